@@ -1,0 +1,3 @@
+Partial Public Class FloorPlanForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class GeneralSettingsForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class GeneralSettingsForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents btnBrowseDownloadBookingSavePath As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents cboDownloadBookingOption As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents lblDownloadBookingText As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblSelectOption As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents chkAskPaymentOnCheckIn As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkAllowCheckOutWithAuthorizedPayment As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkAmountReceiveDenomination As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents hgDisplayRates As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents chkPetRate As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkInfantRate As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkChildRate As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkTeenRate As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkAdultRate As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents kgrpDefaultCCChargeMethod As ComponentFactory.Krypton.Toolkit.KryptonGroup
+    Friend WithEvents lblDefaultCCChargeMethod As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents btnNewDayReportPrint As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnNewDayReportEmail As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents lblReservationYears1 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgDefault As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents lblDefaultReservationStatus As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents KryptonBorderEdge15 As ComponentFactory.Krypton.Toolkit.KryptonBorderEdge
+    Friend WithEvents lblDefaultPlanType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblDefaultStayDays As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblDefaultStayHours As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgDisplayRoomImages As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents lblHourlyCheckOutSound As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblFolioNumber As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgListViewFontStyle As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents txtFont As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents btnSelectFont As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents btnDefaultFontStyle As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents hgTapeChartFontStyle As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents txtTapChartFont As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents btnTapChartSelectFont As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents btnTapChartDefaultFont As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents chkShowGuestSearchHistory As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents hgRateOption As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents cboRateApplyOption As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents hgCloudTime As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents cboTimeDifference As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents cboSign As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents lblFiscalYear As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblCloudServerTime As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents chkShowUnitTypeForeColor As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkCRSAutoBookingToReservation As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents txtFranchiseFolioTitle As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblFranchiseFolioCaption As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents cboAuthCheckInChargeType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents chkShowGuestDataVerification As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+End Class

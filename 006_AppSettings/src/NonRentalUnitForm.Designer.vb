@@ -1,0 +1,160 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class NonRentalUnitForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(NonRentalUnitForm))
+        Me.pnlBottom = New ComponentFactory.Krypton.Toolkit.KryptonPanel
+        Me.btnCopy = New ComponentFactory.Krypton.Toolkit.KryptonButton
+        Me.btnAdd = New ComponentFactory.Krypton.Toolkit.KryptonButton
+        Me.btnEdit = New ComponentFactory.Krypton.Toolkit.KryptonButton
+        Me.btnDelete = New ComponentFactory.Krypton.Toolkit.KryptonButton
+        Me.btnClose = New ComponentFactory.Krypton.Toolkit.KryptonButton
+        Me.pnlMain = New ComponentFactory.Krypton.Toolkit.KryptonPanel
+        Me.hgNonRentalUnit = New ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+        Me.chkAll = New ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+        Me.dgList = New ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+        CType(Me.pnlBottom, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlBottom.SuspendLayout()
+        CType(Me.pnlMain, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlMain.SuspendLayout()
+        CType(Me.hgNonRentalUnit, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.hgNonRentalUnit.Panel, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.hgNonRentalUnit.Panel.SuspendLayout()
+        CType(Me.dgList, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'pnlBottom
+        '
+        Me.pnlBottom.Controls.Add(Me.btnCopy)
+        Me.pnlBottom.Controls.Add(Me.btnAdd)
+        Me.pnlBottom.Controls.Add(Me.btnEdit)
+        Me.pnlBottom.Controls.Add(Me.btnDelete)
+        Me.pnlBottom.Controls.Add(Me.btnClose)
+        resources.ApplyResources(Me.pnlBottom, "pnlBottom")
+        Me.pnlBottom.Name = "pnlBottom"
+        '
+        'btnCopy
+        '
+        resources.ApplyResources(Me.btnCopy, "btnCopy")
+        Me.btnCopy.Name = "btnCopy"
+        Me.btnCopy.Values.Text = resources.GetString("btnCopy.Values.Text")
+        '
+        'btnAdd
+        '
+        resources.ApplyResources(Me.btnAdd, "btnAdd")
+        Me.btnAdd.Name = "btnAdd"
+        Me.btnAdd.Values.Text = resources.GetString("btnAdd.Values.Text")
+        '
+        'btnEdit
+        '
+        resources.ApplyResources(Me.btnEdit, "btnEdit")
+        Me.btnEdit.Name = "btnEdit"
+        Me.btnEdit.Values.Text = resources.GetString("btnEdit.Values.Text")
+        '
+        'btnDelete
+        '
+        resources.ApplyResources(Me.btnDelete, "btnDelete")
+        Me.btnDelete.Name = "btnDelete"
+        Me.btnDelete.Values.Text = resources.GetString("btnDelete.Values.Text")
+        '
+        'btnClose
+        '
+        Me.btnClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.btnClose, "btnClose")
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Values.Text = resources.GetString("btnClose.Values.Text")
+        '
+        'pnlMain
+        '
+        Me.pnlMain.Controls.Add(Me.hgNonRentalUnit)
+        resources.ApplyResources(Me.pnlMain, "pnlMain")
+        Me.pnlMain.Name = "pnlMain"
+        '
+        'hgNonRentalUnit
+        '
+        resources.ApplyResources(Me.hgNonRentalUnit, "hgNonRentalUnit")
+        Me.hgNonRentalUnit.HeaderVisiblePrimary = False
+        Me.hgNonRentalUnit.Name = "hgNonRentalUnit"
+        '
+        'hgNonRentalUnit.Panel
+        '
+        Me.hgNonRentalUnit.Panel.Controls.Add(Me.chkAll)
+        Me.hgNonRentalUnit.Panel.Controls.Add(Me.dgList)
+        Me.hgNonRentalUnit.ValuesPrimary.Image = Nothing
+        Me.hgNonRentalUnit.ValuesSecondary.Heading = resources.GetString("hgNonRentalUnit.ValuesSecondary.Heading")
+        '
+        'chkAll
+        '
+        resources.ApplyResources(Me.chkAll, "chkAll")
+        Me.chkAll.Name = "chkAll"
+        Me.chkAll.Values.Text = resources.GetString("chkAll.Values.Text")
+        '
+        'dgList
+        '
+        Me.dgList.AllowUserToAddRows = False
+        Me.dgList.AllowUserToDeleteRows = False
+        resources.ApplyResources(Me.dgList, "dgList")
+        Me.dgList.GridStyles.Style = ComponentFactory.Krypton.Toolkit.DataGridViewStyle.Sheet
+        Me.dgList.GridStyles.StyleBackground = ComponentFactory.Krypton.Toolkit.PaletteBackStyle.GridBackgroundSheet
+        Me.dgList.GridStyles.StyleColumn = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
+        Me.dgList.GridStyles.StyleDataCells = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
+        Me.dgList.GridStyles.StyleRow = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
+        Me.dgList.HideOuterBorders = True
+        Me.dgList.Name = "dgList"
+        Me.dgList.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        Me.dgList.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.dgList.StandardTab = True
+        Me.dgList.StateNormal.Background.Color1 = System.Drawing.Color.White
+        '
+        'UF_RentalUnit
+        '
+        Me.AcceptButton = Me.btnAdd
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.CancelButton = Me.btnClose
+        Me.Controls.Add(Me.pnlMain)
+        Me.Controls.Add(Me.pnlBottom)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "UF_RentalUnit"
+        Me.ShowInTaskbar = False
+        CType(Me.pnlBottom, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlBottom.ResumeLayout(False)
+        CType(Me.pnlMain, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlMain.ResumeLayout(False)
+        CType(Me.hgNonRentalUnit.Panel, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.hgNonRentalUnit.Panel.ResumeLayout(False)
+        CType(Me.hgNonRentalUnit, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dgList, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents pnlBottom As ComponentFactory.Krypton.Toolkit.KryptonPanel
+    Friend WithEvents btnAdd As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnEdit As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnDelete As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnClose As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents pnlMain As ComponentFactory.Krypton.Toolkit.KryptonPanel
+    Friend WithEvents hgNonRentalUnit As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents chkAll As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents dgList As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents btnCopy As ComponentFactory.Krypton.Toolkit.KryptonButton
+End Class

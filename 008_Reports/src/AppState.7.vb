@@ -1,0 +1,430 @@
+#Region " Imports "
+
+Imports System.Data.SqlClient
+Imports ELTETIX.Libraries.Enumerations
+
+#End Region
+
+Partial Module AppState
+
+    Public AllPrivilegesGranted As Boolean
+
+    Public Privilege70Held As Integer
+
+    'Licensed Privileges ---------------
+
+
+    Public Function ValidateKey(ByVal key As String) As Boolean
+        Dim query As String = ""
+        Try
+            EnforceLicense()
+            query = """" & key & "."
+
+            Dim found As Boolean = DatabaseModule.QueryHasRows(query)
+            If Not found Then zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1151, "").Replace("[AppName]", AppName), AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop)
+
+            Return found
+
+        Catch ex As Exception
+            HandleError(_errorPrefix & "ValidateKey", ex.Message, "")
+            Return False
+        End Try
+
+    End Function
+
+    Public Sub ShowTreeView()
+        Dim repository As New BillingRepository
+        repository.LoadCategoryTree(Hosting.MyServices.Forms.GetMainForm().trDisplayDays, Hosting.MyServices.Forms.GetMainForm().IconTreeView)
+        repository = Nothing
+    End Sub
+    Public Function EnforceLicense(Optional ByVal mode As Integer = 0) As Boolean
+        Try
+            Dim query As String = """" & CurrentUserName & """."
+
+            Dim notFound As Boolean = Not DatabaseModule.QueryHasRows(query)
+
+            If notFound Then
+                If mode = 0 Then
+                    MessageBox.Show(Hosting.MyServices.Forms.GetMainForm(), MessageCatalog.GetMessage(1142, ""), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End
+                ElseIf CurrentMode = "" Then
+                    MessageBox.Show(Hosting.MyServices.Forms.GetMainForm(), MessageCatalog.GetMessage(1143, ""), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End
+                Else
+                    MessageBox.Show(Hosting.MyServices.Forms.GetMainForm(), """[AppName]"" is either being used by another computer or due to an unexpected shutdown, an unknown error occured. Consult Contoso Technical Help Desk to resolve this issue.".Replace("[AppName]", AppTitle), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End
+                End If
+                Hosting.MyServices.Forms.GetMainForm().mnuExit_Click(New Object(), New EventArgs())
+
+                Hosting.MyServices.Forms.GetMainForm().Close()
+                Exit Function
+            End If
+            Return notFound
+        Catch ex As Exception
+            HandleError(_errorPrefix & "EnforceLicense", ex.Message, "")
+            Return False
+        End Try
+    End Function
+
+    Public Sub LoadPrivileges()
+        Dim sql As String = ""
+        Dim cmd As SqlCommand = Nothing
+        Dim reader As SqlDataReader = Nothing
+
+        Try
+            If (AllPrivilegesGranted) Then
+                ConfigValue01 = 1
+                ConfigValue02 = 1
+                ConfigValue03 = 1
+                ConfigValue04 = 1
+                ConfigValue05 = 1
+                ConfigValue06 = 1
+                ConfigValue07 = 1
+                ConfigValue08 = 1
+                ConfigValue10 = 1
+                ConfigValue11 = 1
+                ConfigValue12 = 1
+                ConfigValue13 = 1
+                ConfigValue14 = 1
+                ConfigValue15 = 1
+                ConfigValue16 = 1
+                ConfigValue17 = 1
+                ConfigValue18 = 1
+                ConfigValue19 = 1
+                ConfigValue20 = 1
+                ConfigValue21 = 1
+                ConfigValue22 = 1
+                ConfigValue23 = 1
+                ConfigValue25 = 1
+                ConfigValue26 = 1
+                ConfigValue30 = 1
+                ConfigValue31 = 1
+                ConfigValue32 = 1
+                ConfigValue33 = 1
+                ConfigValue34 = 1
+                ConfigValue55 = 1
+                ConfigValue27 = 1
+                ConfigValue28 = 1
+                ConfigValue29 = 1
+                IndentLevel = 1
+                MarginLeft = 1
+                MarginRight = 1
+                ConfigValue37 = 1
+                ConfigValue38 = 1
+                ConfigValue39 = 1
+                ConfigValue40 = 1
+                ConfigValue41 = 1
+                ConfigValue42 = 1
+                ConfigValue43 = 1
+                ConfigValue44 = 1
+                ConfigValue45 = 1
+                ConfigValue46 = 1
+                ConfigValue47 = 1
+                ConfigValue48 = 1
+                ConfigValue99 = 1
+                ConfigValue100 = 1
+                ConfigValue101 = 1
+                ConfigValue49 = 1
+                ConfigValue50 = 1
+                ConfigValue51 = 1
+                ConfigValue35 = 1
+                Privilege54Held = 1
+                MaxWidth = 1
+                MinWidth = 1
+                ConfigValue52 = 1
+                ConfigValue53 = 1
+                ConfigValue54 = 1
+                ConfigValue36 = 1
+                ConfigValue24 = 1
+
+                MapVersion = 1
+                Privilege65Held = 1
+                ColumnOffset = 1
+                PageNumber = 1
+                PageCount = 1
+                PageIndex = 1
+                LineNumber = 1
+                ParagraphCount = 1
+                ConfigValue09 = 1
+
+                Privilege68Held = 1
+                CharCount = 1
+                Privilege70Held = 1
+                Privilege71Held = 1
+            Else
+                ConfigValue01 = 0
+                ConfigValue02 = 0
+                ConfigValue03 = 0
+                ConfigValue04 = 0
+                ConfigValue05 = 0
+                ConfigValue06 = 0
+                ConfigValue07 = 0
+                ConfigValue08 = 0
+                ConfigValue10 = 0
+                ConfigValue11 = 0
+                ConfigValue12 = 0
+                ConfigValue13 = 0
+                ConfigValue14 = 0
+                ConfigValue15 = 0
+                ConfigValue16 = 0
+                ConfigValue17 = 0
+                ConfigValue18 = 0
+                ConfigValue19 = 0
+                ConfigValue20 = 0
+                ConfigValue21 = 0
+                ConfigValue22 = 0
+                ConfigValue23 = 0
+                ConfigValue25 = 0
+                ConfigValue26 = 0
+                ConfigValue30 = 0
+                ConfigValue31 = 0
+                ConfigValue32 = 0
+                ConfigValue33 = 0
+                ConfigValue34 = 0
+                ConfigValue55 = 0
+                ConfigValue27 = 0
+                ConfigValue28 = 0
+                ConfigValue29 = 0
+                IndentLevel = 0
+                MarginLeft = 0
+                MarginRight = 0
+                ConfigValue37 = 0
+                ConfigValue38 = 0
+                ConfigValue39 = 0
+                ConfigValue40 = 0
+                ConfigValue41 = 0
+                ConfigValue42 = 0
+                ConfigValue43 = 0
+                ConfigValue44 = 0
+                ConfigValue45 = 0
+                ConfigValue46 = 0
+                ConfigValue47 = 0
+                ConfigValue48 = 0
+                ConfigValue99 = 0
+                ConfigValue100 = 0
+                ConfigValue101 = 0
+                ConfigValue49 = 0
+                ConfigValue50 = 0
+                ConfigValue51 = 0
+                ConfigValue35 = 0
+                Privilege54Held = 0
+                MinWidth = 0
+                MaxWidth = 0
+                ConfigValue52 = 0
+                ConfigValue53 = 0
+                ConfigValue54 = 0
+                ConfigValue36 = 0
+                ConfigValue24 = 0
+
+                MapVersion = 0
+                Privilege65Held = 0
+                ColumnOffset = 0
+                PageNumber = 0
+                PageCount = 0
+                PageIndex = 0
+                LineNumber = 0
+                ParagraphCount = 0
+                ConfigValue09 = 0
+
+                Privilege68Held = 0
+                CharCount = 0
+                Privilege70Held = 0
+                Privilege71Held = 0
+            End If
+
+            cmd = New SqlCommand
+
+            sql = "SELECT * FROM [tblGroupPrivileges] WHERE [GroupID]=@GroupID ORDER BY [PrivilegeID]"
+
+            With cmd
+                .CommandText = sql
+                .Connection = DbConnection
+                .CommandType = CommandType.Text
+                .Parameters.AddWithValue("@GroupID", ClientModuleId)
+                reader = .ExecuteReader
+            End With
+
+            If reader.HasRows Then
+                While reader.Read
+                    Select Case reader("PrivilegeID")
+                        Case gEnumPrivileges.ptAddPatient
+                            ConfigValue01 = 1
+                        Case gEnumPrivileges.ptEditPatient
+                            ConfigValue02 = 1
+                        Case gEnumPrivileges.ptViewPatient
+                            ConfigValue03 = 1
+                        Case gEnumPrivileges.ptAddAdmission
+                            ConfigValue04 = 1
+                        Case gEnumPrivileges.ptEditAdmission
+                            ConfigValue05 = 1
+                        Case gEnumPrivileges.ptViewAdmission
+                            ConfigValue06 = 1
+                        Case gEnumPrivileges.ptAddCaseManager
+                            ConfigValue07 = 1
+                        Case gEnumPrivileges.ptListCaseManagers
+                            ConfigValue08 = 1
+                        Case gEnumPrivileges.ptViewOutcomes
+                            MinWidth = 1
+                        Case gEnumPrivileges.ptViewAssessmentsandFields
+                            MaxWidth = 1
+                        Case gEnumPrivileges.ptForms_ViewFlowsheet
+                            ConfigValue09 = 1
+                        Case gEnumPrivileges.ptAddForm
+                            ConfigValue10 = 1
+                        Case gEnumPrivileges.ptEditForm
+                            ConfigValue11 = 1
+                        Case gEnumPrivileges.ptForms_ViewDischarge
+                            ConfigValue12 = 1
+                        Case gEnumPrivileges.ptAddSection
+                            ConfigValue13 = 1
+                        Case gEnumPrivileges.ptAddField
+                            ConfigValue14 = 1
+                        Case gEnumPrivileges.ptEditField
+                            ConfigValue15 = 1
+                        Case gEnumPrivileges.ptDeleteField
+                            ConfigValue16 = 1
+                        Case gEnumPrivileges.ptEditFieldProperty
+                            ConfigValue17 = 1
+                        Case gEnumPrivileges.ptAddReference
+                            ConfigValue18 = 1
+                        Case gEnumPrivileges.ptDeleteSection
+                        Case gEnumPrivileges.ptEditReference
+                            ConfigValue19 = 1
+                        Case gEnumPrivileges.ptDeleteReference
+                            ConfigValue20 = 1
+                        Case gEnumPrivileges.ptModifyListData
+                            ConfigValue21 = 1
+                        Case gEnumPrivileges.ptVersionUpdate
+                            ConfigValue22 = 1
+                        Case gEnumPrivileges.ptDeleteForm
+                            ConfigValue23 = 1
+                        Case gEnumPrivileges.ptReporting_DesignCustomData
+                            ConfigValue25 = 1
+                        Case gEnumPrivileges.ptReporting_DesignCustomDataWithCode
+                            ConfigValue26 = 1
+                        Case gEnumPrivileges.ptReporting_Fields
+                            ConfigValue30 = 1
+                        Case gEnumPrivileges.ptReporting_DynaForms
+                            ConfigValue31 = 1
+                        Case gEnumPrivileges.ptReporting_Forms
+                            ConfigValue32 = 1
+                        Case gEnumPrivileges.ptReporting_FilteredData
+                            ConfigValue33 = 1
+                        Case gEnumPrivileges.ptReporting_Demographic
+                            ConfigValue34 = 1
+                        Case gEnumPrivileges.ptMenu_ToolsBar
+                            ConfigValue55 = 1
+                        Case gEnumPrivileges.ptMenu_EditPatientData
+                            ConfigValue27 = 1
+                        Case gEnumPrivileges.ptMenu_ViewPatientHistory
+                            ConfigValue28 = 1
+                        Case gEnumPrivileges.ptMenu_RemovePatientSession
+                            ConfigValue29 = 1
+                        Case gEnumPrivileges.ptMenu_UpgradeDatabase
+                            MarginRight = 1
+                        Case gEnumPrivileges.ptConfigurationls_Integration
+                            ConfigValue37 = 1
+                        Case gEnumPrivileges.ptAddQuestionMark
+                            ConfigValue38 = 1
+                        Case gEnumPrivileges.ptEditQuestionMark
+                            ConfigValue39 = 1
+                        Case gEnumPrivileges.ptViewPatientQuestionMark
+                            ConfigValue40 = 1
+                        Case gEnumPrivileges.ptAddScratchPad
+                            ConfigValue41 = 1
+                        Case gEnumPrivileges.ptEditScratchPad
+                            ConfigValue42 = 1
+                        Case gEnumPrivileges.ptViewPatientScratchPad
+                            ConfigValue43 = 1
+                        Case gEnumPrivileges.ptAddAttachment
+                            ConfigValue44 = 1
+                        Case gEnumPrivileges.ptEditAttachment
+                            ConfigValue45 = 1
+                        Case gEnumPrivileges.ptViewAttachment
+                            ConfigValue46 = 1
+                        Case gEnumPrivileges.ptAddBillingData
+                            ConfigValue47 = 1
+                        Case gEnumPrivileges.ptEditBillingData
+                            ConfigValue48 = 1
+                        Case gEnumPrivileges.ptViewBillingData
+                            ConfigValue99 = 1
+                        Case gEnumPrivileges.ptAddNarratice
+                            ConfigValue100 = 1
+                        Case gEnumPrivileges.ptEditNarratice
+                            ConfigValue101 = 1
+                        Case gEnumPrivileges.ptViewNarratice
+                            ConfigValue49 = 1
+                        Case gEnumPrivileges.ptPatientSignOn
+                            ConfigValue50 = 1
+                        Case gEnumPrivileges.ptPrintForms
+                            ConfigValue51 = 1
+                        Case gEnumPrivileges.ptConfigurationls_DorlaTor
+                            ConfigValue35 = 1
+                        Case gEnumPrivileges.ptConfigurationls_BELBEMEX
+                            Privilege54Held = 1
+                        Case gEnumPrivileges.ptRequireModifydata
+                            ConfigValue52 = 1
+                        Case gEnumPrivileges.ptRequireSendData
+                            ConfigValue53 = 1
+                        Case gEnumPrivileges.ptRequireIntegratedData
+                            ConfigValue54 = 1
+                        Case gEnumPrivileges.ptRPTDisplayBRIVAVIOMambersnCO
+                            ConfigValue36 = 1
+                        Case gEnumPrivileges.ptDisplaytherapy
+                            ConfigValue24 = 1
+
+                        Case gEnumPrivileges.ptMenu_File
+                            MapVersion = 1
+                        Case gEnumPrivileges.ptMenu_Tools
+                            Privilege65Held = 1
+                        Case gEnumPrivileges.ptMenu_Reports
+                            ColumnOffset = 1
+                        Case gEnumPrivileges.ptMenu_Import
+                            PageNumber = 1
+                        Case gEnumPrivileges.ptMenu_Export
+                            PageCount = 1
+                        Case gEnumPrivileges.ptMenu_Send
+                            PageIndex = 1
+                        Case gEnumPrivileges.ptMenu_QuickLink
+                            LineNumber = 1
+                        Case gEnumPrivileges.tbOpenPatient
+                            ParagraphCount = 1
+                        Case gEnumPrivileges.mPreviewPaperform
+                            Privilege68Held = 1
+                        Case gEnumPrivileges.mDataPrint
+                            CharCount = 1
+                        Case gEnumPrivileges.mPaperForms
+                            Privilege70Held = 1
+                        Case gEnumPrivileges.ptMenu_Reports_CaseloadforAllProgram
+                            Privilege71Held = 1
+                        Case gEnumPrivileges.ptMenu_Reports_CaseloadforGarvoVo
+                            IndentLevel = 1
+                        Case gEnumPrivileges.ptMenu_Reports_Collection
+                            MarginLeft = 1
+
+                    End Select
+                End While
+            End If
+
+            reader.Close()
+            Exit Sub
+        Catch ex As SqlException
+            HandleError(_errorPrefix & "LoadPrivileges", ex.Message, "")
+
+        Catch ex As Exception
+            HandleError(_errorPrefix & "LoadPrivileges", ex.Message, "")
+        Finally
+            If Not IsNothing(reader) Then
+                If Not reader.IsClosed Then reader.Close()
+                reader = Nothing
+            End If
+
+            If Not IsNothing(cmd) Then
+                cmd.Parameters.Clear()
+                cmd = Nothing
+            End If
+
+        End Try
+    End Sub
+
+End Module

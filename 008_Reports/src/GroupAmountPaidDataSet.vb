@@ -1,0 +1,2 @@
+Partial Class GroupAmountPaidDataSet
+End Class

@@ -1,0 +1,54 @@
+Partial Class GuestCheckInForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents btnDocumentEdit As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnDocumentDelete As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents chkAll As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents hgStay As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents dtpOutDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpInDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblInDate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblOutDate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblNoOfDays As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgUnitOperation As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents chkIsMicroUnitAvailable As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents lblUnitComment As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtUnitComment As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents cboUnit As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents btnUnitProperties As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents cboPlanType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents txtPlanDays As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents cboUnitType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents cboFloor As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents cboBuilding As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents lblPlanType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblUnitType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblFloor As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblBuilding As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lnkNoOfGuest As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lblUnit As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgSummary As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents dgDocumentType As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents btnHourlyRental As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestSwipe As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents timerSwipeCard As System.Windows.Forms.Timer
+    Friend WithEvents btnGuestSearch As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestScanID As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestScanPassport As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents dgSummary As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents cboMicroUnit As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents btnMicroUnitProperties As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents picLeft As System.Windows.Forms.PictureBox
+    Friend WithEvents nduNoOfDays As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents nduNoOfHours As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents nduNoofGuest As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents cboPrimary As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents chkPrimary As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents txtCountry As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtZipCode As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtState As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtCity As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtSwipeCard As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+End Class

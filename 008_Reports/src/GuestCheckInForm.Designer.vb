@@ -1,0 +1,56 @@
+Partial Class GuestCheckInForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents cmsEmail As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmBusinessEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomeEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents cmsPhoneNo As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmBusinessPhoneNo1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmBusinessPhoneNo2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmBusinessFaxNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomePhoneNo1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomePhoneNo2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomeFaxNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmMobileNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherPhoneNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherFaxNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsAddress As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmBusinessAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomeAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents hgGuestInstruction As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents hgGuestInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents txtEmail As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtPhoneNumber As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents chkPrimaryAddress As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents btnCompany As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnFullName As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnPhone As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnEmail As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnAddress As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents chkPrimaryEmail As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkPrimaryPhoneNo As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents txtStreet As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblContactInfo As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtCompanyName As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtFullName As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents gbGuestPicture As ComponentFactory.Krypton.Toolkit.KryptonGroup
+    Friend WithEvents picGuestPicture As PictureBox
+    Friend WithEvents hgButtons As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnBack As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnClose As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnNext As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents hgDocumentVehicle As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents KryptonLabel1 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents KryptonBorderEdge1 As ComponentFactory.Krypton.Toolkit.KryptonBorderEdge
+    Friend WithEvents hgVehicleInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnVehicleAdd As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnVehicleEdit As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnVehicleDelete As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents chkAllVehicle As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents dgVehicleDetail As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents hgDocumentInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnDocumentAdd As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+End Class

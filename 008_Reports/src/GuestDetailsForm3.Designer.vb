@@ -1,0 +1,53 @@
+Partial Class GuestDetailsForm3
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents cmsPhoneNo As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmBusinessPhoneNo1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmBusinessPhoneNo2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmBusinessFaxNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomePhoneNo1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomePhoneNo2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomeFaxNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmMobileNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherPhoneNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherFaxNo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsAddress As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmBusinessAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomeAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsEmail As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmBusinessEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmHomeEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmOtherEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents gbButtons As ComponentFactory.Krypton.Toolkit.KryptonGroup
+    Friend WithEvents btnSave As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnSaveClose As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnCancel As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents hgMain As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents hgDocumentInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnDocumentAdd As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnDocumentEdit As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnDocumentDelete As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents hgVehicleInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnVehicleAdd As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnVehicleEdit As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnVehicleDelete As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents txtFullName As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents cboContactCategory As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents picGuestPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents txtCompanyName As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblContactInfo As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtPhoneNumber As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtEmail As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtStreet As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents chkPrimaryPhoneNo As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkPrimaryEmail As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents btnAddress As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnEmail As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnPhone As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnFullName As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnCompany As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents chkPrimaryAddress As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkVehicleAll As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents dgVehicleDetail As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+End Class

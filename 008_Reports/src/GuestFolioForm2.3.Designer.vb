@@ -1,0 +1,62 @@
+Partial Class GuestFolioForm2
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents tsmPayment As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtFolioNumber As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblFolioNumber As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents tsSepFolio1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsEmailFolio As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsEMailReservationConfirmation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtFranchiseFolio As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblFranchiseFolio As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents tsSepFolio2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsPreviewResConfirmation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsPrintAllFolio As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsPrintAllResConfirmation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsSepFolio4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tpgUnit As ComponentFactory.Krypton.Navigator.KryptonPage
+
+    Friend WithEvents tbGuestInfo As ComponentFactory.Krypton.Navigator.KryptonNavigator
+    Friend WithEvents tbpGroupInfo As ComponentFactory.Krypton.Navigator.KryptonPage
+    Friend WithEvents hgUnitPlanInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnMultipleRate As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents txtTotalAmtPaid_Authorized As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalOtherChargesAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents cboPlanType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents txtDiscountAmount As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtBalanceAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalAmtPaid As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblExpiryDate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtTotalOccupancyTaxAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents dtpExpiryDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txtTotalOccupancyChargeAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtRatePeriod As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalRentAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblTotalAmountPaid_authorized As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblPlanType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgGroupMembers As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnCheckOut As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnCheckIn As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnReservation As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnBooking As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnOperation As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnAdd As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnEdit As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnRemove As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnCancel As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnPrintMember As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGroupMembersMinMax As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents chkAll As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents dgGroupMembers As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents chkBox As ComponentFactory.Krypton.Toolkit.KryptonDataGridViewCheckBoxColumn
+    Friend WithEvents colUnit As ComponentFactory.Krypton.Toolkit.KryptonDataGridViewTextBoxColumn
+    Friend WithEvents colBalance As ComponentFactory.Krypton.Toolkit.KryptonDataGridViewTextBoxColumn
+    Friend WithEvents lblTotlRental As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lnkDiscount As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lblTotal As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents chkOccupancyTaxCount As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents lnklblTaxRemark As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lnkRatePeriod As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lnkAmountPaid As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+End Class

@@ -1,0 +1,53 @@
+Partial Class GuestFolioForm2
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents lnkOtherCharges As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lblBalance As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblTotlCharges As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgStayInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents ButtonSpecHeaderGroup1 As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents nduNoOfDays As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents nduNoOfHours As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
+    Friend WithEvents lblNoofDays As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents dtpOutDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpInDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents hgGuestInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnGuestSearch As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestSwipe As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestScanID As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestScanPassport As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestSignature As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents hgDocumentInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnDocumentAdd As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnDocumentEdit As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnDocumentDelete As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents chkAllDoc As System.Windows.Forms.CheckBox
+    Friend WithEvents dgDocumentType As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents lblGroupName As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtCountry As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtZipCode As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents btnGetZipData As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents txtState As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtCity As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents chkPrimary As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents cboPrimary As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents txtRemark As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents btnRemark As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents gbGuestPicture As ComponentFactory.Krypton.Toolkit.KryptonGroup
+    Friend WithEvents picGuestPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents txtEmail As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtPhoneNumber As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents cboBusinessSourceCategory As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents btnBusinessSource As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnFullName As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnPhone As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnEmail As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnAddress As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents chkPrimaryEmail As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkPrimaryPhoneNo As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents txtStreet As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblContactInfo As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtGroupName As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+End Class

@@ -1,0 +1,135 @@
+Imports ComponentFactory.Krypton.Toolkit
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class RecordConsolidationDialog
+    Inherits KryptonForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Krypton Components
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Krypton Components
+    'It can be modified using the Krypton Component Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(RecordConsolidationDialog))
+        Me.gbButtons = New ComponentFactory.Krypton.Toolkit.KryptonGroup()
+        Me.btnMasterRec = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.btnConsolidate = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.btnClose = New ComponentFactory.Krypton.Toolkit.KryptonButton()
+        Me.gbMain = New ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup()
+        Me.dgList = New ComponentFactory.Krypton.Toolkit.KryptonDataGridView()
+        CType(Me.gbButtons, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gbButtons.Panel, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.gbButtons.Panel.SuspendLayout()
+        Me.gbButtons.SuspendLayout()
+        CType(Me.gbMain, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gbMain.Panel, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.gbMain.Panel.SuspendLayout()
+        Me.gbMain.SuspendLayout()
+        CType(Me.dgList, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'gbButtons
+        '
+        resources.ApplyResources(Me.gbButtons, "gbButtons")
+        Me.gbButtons.GroupBackStyle = ComponentFactory.Krypton.Toolkit.PaletteBackStyle.GroupToolRibbon
+        Me.gbButtons.Name = "gbButtons"
+        '
+        'gbButtons.Panel
+        '
+        Me.gbButtons.Panel.Controls.Add(Me.btnMasterRec)
+        Me.gbButtons.Panel.Controls.Add(Me.btnConsolidate)
+        Me.gbButtons.Panel.Controls.Add(Me.btnClose)
+        '
+        'btnMasterRec
+        '
+        resources.ApplyResources(Me.btnMasterRec, "btnMasterRec")
+        Me.btnMasterRec.Name = "btnMasterRec"
+        Me.btnMasterRec.Values.Text = resources.GetString("btnMasterRec.Values.Text")
+        '
+        'btnConsolidate
+        '
+        resources.ApplyResources(Me.btnConsolidate, "btnConsolidate")
+        Me.btnConsolidate.Name = "btnConsolidate"
+        Me.btnConsolidate.Values.Text = resources.GetString("btnConsolidate.Values.Text")
+        '
+        'btnClose
+        '
+        Me.btnClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.btnClose, "btnClose")
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Values.Text = resources.GetString("btnClose.Values.Text")
+        '
+        'gbMain
+        '
+        resources.ApplyResources(Me.gbMain, "gbMain")
+        Me.gbMain.HeaderVisiblePrimary = False
+        Me.gbMain.Name = "gbMain"
+        '
+        'gbMain.Panel
+        '
+        Me.gbMain.Panel.Controls.Add(Me.dgList)
+        Me.gbMain.ValuesPrimary.Heading = resources.GetString("gbMain.ValuesPrimary.Heading")
+        Me.gbMain.ValuesPrimary.Image = Nothing
+        Me.gbMain.ValuesSecondary.Description = resources.GetString("gbMain.ValuesSecondary.Description")
+        Me.gbMain.ValuesSecondary.Heading = resources.GetString("gbMain.ValuesSecondary.Heading")
+        '
+        'dgList
+        '
+        Me.dgList.AllowUserToAddRows = False
+        Me.dgList.AllowUserToDeleteRows = False
+        resources.ApplyResources(Me.dgList, "dgList")
+        Me.dgList.GridStyles.Style = ComponentFactory.Krypton.Toolkit.DataGridViewStyle.Sheet
+        Me.dgList.GridStyles.StyleBackground = ComponentFactory.Krypton.Toolkit.PaletteBackStyle.GridBackgroundSheet
+        Me.dgList.GridStyles.StyleColumn = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
+        Me.dgList.GridStyles.StyleDataCells = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
+        Me.dgList.GridStyles.StyleRow = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
+        Me.dgList.HideOuterBorders = True
+        Me.dgList.Name = "dgList"
+        Me.dgList.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.dgList.StandardTab = True
+        Me.dgList.StateNormal.Background.Color1 = System.Drawing.Color.White
+        '
+        'RecordConsolidationDialog
+        '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.CancelButton = Me.btnClose
+        resources.ApplyResources(Me, "$this")
+        Me.Controls.Add(Me.gbMain)
+        Me.Controls.Add(Me.gbButtons)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "RecordConsolidationDialog"
+        Me.ShowInTaskbar = False
+        CType(Me.gbButtons.Panel, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.gbButtons.Panel.ResumeLayout(False)
+        CType(Me.gbButtons, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.gbButtons.ResumeLayout(False)
+        CType(Me.gbMain.Panel, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.gbMain.Panel.ResumeLayout(False)
+        CType(Me.gbMain, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.gbMain.ResumeLayout(False)
+        CType(Me.dgList, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents gbButtons As ComponentFactory.Krypton.Toolkit.KryptonGroup
+    Friend WithEvents btnMasterRec As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnConsolidate As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnClose As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents gbMain As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents dgList As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+End Class

@@ -1,0 +1,54 @@
+Partial Class ReservationForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents tsBooking As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsExpressBooking As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsComplimentaryBooking As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BottomToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents TopToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents RightToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents LeftToolStripPanel As System.Windows.Forms.ToolStripPanel
+    Friend WithEvents ContentPanel As System.Windows.Forms.ToolStripContentPanel
+    Friend WithEvents tsPreviewFolio1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KrypSwipeCard As ComponentFactory.Krypton.Toolkit.KryptonCommand
+    Friend WithEvents KrypSearchGuest As ComponentFactory.Krypton.Toolkit.KryptonCommand
+    Friend WithEvents KrypScanID As ComponentFactory.Krypton.Toolkit.KryptonCommand
+    Friend WithEvents KrypScanPassport As ComponentFactory.Krypton.Toolkit.KryptonCommand
+    Friend WithEvents KrypGuestSignature As ComponentFactory.Krypton.Toolkit.KryptonCommand
+    Friend WithEvents tsPreviewFolio2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents hgGuestInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents chkPrimaryAddress As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents btnCompany As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnFullName As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnPhone As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnEmail As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnAddress As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents chkPrimaryEmail As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents chkPrimaryPhoneNo As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents txtEmail As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtStreet As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtPhoneNumber As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblContactInfo As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtCompanyName As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtFullName As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents picGuestPicture As System.Windows.Forms.PictureBox
+    Friend WithEvents btnBusinessSource As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents hgDocumentInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents btnDocumentAdd As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnDocumentEdit As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnDocumentDelete As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents chkAll As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents dgDocumentType As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+    Friend WithEvents gbButtons As ComponentFactory.Krypton.Toolkit.KryptonGroup
+    Friend WithEvents btnClose As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents hgStayInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents dtpOutDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpOutTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpInTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpInDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblNoofDays As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgUnitPlanInfo As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents line2 As ComponentFactory.Krypton.Toolkit.KryptonBorderEdge
+    Friend WithEvents txtRatePeriod As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+End Class

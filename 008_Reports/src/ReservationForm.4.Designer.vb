@@ -1,0 +1,55 @@
+Partial Class ReservationForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents txtTotalOccupancyChargeAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalOccupancyTaxAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalRentAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalOtherChargesAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtTotalAmtPaid As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents txtBalanceAmt As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblTotlCharges As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblBalance As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lnkRatePeriod As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lnkAmountPaid As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lnkOtherCharges As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents btnMultipleRate As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents lnklblTaxRemark As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents chkOccupancyTaxCount As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents lnkNoOfGuest As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents lblBuilding As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblFloor As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblUnitType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblPlanType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblConfirm As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents cboBuilding As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents cboPlanType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents cboUnitType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents cboFloor As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents cboConfirm As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents chkUnitCheckIn As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents cboUnit As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents lblTotal As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lnkDiscount As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
+    Friend WithEvents txtDiscountAmount As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents btnUnitProperties As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents txtFolioNumber As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents lblFolioNumber As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents btnPrint As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnUndo As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnUpdate As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents btnChkIn As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnReservation As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnGuestSearch As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestSwipe As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestScanID As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestScanPassport As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnGuestSignature As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnHourlyRental As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents lblTotlRental As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents txtUnitComment As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+    Friend WithEvents cboMicroUnit As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents btnMicroUnitProperties As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
+    Friend WithEvents chkIsMicroUnitAvailable As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents txtPINnumberUsed As ComponentFactory.Krypton.Toolkit.KryptonTextBox
+End Class

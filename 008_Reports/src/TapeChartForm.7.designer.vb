@@ -1,0 +1,63 @@
+Partial Class TapeChartForm
+    Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
+
+    Friend WithEvents cmsFlashUnit As ComponentFactory.Krypton.Toolkit.KryptonContextMenu
+    Friend WithEvents btnflashUnit As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents btnTapChartViewUnit As ComponentFactory.Krypton.Toolkit.KryptonDropButton
+    Friend WithEvents cmsTapChartUnit As ComponentFactory.Krypton.Toolkit.KryptonContextMenu
+    Friend WithEvents btnBusinessSourceCategory As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton
+    Friend WithEvents btnRateUnitTypeColor As ComponentFactory.Krypton.Navigator.ButtonSpecNavigator
+    Friend WithEvents btnTapChartUnitTypeColor As ComponentFactory.Krypton.Navigator.ButtonSpecNavigator
+    Friend WithEvents btnRateView As ComponentFactory.Krypton.Ribbon.KryptonRibbonQATButton
+    Friend WithEvents tabRateView As ComponentFactory.Krypton.Navigator.KryptonNavigator
+    Friend WithEvents tbpRate As ComponentFactory.Krypton.Navigator.KryptonPage
+    Friend WithEvents flxRate As FlexCell.Grid
+    Friend WithEvents hgRate As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents lblToDate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblFromDate As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblPlanType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents cboRatePlanType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents btnRateShow As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents dtpFlashRateToDate As ComponentFactory.Krypton.Toolkit.KryptonDateTimePicker
+    Friend WithEvents dtpFlashRateFromDate As ComponentFactory.Krypton.Toolkit.KryptonDateTimePicker
+    Friend WithEvents tbpMicroUnitRate As ComponentFactory.Krypton.Navigator.KryptonPage
+    Friend WithEvents flxMicroRate As FlexCell.Grid
+    Friend WithEvents hgMicrounitRate As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents KryptonLabel1 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents KryptonLabel2 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblMicroPlanType As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents cboMicroPlanType As ComponentFactory.Krypton.Toolkit.KryptonComboBox
+    Friend WithEvents btnMicroUnitRateShow As ComponentFactory.Krypton.Toolkit.KryptonButton
+    Friend WithEvents dtpMicroToDate As ComponentFactory.Krypton.Toolkit.KryptonDateTimePicker
+    Friend WithEvents dtpMicroFromDate As ComponentFactory.Krypton.Toolkit.KryptonDateTimePicker
+    Friend WithEvents mnuRateView As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
+    Friend WithEvents btnUnitToolTip As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents lblToolTip As System.Windows.Forms.Label
+    Friend WithEvents btnUnitViewToolTip As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents btnFlashViewTooTip As ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup
+    Friend WithEvents lblBlankArea As System.Windows.Forms.ToolStripStatusLabel
+
+    Friend WithEvents zaldetiaTrackBar1 As ZALDETIA.Controls.TrackBar
+    Friend WithEvents lblTrackBarValue As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnuMonthlySheet_Revenue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGuestListReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMonthlyBusinessSourceReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rCallLogging As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroup
+    Friend WithEvents KryptonRibbonGroupTriple31 As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupTriple
+    Friend WithEvents btnUnPostedCalls As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton
+    Friend WithEvents hgFlashViewChart As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents flxChartGrid As FlexCell.Grid
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuGuestStaySummaryReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuUnitHistoryReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkCurrentStatusInventory As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
+    Friend WithEvents pgBarAvailibilitySummary As System.Windows.Forms.ProgressBar
+    Friend WithEvents rGroupCharts As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroup
+    Friend WithEvents KryptonRibbonGroupTriple32 As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupTriple
+    Friend WithEvents btnADRChart As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton
+    Friend WithEvents btnRevPARChart As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton
+    Friend WithEvents rTabCharts As ComponentFactory.Krypton.Ribbon.KryptonRibbonTab
+    Friend WithEvents mnuAdultChildDetailReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCashiersReport As ToolStripMenuItem
+End Class
