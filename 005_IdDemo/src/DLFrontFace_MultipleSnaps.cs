@@ -83,12 +83,12 @@ namespace IdDemo
             // folder.
             this._InitSDK();
 
-            if (!Directory.Exists(CSSNCore.tempFolderPath))
+            if (!Directory.Exists(OBBETROCore.tempFolderPath))
             {
-                Directory.CreateDirectory(CSSNCore.tempFolderPath);
+                Directory.CreateDirectory(OBBETROCore.tempFolderPath);
             }
 
-            this.txtFilePath.Text = CSSNCore.tempFolderPath + "scannedImage.jpg";
+            this.txtFilePath.Text = OBBETROCore.tempFolderPath + "scannedImage.jpg";
             // The designer leaves this box unchecked, so setting it here fires
             // cbAutoDetectState_CheckedChanged. That handler fills the region, country and state
             // lists at startup.
@@ -100,17 +100,17 @@ namespace IdDemo
             _sLibEx.DefaultScanner = 13;
 
             // Any negative result is shown to the user except -13, which is passed over silently.
-            int ret = _sLibEx.InitLibraryEx(CSSNCore.license, 1, "Utility");
+            int ret = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "Utility");
                if (ret < 0 && ret != -13)
             {
-                Alert(CSSNCore.GetScannerClassError(ret));
+                Alert(OBBETROCore.GetScannerClassError(ret));
             }
 
             // These results are overwritten and never checked.
-            ret = _image.InitLibrary(CSSNCore.license);
-            ret = _idData.InitLibrary(CSSNCore.license);
+            ret = _image.InitLibrary(OBBETROCore.license);
+            ret = _idData.InitLibrary(OBBETROCore.license);
 
-            tsStatuslblScannerName.Text = CSSNConstants.GetScannerNameByType(this._sLib.ScannerType);
+            tsStatuslblScannerName.Text = OBBETROConstants.GetScannerNameByType(this._sLib.ScannerType);
 
             // Each connected scanner is listed by its index as text, and each one is assigned in
             // turn. The combo box is sorted, so its order follows the text order of the indexes.
@@ -151,7 +151,7 @@ namespace IdDemo
                 // A negative state id is reported, but processing still goes on with that id.
                 if (stateId < 0)
                 {
-                    Alert(CSSNCore.GetIdDataClassError(stateId));
+                    Alert(OBBETROCore.GetIdDataClassError(stateId));
                 }
             }
             else
@@ -159,14 +159,14 @@ namespace IdDemo
                 stateId = this._idData.State2Id(this.cboState.Text);
                 if (stateId < 0)
                 {
-                    Alert(CSSNCore.GetIdDataClassError(stateId));
+                    Alert(OBBETROCore.GetIdDataClassError(stateId));
                 }
             }
 
             int ret = this._idData.ProcState(filePath, stateId);
             if (ret < 0)
             {
-                Alert(CSSNCore.GetIdDataClassError(ret));
+                Alert(OBBETROCore.GetIdDataClassError(ret));
             }
 
             // Fields are read only after a successful ProcState, and RefreshData is called first
@@ -203,11 +203,11 @@ namespace IdDemo
                                 "Fee -" + this._idData.Fee + Environment.NewLine +
                                 "Social Security -" + this._idData.SocialSecurity + Environment.NewLine;
 
-                _faceImage = CSSNCore.tempFolderPath + "faceImage" + CSSNCore.imageSuffix;
+                _faceImage = OBBETROCore.tempFolderPath + "faceImage" + OBBETROCore.imageSuffix;
                 ret = this._idData.GetFaceImage(filePath, _faceImage, stateId);
                 if (ret < 0)
                 {
-                    Alert(CSSNCore.GetIdDataClassError(ret));
+                    Alert(OBBETROCore.GetIdDataClassError(ret));
                 }
                 // Only a positive result loads the picture. A result of zero clears it without any
                 // alert.
@@ -219,11 +219,11 @@ namespace IdDemo
                 {
                     picFaceImage.Image = null;
                 }
-                _signImage = CSSNCore.tempFolderPath + "signImage" + CSSNCore.imageSuffix;
+                _signImage = OBBETROCore.tempFolderPath + "signImage" + OBBETROCore.imageSuffix;
                 ret = this._idData.GetSignImage(filePath, _signImage, stateId);
                 if (ret < 0)
                 {
-                    Alert(CSSNCore.GetIdDataClassError(ret));
+                    Alert(OBBETROCore.GetIdDataClassError(ret));
                 }
                 if (ret > 0)
                 {
@@ -252,7 +252,7 @@ namespace IdDemo
             }
             else
             {
-                Alert(CSSNCore.GetImageClassError(ret));
+                Alert(OBBETROCore.GetImageClassError(ret));
             }
         }
 
@@ -299,7 +299,7 @@ namespace IdDemo
             }
             else
             {
-                Alert(CSSNCore.GetImageClassError(ret));
+                Alert(OBBETROCore.GetImageClassError(ret));
             }
         }
 
@@ -474,7 +474,7 @@ namespace IdDemo
                 int ret = this._sLib.ScanToFileEx(this.txtFilePath.Text);
                 if (ret < 0)
                 {
-                    Alert(CSSNCore.GetScannerClassError(ret));
+                    Alert(OBBETROCore.GetScannerClassError(ret));
                 }
 
                 //dump image
@@ -484,7 +484,7 @@ namespace IdDemo
                 }
                 else if (ret < 0)
                 {
-                    Alert(CSSNCore.GetImageClassError(ret));
+                    Alert(OBBETROCore.GetImageClassError(ret));
                 }
             }
             else
