@@ -10,7 +10,7 @@ Public Class BookingControlRule
 #Region "Declaration"
 
     Private mstrModuleName As String
-    Private mobjLocalization As Localization
+    Private mobjLocalization As New Localization
     Private gdbConn As SqlClient.SqlConnection
 
     Private mstrErrorMessage As String

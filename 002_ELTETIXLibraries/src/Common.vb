@@ -16,6 +16,10 @@ Public Class Common
 
     Public Const ZALDETIASystem1 As String = "ELTETIX600"
     Public Const ZALDETIASystem2 As String = "<password>"
+    ' The default sort and the date parameter's name that 006's SortOrderForm reads. The SQL they
+    ' go with is hidden, so both are empty.
+    Public Const SortParam As String = ""
+    Public Const ColumnNamesKeyword As String = ""
 
     ''' <summary>
     ''' Returns False only when an exception is thrown, so a non-administrator or an already running

@@ -3,6 +3,7 @@ Imports Microsoft.Win32
 Imports System.Windows.Forms
 
 Public Class DatabaseConnection
+    Implements IDisposable
 
     Private mblnIsVersionCompatibilityProblem As Boolean
     Private mintErrorCode As Integer
@@ -426,5 +427,11 @@ Public Class DatabaseConnection
         End Try
         Return (strDatabaseVersion)
     End Function
+
+    ''' <summary>
+    ''' The connections it hands out belong to the caller, so nothing is held here to release.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 
 End Class

@@ -41,6 +41,9 @@ Public Module Enumerations
         SnapShell = 3
         SnapShellPassport = 4
         ScanShell800DXN = 5
+        Passport = 6
+        Standard = 7
+        ZALDETIAScanWEB = 8
     End Enum
 
 
@@ -85,6 +88,34 @@ Public Module Enumerations
         OtherDocument
         Vehicle
         NewsPaper
+        Addres
+        Address2
+        Address3
+        AliasName1
+        Alias_Pswd
+        Cell_Phone
+        Cell_phone_2
+        Company_Phone
+        Company_phone2
+        DBA
+        EIN
+        Email_Other
+        FullName
+        ID
+        MiddleInitial
+        Passport
+        Pswd_Other1
+        Pswd_Other2
+        Username
+        Username_Pswd
+        Vehicle_Detail
+        home_Phone
+        home_email
+        work_email
+        work_phone1
+        work_phone2
+        work_phone3
+        work_phone4
     End Enum
 
     ''' <summary>
@@ -127,6 +158,8 @@ Public Module Enumerations
         Vehicle
         Passport
         UnitShortType
+        gDisplay_Grid
+        gDisplay_Location
     End Enum
 
     ''' <summary>
@@ -146,6 +179,20 @@ Public Module Enumerations
         CheckOut = 4
         Cleaned = 5
 
+        DIRTY = 6
+        GuestReg = 7
+        Ledger = 8
+        MainGuestReg = 9
+        Modifica = 10
+        ModificadoPor = 11
+        OWED = 12
+        OccupancyReg = 13
+        PAID = 14
+        PROSPECT = 15
+        PnR = 16
+        Produccion = 17
+        Settlement = 18
+        bVOID = 19
     End Enum
 
     ''' <summary>
@@ -164,6 +211,9 @@ Public Module Enumerations
         Discover
         AmericanExpress
 
+        Charges
+        Refund
+        ePurchaseCard
     End Enum
 
     ''' <summary>
@@ -182,6 +232,115 @@ Public Module Enumerations
         ReservationBooking = 8
         Deleted = 9
         UpdateData = 10 'special case for flash view window for handling update
+        AccDayPayment = 11
+        Active = 12
+        AllocatedUnit = 13
+        Archived = 14
+        Assigned = 15
+        Available = 16
+        Blocked = 17
+        CHECKED_IN = 18
+        Canceled = 19
+        Cancelled = 20
+        CheckIn = 21
+        CheckedIn = 22
+        CheckedOut = 23
+        Clean = 24
+        Cleaned = 25
+        Cleaning = 26
+        Closed = 27
+        Complete = 28
+        Completed = 29
+        Consignacion = 30
+        Container = 31
+        DIRTY = 32
+        DUE_OUT = 33
+        Departed = 34
+        Deployed = 35
+        DigV = 36
+        DirectComplete = 37
+        DirtyCheckOut = 38
+        EXDoc = 39
+        Empty = 40
+        Expired = 41
+        Extraviada = 42
+        FRLB = 43
+        ForwardedOut = 44
+        GOOD = 45
+        GQ = 46
+        Gauged = 47
+        Guaranteed = 48
+        HOUSEKEEPING = 49
+        Hold = 50
+        IMPORT_RESERVATION = 51
+        IN_HOUSE_GUESTS = 52
+        InHouse = 53
+        InMaintenance = 54
+        InProgress = 55
+        InTransit = 56
+        Invetario = 57
+        IsNotAvailable = 58
+        MISSED = 59
+        MISSING = 60
+        Maintenance = 61
+        MonthlyPayment = 62
+        Moved = 63
+        NWID = 64
+        NoShow = 65
+        Not_Refusal = 66
+        OFFLEASE = 67
+        OK = 68
+        OPNU = 69
+        OUT = 70
+        OUTOFORDER = 71
+        OUTOFSERVICE = 72
+        Occupied = 73
+        Occupied_Blocked = 74
+        Occupied_NotReady = 75
+        OnCannibal = 76
+        OnHire = 77
+        OnHold = 78
+        OnLocation = 79
+        Open = 80
+        Packed = 81
+        Pending = 82
+        Points = 83
+        Probada = 84
+        ProbadaPorProspecto = 85
+        Promised = 86
+        Quarantined = 87
+        RESERVED = 88
+        Received = 89
+        Recuperada = 90
+        Rental = 91
+        ReservedUnit = 92
+        ReturnAndStay = 93
+        Transferred = 94
+        UnitBalance = 95
+        UnitCounts = 96
+        Unloaded = 97
+        Unpacked = 98
+        VACANT = 99
+        VACANTINSPECTED = 100
+        VACANTUNCLEAN = 101
+        Vacant_Gone = 102
+        Vacant_Habitable = 103
+        Vacant_NeedsMaint = 104
+        Vacant_Not_Ready = 105
+        VentaProbada = 106
+        Wait = 107
+        WorkingInProgress = 108
+        ctApproved = 109
+        ctUnapproved = 110
+        enuAdjusted = 111
+        enuCheckedOut = 112
+        enuInactive = 113
+        enuOwned = 114
+        enuPrepaid = 115
+        enuRented = 116
+        gEnumStatusActive = 117
+        gEnumStatusRejected = 118
+        gEnumStatusUnserviceable = 119
     End Enum
 
     ''' <summary>
@@ -392,6 +551,11 @@ Public Module Enumerations
         ''' </summary>
         OccupancyTax = 1
         SalesTax = 3
+        FlatRate = 4
+        Monthly = 5
+        STAX = 6
+        Taxing = 7
+        aftt_RPT = 8
     End Enum
 
     ''' <summary>
@@ -418,6 +582,13 @@ Public Module Enumerations
         NoTaxExempt = 0
         TaxExempt = 1
         PartialTaxExempt = 2
+        AdjustedIn = 3
+        AdjustedOut = 4
+        No_Registered_Day = 5
+        NotAdjusted = 6
+        Registered_Day_Of_Rate = 7
+        Registration_Day_Of_Full_Disount = 8
+        Taxed = 9
     End Enum
 
     ''' <summary>
@@ -428,6 +599,20 @@ Public Module Enumerations
         NoFrequency = 0
         TaxPerDay = 1
         TaxPerStay = 2
+        Annual = 3
+        CustomisableDays = 4
+        Daily = 5
+        Monthly = 6
+        OneTime = 7
+        PerEvent = 8
+        Periodic = 9
+        Quarterly = 10
+        Terminal = 11
+        Weekly = 12
+        Yearly = 13
+        aftf_WEEKLY_FRIDAY = 14
+        aftf_WEEKLY_MONDAY = 15
+        eOneTime = 16
     End Enum
 
     ''' <summary>
@@ -458,6 +643,7 @@ Public Module Enumerations
     Public Enum gEnumDiscountLimitType
         CurrencyType = 0
         PercentageType = 1
+        Fixed = 2
     End Enum
 
     'for New day setting 
@@ -481,6 +667,18 @@ Public Module Enumerations
         'End Here subreport column of ledgerSummaryReport 
         BusinessSourceAgingReport
 
+        FrmDailyReport
+        frmAgingConsolidated
+        frmAgingConsolidatedPortrait
+        frmAgingWorksheet
+        frmReportByDate
+        frmReportOfAuthorizations
+        frmReportOfBankReceipts
+        frmReportOfCancellations
+        frmReportOfCashReceipts
+        frmReportOfCharges
+        frmReportOfCreditDeleted
+        frmReportOfPays
     End Enum
 
     Public Enum gEnumReportType
@@ -524,6 +722,7 @@ Public Module Enumerations
         unit = 1
         microUnit = 2
         smokingIcon = 3
+        Register = 4
     End Enum
 
     Public Enum genumPalette
@@ -624,6 +823,16 @@ Public Module Enumerations
         OfficeBuilding = 2
         CruiseShip = 3
         MotherBabyResort = 4
+        Chiropractic = 5
+        Corporate = 6
+        Hospital = 7
+        Hotel = 8
+        LawFirm = 9
+        Medical = 10
+        Ship = 11
+        Timeshare = 12
+        Tour = 13
+        Traveling = 14
     End Enum
 
 
@@ -669,6 +878,7 @@ Public Module Enumerations
         DocumentDetails = 6
         VehicleDetails = 7
         NewsPaperDetails = 8
+        _Offence = 9
     End Enum
 
     ''' <summary>
@@ -697,6 +907,21 @@ Public Module Enumerations
         DirectSales = 0
         AuthorizeOnly = 1
         AuthorizeToSale = 2
+        Approved = 3
+        Authorize = 4
+        AuthorizeNext = 5
+        Authorized = 6
+        Current = 7
+        Declined = 8
+        None = 9
+        NotAuthorized = 10
+        Open = 11
+        Pending = 12
+        Reject = 13
+        Reversal = 14
+        Sale = 15
+        Voided = 16
+        gDecline = 17
     End Enum
 
     ''' <summary>
@@ -735,6 +960,8 @@ Public Module Enumerations
         OtherChargesMessage
         RentalChargesMessage
         ReservationConfirmationEmail
+        BillingNotice
+        ePaymentReport
     End Enum
 
     'enum for for sending monthly reports Folio
@@ -887,6 +1114,33 @@ Public Module Enumerations
         Discount
         Complimentary
         Others
+        Allocation
+        Arrear
+        BankA
+        BankB
+        Bet
+        Billing
+        CheckIn
+        Cheque
+        Commission
+        Credit
+        CreditCard
+        Deposit
+        DirectDebit
+        Misc_Earnings
+        Mortgage
+        NotDeposit
+        Payments
+        PostDelete
+        RTGS
+        Receipts
+        Renewal
+        Repair
+        Scholar
+        SubAdj
+        SubWithdraw
+        Utility
+        pgSchoolIn
     End Enum
 
     Public Enum gEnumMonthlyReport
@@ -1337,6 +1591,122 @@ Public Module Enumerations
         ExactNights
         MinimumNightsStayThrough
         MaximumNightsStayThrough
+        CreateGuestLog
+        FileRead
+        FileReadPriv
+        FileWrite
+        FileWritePriv
+        ModifyGuestLog
+        PRIV_ALLOCATE_DEDUCTION
+        PRIV_ALLOCATE_DISCOUNT
+        PRIV_ALLOCATE_DISPUTE
+        PRIV_ALLOCATE_PARAM_PRIVILEGE
+        PRIV_ALLOCATE_STOCK
+        PRIV_ALLOCATE_STOCK_CONTROL
+        PRIV_CREATE_EMPLOYEE
+        PRIV_EDIT_DYNAMIC_SAVE_PARAM
+        PRIV_EDIT_DYNAMIC_SUBMIT_PARAM
+        PRIV_EDIT_DYNAMIC_TASK
+        PRIV_EDIT_EMPLOYEE
+        PRIV_EDIT_PARAM
+        PRIV_EDIT_PARAM_DYNAMIC_SAVE
+        PRIV_EDIT_PARAM_DYNAMIC_SUBMIT
+        PRIV_EDIT_PARAM_INPUT
+        PRIV_EDIT_PARAM_TASK
+        PRIV_SEED_PARAM
+        PRIV_VIEW_INPUT_PARAM
+        PartyRead
+        PartyReadPriv
+        PartyWrite
+        PartyWritePriv
+        ProvisionRead
+        ProvisionReadPriv
+        ProvisionWrite
+        ProvisionWritePriv
+        PublicArea
+        PublicRecordAccess
+        PublicRecordAccessPriv
+        PublicRecordQuery
+        SearchGuestLog
+        TaskAdmin
+        TaskAdminPriv
+        mDataPrint
+        mPaperForms
+        mPreviewPaperform
+        ptAddAdmission
+        ptAddAttachment
+        ptAddBillingData
+        ptAddCaseManager
+        ptAddField
+        ptAddForm
+        ptAddNarratice
+        ptAddPatient
+        ptAddQuestionMark
+        ptAddReference
+        ptAddScratchPad
+        ptAddSection
+        ptConfigurationls_BELBEMEX
+        ptConfigurationls_DorlaTor
+        ptConfigurationls_Integration
+        ptDeleteField
+        ptDeleteForm
+        ptDeleteReference
+        ptDeleteSection
+        ptDisplaytherapy
+        ptEditAdmission
+        ptEditAttachment
+        ptEditBillingData
+        ptEditField
+        ptEditFieldProperty
+        ptEditForm
+        ptEditNarratice
+        ptEditPatient
+        ptEditQuestionMark
+        ptEditReference
+        ptEditScratchPad
+        ptForms_ViewDischarge
+        ptForms_ViewFlowsheet
+        ptListCaseManagers
+        ptMenu_EditPatientData
+        ptMenu_Export
+        ptMenu_File
+        ptMenu_Import
+        ptMenu_QuickLink
+        ptMenu_RemovePatientSession
+        ptMenu_Reports
+        ptMenu_Reports_CaseloadforAllProgram
+        ptMenu_Reports_CaseloadforGarvoVo
+        ptMenu_Reports_Collection
+        ptMenu_Send
+        ptMenu_Tools
+        ptMenu_ToolsBar
+        ptMenu_UpgradeDatabase
+        ptMenu_ViewPatientHistory
+        ptModifyListData
+        ptPatientSignOn
+        ptPrintForms
+        ptRPTDisplayBRIVAVIOMambersnCO
+        ptReporting_Demographic
+        ptReporting_DesignCustomData
+        ptReporting_DesignCustomDataWithCode
+        ptReporting_DynaForms
+        ptReporting_Fields
+        ptReporting_FilteredData
+        ptReporting_Forms
+        ptRequireIntegratedData
+        ptRequireModifydata
+        ptRequireSendData
+        ptVersionUpdate
+        ptViewAdmission
+        ptViewAssessmentsandFields
+        ptViewAttachment
+        ptViewBillingData
+        ptViewNarratice
+        ptViewOutcomes
+        ptViewPatient
+        ptViewPatientQuestionMark
+        ptViewPatientScratchPad
+        tbOpenPatient
     End Enum
 
     ''' <summary>
@@ -1369,6 +1739,11 @@ Public Module Enumerations
         maximumNightsStayThrough
 
 
+        CheckInRelease
+        CheckOutRelease
+        DepositRelease
+        WalkInAvailableCapacity
+        WalkInWalkInCapacity
     End Enum
 
     ''' <summary>
@@ -1401,6 +1776,51 @@ Public Module Enumerations
         Travelocity
         Agoda
         ASIGDS
+        AR5
+        Acura
+        Aprilia
+        Audi
+        Authorize
+        BMW
+        Cash
+        Chrysler
+        Cloud
+        EDL
+        EWAY
+        Executrix
+        FirstData
+        GLE
+        GM
+        Honda
+        IHG
+        INN
+        Nissan
+        OnLine
+        Other
+        Paymentech
+        Premier
+        Reznet
+        SUZUKI
+        StarNet
+        ThinkConnect
+        Toyota
+        Volkswagen
+        ZALDETIA
+        ZALDETIAReservation
+        ZALDETIAReservationRede
+        eProcessing
+        ' The engine codes as DateRangeForm sets them by flag position.
+        Sabre = 1
+        Apollo = 2
+        Amadeus = 3
+        WorldSpan = 4
+        Galileo = 5
+        Abacas = 6
+        Axess = 8
+        Infini = 9
+        Topas = 10
+        Pars = 11
+        Fantasia = 12
     End Enum
 
     Public Enum gEnumWebResStatus
@@ -1637,6 +2057,10 @@ Public Module Enumerations
         Business = 1
         Home = 2
         Other = 3
+        Billing = 4
+        Mailing = 5
+        Physical = 6
+        Shipping = 7
     End Enum
 
     ''' <summary>
@@ -1697,6 +2121,8 @@ Public Module Enumerations
     Public Enum gEnumChartPrivileges
         ADRChart = 1
         RevAvlRoomChart = 2
+        Edit = 3
+        View = 4
     End Enum
 
     ''' <summary>

@@ -399,7 +399,7 @@ Partial Public Class InventoryRequests
 233:
 234:                    Select Case strEngineCode
                         ' strEngineCode now holds this row's flags string, and that same value
-                        ' goes to SaveInventoryRequestOn as the code. Each known flags string
+                        ' goes to saveInventoryRequest as the code. Each known flags string
                         ' maps back to the position number that created it.
                         Case StringDecryptor.DecryptString2(1292)
 235:                            intPlanType = 1
@@ -436,7 +436,7 @@ Partial Public Class InventoryRequests
                             intPlanType = 12
 252:
                     End Select
-253:                    dtCutOffDate = GetCutOffDateOf(Me, intPlanType, CInt(Val(tbUnitType.Rows(i)(StringDecryptor.DecryptString2(1332)))))
+253:                    dtCutOffDate = getCutOffDate(intPlanType, CInt(Val(tbUnitType.Rows(i)(StringDecryptor.DecryptString2(1332)))))
 254:                    If dtCutOffDate <> Date.MinValue Then
 255:                        If mobjLocalization.convertDate(CStr(dtToDate), False, True, True) > mobjLocalization.convertDate(CStr(dtCutOffDate), False, True, True) Then
 256:                            strToDate = mobjLocalization.convertDate(CStr(dtCutOffDate), False, True, True)
@@ -482,10 +482,10 @@ Partial Public Class InventoryRequests
 288:
                     End If
 289:                        If dicBlockDate.ContainsKey(mobjLocalization.convertDate(CStr(_date), False, True, True)) Then
-290:                            SaveInventoryRequestOn(Me, strDate, strEngineCode, strUnitTypeCode, 0)
+290:                            saveInventoryRequest(strDate, strEngineCode, strUnitTypeCode, 0)
 291:
                     Else
-292:                            SaveInventoryRequestOn(Me, strDate, strEngineCode, strUnitTypeCode, intCountRow)
+292:                            saveInventoryRequest(strDate, strEngineCode, strUnitTypeCode, intCountRow)
 293:
                     End If
 294:                        _date = _date.AddDays(1)

@@ -236,11 +236,11 @@ Partial Public Class InventoryRequests
                                     End If
 
                                 Case 5
-                                    ' A non-positive id from GetPlanTypeIDOf falls back to
+                                    ' A non-positive id from getPlanTypeID falls back to
                                     ' plan type 8. That is the same key as position 2, so if
                                     ' both flags are set Rows.Add throws ConstraintException
                                     ' and the outer Catch stops all remaining unit types.
-                                    strPlanType5 = CStr(GetPlanTypeIDOf(Me, 5))
+                                    strPlanType5 = CStr(getPlanTypeID(5))
                                     If strPlanType5 > 0 Then
                                         strName5 = StringDecryptor.DecryptString2(1544)
                                     Else
@@ -301,7 +301,7 @@ Partial Public Class InventoryRequests
                                     ' Same fallback to plan type 8 as position 5, with the
                                     ' same duplicate-key risk when position 2 or 5 is also
                                     ' enabled.
-                                    strPlanType10 = CStr(GetPlanTypeIDOf(Me, 10))
+                                    strPlanType10 = CStr(getPlanTypeID(10))
                                     If strPlanType10 > 0 Then
                                         strName10 = StringDecryptor.DecryptString2(1584)
                                     Else
@@ -324,7 +324,7 @@ Partial Public Class InventoryRequests
 
                                 Case 11
                                     ' Same fallback to plan type 8 as positions 5 and 10.
-                                    strPlanType11 = CStr(GetPlanTypeIDOf(Me, mintPlanTypeID_CRS))
+                                    strPlanType11 = CStr(getPlanTypeID(mintPlanTypeID_CRS))
                                     If strPlanType11 > 0 Then
                                         strName11 = StringDecryptor.DecryptString2(1600)
                                     Else
@@ -390,7 +390,7 @@ Partial Public Class InventoryRequests
                         End If
                     End If
 
-                    ' The code string picks the period type passed to GetCutOffDateOf.
+                    ' The code string picks the period type passed to getCutOffDate.
                     ' intPeriodType is not reset per row, so a code matching no Case reuses
                     ' the previous row's value, or 0 on the first row.
                     Select Case strType
@@ -417,7 +417,7 @@ Partial Public Class InventoryRequests
                     End Select
 
                     ' Val turns non-numeric text into 0 before the cut-off lookup.
-                    dtCutOffDate = GetCutOffDateOf(Me, intPeriodType, CInt(Val(dtbUnitType.Rows(intArrayCounter)(StringDecryptor.DecryptString2(1680)))))
+                    dtCutOffDate = getCutOffDate(intPeriodType, CInt(Val(dtbUnitType.Rows(intArrayCounter)(StringDecryptor.DecryptString2(1680)))))
                     ' Date.MinValue means no cut-off, so the full requested range is used.
                     ' Otherwise the request ends at whichever is earlier, dtToDate or the
                     ' cut-off.

@@ -186,7 +186,7 @@ Partial Public Class InventoryRequests
         strUnitTypeName = ""
 
         dtUnitType = getAllUnitType(intUnitTypeID)
-        dtPromo = GetAllPromotions(intPromoId)
+        dtPromo = getAllPromo(intPromoId)
 
         ' A single command object is reused for every statement, and its parameters are
         ' cleared before each use.
@@ -285,7 +285,7 @@ Partial Public Class InventoryRequests
                 For intRow = 0 To dtRule.Rows.Count - 1
                     intEngineID = CInt(dtRule.Rows(intRow)(""))
                     strVal = CStr(dtRule.Rows(intRow)(""))
-                    intProductID = GetProductIdForEngine(intEngineID)
+                    intProductID = BookingControlRule.getProductID(intEngineID)
 
                     Dim dcView(1) As DataColumn
                     Dim arrViewKey(1) As Object

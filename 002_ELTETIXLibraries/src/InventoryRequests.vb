@@ -2,7 +2,7 @@ Partial Public Class InventoryRequests
     Inherits ELTETIX.Libraries.clsMain
 
 
-    Private mobjLocalization As Localization
+    Private mobjLocalization As New Localization
 
     Private gdbConn As SqlClient.SqlConnection
     'Dates

@@ -4,7 +4,7 @@ Imports System.Math
 Public Class UnitTypeInventory
     Inherits clsMain
 
-    Private mobjLocalization As Localization
+    Private mobjLocalization As New Localization
 
     Private gdbConn As SqlConnection
     Private gMaxDate As Date
