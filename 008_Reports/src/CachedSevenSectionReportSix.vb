@@ -57,3 +57,9 @@ Imports System.ComponentModel
     End Function
 
 End Class
+
+''' <summary>
+''' The report CachedSevenSectionReportSix creates. Its stored layout is not in the repo.
+''' </summary>
+Public Class SevenSectionReportSix : Inherits ReportClass
+End Class

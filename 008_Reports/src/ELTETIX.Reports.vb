@@ -1053,6 +1053,7 @@ Public Class ReportEight2
     End Property
 End Class
 
+#If False Then ' CachedReportEight2 also stands in ASIRP9.vb; that copy is built.
 ''' <summary>
 ''' Cache companion for ReportEight2, with the same caching choices as CachedReportOne3.
 ''' </summary>
@@ -1119,3 +1120,4 @@ Public Class CachedReportEight2
     End Property
 
 End Class
+#End If

@@ -805,7 +805,7 @@ Public Class FolioDataSet
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-        Public Function NewRecordRow() As RecordDataRow
+        Public Function NewRecordTableRow() As RecordDataRow
             Return CType(Me.NewRow,RecordDataRow)
         End Function
         

@@ -14,6 +14,8 @@ Option Explicit On
 Public Class UnitCommentsDataSet
     Inherits Global.System.Data.DataSet
     
+    Public Const DT_ESTIMATED_GRANTS_RECEIVED_DATA As String = "UnitComments"
+    
     Private tableUnitComments As CommentTable
     
     Private tableMapBytes As AttachmentTable
