@@ -1,3 +1,4 @@
+namespace zaldetiaMessageBox;
 partial class frmMessageBox
 {
     /// <summary>

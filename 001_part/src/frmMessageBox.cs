@@ -6,6 +6,8 @@ using System.Text;
 using System.Windows.Forms;
 using ComponentFactory.Krypton.Toolkit;
 
+namespace zaldetiaMessageBox;
+
 internal partial class frmMessageBox : KryptonForm
 {
     #region VARIABLE DEFINITION

@@ -2,12 +2,14 @@ using System;
 using System.Drawing;
 using System.Windows.Forms;
 
+namespace zaldetiaMessageBox;
+
 /// <summary>
 /// Static facade over frmMessageBox. All settings live in static fields, so they are shared by
 /// every caller in the process and by every box shown after they are set. Changing a colour,
 /// alignment, style or font size affects all later boxes, not just the next one.
 /// </summary>
-public class zaldetiaMsgBox
+public partial class zaldetiaMsgBox
 {
 
     /// <summary>

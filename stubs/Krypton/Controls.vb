@@ -120,9 +120,20 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public ReadOnly Property StateTracking As New PaletteContentRedirect
         Public ReadOnly Property OverrideDefault As New PaletteContentRedirect
         Public ReadOnly Property OverrideFocus As New PaletteContentRedirect
+        ''' <summary>Raises Click before the form takes the button's DialogResult: Mono closes a modal form
+        ''' at once, while Windows Forms closes it after the Click handlers have run.</summary>
         Protected Overrides Sub OnClick(e As EventArgs)
+            Dim result As DialogResult = DialogResult
+            DialogResult = DialogResult.None
             MyBase.OnClick(e)
+            DialogResult = result
             If KryptonCommand IsNot Nothing Then KryptonCommand.PerformExecute()
+            Dim f As Form = FindForm()
+            If result <> DialogResult.None AndAlso f IsNot Nothing Then f.DialogResult = result
+        End Sub
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If e.Button = MouseButtons.Right AndAlso KryptonContextMenu IsNot Nothing Then KryptonContextMenu.Show(Me, PointToScreen(e.Location))
         End Sub
     End Class
 
@@ -296,8 +307,9 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Class KryptonLabel
         Inherits Label
         Public Sub New()
-            AutoSize = True
             Values = New ButtonValues(Me)
+            AutoSize = True
+            BackColor = Color.Transparent
         End Sub
         Public ReadOnly Property Values As ButtonValues
         Public Property LabelStyle As LabelStyle
@@ -327,6 +339,7 @@ Namespace ComponentFactory.Krypton.Toolkit
         Inherits Label
         Public Sub New()
             AutoSize = True
+            BackColor = Color.Transparent
         End Sub
         Public Property LabelStyle As LabelStyle
         Public Property PaletteMode As PaletteMode
@@ -338,8 +351,9 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Class KryptonLinkLabel
         Inherits LinkLabel
         Public Sub New()
-            AutoSize = True
             Values = New ButtonValues(Me)
+            AutoSize = True
+            BackColor = Color.Transparent
         End Sub
         Public ReadOnly Property Values As ButtonValues
         Public Property LabelStyle As LabelStyle
@@ -358,8 +372,9 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Class KryptonCheckBox
         Inherits CheckBox
         Public Sub New()
-            AutoSize = True
             Values = New ButtonValues(Me)
+            AutoSize = True
+            BackColor = Color.Transparent
         End Sub
         Public ReadOnly Property Values As ButtonValues
         Public Property LabelStyle As LabelStyle
@@ -376,8 +391,9 @@ Namespace ComponentFactory.Krypton.Toolkit
     Public Class KryptonRadioButton
         Inherits RadioButton
         Public Sub New()
-            AutoSize = True
             Values = New ButtonValues(Me)
+            AutoSize = True
+            BackColor = Color.Transparent
         End Sub
         Public ReadOnly Property Values As ButtonValues
         Public Property LabelStyle As LabelStyle
@@ -437,8 +453,10 @@ Namespace ComponentFactory.Krypton.Toolkit
 
     Public Class KryptonComboBox
         Inherits ComboBox
+        Implements ISupportInitialize
         Public Sub New()
             ButtonSpecs = New KryptonCollection(Of ButtonSpecAny)
+            ButtonSpecView.Attach(Me, ButtonSpecs)
         End Sub
         Public ReadOnly Property ButtonSpecs As KryptonCollection(Of ButtonSpecAny)
         Public Property InputControlStyle As InputControlStyle
@@ -451,6 +469,10 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public ReadOnly Property StateNormal As New PaletteContentRedirect
         Public ReadOnly Property StateDisabled As New PaletteContentRedirect
         Public ReadOnly Property StateActive As New PaletteContentRedirect
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
     End Class
 
     Public Class KryptonNumericUpDown
@@ -567,6 +589,11 @@ Namespace ComponentFactory.Krypton.Toolkit
             MyBase.OnPaint(e)
             ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid)
         End Sub
+        ''' <summary>Lays out the header(s) and panel once shown: the form may size the group while its layout is suspended.</summary>
+        Protected Overrides Sub OnCreateControl()
+            MyBase.OnCreateControl()
+            PerformLayout()
+        End Sub
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
@@ -657,6 +684,7 @@ Namespace ComponentFactory.Krypton.Toolkit
     ''' <summary>A header bar: image, heading and description, with its ButtonSpecs as buttons on the far side.</summary>
     Public Class KryptonHeader
         Inherits Control
+        Implements ISupportInitialize
         Friend _values As HeaderValuesBase
 
         Public Sub New()
@@ -706,6 +734,10 @@ Namespace ComponentFactory.Krypton.Toolkit
             Dim f As Font = If(StateCommon.Content.ShortText.Font, If(HeaderStyle = HeaderStyle.Primary, New Font(Font, FontStyle.Bold), Font))
             Dim s As String = _values.Heading & If(_values.Description = "", "", "  " & _values.Description)
             TextRenderer.DrawText(e.Graphics, s, f, New Rectangle(x, 0, Width - x, Height), fore, TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+        End Sub
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
     End Class
 
@@ -828,6 +860,11 @@ Namespace ComponentFactory.Krypton.Toolkit
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
             ControlPaint.DrawBorder(e.Graphics, ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid)
+        End Sub
+        ''' <summary>Lays out the header(s) and panel once shown: the form may size the group while its layout is suspended.</summary>
+        Protected Overrides Sub OnCreateControl()
+            MyBase.OnCreateControl()
+            PerformLayout()
         End Sub
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub

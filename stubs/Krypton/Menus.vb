@@ -128,6 +128,11 @@ Namespace ComponentFactory.Krypton.Toolkit
     Friend Class ButtonSpecView
         Inherits Button
         Private ReadOnly _spec As ButtonSpec
+        Friend ReadOnly Property Spec As ButtonSpec
+            Get
+                Return _spec
+            End Get
+        End Property
 
         Private Sub New(spec As ButtonSpec)
             _spec = spec
@@ -168,17 +173,46 @@ Namespace ComponentFactory.Krypton.Toolkit
             If _spec.ContextMenuStrip IsNot Nothing Then _spec.ContextMenuStrip.Show(Me, New Point(0, Height))
         End Sub
 
-        ''' <summary>Shows the specs of the collection on the host, and again whenever it changes.</summary>
+        ''' <summary>Shows the specs of the collection on the host, and again whenever it changes.
+        ''' A text box or combo box does not draw child controls, so their buttons go on the parent over its right end.</summary>
         Friend Shared Sub Attach(Of T As ButtonSpec)(host As Control, specs As KryptonCollection(Of T))
-            AddHandler specs.Changed,
+            Dim views As New List(Of ButtonSpecView)
+            Dim beside As Boolean = TypeOf host Is TextBoxBase OrElse TypeOf host Is ComboBox
+            Dim place As Action =
                 Sub()
-                    For Each old As ButtonSpecView In host.Controls.OfType(Of ButtonSpecView).ToList()
-                        host.Controls.Remove(old)
-                    Next
-                    For Each s As T In specs
-                        host.Controls.Add(New ButtonSpecView(s))
+                    Dim x As Integer = host.Right - 1
+                    For Each v As ButtonSpecView In views
+                        If beside AndAlso v.Parent IsNot host.Parent Then
+                            v.Parent?.Controls.Remove(v)
+                            host.Parent?.Controls.Add(v)
+                        End If
+                        If beside Then
+                            x -= v.Width
+                            v.SetBounds(x, host.Top + 1, v.Width, host.Height - 2)
+                            v.Visible = host.Visible AndAlso v.Spec.Visible
+                            v.BringToFront()
+                        End If
                     Next
                 End Sub
+            AddHandler specs.Changed,
+                Sub()
+                    For Each old As ButtonSpecView In views
+                        old.Parent?.Controls.Remove(old)
+                    Next
+                    views.Clear()
+                    For Each s As T In specs
+                        Dim v As New ButtonSpecView(s)
+                        If beside Then v.Dock = DockStyle.None Else host.Controls.Add(v)
+                        views.Add(v)
+                    Next
+                    place()
+                End Sub
+            If beside Then
+                AddHandler host.ParentChanged, Sub() place()
+                AddHandler host.LocationChanged, Sub() place()
+                AddHandler host.SizeChanged, Sub() place()
+                AddHandler host.VisibleChanged, Sub() place()
+            End If
         End Sub
     End Class
 
@@ -289,6 +323,11 @@ Namespace ComponentFactory.Krypton.Toolkit
             Dim x As Integer = If(horz = KryptonContextMenuPositionH.Left OrElse horz = KryptonContextMenuPositionH.Before, screenRect.Left, screenRect.Right)
             Dim y As Integer = If(vert = KryptonContextMenuPositionV.Top OrElse vert = KryptonContextMenuPositionV.Above, screenRect.Top, screenRect.Bottom)
             Return Show(caller, New Point(x, y))
+        End Function
+        Public Function Show(caller As Object, horz As KryptonContextMenuPositionH, vert As KryptonContextMenuPositionV) As Boolean
+            Dim target As Control = TryCast(caller, Control)
+            If target Is Nothing Then Return Show(caller)
+            Return Show(caller, target.RectangleToScreen(target.ClientRectangle), horz, vert)
         End Function
         Public Sub Close()
             If _strip IsNot Nothing Then _strip.Close()

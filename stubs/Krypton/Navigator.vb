@@ -150,6 +150,7 @@ Namespace ComponentFactory.Krypton.Navigator
     ''' Visible = False takes its tab away.</summary>
     Public Class KryptonPage
         Inherits TabPage
+        Implements ISupportInitialize
         Private _visible As Boolean = True
         Private _imageSmall As Image
 
@@ -216,6 +217,10 @@ Namespace ComponentFactory.Krypton.Navigator
         Public Function AreFlagsSet(value As KryptonPageFlags) As Boolean
             Return (Flags And value) = value
         End Function
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
     End Class
 
     Public Class KryptonPageCollection
@@ -310,6 +315,10 @@ Namespace ComponentFactory.Krypton.Navigator
             End If
             Return True
         End Function
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If e.Button = MouseButtons.Right AndAlso KryptonContextMenu IsNot Nothing Then KryptonContextMenu.Show(Me, PointToScreen(e.Location))
+        End Sub
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             RaiseEvent SelectedPageChanged(Me, e)

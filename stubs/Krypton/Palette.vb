@@ -1,4 +1,5 @@
-' Stand-in replacement of the Krypton toolkit on Windows Forms: palette values, palettes, manager and enums.
+' Stand-in replacement of the Krypton toolkit on Windows Forms: palette values, palettes, the manager,
+' a small gradient renderer and the enums.
 ' State and palette objects only hold the values that forms set, so that code reading them back gets them.
 Imports System.Runtime.CompilerServices
 
@@ -423,7 +424,7 @@ Namespace ComponentFactory.Krypton.Toolkit
         Protected Function Part(<CallerMemberName> Optional name As String = Nothing) As PaletteTripleRedirect
             Dim p As PaletteTripleRedirect = Nothing
             If Not _parts.TryGetValue(name, p) Then
-                p = If(name = "Content" OrElse name = "Item" OrElse name = "ItemTextStandard", New PaletteContentRedirect, New PaletteTripleRedirect)
+                p = If(name = "Content", New PaletteContentRedirect, New PaletteTripleRedirect)
                 _parts(name) = p
             End If
             Return p
@@ -564,7 +565,9 @@ Namespace ComponentFactory.Krypton.Toolkit
 
     ''' <summary>A named palette with the colours of its look; controls take their colours from the global one.</summary>
     Public Class PaletteBase
-        Public Event PalettePaint As EventHandler(Of PaletteLayoutEventArgs)
+        Implements IPalette
+        Private Shared ReadOnly _renderer As New RenderStandard
+        Public Event PalettePaint As EventHandler(Of PaletteLayoutEventArgs) Implements IPalette.PalettePaint
 
         Public Sub New(mode As PaletteModeManager, header As Color, back As Color, text As Color)
             Me.Mode = mode
@@ -576,9 +579,17 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public ReadOnly Property HeaderColor As Color
         Public ReadOnly Property BackColor As Color
         Public ReadOnly Property TextColor As Color
-        Public ReadOnly Property ColorTable As ProfessionalColorTable = New ProfessionalColorTable
+        Public ReadOnly Property ColorTable As ProfessionalColorTable = New ProfessionalColorTable Implements IPalette.ColorTable
+
+        Public Function GetRenderer() As IRenderer Implements IPalette.GetRenderer
+            Return _renderer
+        End Function
 
         Public Function GetBackColor1(style As PaletteBackStyle, state As PaletteState) As Color
+            Select Case state
+                Case PaletteState.Tracking, PaletteState.CheckedTracking : Return Color.FromArgb(255, 231, 162)
+                Case PaletteState.Pressed, PaletteState.CheckedPressed : Return Color.FromArgb(251, 160, 90)
+            End Select
             If style.ToString().StartsWith("Header") Then Return HeaderColor
             Return BackColor
         End Function
@@ -600,6 +611,151 @@ Namespace ComponentFactory.Krypton.Toolkit
         Protected Sub OnPalettePaint(e As PaletteLayoutEventArgs)
             RaiseEvent PalettePaint(Me, e)
         End Sub
+    End Class
+
+    Public Interface IPalette
+        Event PalettePaint As EventHandler(Of PaletteLayoutEventArgs)
+        ReadOnly Property ColorTable As ProfessionalColorTable
+        Function GetRenderer() As IRenderer
+    End Interface
+
+    ''' <summary>The text and image a renderer lays out for a control.</summary>
+    Public Interface IContentValues
+        Function GetImage(state As PaletteState) As Image
+        Function GetImageTransparentColor(state As PaletteState) As Color
+        Function GetShortText() As String
+        Function GetLongText() As String
+    End Interface
+
+    ''' <summary>Passes palette requests on to its Target palette.</summary>
+    Public Class PaletteRedirect
+        Public Sub New(target As IPalette)
+            Me.Target = target
+        End Sub
+        Public Property Target As IPalette
+        Friend ReadOnly Property Palette As PaletteBase
+            Get
+                Return If(TryCast(Target, PaletteBase), KryptonManager.CurrentGlobalPalette)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>Background values of one back style, taken from the redirect's palette.</summary>
+    Public Class PaletteBackInheritRedirect
+        Private ReadOnly _redirect As PaletteRedirect
+        Public Sub New(redirect As PaletteRedirect)
+            _redirect = redirect
+        End Sub
+        Public Property Style As PaletteBackStyle
+        ''' <summary>A background is drawn while the pointer is over or pressing the control.</summary>
+        Public Function GetBackDraw(state As PaletteState) As InheritBool
+            Return If(state = PaletteState.Normal OrElse state = PaletteState.Disabled, InheritBool.False, InheritBool.True)
+        End Function
+        Public Function GetBackColor1(state As PaletteState) As Color
+            Return _redirect.Palette.GetBackColor1(Style, state)
+        End Function
+        Public Function GetBackColor2(state As PaletteState) As Color
+            Return _redirect.Palette.GetBackColor2(Style, state)
+        End Function
+    End Class
+
+    Public Class PaletteBorderInheritRedirect
+        Private ReadOnly _redirect As PaletteRedirect
+        Public Sub New(redirect As PaletteRedirect)
+            _redirect = redirect
+        End Sub
+        Public Property Style As PaletteBorderStyle
+        Public Function GetBorderDraw(state As PaletteState) As InheritBool
+            Return If(state = PaletteState.Disabled, InheritBool.False, InheritBool.True)
+        End Function
+        Public Function GetBorderColor1(state As PaletteState) As Color
+            Return _redirect.Palette.GetBorderColor1(Style, state)
+        End Function
+        Public Function GetBorderColor2(state As PaletteState) As Color
+            Return ControlPaint.Dark(GetBorderColor1(state))
+        End Function
+    End Class
+
+    Public Class PaletteContentInheritRedirect
+        Private ReadOnly _redirect As PaletteRedirect
+        Public Sub New(redirect As PaletteRedirect)
+            _redirect = redirect
+        End Sub
+        Public Property Style As PaletteContentStyle
+        Public Function GetContentShortTextColor1(state As PaletteState) As Color
+            Return _redirect.Palette.GetContentShortTextColor1(Style, state)
+        End Function
+        Public Function GetContentShortTextFont(state As PaletteState) As Font
+            Return _redirect.Palette.GetContentShortTextFont(Style, state)
+        End Function
+    End Class
+
+    ''' <summary>What a renderer draws with: the control, its graphics and the area.</summary>
+    Public Class ViewLayoutContext
+        Implements IDisposable
+        Public Sub New(control As Control, renderer As IRenderer)
+            Me.Control = control
+            Me.Renderer = renderer
+        End Sub
+        Public ReadOnly Property Control As Control
+        Public ReadOnly Property Renderer As IRenderer
+        Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+
+    Public Class RenderContext
+        Inherits ViewLayoutContext
+        Public Sub New(control As Control, graphics As Graphics, clipRect As Rectangle, renderer As IRenderer)
+            MyBase.New(control, renderer)
+            Me.Graphics = graphics
+            Me.ClipRect = clipRect
+        End Sub
+        Public ReadOnly Property Graphics As Graphics
+        Public ReadOnly Property ClipRect As Rectangle
+    End Class
+
+    Public Interface IRenderer
+        ReadOnly Property RenderStandardBack As IRenderBack
+        ReadOnly Property RenderStandardContent As IRenderContent
+    End Interface
+
+    Public Interface IRenderBack
+        Function DrawBack(context As RenderContext, rect As Rectangle, path As Drawing2D.GraphicsPath, palette As PaletteBackInheritRedirect,
+                          orientation As VisualOrientation, state As PaletteState, memento As IDisposable) As IDisposable
+    End Interface
+
+    Public Interface IRenderContent
+        Function LayoutContent(context As ViewLayoutContext, availableRect As Rectangle, palette As PaletteContentInheritRedirect, values As IContentValues,
+                               orientation As VisualOrientation, state As PaletteState, composition As Boolean) As IDisposable
+    End Interface
+
+    ''' <summary>Draws backgrounds as a gradient of the palette's two colours inside the given path.</summary>
+    Public Class RenderStandard
+        Implements IRenderer, IRenderBack, IRenderContent
+
+        Public ReadOnly Property RenderStandardBack As IRenderBack Implements IRenderer.RenderStandardBack
+            Get
+                Return Me
+            End Get
+        End Property
+        Public ReadOnly Property RenderStandardContent As IRenderContent Implements IRenderer.RenderStandardContent
+            Get
+                Return Me
+            End Get
+        End Property
+        Public Function DrawBack(context As RenderContext, rect As Rectangle, path As Drawing2D.GraphicsPath, palette As PaletteBackInheritRedirect,
+                                 orientation As VisualOrientation, state As PaletteState, memento As IDisposable) As IDisposable Implements IRenderBack.DrawBack
+            Dim angle As Single = If(orientation = VisualOrientation.Left OrElse orientation = VisualOrientation.Right, 0.0F, 90.0F)
+            Using b As New Drawing2D.LinearGradientBrush(rect, palette.GetBackColor2(state), palette.GetBackColor1(state), angle)
+                context.Graphics.FillPath(b, path)
+            End Using
+            Return memento
+        End Function
+        ''' <summary>The content drawn here is the control's own, so there is nothing to keep between layouts.</summary>
+        Public Function LayoutContent(context As ViewLayoutContext, availableRect As Rectangle, palette As PaletteContentInheritRedirect, values As IContentValues,
+                                      orientation As VisualOrientation, state As PaletteState, composition As Boolean) As IDisposable Implements IRenderContent.LayoutContent
+            Return Nothing
+        End Function
     End Class
 
     ''' <summary>Sets the palette of the whole application.</summary>

@@ -466,10 +466,11 @@ Namespace ComponentFactory.Krypton.Ribbon
         Public Event AppButtonMenuOpening As CancelEventHandler
         Public Event AppButtonMenuOpened As EventHandler
         Public Event ShowQATCustomizeMenu As EventHandler(Of ContextMenuArgs)
+        Public Event ShowRibbonContextMenu As EventHandler(Of ContextMenuArgs)
 
         Public Sub New()
             Dock = DockStyle.Top
-            Height = 136
+            Height = 150
             Controls.Add(_tabs)
             Controls.Add(_strip)
             AddHandler RibbonTabs.Changed, AddressOf Changed
@@ -478,6 +479,17 @@ Namespace ComponentFactory.Krypton.Ribbon
             AddHandler _strip.MouseUp,
                 Sub(s, e)
                     If e.Button = MouseButtons.Right Then ShowCustomizeMenu(_strip.PointToScreen(e.Location))
+                End Sub
+            AddHandler _tabs.MouseUp,
+                Sub(s, e)
+                    If e.Button <> MouseButtons.Right Then Return
+                    Dim menu As New KryptonContextMenu
+                    Dim entries As New KryptonContextMenuItems
+                    entries.Items.Add(New KryptonContextMenuItem(RibbonStrings.Minimize, Sub() MinimizedMode = Not MinimizedMode))
+                    menu.Items.Add(entries)
+                    Dim args As New ContextMenuArgs(menu)
+                    RaiseEvent ShowRibbonContextMenu(Me, args)
+                    If Not args.Cancel Then args.KryptonContextMenu?.Show(Me, _tabs.PointToScreen(e.Location))
                 End Sub
             AddHandler _tabs.SelectedIndexChanged,
                 Sub()

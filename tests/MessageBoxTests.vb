@@ -1,0 +1,56 @@
+Imports zaldetiaMessageBox
+
+Public Class MessageBoxTests
+
+    ''' <summary>Presses the button with this text on the box with this caption once it is open,
+    ''' from another thread through the box's own message loop.</summary>
+    Private Shared Function PressWhenOpen(caption As String, buttonText As String) As Task
+        Return Task.Run(
+            Sub()
+                For i As Integer = 1 To 100
+                    Threading.Thread.Sleep(100)
+                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                        If f.Text = caption AndAlso f.IsHandleCreated AndAlso
+                           CBool(f.Invoke(Function() Press(f, buttonText))) Then Return
+                    Next
+                Next
+            End Sub)
+    End Function
+
+    Private Shared Function Press(f As Form, buttonText As String) As Boolean
+        Dim b As Button = FindButton(f, buttonText)
+        If b Is Nothing OrElse Not b.Visible Then Return False
+        b.PerformClick()
+        Return True
+    End Function
+
+    Private Shared Function FindButton(parent As Control, text As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Text = text Then Return DirectCast(c, Button)
+            Dim found As Button = FindButton(c, text)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub ShowReturnsTheAnswerOfThePressedButton()
+        PressWhenOpen("Delete unit", "&No")
+        Dim answer As DialogResult = zaldetiaMsgBox.Show("Delete this unit?", "Delete unit", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        Assert.Equal(DialogResult.No, answer)
+        Assert.Equal("No", zaldetiaMsgBox.CustomResult)
+    End Sub
+
+    <Fact>
+    Public Sub ACustomButtonReturnsItsValueAndIsUsedForOneBoxOnly()
+        zaldetiaMsgBox.SetCustomButtons("Print", "P", "Email", "E")
+        PressWhenOpen("Folio", "&Email")
+        Dim answer As DialogResult = zaldetiaMsgBox.Show("Send the folio?", "Folio", MessageBoxButtons.Custom, MessageBoxIcon.Information)
+        Assert.Equal(DialogResult.Cancel, answer)
+        Assert.Equal("E", zaldetiaMsgBox.CustomResult)
+
+        PressWhenOpen("Folio", "&OK")
+        zaldetiaMsgBox.Show("Folio sent.", "Folio", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Assert.Equal("OK", zaldetiaMsgBox.CustomResult)
+    End Sub
+End Class
