@@ -178,7 +178,7 @@ Public Class AdminPasswordForm
     ''' <remarks>None</remarks>
     Private Sub ChangePassword_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = frmMainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
                 hgAdminPassword.StateCommon.HeaderPrimary.Content.Padding = New Padding(-1, -2, -1, -2)

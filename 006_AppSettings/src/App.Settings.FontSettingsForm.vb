@@ -96,7 +96,7 @@ Public Class FontSettingsForm
     Private Function SaveValues() As Boolean
         Try
             If blnValues() = False Then
-                calriLia.Show(DISPLAY_MESSAGE_HEIGHT_WIDTH_ZERO_NOT_ALLOW, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(DISPLAY_MESSAGE_HEIGHT_WIDTH_ZERO_NOT_ALLOW, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
 
             End If
@@ -233,7 +233,7 @@ Public Class FontSettingsForm
 
 
             '''''' Universal Form Properties 
-            Me.Icon = My.Forms.frmMDIMain.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
                 Me.hdrTitle.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2) 'Header Height

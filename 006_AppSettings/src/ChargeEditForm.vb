@@ -349,7 +349,7 @@ Public Class ChargeEditForm
 
     Private Sub genCharges_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainWindow.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             'Set Form Chrome Visibility
             Me.AllowFormChrome = GlobalState.IsInitialized
@@ -412,7 +412,7 @@ Public Class ChargeEditForm
     Private Sub saveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             If SaveInstance() Then
-                My.Forms.cMenu.LoadModuleList(My.Forms.cMenu.dgList, False)
+                My.Forms.ItemListForm.RefreshGrid(My.Forms.ItemListForm.dgList, False)
 
                 SetupAddFields()
                 Me.txtAlias.Focus()
@@ -512,9 +512,9 @@ Public Class ChargeEditForm
             ' The count taken before the dialog shows whether an item was added. If it was, the
             ' new item is selected; otherwise the first is selected.
             Dim nCount As Integer = Me.cboCategory.Items.Count
-            My.Forms.CategoryForm.ShowDialog()
+            My.Forms.frmOtherChargeCategory.ShowDialog()
             ' Clearing the default instance makes the next open build a fresh dialog.
-            My.Forms.CategoryForm = Nothing
+            My.Forms.frmOtherChargeCategory = Nothing
             ' SetupCombos rebinds both lists and selects the first item in each, so the other
             ' combo's selection is reset too.
             SetupCombos()
@@ -531,8 +531,8 @@ Public Class ChargeEditForm
     Private Sub btnAddMeasurement_Click(sender As Object, e As EventArgs) Handles btnAddMeasurement.Click
         Try
             Dim nCount As Integer = Me.cboMeasurement.Items.Count
-            My.Forms.MeasurementForm.ShowDialog()
-            My.Forms.MeasurementForm = Nothing
+            My.Forms.frmOtherChargeUnit.ShowDialog()
+            My.Forms.frmOtherChargeUnit = Nothing
             SetupCombos()
             If nCount = Me.cboMeasurement.Items.Count Then
                 Me.cboMeasurement.SelectedIndex = 0

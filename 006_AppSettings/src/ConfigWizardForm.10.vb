@@ -113,7 +113,7 @@ Partial Public Class ConfigWizardForm
 
             With _gridFormatter
                 .SaveEntry(Me._sessionKey)
-                .PrimaryTable(_dataTable)
+                .PrimaryTable = _dataTable
                 ' _isDataLoaded stays False while the grid is filled, so OnRateCellChanging
                 ' ignores the writes made during loading. Turning it on afterwards lets user edits
                 ' reach the table.
@@ -171,7 +171,7 @@ Partial Public Class ConfigWizardForm
 
         ' The current table is handed to the controller before the change and read back after it,
         ' so _dataTable always holds the latest values.
-        Me._gridFormatter.PrimaryTable(Me._dataTable)
+        Me._gridFormatter.PrimaryTable = Me._dataTable
         Me._gridFormatter.SetPrimaryValue(Me.flxgdRate.ActiveCell.Row, Me.flxgdRate.ActiveCell.Col, dbl)
         Me._dataTable = Me._gridFormatter.PrimaryTable()
     End Sub
@@ -475,7 +475,7 @@ Partial Public Class ConfigWizardForm
 
             With Me._gridFormatter
                 .DeleteEntry(Me._sessionKey)
-                .SecondaryTable(Me._microRateTable)
+                .SecondaryTable = Me._microRateTable
                 ' Loading is suppressed in the same way as LoadRateGrid, so fill-time changes are
                 ' not written back.
                 Me._isDataLoaded = False
@@ -506,7 +506,7 @@ Partial Public Class ConfigWizardForm
 
         dbl = Val(Me.flxgdMicroUnitTypeRate.ActiveCell.Text)
 
-        Me._gridFormatter.SecondaryTable(Me._microRateTable)
+        Me._gridFormatter.SecondaryTable = Me._microRateTable
         Me._gridFormatter.SetSecondaryValue(Me.flxgdMicroUnitTypeRate.ActiveCell.Row, Me.flxgdMicroUnitTypeRate.ActiveCell.Col, dbl)
         ' The sub-unit table is reassigned after each change so it holds the controller's latest
         ' copy.

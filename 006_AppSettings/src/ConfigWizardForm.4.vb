@@ -32,20 +32,20 @@ Partial Public Class ConfigWizardForm
             ' created it first.
             _paletteHelper = New ValueTable()
             With _paletteHelper
-                cboCountry.Text = .GetValue("Country").ToString()
+                cboCountry.Text = .Setting("Country").ToString()
                 ' The stored index must fall within 0 to 4 for the five items added in
                 ' LoadLookupOptions. Any other value throws, and the rest of the fields below are
                 ' skipped.
-                cboTypeofBusiness.SelectedIndex = .GetValue("TypeofBusiness")
-                txtLocalizationOccupancyTax.Text = .GetValue("LocalizationOccupancyTax")
-                txtLocalizationSalesTax.Text = .GetValue("LocalizationSalesTax")
-                txtCountryAlias.Text = .GetValue("CountryAlias")
-                txtStateProvince.Text = .GetValue("StateProvince")
-                txtZipPostalCode.Text = .GetValue("ZipPostalCode")
-                txtCurrency.Text = .GetValue("Currency")
-                txtGuestTitle.Text = .GetValue("GuestTitle")
-                txtUnitTitle.Text = .GetValue("UnitTitle")
-                txtPlanTypeTitle.Text = .GetValue("PlanTypeTitle")
+                cboTypeofBusiness.SelectedIndex = .Setting("TypeofBusiness")
+                txtLocalizationOccupancyTax.Text = .Setting("LocalizationOccupancyTax")
+                txtLocalizationSalesTax.Text = .Setting("LocalizationSalesTax")
+                txtCountryAlias.Text = .Setting("CountryAlias")
+                txtStateProvince.Text = .Setting("StateProvince")
+                txtZipPostalCode.Text = .Setting("ZipPostalCode")
+                txtCurrency.Text = .Setting("Currency")
+                txtGuestTitle.Text = .Setting("GuestTitle")
+                txtUnitTitle.Text = .Setting("UnitTitle")
+                txtPlanTypeTitle.Text = .Setting("PlanTypeTitle")
             End With
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -57,25 +57,25 @@ Partial Public Class ConfigWizardForm
             _paletteHelper = Nothing
             _paletteHelper = New ValueTable()
             With _paletteHelper
-                chkDetailedTax.CheckState = .GetValue("DetailedTax")
-                chkGroup.CheckState = .GetValue("Group")
-                chkBookingAvailable.CheckState = .GetValue("BookingAvailable")
-                chkTaxInclusive.CheckState = .GetValue("TaxInclusive")
-                chkMultipleCurrency.CheckState = .GetValue("MultipleCurrency")
-                chkBusinessSource.CheckState = .GetValue("BusinessSource")
-                chkReservation.CheckState = .GetValue("Reservation")
-                chkShift.CheckState = .GetValue("Shift")
-                chkUnitTransfer.CheckState = .GetValue("UnitTransfer")
-                chkDispalySmokingImage.CheckState = .GetValue("DisplaySmokingImage")
-                chkDispalyNoSmokingImage.CheckState = .GetValue("DisplayNoSmokingImage")
-                chkMicroUnit.CheckState = .GetValue("MicroUnit")
+                chkDetailedTax.CheckState = .Setting("DetailedTax")
+                chkGroup.CheckState = .Setting("Group")
+                chkBookingAvailable.CheckState = .Setting("BookingAvailable")
+                chkTaxInclusive.CheckState = .Setting("TaxInclusive")
+                chkMultipleCurrency.CheckState = .Setting("MultipleCurrency")
+                chkBusinessSource.CheckState = .Setting("BusinessSource")
+                chkReservation.CheckState = .Setting("Reservation")
+                chkShift.CheckState = .Setting("Shift")
+                chkUnitTransfer.CheckState = .Setting("UnitTransfer")
+                chkDispalySmokingImage.CheckState = .Setting("DisplaySmokingImage")
+                chkDispalyNoSmokingImage.CheckState = .Setting("DisplayNoSmokingImage")
+                chkMicroUnit.CheckState = .Setting("MicroUnit")
                 ' The box's enabled state follows the loaded check state. Only a Checked state
                 ' enables it, and Indeterminate leaves it disabled.
                 txtMicroUnitText.Enabled = IIf(chkMicroUnit.CheckState = CheckState.Checked, True, False)
-                txtMicroUnitText.Text = .GetValue("MicroUnitText")
-                chkAutomaticRent.CheckState = .GetValue("AutomaticRent")
-                chkDisplayHandicappedImage.CheckState = .GetValue("DisplayHandicappedImage")
-                chkDisplayPetImage.CheckState = .GetValue("DisplayPetImage")
+                txtMicroUnitText.Text = .Setting("MicroUnitText")
+                chkAutomaticRent.CheckState = .Setting("AutomaticRent")
+                chkDisplayHandicappedImage.CheckState = .Setting("DisplayHandicappedImage")
+                chkDisplayPetImage.CheckState = .Setting("DisplayPetImage")
 
             End With
         Catch ex As Exception
@@ -92,22 +92,22 @@ Partial Public Class ConfigWizardForm
                 Exit Function
             End If
             With _paletteHelper
-                .SetValue("DetailedTax", chkDetailedTax.CheckState)
-                .SetValue("Group", chkGroup.CheckState)
-                .SetValue("BookingAvailable", chkBookingAvailable.CheckState)
-                .SetValue("TaxInclusive", chkTaxInclusive.CheckState)
-                .SetValue("MultipleCurrency", chkMultipleCurrency.CheckState)
-                .SetValue("BusinessSource", chkBusinessSource.CheckState)
-                .SetValue("Reservation", chkReservation.CheckState)
-                .SetValue("Shift", chkShift.CheckState)
-                .SetValue("UnitTransfer", chkUnitTransfer.CheckState)
-                .SetValue("DispalySmokingImage", chkDispalySmokingImage.CheckState)
-                .SetValue("DispalyNoSmokingImage", chkDispalyNoSmokingImage.CheckState)
-                .SetValue("MicroUnit", chkMicroUnit.CheckState)
-                .SetValue("MicroUnitText", txtMicroUnitText.Text)
-                .SetValue("AutomaticRent", chkAutomaticRent.CheckState)
-                .SetValue("DisplayHandicappedImage", chkDisplayHandicappedImage.CheckState)
-                .SetValue("DisplayPetImage", chkDisplayPetImage.CheckState)
+                .Setting("DetailedTax") = chkDetailedTax.CheckState
+                .Setting("Group") = chkGroup.CheckState
+                .Setting("BookingAvailable") = chkBookingAvailable.CheckState
+                .Setting("TaxInclusive") = chkTaxInclusive.CheckState
+                .Setting("MultipleCurrency") = chkMultipleCurrency.CheckState
+                .Setting("BusinessSource") = chkBusinessSource.CheckState
+                .Setting("Reservation") = chkReservation.CheckState
+                .Setting("Shift") = chkShift.CheckState
+                .Setting("UnitTransfer") = chkUnitTransfer.CheckState
+                .Setting("DispalySmokingImage") = chkDispalySmokingImage.CheckState
+                .Setting("DispalyNoSmokingImage") = chkDispalyNoSmokingImage.CheckState
+                .Setting("MicroUnit") = chkMicroUnit.CheckState
+                .Setting("MicroUnitText") = txtMicroUnitText.Text
+                .Setting("AutomaticRent") = chkAutomaticRent.CheckState
+                .Setting("DisplayHandicappedImage") = chkDisplayHandicappedImage.CheckState
+                .Setting("DisplayPetImage") = chkDisplayPetImage.CheckState
             End With
             ' The globals are updated only after every value is stored, so the running session
             ' matches the saved settings.
@@ -152,37 +152,37 @@ Partial Public Class ConfigWizardForm
             End If
             ApplyCaptionReplacements()
             With _paletteHelper
-                .SetValue("Country", cboCountry.Text)
-                .SetValue("CountryAlias", txtCountryAlias.Text)
-                .SetValue("StateProvince", txtStateProvince.Text)
-                .SetValue("ZipPostalCode", txtZipPostalCode.Text)
-                .SetValue("Currency", txtCurrency.Text)
+                .Setting("Country") = cboCountry.Text
+                .Setting("CountryAlias") = txtCountryAlias.Text
+                .Setting("StateProvince") = txtStateProvince.Text
+                .Setting("ZipPostalCode") = txtZipPostalCode.Text
+                .Setting("Currency") = txtCurrency.Text
                 ' The global gets the trimmed currency, while the stored setting keeps the text as
                 ' typed.
                 GlobalState.CurrentStatus = txtCurrency.Text.Trim
-                .SetValue("LocalizationOccupancyTax", txtLocalizationOccupancyTax.Text)
-                .SetValue("LocalizationSalesTax", txtLocalizationSalesTax.Text)
+                .Setting("LocalizationOccupancyTax") = txtLocalizationOccupancyTax.Text
+                .Setting("LocalizationSalesTax") = txtLocalizationSalesTax.Text
                 ' The stored TypeofBusiness is the list index, not the text, so the order of the
                 ' items added in LoadLookupOptions is the persisted meaning. Reordering or
                 ' inserting items there changes what every saved value refers to.
-                .SetValue("TypeofBusiness", cboTypeofBusiness.SelectedIndex)
+                .Setting("TypeofBusiness") = cboTypeofBusiness.SelectedIndex
                 GlobalState.BusinessType = cboTypeofBusiness.SelectedIndex
 
-                .SetValue("GuestTitle", txtGuestTitle.Text)
-                .SetValue("UnitTitle", txtUnitTitle.Text)
-                .SetValue("PlanTypeTitle", txtPlanTypeTitle.Text)
+                .Setting("GuestTitle") = txtGuestTitle.Text
+                .Setting("UnitTitle") = txtUnitTitle.Text
+                .Setting("PlanTypeTitle") = txtPlanTypeTitle.Text
                 GlobalState.GuestDataText = txtGuestTitle.Text
                 GlobalState.PropertyUnitText = txtUnitTitle.Text
                 GlobalState.UnitTypeText = txtPlanTypeTitle.Text
 
                 ' This reads back the TypeofBusiness written just above, so it must stay after
                 ' that SetValue. Timeshare or Hotel gives format 1, and every other type gives 0.
-                If .GetValue("TypeofBusiness") = ELTETIX.Libraries.Enumerations.gEnumBusinessType.Timeshare Or .GetValue("TypeofBusiness") = ELTETIX.Libraries.Enumerations.gEnumBusinessType.Hotel Then
-                    .SetValue("LocalizationFormat", 1)
+                If .Setting("TypeofBusiness") = ELTETIX.Libraries.Enumerations.gEnumBusinessType.Timeshare Or .Setting("TypeofBusiness") = ELTETIX.Libraries.Enumerations.gEnumBusinessType.Hotel Then
+                    .Setting("LocalizationFormat") = 1
                 Else
-                    .SetValue("LocalizationFormat", 0)
+                    .Setting("LocalizationFormat") = 0
                 End If
-                GlobalState.IsOptionEnabled = .GetValue("LocalizationFormat")
+                GlobalState.IsOptionEnabled = .Setting("LocalizationFormat")
             End With
 
             dictParams = New Dictionary(Of String, String)
@@ -368,20 +368,20 @@ Partial Public Class ConfigWizardForm
                 Exit Function
             End If
             With _rateCalculator
-                .Title(txtPropertyName.Text)
-                .Subtitle(txtAddress.Text)
-                .Address(txtCity.Text)
-                .City(txtState.Text)
-                .Region(ZipTextBox.Text)
-                .Country(txtPropCountry.Text)
-                .PostalCode(txtPhone.Text)
-                .Phone(txtFax.Text)
-                .Email(txtEmail.Text)
-                .Website(txtURL.Text)
+                .Title = txtPropertyName.Text
+                .Subtitle = txtAddress.Text
+                .Address = txtCity.Text
+                .City = txtState.Text
+                .Region = ZipTextBox.Text
+                .Country = txtPropCountry.Text
+                .PostalCode = txtPhone.Text
+                .Phone = txtFax.Text
+                .Email = txtEmail.Text
+                .Website = txtURL.Text
                 ' _isNew is True only after the picture was added or removed since the last
                 ' snapshot.
-                .IsPublished(_isNew)
-                .PrimaryImage(picboxImage.Image)
+                .IsPublished = _isNew
+                .PrimaryImage = picboxImage.Image
                 SavePropertyRecord = .SaveRecordDetails(True)
             End With
         Catch ex As Exception

@@ -12,7 +12,7 @@ Partial Public Class ConfigWizardForm
             chkAllMicroUnit.Checked = False
             _unitFilter = New OperationPanel
             _unitFilter.btnActive.Checked = True
-            _unitFilter.hel(dgMicroUnitOperation, True)
+            _unitFilter.LoadGrid(dgMicroUnitOperation, True)
             With dgMicroUnitOperation
                 .Columns(3).HeaderText = GlobalState.MicroUnitLabel & ResourceHelper.GetLocalizedString(612, ProcessMemoryHelper.ResolveName(25172))
                 ' The header height is fixed at 24 and cannot be resized, because the check box

@@ -39,7 +39,7 @@ Partial Public Class ConfigWizardForm
             If SaveUnitType() Then
                 ResetUnitTypeForm()
                 txtUnitTypeAlias.Focus()
-                _planSetup.SetUnitTypeId(0)
+                _planSetup.SetId(0)
                 txtUnitTypeAlias.Text = ""
                 txtUnitTypeName.Text = ""
                 ' The grid is reloaded before the next colour is chosen, so the scan below also
@@ -152,24 +152,24 @@ Partial Public Class ConfigWizardForm
         Try
             If Not ValidatePlanInput() Then Return False
             With _wizardFlow
-                .set_LicenseId(_lastStep)
-                .set_OwnerName(Trim(txtPlanAlias.Text))
-                .set_OwnerCode(Trim(txtPlanName.Text))
-                .set_OwnerRegion("")
-                .set_Status(255)
+                .LicenseId = _lastStep
+                .OwnerName = Trim(txtPlanAlias.Text)
+                .OwnerCode = Trim(txtPlanName.Text)
+                .OwnerRegion = ""
+                .Status = 255
                 ' Val reads the leading number and ignores the rest: "" gives 0 and "12abc" gives
                 ' 12.
-                .set_SetupFee(Val(txtBindWithRack.Text.Trim))
+                .SetupFee = Val(txtBindWithRack.Text.Trim)
                 ' Quantity encoding: index 4 stores the typed count, and indexes 0 to 3 store
                 ' -(index + 1), so index 2 is stored as -3.
                 If Me.cboPlanReoccurance.SelectedIndex = 4 Then
-                    .set_Quantity(Val(txtPlanReoccurance.Text))
+                    .Quantity = Val(txtPlanReoccurance.Text)
                 Else
-                    .set_Quantity(-1 * (cboPlanReoccurance.SelectedIndex + 1))
+                    .Quantity = -1 * (cboPlanReoccurance.SelectedIndex + 1)
                 End If
                 ' Index 5 would be -6 under the rule above but is stored as -1, the same quantity
                 ' as index 0.
-                If Me.cboPlanReoccurance.SelectedIndex = 5 Then .set_Quantity(-1)
+                If Me.cboPlanReoccurance.SelectedIndex = 5 Then .Quantity = -1
 
                 Return .SaveRecord()
             End With
@@ -197,8 +197,8 @@ Partial Public Class ConfigWizardForm
                 With _wizardFlow
                     ' Name and code are set before IsUnregistered because that check reads them
                     ' from the same object.
-                    .set_OwnerName(Trim(txtPlanAlias.Text))
-                    .set_OwnerCode(Trim(txtPlanName.Text))
+                    .OwnerName = Trim(txtPlanAlias.Text)
+                    .OwnerCode = Trim(txtPlanName.Text)
                     If Not .IsUnregistered Then
                         zaldetiaMsgBox.Show(Replace(ProcessMemoryHelper.ResolveName(25392), ProcessMemoryHelper.ResolveName(25396), GlobalState.UnitTypeText), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Return False
@@ -217,7 +217,7 @@ Partial Public Class ConfigWizardForm
         Try
             If Me.SavePlanData Then
                 ' After a successful save the id held on _wizardFlow is cleared.
-                _wizardFlow.set_LicenseId(0)
+                _wizardFlow.LicenseId = 0
                 txtPlanAlias.Focus()
                 ConfigurePlanGrid()
                 txtPlanAlias.Text = ""
@@ -360,7 +360,7 @@ Partial Public Class ConfigWizardForm
         Try
             If SaveBuildingData() Then
                 txtBuildingName.Focus()
-                _buildingSetup.SetId(0)
+                _buildingSetup.RecordId = 0
                 ConfigureBuildingGrid()
                 txtBuildingName.Text = ""
                 txtBuidingDescription.Text = ""
@@ -376,20 +376,20 @@ Partial Public Class ConfigWizardForm
             ' that is saved below.
             If Not ValidateBuildingInput() Then Return False
             With _buildingSetup
-                .SetId(_buildingId)
-                .SetName(Trim(txtBuildingName.Text))
-                .SetDescription(Trim(txtBuidingDescription.Text))
+                .RecordId = _buildingId
+                .FirstName = Trim(txtBuildingName.Text)
+                .LastName = Trim(txtBuidingDescription.Text)
                 ' Every save writes all the extra fields as empty strings and sets the status to
                 ' 255.
-                .SetExtra1("")
-                .SetExtra2("")
-                .SetExtra3("")
-                .SetExtra8("")
-                .SetExtra5("")
-                .SetExtra4("")
-                .SetExtra6("")
-                .SetExtra7("")
-                .SetStatus(255)
+                .Address = ""
+                .City = ""
+                .Region = ""
+                .Notes = ""
+                .Phone = ""
+                .PostalCode = ""
+                .Email = ""
+                .Fax = ""
+                .Status = 255
                 Return .Save()
             End With
         Catch ex As System.Exception
@@ -406,7 +406,7 @@ Partial Public Class ConfigWizardForm
                 Return False
             Else
                 With _buildingSetup
-                    .SetName(txtBuildingName.Text)
+                    .FirstName = txtBuildingName.Text
                     ' A name that is not available stops the save and returns focus to the name
                     ' box.
                     If Not .IsAvailable() Then
@@ -477,7 +477,7 @@ Partial Public Class ConfigWizardForm
                 Return False
             Else
                 With _floorSetup
-                    .SetName(txtFloorName.Text)
+                    .AccountName = txtFloorName.Text
                     ' A name that is not unique stops the save and returns focus to the name box.
                     If Not .IsUnique() Then
                         zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(634, ProcessMemoryHelper.ResolveName(25464)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -498,10 +498,10 @@ Partial Public Class ConfigWizardForm
             With _floorSetup
                 ' The id comes from _floorId, not from the SetId(0) that AddFloor calls after a
                 ' save.
-                .SetId(_floorId)
-                .SetName(Trim(txtFloorName.Text))
-                .SetDescription(Trim(txtFloorDescription.Text))
-                .SetStatus(255)
+                .Id = _floorId
+                .AccountName = Trim(txtFloorName.Text)
+                .AccountNumber = Trim(txtFloorDescription.Text)
+                .Status = 255
                 Return .Save()
             End With
         Catch ex As System.Exception
@@ -516,7 +516,7 @@ Partial Public Class ConfigWizardForm
         Try
             If SaveFloorData() Then
                 txtFloorName.Focus()
-                _floorSetup.SetId(0)
+                _floorSetup.Id = 0
                 ConfigureFloorGrid()
                 txtFloorName.Text = ""
                 txtFloorDescription.Text = ""

@@ -141,8 +141,8 @@ Partial Public Class ConfigWizardForm
             With _paletteHelper
                 ' The names go into GlobalState first because the labels and headings below read
                 ' them back from there.
-                GlobalState.MainTitleText = CStr(.GetValue("OCCUPANCYTAX1NAME"))
-                GlobalState.SubTitleText = CStr(.GetValue("SALESTAXNAME"))
+                GlobalState.MainTitleText = CStr(.Setting("OCCUPANCYTAX1NAME"))
+                GlobalState.SubTitleText = CStr(.Setting("SALESTAXNAME"))
             End With
             Me.lblOccTaxInTaxPanel.Text = GlobalState.MainTitleText
             ' Replace only changes captions whose current text still contains the literal, and it

@@ -45,12 +45,12 @@ Partial Public Class ConfigWizardForm
             End If
             ' The first OEM name keeps the designer branding. Only the three names on the next
             ' line get the custom title, headings, side image and message text.
-            If GlobalState.OemName = StringLookup.ResolveName(25696) Then
-            ElseIf GlobalState.OemName = StringLookup.ResolveName(25700) Or GlobalState.OemName = StringLookup.ResolveName(25704) Or GlobalState.OemName = StringLookup.ResolveName(25708) Then
+            If GlobalState.OemName = ProcessMemoryHelper.ResolveName(25696) Then
+            ElseIf GlobalState.OemName = ProcessMemoryHelper.ResolveName(25700) Or GlobalState.OemName = ProcessMemoryHelper.ResolveName(25704) Or GlobalState.OemName = ProcessMemoryHelper.ResolveName(25708) Then
                 ' The image resource name is built from OemName. If no resource matches, the
                 ' Bitmap constructor throws, and the catch skips everything that follows,
                 ' including choosing the step.
-                Me.Text = GlobalState.MessageTitle & StringLookup.ResolveName(25712)
+                Me.Text = GlobalState.MessageTitle & ProcessMemoryHelper.ResolveName(25712)
                 gbFirstPanel.ValuesPrimary.Heading = GlobalState.MessageTitle
                 gbLastPanel.ValuesPrimary.Heading = GlobalState.MessageTitle
                 '--- Taking basic image from assembly
@@ -221,18 +221,18 @@ Partial Public Class ConfigWizardForm
     Private Sub RunSetupSteps()
         Try
             ' With no first record, the wizard starts at page 1 and loads nothing else.
-            If DataAccess.GetIntScalar(StringLookup.ResolveName(25748), "") = 0 Then
+            If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25748), "") = 0 Then
                 SelectedIndex = 1
                 Exit Sub
             End If
 
-            If DataAccess.GetIntScalar(StringLookup.ResolveName(25752), "") <> 0 Then
+            If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25752), "") <> 0 Then
                 SelectedIndex = 4
                 _rateCalculator = New RecordDetails
 
                 Call LoadPropertyRecord()
 
-                If DataAccess.GetIntScalar(StringLookup.ResolveName(25756), "") <> 0 Then
+                If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25756), "") <> 0 Then
                     SelectedIndex = 5
                     _planSetup = New RecordRepository
                     _planSetup.SetId(_pageCount)
@@ -240,18 +240,18 @@ Partial Public Class ConfigWizardForm
                     Call ResetUnitTypeForm()
                     Call InitializeUnitGrid()
 
-                    If DataAccess.GetIntScalar(StringLookup.ResolveName(25760), "") <> 0 Then
+                    If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25760), "") <> 0 Then
                         Call InitializeUnitGrid()
 
-                        If DataAccess.GetIntScalar(StringLookup.ResolveName(25764), "") <> 0 Then
+                        If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25764), "") <> 0 Then
                             Dim microUnitPending, unitPending As Boolean
-                            Dim deploymentType As String = DataAccess.GetStringValue(StringLookup.ResolveName(25768))
+                            Dim deploymentType As String = DataAccess.GetStringValue(ProcessMemoryHelper.ResolveName(25768))
 
                             ' Only this deployment type requires micro-unit types and their rates.
                             ' Every other type validates only the unit rates, and resumes at 7 or
                             ' 10.
-                            If deploymentType = StringLookup.ResolveName(25772) Then
-                                If DataAccess.GetIntScalar(StringLookup.ResolveName(25776), "") <> 0 Then
+                            If deploymentType = ProcessMemoryHelper.ResolveName(25772) Then
+                                If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25776), "") <> 0 Then
                                     Call LoadMicroUnitTypeRate()
                                     Call LoadRateGrid()
 
@@ -303,25 +303,27 @@ Partial Public Class ConfigWizardForm
                             If SelectedIndex = 10 Then
                                 _buildingSetup = New UserRecord
                                 Call ConfigureBuildingGrid()
-                                _buildingSetup.LoadById(_buildingId)
+                                _buildingSetup.RecordId = _buildingId
+                                _buildingSetup.Load()
 
-                                If DataAccess.GetIntScalar(StringLookup.ResolveName(25780), "") <> 0 Then
+                                If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25780), "") <> 0 Then
                                     SelectedIndex = 11
                                     _floorSetup = New Account2
                                     Call ConfigureFloorGrid()
-                                    _floorSetup.LoadById(_floorId)
+                                    _floorSetup.Id = _floorId
+                                    _floorSetup.Load()
 
-                                    If DataAccess.GetIntScalar(StringLookup.ResolveName(25784), "") <> 0 Then
+                                    If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25784), "") <> 0 Then
                                         SelectedIndex = 12
                                         ' Tax settings are loaded only when they exist, and the
                                         ' wizard then resumes at the final page (13).
-                                        If DataAccess.GetIntScalar(StringLookup.ResolveName(25788), "") <> 0 Then
+                                        If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25788), "") <> 0 Then
                                             Call LoadTaxSettings()
                                             SelectedIndex = 13
                                         Else
                                             SelectedIndex = 12
                                         End If
-                                    ElseIf DataAccess.GetIntScalar(StringLookup.ResolveName(25792), "") > 1 Then
+                                    ElseIf DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25792), "") > 1 Then
                                         SelectedIndex = 11
                                     Else
                                         SelectedIndex = 10

@@ -132,7 +132,7 @@ Partial Public Class ConfigWizardForm
                 tbConfigWizard.SelectedIndex = stepIndex - 1
 
                 _localeInfo = New DocumentRecord()
-                _localeInfo.set_RecordId(_currentStep)
+                _localeInfo.RecordId = _currentStep
                 ResetMicroUnitTypeForm()
                 InitMicroUnitGridLayout()
                 txtMicroUnitTypeAlias.Focus()
@@ -189,7 +189,7 @@ Partial Public Class ConfigWizardForm
                 Me.AcceptButton = Nothing
                 ' Pending micro-unit rates are saved before LoadRateGrid reloads the grid, so
                 ' they are written first.
-                If _gridFormatter IsNot Nothing AndAlso _gridFormatter.getUnitTypes() IsNot Nothing Then
+                If _gridFormatter IsNot Nothing AndAlso _gridFormatter.PrimaryTable() IsNot Nothing Then
                     SaveMicroUnitTypeRate()
                 End If
                 LoadRateGrid()
@@ -202,7 +202,7 @@ Partial Public Class ConfigWizardForm
                 Return
             ElseIf stepIndex = 9 Then
                 ' The unit rates are saved before the micro-unit rate grid is loaded.
-                If _gridFormatter IsNot Nothing AndAlso _gridFormatter.getmicroUnitTypes() IsNot Nothing Then
+                If _gridFormatter IsNot Nothing AndAlso _gridFormatter.SecondaryTable() IsNot Nothing Then
                     SaveRateGrid()
                 End If
                 LoadMicroUnitTypeRate()
@@ -226,7 +226,7 @@ Partial Public Class ConfigWizardForm
                     If _gridFormatter IsNot Nothing Then
                         SaveRateGrid()
                     End If
-                ElseIf _gridFormatter IsNot Nothing AndAlso _gridFormatter.getUnitTypes() IsNot Nothing Then
+                ElseIf _gridFormatter IsNot Nothing AndAlso _gridFormatter.PrimaryTable() IsNot Nothing Then
                     SaveMicroUnitTypeRate()
                 End If
 
@@ -236,7 +236,8 @@ Partial Public Class ConfigWizardForm
 
                 _buildingSetup = New UserRecord()
                 ConfigureBuildingGrid()
-                _buildingSetup.getBuildingInfo(_buildingId)
+                _buildingSetup.RecordId = _buildingId
+                _buildingSetup.Load()
                 txtBuildingName.Focus()
                 ' create a blank row at the first time in the datagrid
                 If Me.dgBuildingSettings.RowCount = 0 Then
@@ -261,7 +262,8 @@ Partial Public Class ConfigWizardForm
 
                 _floorSetup = New Account2()
                 ConfigureFloorGrid()
-                _floorSetup.getFloorInfo(_floorId)
+                _floorSetup.Id = _floorId
+                _floorSetup.Load()
                 txtFloorName.Focus()
 
                 txtFloorName.Text = ""
@@ -347,9 +349,9 @@ Partial Public Class ConfigWizardForm
                 ' main form is shown.
                 GlobalState.LoadPrivileges(1)
                 Me.Hide()
-                If Not My.Forms.InventoryApp.DefaultLanguageID() Then
-                    My.Forms.frmProInventory.Text = GlobalState.MessageTitle
-                    My.Forms.frmProInventory.ShowInTaskbar = True
+                If Not My.Forms.FloorPlanForm.Visible Then
+                    My.Forms.FloorPlanForm.Text = GlobalState.MessageTitle
+                    My.Forms.FloorPlanForm.ShowInTaskbar = True
                 End If
 
                 GlobalState.LoadSettings()
@@ -357,11 +359,11 @@ Partial Public Class ConfigWizardForm
                 GlobalState.LoadTrialDaysGrace()
 
                 'set up app status
-                My.Forms.InventoryApp.CompletedGlobalConfig()
+                My.Forms.FloorPlanForm.LoadSettings()
 
                 ' Showing Main Form
-                My.Forms.frmProInventory.ShowDialog()
-                My.Forms.InventoryApp = Nothing
+                My.Forms.FloorPlanForm.ShowDialog()
+                My.Forms.FloorPlanForm = Nothing
                 Return
             End If
 
@@ -416,7 +418,7 @@ Partial Public Class ConfigWizardForm
 
                     ' The stored value is overwritten only when it matches one of the listed
                     ' values. Any other value is left as is.
-                    Dim settingValue As String = CStr(_paletteHelper.GetValue(ProcessMemoryHelper.ResolveName(25948)))
+                    Dim settingValue As String = CStr(_paletteHelper.Setting(ProcessMemoryHelper.ResolveName(25948)))
                     If settingValue = ProcessMemoryHelper.ResolveName(25952) Or settingValue = ProcessMemoryHelper.ResolveName(25956) Or _
                         settingValue = ProcessMemoryHelper.ResolveName(25960) Or settingValue = ProcessMemoryHelper.ResolveName(25964) Or _
                         settingValue = ProcessMemoryHelper.ResolveName(25968) Or settingValue = ProcessMemoryHelper.ResolveName(25972) Or _
@@ -426,7 +428,7 @@ Partial Public Class ConfigWizardForm
                         settingValue = ProcessMemoryHelper.ResolveName(26000) Or settingValue = ProcessMemoryHelper.ResolveName(26004) Or _
                         settingValue = ProcessMemoryHelper.ResolveName(26008) Or settingValue = ProcessMemoryHelper.ResolveName(26012) Or _
                         settingValue = ProcessMemoryHelper.ResolveName(26016) Or settingValue = ProcessMemoryHelper.ResolveName(26020) Then
-                        _paletteHelper.SetValue(ProcessMemoryHelper.ResolveName(26024), ProcessMemoryHelper.ResolveName(26028))
+                        _paletteHelper.Setting(ProcessMemoryHelper.ResolveName(26024)) = ProcessMemoryHelper.ResolveName(26028)
                     End If
                     ' This returns early, so nothing else in this handler runs after the
                     ' step-4 setup.

@@ -202,6 +202,7 @@ Partial Public Class ConfigWizardForm
     ''' </summary>
     Private _dataTable As System.Data.DataTable
     Private _isDataLoaded As Boolean
+    Private _isComboLoaded As Boolean
     Private _microRateTable As System.Data.DataTable
     ''' <summary>
     ''' _hiddenPageCount and _pageCount are separate counters, and both are 0 on a new form.

@@ -138,7 +138,7 @@ Public Class ContactEditForm
         Try
             Dim lcErr As String = ""
             If Trim(Me.txtName.Text) = "" Then
-                calriLia.Show(ResourceHelper.GetLocalizedString(557, "NAME field is required."), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
+                zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(557, "NAME field is required."), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
                 Me.txtName.Focus()
                 Return False
             End If
@@ -146,7 +146,7 @@ Public Class ContactEditForm
             If Trim(Me.txtEmail.Text) <> "" Then
                 If Not (Me.txtEmail.Text Like "*?@?*.?*") Then
                     lcErr = ResourceHelper.GetLocalizedString(558, "Email Address is invalid.  Please try again.")
-                    calriLia.Show(lcErr, GlobalState.MessageTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
+                    zaldetiaMsgBox.Show(lcErr, GlobalState.MessageTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
                     Me.txtEmail.Focus()
                     Return False
                 End If
@@ -157,7 +157,7 @@ Public Class ContactEditForm
                 ' before the call.
                 .FirstName = Me.txtName.Text
                 If Not (.IsAvailable) Then
-                    calriLia.Show(ResourceHelper.GetLocalizedString(559, "Name is already in use.  Please enter a different one."), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
+                    zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(559, "Name is already in use.  Please enter a different one."), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
                     Me.txtName.Focus()
                     Return False
                 End If
@@ -229,7 +229,7 @@ Public Class ContactEditForm
             Dim lcMessage As String = ""
             If Dirty() Then
                 lcMessage = ResourceHelper.GetLocalizedString(531, "Do you want to save your changes?")
-                llResponse = calriLia.Show(lcMessage, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
+                llResponse = zaldetiaMsgBox.Show(lcMessage, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
 
                 Select Case llResponse
                     Case MsgBoxResult.Yes
@@ -242,7 +242,7 @@ Public Class ContactEditForm
                 End Select
             End If
             ' This line runs whether the close goes ahead or is cancelled.
-            AppAccessors.Forms.GetMainWindow().GetTimer()
+            AppAccessors.Forms.GetMainWindow().timerNetwork.Start()
         Catch ex As Exception
             Call GlobalState.LogError(ex.Source, ex.Message, "")
         End Try

@@ -54,7 +54,7 @@ Public Class DateSelectDialog
 
         Try
 
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             ' Krypton draws its own window chrome only once GlobalState reports it is initialized.
             Me.AllowFormChrome = GlobalState.IsInitialized

@@ -295,7 +295,7 @@ Public Class DeskUserCategoryForm
     Private Sub DeskUserCategoryForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
                 gbMain.StateCommon.HeaderPrimary.Content.Padding = New Padding(-1, -2, -1, -2)

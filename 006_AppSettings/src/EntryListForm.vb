@@ -60,7 +60,7 @@ Public Class EntryListForm
 
         Try
             mCanSort = False
-            Me.Icon = My.Forms.GetMainWindow.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             mToAdd = New Invoice
@@ -79,10 +79,10 @@ Public Class EntryListForm
 
         Try
 
-            My.Forms.EntryEditor.LoadEntry(0)
+            My.Forms.CurrencyEntryForm.OpenForIndex(0)
             ' Setting a My.Forms entry to Nothing disposes it, so the next use creates a new
             ' instance.
-            My.Forms.EntryWorkForm = Nothing
+            My.Forms.CurrencyEntryForm = Nothing
             ReloadGrid(dgList, False)
 
         Catch ex As Exception
@@ -101,8 +101,8 @@ Public Class EntryListForm
             mKey = 1
             mRowIndex = dgList.SelectedRows(0).Index
 
-            My.Forms.EntryEditor.LoadEntry(CInt(dgList.Item(mKey, mRowIndex).Value.ToString))
-            My.Forms.EntryWorkForm = Nothing
+            My.Forms.CurrencyEntryForm.OpenForIndex(CInt(dgList.Item(mKey, mRowIndex).Value.ToString))
+            My.Forms.CurrencyEntryForm = Nothing
             ReloadGrid(dgList, False)
 
             ' The row is reselected by its old position, not by its key.

@@ -44,7 +44,7 @@ Public Class ExtensionManagerForm
             frmLoaded = False
 
             'Set the Icon
-            Me.Icon = My.Forms.frmMain.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             'Set with flatstyle
             Me.AllowFormChrome = GlobalState.IsInitialized
@@ -142,9 +142,9 @@ Public Class ExtensionManagerForm
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
-            My.Forms.FormApprovers.ShowDialog()
+            My.Forms.GenerateExtensionsForm.ShowDialog()
             ' Clearing the default instance makes the next Add open a fresh dialog.
-            My.Forms.FormApprovers = Nothing
+            My.Forms.GenerateExtensionsForm = Nothing
 
 
             LoadExtensions()

@@ -91,8 +91,8 @@ Partial Public Class FloorPlanForm
             ' A form shown with ShowDialog is not disposed when it closes. Setting the My.Forms
             ' default instance to Nothing disposes it, so the next open starts from a fresh form.
             ' The other dialog openers follow the same pattern.
-            My.Forms.ListViewSetting.ShowDialog()
-            My.Forms.ListViewSetting = Nothing
+            My.Forms.SortableListForm.ShowDialog()
+            My.Forms.SortableListForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45820), ex.Message, "")
         End Try
@@ -153,8 +153,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogTwo(ByVal sender As Object, ByVal e As EventArgs) Handles btnPropertyInformation.Click, MnuPropertyInfo.Click
         Try
-            My.Forms.HotelConfig0.ShowDialog()
-            My.Forms.HotelConfig0 = Nothing
+            My.Forms.PropertyDetailsForm.ShowDialog()
+            My.Forms.PropertyDetailsForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45828) & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, ex.Message, "")
         End Try
@@ -162,8 +162,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogThree(ByVal sender As Object, ByVal e As EventArgs) Handles btnTaxSetting.Click
         Try
-            My.Forms.TaxSetting.ShowDialog()
-            My.Forms.TaxSetting = Nothing
+            My.Forms.RateEntryForm2.ShowDialog()
+            My.Forms.RateEntryForm2 = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45832) & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, ex.Message, "")
         End Try
@@ -171,8 +171,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogFour(ByVal sender As Object, ByVal e As EventArgs) Handles btnBuilding.Click
         Try
-            My.Forms.Building0.ShowDialog()
-            My.Forms.Building0 = Nothing
+            My.Forms.BuildingGridManager.ShowDialog()
+            My.Forms.BuildingGridManager = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45836) & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, ex.Message, "")
         End Try
@@ -180,8 +180,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogFive(ByVal sender As Object, ByVal e As EventArgs) Handles btnFloor.Click
         Try
-            My.Forms.Floor.ShowDialog()
-            My.Forms.Floor = Nothing
+            My.Forms.EventHub.ShowDialog()
+            My.Forms.EventHub = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45840) & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, ex.Message, "")
         End Try
@@ -189,8 +189,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogSix(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitType.Click
         Try
-            My.Forms.Unit0Type.ShowDialog()
-            My.Forms.Unit0Type = Nothing
+            My.Forms.PlanModel.ShowDialog()
+            My.Forms.PlanModel = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45844) & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, ex.Message, "")
         End Try
@@ -198,8 +198,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogSeven(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnit.Click
         Try
-            My.Forms.Unit__0Details.ShowDialog()
-            My.Forms.Unit__0Details = Nothing
+            My.Forms.RateRules.ShowDialog()
+            My.Forms.RateRules = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45848) & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, ex.Message, "")
         End Try
@@ -207,8 +207,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogEight(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitStatus.Click
         Try
-            My.Forms.UnitStatus.ShowDialog()
-            My.Forms.UnitStatus = Nothing
+            My.Forms.RoomStatusForm.ShowDialog()
+            My.Forms.RoomStatusForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45852) & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, ex.Message, "")
         End Try
@@ -231,13 +231,13 @@ Partial Public Class FloorPlanForm
 
             Else
                 ' The building menu is rebuilt only when WasLoaded reports true.
-                wasLoaded = My.Forms.UnitPropertySetting.WasLoaded()
+                wasLoaded = My.Forms.PropertyEditForm2.ShowDialog() = DialogResult.OK
 
                 If wasLoaded Then
                     LoadBuildingMenu()
                 End If
                 ' The default instance is released whichever way WasLoaded returned.
-                My.Forms.UnitPropertySetting = Nothing
+                My.Forms.PropertyEditForm2 = Nothing
             End If
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45868) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
@@ -248,10 +248,10 @@ Partial Public Class FloorPlanForm
         Try
             ' AndAlso still calls WasLoaded on every click. Only the view refresh depends on
             ' MinimumVersion being 2.
-            If My.Forms.UnitOrdering.WasLoaded() AndAlso GlobalState.MinimumVersion = 2 Then
+            If My.Forms.SortOrderForm.ShowAndConfirm() AndAlso GlobalState.MinimumVersion = 2 Then
                 RefreshViewMode()
             End If
-            My.Forms.UnitOrdering = Nothing
+            My.Forms.SortOrderForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45872) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
         End Try
@@ -276,8 +276,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogNine(ByVal sender As Object, ByVal e As EventArgs) Handles btnMicroUnitType.Click
         Try
-            My.Forms.MicroUnitType.ShowDialog()
-            My.Forms.MicroUnitType = Nothing
+            My.Forms.OperationPanel.ShowDialog()
+            My.Forms.OperationPanel = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45888) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
         End Try
@@ -289,16 +289,16 @@ Partial Public Class FloorPlanForm
             ' Sub therefore runs only when the count is zero, and the dialog below opens
             ' otherwise.
             If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(45892), ProcessMemoryHelper.ResolveName(45896)) = 0 Then zaldetiaMsgBox.Show(Replace(ProcessMemoryHelper.ResolveName(45900) & GlobalState.MicroUnitLabel & ProcessMemoryHelper.ResolveName(45904), ProcessMemoryHelper.ResolveName(45908), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning) : Exit Sub
-            My.Forms.MicroUnit.ShowDialog()
-            My.Forms.MicroUnit = Nothing
+            My.Forms.MakeUnitsForm.ShowDialog()
+            My.Forms.MakeUnitsForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45912) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
         End Try
     End Sub
     Private Sub OpenManagedDialogTen(ByVal sender As Object, ByVal e As EventArgs) Handles btnPlanType.Click
         Try
-            My.Forms.MealPlanRelationSetup0.ShowDialog()
-            My.Forms.MealPlanRelationSetup0 = Nothing
+            My.Forms.PlanGridManager.ShowDialog()
+            My.Forms.PlanGridManager = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45916) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
         End Try
@@ -339,8 +339,8 @@ Partial Public Class FloorPlanForm
     End Sub
     Private Sub OpenManagedDialogEleven(ByVal sender As Object, ByVal e As EventArgs) Handles btnExtension.Click
         Try
-            My.Forms.Extension0.ShowDialog()
-            My.Forms.Extension0 = Nothing
+            My.Forms.ExtensionManagerForm.ShowDialog()
+            My.Forms.ExtensionManagerForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45928) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
         End Try
@@ -348,8 +348,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenManagedDialogTwelve(ByVal sender As Object, ByVal e As EventArgs) Handles btnExtensionAssignment.Click
         Try
-            My.Forms.ExtensionAssignment.ShowDialog()
-            My.Forms.ExtensionAssignment = Nothing
+            My.Forms.UnitAssignForm.ShowDialog()
+            My.Forms.UnitAssignForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45932) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
         End Try

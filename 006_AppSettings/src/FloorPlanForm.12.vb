@@ -5,11 +5,11 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenAreaDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOtherCharge.Click
         Try
-            My.Forms.frmOtherCharge.ShowDialog()
+            My.Forms.ItemListForm.ShowDialog()
             ' Assigning Nothing to a My.Forms entry disposes the default instance, so the next
             ' click opens a freshly built dialog. Every setup handler here follows the same
             ' ShowDialog-then-Nothing pair.
-            My.Forms.frmOtherCharge = Nothing
+            My.Forms.ItemListForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45936) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -24,8 +24,8 @@ Partial Public Class FloorPlanForm
     End Sub
     Private Sub OpenRateDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRentalPackage.Click
         Try
-            My.Forms.frmRate.ShowDialog()
-            My.Forms.frmRate = Nothing
+            My.Forms.UnitRateForm.ShowDialog()
+            My.Forms.UnitRateForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45944) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -42,8 +42,8 @@ Partial Public Class FloorPlanForm
     End Sub
     Private Sub OpenPackageDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOtherChargePackage.Click
         Try
-            My.Forms.frmOtherChargePackage.ShowDialog()
-            My.Forms.frmOtherChargePackage = Nothing
+            My.Forms.PackageChargeForm.ShowDialog()
+            My.Forms.PackageChargeForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45952) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -69,16 +69,16 @@ Partial Public Class FloorPlanForm
     End Sub
     Private Sub OpenChannelDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPaymentType.Click
         Try
-            My.Forms.frmPaymentType.ShowDialog()
-            My.Forms.frmPaymentType = Nothing
+            My.Forms.PropertyEditForm.ShowDialog()
+            My.Forms.PropertyEditForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45960) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
     End Sub
     Private Sub OpenTaxDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUserRoles.Click
         Try
-            My.Forms.frmUserRole.ShowDialog()
-            My.Forms.frmUserRole = Nothing
+            My.Forms.DeskUserCategoryForm.ShowDialog()
+            My.Forms.DeskUserCategoryForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45964) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -86,16 +86,16 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenPaymentDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGuestDocument.Click
         Try
-            My.Forms.frmDocumentType.ShowDialog()
-            My.Forms.frmDocumentType = Nothing
+            My.Forms.EntryEditForm3.ShowDialog()
+            My.Forms.EntryEditForm3 = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45968) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
     End Sub
     Private Sub OpenDiscountDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExchangeRate.Click
         Try
-            My.Forms.frmExchangeRate.ShowDialog()
-            My.Forms.frmExchangeRate = Nothing
+            My.Forms.CurrencyEditForm.ShowDialog()
+            My.Forms.CurrencyEditForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45972) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -109,24 +109,24 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenRoomDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDNRReason.Click
         Try
-            My.Forms.frmDnrReason.ShowDialog()
-            My.Forms.frmDnrReason = Nothing
+            My.Forms.ReasonForm.ShowDialog()
+            My.Forms.ReasonForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45976) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
     End Sub
     Private Sub OpenMealDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewspaper.Click
         Try
-            My.Forms.frmNewspaper.ShowDialog()
-            My.Forms.frmNewspaper = Nothing
+            My.Forms.NewsPaperEditForm.ShowDialog()
+            My.Forms.NewsPaperEditForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45980) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
     End Sub
     Private Sub OpenCancelDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDenominations.Click
         Try
-            My.Forms.frmDenomination.ShowDialog()
-            My.Forms.frmDenomination = Nothing
+            My.Forms.EntryListForm.ShowDialog()
+            My.Forms.EntryListForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(45984) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -165,8 +165,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenRateCodeDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUserCategory.Click
         Try
-            My.Forms.frmUserCategory.ShowDialog()
-            My.Forms.frmUserCategory = Nothing
+            My.Forms.DeskUserCategoryForm.ShowDialog()
+            My.Forms.DeskUserCategoryForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46000) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -174,8 +174,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenVoucherDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnblockUser.Click
         Try
-            My.Forms.frmUnblockUser.ShowDialog()
-            My.Forms.frmUnblockUser = Nothing
+            My.Forms.NetLocksForm.ShowDialog()
+            My.Forms.NetLocksForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46004) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -185,8 +185,8 @@ Partial Public Class FloorPlanForm
         Try
             ' The wait cursor covers the time taken to build and show the settings dialog.
             Me.Cursor = Cursors.WaitCursor
-            My.Forms.frmSetting.ShowDialog()
-            My.Forms.frmSetting = Nothing
+            My.Forms.GeneralSettingsForm.ShowDialog()
+            My.Forms.GeneralSettingsForm = Nothing
             Me.Cursor = Cursors.Default
 
             ' Permissions and option switches are reloaded after the settings dialog closes, so
@@ -199,16 +199,16 @@ Partial Public Class FloorPlanForm
     End Sub
     Private Sub OpenPriceDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAbout.Click
         Try
-            My.Forms.frmAbout.ShowDialog()
-            My.Forms.frmAbout = Nothing
+            My.Forms.AboutForm.ShowDialog()
+            My.Forms.AboutForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46012) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
     End Sub
     Private Sub OpenRoomPlanDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGuestDataCollection.Click
         Try
-            My.Forms.frmDataCollection.ShowDialog()
-            My.Forms.frmDataCollection = Nothing
+            My.Forms.ItemSelectionForm.ShowDialog()
+            My.Forms.ItemSelectionForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46016) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -216,8 +216,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenUserDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnListViewSetting.Click
         Try
-            My.Forms.frmListViewSetting.ShowDialog()
-            My.Forms.frmListViewSetting = Nothing
+            My.Forms.SortableListForm.ShowDialog()
+            My.Forms.SortableListForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46020) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -300,16 +300,16 @@ Partial Public Class FloorPlanForm
             ' to exist before the first assignment.
             _settingsStore = New ValueTable
             With _settingsStore
-                chkGroup.Checked = .selectValue(ProcessMemoryHelper.ResolveName(46076))
+                chkGroup.Checked = .Setting(ProcessMemoryHelper.ResolveName(46076))
                 ' Only a stored value of exactly 1 counts as checked. A value CInt cannot convert
                 ' throws, and the rest of the load is skipped.
-                chkBookingAvailable.Checked = IIf(CInt(.selectValue(ProcessMemoryHelper.ResolveName(46080))) = 1, True, False)
+                chkBookingAvailable.Checked = IIf(CInt(.Setting(ProcessMemoryHelper.ResolveName(46080))) = 1, True, False)
                 ' Whenever booking-available is off, a second setting is forced to 1.
                 ' OnBookingAvailableChanged keeps the same pairing.
                 If Not chkBookingAvailable.Checked Then
-                    .updateSetting(ProcessMemoryHelper.ResolveName(46084), 1)
+                    .Setting(ProcessMemoryHelper.ResolveName(46084)) = 1
                 End If
-                chkDetailedTax.Checked = .selectValue(ProcessMemoryHelper.ResolveName(46088))
+                chkDetailedTax.Checked = .Setting(ProcessMemoryHelper.ResolveName(46088))
                 strSQL = ProcessMemoryHelper.ResolveName(46092)
                 ' When this query returns rows, the detailed-tax switch is shown but locked at its
                 ' stored value.
@@ -322,12 +322,12 @@ Partial Public Class FloorPlanForm
 
                 ' This option is stored as a text value, and only a match with the resolved name
                 ' counts as checked.
-                chkTaxInclusive.Checked = IIf(.selectValue(ProcessMemoryHelper.ResolveName(46096)) = ProcessMemoryHelper.ResolveName(46100), True, False)
-                chkShift.Checked = .selectValue(ProcessMemoryHelper.ResolveName(46104))
-                chkBusinessSource.Checked = .selectValue(ProcessMemoryHelper.ResolveName(46108))
-                chkReservation.Checked = .selectValue(ProcessMemoryHelper.ResolveName(46112))
-                chkUnitTransfer.Checked = .selectValue(ProcessMemoryHelper.ResolveName(46116))
-                chkMultipleCurrency.Checked = .selectValue(ProcessMemoryHelper.ResolveName(46120))
+                chkTaxInclusive.Checked = IIf(.Setting(ProcessMemoryHelper.ResolveName(46096)) = ProcessMemoryHelper.ResolveName(46100), True, False)
+                chkShift.Checked = .Setting(ProcessMemoryHelper.ResolveName(46104))
+                chkBusinessSource.Checked = .Setting(ProcessMemoryHelper.ResolveName(46108))
+                chkReservation.Checked = .Setting(ProcessMemoryHelper.ResolveName(46112))
+                chkUnitTransfer.Checked = .Setting(ProcessMemoryHelper.ResolveName(46116))
+                chkMultipleCurrency.Checked = .Setting(ProcessMemoryHelper.ResolveName(46120))
 
                 ' Booking-available depends on the reservation switch. With reservations off it is
                 ' unchecked and greyed out. OnReservationChanged applies the same rule.
@@ -364,11 +364,11 @@ Partial Public Class FloorPlanForm
             End If
 
             ' CheckState is stored as its enum value: Unchecked is 0, Checked is 1.
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46136), chkBookingAvailable.CheckState)
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46136)) = chkBookingAvailable.CheckState
             ' Turning booking-available off also forces the same paired setting to 1 that
             ' LoadSettings forces.
             If Not chkBookingAvailable.Checked Then
-                _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46140), 1)
+                _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46140)) = 1
             End If
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46144) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
@@ -377,7 +377,7 @@ Partial Public Class FloorPlanForm
 
     Private Sub OnGroupChanged(sender As Object, e As System.EventArgs) Handles chkGroup.CheckedChanged
         Try
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46148), chkGroup.CheckState)
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46148)) = chkGroup.CheckState
             GlobalState.AllowCancellation = chkGroup.CheckState
 
         Catch ex As Exception
@@ -388,7 +388,7 @@ Partial Public Class FloorPlanForm
         Try
             ' Saved before the dependent checkbox changes. Unchecking chkBookingAvailable below
             ' raises its own handler, which stores that switch separately.
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46156), chkReservation.CheckState)
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46156)) = chkReservation.CheckState
             GlobalState.AllowWalkIn = chkReservation.CheckState
 
             If chkReservation.Checked Then
@@ -406,7 +406,7 @@ Partial Public Class FloorPlanForm
     Private Sub OnTaxInclusiveChanged(sender As Object, e As System.EventArgs) Handles chkTaxInclusive.CheckedChanged
         Try
 
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46164), chkTaxInclusive.CheckState)
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46164)) = chkTaxInclusive.CheckState
 
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46168) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
@@ -415,7 +415,7 @@ Partial Public Class FloorPlanForm
     Private Sub OnShiftChanged(sender As Object, e As System.EventArgs) Handles chkShift.CheckedChanged
         Try
             ' Unlike the other switches, this one is stored as an explicit 1 or 0.
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46172), IIf(chkShift.CheckState = CheckState.Checked, 1, 0))
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46172)) = IIf(chkShift.CheckState = CheckState.Checked, 1, 0)
 
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46176) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
@@ -441,14 +441,14 @@ Partial Public Class FloorPlanForm
             btnBusinessSource.Enabled = chkBusinessSource.CheckState
             btnBusinessSourceCategory.Enabled = chkBusinessSource.CheckState
 
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46200), chkBusinessSource.CheckState)
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46200)) = chkBusinessSource.CheckState
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46204) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
         End Try
     End Sub
     Private Sub OnUnitTransferChanged(sender As Object, e As System.EventArgs) Handles chkUnitTransfer.CheckedChanged
         Try
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46208), chkUnitTransfer.CheckState)
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46208)) = chkUnitTransfer.CheckState
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46212) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
         End Try
@@ -458,7 +458,7 @@ Partial Public Class FloorPlanForm
             ' The global flag is set first because the exchange-rate button reads it back two
             ' lines below.
             GlobalState.IsPosEnabled = chkMultipleCurrency.Checked
-            _settingsStore.updateSetting(ProcessMemoryHelper.ResolveName(46216), chkMultipleCurrency.CheckState)
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46216)) = chkMultipleCurrency.CheckState
             btnExchangeRate.Enabled = GlobalState.IsPosEnabled
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46220) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
@@ -471,8 +471,8 @@ Partial Public Class FloorPlanForm
         Try
             ' Opens the same package dialog as OpenPackageDialog, here from a second ribbon
             ' button.
-            My.Forms.frmOtherChargePackage.ShowDialog()
-            My.Forms.frmOtherChargePackage = Nothing
+            My.Forms.PackageChargeForm.ShowDialog()
+            My.Forms.PackageChargeForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46224) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try

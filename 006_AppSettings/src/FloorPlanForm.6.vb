@@ -27,23 +27,23 @@ Partial Public Class FloorPlanForm
             If GlobalState.MinimumVersion = 2 Or GlobalState.MinimumVersion = 3 Or GlobalState.MinimumVersion = 4 Then
 
                 If _childCount > 0 Then
-                    My.Forms.StayView.ListRooms(_childCount)
+                    My.Forms.RateRules.ShowDialog()
                     ' Assigning Nothing to a My.Forms default instance disposes it, so the next
                     ' access creates a fresh form.
-                    My.Forms.StayView = Nothing
+                    My.Forms.RateRules = Nothing
                 Else
-                    My.Forms.FloorView.List_Floor(_currentRoomId)
-                    My.Forms.FloorView = Nothing
+                    My.Forms.RateRules.ShowDialog()
+                    My.Forms.RateRules = Nothing
                 End If
 
 
             Else
                 If _selectedButton.Name.StartsWith(ProcessMemoryHelper.ResolveName(44016)) Then
-                    My.Forms.RoomNumberGroupView.Show_Number_byGroup(Val(_selectedButton.Tag))
-                    My.Forms.RoomNumberGroupView = Nothing
+                    My.Forms.RateRules.ShowDialog()
+                    My.Forms.RateRules = Nothing
                 Else
-                    My.Forms.FloorView.List_Floor(Val(_selectedButton.Tag))
-                    My.Forms.FloorView = Nothing
+                    My.Forms.RateRules.ShowDialog()
+                    My.Forms.RateRules = Nothing
                 End If
 
             End If
@@ -127,16 +127,16 @@ Partial Public Class FloorPlanForm
             ' Same version split as in ApplyButtonAction. Here the list path edits _currentRoomId,
             ' and the other path edits the selected button's tag.
             If GlobalState.MinimumVersion = 2 Or GlobalState.MinimumVersion = 3 Or GlobalState.MinimumVersion = 4 Then
-                My.Forms.FloorEditView.Floor_ID = _currentRoomId
+                My.Forms.UnitSettingsForm.SetUnitId(_currentRoomId)
 
-                My.Forms.FloorEditView.UserActivity = ProcessMemoryHelper.ResolveName(44044)
+                My.Forms.UnitSettingsForm.SetEditMode(ProcessMemoryHelper.ResolveName(44044))
                 Dim GN As New UnitModel(_currentRoomId)
-                My.Forms.FloorEditView.Notes = GN.Location
+                My.Forms.UnitSettingsForm.SetWindowLocation(GN.Location)
                 GN = Nothing
-                My.Forms.FloorEditView.ShowDialog(Me)
-                My.Forms.FloorEditView = Nothing
+                My.Forms.UnitSettingsForm.ShowDialog(Me)
+                My.Forms.UnitSettingsForm = Nothing
 
-                If My.Forms.FloorEditView.Saved = False Then
+                If My.Forms.UnitSettingsForm.DialogResult <> DialogResult.OK Then
 
                     LoadBuildingMenu()
 
@@ -145,15 +145,15 @@ Partial Public Class FloorPlanForm
             Else
                 If _selectedButton.Name.StartsWith(ProcessMemoryHelper.ResolveName(44048)) Then
 
-                    My.Forms.FloorEditView.Floor_ID = Val(_selectedButton.Tag)
+                    My.Forms.UnitSettingsForm.SetUnitId(Val(_selectedButton.Tag))
 
-                    My.Forms.FloorEditView.UserActivity = ProcessMemoryHelper.ResolveName(44052)
-                    My.Forms.FloorEditView.Notes = _selectedButton.Location
+                    My.Forms.UnitSettingsForm.SetEditMode(ProcessMemoryHelper.ResolveName(44052))
+                    My.Forms.UnitSettingsForm.SetWindowLocation(_selectedButton.Location)
 
-                    My.Forms.FloorEditView.ShowDialog(Me)
+                    My.Forms.UnitSettingsForm.ShowDialog(Me)
 
 
-                    If My.Forms.FloorEditView.Saved = False Then
+                    If My.Forms.UnitSettingsForm.DialogResult <> DialogResult.OK Then
                         ' SelectedIndex is -1 when no tab is selected, so the stored index falls
                         ' back to 0.
                         FloorTabIndex = IIf(tabFloor.SelectedIndex >= 0, tabFloor.SelectedIndex, 0)
@@ -162,24 +162,24 @@ Partial Public Class FloorPlanForm
                     End If
                     ' Saved is read before the instance is cleared. Clearing disposes the dialog,
                     ' and any later access would see a new form instead.
-                    My.Forms.FloorEditView = Nothing
+                    My.Forms.UnitSettingsForm = Nothing
 
                 Else
 
-                    My.Forms.FloorEditView.Floor_ID = Val(_selectedButton.Tag)
-                    My.Forms.FloorEditView.Notes = _selectedButton.Location
+                    My.Forms.UnitSettingsForm.SetUnitId(Val(_selectedButton.Tag))
+                    My.Forms.UnitSettingsForm.SetWindowLocation(_selectedButton.Location)
 
-                    My.Forms.FloorEditView.UserActivity = ProcessMemoryHelper.ResolveName(44056)
+                    My.Forms.UnitSettingsForm.SetEditMode(ProcessMemoryHelper.ResolveName(44056))
 
 
-                    My.Forms.FloorEditView.ShowDialog(Me)
-                    If My.Forms.FloorEditView.Saved = False Then
+                    My.Forms.UnitSettingsForm.ShowDialog(Me)
+                    If My.Forms.UnitSettingsForm.DialogResult <> DialogResult.OK Then
                         FloorTabIndex = IIf(tabFloor.SelectedIndex >= 0, tabFloor.SelectedIndex, 0)
                         LoadBuildingMenu()
                         IsRefreshing = False
 
                     End If
-                    My.Forms.FloorEditView = Nothing
+                    My.Forms.UnitSettingsForm = Nothing
 
                 End If
 
@@ -333,7 +333,7 @@ Partial Public Class FloorPlanForm
             ' The chosen item's name is stored as a preference.
             pgname = CStr(CallByName(sender, ProcessMemoryHelper.ResolveName(44116), CallType.Get))
             With _settingsStore
-                .UpdateKeyPrefSetting(ProcessMemoryHelper.ResolveName(44120), pgname)
+                .Setting(ProcessMemoryHelper.ResolveName(44120)) = pgname
             End With
             'this paints over any problems on controls during moves in the screen.
             System.Windows.Forms.Application.DoEvents()
@@ -371,7 +371,7 @@ Partial Public Class FloorPlanForm
     Private Sub HandlePlaceholder(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Sub RunBackgroundRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunBackgroundRefresh(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerNetwork.Tick
 
         Try
             GlobalState.VerifyLicense()
@@ -451,7 +451,7 @@ Partial Public Class FloorPlanForm
 #End Region
 
 #Region "form and properties"
-    Private Sub OnMainFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub OnMainFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         Try
             ' Application.Exit runs in Finally, so closing this form ends the application even if
@@ -476,7 +476,7 @@ Partial Public Class FloorPlanForm
 
         End Try
     End Sub
-    Private Sub ResizeFloorTab(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ResizeFloorTab(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Dim dgv As KryptonDataGridView
         Try
             ' Skips layout until OnFormLoad sets _isBusy to True at its end, so resizes during
@@ -508,7 +508,7 @@ Partial Public Class FloorPlanForm
         End Try
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim sublanguage As System.Collections.Generic.Dictionary(Of String, String)
         Dim pgname As String = ""
@@ -590,21 +590,21 @@ Partial Public Class FloorPlanForm
                 ' disposed before the profile dialog opens.
                 timerNetwork.Enabled = False
 
-                My.Forms.DeskSignon.Dispose()
+                My.Forms.LoginForm.Dispose()
 
                 If GlobalState.IsAuditEnabled Then
 
 
-                    My.Forms.EditProfile.ShowDialog()
-                ElseIf My.Forms.front_desk_settings.GetProfileName(ProcessMemoryHelper.ResolveName(44280)) Then
+                    My.Forms.ConfigWizardForm.ShowDialog()
+                ElseIf My.Forms.ConfigWizardForm.HasCountryData() Then
                     ' Cleared before ShowDialog so that a fresh profile form is shown.
-                    My.Forms.EditProfile = Nothing
+                    My.Forms.ConfigWizardForm = Nothing
 
-                    My.Forms.EditProfile.ShowDialog()
+                    My.Forms.ConfigWizardForm.ShowDialog()
 
 
                 Else
-                    My.Forms.EditProfile = Nothing
+                    My.Forms.ConfigWizardForm = Nothing
 
                     ' Neither condition held, so the main form closes.
                     Me.Close()

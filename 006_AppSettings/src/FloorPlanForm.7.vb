@@ -257,7 +257,7 @@ Partial Public Class FloorPlanForm
             End If
 
 
-            LoadFloorButtons()
+            LoadRoomButtons()
         Catch ex As Exception
             GlobalState.LogError(ProcessMemoryHelper.ResolveName(44368), ex.Message, "")
 

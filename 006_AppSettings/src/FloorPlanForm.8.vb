@@ -365,10 +365,11 @@ Partial Public Class FloorPlanForm
             ' Column 1 holds the unit id used to open the details.
             Dim c As Integer = 1
             Dim r As Integer = pGrid.SelectedRows(0).Index
-            My.Forms.UnitDetailForm.LoadUnit(CInt(pGrid.Item(c, r).Value.ToString))
+            My.Forms.UnitSettingsForm.SetUnitId(CInt(pGrid.Item(c, r).Value.ToString))
+            My.Forms.UnitSettingsForm.ShowDialog()
             ' Clearing the default UnitListForm instance means the next access creates a new one.
             ' The list is then reloaded so edits show.
-            My.Forms.UnitListForm = Nothing
+            My.Forms.UnitSettingsForm = Nothing
             LoadUnitGrid()
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(44848), ex.Message, "")

@@ -286,10 +286,10 @@ Partial Public Class FloorPlanForm
 
     Private Sub OnSettingsClicked(ByVal sender As Object, ByVal e As EventArgs) Handles mnuGuestDataCollection.Click
         Try
-            My.Forms.GuestDataCollectionForm.ShowDialog()
+            My.Forms.ItemSelectionForm.ShowDialog()
             ' Setting a My.Forms instance to Nothing disposes it, so the next open builds a fresh
             ' form.
-            My.Forms.GuestDataCollectionForm = Nothing
+            My.Forms.ItemSelectionForm = Nothing
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(44972), ex.Message, "")
         End Try

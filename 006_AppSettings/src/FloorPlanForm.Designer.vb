@@ -202,7 +202,7 @@ Partial Public Class FloorPlanForm
         Me.KryptonRibbonGroupTriple17 = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupTriple()
         Me.btnZALDETIAHomePagel = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton()
         Me.btnOnlineSupport = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton()
-        Me.btnRaltaVioUpdates = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton()
+        Me.btnZALDETIAFrontDeskUpdates = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton()
         Me.rgroupHelpAbout = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroup()
         Me.KryptonRibbonGroupTriple18 = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupTriple()
         Me.btnAbout = New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton()
@@ -1101,7 +1101,7 @@ Partial Public Class FloorPlanForm
         '
         'KryptonRibbonGroupTriple17
         '
-        Me.KryptonRibbonGroupTriple17.Items.AddRange(New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupItem() {Me.btnZALDETIAHomePagel, Me.btnOnlineSupport, Me.btnRaltaVioUpdates})
+        Me.KryptonRibbonGroupTriple17.Items.AddRange(New ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupItem() {Me.btnZALDETIAHomePagel, Me.btnOnlineSupport, Me.btnZALDETIAFrontDeskUpdates})
         '
         'btnZALDETIAHomePagel
         '
@@ -1111,9 +1111,9 @@ Partial Public Class FloorPlanForm
         '
         resources.ApplyResources(Me.btnOnlineSupport, "btnOnlineSupport")
         '
-        'btnRaltaVioUpdates
+        'btnZALDETIAFrontDeskUpdates
         '
-        resources.ApplyResources(Me.btnRaltaVioUpdates, "btnRaltaVioUpdates")
+        resources.ApplyResources(Me.btnZALDETIAFrontDeskUpdates, "btnRaltaVioUpdates")
         '
         'rgroupHelpAbout
         '

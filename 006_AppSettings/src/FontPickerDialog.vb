@@ -68,7 +68,7 @@ Public Class FontPickerDialog
 
     Private Sub DialogueChooseFont_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.Desktop.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
 
             'Must set this to False in case the load process changes the value of the dropdown selections.

@@ -79,7 +79,7 @@ Partial Public Class GeneralSettingsForm
     Private Sub LoadWeekdayChecks()
         Dim oWeekOffs As String = ""
         Try
-            oWeekOffs = CStr(_settingsData.GetValue(InfoWeekOffDays))
+            oWeekOffs = CStr(_settingsData.Setting(InfoWeekOffDays))
             ' The string holds one character per day, Sunday at index 0 through Saturday at index
             ' 6. Only "N" leaves a day unchecked. For example, "NYNNNNY" checks Monday and
             ' Saturday. A string shorter than 7 characters throws after the earlier days are set,
@@ -113,7 +113,7 @@ Partial Public Class GeneralSettingsForm
             oWeekOffs = oWeekOffs & IIf(chkFriday.CheckState = CheckState.Unchecked, "N", "Y")
             oWeekOffs = oWeekOffs & IIf(chkSaturday.CheckState = CheckState.Unchecked, "N", "Y")
 
-            _settingsData.SetValue(InfoWeekOffDays, oWeekOffs)
+            _settingsData.Setting(InfoWeekOffDays) = oWeekOffs
 
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -227,7 +227,7 @@ Partial Public Class GeneralSettingsForm
         Dim oCurrentYear As Integer
         Dim oTmpStartDate As Date
         Try
-            oCurrentYear = Val(_settingsData.GetValue(InfoFinancialYear))
+            oCurrentYear = Val(_settingsData.Setting(InfoFinancialYear))
             ' This is the current period's end date. The day-by-day inserts below run from the
             ' next day.
             oEndDate = CDate(DataAccess.GetStringValue(SqlGetFinancialYearEndDate))

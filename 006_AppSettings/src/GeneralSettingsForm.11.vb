@@ -12,7 +12,7 @@ Partial Public Class GeneralSettingsForm
             ' TextChanged again, so the reset value must pass this same check or the message
             ' repeats.
             If (Val(txtFromBalance.Text) < -5 Or Val(txtFromBalance.Text) > 5) Then
-                Call calriLia.Show(ProcessMemoryHelper.ResolveName(41228), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41228), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtFromBalance.Text = ProcessMemoryHelper.ResolveName(41232)
                 txtFromBalance.SelectAll()
             End If
@@ -26,7 +26,7 @@ Partial Public Class GeneralSettingsForm
             ' Unlike the lower bound, this one may not go below 0; the allowed range is 0 to 5
             ' inclusive.
             If (Val(txtToBalance.Text) < 0 Or Val(txtToBalance.Text) > 5) Then
-                Call calriLia.Show(ProcessMemoryHelper.ResolveName(41240), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41240), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtToBalance.Text = ProcessMemoryHelper.ResolveName(41244)
                 txtToBalance.SelectAll()
             End If
@@ -76,7 +76,7 @@ Partial Public Class GeneralSettingsForm
             ' Checked back to True raises this event again, but the state is then Checked, so the
             ' check is not repeated.
             If chkMultipleUnitStay.CheckState = CheckState.Unchecked AndAlso CheckUnitStayLimit() Then
-                Call calriLia.Show(ProcessMemoryHelper.ResolveName(41264), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41264), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 chkMultipleUnitStay.Checked = True
                 Exit Sub
             End If
@@ -121,23 +121,23 @@ Partial Public Class GeneralSettingsForm
 
                 blnEmailRecordChanged = True
                 With _settingsData
-                    .Add(ProcessMemoryHelper.ResolveName(41292), Trim(txtMailServerName.Text))
-                    .Add(ProcessMemoryHelper.ResolveName(41296), Trim(txtMailPortNumber.Text))
-                    .Add(ProcessMemoryHelper.ResolveName(41300), Trim(txtMailUserName.Text))
-                    .Add(ProcessMemoryHelper.ResolveName(41304), Trim(txtMailPassword.Text))
-                    .Add(ProcessMemoryHelper.ResolveName(41308), Trim(txtMailDomain.Text))
-                    .Add(ProcessMemoryHelper.ResolveName(41312), IIf(chkMailSSL.Checked, 1, 0))
+                    .Setting(ProcessMemoryHelper.ResolveName(41292)) = Trim(txtMailServerName.Text)
+                    .Setting(ProcessMemoryHelper.ResolveName(41296)) = Trim(txtMailPortNumber.Text)
+                    .Setting(ProcessMemoryHelper.ResolveName(41300)) = Trim(txtMailUserName.Text)
+                    .Setting(ProcessMemoryHelper.ResolveName(41304)) = Trim(txtMailPassword.Text)
+                    .Setting(ProcessMemoryHelper.ResolveName(41308)) = Trim(txtMailDomain.Text)
+                    .Setting(ProcessMemoryHelper.ResolveName(41312)) = IIf(chkMailSSL.Checked, 1, 0)
                 End With
             End If
             SendReportEmail()
             If blnEmailRecordChanged Then
                 With _settingsData
-                    .Add(ProcessMemoryHelper.ResolveName(41316), txtMailServerName.Tag)
-                    .Add(ProcessMemoryHelper.ResolveName(41320), txtMailPortNumber.Tag)
-                    .Add(ProcessMemoryHelper.ResolveName(41324), txtMailUserName.Tag)
-                    .Add(ProcessMemoryHelper.ResolveName(41328), txtMailPassword.Tag)
-                    .Add(ProcessMemoryHelper.ResolveName(41332), txtMailDomain.Tag)
-                    .Add(ProcessMemoryHelper.ResolveName(41336), chkMailSSL.Tag)
+                    .Setting(ProcessMemoryHelper.ResolveName(41316)) = txtMailServerName.Tag
+                    .Setting(ProcessMemoryHelper.ResolveName(41320)) = txtMailPortNumber.Tag
+                    .Setting(ProcessMemoryHelper.ResolveName(41324)) = txtMailUserName.Tag
+                    .Setting(ProcessMemoryHelper.ResolveName(41328)) = txtMailPassword.Tag
+                    .Setting(ProcessMemoryHelper.ResolveName(41332)) = txtMailDomain.Tag
+                    .Setting(ProcessMemoryHelper.ResolveName(41336)) = chkMailSSL.Tag
                 End With
             End If
         Catch ex As Exception
@@ -154,42 +154,42 @@ Partial Public Class GeneralSettingsForm
         Try
             obj_Email = New ELTETIX.Libraries.Email
             If Len(txtMailServerName.Text) = 0 Then
-                Call calriLia.Show(ResourceHelper.GetLocalizedString(735, ProcessMemoryHelper.ResolveName(41344)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Call zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(735, ProcessMemoryHelper.ResolveName(41344)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtMailServerName.Focus()
                 Return False
             End If
             If AppSettings.IsReadOnly = False Then
                 If Len(txtMailUserName.Text) = 0 Then
-                    Call calriLia.Show(ResourceHelper.GetLocalizedString(736, ProcessMemoryHelper.ResolveName(41348)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Call zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(736, ProcessMemoryHelper.ResolveName(41348)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtMailUserName.Focus()
                     Return False
                 End If
                 If Trim(txtMailUserName.Text) = ProcessMemoryHelper.ResolveName(41352) Then
-                    Call calriLia.Show(ProcessMemoryHelper.ResolveName(41356), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41356), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtMailUserName.Focus()
                     txtMailUserName.Select(0, 11)
                     Return False
                 End If
                 If obj_Email.isEmailAddressValid(txtMailUserName.Text.ToString().Trim()) = False Then
-                    Call calriLia.Show(ProcessMemoryHelper.ResolveName(41360), GlobalState.MessageTitle, MessageBoxIcon.Exclamation)
+                    Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41360), GlobalState.MessageTitle, MessageBoxIcon.Exclamation)
                     txtMailUserName.Focus()
                     Return False
                 End If
 
                 If Len(txtMailPassword.Text) = 0 Then
-                    Call calriLia.Show(ResourceHelper.GetLocalizedString(733, ProcessMemoryHelper.ResolveName(41364)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Call zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(733, ProcessMemoryHelper.ResolveName(41364)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtMailPassword.Focus()
                     Return False
                 End If
 
                 If Len(txtMailPortNumber.Text) = 0 Then
-                    Call calriLia.Show(ResourceHelper.GetLocalizedString(734, ProcessMemoryHelper.ResolveName(41368)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Call zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(734, ProcessMemoryHelper.ResolveName(41368)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtMailPortNumber.Focus()
                     Return False
                 End If
             End If
             If Len(txtReportEmailAddress.Text) = 0 Then
-                Call calriLia.Show(ProcessMemoryHelper.ResolveName(41372), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41372), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtReportEmailAddress.Focus()
                 Return False
             End If
@@ -243,7 +243,7 @@ Partial Public Class GeneralSettingsForm
                     ' Processes pending window messages so the form can repaint before the modal
                     ' message blocks.
                     Call Application.DoEvents()
-                    Call calriLia.Show(ProcessMemoryHelper.ResolveName(41420) & txtReportEmailAddress.Text & ProcessMemoryHelper.ResolveName(41424), GlobalState.MessageTitle, MessageBoxIcon.Exclamation)
+                    Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41420) & txtReportEmailAddress.Text & ProcessMemoryHelper.ResolveName(41424), GlobalState.MessageTitle, MessageBoxIcon.Exclamation)
                 End If
             End With
             obj_Email = Nothing
@@ -360,7 +360,7 @@ Partial Public Class GeneralSettingsForm
 
                 str = ProcessMemoryHelper.ResolveName(41548) & RegionalFormats.FormatDisplayDate(CStr(GlobalState.StartDate), False) & ProcessMemoryHelper.ResolveName(41552) & strColumnName
                 If DataAccess.HasRows(str) Then
-                    Call calriLia.Show(ProcessMemoryHelper.ResolveName(41556) & chkBox & ProcessMemoryHelper.ResolveName(41560) & chkBox & ProcessMemoryHelper.ResolveName(41564), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Call zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(41556) & chkBox & ProcessMemoryHelper.ResolveName(41560) & chkBox & ProcessMemoryHelper.ResolveName(41564), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     ' Writing True back raises the handler again. The read value is then True, so
                     ' no second query or message follows.
                     CallByName(sender, ProcessMemoryHelper.ResolveName(41568), vbLet, True)

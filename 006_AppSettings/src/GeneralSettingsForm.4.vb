@@ -32,19 +32,19 @@ Partial Public Class GeneralSettingsForm
         ' the screen unfilled.
         Try
             'Get the Values 
-            txtOccupancyTaxText.Text = _settingsData.GetIniValue(gEnumSettingCode.OccupancyTaxCode)
-            txtsalesTaxText.Text = _settingsData.GetIniValue(gEnumSettingCode.SalesTaxCode)
-            cboCountry.Text = _settingsData.GetIniValue(gEnumSettingCode.CountryCode)
-            txtCountryAlias.Text = _settingsData.GetIniValue(gEnumSettingCode.CountryAliasCode)
-            txtState.Text = _settingsData.GetIniValue(gEnumSettingCode.StateCode)
-            ZipTextBox.Text = _settingsData.GetIniValue(gEnumSettingCode.ZipCode)
-            txtCurrency.Text = _settingsData.GetIniValue(gEnumSettingCode.CurrencyCode)
-            txtOccupancyTaxText.Text = _settingsData.GetIniValue(gEnumSettingCode.OccupancyTaxCode)
-            txtsalesTaxText.Text = _settingsData.GetIniValue(gEnumSettingCode.SalesTaxCode)
-            txtFranchiseFolioTitle.Text = _settingsData.GetIniValue(gEnumSettingCode.FranchiseFolioTitle)
-            chkShowGuestSearchHistory.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.ShowGuestSearchHistory) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
-            chkShowGuestDataVerification.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.ShowGuestDataVerification) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
-            cboRateApplyOption.SelectedIndex = Val(_settingsData.GetIniValue(gEnumSettingCode.RateApplyOption))
+            txtOccupancyTaxText.Text = _settingsData.Setting(gEnumSettingCode.OccupancyTaxCode)
+            txtsalesTaxText.Text = _settingsData.Setting(gEnumSettingCode.SalesTaxCode)
+            cboCountry.Text = _settingsData.Setting(gEnumSettingCode.CountryCode)
+            txtCountryAlias.Text = _settingsData.Setting(gEnumSettingCode.CountryAliasCode)
+            txtState.Text = _settingsData.Setting(gEnumSettingCode.StateCode)
+            ZipTextBox.Text = _settingsData.Setting(gEnumSettingCode.ZipCode)
+            txtCurrency.Text = _settingsData.Setting(gEnumSettingCode.CurrencyCode)
+            txtOccupancyTaxText.Text = _settingsData.Setting(gEnumSettingCode.OccupancyTaxCode)
+            txtsalesTaxText.Text = _settingsData.Setting(gEnumSettingCode.SalesTaxCode)
+            txtFranchiseFolioTitle.Text = _settingsData.Setting(gEnumSettingCode.FranchiseFolioTitle)
+            chkShowGuestSearchHistory.Checked = IIf(_settingsData.Setting(gEnumSettingCode.ShowGuestSearchHistory) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
+            chkShowGuestDataVerification.Checked = IIf(_settingsData.Setting(gEnumSettingCode.ShowGuestDataVerification) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
+            cboRateApplyOption.SelectedIndex = Val(_settingsData.Setting(gEnumSettingCode.RateApplyOption))
             chkRememberRate.Text = CStr(gEnumELTETIXSettingCode.RememberRateText) & GlobalState.GuestDataText
             'Set Tags
             If Not IsNothing(cboCountry.SelectedValue) Then
@@ -58,23 +58,23 @@ Partial Public Class GeneralSettingsForm
                 cboCountry.Tag = 0
             End If
             'Financial Year
-            i = Val(Mid(_settingsData.GetIniValue(gEnumSettingCode.FinancialYearFrom), 1, 2))
+            i = Val(Mid(_settingsData.Setting(gEnumSettingCode.FinancialYearFrom), 1, 2))
             If i = 0 Then i = 1
             cboFromMonth.SelectedIndex = i
             ' Mid from position 3 takes everything after the month, so "0415" gives 15 and "041"
             ' gives 1.
-            i = Val(Mid(_settingsData.GetIniValue(gEnumSettingCode.FinancialYearFrom), 3))
+            i = Val(Mid(_settingsData.Setting(gEnumSettingCode.FinancialYearFrom), 3))
             If i = 0 Then i = 1
             cboFromDay.Text = i
             UpdateSeasonEnd()
-            txtNumberFormat.Text = _settingsData.GetIniValue(gEnumSettingCode.NumberFormat)
-            txtGuestTitle.Text = _settingsData.GetIniValue(gEnumSettingCode.GuestTitle)
-            txtUnitTitle.Text = _settingsData.GetIniValue(gEnumSettingCode.UnitTitle)
-            txtPlanTypeTitle.Text = _settingsData.GetIniValue(gEnumSettingCode.PlanTypeTitle)
+            txtNumberFormat.Text = _settingsData.Setting(gEnumSettingCode.NumberFormat)
+            txtGuestTitle.Text = _settingsData.Setting(gEnumSettingCode.GuestTitle)
+            txtUnitTitle.Text = _settingsData.Setting(gEnumSettingCode.UnitTitle)
+            txtPlanTypeTitle.Text = _settingsData.Setting(gEnumSettingCode.PlanTypeTitle)
             ' IIf always evaluates both branches, so the setting is read twice. A non-empty value
             ' is converted to an index and throws if it isn't numeric. Empty selects index 0.
-            cboMeasurementUnit.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.MeasurementUnit) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.MeasurementUnit))
-            Dim strUserSelectedGuestListInfoType As String = _settingsData.GetIniValue(gEnumSettingCode.UserSelectedGuestListInfoType)
+            cboMeasurementUnit.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.MeasurementUnit) = "", 0, _settingsData.Setting(gEnumSettingCode.MeasurementUnit))
+            Dim strUserSelectedGuestListInfoType As String = _settingsData.Setting(gEnumSettingCode.UserSelectedGuestListInfoType)
 
             ' Each of the first four characters of the stored string is a separate flag: position
             ' 0 is rent, 1 other charges, 2 occupancy tax and 3 sales tax. A string shorter than
@@ -111,58 +111,58 @@ Partial Public Class GeneralSettingsForm
             Next
             ' Any value other than the percentage code, including empty, selects the amount
             ' option.
-            rdBtnpercentage.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.DiscountPercentage) = CStr(gEnumStandardFalseValues.rdBtnpercentage), True, False)
+            rdBtnpercentage.Checked = IIf(_settingsData.Setting(gEnumSettingCode.DiscountPercentage) = CStr(gEnumStandardFalseValues.rdBtnpercentage), True, False)
             rdBtnAmount.Checked = Not (rdBtnpercentage.Checked)
             'Folio
-            cboTypeofFolioNo.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.FolioNoOption) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.FolioNoOption))
-            txtLastFolioNo.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioNumber)
-            txtFolioPrefix.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioPrefix)
-            cboTypeofCompliFolioNo.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.CompliFolioNoOption) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.CompliFolioNoOption))
-            txtCompliFolioPrefix.Text = _settingsData.GetIniValue(gEnumSettingCode.CompliFolioPrefix)
-            txtCompliFolioNo.Text = _settingsData.GetIniValue(gEnumSettingCode.CompliFolioNumber)
+            cboTypeofFolioNo.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.FolioNoOption) = "", 0, _settingsData.Setting(gEnumSettingCode.FolioNoOption))
+            txtLastFolioNo.Text = _settingsData.Setting(gEnumSettingCode.FolioNumber)
+            txtFolioPrefix.Text = _settingsData.Setting(gEnumSettingCode.FolioPrefix)
+            cboTypeofCompliFolioNo.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.CompliFolioNoOption) = "", 0, _settingsData.Setting(gEnumSettingCode.CompliFolioNoOption))
+            txtCompliFolioPrefix.Text = _settingsData.Setting(gEnumSettingCode.CompliFolioPrefix)
+            txtCompliFolioNo.Text = _settingsData.Setting(gEnumSettingCode.CompliFolioNumber)
             'Folio Residential
-            txtFolioPrefixRes.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioPrefixRes)
-            cboTypeofCompliFolioNoRes.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.CompliFolioNoOptionRes) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.CompliFolioNoOptionRes))
-            txtCompliFolioPrefixRes.Text = _settingsData.GetIniValue(gEnumSettingCode.CompliFolioPrefixRes)
-            txtCompliFolioNoRes.Text = _settingsData.GetIniValue(gEnumSettingCode.CompliFolioNumberRes)
-            cboTypeofFolioNoRes.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.FolioNoOptionRes) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.FolioNoOptionRes))
-            txtLastFolioNoRes.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioNumberRes)
+            txtFolioPrefixRes.Text = _settingsData.Setting(gEnumSettingCode.FolioPrefixRes)
+            cboTypeofCompliFolioNoRes.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.CompliFolioNoOptionRes) = "", 0, _settingsData.Setting(gEnumSettingCode.CompliFolioNoOptionRes))
+            txtCompliFolioPrefixRes.Text = _settingsData.Setting(gEnumSettingCode.CompliFolioPrefixRes)
+            txtCompliFolioNoRes.Text = _settingsData.Setting(gEnumSettingCode.CompliFolioNumberRes)
+            cboTypeofFolioNoRes.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.FolioNoOptionRes) = "", 0, _settingsData.Setting(gEnumSettingCode.FolioNoOptionRes))
+            txtLastFolioNoRes.Text = _settingsData.Setting(gEnumSettingCode.FolioNumberRes)
             'Folio Booking
-            txtFolioPrefixBooking.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioPrefixBooking)
-            cboTypeofCompliFolioNoBooking.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.CompliFolioNoOptionBooking) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.CompliFolioNoOptionBooking))
-            txtCompliFolioPrefixBooking.Text = _settingsData.GetIniValue(gEnumSettingCode.CompliFolioPrefixBooking)
-            txtCompliFolioNoBooking.Text = _settingsData.GetIniValue(gEnumSettingCode.CompliFolioNumberBooking)
-            cboTypeofFolioNoBooking.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.FolioNoOptionBooking) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.FolioNoOptionBooking))
-            txtLastFolioNoBooking.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioNumberBooking)
+            txtFolioPrefixBooking.Text = _settingsData.Setting(gEnumSettingCode.FolioPrefixBooking)
+            cboTypeofCompliFolioNoBooking.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.CompliFolioNoOptionBooking) = "", 0, _settingsData.Setting(gEnumSettingCode.CompliFolioNoOptionBooking))
+            txtCompliFolioPrefixBooking.Text = _settingsData.Setting(gEnumSettingCode.CompliFolioPrefixBooking)
+            txtCompliFolioNoBooking.Text = _settingsData.Setting(gEnumSettingCode.CompliFolioNumberBooking)
+            cboTypeofFolioNoBooking.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.FolioNoOptionBooking) = "", 0, _settingsData.Setting(gEnumSettingCode.FolioNoOptionBooking))
+            txtLastFolioNoBooking.Text = _settingsData.Setting(gEnumSettingCode.FolioNumberBooking)
             'Folio Group
-            cboTypeofFolioNoGroup.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.FolioNoOptionGroup) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.FolioNoOptionGroup))
-            txtFolioPrefixGroup.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioPrefixGroup)
-            txtLastFolioNoGroup.Text = _settingsData.GetIniValue(gEnumSettingCode.FolioNumberGroup)
-            cboReceiptType.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.ReceiptType) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.ReceiptType))
-            txtReceiptIncremental.Text = _settingsData.GetIniValue(gEnumSettingCode.ReceiptNumber)
+            cboTypeofFolioNoGroup.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.FolioNoOptionGroup) = "", 0, _settingsData.Setting(gEnumSettingCode.FolioNoOptionGroup))
+            txtFolioPrefixGroup.Text = _settingsData.Setting(gEnumSettingCode.FolioPrefixGroup)
+            txtLastFolioNoGroup.Text = _settingsData.Setting(gEnumSettingCode.FolioNumberGroup)
+            cboReceiptType.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.ReceiptType) = "", 0, _settingsData.Setting(gEnumSettingCode.ReceiptType))
+            txtReceiptIncremental.Text = _settingsData.Setting(gEnumSettingCode.ReceiptNumber)
 
             'Automatically call night auditor at the end of each day, set by user or take system date as parameter
-            chkAutomaticDeposit.CheckState = _settingsData.GetIniValue(gEnumSettingCode.AutomaticDepositOpening)
-            chkAutomaticRent.CheckState = _settingsData.GetIniValue(gEnumSettingCode.AutomaticRentCharging)
+            chkAutomaticDeposit.CheckState = _settingsData.Setting(gEnumSettingCode.AutomaticDepositOpening)
+            chkAutomaticRent.CheckState = _settingsData.Setting(gEnumSettingCode.AutomaticRentCharging)
             'Business Source Invoice No
-            cboBusinessSourceInvoiceNumber.SelectedIndex = IIf(_settingsData.GetIniValue(gEnumSettingCode.BusinessSourceInvoiceOption) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.BusinessSourceInvoiceOption))
-            txtPrefixBusinessSourceInvoice.Text = _settingsData.GetIniValue(gEnumSettingCode.BusinessSourceInvoicePrefix)
-            txtLastBusinessSourceInvoiceNumber.Text = _settingsData.GetIniValue(gEnumSettingCode.BusinessSourceInvoiceNumber)
+            cboBusinessSourceInvoiceNumber.SelectedIndex = IIf(_settingsData.Setting(gEnumSettingCode.BusinessSourceInvoiceOption) = "", 0, _settingsData.Setting(gEnumSettingCode.BusinessSourceInvoiceOption))
+            txtPrefixBusinessSourceInvoice.Text = _settingsData.Setting(gEnumSettingCode.BusinessSourceInvoicePrefix)
+            txtLastBusinessSourceInvoiceNumber.Text = _settingsData.Setting(gEnumSettingCode.BusinessSourceInvoiceNumber)
             'Online Credit Card Authorization
-            rdbtnSale.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.OnlineCreditCardType) = CStr(gEnumCreditCardType.SALE), True, False)
+            rdbtnSale.Checked = IIf(_settingsData.Setting(gEnumSettingCode.OnlineCreditCardType) = CStr(gEnumCreditCardType.SALE), True, False)
 
-            rdbtnAuthorization.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.OnlineCreditCardType) = CStr(gEnumCreditCardType.AUTHORIZATION), True, False)
+            rdbtnAuthorization.Checked = IIf(_settingsData.Setting(gEnumSettingCode.OnlineCreditCardType) = CStr(gEnumCreditCardType.AUTHORIZATION), True, False)
 
 
             ' Comparing the stored string with the number 1 converts the string to a number. An
             ' empty or non-numeric value throws here and ends the load in the outer Catch, unlike
             ' the Val calls elsewhere, which turn such values into 0.
-            btnOnlineCreditCardOn.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.CreditCardOnline) = 1, ButtonCheckState.Checked, ButtonCheckState.Unchecked)
+            btnOnlineCreditCardOn.Checked = IIf(_settingsData.Setting(gEnumSettingCode.CreditCardOnline) = 1, ButtonCheckState.Checked, ButtonCheckState.Unchecked)
             If btnOnlineCreditCardOn.Checked = ButtonCheckState.Checked Then
                 cboCreditCardService.Enabled = True
                 ' CreditCardService is read only when online processing is on. Otherwise the combo
                 ' keeps its previous index and only its enabled state changes.
-                cboCreditCardService.SelectedIndex = Val(_settingsData.GetIniValue(gEnumSettingCode.CreditCardService))
+                cboCreditCardService.SelectedIndex = Val(_settingsData.Setting(gEnumSettingCode.CreditCardService))
                 chkAllowExpCredicardPayment.Enabled = True
                 txtAuthorizePer.Enabled = True
                 cboAuthCheckInChargeType.Enabled = True
@@ -174,33 +174,33 @@ Partial Public Class GeneralSettingsForm
             End If
             ' _isInitialized mirrors the online card toggle as loaded.
             _isInitialized = IIf(btnOnlineCreditCardOn.Checked = ButtonCheckState.Checked, True, False)
-            txtXChargeTimeOutPeriod.Text = _settingsData.GetIniValue(gEnumSettingCode.XChargeTimeOutPeriod)
-            txtXChargeTransactionFilePath.Text = _settingsData.GetIniValue(gEnumSettingCode.XChargeTransactionFilePath)
-            txtSlimCDServerName.Text = _settingsData.GetIniValue(gEnumSettingCode.SlimCDServerName)
-            txtSlimCDClientID.Text = _settingsData.GetIniValue(gEnumSettingCode.SlimCDClientID)
-            txtSlimCDSiteID.Text = _settingsData.GetIniValue(gEnumSettingCode.SlimCDSiteID)
-            txtSlimCDPriceID.Text = _settingsData.GetIniValue(gEnumSettingCode.SlimCDPriceID)
-            txtSlimCDPassword.Text = _settingsData.GetIniValue(gEnumSettingCode.SlimCDPassword)
-            txtSlimCDKey.Text = _settingsData.GetIniValue(gEnumSettingCode.SlimCDKey)
+            txtXChargeTimeOutPeriod.Text = _settingsData.Setting(gEnumSettingCode.XChargeTimeOutPeriod)
+            txtXChargeTransactionFilePath.Text = _settingsData.Setting(gEnumSettingCode.XChargeTransactionFilePath)
+            txtSlimCDServerName.Text = _settingsData.Setting(gEnumSettingCode.SlimCDServerName)
+            txtSlimCDClientID.Text = _settingsData.Setting(gEnumSettingCode.SlimCDClientID)
+            txtSlimCDSiteID.Text = _settingsData.Setting(gEnumSettingCode.SlimCDSiteID)
+            txtSlimCDPriceID.Text = _settingsData.Setting(gEnumSettingCode.SlimCDPriceID)
+            txtSlimCDPassword.Text = _settingsData.Setting(gEnumSettingCode.SlimCDPassword)
+            txtSlimCDKey.Text = _settingsData.Setting(gEnumSettingCode.SlimCDKey)
 
-            If Val(_settingsData.GetIniValue(gEnumSettingCode.CreditCardValidation)) = 1 Then
+            If Val(_settingsData.Setting(gEnumSettingCode.CreditCardValidation)) = 1 Then
                 chkCreditCardValidation.CheckState = CheckState.Checked
             Else
                 chkCreditCardValidation.CheckState = CheckState.Unchecked
             End If
             'Payment Prompt On Check In
-            chkAskPaymentOnCheckIn.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.AskPaymentOnCheckIn) = 1, True, False)
+            chkAskPaymentOnCheckIn.Checked = IIf(_settingsData.Setting(gEnumSettingCode.AskPaymentOnCheckIn) = 1, True, False)
 
-            chkCapitalizeGuestInfo.CheckState = Val(_settingsData.GetIniValue(gEnumSettingCode.CapitalizeGuestInfo))
-            chkGuestNameProperCase.CheckState = Val(_settingsData.GetIniValue(gEnumSettingCode.GuestNameProperCase))
+            chkCapitalizeGuestInfo.CheckState = Val(_settingsData.Setting(gEnumSettingCode.CapitalizeGuestInfo))
+            chkGuestNameProperCase.CheckState = Val(_settingsData.Setting(gEnumSettingCode.GuestNameProperCase))
             chkExpressCheckin.Checked = True
-            chkExpressCheckin.CheckState = Val(_settingsData.GetIniValue(gEnumSettingCode.ExpressCheckin))
+            chkExpressCheckin.CheckState = Val(_settingsData.Setting(gEnumSettingCode.ExpressCheckin))
 
-            chkExpressCheckOut.CheckState = Val(_settingsData.GetIniValue(gEnumSettingCode.ExpressCheckOut))
-            chkShowStayOver.CheckState = Val(_settingsData.GetIniValue(gEnumSettingCode.ShowStayover))
-            chkID_DriverLicense.Checked = IIf(Val(_settingsData.GetIniValue(gEnumSettingCode.IdDriverLicenceCheck)) = 0, False, True)
-            chkCreditCard.Checked = IIf(Val(_settingsData.GetIniValue(gEnumSettingCode.CreditCardCheck)) = 0, False, True)
-            chkWriteLog.Checked = IIf(Val(_settingsData.GetIniValue(gEnumSettingCode.WriteLog)) = 0, False, True)
+            chkExpressCheckOut.CheckState = Val(_settingsData.Setting(gEnumSettingCode.ExpressCheckOut))
+            chkShowStayOver.CheckState = Val(_settingsData.Setting(gEnumSettingCode.ShowStayover))
+            chkID_DriverLicense.Checked = IIf(Val(_settingsData.Setting(gEnumSettingCode.IdDriverLicenceCheck)) = 0, False, True)
+            chkCreditCard.Checked = IIf(Val(_settingsData.Setting(gEnumSettingCode.CreditCardCheck)) = 0, False, True)
+            chkWriteLog.Checked = IIf(Val(_settingsData.Setting(gEnumSettingCode.WriteLog)) = 0, False, True)
             ' The Tags keep the three swipe options as loaded, before chkWriteLog is set again
             ' below.
             chkID_DriverLicense.Tag = chkID_DriverLicense.Checked
@@ -219,37 +219,37 @@ Partial Public Class GeneralSettingsForm
             End If
             ' chkWriteLog is set a second time, now through CheckState, so a stored 2 shows as
             ' indeterminate instead of checked.
-            chkWriteLog.CheckState = Val(_settingsData.GetIniValue(gEnumSettingCode.WriteLog))
-            txtMinRentalAge.Text = _settingsData.GetIniValue(gEnumSettingCode.MinimumRentalAge)
-            txtFlashStayOverDays.Text = _settingsData.GetIniValue(gEnumSettingCode.FlashStayOver)
-            txtFlashDelinquentBal.Text = _settingsData.GetIniValue(gEnumSettingCode.FlashDelinquentBalance)
+            chkWriteLog.CheckState = Val(_settingsData.Setting(gEnumSettingCode.WriteLog))
+            txtMinRentalAge.Text = _settingsData.Setting(gEnumSettingCode.MinimumRentalAge)
+            txtFlashStayOverDays.Text = _settingsData.Setting(gEnumSettingCode.FlashStayOver)
+            txtFlashDelinquentBal.Text = _settingsData.Setting(gEnumSettingCode.FlashDelinquentBalance)
             ' Only the exact text "0" turns the lock off. Any other value, including empty, checks
             ' the box and copies the text.
-            If _settingsData.GetIniValue(gEnumSettingCode.LockDaysAfter) = "0" Then
+            If _settingsData.Setting(gEnumSettingCode.LockDaysAfter) = "0" Then
                 chkLockDaysAfter.Checked = False
                 txtLockDaysAfter.Enabled = False
                 txtLockDaysAfter.Text = ""
             Else
                 chkLockDaysAfter.Checked = True
-                txtLockDaysAfter.Text = _settingsData.GetIniValue(gEnumSettingCode.LockDaysAfter)
+                txtLockDaysAfter.Text = _settingsData.Setting(gEnumSettingCode.LockDaysAfter)
             End If
 
             ' The same string-to-CheckState conversion applies to each of these assignments. A
             ' missing value here stops everything after it.
-            chkRememberRate.CheckState = _settingsData.GetIniValue(gEnumSettingCode.RememberRate)
-            chkRememberUnitNo.CheckState = _settingsData.GetIniValue(gEnumSettingCode.RememberUnitNumber)
-            chkPermitZeroBalChk_Out.CheckState = _settingsData.GetIniValue(gEnumSettingCode.PermitCheckOut)
-            chkGroup.CheckState = _settingsData.GetIniValue(gEnumSettingCode.GroupCheckIn)
-            chkDetailedTax.CheckState = _settingsData.GetIniValue(gEnumSettingCode.DetailedTaxReceipt)
+            chkRememberRate.CheckState = _settingsData.Setting(gEnumSettingCode.RememberRate)
+            chkRememberUnitNo.CheckState = _settingsData.Setting(gEnumSettingCode.RememberUnitNumber)
+            chkPermitZeroBalChk_Out.CheckState = _settingsData.Setting(gEnumSettingCode.PermitCheckOut)
+            chkGroup.CheckState = _settingsData.Setting(gEnumSettingCode.GroupCheckIn)
+            chkDetailedTax.CheckState = _settingsData.Setting(gEnumSettingCode.DetailedTaxReceipt)
             Dim strZipCode As String = gEnumSettingCode.ZipCode
             If DataAccess.HasRows(strZipCode) Then
                 chkDetailedTax.Enabled = False
             Else
                 chkDetailedTax.Enabled = True
             End If
-            chkSelectAvailableUnit.CheckState = _settingsData.GetIniValue(gEnumSettingCode.SelectAvailableUnit)
-            chkAutoAtNew.CheckState = _settingsData.GetIniValue(gEnumSettingCode.AutoAtNew)
-            If _settingsData.GetIniValue(gEnumSettingCode.IsWakeupCall) = "1" Then
+            chkSelectAvailableUnit.CheckState = _settingsData.Setting(gEnumSettingCode.SelectAvailableUnit)
+            chkAutoAtNew.CheckState = _settingsData.Setting(gEnumSettingCode.AutoAtNew)
+            If _settingsData.Setting(gEnumSettingCode.IsWakeupCall) = "1" Then
                 btnWakeUpCall.Checked = ButtonCheckState.Checked
                 rdbtnSysDate.Enabled = True
                 rdbtnELTETIXDate.Enabled = True
@@ -260,11 +260,11 @@ Partial Public Class GeneralSettingsForm
             End If
             ' Only 1 selects the system date and only 0 selects the other option. Any other number
             ' leaves both unchecked, and an empty value throws.
-            rdbtnSysDate.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.IsSysDateWakeupCall) = 1, True, False)
-            rdbtnELTETIXDate.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.IsSysDateWakeupCall) = 0, True, False)
-            chkVirtualUnit.CheckState = _settingsData.GetIniValue(gEnumSettingCode.VirtualUnit)
-            chkFillAvailableUnit.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.UseAvailableUnit) = enumELTETIXTrueFalse.mdTrue, True, False)
-            chkAutoSelect.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.UseAvailableUnitAutoSelect) = enumELTETIXTrueFalse.mdTrue, True, False)
+            rdbtnSysDate.Checked = IIf(_settingsData.Setting(gEnumSettingCode.IsSysDateWakeupCall) = 1, True, False)
+            rdbtnELTETIXDate.Checked = IIf(_settingsData.Setting(gEnumSettingCode.IsSysDateWakeupCall) = 0, True, False)
+            chkVirtualUnit.CheckState = _settingsData.Setting(gEnumSettingCode.VirtualUnit)
+            chkFillAvailableUnit.Checked = IIf(_settingsData.Setting(gEnumSettingCode.UseAvailableUnit) = enumELTETIXTrueFalse.mdTrue, True, False)
+            chkAutoSelect.Checked = IIf(_settingsData.Setting(gEnumSettingCode.UseAvailableUnitAutoSelect) = enumELTETIXTrueFalse.mdTrue, True, False)
             If chkFillAvailableUnit.Checked = True Then
                 chkAutoSelect.Enabled = True
             Else
@@ -272,11 +272,11 @@ Partial Public Class GeneralSettingsForm
             End If
 
             'Default Express Payment
-            cboExpressPayment.SelectedValue = CInt(IIf(_settingsData.GetIniValue(gEnumSettingCode.ExpressPayment) = "", 1, (_settingsData.GetIniValue(gEnumSettingCode.ExpressPayment))))
+            cboExpressPayment.SelectedValue = CInt(IIf(_settingsData.Setting(gEnumSettingCode.ExpressPayment) = "", 1, (_settingsData.Setting(gEnumSettingCode.ExpressPayment))))
 
             'MicroUnit
             txtMicroUnitText.Enabled = GlobalState.IsMicroUnitEnabled
-            If Val(_settingsData.GetIniValue(gEnumSettingCode.MicroUnit)) = 1 Then
+            If Val(_settingsData.Setting(gEnumSettingCode.MicroUnit)) = 1 Then
                 btnMicroUnitOn.Checked = ButtonCheckState.Checked
             Else
                 btnMicroUnitOn.Checked = ButtonCheckState.Unchecked
@@ -294,7 +294,7 @@ Partial Public Class GeneralSettingsForm
             If AppSettings.IsReadOnly Then
                 cboTimeDifference.Tag = ""
 
-                Dim intTimeDiff As Integer = Val(_settingsData.GetIniValue(gEnumSettingCode.TimeDifference))
+                Dim intTimeDiff As Integer = Val(_settingsData.Setting(gEnumSettingCode.TimeDifference))
                 If intTimeDiff <> 0 Then
                     If intTimeDiff < 0 Then
                         cboSign.SelectedIndex = 1
@@ -305,56 +305,56 @@ Partial Public Class GeneralSettingsForm
                 ' The Tags keep the time offset as loaded.
                 cboSign.Tag = cboSign.SelectedIndex
             End If
-            txtMicroUnitText.Text = _settingsData.GetIniValue(gEnumSettingCode.MicroUnitText)
+            txtMicroUnitText.Text = _settingsData.Setting(gEnumSettingCode.MicroUnitText)
             'Default Plan Type
-            cboDefaultPlanType.SelectedValue = _settingsData.GetIniValue(gEnumSettingCode.DefaultPlanType)
+            cboDefaultPlanType.SelectedValue = _settingsData.Setting(gEnumSettingCode.DefaultPlanType)
             'Default Days
-            If Val(_settingsData.GetIniValue(gEnumSettingCode.DefaultDays)) > 0 Then
-                txtDefaultDays.Text = Val(_settingsData.GetIniValue(gEnumSettingCode.DefaultDays))
+            If Val(_settingsData.Setting(gEnumSettingCode.DefaultDays)) > 0 Then
+                txtDefaultDays.Text = Val(_settingsData.Setting(gEnumSettingCode.DefaultDays))
             Else
                 txtDefaultDays.Text = "1"
             End If
 
             ' Assigning the stored string to Checked converts it to Boolean. "True", "False" and
             ' numeric strings work (non-zero is True), while an empty value throws.
-            chkBookingAvailable.Checked = _settingsData.GetIniValue(gEnumSettingCode.BookingAvailable)
+            chkBookingAvailable.Checked = _settingsData.Setting(gEnumSettingCode.BookingAvailable)
 
             'AutoCompleteUsername
-            chkAutoCompleteUserName.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.AutoCompleteUserName) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
-            txtSoundFileName.Text = _settingsData.GetIniValue(gEnumSettingCode.SoundFilename)
-            chkTaxInclusive.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.TaxInclusive) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
+            chkAutoCompleteUserName.Checked = IIf(_settingsData.Setting(gEnumSettingCode.AutoCompleteUserName) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
+            txtSoundFileName.Text = _settingsData.Setting(gEnumSettingCode.SoundFilename)
+            chkTaxInclusive.Checked = IIf(_settingsData.Setting(gEnumSettingCode.TaxInclusive) = ZALDETIA.LanguageConstant.enumTrueFalseValues.True, True, False)
             ' The zip code file option counts as on whenever a path is stored. The path text is
             ' filled even when the box is disabled.
-            chkZipCode.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.UseZipCodeFile) <> "", True, False)
+            chkZipCode.Checked = IIf(_settingsData.Setting(gEnumSettingCode.UseZipCodeFile) <> "", True, False)
             If chkZipCode.Checked Then
                 txtZipCodeFile.Enabled = True
             Else
                 txtZipCodeFile.Enabled = False
             End If
-            txtZipCodeFile.Text = _settingsData.GetIniValue(gEnumSettingCode.UseZipCodeFile)
+            txtZipCodeFile.Text = _settingsData.Setting(gEnumSettingCode.UseZipCodeFile)
 
-            chkGuestCheckIn.CheckState = _settingsData.GetIniValue(gEnumSettingCode.GuestCheckInCheck)
-            chkGuestCheckOut.CheckState = _settingsData.GetIniValue(gEnumSettingCode.GuestCheckOutCheck)
-            chkUnitInfoUpdate.CheckState = _settingsData.GetIniValue(gEnumSettingCode.UnitCheck)
-            chkGuestPayment.CheckState = _settingsData.GetIniValue(gEnumSettingCode.GuestPaymentCheck)
-            txtPath.Text = _settingsData.GetIniValue(gEnumSettingCode.Path)
-            chkBusinessSource.CheckState = _settingsData.GetIniValue(gEnumSettingCode.BusinessSourceCheck)
-            chkUnitTransfer.CheckState = _settingsData.GetIniValue(gEnumSettingCode.UnitTransferCheck)
-            chkReservation.CheckState = _settingsData.GetIniValue(gEnumSettingCode.ReservationCheck)
-            chkMultipleCurrency.Checked = _settingsData.GetIniValue(gEnumSettingCode.MultipleCurrency)
+            chkGuestCheckIn.CheckState = _settingsData.Setting(gEnumSettingCode.GuestCheckInCheck)
+            chkGuestCheckOut.CheckState = _settingsData.Setting(gEnumSettingCode.GuestCheckOutCheck)
+            chkUnitInfoUpdate.CheckState = _settingsData.Setting(gEnumSettingCode.UnitCheck)
+            chkGuestPayment.CheckState = _settingsData.Setting(gEnumSettingCode.GuestPaymentCheck)
+            txtPath.Text = _settingsData.Setting(gEnumSettingCode.Path)
+            chkBusinessSource.CheckState = _settingsData.Setting(gEnumSettingCode.BusinessSourceCheck)
+            chkUnitTransfer.CheckState = _settingsData.Setting(gEnumSettingCode.UnitTransferCheck)
+            chkReservation.CheckState = _settingsData.Setting(gEnumSettingCode.ReservationCheck)
+            chkMultipleCurrency.Checked = _settingsData.Setting(gEnumSettingCode.MultipleCurrency)
 
             'Hall Image code 
-            chkDispalySmokingImage.CheckState = _settingsData.GetIniValue(gEnumSettingCode.DisplaySmokingCheck)
-            chkDispalyNoSmokingImage.CheckState = _settingsData.GetIniValue(gEnumSettingCode.DisplayNonSmokingCheck)
+            chkDispalySmokingImage.CheckState = _settingsData.Setting(gEnumSettingCode.DisplaySmokingCheck)
+            chkDispalyNoSmokingImage.CheckState = _settingsData.Setting(gEnumSettingCode.DisplayNonSmokingCheck)
 
             'Msgbox related to check IN/UPDATE/CHECKOUT , Reservation And Reservation Update.. 
-            txtMsgCheckIn.Text = _settingsData.GetIniValue(gEnumSettingCode.MsgCheckIn)
-            txtMsgCheckInUpdate.Text = _settingsData.GetIniValue(gEnumSettingCode.MsgCheckInUpdate)
-            txtMsgReservation.Text = _settingsData.GetIniValue(gEnumSettingCode.MsgReservation)
-            txtMsgReservationUpdate.Text = _settingsData.GetIniValue(gEnumSettingCode.MsgReservationUpdate)
-            txtMsgCheckOut.Text = _settingsData.GetIniValue(gEnumSettingCode.MsgCheckOut)
+            txtMsgCheckIn.Text = _settingsData.Setting(gEnumSettingCode.MsgCheckIn)
+            txtMsgCheckInUpdate.Text = _settingsData.Setting(gEnumSettingCode.MsgCheckInUpdate)
+            txtMsgReservation.Text = _settingsData.Setting(gEnumSettingCode.MsgReservation)
+            txtMsgReservationUpdate.Text = _settingsData.Setting(gEnumSettingCode.MsgReservationUpdate)
+            txtMsgCheckOut.Text = _settingsData.Setting(gEnumSettingCode.MsgCheckOut)
 
-            If _settingsData.GetIniValue(gEnumSettingCode.IsAutoNewDayDate) = 1 Then
+            If _settingsData.Setting(gEnumSettingCode.IsAutoNewDayDate) = 1 Then
                 chkPromptForNewDayCreation.CheckState = CheckState.Checked
                 dtpPromptNewDay.Enabled = True
             Else
@@ -365,7 +365,7 @@ Partial Public Class GeneralSettingsForm
             ' Time settings have their own handler, so an unparsable date or time is logged and
             ' the load goes on. A failure still skips the remaining pickers in this block.
             Try
-                If _settingsData.GetIniValue(gEnumSettingCode.PromptNewDayDate) <> "" Then
+                If _settingsData.Setting(gEnumSettingCode.PromptNewDayDate) <> "" Then
                     dtpPromptNewDay.CustomFormat = "dd-MMM-yyyy HH:mm"
                     If AppSettings.IsReadOnly Then
                         ' In read-only mode the date part comes from the current time after
@@ -374,9 +374,9 @@ Partial Public Class GeneralSettingsForm
                         ' time, for example today's date plus "23:00".
                         Dim tDateNow As DateTime = CDate(Format(Now, GlobalState.DateFormat) & " " & Format(Now, GlobalState.TimeFormat))
                         tDateNow = GlobalState.ApplyTimeOffset(tDateNow)
-                        dtpPromptNewDay.Value = tDateNow.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.PromptNewDayDate)
+                        dtpPromptNewDay.Value = tDateNow.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.PromptNewDayDate)
                     Else
-                        dtpPromptNewDay.Value = Now.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.PromptNewDayDate)
+                        dtpPromptNewDay.Value = Now.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.PromptNewDayDate)
                     End If
 
                 Else
@@ -389,63 +389,63 @@ Partial Public Class GeneralSettingsForm
                 If AppSettings.IsReadOnly Then
                     Dim tDateNow As DateTime = CDate(Format(Now, GlobalState.DateFormat) & " " & Format(Now, GlobalState.TimeFormat))
                     tDateNow = GlobalState.ApplyTimeOffset(tDateNow)
-                    dtpNewDayAfter.Value = tDateNow.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.NewDayAfter)
+                    dtpNewDayAfter.Value = tDateNow.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.NewDayAfter)
                 Else
-                    dtpNewDayAfter.Value = Now.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.NewDayAfter)
+                    dtpNewDayAfter.Value = Now.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.NewDayAfter)
                 End If
                 dtpPropertyCheckInTime.CustomFormat = "dd-MMM-yyyy HH:mm"
 
                 If AppSettings.IsReadOnly Then
                     Dim tDateNow As DateTime = CDate(Format(Now, GlobalState.DateFormat) & " " & Format(Now, GlobalState.TimeFormat))
                     tDateNow = GlobalState.ApplyTimeOffset(tDateNow)
-                    dtpPropertyCheckInTime.Value = tDateNow.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.PropertyCheckInTime)
+                    dtpPropertyCheckInTime.Value = tDateNow.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.PropertyCheckInTime)
                 Else
-                    dtpPropertyCheckInTime.Value = Now.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.PropertyCheckInTime)
+                    dtpPropertyCheckInTime.Value = Now.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.PropertyCheckInTime)
                 End If
                 dtpPropertyCheckOutTime.CustomFormat = "dd-MMM-yyyy HH:mm"
                 If AppSettings.IsReadOnly Then
                     Dim tDateNow As DateTime = CDate(Format(Now, GlobalState.DateFormat) & " " & Format(Now, GlobalState.TimeFormat))
                     tDateNow = GlobalState.ApplyTimeOffset(tDateNow)
-                    dtpPropertyCheckOutTime.Value = tDateNow.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.PropertyCheckOutTime)
+                    dtpPropertyCheckOutTime.Value = tDateNow.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.PropertyCheckOutTime)
                 Else
-                    dtpPropertyCheckOutTime.Value = Now.Date.Date & " " & _settingsData.GetIniValue(gEnumSettingCode.PropertyCheckOutTime)
+                    dtpPropertyCheckOutTime.Value = Now.Date.Date & " " & _settingsData.Setting(gEnumSettingCode.PropertyCheckOutTime)
                 End If
             Catch ex As Exception
                 GlobalState.LogError(ex.Source, ex.Message, "")
             End Try
 
             'Showing hour  into Numeric UpDown from Database 
-            numHour.Value = _settingsData.GetIniValue(gEnumSettingCode.BlinkingTime)
+            numHour.Value = _settingsData.Setting(gEnumSettingCode.BlinkingTime)
 
             'Showing the background Colour and Text Colour in form
-            cboBackGroundColor.SelectedIndex = _settingsData.GetIniValue(gEnumSettingCode.BackgroundColour)
-            cboTextColor.SelectedIndex = _settingsData.GetIniValue(gEnumSettingCode.TextColour)
-            chkShift.CheckState = _settingsData.GetIniValue(gEnumSettingCode.ShiftXAmount)
-            cboGuestInvoiceOption.SelectedIndex = Val(_settingsData.GetIniValue(gEnumSettingCode.GuestInvoiceOption))
-            chkAllowExpCredicardPayment.CheckState = _settingsData.GetIniValue(gEnumSettingCode.AllowExpCredicardPayment)
+            cboBackGroundColor.SelectedIndex = _settingsData.Setting(gEnumSettingCode.BackgroundColour)
+            cboTextColor.SelectedIndex = _settingsData.Setting(gEnumSettingCode.TextColour)
+            chkShift.CheckState = _settingsData.Setting(gEnumSettingCode.ShiftXAmount)
+            cboGuestInvoiceOption.SelectedIndex = Val(_settingsData.Setting(gEnumSettingCode.GuestInvoiceOption))
+            chkAllowExpCredicardPayment.CheckState = _settingsData.Setting(gEnumSettingCode.AllowExpCredicardPayment)
             ' When AuthorizePer has more than one comma-separated part, only its first part is the
             ' numeric amount. For example, "25,x" gives 25.
-            If Split(_settingsData.GetIniValue(gEnumSettingCode.AuthorizePer), ZALDETIA.DatabaseConstant.SQLComma).Length > 1 Then
+            If Split(_settingsData.Setting(gEnumSettingCode.AuthorizePer), ZALDETIA.DatabaseConstant.SQLComma).Length > 1 Then
 
-                txtAuthorizePer.Text = Val(Split(_settingsData.GetIniValue(gEnumSettingCode.AuthorizePer), ZALDETIA.DatabaseConstant.SQLComma)(0))
-                cboAuthCheckInChargeType.Text = Split(_settingsData.GetIniValue(gEnumSettingCode.CheckInChargeType), ZALDETIA.DatabaseConstant.SQLComma)(1)
+                txtAuthorizePer.Text = Val(Split(_settingsData.Setting(gEnumSettingCode.AuthorizePer), ZALDETIA.DatabaseConstant.SQLComma)(0))
+                cboAuthCheckInChargeType.Text = Split(_settingsData.Setting(gEnumSettingCode.CheckInChargeType), ZALDETIA.DatabaseConstant.SQLComma)(1)
             Else
                 ' With a single part, the charge type falls back to index 0.
-                txtAuthorizePer.Text = Val(_settingsData.GetIniValue(gEnumSettingCode.AuthorizePer))
+                txtAuthorizePer.Text = Val(_settingsData.Setting(gEnumSettingCode.AuthorizePer))
                 cboAuthCheckInChargeType.SelectedIndex = 0
             End If
             ' _rate keeps the numeric value of the loaded text. Text that isn't a number gives 0.
             _rate = Val((txtAuthorizePer.Text))
-            btnEmailOn.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.EmailOn) = 1, ButtonCheckState.Checked, ButtonCheckState.Unchecked)
+            btnEmailOn.Checked = IIf(_settingsData.Setting(gEnumSettingCode.EmailOn) = 1, ButtonCheckState.Checked, ButtonCheckState.Unchecked)
             ' The toggle handler is run once by hand so the dependent mail controls follow the
             ' loaded state.
             OnEmailToggled(New Object(), New System.EventArgs)
-            txtMailDomain.Text = _settingsData.GetIniValue(gEnumSettingCode.MailDomain)
-            txtMailPassword.Text = _settingsData.GetIniValue(gEnumSettingCode.MailPassword)
-            txtMailPortNumber.Text = _settingsData.GetIniValue(gEnumSettingCode.MailPortNo)
-            txtMailServerName.Text = _settingsData.GetIniValue(gEnumSettingCode.MailServerName)
-            txtMailUserName.Text = _settingsData.GetIniValue(gEnumSettingCode.MailUserName)
-            chkMailSSL.Checked = IIf(_settingsData.GetIniValue(gEnumSettingCode.MailSSL) = 1, CheckState.Checked, CheckState.Unchecked)
+            txtMailDomain.Text = _settingsData.Setting(gEnumSettingCode.MailDomain)
+            txtMailPassword.Text = _settingsData.Setting(gEnumSettingCode.MailPassword)
+            txtMailPortNumber.Text = _settingsData.Setting(gEnumSettingCode.MailPortNo)
+            txtMailServerName.Text = _settingsData.Setting(gEnumSettingCode.MailServerName)
+            txtMailUserName.Text = _settingsData.Setting(gEnumSettingCode.MailUserName)
+            chkMailSSL.Checked = IIf(_settingsData.Setting(gEnumSettingCode.MailSSL) = 1, CheckState.Checked, CheckState.Unchecked)
 
             ' Mail Related settings to global variable
             txtMailServerName.Tag = txtMailServerName.Text
@@ -466,36 +466,36 @@ Partial Public Class GeneralSettingsForm
             End If
 
             'Display Handicapped Image
-            chkDisplayHandicappedImage.Checked = _settingsData.GetIniValue(gEnumSettingCode.DisplayHandicappedImage)
+            chkDisplayHandicappedImage.Checked = _settingsData.Setting(gEnumSettingCode.DisplayHandicappedImage)
             'Display Pet Image
-            chkDisplayPetImage.Checked = _settingsData.GetIniValue(gEnumSettingCode.DisplayPetImage)
+            chkDisplayPetImage.Checked = _settingsData.Setting(gEnumSettingCode.DisplayPetImage)
             ' Backup paths are read only for these two service types. Other types hide both labels
             ' and boxes.
             If GlobalState.DatabaseServiceType = 128 Or GlobalState.DatabaseServiceType = 64 Then
-                txtBackupPath.Text = _settingsData.GetIniValue(gEnumSettingCode.BackupPath)
-                txtBackupPath2.Text = _settingsData.GetIniValue(gEnumSettingCode.BackupPath2)
+                txtBackupPath.Text = _settingsData.Setting(gEnumSettingCode.BackupPath)
+                txtBackupPath2.Text = _settingsData.Setting(gEnumSettingCode.BackupPath2)
             Else
                 lblBackupPath.Visible = False
                 txtBackupPath.Visible = False
                 lblBackupPath2.Visible = False
                 txtBackupPath2.Visible = False
             End If
-            txtFlatTaxPerDayText.Text = _settingsData.GetIniValue(gEnumSettingCode.FlatRateTaxPerDay)
-            txtFlatTaxPerStayText.Text = _settingsData.GetIniValue(gEnumSettingCode.FlatRateTaxPerStay)
+            txtFlatTaxPerDayText.Text = _settingsData.Setting(gEnumSettingCode.FlatRateTaxPerDay)
+            txtFlatTaxPerStayText.Text = _settingsData.Setting(gEnumSettingCode.FlatRateTaxPerStay)
 
             'To Display dirty unit for Reseravation & Check In
-            chkDisplayDirtyUnitForReservationAndCheckIn.Checked = _settingsData.GetIniValue(gEnumSettingCode.DisplayDirtyUnitForReservationAndCheckIn)
+            chkDisplayDirtyUnitForReservationAndCheckIn.Checked = _settingsData.Setting(gEnumSettingCode.DisplayDirtyUnitForReservationAndCheckIn)
             'Refund Deposit On CheckOut Checkbox
-            chkDepositRefundOnCheckOut.Checked = IIf(Val(_settingsData.GetIniValue(gEnumSettingCode.RefundDipositOnCheckOut)) = 1, True, False)
+            chkDepositRefundOnCheckOut.Checked = IIf(Val(_settingsData.Setting(gEnumSettingCode.RefundDipositOnCheckOut)) = 1, True, False)
 
             'No Of Year Code
-            cboNoOfYear.SelectedItem = _settingsData.GetIniValue(gEnumSettingCode.NoOfYear)
+            cboNoOfYear.SelectedItem = _settingsData.Setting(gEnumSettingCode.NoOfYear)
             cboNoOfYear.Tag = cboNoOfYear.SelectedItem
 
-            cboReportFontSize.Text = _settingsData.GetIniValue(gEnumSettingCode.ReportFontSize)
+            cboReportFontSize.Text = _settingsData.Setting(gEnumSettingCode.ReportFontSize)
             cboReportFontSize.Tag = cboReportFontSize.SelectedItem
             'Report Export Path
-            txtReportExportPath.Text = _settingsData.GetIniValue(gEnumSettingCode.ReportExportPath)
+            txtReportExportPath.Text = _settingsData.Setting(gEnumSettingCode.ReportExportPath)
 
             ' An empty export path falls back to DataFolderPath. If creating the folder fails, the
             ' outer Catch logs it and the rest of the load is skipped.
@@ -508,19 +508,19 @@ Partial Public Class GeneralSettingsForm
             ' Loading the form writes the resolved export path back to ELTETIXReportPath. Simply
             ' opening the screen saves this setting, including the DataFolderPath fallback, even
             ' if nothing else is changed.
-            _settingsData.SetIniValue(gEnumSettingCode.ELTETIXReportPath, txtReportExportPath.Text.Trim)
+            _settingsData.Setting(gEnumSettingCode.ELTETIXReportPath) = txtReportExportPath.Text.Trim
 
             'Report Email Address
-            txtReportEmailAddress.Text = _settingsData.GetIniValue(gEnumSettingCode.ReportEmailAddress)
+            txtReportEmailAddress.Text = _settingsData.Setting(gEnumSettingCode.ReportEmailAddress)
 
             'Newday Report : Print & Email setting
-            If Val(_settingsData.GetIniValue(gEnumSettingCode.PrintNewdayReportOnClosingNewDay)) = 1 Then
+            If Val(_settingsData.Setting(gEnumSettingCode.PrintNewdayReportOnClosingNewDay)) = 1 Then
                 btnNewDayReportPrint.Checked = ButtonCheckState.Checked
             Else
                 btnNewDayReportPrint.Checked = ButtonCheckState.Unchecked
             End If
 
-            If Val(_settingsData.GetIniValue(gEnumSettingCode.EmailNewdayReportOnClosingNewDay)) = 1 Then
+            If Val(_settingsData.Setting(gEnumSettingCode.EmailNewdayReportOnClosingNewDay)) = 1 Then
                 btnNewDayReportEmail.Checked = ButtonCheckState.Checked
             Else
                 btnNewDayReportEmail.Checked = ButtonCheckState.Unchecked
@@ -534,16 +534,16 @@ Partial Public Class GeneralSettingsForm
             End If
 
             'Added for Quote Change
-            cboResBookingStatus.SelectedIndex = _settingsData.GetIniValue(gEnumSettingCode.QuoteChange)
-            If _settingsData.GetIniValue(gEnumSettingCode.GuestNameHouseKeeping) = gEnumGuestNameHouseKeeping.Yes Then
+            cboResBookingStatus.SelectedIndex = _settingsData.Setting(gEnumSettingCode.QuoteChange)
+            If _settingsData.Setting(gEnumSettingCode.GuestNameHouseKeeping) = gEnumGuestNameHouseKeeping.Yes Then
                 chkGuestNameHouseKeeping.Checked = True
             Else
                 chkGuestNameHouseKeeping.Checked = False
             End If
 
             ' An empty balance shows as 0.
-            txtFromBalance.Text = IIf(_settingsData.GetIniValue(gEnumSettingCode.FromBalance) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.FromBalance))
-            txtToBalance.Text = IIf(_settingsData.GetIniValue(gEnumSettingCode.ToBalance) = "", 0, _settingsData.GetIniValue(gEnumSettingCode.ToBalance))
+            txtFromBalance.Text = IIf(_settingsData.Setting(gEnumSettingCode.FromBalance) = "", 0, _settingsData.Setting(gEnumSettingCode.FromBalance))
+            txtToBalance.Text = IIf(_settingsData.Setting(gEnumSettingCode.ToBalance) = "", 0, _settingsData.Setting(gEnumSettingCode.ToBalance))
 
 
             'Setting to control PermitChk_Out Message box
@@ -555,70 +555,70 @@ Partial Public Class GeneralSettingsForm
                 txtToBalance.Enabled = False
             End If
 
-            If _settingsData.GetIniValue(gEnumSettingCode.EmailErrorsToZALDETIASupport) = gEnumEmailErrorsToZALDETIASupport.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.EmailErrorsToZALDETIASupport) = gEnumEmailErrorsToZALDETIASupport.Yes Then
                 chkEmailErrorsToZALDETIASupport.Checked = True
             Else
                 chkEmailErrorsToZALDETIASupport.Checked = False
             End If
 
-            If _settingsData.GetIniValue(gEnumSettingCode.NeedMultipleUnitStay) = gEnumNeedMultipleUnitStay.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.NeedMultipleUnitStay) = gEnumNeedMultipleUnitStay.Yes Then
                 chkMultipleUnitStay.Checked = True
             Else
                 chkMultipleUnitStay.Checked = False
             End If
 
             ' A value matching neither option leaves both radio buttons as they were.
-            If _settingsData.GetIniValue(gEnumSettingCode.BWCheckInTime) = gEnumASIFDBWCheckInTime.DefaultCheckInTime Then
+            If _settingsData.Setting(gEnumSettingCode.BWCheckInTime) = gEnumASIFDBWCheckInTime.DefaultCheckInTime Then
                 rdbtnDefaultCheckInTime.Checked = True
-            ElseIf _settingsData.GetIniValue(gEnumSettingCode.BWCheckInTime) = gEnumASIFDBWCheckInTime.SystemTime Then
+            ElseIf _settingsData.Setting(gEnumSettingCode.BWCheckInTime) = gEnumASIFDBWCheckInTime.SystemTime Then
                 rdbtnSystemTime.Checked = True
             End If
 
             'Added the settings to display vacant clean unit as available unit
-            If _settingsData.GetIniValue(gEnumSettingCode.VacantCleanAsAvailableUnit) = gEnumVacantCleanAsAvailableUnit.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.VacantCleanAsAvailableUnit) = gEnumVacantCleanAsAvailableUnit.Yes Then
                 chkVacantCleanAsAvailableUnit.Checked = True
             Else
                 chkVacantCleanAsAvailableUnit.Checked = False
             End If
 
             'Added the settings to display vacant dirty unit as available unit
-            If _settingsData.GetIniValue(gEnumSettingCode.VacantDirtyAsAvailableUnit) = gEnumVacantDirtyAsAvailableUnit.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.VacantDirtyAsAvailableUnit) = gEnumVacantDirtyAsAvailableUnit.Yes Then
                 chkVacantDirtyAsAvailableUnit.Checked = True
             Else
                 chkVacantDirtyAsAvailableUnit.Checked = False
             End If
 
             'Download booking option
-            cboDownloadBookingOption.SelectedIndex = _settingsData.GetIniValue(gEnumSettingCode.DownloadBooking)
+            cboDownloadBookingOption.SelectedIndex = _settingsData.Setting(gEnumSettingCode.DownloadBooking)
 
             ' Index 2 shows the email box and index 3 the path box. Any other index hides the
             ' label and both boxes. Nothing here makes a hidden control visible again.
             If cboDownloadBookingOption.SelectedIndex = 2 Then
                 txtDownloadBookingPath.Visible = False
                 lblDownloadBookingText.Text = "Email"
-                txtDownloadBookingEmail.Text = _settingsData.GetIniValue(gEnumSettingCode.DownloadBookingEmail)
+                txtDownloadBookingEmail.Text = _settingsData.Setting(gEnumSettingCode.DownloadBookingEmail)
             ElseIf cboDownloadBookingOption.SelectedIndex = 3 Then
                 txtDownloadBookingEmail.Visible = False
                 lblDownloadBookingText.Text = "Path"
-                txtDownloadBookingPath.Text = _settingsData.GetIniValue(gEnumSettingCode.DownloadBookingPath)
+                txtDownloadBookingPath.Text = _settingsData.Setting(gEnumSettingCode.DownloadBookingPath)
             Else
                 lblDownloadBookingText.Visible = False
                 txtDownloadBookingPath.Visible = False
                 txtDownloadBookingEmail.Visible = False
             End If
 
-            If _settingsData.GetIniValue(gEnumSettingCode.IsAmountReceivedDenomination) = gEnumIsAmountReceivedDenomination.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.IsAmountReceivedDenomination) = gEnumIsAmountReceivedDenomination.Yes Then
                 chkAmountReceiveDenomination.Checked = True
             Else
                 chkAmountReceiveDenomination.Checked = False
             End If
-            If _settingsData.GetIniValue(gEnumSettingCode.AllowCheckOutWithAuthorizedPayment) = gEnumAllowCheckOutWithAuthorizedPayment.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.AllowCheckOutWithAuthorizedPayment) = gEnumAllowCheckOutWithAuthorizedPayment.Yes Then
                 chkAllowCheckOutWithAuthorizedPayment.Checked = True
             Else
                 chkAllowCheckOutWithAuthorizedPayment.Checked = False
             End If
             'Added the settings to display different rate types
-            Dim strRateType As String = _settingsData.GetIniValue(gEnumSettingCode.SettingRateType)
+            Dim strRateType As String = _settingsData.Setting(gEnumSettingCode.SettingRateType)
             ' Rate types are five one-character flags in the order adult, teen, child, infant,
             ' pet. An empty value becomes five No flags. A non-empty value shorter than five
             ' characters makes Substring throw and ends the load.
@@ -631,12 +631,12 @@ Partial Public Class GeneralSettingsForm
             ShowFontSettings()
 
             'Added for show unit type name with forecolor or with Time
-            If _settingsData.GetIniValue(gEnumSettingCode.ShowUnitTypeForeColor) = gEnumShowUnitTypeForeColor.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.ShowUnitTypeForeColor) = gEnumShowUnitTypeForeColor.Yes Then
                 chkShowUnitTypeForeColor.Checked = True
             Else
                 chkShowUnitTypeForeColor.Checked = False
             End If
-            If _settingsData.GetIniValue(gEnumSettingCode.CRSAutoBookingToReservation) = gEnumCRSAutoBookingToReservation.Yes Then
+            If _settingsData.Setting(gEnumSettingCode.CRSAutoBookingToReservation) = gEnumCRSAutoBookingToReservation.Yes Then
                 chkCRSAutoBookingToReservation.Checked = True
             Else
                 chkCRSAutoBookingToReservation.Checked = False

@@ -91,7 +91,7 @@ Partial Public Class GeneralSettingsForm
                 ElseIf vmm = MsgBoxResult.Cancel Then
                     Exit Function
                 Else
-                    _settingsData.blp(ProcessMemoryHelper.ResolveName(38680), Val(txtReceiptIncremental.Text))
+                    _settingsData.Setting(ProcessMemoryHelper.ResolveName(38680)) = Val(txtReceiptIncremental.Text)
                 End If
             End If
         End If

@@ -23,23 +23,23 @@ Partial Public Class GeneralSettingsForm
             If pValidate() = False Then Return False
 
             With _settingsData
-                .WriteToProfileString(GB.abi, IIf(chkShowGuestSearchHistory.Checked, 1, 0))
-                .WriteToProfileString(GB.abA, cboRateApplyOption.SelectedIndex)
-                .WriteToProfileString(GB.abC, IIf(chkAskPaymentOnCheckIn.Checked, 1, 0))
-                .WriteToProfileString(GB.abD, txtOccupancyTaxText.Text)
-                .WriteToProfileString(GB.abE, txtsalesTaxText.Text)
+                .Setting(GB.abi) = IIf(chkShowGuestSearchHistory.Checked, 1, 0)
+                .Setting(GB.abA) = cboRateApplyOption.SelectedIndex
+                .Setting(GB.abC) = IIf(chkAskPaymentOnCheckIn.Checked, 1, 0)
+                .Setting(GB.abD) = txtOccupancyTaxText.Text
+                .Setting(GB.abE) = txtsalesTaxText.Text
                 Call UpdateSeasonEnd()
                 ' Stored as month index and day, each padded to two digits. Index 3 and day "7"
                 ' give "0307". A non-numeric day text throws in CInt and ends up in the Catch.
-                .WriteToProfileString(GB.abN, Trim(Format(cboFromMonth.SelectedIndex, "00")) & Trim(Format(CInt(cboFromDay.Text), "00")))
-                .WriteToProfileString(GB.aaZ, Trim(txtNumberFormat.Text))
-                .WriteToProfileString(GB.abh, txtFranchiseFolioTitle.Text.Trim)
+                .Setting(GB.abN) = Trim(Format(cboFromMonth.SelectedIndex, "00")) & Trim(Format(CInt(cboFromDay.Text), "00"))
+                .Setting(GB.aaZ) = Trim(txtNumberFormat.Text)
+                .Setting(GB.abh) = txtFranchiseFolioTitle.Text.Trim
 
                 Call ApplyUnitTitles()
 
-                .WriteToProfileString(GB.abj, txtGuestTitle.Text)
-                .WriteToProfileString(GB.abk, txtUnitTitle.Text)
-                .WriteToProfileString(GB.abl, txtPlanTypeTitle.Text)
+                .Setting(GB.abj) = txtGuestTitle.Text
+                .Setting(GB.abk) = txtUnitTitle.Text
+                .Setting(GB.abl) = txtPlanTypeTitle.Text
 
                 ' Shared captions are updated at once so other screens pick up the new titles.
                 GlobalState.GuestDataText = txtGuestTitle.Text
@@ -58,10 +58,10 @@ Partial Public Class GeneralSettingsForm
                         vTimeDifference = TimeSpan.Parse(cboTimeDifference.Text)
                         vTotalMinutes = vTimeDifference.TotalMinutes
                         If cboSign.SelectedIndex = 1 And vTotalMinutes > 0 Then vTotalMinutes *= -1
-                        .WriteToProfileString(GB.abr, vTotalMinutes)
+                        .Setting(GB.abr) = vTotalMinutes
                     End If
                 End If
-                .WriteToProfileString(GB.abv, cboMeasurementUnit.SelectedIndex)
+                .Setting(GB.abv) = cboMeasurementUnit.SelectedIndex
                 ' A four-character flag string with a fixed order: rent, other charges, occupancy
                 ' tax, sales tax. Rent and occupancy tax checked give "1010".
                 Dim vPeriod As Char()
@@ -84,15 +84,15 @@ Partial Public Class GeneralSettingsForm
                     End Select
                 Next
 
-                .WriteToProfileString(GB.abz, vPeriod)
-                .WriteToProfileString(GB.abB, IIf(rdBtnpercentage.Checked, GB.abQ, GB.abR))
+                .Setting(GB.abz) = vPeriod
+                .Setting(GB.abB) = IIf(rdBtnpercentage.Checked, GB.abQ, GB.abR)
 
                 ' Index 0 means user entry and always stores 1. Any other index stores the last
                 ' number typed. Val gives 0 for blank or non-numeric text, which triggers the
                 ' prompt.
-                .WriteToProfileString(GB.abH, cboTypeofFolioNo.SelectedIndex)
+                .Setting(GB.abH) = cboTypeofFolioNo.SelectedIndex
                 If cboTypeofFolioNo.SelectedIndex = 0 Then
-                    .WriteToProfileString(GB.abI, 1) 'User Entry
+                    .Setting(GB.abI) = 1 'User Entry
                 Else
                     If Val(txtLastFolioNo.Text) = 0 Then
                         ' Cancel leaves with False and keeps the keys written above. No closes the
@@ -105,15 +105,15 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(GB.abI, Val(txtLastFolioNo.Text)) 'Incremental
+                    .Setting(GB.abI) = Val(txtLastFolioNo.Text) 'Incremental
                 End If
-                .WriteToProfileString(GB.abJ, txtFolioPrefix.Text)
+                .Setting(GB.abJ) = txtFolioPrefix.Text
 
                 ' Complimentary, reservation, booking, group and business-source numbers repeat
                 ' the same blank-number prompt and the same Cancel and No behaviour.
-                .WriteToProfileString(GB.abK, cboTypeofCompliFolioNo.SelectedIndex)
+                .Setting(GB.abK) = cboTypeofCompliFolioNo.SelectedIndex
                 If cboTypeofCompliFolioNo.SelectedIndex = 0 Then
-                    .WriteToProfileString(gs_gstrELTETIX_CompliFolioNoIncremental, 1) 'User Entry
+                    .Setting(gs_gstrELTETIX_CompliFolioNoIncremental) = 1 'User Entry
                 Else
                     If Val(txtCompliFolioNo.Text) = 0 Then
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(738, "LastCompliFolioNumber_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
@@ -123,13 +123,13 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(gs_gstrELTETIX_CompliFolioNoIncremental, Val(txtCompliFolioNo.Text)) 'Incremental
+                    .Setting(gs_gstrELTETIX_CompliFolioNoIncremental) = Val(txtCompliFolioNo.Text) 'Incremental
                 End If
-                .WriteToProfileString(gs_gstrELTETIX_CompliFolioPrefix, txtCompliFolioPrefix.Text)
+                .Setting(gs_gstrELTETIX_CompliFolioPrefix) = txtCompliFolioPrefix.Text
 
-                .WriteToProfileString(gs_gstrELTETIX_TypeofFolioNoResIncre, cboTypeofFolioNoRes.SelectedIndex)
+                .Setting(gs_gstrELTETIX_TypeofFolioNoResIncre) = cboTypeofFolioNoRes.SelectedIndex
                 If cboTypeofFolioNoRes.SelectedIndex = 0 Then
-                    .WriteToProfileString(gs_gstrELTETIX_FolioNoResIncremental, 1) 'User Entry
+                    .Setting(gs_gstrELTETIX_FolioNoResIncremental) = 1 'User Entry
                 Else
                     If Val(txtLastFolioNoRes.Text) = 0 Then
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(739, "LastFolioNumberRes_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
@@ -139,13 +139,13 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(gs_gstrELTETIX_FolioNoResIncremental, Val(txtLastFolioNoRes.Text)) 'Incremental
+                    .Setting(gs_gstrELTETIX_FolioNoResIncremental) = Val(txtLastFolioNoRes.Text) 'Incremental
                 End If
-                .WriteToProfileString(gs_gstrELTETIX_FolioPrefixRes, txtFolioPrefixRes.Text)
+                .Setting(gs_gstrELTETIX_FolioPrefixRes) = txtFolioPrefixRes.Text
 
-                .WriteToProfileString(gs_gstrELTETIX_TypeOfCompliFolioNoRes, cboTypeofCompliFolioNoRes.SelectedIndex)
+                .Setting(gs_gstrELTETIX_TypeOfCompliFolioNoRes) = cboTypeofCompliFolioNoRes.SelectedIndex
                 If cboTypeofCompliFolioNoRes.SelectedIndex = 0 Then
-                    .WriteToProfileString(gs_gstrELTETIX_CompliFolioNoResIncremental, 1) 'User Entry
+                    .Setting(gs_gstrELTETIX_CompliFolioNoResIncremental) = 1 'User Entry
                 Else
                     If Val(txtCompliFolioNoRes.Text) = 0 Then
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(740, "LastCompliFolioNumberRes_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
@@ -155,13 +155,13 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(gs_gstrELTETIX_CompliFolioNoResIncremental, Val(txtCompliFolioNoRes.Text)) 'Incremental
+                    .Setting(gs_gstrELTETIX_CompliFolioNoResIncremental) = Val(txtCompliFolioNoRes.Text) 'Incremental
                 End If
-                .WriteToProfileString(gs_gstrELTETIX_CompliFolioPrefixRes, txtCompliFolioPrefixRes.Text)
+                .Setting(gs_gstrELTETIX_CompliFolioPrefixRes) = txtCompliFolioPrefixRes.Text
 
-                .WriteToProfileString(gs_gstrELTETIX_TypeofFolioNoBkInc, cboTypeofFolioNoBooking.SelectedIndex)
+                .Setting(gs_gstrELTETIX_TypeofFolioNoBkInc) = cboTypeofFolioNoBooking.SelectedIndex
                 If cboTypeofFolioNoBooking.SelectedIndex = 0 Then
-                    .WriteToProfileString(gs_gstrELTETIX_FolioNoBkIncremental, 1) 'User Entry
+                    .Setting(gs_gstrELTETIX_FolioNoBkIncremental) = 1 'User Entry
                 Else
                     If Val(txtLastFolioNoBooking.Text) = 0 Then
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(741, "LastFolioNumberBk_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
@@ -171,13 +171,13 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(gs_gstrELTETIX_FolioNoBkIncremental, Val(txtLastFolioNoBooking.Text)) 'Incremental
+                    .Setting(gs_gstrELTETIX_FolioNoBkIncremental) = Val(txtLastFolioNoBooking.Text) 'Incremental
                 End If
-                .WriteToProfileString(gs_gstrELTETIX_FolioPrefixBk, txtFolioPrefixBooking.Text)
+                .Setting(gs_gstrELTETIX_FolioPrefixBk) = txtFolioPrefixBooking.Text
 
-                .WriteToProfileString(gs_gstrELTETIX_TypeofCompliFolioBkInc, cboTypeofCompliFolioNoBooking.SelectedIndex)
+                .Setting(gs_gstrELTETIX_TypeofCompliFolioBkInc) = cboTypeofCompliFolioNoBooking.SelectedIndex
                 If cboTypeofCompliFolioNoBooking.SelectedIndex = 0 Then
-                    .WriteToProfileString(gs_gstrELTETIX_CompliFolioNoBkIncremental, 1) 'User Entry
+                    .Setting(gs_gstrELTETIX_CompliFolioNoBkIncremental) = 1 'User Entry
                 Else
                     If Val(txtCompliFolioNoBooking.Text) = 0 Then
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(742, "LastCompliFolioNumberBk_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
@@ -187,20 +187,20 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(gs_gstrELTETIX_CompliFolioNoBkIncremental, Val(txtCompliFolioNoBooking.Text)) 'Incremental
+                    .Setting(gs_gstrELTETIX_CompliFolioNoBkIncremental) = Val(txtCompliFolioNoBooking.Text) 'Incremental
                 End If
-                .WriteToProfileString(gs_gstrELTETIX_CompliFolioPrefixBk, txtCompliFolioPrefixBooking.Text)
+                .Setting(gs_gstrELTETIX_CompliFolioPrefixBk) = txtCompliFolioPrefixBooking.Text
                 ' Index 1 keeps the typed receipt start number. Any other index clears it.
-                .WriteToProfileString(gs_gstrELTETIX_TypeOfReceiptNo, cboReceiptType.SelectedIndex)
+                .Setting(gs_gstrELTETIX_TypeOfReceiptNo) = cboReceiptType.SelectedIndex
                 If cboReceiptType.SelectedIndex = 1 Then
-                    .WriteToProfileString(gs_gstrELTETIX_ReceiptNoIncremental, txtReceiptIncremental.Text)
+                    .Setting(gs_gstrELTETIX_ReceiptNoIncremental) = txtReceiptIncremental.Text
                 Else
-                    .WriteToProfileString(gs_gstrELTETIX_ReceiptNoIncremental, "")
+                    .Setting(gs_gstrELTETIX_ReceiptNoIncremental) = ""
                 End If
                 '----------------------------GROUP FOLIO NO-------------------------------------------
-                .WriteToProfileString(gs_gstrELTETIX_TypeofGroupFolioNo, cboTypeofFolioNoGroup.SelectedIndex)
+                .Setting(gs_gstrELTETIX_TypeofGroupFolioNo) = cboTypeofFolioNoGroup.SelectedIndex
                 If cboTypeofFolioNoGroup.SelectedIndex = 0 Then
-                    .WriteToProfileString(gs_gstrELTETIX_GroupFolioNoIncremental, 1) 'User Entry
+                    .Setting(gs_gstrELTETIX_GroupFolioNoIncremental) = 1 'User Entry
                 Else
                     If Val(txtLastFolioNoGroup.Text) = 0 Then
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(743, "LastGroupFolioNumber_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
@@ -210,9 +210,9 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(gs_gstrELTETIX_GroupFolioNoIncremental, Val(txtLastFolioNoGroup.Text)) 'Incremental
+                    .Setting(gs_gstrELTETIX_GroupFolioNoIncremental) = Val(txtLastFolioNoGroup.Text) 'Incremental
                 End If
-                .WriteToProfileString(gs_gstrELTETIX_GroupFolioNoPrefix, txtFolioPrefixGroup.Text)
+                .Setting(gs_gstrELTETIX_GroupFolioNoPrefix) = txtFolioPrefixGroup.Text
 
                 '======================BUSINESS SOURCE ============================
                 If cboBusinessSourceInvoiceNumber.SelectedIndex <> 0 Then
@@ -224,18 +224,18 @@ Partial Public Class GeneralSettingsForm
                             Exit Function
                         End If
                     End If
-                    .WriteToProfileString(gs_gstrELTETIX_BSIncremental, Val(txtLastBusinessSourceInvoiceNumber.Text))
-                    .WriteToProfileString(gs_gstrELTETIX_BSInvoiceNumberPrefix, txtPrefixBusinessSourceInvoice.Text)
+                    .Setting(gs_gstrELTETIX_BSIncremental) = Val(txtLastBusinessSourceInvoiceNumber.Text)
+                    .Setting(gs_gstrELTETIX_BSInvoiceNumberPrefix) = txtPrefixBusinessSourceInvoice.Text
                 End If
-                .WriteToProfileString(gs_gstrELTETIX_BSInvoiceNumberOption, cboBusinessSourceInvoiceNumber.SelectedIndex)
+                .Setting(gs_gstrELTETIX_BSInvoiceNumberOption) = cboBusinessSourceInvoiceNumber.SelectedIndex
                 '-----------------------------------------------------------------------------------------------------------------------
-                .WriteToProfileString(GB.abT, chkAutomaticDeposit.CheckState)
-                .WriteToProfileString(GB.abU, chkAutomaticRent.CheckState)
-                .WriteToProfileString(GB.acw, IIf(rdbtnSale.Checked, GB.abW, GB.abX))
-                .WriteToProfileString(GB.acx, IIf(rdbtnAuthorization.Checked, GB.abY, GB.abZ))
+                .Setting(GB.abT) = chkAutomaticDeposit.CheckState
+                .Setting(GB.abU) = chkAutomaticRent.CheckState
+                .Setting(GB.acw) = IIf(rdbtnSale.Checked, GB.abW, GB.abX)
+                .Setting(GB.acx) = IIf(rdbtnAuthorization.Checked, GB.abY, GB.abZ)
                 ' Asked only once the form is initialised and the stored category value is 0. The
                 ' statement runs only on Yes.
-                If _isInitialized And _settingsData.gReadFromProfileString(GB.ablPaymentMethodCategoryC) = 0 Then
+                If _isInitialized And _settingsData.Setting(GB.ablPaymentMethodCategoryC) = 0 Then
                     If zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(1467, "You_Have_Chosen_An_Option_To_Setup"), GlobalState.MessageTitle,
                                       MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                         DataAccess.ExecuteNonQuery(PayI & 3 & "")
@@ -245,80 +245,80 @@ Partial Public Class GeneralSettingsForm
                 ' Krypton On buttons here map Unchecked to 1 and any other state to 0. The same
                 ' mapping is used for the micro-unit, e-mail, report and call-logging buttons.
                 ' Keep them consistent.
-                _settingsData.WriteToProfileString(GB.aca, IIf(btnOnlineCreditCardOn.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, 1, 0))
-                _settingsData.WriteToProfileString(GB.acb, cboCreditCardService.SelectedIndex)
-                _settingsData.WriteToProfileString(GB.acc, txtXChargeTimeOutPeriod.Text)
-                _settingsData.WriteToProfileString(GB.acd, txtXChargeTransactionFilePath.Text)
-                _settingsData.WriteToProfileString(GB.ace, txtSlimCDServerName.Text)
-                _settingsData.WriteToProfileString(GB.acf, txtSlimCDClientID.Text)
-                _settingsData.WriteToProfileString(GB.acg, txtSlimCDSiteID.Text)
-                _settingsData.WriteToProfileString(GB.ach, txtSlimCDPriceID.Text)
-                _settingsData.WriteToProfileString(GB.aci, txtSlimCDPassword.Text)
-                _settingsData.WriteToProfileString(GB.acj, txtSlimCDKey.Text)
+                _settingsData.Setting(GB.aca) = IIf(btnOnlineCreditCardOn.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, 1, 0)
+                _settingsData.Setting(GB.acb) = cboCreditCardService.SelectedIndex
+                _settingsData.Setting(GB.acc) = txtXChargeTimeOutPeriod.Text
+                _settingsData.Setting(GB.acd) = txtXChargeTransactionFilePath.Text
+                _settingsData.Setting(GB.ace) = txtSlimCDServerName.Text
+                _settingsData.Setting(GB.acf) = txtSlimCDClientID.Text
+                _settingsData.Setting(GB.acg) = txtSlimCDSiteID.Text
+                _settingsData.Setting(GB.ach) = txtSlimCDPriceID.Text
+                _settingsData.Setting(GB.aci) = txtSlimCDPassword.Text
+                _settingsData.Setting(GB.acj) = txtSlimCDKey.Text
                 '================================================================
-                _settingsData.WriteToProfileString(GB.ack, chkCapitalizeGuestInfo.CheckState)
-                _settingsData.WriteToProfileString(GB.acl, chkGuestNameProperCase.CheckState)
-                _settingsData.WriteToProfileString(GB.acm, chkExpressCheckin.CheckState)
-                _settingsData.WriteToProfileString(GB.acn, chkExpressCheckOut.CheckState)
-                _settingsData.WriteToProfileString(GB.aco, chkShowStayOver.CheckState)
-                _settingsData.WriteToProfileString(GB.acp, chkID_DriverLicense.CheckState)
-                _settingsData.WriteToProfileString(GB.acv, chkCreditCard.CheckState)
-                _settingsData.WriteToProfileString(GB.acs, chkWriteLog.CheckState)
-                _settingsData.WriteToProfileString(GB.act, txtMinRentalAge.Text)
-                _settingsData.WriteToProfileString(GB.acu, txtFlashStayOverDays.Text)
-                _settingsData.WriteToProfileString(GB.aar, txtFlashDelinquentBal.Text)
+                _settingsData.Setting(GB.ack) = chkCapitalizeGuestInfo.CheckState
+                _settingsData.Setting(GB.acl) = chkGuestNameProperCase.CheckState
+                _settingsData.Setting(GB.acm) = chkExpressCheckin.CheckState
+                _settingsData.Setting(GB.acn) = chkExpressCheckOut.CheckState
+                _settingsData.Setting(GB.aco) = chkShowStayOver.CheckState
+                _settingsData.Setting(GB.acp) = chkID_DriverLicense.CheckState
+                _settingsData.Setting(GB.acv) = chkCreditCard.CheckState
+                _settingsData.Setting(GB.acs) = chkWriteLog.CheckState
+                _settingsData.Setting(GB.act) = txtMinRentalAge.Text
+                _settingsData.Setting(GB.acu) = txtFlashStayOverDays.Text
+                _settingsData.Setting(GB.aar) = txtFlashDelinquentBal.Text
                 '----------------------------------------------------------------
                 If chkLockDaysAfter.Checked = True Then
-                    _settingsData.WriteToProfileString(gc_gstrELTETIX_LockDaysAfter, txtLockDaysAfter.Text)
+                    _settingsData.Setting(gc_gstrELTETIX_LockDaysAfter) = txtLockDaysAfter.Text
                 Else
-                    _settingsData.WriteToProfileString(gc_gstrELTETIX_LockDaysAfter, 0)
+                    _settingsData.Setting(gc_gstrELTETIX_LockDaysAfter) = 0
                 End If
-                _settingsData.WriteToProfileString(GB.acA, chkRememberRate.CheckState)
-                _settingsData.WriteToProfileString(GB.acB, chkRememberUnitNo.CheckState)
-                _settingsData.WriteToProfileString(GB.acC, chkPermitZeroBalChk_Out.CheckState)
+                _settingsData.Setting(GB.acA) = chkRememberRate.CheckState
+                _settingsData.Setting(GB.acB) = chkRememberUnitNo.CheckState
+                _settingsData.Setting(GB.acC) = chkPermitZeroBalChk_Out.CheckState
 
                 '------------- For Combine ReportSelection ----------**
-                _settingsData.WriteToProfileString(GB.acI, chkGroup.CheckState)
+                _settingsData.Setting(GB.acI) = chkGroup.CheckState
                 ' The CheckState converts to Boolean, so both Checked and Indeterminate count as
                 ' True.
                 GlobalState.AllowCancellation = (chkGroup.CheckState)
 
-                _settingsData.WriteToProfileString(GB.acJ, chkDetailedTax.CheckState)
-                _settingsData.WriteToProfileString(GB.acK, chkSelectAvailableUnit.CheckState)
-                _settingsData.WriteToProfileString(GB.acL, chkAutoAtNew.CheckState)
-                .WriteToProfileString(GB.acM, IIf(btnWakeUpCall.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, GB.acN, GB.acO))
+                _settingsData.Setting(GB.acJ) = chkDetailedTax.CheckState
+                _settingsData.Setting(GB.acK) = chkSelectAvailableUnit.CheckState
+                _settingsData.Setting(GB.acL) = chkAutoAtNew.CheckState
+                .Setting(GB.acM) = IIf(btnWakeUpCall.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, GB.acN, GB.acO)
                 If rdbtnSysDate.Checked Then
-                    .WriteToProfileString(GB.ada, GB.acQ)
+                    .Setting(GB.ada) = GB.acQ
                 Else
-                    .WriteToProfileString(GB.ada, GB.acR)
+                    .Setting(GB.ada) = GB.acR
                 End If
-                .WriteToProfileString(GB.acS, IIf(chkVirtualUnit.Checked, GB.acT, GB.acU))
-                .WriteToProfileString(GB.acV, IIf(chkFillAvailableUnit.Checked, GB.acW, GB.acX))
-                .WriteToProfileString(GB.acY, IIf(chkAutoSelect.Checked, GB.acZ, GB.ada))
-                .WriteToProfileString(GB.adb, cboExpressPayment.SelectedValue)
-                .WriteToProfileString(GB.AddressOn, IIf(btnMicroUnitOn.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, 1, 0))
-                .WriteToProfileString(GB.adf, Trim(txtMicroUnitText.Text))
-                .WriteToProfileString(GB.adg, cboDefaultPlanType.SelectedValue)
+                .Setting(GB.acS) = IIf(chkVirtualUnit.Checked, GB.acT, GB.acU)
+                .Setting(GB.acV) = IIf(chkFillAvailableUnit.Checked, GB.acW, GB.acX)
+                .Setting(GB.acY) = IIf(chkAutoSelect.Checked, GB.acZ, GB.ada)
+                .Setting(GB.adb) = cboExpressPayment.SelectedValue
+                .Setting(GB.AddressOn) = IIf(btnMicroUnitOn.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, 1, 0)
+                .Setting(GB.adf) = Trim(txtMicroUnitText.Text)
+                .Setting(GB.adg) = cboDefaultPlanType.SelectedValue
                 ' -1 is stored in place of the default days when _retryCount is not positive.
                 If _retryCount > 0 Then
-                    .WriteToProfileString(GB.adh, Val(txtDefaultDays.Text))
+                    .Setting(GB.adh) = Val(txtDefaultDays.Text)
                 Else
-                    .WriteToProfileString(GB.adh, -1)
+                    .Setting(GB.adh) = -1
                 End If
-                .WriteToProfileString(GB.adi, IIf(chkBookingAvailable.Checked, GB.adj, GB.adk))
+                .Setting(GB.adi) = IIf(chkBookingAvailable.Checked, GB.adj, GB.adk)
                 ' When booking is available, this key keeps its previous value.
                 If chkBookingAvailable.Checked = False Then  ''If Booking Is Not Available then Only Following Option Can be use
-                    .WriteToProfileString(GB.adl, 1)
+                    .Setting(GB.adl) = 1
                 End If
                 '----------------------------------------------
                 If chkCreditCardValidation.Checked = False Then
-                    .WriteToProfileString(GB.adm, 0) ''Only Gives Warning If Invalid
+                    .Setting(GB.adm) = 0 ''Only Gives Warning If Invalid
                 Else
-                    .WriteToProfileString(GB.adm, 1) 'Not Allow User To Save Transaction if Invalid
+                    .Setting(GB.adm) = 1 'Not Allow User To Save Transaction if Invalid
                 End If
-                .WriteToProfileString(GB.adu, IIf(chkAutoCompleteUserName.Checked, GB.adv, GB.adz))
-                .WriteToProfileString(GB.adA, Trim(txtSoundFileName.Text))
-                .WriteToProfileString(GB.adB, chkTaxInclusive.CheckState)
+                .Setting(GB.adu) = IIf(chkAutoCompleteUserName.Checked, GB.adv, GB.adz)
+                .Setting(GB.adA) = Trim(txtSoundFileName.Text)
+                .Setting(GB.adB) = chkTaxInclusive.CheckState
                 ' Skipped when the combo is disabled. A blank or non-numeric size falls back to
                 ' 10.
                 If cboUnitFontSize.Enabled Then
@@ -329,66 +329,66 @@ Partial Public Class GeneralSettingsForm
                     End If
                 End If
 
-                .WriteToProfileString(GB.adC, cboReportFontSize.Text)
+                .Setting(GB.adC) = cboReportFontSize.Text
                 ' Unchecking clears the stored zip-code file path.
                 If chkZipCode.Checked = True Then
-                    .WriteToProfileString(GB.adE, txtZipCodeFile.Text)
+                    .Setting(GB.adE) = txtZipCodeFile.Text
                 Else
-                    .WriteToProfileString(GB.adE, "")
+                    .Setting(GB.adE) = ""
                 End If
-                .WriteToProfileString(GB.adF, chkGuestCheckIn.CheckState)
-                .WriteToProfileString(GB.adG, chkGuestCheckOut.CheckState)
-                .WriteToProfileString(GB.adH, chkUnitInfoUpdate.CheckState)
-                .WriteToProfileString(GB.adI, chkGuestPayment.CheckState)
-                .WriteToProfileString(GB.arm, txtPath.Text)
-                .WriteToProfileString(GB.acr, chkBusinessSource.CheckState)
-                .WriteToProfileString(GB.acs, chkUnitTransfer.CheckState)
-                .WriteToProfileString(GB.acS, chkMultipleCurrency.CheckState)
+                .Setting(GB.adF) = chkGuestCheckIn.CheckState
+                .Setting(GB.adG) = chkGuestCheckOut.CheckState
+                .Setting(GB.adH) = chkUnitInfoUpdate.CheckState
+                .Setting(GB.adI) = chkGuestPayment.CheckState
+                .Setting(GB.arm) = txtPath.Text
+                .Setting(GB.acr) = chkBusinessSource.CheckState
+                .Setting(GB.acs) = chkUnitTransfer.CheckState
+                .Setting(GB.acS) = chkMultipleCurrency.CheckState
                 GlobalState.IsPosEnabled = chkMultipleCurrency.Checked
-                .WriteToProfileString(GB.acT, chkReservation.CheckState)
+                .Setting(GB.acT) = chkReservation.CheckState
                 ' Applied to the main form at once, so the buttons change without a restart.
                 ' Indeterminate counts as shown.
                 AppAccessors.Forms.MainForm.btnBusinessSource.Visible = IIf(chkBusinessSource.CheckState, True, False)
                 AppAccessors.Forms.MainForm.btnBusinessSourceCategory.Visible = IIf(chkBusinessSource.CheckState, True, False)
                 GlobalState.AllowWalkIn = chkReservation.Checked
-                .WriteToProfileString(GB.TempReservationUse, chkDispalySmokingImage.CheckState)
-                .WriteToProfileString(GB.acV, chkDispalyNoSmokingImage.CheckState)
-                .WriteToProfileString(GB.acW, Trim(txtMsgCheckIn.Text))
-                .WriteToProfileString(GB.acX, Trim(txtMsgCheckInUpdate.Text))
-                .WriteToProfileString(GB.acY, Trim(txtMsgReservation.Text))
-                .WriteToProfileString(GB.acZ, Trim(txtMsgReservationUpdate.Text))
-                .WriteToProfileString(GB.ada, Trim(txtMsgCheckOut.Text))
+                .Setting(GB.TempReservationUse) = chkDispalySmokingImage.CheckState
+                .Setting(GB.acV) = chkDispalyNoSmokingImage.CheckState
+                .Setting(GB.acW) = Trim(txtMsgCheckIn.Text)
+                .Setting(GB.acX) = Trim(txtMsgCheckInUpdate.Text)
+                .Setting(GB.acY) = Trim(txtMsgReservation.Text)
+                .Setting(GB.acZ) = Trim(txtMsgReservationUpdate.Text)
+                .Setting(GB.ada) = Trim(txtMsgCheckOut.Text)
                 '--------------New Day Checking-------', Prompt for New Day Creation
-                .WriteToProfileString(GB.agZ, IIf(chkPromptForNewDayCreation.CheckState = CheckState.Checked, 1, 0))
+                .Setting(GB.agZ) = IIf(chkPromptForNewDayCreation.CheckState = CheckState.Checked, 1, 0)
                 ' When the prompt is off, the old prompt time is kept rather than cleared.
                 If chkPromptForNewDayCreation.CheckState = CheckState.Checked Then
-                    .WriteToProfileString("PromptNewDayTime", RegionalFormats.FormatDisplayTime(CStr(dtpPromptNewDay.Value), False))
+                    .Setting("PromptNewDayTime") = RegionalFormats.FormatDisplayTime(CStr(dtpPromptNewDay.Value), False)
                 End If
-                .WriteToProfileString("NewDayCreationAfter", RegionalFormats.FormatDisplayTime(CStr(dtpNewDayAfter.Value), False))
-                .WriteToProfileString("PropertyCheckinTime", RegionalFormats.FormatDisplayTime(CStr(dtpPropertyCheckInTime.Value), False))
-                .WriteToProfileString("PropertyCheckOutTime", RegionalFormats.FormatDisplayTime(CStr(dtpPropertyCheckOutTime.Value), False))
-                .WriteToProfileString("NoOfHour", Convert.ToInt32(numHour.Value))
-                .WriteToProfileString("BackGroundColor", cboBackGroundColor.SelectedIndex)
-                .WriteToProfileString("TextColor", cboTextColor.SelectedIndex)
-                .WriteToProfileString("Shift", IIf(chkShift.CheckState = CheckState.Checked, 1, 0))
+                .Setting("NewDayCreationAfter") = RegionalFormats.FormatDisplayTime(CStr(dtpNewDayAfter.Value), False)
+                .Setting("PropertyCheckinTime") = RegionalFormats.FormatDisplayTime(CStr(dtpPropertyCheckInTime.Value), False)
+                .Setting("PropertyCheckOutTime") = RegionalFormats.FormatDisplayTime(CStr(dtpPropertyCheckOutTime.Value), False)
+                .Setting("NoOfHour") = Convert.ToInt32(numHour.Value)
+                .Setting("BackGroundColor") = cboBackGroundColor.SelectedIndex
+                .Setting("TextColor") = cboTextColor.SelectedIndex
+                .Setting("Shift") = IIf(chkShift.CheckState = CheckState.Checked, 1, 0)
                 '---------------------------------------------------------------------------------
-                .WriteToProfileString(GB.agq, cboGuestInvoiceOption.SelectedIndex)
-                .WriteToProfileString(GB.agy, IIf(chkAllowExpCredicardPayment.Checked, 1, 0))
+                .Setting(GB.agq) = cboGuestInvoiceOption.SelectedIndex
+                .Setting(GB.agy) = IIf(chkAllowExpCredicardPayment.Checked, 1, 0)
                 ' Stored as "amount,charge type". A percentage of "12.5" gives "12.5," followed by
                 ' the combo text. Blank or non-numeric input gives "0,".
-                .WriteToProfileString(GB.agx, CDbl(Val(txtAuthorizePer.Text)).ToString + "," + cboAuthCheckInChargeType.Text)
+                .Setting(GB.agx) = CDbl(Val(txtAuthorizePer.Text)).ToString + "," + cboAuthCheckInChargeType.Text
                 ' When e-mail is off, only the flag is written. The server, port and credential
                 ' keys keep their previous values.
                 If btnEmailOn.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                    .WriteToProfileString(GB.aha, 1)
-                    .WriteToProfileString(GB.ahb, Trim(txtMailServerName.Text))
-                    .WriteToProfileString(GB.ahc, Trim(txtMailPortNumber.Text))
-                    .WriteToProfileString(GB.ahd, Trim(txtMailUserName.Text))
-                    .WriteToProfileString(GB.ahe, Trim(txtMailPassword.Text))
-                    .WriteToProfileString(GB.ahf, Trim(txtMailDomain.Text))
-                    .WriteToProfileString(GB.ahg, IIf(chkMailSSL.Checked, 1, 0))
+                    .Setting(GB.aha) = 1
+                    .Setting(GB.ahb) = Trim(txtMailServerName.Text)
+                    .Setting(GB.ahc) = Trim(txtMailPortNumber.Text)
+                    .Setting(GB.ahd) = Trim(txtMailUserName.Text)
+                    .Setting(GB.ahe) = Trim(txtMailPassword.Text)
+                    .Setting(GB.ahf) = Trim(txtMailDomain.Text)
+                    .Setting(GB.ahg) = IIf(chkMailSSL.Checked, 1, 0)
                 Else
-                    .WriteToProfileString(GB.aha, 0)
+                    .Setting(GB.aha) = 0
                 End If
                 Call SaveWeekdayChecks()
                 ' Reloads shared settings at this point. Keys written after this call are not
@@ -419,60 +419,60 @@ Partial Public Class GeneralSettingsForm
                     vSql = GB.gHoldEmailAutoDeliveryReportInsertProcess & vStrPrintingFile & GB.CommaSingleQuotaion
                     DataAccess.ExecuteNonQuery(vSql)
                     If btnNewDayReportPrint.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                        .WriteToProfileString(GB.aia, GB.gaEmailScheduleNewDayYES)
+                        .Setting(GB.aia) = GB.gaEmailScheduleNewDayYES
                     Else
-                        .WriteToProfileString(GB.aia, GB.gaEmailScheduleNewDayNO)
+                        .Setting(GB.aia) = GB.gaEmailScheduleNewDayNO
                     End If
                     If btnNewDayReportEmail.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                        .WriteToProfileString(GB.aib, GB.gdvAssign)
+                        .Setting(GB.aib) = GB.gdvAssign
                     Else
-                        .WriteToProfileString(GB.aib, GB.gdvNotAssign)
+                        .Setting(GB.aib) = GB.gdvNotAssign
                     End If
                     GlobalState.DisplayColumns = cboReportEmailFormat.SelectedIndex
-                    .WriteToProfileString(GB.aid, GlobalState.DisplayColumns)
+                    .Setting(GB.aid) = GlobalState.DisplayColumns
                 Else
-                    .WriteToProfileString(GB.aia, GB.gaEmailScheduleNewDayNO)
-                    .WriteToProfileString(GB.aib, GB.gdvNotAssign)
+                    .Setting(GB.aia) = GB.gaEmailScheduleNewDayNO
+                    .Setting(GB.aib) = GB.gdvNotAssign
                 End If
                 'Call Logging
                 If btnCallLoggingOn.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                    .WriteToProfileString(GB.aie, "1")
-                    .WriteToProfileString(GB.aif, cboCallLogging.SelectedIndex)
+                    .Setting(GB.aie) = "1"
+                    .Setting(GB.aif) = cboCallLogging.SelectedIndex
                     GlobalState.IsPetFriendly = True
                     GlobalState.MaxRoomsPerBlock = cboCallLogging.SelectedIndex
 
                 Else
-                    .WriteToProfileString(GB.aie, "0")
-                    .WriteToProfileString(GB.aif, "0")
+                    .Setting(GB.aie) = "0"
+                    .Setting(GB.aif) = "0"
                     GlobalState.IsPetFriendly = False
                     GlobalState.MaxRoomsPerBlock = 0
                 End If
-                .WriteToProfileString(GB.aih, IIf(chkDisplayHandicappedImage.CheckState = CheckState.Checked, 1, 0))
-                .WriteToProfileString(GB.aig, IIf(chkDisplayPetImage.CheckState = CheckState.Checked, 1, 0))
+                .Setting(GB.aih) = IIf(chkDisplayHandicappedImage.CheckState = CheckState.Checked, 1, 0)
+                .Setting(GB.aig) = IIf(chkDisplayPetImage.CheckState = CheckState.Checked, 1, 0)
                 GlobalState.ShowDiscounts = IIf(chkDisplayHandicappedImage.CheckState = CheckState.Checked, True, False)
                 GlobalState.ShowDeposits = IIf(chkDisplayPetImage.CheckState = CheckState.Checked, True, False)
                 ' Backup paths are saved only for these two service types. Other types keep the
                 ' stored paths.
                 If GlobalState.DatabaseServiceType = 128 Or GlobalState.DatabaseServiceType = 64 Then
-                    .WriteToProfileString(GB.InvoiceFolder9C, txtBackupPath.Text.Trim)
+                    .Setting(GB.InvoiceFolder9C) = txtBackupPath.Text.Trim
                     ' The comparison is after trimming and is case-sensitive. A second path equal
                     ' to the first is stored as blank.
                     If Not (txtBackupPath.Text.Trim = txtBackupPath2.Text.Trim) Then
-                        .WriteToProfileString(GB.InvoiceFolder9C_Others, txtBackupPath2.Text.Trim)
+                        .Setting(GB.InvoiceFolder9C_Others) = txtBackupPath2.Text.Trim
                     Else
-                        .WriteToProfileString(GB.InvoiceFolder9C_Others, "")
+                        .Setting(GB.InvoiceFolder9C_Others) = ""
                     End If
                 End If
-                .WriteToProfileString(GB.agB, txtFlatTaxPerDayText.Text.Trim)
-                .WriteToProfileString(GB.agC, txtFlatTaxPerStayText.Text.Trim)
-                .WriteToProfileString(GB.ahD, IIf(chkDisplayDirtyUnitForReservationAndCheckIn.CheckState = CheckState.Checked, 1, 0))
-                .WriteToProfileString(gc_gstrELTETIX_DepositRefundOnCheckOut, IIf(chkDepositRefundOnCheckOut.Checked = True, 1, 0))
+                .Setting(GB.agB) = txtFlatTaxPerDayText.Text.Trim
+                .Setting(GB.agC) = txtFlatTaxPerStayText.Text.Trim
+                .Setting(GB.ahD) = IIf(chkDisplayDirtyUnitForReservationAndCheckIn.CheckState = CheckState.Checked, 1, 0)
+                .Setting(gc_gstrELTETIX_DepositRefundOnCheckOut) = IIf(chkDepositRefundOnCheckOut.Checked = True, 1, 0)
                 ' Tag holds the value loaded into the combo. The new year count is saved, and
                 ' shared state updated, only when it changed and GenerateRateSchedule returns
                 ' True.
                 If cboNoOfYear.Tag <> cboNoOfYear.SelectedItem Then
                     If GenerateRateSchedule() = True Then
-                        .WriteToProfileString(gcstrELTETIX_RecordPurgeNoOfYear, cboNoOfYear.SelectedItem)
+                        .Setting(gcstrELTETIX_RecordPurgeNoOfYear) = cboNoOfYear.SelectedItem
                         GlobalState.DisplayMode = cboNoOfYear.SelectedItem
                     End If
                 End If
@@ -482,7 +482,7 @@ Partial Public Class GeneralSettingsForm
                 If Directory.Exists(txtReportExportPath.Text.Trim & "\ReportExportFile") = False Then
                     Directory.CreateDirectory(txtReportExportPath.Text.Trim & "\ReportExportFile")
                 End If
-                .WriteToProfileString("ReportExportPath", txtReportExportPath.Text.Trim)
+                .Setting("ReportExportPath") = txtReportExportPath.Text.Trim
 
                 Dim oEmail As New ELTETIX.Libraries.Email()
                 ' This check runs after almost every other key is written. An invalid address
@@ -491,89 +491,89 @@ Partial Public Class GeneralSettingsForm
                     zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(225, "PleaseInputValidEmailFormat"), GlobalState.MessageTitle, MessageBoxIcon.Exclamation)
                     Exit Function
                 Else
-                    .WriteToProfileString("ReportExportEmail", Trim(txtReportEmailAddress.Text))
+                    .Setting("ReportExportEmail") = Trim(txtReportEmailAddress.Text)
                 End If
                 oEmail = Nothing
 
                 If chkGuestNameHouseKeeping.Checked Then
-                    .WriteToProfileString("UnitNumberCaption", "HouseKeeping")
+                    .Setting("UnitNumberCaption") = "HouseKeeping"
                 Else
-                    .WriteToProfileString("UnitNumberCaption", "Unit Number")
+                    .Setting("UnitNumberCaption") = "Unit Number"
                 End If
 
-                .WriteToProfileString("ResBookingHoldStatus", cboResBookingStatus.SelectedIndex)
-                .WriteToProfileString("From", Val(txtFromBalance.Text))
-                .WriteToProfileString("To", Val(txtToBalance.Text))
-                .WriteToProfileString("EmailErrorsToZALDETIASupport", IIf(chkEmailErrorsToZALDETIASupport.CheckState = CheckState.Checked, 1, 0))
-                .WriteToProfileString("MultipleUnitStay", IIf(chkMultipleUnitStay.CheckState = CheckState.Checked, 1, 0))
+                .Setting("ResBookingHoldStatus") = cboResBookingStatus.SelectedIndex
+                .Setting("From") = Val(txtFromBalance.Text)
+                .Setting("To") = Val(txtToBalance.Text)
+                .Setting("EmailErrorsToZALDETIASupport") = IIf(chkEmailErrorsToZALDETIASupport.CheckState = CheckState.Checked, 1, 0)
+                .Setting("MultipleUnitStay") = IIf(chkMultipleUnitStay.CheckState = CheckState.Checked, 1, 0)
 
                 ' With neither option checked, the stored check-in time mode is left as it was.
                 If rdbtnSystemTime.Checked = True Then
-                    .WriteToProfileString("CheckInTime", ELTETIX.Libraries.Enumerations.gEnumASIFDBWCheckInTime.SystemTime)
+                    .Setting("CheckInTime") = ELTETIX.Libraries.Enumerations.gEnumASIFDBWCheckInTime.SystemTime
                 ElseIf rdbtnDefaultCheckInTime.Checked = True Then
-                    .WriteToProfileString("CheckInTime", ELTETIX.Libraries.Enumerations.gEnumASIFDBWCheckInTime.DefaultTime)
+                    .Setting("CheckInTime") = ELTETIX.Libraries.Enumerations.gEnumASIFDBWCheckInTime.DefaultCheckInTime
                 End If
 
                 If chkVacantDirtyAsAvailableUnit.Checked Then
-                    .WriteToProfileString("VacantDirtyAsAvailable", RegMode.V_Setting)
+                    .Setting("VacantDirtyAsAvailable") = RegMode.V_Setting
                 Else
-                    .WriteToProfileString("VacantDirtyAsAvailable", RegMode.V_NoSetting)
+                    .Setting("VacantDirtyAsAvailable") = RegMode.V_NoSetting
                 End If
 
                 If chkVacantCleanAsAvailableUnit.Checked Then
-                    .WriteToProfileString("VacantCleanAsAvailable", RegMode.V_Setting)
+                    .Setting("VacantCleanAsAvailable") = RegMode.V_Setting
                 Else
-                    .WriteToProfileString("VacantCleanAsAvailable", RegMode.V_NoSetting)
+                    .Setting("VacantCleanAsAvailable") = RegMode.V_NoSetting
                 End If
 
-                .WriteToProfileString("DownloadBookingOption", cboDownloadBookingOption.SelectedIndex)
+                .Setting("DownloadBookingOption") = cboDownloadBookingOption.SelectedIndex
 
                 ' Option 2 writes only the e-mail key and option 3 only the path key. Each leaves
                 ' the other key unchanged. Every other option clears both.
                 If cboDownloadBookingOption.SelectedIndex = 2 Then
-                    .WriteToProfileString("ZipCodeFileEmail", txtDownloadBookingEmail.Text)
+                    .Setting("ZipCodeFileEmail") = txtDownloadBookingEmail.Text
                 ElseIf cboDownloadBookingOption.SelectedIndex = 3 Then
-                    .WriteToProfileString("ZipCodeFilePath", txtDownloadBookingPath.Text)
+                    .Setting("ZipCodeFilePath") = txtDownloadBookingPath.Text
                 Else
-                    .WriteToProfileString("ZipCodeFileEmail", "")
-                    .WriteToProfileString("ZipCodeFilePath", "")
+                    .Setting("ZipCodeFileEmail") = ""
+                    .Setting("ZipCodeFilePath") = ""
                 End If
                 If chkAmountReceiveDenomination.Checked Then
-                    .WriteToProfileString("AmountReceiveDenomination", RegMode.V_DefaultZero)
+                    .Setting("AmountReceiveDenomination") = RegMode.V_DefaultZero
                 Else
-                    .WriteToProfileString("AmountReceiveDenomination", RegMode.V_Ignore)
+                    .Setting("AmountReceiveDenomination") = RegMode.V_Ignore
                 End If
-                .WriteToProfileString("AllowCheckOutWithAuthorizedPayment", IIf(chkAllowCheckOutWithAuthorizedPayment.CheckState = CheckState.Checked, 1, 0))
-                .WriteToProfileString("MastercardAccepted", BuildRateString())
+                .Setting("AllowCheckOutWithAuthorizedPayment") = IIf(chkAllowCheckOutWithAuthorizedPayment.CheckState = CheckState.Checked, 1, 0)
+                .Setting("MastercardAccepted") = BuildRateString()
                 ' Stored as "family/size/style" and mirrored into GlobalState so it applies
                 ' without reloading.
-                .WriteToProfileString("ZALDETIA5", _fontFamily & "/" & _fontSize & "/" & _fontStyle)
+                .Setting("ZALDETIA5") = _fontFamily & "/" & _fontSize & "/" & _fontStyle
                 GlobalState.ThemeName = _fontFamily
                 GlobalState.ThemeMajorVersion = _fontSize
                 GlobalState.ThemeMinorVersion = _fontStyle
                 ' The three parts are joined with "/" in this order and mirrored into GlobalState.
-                .WriteToProfileString("VisaAccepted", _password & "/" & _counter & "/" & _limit)
+                .Setting("VisaAccepted") = _password & "/" & _counter & "/" & _limit
                 GlobalState.SkinName = _password
                 GlobalState.SkinMajorVersion = _counter
                 GlobalState.SkinMinorVersion = _limit
                 If chkShowUnitTypeForeColor.Checked = True Then
-                    .WriteToProfileString("Show_Unit_Type_Color", RegMode.V_Setting)
+                    .Setting("Show_Unit_Type_Color") = RegMode.V_Setting
                 Else
-                    .WriteToProfileString("Show_Unit_Type_Color", RegMode.V_NoSetting)
+                    .Setting("Show_Unit_Type_Color") = RegMode.V_NoSetting
                 End If
 
                 If chkCRSAutoBookingToReservation.Checked Then
-                    .WriteToProfileString("CRS_AutoBooking_Reservation", RegMode.V_Setting)
+                    .Setting("CRS_AutoBooking_Reservation") = RegMode.V_Setting
                     GlobalState.IsTaxIncluded = True
                 Else
-                    .WriteToProfileString("CRS_AutoBooking_Reservation", RegMode.V_NoSetting)
+                    .Setting("CRS_AutoBooking_Reservation") = RegMode.V_NoSetting
                     GlobalState.IsTaxIncluded = False
                 End If
 
                 If chkShowGuestDataVerification.Checked = True Then
-                    .WriteToProfileString(gc_gstrELTETIX_Show_Guest_Data_Verification, RegMode.V_Setting)
+                    .Setting(gc_gstrELTETIX_Show_Guest_Data_Verification) = RegMode.V_Setting
                 Else
-                    .WriteToProfileString(gc_gstrELTETIX_Show_Guest_Data_Verification, RegMode.V_NoSetting)
+                    .Setting(gc_gstrELTETIX_Show_Guest_Data_Verification) = RegMode.V_NoSetting
                 End If
 
                 Return True

@@ -108,14 +108,14 @@ Partial Public Class GeneralSettingsForm
                 Else
                     ' Each saved value is also copied into GlobalState so the running session sees
                     ' it without reloading.
-                    _settingsData.SetValue(ProcessMemoryHelper.ResolveName(39956), cboCountry.Text.ToString.Trim)
+                    _settingsData.Setting(ProcessMemoryHelper.ResolveName(39956)) = cboCountry.Text.ToString.Trim
                     GlobalState.ReservationLabel = cboCountry.Text.ToString.Trim
-                    _settingsData.SetValue(ProcessMemoryHelper.ResolveName(39960), txtCountryAlias.Text.ToString.Trim)
-                    _settingsData.SetValue(ProcessMemoryHelper.ResolveName(39964), txtState.Text.ToString.Trim)
+                    _settingsData.Setting(ProcessMemoryHelper.ResolveName(39960)) = txtCountryAlias.Text.ToString.Trim
+                    _settingsData.Setting(ProcessMemoryHelper.ResolveName(39964)) = txtState.Text.ToString.Trim
                     GlobalState.CaptionTwo = txtState.Text.ToString.Trim
-                    _settingsData.SetValue(ProcessMemoryHelper.ResolveName(39968), ZipTextBox.Text.ToString.Trim)
+                    _settingsData.Setting(ProcessMemoryHelper.ResolveName(39968)) = ZipTextBox.Text.ToString.Trim
                     GlobalState.CaptionOne = ZipTextBox.Text.ToString.Trim
-                    _settingsData.SetValue(ProcessMemoryHelper.ResolveName(39972), txtCurrency.Text.ToString.Trim)
+                    _settingsData.Setting(ProcessMemoryHelper.ResolveName(39972)) = txtCurrency.Text.ToString.Trim
                     GlobalState.CurrentStatus = txtCurrency.Text.ToString.Trim
 
                     m_SAString = ProcessMemoryHelper.ResolveName(39976) & CStr(m_CountryKey) & ""
@@ -542,7 +542,7 @@ Partial Public Class GeneralSettingsForm
     ''' _settingsData is released here. Anything using it after close will find Nothing.
     ''' </summary>
     Private Sub OnFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
-        AppAccessors.MainFormProvider.GetMainForm().RemoveMenuCaption()
+        AppAccessors.MainFormProvider.GetMainForm().ReplaceButtonLabels()
         _settingsData = Nothing
     End Sub
 

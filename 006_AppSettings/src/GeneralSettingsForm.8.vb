@@ -511,7 +511,7 @@ Partial Public Class GeneralSettingsForm
   Private Sub LockDaysAfterChanged(sender As Object, e As EventArgs) Handles chkLockDaysAfter.CheckedChanged
     If chkLockDaysAfter.Checked Then
       txtLockDaysAfter.Enabled = True
-      txtLockDaysAfter.Text = CStr(_settingsData.ReadValue(ProcessMemoryHelper.ResolveName(40528)))
+      txtLockDaysAfter.Text = CStr(_settingsData.Setting(ProcessMemoryHelper.ResolveName(40528)))
       If txtLockDaysAfter.Text.Trim = String.Empty Then
         ' With no stored value, the lock period starts at 365 days.
         txtLockDaysAfter.Text = "365"  '-A year should be our guess for starting

@@ -308,7 +308,7 @@ Module GlobalState
                 Dim objCommon As New PaymentManager
                 objCommon.RunDatabaseUpgrades()
                 objCommon = Nothing
-                My.Forms.MainForm.Show()
+                My.Forms.FloorPlanForm.Show()
             End If
             dlgSetup = Nothing
 
@@ -325,7 +325,7 @@ Module GlobalState
     Public Sub LoadOemInfo()
 
         '--- OEM ---
-        Dim oemInfo As New ELTETIX.Libraries.clsOEM
+        Dim oemInfo As New ELTETIX.Libraries.OemInfo
 
         OemName = oemInfo.OEMName
 
@@ -607,10 +607,10 @@ Module GlobalState
 
                 Else
 
-                    If My.Forms.MainForm.Visible = True And My.Forms.MainForm.Enabled = True Then
-                        MessageBox.Show(My.Forms.MainForm, ProcessMemoryHelper.ResolveName(69632), strCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    If My.Forms.FloorPlanForm.Visible = True And My.Forms.FloorPlanForm.Enabled = True Then
+                        MessageBox.Show(My.Forms.FloorPlanForm, ProcessMemoryHelper.ResolveName(69632), strCaption, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
                     Else
-                        MessageBox.Show(ProcessMemoryHelper.ResolveName(69636), strCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show(ProcessMemoryHelper.ResolveName(69636), strCaption, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
                     End If
                     CloseDatabaseConnection()
                 End If
@@ -619,7 +619,7 @@ Module GlobalState
 
             ' This is shown on every call, whether or not the insert ran, so each logged error
             ' also reaches the user.
-            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69640) & strSource & ProcessMemoryHelper.ResolveName(69644) & strDescription, strCaption, 1, 4)
+            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69640) & strSource & ProcessMemoryHelper.ResolveName(69644) & strDescription, strCaption, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
 
         Catch sqlEx As SqlException
 
@@ -735,7 +735,7 @@ Module GlobalState
 
         Catch sqlEx As SqlException
 
-            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69700).Replace(ProcessMemoryHelper.ResolveName(69704), PropertyUnitText), MessageTitle, 1, 4)
+            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69700).Replace(ProcessMemoryHelper.ResolveName(69704), PropertyUnitText), MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
 
             ' A failed unit query turns IsCrsLicensed off, so the rest of LoadSettings runs as
             ' unlicensed for this feature.
@@ -789,7 +789,7 @@ Module GlobalState
 
                 LicenseType = AppSettings.ProductVersion
                 LicenseCount = AppSettings.SerialNumber
-                LicenseExpiry = AppSettings.RegisteredTo
+                LicenseExpiry = AppSettings.UserName
                 LicenseHolder = AppSettings.WebSite
                 LicenseProduct = AppSettings.SupportPhone
 
@@ -1029,15 +1029,15 @@ Module GlobalState
             ' Replace works on the button's current text. Once the placeholder has been replaced
             ' it is no longer there, so a later call only changes the text if the new label still
             ' contains the placeholder.
-            My.Forms.MainForm.btnMicroUnit.TextLine1 = Replace(My.Forms.MainForm.btnMicroUnit.TextLine1, ProcessMemoryHelper.ResolveName(70144), MicroUnitLabel)
-            My.Forms.MainForm.mnuGuestDataCollection.Text = Replace(My.Forms.MainForm.mnuGuestDataCollection.Text, ProcessMemoryHelper.ResolveName(70148), GuestDataText)
-            My.Forms.MainForm.btnGuestDataCollection.TextLine1 = Replace(My.Forms.MainForm.btnGuestDataCollection.TextLine1, ProcessMemoryHelper.ResolveName(70152), GuestDataText)
-            My.Forms.MainForm.btnGuestDocument.TextLine1 = Replace(My.Forms.MainForm.btnGuestDocument.TextLine1, ProcessMemoryHelper.ResolveName(70156), GuestDataText)
-            My.Forms.MainForm.rgroupPropertyUnit.TextLine1 = PropertyUnitText
-            My.Forms.MainForm.btnMicroUnitType.TextLine1 = Replace(My.Forms.MainForm.btnMicroUnitType.TextLine1, ProcessMemoryHelper.ResolveName(70160), MicroUnitLabel)
-            My.Forms.MainForm.btnMicroUnit.Enabled = IsMicroUnitEnabled
-            My.Forms.MainForm.btnMicroUnitType.Enabled = IsMicroUnitEnabled
-            My.Forms.MainForm.btnMicroUnitRate.Enabled = IsMicroUnitEnabled
+            My.Forms.FloorPlanForm.btnMicroUnit.TextLine1 = Replace(My.Forms.FloorPlanForm.btnMicroUnit.TextLine1, ProcessMemoryHelper.ResolveName(70144), MicroUnitLabel)
+            My.Forms.FloorPlanForm.mnuGuestDataCollection.Text = Replace(My.Forms.FloorPlanForm.mnuGuestDataCollection.Text, ProcessMemoryHelper.ResolveName(70148), GuestDataText)
+            My.Forms.FloorPlanForm.btnGuestDataCollection.TextLine1 = Replace(My.Forms.FloorPlanForm.btnGuestDataCollection.TextLine1, ProcessMemoryHelper.ResolveName(70152), GuestDataText)
+            My.Forms.FloorPlanForm.btnGuestDocument.TextLine1 = Replace(My.Forms.FloorPlanForm.btnGuestDocument.TextLine1, ProcessMemoryHelper.ResolveName(70156), GuestDataText)
+            My.Forms.FloorPlanForm.rgroupPropertyUnit.TextLine1 = PropertyUnitText
+            My.Forms.FloorPlanForm.btnMicroUnitType.TextLine1 = Replace(My.Forms.FloorPlanForm.btnMicroUnitType.TextLine1, ProcessMemoryHelper.ResolveName(70160), MicroUnitLabel)
+            My.Forms.FloorPlanForm.btnMicroUnit.Enabled = IsMicroUnitEnabled
+            My.Forms.FloorPlanForm.btnMicroUnitType.Enabled = IsMicroUnitEnabled
+            My.Forms.FloorPlanForm.btnMicroUnitRate.Enabled = IsMicroUnitEnabled
 
             'Load Privilege access
             strSql = ProcessMemoryHelper.ResolveName(70164) & CStr(BookingId) & ProcessMemoryHelper.ResolveName(70168)
@@ -1123,10 +1123,10 @@ Module GlobalState
             ' When the query finds no row, the user is told and the application is shut down.
             If boolFound Then
 
-                zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(1050, ProcessMemoryHelper.ResolveName(70220)), MessageTitle, 1, 4)
+                zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(1050, ProcessMemoryHelper.ResolveName(70220)), MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
 
                 'Shut the application down
-                My.Forms.MainForm.CloseApplication(New Object(), New System.EventArgs)
+                My.Forms.FloorPlanForm.ConfirmAndClose(New Object(), New System.EventArgs)
 
                 ' Exit Function leaves before any assignment, so the function returns False on
                 ' this path.

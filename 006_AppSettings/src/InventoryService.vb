@@ -10,7 +10,7 @@ Public Class InventoryService
   Public Sub RefreshInventory(ByVal startDate As Date, ByVal endDate As Date, Optional ByVal iPriorYears As Integer = 0)
     Dim dt As Data.DataTable
     Dim dd As DailyReportBuilder
-    Dim crs As ELTETIX.Libraries.CRS
+    Dim crs As ELTETIX.Libraries.InventoryRequests
 
     If endDate < GlobalState.StartDate Then Exit Sub
     If startDate < GlobalState.StartDate Then startDate = GlobalState.StartDate
@@ -28,7 +28,7 @@ Public Class InventoryService
       ' The reservation service is called only when ContainsMarker is set. Otherwise the daily
       ' table is built and then discarded.
       If AppSettings.ContainsMarker = True Then
-        crs = New ELTETIX.Libraries.CRS
+        crs = New ELTETIX.Libraries.InventoryRequests
         With crs
           .ApplicationName = GlobalState.MessageTitle
           .DatabaseConnection = GlobalState.DatabaseConnection
@@ -52,14 +52,14 @@ Public Class InventoryService
   ''' table, with no inventory table.
   ''' </summary>
   Public Sub RequestUnitTypeRates(ByVal startDate As Date, ByVal endDate As Date, Optional ByVal iPriorYears As Integer = 0, Optional ByVal days As Integer = 0)
-    Dim crs As ELTETIX.Libraries.CRS
+    Dim crs As ELTETIX.Libraries.InventoryRequests
 
     If endDate < GlobalState.StartDate Then Exit Sub
     If startDate < GlobalState.StartDate Then startDate = GlobalState.StartDate
 
     Try
       If AppSettings.ContainsMarker = True Then
-        crs = New ELTETIX.Libraries.CRS
+        crs = New ELTETIX.Libraries.InventoryRequests
         With crs
           .ApplicationName = GlobalState.MessageTitle
           .DatabaseConnection = GlobalState.DatabaseConnection

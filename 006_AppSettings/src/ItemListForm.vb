@@ -115,7 +115,7 @@ Public Class ItemListForm
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
-            AppAccessors.Forms.GetPayrollMethodForm().sMenu(0)
+            AppAccessors.Forms.GetPayrollMethodForm().OpenForRecord(0)
             AppAccessors.Forms.SetPayrollMethodForm(Nothing)
             Call RefreshGrid(dgList)
         Catch ex As Exception
@@ -132,7 +132,7 @@ Public Class ItemListForm
             ' This is the column index of the sequence value, not a sequence number.
             iSEQ = 1
             icurr_row = dgList.SelectedRows.Item(0).Index
-            AppAccessors.Forms.GetPayrollMethodForm().sMenu(CInt(dgList.Item(iSEQ, icurr_row).Value.ToString))
+            AppAccessors.Forms.GetPayrollMethodForm().OpenForRecord(CInt(dgList.Item(iSEQ, icurr_row).Value.ToString))
             AppAccessors.Forms.SetPayrollMethodForm(Nothing)
             Call RefreshGrid(dgList)
 

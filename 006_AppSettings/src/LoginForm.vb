@@ -40,13 +40,13 @@ Public Class LoginForm
         ' Cloud sign-in runs only in demo mode while no client id is stored. If it fails, End
         ' stops the process before this form is shown.
         If (AppSettings.IsDemo = True And GlobalState.CloudClientId = "") Then
-            If My.Forms.CloudLoginForm.Authenticate() Then
-                GlobalState.CloudClientId = My.Forms.CloudLoginForm.ClientId
+            If My.Forms.ClientIdForm.ShowAndConfirm() Then
+                GlobalState.CloudClientId = My.Forms.ClientIdForm.GetClientId()
                 ' Setting a My.Forms default instance to Nothing disposes it, so the next access
                 ' builds a fresh form.
-                My.Forms.CloudLoginForm = Nothing
+                My.Forms.ClientIdForm = Nothing
             Else
-                My.Forms.CloudLoginForm = Nothing
+                My.Forms.ClientIdForm = Nothing
                 End
             End If
         End If
@@ -104,7 +104,7 @@ Public Class LoginForm
             ' Getcoll leaves m_GeneralSetting as Nothing, so a new instance is needed here.
             ' btnLogin_Click uses it. Val yields 0 for non-numeric text.
             m_GeneralSetting = New ValueTable
-            m_IdCollection = CInt(Val(m_GeneralSetting.GetValue(ProcessMemoryHelper.ResolveName(42612))))
+            m_IdCollection = CInt(Val(m_GeneralSetting.Setting(ProcessMemoryHelper.ResolveName(42612))))
             If Debugg = 1 Then
                 txtPassword.Focus()
             End If
@@ -172,14 +172,14 @@ Public Class LoginForm
                         DataAccess.ExecuteNonQuery(m_str)
                     End If
                     ' Remembers the last signed-in user for the next start.
-                    m_GeneralSetting.SetValue(ProcessMemoryHelper.ResolveName(42660), GlobalState.BookingId)
+                    m_GeneralSetting.Setting(ProcessMemoryHelper.ResolveName(42660)) = GlobalState.BookingId
                     m_str = ProcessMemoryHelper.ResolveName(42664) & CStr(GlobalState.BookingId) & ProcessMemoryHelper.ResolveName(42668)
                     ' CInt throws on a non-numeric result. The Catch below then logs it and no
                     ' main window opens.
                     GlobalState.MinimumVersion = CInt(DataAccess.GetStringValue(m_str))
 
-                    Call My.Forms.MainForm.Show()
-                    Call My.Forms.StartupForm.Initialize()
+                    Call My.Forms.FloorPlanForm.Show()
+                    Call My.Forms.FloorPlanForm.LoadSettings()
                     ' This is set before Close so that FormClosed does not close the form again.
                     m_bExit = True
                     Me.Close()
@@ -316,7 +316,7 @@ Public Class LoginForm
             GlobalState.DatabaseAdapter.Dispose()
             Dim bShowTextAsDefault As Boolean
             m_GeneralSetting = New ValueTable
-            bShowTextAsDefault = IIf(m_GeneralSetting.GetValue(ProcessMemoryHelper.ResolveName(42524)) = ProcessMemoryHelper.ResolveName(42528), True, False)
+            bShowTextAsDefault = IIf(m_GeneralSetting.Setting(ProcessMemoryHelper.ResolveName(42524)) = ProcessMemoryHelper.ResolveName(42528), True, False)
             m_GeneralSetting = Nothing
             Dim i As Integer
 

@@ -91,7 +91,7 @@ Public Class NetLocksForm
     Private Sub UsersNetLogin_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             AllowFormClose = True 'For the FormClose event
-            Me.Icon = My.Forms.frmMain.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             SetControls()
         Catch ex As Exception

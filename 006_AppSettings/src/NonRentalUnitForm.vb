@@ -62,10 +62,10 @@ Public Class NonRentalUnitForm
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
-            My.Forms.NonRentalUnitDetailForm.LoadNonRentalUnit(0)
+            My.Forms.RoomEditForm.ShowEditor(0)
             ' Clearing the default instance means the next access through My.Forms creates a fresh
             ' detail form.
-            My.Forms.NonRentalUnitDetailForm = Nothing
+            My.Forms.RoomEditForm = Nothing
             LoadGrid()
         Catch ex As Exception
             GlobalState.LogError(Me.Name & " >> btnAdd_Click -> ", ex.Message, "")
@@ -85,14 +85,14 @@ Public Class NonRentalUnitForm
         objNonRentalUnit = Nothing
         NonRentalUnitInit = False
         ' The main tree is reloaded so it reflects units added, copied or deleted here.
-        My.Forms.MainForm.ReloadTree()
+        My.Forms.FloorPlanForm.ReloadTree()
     End Sub
 
     Private Sub UF_NonRentalUnit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             NonRentalUnitInit = False
 
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             objNonRentalUnit = New NonRentalUnit
 
@@ -166,8 +166,8 @@ Public Class NonRentalUnitForm
             ' Column 1 holds the unit ID. It is hidden in LoadGrid but still read here and by
             ' btnDelete_Click.
             NonRentalUnitID = Me.dgList.Item(1, Me.dgList.SelectedRows(0).Index).Value
-            My.Forms.NonRentalUnitDetailForm.LoadNonRentalUnit(NonRentalUnitID)
-            My.Forms.NonRentalUnitDetailForm = Nothing
+            My.Forms.RoomEditForm.ShowEditor(NonRentalUnitID)
+            My.Forms.RoomEditForm = Nothing
             Me.LoadGrid()
             UiHelpers.SelectRow(Me.dgList, ItemIndex)
         Catch ex As Exception

@@ -266,7 +266,7 @@ Public Class OccupancyEditForm
     Private Sub Frm_dmg_TourFileRates_SetColorChange()
         If _pIdTourFileRate > 0 Then
             If _intColorBk <> 0 And _intColorBk <> btnColor.SelectedColor.ToArgb Then
-                AppAccessors.Forms.GetMainWindow().HierarchyReload()
+                AppAccessors.Forms.GetMainWindow().LoadBuildingMenu()
             End If
         End If
     End Sub

@@ -31,7 +31,7 @@ Public Class OccupancyTaxForm
     Private Sub InitializeComponent(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             m_TaxManager = New TaxCalculator
@@ -339,7 +339,7 @@ Public Class OccupancyTaxForm
             ' modal loop pumps messages. It is what closes WaitForm on success, and ShowDialog
             ' blocks here until then.
             If bkWorker.IsBusy Then
-                My.Forms.WaitForm.ShowDialog()
+                My.Forms.LoadingDialog.ShowDialog()
             End If
 
             If blnClosing = False Then
@@ -559,11 +559,11 @@ Public Class OccupancyTaxForm
             ' of 0 to 3.
             m_blnHistoryValueSelected = False
             If Me.m_blnShowSummaryDialog Then
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(0, m_dt, m_blnHistoryValueSelected, True)
+                My.Forms.TaxDetailForm.OpenDialog(0, m_dt, m_blnHistoryValueSelected, True)
             Else
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(0, m_dt, m_blnHistoryValueSelected, False)
+                My.Forms.TaxDetailForm.OpenDialog(0, m_dt, m_blnHistoryValueSelected, False)
             End If
-            My.Forms.rfrLoadFormsAfterSaveOfTaxOrFee = Nothing
+            My.Forms.TaxDetailForm = Nothing
             If m_blnHistoryValueSelected = True Then
                 m_TaxManager.TryLoadTaxRate(True, 1, 0, 0, m_dblOccupancyTax, m_dt, False)
             End If
@@ -591,11 +591,11 @@ Public Class OccupancyTaxForm
             Me.lnkOccupancyFlatTaxPerDay.LinkVisited = True
             m_blnHistoryValueSelected = False
             If Me.m_blnShowSummaryDialog Then
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(1, m_dt, m_blnHistoryValueSelected, True)
+                My.Forms.TaxDetailForm.OpenDialog(1, m_dt, m_blnHistoryValueSelected, True)
             Else
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(1, m_dt, m_blnHistoryValueSelected, False)
+                My.Forms.TaxDetailForm.OpenDialog(1, m_dt, m_blnHistoryValueSelected, False)
             End If
-            My.Forms.rfrLoadFormsAfterSaveOfTaxOrFee = Nothing
+            My.Forms.TaxDetailForm = Nothing
 
             If m_blnHistoryValueSelected = True Then
                 m_TaxManager.TryLoadTaxRate(True, 1, 1, 1, m_dblOccupancyFlatTaxPerDay, m_dt, False)
@@ -623,11 +623,11 @@ Public Class OccupancyTaxForm
             Me.lnkOccupancyFlatTaxPerStay.LinkVisited = True
             m_blnHistoryValueSelected = False
             If Me.m_blnShowSummaryDialog Then
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(2, m_dt, m_blnHistoryValueSelected, True)
+                My.Forms.TaxDetailForm.OpenDialog(2, m_dt, m_blnHistoryValueSelected, True)
             Else
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(2, m_dt, m_blnHistoryValueSelected, False)
+                My.Forms.TaxDetailForm.OpenDialog(2, m_dt, m_blnHistoryValueSelected, False)
             End If
-            My.Forms.rfrLoadFormsAfterSaveOfTaxOrFee = Nothing
+            My.Forms.TaxDetailForm = Nothing
             If m_blnHistoryValueSelected = True Then
                 m_TaxManager.TryLoadTaxRate(True, 1, 1, 2, m_dblOccupancyFlatTaxPerStay, m_dt, False)
             End If
@@ -651,11 +651,11 @@ Public Class OccupancyTaxForm
             Me.lnkSalesTaxRate.LinkVisited = True
             m_blnHistoryValueSelected = False
             If Me.m_blnShowSummaryDialog Then
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(3, m_dt, m_blnHistoryValueSelected, True)
+                My.Forms.TaxDetailForm.OpenDialog(3, m_dt, m_blnHistoryValueSelected, True)
             Else
-                My.Forms.TaxHistoryForm.LoadTaxHistoryForm(3, m_dt, m_blnHistoryValueSelected, False)
+                My.Forms.TaxDetailForm.OpenDialog(3, m_dt, m_blnHistoryValueSelected, False)
             End If
-            My.Forms.rfrLoadFormsAfterSaveOfTaxOrFee = Nothing
+            My.Forms.TaxDetailForm = Nothing
             If m_blnHistoryValueSelected = True Then
                 m_TaxManager.TryLoadTaxRate(True, 3, 0, 0, m_dblSalesTax, m_dt, False)
             End If
@@ -714,7 +714,7 @@ Public Class OccupancyTaxForm
             ' An error occurred during DoWork.
             zaldetiaMsgBox.Show("system_working_save_error" & e.Error.Message.ToString, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            My.Forms.WaitForm.Close()
+            My.Forms.LoadingDialog.Close()
         End If
 
     End Sub

@@ -320,7 +320,7 @@ Public Class PackageChargeForm
             ' Handlers that check formLoaded ignore the combo changes made during setup.
             formLoaded = False
 
-            Me.Icon = My.Forms.frmMainFrame.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
 
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
@@ -469,9 +469,9 @@ Public Class PackageChargeForm
         Try
             Dim rowCount As Integer = cboPlanType.Items.Count
 
-            My.Forms.frmSetupPlanType.ShowSetup(0)
+            My.Forms.RateEditForm2.ShowEditor(0)
             ' Clearing the default instance means the next open gets a new form.
-            My.Forms.frmSetupPlanType = Nothing
+            My.Forms.RateEditForm2 = Nothing
             POPULATE_CBO_PLANTYPE()
 
             ' If the count is unchanged, nothing was added, so the first item is selected.
@@ -510,8 +510,8 @@ Public Class PackageChargeForm
         Try
             Dim rowCount As Integer = cboOtherCharges.Items.Count
 
-            My.Forms.frmSetupOtherCharges.ShowSetup(0)
-            My.Forms.frmSetupOtherCharges = Nothing
+            My.Forms.ChargeEditForm.OpenForRecord(0)
+            My.Forms.ChargeEditForm = Nothing
             Call POPULATE_CBO_OTHER_CHARGES()
 
             ' An empty charge list leaves no selection instead of setting an index that does not

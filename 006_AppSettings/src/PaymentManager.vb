@@ -255,8 +255,8 @@ Public Class PaymentManager
             ' Runs only when no matching admin record exists. Creation goes through the gateway,
             ' not direct SQL, and the returned ID is then written locally.
             If DataAccess.GetIntScalar(ResolveName(5964), ResolveName(5968)) = 0 Then
-                Dim sPassword As String = My.Forms.MainForm.GetAdminPassword()
-                sUserName = My.Forms.MainForm.GetAdminUserName()
+                Dim sPassword As String = My.Forms.AdminPasswordForm.ShowAndGetPassword()
+                sUserName = My.Forms.AdminPasswordForm.txtAdminName.Text
 
                 Dim objRez As Integer = 0
                 Dim pgClient As ASIPG = New ASIPG(GlobalState.ReportTemplatePath, GlobalState.ServerName, GlobalState.InstanceName, GlobalState.DatabaseNameAsipg, GlobalState.DatabaseUserName, GlobalState.DatabasePassword, AppSettings.IsReadOnly, GlobalState.TimeOffsetMinutes)

@@ -117,12 +117,12 @@ Public Class PropertyDetailsForm
         End If
         If Len(sMsg) Then
             sMsg = ResourceHelper.GetLocalizedString(528, "Property Information is Incomplete.") & vbNewLine & vbNewLine & sMsg & vbNewLine & ResourceHelper.GetLocalizedString(529, "Please complete the required fields.")
-            calriLia.Show(sMsg, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            zaldetiaMsgBox.Show(sMsg, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return False
         Else
             If txtEmail.Text.Trim.Length > 0 Then 'validate email entries
                 If Not txtEmail.Text Like "*?@?*.??*" Then
-                    calriLia.Show(ResourceHelper.GetLocalizedString(558, "sa558"), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(558, "sa558"), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return False
                 End If
             End If
@@ -134,7 +134,7 @@ Public Class PropertyDetailsForm
                 ' The limit is 300,000 bytes. For example, 307,200 bytes gives 307.2 and is
                 ' rejected.
                 If fi.Length / 1000 > 300 Then
-                    calriLia.Show("The selected image size is above the maximum size limit." & vbNewLine & "Please select another image or reduce the image" & vbNewLine & "size using a graphics editing program.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    zaldetiaMsgBox.Show("The selected image size is above the maximum size limit." & vbNewLine & "Please select another image or reduce the image" & vbNewLine & "size using a graphics editing program.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     ' Exit Function returns False, the Boolean default.
                     Exit Function
                 End If
@@ -185,7 +185,7 @@ Public Class PropertyDetailsForm
             If isFieldDirty() Then
                 strMsg = ResourceHelper.GetLocalizedString(531, "sa531")
                 ' The default button is No. Any answer other than Yes or No keeps the form open.
-                MsgBoxResult = calriLia.Show(strMsg, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                MsgBoxResult = zaldetiaMsgBox.Show(strMsg, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                 Select Case MsgBoxResult
                     Case Microsoft.VisualBasic.MsgBoxResult.Yes
                         ' With dirty fields, a False result here means validation or the save
@@ -221,9 +221,9 @@ Public Class PropertyDetailsForm
                 GlobalState.LicenseProduct = AppSettings.SupportPhone
             End If
 
-            My.Forms.frmMain.TextExtra = GlobalState.LicenseType
+            My.Forms.FloorPlanForm.TextExtra = GlobalState.LicenseType
             ' Each space becomes a line break, so "Seaside Inn" is shown on two lines.
-            My.Forms.frmMain.lblCompanyName.Text = Replace(GlobalState.LicenseType, " ", vbCrLf)
+            My.Forms.FloorPlanForm.lblCompanyName.Text = Replace(GlobalState.LicenseType, " ", vbCrLf)
 
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -234,7 +234,7 @@ Public Class PropertyDetailsForm
     Private Sub frmDTO_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
-            Me.Icon = My.Forms.frmMain.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             If Common.GetDPI(Me) > 96 Then

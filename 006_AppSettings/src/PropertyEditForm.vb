@@ -303,7 +303,7 @@ Public Class PropertyEditForm
         Try
 
             'Set form Icon Using Main Icon
-            Me.Icon = My.Forms.GetMainWindow.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' Above 96 DPI the header padding is tightened.

@@ -431,7 +431,7 @@ Partial Public Class RateEditForm2
             If mRateId > 0 And mWasActive And Not chkActive.Checked Then
                 sql = ""
                 values = New ValueTable()
-                If values.GetValue(ProcessMemoryHelper.ResolveName(55928)) = mRateId Then
+                If values.Setting(ProcessMemoryHelper.ResolveName(55928)) = mRateId Then
                     zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(55932) & GlobalState.UnitTypeText & ProcessMemoryHelper.ResolveName(55936) & GlobalState.UnitTypeText & ProcessMemoryHelper.ResolveName(55940), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Return False
                 End If
@@ -548,7 +548,7 @@ Partial Public Class RateEditForm2
             ' happen while this method is still running. ShowDialog then blocks until that handler
             ' closes the wait window.
             If bkWorker.IsBusy Then
-                My.Forms.WaitWindow.ShowDialog()
+                My.Forms.LoadingDialog.ShowDialog()
                 Return True
             End If
         Catch ex As Exception
@@ -631,7 +631,7 @@ Partial Public Class RateEditForm2
 
     Private Sub RateEditForm2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainWindow.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             ' Above 96 DPI, the header padding is made negative.
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
@@ -692,7 +692,7 @@ Partial Public Class RateEditForm2
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             If SaveRate() Then
-                My.Forms.RatesListWindow.LoadGrid(My.Forms.RatesListWindow.dgList, False)
+                My.Forms.PlanGridManager.LoadGrid(My.Forms.PlanGridManager.dgList, False)
                 ' Resetting LicenseId to 0 makes the next save add a new record instead of
                 ' overwriting the one just saved.
                 ClearForm()
@@ -918,7 +918,7 @@ Partial Public Class RateEditForm2
             zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(56092) & e.Error.Message.ToString(), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Else
             ' The wait window is closed only in this branch.
-            My.Forms.WaitWindow.Close()
+            My.Forms.LoadingDialog.Close()
         End If
     End Sub
 

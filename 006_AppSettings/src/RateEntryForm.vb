@@ -22,7 +22,7 @@ Public Class RateEntryForm
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             bLoaded = False
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             m_obj = New ReportGridBuilder
             FillData()

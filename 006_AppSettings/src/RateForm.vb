@@ -491,7 +491,7 @@ Partial Public Class RateForm
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
-    Private Sub KryptonHeaderGroup1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles gbButtons.Panel.Paint
+    Private Sub KryptonHeaderGroup1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles gbButtons.Paint
 
     End Sub
 

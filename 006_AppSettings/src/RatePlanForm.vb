@@ -33,7 +33,7 @@ Public Class RatePlanForm
     Private Sub RatePlanForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             mbLoadingData = False
-            Icon = My.Forms.MainForm.Icon
+            Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
 
 

@@ -40,7 +40,7 @@ Partial Public Class RateSelectionForm2
     Private Sub brwGenSourceCostRates_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             m_blnPageLoading = False
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             m_temprate = New SheetController
             ApplyTitleReplacements()

@@ -314,7 +314,7 @@ Public Class RoomStatusForm
     Private Sub btnSave_Click(sender As System.Object, Args As System.EventArgs) Handles btnSave.Click
         color_Save()
         ' Runs whether or not color_Save succeeded.
-        AppAccessors.Forms.MainForm().RefreshRoomStatus()
+        AppAccessors.Forms.MainForm().LoadBuildingMenu()
     End Sub
 
     Private Function color_VerifySave() As Boolean

@@ -422,7 +422,7 @@ Public Class RoomTypeEditorForm
             ' The main window is refreshed only for an existing type whose loaded colour was
             ' non-zero and differs from the one now selected.
             If Not (bgColor = 0) And Not (bgColor = btnColor.SelectedColor.ToArgb()) Then
-                AppAccessors.Forms.GetMainWindow().RefreshRoomColors()
+                AppAccessors.Forms.GetMainWindow().LoadBuildingMenu()
             End If
         End If
     End Sub

@@ -270,7 +270,7 @@ Public Class SortOrderForm
             ' ignored until it is set to True at the end.
             m_bData = False
 
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
 
             ' 96 DPI is 100% scaling; the tighter header padding applies only above it.

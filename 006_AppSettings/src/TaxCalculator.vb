@@ -221,8 +221,8 @@ Public Class TaxCalculator
                 Return False
             End If
 
-            pCmd.blp(ResolveName(15404), iTaxID)
-            pCmd.blp(ResolveName(15408), iTIID)
+            pCmd.Setting(ResolveName(15404)) = iTaxID
+            pCmd.Setting(ResolveName(15408)) = iTIID
 
             ' These two values become the night limits in CalculateTaxBreakdown. ReservationWindow
             ' caps the nights charged the occupancy table rate, and ReservationMargin caps those
@@ -641,9 +641,9 @@ Public Class TaxCalculator
 
                                             .Parameters.Clear()
                                             .Parameters.AddWithValue(ResolveName(15572), RegionalFormats.FormatDisplayDate(CStr(tmpdt), False))
-                                            .Parameters.AddWithValue(ResolveName(15576), gEnumTaxType.Occupancy)
-                                            .Parameters.AddWithValue(ResolveName(15580), gEnumTaxPercentageOrCurrency.Percentage)
-                                            .Parameters.AddWithValue(ResolveName(15584), gEnumTaxFrequency.None)
+                                            .Parameters.AddWithValue(ResolveName(15576), gEnumTaxType.OccupancyTax)
+                                            .Parameters.AddWithValue(ResolveName(15580), gEnumTaxPercentageOrCurrency.IsPercentage)
+                                            .Parameters.AddWithValue(ResolveName(15584), gEnumTaxFrequency.NoFrequency)
 
                                             GlobalState.DatabaseAdapter = New SqlDataAdapter(myExTmt1)
                                             GlobalState.DatabaseAdapter.Fill(m_DT)
@@ -712,9 +712,9 @@ Public Class TaxCalculator
 
                                             .Parameters.Clear()
                                             .Parameters.AddWithValue(ResolveName(15608), RegionalFormats.FormatDisplayDate(CStr(tmpdt), False))
-                                            .Parameters.AddWithValue(ResolveName(15612), gEnumTaxType.Occupancy)
-                                            .Parameters.AddWithValue(ResolveName(15616), gEnumTaxPercentageOrCurrency.Currency)
-                                            .Parameters.AddWithValue(ResolveName(15620), gEnumTaxFrequency.PerDay)
+                                            .Parameters.AddWithValue(ResolveName(15612), gEnumTaxType.OccupancyTax)
+                                            .Parameters.AddWithValue(ResolveName(15616), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                            .Parameters.AddWithValue(ResolveName(15620), gEnumTaxFrequency.TaxPerDay)
 
                                             GlobalState.DatabaseAdapter = New SqlDataAdapter(myExTmt1)
                                             GlobalState.DatabaseAdapter.Fill(m_DT1)
@@ -773,9 +773,9 @@ Public Class TaxCalculator
 
                                             .Parameters.Clear()
                                             .Parameters.AddWithValue(ResolveName(15644), RegionalFormats.FormatDisplayDate(CStr(tmpdt), False))
-                                            .Parameters.AddWithValue(ResolveName(15648), gEnumTaxType.Occupancy)
-                                            .Parameters.AddWithValue(ResolveName(15652), gEnumTaxPercentageOrCurrency.Currency)
-                                            .Parameters.AddWithValue(ResolveName(15656), gEnumTaxFrequency.PerStay)
+                                            .Parameters.AddWithValue(ResolveName(15648), gEnumTaxType.OccupancyTax)
+                                            .Parameters.AddWithValue(ResolveName(15652), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                            .Parameters.AddWithValue(ResolveName(15656), gEnumTaxFrequency.TaxPerStay)
 
                                             GlobalState.DatabaseAdapter = New SqlDataAdapter(myExTmt1)
                                             GlobalState.DatabaseAdapter.Fill(m_DT2)
@@ -881,9 +881,9 @@ Public Class TaxCalculator
 
                                         .Parameters.Clear()
                                         .Parameters.AddWithValue(ResolveName(15680), RegionalFormats.FormatDisplayDate(CStr(tmpdt), False))
-                                        .Parameters.AddWithValue(ResolveName(15684), gEnumTaxType.Occupancy)
-                                        .Parameters.AddWithValue(ResolveName(15688), gEnumTaxPercentageOrCurrency.Percentage)
-                                        .Parameters.AddWithValue(ResolveName(15692), gEnumTaxFrequency.None)
+                                        .Parameters.AddWithValue(ResolveName(15684), gEnumTaxType.OccupancyTax)
+                                        .Parameters.AddWithValue(ResolveName(15688), gEnumTaxPercentageOrCurrency.IsPercentage)
+                                        .Parameters.AddWithValue(ResolveName(15692), gEnumTaxFrequency.NoFrequency)
 
                                         GlobalState.DatabaseAdapter = New SqlDataAdapter(myExTmt1)
                                         GlobalState.DatabaseAdapter.Fill(m_DT)
@@ -944,9 +944,9 @@ Public Class TaxCalculator
 
                                         .Parameters.Clear()
                                         .Parameters.AddWithValue(ResolveName(15716), RegionalFormats.FormatDisplayDate(CStr(tmpdt), False))
-                                        .Parameters.AddWithValue(ResolveName(15720), gEnumTaxType.Occupancy)
-                                        .Parameters.AddWithValue(ResolveName(15724), gEnumTaxPercentageOrCurrency.Currency)
-                                        .Parameters.AddWithValue(ResolveName(15728), gEnumTaxFrequency.PerDay)
+                                        .Parameters.AddWithValue(ResolveName(15720), gEnumTaxType.OccupancyTax)
+                                        .Parameters.AddWithValue(ResolveName(15724), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                        .Parameters.AddWithValue(ResolveName(15728), gEnumTaxFrequency.TaxPerDay)
 
                                         GlobalState.DatabaseAdapter = New SqlDataAdapter(myExTmt1)
                                         GlobalState.DatabaseAdapter.Fill(m_DT1)
@@ -1001,9 +1001,9 @@ Public Class TaxCalculator
 
                                         .Parameters.Clear()
                                         .Parameters.AddWithValue(ResolveName(15752), RegionalFormats.FormatDisplayDate(CStr(tmpdt), False))
-                                        .Parameters.AddWithValue(ResolveName(15756), gEnumTaxType.Occupancy)
-                                        .Parameters.AddWithValue(ResolveName(15760), gEnumTaxPercentageOrCurrency.Currency)
-                                        .Parameters.AddWithValue(ResolveName(15764), gEnumTaxFrequency.PerStay)
+                                        .Parameters.AddWithValue(ResolveName(15756), gEnumTaxType.OccupancyTax)
+                                        .Parameters.AddWithValue(ResolveName(15760), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                        .Parameters.AddWithValue(ResolveName(15764), gEnumTaxFrequency.TaxPerStay)
 
                                         GlobalState.DatabaseAdapter = New SqlDataAdapter(myExTmt1)
                                         GlobalState.DatabaseAdapter.Fill(m_DT2)
@@ -1099,12 +1099,12 @@ Public Class TaxCalculator
                             If tmpSDic(CInt(RegionalFormats.FormatDisplayDate(CStr(dtRowDate), False))) <> "" Then
                                 If tmpSDic(CInt(RegionalFormats.FormatDisplayDate(CStr(dtRowDate), False))) = RegionalFormats.FormatDisplayDate(CStr(taxDataRdr(ResolveName(15800))), False) Then
                                     If dbOccFTax + dbSalesTax + dbSalesOnOccTax = 0 Then
-                                        .Parameters.AddWithValue(ResolveName(15804), gEnumTaxInfo.Exempt)
+                                        .Parameters.AddWithValue(ResolveName(15804), gEnumTaxInfo.TaxExempt)
                                     Else
-                                        .Parameters.AddWithValue(ResolveName(15808), gEnumTaxInfo.PartialExempt)
+                                        .Parameters.AddWithValue(ResolveName(15808), gEnumTaxInfo.PartialTaxExempt)
                                     End If
                                 Else
-                                    .Parameters.AddWithValue(ResolveName(15812), gEnumTaxInfo.PartialExempt)
+                                    .Parameters.AddWithValue(ResolveName(15812), gEnumTaxInfo.PartialTaxExempt)
                                 End If
                             Else
                                 .Parameters.AddWithValue(ResolveName(15816), gEnumTaxInfo.Taxed)
@@ -1860,7 +1860,7 @@ Public Class TaxCalculator
                         If Val(m_DT.Rows(y)(ResolveName(16436))) = 3 Then
                             .Rows(ri).Cells(ResolveName(16440)).Tag = gEnumTaxType.FlatRate
                         Else
-                            .Rows(ri).Cells(ResolveName(16444)).Tag = gEnumTaxType.Occupancy
+                            .Rows(ri).Cells(ResolveName(16444)).Tag = gEnumTaxType.OccupancyTax
                         End If
 
                         .Rows(ri).Cells(ResolveName(16448)).Value = m_DT.Rows(y)(ResolveName(16452))
@@ -1872,15 +1872,15 @@ Public Class TaxCalculator
                         If Val(m_DT.Rows(y)(ResolveName(16476))) = 0 Then
                             .Rows(ri).Cells(ResolveName(16480)).Value = ResolveName(16484)
                             .Rows(ri).Cells(ResolveName(16488)).Value = ""
-                            .Rows(ri).Cells(ResolveName(16492)).Tag = gEnumTaxFrequency.None
+                            .Rows(ri).Cells(ResolveName(16492)).Tag = gEnumTaxFrequency.NoFrequency
                         ElseIf Val(m_DT.Rows(y)(ResolveName(16496))) = 1 Then
                             .Rows(ri).Cells(ResolveName(16500)).Value = GlobalState.CurrentStatus
                             .Rows(ri).Cells(ResolveName(16504)).Value = ResourceHelper.GetLocalizedString(497, ResolveName(16508))
-                            .Rows(ri).Cells(ResolveName(16512)).Tag = gEnumTaxFrequency.PerDay
+                            .Rows(ri).Cells(ResolveName(16512)).Tag = gEnumTaxFrequency.TaxPerDay
                         ElseIf Val(m_DT.Rows(y)(ResolveName(16516))) = 2 Then
                             .Rows(ri).Cells(ResolveName(16520)).Value = GlobalState.CurrentStatus
                             .Rows(ri).Cells(ResolveName(16524)).Value = ResourceHelper.GetLocalizedString(498, ResolveName(16528))
-                            .Rows(ri).Cells(ResolveName(16532)).Tag = gEnumTaxFrequency.PerStay
+                            .Rows(ri).Cells(ResolveName(16532)).Tag = gEnumTaxFrequency.TaxPerStay
                         End If
 
                         .Rows(ri).Cells(ResolveName(16536)).Value = m_DT.Rows(y)(ResolveName(16540))

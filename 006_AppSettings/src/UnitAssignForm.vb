@@ -213,7 +213,7 @@ Public Class UnitAssignForm
       chkAllAssigned.Focus()
       Application.DoEvents()
       If UiHelpers.CountCheckedRows(dgRemove) = 0 Then
-        calriLia.Show(ResourceHelper.GetLocalizedString(711, "No available data to de-assign."), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(711, "No available data to de-assign."), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Exit Sub
       End If
       For Each myrow In dgRemove.Rows
@@ -239,7 +239,7 @@ Public Class UnitAssignForm
       chkSelectAllUnAssign.Focus()
       Application.DoEvents()
       If UiHelpers.CountCheckedRows(dgAssign) = 0 Then
-        calriLia.Show(ResourceHelper.GetLocalizedString(712, "No available data to assign."), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(712, "No available data to assign."), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Exit Sub
       End If
 
@@ -349,7 +349,7 @@ Public Class UnitAssignForm
     Dim dcAssignedAutoIncrement As Object = New DataColumn("intAutoIncrement")
     Dim dcUnassignedAutoIncrement As Object = New DataColumn("intAutoIncrement")
 
-    If DialogResult.No = calriLia.Show(ResourceHelper.GetLocalizedString(715, "This will add the new production units to all existing providers.") & vbCrLf & ResourceHelper.GetLocalizedString(716, "Are you sure you want to process all providers?"), GlobalState.MessageTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) Then Exit Sub
+    If DialogResult.No = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(715, "This will add the new production units to all existing providers.") & vbCrLf & ResourceHelper.GetLocalizedString(716, "Are you sure you want to process all providers?"), GlobalState.MessageTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) Then Exit Sub
 
     strSQL = ProcessMemoryHelper.ResolveName(32108)
     DataAccess.ExecuteNonQuery(strSQL)

@@ -82,6 +82,15 @@ Imports App.Localization
 
 #End Region
 
+' The constructors are missing from the first commit: the floor plan makes a unit by its id.
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal id As Integer)
+        mvarID = id
+        LoadDetails(False)
+    End Sub
+
 #Region " Propeties Appearance "
 
     <Browsable(False)> Public Property UnitId() As Int32
@@ -516,7 +525,7 @@ Imports App.Localization
 6:          Dim oEU As New RecordGateway
 7:          If mvarSize.Width = 0 Or mvarSize.Height = 0 Then
 8:              stMessage = Replace(ProcessMemoryHelper.ResolveName(16904), ProcessMemoryHelper.ResolveName(16908), LCase(GlobalState.PropertyUnitText), 1, -1, CompareMethod.Binary)
-9:              calriLia.Show(stMessage, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+9:              zaldetiaMsgBox.Show(stMessage, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
 10:             Return False
 11:         End If
 12:         If mvarID = 0 Then
@@ -616,7 +625,7 @@ Imports App.Localization
 106:                Dim dtEdited As Date
 107:                Dim colNum As New Dictionary(Of String, String)
 108:                With clsOccADR
-109:                    .SaveValue(ProcessMemoryHelper.ResolveName(17132), Left(RegionalFormats.FormatDisplayDate(CStr(mvarReferenceDate), False), 4))
+109:                    .Setting(ProcessMemoryHelper.ResolveName(17132)) = Left(RegionalFormats.FormatDisplayDate(CStr(mvarReferenceDate), False), 4)
 110:                End With
 111:                clsOccADR = Nothing
 112:                stSql = ""
@@ -1606,7 +1615,7 @@ Imports App.Localization
             End With
 
             If oReader.HasRows Then
-                calriLia.Show(ProcessMemoryHelper.ResolveName(18076) & GlobalState.PropertyUnitText & ProcessMemoryHelper.ResolveName(18080) & GlobalState.PropertyUnitText & ProcessMemoryHelper.ResolveName(18084), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(18076) & GlobalState.PropertyUnitText & ProcessMemoryHelper.ResolveName(18080) & GlobalState.PropertyUnitText & ProcessMemoryHelper.ResolveName(18084), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 bResult = False
             End If
             oReader.Close()
@@ -1645,7 +1654,7 @@ Imports App.Localization
                 dv = dt.DefaultView
                 dv.RowFilter = ProcessMemoryHelper.ResolveName(18144)
                 If dv.Count > 0 Then
-                    calriLia.Show(ProcessMemoryHelper.ResolveName(18148) & GlobalState.PropertyUnitText & ProcessMemoryHelper.ResolveName(18152) & RegionalFormats.FormatDisplayDate(CStr(dv(0)(ProcessMemoryHelper.ResolveName(18156))), True) & ProcessMemoryHelper.ResolveName(18160), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(18148) & GlobalState.PropertyUnitText & ProcessMemoryHelper.ResolveName(18152) & RegionalFormats.FormatDisplayDate(CStr(dv(0)(ProcessMemoryHelper.ResolveName(18156))), True) & ProcessMemoryHelper.ResolveName(18160), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     bResult = False
                 End If
                 dv.RowFilter = ""

@@ -762,7 +762,7 @@ Public Class UserEditForm
 
     Private Sub m_UserMaster_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.frmMain.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             AllowFormChrome = GlobalState.IsInitialized
             If (ELTETIX.Libraries.Common.GetDPI(Me) > 96) Then
@@ -837,7 +837,7 @@ Public Class UserEditForm
             ' btnSave is visible only for new users. After saving it refreshes the admin user list
             ' and returns to mode 0 with user id 0 for the next entry.
             If SaveUserMaster() Then
-                My.Forms.QuerywinAdmin.UserQuery(My.Forms.QuerywinAdmin.dgList, False)
+                My.Forms.frmUser.LoadGrid(My.Forms.frmUser.dgList, False)
                 miMode = 0
                 NewUserMaster()
                 txtUserName.Focus()

@@ -9,6 +9,42 @@ Public Class RecordGateway
 
 #Region "Move Functions"
     ''' <summary>
+    ''' The floors of a building as the floor plan's tab pages: the text is the floor's name and the
+    ''' Tag its id. Missing from the first commit; errors are logged like the methods above.
+    ''' </summary>
+    Public Sub FillFloorTabs(ByVal tabs As System.Windows.Forms.TabControl, ByVal buildingId As Object)
+
+        Try
+            tabs.TabPages.Clear()
+
+            With DatabaseCommand
+                .CommandType = CommandType.StoredProcedure
+                .Connection = DatabaseConnection
+                .CommandText = "SP_Select_Floors"
+                .Parameters.Clear()
+                .Parameters.AddWithValue("@BuildingID", CInt(Val(buildingId)))
+
+                DatabaseReader = .ExecuteReader
+                While DatabaseReader.Read
+                    Dim page As New TabPage(CStr(DatabaseReader(1)))
+                    page.Tag = DatabaseReader(0)
+                    tabs.TabPages.Add(page)
+                End While
+            End With
+
+        Catch exc As Exception
+
+            LogError(Me.ToString & ".FillFloorTabs", exc.Message, "")
+
+        Finally
+
+            DatabaseCommand.Parameters.Clear()
+            If DatabaseReader IsNot Nothing Then DatabaseReader.Close()
+
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Errors are logged and never rethrown. Because the collection is cleared first, a failed load
     ''' leaves it empty or holding only the rows read before the error.
     ''' </summary>

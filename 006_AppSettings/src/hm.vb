@@ -262,6 +262,15 @@ Imports App.Localization
 #End Region
 
 #Region "Define Class Methods"
+    ' The constructors are missing from the first commit: the unit forms make a non-rental unit by
+    ' its id. No loader of its fields is in the class.
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal id As Integer)
+        mintId = id
+    End Sub
+
 
     ''' <summary>
     ''' Returns False both for a duplicate name and for any error, so Save refuses to write in

@@ -1,0 +1,197 @@
+' The code's own renamed My.Forms accessors (App.Core), missing from the first commit: Get/Set
+' pairs over the default form instances. The main window is FloorPlanForm. A form that no class of
+' the project stands for is held as an Object that nothing sets, so its callers take their own
+' error path.
+Namespace Global.App.Core
+    Friend NotInheritable Class AppAccessors
+
+        Public NotInheritable Class Forms
+            Private Shared _others As New Dictionary(Of String, Object)
+
+            Private Shared Function GetOther(ByVal name As String) As Object
+                Dim value As Object = Nothing
+                _others.TryGetValue(name, value)
+                Return value
+            End Function
+
+            Private Shared Sub SetOther(ByVal name As String, ByVal value As Object)
+                _others(name) = value
+            End Sub
+
+            Public Shared Function GetMainWindow() As Global.App.Settings.FloorPlanForm
+                Return Global.App.Settings.My.Forms.FloorPlanForm
+            End Function
+
+            Public Shared Function GetMainForm() As Global.App.Settings.FloorPlanForm
+                Return Global.App.Settings.My.Forms.FloorPlanForm
+            End Function
+
+            Public Shared ReadOnly Property MainForm() As Global.App.Settings.FloorPlanForm
+                Get
+                    Return Global.App.Settings.My.Forms.FloorPlanForm
+                End Get
+            End Property
+
+            Public Shared ReadOnly Property mdiMain() As Global.App.Settings.FloorPlanForm
+                Get
+                    Return Global.App.Settings.My.Forms.FloorPlanForm
+                End Get
+            End Property
+
+            Public Shared ReadOnly Property mnuMain() As Global.App.Settings.FloorPlanForm
+                Get
+                    Return Global.App.Settings.My.Forms.FloorPlanForm
+                End Get
+            End Property
+
+            Public Shared Function rr() As Global.App.Settings.FloorPlanForm
+                Return Global.App.Settings.My.Forms.FloorPlanForm
+            End Function
+
+            Public Shared Function POSDayForm() As Global.App.Settings.FloorPlanForm
+                Return Global.App.Settings.My.Forms.FloorPlanForm
+            End Function
+
+            Public Shared Function GetPayrollMethodForm() As Global.App.Settings.ChargeEditForm
+                Return Global.App.Settings.My.Forms.ChargeEditForm
+            End Function
+
+            Public Shared Sub SetPayrollMethodForm(ByVal value As Global.App.Settings.ChargeEditForm)
+                Global.App.Settings.My.Forms.ChargeEditForm = value
+            End Sub
+
+            Public Shared Function GetListWindow() As Object
+                Return GetOther("ListWindow")
+            End Function
+
+            Public Shared Function GetOtherChargeWindow() As Object
+                Return GetOther("LookupWindow")
+            End Function
+
+            Public Shared Sub SetLookupWindow(ByVal value As Object)
+                SetOther("LookupWindow", value)
+            End Sub
+
+            Public Shared Function GetMainParent() As Object
+                Return GetOther("MainParent")
+            End Function
+
+            Public Shared Function GetRoomTypeGrid() As Object
+                Return GetOther("RoomTypeGrid")
+            End Function
+
+            Public Shared Function GetControlCenter() As Object
+                Return GetOther("ControlCenter")
+            End Function
+
+            Public Shared Function GetTaxNamesForm() As Object
+                Return GetOther("TaxNamesForm")
+            End Function
+
+            Public Shared Sub SetTaxNamesForm(ByVal value As Object)
+                SetOther("TaxNamesForm", value)
+            End Sub
+
+            Public Shared Function GetNewsPaperList() As Object
+                Return GetOther("NewsPaperList")
+            End Function
+
+            Public Shared Function DailyCashDetail() As Object
+                Return GetOther("CashierDetail")
+            End Function
+
+            Public Shared Sub CashierDetailSetOK(ByVal value As Object)
+                SetOther("CashierDetail", value)
+            End Sub
+
+            Public Shared Function ReportSettings() As Object
+                Return GetOther("ReportsForm")
+            End Function
+
+            Public Shared Sub SetReportsFrom(ByVal value As Object)
+                SetOther("ReportsForm", value)
+            End Sub
+
+            Public Shared Function GetProductionForm() As Object
+                Return GetOther("ProductionForm")
+            End Function
+
+            Public Shared ReadOnly Property GridBox() As Object
+                Get
+                    Return GetOther("GridBox")
+                End Get
+            End Property
+
+            Public Shared Function GetExternalUnitForm() As Object
+                Return GetOther("ExternalUnitForm")
+            End Function
+
+            Public Shared Sub SetExternalUnitForm(ByVal value As Object)
+                SetOther("ExternalUnitForm", value)
+            End Sub
+
+            Public Shared Function GetExecutionQueues() As Object
+                Return GetOther("ExecutionQueues")
+            End Function
+
+            Public Shared ReadOnly Property currForm() As Object
+                Get
+                    Return GetOther("currForm")
+                End Get
+            End Property
+
+            Public Shared ReadOnly Property SettingsForm() As Object
+                Get
+                    Return GetOther("SettingsForm")
+                End Get
+            End Property
+        End Class
+
+        Public NotInheritable Class MainFormProvider
+            Private Shared _others As New Dictionary(Of String, Object)
+
+            Public Shared Function GetMainForm() As Global.App.Settings.FloorPlanForm
+                Return Global.App.Settings.My.Forms.FloorPlanForm
+            End Function
+
+            Public Shared Function GetMainWindow() As Global.App.Settings.FloorPlanForm
+                Return Global.App.Settings.My.Forms.FloorPlanForm
+            End Function
+
+            Public Shared Function GetListForm() As Object
+                Return GetOther("ListForm")
+            End Function
+
+            Public Shared Function ChoiceEditor() As Object
+                Return GetOther("ChoiceEditor")
+            End Function
+
+            Public Shared Sub SetChoiceRecord(ByVal value As Object)
+                _others("ChoiceEditor") = value
+            End Sub
+
+            Public Shared Function GetPermissions() As Object
+                Return GetOther("Permissions")
+            End Function
+
+            Public Shared Sub SetStatusText(ByVal value As Object)
+                _others("Permissions") = value
+            End Sub
+
+            Private Shared Function GetOther(ByVal name As String) As Object
+                Dim value As Object = Nothing
+                _others.TryGetValue(name, value)
+                Return value
+            End Function
+        End Class
+    End Class
+
+End Namespace
+
+Namespace Global.App.Settings
+    Friend NotInheritable Class MainFormHolder
+        Public Shared Function GetMainForm() As FloorPlanForm
+            Return My.Forms.FloorPlanForm
+        End Function
+    End Class
+End Namespace

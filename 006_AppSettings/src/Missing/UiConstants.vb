@@ -1,0 +1,42 @@
+' The constants that UiHelpers reads and the first commit does not hold: the keys its numeric-key
+' check compares with, and the default texts of its error messages (their text is not in the
+' repo: empty, so the localized lookup gives the message).
+Module UiConstants
+    Public Const cDataMinus As String = "-"
+    Public Const cDataReturn As String = vbCr
+    Public Const cDataBack As String = vbBack
+    Public Const ErrorAcc As String = ""
+    Public Const ErrorOnline_ID As String = ""
+    Public Const ErrorPelayanan As String = ""
+    Public Const ErrorRencanaHaulBloklistPotHaul As String = ""
+    Public Const ErrorReportPencapaianMingguan As String = ""
+    Public Const ErrorReportScrap As String = ""
+    Public Const ErrorShiftCode As String = ""
+    Public Const ErrorTitleBank As String = ""
+    Public Const ErrorTitleBarang As String = ""
+    Public Const ErrorTitleBarangPemakaian As String = ""
+    Public Const ErrorTitleBarangPembelian As String = ""
+    Public Const ErrorTitleBarangPenyimpanan As String = ""
+    Public Const ErrorTitleBlock As String = ""
+    Public Const ErrorTitleCustomer As String = ""
+    Public Const ErrorTitleData As String = ""
+    Public Const ErrorTitleGudang As String = ""
+    Public Const ErrorTitleJabatan As String = ""
+    Public Const ErrorTitleJenis As String = ""
+    Public Const ErrorTitleKendaraan As String = ""
+    Public Const ErrorTitleKomoditi As String = ""
+    Public Const ErrorTitleLokasi As String = ""
+    Public Const ErrorTitleMekanik As String = ""
+    Public Const ErrorTitlePO As String = ""
+    Public Const ErrorTitlePPN As String = ""
+    Public Const ErrorTitleRayon As String = ""
+    Public Const ErrorTitleSales As String = ""
+    Public Const ErrorTitleSubBlock As String = ""
+    Public Const ErrorTitleTenagaKerja As String = ""
+    Public Const ErrorTitleUser As String = ""
+    Public Const ErrorType As String = ""
+    Public Const ErrorUploadBlock As String = ""
+    Public Const cErrorNameExist As String = ""
+    Public Const cErrorTitleCreditLimit As String = ""
+    Public Const cErrorTitleParam As String = ""
+End Module
