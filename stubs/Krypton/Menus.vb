@@ -534,8 +534,10 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public Property MaxSelectionCount As Integer = 7
         Public Property TodayDate As Date = Date.Today
         Public Property AutoClose As Boolean = True
+        Public Property MinDate As Date = DateTimePicker.MinimumDateTime
+        Public Property MaxDate As Date = DateTimePicker.MaximumDateTime
         Friend Overrides Function CreateItems() As IEnumerable(Of ToolStripItem)
-            Dim cal As New MonthCalendar With {.MaxSelectionCount = MaxSelectionCount, .TodayDate = TodayDate}
+            Dim cal As New MonthCalendar With {.MinDate = MinDate, .MaxDate = MaxDate, .MaxSelectionCount = MaxSelectionCount, .TodayDate = TodayDate}
             cal.SetSelectionRange(SelectionStart, SelectionEnd)
             Dim host As New ToolStripControlHost(cal)
             AddHandler cal.DateChanged,

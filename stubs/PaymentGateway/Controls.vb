@@ -5,6 +5,13 @@ Namespace ZALDETIAPaymentGateway
     Public Class pgTextBox
         Inherits TextBox
 
+        Public Sub New()
+        End Sub
+
+        Public Sub New(container As System.ComponentModel.IContainer)
+            container.Add(Me)
+        End Sub
+
         Public Enum TextBoxTypes
             None
             Text
@@ -55,6 +62,13 @@ Namespace ZALDETIAPaymentGateway
     Public Class pgComboBox
         Inherits ComboBox
 
+        Public Sub New()
+        End Sub
+
+        Public Sub New(container As System.ComponentModel.IContainer)
+            container.Add(Me)
+        End Sub
+
         Public Enum ComboBoxTypes
             None
             Text
@@ -89,6 +103,13 @@ Namespace ZALDETIAPaymentGateway
 
     Public Class pgMaskedTextBox
         Inherits MaskedTextBox
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(container As System.ComponentModel.IContainer)
+            container.Add(Me)
+        End Sub
 
         Public Enum Seperators
             None
