@@ -514,6 +514,15 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public ReadOnly Property StateNormal As New PaletteContentRedirect
         Public ReadOnly Property StateDisabled As New PaletteContentRedirect
         Public ReadOnly Property StateActive As New PaletteContentRedirect
+        Public Event CheckedChanged As EventHandler
+        Private _wasChecked As Boolean = True
+        Protected Overrides Sub OnValueChanged(e As EventArgs)
+            MyBase.OnValueChanged(e)
+            If Checked <> _wasChecked Then
+                _wasChecked = Checked
+                RaiseEvent CheckedChanged(Me, EventArgs.Empty)
+            End If
+        End Sub
     End Class
 
     ''' <summary>A panel painted with its StateCommon/StateNormal back colour, or the global palette's.</summary>

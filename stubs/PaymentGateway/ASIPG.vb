@@ -168,6 +168,10 @@ Namespace ZALDETIAPaymentGateway
             Return Answered(Of Result)()
         End Function
 
+        Public Function EditPaymentID(ByVal ParamArray values() As Object) As Result
+            Return Answered(Of Result)()
+        End Function
+
         Public Function GetPaymentID(ByVal paymentId As Integer, Optional ByVal profileId As Object = Nothing, Optional ByVal companyId As Object = Nothing, Optional ByVal cardNumber As Object = Nothing, Optional ByVal validTill As Object = Nothing, Optional ByVal holderName As Object = Nothing) As PaymentIDResponse
             Dim r As New PaymentIDResponse With {.ErrorCode = Answer}
             If Answer = 0 Then r.PayId = paymentId
