@@ -7,7 +7,7 @@ Partial Public Class ConfigWizardForm
 
     Private _isUpdating As Boolean
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Stays False until the end of a successful load. If anything throws first, the catch
             ' logs it and the flag is never set True.

@@ -534,20 +534,20 @@ Partial Public Class GeneralSettingsForm
         txtSlimCDSiteID.Text = txtSlimCDSiteID.Text.Trim
     End Sub
 
-    Private Sub OnBringToFront(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnBringToFront(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         BringToFront()
     End Sub
 
     ''' <summary>
     ''' _settingsData is released here. Anything using it after close will find Nothing.
     ''' </summary>
-    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         AppAccessors.MainFormProvider.GetMainForm().ReplaceButtonLabels()
         _settingsData = Nothing
     End Sub
 
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
             ' _isActive stays False until the end of a successful load. If an exception occurs it
             ' remains False.

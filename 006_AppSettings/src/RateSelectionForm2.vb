@@ -382,9 +382,9 @@ Partial Public Class RateSelectionForm2
     Private Sub lnkBusinessSourceRate_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnkBusinessSourceRate.LinkClicked
         ' The default instance is dropped after the dialog closes, so the next click builds a new
         ' form.
-        My.Forms.BusinessSourceRate.ShowDialog()
+        My.Forms.BusinessSourceRateForm.ShowDialog()
 
-        My.Forms.BusinessSourceRate = Nothing
+        My.Forms.BusinessSourceRateForm = Nothing
     End Sub
     Private Sub btnGO_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGO.Click
         Try

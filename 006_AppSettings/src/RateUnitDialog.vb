@@ -33,7 +33,7 @@ Public Class RateUnitDialog
         Try
             lblnIsFormLoad = False
 
-            Me.Icon = gcMainMDI.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             lobjExchangeRate = New SheetController
@@ -373,9 +373,9 @@ Public Class RateUnitDialog
     End Sub
 
     Private Sub Form_ShowPopupRate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkBusinessSourceRate.LinkClicked
-        frmDEFBusinessSourceRateDialog.ShowDialog()
+        My.Forms.BusinessSourceRateForm.ShowDialog()
         ' The reference is cleared once the modal dialog returns.
-        frmDEFBusinessSourceRateDialog = Nothing
+        My.Forms.BusinessSourceRateForm = Nothing
     End Sub
 
     Private Sub Form_LockOnOffRecord()

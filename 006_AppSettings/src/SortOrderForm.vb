@@ -30,8 +30,8 @@ Public Class SortOrderForm
         MyBase.New()
 
         ' Initialize class variables.
-        SortFName = Resources.FFTViewFirstName__1
-        SortBName = Resources.FFTViewBuildingName__2
+        SortFName = My.Resources.FFTViewFirstName__1
+        SortBName = My.Resources.FFTViewBuildingName__2
         ' This order must match the Case 0 and Case 1 branches in cboSortOn_SelectedIndexChanged.
         laUpDn = {Replace(SortFName, cPR, GlobalState.PropertyUnitText), Replace(SortBName, cPR, GlobalState.PropertyUnitText)}
 
@@ -62,7 +62,7 @@ Public Class SortOrderForm
             End If
             ' While m_bData is False, during load or reset, the caller's sort is replaced by the
             ' default SortParam.
-            If m_bData = False Then lcSortCriteria = Libraries.Common.SortParam
+            If m_bData = False Then lcSortCriteria = ELTETIX.Libraries.Common.SortParam
             If lcSortCriteria <> "" Then cmd &= " for orderby " & lcSortCriteria
             d.Add(ELTETIX.Libraries.Common.ColumnNamesKeyword, RegionalFormats.FormatDisplayDate(CStr(GlobalState.StartDate), False))
             DataAccess.FillGridWithParams(cmd, dgList, d)
@@ -450,7 +450,7 @@ Public Class SortOrderForm
             ' Clear sort checkbox.
             chkSort.Checked = False
 
-            lcSortCriteria = Libraries.Common.SortParam
+            lcSortCriteria = ELTETIX.Libraries.Common.SortParam
 
             ' Clearing the selection with m_bData False stops cboSortOn_SelectedIndexChanged from
             ' reloading and renumbering a second time.

@@ -60,16 +60,16 @@ Public Class UnitSettingsForm
 
 #Region " Events "
 
-    Private Sub Form_Show(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form_Show(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Visible = True
         Me.BringToFront()
     End Sub
 
-    Private Sub Form_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub Form_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         m_eUnitCategory = Nothing
     End Sub
 
-    Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             AllowFormChrome = GlobalState.IsInitialized
             ' _cancelled becomes True only through Cancel. Load and every successful save reset it

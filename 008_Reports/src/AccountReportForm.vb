@@ -20,8 +20,8 @@ Public Class AccountReportForm
     Private crvReportViewer As New CrystalDecisions.Windows.Forms.CrystalReportViewer
     Private svoReportViewer As ReportController
     Private intStatementType As Integer
-    Private paymentGateway As MineVan.QUATAZA
-    Private paymentIDResponse As MineVan.QUATAZA.PaymentIDResponse
+    Private paymentGateway As ZALDETIAPaymentGateway.ASIPG
+    Private paymentIDResponse As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
 
     ''' <summary>
     ''' The statement type must be set before ShowDialog, because Load uses it to pick the account
@@ -449,7 +449,7 @@ Public Class AccountReportForm
 
             ' The gateway is created once per dialog. Every Fill method calls it for card lookups,
             ' so it must exist before btnShow_Click runs.
-            paymentGateway = New MineVan.QUATAZA(AppState.GatewayUri, AppState.ServerName, _
+            paymentGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayUri, AppState.ServerName, _
              AppState.InstanceName, AppState.DatabaseNameQuataza, _
              AppState.DatabaseUser, AppState.DatabasePassword, _
              AppSettings.ExportToExcel, AppState.InitStep)

@@ -152,15 +152,15 @@ Public Class AddressEditForm
             tsBtnOtherAdd.Visible = False
             For i As Integer = 0 To SalesHelpers.LookupTable.Rows.Count - 1
                 Select Case SalesHelpers.LookupTable.Rows(i)(Resources2.StringTable.GetString2(106532))
-                    Case gEnumGuestDetailGroup.Address_Info
+                    Case gEnumGuestDetailGroup.AddressDetails
                         Select Case SalesHelpers.LookupTable.Rows(i)(Resources2.StringTable.GetString2(106536))
-                            Case gEnumGuestSettings.AddBusiness
+                            Case gEnumGuestSettings.BusinessAddress
                                 tsBtnBusinessAdd.Visible = True
                                 ToolStripSeparator1.Visible = True
-                            Case gEnumGuestSettings.AddHome
+                            Case gEnumGuestSettings.HomeAddress
                                 tsBtnHomeAdd.Visible = True
                                 ToolStripSeparator2.Visible = True
-                            Case gEnumGuestSettings.AddOther
+                            Case gEnumGuestSettings.OtherAddress
                                 tsBtnOtherAdd.Visible = True
                                 ToolStripSeparator3.Visible = True
                         End Select

@@ -2,7 +2,6 @@ Imports ELTETIX.DB
 Imports System.Data.OleDb
 Imports ELTETIX.Libraries
 Imports System.Drawing.Font
-Imports System.Drawing.FontStyle
 Imports zaldetiaMessageBox
 Imports ELTETIX.Libraries.Constants
 Imports ELTETIX.Common
@@ -159,13 +158,13 @@ Public Class AllocationDialog
             With dgList
                 For i = 0 To .Rows.Count - 1
                     If Val(.Rows(i).Cells(0).Value) = Enumerations.gEnumProcess.OWED Then
-                        .Rows(i).DefaultCellStyle.ForeColor = frmZALDETIAControler.lblReserved.ForeColor
+                        .Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
                     ElseIf Val(.Rows(i).Cells(0).Value) = Enumerations.gEnumProcess.PAID Then
-                        .Rows(i).DefaultCellStyle.ForeColor = frmZALDETIAControler.lblCheckIn.ForeColor
+                        .Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
                     ElseIf Val(.Rows(i).Cells(0).Value) = Enumerations.gEnumProcess.PROSPECT Then
                         .Rows(i).DefaultCellStyle.ForeColor = Drawing.Color.Black
                     ElseIf Val(.Rows(i).Cells(0).Value) = Enumerations.gEnumProcess.DIRTY Then
-                        .Rows(i).DefaultCellStyle.ForeColor = frmZALDETIAControler.lblDirty.ForeColor
+                        .Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblDirty.ForeColor
                     End If
                     ' Selection colour matches the row colour, so the status colour still shows on
                     ' a selected row.
@@ -342,15 +341,15 @@ Public Class AllocationDialog
     ''' </summary>
     Private Sub frmAllocatePayment_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = frmZALDETIAControler.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             AttachEditingHandler()
             objProcessGrid = New ProcessGridManager
             With objProcessGrid
                 ' The manager must have these set before DisplayDetails calls BuildProcessGrid or
                 ' RefreshProcessGrid.
-                .SetProcessName(intLedgerType)
-                .SetMode(intStudentID)
+                .ProcessName = intLedgerType
+                .Mode = intStudentID
             End With
             DisplayDetails()
         Catch ex As Exception

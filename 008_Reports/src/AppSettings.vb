@@ -28,6 +28,74 @@ Module AppSettings
     Public Feature7Enabled As Boolean
     Public Feature8Enabled As Boolean
     Public HasEditionOption As Boolean = False
+    ' Licence-given options and owner details that LoadSettings does not fill: an unlicensed
+    ' copy keeps them at these defaults.
+    Public ProductId As String = ""
+    Public RegisteredName As String = ""
+    Public RegisteredType As String = ""
+    Public RegisteredAddressLine2 As String = ""
+    Public RegisteredCity As String = ""
+    Public RegisteredPostalCode As String = ""
+    Public RegisteredArchiveFolder As String = ""
+    Public Hotel1 As String = ""
+    Public Hotel2 As String = ""
+    Public Hotel3 As String = ""
+    Public Hotel4 As String = ""
+    Public ClientId As String = ""
+    Public DatabaseType As String = ""
+    Public DatabaseVersion As Integer
+    Public MainVersion As String = ""
+    Public MaxSystemDate As String = ""
+    Public EndAuditDate As String = ""
+    Public FeatureFlags As String = ""
+    Public EngineFlags As String = ""
+    Public CrsEngineFlags As String = ""
+    Public EnabledOptions As String = ""
+    Public strbit1 As String = ""
+    Public abes As String = ""
+    Public GatewayOption As String = ""
+    Public DefaultCountry As String = ""
+    Public HomeCountry As String = ""
+    Public SwipeDefaultCountry As String = ""
+    Public CountryCanada As String = ""
+    Public UnknownCity As String = ""
+    Public abew As Boolean
+    Public bNewFormat As Boolean
+    Public UseExternalScanner As Boolean
+    Public CrsEnabled As Boolean
+    Public CrsCodeAllowInvRule As Boolean
+    Public HasCrsLicense As Boolean
+    Public IsCrsLicense As Boolean
+    Public LicenseOnlineReservation As Boolean
+    Public AutomatedMode As Boolean
+    Public IsCloudClient As Boolean
+    Public HasCloudScanner As Boolean
+    Public UseAccessDatabase As Boolean
+    Public CalendarDateWithTime As Boolean
+    Public IsEnabledAutoTime As Boolean
+    Public TimeOffsetEnabled As Boolean
+    Public UseBranchFolders As Boolean
+    Public UseBranchPhotoFolders As Boolean
+    Public UseBranchDatabase As Boolean
+    Public ExportToExcel As Boolean
+    Public ExportDisabled As Boolean
+    Public rpt2file As Boolean
+    Public IsPasswordProtected As Boolean
+    Public AllowOffline As Boolean
+    Public AllowDemo As Boolean
+    Public AllowBatch As Boolean
+    Public AllowHighlight As Boolean
+    Public AllowCloudScanner As Boolean
+    Public AllowConfigFile As Boolean
+    Public IsDatabaseInitialized As Boolean
+    Public IsScannerAllowed As Boolean
+    Public IsSignPadAllowed As Boolean
+    Public RegisterOnline As Boolean
+    Public ShowDetails As Boolean
+    Public IsDemoAccount As Boolean
+    Public IsWizardAuthorized As Boolean
+    Public IsLiteMode As Boolean
+    Public IsKeyboxEnabled As Boolean
     Public EditionCode As String = Resources2.StringTable.GetString2(234800)
     Public ShowParameters As Boolean = False
     Public ShowAdvanced As Boolean = False

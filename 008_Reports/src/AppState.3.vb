@@ -38,13 +38,13 @@ Partial Friend Module AppState
             ' matches leave the header text unchanged.
             Dim objMatchCollection As MatchCollection = Regex.Matches(headerText1, StringTable.GetString2(225592))
             If objMatchCollection.Count = 1 Then
-                MainForm.TextExtra = Replace(headerText1, StringTable.GetString2(225596), StringTable.GetString2(225600))
+                My.Forms.MainForm.TextExtra = Replace(headerText1, StringTable.GetString2(225596), StringTable.GetString2(225600))
             Else
-                MainForm.TextExtra = headerText1
+                My.Forms.MainForm.TextExtra = headerText1
             End If
             ' The label text is padded with two spaces on each side before the replacement, so the
             ' replacement also sees the padding.
-            MainForm.lblCompanyName.Text = Replace(Space(2) + headerText1 + Space(2), StringTable.GetString2(225604), StringTable.GetString2(225608))
+            My.Forms.MainForm.lblCompanyName.Text = Replace(Space(2) + headerText1 + Space(2), StringTable.GetString2(225604), StringTable.GetString2(225608))
 
             DateFormatting.InitRegionalFormats()
 
@@ -328,13 +328,13 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226068))
                             PaperSize = rdLoadINI(StringTable.GetString2(226072))
                         Case UCase(StringTable.GetString2(226076))
-                            Orientation = rdLoadINI(StringTable.GetString2(226080))
+                            OrientationName = rdLoadINI(StringTable.GetString2(226080))
                         Case UCase(StringTable.GetString2(226084))
                             Margins = rdLoadINI(StringTable.GetString2(226088))
                         Case UCase(StringTable.GetString2(226092))
                             FontFamily = rdLoadINI(StringTable.GetString2(226096))
                         Case UCase(StringTable.GetString2(226100))
-                            FontStyle = rdLoadINI(StringTable.GetString2(226104))
+                            FontStyleName = rdLoadINI(StringTable.GetString2(226104))
                         Case UCase(StringTable.GetString2(226108))
                             FontSize = rdLoadINI(StringTable.GetString2(226112))
                         Case UCase(StringTable.GetString2(226116))
@@ -473,7 +473,7 @@ Partial Friend Module AppState
                             ' gives 0.
                             If Split(rdLoadINI(StringTable.GetString2(226596)), StringTable.GetString2(226600)).Length > 1 Then
                                 CodeWeight = Val(Split(rdLoadINI(StringTable.GetString2(226604)), StringTable.GetString2(226608))(0))
-                                CodeOffset = IIf(Split(rdLoadINI(StringTable.GetString2(226612)), StringTable.GetString2(226616))(1) = CurrentNumber, gEnumAuthPercentageType.Percent, gEnumAuthPercentageType.Amount)
+                                CodeOffset = IIf(Split(rdLoadINI(StringTable.GetString2(226612)), StringTable.GetString2(226616))(1) = CurrentNumber, gEnumAuthPercentageType.PercentageType, gEnumAuthPercentageType.CurrencyType)
                             Else
                                 CodeWeight = Val(rdLoadINI(StringTable.GetString2(226620)))
                                 CodeOffset = 1
@@ -562,7 +562,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226920))
                             PageHeader = rdLoadINI(StringTable.GetString2(226924))
                         Case UCase(StringTable.GetString2(226928))
-                            Padding = rdLoadINI(StringTable.GetString2(226932))
+                            PaddingValue = rdLoadINI(StringTable.GetString2(226932))
                         Case UCase(StringTable.GetString2(226936))
                             IsRightAligned = rdLoadINI(StringTable.GetString2(226940))
                         Case UCase(StringTable.GetString2(226944))

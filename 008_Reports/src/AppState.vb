@@ -131,7 +131,7 @@ Partial Module AppState
     Public PrintCopies As Integer
     Public DisplayMode As String
     Public DisplayWidth As Integer
-    Public SortOrder As String
+    Public SortOrderName As String
     Public SortColumn As Integer
     Public FilterExpression As String
     Public FilterCount As Integer
@@ -229,10 +229,10 @@ Partial Module AppState
     Public PaperWidth As Integer
     Public PaperHeight As Integer
     Public PaperSize As String
-    Public Orientation As String
+    Public OrientationName As String
     Public Margins As String
     Public FontFamily As String
-    Public FontStyle As String
+    Public FontStyleName As String
     Public FontSize As String
     Public Const CodeC1 = "C1"
     Public Const CodeC2 = "C2"
@@ -288,7 +288,7 @@ Partial Module AppState
     Public DisplayLabel As String = ""
     Public Precision As Integer
     Public GracePeriodDays As Integer
-    Public Padding As Integer
+    Public PaddingValue As Integer
     Public IsRightAligned As Boolean
     Public IsCentered As Boolean
     Public IsWrapped As Boolean = False
@@ -664,7 +664,7 @@ Partial Module AppState
     ''' is Nothing and CurrentMode holds its fallback value.
     ''' </summary>
     Public Sub LoadOemInformation()
-        Dim oeminfo As New clsOEM()
+        Dim oeminfo As New OemInfo()
 
         CurrentMode = oeminfo.OEMName()
         AppTitle = oeminfo.ApplicationTitle()

@@ -3,7 +3,6 @@ Imports ComponentFactory.Krypton.Toolkit
 
 Partial Public Class AvailabilityUpdater
 
-    Dim RecordId As Integer
 
 
     Public Sub PersistEntry(ByVal BenefitPayID As String)

@@ -228,18 +228,18 @@ Public Class BackupForm
                     dtBackup = AppState.ApplyTimeOffset(dtBackup)
                     ' Round-tripping through ToString and CDate drops fractions of a second, e.g.
                     ' 10:15:30.750 is stored as 10:15:30.
-                    .SetRecordDate(CDate(dtBackup.ToString))
+                    .RecordDate = CDate(dtBackup.ToString)
                 Else
-                    .SetRecordDate(CDate(System.DateTime.Now.ToString))
+                    .RecordDate = CDate(System.DateTime.Now.ToString)
                 End If
-                .SetReference(sBackupName)
+                .Reference = sBackupName
 
                 If AppState.LicenseMode <> 256 Then
-                    .SetDescription(sPath)
+                    .Description = sPath
                 Else
                     ' In license mode 256 the stored path has DIR_COMPOSITE replaced by
                     ' DIR_DOWN_DPU.
-                    .SetDescription(sPath.Replace(DIR_COMPOSITE, DIR_DOWN_DPU))
+                    .Description = sPath.Replace(DIR_COMPOSITE, DIR_DOWN_DPU)
                 End If
 
                 .SaveRecord()

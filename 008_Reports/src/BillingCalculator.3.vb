@@ -1,5 +1,5 @@
 Imports ComponentFactory.Krypton.Toolkit
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 Partial Public Class BillingCalculator
     ''' <summary>

@@ -73,7 +73,7 @@ Partial Public Class BillingCalculator
             ' occTaxMode is 0 when the box is checked and 1 otherwise. Mode 1 forces every value
             ' taken from DayCodes, DayLabels and DayNotes to 0, add-on amounts included. IIf
             ' evaluates both arms, so the lookup still runs in mode 1.
-            occTaxMode = IIf(AppHost.MyServices.Forms.SettingsForm().chkOccupancyTaxCount.Checked, 0, 1)
+            occTaxMode = IIf(My.Forms.GuestFolioForm2.chkOccupancyTaxCount.Checked, 0, 1)
 
             dayCount = 1
 

@@ -151,7 +151,7 @@ Partial Public Class BillingCalculator
                 sumSalPay = sumSalPay + Val(Me.ResultTable.Rows(i).Item(Resources2.StringTable.GetString2(35060)))
                 ' Only mode 1 refreshes rateValue here. The out date is compared as formatted text
                 ' against CurrentDateText.
-                If searchMode = 1 And DateFormatting.FormatDate(CStr(Hosting.MyServices.Forms.GetReportForm().dtpOutDate.Value), False, True, True) <= AppState.CurrentDateText Then
+                If searchMode = 1 And DateFormatting.FormatDate(CStr(My.Forms.GuestFolioForm2.dtpOutDate.Value), False, True, True) <= AppState.CurrentDateText Then
                     rateValue = CType(grid.Item(3, i).Value, Double)
                 End If
 

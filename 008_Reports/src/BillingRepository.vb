@@ -598,7 +598,7 @@ Public Class BillingRepository
             mysqlda = New SqlDataAdapter
             mysqlda.SelectCommand = New SqlClient.SqlCommand(sqlConsCR_Unidades, AppState.DbConnection)
             With mysqlda.SelectCommand.Parameters
-                .AddWithValue(Resources2.StringTable.GetString2(41996), AppState.CurrentUserId)
+                .AddWithValue(Resources2.StringTable.GetString2(41996), AppState.ClientModuleId)
                 .AddWithValue(Resources2.StringTable.GetString2(42000), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
             End With
 
@@ -700,7 +700,7 @@ Public Class BillingRepository
                 .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .Parameters.Clear()
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(42124), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(42124), AppState.ClientModuleId)
                 myreader = .ExecuteReader()
                 tblTot.Load(myreader)
                 ' tblTot is searched by primary key with the COJ cell below. Duplicate key values
@@ -796,7 +796,7 @@ Public Class BillingRepository
                 .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .Parameters.Clear()
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(42272), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(42272), AppState.ClientModuleId)
                 myreader = .ExecuteReader()
                 co.Load(myreader)
 
@@ -856,7 +856,7 @@ Public Class BillingRepository
                 .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .Parameters.Clear()
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(42328), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(42328), AppState.ClientModuleId)
                 myreader = .ExecuteReader()
                 objEstatus.Load(myreader)
             End With
@@ -1148,7 +1148,7 @@ Public Class BillingRepository
                     If es_id_busquedad > 0 Then
                         .AddWithValue(Resources2.StringTable.GetString2(42924), es_id_busquedad)
                     End If
-                    .AddWithValue(Resources2.StringTable.GetString2(42928), AppState.CurrentUserId)
+                    .AddWithValue(Resources2.StringTable.GetString2(42928), AppState.ClientModuleId)
                 End With
 
                 mydr = .ExecuteReader
@@ -1563,7 +1563,7 @@ Public Class BillingRepository
                         If cu_id > 0 Then
                             ' If CInt cannot convert the text this lookup returns, it throws and
                             ' the function returns False.
-                            pc_id = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(43204) & CStr(cu_id) & Resources2.StringTable.GetString2(43208) & AppState.CurrentUserId & Resources2.StringTable.GetString2(43212)))
+                            pc_id = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(43204) & CStr(cu_id) & Resources2.StringTable.GetString2(43208) & AppState.ClientModuleId & Resources2.StringTable.GetString2(43212)))
                         End If
 
                     ElseIf mvarCurrentStatus = 7 Then
@@ -1571,7 +1571,7 @@ Public Class BillingRepository
                         es_id = CInt(IIf(IsDBNull(drBorrarEV(Resources2.StringTable.GetString2(43216))), -1, drBorrarEV(Resources2.StringTable.GetString2(43220))))
 
                         If es_id > 0 Then
-                            pc_id = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(43224) & CStr(es_id) & Resources2.StringTable.GetString2(43228) & AppState.CurrentUserId & Resources2.StringTable.GetString2(43232)))
+                            pc_id = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(43224) & CStr(es_id) & Resources2.StringTable.GetString2(43228) & AppState.ClientModuleId & Resources2.StringTable.GetString2(43232)))
                         End If
                     Else
                         cu_id = -1
@@ -1636,7 +1636,7 @@ Public Class BillingRepository
                 .Connection = AppState.DbConnection
 
                 .Parameters.Clear()
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43264), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43264), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43268), co_id)
 
                 If item > 0 Then
@@ -2089,7 +2089,7 @@ Public Class BillingRepository
                 .CommandText = msg
                 .Parameters.Clear()
 
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43516), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43516), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43520), gEnumUnitStatus.Probada)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43524), CUID)
                 If ESID > 0 Then
@@ -2146,7 +2146,7 @@ Public Class BillingRepository
                 .CommandType = CommandType.Text
                 .Parameters.Clear()
 
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43568), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43568), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43572), gEnumUnitStatus.VentaProbada)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43576), gEnumUnitStatus.Recuperada)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43580), CUID)
@@ -2236,7 +2236,7 @@ Public Class BillingRepository
                 .CommandType = CommandType.Text
                 .Parameters.Clear()
 
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43640), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43640), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43644), CUID)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43648), ESID)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43652), CRID)
@@ -2489,7 +2489,7 @@ Public Class BillingRepository
                 .Connection = AppState.DbConnection
                 .Parameters.Clear()
 
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43852), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43852), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43856), CUID)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43860), ESID)
                 myreader = .ExecuteReader()
@@ -2536,7 +2536,7 @@ Public Class BillingRepository
                 .CommandText = msg
                 .Parameters.Clear()
 
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43884), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43884), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43888), CUID)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43892), gEnumAuthorizeStatus.Authorized)
                 If ESID > 0 Then
@@ -2589,7 +2589,7 @@ Public Class BillingRepository
                 .Connection = AppState.DbConnection
                 .Parameters.Clear()
 
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43924), AppState.CurrentUserId)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(43924), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43928), CUID)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43932), ESID)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(43936), gEnumPaymentCategorys.Cash)
@@ -2647,7 +2647,7 @@ Public Class BillingRepository
                 .Parameters.Clear()
 
                 If AppState.LogLevel = 0 Then
-                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(43964), AppState.CurrentUserId)
+                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(43964), AppState.ClientModuleId)
                 ElseIf AppState.LogLevel = 1 Then
                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(43968), DateFormatting.FormatDate(CStr(Now), False, True, True))
                 End If

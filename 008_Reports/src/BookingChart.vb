@@ -238,8 +238,8 @@ Partial Public Class BookingChart
 
             refGrid.BackColorFixed = AppState.BackColorPrimary
             refGrid.BackColorFixedSel = AppState.BackColorSecondary
-            refGrid.GridColor = AppState.aans
-            refGrid.CellBorderColorFixed = AppState.aant
+            refGrid.GridColor = AppState.BorderColorPrimary
+            refGrid.CellBorderColorFixed = AppState.BorderColorSecondary
 
             dtmDate = dtDateRangeStart
             intDayCols = refGrid.Cols - refGrid.FixedCols
@@ -512,7 +512,7 @@ Partial Public Class BookingChart
                     refGrid.Cell(intRowOpn, intCName).BackColor = AppState.BackColorPrimary
                 Next intCName
 
-                refGrid.CellBorderColor = AppState.aant
+                refGrid.CellBorderColor = AppState.BorderColorSecondary
 
                 intRowOpn = mintCRRow + 1
                 intColWidth = intColWidth + 1

@@ -307,8 +307,8 @@ Public Class BookingSelectForm
 
             Dim lpLoader As New CheckInInfoLoader
             ' Item 180 holds "1" when the row's flag was True, which compares equal to 1 here.
-            lpLoader.set_IsActive(IIf(mCheckInData.Item(180) = 1, True, False))
-            lpLoader.set_ChangeCount(mCheckInData.Item(117))
+            lpLoader.IsActive = IIf(mCheckInData.Item(180) = 1, True, False)
+            lpLoader.ChangeCount = mCheckInData.Item(117)
 
             lpLoader = Nothing
 
@@ -412,7 +412,7 @@ Public Class BookingSelectForm
         ' btnOK_Click all treat a Tag whose Val is above 0 as "unit assigned", and an empty Tag
         ' gives 0, which means not assigned.
         dgList.CurrentCell.Tag = cboUnitName.SelectedValue
-        mCheckInLoader.set_SortOrder(cboUnitName.SelectedValue)
+        mCheckInLoader.SortOrder = cboUnitName.SelectedValue
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
@@ -452,7 +452,7 @@ Public Class BookingSelectForm
 
                     ' The row's chosen unit is set on the loader before SaveRoomRecord, which
                     ' reads the row's own values.
-                    lpCheckIn.set_SortOrder(dgList.Rows(k).Cells(StringTable.GetString2(116320)).Tag)
+                    lpCheckIn.SortOrder = dgList.Rows(k).Cells(StringTable.GetString2(116320)).Tag
                     lpCheckIn.SaveRoomRecord(-1, mSessionID, CStr(2), False, dgList.Rows(k).Cells(StringTable.GetString2(116324)).Value, dgList.Rows(k).Cells(StringTable.GetString2(116328)).Value, False, dgList.Rows(k).Cells(StringTable.GetString2(116332)).Value, dgList.Rows(k).Cells(StringTable.GetString2(116336)).Value, True)
 
                     If AppState.IsLogEnabled Then
@@ -495,22 +495,22 @@ Public Class BookingSelectForm
                     ' These checks read what LoadUnitAvailability just loaded for this row, so
                     ' they must stay after that call. Every one of them stops the whole batch
                     ' except the get_Email case, which only warns.
-                    If lpCheckIn.get_IsPrimary() = True Then
+                    If lpCheckIn.IsPrimary = True Then
                         zaldetiaMsgBox.Show(MessageCatalog.bbev(20, StringTable.GetString2(116388)) & StringTable.GetString2(116392) & MessageCatalog.bbev(1014, StringTable.GetString2(116396)), AppState.AppTitle, MessageBoxIcon.Warning)
                         Exit Sub
                     End If
 
-                    If lpCheckIn.get_Reference() <> "" Then
-                        zaldetiaMsgBox.Show(AppState.AppName & StringTable.GetString2(116400) & lpTest & StringTable.GetString2(116404) & AppState.AppName & StringTable.GetString2(116408) & DateFormatting.FormatDate(lpCheckIn.get_Reference(), True, True, True) & StringTable.GetString2(116412), AppState.AppTitle, MessageBoxIcon.Warning)
+                    If lpCheckIn.Reference <> "" Then
+                        zaldetiaMsgBox.Show(AppState.AppName & StringTable.GetString2(116400) & lpTest & StringTable.GetString2(116404) & AppState.AppName & StringTable.GetString2(116408) & DateFormatting.FormatDate(lpCheckIn.Reference, True, True, True) & StringTable.GetString2(116412), AppState.AppTitle, MessageBoxIcon.Warning)
                         Exit Sub
                     End If
 
-                    If lpCheckIn.get_LastName() <> "" Then
-                        lpRefMessage = lpCheckIn.get_LastName()
-                        lpAgentCheckinBlocked = lpCheckIn.get_MiddleName()
-                        lpReferralCheckinBlocked = lpCheckIn.get_FirstName()
+                    If lpCheckIn.LastName <> "" Then
+                        lpRefMessage = lpCheckIn.LastName
+                        lpAgentCheckinBlocked = lpCheckIn.MiddleName
+                        lpReferralCheckinBlocked = lpCheckIn.FirstName
                         lpMessage = MessageCatalog.bbev(1956, StringTable.GetString2(116416))
-                        If lpCheckIn.get_IsVerified() = True Then
+                        If lpCheckIn.IsVerified = True Then
                             lpMessage = Replace(lpMessage, StringTable.GetString2(116420), AppState.PrinterQueue)
                         Else
                             lpMessage = Replace(lpMessage, StringTable.GetString2(116424), AppState.AppName)
@@ -523,8 +523,8 @@ Public Class BookingSelectForm
 
                     ' This is the one warning that does not Exit Sub. The row goes on to be saved
                     ' after the message is closed.
-                    If lpCheckIn.get_Email() <> "" Then
-                        lpGroupsBlocked = lpCheckIn.get_Email()
+                    If lpCheckIn.Email <> "" Then
+                        lpGroupsBlocked = lpCheckIn.Email
                         lpMessage = MessageCatalog.bbev(1195, StringTable.GetString2(116436))
                         lpMessage = Replace(lpMessage, StringTable.GetString2(116440), LCase(AppState.AppName))
                         lpMessage = Replace(lpMessage, StringTable.GetString2(116444), lpTest)
@@ -533,12 +533,12 @@ Public Class BookingSelectForm
                         zaldetiaMsgBox.Show(lpMessage, AppState.AppTitle, MessageBoxIcon.Warning)
                     End If
 
-                    If lpCheckIn.get_City() <> "" Then
-                        lpSchedulerMessage = lpCheckIn.get_City()
-                        lpSchedulerAgent = lpCheckIn.get_State()
-                        lpSchedulerReferral = lpCheckIn.get_Street()
+                    If lpCheckIn.City <> "" Then
+                        lpSchedulerMessage = lpCheckIn.City
+                        lpSchedulerAgent = lpCheckIn.State
+                        lpSchedulerReferral = lpCheckIn.Street
                         lpMessage = MessageCatalog.bbev(1057, StringTable.GetString2(116456))
-                        If lpCheckIn.get_IsVerified() = True Then
+                        If lpCheckIn.IsVerified = True Then
                             lpMessage = Replace(lpMessage, StringTable.GetString2(116460), AppState.PrinterQueue)
                         Else
                             lpMessage = Replace(lpMessage, StringTable.GetString2(116464), AppState.AppName)
@@ -703,7 +703,7 @@ Public Class BookingSelectForm
                         .Item(137) = False
                         .Item(142) = dgList.Rows(k).Cells(StringTable.GetString2(116932)).Value
                         .Item(146) = dgList.Rows(k).Cells(StringTable.GetString2(116936)).Value  'LegalOtherPax
-                        lpCheckIn.set_Score(IIf(IsDBNull(dgList.Rows(k).Cells(StringTable.GetString2(116940)).Value), 0, dgList.Rows(k).Cells(StringTable.GetString2(116944)).Value))
+                        lpCheckIn.Score = IIf(IsDBNull(dgList.Rows(k).Cells(StringTable.GetString2(116940)).Value), 0, dgList.Rows(k).Cells(StringTable.GetString2(116944)).Value)
                         .Item(144) = 0
                         .Item(143) = 0
                         .Item(145) = AppState.ClientModuleId

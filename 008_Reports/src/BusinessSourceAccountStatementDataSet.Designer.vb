@@ -43,18 +43,18 @@ Public Class BusinessSourceAccountStatementDataSet
             AddHandler Me.RelationCollection.CollectionChanged, schemaChangedHandler1
             Return
         End If
-        Dim strSchema As String = CType(info.GetValue(Global.Resources2.StringTable.GetString2(269876), GetType(String)),String)
+        Dim strSchema As String = CType(info.GetValue(Global.Reports.ResourceStrings.StringTable.GetString2(269876), GetType(String)),String)
         If (Me.DetermineSchemaSerializationMode(info, context) = Global.System.Data.SchemaSerializationMode.IncludeSchema) Then
             Dim ds As Global.System.Data.DataSet = New Global.System.Data.DataSet()
             ds.ReadXmlSchema(New Global.System.Xml.XmlTextReader(New Global.System.IO.StringReader(strSchema)))
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(269880))) Is Nothing) Then
-                Me.Tables.Add(New HeaderTable2(ds.Tables(Global.Resources2.StringTable.GetString2(269884))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269880))) Is Nothing) Then
+                Me.Tables.Add(New HeaderTable2(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269884))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(269888))) Is Nothing) Then
-                Me.Tables.Add(New DetailTable2(ds.Tables(Global.Resources2.StringTable.GetString2(269892))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269888))) Is Nothing) Then
+                Me.Tables.Add(New DetailTable2(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269892))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(269896))) Is Nothing) Then
-                Me.Tables.Add(New SummaryTable2(ds.Tables(Global.Resources2.StringTable.GetString2(269900))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269896))) Is Nothing) Then
+                Me.Tables.Add(New SummaryTable2(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269900))))
             End If
             Me.DataSetName = ds.DataSetName
             Me.Prefix = ds.Prefix
@@ -159,14 +159,14 @@ Public Class BusinessSourceAccountStatementDataSet
             Me.Reset
             Dim ds As Global.System.Data.DataSet = New Global.System.Data.DataSet()
             ds.ReadXml(reader)
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(269904))) Is Nothing) Then
-                Me.Tables.Add(New HeaderTable2(ds.Tables(Global.Resources2.StringTable.GetString2(269908))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269904))) Is Nothing) Then
+                Me.Tables.Add(New HeaderTable2(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269908))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(269912))) Is Nothing) Then
-                Me.Tables.Add(New DetailTable2(ds.Tables(Global.Resources2.StringTable.GetString2(269916))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269912))) Is Nothing) Then
+                Me.Tables.Add(New DetailTable2(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269916))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(269920))) Is Nothing) Then
-                Me.Tables.Add(New SummaryTable2(ds.Tables(Global.Resources2.StringTable.GetString2(269924))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269920))) Is Nothing) Then
+                Me.Tables.Add(New SummaryTable2(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269924))))
             End If
             Me.DataSetName = ds.DataSetName
             Me.Prefix = ds.Prefix
@@ -197,19 +197,19 @@ Public Class BusinessSourceAccountStatementDataSet
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend Overloads Sub UpdateTableReferences(ByVal initTable As Boolean)
-        Me.tableHeader = CType(Me.Tables(Global.Resources2.StringTable.GetString2(269928)),HeaderTable2)
+        Me.tableHeader = CType(Me.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269928)),HeaderTable2)
         If (initTable = true) Then
             If (Not (Me.tableHeader) Is Nothing) Then
                 Me.tableHeader.InitializeVars
             End If
         End If
-        Me.tableDetail = CType(Me.Tables(Global.Resources2.StringTable.GetString2(269932)),DetailTable2)
+        Me.tableDetail = CType(Me.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269932)),DetailTable2)
         If (initTable = true) Then
             If (Not (Me.tableDetail) Is Nothing) Then
                 Me.tableDetail.AssignColumns
             End If
         End If
-        Me.tableSummary = CType(Me.Tables(Global.Resources2.StringTable.GetString2(269936)),SummaryTable2)
+        Me.tableSummary = CType(Me.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(269936)),SummaryTable2)
         If (initTable = true) Then
             If (Not (Me.tableSummary) Is Nothing) Then
                 Me.tableSummary.AssignColumns
@@ -219,9 +219,9 @@ Public Class BusinessSourceAccountStatementDataSet
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Private Sub InitClass()
-        Me.DataSetName = Global.Resources2.StringTable.GetString2(269940)
+        Me.DataSetName = Global.Reports.ResourceStrings.StringTable.GetString2(269940)
         Me.Prefix = ""
-        Me.Namespace = Global.Resources2.StringTable.GetString2(269944)
+        Me.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(269944)
         Me.EnforceConstraints = true
         Me.SchemaSerializationMode = Global.System.Data.SchemaSerializationMode.IncludeSchema
         Me.tableHeader = New HeaderTable2()
@@ -322,7 +322,7 @@ Public Class BusinessSourceAccountStatementDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(269948)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(269948)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -463,23 +463,23 @@ Public Class BusinessSourceAccountStatementDataSet
             Dim sequence As Global.System.Xml.Schema.XmlSchemaSequence = New Global.System.Xml.Schema.XmlSchemaSequence()
             Dim ds As BusinessSourceAccountStatementDataSet = New BusinessSourceAccountStatementDataSet()
             Dim any1 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any1.Namespace = Global.Resources2.StringTable.GetString2(269952)
+            any1.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(269952)
             any1.MinOccurs = New Decimal(0)
             any1.MaxOccurs = Decimal.MaxValue
             any1.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any1)
             Dim any2 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any2.Namespace = Global.Resources2.StringTable.GetString2(269956)
+            any2.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(269956)
             any2.MinOccurs = New Decimal(1)
             any2.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any2)
             Dim attribute1 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute1.Name = Global.Resources2.StringTable.GetString2(269960)
+            attribute1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(269960)
             attribute1.FixedValue = ds.Namespace
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute2.Name = Global.Resources2.StringTable.GetString2(269964)
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(269968)
+            attribute2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(269964)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(269968)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -562,7 +562,7 @@ Public Class BusinessSourceAccountStatementDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(269972)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(269972)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -738,60 +738,60 @@ Public Class BusinessSourceAccountStatementDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub AssignColumns()
-            Me._columnOne = MyBase.Columns(Global.Resources2.StringTable.GetString2(269976))
-            Me._columnTwo = MyBase.Columns(Global.Resources2.StringTable.GetString2(269980))
-            Me._columnThree = MyBase.Columns(Global.Resources2.StringTable.GetString2(269984))
-            Me._columnFour = MyBase.Columns(Global.Resources2.StringTable.GetString2(269988))
-            Me._columnFive = MyBase.Columns(Global.Resources2.StringTable.GetString2(269992))
-            Me._columnSix = MyBase.Columns(Global.Resources2.StringTable.GetString2(269996))
-            Me._columnSeven = MyBase.Columns(Global.Resources2.StringTable.GetString2(270000))
-            Me._columnEight = MyBase.Columns(Global.Resources2.StringTable.GetString2(270004))
-            Me._columnNine = MyBase.Columns(Global.Resources2.StringTable.GetString2(270008))
-            Me._columnTen = MyBase.Columns(Global.Resources2.StringTable.GetString2(270012))
-            Me._columnEleven = MyBase.Columns(Global.Resources2.StringTable.GetString2(270016))
-            Me._columnTwelve = MyBase.Columns(Global.Resources2.StringTable.GetString2(270020))
-            Me._columnThirteen = MyBase.Columns(Global.Resources2.StringTable.GetString2(270024))
+            Me._columnOne = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(269976))
+            Me._columnTwo = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(269980))
+            Me._columnThree = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(269984))
+            Me._columnFour = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(269988))
+            Me._columnFive = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(269992))
+            Me._columnSix = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(269996))
+            Me._columnSeven = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270000))
+            Me._columnEight = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270004))
+            Me._columnNine = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270008))
+            Me._columnTen = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270012))
+            Me._columnEleven = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270016))
+            Me._columnTwelve = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270020))
+            Me._columnThirteen = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270024))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
-            Me._columnOne = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270028), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnOne = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270028), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnOne)
-            Me._columnTwo = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270032), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnTwo = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270032), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnTwo)
-            Me._columnThree = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270036), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnThree = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270036), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnThree)
-            Me._columnFour = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270040), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnFour = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270040), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnFour)
-            Me._columnFive = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270044), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnFive = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270044), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnFive)
-            Me._columnSix = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270048), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnSix = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270048), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnSix)
-            Me._columnSeven = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270052), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnSeven = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270052), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnSeven)
-            Me._columnEight = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270056), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnEight = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270056), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnEight)
-            Me._columnNine = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270060), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnNine = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270060), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnNine)
-            Me._columnTen = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270064), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnTen = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270064), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnTen)
-            Me._columnEleven = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270068), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnEleven = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270068), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnEleven)
-            Me._columnTwelve = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270072), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnTwelve = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270072), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnTwelve)
-            Me._columnThirteen = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270076), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnThirteen = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270076), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnThirteen)
-            Me._columnFive.Caption = Global.Resources2.StringTable.GetString2(270080)
-            Me._columnSix.Caption = Global.Resources2.StringTable.GetString2(270084)
-            Me._columnSeven.Caption = Global.Resources2.StringTable.GetString2(270088)
-            Me._columnEight.Caption = Global.Resources2.StringTable.GetString2(270092)
-            Me.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(270096), Global.Resources2.StringTable.GetString2(270100))
-            Me.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(270104), Global.Resources2.StringTable.GetString2(270108))
-            Me.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(270112), Global.Resources2.StringTable.GetString2(270116))
-            Me.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(270120), Global.Resources2.StringTable.GetString2(270124))
-            Me.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(270128), Global.Resources2.StringTable.GetString2(270132))
-            Me.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(270136), Global.Resources2.StringTable.GetString2(270140))
-            Me.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(270144), Global.Resources2.StringTable.GetString2(270148))
+            Me._columnFive.Caption = Global.Reports.ResourceStrings.StringTable.GetString2(270080)
+            Me._columnSix.Caption = Global.Reports.ResourceStrings.StringTable.GetString2(270084)
+            Me._columnSeven.Caption = Global.Reports.ResourceStrings.StringTable.GetString2(270088)
+            Me._columnEight.Caption = Global.Reports.ResourceStrings.StringTable.GetString2(270092)
+            Me.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(270096), Global.Reports.ResourceStrings.StringTable.GetString2(270100))
+            Me.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(270104), Global.Reports.ResourceStrings.StringTable.GetString2(270108))
+            Me.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(270112), Global.Reports.ResourceStrings.StringTable.GetString2(270116))
+            Me.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(270120), Global.Reports.ResourceStrings.StringTable.GetString2(270124))
+            Me.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(270128), Global.Reports.ResourceStrings.StringTable.GetString2(270132))
+            Me.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(270136), Global.Reports.ResourceStrings.StringTable.GetString2(270140))
+            Me.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(270144), Global.Reports.ResourceStrings.StringTable.GetString2(270148))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
@@ -844,23 +844,23 @@ Public Class BusinessSourceAccountStatementDataSet
             Dim sequence As Global.System.Xml.Schema.XmlSchemaSequence = New Global.System.Xml.Schema.XmlSchemaSequence()
             Dim ds As BusinessSourceAccountStatementDataSet = New BusinessSourceAccountStatementDataSet()
             Dim any1 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any1.Namespace = Global.Resources2.StringTable.GetString2(270152)
+            any1.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(270152)
             any1.MinOccurs = New Decimal(0)
             any1.MaxOccurs = Decimal.MaxValue
             any1.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any1)
             Dim any2 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any2.Namespace = Global.Resources2.StringTable.GetString2(270156)
+            any2.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(270156)
             any2.MinOccurs = New Decimal(1)
             any2.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any2)
             Dim attribute1 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute1.Name = Global.Resources2.StringTable.GetString2(270160)
+            attribute1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(270160)
             attribute1.FixedValue = ds.Namespace
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute2.Name = Global.Resources2.StringTable.GetString2(270164)
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(270168)
+            attribute2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(270164)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(270168)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -931,7 +931,7 @@ Public Class BusinessSourceAccountStatementDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(270172)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(270172)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -1065,30 +1065,30 @@ Public Class BusinessSourceAccountStatementDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub AssignColumns()
-            Me._columnOne = MyBase.Columns(Global.Resources2.StringTable.GetString2(270176))
-            Me._columnTwo = MyBase.Columns(Global.Resources2.StringTable.GetString2(270180))
-            Me._columnThree = MyBase.Columns(Global.Resources2.StringTable.GetString2(270184))
-            Me._columnFour = MyBase.Columns(Global.Resources2.StringTable.GetString2(270188))
-            Me._columnFive = MyBase.Columns(Global.Resources2.StringTable.GetString2(270192))
-            Me._columnSix = MyBase.Columns(Global.Resources2.StringTable.GetString2(270196))
-            Me._columnSeven = MyBase.Columns(Global.Resources2.StringTable.GetString2(270200))
+            Me._columnOne = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270176))
+            Me._columnTwo = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270180))
+            Me._columnThree = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270184))
+            Me._columnFour = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270188))
+            Me._columnFive = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270192))
+            Me._columnSix = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270196))
+            Me._columnSeven = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(270200))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
-            Me._columnOne = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270204), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnOne = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270204), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnOne)
-            Me._columnTwo = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270208), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnTwo = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270208), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnTwo)
-            Me._columnThree = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270212), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnThree = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270212), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnThree)
-            Me._columnFour = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270216), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnFour = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270216), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnFour)
-            Me._columnFive = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270220), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnFive = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270220), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnFive)
-            Me._columnSix = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270224), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnSix = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270224), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnSix)
-            Me._columnSeven = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(270228), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me._columnSeven = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(270228), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me._columnSeven)
         End Sub
         
@@ -1142,23 +1142,23 @@ Public Class BusinessSourceAccountStatementDataSet
             Dim sequence As Global.System.Xml.Schema.XmlSchemaSequence = New Global.System.Xml.Schema.XmlSchemaSequence()
             Dim ds As BusinessSourceAccountStatementDataSet = New BusinessSourceAccountStatementDataSet()
             Dim any1 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any1.Namespace = Global.Resources2.StringTable.GetString2(270232)
+            any1.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(270232)
             any1.MinOccurs = New Decimal(0)
             any1.MaxOccurs = Decimal.MaxValue
             any1.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any1)
             Dim any2 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any2.Namespace = Global.Resources2.StringTable.GetString2(270236)
+            any2.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(270236)
             any2.MinOccurs = New Decimal(1)
             any2.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any2)
             Dim attribute1 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute1.Name = Global.Resources2.StringTable.GetString2(270240)
+            attribute1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(270240)
             attribute1.FixedValue = ds.Namespace
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute2.Name = Global.Resources2.StringTable.GetString2(270244)
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(270248)
+            attribute2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(270244)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(270248)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -1240,7 +1240,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnOne),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270252), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270252), e)
                 End Try
             End Get
             Set
@@ -1254,7 +1254,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnTwo),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270256), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270256), e)
                 End Try
             End Get
             Set
@@ -1268,7 +1268,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnThree),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270260), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270260), e)
                 End Try
             End Get
             Set
@@ -1282,7 +1282,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnFour),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270264), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270264), e)
                 End Try
             End Get
             Set
@@ -1296,7 +1296,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnFive),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270268), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270268), e)
                 End Try
             End Get
             Set
@@ -1310,7 +1310,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnSix),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270272), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270272), e)
                 End Try
             End Get
             Set
@@ -1324,7 +1324,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnSeven),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270276), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270276), e)
                 End Try
             End Get
             Set
@@ -1338,7 +1338,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnEight),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270280), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270280), e)
                 End Try
             End Get
             Set
@@ -1352,7 +1352,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnNine),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270284), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270284), e)
                 End Try
             End Get
             Set
@@ -1366,7 +1366,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnTen),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270288), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270288), e)
                 End Try
             End Get
             Set
@@ -1380,7 +1380,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnEleven),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270292), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270292), e)
                 End Try
             End Get
             Set
@@ -1394,7 +1394,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnTwelve),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270296), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270296), e)
                 End Try
             End Get
             Set
@@ -1408,7 +1408,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.ColumnThirteen),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270300), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270300), e)
                 End Try
             End Get
             Set
@@ -1569,7 +1569,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableSummary.ColumnOne),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270304), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270304), e)
                 End Try
             End Get
             Set
@@ -1583,7 +1583,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableSummary.ColumnTwo),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270308), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270308), e)
                 End Try
             End Get
             Set
@@ -1597,7 +1597,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableSummary.ColumnThree),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270312), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270312), e)
                 End Try
             End Get
             Set
@@ -1611,7 +1611,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableSummary.ColumnFour),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270316), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270316), e)
                 End Try
             End Get
             Set
@@ -1625,7 +1625,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableSummary.ColumnFive),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270320), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270320), e)
                 End Try
             End Get
             Set
@@ -1639,7 +1639,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableSummary.ColumnSix),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270324), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270324), e)
                 End Try
             End Get
             Set
@@ -1653,7 +1653,7 @@ Public Class BusinessSourceAccountStatementDataSet
                 Try 
                     Return CType(Me(Me.tableSummary.ColumnSeven),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(270328), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(270328), e)
                 End Try
             End Get
             Set

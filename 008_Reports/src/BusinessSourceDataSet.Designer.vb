@@ -47,14 +47,14 @@ Public Class BusinessSourceDataSet
         If (Me.DetermineSchemaSerializationMode(info, context) = Global.System.Data.SchemaSerializationMode.IncludeSchema) Then
             Dim ds As Global.System.Data.DataSet = New Global.System.Data.DataSet()
             ds.ReadXmlSchema(New Global.System.Xml.XmlTextReader(New Global.System.IO.StringReader(strSchema)))
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(278084))) Is Nothing) Then
-                MyBase.Tables.Add(New ItemTable(ds.Tables(Global.Resources2.StringTable.GetString2(278088))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278084))) Is Nothing) Then
+                MyBase.Tables.Add(New ItemTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278088))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(278092))) Is Nothing) Then
-                MyBase.Tables.Add(New GroupTable(ds.Tables(Global.Resources2.StringTable.GetString2(278096))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278092))) Is Nothing) Then
+                MyBase.Tables.Add(New GroupTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278096))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(278100))) Is Nothing) Then
-                MyBase.Tables.Add(New BinaryTable(ds.Tables(Global.Resources2.StringTable.GetString2(278104))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278100))) Is Nothing) Then
+                MyBase.Tables.Add(New BinaryTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278104))))
             End If
             Me.DataSetName = ds.DataSetName
             Me.Prefix = ds.Prefix
@@ -159,14 +159,14 @@ Public Class BusinessSourceDataSet
             Me.Reset
             Dim ds As Global.System.Data.DataSet = New Global.System.Data.DataSet()
             ds.ReadXml(reader)
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(278108))) Is Nothing) Then
-                MyBase.Tables.Add(New ItemTable(ds.Tables(Global.Resources2.StringTable.GetString2(278112))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278108))) Is Nothing) Then
+                MyBase.Tables.Add(New ItemTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278112))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(278116))) Is Nothing) Then
-                MyBase.Tables.Add(New GroupTable(ds.Tables(Global.Resources2.StringTable.GetString2(278120))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278116))) Is Nothing) Then
+                MyBase.Tables.Add(New GroupTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278120))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(278124))) Is Nothing) Then
-                MyBase.Tables.Add(New BinaryTable(ds.Tables(Global.Resources2.StringTable.GetString2(278128))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278124))) Is Nothing) Then
+                MyBase.Tables.Add(New BinaryTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278128))))
             End If
             Me.DataSetName = ds.DataSetName
             Me.Prefix = ds.Prefix
@@ -197,19 +197,19 @@ Public Class BusinessSourceDataSet
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend Overloads Sub InitTableReferences(ByVal initTable As Boolean)
-        Me.tableItem = CType(MyBase.Tables(Global.Resources2.StringTable.GetString2(278132)),ItemTable)
+        Me.tableItem = CType(MyBase.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278132)),ItemTable)
         If (initTable = true) Then
             If (Not (Me.tableItem) Is Nothing) Then
                 Me.tableItem.InitVars
             End If
         End If
-        Me.tableGroup = CType(MyBase.Tables(Global.Resources2.StringTable.GetString2(278136)),GroupTable)
+        Me.tableGroup = CType(MyBase.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278136)),GroupTable)
         If (initTable = true) Then
             If (Not (Me.tableGroup) Is Nothing) Then
                 Me.tableGroup.InitVars
             End If
         End If
-        Me.tableBinary = CType(MyBase.Tables(Global.Resources2.StringTable.GetString2(278140)),BinaryTable)
+        Me.tableBinary = CType(MyBase.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(278140)),BinaryTable)
         If (initTable = true) Then
             If (Not (Me.tableBinary) Is Nothing) Then
                 Me.tableBinary.InitVars
@@ -219,9 +219,9 @@ Public Class BusinessSourceDataSet
     
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Private Sub InitClass()
-        Me.DataSetName = Global.Resources2.StringTable.GetString2(278144)
+        Me.DataSetName = Global.Reports.ResourceStrings.StringTable.GetString2(278144)
         Me.Prefix = ""
-        Me.Namespace = Global.Resources2.StringTable.GetString2(278148)
+        Me.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(278148)
         Me.EnforceConstraints = true
         Me.SchemaSerializationMode = Global.System.Data.SchemaSerializationMode.IncludeSchema
         Me.tableItem = New ItemTable()
@@ -356,7 +356,7 @@ Public Class BusinessSourceDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(278152)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(278152)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -539,51 +539,51 @@ Public Class BusinessSourceDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub InitVars()
-            Me.columnFirst = MyBase.Columns(Global.Resources2.StringTable.GetString2(278156))
-            Me.columnSecond = MyBase.Columns(Global.Resources2.StringTable.GetString2(278160))
-            Me.columnThird = MyBase.Columns(Global.Resources2.StringTable.GetString2(278164))
-            Me.columnFourth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278168))
-            Me.columnFifth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278172))
-            Me.columnSixth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278176))
-            Me.columnSeventh = MyBase.Columns(Global.Resources2.StringTable.GetString2(278180))
-            Me.columnEighth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278184))
-            Me.columnNinth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278188))
-            Me.columnTenth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278192))
-            Me.columnEleventh = MyBase.Columns(Global.Resources2.StringTable.GetString2(278196))
-            Me.columnTwelfth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278200))
-            Me.columnThirteenth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278204))
-            Me.columnFourteenth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278208))
+            Me.columnFirst = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278156))
+            Me.columnSecond = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278160))
+            Me.columnThird = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278164))
+            Me.columnFourth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278168))
+            Me.columnFifth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278172))
+            Me.columnSixth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278176))
+            Me.columnSeventh = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278180))
+            Me.columnEighth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278184))
+            Me.columnNinth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278188))
+            Me.columnTenth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278192))
+            Me.columnEleventh = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278196))
+            Me.columnTwelfth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278200))
+            Me.columnThirteenth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278204))
+            Me.columnFourteenth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278208))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
-            Me.columnFirst = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278212), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnFirst = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278212), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnFirst)
-            Me.columnSecond = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278216), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnSecond = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278216), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnSecond)
-            Me.columnThird = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278220), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnThird = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278220), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnThird)
-            Me.columnFourth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278224), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnFourth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278224), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnFourth)
-            Me.columnFifth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278228), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnFifth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278228), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnFifth)
-            Me.columnSixth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278232), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnSixth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278232), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnSixth)
-            Me.columnSeventh = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278236), GetType(Long), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnSeventh = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278236), GetType(Long), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnSeventh)
-            Me.columnEighth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278240), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnEighth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278240), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnEighth)
-            Me.columnNinth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278244), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnNinth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278244), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnNinth)
-            Me.columnTenth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278248), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnTenth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278248), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnTenth)
-            Me.columnEleventh = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278252), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnEleventh = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278252), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnEleventh)
-            Me.columnTwelfth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278256), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnTwelfth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278256), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnTwelfth)
-            Me.columnThirteenth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278260), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnThirteenth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278260), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnThirteenth)
-            Me.columnFourteenth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278264), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnFourteenth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278264), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnFourteenth)
         End Sub
         
@@ -661,7 +661,7 @@ Public Class BusinessSourceDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(278284)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(278284)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -726,7 +726,7 @@ Public Class BusinessSourceDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(278288)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(278288)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -839,21 +839,21 @@ Public Class BusinessSourceDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub InitVars()
-            Me.columnFirst = MyBase.Columns(Global.Resources2.StringTable.GetString2(278292))
-            Me.columnSecond = MyBase.Columns(Global.Resources2.StringTable.GetString2(278296))
-            Me.columnThird = MyBase.Columns(Global.Resources2.StringTable.GetString2(278300))
-            Me.columnFourth = MyBase.Columns(Global.Resources2.StringTable.GetString2(278304))
+            Me.columnFirst = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278292))
+            Me.columnSecond = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278296))
+            Me.columnThird = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278300))
+            Me.columnFourth = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278304))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
-            Me.columnFirst = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278308), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnFirst = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278308), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnFirst)
-            Me.columnSecond = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278312), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnSecond = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278312), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnSecond)
-            Me.columnThird = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278316), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnThird = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278316), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnThird)
-            Me.columnFourth = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278320), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnFourth = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278320), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnFourth)
         End Sub
         
@@ -931,7 +931,7 @@ Public Class BusinessSourceDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(278340)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(278340)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -994,7 +994,7 @@ Public Class BusinessSourceDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(278344)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(278344)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -1100,18 +1100,18 @@ Public Class BusinessSourceDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub InitVars()
-            Me.columnFirst = MyBase.Columns(Global.Resources2.StringTable.GetString2(278348))
-            Me.columnSecond = MyBase.Columns(Global.Resources2.StringTable.GetString2(278352))
-            Me.columnThird = MyBase.Columns(Global.Resources2.StringTable.GetString2(278356))
+            Me.columnFirst = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278348))
+            Me.columnSecond = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278352))
+            Me.columnThird = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(278356))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
-            Me.columnFirst = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278360), GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnFirst = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278360), GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnFirst)
-            Me.columnSecond = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278364), GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnSecond = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278364), GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnSecond)
-            Me.columnThird = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(278368), GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnThird = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(278368), GetType(Byte()), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnThird)
         End Sub
         
@@ -1189,7 +1189,7 @@ Public Class BusinessSourceDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(278388)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(278388)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -1254,7 +1254,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.FirstColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278392), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278392), e)
                 End Try
             End Get
             Set
@@ -1268,7 +1268,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.SecondColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278396), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278396), e)
                 End Try
             End Get
             Set
@@ -1282,7 +1282,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.ThirdColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278400), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278400), e)
                 End Try
             End Get
             Set
@@ -1296,7 +1296,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.FourthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278404), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278404), e)
                 End Try
             End Get
             Set
@@ -1310,7 +1310,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.FifthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278408), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278408), e)
                 End Try
             End Get
             Set
@@ -1324,7 +1324,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.SixthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278412), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278412), e)
                 End Try
             End Get
             Set
@@ -1338,7 +1338,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.SeventhColumn),Long)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278416), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278416), e)
                 End Try
             End Get
             Set
@@ -1352,7 +1352,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.EighthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278420), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278420), e)
                 End Try
             End Get
             Set
@@ -1366,7 +1366,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.NinthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278424), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278424), e)
                 End Try
             End Get
             Set
@@ -1380,7 +1380,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.TenthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278428), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278428), e)
                 End Try
             End Get
             Set
@@ -1394,7 +1394,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.EleventhColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278432), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278432), e)
                 End Try
             End Get
             Set
@@ -1408,7 +1408,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.TwelfthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278436), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278436), e)
                 End Try
             End Get
             Set
@@ -1422,7 +1422,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.ThirteenthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278440), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278440), e)
                 End Try
             End Get
             Set
@@ -1436,7 +1436,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableItem.FourteenthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278444), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278444), e)
                 End Try
             End Get
             Set
@@ -1606,7 +1606,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableGroup.FirstColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278448), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278448), e)
                 End Try
             End Get
             Set
@@ -1620,7 +1620,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableGroup.SecondColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278452), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278452), e)
                 End Try
             End Get
             Set
@@ -1634,7 +1634,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableGroup.ThirdColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278456), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278456), e)
                 End Try
             End Get
             Set
@@ -1648,7 +1648,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableGroup.FourthColumn),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278460), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278460), e)
                 End Try
             End Get
             Set
@@ -1718,7 +1718,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableBinary.FirstColumn),Byte())
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278464), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278464), e)
                 End Try
             End Get
             Set
@@ -1732,7 +1732,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableBinary.SecondColumn),Byte())
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278468), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278468), e)
                 End Try
             End Get
             Set
@@ -1746,7 +1746,7 @@ Public Class BusinessSourceDataSet
                 Try 
                     Return CType(Me(Me.tableBinary.ThirdColumn),Byte())
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(278472), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(278472), e)
                 End Try
             End Get
             Set

@@ -290,11 +290,11 @@ Partial Public Class BusinessSourceForm
         End Try
     End Sub
 
-    Private Sub HandleFormActivated(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleFormActivated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
 
-    Private Sub HandleFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub HandleFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             ' Temporary files are looked for only when this setting is on.
             If AppState.IsCodeEnabled Then
@@ -323,7 +323,7 @@ Partial Public Class BusinessSourceForm
 
     End Sub
 
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim intResponse As Integer
         Dim strMessage As String = ""
         Try
@@ -356,7 +356,7 @@ Partial Public Class BusinessSourceForm
         End Try
     End Sub
 
-    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             '' Added to set icon
             Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon

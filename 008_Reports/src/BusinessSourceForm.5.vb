@@ -268,9 +268,9 @@ Partial Public Class BusinessSourceForm
     Private Sub OnCommissionApplyChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkIsCommissionApply.Click
         Try
             If chkIsCommissionApply.Checked = ButtonCheckState.Checked Then
-                ' When IsCommissionAllowed refuses, the box is put back to unchecked and the panel
+                ' When IsCodeAvailable refuses, the box is put back to unchecked and the panel
                 ' state is left unchanged.
-                If _currentAgent.IsCommissionAllowed(_agentId) = False Then
+                If _currentAgent.IsCodeAvailable(_agentId) = False Then
                     zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(119608), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     chkIsCommissionApply.Checked = ButtonCheckState.Unchecked
                     Exit Sub
@@ -289,9 +289,9 @@ Partial Public Class BusinessSourceForm
     Private Sub OnCreditApplyChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkIsCreditApply.Click
         Try
             If chkIsCreditApply.Checked = ButtonCheckState.Checked Then
-                ' When IsCreditAllowed refuses, the box is put back to unchecked and the panel
+                ' When IsNameAvailable refuses, the box is put back to unchecked and the panel
                 ' state is left unchanged.
-                If _currentAgent.IsCreditAllowed(_agentId) = False Then
+                If _currentAgent.IsNameAvailable(_agentId) = False Then
                     zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(119616), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     chkIsCreditApply.Checked = ButtonCheckState.Unchecked
                     Exit Sub

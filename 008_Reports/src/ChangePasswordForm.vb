@@ -141,7 +141,7 @@ Public Class ChangePasswordForm
 
             Dim result As ZALDETIAPaymentGateway.ASIPG.Result
             ' Expiry is counted 90 days from AppState.ReferenceDate, not from the machine clock.
-            result = alibiSec.ChangeUserPassword(STR_DatabaseName, STR_SubdirectoryName, AppState.ClientModuleId, txtOldPassword.Text, txtNewPassword.Text, DateAdd(DateInterval.Day, 90, AppState.ReferenceDate))
+            result = alibiSec.ChangeUserPassword(Language._ZZ164, Language._ZZ165, AppState.ClientModuleId, txtOldPassword.Text, txtNewPassword.Text, DateAdd(DateInterval.Day, 90, AppState.ReferenceDate))
 
             ' ErrorCode 0 is the only success; any other code leaves the dialog open for another
             ' try. Closing leaves DialogResult as Cancel because btnOk sets none.

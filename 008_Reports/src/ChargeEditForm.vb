@@ -671,113 +671,113 @@ Public Class ChargeEditForm
                 For intLoop = 0 To mdtbGSTOtherDesc.Rows.Count - 1
 
                     With objOtherCharges
-                        .Date(dtpChargeDate.Value.Date)
-                        .Code(cboChargeType.Text)
-                        .Notes(txtVoucherNo.Text)
-                        .Quantity(CInt(Val(mdtbGSTOtherDesc.Rows(intLoop)("Qty"))))
-                        .BasePrice(CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("Rate")), "##,##0.000")))
-                        .TaxRate(CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("Amount")), "##,##0.000")))
+                        .Date = dtpChargeDate.Value.Date
+                        .Code = cboChargeType.Text
+                        .Notes = txtVoucherNo.Text
+                        .Quantity = CInt(Val(mdtbGSTOtherDesc.Rows(intLoop)("Qty")))
+                        .BasePrice = CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("Rate")), "##,##0.000"))
+                        .TaxRate = CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("Amount")), "##,##0.000"))
 
                         ' Discount gets the same date-dependent percent that computeTaxAmount uses
                         ' for tax.
                         If dtpChargeDate.Value.Date = AppState.ReferenceDate Then
-                            .Discount(CDbl(Format(AppState.OutputAmount01, AppState.TempPath)))
+                            .Discount = CDbl(Format(AppState.OutputAmount01, AppState.TempPath))
                         ElseIf dtpChargeDate.Value.Date > AppState.ReferenceDate Then
-                            .Discount(CDbl(Format(AppState.OutputAmount02, AppState.TempPath)))
+                            .Discount = CDbl(Format(AppState.OutputAmount02, AppState.TempPath))
                         ElseIf dtpChargeDate.Value.Date < AppState.ReferenceDate Then
-                            .Discount(CDbl(Format(mdblTaxRate, AppState.TempPath)))
+                            .Discount = CDbl(Format(mdblTaxRate, AppState.TempPath))
                         End If
 
-                        .Surcharge(CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("TaxAmount")), "##,##0.000")))
+                        .Surcharge = CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("TaxAmount")), "##,##0.000"))
 
                         ' IsTaxed carries the repeat box and IsRounded the inverse of the tax box.
                         ' btnUpdate_Click maps them the same way, so change both together.
-                        .IsTaxed(IIf(chkReoccur.CheckState = CheckState.Checked, True, False))
-                        .IsRounded(IIf(chkTaxCount.CheckState = CheckState.Checked, False, True))
-                        .Balance(CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("NetAmount")), "##,##0.000")))
+                        .IsTaxed = IIf(chkReoccur.CheckState = CheckState.Checked, True, False)
+                        .IsRounded = IIf(chkTaxCount.CheckState = CheckState.Checked, False, True)
+                        .Balance = CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("NetAmount")), "##,##0.000"))
 
                         ' The remark stored per row comes from the schedule unless the remark box
                         ' was edited after the last quantity change. mstrRemark is captured in
                         ' QtyTextBox_TextChanged.
                         If mstrRemark = txtRemark.Text Then
-                            .Reference(CStr(mdtbGSTOtherDesc.Rows(intLoop)("Remark")))
+                            .Reference = CStr(mdtbGSTOtherDesc.Rows(intLoop)("Remark"))
                         Else
-                            .Reference(txtRemark.Text)
+                            .Reference = txtRemark.Text
                         End If
 
-                        .IsPaid(CBool(mdtbGSTOtherDesc.Rows(intLoop)("IsInclusive")))
+                        .IsPaid = CBool(mdtbGSTOtherDesc.Rows(intLoop)("IsInclusive"))
 
-                        .Units(mintOtherChargeID)
+                        .Units = mintOtherChargeID
 
                         ' Unit type 1, 2 or 3 goes to Kind with the unit's RegID as PeriodStart;
                         ' any other type is saved as 3. PeriodEnd carries mintUnitRegID, read in
                         ' cboUnitName_SelectedIndexChanged.
                         ctRow = CType(cboUnitName.Items(cboUnitName.SelectedIndex), UnitItem)
                         If ctRow.UnitType() = 1 Then
-                            .PeriodStart(ctRow.UnitId())
-                            .Kind(1)
+                            .PeriodStart = ctRow.UnitId()
+                            .Kind = 1
                         ElseIf ctRow.UnitType() = 2 Then
-                            .PeriodStart(ctRow.UnitId())
-                            .Kind(2)
+                            .PeriodStart = ctRow.UnitId()
+                            .Kind = 2
                         Else
-                            .PeriodStart(ctRow.UnitId())
-                            .Kind(3)
+                            .PeriodStart = ctRow.UnitId()
+                            .Kind = 3
                         End If
 
-                        .PeriodEnd(mintUnitRegID)
-                        .Flagged(False)
-                        .Comment(mstrQuery)
+                        .PeriodEnd = mintUnitRegID
+                        .Flagged = False
+                        .Comment = mstrQuery
                     End With
                     objOtherCharges.Save()
                 Next intLoop
             Else
 
                 With objOtherCharges
-                    .Date(dtpChargeDate.Value.Date)
-                    .Code(cboChargeType.Text)
-                    .Notes(txtVoucherNo.Text)
-                    .Quantity(CInt(Val(QtyTextBox.Text)))
-                    .BasePrice(CDbl(Format(Val(txtRate.Text), "##,##0.000")))
-                    .TaxRate(CDbl(Format(Val(txtAmount.Text), "##,##0.000")))
+                    .Date = dtpChargeDate.Value.Date
+                    .Code = cboChargeType.Text
+                    .Notes = txtVoucherNo.Text
+                    .Quantity = CInt(Val(QtyTextBox.Text))
+                    .BasePrice = CDbl(Format(Val(txtRate.Text), "##,##0.000"))
+                    .TaxRate = CDbl(Format(Val(txtAmount.Text), "##,##0.000"))
 
                     If dtpChargeDate.Value.Date = AppState.ReferenceDate Then
-                        .Discount(CDbl(Format(AppState.OutputAmount01, AppState.TempPath)))
+                        .Discount = CDbl(Format(AppState.OutputAmount01, AppState.TempPath))
                     ElseIf dtpChargeDate.Value.Date > AppState.ReferenceDate Then
-                        .Discount(CDbl(Format(AppState.OutputAmount02, AppState.TempPath)))
+                        .Discount = CDbl(Format(AppState.OutputAmount02, AppState.TempPath))
                     ElseIf dtpChargeDate.Value.Date < AppState.ReferenceDate Then
-                        .Discount(CDbl(Format(mdblTaxRate, AppState.TempPath)))
+                        .Discount = CDbl(Format(mdblTaxRate, AppState.TempPath))
                     End If
 
-                    .Surcharge(CDbl(Format(Val(txtTaxAmount.Text), "##,##0.000")))
-                    .IsTaxed(IIf(chkReoccur.CheckState = CheckState.Checked, True, False))
-                    .IsRounded(IIf(chkTaxCount.CheckState = CheckState.Checked, False, True))
-                    .Balance(CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath)))
+                    .Surcharge = CDbl(Format(Val(txtTaxAmount.Text), "##,##0.000"))
+                    .IsTaxed = IIf(chkReoccur.CheckState = CheckState.Checked, True, False)
+                    .IsRounded = IIf(chkTaxCount.CheckState = CheckState.Checked, False, True)
+                    .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath))
 
                     ' Same remark rule as in the loop above. Rows(0) requires mdtbGSTOtherDesc to
                     ' hold at least one row, as filled by the schedule call in computeTaxAmount.
                     If mstrRemark = txtRemark.Text Then
-                        .Reference(CStr(mdtbGSTOtherDesc.Rows(0)("Remark")))
+                        .Reference = CStr(mdtbGSTOtherDesc.Rows(0)("Remark"))
                     Else
-                        .Reference(txtRemark.Text)
+                        .Reference = txtRemark.Text
                     End If
-                    .IsPaid(CBool(mdtbGSTOtherDesc.Rows(0)("IsInclusive")))
-                    .Units(mintOtherChargeID)
+                    .IsPaid = CBool(mdtbGSTOtherDesc.Rows(0)("IsInclusive"))
+                    .Units = mintOtherChargeID
 
                     ctRow = CType(cboUnitName.Items(cboUnitName.SelectedIndex), UnitItem)
                     If ctRow.UnitType() = 1 Then
-                        .PeriodStart(ctRow.UnitId())
-                        .Kind(1)
+                        .PeriodStart = ctRow.UnitId()
+                        .Kind = 1
                     ElseIf ctRow.UnitType() = 2 Then
-                        .PeriodStart(ctRow.UnitId())
-                        .Kind(2)
+                        .PeriodStart = ctRow.UnitId()
+                        .Kind = 2
                     Else
-                        .PeriodStart(ctRow.UnitId())
-                        .Kind(3)
+                        .PeriodStart = ctRow.UnitId()
+                        .Kind = 3
                     End If
 
-                    .PeriodEnd(mintUnitRegID)
-                    .Flagged(False)
-                    .Comment(mstrQuery)
+                    .PeriodEnd = mintUnitRegID
+                    .Flagged = False
+                    .Comment = mstrQuery
                 End With
                 objOtherCharges.Save()
             End If
@@ -1114,41 +1114,41 @@ Public Class ChargeEditForm
             ' The keys come from columns 19 to 22 of the selected row. The unit, charge type and
             ' amounts come from the entry fields, which may differ from that row.
             With objOtherCharges
-                .Level2(CInt(dgOtherCharges.SelectedRows(0).Cells(20).Value))
-                .Level3(CInt(dgOtherCharges.SelectedRows(0).Cells(21).Value))
-                .Level1(CInt(dgOtherCharges.SelectedRows(0).Cells(19).Value))
-                .Sequence(CInt(dgOtherCharges.SelectedRows(0).Cells(22).Value))
+                .Level2 = CInt(dgOtherCharges.SelectedRows(0).Cells(20).Value)
+                .Level3 = CInt(dgOtherCharges.SelectedRows(0).Cells(21).Value)
+                .Level1 = CInt(dgOtherCharges.SelectedRows(0).Cells(19).Value)
+                .Sequence = CInt(dgOtherCharges.SelectedRows(0).Cells(22).Value)
 
                 dr = CType(cboUnitName.Items(cboUnitName.SelectedIndex), UnitItem)
                 If dr.UnitType() = 1 Then
-                    .PeriodStart(dr.UnitId())
-                    .Kind(1)
+                    .PeriodStart = dr.UnitId()
+                    .Kind = 1
                 ElseIf dr.UnitType() = 2 Then
-                    .PeriodStart(dr.UnitId())
-                    .Kind(2)
+                    .PeriodStart = dr.UnitId()
+                    .Kind = 2
                 Else
-                    .PeriodStart(dr.UnitId())
-                    .Kind(3)
+                    .PeriodStart = dr.UnitId()
+                    .Kind = 3
                 End If
 
-                .PeriodEnd(mintUnitRegID)
-                .Units(mintOtherChargeID)
-                .Code(cboChargeType.Text)
-                .Quantity(CInt(Val(QtyTextBox.Text)))
-                .BasePrice(CDbl(Format(Val(txtRate.Text), "##,##0.000")))
-                .TaxRate(CDbl(Format(Val(txtAmount.Text), "##,##0.000")))
-                .Discount(CDbl(Format(mdblTaxRate, AppState.TempPath)))
-                .Surcharge(CDbl(Format(Val(txtTaxAmount.Text), "##,##0.000")))
-                .Date(dtpChargeDate.Value.Date)
+                .PeriodEnd = mintUnitRegID
+                .Units = mintOtherChargeID
+                .Code = cboChargeType.Text
+                .Quantity = CInt(Val(QtyTextBox.Text))
+                .BasePrice = CDbl(Format(Val(txtRate.Text), "##,##0.000"))
+                .TaxRate = CDbl(Format(Val(txtAmount.Text), "##,##0.000"))
+                .Discount = CDbl(Format(mdblTaxRate, AppState.TempPath))
+                .Surcharge = CDbl(Format(Val(txtTaxAmount.Text), "##,##0.000"))
+                .Date = dtpChargeDate.Value.Date
 
-                .Notes(txtVoucherNo.Text)
-                .IsTaxed(IIf(chkReoccur.CheckState = CheckState.Checked, True, False))
-                .Flagged(False)
-                .IsRounded(IIf(chkTaxCount.CheckState = CheckState.Checked, False, True))
-                .Balance(CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath)))
+                .Notes = txtVoucherNo.Text
+                .IsTaxed = IIf(chkReoccur.CheckState = CheckState.Checked, True, False)
+                .Flagged = False
+                .IsRounded = IIf(chkTaxCount.CheckState = CheckState.Checked, False, True)
+                .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath))
 
-                .Reference(txtRemark.Text)
-                .Comment(mstrQuery)
+                .Reference = txtRemark.Text
+                .Comment = mstrQuery
                 objOtherCharges.SaveSummary()
             End With
 
@@ -1241,7 +1241,7 @@ Public Class ChargeEditForm
         End Try
     End Sub
 
-    Private Sub dtChargeDate_Leave(ByVal pobjSender As System.Object, ByVal pobjEventArgs As System.EventArgs)
+    Private Sub dtChargeDate_Leave(ByVal pobjSender As System.Object, ByVal pobjEventArgs As System.EventArgs) Handles dtpChargeDate.Leave
 
         Try
 

@@ -244,8 +244,8 @@ Public Class ChartReportForm
 
                 .BackColorFixed = AppState.BackColorPrimary
                 .BackColorFixedSel = AppState.BackColorSecondary
-                .GridColor = AppState.GridLineColor
-                .CellBorderColorFixed = AppState.CellBorderColor
+                .GridColor = AppState.BorderColorPrimary
+                .CellBorderColorFixed = AppState.BorderColorSecondary
 
                 .Cell(1, 1).Text = AppState.ReportHeader
                 .Cell(2, 1).Text = AppState.CurrentUser

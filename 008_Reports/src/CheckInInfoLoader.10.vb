@@ -455,7 +455,7 @@ Partial Public Class CheckInInfoLoader
                                     Call parameters.Add(Resources2.StringTable.GetString2(91504), code)
                                     Call parameters.Add(Resources2.StringTable.GetString2(91508), filterId)
                                     Call parameters.Add(Resources2.StringTable.GetString2(91512), DateFormatting.FormatDate(startDate.AddDays(1), False, True, True))
-                                    Call parameters.Add(Resources2.StringTable.GetString2(91516), CStr(Val(Format(scheduleAmount * get_Balance() / 100, Resources2.StringTable.GetString2(91520)))))
+                                    Call parameters.Add(Resources2.StringTable.GetString2(91516), CStr(Val(Format(scheduleAmount * Balance / 100, Resources2.StringTable.GetString2(91520)))))
                                     Call DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
                                     Hosting.MyServices.Forms.GetMainForm().RefreshPending = True
                                 End If

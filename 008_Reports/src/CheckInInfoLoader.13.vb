@@ -57,8 +57,8 @@ Partial Public Class CheckInInfoLoader
 
             ' Formatted once and kept in AppState. Later calls reuse it until the text is
             ' emptied again.
-            If AppState.LastBusinessDateText = "" Then
-                AppState.LastBusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+            If AppState.BusinessDateText = "" Then
+                AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
             End If
 
             Do
@@ -77,7 +77,7 @@ Partial Public Class CheckInInfoLoader
                         .Clear()
                         .AddWithValue(Resources2.StringTable.GetString2(92692), DateFormatting.FormatDate(CStr(vStartNo), False, True, True))
                         .AddWithValue(Resources2.StringTable.GetString2(92696), DateFormatting.FormatDate(CStr(vEndNo), False, True, True))
-                        .AddWithValue(Resources2.StringTable.GetString2(92700), AppState.LastBusinessDateText)
+                        .AddWithValue(Resources2.StringTable.GetString2(92700), AppState.BusinessDateText)
                         .AddWithValue(Resources2.StringTable.GetString2(92704), intAdults)
                         If intFilterID > 0 Then
                             .AddWithValue(Resources2.StringTable.GetString2(92708), intFilterID)
@@ -131,7 +131,7 @@ Partial Public Class CheckInInfoLoader
                     .Connection = AppState.DbConnection
                     With .Parameters
                         .Clear()
-                        .AddWithValue(Resources2.StringTable.GetString2(92736), AppState.LastBusinessDateText)
+                        .AddWithValue(Resources2.StringTable.GetString2(92736), AppState.BusinessDateText)
                     End With
 
                     dr = .ExecuteReader
@@ -146,7 +146,7 @@ Partial Public Class CheckInInfoLoader
 
         Catch ex As Exception
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(92740), ex.Message, _
-                                 Resources2.StringTable.GetString2(92744) & AppState.LastBusinessDateText & _
+                                 Resources2.StringTable.GetString2(92744) & AppState.BusinessDateText & _
                                  Resources2.StringTable.GetString2(92748) & vStartNo.Date & _
                                  Resources2.StringTable.GetString2(92752) & vEndNo)
 

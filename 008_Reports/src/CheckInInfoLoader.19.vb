@@ -224,7 +224,7 @@ Partial Public Class CheckInInfoLoader
                 If parentNumber <> 0 Then
 
                     ' Applied before the two updates, which run in this order.
-                    set_Discount(discount)
+                    Me.Discount = discount
 
                     sql = StringTable.GetString2(96072)
 

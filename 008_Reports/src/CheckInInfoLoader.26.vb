@@ -216,7 +216,7 @@ Partial Public Class CheckInInfoLoader
         Dim strSQL As String = ""
         Try
             strSQL = Resources2.StringTable.GetString2(99516) & pintActivityReportID & Resources2.StringTable.GetString2(99520) & pstrSampleFormID & Resources2.StringTable.GetString2(99524)
-            frmMain.WordOpener = True
+            My.Forms.MainForm.WordOpener = True
             DatabaseModule.ExecuteCommand(strSQL)
 
         Catch ex As Exception

@@ -419,7 +419,7 @@ Public Class CheckInRecorder
                         Else
                             omRechState.InvokeExternalWithDates(CInt(Val(dicCheckInInfo(1))), CInt(Val(dicCheckInInfo(89))), CInt(Val(dicCheckInInfo(90))), CDate(DateFormatting.FormatDateRange(dtTimeWentOut.Date, dtTimeGone)), CDate(DateFormatting.FormatDateRange(dtTimeCame.Date, dtTimeBack)), 0, Val(dicCheckInInfo(112)), Val(dicCheckInInfo(111)), bShowHTML, False, CBool(dicCheckInInfo(157)), False, True, 1)
                         End If
-                        frmEmailNotification = Nothing
+                        omRechState = Nothing
                 End Select
 
                 ' Mail is sent only when the file named by the template number from key 1 exists.

@@ -185,11 +185,11 @@ Partial Public Class CheckOutFolioForm
 
 #Region "Forms Handler"
 
-    Private Sub BringFormToFront(sender As Object, e As EventArgs)
+    Private Sub BringFormToFront(sender As Object, e As EventArgs) Handles Me.Activated
         BringToFront()
     End Sub
 
-    Private Sub HandleFormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub HandleFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Try
             ' This runs before the references below are cleared, since it needs _authorizer. If it
             ' throws, the Catch skips the clearing and AlertCounter is not reset.
@@ -205,7 +205,7 @@ Partial Public Class CheckOutFolioForm
         End Try
     End Sub
 
-    Private Sub HandleFormLoad(sender As Object, e As EventArgs)
+    Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' _isLoaded stays False until all four grids are built. If any step throws, it remains
             ' False.

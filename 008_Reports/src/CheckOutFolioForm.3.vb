@@ -23,7 +23,7 @@ Partial Public Class CheckOutFolioForm
             ' format sorts like the date itself. With ReferenceDate on the 10th, an out date of
             ' the 11th passes and the 12th is refused.
             If DateFormatting.FormatDate(dtpOutDate.Value, False, True, True) > DateFormatting.FormatDate(DateAdd(DateInterval.Day, 1, AppState.ReferenceDate.Date), False, True, True) Then
-                calriLia.Show(MessageCatalog.GetMessage(297, ResourceStrings.StringTable.GetString2(127268)), AppState.AppTitle, MessageBoxIcon.Stop)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(297, ResourceStrings.StringTable.GetString2(127268)), AppState.AppTitle, MessageBoxIcon.Stop)
                 dtpOutDate.Focus()
                 Exit Sub
             End If
@@ -66,7 +66,7 @@ Partial Public Class CheckOutFolioForm
 
                     lc_Msg2 = Replace(ResourceStrings.StringTable.GetString2(127272), ResourceStrings.StringTable.GetString2(127276), LCase(AppState.MessageTokenOne))
 
-                    calriLia.Show(lc_Msg2, AppState.AppTitle, MessageBoxIcon.Stop)
+                    zaldetiaMsgBox.Show(lc_Msg2, AppState.AppTitle, MessageBoxIcon.Stop)
                     Exit Sub
                 End If
             End If
@@ -80,7 +80,7 @@ Partial Public Class CheckOutFolioForm
                     Dim msg As String = ""
 
                     msg = ResourceStrings.StringTable.GetString2(127284)
-                    lc_Reply = calriLia.Show(msg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+                    lc_Reply = zaldetiaMsgBox.Show(msg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                     If (lc_Reply = Windows.Forms.DialogResult.No) Then
                         Exit Sub
                     End If
@@ -151,7 +151,7 @@ Partial Public Class CheckOutFolioForm
 
                 Call OpenReport(_fieldValues.Item(1))
 
-                If AppState.CodeGroup <> "" Then calriLia.Show(AppState.CodeGroup, AppState.AppTitle, MessageBoxIcon.Stop)
+                If AppState.CodeGroup <> "" Then zaldetiaMsgBox.Show(AppState.CodeGroup, AppState.AppTitle, MessageBoxIcon.Stop)
 
                 'If Show Rental Agreeement
                 If AppState.IsLogEnabled Then
@@ -197,7 +197,7 @@ Partial Public Class CheckOutFolioForm
             If DatabaseModule.QueryHasRows(lc_File) Then
 
 
-                If calriLia.Show(ResourceStrings.StringTable.GetString2(127332) & AppState.MessageTokenOne & ResourceStrings.StringTable.GetString2(127336) & AppState.AppName & ResourceStrings.StringTable.GetString2(127340) & AppState.AppName & ResourceStrings.StringTable.GetString2(127344) & AppState.MessageTokenOne & ResourceStrings.StringTable.GetString2(127348) & AppState.AppName & ResourceStrings.StringTable.GetString2(127352), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(127332) & AppState.MessageTokenOne & ResourceStrings.StringTable.GetString2(127336) & AppState.AppName & ResourceStrings.StringTable.GetString2(127340) & AppState.AppName & ResourceStrings.StringTable.GetString2(127344) & AppState.MessageTokenOne & ResourceStrings.StringTable.GetString2(127348) & AppState.AppName & ResourceStrings.StringTable.GetString2(127352), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                     obj = New UnitSelectionForm2
                     obj.PendingCount = lc_ResNo
                     obj.ShowDialog()
@@ -232,8 +232,8 @@ Partial Public Class CheckOutFolioForm
         Dim lM_ActualValue As Double = 0
         Dim lc_ResNo As Integer
         Dim lc_Row, lc_Status As Integer
-        Dim lc_Gateway As MineVan.QUATAZA
-        Dim lc_Payment As MineVan.QUATAZA.PaymentIDResponse
+        Dim lc_Gateway As ZALDETIAPaymentGateway.ASIPG
+        Dim lc_Payment As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Dim lc_OutDate As String = ""
         Dim lc_CardNo As String = ""
         Dim x, y, z, w, v As Integer
@@ -313,7 +313,7 @@ Partial Public Class CheckOutFolioForm
                     Call _folioData.ShowReportGrid(dg, lc_ResNo)
 
                     ' One gateway instance serves all rows of this load.
-                    lc_Gateway = New MineVan.QUATAZA(AppState.DatabaseType, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+                    lc_Gateway = New ZALDETIAPaymentGateway.ASIPG(AppState.DatabaseType, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
                     For lc_Row = 0 To dg.Rows.Count - 1
                         lc_CardNo = ""
@@ -556,7 +556,7 @@ Partial Public Class CheckOutFolioForm
                 End If
 
                 If CheckDepositMismatch = True Then
-                    Call calriLia.Show(MessageCatalog.GetMessage(299, ResourceStrings.StringTable.GetString2(127428)) & ResourceStrings.StringTable.GetString2(127432) & MessageCatalog.GetMessage(300, ResourceStrings.StringTable.GetString2(127436)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                    Call zaldetiaMsgBox.Show(MessageCatalog.GetMessage(299, ResourceStrings.StringTable.GetString2(127428)) & ResourceStrings.StringTable.GetString2(127432) & MessageCatalog.GetMessage(300, ResourceStrings.StringTable.GetString2(127436)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 End If
 
                 Return CheckDepositMismatch
@@ -634,8 +634,8 @@ Partial Public Class CheckOutFolioForm
             If System.IO.File.Exists(lc_File) Then
                 Call BuildReportValues(lc_ResNo)
 
-                Dim obj As NewCardForm
-                obj = New NewCardForm
+                Dim obj As NewCardDialog
+                obj = New NewCardDialog
                 Call obj.ShowCard(PageNames)
                 obj = Nothing
 

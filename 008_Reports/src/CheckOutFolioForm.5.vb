@@ -45,7 +45,7 @@ Partial Public Class CheckOutFolioForm
             End If
 
             objReport = New ReportBuilder
-            objReport.dwp(pintFolioId)
+            objReport.PrimaryId = pintFolioId
             DtReport = objReport.BuildReport()
             ' These fields are refreshed before the Nothing check, so they change even when
             ' BuildReport returns no table.

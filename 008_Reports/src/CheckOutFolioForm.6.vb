@@ -354,9 +354,9 @@ Partial Public Class CheckOutFolioForm
             ' Indexes 0 and 1 differ only in the fourth argument of the print call. Index 2 emails
             ' through the ReservationForm default instance.
             If kcmFolio.SelectedIndex = 0 Then
-                _reportPrinter.PrintFolio(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), True, False, 1)
+                _reportPrinter.InvokeExternalSecondary(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), True, False, 1)
             ElseIf kcmFolio.SelectedIndex = 1 Then
-                _reportPrinter.PrintFolio(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), False, False, 1)
+                _reportPrinter.InvokeExternalSecondary(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), False, False, 1)
             ElseIf kcmFolio.SelectedIndex = 2 Then
                 fncFolio = New CheckInInfoLoader
                 Dim fncProps As ReservationForm = My.Forms.ReservationForm
@@ -392,9 +392,9 @@ Partial Public Class CheckOutFolioForm
 
         Try
             If kcmFolio1.SelectedIndex = 0 Then
-                _reportPrinter.PrintGuestFolio(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), True, False, 1)
+                _reportPrinter.InvokeExternalPrimary(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), True, False, 1)
             ElseIf kcmFolio1.SelectedIndex = 1 Then
-                _reportPrinter.PrintGuestFolio(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), False, False, 1)
+                _reportPrinter.InvokeExternalPrimary(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), False, False, 1)
             ElseIf kcmFolio1.SelectedIndex = 2 Then
                 fncFolio = New CheckInInfoLoader
 
@@ -431,17 +431,17 @@ Partial Public Class CheckOutFolioForm
                 ' combined into a string and parsed back with CDate, which follows the current
                 ' culture.
                 If _isDateMode = False Then
-                    _reportPrinter.PrintFolioByDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), dtpInDate.Value.Date, dtpOutDate.Value.Date, _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), True, False, 1)
+                    _reportPrinter.InvokeExternalWithDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), dtpInDate.Value.Date, dtpOutDate.Value.Date, _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), True, False, 1)
                 Else
-                    _reportPrinter.PrintFolioByDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), True, False, 1)
+                    _reportPrinter.InvokeExternalWithDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), True, False, 1)
                 End If
 
             ElseIf kcmFolio2.SelectedIndex = 1 Then
 
                 If _isDateMode = False Then
-                    _reportPrinter.PrintFolioByDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), dtpInDate.Value.Date, dtpOutDate.Value.Date, _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), False, False, 1)
+                    _reportPrinter.InvokeExternalWithDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), dtpInDate.Value.Date, dtpOutDate.Value.Date, _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), False, False, 1)
                 Else
-                    _reportPrinter.PrintFolioByDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), False, False, 1)
+                    _reportPrinter.InvokeExternalWithDates(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, CBool(_fieldValues(157)), False, False, 1)
                 End If
 
             ElseIf kcmFolio2.SelectedIndex = 2 Then
@@ -491,9 +491,9 @@ Partial Public Class CheckOutFolioForm
             End If
 
             If kcmBusinessSourceFolio.SelectedIndex = 0 Then
-                _reportPrinter.PrintBusinessSourceFolio(CInt(_fieldValues(1)), 0, 0, True, False, 1)
+                _reportPrinter.SubmitSingleItem(CInt(_fieldValues(1)), 0, 0, True, False, 1)
             ElseIf kcmBusinessSourceFolio.SelectedIndex = 1 Then
-                _reportPrinter.PrintBusinessSourceFolio(CInt(_fieldValues(1)), 0, 0, False, False, 1)
+                _reportPrinter.SubmitSingleItem(CInt(_fieldValues(1)), 0, 0, False, False, 1)
             ElseIf kcmBusinessSourceFolio.SelectedIndex = 2 Then
                 Dim fncProps As ReservationForm = My.Forms.ReservationForm
 

@@ -3,7 +3,7 @@ Imports ELTETIX.Libraries.Enumerations
 Imports Reports.AppState
 Imports Reports.SalesHelpers
 Imports Reports.DatabaseModule
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 ''' <summary>
 ''' This class handles sign-in, loads each user's settings, records sessions, and enforces licence

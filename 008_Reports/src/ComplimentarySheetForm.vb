@@ -79,8 +79,8 @@ Public Class ComplimentarySheetForm
         Try
 
             objRent = New StatementReport
-            objRent.SetFromDate(dtpFromDate.Value)
-            objRent.SetToDate(dtpToDate.Value)
+            objRent.StartDate = dtpFromDate.Value
+            objRent.EndDate = dtpToDate.Value
             objRent.Render(flxComplimentarySheet)
 
         Catch ex As Exception

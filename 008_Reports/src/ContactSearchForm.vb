@@ -75,7 +75,7 @@ Public Class ContactSearchForm
             ' Carica dati nel datagrid
             LoadData()
             If dgList.RowCount = 0 Then
-                calriLia.Show(MessageCatalog.Translate(307, Resources2.StringTable.GetString2(130452)), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.Translate(307, Resources2.StringTable.GetString2(130452)), AppState.AppTitle, MessageBoxIcon.Information)
             End If
             Return
         Catch Excp As Exception
@@ -250,8 +250,8 @@ Public Class ContactSearchForm
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
             ' Apre maschera Contatti
-            My.Forms.ContactForm.SetMode(0)
-            My.Forms.ContactForm.LoadSubWindow(Resources2.StringTable.GetString2(130440), -1, -1, -1, -1, -1, -1, -1)
+            My.Forms.ContactForm.SetSaveCloseMode(0)
+            My.Forms.ContactForm.ShowForRecord(-1)
             My.Forms.ContactForm = Nothing
 
             LoadData()
@@ -269,8 +269,8 @@ Public Class ContactSearchForm
             lDocH = CType(dgList.SelectedRows(0).Cells(DGC_DOCUMENT_NO).Value.ToString, Integer)
 
             ' Apre maschera Contatti
-            My.Forms.ContactForm.SetMode(1)
-            My.Forms.ContactForm.LoadSubWindow(Resources2.StringTable.GetString2(130672), -1, lDocH, -1, -1, -1, -1, -1)
+            My.Forms.ContactForm.SetSaveCloseMode(1)
+            My.Forms.ContactForm.ShowForRecord(lDocH)
             My.Forms.ContactForm = Nothing
 
             LoadData()
@@ -302,11 +302,11 @@ Public Class ContactSearchForm
         Try
             ' Verifica sia stata effettiva scelta
             If SalesHelpers.CountCheckedRows(dgList) = 0 Then
-                calriLia.Show(MessageCatalog.Translate(107, Resources2.StringTable.GetString2(130680)), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.Translate(107, Resources2.StringTable.GetString2(130680)), AppState.AppTitle, MessageBoxIcon.Information)
                 Exit Sub
             End If
             ' Chiedi conferma
-            If calriLia.Show(Resources2.StringTable.GetString2(130684), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
+            If zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(130684), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
             ' Legge numeri documento selezionati
@@ -414,7 +414,7 @@ Public Class ContactSearchForm
 
 
             If Not oEmail.isEmailAddressValid(txtEmail.Text.ToString.Trim) Then
-                calriLia.Show(MessageCatalog.Translate(225, Resources2.StringTable.GetString2(130768)), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.Translate(225, Resources2.StringTable.GetString2(130768)), AppState.AppTitle, MessageBoxIcon.Information)
                 e.Cancel = True
             End If
 

@@ -12,7 +12,7 @@ Public Class CrsRequestService
 
         Dim ThisTable As DataTable
         Dim TUT As ELTETIX.Libraries.UnitTypeInventory
-        Dim ATMFE As ELTETIX.Libraries.CRS
+        Dim ATMFE As ELTETIX.Libraries.InventoryRequests
 
         Try
             ' Build Dates - Datasource Table
@@ -29,7 +29,7 @@ Public Class CrsRequestService
             TUT = Nothing
 
             If AppSettings.CrsEnabled Then
-                ATMFE = New ELTETIX.Libraries.CRS
+                ATMFE = New ELTETIX.Libraries.InventoryRequests
                 With ATMFE
                     .ApplicationName = AppState.AppTitle
                     .DatabaseConnection = AppState.DbConnection
@@ -58,11 +58,11 @@ Public Class CrsRequestService
         If toDate < AppState.ReferenceDate Then Exit Sub
         If fromDate < AppState.ReferenceDate Then fromDate = AppState.ReferenceDate
 
-        Dim ATMFE As ELTETIX.Libraries.CRS
+        Dim ATMFE As ELTETIX.Libraries.InventoryRequests
 
         Try
             If AppSettings.CrsEnabled Then
-                ATMFE = New ELTETIX.Libraries.CRS
+                ATMFE = New ELTETIX.Libraries.InventoryRequests
                 With ATMFE
                     .ApplicationName = AppState.AppTitle
                     .DatabaseConnection = AppState.DbConnection
@@ -83,11 +83,11 @@ Public Class CrsRequestService
         If toDate < AppState.ReferenceDate Then Exit Sub
         If fromDate < AppState.ReferenceDate Then fromDate = AppState.ReferenceDate
 
-        Dim ATMFE As ELTETIX.Libraries.CRS
+        Dim ATMFE As ELTETIX.Libraries.InventoryRequests
 
         Try
             If AppSettings.CrsEnabled Then
-                ATMFE = New ELTETIX.Libraries.CRS
+                ATMFE = New ELTETIX.Libraries.InventoryRequests
                 With ATMFE
                     .ApplicationName = AppState.AppTitle
                     .DatabaseConnection = AppState.DbConnection

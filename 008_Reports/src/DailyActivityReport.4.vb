@@ -107,8 +107,8 @@ Partial Public Class DailyActivityReport
 
                     .BackColorFixed = AppState.BackColorPrimary
                     .BackColorFixedSel = AppState.BackColorSecondary
-                    .GridColor = AppState.GridLineColor
-                    .CellBorderColorFixed = AppState.FixedBorderColor
+                    .GridColor = AppState.BorderColorPrimary
+                    .CellBorderColorFixed = AppState.BorderColorSecondary
 
                     With .Row(0)
                         .Height = 45
@@ -548,8 +548,8 @@ Partial Public Class DailyActivityReport
 
                     .BackColorFixed = AppState.BackColorPrimary
                     .BackColorFixedSel = AppState.BackColorSecondary
-                    .GridColor = AppState.GridLineColor
-                    .CellBorderColorFixed = AppState.FixedBorderColor
+                    .GridColor = AppState.BorderColorPrimary
+                    .CellBorderColorFixed = AppState.BorderColorSecondary
 
                     With .Row(0)
                         .Height = 45

@@ -250,8 +250,8 @@ NextItem:
 
             pobjGrid.BackColorFixed = AppState.BackColorPrimary
             pobjGrid.BackColorFixedSel = AppState.BackColorSecondary
-            pobjGrid.GridColor = AppState.GridLineColor
-            pobjGrid.CellBorderColorFixed = AppState.FixedCellBorderColor
+            pobjGrid.GridColor = AppState.BorderColorPrimary
+            pobjGrid.CellBorderColorFixed = AppState.BorderColorSecondary
 
             ' This runs before any data row exists; LoadGrid calls it again once rows are added,
             ' since the width depends on the visible row count.
@@ -556,10 +556,10 @@ NextItem:
                 ' A value of 0 makes the whole grid read-only and disables the range rate button
                 ' on the main form.
                 pobjGrid.Locked = True
-                CType(My.Forms.frmMain.btnRangeRateOperation, ComponentFactory.Krypton.Toolkit.ButtonSpecAny).Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.False
+                CType(My.Forms.TapeChartForm.btnRangeRateOperation, ComponentFactory.Krypton.Toolkit.ButtonSpecAny).Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.False
             Else
                 pobjGrid.Locked = False
-                CType(My.Forms.frmMain.btnRangeRateOperation, ComponentFactory.Krypton.Toolkit.ButtonSpecAny).Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.True
+                CType(My.Forms.TapeChartForm.btnRangeRateOperation, ComponentFactory.Krypton.Toolkit.ButtonSpecAny).Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.True
             End If
 
         Catch ex As Exception

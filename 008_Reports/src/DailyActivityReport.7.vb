@@ -259,15 +259,15 @@ Partial Public Class DailyActivityReport
                     ElseIf i = LevelDifference - 1 Then
                         ' This is the elbow into the current node. It continues to the bottom
                         ' only when a sibling follows.
-                        e.Graphics.DrawLine(dPen, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top - 1, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top + (e.Bounds.Height / 2))
+                        e.Graphics.DrawLine(dPen, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top - 1, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top + (e.Bounds.Height \ 2))
                         If currdj.GetNextSibling() IsNot Nothing Then
-                            e.Graphics.DrawLine(dPen, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top + (e.Bounds.Height / 2), e.Bounds.Left + 6 + (10 * i), e.Bounds.Bottom + 1)
+                            e.Graphics.DrawLine(dPen, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top + (e.Bounds.Height \ 2), e.Bounds.Left + 6 + (10 * i), e.Bounds.Bottom + 1)
                         End If
                     ElseIf i = LevelDifference AndAlso currdj.GetVisibleCount() > 1 Then
-                        e.Graphics.DrawLine(dPen, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top + (e.Bounds.Height / 2), e.Bounds.Left + 6 + (10 * i), e.Bounds.Bottom + 1)
+                        e.Graphics.DrawLine(dPen, e.Bounds.Left + 6 + (10 * i), e.Bounds.Top + (e.Bounds.Height \ 2), e.Bounds.Left + 6 + (10 * i), e.Bounds.Bottom + 1)
                     End If
                     If LevelDifference > 0 Then
-                        e.Graphics.DrawLine(dPen, e.Bounds.Left - 4 + (10 * LevelDifference), e.Bounds.Top + (e.Bounds.Height / 2), e.Bounds.Left + 6 + (10 * LevelDifference), e.Bounds.Top + (e.Bounds.Height / 2))
+                        e.Graphics.DrawLine(dPen, e.Bounds.Left - 4 + (10 * LevelDifference), e.Bounds.Top + (e.Bounds.Height \ 2), e.Bounds.Left + 6 + (10 * LevelDifference), e.Bounds.Top + (e.Bounds.Height \ 2))
                     End If
                 Next
                 dPen.Dispose()

@@ -242,8 +242,8 @@ Partial Public Class DailyActivityReport
                 If Not Me._refreshOnly Then
                     ctrl.BackColorFixed = AppState.BackColorPrimary
                     ctrl.BackColorFixedSel = AppState.BackColorSecondary
-                    ctrl.GridColor = AppState.GridLineColor
-                    ctrl.CellBorderColorFixed = AppState.FixedCellBorderColor
+                    ctrl.GridColor = AppState.BorderColorPrimary
+                    ctrl.CellBorderColorFixed = AppState.BorderColorSecondary
                     ctrl.Range(0, 0, (ctrl.Rows - 1), (ctrl.Cols - 1)).ClearAll()
                     ' LoadGridRows has to run before BuildDateHeader. It sets the row count and
                     ' the width of column 0, and the header width calculation reads that width.

@@ -1,5 +1,5 @@
 Imports ELTETIX.Libraries.Enumerations
-Imports MineVan
+Imports ZALDETIAPaymentGateway
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.Windows.Forms
@@ -23,7 +23,7 @@ Public Class DailyPaymentReportForm
     Private reportViewer As CrystalReportViewer = New CrystalReportViewer
     Private controller As ReportController
     Private totalAmount As Double
-    Private transactions As List(Of QUATAZA.TransactionInfoResponse)
+    Private transactions As List(Of ASIPG.TransactionInfoResponse)
     Private authorizations As Dictionary(Of Integer, String)
 
     Private type6Total As Double = 0
@@ -53,13 +53,13 @@ Public Class DailyPaymentReportForm
         Dim sql As String = ""
         Dim row As DataRow = Nothing
         Dim command As SqlCommand = Nothing, reader As SqlDataReader = Nothing, paymentIds As String = ""
-        Dim gateway As QUATAZA, paymentInfo As QUATAZA.PaymentIDResponse
+        Dim gateway As ASIPG, paymentInfo As ASIPG.PaymentIDResponse
         Dim index As Integer
         Try
             command = New SqlCommand
             reportData.DailyPayments.Clear()
 
-            gateway = New QUATAZA(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+            gateway = New ASIPG(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
             ' There are three branches: created on the date and not refunded, linked in
             ' acctoPayment on the date, and refunded on the date. UNION drops identical rows, so a
@@ -404,9 +404,9 @@ Public Class DailyPaymentReportForm
         End Try
     End Sub
     Private Sub LoadTransactions()
-        Dim gateway As QUATAZA
+        Dim gateway As ASIPG
         Try
-            gateway = New QUATAZA(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+            gateway = New ASIPG(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
             ' The range runs from the picked day's midnight to the next day's. If the call fails,
             ' transactions keeps its previous value, which is Nothing on the first run, and the
             ' loop in LoadPayments then throws.

@@ -243,10 +243,10 @@ Public Class DailyReportForm2
 
             If AppSettings.ShowParameters = True Then
                 With reportController
-                    .set_ReportName(Resources2.StringTable.GetString2(306564))
-                    .set_ReportDate(DateFormatting.FormatDate(CStr(dtpDaily.Value), False, True, True))
-                    .set_ReportKind(1)
-                    .set_ReportDocument(report)
+                    .ReportName = Resources2.StringTable.GetString2(306564)
+                    .ReportDate = DateFormatting.FormatDate(CStr(dtpDaily.Value), False, True, True)
+                    .ReportKind = 1
+                    .ReportDocument = report
                     .ReplaceToolbarButtons(reportViewer)
                 End With
             End If
@@ -435,13 +435,13 @@ Public Class DailyReportForm2
 
         Dim cmdReader As SqlDataReader
         Dim newRow As DataRow
-        Dim Response As MineVan.QUATAZA.PaymentIDResponse
+        Dim Response As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
 
         Dim SQL As String = ""
 
         ' A gateway client is created for each call, using the configured server, instance,
         ' database and credentials.
-        Dim pg As New MineVan.QUATAZA(AppState.GatewayHost, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+        Dim pg As New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayHost, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
         Try
 

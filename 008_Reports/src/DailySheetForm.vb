@@ -503,7 +503,7 @@ Public Class DailySheetForm
                     .Cols = 1
                     .NullText = ""
                     .BackColorBkg = Color.White
-                    .GridColor = AppState.GridColor
+                    .GridColor = AppState.BorderColorPrimary
                     .AllowUserReorderColumn = False
                     .AllowUserResizing = FlexCell.ResizeEnum.None
                     .Font = New Font("Arial", .Font.Size, FontStyle.Regular)
@@ -649,7 +649,7 @@ Public Class DailySheetForm
                     .Cols = 1
                     .NullText = ""
                     .BackColorBkg = Color.White
-                    .GridColor = AppState.GridColor
+                    .GridColor = AppState.BorderColorPrimary
                     .AllowUserReorderColumn = False
                     .AllowUserResizing = FlexCell.ResizeEnum.None
                     .Font = New Font("Arial", .Font.Size, FontStyle.Regular)

@@ -512,7 +512,7 @@ Public Class DailySheetForm3
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = ResizeEnum.flexResizeNone
                 .Font = New Font(StringTable.GetString2(316116), .Font.Size, FontStyle.Regular)

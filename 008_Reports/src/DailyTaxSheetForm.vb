@@ -659,7 +659,7 @@ Public Class DailyTaxSheetForm
 
             'Display color background of Flexcell
             loGridList.BackColorBkg = Color.White
-            loGridList.GridColor = AppState.GridColor
+            loGridList.GridColor = AppState.BorderColorPrimary
 
             loGridList.AllowUserReorderColumn = False
             loGridList.AllowUserResizing = FlexCell.ResizeEnum.None

@@ -1626,7 +1626,7 @@ Module DatabaseModule
         blnValid = False
         blnHasRows = False
         Try
-            If Not AppState.PaperSize = "" And Not AppState.Orientation = "" And Not AppState.Margins = "" And Not AppState.FontFamily = "" And Not AppState.FontStyle = "" And Not AppState.FontSize = "" And AppState.PrinterIndex <= 0 Then
+            If Not AppState.PaperSize = "" And Not AppState.OrientationName = "" And Not AppState.Margins = "" And Not AppState.FontFamily = "" And Not AppState.FontStyleName = "" And Not AppState.FontSize = "" And AppState.PrinterIndex <= 0 Then
                 blnValid = True
             Else
                 blnValid = False

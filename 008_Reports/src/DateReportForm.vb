@@ -62,12 +62,12 @@ Partial Public Class DateReportForm
                 .CustomFormat = AppState.dateFormat
                 .Format = DateTimePickerFormat.Custom
                 .MinDate = AppState.LastClosedDate
-                .MaxDate = AppState.reportDate
+                .MaxDate = AppState.ReferenceDate
                 ' Setting Value above MaxDate would throw, so a later date is pulled back to
                 ' reportDate. Only the upper bound is adjusted, so callers must pass a date no
                 ' earlier than LastClosedDate.
-                If gdtShowDate.Date > AppState.reportDate.Date Then
-                    .Value = AppState.reportDate.Date
+                If gdtShowDate.Date > AppState.ReferenceDate.Date Then
+                    .Value = AppState.ReferenceDate.Date
                 Else
                     .Value = gdtShowDate.Date
                 End If

@@ -27,23 +27,23 @@ Partial Class DateReportForm3
         'dtpDate
         '
         Me.dtpDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
-        resources.ApplyResources(Me.dtpDate, Global.Resources2.StringTable.GetString2(355668))
+        resources.ApplyResources(Me.dtpDate, Global.Reports.ResourceStrings.StringTable.GetString2(355668))
         Me.dtpDate.Name = "dtpDate"
         '
         'btnShow
         '
-        resources.ApplyResources(Me.btnShow, Global.Resources2.StringTable.GetString2(355676))
+        resources.ApplyResources(Me.btnShow, Global.Reports.ResourceStrings.StringTable.GetString2(355676))
         Me.btnShow.Name = "btnShow"
         Me.btnShow.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
-        Me.btnShow.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(355684))
+        Me.btnShow.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(355684))
         '
         'DateReportForm3
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        resources.ApplyResources(Me, Global.Resources2.StringTable.GetString2(355688))
+        resources.ApplyResources(Me, Global.Reports.ResourceStrings.StringTable.GetString2(355688))
         Me.Controls.Add(Me.dtpDate)
         Me.Controls.Add(Me.btnShow)
-        Me.Name = Global.Resources2.StringTable.GetString2(355692)
+        Me.Name = Global.Reports.ResourceStrings.StringTable.GetString2(355692)
         Me.ShowInTaskbar = False
         Me.ResumeLayout(False)
 

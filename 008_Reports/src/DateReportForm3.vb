@@ -12,7 +12,7 @@ Imports CrystalDecisions.Windows.Forms
 ''' straight away; each click of btnShow rebuilds the report for the picked date.
 ''' </summary>
 Public Class DateReportForm3
-    Private _strClassName As String = Global.Resources2.StringTable.GetString2(355696)
+    Private _strClassName As String = Global.Reports.ResourceStrings.StringTable.GetString2(355696)
     Private _cDs As ReportDataSet4
 
     Private _cRpt As ReportDocument
@@ -24,7 +24,7 @@ Public Class DateReportForm3
 
 #Region "Form"
     Private Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Icon = MDIMain.Icon
+        Me.Icon = My.Forms.MainForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         ' The dataset must exist before the first build, because _load_data clears and fills its
         ' DailySales table.
@@ -68,18 +68,18 @@ Public Class DateReportForm3
 
             If AppSettings.ShowParameters Then
                 With _cRptLib
-                    .set_ReportName(AppState.MessageTokenOne & Global.Resources2.StringTable.GetString2(355700)) 'assigned path and the file name 
+                    .ReportName = AppState.MessageTokenOne & Global.Reports.ResourceStrings.StringTable.GetString2(355700) 'assigned path and the file name 
                     ' Same FormatDate call and arguments as the @strDate filter in _load_data, so
                     ' the shown date matches the filtered date.
-                    .set_ReportDate(DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True)) 'criteria to filter the report database
-                    .set_ReportKind(7)
-                    .set_ReportDocument(_cRpt) 'assined the report document according to the file path and name
+                    .ReportDate = DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True) 'criteria to filter the report database
+                    .ReportKind = 7
+                    .ReportDocument = _cRpt 'assined the report document according to the file path and name
                     .ReplaceToolbarButtons(_cRptViewer) ' viewer to show the report out
                 End With
             End If
 
         Catch ex As Exception
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(355704), ex.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(355704), ex.Message, "")
         End Try
     End Sub
 
@@ -120,7 +120,7 @@ Public Class DateReportForm3
             ' click.
             _cDs.DailySales.Clear()
 
-            _strSQLStatement = Global.Resources2.StringTable.GetString2(355708)
+            _strSQLStatement = Global.Reports.ResourceStrings.StringTable.GetString2(355708)
 
             _adp = New SqlClient.SqlDataAdapter
             _adp.SelectCommand = New SqlClient.SqlCommand(_strSQLStatement, AppState.DbConnection)
@@ -141,7 +141,7 @@ Public Class DateReportForm3
                 _drRow = _cDs.DailySales.NewRow
 
                 'select regular payment ID with regularNetFee
-                _strSQLStatement1 = Global.Resources2.StringTable.GetString2(355724)
+                _strSQLStatement1 = Global.Reports.ResourceStrings.StringTable.GetString2(355724)
 
                 _adp = New SqlClient.SqlDataAdapter
                 _adp.SelectCommand = New SqlClient.SqlCommand(_strSQLStatement1, AppState.DbConnection)
@@ -167,10 +167,10 @@ Public Class DateReportForm3
                     _dvView.RowFilter = "_strType ='Regular Payment'" 'Get record to display Regular Payment
                     If (_dvView.Find("Regular Payment") >= 0) Then
                         _iIndex = _dvView.Find("Regular Payment")
-                        _drRow.Item("RegularPayID") = NewLateBinding.LateGet(Nothing, GetType(Strings), Global.Resources2.StringTable.GetString2(355760), New Object() {_dvView(_iIndex)("_strReferenceNo")}, Nothing, Nothing, Nothing) & " " & Space(2) & _dvView(_iIndex)("_strNetFee")
+                        _drRow.Item("RegularPayID") = NewLateBinding.LateGet(Nothing, GetType(Strings), Global.Reports.ResourceStrings.StringTable.GetString2(355760), New Object() {_dvView(_iIndex)("_strReferenceNo")}, Nothing, Nothing, Nothing) & " " & Space(2) & _dvView(_iIndex)("_strNetFee")
                     ElseIf _dvView.Count > 0 Then
                         ' After the filter, row 0 is the newest regular payment.
-                        _drRow.Item("RegularPayID") = NewLateBinding.LateGet(Nothing, GetType(Strings), Global.Resources2.StringTable.GetString2(355780), New Object() {_dvView(0)("_strReferenceNo")}, Nothing, Nothing, Nothing) & " " & Space(2) & _dvView(0)("_strNetFee")
+                        _drRow.Item("RegularPayID") = NewLateBinding.LateGet(Nothing, GetType(Strings), Global.Reports.ResourceStrings.StringTable.GetString2(355780), New Object() {_dvView(0)("_strReferenceNo")}, Nothing, Nothing, Nothing) & " " & Space(2) & _dvView(0)("_strNetFee")
                     Else
                         ' With no regular payment, the filter is dropped so the overnight
                         ' extra-hour record can be used instead.
@@ -186,7 +186,7 @@ Public Class DateReportForm3
                             ' number ("12ab" gives 12).
                             _resultPID = cPG.GetPaymentID(CInt(Val(_strReferenceNo)))
 
-                            _drRow.Item("RegularPayID") = NewLateBinding.LateGet(Nothing, GetType(Strings), Global.Resources2.StringTable.GetString2(355812), New Object() {_dvView(_iIndex)("_strType")}, Nothing, Nothing, Nothing) & " " & Space(2) & SalesHelpers.FormatInGroupsOfFour(_resultPID.CardNumber)
+                            _drRow.Item("RegularPayID") = NewLateBinding.LateGet(Nothing, GetType(Strings), Global.Reports.ResourceStrings.StringTable.GetString2(355812), New Object() {_dvView(_iIndex)("_strType")}, Nothing, Nothing, Nothing) & " " & Space(2) & SalesHelpers.FormatInGroupsOfFour(_resultPID.CardNumber)
                         End If
                     End If
                 End If
@@ -194,7 +194,7 @@ Public Class DateReportForm3
                 _dvView = Nothing
 
                 'select overnight extra hour and net fee
-                _strSQLStatement2 = Global.Resources2.StringTable.GetString2(355824)
+                _strSQLStatement2 = Global.Reports.ResourceStrings.StringTable.GetString2(355824)
 
                 _adp = New SqlClient.SqlDataAdapter
                 _adp.SelectCommand = New SqlClient.SqlCommand(_strSQLStatement2, AppState.DbConnection)
@@ -261,10 +261,10 @@ Public Class DateReportForm3
 
             Exit Sub
         Catch exSql As SqlClient.SqlException
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(355992), exSql.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(355992), exSql.Message, "")
             Exit Sub
         Catch ex As Exception
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(355996), ex.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(355996), ex.Message, "")
             Exit Sub
         Finally
             _adp = Nothing
@@ -280,7 +280,7 @@ Public Class DateReportForm3
         Dim _strReport As String = ""
 
         Try
-            _strReport = AppState.LicenseKey & Global.Resources2.StringTable.GetString2(356000)
+            _strReport = AppState.LicenseKey & Global.Reports.ResourceStrings.StringTable.GetString2(356000)
 
             _cRpt = New ReportDocument
             _cRpt.Load(_strReport)
@@ -294,8 +294,8 @@ Public Class DateReportForm3
             With _cRptLib
                 .FindTextObject("dtx_from", _cRpt).Text = CStr(dtpDate.Value.Date)
                 .FindTextObject("gstrUserName", _cRpt).Text = AppState.DisabledMessage
-                .SetReportFooter(_cRpt, Global.Resources2.StringTable.GetString2(356012))
-                .SetReportDates(_cRpt, Global.Resources2.StringTable.GetString2(356016), Global.Resources2.StringTable.GetString2(356020))
+                .SetReportFooter(_cRpt, Global.Reports.ResourceStrings.StringTable.GetString2(356012))
+                .SetReportDates(_cRpt, Global.Reports.ResourceStrings.StringTable.GetString2(356016), Global.Reports.ResourceStrings.StringTable.GetString2(356020))
             End With
 
             _load_data()
@@ -304,7 +304,7 @@ Public Class DateReportForm3
         Catch ex As Exception
             ' Reports the full exception text, not just the message. Failures inside _load_data
             ' are reported by its own handlers and never reach here.
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356024), ex.ToString, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356024), ex.ToString, "")
             Exit Sub
         End Try
     End Sub
@@ -337,7 +337,7 @@ Public Class DateReportForm3
             End With
 
         Catch ex As Exception
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356048), ex.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356048), ex.Message, "")
             Exit Sub
         End Try
     End Sub
@@ -360,7 +360,7 @@ Public Class DateReportForm3
                 .MinDate = AppState.LastClosedDate
             End With
         Catch ex As Exception
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356052), ex.ToString, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356052), ex.ToString, "")
             Exit Sub
         End Try
     End Sub

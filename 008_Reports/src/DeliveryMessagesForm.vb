@@ -462,11 +462,11 @@ Public Class DeliveryMessagesForm
             End With
             If lIntCheckedCount = 0 Then
                 ' The OK/Cancel answer is not read; either one just returns.
-                calriLia.Show(MessageCatalog.GetMessage(659, "Please select at least one message."), AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(659, "Please select at least one message."), AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
                 Exit Sub
             End If
             ' Button2 makes No the default, so pressing Enter does not confirm.
-            If calriLia.Show(MessageCatalog.GetMessage(660, "Mark the selected messages as delivered?"), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
+            If zaldetiaMsgBox.Show(MessageCatalog.GetMessage(660, "Mark the selected messages as delivered?"), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
             With dgMsg
@@ -498,10 +498,10 @@ Public Class DeliveryMessagesForm
                 Next
             End With
             If lIntCheckedCount = 0 Then
-                calriLia.Show(MessageCatalog.GetMessage(661, "Please select at least one message to delete."), AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(661, "Please select at least one message to delete."), AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
                 Exit Sub
             End If
-            If calriLia.Show("Are you sure you want to delete the selected messages?", AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
+            If zaldetiaMsgBox.Show("Are you sure you want to delete the selected messages?", AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
             With dgMsg

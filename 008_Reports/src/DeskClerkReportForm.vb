@@ -142,10 +142,10 @@ Public Class DeskClerkReportForm
 
             If AppSettings.ShowParameters Then
                 With controller
-                    .set_ReportName(reportViewer.Name)
-                    .set_ReportDate(Me.cboMonth.Text & " month of " & Me.cboYear.Text)
-                    .set_ReportKind(2)
-                    .set_ReportDocument(report)
+                    .ReportName = reportViewer.Name
+                    .ReportDate = Me.cboMonth.Text & " month of " & Me.cboYear.Text
+                    .ReportKind = 2
+                    .ReportDocument = report
                     .ReplaceToolbarButtons(reportViewer)
                 End With
             End If

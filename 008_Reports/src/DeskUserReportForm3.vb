@@ -96,7 +96,7 @@ Public Class DeskUserReportForm3
                     row.Item(ba("JQ==")) = AppState.ActiveReader.Item(ba("JQYYPFMC"))
                     row.Item(ba("AQ==")) = AppState.ActiveReader.Item(ba("AQoJfXIJDg=="))
                     ' The date is stored as a display string in the program's display format.
-                    row.Item(ba("Jg==")) = Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.DisplayDateFormat)
+                    row.Item(ba("Jg==")) = Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.DateFormat)
                     ' There is one column per session type, 1 to 6. A row fills only the column
                     ' matching its type and gets 0 in the other five. For example, a type-3 row
                     ' fills only the third column. IIf evaluates both branches, so the inner CDbl
@@ -180,7 +180,7 @@ Public Class DeskUserReportForm3
                     .Value = AppState.ReferenceDate
                     .MaxDate = AppState.ReferenceDate
                     .Format = DateTimePickerFormat.Custom
-                    .CustomFormat = AppState.DisplayDateFormat
+                    .CustomFormat = AppState.DateFormat
                 End With
                 Exit Sub
             End If
@@ -194,7 +194,7 @@ Public Class DeskUserReportForm3
             controller.FindTextObject(ba("Pww8EzoaFccLMEYaGBJB"), report).Text = AppState.CurrentUser
             controller.FindTextObject(Resources2.StringTable.GetString2(380124), report).Text = AppState.ContactInfo
             controller.FindTextObject(ba("Pww8EzoBBMwJbXIU"), report).Text = AppState.CurrentModule
-            controller.FindTextObject(ba("Pww8EzoUFcwDMFJSEw=="), report).Text = ba("DQgICwNSUQ==") & Format(dtpFrom.Value, AppState.DisplayDateFormat) & ba("UlIC") & Format(dtpTo.Value, AppState.DisplayDateFormat)
+            controller.FindTextObject(ba("Pww8EzoUFcwDMFJSEw=="), report).Text = ba("DQgICwNSUQ==") & Format(dtpFrom.Value, AppState.DateFormat) & ba("UlIC") & Format(dtpTo.Value, AppState.DateFormat)
             controller.FindTextObject(ba("Pww8EzoeH8oALRMOWQ=="), report).Text = DatabaseModule.QueryString(ba("CwcBP1UUBsoJPlEbXhYB") & AppState.ClientModuleId)
             controller.FindTextObject(ba("Pww8EzoIAcoINw=="), report).Text = AppState.MessageTokenOne
             controller.FindTextObject(ba("Pww8EzoUC8wJPQ=="), report).Text = AppState.AppName
@@ -249,7 +249,7 @@ Public Class DeskUserReportForm3
 
             With dtpFrom
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.DisplayDateFormat
+                .CustomFormat = AppState.DateFormat
                 .Value = AppState.ReferenceDate
                 .MaxDate = AppState.ReferenceDate
                 ' Setting MinDate later than MaxDate throws, so LastClosedDate must not be after
@@ -258,7 +258,7 @@ Public Class DeskUserReportForm3
             End With
             With dtpTo
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.DisplayDateFormat
+                .CustomFormat = AppState.DateFormat
                 .Value = AppState.ReferenceDate
                 .MaxDate = AppState.ReferenceDate
                 .MinDate = AppState.LastClosedDate

@@ -25,8 +25,8 @@ Partial Class DetailReportForm
         'DetailReportForm
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        resources.ApplyResources(Me, Global.Resources2.StringTable.GetString2(356056))
-        Me.Name = Global.Resources2.StringTable.GetString2(356060)
+        resources.ApplyResources(Me, Global.Reports.ResourceStrings.StringTable.GetString2(356056))
+        Me.Name = Global.Reports.ResourceStrings.StringTable.GetString2(356060)
         Me.ShowInTaskbar = False
         Me.ResumeLayout(False)
 

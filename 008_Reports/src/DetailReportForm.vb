@@ -10,7 +10,7 @@ Imports CrystalDecisions.Windows.Forms
 ''' loads.
 ''' </summary>
 Public Class DetailReportForm
-    Private _strClassName As String = Global.Resources2.StringTable.GetString2(356064)
+    Private _strClassName As String = Global.Reports.ResourceStrings.StringTable.GetString2(356064)
     Private _cDs As GuestMessageDataSet
 
     Private _cRpt As ReportDocument
@@ -29,7 +29,7 @@ Public Class DetailReportForm
             _iDaysAgo = iDaysAgo
             Me.ShowDialog()
         Catch ex As Exception
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356068), ex.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356068), ex.Message, "")
         End Try
 
     End Sub
@@ -51,14 +51,14 @@ Public Class DetailReportForm
         Dim _strReport As String
 
         Try
-            Me.Icon = MDIMain.Icon
+            Me.Icon = My.Forms.MainForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             _cDs = New GuestMessageDataSet
 
             _cRptLib = New ReportController
 
-            _strReport = AppState.LicenseKey & Global.Resources2.StringTable.GetString2(356072)
+            _strReport = AppState.LicenseKey & Global.Reports.ResourceStrings.StringTable.GetString2(356072)
             _cRpt = New ReportDocument
 
             _cRpt.Load(_strReport)
@@ -77,8 +77,8 @@ Public Class DetailReportForm
             End With
 
             With _cRptLib
-                .SetReportFooter(_cRpt, Global.Resources2.StringTable.GetString2(356092))
-                .SetReportDates(_cRpt, Global.Resources2.StringTable.GetString2(356096), Global.Resources2.StringTable.GetString2(356100))
+                .SetReportFooter(_cRpt, Global.Reports.ResourceStrings.StringTable.GetString2(356092))
+                .SetReportDates(_cRpt, Global.Reports.ResourceStrings.StringTable.GetString2(356096), Global.Reports.ResourceStrings.StringTable.GetString2(356100))
             End With
 
             Data_Load()
@@ -98,14 +98,14 @@ Public Class DetailReportForm
             If AppSettings.ShowParameters Then
                 With _cRptLib
                     'assigned path and the file name 
-                    .set_ReportName(AppState.MessageTokenOne & Global.Resources2.StringTable.GetString2(356104))
+                    .ReportName = AppState.MessageTokenOne & Global.Reports.ResourceStrings.StringTable.GetString2(356104)
 
                     'criteria to filter the report database
-                    .set_ReportDate(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
+                    .ReportDate = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
 
-                    .set_ReportKind(7)
+                    .ReportKind = 7
                     'assined the report document according to the file path and name
-                    .set_ReportDocument(_cRpt)
+                    .ReportDocument = _cRpt
 
                     ' viewer to show the report out
                     .ReplaceToolbarButtons(_cRptViewer)
@@ -113,7 +113,7 @@ Public Class DetailReportForm
             End If
 
         Catch ex As Exception
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356108), ex.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356108), ex.Message, "")
             Exit Sub
         End Try
     End Sub
@@ -124,25 +124,25 @@ Public Class DetailReportForm
 
     Private Sub UpdateTitle()
         ' If the token is not found in the title, the title is left unchanged.
-        Me.Text = Replace(Me.Text, Global.Resources2.StringTable.GetString2(356112), AppState.MessageTokenOne)
+        Me.Text = Replace(Me.Text, Global.Reports.ResourceStrings.StringTable.GetString2(356112), AppState.MessageTokenOne)
     End Sub
 
     Private Sub Summary_Load()
         Dim _strSQLStatement As String = ""
         Try
-            _strSQLStatement = Global.Resources2.StringTable.GetString2(356116)
+            _strSQLStatement = Global.Reports.ResourceStrings.StringTable.GetString2(356116)
 
             ' Cleared because Fill appends to an existing table.
-            _cDs.TableList(Global.Resources2.StringTable.GetString2(356120)).Rows.Clear()
+            _cDs.TableList(Global.Reports.ResourceStrings.StringTable.GetString2(356120)).Rows.Clear()
 
             AppState.SqlAdapter = New SqlClient.SqlDataAdapter(_strSQLStatement, AppState.DbConnection)
-            AppState.SqlAdapter.Fill(_cDs, Global.Resources2.StringTable.GetString2(356124))
+            AppState.SqlAdapter.Fill(_cDs, Global.Reports.ResourceStrings.StringTable.GetString2(356124))
             AppState.SqlAdapter.Dispose()
 
         Catch exSql As SqlClient.SqlException
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356128), exSql.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356128), exSql.Message, "")
         Catch ex As Exception
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356132), ex.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356132), ex.Message, "")
         End Try
     End Sub
 
@@ -154,15 +154,15 @@ Public Class DetailReportForm
             ' example, 7 gives "_iDaysAgoScreen = 7".
             _strSQLStatement = "SELECT * FROM dbo.GState() WHERE  _iDaysAgoScreen = " & CStr(_iDaysAgo) & ""
 
-            _cDs.TableList(Global.Resources2.StringTable.GetString2(356140)).Rows.Clear()
+            _cDs.TableList(Global.Reports.ResourceStrings.StringTable.GetString2(356140)).Rows.Clear()
 
             AppState.SqlAdapter = New SqlClient.SqlDataAdapter(_strSQLStatement, AppState.DbConnection)
-            AppState.SqlAdapter.Fill(_cDs, Global.Resources2.StringTable.GetString2(356144))
+            AppState.SqlAdapter.Fill(_cDs, Global.Reports.ResourceStrings.StringTable.GetString2(356144))
             AppState.SqlAdapter.Dispose()
 
         Catch ex As Exception
             ' As in Summary_Load, a failure leaves the table empty and the form still opens.
-            AppState.HandleError(_strClassName & Global.Resources2.StringTable.GetString2(356148), ex.Message, "")
+            AppState.HandleError(_strClassName & Global.Reports.ResourceStrings.StringTable.GetString2(356148), ex.Message, "")
             Exit Sub
         End Try
     End Sub

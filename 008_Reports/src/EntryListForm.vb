@@ -95,7 +95,7 @@ Public Class EntryListForm
             APPLY_BLUR = False
 
             '   set icon
-            Me.Icon = MainMenuForm.Icon
+            Me.Icon = My.Forms.MainForm.Icon
 
             '   set form chrome
             AllowFormChrome = AppState.allowFormChrome

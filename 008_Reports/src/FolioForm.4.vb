@@ -360,7 +360,7 @@ Partial Public Class FolioForm
     ''' closes without saving. Cancel or dismissing the box keeps the form open. An exception is
     ''' logged and the close goes ahead.
     ''' </summary>
-    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 
         Dim result As DialogResult
         Dim message As String = ""
@@ -398,7 +398,7 @@ Partial Public Class FolioForm
 
 #Region "Base Form Events"
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
         Try
 

@@ -178,68 +178,68 @@ Partial Public Class SettingsForm
 
                     ' The Decimal from the control goes to the store as it is, and AppState gets
                     ' it as Int32.
-                    .SetValue(StringTable.GetString2(201856), nduCheckInFolio_Copies.Value)
+                    .SetSchemaValue(StringTable.GetString2(201856), nduCheckInFolio_Copies.Value)
                     AppState.OutputCount = Convert.ToInt32(nduCheckInFolio_Copies.Value)
-                    .SetValue(StringTable.GetString2(201860), nduCheckOutFolio_Copies.Value)
+                    .SetSchemaValue(StringTable.GetString2(201860), nduCheckOutFolio_Copies.Value)
                     AppState.WarningCount = Convert.ToInt32(nduCheckOutFolio_Copies.Value)
 
-                    .SetValue(StringTable.GetString2(201864), _AutoFolio)
+                    .SetSchemaValue(StringTable.GetString2(201864), _AutoFolio)
                     AppState.MaxUsers = _AutoFolio
 
-                    .SetValue(StringTable.GetString2(201868), _SelectedAuto)
+                    .SetSchemaValue(StringTable.GetString2(201868), _SelectedAuto)
                     AppState.MinUsers = _SelectedAuto
 
-                    .SetValue(StringTable.GetString2(201872), _selectedManual)
+                    .SetSchemaValue(StringTable.GetString2(201872), _selectedManual)
                     AppState.UserSlots = _selectedManual
 
-                    .SetValue(StringTable.GetString2(201876), Me.cboDefaultFolio.SelectedIndex)
+                    .SetSchemaValue(StringTable.GetString2(201876), Me.cboDefaultFolio.SelectedIndex)
                     AppState.ActiveSessions = Me.cboDefaultFolio.SelectedIndex
 
                     'Version 2.6
-                    .SetValue(StringTable.GetString2(201880), Me.nduCopies.Value)
+                    .SetSchemaValue(StringTable.GetString2(201880), Me.nduCopies.Value)
                     AppState.SessionTimeout = Convert.ToInt32(nduCopies.Value)
 
                     'Version 2.6
-                    .SetValue(StringTable.GetString2(201884), Me.chkShowChkOutTime.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(201884), Me.chkShowChkOutTime.CheckState)
                     AppState.IsMultiUser = Me.chkShowChkOutTime.CheckState
                     'Version 3.0
-                    .SetValue(StringTable.GetString2(201888), Me.chkShowDeskClerk.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(201888), Me.chkShowDeskClerk.CheckState)
                     AppState.LicenseSeats = Me.chkShowDeskClerk.CheckState
 
-                    .SetValue(StringTable.GetString2(201892), Me.chkShowGuestSignature.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(201892), Me.chkShowGuestSignature.CheckState)
                     AppState.GraceDays = Me.chkShowGuestSignature.CheckState
 
-                    .SetValue(StringTable.GetString2(201896), Me.chkShowFolioNo.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(201896), Me.chkShowFolioNo.CheckState)
                     AppState.ReminderDays = Me.chkShowFolioNo.CheckState
 
-                    .SetValue(StringTable.GetString2(201900), Me.chkShowBusinessSource.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(201900), Me.chkShowBusinessSource.CheckState)
                     AppState.ArchiveDays = Me.chkShowBusinessSource.CheckState
 
                     'version 4.0
                     If chkbtnCheckIn_RegForm.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                        .SetValue(StringTable.GetString2(201904), 1)
+                        .SetSchemaValue(StringTable.GetString2(201904), 1)
                         AppState.IsTrialActive = True
                     Else
-                        .SetValue(StringTable.GetString2(201908), 0)
+                        .SetSchemaValue(StringTable.GetString2(201908), 0)
                         AppState.IsTrialActive = False
                     End If
 
                     ' IIf returns Object. Option Strict Off lets it convert to the 1 or 0 stored
                     ' here.
-                    .SetValue(StringTable.GetString2(201912), IIf(Me.chkbtnMailCheckIn.Checked = True, 1, 0))
+                    .SetSchemaValue(StringTable.GetString2(201912), IIf(Me.chkbtnMailCheckIn.Checked = True, 1, 0))
                     If Me.chkbtnMailCheckIn.Checked = True Then
-                        .SetValue(StringTable.GetString2(201916), Me.cboFolio_MailCheckIn.SelectedIndex)
+                        .SetSchemaValue(StringTable.GetString2(201916), Me.cboFolio_MailCheckIn.SelectedIndex)
                     Else
-                        .SetValue(StringTable.GetString2(201920), 0)
+                        .SetSchemaValue(StringTable.GetString2(201920), 0)
                     End If
                     If chkbtnEmailCheckOut.Checked = True Then
-                        .SetValue(StringTable.GetString2(201924), 1)
-                        .SetValue(StringTable.GetString2(201928), Me.cboFolio_MailCheckOut.SelectedIndex)
+                        .SetSchemaValue(StringTable.GetString2(201924), 1)
+                        .SetSchemaValue(StringTable.GetString2(201928), Me.cboFolio_MailCheckOut.SelectedIndex)
                         AppState.IsRangeValidated = True
                         AppState.InputCount = Me.cboFolio_MailCheckOut.SelectedIndex
                     Else
-                        .SetValue(StringTable.GetString2(201932), 0)
-                        .SetValue(StringTable.GetString2(201936), 0)
+                        .SetSchemaValue(StringTable.GetString2(201932), 0)
+                        .SetSchemaValue(StringTable.GetString2(201936), 0)
                         AppState.IsRangeValidated = False
                     End If
 
@@ -250,30 +250,30 @@ Partial Public Class SettingsForm
                     AppState.LastIndex = Me.cboFolio_MailCheckIn.SelectedIndex
 
 
-                    .SetValue(StringTable.GetString2(201940), IIf(Me.chkDisplayDeletedCardPayment.Checked = True, 1, 0))
+                    .SetSchemaValue(StringTable.GetString2(201940), IIf(Me.chkDisplayDeletedCardPayment.Checked = True, 1, 0))
                     AppState.DisplayDeletedCardPayment = chkDisplayDeletedCardPayment.Checked
 
-                    .SetValue(StringTable.GetString2(201944), IIf(Me.chkShowPlanType.Checked = True, 1, 0))
+                    .SetSchemaValue(StringTable.GetString2(201944), IIf(Me.chkShowPlanType.Checked = True, 1, 0))
                     AppState.IsMapLoaded = chkShowPlanType.Checked
 
                     If chkbtnReservationAdd.Checked = True Then
-                        ThemeOptions.SetValue(StringTable.GetString2(201948), 1)
-                        .SetValue(StringTable.GetString2(201952), cboFolio_ReservationAdd.SelectedIndex)
+                        ThemeOptions.SetSchemaValue(StringTable.GetString2(201948), 1)
+                        .SetSchemaValue(StringTable.GetString2(201952), cboFolio_ReservationAdd.SelectedIndex)
                     Else
-                        ThemeOptions.SetValue(StringTable.GetString2(201956), 0)
-                        .SetValue(StringTable.GetString2(201960), 0)
+                        ThemeOptions.SetSchemaValue(StringTable.GetString2(201956), 0)
+                        .SetSchemaValue(StringTable.GetString2(201960), 0)
                     End If
-                    .SetValue(StringTable.GetString2(201964), Me.nduReservation.Value)
+                    .SetSchemaValue(StringTable.GetString2(201964), Me.nduReservation.Value)
                     AppState.WarningDays = Val(nduReservation.Value)
                     AppState.SelectionStart = IIf(Me.chkbtnReservationAdd.Checked = True, 1, 0)
                     AppState.SelectionEnd = cboFolio_ReservationAdd.SelectedIndex
                     ' EndIndex is set again by the booking print block below under the same
                     ' condition, so the later assignment is the one that remains.
                     If chkbtnBookingMailAdd.Checked = True Then
-                        .SetValue(StringTable.GetString2(201968), 1)
+                        .SetSchemaValue(StringTable.GetString2(201968), 1)
                         AppState.EndIndex = cboFolio_BookingMailAdd.SelectedIndex
                     Else
-                        .SetValue(StringTable.GetString2(201972), 0)
+                        .SetSchemaValue(StringTable.GetString2(201972), 0)
                         ' -1 marks the booking mail template as off. Index 0 would be a real
                         ' selection.
                         AppState.EndIndex = -1
@@ -281,76 +281,76 @@ Partial Public Class SettingsForm
 
                     If chkbtnReservationMailAdd.Checked = True Then
                         AppState.CursorAnchor = cboFolio_ReservationMailAdd.SelectedIndex
-                        ThemeOptions.SetValue(StringTable.GetString2(201976), cboFolio_ReservationMailAdd.SelectedIndex)
+                        ThemeOptions.SetSchemaValue(StringTable.GetString2(201976), cboFolio_ReservationMailAdd.SelectedIndex)
                     Else
-                        .SetValue(StringTable.GetString2(201980), 0)
+                        .SetSchemaValue(StringTable.GetString2(201980), 0)
                         ' -1 marks the reservation mail template as off in AppState. The store
                         ' gets 0.
                         AppState.CursorAnchor = -1
                     End If
 
-                    .SetValue(StringTable.GetString2(201984), Trim(txtBookingCCTo.Text))
+                    .SetSchemaValue(StringTable.GetString2(201984), Trim(txtBookingCCTo.Text))
                     AppState.NumberFormat = Trim(txtBookingCCTo.Text)
 
-                    .SetValue(StringTable.GetString2(201988), Trim(txtResCCTo.Text))
+                    .SetSchemaValue(StringTable.GetString2(201988), Trim(txtResCCTo.Text))
                     AppState.DateFormat = Trim(txtResCCTo.Text)
 
-                    .SetValue(StringTable.GetString2(201992), Trim(txtCheckInCCTo.Text))
+                    .SetSchemaValue(StringTable.GetString2(201992), Trim(txtCheckInCCTo.Text))
                     AppState.TimeFormat = Trim(txtCheckInCCTo.Text)
 
-                    .SetValue(StringTable.GetString2(201996), chkConfirmationBookingLetter.CheckState)
-                    .SetValue(StringTable.GetString2(202000), chkConfirmation.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(201996), chkConfirmationBookingLetter.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(202000), chkConfirmation.CheckState)
                     AppState.RetentionDays = chkConfirmation.CheckState
                     AppState.CursorIndex = IIf(Me.chkbtnReservationMailAdd.Checked = True, 1, 0)
-                    .SetValue(StringTable.GetString2(202004), chkOnlineReservation.CheckState)
-                    AppState.Padding = chkOnlineReservation.CheckState
+                    .SetSchemaValue(StringTable.GetString2(202004), chkOnlineReservation.CheckState)
+                    AppState.PaddingValue = chkOnlineReservation.CheckState
 
 
                     If chkbtnBookingPrintAdd.Checked = True Then
-                        ThemeOptions.SetValue(StringTable.GetString2(202008), 1)
-                        .SetValue(StringTable.GetString2(202012), cboFolio_BookingPrintAdd.SelectedIndex)
+                        ThemeOptions.SetSchemaValue(StringTable.GetString2(202008), 1)
+                        .SetSchemaValue(StringTable.GetString2(202012), cboFolio_BookingPrintAdd.SelectedIndex)
                     Else
-                        ThemeOptions.SetValue(StringTable.GetString2(202016), 0)
-                        .SetValue(StringTable.GetString2(202020), 0)
+                        ThemeOptions.SetSchemaValue(StringTable.GetString2(202016), 0)
+                        .SetSchemaValue(StringTable.GetString2(202020), 0)
                     End If
                     ' Val turns the control value into a Double before it is assigned to
                     ' PurgeDays.
-                    .SetValue(StringTable.GetString2(202024), Me.nudBooking.Value)
+                    .SetSchemaValue(StringTable.GetString2(202024), Me.nudBooking.Value)
                     AppState.PurgeDays = Val(nudBooking.Value)
                     AppState.RowIndex = IIf(Me.chkbtnBookingPrintAdd.Checked = True, 1, 0)
                     AppState.PreviousIndex = cboFolio_BookingPrintAdd.SelectedIndex
 
                     If chkbtnBookingMailAdd.Checked = True Then
-                        .SetValue(StringTable.GetString2(202028), 1)
-                        ThemeOptions.SetValue(StringTable.GetString2(202032), Me.cboFolio_BookingMailAdd.SelectedIndex)
+                        .SetSchemaValue(StringTable.GetString2(202028), 1)
+                        ThemeOptions.SetSchemaValue(StringTable.GetString2(202032), Me.cboFolio_BookingMailAdd.SelectedIndex)
                         AppState.EndIndex = cboFolio_BookingMailAdd.SelectedIndex
                     Else
-                        .SetValue(StringTable.GetString2(202036), 0)
+                        .SetSchemaValue(StringTable.GetString2(202036), 0)
                         ' Unlike the other unchecked template branches, this one stores -1 rather
                         ' than 0.
-                        .SetValue(StringTable.GetString2(202040), -1)
+                        .SetSchemaValue(StringTable.GetString2(202040), -1)
                         AppState.EndIndex = -1
                     End If
                     AppState.SelectedIndex = chkConfirmationBookingLetter.CheckState
                     AppState.StartIndex = IIf(Me.chkbtnBookingMailAdd.Checked = True, 1, 0)
-                    .SetValue(StringTable.GetString2(202044), chkCancelBookingLetter.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(202044), chkCancelBookingLetter.CheckState)
                     AppState.RowCount = chkCancelBookingLetter.CheckState
-                    .SetValue(StringTable.GetString2(202048), chkCancelResLetter.CheckState)
+                    .SetSchemaValue(StringTable.GetString2(202048), chkCancelResLetter.CheckState)
                     AppState.CancelResLetter = chkCancelResLetter.CheckState
-                    .SetValue(StringTable.GetString2(202052), Trim(txtResCancelCCTo.Text))
+                    .SetSchemaValue(StringTable.GetString2(202052), Trim(txtResCancelCCTo.Text))
                     AppState.PageFooter = Trim(txtResCancelCCTo.Text)
-                    .SetValue(StringTable.GetString2(202056), Trim(txtBookingCancelCCTo.Text))
+                    .SetSchemaValue(StringTable.GetString2(202056), Trim(txtBookingCancelCCTo.Text))
                     AppState.PageHeader = Trim(txtBookingCancelCCTo.Text)
-                    .SetValue(StringTable.GetString2(202060), nduCloudScanIntervalTime.Value)
+                    .SetSchemaValue(StringTable.GetString2(202060), nduCloudScanIntervalTime.Value)
                     AppState.RetryCount = Convert.ToInt32(nduCloudScanIntervalTime.Value)
 
                     'Sign Pad
                     If chkSignPadBalance.Checked = True Then
                         ' Both branches write a string pair from the table, not a number.
-                        .SetValue(StringTable.GetString2(202064), StringTable.GetString2(202068))
+                        .SetSchemaValue(StringTable.GetString2(202064), StringTable.GetString2(202068))
                         AppState.IsServerMode = True
                     Else
-                        .SetValue(StringTable.GetString2(202072), StringTable.GetString2(202076))
+                        .SetSchemaValue(StringTable.GetString2(202072), StringTable.GetString2(202076))
                         AppState.IsServerMode = False
                     End If
 

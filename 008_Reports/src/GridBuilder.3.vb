@@ -291,9 +291,9 @@ Partial Public Class GridBuilder
                                     ' Otherwise the parameter names would be duplicated.
                                     .Parameters.Clear()
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(46656), DateFormatting.FormatDate(CStr(dNewDate), False, True, True))
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46660), gEnumTaxType.Occupancy)
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46664), gEnumTaxPercentageOrCurrency.Percentage)
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46668), gEnumTaxFrequency.None)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46660), gEnumTaxType.OccupancyTax)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46664), gEnumTaxPercentageOrCurrency.IsPercentage)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46668), gEnumTaxFrequency.NoFrequency)
                                     SqlAdapter = New SqlDataAdapter(SqlCmd)
                                     SqlAdapter.Fill(dtPercent)
                                     For iRow = 0 To dtPercent.Rows.Count - 1
@@ -360,9 +360,9 @@ Partial Public Class GridBuilder
                                     .CommandText = sSql
                                     .Parameters.Clear()
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(46692), DateFormatting.FormatDate(CStr(dNewDate), False, True, True))
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46696), gEnumTaxType.Occupancy)
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46700), gEnumTaxPercentageOrCurrency.Currency)
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46704), gEnumTaxFrequency.PerDay)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46696), gEnumTaxType.OccupancyTax)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46700), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46704), gEnumTaxFrequency.TaxPerDay)
                                     SqlAdapter = New SqlDataAdapter(SqlCmd)
                                     SqlAdapter.Fill(dtDaily)
                                     iRow = 0
@@ -419,9 +419,9 @@ Partial Public Class GridBuilder
                                     .CommandText = sSql
                                     .Parameters.Clear()
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(46728), DateFormatting.FormatDate(CStr(dNewDate), False, True, True))
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46732), gEnumTaxType.Occupancy)
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46736), gEnumTaxPercentageOrCurrency.Currency)
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46740), gEnumTaxFrequency.PerStay)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46732), gEnumTaxType.OccupancyTax)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46736), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(46740), gEnumTaxFrequency.TaxPerStay)
                                     SqlAdapter = New SqlDataAdapter(SqlCmd)
                                     SqlAdapter.Fill(dtStay)
                                     iRow = 0
@@ -544,9 +544,9 @@ Partial Public Class GridBuilder
                                 .Connection = AppState.DbConnection
                                 .Parameters.Clear()
                                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(46772), DateFormatting.FormatDate(CStr(dNewDate), False, True, True))
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46776), gEnumTaxType.Occupancy)
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46780), gEnumTaxPercentageOrCurrency.Percentage)
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46784), gEnumTaxFrequency.None)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46776), gEnumTaxType.OccupancyTax)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46780), gEnumTaxPercentageOrCurrency.IsPercentage)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46784), gEnumTaxFrequency.NoFrequency)
                                 SqlAdapter = New SqlDataAdapter(SqlCmd)
                                 SqlAdapter.Fill(dtPercentRates)
                                 For iRateRow = 0 To dtPercentRates.Rows.Count - 1
@@ -608,9 +608,9 @@ Partial Public Class GridBuilder
                                 .Connection = AppState.DbConnection
                                 .Parameters.Clear()
                                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(46816), DateFormatting.FormatDate(CStr(dNewDate), False, True, True))
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46820), gEnumTaxType.Occupancy)
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46824), gEnumTaxPercentageOrCurrency.Currency)
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46828), gEnumTaxFrequency.PerDay)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46820), gEnumTaxType.OccupancyTax)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46824), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46828), gEnumTaxFrequency.TaxPerDay)
                                 SqlAdapter = New SqlDataAdapter(SqlCmd)
                                 SqlAdapter.Fill(dtDailyRates)
                                 iRateRow = 0
@@ -663,9 +663,9 @@ Partial Public Class GridBuilder
                                 .CommandText = sSql
                                 .Parameters.Clear()
                                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(46852), DateFormatting.FormatDate(CStr(dNewDate), False, True, True))
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46856), gEnumTaxType.Occupancy)
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46860), gEnumTaxPercentageOrCurrency.Currency)
-                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46864), gEnumTaxFrequency.PerStay)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46856), gEnumTaxType.OccupancyTax)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46860), gEnumTaxPercentageOrCurrency.IsCurrency)
+                                .Parameters.AddWithValue(Resources2.StringTable.GetString2(46864), gEnumTaxFrequency.TaxPerStay)
                                 SqlAdapter = New SqlDataAdapter(SqlCmd)
                                 SqlAdapter.Fill(dtStayRates)
                                 iRateRow = 0

@@ -1,6 +1,6 @@
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 Imports ComponentFactory.Krypton.Toolkit
 Imports System.Data.SqlClient
 
@@ -25,8 +25,8 @@ Public Class GridLoader
                 procedureName = Resources2.StringTable.GetString2(10480)
             End If
 
-            ' Both branches take the same single parameter, AppState.CurrentUserId.
-            parameters.Add(Resources2.StringTable.GetString2(10484), AppState.CurrentUserId)
+            ' Both branches take the same single parameter, AppState.ClientModuleId.
+            parameters.Add(Resources2.StringTable.GetString2(10484), AppState.ClientModuleId)
 
             Call DatabaseModule.BindGridWithParameters(procedureName, grid, parameters, False)
         Catch ex As SqlException

@@ -358,7 +358,7 @@ Public Class GridReportBuilder
         .Cols = 1
         .NullText = ""
         .BackColorBkg = Color.White
-        .GridColor = AppState.GridLineColor
+        .GridColor = AppState.BorderColorPrimary
         .AllowUserReorderColumn = False
         .AllowUserResizing = FlexCell.ResizeEnum.None
 

@@ -117,9 +117,9 @@ Public Class GridReportForm2
             fullName = Resources2.StringTable.GetString2(297256)
 
             'Show Delete/Include option section (only show if trans reject)
-            If My.Forms.frmShowBatchSummaryDet.chkbtnActive.Checked Then
+            If My.Forms.ReservationSearchForm.chkbtnActive.Checked Then
                 ' Active takes precedence when both check buttons are checked. Both are read from
-                ' the default instance of frmShowBatchSummaryDet, which My.Forms creates if none
+                ' the default instance of ReservationSearchForm, which My.Forms creates if none
                 ' exists; in that case the buttons hold their initial state. Only this branch sets
                 ' transTypeName.
                 rptController.FindFieldObject(Resources2.StringTable.GetString2(297260), rptDocument).ObjectFormat.EnableSuppress = True
@@ -133,7 +133,7 @@ Public Class GridReportForm2
                 rptController.FindLineObject(Resources2.StringTable.GetString2(297288), rptDocument).ObjectFormat.EnableSuppress = True
                 transTypeName = Resources2.StringTable.GetString2(297292)
 
-            ElseIf My.Forms.frmShowBatchSummaryDet.chkbtnCancelled.Checked Then
+            ElseIf My.Forms.ReservationSearchForm.chkbtnCancelled.Checked Then
                 ' Cancelled is the only state that sets these eight objects visible. An explicit
                 ' False shows them even if the loaded report has them suppressed.
                 rptController.FindFieldObject(Resources2.StringTable.GetString2(297296), rptDocument).ObjectFormat.EnableSuppress = False

@@ -288,7 +288,7 @@ Partial Public Class GroupBookingForm
         End Try
     End Sub
 
-    Private Sub BringFormToFront(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BringFormToFront(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
     ''' <summary>
@@ -310,7 +310,7 @@ Partial Public Class GroupBookingForm
             AppState.HandleError(_errorPrefix & StringTable.GetString2(154032), ex.ToString, "")
         End Try
     End Sub
-    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim ex As Exception
         Try
             Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon

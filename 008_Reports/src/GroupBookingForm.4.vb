@@ -142,7 +142,7 @@ Partial Public Class GroupBookingForm
 
             ' This text must be built after any Bates override so that it matches
             ' LastBusinessDate.
-            AppState.LastBusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+            AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
             'give the main form the id and selected row.
             Hosting.MyServices.MainFormProvider.GetMainForm().UnitUpdated(sender, e)
 

@@ -257,11 +257,11 @@ Public Class GroupListForm
             sReturnMSG = ""
             ' With nothing checked, a message is shown and nothing is deleted.
             If SalesHelpers.CountCheckedRows(dgList) = 0 Then
-                calriLia.Show(MessageCatalog.GetText(107, Resources2.StringTable.GetString2(142744)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.GetText(107, Resources2.StringTable.GetString2(142744)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
-            If calriLia.Show(Resources2.StringTable.GetString2(142748), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+            If zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(142748), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                 Exit Sub
             End If
 
@@ -288,7 +288,7 @@ Public Class GroupListForm
                 ' of the text appended after the last name. The list is then wrapped and
                 ' substituted into the catalog message.
                 sReturnMSG = Resources2.StringTable.GetString2(142768) & Mid(sReturnMSG, 1, Len(sReturnMSG) - 1) & Resources2.StringTable.GetString2(142772)
-                calriLia.Show(MessageCatalog.GetText(1180, Resources2.StringTable.GetString2(142776)).Replace(Resources2.StringTable.GetString2(142780), sReturnMSG), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.GetText(1180, Resources2.StringTable.GetString2(142776)).Replace(Resources2.StringTable.GetString2(142780), sReturnMSG), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             ' Reloads even when some groups were kept, so the deleted ones leave the list.
             Call grInitGrid()

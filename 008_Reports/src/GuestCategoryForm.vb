@@ -94,8 +94,8 @@ Public Class GuestCategoryForm
 
         With cls
             ' The trimmed alias and name must be set on cls before IsNameAvailable is called.
-            .Label(Trim(txtAlias.Text))
-            .Note(Trim(txtName.Text))
+            .Label = Trim(txtAlias.Text)
+            .Note = Trim(txtName.Text)
 
             'Is Unique
             If Not .IsNameAvailable() Then
@@ -116,11 +116,11 @@ Public Class GuestCategoryForm
 
             'Else fields have data... do the save...
             With cls
-                .EntryId(iRecordID)
-                .Label(Trim(txtAlias.Text))
-                .Note(Trim(txtName.Text))
-                .Code(Trim(txtDescription.Text))
-                .IsEnabled(IIf(chkActive.CheckState = CheckState.Checked, True, False))
+                .EntryId = iRecordID
+                .Label = Trim(txtAlias.Text)
+                .Note = Trim(txtName.Text)
+                .Code = Trim(txtDescription.Text)
+                .IsEnabled = IIf(chkActive.CheckState = CheckState.Checked, True, False)
                 Return .SaveEntry()
 
             End With
@@ -222,7 +222,7 @@ Public Class GuestCategoryForm
             '***************************
             cls = New EntryEditor
             ' cls is created on load, so it is Nothing until the form has loaded.
-            cls.EntryId(iRecordID)
+            cls.EntryId = iRecordID
 
             '************************************
             '**  Set the alias to upper case  **
@@ -266,7 +266,7 @@ Public Class GuestCategoryForm
                 ' straight away without a save prompt on close.
                 InitializeFields()
                 ' Save is only visible when iRecordID is 0, so this path always stays in add mode.
-                cls.EntryId(0)
+                cls.EntryId = 0
                 txtAlias.Focus()
                 ' Only this button refreshes the guest list grid. Save & Close does not.
                 cls.ConfigureResultsGrid(Hosting.MyServices.MainFormProvider.GetGuestListForm().dgList, Hosting.MyServices.MainFormProvider.GetGuestListForm().chkAll, 0) ' refresh List

@@ -288,7 +288,7 @@ Partial Public Class GuestCheckInForm
 
     End Sub
 
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 
         _booking = Nothing
 
@@ -298,7 +298,7 @@ Partial Public Class GuestCheckInForm
     ''' _isLoaded stays False while the lists are filled, so the cascade handlers return early until
     ''' InitializeForm has run.
     ''' </summary>
-    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
 
         Try
             Me.Icon = AppHost.MyServices.MainFormProvider.GetMainForm().Icon
@@ -352,7 +352,7 @@ Partial Public Class GuestCheckInForm
 
     End Sub
 
-    Private Sub HandleFormActivated(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleFormActivated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         txtFullName.Focus()
         Me.BringToFront()
     End Sub
@@ -398,7 +398,7 @@ Partial Public Class GuestCheckInForm
             ' _adultCount takes the unit type's SelectedValue here. CollectReservationData stores
             ' it as item 153.
             _adultCount = cboUnitType.SelectedValue
-            _booking.set_StatusCode(_adultCount)
+            _booking.StatusCode = _adultCount
 
             Call LoadUnits()
             HandleUnitChanged(sender, e)
@@ -412,10 +412,10 @@ Partial Public Class GuestCheckInForm
 
         Try
             If _isLoaded = False Or AppState.SuppressEvents = True Or cboUnit.SelectedIndex = -1 Then Return
-            _booking.set_SortOrder(_bookingId2)
+            _booking.SortOrder = _bookingId2
 
             _bookingId2 = cboUnit.SelectedValue
-            _booking.set_SortOrder(_bookingId2)
+            _booking.SortOrder = _bookingId2
 
             ' A new unit always starts with no micro unit selected, even if the previous unit had
             ' one.
@@ -429,7 +429,7 @@ Partial Public Class GuestCheckInForm
             ' branch.
             chkIsMicroUnitAvailable.Checked = False
             cboMicroUnit.SelectedIndex = -1 : cboMicroUnit.Enabled = False
-            _microUnitId = -1 : _booking.set_GroupId(_microUnitId)
+            _microUnitId = -1 : _booking.GroupId = _microUnitId
 
         Catch ex As Exception
             AppState.HandleError(_errorContext + Resources2.StringTable.GetString2(223872), ex.Message, "")
@@ -446,7 +446,7 @@ Partial Public Class GuestCheckInForm
                 ' Assumes the list is not empty; see the enabling rule in HandleUnitChanged.
                 cboMicroUnit.SelectedIndex = 0
                 _microUnitId = cboMicroUnit.SelectedValue
-                _booking.set_GroupId(_microUnitId)
+                _booking.GroupId = _microUnitId
                 cboMicroUnit.Enabled = True
 
                 Return
@@ -460,7 +460,7 @@ Partial Public Class GuestCheckInForm
             _isLoaded = True
             cboMicroUnit.Enabled = False
             _microUnitId = -1
-            _booking.set_GroupId(_microUnitId)
+            _booking.GroupId = _microUnitId
 
 
             ' Once the micro unit is released, the unit type value is taken again and a unit is

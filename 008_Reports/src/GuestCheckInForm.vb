@@ -137,7 +137,7 @@
     ''' resource lookup happens once per instance at construction and the string table must be
     ''' reachable by then.
     ''' </summary>
-    Private _errorContext As String = Global.Resources2.StringTable.GetString2(222208)
+    Private _errorContext As String = Global.Reports.ResourceStrings.StringTable.GetString2(222208)
     ''' <summary>
     ''' This is public and never created here, so it is Nothing until a caller assigns a dictionary,
     ''' and readers must allow for that.

@@ -185,7 +185,7 @@ Public Class GuestDetailsDialog
 
             For intIndex As Integer = 0 To SalesHelpers.LookupTable.Rows.Count - 1
                 Select Case SalesHelpers.LookupTable.Rows(intIndex).Item(fldTypeOfGroup)
-                    Case Enumerations.gEnumGuestDetailGroup.Primary
+                    Case Enumerations.gEnumGuestDetailGroup.NameDetails
 
                         Select Case SalesHelpers.LookupTable.Rows(intIndex).Item(fldTypeOfSetting)
                             Case Enumerations.gEnumGuestSettings.Title
@@ -203,7 +203,7 @@ Public Class GuestDetailsDialog
                             Case Enumerations.gEnumGuestSettings.Suffix
                                 Me.lblSuffix.Visible = True
                                 Me.cboSuffix.Visible = True
-                            Case Enumerations.gEnumGuestSettings.BirthDay
+                            Case Enumerations.gEnumGuestSettings.BirthDate
                                 Me.lblBirthDate.Visible = True
                                 Me.dtpBirthDate.Visible = True
                             Case Enumerations.gEnumGuestSettings.Gender
@@ -212,10 +212,10 @@ Public Class GuestDetailsDialog
                             Case Enumerations.gEnumGuestSettings.Nationality
                                 Me.lblNationality.Visible = True
                                 Me.txtNationality.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GreetingLetter
+                            Case Enumerations.gEnumGuestSettings.LetterGreeting
                                 Me.lblGreetingLetter.Visible = True
                                 Me.cboGreetingLetter.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GreetingAddress
+                            Case Enumerations.gEnumGuestSettings.AddressGreeting
                                 Me.lblGreetingAddress.Visible = True
                                 Me.cboGreetingAddress.Visible = True
                         End Select

@@ -73,7 +73,7 @@ Public Class GuestDetailsForm
             cboCompany.Visible = False
             For iRowIndex = 0 To LookupTable.Rows.Count - 1
                 Select Case LookupTable.Rows(iRowIndex)(msg0751)
-                    Case gEnumGuestDetailGroup.Guest
+                    Case gEnumGuestDetailGroup.CompanyDetails
                         Select Case LookupTable.Rows(iRowIndex)(msg0752)
                             Case gEnumGuestSettings.Designation
                                 lblDesignation.Visible = True
@@ -194,7 +194,7 @@ Public Class GuestDetailsForm
     Private Sub AddressControl_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboCompany.KeyPress
         ' Only typed characters are upper-cased; pasted, auto-completed or pre-filled text keeps
         ' its case.
-        If gb_IsUpperCase Then
+        If AppState.UpperCaseInput Then
             e.KeyChar = UCase(e.KeyChar)
         End If
     End Sub

@@ -21,9 +21,9 @@ Partial Public Class GuestDetailsForm2
                 Dim goTo_VerificationSource As GuestFolioForm2 = My.Forms.GuestFolioForm2
 
                 goTo_VerificationSource.FolioNumber = Resources2.StringTable.GetString2(156544)
-                goTo_VerificationSource.ClientName(_lastValue)
-                goTo_VerificationSource.GroupCount(cboBusinessSourceCategory.SelectedIndex)
-                goTo_VerificationSource.FolioNumber2(_guestId)
+                goTo_VerificationSource.ClientName = _lastValue
+                goTo_VerificationSource.GroupCount = cboBusinessSourceCategory.SelectedIndex
+                goTo_VerificationSource.FolioNumber2 = _guestId
 
                 goTo_VerificationSource.ShowDialog()
 
@@ -49,7 +49,7 @@ Partial Public Class GuestDetailsForm2
 
 #Region "Form Events"
 
-    Private Sub InitializeForm(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub InitializeForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
 
@@ -98,7 +98,7 @@ Partial Public Class GuestDetailsForm2
 
 #Region "Textbox Events"
 
-    Private Sub FocusGroupNameOnEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FocusGroupNameOnEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         txtGroupName.Focus()
 

@@ -114,7 +114,7 @@ Partial Public Class GuestDetailsForm2
                 _hasPicture = True
 
                 ' Now Get the Hotel Reservation Detail and return it.
-                _guestId = _guestRecord.GetGuestId()
+                _guestId = _guestRecord.RecordId
 
                 ' Close does not leave this handler. The jump below is what keeps the panel
                 ' counter from being advanced on a closing form.

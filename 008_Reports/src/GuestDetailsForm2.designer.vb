@@ -114,11 +114,11 @@ Partial Class GuestDetailsForm2
         '
         'hgButtons
         '
-        resources.ApplyResources(Me.hgButtons, Global.Resources2.StringTable.GetString2(155832))
+        resources.ApplyResources(Me.hgButtons, Global.Reports.ResourceStrings.StringTable.GetString2(155832))
         Me.hgButtons.GroupBackStyle = CType(57, ComponentFactory.Krypton.Toolkit.PaletteBackStyle)
         Me.hgButtons.HeaderVisiblePrimary = False
         Me.hgButtons.HeaderVisibleSecondary = False
-        Me.hgButtons.Name = Global.Resources2.StringTable.GetString2(155836)
+        Me.hgButtons.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155836)
         '
         'hgButtons.Panel
         '
@@ -129,29 +129,29 @@ Partial Class GuestDetailsForm2
         '
         'btnBack
         '
-        resources.ApplyResources(Me.btnBack, Global.Resources2.StringTable.GetString2(155840))
-        Me.btnBack.Name = Global.Resources2.StringTable.GetString2(155844)
-        Me.btnBack.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(155848))
+        resources.ApplyResources(Me.btnBack, Global.Reports.ResourceStrings.StringTable.GetString2(155840))
+        Me.btnBack.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155844)
+        Me.btnBack.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(155848))
         '
         'btnClose
         '
         Me.btnClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        resources.ApplyResources(Me.btnClose, Global.Resources2.StringTable.GetString2(155852))
-        Me.btnClose.Name = Global.Resources2.StringTable.GetString2(155856)
-        Me.btnClose.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(155860))
+        resources.ApplyResources(Me.btnClose, Global.Reports.ResourceStrings.StringTable.GetString2(155852))
+        Me.btnClose.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155856)
+        Me.btnClose.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(155860))
         '
         'btnNext
         '
-        resources.ApplyResources(Me.btnNext, Global.Resources2.StringTable.GetString2(155864))
-        Me.btnNext.Name = Global.Resources2.StringTable.GetString2(155868)
-        Me.btnNext.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(155872))
+        resources.ApplyResources(Me.btnNext, Global.Reports.ResourceStrings.StringTable.GetString2(155864))
+        Me.btnNext.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155868)
+        Me.btnNext.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(155872))
         '
         'hgGuestInstruction
         '
-        resources.ApplyResources(Me.hgGuestInstruction, Global.Resources2.StringTable.GetString2(155876))
+        resources.ApplyResources(Me.hgGuestInstruction, Global.Reports.ResourceStrings.StringTable.GetString2(155876))
         Me.hgGuestInstruction.HeaderVisiblePrimary = False
         Me.hgGuestInstruction.HeaderVisibleSecondary = False
-        Me.hgGuestInstruction.Name = Global.Resources2.StringTable.GetString2(155880)
+        Me.hgGuestInstruction.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155880)
         '
         'hgGuestInstruction.Panel
         '
@@ -161,10 +161,10 @@ Partial Class GuestDetailsForm2
         'picLeft
         '
         Me.picLeft.BackColor = System.Drawing.Color.Transparent
-        resources.ApplyResources(Me.picLeft, Global.Resources2.StringTable.GetString2(155884))
+        resources.ApplyResources(Me.picLeft, Global.Reports.ResourceStrings.StringTable.GetString2(155884))
         Me.picLeft.ErrorImage = Nothing
         Me.picLeft.InitialImage = Nothing
-        Me.picLeft.Name = Global.Resources2.StringTable.GetString2(155888)
+        Me.picLeft.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155888)
         Me.picLeft.TabStop = False
         '
         'hgGuestInfo
@@ -172,8 +172,8 @@ Partial Class GuestDetailsForm2
         Me.hgGuestInfo.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecHeaderGroup() {Me.btnGuestSearch, Me.btnGuestSwipe, Me.btnGuestScanID, Me.btnGuestScanPassport, Me.btnGuestSignature})
         Me.hgGuestInfo.HeaderStylePrimary = ComponentFactory.Krypton.Toolkit.HeaderStyle.Secondary
         Me.hgGuestInfo.HeaderVisibleSecondary = False
-        resources.ApplyResources(Me.hgGuestInfo, Global.Resources2.StringTable.GetString2(155892))
-        Me.hgGuestInfo.Name = Global.Resources2.StringTable.GetString2(155896)
+        resources.ApplyResources(Me.hgGuestInfo, Global.Reports.ResourceStrings.StringTable.GetString2(155892))
+        Me.hgGuestInfo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155896)
         '
         'hgGuestInfo.Panel
         '
@@ -204,74 +204,74 @@ Partial Class GuestDetailsForm2
         Me.hgGuestInfo.Panel.Controls.Add(Me.txtGroupName)
         Me.hgGuestInfo.Panel.Controls.Add(Me.txtFullName)
         Me.hgGuestInfo.Panel.Controls.Add(Me.chkPrimaryAddress)
-        Me.hgGuestInfo.ValuesPrimary.Heading = resources.GetString(Global.Resources2.StringTable.GetString2(155900))
+        Me.hgGuestInfo.ValuesPrimary.Heading = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(155900))
         Me.hgGuestInfo.ValuesPrimary.Image = Nothing
         '
         'btnGuestSearch
         '
-        resources.ApplyResources(Me.btnGuestSearch, Global.Resources2.StringTable.GetString2(155904))
-        Me.btnGuestSearch.UniqueName = Global.Resources2.StringTable.GetString2(155908)
+        resources.ApplyResources(Me.btnGuestSearch, Global.Reports.ResourceStrings.StringTable.GetString2(155904))
+        Me.btnGuestSearch.UniqueName = Global.Reports.ResourceStrings.StringTable.GetString2(155908)
         '
         'btnGuestSwipe
         '
-        resources.ApplyResources(Me.btnGuestSwipe, Global.Resources2.StringTable.GetString2(155912))
-        Me.btnGuestSwipe.UniqueName = Global.Resources2.StringTable.GetString2(155916)
+        resources.ApplyResources(Me.btnGuestSwipe, Global.Reports.ResourceStrings.StringTable.GetString2(155912))
+        Me.btnGuestSwipe.UniqueName = Global.Reports.ResourceStrings.StringTable.GetString2(155916)
         '
         'btnGuestScanID
         '
-        resources.ApplyResources(Me.btnGuestScanID, Global.Resources2.StringTable.GetString2(155920))
-        Me.btnGuestScanID.UniqueName = Global.Resources2.StringTable.GetString2(155924)
+        resources.ApplyResources(Me.btnGuestScanID, Global.Reports.ResourceStrings.StringTable.GetString2(155920))
+        Me.btnGuestScanID.UniqueName = Global.Reports.ResourceStrings.StringTable.GetString2(155924)
         '
         'btnGuestScanPassport
         '
-        resources.ApplyResources(Me.btnGuestScanPassport, Global.Resources2.StringTable.GetString2(155928))
-        Me.btnGuestScanPassport.UniqueName = Global.Resources2.StringTable.GetString2(155932)
+        resources.ApplyResources(Me.btnGuestScanPassport, Global.Reports.ResourceStrings.StringTable.GetString2(155928))
+        Me.btnGuestScanPassport.UniqueName = Global.Reports.ResourceStrings.StringTable.GetString2(155932)
         '
         'btnGuestSignature
         '
-        resources.ApplyResources(Me.btnGuestSignature, Global.Resources2.StringTable.GetString2(155936))
-        Me.btnGuestSignature.UniqueName = Global.Resources2.StringTable.GetString2(155940)
+        resources.ApplyResources(Me.btnGuestSignature, Global.Reports.ResourceStrings.StringTable.GetString2(155936))
+        Me.btnGuestSignature.UniqueName = Global.Reports.ResourceStrings.StringTable.GetString2(155940)
         '
         'txtCountry
         '
         Me.txtCountry.AlwaysActive = False
         Me.txtCountry.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtCountry, Global.Resources2.StringTable.GetString2(155944))
-        Me.txtCountry.Name = Global.Resources2.StringTable.GetString2(155948)
+        resources.ApplyResources(Me.txtCountry, Global.Reports.ResourceStrings.StringTable.GetString2(155944))
+        Me.txtCountry.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155948)
         '
         'txtZipCode
         '
         Me.txtZipCode.AlwaysActive = False
         Me.txtZipCode.ButtonSpecs.AddRange(New ComponentFactory.Krypton.Toolkit.ButtonSpecAny() {Me.btnGetZipData})
         Me.txtZipCode.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtZipCode, Global.Resources2.StringTable.GetString2(155952))
-        Me.txtZipCode.Name = Global.Resources2.StringTable.GetString2(155956)
+        resources.ApplyResources(Me.txtZipCode, Global.Reports.ResourceStrings.StringTable.GetString2(155952))
+        Me.txtZipCode.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155956)
         '
         'btnGetZipData
         '
-        resources.ApplyResources(Me.btnGetZipData, Global.Resources2.StringTable.GetString2(155960))
-        Me.btnGetZipData.UniqueName = Global.Resources2.StringTable.GetString2(155964)
+        resources.ApplyResources(Me.btnGetZipData, Global.Reports.ResourceStrings.StringTable.GetString2(155960))
+        Me.btnGetZipData.UniqueName = Global.Reports.ResourceStrings.StringTable.GetString2(155964)
         '
         'txtState
         '
         Me.txtState.AlwaysActive = False
         Me.txtState.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtState, Global.Resources2.StringTable.GetString2(155968))
-        Me.txtState.Name = Global.Resources2.StringTable.GetString2(155972)
+        resources.ApplyResources(Me.txtState, Global.Reports.ResourceStrings.StringTable.GetString2(155968))
+        Me.txtState.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155972)
         '
         'txtCity
         '
         Me.txtCity.AlwaysActive = False
         Me.txtCity.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtCity, Global.Resources2.StringTable.GetString2(155976))
-        Me.txtCity.Name = Global.Resources2.StringTable.GetString2(155980)
+        resources.ApplyResources(Me.txtCity, Global.Reports.ResourceStrings.StringTable.GetString2(155976))
+        Me.txtCity.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155980)
         '
         'chkPrimary
         '
         Me.chkPrimary.LabelStyle = ComponentFactory.Krypton.Toolkit.LabelStyle.NormalControl
-        resources.ApplyResources(Me.chkPrimary, Global.Resources2.StringTable.GetString2(155984))
-        Me.chkPrimary.Name = Global.Resources2.StringTable.GetString2(155988)
-        Me.chkPrimary.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(155992))
+        resources.ApplyResources(Me.chkPrimary, Global.Reports.ResourceStrings.StringTable.GetString2(155984))
+        Me.chkPrimary.Name = Global.Reports.ResourceStrings.StringTable.GetString2(155988)
+        Me.chkPrimary.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(155992))
         '
         'cboPrimary
         '
@@ -281,21 +281,21 @@ Partial Class GuestDetailsForm2
         Me.cboPrimary.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboPrimary.DropDownWidth = 132
         Me.cboPrimary.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.cboPrimary, Global.Resources2.StringTable.GetString2(155996))
-        Me.cboPrimary.Name = Global.Resources2.StringTable.GetString2(156000)
+        resources.ApplyResources(Me.cboPrimary, Global.Reports.ResourceStrings.StringTable.GetString2(155996))
+        Me.cboPrimary.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156000)
         '
         'lblExpiryDate
         '
-        resources.ApplyResources(Me.lblExpiryDate, Global.Resources2.StringTable.GetString2(156004))
-        Me.lblExpiryDate.Name = Global.Resources2.StringTable.GetString2(156008)
-        Me.lblExpiryDate.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156012))
+        resources.ApplyResources(Me.lblExpiryDate, Global.Reports.ResourceStrings.StringTable.GetString2(156004))
+        Me.lblExpiryDate.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156008)
+        Me.lblExpiryDate.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156012))
         '
         'dtpExpiryDate
         '
         Me.dtpExpiryDate.Checked = False
-        resources.ApplyResources(Me.dtpExpiryDate, Global.Resources2.StringTable.GetString2(156016))
+        resources.ApplyResources(Me.dtpExpiryDate, Global.Reports.ResourceStrings.StringTable.GetString2(156016))
         Me.dtpExpiryDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.dtpExpiryDate.Name = Global.Resources2.StringTable.GetString2(156020)
+        Me.dtpExpiryDate.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156020)
         Me.dtpExpiryDate.ShowCheckBox = True
         Me.dtpExpiryDate.Value = New Date(2007, 8, 7, 0, 0, 0, 0)
         '
@@ -303,53 +303,53 @@ Partial Class GuestDetailsForm2
         '
         Me.txtRemark.AlwaysActive = False
         Me.txtRemark.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtRemark, Global.Resources2.StringTable.GetString2(156024))
-        Me.txtRemark.Name = Global.Resources2.StringTable.GetString2(156028)
+        resources.ApplyResources(Me.txtRemark, Global.Reports.ResourceStrings.StringTable.GetString2(156024))
+        Me.txtRemark.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156028)
         '
         'btnRemark
         '
         Me.btnRemark.ContextMenuStrip = Me.cmsRemark
-        resources.ApplyResources(Me.btnRemark, Global.Resources2.StringTable.GetString2(156032))
-        Me.btnRemark.Name = Global.Resources2.StringTable.GetString2(156036)
+        resources.ApplyResources(Me.btnRemark, Global.Reports.ResourceStrings.StringTable.GetString2(156032))
+        Me.btnRemark.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156036)
         Me.btnRemark.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
         Me.btnRemark.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Near
-        Me.btnRemark.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156040))
+        Me.btnRemark.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156040))
         '
         'cmsRemark
         '
-        resources.ApplyResources(Me.cmsRemark, Global.Resources2.StringTable.GetString2(156044))
+        resources.ApplyResources(Me.cmsRemark, Global.Reports.ResourceStrings.StringTable.GetString2(156044))
         Me.cmsRemark.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmGroup, Me.tsmCheckIn, Me.tsmCheckOut, Me.tsmInHouse, Me.tsmPayment})
-        Me.cmsRemark.Name = Global.Resources2.StringTable.GetString2(156048)
+        Me.cmsRemark.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156048)
         '
         'tsmGroup
         '
-        Me.tsmGroup.Name = Global.Resources2.StringTable.GetString2(156052)
-        resources.ApplyResources(Me.tsmGroup, Global.Resources2.StringTable.GetString2(156056))
+        Me.tsmGroup.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156052)
+        resources.ApplyResources(Me.tsmGroup, Global.Reports.ResourceStrings.StringTable.GetString2(156056))
         '
         'tsmCheckIn
         '
-        Me.tsmCheckIn.Name = Global.Resources2.StringTable.GetString2(156060)
-        resources.ApplyResources(Me.tsmCheckIn, Global.Resources2.StringTable.GetString2(156064))
+        Me.tsmCheckIn.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156060)
+        resources.ApplyResources(Me.tsmCheckIn, Global.Reports.ResourceStrings.StringTable.GetString2(156064))
         '
         'tsmCheckOut
         '
-        Me.tsmCheckOut.Name = Global.Resources2.StringTable.GetString2(156068)
-        resources.ApplyResources(Me.tsmCheckOut, Global.Resources2.StringTable.GetString2(156072))
+        Me.tsmCheckOut.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156068)
+        resources.ApplyResources(Me.tsmCheckOut, Global.Reports.ResourceStrings.StringTable.GetString2(156072))
         '
         'tsmInHouse
         '
-        Me.tsmInHouse.Name = Global.Resources2.StringTable.GetString2(156076)
-        resources.ApplyResources(Me.tsmInHouse, Global.Resources2.StringTable.GetString2(156080))
+        Me.tsmInHouse.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156076)
+        resources.ApplyResources(Me.tsmInHouse, Global.Reports.ResourceStrings.StringTable.GetString2(156080))
         '
         'tsmPayment
         '
-        Me.tsmPayment.Name = Global.Resources2.StringTable.GetString2(156084)
-        resources.ApplyResources(Me.tsmPayment, Global.Resources2.StringTable.GetString2(156088))
+        Me.tsmPayment.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156084)
+        resources.ApplyResources(Me.tsmPayment, Global.Reports.ResourceStrings.StringTable.GetString2(156088))
         '
         'gbGuestPicture
         '
-        resources.ApplyResources(Me.gbGuestPicture, Global.Resources2.StringTable.GetString2(156092))
-        Me.gbGuestPicture.Name = Global.Resources2.StringTable.GetString2(156096)
+        resources.ApplyResources(Me.gbGuestPicture, Global.Reports.ResourceStrings.StringTable.GetString2(156092))
+        Me.gbGuestPicture.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156096)
         '
         'gbGuestPicture.Panel
         '
@@ -358,23 +358,23 @@ Partial Class GuestDetailsForm2
         'picGuestPicture
         '
         Me.picGuestPicture.BackColor = System.Drawing.Color.White
-        resources.ApplyResources(Me.picGuestPicture, Global.Resources2.StringTable.GetString2(156100))
-        Me.picGuestPicture.Name = Global.Resources2.StringTable.GetString2(156104)
+        resources.ApplyResources(Me.picGuestPicture, Global.Reports.ResourceStrings.StringTable.GetString2(156100))
+        Me.picGuestPicture.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156104)
         Me.picGuestPicture.TabStop = False
         '
         'txtEmail
         '
         Me.txtEmail.AlwaysActive = False
         Me.txtEmail.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtEmail, Global.Resources2.StringTable.GetString2(156108))
-        Me.txtEmail.Name = Global.Resources2.StringTable.GetString2(156112)
+        resources.ApplyResources(Me.txtEmail, Global.Reports.ResourceStrings.StringTable.GetString2(156108))
+        Me.txtEmail.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156112)
         '
         'txtPhoneNumber
         '
         Me.txtPhoneNumber.AlwaysActive = False
         Me.txtPhoneNumber.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtPhoneNumber, Global.Resources2.StringTable.GetString2(156116))
-        Me.txtPhoneNumber.Name = Global.Resources2.StringTable.GetString2(156120)
+        resources.ApplyResources(Me.txtPhoneNumber, Global.Reports.ResourceStrings.StringTable.GetString2(156116))
+        Me.txtPhoneNumber.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156120)
         '
         'cboBusinessSourceCategory
         '
@@ -382,201 +382,201 @@ Partial Class GuestDetailsForm2
         Me.cboBusinessSourceCategory.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboBusinessSourceCategory.DropDownWidth = 132
         Me.cboBusinessSourceCategory.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.cboBusinessSourceCategory, Global.Resources2.StringTable.GetString2(156124))
-        Me.cboBusinessSourceCategory.Name = Global.Resources2.StringTable.GetString2(156128)
+        resources.ApplyResources(Me.cboBusinessSourceCategory, Global.Reports.ResourceStrings.StringTable.GetString2(156124))
+        Me.cboBusinessSourceCategory.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156128)
         '
         'btnBusinessSource
         '
-        resources.ApplyResources(Me.btnBusinessSource, Global.Resources2.StringTable.GetString2(156132))
-        Me.btnBusinessSource.Name = Global.Resources2.StringTable.GetString2(156136)
+        resources.ApplyResources(Me.btnBusinessSource, Global.Reports.ResourceStrings.StringTable.GetString2(156132))
+        Me.btnBusinessSource.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156136)
         Me.btnBusinessSource.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
         Me.btnBusinessSource.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Near
-        Me.btnBusinessSource.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156140))
+        Me.btnBusinessSource.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156140))
         '
         'btnGroup
         '
-        resources.ApplyResources(Me.btnGroup, Global.Resources2.StringTable.GetString2(156144))
-        Me.btnGroup.Name = Global.Resources2.StringTable.GetString2(156148)
+        resources.ApplyResources(Me.btnGroup, Global.Reports.ResourceStrings.StringTable.GetString2(156144))
+        Me.btnGroup.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156148)
         Me.btnGroup.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
         Me.btnGroup.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Near
-        Me.btnGroup.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156152))
+        Me.btnGroup.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156152))
         '
         'btnFullName
         '
-        resources.ApplyResources(Me.btnFullName, Global.Resources2.StringTable.GetString2(156156))
-        Me.btnFullName.Name = Global.Resources2.StringTable.GetString2(156160)
+        resources.ApplyResources(Me.btnFullName, Global.Reports.ResourceStrings.StringTable.GetString2(156156))
+        Me.btnFullName.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156160)
         Me.btnFullName.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
         Me.btnFullName.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Near
-        Me.btnFullName.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156164))
+        Me.btnFullName.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156164))
         '
         'btnPhone
         '
         Me.btnPhone.ContextMenuStrip = Me.cmsPhoneNo
-        resources.ApplyResources(Me.btnPhone, Global.Resources2.StringTable.GetString2(156168))
-        Me.btnPhone.Name = Global.Resources2.StringTable.GetString2(156172)
+        resources.ApplyResources(Me.btnPhone, Global.Reports.ResourceStrings.StringTable.GetString2(156168))
+        Me.btnPhone.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156172)
         Me.btnPhone.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
         Me.btnPhone.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Near
-        Me.btnPhone.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156176))
+        Me.btnPhone.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156176))
         '
         'cmsPhoneNo
         '
-        resources.ApplyResources(Me.cmsPhoneNo, Global.Resources2.StringTable.GetString2(156180))
+        resources.ApplyResources(Me.cmsPhoneNo, Global.Reports.ResourceStrings.StringTable.GetString2(156180))
         Me.cmsPhoneNo.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmBusinessPhoneNo1, Me.tsmBusinessPhoneNo2, Me.tsmBusinessFaxNo, Me.tsmHomePhoneNo1, Me.tsmHomePhoneNo2, Me.tsmHomeFaxNo, Me.tsmMobileNo, Me.tsmOtherPhoneNo, Me.tsmOtherFaxNo})
-        Me.cmsPhoneNo.Name = Global.Resources2.StringTable.GetString2(156184)
+        Me.cmsPhoneNo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156184)
         '
         'tsmBusinessPhoneNo1
         '
-        Me.tsmBusinessPhoneNo1.Name = Global.Resources2.StringTable.GetString2(156188)
-        resources.ApplyResources(Me.tsmBusinessPhoneNo1, Global.Resources2.StringTable.GetString2(156192))
+        Me.tsmBusinessPhoneNo1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156188)
+        resources.ApplyResources(Me.tsmBusinessPhoneNo1, Global.Reports.ResourceStrings.StringTable.GetString2(156192))
         '
         'tsmBusinessPhoneNo2
         '
-        Me.tsmBusinessPhoneNo2.Name = Global.Resources2.StringTable.GetString2(156196)
-        resources.ApplyResources(Me.tsmBusinessPhoneNo2, Global.Resources2.StringTable.GetString2(156200))
+        Me.tsmBusinessPhoneNo2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156196)
+        resources.ApplyResources(Me.tsmBusinessPhoneNo2, Global.Reports.ResourceStrings.StringTable.GetString2(156200))
         '
         'tsmBusinessFaxNo
         '
-        Me.tsmBusinessFaxNo.Name = Global.Resources2.StringTable.GetString2(156204)
-        resources.ApplyResources(Me.tsmBusinessFaxNo, Global.Resources2.StringTable.GetString2(156208))
+        Me.tsmBusinessFaxNo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156204)
+        resources.ApplyResources(Me.tsmBusinessFaxNo, Global.Reports.ResourceStrings.StringTable.GetString2(156208))
         '
         'tsmHomePhoneNo1
         '
-        Me.tsmHomePhoneNo1.Name = Global.Resources2.StringTable.GetString2(156212)
-        resources.ApplyResources(Me.tsmHomePhoneNo1, Global.Resources2.StringTable.GetString2(156216))
+        Me.tsmHomePhoneNo1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156212)
+        resources.ApplyResources(Me.tsmHomePhoneNo1, Global.Reports.ResourceStrings.StringTable.GetString2(156216))
         '
         'tsmHomePhoneNo2
         '
-        Me.tsmHomePhoneNo2.Name = Global.Resources2.StringTable.GetString2(156220)
-        resources.ApplyResources(Me.tsmHomePhoneNo2, Global.Resources2.StringTable.GetString2(156224))
+        Me.tsmHomePhoneNo2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156220)
+        resources.ApplyResources(Me.tsmHomePhoneNo2, Global.Reports.ResourceStrings.StringTable.GetString2(156224))
         '
         'tsmHomeFaxNo
         '
-        Me.tsmHomeFaxNo.Name = Global.Resources2.StringTable.GetString2(156228)
-        resources.ApplyResources(Me.tsmHomeFaxNo, Global.Resources2.StringTable.GetString2(156232))
+        Me.tsmHomeFaxNo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156228)
+        resources.ApplyResources(Me.tsmHomeFaxNo, Global.Reports.ResourceStrings.StringTable.GetString2(156232))
         '
         'tsmMobileNo
         '
-        Me.tsmMobileNo.Name = Global.Resources2.StringTable.GetString2(156236)
-        resources.ApplyResources(Me.tsmMobileNo, Global.Resources2.StringTable.GetString2(156240))
+        Me.tsmMobileNo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156236)
+        resources.ApplyResources(Me.tsmMobileNo, Global.Reports.ResourceStrings.StringTable.GetString2(156240))
         '
         'tsmOtherPhoneNo
         '
-        Me.tsmOtherPhoneNo.Name = Global.Resources2.StringTable.GetString2(156244)
-        resources.ApplyResources(Me.tsmOtherPhoneNo, Global.Resources2.StringTable.GetString2(156248))
+        Me.tsmOtherPhoneNo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156244)
+        resources.ApplyResources(Me.tsmOtherPhoneNo, Global.Reports.ResourceStrings.StringTable.GetString2(156248))
         '
         'tsmOtherFaxNo
         '
-        Me.tsmOtherFaxNo.Name = Global.Resources2.StringTable.GetString2(156252)
-        resources.ApplyResources(Me.tsmOtherFaxNo, Global.Resources2.StringTable.GetString2(156256))
+        Me.tsmOtherFaxNo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156252)
+        resources.ApplyResources(Me.tsmOtherFaxNo, Global.Reports.ResourceStrings.StringTable.GetString2(156256))
         '
         'btnEmail
         '
         Me.btnEmail.ContextMenuStrip = Me.cmsEmail
-        resources.ApplyResources(Me.btnEmail, Global.Resources2.StringTable.GetString2(156260))
-        Me.btnEmail.Name = Global.Resources2.StringTable.GetString2(156264)
+        resources.ApplyResources(Me.btnEmail, Global.Reports.ResourceStrings.StringTable.GetString2(156260))
+        Me.btnEmail.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156264)
         Me.btnEmail.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
         Me.btnEmail.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Near
-        Me.btnEmail.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156268))
+        Me.btnEmail.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156268))
         '
         'cmsEmail
         '
-        resources.ApplyResources(Me.cmsEmail, Global.Resources2.StringTable.GetString2(156272))
+        resources.ApplyResources(Me.cmsEmail, Global.Reports.ResourceStrings.StringTable.GetString2(156272))
         Me.cmsEmail.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmEmail1, Me.tsmEmail2, Me.tsmEmail3})
-        Me.cmsEmail.Name = Global.Resources2.StringTable.GetString2(156276)
+        Me.cmsEmail.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156276)
         '
         'tsmEmail1
         '
-        Me.tsmEmail1.Name = Global.Resources2.StringTable.GetString2(156280)
-        resources.ApplyResources(Me.tsmEmail1, Global.Resources2.StringTable.GetString2(156284))
+        Me.tsmEmail1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156280)
+        resources.ApplyResources(Me.tsmEmail1, Global.Reports.ResourceStrings.StringTable.GetString2(156284))
         '
         'tsmEmail2
         '
-        Me.tsmEmail2.Name = Global.Resources2.StringTable.GetString2(156288)
-        resources.ApplyResources(Me.tsmEmail2, Global.Resources2.StringTable.GetString2(156292))
+        Me.tsmEmail2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156288)
+        resources.ApplyResources(Me.tsmEmail2, Global.Reports.ResourceStrings.StringTable.GetString2(156292))
         '
         'tsmEmail3
         '
-        Me.tsmEmail3.Name = Global.Resources2.StringTable.GetString2(156296)
-        resources.ApplyResources(Me.tsmEmail3, Global.Resources2.StringTable.GetString2(156300))
+        Me.tsmEmail3.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156296)
+        resources.ApplyResources(Me.tsmEmail3, Global.Reports.ResourceStrings.StringTable.GetString2(156300))
         '
         'btnAddress
         '
         Me.btnAddress.ContextMenuStrip = Me.cmsAddress
-        resources.ApplyResources(Me.btnAddress, Global.Resources2.StringTable.GetString2(156304))
-        Me.btnAddress.Name = Global.Resources2.StringTable.GetString2(156308)
+        resources.ApplyResources(Me.btnAddress, Global.Reports.ResourceStrings.StringTable.GetString2(156304))
+        Me.btnAddress.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156308)
         Me.btnAddress.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
         Me.btnAddress.StateCommon.Content.ShortText.TextH = ComponentFactory.Krypton.Toolkit.PaletteRelativeAlign.Near
-        Me.btnAddress.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156312))
+        Me.btnAddress.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156312))
         '
         'cmsAddress
         '
-        resources.ApplyResources(Me.cmsAddress, Global.Resources2.StringTable.GetString2(156316))
+        resources.ApplyResources(Me.cmsAddress, Global.Reports.ResourceStrings.StringTable.GetString2(156316))
         Me.cmsAddress.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmBusinessAdd, Me.tsmHomeAdd, Me.tsmOtherAdd})
-        Me.cmsAddress.Name = Global.Resources2.StringTable.GetString2(156320)
+        Me.cmsAddress.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156320)
         '
         'tsmBusinessAdd
         '
-        Me.tsmBusinessAdd.Name = Global.Resources2.StringTable.GetString2(156324)
-        resources.ApplyResources(Me.tsmBusinessAdd, Global.Resources2.StringTable.GetString2(156328))
+        Me.tsmBusinessAdd.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156324)
+        resources.ApplyResources(Me.tsmBusinessAdd, Global.Reports.ResourceStrings.StringTable.GetString2(156328))
         '
         'tsmHomeAdd
         '
-        Me.tsmHomeAdd.Name = Global.Resources2.StringTable.GetString2(156332)
-        resources.ApplyResources(Me.tsmHomeAdd, Global.Resources2.StringTable.GetString2(156336))
+        Me.tsmHomeAdd.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156332)
+        resources.ApplyResources(Me.tsmHomeAdd, Global.Reports.ResourceStrings.StringTable.GetString2(156336))
         '
         'tsmOtherAdd
         '
-        Me.tsmOtherAdd.Name = Global.Resources2.StringTable.GetString2(156340)
-        resources.ApplyResources(Me.tsmOtherAdd, Global.Resources2.StringTable.GetString2(156344))
+        Me.tsmOtherAdd.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156340)
+        resources.ApplyResources(Me.tsmOtherAdd, Global.Reports.ResourceStrings.StringTable.GetString2(156344))
         '
         'chkPrimaryEmail
         '
         Me.chkPrimaryEmail.LabelStyle = ComponentFactory.Krypton.Toolkit.LabelStyle.NormalControl
-        resources.ApplyResources(Me.chkPrimaryEmail, Global.Resources2.StringTable.GetString2(156348))
-        Me.chkPrimaryEmail.Name = Global.Resources2.StringTable.GetString2(156352)
-        Me.chkPrimaryEmail.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156356))
+        resources.ApplyResources(Me.chkPrimaryEmail, Global.Reports.ResourceStrings.StringTable.GetString2(156348))
+        Me.chkPrimaryEmail.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156352)
+        Me.chkPrimaryEmail.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156356))
         '
         'chkPrimaryPhoneNo
         '
         Me.chkPrimaryPhoneNo.LabelStyle = ComponentFactory.Krypton.Toolkit.LabelStyle.NormalControl
-        resources.ApplyResources(Me.chkPrimaryPhoneNo, Global.Resources2.StringTable.GetString2(156360))
-        Me.chkPrimaryPhoneNo.Name = Global.Resources2.StringTable.GetString2(156364)
-        Me.chkPrimaryPhoneNo.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156368))
+        resources.ApplyResources(Me.chkPrimaryPhoneNo, Global.Reports.ResourceStrings.StringTable.GetString2(156360))
+        Me.chkPrimaryPhoneNo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156364)
+        Me.chkPrimaryPhoneNo.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156368))
         '
         'txtStreet
         '
         Me.txtStreet.AlwaysActive = False
         Me.txtStreet.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtStreet, Global.Resources2.StringTable.GetString2(156372))
-        Me.txtStreet.Name = Global.Resources2.StringTable.GetString2(156376)
+        resources.ApplyResources(Me.txtStreet, Global.Reports.ResourceStrings.StringTable.GetString2(156372))
+        Me.txtStreet.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156376)
         '
         'lblContactInfo
         '
-        resources.ApplyResources(Me.lblContactInfo, Global.Resources2.StringTable.GetString2(156380))
-        Me.lblContactInfo.Name = Global.Resources2.StringTable.GetString2(156384)
-        Me.lblContactInfo.StateCommon.ShortText.Font = New System.Drawing.Font(Global.Resources2.StringTable.GetString2(156388), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblContactInfo.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156392))
+        resources.ApplyResources(Me.lblContactInfo, Global.Reports.ResourceStrings.StringTable.GetString2(156380))
+        Me.lblContactInfo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156384)
+        Me.lblContactInfo.StateCommon.ShortText.Font = New System.Drawing.Font(Global.Reports.ResourceStrings.StringTable.GetString2(156388), 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblContactInfo.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156392))
         '
         'txtGroupName
         '
         Me.txtGroupName.AlwaysActive = False
         Me.txtGroupName.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtGroupName, Global.Resources2.StringTable.GetString2(156396))
-        Me.txtGroupName.Name = Global.Resources2.StringTable.GetString2(156400)
+        resources.ApplyResources(Me.txtGroupName, Global.Reports.ResourceStrings.StringTable.GetString2(156396))
+        Me.txtGroupName.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156400)
         '
         'txtFullName
         '
         Me.txtFullName.AlwaysActive = False
         Me.txtFullName.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.txtFullName, Global.Resources2.StringTable.GetString2(156404))
-        Me.txtFullName.Name = Global.Resources2.StringTable.GetString2(156408)
+        resources.ApplyResources(Me.txtFullName, Global.Reports.ResourceStrings.StringTable.GetString2(156404))
+        Me.txtFullName.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156408)
         '
         'chkPrimaryAddress
         '
         Me.chkPrimaryAddress.LabelStyle = ComponentFactory.Krypton.Toolkit.LabelStyle.NormalControl
-        resources.ApplyResources(Me.chkPrimaryAddress, Global.Resources2.StringTable.GetString2(156412))
-        Me.chkPrimaryAddress.Name = Global.Resources2.StringTable.GetString2(156416)
-        Me.chkPrimaryAddress.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156420))
+        resources.ApplyResources(Me.chkPrimaryAddress, Global.Reports.ResourceStrings.StringTable.GetString2(156412))
+        Me.chkPrimaryAddress.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156416)
+        Me.chkPrimaryAddress.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156420))
         '
         'hgStayInfo
         '
@@ -584,8 +584,8 @@ Partial Class GuestDetailsForm2
         Me.hgStayInfo.HeaderPositionSecondary = ComponentFactory.Krypton.Toolkit.VisualOrientation.Top
         Me.hgStayInfo.HeaderStylePrimary = ComponentFactory.Krypton.Toolkit.HeaderStyle.Secondary
         Me.hgStayInfo.HeaderVisibleSecondary = False
-        resources.ApplyResources(Me.hgStayInfo, Global.Resources2.StringTable.GetString2(156424))
-        Me.hgStayInfo.Name = Global.Resources2.StringTable.GetString2(156428)
+        resources.ApplyResources(Me.hgStayInfo, Global.Reports.ResourceStrings.StringTable.GetString2(156424))
+        Me.hgStayInfo.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156428)
         '
         'hgStayInfo.Panel
         '
@@ -598,27 +598,27 @@ Partial Class GuestDetailsForm2
         Me.hgStayInfo.Panel.Controls.Add(Me.lblGroupInDateTime)
         Me.hgStayInfo.Panel.Controls.Add(Me.lblNoofDays)
         Me.hgStayInfo.Panel.Controls.Add(Me.lblGroupOutDateTime)
-        Me.hgStayInfo.ValuesPrimary.Heading = resources.GetString(Global.Resources2.StringTable.GetString2(156432))
+        Me.hgStayInfo.ValuesPrimary.Heading = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156432))
         Me.hgStayInfo.ValuesPrimary.Image = Nothing
-        Me.hgStayInfo.ValuesSecondary.Description = resources.GetString(Global.Resources2.StringTable.GetString2(156436))
+        Me.hgStayInfo.ValuesSecondary.Description = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156436))
         '
         'ButtonSpecHeaderGroup1
         '
-        resources.ApplyResources(Me.ButtonSpecHeaderGroup1, Global.Resources2.StringTable.GetString2(156440))
-        Me.ButtonSpecHeaderGroup1.UniqueName = Global.Resources2.StringTable.GetString2(156444)
+        resources.ApplyResources(Me.ButtonSpecHeaderGroup1, Global.Reports.ResourceStrings.StringTable.GetString2(156440))
+        Me.ButtonSpecHeaderGroup1.UniqueName = Global.Reports.ResourceStrings.StringTable.GetString2(156444)
         '
         'dtpInDate
         '
-        resources.ApplyResources(Me.dtpInDate, Global.Resources2.StringTable.GetString2(156448))
+        resources.ApplyResources(Me.dtpInDate, Global.Reports.ResourceStrings.StringTable.GetString2(156448))
         Me.dtpInDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.dtpInDate.Name = Global.Resources2.StringTable.GetString2(156452)
+        Me.dtpInDate.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156452)
         Me.dtpInDate.Value = New Date(2007, 8, 7, 0, 0, 0, 0)
         '
         'dtpInTime
         '
-        resources.ApplyResources(Me.dtpInTime, Global.Resources2.StringTable.GetString2(156456))
+        resources.ApplyResources(Me.dtpInTime, Global.Reports.ResourceStrings.StringTable.GetString2(156456))
         Me.dtpInTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.dtpInTime.Name = Global.Resources2.StringTable.GetString2(156460)
+        Me.dtpInTime.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156460)
         Me.dtpInTime.ShowUpDown = True
         Me.dtpInTime.Value = New Date(2007, 8, 17, 0, 0, 0, 0)
         '
@@ -626,10 +626,10 @@ Partial Class GuestDetailsForm2
         '
         Me.nduNoOfDays.AlwaysActive = False
         Me.nduNoOfDays.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.nduNoOfDays, Global.Resources2.StringTable.GetString2(156464))
+        resources.ApplyResources(Me.nduNoOfDays, Global.Reports.ResourceStrings.StringTable.GetString2(156464))
         Me.nduNoOfDays.Maximum = New Decimal(New Integer() {10000, 0, 0, 0})
         Me.nduNoOfDays.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.nduNoOfDays.Name = Global.Resources2.StringTable.GetString2(156468)
+        Me.nduNoOfDays.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156468)
         Me.nduNoOfDays.ReadOnly = True
         Me.nduNoOfDays.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
@@ -637,50 +637,50 @@ Partial Class GuestDetailsForm2
         '
         Me.nduNoOfHours.AlwaysActive = False
         Me.nduNoOfHours.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
-        resources.ApplyResources(Me.nduNoOfHours, Global.Resources2.StringTable.GetString2(156472))
+        resources.ApplyResources(Me.nduNoOfHours, Global.Reports.ResourceStrings.StringTable.GetString2(156472))
         Me.nduNoOfHours.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.nduNoOfHours.Name = Global.Resources2.StringTable.GetString2(156476)
+        Me.nduNoOfHours.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156476)
         Me.nduNoOfHours.ReadOnly = True
         Me.nduNoOfHours.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
         'dtpOutDate
         '
-        resources.ApplyResources(Me.dtpOutDate, Global.Resources2.StringTable.GetString2(156480))
+        resources.ApplyResources(Me.dtpOutDate, Global.Reports.ResourceStrings.StringTable.GetString2(156480))
         Me.dtpOutDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.dtpOutDate.Name = Global.Resources2.StringTable.GetString2(156484)
+        Me.dtpOutDate.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156484)
         Me.dtpOutDate.Value = New Date(2007, 8, 7, 0, 0, 0, 0)
         '
         'dtpOutTime
         '
-        resources.ApplyResources(Me.dtpOutTime, Global.Resources2.StringTable.GetString2(156488))
+        resources.ApplyResources(Me.dtpOutTime, Global.Reports.ResourceStrings.StringTable.GetString2(156488))
         Me.dtpOutTime.Format = System.Windows.Forms.DateTimePickerFormat.Custom
-        Me.dtpOutTime.Name = Global.Resources2.StringTable.GetString2(156492)
+        Me.dtpOutTime.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156492)
         Me.dtpOutTime.ShowUpDown = True
         Me.dtpOutTime.Value = New Date(2008, 4, 25, 0, 0, 0, 0)
         '
         'lblGroupInDateTime
         '
-        resources.ApplyResources(Me.lblGroupInDateTime, Global.Resources2.StringTable.GetString2(156496))
-        Me.lblGroupInDateTime.Name = Global.Resources2.StringTable.GetString2(156500)
-        Me.lblGroupInDateTime.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156504))
+        resources.ApplyResources(Me.lblGroupInDateTime, Global.Reports.ResourceStrings.StringTable.GetString2(156496))
+        Me.lblGroupInDateTime.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156500)
+        Me.lblGroupInDateTime.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156504))
         '
         'lblNoofDays
         '
-        resources.ApplyResources(Me.lblNoofDays, Global.Resources2.StringTable.GetString2(156508))
-        Me.lblNoofDays.Name = Global.Resources2.StringTable.GetString2(156512)
-        Me.lblNoofDays.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156516))
+        resources.ApplyResources(Me.lblNoofDays, Global.Reports.ResourceStrings.StringTable.GetString2(156508))
+        Me.lblNoofDays.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156512)
+        Me.lblNoofDays.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156516))
         '
         'lblGroupOutDateTime
         '
-        resources.ApplyResources(Me.lblGroupOutDateTime, Global.Resources2.StringTable.GetString2(156520))
-        Me.lblGroupOutDateTime.Name = Global.Resources2.StringTable.GetString2(156524)
-        Me.lblGroupOutDateTime.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(156528))
+        resources.ApplyResources(Me.lblGroupOutDateTime, Global.Reports.ResourceStrings.StringTable.GetString2(156520))
+        Me.lblGroupOutDateTime.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156524)
+        Me.lblGroupOutDateTime.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(156528))
         '
         'GuestDetailsForm2
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.btnClose
-        resources.ApplyResources(Me, Global.Resources2.StringTable.GetString2(156532))
+        resources.ApplyResources(Me, Global.Reports.ResourceStrings.StringTable.GetString2(156532))
         Me.Controls.Add(Me.hgStayInfo)
         Me.Controls.Add(Me.hgGuestInfo)
         Me.Controls.Add(Me.hgGuestInstruction)
@@ -688,7 +688,7 @@ Partial Class GuestDetailsForm2
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = Global.Resources2.StringTable.GetString2(156536)
+        Me.Name = Global.Reports.ResourceStrings.StringTable.GetString2(156536)
         Me.ShowInTaskbar = False
         CType(Me.hgButtons.Panel, System.ComponentModel.ISupportInitialize).EndInit()
         Me.hgButtons.Panel.ResumeLayout(False)

@@ -251,7 +251,7 @@ Partial Public Class GuestDetailsForm3
 #Region "   Events   "
 
 
-    Private Sub BringFormToFront(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BringFormToFront(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
     Private Sub CleanUpTempFiles()
@@ -329,7 +329,7 @@ Partial Public Class GuestDetailsForm3
             AppState.HandleError(CaptionPrefix & Resources2.StringTable.GetString2(158792), ex.Message, "")
         End Try
     End Sub
-    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub OnFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         Dim strFile As String
         Dim strPath As String = ""
@@ -354,7 +354,7 @@ Partial Public Class GuestDetailsForm3
         End Try
 
     End Sub
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Me.Icon = My.Forms.GetMainForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome

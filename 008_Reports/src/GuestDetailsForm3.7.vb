@@ -9,7 +9,6 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
 Imports System.Media
-Imports System.IO.File
 #End Region
 
 Partial Public Class GuestDetailsForm3

@@ -250,7 +250,7 @@ Partial Public Class GuestDetailsForm3
             If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(159368), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then Exit Sub
 
             fsBulk = New CustomerRecord
-            fsBulk.set_Category(Action)
+            fsBulk.Category = Action
 
             ' Each ticked row is deleted by the id in column 1. The grid is reloaded once, after
             ' all the deletions.

@@ -219,7 +219,7 @@ Partial Public Class GuestDetailsForm3
     Private Sub ExportGuestData(ByVal sender As Object, ByVal e As EventArgs) Handles btnGuestSignature.Click
         Try
             Dim objVisitorSignature As New SignatureForm
-            objVisitorSignature.SignerName("")
+            objVisitorSignature.SignerName = ""
             objVisitorSignature.ShowSignature(GuestId, GuestCount, "")
             objVisitorSignature = Nothing
         Catch ex As Exception

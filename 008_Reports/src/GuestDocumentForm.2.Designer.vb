@@ -56,11 +56,11 @@ Partial Class GuestDocumentForm
     Friend WithEvents lnkCopyHomeAddress As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
     Friend WithEvents lnkCopyBusinessAddress As ComponentFactory.Krypton.Toolkit.KryptonLinkLabel
     Friend WithEvents lblCopyAddressShared As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents txtCCname As MineVan.pgTextBox
-    Friend WithEvents txtCCValidTill As MineVan.pgMaskedTextBox
-    Friend WithEvents txtDocumentNoCC As MineVan.pgTextBox
-    Friend WithEvents cboCardType As MineVan.pgComboBox
-    Friend WithEvents txtSwipeCardCC As MineVan.pgTextBox
+    Friend WithEvents txtCCname As ZALDETIAPaymentGateway.pgTextBox
+    Friend WithEvents txtCCValidTill As ZALDETIAPaymentGateway.pgMaskedTextBox
+    Friend WithEvents txtDocumentNoCC As ZALDETIAPaymentGateway.pgTextBox
+    Friend WithEvents cboCardType As ZALDETIAPaymentGateway.pgComboBox
+    Friend WithEvents txtSwipeCardCC As ZALDETIAPaymentGateway.pgTextBox
     Friend WithEvents txtCCCountry As ComponentFactory.Krypton.Toolkit.KryptonTextBox
     Friend WithEvents txtCCCity As ComponentFactory.Krypton.Toolkit.KryptonTextBox
     Friend WithEvents txtCCRemark As ComponentFactory.Krypton.Toolkit.KryptonTextBox

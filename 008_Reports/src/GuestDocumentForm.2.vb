@@ -1,6 +1,6 @@
 Imports ComponentFactory.Krypton.Toolkit
 Imports ZALDETIAPaymentGateway
-Imports ZALDETIA = ZALDETIAPaymentGateway.ASIPG
+Imports ASIPG = ZALDETIAPaymentGateway.ASIPG
 
 Partial Public Class GuestDocumentForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
@@ -121,7 +121,7 @@ Partial Public Class GuestDocumentForm
     End Function
 
     ' Form Events 
-    Private Sub BringToFrontOnActivated(sender As Object, e As System.EventArgs)
+    Private Sub BringToFrontOnActivated(sender As Object, e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
         ' A one-shot flag set at load, so the swipe box gets focus on the first activation only.
         If _isSwipeEnabled Then
@@ -135,7 +135,7 @@ Partial Public Class GuestDocumentForm
     ''' from ConfirmDiscardChanges keeps the form open. The flag is cleared either way, so the next
     ''' close does not ask again.
     ''' </summary>
-    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If _isImageLoaded Then
             If CardReaderCount = 0 Then
                 If ConfirmDiscardChanges() Then
@@ -149,7 +149,7 @@ Partial Public Class GuestDocumentForm
         _isCopyShared = False
     End Sub
 
-    Private Sub HandleFormLoad(sender As Object, e As EventArgs)
+    Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles Me.Load
         Try
             Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
@@ -381,13 +381,13 @@ Partial Public Class GuestDocumentForm
                 .SetStatusMessage(_remarkValue)
 
 
-                Dim APass As ZALDETIA
-                Dim resu As ZALDETIA.Result
+                Dim APass As ASIPG
+                Dim resu As ASIPG.Result
                 Dim err As String
                 Dim i As Integer
                 If Me.cboDocumentType.SelectedValue = 1 Then
 
-                    APass = New ZALDETIA(
+                    APass = New ASIPG(
                                          AppState.DatabaseProvider,
                                          AppState.ServerName, AppState.InstanceName,
                                          AppState.DatabaseNameAsipg,

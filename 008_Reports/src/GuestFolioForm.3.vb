@@ -516,11 +516,11 @@ Partial Public Class GuestFolioForm
 
 #End Region
 #Region "Events"
-    Private Sub HandleBringToFront(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleBringToFront(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
 
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Releases the form's helpers and dictionaries. A refresh after this point would find
             ' them empty.
@@ -534,7 +534,7 @@ Partial Public Class GuestFolioForm
         End Try
     End Sub
 
-    Private Sub HandleFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HandleFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' _isDirty stays False while the form is being filled and becomes True only after
             ' setup succeeds. An exception leaves it False.

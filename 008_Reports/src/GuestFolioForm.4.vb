@@ -128,7 +128,7 @@ Partial Public Class GuestFolioForm
                 ' block restores it. Every exit below, including the early Exit Sub, still runs
                 ' that restore.
                 AppState.LastBusinessDate = CDate(dgMainGuest.SelectedRows(0).Cells(5).Value).Date
-                AppState.AccountingDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+                AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
                 SalesHelpers.LoadRangeValues(_reservationId, startValue, endValue, _groupId, extraValue)
                 resolvedId = DatabaseModule.ExecuteStoredProcedure(startValue, endValue)
                 ' If the id resolved from the range differs from the row's reservation id, only
@@ -158,7 +158,7 @@ Partial Public Class GuestFolioForm
                 ' This covers both paths. The group path has not set the date yet, and the
                 ' reservation path sets it again to the same value.
                 AppState.LastBusinessDate = CDate(dgMainGuest.SelectedRows(0).Cells(5).Value).Date
-                AppState.AccountingDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+                AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
 
                 My.Forms.GetMainForm.RangeStart = startValue
                 My.Forms.GetMainForm.SetDetailId(_groupId)
@@ -178,7 +178,7 @@ Partial Public Class GuestFolioForm
             ' cleared together with it.
             If savedDate <> "" Then
                 AppState.LastBusinessDate = CDate(savedDate)
-                AppState.AccountingDateText = DateFormatting.FormatDate(savedDate, False, True, True)
+                AppState.BusinessDateText = DateFormatting.FormatDate(savedDate, False, True, True)
                 AppState.ActiveRequestCount = 0
             End If
         End Try

@@ -25,7 +25,7 @@ Partial Class GuestFolioForm
         Me.cboIDType = New ComponentFactory.Krypton.Toolkit.KryptonComboBox
         Me.txtFranchiseFolioNo = New ComponentFactory.Krypton.Toolkit.KryptonTextBox
         Me.txtEmail = New ComponentFactory.Krypton.Toolkit.KryptonTextBox
-        Me.txtDocumentNoCC = New MineVan.pgTextBox(Me._components)
+        Me.txtDocumentNoCC = New ZALDETIAPaymentGateway.pgTextBox(Me._components)
         Me.txtLicense = New ComponentFactory.Krypton.Toolkit.KryptonTextBox
         Me.txtLastName = New ComponentFactory.Krypton.Toolkit.KryptonTextBox
         Me.txtVehiclYear = New ComponentFactory.Krypton.Toolkit.KryptonTextBox
@@ -374,14 +374,14 @@ Partial Class GuestFolioForm
         '
         'txtDocumentNoCC
         '
-        Me.txtDocumentNoCC.CardType = MineVan.pgTextBox.CardTypes.Gift
+        Me.txtDocumentNoCC.CardType = ZALDETIAPaymentGateway.pgTextBox.CardTypes.Gift
         Me.txtDocumentNoCC.ControlGroup = ""
         Me.txtDocumentNoCC.IsFirstNameFirst = False
         resources.ApplyResources(Me.txtDocumentNoCC, "txtDocumentNoCC")
         Me.txtDocumentNoCC.Name = "txtDocumentNoCC"
         Me.txtDocumentNoCC.SwipeString = ""
         Me.txtDocumentNoCC.SwipeStringProcessInterval = 2000
-        Me.txtDocumentNoCC.TextBoxType = MineVan.pgTextBox.TextBoxTypes.Standard
+        Me.txtDocumentNoCC.TextBoxType = ZALDETIAPaymentGateway.pgTextBox.TextBoxTypes.Standard
         '
         'txtLicense
         '

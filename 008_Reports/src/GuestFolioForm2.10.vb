@@ -177,9 +177,9 @@ Partial Public Class GuestFolioForm2
                 SaveGuestDetails()
                 Dim clsWork As RateEditForm = My.Forms.RateEditForm
                 With clsWork
-                    .SetIncludeInactive(ReuseRoomFlag)
-                    .SetRatesByAge(DailyRates)
-                    .SetUnitsByAge(DailyCounts)
+                    .IncludeInactive = ReuseRoomFlag
+                    .RatesByAge = DailyRates
+                    .UnitsByAge = DailyCounts
                     ' Totals and the member grid are refreshed only when the editor returns True.
                     If .OpenForEdit(GuestId, ContactData, chkOccupancyTaxCount.Checked, TaxChargeIds) Then
                         CalculateTotals()
@@ -610,9 +610,9 @@ Partial Public Class GuestFolioForm2
             ' The signer name is filled from the total only when DatabaseModule.TryDeleteRecord
             ' returns True for this booking; otherwise it is blank.
             If DatabaseModule.TryDeleteRecord(0, 0, 0, _bookingId, "") Then
-                objSigPad.SignerName(txtTotalAmt.Text)
+                objSigPad.SignerName = txtTotalAmt.Text
             Else
-                objSigPad.SignerName("")
+                objSigPad.SignerName = ""
             End If
             objSigPad.ShowSignature(GuestId, _bookingId, Resources2.StringTable.GetString2(147084))
             objSigPad = Nothing

@@ -134,7 +134,7 @@ Partial Public Class GuestFolioForm2
                 ' shows the pop-up. An empty pick leaves strTo empty, which returns False below.
                 If intEmailCount > 1 Then
                     strTo = ""
-                    My.Forms.EmailSelectionForm.GetEmailFromPopUp(strTo, ContactData)
+                    My.Forms.EmailSelectionForm.SelectEmails(strTo, ContactData)
                     ' Clearing the default instance disposes it, so the next access builds a fresh
                     ' form instead of reusing old state.
                     My.Forms.EmailSelectionForm = Nothing

@@ -35,7 +35,7 @@ Partial Public Class GuestFolioForm2
 #End Region
 
 #Region " Form Control Procedures "
-    Private Sub OnFormClosedCleanup(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub OnFormClosedCleanup(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Dim tempDBPath As String = ""
         Dim tempDBPath2 As String = ""
         Try
@@ -103,7 +103,7 @@ Partial Public Class GuestFolioForm2
         End Try
     End Sub
 
-    Private Sub OnFormActivatedFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormActivatedFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         txtGroupName.Focus()
         Me.BringToFront()
     End Sub
@@ -112,7 +112,7 @@ Partial Public Class GuestFolioForm2
     ''' FormClosing fires before FormClosed, so _planCalculator is still set here;
     ''' OnFormClosedCleanup clears it afterwards.
     ''' </summary>
-    Private Sub OnFormClosingSave(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub OnFormClosingSave(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim RecordStatus As Integer = CheckUnsavedChanges()
         ' Only a status of 1 saves, and closing is never cancelled here.
         If RecordStatus = 1 Then
@@ -121,7 +121,7 @@ Partial Public Class GuestFolioForm2
         _planCalculator.SyncPayIds(GuestId, 0, Nothing, Nothing)
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.Icon = My.Forms.GetMainForm.Icon
 
@@ -398,7 +398,7 @@ Partial Public Class GuestFolioForm2
             ReuseRoomFlag = False
             DailyRates = Nothing
             DailyCounts = Nothing
-            origtravelAgentId = 0
+            _businessSourceBefore = 0
             _roomCount = cboBusinessSourceCategory.SelectedValue
             _isSwiping = False
             _rowIndex = cboBusinessSourceCategory.SelectedValue

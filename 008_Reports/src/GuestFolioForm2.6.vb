@@ -465,9 +465,9 @@ Partial Public Class GuestFolioForm2
             End If
 
             If ContactData(180) = False Then
-                IsPaymentDue(False)
+                IsPaymentDue = False
             Else
-                IsPaymentDue(True)
+                IsPaymentDue = True
                 LoadRates()
             End If
 
@@ -481,9 +481,9 @@ Partial Public Class GuestFolioForm2
             cboPlanType.Tag = cboPlanType.Text
 
             If ContactData(209) = False Then
-                IsPrimaryChecked(False)
+                IsPrimaryChecked = False
             Else
-                IsPrimaryChecked(True)
+                IsPrimaryChecked = True
             End If
             dtpInTime.Value = ContactData(96)
             dtpOutTime.Value = ContactData(98)

@@ -388,7 +388,7 @@ Partial Public Class GuestFolioForm2
                 ' Replaces the empty value written to 146 above, so the text box value is what
                 ' remains.
                 .Item(146) = Trim$(txtFranchiseFolio.Text)
-                .Item(117) = CStr(blnNewUnit)
+                .Item(117) = CStr(_businessSourceBefore)
                 .Item(116) = CStr(_roomCount)
                 .Item(180) = CStr(_isSwiping)
                 .Item(209) = CStr(_isReturnTrip)

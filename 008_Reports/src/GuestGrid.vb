@@ -1449,8 +1449,8 @@ Public Class GuestGrid
     End Sub
 
     Private Sub FormatPaymentGrid(ByRef dgv As ComponentFactory.Krypton.Toolkit.KryptonDataGridView)
-        Dim paymentGateway As MineVan.QUATAZA = Nothing
-        Dim ras As MineVan.QUATAZA.PaymentIDResponse
+        Dim paymentGateway As ZALDETIAPaymentGateway.ASIPG = Nothing
+        Dim ras As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Dim x As Integer
         Dim PaymentStatus As Integer? = Nothing
         Try
@@ -1482,7 +1482,7 @@ Public Class GuestGrid
                 .Columns(8).Width = 75
                 .Columns(9).Width = SalesHelpers.CalculateGridRemainingWidth(dgv, 9, 8)
 
-                paymentGateway = New MineVan.QUATAZA(AppState.GatewayConnection, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+                paymentGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayConnection, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
                 For x = 0 To .RowCount - 1
                     If Not IsDBNull(.Item(13, x).Value) Then

@@ -97,7 +97,7 @@ Partial Public Class GuestLedgerForm2
     End Sub
 
 
-    Private Sub BringFormToFront(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub BringFormToFront(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
 
@@ -121,8 +121,8 @@ Partial Public Class GuestLedgerForm2
             End If
             ' Each label is the current culture's abbreviated day name followed by the date in the
             ' configured format.
-            mdiZALDETIAFrontDesk.lblZALDETIAFrontDeskDateValue.Text = System.Globalization.DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(AppState.ReferenceDate.DayOfWeek) + Format$(AppState.ReferenceDate, ResourceStrings.StringTable.GetString(190640))
-            mdiZALDETIAFrontDesk.lblSystemDateValue.Text = System.Globalization.DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(dtSystemDate.DayOfWeek) + Format$(dtSystemDate, ResourceStrings.StringTable.GetString(190644))
+            My.Forms.TapeChartForm.lblZALDETIAFrontDeskDateValue.Text = System.Globalization.DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(AppState.ReferenceDate.DayOfWeek) + Format$(AppState.ReferenceDate, ResourceStrings.StringTable.GetString(190640))
+            My.Forms.TapeChartForm.lblSystemDateValue.Text = System.Globalization.DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(dtSystemDate.DayOfWeek) + Format$(dtSystemDate, ResourceStrings.StringTable.GetString(190644))
             Me.ResumeLayout()
 
         Catch ex As Exception
@@ -131,11 +131,11 @@ Partial Public Class GuestLedgerForm2
     End Sub
 
 
-    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim dtSystemDate As Date = Date.Now
         Try
 
-            Me.Icon = mdiZALDETIAFrontDesk.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.UseFormChrome
             ' Kept False while the form loads and set True only at the end, so it stays False if
             ' loading fails.

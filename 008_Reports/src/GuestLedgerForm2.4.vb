@@ -466,7 +466,7 @@ Partial Public Class GuestLedgerForm2
             Dim nMonth As Integer = Month(_lastNewDay)
             AppState.CurrentMonthName = MonthName(nMonth, True)
             AppState.LastBusinessDate = _lastNewDay
-            AppState.LastBusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+            AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
             ' Everything after this reads AppState.ReferenceDate and LastBackupDate for the main
             ' window, so it has to stay after this reload.
             AppState.LoadDateSettings()

@@ -97,10 +97,10 @@ Partial Public Class GuestLedgerForm2
         chkCloseCCProcessBatch.Checked = False : chkCloseCCProcessBatch.Enabled = False
 
         ' Val gives 0 for an empty or non-numeric option, so a missing option reads as False.
-        AppState.IsScannerRegistered = IIf(Val(_backupService.GetOption(ResourceStrings.StringTable.GetString(191420))) = 1, True, False)
-        AppState.ScannerName = _backupService.GetOption(ResourceStrings.StringTable.GetString(191424))
+        AppState.IsScannerRegistered = IIf(Val(_backupService.GetSchemaValue(ResourceStrings.StringTable.GetString(191420))) = 1, True, False)
+        AppState.ScannerName = _backupService.GetSchemaValue(ResourceStrings.StringTable.GetString(191424))
 
-        AppState.IsHeaderVisible = IIf(Val(_backupService.GetOption(ResourceStrings.StringTable.GetString(191428))) = 1, True, False)
+        AppState.IsHeaderVisible = IIf(Val(_backupService.GetSchemaValue(ResourceStrings.StringTable.GetString(191428))) = 1, True, False)
         ' Only employee type 2 gets the close-batch box enabled and checked.
         If AppState.EmployeeType = 2 Then
             chkCloseCCProcessBatch.Checked = True : chkCloseCCProcessBatch.Enabled = True
@@ -232,18 +232,18 @@ Partial Public Class GuestLedgerForm2
             ' A blank path saves only the check state, and under a different option key than the
             ' one used when a path exists.
             If Trim(_backupPath) <> "" Then
-                _backupService.SetOption(ResourceStrings.StringTable.GetString(191448), chkAutomaticBackup.CheckState)
+                _backupService.SetSchemaValue(ResourceStrings.StringTable.GetString(191448), chkAutomaticBackup.CheckState)
                 ' When unchecked, an empty path is saved even if _backupPath still holds the last
                 ' folder.
-                _backupService.SetOption(ResourceStrings.StringTable.GetString(191452), IIf(chkAutomaticBackup.Checked, _backupPath, ""))
+                _backupService.SetSchemaValue(ResourceStrings.StringTable.GetString(191452), IIf(chkAutomaticBackup.Checked, _backupPath, ""))
             Else
-                _backupService.SetOption(ResourceStrings.StringTable.GetString(191456), chkAutomaticBackup.CheckState)
+                _backupService.SetSchemaValue(ResourceStrings.StringTable.GetString(191456), chkAutomaticBackup.CheckState)
             End If
-            _backupService.SetOption(ResourceStrings.StringTable.GetString(191460), chkUploadBackup.CheckState)
+            _backupService.SetSchemaValue(ResourceStrings.StringTable.GetString(191460), chkUploadBackup.CheckState)
             ' Tag holds the value read in LoadSettings, so this option is written only if the user
             ' changed it.
             If chkAutoCheckOutStayOver.Tag <> chkAutoCheckOutStayOver.Checked Then
-                _backupService.SetOption(ResourceStrings.StringTable.GetString(191464), chkAutoCheckOutStayOver.Checked)
+                _backupService.SetSchemaValue(ResourceStrings.StringTable.GetString(191464), chkAutoCheckOutStayOver.Checked)
             End If
         End If
 
@@ -334,8 +334,8 @@ Partial Public Class GuestLedgerForm2
             lsTimeInINI = ResourceStrings.StringTable.GetString(191480) & Format(dtAutomaticNewDay.Value, "hh:mm:ss")
             If chkAutomaticNewDay.Checked Then
                 With _backupService
-                    .SetOption(ResourceStrings.StringTable.GetString(191488), chkAutomaticNewDay.CheckState)
-                    .SetOption(ResourceStrings.StringTable.GetString(191492), Format(dtAutomaticNewDay.Value, "yyyy-MM-dd"))
+                    .SetSchemaValue(ResourceStrings.StringTable.GetString(191488), chkAutomaticNewDay.CheckState)
+                    .SetSchemaValue(ResourceStrings.StringTable.GetString(191492), Format(dtAutomaticNewDay.Value, "yyyy-MM-dd"))
                 End With
                 lsGuestFolder = "start """ & AppState.ApiEndpoint & "\GuestFolder\"" """
                 ' Shell does not wait here, so both commands start without any check that the

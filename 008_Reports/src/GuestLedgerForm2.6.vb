@@ -53,7 +53,7 @@ Partial Public Class GuestLedgerForm2
                         msg = msg.Replace(Resources2.StringTable.GetString2(191668), AppState.AppName)
                         msg = msg.Replace(Resources2.StringTable.GetString2(191672), AppState.MessageTokenOne)
                         msg = msg.Replace(Resources2.StringTable.GetString2(191676), AppState.MessageTokenTwo)
-                        calriLia.Show(msg, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
+                        zaldetiaMsgBox.Show(msg, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
                         Exit Sub
                     End If
                     spID = CInt(Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(191680) & newID)))

@@ -463,7 +463,7 @@ Public Class GuestListForm2
                 .NullText = ""
 
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = CType(0, FlexCell.ResizeEnum)
                 .Font = New Font(Resources2.StringTable.GetString2(162936), .Font.Size, FontStyle.Regular)

@@ -232,11 +232,11 @@ Public Class GuestStatusForm
             sourceTable = New DataTable
 
             With sw
-                .RecordId(reportId)
-                .PartyName(guestFirstName)
-                .PartyCode(guestLastName)
-                .StartDate(arrivalDate)
-                .EndDate(departureDate)
+                .RecordId = reportId
+                .PartyName = guestFirstName
+                .PartyCode = guestLastName
+                .StartDate = arrivalDate
+                .EndDate = departureDate
                 .BuildReport(sourceTable)
             End With
             BuildReportTable()
@@ -363,7 +363,7 @@ Public Class GuestStatusForm
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .Font = New Font("Arial", .Font.Size, FontStyle.Regular)

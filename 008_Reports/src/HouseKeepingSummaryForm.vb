@@ -247,7 +247,7 @@ Public Class HouseKeepingSummaryForm
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .Font = New Font(AppState.PrimaryFont.Name, .Font.Size, FontStyle.Regular)

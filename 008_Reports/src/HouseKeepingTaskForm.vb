@@ -10,7 +10,7 @@ Imports ZALDETIA.DatabaseLayer
 ''' </summary>
 Public Class HouseKeepingTaskForm
 
-    Private _strModule As String = _Logger.ModuleName
+    Private _strModule As String = GetType(HouseKeepingTaskForm).Name
     Private _intHouseKeepingTaskIn As Integer
     Private _objWork As DocumentRecord
 
@@ -26,7 +26,7 @@ Public Class HouseKeepingTaskForm
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        _strModule = _Logger.ModuleName
+        _strModule = GetType(HouseKeepingTaskForm).Name
     End Sub
 
     ''' ********************************************************************************

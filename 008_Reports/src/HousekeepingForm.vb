@@ -640,31 +640,31 @@ Public Class HousekeepingForm
         End If
     End Sub
 
-    Private Sub dgClean_DragDrop(sender As System.Object, e As System.EventArgs)
+    Private Sub dgClean_DragDrop(sender As System.Object, e As System.EventArgs) Handles dgClean.DragDrop
 
     End Sub
 
-    Private Sub dgClean_DragEnter(sender As System.Object, e As System.EventArgs)
+    Private Sub dgClean_DragEnter(sender As System.Object, e As System.EventArgs) Handles dgClean.DragEnter
 
     End Sub
 
-    Private Sub dgVacant_DragDrop(sender As System.Object, e As System.EventArgs)
+    Private Sub dgVacant_DragDrop(sender As System.Object, e As System.EventArgs) Handles dgVacant.DragDrop
 
     End Sub
 
-    Private Sub dgVacant_DragEnter(sender As System.Object, e As System.EventArgs)
+    Private Sub dgVacant_DragEnter(sender As System.Object, e As System.EventArgs) Handles dgVacant.DragEnter
 
     End Sub
 
-    Private Sub dgOccpiedDirty_DragDrop(sender As System.Object, e As System.EventArgs)
+    Private Sub dgOccpiedDirty_DragDrop(sender As System.Object, e As System.EventArgs) Handles dgOccpiedDirty.DragDrop
 
     End Sub
 
-    Private Sub dgOccpiedDirty_DragEnter(sender As System.Object, e As System.EventArgs)
+    Private Sub dgOccpiedDirty_DragEnter(sender As System.Object, e As System.EventArgs) Handles dgOccpiedDirty.DragEnter
 
     End Sub
 
-    Private Sub dgCheckIn_DragDrop(sender As System.Object, e As System.EventArgs)
+    Private Sub dgCheckIn_DragDrop(sender As System.Object, e As System.EventArgs) Handles dgCheckIn.DragDrop
 
     End Sub
 

@@ -40,6 +40,7 @@ Public Class LoginForm2
     Public Sub New()
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
+        AddHandlerToControls()
     End Sub
 
     Private Sub lblPropertyNameSetText()
@@ -443,7 +444,7 @@ Public Class LoginForm2
             mdctTable = New Dictionary(Of String, Integer)
             If pcsLogin.CheckLicenseLimits = False Then
 
-                If My.Forms.SetupForm.IsSetExist = True Then
+                If My.Forms.SetupForm.ShowAndGetResult() = True Then
 
                     If My.Forms.SetupForm.rdoConfigureProperty.Checked = True Then
                         If System.IO.File.Exists(AppState.DataDirectory & ResourceStrings.StringTable.GetString2(168924)) = True Then

@@ -1,5 +1,5 @@
 Imports ComponentFactory.Krypton.Toolkit
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 Public Class LostItemForm
 #Region "Variables ..."
     ''' <summary>

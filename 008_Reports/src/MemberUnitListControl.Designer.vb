@@ -33,8 +33,8 @@ Partial Class MemberUnitListControl
         '
         'txtMemberName
         '
-        resources.ApplyResources(Me.txtMemberName, Global.Resources2.StringTable.GetString2(390480))
-        Me.txtMemberName.Name = Global.Resources2.StringTable.GetString2(390484)
+        resources.ApplyResources(Me.txtMemberName, Global.Reports.ResourceStrings.StringTable.GetString2(390480))
+        Me.txtMemberName.Name = Global.Reports.ResourceStrings.StringTable.GetString2(390484)
         '
         'dgMemberWiseUnitList
         '
@@ -44,12 +44,12 @@ Partial Class MemberUnitListControl
         Me.dgMemberWiseUnitList.AllowUserToResizeColumns = False
         Me.dgMemberWiseUnitList.AllowUserToResizeRows = False
         Me.dgMemberWiseUnitList.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.unitID, Me.nrUnitID, Me.unitName})
-        resources.ApplyResources(Me.dgMemberWiseUnitList, Global.Resources2.StringTable.GetString2(390488))
+        resources.ApplyResources(Me.dgMemberWiseUnitList, Global.Reports.ResourceStrings.StringTable.GetString2(390488))
         Me.dgMemberWiseUnitList.GridStyles.Style = ComponentFactory.Krypton.Toolkit.DataGridViewStyle.Mixed
         Me.dgMemberWiseUnitList.GridStyles.StyleBackground = CType(44, ComponentFactory.Krypton.Toolkit.PaletteBackStyle)
         Me.dgMemberWiseUnitList.GridStyles.StyleDataCells = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
         Me.dgMemberWiseUnitList.GridStyles.StyleRow = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
-        Me.dgMemberWiseUnitList.Name = Global.Resources2.StringTable.GetString2(390492)
+        Me.dgMemberWiseUnitList.Name = Global.Reports.ResourceStrings.StringTable.GetString2(390492)
         Me.dgMemberWiseUnitList.RowHeadersVisible = False
         Me.dgMemberWiseUnitList.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgMemberWiseUnitList.StateCommon.Background.Color1 = System.Drawing.Color.White
@@ -63,27 +63,27 @@ Partial Class MemberUnitListControl
         '
         'unitID
         '
-        resources.ApplyResources(Me.unitID, Global.Resources2.StringTable.GetString2(390496))
-        Me.unitID.Name = Global.Resources2.StringTable.GetString2(390500)
+        resources.ApplyResources(Me.unitID, Global.Reports.ResourceStrings.StringTable.GetString2(390496))
+        Me.unitID.Name = Global.Reports.ResourceStrings.StringTable.GetString2(390500)
         '
         'nrUnitID
         '
-        resources.ApplyResources(Me.nrUnitID, Global.Resources2.StringTable.GetString2(390504))
-        Me.nrUnitID.Name = Global.Resources2.StringTable.GetString2(390508)
+        resources.ApplyResources(Me.nrUnitID, Global.Reports.ResourceStrings.StringTable.GetString2(390504))
+        Me.nrUnitID.Name = Global.Reports.ResourceStrings.StringTable.GetString2(390508)
         '
         'unitName
         '
-        resources.ApplyResources(Me.unitName, Global.Resources2.StringTable.GetString2(390512))
-        Me.unitName.Name = Global.Resources2.StringTable.GetString2(390516)
+        resources.ApplyResources(Me.unitName, Global.Reports.ResourceStrings.StringTable.GetString2(390512))
+        Me.unitName.Name = Global.Reports.ResourceStrings.StringTable.GetString2(390516)
         '
         'MemberUnitListControl
         '
-        resources.ApplyResources(Me, Global.Resources2.StringTable.GetString2(390520))
+        resources.ApplyResources(Me, Global.Reports.ResourceStrings.StringTable.GetString2(390520))
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Controls.Add(Me.dgMemberWiseUnitList)
         Me.Controls.Add(Me.txtMemberName)
-        Me.Name = Global.Resources2.StringTable.GetString2(390524)
+        Me.Name = Global.Reports.ResourceStrings.StringTable.GetString2(390524)
         CType(Me.dgMemberWiseUnitList, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -154,27 +154,27 @@ Partial Public Class MessageBookForm
               ' the unit, ParentId the sub-unit, StartDate the date and EndDate the time.
               ' LoadMessage reads the same fields back, so any change here must be mirrored
               ' there.
-              .SetLevel(aiguestID)
-              .SetSequence(cboUnit.SelectedValue)
-              .SetOwnerUnitId(aiunitID)
-              .SetParentId(cboMicroUnit.SelectedValue)
-              .SetStartDate(dtpMsgDate.Value)
-              .SetEndDate(dtMsgTime.Value)
-              .SetTitle(txtFrom.Text)
-              .SetDescription(txtCompany.Text)
-              .SetLabel(txtPhone.Text)
-              .SetNotes(txtMessage.Text)
+              .Level = aiguestID
+              .Sequence = cboUnit.SelectedValue
+              .OwnerUnitId = aiunitID
+              .ParentId = cboMicroUnit.SelectedValue
+              .StartDate = dtpMsgDate.Value
+              .EndDate = dtMsgTime.Value
+              .Title = txtFrom.Text
+              .Description = txtCompany.Text
+              .Label = txtPhone.Text
+              .Notes = txtMessage.Text
               ' Each flag maps to one record property, for example Telephoned to IsActive and
               ' Rush to IsPinned. Keep this mapping in step with LoadMessage.
-              .SetIsActive(chkTelephoned.Checked)
-              .SetIsHidden(chkReturnedCall.Checked)
-              .SetIsLocked(chkPlsCall.Checked)
-              .SetIsPublished(chkCallAgain.Checked)
-              .SetIsArchived(chkCameToSee.Checked)
-              .SetIsDefault(chkWantsToSee.Checked)
-              .SetIsPinned(chkRush.Checked) ' ** Priority
-              .SetIsDeleted(chkSpecial.Checked)
-              .SetIsFeatured(chkDelivered.Checked)
+              .IsActive = chkTelephoned.Checked
+              .IsHidden = chkReturnedCall.Checked
+              .IsLocked = chkPlsCall.Checked
+              .IsPublished = chkCallAgain.Checked
+              .IsArchived = chkCameToSee.Checked
+              .IsDefault = chkWantsToSee.Checked
+              .IsPinned = chkRush.Checked ' ** Priority
+              .IsDeleted = chkSpecial.Checked
+              .IsFeatured = chkDelivered.Checked
 
               Return .Save()
           End With
@@ -300,7 +300,7 @@ Partial Public Class MessageBookForm
           SetupTextboxes()
           ResetMessage()
           ' LoadMessage relies on this id being set first.
-          messageRecord.SetRecordId(messageId)
+          messageRecord.Id = messageId
 
           ' An id of 0 means a new message. Any other id opens an existing message with the
           ' selectors locked and only Save and Close offered.
@@ -336,7 +336,7 @@ Partial Public Class MessageBookForm
               ' Resetting the record id returns the form to the same state as a new entry in
               ' Form_Load.
               ResetMessage()
-              messageRecord.SetRecordId(0)
+              messageRecord.Id = 0
           End If
       Catch ex As Exception
           AppState.HandleError(errorPrefix & "Save_click()", ex.Message, "")

@@ -28,12 +28,12 @@ Public Class MonthlyCreditCardForm
             With Me.cboMonth
                 .Items.Clear()
                 .Items.Add(Resources2.StringTable.GetString2(367240))
-                For zaldetia = 1 To 12
+                For zaldetia As Integer = 1 To 12
                     .Items.Add(MonthName(zaldetia))
                 Next zaldetia
                 ' Index 0 is the placeholder item, so indexes 1 to 12 line up with month numbers;
                 ' a March report date selects index 3.
-                .SelectedIndex = Month(AppState.reportDate)
+                .SelectedIndex = Month(AppState.ReferenceDate)
 
             End With
             oCurrentYear = New ComboBoxFiller
@@ -163,7 +163,7 @@ Public Class MonthlyCreditCardForm
                 .NullText = ""
                 'Set style for the grid
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .Font = New System.Drawing.Font(Resources2.StringTable.GetString2(367292), .Font.Size, FontStyle.Regular)
@@ -245,7 +245,7 @@ Public Class MonthlyCreditCardForm
                 .Column(detailRowIndex).Alignment = 14
                 ' With no report rows only the caption row is bolded.
                 detailCount = dtReport.Rows.Count
-                For zaldetia = 1 To .Cols - 1
+                For zaldetia As Integer = 1 To .Cols - 1
 
                     .Cell(currentRowNumber, zaldetia).Font = New System.Drawing.Font(Resources2.StringTable.GetString2(367328), .Font.Size, FontStyle.Bold)
                     If detailCount > 0 Then

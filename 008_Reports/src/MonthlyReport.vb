@@ -600,7 +600,7 @@ Public Class MonthlyReport
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
 
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None

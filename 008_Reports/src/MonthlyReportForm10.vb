@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Windows.Forms
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 Public Class MonthlyReportForm10
     ''' <summary>
@@ -61,14 +61,14 @@ Public Class MonthlyReportForm10
             ' times and DailyTotals stays empty.
             If AppState.LastClosedDate.Month = iMonth And AppState.LastClosedDate.Year = iYear Then
                 iInitDay = AppState.LastClosedDate.Day
-                If AppState.reportDate.Month = AppState.LastClosedDate.Month And AppState.reportDate.Year = iYear Then
-                    iLastDay = AppState.reportDate.Day
+                If AppState.ReferenceDate.Month = AppState.LastClosedDate.Month And AppState.ReferenceDate.Year = iYear Then
+                    iLastDay = AppState.ReferenceDate.Day
                 Else
                     iLastDay = Date.DaysInMonth(iYear, iMonth)
                 End If
-            ElseIf AppState.reportDate.Month = iMonth And AppState.reportDate.Year = iYear Then
+            ElseIf AppState.ReferenceDate.Month = iMonth And AppState.ReferenceDate.Year = iYear Then
                 iInitDay = 1
-                iLastDay = AppState.reportDate.Day
+                iLastDay = AppState.ReferenceDate.Day
             Else
                 iInitDay = 1
                 iLastDay = Date.DaysInMonth(iYear, iMonth)
@@ -79,7 +79,7 @@ Public Class MonthlyReportForm10
             ' text.
             strSQL = GetString2(371864)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(371868), iMonth)
@@ -97,7 +97,7 @@ Public Class MonthlyReportForm10
 
             strSQL = GetString2(371876)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(371880), iMonth)
@@ -109,7 +109,7 @@ Public Class MonthlyReportForm10
 
             strSQL = GetString2(371888)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(371892), iMonth)
@@ -121,7 +121,7 @@ Public Class MonthlyReportForm10
 
             strSQL = GetString2(371900)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(371904), iMonth)
@@ -133,7 +133,7 @@ Public Class MonthlyReportForm10
 
             strSQL = GetString2(371912) & 6 & GetString2(371916) & 9 & GetString2(371920)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(371924), iMonth)
@@ -154,7 +154,7 @@ Public Class MonthlyReportForm10
             strSQL &= GetString2(372000) & 3 & GetString2(372004) & 2 & GetString2(372008) & 6 & GetString2(372012)
             strSQL = GetString2(372016) & strSQL & GetString2(372020)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(372024), iMonth)
@@ -166,7 +166,7 @@ Public Class MonthlyReportForm10
 
             strSQL = GetString2(372032)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(372036), iMonth)
@@ -178,7 +178,7 @@ Public Class MonthlyReportForm10
 
             strSQL = GetString2(372044)
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(372048), iMonth)
@@ -457,7 +457,7 @@ Public Class MonthlyReportForm10
             cboMonth.Items.Add(MonthName(iMonth, False))
         Next
         ' Month returns 1 to 12, which matches the index layout above.
-        cboMonth.SelectedIndex = Month(AppState.reportDate)
+        cboMonth.SelectedIndex = Month(AppState.ReferenceDate)
 
         myCboUtilities.FillComboBox(cboYear)
         If cboYear.Items.Count > 0 Then
@@ -617,7 +617,7 @@ Public Class MonthlyReportForm10
 
             tblAdjustments = New DataTable()
             myAdapter = New SqlDataAdapter()
-            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            myAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With myAdapter.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(GetString2(372644), cboMonth.SelectedIndex)

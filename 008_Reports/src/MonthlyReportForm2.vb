@@ -91,7 +91,7 @@ Public Class MonthlyReportForm2
             Next
             ' Month() returns 1 to 12. Because the placeholder sits at index 0, that number is
             ' also the index of the matching month name.
-            Me.cboMonth.SelectedIndex = Month(AppState.reportDate)
+            Me.cboMonth.SelectedIndex = Month(AppState.ReferenceDate)
 
             sYear = New ComboBoxFiller
             sYear.FillComboBox(Me.cboYear)
@@ -131,7 +131,7 @@ Public Class MonthlyReportForm2
             sSQL = qrySelReportVatTaxData
             cmdTemp = New SqlClient.SqlCommand()
             With cmdTemp
-                .Connection = AppState.connection
+                .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .CommandText = sSQL
 
@@ -421,7 +421,7 @@ Public Class MonthlyReportForm2
             If Me.cboMonth.SelectedIndex = 0 Then
                 ' The button result is not read. Either button returns the user to the dialog
                 ' without a report.
-                zaldetiaMsgBox.Show("Select Month", AppState.ProductTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show("Select Month", AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
                 Return False
             End If
 

@@ -85,12 +85,12 @@ Public Class MonthlyReportForm4
             ' are shown.
             If (AppSettings.ShowParameters = True) Then
                 With objReport
-                    .set_ReportName("Date")
+                    .ReportName = "Date"
                     ' The date reads as month text, a dash and the year, for example "March-"
                     ' followed by the year.
-                    .set_ReportDate(cboMonth.Text & "-" & cboYear.Text)
-                    .set_ReportKind(2)
-                    .set_ReportDocument(rptDocument)
+                    .ReportDate = cboMonth.Text & "-" & cboYear.Text
+                    .ReportKind = 2
+                    .ReportDocument = rptDocument
                     .ReplaceToolbarButtons(crvViewer)
                 End With
             End If

@@ -48,7 +48,7 @@ Public Class MonthlyReportForm6
 			Next
 			' Index 0 of the month list is the all-months entry, so the month number from Month()
 			' (1 to 12) is also its list index.
-			cboMonth.SelectedIndex = Month(AppState.reportDate)
+			cboMonth.SelectedIndex = Month(AppState.ReferenceDate)
 			mdbMaintenance.FillComboBox(cboYear)
 			If cboYear.Items.Count > 0 Then
 				cboYear.SelectedItem = AppState.QueueLength
@@ -129,7 +129,7 @@ Public Class MonthlyReportForm6
 			'Instantiate Our Table For Proof Listing
 			Dim ds As New DataSet
 			AppState.SqlAdapter = New SqlDataAdapter
-			AppState.SqlAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+			AppState.SqlAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
 
 			'Create parameters for date range.
 			Dim prams As SqlParameterCollection = AppState.SqlAdapter.SelectCommand.Parameters
@@ -288,7 +288,7 @@ Public Class MonthlyReportForm6
 			strCurrentFilter = My.Resources.General.TimeCodeOptions
 
 			Dim dLoad As New Dictionary(Of String, String)
-			dLoad.Add(My.Resources.General.TagYear, DateFormatting.FormatDate(CStr(AppState.reportDate), False, True, True))
+			dLoad.Add(My.Resources.General.TagYear, DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
 			' 0 here means all months.
 			dLoad.Add(My.Resources.General.TagMonth, CStr(cboMonth.SelectedIndex))
 			dLoad.Add(My.Resources.General.TagCycle, cboYear.Text)

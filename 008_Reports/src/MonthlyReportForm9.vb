@@ -412,7 +412,7 @@ Public Class MonthlyReportForm9
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .Font = New Font("Tahoma", .Font.Size, FontStyle.Regular)

@@ -110,7 +110,7 @@ Public Class MonthlySheetForm
                 cmd = New SqlClient.SqlCommand
                 With cmd
                     .Parameters.Clear()
-                    .Connection = AppState.connection
+                    .Connection = AppState.DbConnection
                     .CommandType = CommandType.Text
                     .CommandText = Sql_str1
                     .Parameters.AddWithValue("dMonth", (cboMonth.SelectedIndex + 1))
@@ -389,7 +389,7 @@ Public Class MonthlySheetForm
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .Font = New Font("Arial Unicode MS", .Font.Size, FontStyle.Regular)
@@ -711,7 +711,7 @@ Public Class MonthlySheetForm
             AttdTable = New DataTable
             ' CInt throws on a non-numeric year, which lands in the Catch.
             Sql_str = "select dsid,dda,dor,dattn,dcom from f_getUsrAtnd(" & (cboMonth.SelectedIndex + 1) & "," & CInt(cboYear.Text) & ") "
-            Scmd = New SqlClient.SqlDataAdapter(Sql_str, AppState.connection)
+            Scmd = New SqlClient.SqlDataAdapter(Sql_str, AppState.DbConnection)
             Scmd.Fill(AttdTable)
 
         Catch ex As Exception
@@ -734,10 +734,10 @@ Public Class MonthlySheetForm
         Next
         ' The items hold months 1 to 12 at indexes 0 to 11, which is why SelectedIndex + 1 is used
         ' as the month number elsewhere.
-        cboMonth.SelectedIndex = Month(AppState.reportDate) - 1
+        cboMonth.SelectedIndex = Month(AppState.ReferenceDate) - 1
         Dim l_objFunction = New ComboBoxFiller
         l_objFunction.FillComboBox(cboYear)
-        cboYear.Text = Year(AppState.reportDate)
+        cboYear.Text = Year(AppState.ReferenceDate)
         l_objFunction = Nothing
         ' CreateFullTable must run before btnShow_Click, which hands FullTable to GenerateReport.
         CreateFullTable()

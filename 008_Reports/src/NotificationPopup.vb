@@ -92,6 +92,28 @@ Partial Public Class NotificationPopup
 
     Private _popupSize As Size
 
+    Public Enum AnchorSide
+        BottomToTop
+        TopToBottom
+        RightToLeft
+        BottomRight
+    End Enum
+
+    Public Enum ThemeKind
+        None
+        Custom
+        Classic
+        ModernAndGradientTitle
+        Gray
+        Blue
+        Yellow
+        Orange
+        Red
+        WhiteAndBlack
+        Office
+        Office14
+    End Enum
+
     Private _anchor As AnchorSide
 
     Private _theme As ThemeKind

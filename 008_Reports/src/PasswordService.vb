@@ -1,4 +1,4 @@
-Imports MineVan
+Imports ZALDETIAPaymentGateway
 Imports torvoRio
 
 Imports System.Data.SqlClient
@@ -12,12 +12,12 @@ Public Class PasswordService
     Dim ClassName As String = Language._ZZ163
 
     Public Function ChangePassword(ByVal newPassword As String, ByVal userName As String) As Boolean
-        Dim PMO As QUATAZA
-        Dim Results As QUATAZA.Result
+        Dim PMO As ASIPG
+        Dim Results As ASIPG.Result
 
         Try
             Dim ErrorMessage As String
-            PMO = New QUATAZA(AppState.PaymentGatewayName, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+            PMO = New ASIPG(AppState.PaymentGatewayName, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
             With PMO
                 ' The new password is given an expiry of 90 days from today.
                 Results = .ChangeUserPassword(Language._ZZ164, Language._ZZ165, AppState.ClientModuleId, userName, newPassword, Today.AddDays(90))
@@ -26,7 +26,7 @@ Public Class PasswordService
                 If Results.ErrorCode <> 0 Then
                     ErrorMessage = ""
                     ErrorMessage = SalesHelpers.GetErrorMessage(Results.ErrorCode)
-                    calriLia.Show(ErrorMessage, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    zaldetiaMsgBox.Show(ErrorMessage, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return False
                 End If
             End With

@@ -286,21 +286,21 @@ Public Class PaymentAmountDialog
             ' Val reads only the leading number, so empty or non-numeric text counts as 0 and is
             ' rejected.
             If Val(txtAmount.Text) <= 0 Then
-                calriLia.Show(MessageCatalog.GetMessage(128, Variables.b_me_va.Value(40015)), AppState.AppTitle, MessageBoxIcon.Stop)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(128, Variables.b_me_va.Value(40015)), AppState.AppTitle, MessageBoxIcon.Stop)
                 Exit Sub
             End If
 
             ' Going over the balance is allowed only after the user answers Yes. The card limit
             ' check below still applies.
             If Val(txtAmount.Text) > Val(dblBalanceAmountSt_Va) Then
-                If calriLia.Show(Variables.b_me_va.Value(40016), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Stop) = DialogResult.No Then Exit Sub
+                If zaldetiaMsgBox.Show(Variables.b_me_va.Value(40016), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Stop) = DialogResult.No Then Exit Sub
             End If
 
             If Not bIsPOSTransaction_Va Then
                 ' Cell 10 of the first row already includes the pooled amounts added before the
                 ' dialog opened.
                 If Val(txtAmount.Text) > Val(dgCCDetail.SelectedRows(0).Cells(10).Value) Then
-                    calriLia.Show(MessageCatalog.GetMessage(267, Variables.b_me_va.Value(40017)), AppState.AppTitle, MessageBoxIcon.Stop)
+                    zaldetiaMsgBox.Show(MessageCatalog.GetMessage(267, Variables.b_me_va.Value(40017)), AppState.AppTitle, MessageBoxIcon.Stop)
                     Exit Sub
                 End If
 
@@ -316,7 +316,7 @@ Public Class PaymentAmountDialog
                 bIsAccountFrozen_Va = True
             Else
                 If Val(txtAmount.Text) > Val(dgCCDetail.SelectedRows(0).Cells(14).Value) Then
-                    calriLia.Show(MessageCatalog.GetMessage(267, Variables.b_me_va.Value(40018)), AppState.AppTitle, MessageBoxIcon.Stop)
+                    zaldetiaMsgBox.Show(MessageCatalog.GetMessage(267, Variables.b_me_va.Value(40018)), AppState.AppTitle, MessageBoxIcon.Stop)
                     Exit Sub
                 End If
                 bResCode_Va = Val(dgCCDetail.SelectedRows(0).Cells(42).Value)

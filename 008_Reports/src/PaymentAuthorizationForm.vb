@@ -54,7 +54,7 @@ Public Class PaymentAuthorizationForm
                         loExec.SetTypeCode(.Cells(12).Value)
                         loExec.SetDocumentNo(.Cells(11).Value)
                         loExec.SetCategoryId(.Cells(10).Value)
-                        loExec.SetReportDate(AppState.reportDate.Date)
+                        loExec.SetReportDate(AppState.ReferenceDate.Date)
                         loExec.SetAmount(.Cells(13).Value)
                         loExec.SetTax(.Cells(14).Value)
                         loExec.SetTotal(.Cells(15).Value)
@@ -64,13 +64,13 @@ Public Class PaymentAuthorizationForm
                         ' The first failed save stops the loop. Rows saved before it stay saved,
                         ' and later rows are not tried.
                         If Not loExec.SaveRecord() Then
-                            zaldetiaMsgBox.Show("Confirmation has failed.", AppState.ProductTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            zaldetiaMsgBox.Show("Confirmation has failed.", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
                     End With
                 End If
             Next
-            zaldetiaMsgBox.Show("Confirmation has been successfully saved.", AppState.ProductTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            zaldetiaMsgBox.Show("Confirmation has been successfully saved.", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             AppState.HandleError(vsFormName & ".btnAuthorizePayment_Click", ex.Message, "")
         Finally
@@ -123,9 +123,9 @@ Public Class PaymentAuthorizationForm
         Try
             ' The picker allows only the report date and the next day. MinDate is set before Value
             ' so the assignment stays in range.
-            dtpPaymentDate.MinDate = AppState.reportDate
-            dtpPaymentDate.MaxDate = AppState.reportDate.Date.AddDays(1)
-            dtpPaymentDate.Value = AppState.reportDate.Date
+            dtpPaymentDate.MinDate = AppState.ReferenceDate
+            dtpPaymentDate.MaxDate = AppState.ReferenceDate.Date.AddDays(1)
+            dtpPaymentDate.Value = AppState.ReferenceDate.Date
             ' LoadSetting must run before LoadList, which writes into the column indexes built
             ' here.
             Call LoadSetting()

@@ -352,7 +352,7 @@ Public Class PaymentDialog
         ' Runs on every close path, including the Cancel button, and hands this session's GUID to
         ' the grid controller before the record is dropped.
         With New ReportGridController
-            .Label(pmvDetLoadID)
+            .Label = pmvDetLoadID
             .SaveLabel()
         End With
         ' Nothing may use pmvCard after this point.

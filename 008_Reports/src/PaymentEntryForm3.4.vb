@@ -501,7 +501,7 @@ Partial Public Class PaymentEntryForm3
         Return blnRet
     End Function
 
-    Private Sub HandleFormActivated(sender As Object, e As EventArgs)
+    Private Sub HandleFormActivated(sender As Object, e As EventArgs) Handles Me.Activated
         'to avoid multiple active calls;
         If Not _authorizeEnabled Then
 
@@ -519,7 +519,7 @@ Partial Public Class PaymentEntryForm3
 
     End Sub
 
-    Private Sub HandleFormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub HandleFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Dim strMsg As String = ""
         Dim ret As Integer = 0
         Dim strRet As String = ""
@@ -577,7 +577,7 @@ Partial Public Class PaymentEntryForm3
         End Try
     End Sub
 
-    Private Sub HandleFormLoad(sender As Object, e As EventArgs)
+    Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
 
             _authorizeEnabled = False

@@ -22,8 +22,8 @@ Partial Public Class PaymentEntryForm3
 		' Exit Sub inside any block ends the whole save, so later blocks are skipped.
 		Try
 			' Backdating before the report date needs confirmation only when ConfigValue40 is 1.
-			If AppState.ConfigValue40 = 1 And dtpPaymentDate.Value.Date < AppState.reportDate.Date Then
-				If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109340) & CStr(dtpPaymentDate.Value.Date) & ResourceStrings.StringTable.GetFDString(109344), AppState.ProductTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+			If AppState.ConfigValue40 = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
+				If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109340) & CStr(dtpPaymentDate.Value.Date) & ResourceStrings.StringTable.GetFDString(109344), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
 					Exit Sub
 				End If
 			End If
@@ -32,7 +32,7 @@ Partial Public Class PaymentEntryForm3
 			End If
 			' A deposit can only be taken from the credit card tab.
 			If chkDeposit.Checked And Me.tabPaymentType.SelectedIndex <> _creditCardTabIndex Then
-				zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109348), AppState.ProductTitle, MessageBoxIcon.Stop)
+				zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109348), AppState.AppTitle, MessageBoxIcon.Stop)
 				Exit Sub
 			End If
 			' Assigning Nothing to the My.Forms default instance releases it, so the next use
@@ -54,16 +54,16 @@ Partial Public Class PaymentEntryForm3
 			' other tab, a negative amount is always refused.
 			If Val(txtCurrencyAmtPaid.Text) < 0 And Me.tabPaymentType.SelectedIndex = _creditCardTabIndex Then
 				If _currencyId = 3 Then
-					zaldetiaMsgBox.Show(MessageCatalog.GetLExString(128, ResourceStrings.StringTable.GetFDString(109356)) & ResourceStrings.StringTable.GetFDString(109360) & MessageCatalog.GetLExString(129, ResourceStrings.StringTable.GetFDString(109364)), AppState.ProductTitle, MessageBoxIcon.Stop)
+					zaldetiaMsgBox.Show(MessageCatalog.GetLExString(128, ResourceStrings.StringTable.GetFDString(109356)) & ResourceStrings.StringTable.GetFDString(109360) & MessageCatalog.GetLExString(129, ResourceStrings.StringTable.GetFDString(109364)), AppState.AppTitle, MessageBoxIcon.Stop)
 					Exit Sub
 				End If
 			ElseIf Val(txtCurrencyAmtPaid.Text) < 0 Then
-				zaldetiaMsgBox.Show(MessageCatalog.GetLExString(128, ResourceStrings.StringTable.GetFDString(109368)) & ResourceStrings.StringTable.GetFDString(109372) & MessageCatalog.GetLExString(129, ResourceStrings.StringTable.GetFDString(109376)), AppState.ProductTitle, MessageBoxIcon.Stop)
+				zaldetiaMsgBox.Show(MessageCatalog.GetLExString(128, ResourceStrings.StringTable.GetFDString(109368)) & ResourceStrings.StringTable.GetFDString(109372) & MessageCatalog.GetLExString(129, ResourceStrings.StringTable.GetFDString(109376)), AppState.AppTitle, MessageBoxIcon.Stop)
 				Exit Sub
 			End If
 			If Me.tabPaymentType.SelectedIndex = _businessSourceTabIndex Then
 				If cboBusinessSource.SelectedIndex = -1 Then
-					zaldetiaMsgBox.Show(MessageCatalog.GetLExString(130, ResourceStrings.StringTable.GetFDString(109380)), AppState.ProductTitle, MessageBoxIcon.Stop)
+					zaldetiaMsgBox.Show(MessageCatalog.GetLExString(130, ResourceStrings.StringTable.GetFDString(109380)), AppState.AppTitle, MessageBoxIcon.Stop)
 					Exit Sub
 				End If
 				lngCardHolderID = CInt(cboBusinessSource.SelectedValue)
@@ -72,7 +72,7 @@ Partial Public Class PaymentEntryForm3
 					' Both dates pass through the same FormatDate call, so their Val results are
 					' compared in the same form.
 					If Val(DateFormatting.FormatDate(CStr(Me.dtpPaymentDate.Value.Date), False, True, True)) < Val(DateFormatting.FormatDate(strMessage, False, True, True)) Then
-						zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109392) & Format(CDate(strMessage), AppState.dateFormat) & ResourceStrings.StringTable.GetFDString(109396), AppState.ProductTitle, MessageBoxIcon.Stop)
+						zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109392) & Format(CDate(strMessage), AppState.dateFormat) & ResourceStrings.StringTable.GetFDString(109396), AppState.AppTitle, MessageBoxIcon.Stop)
 						Exit Sub
 					End If
 				End If
@@ -80,14 +80,14 @@ Partial Public Class PaymentEntryForm3
 					' An amount above the queried limit needs confirmation, but only for a new
 					' payment and not when applying one.
 					If Val(txtCurrencyAmtPaid.Text) > Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetFDString(109400) & CInt(cboBusinessSource.SelectedValue) & ResourceStrings.StringTable.GetFDString(109404))) Then
-						If zaldetiaMsgBox.Show(MessageCatalog.GetLExString(131, ResourceStrings.StringTable.GetFDString(109408)) & ResourceStrings.StringTable.GetFDString(109412) & MessageCatalog.GetLExString(132, ResourceStrings.StringTable.GetFDString(109416)), AppState.ProductTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+						If zaldetiaMsgBox.Show(MessageCatalog.GetLExString(131, ResourceStrings.StringTable.GetFDString(109408)) & ResourceStrings.StringTable.GetFDString(109412) & MessageCatalog.GetLExString(132, ResourceStrings.StringTable.GetFDString(109416)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
 							Exit Sub
 						End If
 					End If
 				End If
 			ElseIf Me.tabPaymentType.SelectedIndex = _defaultTabIndex Then
 				If _sourceId <= 0 Then
-					zaldetiaMsgBox.Show(Replace(ResourceStrings.StringTable.GetFDString(109420), ResourceStrings.StringTable.GetFDString(109424), LCase(AppState.AppName)), AppState.ProductTitle, MessageBoxIcon.Stop)
+					zaldetiaMsgBox.Show(Replace(ResourceStrings.StringTable.GetFDString(109420), ResourceStrings.StringTable.GetFDString(109424), LCase(AppState.AppName)), AppState.AppTitle, MessageBoxIcon.Stop)
 					Exit Sub
 				End If
 			End If
@@ -110,7 +110,7 @@ Partial Public Class PaymentEntryForm3
 					strConfirmMessage = strConfirmMessage & ResourceStrings.StringTable.GetFDString(109436)
 					strConfirmMessage = strConfirmMessage & ResourceStrings.StringTable.GetFDString(109440)
 					strConfirmMessage = strConfirmMessage & ResourceStrings.StringTable.GetFDString(109444)
-					If zaldetiaMsgBox.Show(strConfirmMessage, AppState.ProductTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
+					If zaldetiaMsgBox.Show(strConfirmMessage, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
 						Exit Sub
 					End If
 				End If
@@ -337,7 +337,7 @@ Partial Public Class PaymentEntryForm3
 				strMessage = strMessage & ResourceStrings.StringTable.GetFDString(109508)
 				strMessage = strMessage & ResourceStrings.StringTable.GetFDString(109512)
 				strMessage = strMessage & ResourceStrings.StringTable.GetFDString(109516)
-				If zaldetiaMsgBox.Show(strMessage, AppState.ProductTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
+				If zaldetiaMsgBox.Show(strMessage, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then
 					Exit Sub
 				End If
 			End If
@@ -345,7 +345,7 @@ Partial Public Class PaymentEntryForm3
 			' is deleted. The later parked, split and settlement checks are skipped for these
 			' rows.
 			If Me.dgAmtPaid.SelectedRows(0).Cells(31).Value = True Then
-				If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109520), AppState.ProductTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+				If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109520), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
 					Exit Sub
 				End If
 				With _amountPaidLoader
@@ -368,29 +368,29 @@ Partial Public Class PaymentEntryForm3
 				_currencyId = DatabaseModule.ParseStoredValue(lngPayTypeID)
 			End If
 			If _currencyId = 3 And AppState.ActivityLevel > 0 Then
-				If SalesHelpers.ValidateLicenseDate(lngPayTypeID, AppState.reportDate) = False Then Exit Sub
+				If SalesHelpers.ValidateLicenseDate(lngPayTypeID, AppState.ReferenceDate) = False Then Exit Sub
 			End If
 
 			blnIsParkedOrSplit = CBool(FindMatchingRow(Me.dgAmtPaid.SelectedRows(0).Index))
 			If blnIsParkedOrSplit = True Then
-				zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109524)), AppState.ProductTitle, MessageBoxIcon.Stop)
+				zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109524)), AppState.AppTitle, MessageBoxIcon.Stop)
 				Exit Sub
 			Else
 				' Only the first positive reference among cells 26, 27 and 28 is checked for
 				' linked rows. Once one is positive, the others are not queried.
 				If Me.dgAmtPaid.SelectedRows(0).Cells(26).Value > 0 Then
 					If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetFDString(109528) & CStr(Val(Me.dgAmtPaid.SelectedRows(0).Cells(26).Value)) & ResourceStrings.StringTable.GetFDString(109532)) = True Then
-						zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109536)), AppState.ProductTitle, MessageBoxIcon.Stop)
+						zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109536)), AppState.AppTitle, MessageBoxIcon.Stop)
 						Exit Sub
 					End If
 				ElseIf Me.dgAmtPaid.SelectedRows(0).Cells(27).Value > 0 Then
 					If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetFDString(109540) & CStr(Val(Me.dgAmtPaid.SelectedRows(0).Cells(27).Value)) & ResourceStrings.StringTable.GetFDString(109544)) = True Then
-						zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109548)), AppState.ProductTitle, MessageBoxIcon.Stop)
+						zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109548)), AppState.AppTitle, MessageBoxIcon.Stop)
 						Exit Sub
 					End If
 				ElseIf Me.dgAmtPaid.SelectedRows(0).Cells(28).Value > 0 Then
 					If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetFDString(109552) & CStr(Val(Me.dgAmtPaid.SelectedRows(0).Cells(28).Value)) & ResourceStrings.StringTable.GetFDString(109556)) = True Then
-						zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109560)), AppState.ProductTitle, MessageBoxIcon.Stop)
+						zaldetiaMsgBox.Show(MessageCatalog.GetLExString(133, ResourceStrings.StringTable.GetFDString(109560)), AppState.AppTitle, MessageBoxIcon.Stop)
 						Exit Sub
 					End If
 				End If
@@ -398,13 +398,13 @@ Partial Public Class PaymentEntryForm3
 			' A positive value in cell 21 gets its own confirmation, and that replaces the generic
 			' delete prompt below.
 			If Val(Me.dgAmtPaid.SelectedRows(0).Cells(21).Value) > 0 Then
-				If zaldetiaMsgBox.Show(MessageCatalog.GetLExString(134, ResourceStrings.StringTable.GetFDString(109564)) & ResourceStrings.StringTable.GetFDString(109568) & MessageCatalog.GetLExString(135, ResourceStrings.StringTable.GetFDString(109572)), AppState.ProductTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+				If zaldetiaMsgBox.Show(MessageCatalog.GetLExString(134, ResourceStrings.StringTable.GetFDString(109564)) & ResourceStrings.StringTable.GetFDString(109568) & MessageCatalog.GetLExString(135, ResourceStrings.StringTable.GetFDString(109572)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
 					Exit Sub
 				End If
 				blnIsAuthorizationStatus = True
 			End If
 			If blnIsAuthorizationStatus = False And _isDateChangeConfirmed = False Then
-				If zaldetiaMsgBox.Show(MessageCatalog.GetLExString(135, ResourceStrings.StringTable.GetFDString(109576)), AppState.ProductTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+				If zaldetiaMsgBox.Show(MessageCatalog.GetLExString(135, ResourceStrings.StringTable.GetFDString(109576)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
 					Exit Sub
 				End If
 			End If
@@ -452,7 +452,7 @@ Partial Public Class PaymentEntryForm3
 				If Me.dgAmtPaid.SelectedRows(0).Cells(26).Value > 0 Then
 					If _amountPaidLoader.LoadFirstMatch(strPayTypeRefDetailID, strParkErrorMsg, _creditsBalance, 0, CInt(Me.dgAmtPaid.SelectedRows(0).Cells(26).Value), Nothing) = True Then
 					Else
-						zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109584) & strPayTypeRefDetailID & ResourceStrings.StringTable.GetFDString(109588), AppState.ProductTitle, MessageBoxIcon.Stop)
+						zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109584) & strPayTypeRefDetailID & ResourceStrings.StringTable.GetFDString(109588), AppState.AppTitle, MessageBoxIcon.Stop)
 						Exit Sub
 					End If
 				End If

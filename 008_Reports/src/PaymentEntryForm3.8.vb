@@ -432,7 +432,7 @@ Partial Public Class PaymentEntryForm3
     ''' </summary>
     Private Sub OnAddPaymentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefund.Click
         If AppState.IsLocked = True And AppState.CodeNames.ContainsKey(CInt(cboPayType.SelectedValue)) = True And AppState.LineHouseCode > 0 Then
-            calriLia.Show(MessageCatalog.GetText(141, Resources2.StringTable.GetString2(110100)), AppState.AppTitle, MessageBoxIcon.Stop)
+            zaldetiaMsgBox.Show(MessageCatalog.GetText(141, Resources2.StringTable.GetString2(110100)), AppState.AppTitle, MessageBoxIcon.Stop)
             Exit Sub
         End If
         _isApplyingPayment = True

@@ -1,7 +1,7 @@
 Imports ComponentFactory.Krypton.Toolkit
 Imports ComponentFactory.Krypton.Navigator
 Imports System.Math
-Imports MineVan
+Imports ZALDETIAPaymentGateway
 
 Partial Public Class PaymentEntryForm3
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
@@ -203,7 +203,7 @@ Partial Public Class PaymentEntryForm3
         _defaultDate = kcmCalender.SelectionEnd
         Dim result As String = ""
         If _defaultDate <> AppState.ReferenceDate Or _defaultDate = AppState.ReferenceDate Then
-            If calriLia.Show(Resources2.StringTable.GetString2(110180) & _defaultDate & Resources2.StringTable.GetString2(110184), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+            If zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(110180) & _defaultDate & Resources2.StringTable.GetString2(110184), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                 Return
             End If
             ' Set before EditSelectedPayment runs, so the edit sees the user's Yes to the new

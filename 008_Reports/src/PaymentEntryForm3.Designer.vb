@@ -44,8 +44,8 @@ Partial Class PaymentEntryForm3
     Friend WithEvents btnRefund As ComponentFactory.Krypton.Toolkit.KryptonButton
     Friend WithEvents cmsCreditCardRefund As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents tsCreditCardRefund As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents txtSwipeCard As MineVan.pgTextBox
-    Friend WithEvents txtGuestName As MineVan.pgTextBox
+    Friend WithEvents txtSwipeCard As ZALDETIAPaymentGateway.pgTextBox
+    Friend WithEvents txtGuestName As ZALDETIAPaymentGateway.pgTextBox
     Friend WithEvents cmsDeletePayment As ComponentFactory.Krypton.Toolkit.KryptonContextMenu
     Friend WithEvents kcmCalender As ComponentFactory.Krypton.Toolkit.KryptonContextMenuMonthCalendar
     Friend WithEvents KryptonContextMenuSeparator1 As ComponentFactory.Krypton.Toolkit.KryptonContextMenuSeparator
@@ -54,15 +54,15 @@ Partial Class PaymentEntryForm3
     Friend WithEvents tpgDirectBilling As ComponentFactory.Krypton.Navigator.KryptonPage
     Friend WithEvents tpgUnit As ComponentFactory.Krypton.Navigator.KryptonPage
     Friend WithEvents lblPayType As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents cboPayType As MineVan.pgComboBox
+    Friend WithEvents cboPayType As ZALDETIAPaymentGateway.pgComboBox
     Friend WithEvents lblCardNo As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents cboCreditCard As MineVan.pgComboBox
+    Friend WithEvents cboCreditCard As ZALDETIAPaymentGateway.pgComboBox
     Friend WithEvents txtCardNo As ComponentFactory.Krypton.Toolkit.KryptonTextBox
     Friend WithEvents btnSwipeCard As ComponentFactory.Krypton.Toolkit.KryptonButton
     Friend WithEvents lblValidTill As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents txtCardValidTill As MineVan.pgMaskedTextBox
+    Friend WithEvents txtCardValidTill As ZALDETIAPaymentGateway.pgMaskedTextBox
     Friend WithEvents lblAuthorizedNo As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents txtAuthorizeNo As MineVan.pgTextBox
+    Friend WithEvents txtAuthorizeNo As ZALDETIAPaymentGateway.pgTextBox
     Friend WithEvents chkAuthorize As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
     Friend WithEvents lblAccName As ComponentFactory.Krypton.Toolkit.KryptonLabel
 #End Region

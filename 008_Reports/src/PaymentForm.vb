@@ -142,9 +142,9 @@ Public Class PaymentForm
             ' The controller is configured from the fields set in ShowPaymentDialog.
             ' LoadScreenItems then loads the grid through it.
             With clsScheduledCharges
-                .Label(pstrPayScheduleEntityID)
-                .Level(pintPayScheduleCode)
-                .Identifier(pintTranType)
+                .Label = pstrPayScheduleEntityID
+                .Level = pintPayScheduleCode
+                .Identifier = pintTranType
                 .SaveConfig()
             End With
 

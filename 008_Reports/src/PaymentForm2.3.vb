@@ -269,7 +269,7 @@ Partial Public Class PaymentForm2
             _amountPaidTable = New DataTable
             ' The table is rebuilt on every reset; UpdateExchangeRate below looks rates up in it,
             ' so this must come first.
-            _paymentRecord.FillImportantRates(_amountPaidTable)
+            _paymentRecord.LoadTable(_amountPaidTable)
             With dtpPaymentDate
                 .Format = DateTimePickerFormat.Custom
                 ' The display format is set before ConfigurePaymentDatePicker assigns the range
@@ -398,7 +398,7 @@ Partial Public Class PaymentForm2
                 cboPayType.SelectedIndex = 0
             End If
 
-            _auditTable = _paymentRecord.GetCreditCardList(_cardNumber)
+            _auditTable = _paymentRecord.LoadPaymentRecords(_cardNumber)
             If _auditTable IsNot Nothing AndAlso _auditTable.Rows.Count > 0 Then
                 ' IsDatabind is True only while the card list is bound to cboCreditCard.
                 AppState.IsDatabind = True
@@ -476,8 +476,8 @@ Partial Public Class PaymentForm2
 #Region "Calculate Total Amount Paid"
     ''' <summary>
     ''' Column 14 is summed for rows whose column 31 is False. AuthorizeNext rows count toward the
-    ''' shown total but are not subtracted from num. Example: 100 Sale, 50 AuthorizeNext, and 30
-    ''' with column 31 True, with num 200, give a total of 150 and 100 in txtCurrencyAmtPaid.
+    ''' shown total but are not subtracted from the amount to pay (_amountPaid). Example: 100 Sale, 50 AuthorizeNext, and 30
+    ''' with column 31 True, with _amountPaid 200, give a total of 150 and 100 in txtCurrencyAmtPaid.
     ''' </summary>
     Private Sub UpdateAmountTotals()
         Dim dblAmountPaid As Double = 0
@@ -494,7 +494,7 @@ Partial Public Class PaymentForm2
             Next
             gbMiddle.ValuesSecondary.Heading = dgAmtPaid.RowCount & MessageCatalog.GetMessage(105, ResourceStrings.StringTable.GetString2(141148)) ' Records
             gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, ResourceStrings.StringTable.GetString2(141152)) & Format(dblAmountPaid, AppState.TempPath)
-            _amountTolerance = Format(num - dblRefundPaid, AppState.TempPath)
+            _amountTolerance = Format(_amountPaid - dblRefundPaid, AppState.TempPath)
             txtCurrencyAmtPaid.Text = Format(_amountTolerance, AppState.TempPath)
             txtCurrencyAmtPaid.Focus()
         Catch ex As Exception

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports ELTETIX.Libraries.Enumerations
-Imports MineVan
+Imports ZALDETIAPaymentGateway
 Imports ComponentFactory.Krypton.Toolkit
 Imports ComponentFactory.Krypton.Navigator
 
@@ -178,13 +178,13 @@ Partial Public Class PaymentForm2
                     ' returned. -1 is a failure, and other values leave both flags False.
                     intOutput = PaymentOperations.ProcessBatchResults(intRsvdID, strDescr, strReason, True, "", strSuccess, blnContinueSettle)
                     If intOutput = 1 Then
-                        calriLia.Show(MessageCatalog.GetMessage(77, "Settlement successful."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(77, "Settlement successful."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         blnHostReturned = True
 
                         blnReverseSettlement = False
 
                     ElseIf intOutput = 0 Then
-                        calriLia.Show("Adjustment Successfully", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information, ResourceStrings.StringTable.GetString2(141224), strSuccess)
+                        zaldetiaMsgBox.Show("Adjustment Successfully", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information, ResourceStrings.StringTable.GetString2(141224), strSuccess)
                         blnHostReturned = True
 
                         blnReverseSettlement = False
@@ -193,7 +193,7 @@ Partial Public Class PaymentForm2
                         ' Unless the gateway asked to continue, the user chooses. Answering No
                         ' leaves without posting anything.
                         If blnContinueSettle = False Then
-                            If calriLia.Show("Reverse Payment?", AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, ResourceStrings.StringTable.GetString2(141232), strSuccess) = Windows.Forms.DialogResult.No Then
+                            If zaldetiaMsgBox.Show("Reverse Payment?", AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, ResourceStrings.StringTable.GetString2(141232), strSuccess) = Windows.Forms.DialogResult.No Then
                                 Exit Function
                             End If
                         End If
@@ -329,7 +329,7 @@ Partial Public Class PaymentForm2
 
 #Region "Form Event"
 
-    Private Sub OnFormActivated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormActivated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' The flag is set once, but the window is brought to front on every activation.
         If _hasActivated = False Then
             _hasActivated = True
@@ -337,7 +337,7 @@ Partial Public Class PaymentForm2
         Me.BringToFront()
     End Sub
 
-    Private Sub OnFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub OnFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
 
             Dim cbTmpTransaction As New ProcessGridManager
@@ -363,7 +363,7 @@ Partial Public Class PaymentForm2
 
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             _hasActivated = False
 
@@ -448,7 +448,7 @@ Partial Public Class PaymentForm2
             ' Negative amounts are refused with a message. A zero amount only returns focus to the
             ' field.
             If Val(txtCurrencyAmtPaid.Text) < 0 Then
-                calriLia.Show(MessageCatalog.GetMessage(128, ResourceStrings.StringTable.GetString2(141280)) & ResourceStrings.StringTable.GetString2(141284) & MessageCatalog.GetMessage(129, ResourceStrings.StringTable.GetString2(141288)), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(128, ResourceStrings.StringTable.GetString2(141280)) & ResourceStrings.StringTable.GetString2(141284) & MessageCatalog.GetMessage(129, ResourceStrings.StringTable.GetString2(141288)), AppState.AppTitle, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
@@ -460,7 +460,7 @@ Partial Public Class PaymentForm2
             ' When ConfigValue40 is 1, a payment dated before the reference date needs
             ' confirmation.
             If AppState.ConfigValue40 = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
-                If calriLia.Show(ResourceStrings.StringTable.GetString2(141292) & CStr(dtpPaymentDate.Value.Date) & ResourceStrings.StringTable.GetString2(141296), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
+                If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(141292) & CStr(dtpPaymentDate.Value.Date) & ResourceStrings.StringTable.GetString2(141296), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
             End If
@@ -485,14 +485,14 @@ Partial Public Class PaymentForm2
 
 7:          If chkDeposit.Checked And Not (tabPaymentType.SelectedIndex = _cardTabIndex) Then
                 ' A deposit can only be recorded with a card payment.
-                calriLia.Show(ResourceStrings.StringTable.GetString2(141304), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(141304), AppState.AppTitle, MessageBoxIcon.Information)
                 Exit Sub
             End If
 
 8:          If tabPaymentType.SelectedIndex = _bankTabIndex Then
 9:              If cboBusinessSource.SelectedIndex = -1 Then
                     ' A bank-ledger payment needs a business source.
-                    calriLia.Show(MessageCatalog.GetMessage(130, ResourceStrings.StringTable.GetString2(141308)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    zaldetiaMsgBox.Show(MessageCatalog.GetMessage(130, ResourceStrings.StringTable.GetString2(141308)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
 10:
@@ -502,7 +502,7 @@ Partial Public Class PaymentForm2
 13:                 strMessage = Replace(strMessage, ResourceStrings.StringTable.GetString2(141316), AppState.AppName)
                     ' The application name is substituted into the catalog message before it is
                     ' shown.
-                    calriLia.Show(strMessage, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    zaldetiaMsgBox.Show(strMessage, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
 14:
@@ -516,7 +516,7 @@ Partial Public Class PaymentForm2
                         strConfirm &= ResourceStrings.StringTable.GetString2(141324)
                         strConfirm &= ResourceStrings.StringTable.GetString2(141328)
                         strConfirm &= ResourceStrings.StringTable.GetString2(141332)
-                        If calriLia.Show(strConfirm, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                        If zaldetiaMsgBox.Show(strConfirm, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                             Exit Sub
                         End If
                     End If
@@ -556,7 +556,7 @@ Partial Public Class PaymentForm2
                 For intRow = 0 To dgAmtPaid.RowCount - 1
                     intTransID = CInt(dgAmtPaid.Rows(intRow).Cells(1).Value)
                     If intTransID > 0 Then
-                        _allocator.SetBusinessSourceId(intSourceID)
+                        _allocator.CheckAccountNumber = intSourceID
                         If _allocator.LoadFirstMatch(strRefNo, strRefName, intTransID, intSequence, 0, dtLedger) Then
                             Continue For
                         End If

@@ -46,7 +46,7 @@ Partial Class PaymentForm2
                     strMessage &= Resources2.StringTable.GetString2(141384)
                     strMessage &= Resources2.StringTable.GetString2(141388)
                     strMessage &= Resources2.StringTable.GetString2(141392)
-                    Select Case calriLia.Show(strMessage, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
+                    Select Case zaldetiaMsgBox.Show(strMessage, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                         Case Windows.Forms.DialogResult.No
                             Exit Sub
 
@@ -64,7 +64,7 @@ Partial Class PaymentForm2
                 '----------------------------------------------
                 'PROMPT CONFIRMATION
                 '----------------------------------------------
-                Select Case calriLia.Show(Resources2.StringTable.GetString2(141396), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Error)
+                Select Case zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(141396), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Error)
                     Case Windows.Forms.DialogResult.No
                         Exit Sub
                 End Select
@@ -104,7 +104,7 @@ Partial Class PaymentForm2
 
             ' A match blocks the delete, and the clerk only sees a message.
             If FindMatchingRow(intParentPaymentID, intParentAllocatedID, CInt(dgAmtPaid.SelectedRows(0).Cells(2).Value)) = True Then
-                calriLia.Show(Localizer.GetMessage(133, Resources2.StringTable.GetString2(141400)), AppState.AppTitle, MessageBoxIcon.Exclamation)
+                zaldetiaMsgBox.Show(Localizer.GetMessage(133, Resources2.StringTable.GetString2(141400)), AppState.AppTitle, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
 
@@ -114,7 +114,7 @@ Partial Class PaymentForm2
                 strAuthorizeNo = dgAmtPaid.SelectedRows(0).Cells(4).Value
                 If intParentPaymentID > 0 Then
                     'Check first if already rebated
-                    _allocator.SetChildPaymentId(intChildPaymentID)
+                    _allocator.CheckAccountNumber = intChildPaymentID
                     If dgAmtPaid.SelectedRows(0).Cells(2).Value > 0 Then
                         ' A False result stops the delete. The two strings passed in are then
                         ' shown in the message.
@@ -123,7 +123,7 @@ Partial Class PaymentForm2
                             ' The placeholder in the message text is replaced with the application
                             ' name.
                             strRebateMessage = Replace(strRebateMessage, Resources2.StringTable.GetString2(141420), AppState.AppName)
-                            calriLia.Show(Resources2.StringTable.GetString2(141424) & strRebateMessage, AppState.AppTitle, MessageBoxIcon.Exclamation)
+                            zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(141424) & strRebateMessage, AppState.AppTitle, MessageBoxIcon.Exclamation)
                             Exit Sub
                         End If
                     End If
@@ -131,7 +131,7 @@ Partial Class PaymentForm2
             End If
 
             If blnIsCreditMemo = False Then
-                If calriLia.Show(Localizer.GetMessage(135, Resources2.StringTable.GetString2(141428)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Error) = Windows.Forms.DialogResult.No Then
+                If zaldetiaMsgBox.Show(Localizer.GetMessage(135, Resources2.StringTable.GetString2(141428)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Error) = Windows.Forms.DialogResult.No Then
                     Exit Sub
 
                 Else
@@ -210,12 +210,12 @@ Partial Class PaymentForm2
                                     ' void did not succeed.
                                     Case -1
                                         If blnIsVoidSuccess = False Then
-                                            calriLia.Show(Localizer.GetMessage(213, Resources2.StringTable.GetString2(141468)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                            zaldetiaMsgBox.Show(Localizer.GetMessage(213, Resources2.StringTable.GetString2(141468)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                         End If
                                         Exit Sub
 
                                     Case 0
-                                        calriLia.Show(Localizer.GetMessage(214, Resources2.StringTable.GetString2(141472)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                        zaldetiaMsgBox.Show(Localizer.GetMessage(214, Resources2.StringTable.GetString2(141472)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                         Exit Sub
 
                                     ' Only result 1 marks the reversal successful and continues to
@@ -223,7 +223,7 @@ Partial Class PaymentForm2
                                     ' save, but unmarked.
                                     Case 1
                                         'Proceed with rest of the void
-                                        calriLia.Show(Localizer.GetMessage(77, Resources2.StringTable.GetString2(141476)) & Resources2.StringTable.GetString2(141480) & Localizer.GetMessage(78, Resources2.StringTable.GetString2(141484)) & strAllocateKeys & Resources2.StringTable.GetString2(141488) & Localizer.GetMessage(79, Resources2.StringTable.GetString2(141492)) & strAllocateNumber, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                        zaldetiaMsgBox.Show(Localizer.GetMessage(77, Resources2.StringTable.GetString2(141476)) & Resources2.StringTable.GetString2(141480) & Localizer.GetMessage(78, Resources2.StringTable.GetString2(141484)) & strAllocateKeys & Resources2.StringTable.GetString2(141488) & Localizer.GetMessage(79, Resources2.StringTable.GetString2(141492)) & strAllocateNumber, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                         blnIsReverseSuccess = True
                                         blnIsReverseAttempted = False
                                         'Continue to delete void.
@@ -306,7 +306,7 @@ Partial Class PaymentForm2
                 ' The message appears only when the save reports True. The grid is reloaded either
                 ' way.
                 If .ExecuteSave() Then
-                    calriLia.Show(Localizer.GetMessage(480, Resources2.StringTable.GetString2(141516)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    zaldetiaMsgBox.Show(Localizer.GetMessage(480, Resources2.StringTable.GetString2(141516)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
 
                 '----------------------------------------------

@@ -133,7 +133,7 @@ Partial Public Class PaymentForm2
             If depositId > 0 Then
                 receiptNo = dgAmtPaid.SelectedRows(0).Cells(4).Value
                 If transactionId > 0 Then
-                    _allocator.SelectDeposit(depositId)
+                    _allocator.CheckAccountNumber = depositId
                     If dgAmtPaid.SelectedRows(0).Cells(2).Value > 0 Then
                         If _allocator.LoadFirstMatch(depositNo, depositInfo, transactionId, matchIndex, dgAmtPaid.SelectedRows(0).Cells(2).Value, tblAvail) = False Then
                             parts(0) = "The Original Receipt number " : parts(1) = receiptNo : parts(2) = " is not reconciled with Deposit " : parts(3) = depositNo : parts(4) = ". " : parts(5) = depositInfo : parts(6) = " amount may not be adjusted/refunded. "
@@ -385,7 +385,7 @@ Partial Public Class PaymentForm2
                             ' Ledger and Settlement rows with a record id get a deposit refund
                             ' only if the same reconciliation match used by SavePayment succeeds.
                             If dgAmtPaid.SelectedRows(0).Cells(2).Value > 0 And (dgAmtPaid.SelectedRows(0).Cells(0).Value = gEnumProcess.Ledger Or dgAmtPaid.SelectedRows(0).Cells(0).Value = gEnumProcess.Settlement) Then
-                                _allocator.SelectDeposit(dgAmtPaid.SelectedRows(0).Cells(25).Value)
+                                _allocator.CheckAccountNumber = dgAmtPaid.SelectedRows(0).Cells(25).Value
                                 If _allocator.LoadFirstMatch("", "", dgAmtPaid.SelectedRows(0).Cells(1).Value, 0, dgAmtPaid.SelectedRows(0).Cells(2).Value, Nothing) = False Then
                                     dgAmtPaid.ContextMenuStrip = Nothing
                                     Exit Sub

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports ELTETIX.SharedFunctions
 Imports CrystalDecisions.Shared
 Imports System.Data.OleDb
-Imports MineVan
+Imports ZALDETIAPaymentGateway
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class PaymentForm2
@@ -67,12 +67,12 @@ Partial Public Class PaymentForm2
     Friend WithEvents refGuestLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents refUnitNameLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents toolTip As System.Windows.Forms.ToolTip
-    Friend WithEvents authorizeNoBox As MineVan.pgTextBox
-    Friend WithEvents cardValidTillBox As MineVan.pgMaskedTextBox
-    Friend WithEvents payTypeComboBox As MineVan.pgComboBox
-    Friend WithEvents swipeCardBox As MineVan.pgTextBox
-    Friend WithEvents guestNameBox As MineVan.pgTextBox
-    Friend WithEvents creditCardComboBox As MineVan.pgComboBox
+    Friend WithEvents authorizeNoBox As ZALDETIAPaymentGateway.pgTextBox
+    Friend WithEvents cardValidTillBox As ZALDETIAPaymentGateway.pgMaskedTextBox
+    Friend WithEvents payTypeComboBox As ZALDETIAPaymentGateway.pgComboBox
+    Friend WithEvents swipeCardBox As ZALDETIAPaymentGateway.pgTextBox
+    Friend WithEvents guestNameBox As ZALDETIAPaymentGateway.pgTextBox
+    Friend WithEvents creditCardComboBox As ZALDETIAPaymentGateway.pgComboBox
     Friend WithEvents paymentTypeTabs As ComponentFactory.Krypton.Navigator.KryptonNavigator
     Friend WithEvents payTypePage As ComponentFactory.Krypton.Navigator.KryptonPage
     Friend WithEvents directBillingPage As ComponentFactory.Krypton.Navigator.KryptonPage

@@ -196,9 +196,9 @@ Module PaymentOperations
                 With SlimCD_Processors
                     ' Processor credentials come from these AppState fields as they stand. They
                     ' are attached to the request only when UseSlimCD is True.
-                    .ClientId = CInt(AppState.Orientation)
+                    .ClientId = CInt(AppState.OrientationName)
                     .Key = AppState.FontSize
-                    .Password = AppState.FontStyle
+                    .Password = AppState.FontStyleName
                     .PriceId = CInt(AppState.FontFamily)
                     .SiteId = CInt(AppState.Margins)
                 End With

@@ -175,9 +175,9 @@ Partial Public Class PaymentReceiptForm
 
         Dim sSalesPerson As String = ""
 
-        Dim objPayment As MineVan.QUATAZA
+        Dim objPayment As ZALDETIAPaymentGateway.ASIPG
 
-        Dim objPGResponse As MineVan.QUATAZA.PaymentIDResponse
+        Dim objPGResponse As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Dim objPGParam As Nullable(Of Integer) = Nothing
 
         Try
@@ -373,7 +373,7 @@ Partial Public Class PaymentReceiptForm
                 If Val(drBilling("AllowRenewalPayments")) = 1 Then
                     'SM 3.x Payment Processing****************************************
                     If Val(drBilling("PaymentGatewayID")) > 0 Then
-                        objPayment = New MineVan.QUATAZA(AppState.ServiceBaseUrl, _
+                        objPayment = New ZALDETIAPaymentGateway.ASIPG(AppState.ServiceBaseUrl, _
                                                                  AppState.ServerName, _
                                                                  AppState.InstanceName, _
                                                                  AppState.DatabaseNameQuataza, _

@@ -104,11 +104,11 @@ Public Class PaymentReportForm3
                 If AppState.DefaultMonth = 1 Then
                     .MinDate = AppState.LastClosedDate
                 Else
-                    .MinDate = AppState.reportDate
+                    .MinDate = AppState.ReferenceDate
                 End If
-                .MaxDate = AppState.reportDate
-                .Value = AppState.reportDate
-                .CalendarTodayDate = AppState.reportDate
+                .MaxDate = AppState.ReferenceDate
+                .Value = AppState.ReferenceDate
+                .CalendarTodayDate = AppState.ReferenceDate
             End With
             ' The handler ignores e, so passing Nothing is accepted. This refreshes the user list
             ' for the dates just set.
@@ -120,11 +120,11 @@ Public Class PaymentReportForm3
                 If AppState.DefaultMonth = 1 Then
                     .MinDate = AppState.LastClosedDate
                 Else
-                    .MinDate = AppState.reportDate
+                    .MinDate = AppState.ReferenceDate
                 End If
-                .MaxDate = AppState.reportDate
-                .Value = AppState.reportDate
-                .CalendarTodayDate = AppState.reportDate
+                .MaxDate = AppState.ReferenceDate
+                .Value = AppState.ReferenceDate
+                .CalendarTodayDate = AppState.ReferenceDate
             End With
             Me.dtpFrom_Validating(sender, Nothing)
 
@@ -157,7 +157,7 @@ Public Class PaymentReportForm3
             ' A reversed range is rejected before any report is loaded or any table cleared, so
             ' the current report stays on screen.
             If Me.dtpFrom.Value > Me.dtpTo.Value Then
-                zaldetiaMsgBox.Show(StringTable.GetString2(376900), AppState.ProductTitle, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(StringTable.GetString2(376900), AppState.AppTitle, MessageBoxIcon.Warning)
                 Me.dtpFrom.Focus()
                 Exit Sub
             End If
@@ -374,7 +374,7 @@ Public Class PaymentReportForm3
             dctParameters.Clear()
             dctParameters.Add(StringTable.GetString2(377124), DateFormatting.FormatDate(CStr(Me.dtpFrom.Value), False, True, True))
             dctParameters.Add(StringTable.GetString2(377128), DateFormatting.FormatDate(CStr(Me.dtpTo.Value), False, True, True))
-            dctParameters.Add(StringTable.GetString2(377132), DateFormatting.FormatDate(CStr(AppState.reportDate), False, True, True))
+            dctParameters.Add(StringTable.GetString2(377132), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
             ' Not binds tighter than And, so this reads as (not administrator) And (level 0). Such
             ' users see only their own reportCode.
             If Not AppState.IsAdministrator And AppState.UserLevel = 0 Then
@@ -414,7 +414,7 @@ Public Class PaymentReportForm3
         Dim drWriteOff As DataRow
         Dim drSendToUser As DataRow
         Dim drMainUser As DataRow
-        Dim objGateway As MineVan.QUATAZA
+        Dim objGateway As ZALDETIAPaymentGateway.ASIPG
         Dim strLastKey As String = ""
         drNew = Nothing
         drWriteOff = Nothing
@@ -423,12 +423,12 @@ Public Class PaymentReportForm3
         dcm = Nothing
         dtr = Nothing
         Try
-            objGateway = New MineVan.QUATAZA(AppState.GatewayMode, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+            objGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayMode, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
             dcm = New SqlClient.SqlCommand()
             With dcm
                 .CommandType = CommandType.Text
-                .Connection = AppState.connection
+                .Connection = AppState.DbConnection
                 .CommandText = strProdCode
                 With .Parameters
                     .Clear()
@@ -463,7 +463,7 @@ Public Class PaymentReportForm3
                             If drSendToUser Is Nothing Then
                                 drMainUser = odrg.TableCollection(StringTable.GetString2(377180)).NewRow()
                                 drMainUser(StringTable.GetString2(377184)) = dtr(StringTable.GetString2(377188))
-                                ' FillUser opens a second reader on AppState.connection while dtr
+                                ' FillUser opens a second reader on AppState.DbConnection while dtr
                                 ' is still open. SqlClient allows that only when
                                 ' MultipleActiveResultSets is enabled on that connection.
                                 drMainUser(StringTable.GetString2(377192)) = FillUser(CInt(dtr(StringTable.GetString2(377196))))
@@ -478,7 +478,7 @@ Public Class PaymentReportForm3
                         sbsLetterNoteUpdatingGroup(drNew, CInt(drNew(StringTable.GetString2(377220))), CInt(dtr(StringTable.GetString2(377224))), CInt(dtr(StringTable.GetString2(377228))))
                         drNew(StringTable.GetString2(377232)) = dtr(StringTable.GetString2(377236))
                         If dtr(StringTable.GetString2(377240)) = StringTable.GetString2(377244) Then
-                            drNew(StringTable.GetString2(377248)) = IIf(dtr(StringTable.GetString2(377252)) = DateFormatting.FormatDate(CStr(AppState.reportDate), False, True, True), StringTable.GetString2(377256), dtr(StringTable.GetString2(377260)))
+                            drNew(StringTable.GetString2(377248)) = IIf(dtr(StringTable.GetString2(377252)) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True), StringTable.GetString2(377256), dtr(StringTable.GetString2(377260)))
                         Else
                             drNew(StringTable.GetString2(377264)) = dtr(StringTable.GetString2(377268))
                         End If
@@ -541,7 +541,7 @@ Public Class PaymentReportForm3
                         sbsLetterNoteUpdatingGroup(drNew, CInt(drNew(StringTable.GetString2(377492))), CInt(dtr(StringTable.GetString2(377496))), CInt(dtr(StringTable.GetString2(377500))))
                         drNew(StringTable.GetString2(377504)) = dtr(StringTable.GetString2(377508))
                         If dtr(StringTable.GetString2(377512)) = StringTable.GetString2(377516) Then
-                            drNew(StringTable.GetString2(377520)) = IIf(dtr(StringTable.GetString2(377524)) = DateFormatting.FormatDate(CStr(AppState.reportDate), False, True, True), StringTable.GetString2(377528), dtr(StringTable.GetString2(377532)))
+                            drNew(StringTable.GetString2(377520)) = IIf(dtr(StringTable.GetString2(377524)) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True), StringTable.GetString2(377528), dtr(StringTable.GetString2(377532)))
                         Else
                             drNew(StringTable.GetString2(377536)) = dtr(StringTable.GetString2(377540))
                         End If
@@ -591,7 +591,7 @@ Public Class PaymentReportForm3
                                 drNew(StringTable.GetString2(377756)) = 0
                                 drNew(StringTable.GetString2(377760)) = 0
                                 drNew(StringTable.GetString2(377764)) = 0
-                            ElseIf dtr(StringTable.GetString2(377768)) = gEnumPaymentCategorys.Other Then
+                            ElseIf dtr(StringTable.GetString2(377768)) = gEnumPaymentCategorys.Others Then
                                 drNew(StringTable.GetString2(377772)) = IIf(CDbl(dtr(StringTable.GetString2(377776))) = 0, 0, Format(dtr(StringTable.GetString2(377780)), AppState.numberFormat))
                                 If DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377784))), False, True, True) >= DateFormatting.FormatDate(CStr(Me.dtpFrom.Value), False, True, True) And DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377788))), False, True, True) <= DateFormatting.FormatDate(CStr(Me.dtpTo.Value), False, True, True) Then
                                     amountOtherCategoryTotal = amountOtherCategoryTotal + dtr(StringTable.GetString2(377792))
@@ -768,7 +768,7 @@ Public Class PaymentReportForm3
                 drRow(StringTable.GetString2(378336)) = 0
                 drRow(StringTable.GetString2(378340)) = 0
                 drRow(StringTable.GetString2(378344)) = 0
-            ElseIf dtr(StringTable.GetString2(378348)) = gEnumPaymentCategorys.Other Then
+            ElseIf dtr(StringTable.GetString2(378348)) = gEnumPaymentCategorys.Others Then
                 drRow(StringTable.GetString2(378352)) = IIf(CDbl(dtr(StringTable.GetString2(378356))) = 0, 0, Format(dtr(StringTable.GetString2(378360)), AppState.numberFormat))
                 If dtr(StringTable.GetString2(378364)) = True And dtr(StringTable.GetString2(378368)) <> dtr(StringTable.GetString2(378372)) And (DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(378376))), False, True, True) >= DateFormatting.FormatDate(CStr(Me.dtpFrom.Value), False, True, True) And DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(378380))), False, True, True) <= DateFormatting.FormatDate(CStr(Me.dtpTo.Value), False, True, True)) Then
                     amountOtherCategoryTotal = amountOtherCategoryTotal + dtr(StringTable.GetString2(378384)) * -1
@@ -864,7 +864,7 @@ Public Class PaymentReportForm3
             strSQL = StringTable.GetString2(378760)
             dcm = New SqlClient.SqlCommand
             With dcm
-                .Connection = AppState.connection
+                .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .CommandText = strSQL
                 .Parameters.Clear()

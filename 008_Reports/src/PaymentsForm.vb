@@ -116,7 +116,7 @@ Public Class PaymentsForm
 
             sqlcmd = New SqlCommand
             With sqlcmd
-                .Connection = AppState.connection
+                .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .CommandText = sqlstr
                 .Parameters.Clear()
@@ -139,7 +139,7 @@ Public Class PaymentsForm
         Catch ex As Exception
             AppState.HandleError(vPrjNo & "loadVariables: ", ex.Message, "ScoutingFundsID = " & CStr(AppState.reportNumber))
         Finally
-            ' The reader runs on the shared AppState.connection, which is left open here. The
+            ' The reader runs on the shared AppState.DbConnection, which is left open here. The
             ' reader must be closed before that connection can run another command.
             If sqlReader IsNot Nothing Then
                 If Not sqlReader.IsClosed Then

@@ -280,32 +280,32 @@ Public Class PhoneNumberDialog
             For intCtr = 0 To SalesHelpers.LookupTable.Rows.Count - 1
 
                 Select Case SalesHelpers.LookupTable.Rows(intCtr)(Resources2.StringTable.GetString2(117556))
-                    Case Enumerations.gEnumGuestDetailGroup.Contact
+                    Case Enumerations.gEnumGuestDetailGroup.PhoneDetails
                         Select Case SalesHelpers.LookupTable.Rows(intCtr)(Resources2.StringTable.GetString2(117560))
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_BusinessPhoneNo1
+                            Case Enumerations.gEnumGuestSettings.Business
                                 tsBtnBusinessPhoneNo1.Visible = True
                                 ToolStripSeparator1.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_BusinessPhoneNo2
+                            Case Enumerations.gEnumGuestSettings.Business2
                                 tsBtnBusinessPhoneNo2.Visible = True
                                 ToolStripSeparator2.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_BusinessFaxNo
+                            Case Enumerations.gEnumGuestSettings.BusinessFax
                                 tsBtnBusinessFaxNo.Visible = True
                                 ToolStripSeparator3.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_HomePhoneNo1
+                            Case Enumerations.gEnumGuestSettings.Home
                                 tsBtnHomePhoneNo1.Visible = True
                                 ToolStripSeparator4.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_HomePhoneNo2
+                            Case Enumerations.gEnumGuestSettings.Home2
                                 tsBtnHomePhoneNo2.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_HomeFaxNo
+                            Case Enumerations.gEnumGuestSettings.HomeFax
                                 tsBtnHomeFaxNo.Visible = True
                                 ToolStripSeparator5.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_MobilePhoneNo
+                            Case Enumerations.gEnumGuestSettings.Mobile
                                 tsBtnMobileNo.Visible = True
                                 ToolStripSeparator7.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_OtherPhoneNo
+                            Case Enumerations.gEnumGuestSettings.Other
                                 tsBtnOtherPhoneNo.Visible = True
                                 ToolStripSeparator9.Visible = True
-                            Case Enumerations.gEnumGuestSettings.GuestDetail_Contact_OtherFaxNo
+                            Case Enumerations.gEnumGuestSettings.OtherFax
                                 tsBtnOtherFaxNo.Visible = True
                                 ToolStripSeparator10.Visible = True
                         End Select

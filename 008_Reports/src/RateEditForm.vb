@@ -359,7 +359,7 @@ Public Class RateEditForm
 
             End If
 
-            mclsRate_Member.ConvertCurrencyLabor(Me.dgRate, msngPeriod, mintItemType, mblnFriendShip)
+            mclsRate_Member.SaveInvoiceRates(Me.dgRate, msngPeriod, mintItemType, mblnFriendShip)
 
             ' Only a Yes answer clears the valuation and marks the dialog accepted. On No the
             ' lines are still saved, but OpenForEdit returns False and no totals are computed. The

@@ -185,15 +185,15 @@ Public Class RateEntryDialog
             End If
             Call replaceDefaultValue()
             Call fillPlanType()
-            Call objplans.Label(strOldPlan)
-            Call objplans.Mode(RoomID)
-            Call objplans.PendingIndex(intID_RoomBook)
-            Call objplans.CurrentIndex(intRoomAdded)
-            Call objplans.ActiveFlag(CInt(blnisExistIsFix))
-            Call objplans.Offset(intRateNumber)
-            Call objplans.Enabled(pIsDifferentPlan)
-            Call objplans.AmountTotals(pPTypeLogChange)
-            Call objplans.CountsByKey(pPTypeChangeInfo)
+            objplans.Label = strOldPlan
+            objplans.Mode = RoomID
+            objplans.PendingIndex = intID_RoomBook
+            objplans.CurrentIndex = intRoomAdded
+            objplans.ActiveFlag = CInt(blnisExistIsFix)
+            objplans.Offset = intRateNumber
+            objplans.Enabled = pIsDifferentPlan
+            objplans.AmountTotals = pPTypeLogChange
+            objplans.CountsByKey = pPTypeChangeInfo
             Call objplans.LoadLabelMaps(dtmStartDate, dtmEndDate, intResByDate)
             Call RefreshRates()
             cboPlanType.Visible = False

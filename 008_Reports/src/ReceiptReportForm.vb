@@ -1,6 +1,6 @@
 Imports CrystalDecisions.CrystalReports.Engine
 Imports System.ComponentModel
-Imports MineVan
+Imports ZALDETIAPaymentGateway
 Imports System.Data.SqlClient
 
 Public Class ReceiptReportForm
@@ -233,9 +233,9 @@ Public Class ReceiptReportForm
         Dim readerBridgeTicket As SqlDataReader
         Dim dr1 As DataRow
 
-        Dim pg As MineVan.QUATAZA
+        Dim pg As ZALDETIAPaymentGateway.ASIPG
 
-        Dim pgResponse As MineVan.QUATAZA.PaymentIDResponse
+        Dim pgResponse As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
 
         Dim strSql1 As String = ""
 
@@ -244,7 +244,7 @@ Public Class ReceiptReportForm
 
         ' pg is created outside the Try, so a failure in its constructor reaches the handler in
         ' btnShow_Click instead of the ones below.
-        pg = New MineVan.QUATAZA(AppState.WebServiceUrl, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+        pg = New ZALDETIAPaymentGateway.ASIPG(AppState.WebServiceUrl, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
         myshow1 = True
 

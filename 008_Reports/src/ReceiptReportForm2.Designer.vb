@@ -1,4 +1,4 @@
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ReceiptReportForm2

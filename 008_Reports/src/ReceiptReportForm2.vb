@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports CrystalDecisions.CrystalReports.Engine
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 ''' <summary>
 ''' Statement form. ShowReport stores the settings and opens the form, and the Load handler
@@ -188,10 +188,10 @@ Public Class ReceiptReportForm2
     ''' Populate information regarding the customer, project, or ticket.
     ''' </summary>
     Private Sub getCustomerInformation()
-        Dim paymentGateway As MineVan.QUATAZA
-        Dim paymentInfo As MineVan.QUATAZA.PaymentIDResponse
+        Dim paymentGateway As ZALDETIAPaymentGateway.ASIPG
+        Dim paymentInfo As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Dim query As String = ""
-        paymentGateway = New MineVan.QUATAZA(AppState.GatewayPath, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+        paymentGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayPath, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
         Dim customerCommand As SqlCommand
         Try
             If _customerId > 0 Then
@@ -1534,8 +1534,8 @@ Public Class ReceiptReportForm2
         Dim isCardPayment As Boolean
         Dim row, reversalRow As DataRow
         Dim paymentId, transactionId As Integer
-        Dim paymentGateway As New MineVan.QUATAZA(AppState.GatewayPath, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
-        Dim paymentInfo As MineVan.QUATAZA.PaymentIDResponse
+        Dim paymentGateway As New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayPath, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+        Dim paymentInfo As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Try
             Dim cardText As String
             Dim methodText As String

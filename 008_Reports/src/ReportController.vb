@@ -4,7 +4,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.Windows.Forms
 Imports FlexCell
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 ''' <summary>
 ''' Holds the settings for one report (kind, name, document, file name part, subtitle, margins)
@@ -422,7 +422,7 @@ Public Class ReportController
                 ' parent. Without this check, a missing LogPath root would be recreated
                 ' silently.
                 If Not Directory.Exists(AppState.LogPath) Then
-                    calriLia.Show(GetString2(266264), AppState.AppTitle, MessageBoxIcon.Information)
+                    zaldetiaMsgBox.Show(GetString2(266264), AppState.AppTitle, MessageBoxIcon.Information)
                     Return False
                 End If
                 sPathName = ReportsPath()
@@ -445,7 +445,7 @@ Public Class ReportController
             ' still returns True. False comes only from the early checks and from exceptions.
             If Not sPath = "" Then
                 gReport.ExportToHTML(sPath)
-                calriLia.Show(GetString2(266324), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(GetString2(266324), AppState.AppTitle, MessageBoxIcon.Information)
                 ' The written file is opened only outside ShowParameters mode.
                 If Not AppSettings.ShowParameters = True Then SalesHelpers.OpenFileIfExists(sPath)
             End If
@@ -479,7 +479,7 @@ Public Class ReportController
             If AppSettings.ShowParameters = True Then
                 If Not AppState.IsDebugMode Then Return False
                 If Not Directory.Exists(AppState.LogPath) Then
-                    calriLia.Show(GetString2(266356), AppState.AppTitle, MessageBoxIcon.Information)
+                    zaldetiaMsgBox.Show(GetString2(266356), AppState.AppTitle, MessageBoxIcon.Information)
                     Return False
                 End If
                 sPathName = ReportsPath()
@@ -498,7 +498,7 @@ Public Class ReportController
             End If
             If Not sPath = "" Then
                 gReport.ExportToExcel(sPath, True, False)
-                calriLia.Show(GetString2(266416), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(GetString2(266416), AppState.AppTitle, MessageBoxIcon.Information)
                 If Not AppSettings.ShowParameters = True Then SalesHelpers.OpenFileIfExists(sPath)
             End If
             Return True
@@ -591,7 +591,7 @@ Public Class ReportController
                 If AppSettings.ShowParameters = True Then
                     If Not AppState.IsDebugMode Then Return False
                     If Not Directory.Exists(AppState.LogPath) Then
-                        calriLia.Show(GetString2(266520), AppState.AppTitle, MessageBoxIcon.Information)
+                        zaldetiaMsgBox.Show(GetString2(266520), AppState.AppTitle, MessageBoxIcon.Information)
                         Return False
                     End If
                     sPathName = ReportsPath()
@@ -617,7 +617,7 @@ Public Class ReportController
                     Else
                         ExportGridPDF(gReport, sPath, _sSubTitle, True, False, False, False, True, True, False, gZoom)
                     End If
-                    calriLia.Show(GetString2(266580), AppState.AppTitle, MessageBoxIcon.Information)
+                    zaldetiaMsgBox.Show(GetString2(266580), AppState.AppTitle, MessageBoxIcon.Information)
                     If Not AppSettings.ShowParameters = True Then SalesHelpers.OpenFileIfExists(sPath)
                 End If
             Else
@@ -1101,8 +1101,8 @@ Public Class ReportController
         Dim sSQL As String = ""
         oCmd = Nothing
         oRst = Nothing
-        Dim pg As MineVan.QUATAZA
-        Dim pgResponse As MineVan.QUATAZA.PaymentIDResponse
+        Dim pg As ZALDETIAPaymentGateway.ASIPG
+        Dim pgResponse As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Try
             sSQL = GetString2(267476)
             Select Case lType
@@ -1136,9 +1136,9 @@ Public Class ReportController
                         ' Val of a blank or non-numeric value gives 0, so such rows take the
                         ' branch that clears card, country and state.
                         If Val(oRst(GetString2(267528))) > 0 Then
-                            ' A new MineVan.QUATAZA instance is built for every call, from
+                            ' A new ZALDETIAPaymentGateway.ASIPG instance is built for every call, from
                             ' AppState connection settings.
-                            pg = New MineVan.QUATAZA(AppState.GatewayHost, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+                            pg = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayHost, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
                             pgResponse = pg.GetPaymentID(CInt(Val(oRst(GetString2(267532)))), Nothing)
                             ' If GetPaymentID returns Nothing, the first property read throws
                             ' and the remaining fields are left unset. The card number is
@@ -1598,7 +1598,7 @@ Public Class ReportController
             ' although ReportsPath picks its base folder from ShowParameters.
             If Not AppState.IsDebugMode Then Exit Sub
             If Not Directory.Exists(AppState.LogPath) Then
-                calriLia.Show(GetString2(267992), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(GetString2(267992), AppState.AppTitle, MessageBoxIcon.Information)
                 Exit Sub
             End If
             sFilename = _sFilename
@@ -1628,7 +1628,7 @@ Public Class ReportController
             Else
                 _rdSetup.ExportToDisk(ExportFormatType.PortableDocFormat, sPath)
             End If
-            calriLia.Show(GetString2(268056), AppState.AppTitle, MessageBoxIcon.Information)
+            zaldetiaMsgBox.Show(GetString2(268056), AppState.AppTitle, MessageBoxIcon.Information)
         Catch ex As Exception
             AppState.HandleError(Me.ToString & GetString2(268060), ex.Message, "")
         End Try
@@ -1654,7 +1654,7 @@ Public Class ReportController
             If AppSettings.ShowParameters = True Then
                 If Not AppState.IsDebugMode Then Return False
                 If Not Directory.Exists(AppState.LogPath) Then
-                    calriLia.Show(GetString2(268088), AppState.AppTitle, MessageBoxIcon.Information)
+                    zaldetiaMsgBox.Show(GetString2(268088), AppState.AppTitle, MessageBoxIcon.Information)
                     Return False
                 End If
                 sPathName = ReportsPath()
@@ -1673,7 +1673,7 @@ Public Class ReportController
             End If
             If Not sPath = "" Then
                 gReport.ExportToXML(sPath)
-                calriLia.Show(GetString2(268148), AppState.AppTitle, MessageBoxIcon.Information)
+                zaldetiaMsgBox.Show(GetString2(268148), AppState.AppTitle, MessageBoxIcon.Information)
                 If Not AppSettings.ShowParameters = True Then SalesHelpers.OpenFileIfExists(sPath)
             End If
             Return True

@@ -109,7 +109,7 @@ Public Class ReportForm2
     Private Sub ReportForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Icon = CType(My.Forms.GetMainForm, System.Windows.Forms.Form).Icon
         Me.AllowFormChrome = AppState.allowFormChrome
-        Me.dtpDate.Value = AppState.reportDate
+        Me.dtpDate.Value = AppState.ReferenceDate
         Me.reportDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument
         Me.reportFunctions = New ReportController
         Call Me.btnShow_Click(sender, e)
@@ -143,7 +143,7 @@ Public Class ReportForm2
             ' Clearing the rows first stops a repeated fill from adding to the rows already there.
             Me.reportData.Tables("312720").Rows.Clear()
             AppState.SqlAdapter = New SqlDataAdapter
-            AppState.SqlAdapter.SelectCommand = New SqlCommand(strSQL, AppState.connection)
+            AppState.SqlAdapter.SelectCommand = New SqlCommand(strSQL, AppState.DbConnection)
             With AppState.SqlAdapter.SelectCommand.Parameters
                 .Clear()
                 ' The date is passed as a parameter in its formatted string form, not as a Date

@@ -221,7 +221,7 @@ Partial Public Class ReportForm7
             FillBalanceRows()
             BuildSummary()
             LoadComparisonRows()
-            CalculatePercentages()
+            FillControlTable()
 
             _controller.FindTextObject(ResourceStrings.StringTable.GetString2(382360), _report).Text = AppState.HeaderText1
             _controller.FindTextObject(ResourceStrings.StringTable.GetString2(382364), _report).Text = AppState.CurrentUser
@@ -233,7 +233,7 @@ Partial Public Class ReportForm7
             _controller.SetReportFooter(_report, ResourceStrings.StringTable.GetString2(382384))
             _controller.SetReportDates(_report, ResourceStrings.StringTable.GetString2(382388), ResourceStrings.StringTable.GetString2(382392))
 
-            ApplyReportFonts()
+            FitFontsToSpace()
 
             _controller.FindTextObject(ResourceStrings.StringTable.GetString2(382396), _report).Text = AppState.DisabledMessage
 

@@ -2,6 +2,10 @@ Imports System.ComponentModel
 Imports ComponentFactory.Krypton.Toolkit
 
 Public Class ReportRecord2
+    Public Enum ItemKind As Byte
+        None
+    End Enum
+
     Private _moduleName As String
     Private _ownerId As Integer
     Private _name As String

@@ -296,7 +296,7 @@ Public Class ReportViewerForm10
                                 .ReportName = AppState.MessageTokenOne & Resources2.StringTable.GetString2(355300) & AppState.MessageTokenOne & Resources2.StringTable.GetString2(355304)
                         End Select
 
-                        .ReportDate = DateFormatting.FormatDate(CStr(AppState.reportDate), False, True, True)
+                        .ReportDate = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
                         .ReportKind = 7
                         .ReportDocument = _oReportDocument
                         .ReplaceToolbarButtons(_oCRV)

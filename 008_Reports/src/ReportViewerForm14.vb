@@ -1,4 +1,4 @@
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 ''' <summary>
 ''' Shows, prints or exports the charges document for exactly one of a record, slip or sheet id.

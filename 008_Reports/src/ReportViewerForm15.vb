@@ -143,21 +143,21 @@ Public Class ReportViewerForm15
                 If AppSettings.ShowParameters Then
 
                     With controller
-                        .set_FileSuffix(fileSuffix)
-                        .set_ReportName(Resources2.StringTable.GetString2(375748))
-                        .set_ReportDate(DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True))
+                        .FileSuffix = fileSuffix
+                        .ReportName = Resources2.StringTable.GetString2(375748)
+                        .ReportDate = DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)
 
                         ' Only types 2, 7 and 8 set a report kind. Others leave the controller's
                         ' value unchanged.
                         If reportTypeId = 2 Then
-                            .set_ReportKind(12)
+                            .ReportKind = 12
                         ElseIf reportTypeId = 7 Then
-                            .set_ReportKind(11)
+                            .ReportKind = 11
                         ElseIf reportTypeId = 8 Then
-                            .set_ReportKind(10)
+                            .ReportKind = 10
                         End If
 
-                        .set_ReportDocument(crystalReport)
+                        .ReportDocument = crystalReport
                         .ReplaceToolbarButtons(reportViewer)
                     End With
                 End If

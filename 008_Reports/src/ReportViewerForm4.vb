@@ -1206,8 +1206,8 @@ Public Class ReportViewerForm4
     ''' </summary>
     Private Sub SetCreditCardInfo()
         Dim dblFuel As Double
-        Dim objGateway As MineVan.QUATAZA
-        Dim pr As MineVan.QUATAZA.PaymentIDResponse
+        Dim objGateway As ZALDETIAPaymentGateway.ASIPG
+        Dim pr As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Dim strCommand As String = ""
         Dim dblMisc As Double
 
@@ -1215,7 +1215,7 @@ Public Class ReportViewerForm4
         ' This is created before the Try, so a constructor failure is not handled here. It
         ' reaches the catch in setReportProperties and stops every step after
         ' SetCreditCardInfo.
-        objGateway = New MineVan.QUATAZA(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+        objGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
         Try
             ' A task wins over an assignment. Every other case, including all IDs at zero,
@@ -1709,8 +1709,8 @@ Public Class ReportViewerForm4
 
         ' This is created before the first Try, so a constructor failure reaches the catch in
         ' setReportProperties and skips SetTripExpenses and every step after it.
-        Dim objGateway As MineVan.QUATAZA = New MineVan.QUATAZA(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
-        Dim pr As MineVan.QUATAZA.PaymentIDResponse
+        Dim objGateway As ZALDETIAPaymentGateway.ASIPG = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayAddress, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+        Dim pr As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
         Dim objCheckIn As CheckInInfoLoader
         Dim strItemName, strPayment As String
         Dim strPaymentIds As String = ""

@@ -4,7 +4,7 @@ Imports CrystalDecisions.Shared
 Imports ELTETIX.Libraries.Enumerations
 Imports System.Data.SqlClient
 Imports System.IO
-Imports Resources2.StringTable
+Imports Reports.ResourceStrings.StringTable
 
 ''' <summary>
 ''' Modal form that builds one customer or supplier statement inside Form_Load, then shows it,
@@ -556,18 +556,18 @@ Public Class ReportViewerForm7
     Private Sub LoadPaymentInfo()
 
         ' Fills the payment labels from the account's rows, and for a matching card row, the card
-        ' details fetched through MineVan.QUATAZA.
+        ' details fetched through ZALDETIAPaymentGateway.ASIPG.
         Dim sql As String
         Dim mc As SqlCommand = Nothing
         Dim mdr As SqlDataReader = Nothing
-        Dim mObjPay As MineVan.QUATAZA
-        Dim mPayID As MineVan.QUATAZA.PaymentIDResponse
+        Dim mObjPay As ZALDETIAPaymentGateway.ASIPG
+        Dim mPayID As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
 
         sql = ""
 
         ' This object is built before the Try, so an exception from its constructor is not handled
         ' here. It reaches Form_Load's handler, and the remaining fill steps are skipped.
-        mObjPay = New MineVan.QUATAZA(AppState.GatewayHost, _
+        mObjPay = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewayHost, _
             AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameQuataza, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
         Dim accountId As Integer

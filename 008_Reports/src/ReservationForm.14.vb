@@ -35,7 +35,7 @@ Partial Public Class ReservationForm
                 cboUnit, _bookingType, dtpInTime.Value, dtpOutTime.Value, _reservationId, "", False, "", ChargeCodeA)
                 If _bookingType <> 3 Then
                     If _defaultUnitId = 0 And Not IsNothing(cboUnit.SelectedValue) Then
-                        _bookingService.HoverIndex = _reservationId : _bookingService.set_SortOrder(cboUnit.SelectedValue)
+                        _bookingService.HoverIndex = _reservationId : _bookingService.SortOrder = cboUnit.SelectedValue
                         ' The entry is logged only while the count query returns zero, so repeated
                         ' refreshes for the same key add one entry. The flag passed is True when
                         ' hourly rental is off.
@@ -189,8 +189,8 @@ Partial Public Class ReservationForm
             ' against the tertiary rate.
             If txtDiscountAmount.Text <> txtDiscountAmount.Tag And _reservationId > 0 And _tertiaryRateId > 0 Then discountConfirmed = SalesHelpers.ConfirmPaymentEntry(Val(txtDiscountAmount.Text), -1, _tertiaryRateId)
             With _bookingService
-                .set_IsFavorite(_isFavorite) : .set_Photo(picGuestPicture.Image) : .set_Priority(ConflictCount)
-                .set_Sequence(ResultId) : .set_IsLoaded(_isLoading) : .set_IsSelected(discountConfirmed)
+                .IsFavorite = _isFavorite : .Photo = picGuestPicture.Image : .Priority = ConflictCount
+                .Sequence = ResultId : .IsLoaded = _isLoading : .IsSelected = discountConfirmed
                 If .SaveCheckInRecord(FieldValues, _reservationNo, _dayCount) Then
                     ' A successful save clears the conflict and retry counters so the next save
                     ' starts fresh; a failed save keeps them.
@@ -212,7 +212,7 @@ Partial Public Class ReservationForm
         Try
             With _bookingService
                 ' Val turns non-numeric text in field 2 into 0 rather than raising.
-                .set_RetryCount(CInt(Val(FieldValues(2))))
+                .RetryCount = CInt(Val(FieldValues(2)))
                 Return .ExportRecordByDate(_reservationId)
             End With
         Catch ex As Exception
@@ -237,9 +237,9 @@ Partial Public Class ReservationForm
         Try
             Cursor = Cursors.WaitCursor
             With _bookingService
-                .set_IsFavorite(_isFavorite) : .set_Photo(picGuestPicture.Image) : .set_Priority(ConflictCount)
-                .set_Sequence(ResultId)
-                .set_IsReadOnly(_isClosing2)
+                .IsFavorite = _isFavorite : .Photo = picGuestPicture.Image : .Priority = ConflictCount
+                .Sequence = ResultId
+                .IsReadOnly = _isClosing2
                 If .SaveCheckIn(FieldValues, _reservationNo, _dayCount) Then
                     ConflictFound = False : ConflictCount = 0 : _maxRetries = 0 : _errorCount = 0
                     Return True
@@ -258,7 +258,7 @@ Partial Public Class ReservationForm
     Private Function CanCheckOut() As Boolean
         Try
             With _bookingService
-                .set_RetryCount(CInt(Val(FieldValues(2))))
+                .RetryCount = CInt(Val(FieldValues(2)))
                 Return .ExportRecordToFiles(_tertiaryRateId)
             End With
         Catch ex As Exception
@@ -286,9 +286,9 @@ Partial Public Class ReservationForm
             ' the tertiary slot.
             If txtDiscountAmount.Text <> txtDiscountAmount.Tag And _primaryRateId > 0 And _reservationId > 0 Then discountConfirmed = SalesHelpers.ConfirmPaymentEntry(Val(txtDiscountAmount.Text), _reservationId, -1)
             With _bookingService
-                .set_IsFavorite(_isFavorite) : .set_Photo(picGuestPicture.Image) : .set_Priority(ConflictCount)
-                .set_Sequence(ResultId)
-                .set_IsSelected(discountConfirmed)
+                .IsFavorite = _isFavorite : .Photo = picGuestPicture.Image : .Priority = ConflictCount
+                .Sequence = ResultId
+                .IsSelected = discountConfirmed
                 If .SaveRecord(FieldValues, _reservationNo, _dayCount) Then
                     txtAuthorizePayment.Text = Format(Val(FieldValues(199)), AppState.TempPath)
                     ' A negative authorized amount is shown as zero; FieldValues(199) keeps its

@@ -239,7 +239,7 @@ Partial Public Class ReservationForm
     ''' Name validation runs first, so the change check and the save below act on the name as that
     ''' handler leaves it.
     ''' </summary>
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 
         Try
 
@@ -290,7 +290,7 @@ Partial Public Class ReservationForm
 
 #Region "Activated"
 
-    Private Sub HandleFormActivated(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleFormActivated(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Activated
         Try
 
             ' Activated fires every time the form regains focus, so the first-load step is
@@ -352,7 +352,7 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub HandleFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+    Private Sub HandleFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         Dim sFile As String
         Try
             AppState.LogMessage(_reservationNo)
@@ -467,7 +467,7 @@ Partial Public Class ReservationForm
     ''' empty, so keys 71, 91 and 114 read elsewhere must be filled by the loaders, or a read
     ''' throws.
     ''' </summary>
-    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Dim sQuery As String = ""
         Try
             Me.Icon = My.Forms.MainForm.Icon

@@ -12,19 +12,6 @@ Imports System.Data.OleDb
 Partial Public Class ReservationForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
-    Dim ConflictFound As Boolean, ConflictCount As Int32,
-        SavedDateFormat As String,
-        _reservationNo As String,
-        _isLoaded As Boolean,
-        ChargeCodeA As Int32, ChargeCodeB As Int32,
-        _bookingStatus As Int32,
-        _dayCount As Int32,
-        _primaryRateId As Int32, _reservationId As Int32, _tertiaryRateId As Int32,
-        SuppressRecalc As Boolean,
-        GuestCount2 As Int32, _hasDiscount As Boolean, _hasDeposit As Boolean, _hasSaved As Boolean,
-        _bookingType As Int32,
-        _baseAdults As Int32, _baseChildren As Int32, _baseInfants As Int32, _baseExtraAdults As Int32, _baseExtraChildren As Int32, _cachedValue102 As Int32, _cachedValue103 As Int32, _cachedValue104 As Int32, _cachedValue105 As Int32, _cachedValue106 As Int32,
-        UseDateFormat As Boolean
 
     Private Sub HandleAutoChargeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsExpressCheckIn.Click
         Try
@@ -165,7 +152,7 @@ Partial Public Class ReservationForm
                             .SetTertiaryRateId(_tertiaryRateId)
                         End If
                         .SetIsActive(True)
-                        .SetBatchId(ConflictCount)
+                        .BatchId = ConflictCount
                         .SetRoomBlockId(RoomtBlockID)
                         .SetTranId(intTranID)
                         If AppState.CodeNames.ContainsKey(intLogId) = True Then

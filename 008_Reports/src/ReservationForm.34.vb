@@ -140,7 +140,7 @@ Partial Public Class ReservationForm
             ' When flagged, the departure simply follows the arrival with the nights kept, and
             ' plan periods are ignored.
             If IsFlagged = True Then
-                dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DisplayDateFormat)
+                dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DateFormat)
             Else
                 Dim init As Integer = 0
                 Dim intInterval As Double = 0
@@ -167,14 +167,14 @@ Partial Public Class ReservationForm
                     lblPlanDays.Text = SalesHelpers.ResolveDateRangeDays(dtpInDate.Value, intInWeek)
                     _isLoaded = False
                     If intInWeek = -3 Then
-                        dtpOutDate.Value = Format(dtpInDate.Value.AddMonths(inYear), AppState.DisplayDateFormat)
+                        dtpOutDate.Value = Format(dtpInDate.Value.AddMonths(inYear), AppState.DateFormat)
                         ' The minimum stay is the length of one period from the arrival. For
                         ' example, an arrival on 15 Jan gives a minimum of 31 days, and with
                         ' inYear 2 the departure becomes 15 Mar, which is 59 nights in a non-leap
                         ' year.
                         nduNoOfDays.Minimum = DateDiff(DateInterval.Day, dtpInDate.Value, dtpInDate.Value.AddMonths(1))
                     Else
-                        dtpOutDate.Value = Format(dtpInDate.Value.AddYears(inYear), AppState.DisplayDateFormat)
+                        dtpOutDate.Value = Format(dtpInDate.Value.AddYears(inYear), AppState.DateFormat)
                         nduNoOfDays.Minimum = DateDiff(DateInterval.Day, dtpInDate.Value, dtpInDate.Value.AddYears(1))
                     End If
 
@@ -193,7 +193,7 @@ Partial Public Class ReservationForm
                 ElseIf btnHourlyRental.Checked = ButtonCheckState.Unchecked Then
                     UpdateCheckOutFromHours()
                 Else
-                    dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DisplayDateFormat)
+                    dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DateFormat)
                 End If
             End If
             UpdateStayHeader("")
@@ -291,7 +291,7 @@ Partial Public Class ReservationForm
                                 dtpInDate.Value = FieldValues(96)
                             End If
                             ' The nights are kept, so the departure moves with the reset arrival.
-                            dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DisplayDateFormat)
+                            dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DateFormat)
                             _isLoaded = True
                             RefreshUnitSelection(0)
                             ' Without unit check-in no unit is held, and -1 is passed to the
@@ -355,7 +355,7 @@ Partial Public Class ReservationForm
                             intDateDifference = DateDiff(DateInterval.Day, dtpInDate.Value.Date, CDate(FieldValues(96)).Date)
                             dtpInDate.Value = FieldValues(96)
                         End If
-                        dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DisplayDateFormat)
+                        dtpOutDate.Value = Format(dtpInDate.Value.AddDays(nduNoOfDays.Value), AppState.DateFormat)
                         _isLoaded = True
                         RefreshUnitSelection(0)
                         If chkUnitCheckIn.Checked = False Then

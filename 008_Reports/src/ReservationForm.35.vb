@@ -370,7 +370,7 @@ Partial Public Class ReservationForm
                                 ' when RetentionDays = 1.
                                 If AppState.CursorIndex = 1 Or AppState.RetentionDays = 1 Then
                                     If _pendingNote <> "" Then
-                                        If AppState.Padding = 1 Then
+                                        If AppState.PaddingValue = 1 Then
                                             SendReservationEmail(AppState.CursorAnchor, CBool(IIf(AppState.RetentionDays = 1, True, False)))
                                         End If
                                     Else

@@ -580,9 +580,9 @@ Partial Public Class ReservationForm
             ' Val of a blank or non-numeric FieldValues(91) gives 0. The signer name is the total
             ' amount text only when TryDeleteRecord returns True; otherwise it is blank.
             If DatabaseModule.TryDeleteRecord(_primaryRateId, _reservationId, _tertiaryRateId, CInt(Val(FieldValues(91))), _reservationNo) Then
-                objSignature.SignerName(txtTotalAmt.Text)
+                objSignature.SignerName = txtTotalAmt.Text
             Else
-                objSignature.SignerName("")
+                objSignature.SignerName = ""
             End If
             objSignature.ShowSignature(_reservationNo, _primaryRateId, "")
             objSignature = Nothing

@@ -196,71 +196,71 @@ Partial Public Class ReservationForm
             For iRow = 0 To SalesHelpers.LookupTable.Rows.Count - 1
                 Select Case SalesHelpers.LookupTable.Rows(iRow)(Resources2.StringTable.GetString2(209060))
                     ' Personal and Offence rows are recognised here but change no visibility.
-                    Case Enumerations.gEnumGuestDetailGroup._Personal
+                    Case Enumerations.gEnumGuestDetailGroup.NameDetails
                     Case Enumerations.gEnumGuestDetailGroup._Offence
-                    Case Enumerations.gEnumGuestDetailGroup._Phone_Numbers
+                    Case Enumerations.gEnumGuestDetailGroup.PhoneDetails
                         ' Each group reads the setting from its own column name, so the inner
                         ' cases depend on the matching column for that group.
                         Select Case SalesHelpers.LookupTable.Rows(iRow)(Resources2.StringTable.GetString2(209064))
-                            Case Enumerations.gEnumGuestSettings._BusinessPhoneNumber1
+                            Case Enumerations.gEnumGuestSettings.Business
                                 tsmBusinessPhoneNo1.Visible = True
-                            Case Enumerations.gEnumGuestSettings._BusinessPhoneNumber2
+                            Case Enumerations.gEnumGuestSettings.Business2
                                 tsmBusinessPhoneNo2.Visible = True
-                            Case Enumerations.gEnumGuestSettings._BusinessFaxNumber
+                            Case Enumerations.gEnumGuestSettings.BusinessFax
                                 tsmBusinessFaxNo.Visible = True
-                            Case Enumerations.gEnumGuestSettings._HomePhoneNumber1
+                            Case Enumerations.gEnumGuestSettings.Home
                                 tsmHomePhoneNo1.Visible = True
-                            Case Enumerations.gEnumGuestSettings._HomePhoneNumber2
+                            Case Enumerations.gEnumGuestSettings.Home2
                                 tsmHomePhoneNo2.Visible = True
-                            Case Enumerations.gEnumGuestSettings._HomeFaxNumber
+                            Case Enumerations.gEnumGuestSettings.HomeFax
                                 tsmHomeFaxNo.Visible = True
-                            Case Enumerations.gEnumGuestSettings._MobileNumber
+                            Case Enumerations.gEnumGuestSettings.Mobile
                                 tsmMobileNo.Visible = True
-                            Case Enumerations.gEnumGuestSettings._OtherPhoneNumber
+                            Case Enumerations.gEnumGuestSettings.Other
                                 tsmOtherPhoneNo.Visible = True
-                            Case Enumerations.gEnumGuestSettings._OtherFaxNumber
+                            Case Enumerations.gEnumGuestSettings.OtherFax
                                 tsmOtherFaxNo.Visible = True
                         End Select
-                    Case Enumerations.gEnumGuestDetailGroup._Addresses
+                    Case Enumerations.gEnumGuestDetailGroup.AddressDetails
                         Select Case SalesHelpers.LookupTable.Rows(iRow)(Resources2.StringTable.GetString2(209068))
-                            Case Enumerations.gEnumGuestSettings._BusinessAddress
+                            Case Enumerations.gEnumGuestSettings.BusinessAddress
                                 tsmBusinessAdd.Visible = True
-                            Case Enumerations.gEnumGuestSettings._HomeAddress
+                            Case Enumerations.gEnumGuestSettings.HomeAddress
                                 tsmHomeAdd.Visible = True
-                            Case Enumerations.gEnumGuestSettings._OtherAddress
+                            Case Enumerations.gEnumGuestSettings.OtherAddress
                                 tsmOtherAdd.Visible = True
                         End Select
-                    Case Enumerations.gEnumGuestDetailGroup._Email
+                    Case Enumerations.gEnumGuestDetailGroup.EmailDetails
                         Select Case SalesHelpers.LookupTable.Rows(iRow)(Resources2.StringTable.GetString2(209072))
-                            Case Enumerations.gEnumGuestSettings._BusinessEmail
+                            Case Enumerations.gEnumGuestSettings.EMail
                                 tsmBusinessEmail.Visible = True
-                            Case Enumerations.gEnumGuestSettings._PrivateEmail
+                            Case Enumerations.gEnumGuestSettings.EMail2
                                 tsmHomeEmail.Visible = True
-                            Case Enumerations.gEnumGuestSettings._OtherEmail
+                            Case Enumerations.gEnumGuestSettings.EMail3
                                 tsmOtherEmail.Visible = True
                         End Select
-                    Case Enumerations.gEnumGuestDetailGroup._DocumentNumbers ' Document Numbers
+                    Case Enumerations.gEnumGuestDetailGroup.DocumentDetails ' Document Numbers
                         Select Case SalesHelpers.LookupTable.Rows(iRow)(Resources2.StringTable.GetString2(209076))
                             ' Either document setting shows both the add and the edit button.
                             ' Duplicate rows only set True again.
-                            Case Enumerations.gEnumGuestSettings._DriversLicense
+                            Case Enumerations.gEnumGuestSettings.CreditCard
                                 btnDocumentAdd.Visible = True
                                 btnDocumentEdit.Visible = True
-                            Case Enumerations.gEnumGuestSettings._OtherDocumentNumber
+                            Case Enumerations.gEnumGuestSettings.OtherDocument
                                 btnDocumentAdd.Visible = True
                                 btnDocumentEdit.Visible = True
                         End Select
-                    Case Enumerations.gEnumGuestDetailGroup._VehicleDetails ' Vehicle Details
+                    Case Enumerations.gEnumGuestDetailGroup.VehicleDetails ' Vehicle Details
                         Select Case SalesHelpers.LookupTable.Rows(iRow)(Resources2.StringTable.GetString2(209080))
                             ' The vehicle add and edit buttons always appear or stay hidden
                             ' together.
-                            Case Enumerations.gEnumGuestSettings._VehicleDetails
+                            Case Enumerations.gEnumGuestSettings.Vehicle
                                 btnVehicleAdd.Visible = True
                                 btnVehicleEdit.Visible = True
                         End Select
-                    Case Enumerations.gEnumGuestDetailGroup._NewsPaper ' News Paper
+                    Case Enumerations.gEnumGuestDetailGroup.NewsPaperDetails ' News Paper
                         Select Case SalesHelpers.LookupTable.Rows(iRow)(Resources2.StringTable.GetString2(209084))
-                            Case Enumerations.gEnumGuestSettings._NewsPaperName
+                            Case Enumerations.gEnumGuestSettings.NewsPaper
                                 btnAddNewsPaper.Visible = True
                         End Select
                 End Select

@@ -161,10 +161,10 @@ Partial Public Class ReservationForm
                 .SetTertiaryRateId(_tertiaryRateId)
                 .SetCheckInTime(dtpInDate.Value.Date & ResourceStrings.StringTable.GetString(218044) & DateFormatting.FormatDateTime(dtpInTime.Value, False))
                 .SetCheckOutTime(dtpOutDate.Value.Date & ResourceStrings.StringTable.GetString(218048) & DateFormatting.FormatDateTime(dtpOutTime.Value, False))
-                .SetAmounts(_bookingService.get_Amounts())
-                .SetQuantities(_bookingService.get_Quantities())
-                .SetChangeCount(_bookingService.get_ChangeCount())
-                .SetIsActive(_bookingService.get_IsActive())
+                .SetAmounts(_bookingService.Amounts)
+                .SetQuantities(_bookingService.Quantities)
+                .SetChangeCount(_bookingService.ChangeCount)
+                .SetIsActive(_bookingService.IsActive)
 
                 If .ShowAllocation() Then
                     If .RateChanged Then

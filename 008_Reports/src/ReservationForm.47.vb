@@ -248,7 +248,7 @@ Partial Public Class ReservationForm
         Dim guests As DataTable
         Dim documents As DataTable
         Dim gatewayResult As ASIPG.Result
-        Dim paymentGateway As ASIPG = New ASIPG(AppState.PropertyCode, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameAsipg, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+        Dim paymentGateway As ASIPG = New ASIPG(AppState.BranchName, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameAsipg, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
         Try
             sql = ResourceStrings.StringTable.GetString2(218384)
             guests = New DataTable
@@ -364,10 +364,10 @@ Partial Public Class ReservationForm
                     SalesHelpers.FillRowFields(FieldValues, reader, False, False)
                 End If
                 reader.Close()
-                _bookingService.set_IsLocked(False)
+                _bookingService.IsLocked = False
                 FieldValues(2) = guestId
             Else
-                _bookingService.set_IsLocked(True)
+                _bookingService.IsLocked = True
                 FieldValues(2) = ""
             End If
             Return True
@@ -453,11 +453,11 @@ Partial Public Class ReservationForm
             FieldValues(119) = ""
             FieldValues(186) = 0
             FieldValues(187) = 0
-            _bookingService.set_IsActive(False)
-            _bookingService.set_ChangeCount(-1)
-            _bookingService.set_IsBlocked(False)
-            _bookingService.set_Amounts(Nothing)
-            _bookingService.set_Quantities(Nothing)
+            _bookingService.IsActive = False
+            _bookingService.ChangeCount = -1
+            _bookingService.IsBlocked = False
+            _bookingService.Amounts = Nothing
+            _bookingService.Quantities = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(218512), ex.Message, "")
         End Try

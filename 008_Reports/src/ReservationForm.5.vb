@@ -162,8 +162,8 @@ Partial Public Class ReservationForm
                             End If
                         End If
 
-                    Case Enumerations.gEnumGuestSettings.Company_Name
-                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Company_Name)
+                    Case Enumerations.gEnumGuestSettings.Company
+                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Company)
                         If Not drGuestHeader Is Nothing Then
                             If IIf(SalesHelpers.LookupTable.Rows(i)(ResourceStrings.StringTable.GetString2(209176)) = True, 1, 0) = 1 Then
                                 ' The company items read keys 82, 83 and 84, and all send focus to
@@ -425,8 +425,8 @@ Partial Public Class ReservationForm
                             End If
                         End If
 
-                    Case Enumerations.gEnumGuestSettings.Vechile
-                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Vechile)
+                    Case Enumerations.gEnumGuestSettings.Vehicle
+                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Vehicle)
                         If Not drGuestHeader Is Nothing Then
                             If IIf(SalesHelpers.LookupTable.Rows(i)(ResourceStrings.StringTable.GetString2(209348)) = True, 1, 0) = 1 Then
                                 ' This case checks dgNewsPaper and points focus at btnAddNewsPaper

@@ -69,7 +69,7 @@ Partial Public Class ReservationForm
 
                     chkAll.Enabled = Not (dgDocumentType.RowCount = 0)
 
-                    paymentGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.PropertyCode, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameAsipg, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
+                    paymentGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.BranchName, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameAsipg, AppState.DatabaseUser, AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
                     ' Column 8 holds a payment id. Val gives 0 for empty or non-numeric text, so
                     ' those rows skip the gateway. Each failing row opens its own message box, so

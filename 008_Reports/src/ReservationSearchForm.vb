@@ -856,7 +856,7 @@ Public Class ReservationSearchForm
                 ElseIf chkbtnAll.Checked Then
                     ' Under All, the request follows the selected row's ColResAC flag. IIf
                     ' evaluates both enum arms, which is harmless here.
-                    AppState.ActiveRequestCount = IIf(dgReservation.SelectedRows(0).Cells(ColResAC).Value = True, genumResActiveCancel.BookingActive, genumResActiveCancel.BookingCancel)
+                    AppState.ActiveRequestCount = IIf(dgReservation.SelectedRows(0).Cells(ColResAC).Value = True, genumResActiveCancel.ActivateBooking, genumResActiveCancel.CancelBooking)
                 End If
 
                 FillSelectedReservationAndBookingInformation()
@@ -899,7 +899,7 @@ Public Class ReservationSearchForm
                 ElseIf chkbtnCancelled.Checked Then
                     AppState.ActiveRequestCount = 6
                 ElseIf chkbtnAll.Checked Then
-                    AppState.ActiveRequestCount = IIf(dgReservation.SelectedRows(0).Cells(ColResAC).Value = True, genumResActiveCancel.ReservationActive, genumResActiveCancel.ReservationCancel)
+                    AppState.ActiveRequestCount = IIf(dgReservation.SelectedRows(0).Cells(ColResAC).Value = True, genumResActiveCancel.ActivateRes, genumResActiveCancel.CancelRes)
                 End If
 
                 FillSelectedReservationAndBookingInformation()

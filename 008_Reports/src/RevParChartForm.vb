@@ -232,8 +232,8 @@ Public Class RevParChartForm
 
                 .BackColorFixed = AppState.BackColorPrimary
                 .BackColorFixedSel = AppState.BackColorSecondary
-                .GridColor = AppState.GridLineColor
-                .CellBorderColorFixed = AppState.FixedCellBorderColor
+                .GridColor = AppState.BorderColorPrimary
+                .CellBorderColorFixed = AppState.BorderColorSecondary
                 .Cell(1, 1).Text = AppState.headerText1
                 .Cell(2, 1).Text = AppState.CurrentUser
                 .Cell(3, 1).Text = AppState.ContactInfo
@@ -462,9 +462,9 @@ Public Class RevParChartForm
         Try
             He = New ReportController
             With He
-                .set_ReportDate(cboMonth.Text & "" & cboYear.Text)
-                .set_ReportKind(17)
-                .set_ReportName("")
+                .ReportDate = cboMonth.Text & "" & cboYear.Text
+                .ReportKind = 17
+                .ReportName = ""
                 .ExportGridToExcel(flxRevPARChartGrid)
             End With
         Catch ex As Exception
@@ -479,9 +479,9 @@ Public Class RevParChartForm
         Try
             He = New ReportController
             With He
-                .set_ReportDate(cboMonth.Text & "" & cboYear.Text)
-                .set_ReportName("")
-                .set_ReportKind(17)
+                .ReportDate = cboMonth.Text & "" & cboYear.Text
+                .ReportName = ""
+                .ReportKind = 17
                 .ExportGridToHtml(flxRevPARChartGrid)
             End With
         Catch ex As Exception
@@ -496,14 +496,14 @@ Public Class RevParChartForm
         Try
             He = New ReportController
             With He
-                .set_ReportDate(cboMonth.Text & "" & cboYear.Text)
-                .set_ReportName("")
-                .set_ReportKind(17)
-                .set_ReportSubtitle("Rate range based on [" & cboMonth.Text & "] ADR & Revenue Pecent Chart - " & cboYear.Text)
-                .set_BottomMargin(2)
-                .set_TopMargin(1)
-                .set_LeftMargin(0)
-                .set_RightMargin(0)
+                .ReportDate = cboMonth.Text & "" & cboYear.Text
+                .ReportName = ""
+                .ReportKind = 17
+                .ReportSubtitle = "Rate range based on [" & cboMonth.Text & "] ADR & Revenue Pecent Chart - " & cboYear.Text
+                .BottomMargin = 2
+                .TopMargin = 1
+                .LeftMargin = 0
+                .RightMargin = 0
                 .PrintOrExportGrid(flxRevPARChartGrid, False, 100)
             End With
         Catch ex As Exception

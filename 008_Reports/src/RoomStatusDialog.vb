@@ -119,19 +119,19 @@ Public Class RoomStatusDialog
                 mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Not_Ready, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Not_Ready)
             End If
             If (chkOccupiedClean.CheckState = CheckState.Checked) Then
-                mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Occupied_Clean, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Occupied_Clean)
+                mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.OccupiedClean, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.OccupiedClean)
             End If
             If (chkOccupiedDirty.CheckState = CheckState.Checked) Then
                 mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Occupied_NotReady, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Occupied_NotReady)
             End If
             If (chkVacantDirty.CheckState = CheckState.Checked) Then
-                mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Dirty, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Dirty)
+                mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantDirty, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantDirty)
             End If
             If (chkVacantMaintainance.CheckState = CheckState.Checked) Then
                 mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_NeedsMaint, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_NeedsMaint)
             End If
             If (chkVacantClean.CheckState = CheckState.Checked) Then
-                mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Ready, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Ready)
+                mstrFinalFilter = IIf(mstrFinalFilter = "", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantReady, mstrFinalFilter & "," & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantReady)
             End If
             ' Reservation_Ready is kept out of mstrFinalFilter. The caller gets it through
             ' pblnReservationStatus, and it is appended only to the N50_Status item.
@@ -141,16 +141,16 @@ Public Class RoomStatusDialog
                 mblnReservationStatus = False
             End If
             If chkNonRentalUnit.CheckState = CheckState.Checked Then
-                mobjSQLFilter.AddSQLItem("hmy_NonRentalUnit", 1)
+                mobjSQLFilter.SetSchemaValue("hmy_NonRentalUnit", 1)
                 mblnNonRentalStatus = True
             Else
-                mobjSQLFilter.AddSQLItem("hmy_NonRentalUnit", 0)
+                mobjSQLFilter.SetSchemaValue("hmy_NonRentalUnit", 0)
                 mblnNonRentalStatus = False
             End If
             If chkBuildingFloor.CheckState = CheckState.Checked Then
-                mobjSQLFilter.AddSQLItem("S44_Building_Floor", 1)
+                mobjSQLFilter.SetSchemaValue("S44_Building_Floor", 1)
             Else
-                mobjSQLFilter.AddSQLItem("S44_Building_Floor", 0)
+                mobjSQLFilter.SetSchemaValue("S44_Building_Floor", 0)
             End If
             ' OK is refused only when no status and no reservation-ready box is checked.
             ' Non-rental or building/floor alone is not enough. The dialog stays open.
@@ -162,12 +162,12 @@ Public Class RoomStatusDialog
             ' Reservation_Ready when that box is checked.
             If mblnReservationStatus = True Then
                 If mstrFinalFilter = "" Then
-                    mobjSQLFilter.AddSQLItem("N50_Status", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Reservation_Ready)
+                    mobjSQLFilter.SetSchemaValue("N50_Status", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.ReservationReady)
                 Else
-                    mobjSQLFilter.AddSQLItem("N50_Status", mstrFinalFilter & ", " & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Reservation_Ready)
+                    mobjSQLFilter.SetSchemaValue("N50_Status", mstrFinalFilter & ", " & ELTETIX.Libraries.Enumerations.gEnumUnitStatus.ReservationReady)
                 End If
             Else
-                mobjSQLFilter.AddSQLItem("N50_Status", mstrFinalFilter)
+                mobjSQLFilter.SetSchemaValue("N50_Status", mstrFinalFilter)
             End If
             mblnOK = CBool(chkBuildingFloor.CheckState)
             Me.Close()
@@ -199,20 +199,20 @@ Public Class RoomStatusDialog
         Dim lstrEnableStatus As String
         Try
             With mobjSQLFilter
-                lstrTmpStatus = .FormSetting(ELTETIX.Libraries.Enumerations.gstrUnitStatus)
-                lstrEnableStatus = .FormSetting(ELTETIX.Libraries.Enumerations.gstrNonRentalUnitEnable)
+                lstrTmpStatus = .GetSchemaValue(ELTETIX.Libraries.Enumerations.gstrUnitStatus)
+                lstrEnableStatus = .GetSchemaValue(ELTETIX.Libraries.Enumerations.gstrNonRentalUnitEnable)
                 ' Only a stored value of 0 turns non-rental off. Any other value turns it on.
-                mblnNonRentalStatus = IIf(.FormSetting(ELTETIX.Libraries.Enumerations.gstrNonRentalUnitEnable) = 0, False, True)
+                mblnNonRentalStatus = IIf(.GetSchemaValue(ELTETIX.Libraries.Enumerations.gstrNonRentalUnitEnable) = 0, False, True)
             End With
             ' Each box is checked if its status text appears anywhere in the saved setting. An
             ' empty setting unchecks every status box, including the presets from Load.
             chkVaccant.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Not_Ready) > 0
-            chkOccupiedClean.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Occupied_Clean) > 0
+            chkOccupiedClean.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.OccupiedClean) > 0
             chkOccupiedDirty.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Occupied_NotReady) > 0
-            chkVacantDirty.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Dirty) > 0
+            chkVacantDirty.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantDirty) > 0
             chkVacantMaintainance.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_NeedsMaint) > 0
-            chkVacantClean.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Vacant_Ready) > 0
-            chkReservationReady.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Reservation_Ready) > 0
+            chkVacantClean.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantReady) > 0
+            chkReservationReady.Checked = InStr(lstrTmpStatus, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.ReservationReady) > 0
             If mblnNonRentalStatus Then
                 chkNonRentalUnit.Checked = True
             Else

@@ -796,7 +796,7 @@ Module SalesHelpers
 
         Try
 
-            If dg.SortOrder = SortOrder.None Then
+            If dg.SortOrder = Windows.Forms.SortOrder.None Then
 
                 intSortIndex = 0
                 intSortColumn = 0

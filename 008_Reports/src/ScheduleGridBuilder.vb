@@ -64,14 +64,9 @@ Public Class ScheduleGridBuilder
     ''' <summary>
     ''' False makes RenderGrid rebuild the whole grid; True clears and redraws only day cells.
     ''' </summary>
-    Public Property FilteredView() As Boolean
-        Get
-            Return _mFilteredView
-        End Get
-        Set(ByVal value As Boolean)
-            _mFilteredView = value
-        End Set
-    End Property
+    Public Sub FilteredView(ByVal value As Boolean)
+        _mFilteredView = value
+    End Sub
 
     ''' <summary>
     ''' Mode 0 selects one sort order and enables break rows and merged unit labels; any other value
@@ -91,23 +86,13 @@ Public Class ScheduleGridBuilder
     ''' The keys are joined into the unit filter of BuildReportTable; the values are not read in
     ''' this class.
     ''' </summary>
-    Public Property SelectedUnits() As Dictionary(Of Integer, String)
-        Get
-            Return _mSelectedUnits
-        End Get
-        Set(ByVal value As Dictionary(Of Integer, String))
-            _mSelectedUnits = value
-        End Set
-    End Property
+    Public Sub SelectedUnits(ByVal value As Dictionary(Of Integer, String))
+        _mSelectedUnits = value
+    End Sub
 
-    Public Property UseSelectedUnits() As Boolean
-        Get
-            Return _mUseSelectedUnits
-        End Get
-        Set(ByVal value As Boolean)
-            _mUseSelectedUnits = value
-        End Set
-    End Property
+    Public Sub UseSelectedUnits(ByVal value As Boolean)
+        _mUseSelectedUnits = value
+    End Sub
 
 #End Region
 
@@ -238,7 +223,7 @@ Public Class ScheduleGridBuilder
                 'Variables
                 With _da.SelectCommand.Parameters
                     .Clear()
-                    .AddWithValue(ResourceStrings.StringTable.GetString(22684), AppState.UserID)
+                    .AddWithValue(ResourceStrings.StringTable.GetString(22684), AppState.ClientModuleId)
                     .AddWithValue(ResourceStrings.StringTable.GetString(22688), DateFormatting.FormatDate(CType(AppState.ReferenceDate, String), False, True, True))
                 End With
 
@@ -965,8 +950,8 @@ Public Class ScheduleGridBuilder
                 'Set grid color
                 grdCalendar.BackColorFixed = AppState.BackColorPrimary
                 grdCalendar.BackColorFixedSel = AppState.BackColorSecondary
-                grdCalendar.GridColor = AppState.GridLineColor
-                grdCalendar.CellBorderColorFixed = AppState.GridBorderColor
+                grdCalendar.GridColor = AppState.BorderColorPrimary
+                grdCalendar.CellBorderColorFixed = AppState.BorderColorSecondary
 
                 'Clear Content
                 grdCalendar.Range(0, 0, grdCalendar.Rows - 1, grdCalendar.Cols - 1).ClearAll()

@@ -41,71 +41,71 @@ Partial Class SelectionDialog2
         '
         'chkAll
         '
-        resources.ApplyResources(Me.chkAll, Global.Resources2.StringTable.GetString2(192180))
+        resources.ApplyResources(Me.chkAll, Global.Reports.ResourceStrings.StringTable.GetString2(192180))
         Me.chkAll.LabelStyle = ComponentFactory.Krypton.Toolkit.LabelStyle.NormalControl
-        Me.chkAll.Name = Global.Resources2.StringTable.GetString2(192184)
-        Me.chkAll.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(192188))
+        Me.chkAll.Name = Global.Reports.ResourceStrings.StringTable.GetString2(192184)
+        Me.chkAll.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(192188))
         '
         'gbMain
         '
-        resources.ApplyResources(Me.gbMain, Global.Resources2.StringTable.GetString2(192192))
+        resources.ApplyResources(Me.gbMain, Global.Reports.ResourceStrings.StringTable.GetString2(192192))
         Me.gbMain.HeaderVisiblePrimary = False
-        Me.gbMain.Name = Global.Resources2.StringTable.GetString2(192196)
+        Me.gbMain.Name = Global.Reports.ResourceStrings.StringTable.GetString2(192196)
         Me.gbMain.Panel.Controls.Add(Me.chkAll)
         Me.gbMain.Panel.Controls.Add(Me.dgList)
-        Me.gbMain.ValuesPrimary.Heading = resources.GetString(Global.Resources2.StringTable.GetString2(192200))
+        Me.gbMain.ValuesPrimary.Heading = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(192200))
         Me.gbMain.ValuesPrimary.Image = Nothing
-        Me.gbMain.ValuesSecondary.Heading = resources.GetString(Global.Resources2.StringTable.GetString2(192204))
+        Me.gbMain.ValuesSecondary.Heading = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(192204))
         '
         'dgList
         '
         Me.dgList.AllowUserToAddRows = False
         Me.dgList.AllowUserToDeleteRows = False
-        resources.ApplyResources(Me.dgList, Global.Resources2.StringTable.GetString2(192208))
+        resources.ApplyResources(Me.dgList, Global.Reports.ResourceStrings.StringTable.GetString2(192208))
         Me.dgList.GridStyles.Style = ComponentFactory.Krypton.Toolkit.DataGridViewStyle.Sheet
         Me.dgList.GridStyles.StyleBackground = ComponentFactory.Krypton.Toolkit.PaletteBackStyle.GridBackgroundSheet
         Me.dgList.GridStyles.StyleColumn = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
         Me.dgList.GridStyles.StyleDataCells = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
         Me.dgList.GridStyles.StyleRow = ComponentFactory.Krypton.Toolkit.GridStyle.Sheet
         Me.dgList.HideOuterBorders = True
-        Me.dgList.Name = Global.Resources2.StringTable.GetString2(192212)
+        Me.dgList.Name = Global.Reports.ResourceStrings.StringTable.GetString2(192212)
         Me.dgList.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgList.StandardTab = True
         Me.dgList.StateNormal.Background.Color1 = System.Drawing.Color.White
         '
         'gbButtons
         '
-        resources.ApplyResources(Me.gbButtons, Global.Resources2.StringTable.GetString2(192216))
+        resources.ApplyResources(Me.gbButtons, Global.Reports.ResourceStrings.StringTable.GetString2(192216))
         Me.gbButtons.GroupBackStyle = ComponentFactory.Krypton.Toolkit.PaletteBackStyle.PanelAlternate
-        Me.gbButtons.Name = Global.Resources2.StringTable.GetString2(192220)
+        Me.gbButtons.Name = Global.Reports.ResourceStrings.StringTable.GetString2(192220)
         Me.gbButtons.Panel.Controls.Add(Me.btnOk)
         Me.gbButtons.Panel.Controls.Add(Me.btnClose)
         '
         'btnOk
         '
-        resources.ApplyResources(Me.btnOk, Global.Resources2.StringTable.GetString2(192224))
-        Me.btnOk.Name = Global.Resources2.StringTable.GetString2(192228)
-        Me.btnOk.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(192232))
+        resources.ApplyResources(Me.btnOk, Global.Reports.ResourceStrings.StringTable.GetString2(192224))
+        Me.btnOk.Name = Global.Reports.ResourceStrings.StringTable.GetString2(192228)
+        Me.btnOk.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(192232))
         '
         'btnClose
         '
         Me.btnClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        resources.ApplyResources(Me.btnClose, Global.Resources2.StringTable.GetString2(192236))
-        Me.btnClose.Name = Global.Resources2.StringTable.GetString2(192240)
-        Me.btnClose.Values.Text = resources.GetString(Global.Resources2.StringTable.GetString2(192244))
+        resources.ApplyResources(Me.btnClose, Global.Reports.ResourceStrings.StringTable.GetString2(192236))
+        Me.btnClose.Name = Global.Reports.ResourceStrings.StringTable.GetString2(192240)
+        Me.btnClose.Values.Text = resources.GetString(Global.Reports.ResourceStrings.StringTable.GetString2(192244))
         '
         'SelectionDialog2
         '
         Me.AcceptButton = Me.btnOk
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.btnClose
-        resources.ApplyResources(Me, Global.Resources2.StringTable.GetString2(192248))
+        resources.ApplyResources(Me, Global.Reports.ResourceStrings.StringTable.GetString2(192248))
         Me.Controls.Add(Me.gbMain)
         Me.Controls.Add(Me.gbButtons)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = Global.Resources2.StringTable.GetString2(192252)
+        Me.Name = Global.Reports.ResourceStrings.StringTable.GetString2(192252)
         Me.ShowInTaskbar = False
         CType(Me.gbMain.Panel, System.ComponentModel.ISupportInitialize).EndInit()
         Me.gbMain.Panel.ResumeLayout(False)

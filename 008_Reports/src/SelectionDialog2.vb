@@ -5,7 +5,7 @@ Public Class SelectionDialog2
         'Add any initialization after the InitializeComponent() call.
     End Sub
 #Region "Variables"
-    Private strModuleName As String = Global.Resources2.StringTable.GetString2(192256)
+    Private strModuleName As String = Global.Reports.ResourceStrings.StringTable.GetString2(192256)
     Private isFromOptionButtonClicked As Boolean
     Private intSelectedId, intGUIColumn As Integer
     Private strRptTable, rptSelectedColumnName As String
@@ -20,18 +20,18 @@ Public Class SelectionDialog2
         Try
             chkAll.Checked = False
             'Clear Select All Checkbox
-            sql = Global.Resources2.StringTable.GetString2(192260)
+            sql = Global.Reports.ResourceStrings.StringTable.GetString2(192260)
             Call DatabaseModule.BindGridFromQuery(sql, dgView, True)
             ' Headers, the select-all position and the row marks are applied only when not called
             ' from an unpack search.
             If Not fromUnPackSearch = True Then
                 With dgView
-                    .Columns(1).HeaderText = Global.Resources2.StringTable.GetString2(192264)
+                    .Columns(1).HeaderText = Global.Reports.ResourceStrings.StringTable.GetString2(192264)
                     ' Column 1 holds the id matched against column 1 of rptDgSelectedList, so it
                     ' stays in the grid but hidden.
                     .Columns(1).Visible = False
-                    .Columns(2).HeaderText = Global.Localizer.GetText(731, Global.Resources2.StringTable.GetString2(192268))
-                    .Columns(3).HeaderText = Global.Localizer.GetText(732, Global.Resources2.StringTable.GetString2(192272))
+                    .Columns(2).HeaderText = Global.Reports.MessageCatalog.GetText(731, Global.Reports.ResourceStrings.StringTable.GetString2(192268))
+                    .Columns(3).HeaderText = Global.Reports.MessageCatalog.GetText(732, Global.Reports.ResourceStrings.StringTable.GetString2(192272))
                     .Columns(2).Width = 120
                     .Columns(3).Width = SalesHelpers.CalculateGridRemainingWidth(dgView, 3, 14)
                 End With
@@ -39,11 +39,11 @@ Public Class SelectionDialog2
                 ' 30-pixel header, 10 + 15 - 5 = 20.
                 chkAll.Top = (dgView.Location.Y + (dgView.ColumnHeadersHeight / 2)) - 5
                 chkAll.Left = dgView.Location.X + 3
-                gbMain.ValuesSecondary.Heading = dgView.RowCount & Global.Localizer.GetText(173, Global.Resources2.StringTable.GetString2(192276))
+                gbMain.ValuesSecondary.Heading = dgView.RowCount & Global.Reports.MessageCatalog.GetText(173, Global.Reports.ResourceStrings.StringTable.GetString2(192276))
                 MarkMatchingRows()
             End If
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192280), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192280), ex.Message, "")
         End Try
     End Sub
     Public Sub MarkMatchingRows()
@@ -62,7 +62,7 @@ Public Class SelectionDialog2
                 Next j
             Next i
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192284), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192284), ex.Message, "")
         End Try
     End Sub
 
@@ -78,7 +78,7 @@ Public Class SelectionDialog2
         objStatus.SetStatusCode(rptSelectedColumnName)
         Try
             Dim strSQL As String
-            strSQL = Global.Resources2.StringTable.GetString2(192288)
+            strSQL = Global.Reports.ResourceStrings.StringTable.GetString2(192288)
             With objExistCmd
                 .Parameters.Clear()
                 'Change the SQL from query to sqlcommand and catch the Exception if the values are duplicate
@@ -107,14 +107,14 @@ Public Class SelectionDialog2
                                 ' The id in column 1 must convert to Integer, or the save stops in
                                 ' the Catch.
                                 intSelectedId = dgList.Item(1, i).Value
-                                .AddWithValue(Global.Resources2.StringTable.GetString2(192292), intSelectedId)
+                                .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192292), intSelectedId)
                                 ' Only the option value chosen in OpenDialog is set; the other two
                                 ' keep their field values, which start at 0.
-                                .AddWithValue(Global.Resources2.StringTable.GetString2(192296), intValueOpt1)
-                                .AddWithValue(Global.Resources2.StringTable.GetString2(192300), intValueOpt2)
-                                .AddWithValue(Global.Resources2.StringTable.GetString2(192304), intValueOpt3)
-                                .AddWithValue(Global.Resources2.StringTable.GetString2(192308), Global.Resources2.StringTable.GetString2(192312))
-                                .AddWithValue(Global.Resources2.StringTable.GetString2(192316), strRptTable)
+                                .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192296), intValueOpt1)
+                                .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192300), intValueOpt2)
+                                .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192304), intValueOpt3)
+                                .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192308), Global.Reports.ResourceStrings.StringTable.GetString2(192312))
+                                .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192316), strRptTable)
                             End With
                             objExistCmd.ExecuteNonQuery()
                         End If
@@ -123,12 +123,12 @@ Public Class SelectionDialog2
                             ' Insert New Record       
                             .Clear()
                             intSelectedId = dgList.Item(1, i).Value
-                            .AddWithValue(Global.Resources2.StringTable.GetString2(192320), intSelectedId)
-                            .AddWithValue(Global.Resources2.StringTable.GetString2(192324), intValueOpt1)
-                            .AddWithValue(Global.Resources2.StringTable.GetString2(192328), intValueOpt2)
-                            .AddWithValue(Global.Resources2.StringTable.GetString2(192332), intValueOpt3)
-                            .AddWithValue(Global.Resources2.StringTable.GetString2(192336), Global.Resources2.StringTable.GetString2(192340))
-                            .AddWithValue(Global.Resources2.StringTable.GetString2(192344), strRptTable)
+                            .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192320), intSelectedId)
+                            .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192324), intValueOpt1)
+                            .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192328), intValueOpt2)
+                            .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192332), intValueOpt3)
+                            .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192336), Global.Reports.ResourceStrings.StringTable.GetString2(192340))
+                            .AddWithValue(Global.Reports.ResourceStrings.StringTable.GetString2(192344), strRptTable)
                         End With
                         objExistCmd.ExecuteNonQuery()
                     End If
@@ -148,7 +148,7 @@ Public Class SelectionDialog2
                 End If
             Next
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192348), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192348), ex.Message, "")
             Return False
         Finally
             objExistCmd.Parameters.Clear()
@@ -185,7 +185,7 @@ Public Class SelectionDialog2
             Me.ShowDialog()
             Return isValueSelectionChanged
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192352), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192352), ex.Message, "")
         End Try
     End Function
     Private Sub SelectionDialog2_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -208,7 +208,7 @@ Public Class SelectionDialog2
             isFromOptionButtonClicked = False
             blnEditMode = True
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192356), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192356), ex.Message, "")
         End Try
     End Sub
 
@@ -216,7 +216,7 @@ Public Class SelectionDialog2
         Try
             Try
                 If SaveSelection() Then ' Save each from dgList but doesn't need to update every record if the content doesn't change
-                    If rptSelectedColumnName = Global.Resources2.StringTable.GetString2(192360) Then
+                    If rptSelectedColumnName = Global.Reports.ResourceStrings.StringTable.GetString2(192360) Then
                         Call Global.Hosting.MyServices.Forms.GetOwnerForm().ChangeButtonText(False)
                     End If
                 End If
@@ -225,10 +225,10 @@ Public Class SelectionDialog2
                 isValueSelectionChanged = True
                 btnClose_Click(sender, e)
             Catch ex As Exception
-                AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192364), ex.Message, "")
+                AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192364), ex.Message, "")
             End Try
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192368), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192368), ex.Message, "")
         End Try
     End Sub
 
@@ -259,7 +259,7 @@ Public Class SelectionDialog2
             End Select
 
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192372), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192372), ex.Message, "")
         End Try
     End Sub
 
@@ -269,7 +269,7 @@ Public Class SelectionDialog2
             If isFromOptionButtonClicked = True Then Exit Sub
             Call SalesHelpers.SetColumnChecked(Me.dgList, chkAll.CheckState, 0)
         Catch ex As Exception
-            AppState.HandleError(strModuleName & Global.Resources2.StringTable.GetString2(192376), ex.Message, "")
+            AppState.HandleError(strModuleName & Global.Reports.ResourceStrings.StringTable.GetString2(192376), ex.Message, "")
         End Try
     End Sub
 End Class

@@ -31,7 +31,7 @@ Partial Public Class SettingsForm
             ' CStr of a CheckState gives its number: "0" for Unchecked, "1" for Checked, "2" for
             ' Indeterminate. The weekend-color option is stored as 1 or 0 instead.
             strMessage = Resources2.StringTable.GetString2(201148) & CStr(chkELTETIX.CheckState) & Resources2.StringTable.GetString2(201152) & Resources2.StringTable.GetString2(201156) &
-            CStr(chkRefreshAllUnit.CheckState) & Resources2.StringTable.GetString2(201160) & Resources2.StringTable.GetString2(201164) & CStr(IIf(ShowWeekendRateColorCheckBox.Checked, 1, 0)) & Resources2.StringTable.GetString2(201168) & Resources2.StringTable.GetString2(201172) & AppState.ClientModuleId &
+            CStr(chkRefreshAllUnit.CheckState) & Resources2.StringTable.GetString2(201160) & Resources2.StringTable.GetString2(201164) & CStr(IIf(chkShowWeekendRateColor.Checked, 1, 0)) & Resources2.StringTable.GetString2(201168) & Resources2.StringTable.GetString2(201172) & AppState.ClientModuleId &
             Resources2.StringTable.GetString2(201176)
             ' The AppState flags below change only after this command returns. If it throws, they
             ' keep their old values.
@@ -39,7 +39,7 @@ Partial Public Class SettingsForm
             ' True for both Checked and Indeterminate, so only an unchecked box clears it.
             AppState.IsCodeDefault = (chkELTETIX.CheckState <> CheckState.Unchecked)
             AppState.IsAutoNumber = chkRefreshAllUnit.Checked
-            AppState.IsSidebarVisible = ShowWeekendRateColorCheckBox.Checked
+            AppState.IsSidebarVisible = chkShowWeekendRateColor.Checked
 
 
         Catch ex As Exception
@@ -151,7 +151,7 @@ Partial Public Class SettingsForm
     End Function
 
 
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Drops the PasswordService created at the end of OnFormLoad.
         SettingsModel = Nothing
         ' The palette is reapplied only when the combo's text differs from its Tag. The mode is
@@ -162,7 +162,7 @@ Partial Public Class SettingsForm
         End If
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             ' Copies the main form's icon so the dialog matches it.
@@ -322,7 +322,7 @@ Partial Public Class SettingsForm
                 .Items.Add(Resources2.StringTable.GetString2(201448))
                 .SelectedIndex = 0
             End With
-            With DefaultFolioComboBox
+            With cboDefaultFolio
                 .Items.Clear()
                 .Items.Add(Resources2.StringTable.GetString2(201452))
                 .Items.Add(Resources2.StringTable.GetString2(201456))
@@ -416,14 +416,14 @@ Partial Public Class SettingsForm
                 lnkCalibrateScanner.Enabled = False
                 lnkCleanScanner.Enabled = False
                 lnkCleanScannerTray.Enabled = False
-                CloudMinutesLabel.Visible = True
-                CloudScanIntervalTimeLabel.Visible = True
-                CloudScanIntervalTimeUpDown.Visible = True
+                lblCloudMinutes.Visible = True
+                lblCloudScanIntervalTime.Visible = True
+                nduCloudScanIntervalTime.Visible = True
 
             Else
-                CloudMinutesLabel.Visible = False
-                CloudScanIntervalTimeLabel.Visible = False
-                CloudScanIntervalTimeUpDown.Visible = False
+                lblCloudMinutes.Visible = False
+                lblCloudScanIntervalTime.Visible = False
+                nduCloudScanIntervalTime.Visible = False
             End If
 
             ' Created only after loading completes. HandleFormClosing sets it back to Nothing.

@@ -110,7 +110,7 @@ Partial Public Class SettingsForm
             Dim iCkOut As Integer = 0
             ' Option 1 selects check-in only, 2 check-out only, 3 both and 4 neither. Any other
             ' value leaves both buttons unchanged.
-            Dim iFolio_Option As Integer = Val(.GetSetting(Resources2.StringTable.GetString2(201560)))
+            Dim iFolio_Option As Integer = Val(.GetSchemaValue(Resources2.StringTable.GetString2(201560)))
             Select Case iFolio_Option
                 Case 1
                     chkbtnCheckIn.Checked = True
@@ -125,37 +125,37 @@ Partial Public Class SettingsForm
                     chkbtnCheckIn.Checked = False
                     chkbtnCheckOut.Checked = False
             End Select
-            nduCheckInFolio_Copies.Value = .GetSetting(Resources2.StringTable.GetString2(201564))
-            nduCheckOutFolio_Copies.Value = .GetSetting(Resources2.StringTable.GetString2(201568))
+            nduCheckInFolio_Copies.Value = .GetSchemaValue(Resources2.StringTable.GetString2(201564))
+            nduCheckOutFolio_Copies.Value = .GetSchemaValue(Resources2.StringTable.GetString2(201568))
 
-            iCkIn = Val(.GetSetting(Resources2.StringTable.GetString2(201572)))
-            iCkOut = Val(.GetSetting(Resources2.StringTable.GetString2(201576)))
+            iCkIn = Val(.GetSchemaValue(Resources2.StringTable.GetString2(201572)))
+            iCkOut = Val(.GetSchemaValue(Resources2.StringTable.GetString2(201576)))
 
-            txtResCCTo.Text = Trim(.GetSetting(Resources2.StringTable.GetString2(201580)))
-            txtBookingCCTo.Text = Trim(.GetSetting(Resources2.StringTable.GetString2(201584)))
-            txtCheckInCCTo.Text = Trim(.GetSetting(Resources2.StringTable.GetString2(201588)))
+            txtResCCTo.Text = Trim(.GetSchemaValue(Resources2.StringTable.GetString2(201580)))
+            txtBookingCCTo.Text = Trim(.GetSchemaValue(Resources2.StringTable.GetString2(201584)))
+            txtCheckInCCTo.Text = Trim(.GetSchemaValue(Resources2.StringTable.GetString2(201588)))
 
             ' SelectedIndex must lie between -1 and the item count minus one. A missing setting
             ' gives Val 0, which selects the first item.
             cboFolio_CheckIn.SelectedIndex = iCkIn
             cboFolio_CheckOut.SelectedIndex = iCkOut
 
-            cboDefaultFolio.SelectedIndex = Val(.GetSetting(Resources2.StringTable.GetString2(201592)))
-            nduCopies.Value = Val(.GetSetting(Resources2.StringTable.GetString2(201596)))
+            cboDefaultFolio.SelectedIndex = Val(.GetSchemaValue(Resources2.StringTable.GetString2(201592)))
+            nduCopies.Value = Val(.GetSchemaValue(Resources2.StringTable.GetString2(201596)))
             If Trim(nduCopies.Value) = "" Then nduCopies.Value = 1
             ' Any nonzero number checks the box. For example, "2" checks it, while "abc" gives Val
             ' 0 and leaves it unchecked.
-            chkShowFolioNo.Checked = Not (Val(.GetSetting(Resources2.StringTable.GetString2(201600))) = 0)
-            chkShowChkOutTime.Checked = Not (Val(.GetSetting(Resources2.StringTable.GetString2(201604))) = 0)
-            chkShowGuestSignature.Checked = Not (Val(.GetSetting(Resources2.StringTable.GetString2(201608))) = 0)
-            chkShowDeskClerk.Checked = Not (Val(.GetSetting(Resources2.StringTable.GetString2(201612))) = 0)
-            chkShowBusinessSource.Checked = Not (Val(.GetSetting(Resources2.StringTable.GetString2(201616))) = 0)
-            chkShowPlanType.Checked = IIf(Val(.GetSetting(Resources2.StringTable.GetString2(201620))) = 0, False, True)
+            chkShowFolioNo.Checked = Not (Val(.GetSchemaValue(Resources2.StringTable.GetString2(201600))) = 0)
+            chkShowChkOutTime.Checked = Not (Val(.GetSchemaValue(Resources2.StringTable.GetString2(201604))) = 0)
+            chkShowGuestSignature.Checked = Not (Val(.GetSchemaValue(Resources2.StringTable.GetString2(201608))) = 0)
+            chkShowDeskClerk.Checked = Not (Val(.GetSchemaValue(Resources2.StringTable.GetString2(201612))) = 0)
+            chkShowBusinessSource.Checked = Not (Val(.GetSchemaValue(Resources2.StringTable.GetString2(201616))) = 0)
+            chkShowPlanType.Checked = IIf(Val(.GetSchemaValue(Resources2.StringTable.GetString2(201620))) = 0, False, True)
             ' Checking and unchecking read two different settings. If the first is not 1 and the
             ' second is nonzero, the button keeps its current state.
-            If .GetSetting(Resources2.StringTable.GetString2(201624)) = 1 Then
+            If .GetSchemaValue(Resources2.StringTable.GetString2(201624)) = 1 Then
                 chkbtnCheckIn_RegForm.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked
-            ElseIf Val(.GetSetting(Resources2.StringTable.GetString2(201628))) = 0 Then
+            ElseIf Val(.GetSchemaValue(Resources2.StringTable.GetString2(201628))) = 0 Then
                 chkbtnCheckIn_RegForm.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked
             End If
             ' A flag of 1 turns mailing on and selects the stored folio. Otherwise mailing is off
@@ -167,9 +167,9 @@ Partial Public Class SettingsForm
                 chkbtnMailCheckIn.Checked = False
                 cboFolio_MailCheckIn.SelectedIndex = 0
             End If
-            chkDisplayDeletedCardPayment.Checked = IIf(.GetSetting(Resources2.StringTable.GetString2(201632)) = Resources2.StringTable.GetString2(201636), True, False)
+            chkDisplayDeletedCardPayment.Checked = IIf(.GetSchemaValue(Resources2.StringTable.GetString2(201632)) = Resources2.StringTable.GetString2(201636), True, False)
 
-            If .GetSetting(Resources2.StringTable.GetString2(201640)) = 1 Then
+            If .GetSchemaValue(Resources2.StringTable.GetString2(201640)) = 1 Then
                 chkbtnReservationAdd.Checked = True
                 cboFolio_ReservationAdd.SelectedIndex = AppState.SelectionEnd
             Else
@@ -183,7 +183,7 @@ Partial Public Class SettingsForm
                 chkbtnEmailCheckOut.Checked = False
                 cboFolio_MailCheckOut.SelectedIndex = 0
             End If
-            nduReservation.Value = .GetSetting(Resources2.StringTable.GetString2(201644))
+            nduReservation.Value = .GetSchemaValue(Resources2.StringTable.GetString2(201644))
             ' A stored 0 is raised to 1 copy. For example, 0 becomes 1, and 3 stays 3.
             If Trim(nduReservation.Value) = 0 Then nduReservation.Value = 1
             If AppState.CursorIndex = 1 Then
@@ -197,16 +197,16 @@ Partial Public Class SettingsForm
             End If
             ' Numeric states map onto CheckState as 0 Unchecked, 1 Checked and 2 Indeterminate.
             chkConfirmation.CheckState = AppState.RetentionDays
-            chkOnlineReservation.CheckState = AppState.Padding
+            chkOnlineReservation.CheckState = AppState.PaddingValue
 
-            If .GetSetting(Resources2.StringTable.GetString2(201648)) = 1 Then
+            If .GetSchemaValue(Resources2.StringTable.GetString2(201648)) = 1 Then
                 chkbtnBookingPrintAdd.Checked = True
                 cboFolio_BookingPrintAdd.SelectedIndex = AppState.PreviousIndex
             Else
                 chkbtnBookingPrintAdd.Checked = False
                 cboFolio_BookingPrintAdd.SelectedIndex = 0
             End If
-            nudBooking.Value = .GetSetting(Resources2.StringTable.GetString2(201652))
+            nudBooking.Value = .GetSchemaValue(Resources2.StringTable.GetString2(201652))
             ' As with reservations, a stored 0 becomes 1 booking copy.
             If Trim(nudBooking.Value) = 0 Then nudBooking.Value = 1
             If AppState.StartIndex = 1 Then
@@ -228,7 +228,7 @@ Partial Public Class SettingsForm
             Call LoadDeviceOptions()
 
             ''Cloud Scan Interval Time
-            AppState.RetryCount = .GetSetting(Resources2.StringTable.GetString2(201656))
+            AppState.RetryCount = .GetSchemaValue(Resources2.StringTable.GetString2(201656))
             nduCloudScanIntervalTime.Value = AppState.RetryCount
             End With
 

@@ -56,7 +56,7 @@ Partial Public Class SettingsForm
             email = Nothing
         End Try
     End Sub
-    Private Sub ValidateBookingCcEmail(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ValidateBookingCcEmail(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtBookingCCTo.Validating
         Dim email As Email
         Try
             email = New Email

@@ -154,25 +154,25 @@ Partial Public Class SettingsForm
     Friend WithEvents ShowDeskClerkCheckBox As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
     Friend WithEvents ShowFolioNoCheckBox As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
     Friend WithEvents CopiesUpDown As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
-    Friend WithEvents CheckInCopiesLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblCopies_CheckIn As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents DefaultFolioComboBox As ComponentFactory.Krypton.Toolkit.KryptonComboBox
-    Friend WithEvents DefaultLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblDefault As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents CheckInFolioCopiesUpDown As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
-    Friend WithEvents FolioCopiesAtCheckInLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblFolioCopiesAtCheckIn As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents CheckOutFolioCopiesUpDown As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
-    Friend WithEvents FolioCopiesAtCheckOutLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents CancelBookingMailAtGroup As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
-    Friend WithEvents Label5 As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblFolioCopiesAtCheckOut As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgCancelBooking_MailAt As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents KryptonLabel5 As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents BookingCancelCcToTextBox As ComponentFactory.Krypton.Toolkit.KryptonTextBox
     Friend WithEvents CancelBookingLetterCheckBox As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
-    Friend WithEvents CancelReservationMailAtGroup As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
-    Friend WithEvents CcReservationCancellationLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents hgCancelRes_MailAt As ComponentFactory.Krypton.Toolkit.KryptonHeaderGroup
+    Friend WithEvents lblCCReservationCancellation As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents ResCancelCcToTextBox As ComponentFactory.Krypton.Toolkit.KryptonTextBox
     Friend WithEvents CancelResLetterCheckBox As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
     Friend WithEvents ShowWeekendRateColorCheckBox As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
     Friend WithEvents CloudScanIntervalTimeUpDown As ComponentFactory.Krypton.Toolkit.KryptonNumericUpDown
-    Friend WithEvents CloudMinutesLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
-    Friend WithEvents CloudScanIntervalTimeLabel As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblCloudMinutes As ComponentFactory.Krypton.Toolkit.KryptonLabel
+    Friend WithEvents lblCloudScanIntervalTime As ComponentFactory.Krypton.Toolkit.KryptonLabel
     Friend WithEvents SignPadBalanceCheckBox As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
 
     ''' <summary>

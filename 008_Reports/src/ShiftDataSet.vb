@@ -62,23 +62,23 @@ Public Class ShiftDataSet
         End If
         ' The schema arrives as an XML string stored under a key in the SerializationInfo. It is
         ' read before the mode check because both the include and exclude paths need it.
-        Dim strSchema As String = CType(info.GetValue(Global.Resources2.StringTable.GetString2(291112),GetType(String)),String)
+        Dim strSchema As String = CType(info.GetValue(Global.Reports.ResourceStrings.StringTable.GetString2(291112),GetType(String)),String)
         ' With IncludeSchema, the payload's own schema is authoritative. It is loaded into a
         ' scratch DataSet, and only the tables it actually contains are wrapped in typed tables.
         If (Me.DetermineSchemaSerializationMode(info, context) = Global.System.Data.SchemaSerializationMode.IncludeSchema) Then
             Dim ds As Global.System.Data.DataSet = New Global.System.Data.DataSet
             ds.ReadXmlSchema(New Global.System.Xml.XmlTextReader(New Global.System.IO.StringReader(strSchema)))
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(291116))) Is Nothing) Then
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291116))) Is Nothing) Then
                 ' The typed table copies only table-level settings, not columns. The Merge below
                 ' adds the columns through MissingSchemaAction.Add, and RefreshTableReferences
                 ' then binds them to the typed fields.
-                MyBase.Tables.Add(New ShiftTable(ds.Tables(Global.Resources2.StringTable.GetString2(291120))))
+                MyBase.Tables.Add(New ShiftTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291120))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(291124))) Is Nothing) Then
-                MyBase.Tables.Add(New DetailTable(ds.Tables(Global.Resources2.StringTable.GetString2(291128))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291124))) Is Nothing) Then
+                MyBase.Tables.Add(New DetailTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291128))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(291132))) Is Nothing) Then
-                MyBase.Tables.Add(New LookupTable(ds.Tables(Global.Resources2.StringTable.GetString2(291136))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291132))) Is Nothing) Then
+                MyBase.Tables.Add(New LookupTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291136))))
             End If
             ' Dataset-level settings are copied before Merge, so that merged rows land under the
             ' same name, namespace, locale, case rule and constraint setting they were written
@@ -233,14 +233,14 @@ Public Class ShiftDataSet
             ' ReadXml loads schema and data together into the scratch DataSet, and both reach this
             ' instance through the Merge below.
             ds.ReadXml(reader)
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(291140))) Is Nothing) Then
-                MyBase.Tables.Add(New ShiftTable(ds.Tables(Global.Resources2.StringTable.GetString2(291144))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291140))) Is Nothing) Then
+                MyBase.Tables.Add(New ShiftTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291144))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(291148))) Is Nothing) Then
-                MyBase.Tables.Add(New DetailTable(ds.Tables(Global.Resources2.StringTable.GetString2(291152))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291148))) Is Nothing) Then
+                MyBase.Tables.Add(New DetailTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291152))))
             End If
-            If (Not (ds.Tables(Global.Resources2.StringTable.GetString2(291156))) Is Nothing) Then
-                MyBase.Tables.Add(New LookupTable(ds.Tables(Global.Resources2.StringTable.GetString2(291160))))
+            If (Not (ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291156))) Is Nothing) Then
+                MyBase.Tables.Add(New LookupTable(ds.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291160))))
             End If
             Me.DataSetName = ds.DataSetName
             Me.Prefix = ds.Prefix
@@ -283,7 +283,7 @@ Public Class ShiftDataSet
     ''' </summary>
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Friend Overloads Sub RefreshTableReferences(ByVal initTable As Boolean)
-        Me.tableShifts = CType(MyBase.Tables(Global.Resources2.StringTable.GetString2(291164)),ShiftTable)
+        Me.tableShifts = CType(MyBase.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291164)),ShiftTable)
         ' initTable False is for callers whose tables have already bound their own columns, as in
         ' the binary restore path.
         If (initTable = true) Then
@@ -291,13 +291,13 @@ Public Class ShiftDataSet
                 Me.tableShifts.BindColumns
             End If
         End If
-        Me.tableDetails = CType(MyBase.Tables(Global.Resources2.StringTable.GetString2(291168)),DetailTable)
+        Me.tableDetails = CType(MyBase.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291168)),DetailTable)
         If (initTable = true) Then
             If (Not (Me.tableDetails) Is Nothing) Then
                 Me.tableDetails.BindColumns
             End If
         End If
-        Me.tableLookups = CType(MyBase.Tables(Global.Resources2.StringTable.GetString2(291172)),LookupTable)
+        Me.tableLookups = CType(MyBase.Tables(Global.Reports.ResourceStrings.StringTable.GetString2(291172)),LookupTable)
         If (initTable = true) Then
             If (Not (Me.tableLookups) Is Nothing) Then
                 Me.tableLookups.BindColumns
@@ -311,9 +311,9 @@ Public Class ShiftDataSet
     ''' </summary>
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Private Sub InitClass()
-        Me.DataSetName = Global.Resources2.StringTable.GetString2(291176)
+        Me.DataSetName = Global.Reports.ResourceStrings.StringTable.GetString2(291176)
         Me.Prefix = ""
-        Me.Namespace = Global.Resources2.StringTable.GetString2(291180)
+        Me.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(291180)
         ' With EnforceConstraints on, the LookupTable primary key is checked on every add.
         Me.EnforceConstraints = true
         Me.SchemaSerializationMode = Global.System.Data.SchemaSerializationMode.IncludeSchema
@@ -497,7 +497,7 @@ Public Class ShiftDataSet
             MyBase.New
             ' The table name is set before InitClass so that columns are added to a table that
             ' already has its final name.
-            Me.TableName = Global.Resources2.StringTable.GetString2(291184)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(291184)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -760,96 +760,96 @@ Public Class ShiftDataSet
         ''' </summary>
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub BindColumns()
-            Me.columnColumn01 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291188))
-            Me.columnColumn02 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291192))
-            Me.columnColumn03 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291196))
-            Me.columnColumn04 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291200))
-            Me.columnColumn05 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291204))
-            Me.columnColumn06 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291208))
-            Me.columnColumn07 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291212))
-            Me.columnColumn08 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291216))
-            Me.columnColumn09 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291220))
-            Me.columnColumn10 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291224))
-            Me.columnColumn11 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291228))
-            Me.columnColumn12 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291232))
-            Me.columnColumn13 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291236))
-            Me.columnColumn14 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291240))
-            Me.columnColumn15 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291244))
-            Me.columnColumn16 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291248))
-            Me.columnColumn17 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291252))
-            Me.columnColumn18 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291256))
-            Me.columnColumn19 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291260))
-            Me.columnColumn20 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291264))
-            Me.columnColumn21 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291268))
+            Me.columnColumn01 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291188))
+            Me.columnColumn02 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291192))
+            Me.columnColumn03 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291196))
+            Me.columnColumn04 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291200))
+            Me.columnColumn05 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291204))
+            Me.columnColumn06 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291208))
+            Me.columnColumn07 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291212))
+            Me.columnColumn08 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291216))
+            Me.columnColumn09 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291220))
+            Me.columnColumn10 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291224))
+            Me.columnColumn11 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291228))
+            Me.columnColumn12 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291232))
+            Me.columnColumn13 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291236))
+            Me.columnColumn14 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291240))
+            Me.columnColumn15 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291244))
+            Me.columnColumn16 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291248))
+            Me.columnColumn17 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291252))
+            Me.columnColumn18 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291256))
+            Me.columnColumn19 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291260))
+            Me.columnColumn20 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291264))
+            Me.columnColumn21 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291268))
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
             ' The column name passed here must match the name BindColumns looks up. Renaming one
             ' without the other leaves the typed field Nothing after a restore or clone.
-            Me.columnColumn01 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291272), GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn01 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291272), GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
             ' Extended properties travel with the column into any schema written by
             ' WriteXmlSchema.
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291276), Global.Resources2.StringTable.GetString2(291280))
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291284), Global.Resources2.StringTable.GetString2(291288))
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291292), Global.Resources2.StringTable.GetString2(291296))
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291300), Global.Resources2.StringTable.GetString2(291304))
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291276), Global.Reports.ResourceStrings.StringTable.GetString2(291280))
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291284), Global.Reports.ResourceStrings.StringTable.GetString2(291288))
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291292), Global.Reports.ResourceStrings.StringTable.GetString2(291296))
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291300), Global.Reports.ResourceStrings.StringTable.GetString2(291304))
             MyBase.Columns.Add(Me.columnColumn01)
-            Me.columnColumn02 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291308), GetType(String), Nothing, Global.System.Data.MappingType.Element)
-            Me.columnColumn02.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291312), Global.Resources2.StringTable.GetString2(291316))
-            Me.columnColumn02.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291320), Global.Resources2.StringTable.GetString2(291324))
-            Me.columnColumn02.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291328), Global.Resources2.StringTable.GetString2(291332))
-            Me.columnColumn02.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291336), Global.Resources2.StringTable.GetString2(291340))
+            Me.columnColumn02 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291308), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn02.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291312), Global.Reports.ResourceStrings.StringTable.GetString2(291316))
+            Me.columnColumn02.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291320), Global.Reports.ResourceStrings.StringTable.GetString2(291324))
+            Me.columnColumn02.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291328), Global.Reports.ResourceStrings.StringTable.GetString2(291332))
+            Me.columnColumn02.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291336), Global.Reports.ResourceStrings.StringTable.GetString2(291340))
             MyBase.Columns.Add(Me.columnColumn02)
-            Me.columnColumn03 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291344), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn03 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291344), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn03)
-            Me.columnColumn04 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291348), GetType(String), Nothing, Global.System.Data.MappingType.Element)
-            Me.columnColumn04.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291352), Global.Resources2.StringTable.GetString2(291356))
-            Me.columnColumn04.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291360), Global.Resources2.StringTable.GetString2(291364))
-            Me.columnColumn04.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291368), Global.Resources2.StringTable.GetString2(291372))
-            Me.columnColumn04.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291376), Global.Resources2.StringTable.GetString2(291380))
+            Me.columnColumn04 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291348), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn04.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291352), Global.Reports.ResourceStrings.StringTable.GetString2(291356))
+            Me.columnColumn04.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291360), Global.Reports.ResourceStrings.StringTable.GetString2(291364))
+            Me.columnColumn04.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291368), Global.Reports.ResourceStrings.StringTable.GetString2(291372))
+            Me.columnColumn04.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291376), Global.Reports.ResourceStrings.StringTable.GetString2(291380))
             MyBase.Columns.Add(Me.columnColumn04)
-            Me.columnColumn05 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291384), GetType(String), Nothing, Global.System.Data.MappingType.Element)
-            Me.columnColumn05.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291388), Global.Resources2.StringTable.GetString2(291392))
-            Me.columnColumn05.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291396), Global.Resources2.StringTable.GetString2(291400))
-            Me.columnColumn05.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291404), Global.Resources2.StringTable.GetString2(291408))
-            Me.columnColumn05.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291412), Global.Resources2.StringTable.GetString2(291416))
+            Me.columnColumn05 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291384), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn05.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291388), Global.Reports.ResourceStrings.StringTable.GetString2(291392))
+            Me.columnColumn05.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291396), Global.Reports.ResourceStrings.StringTable.GetString2(291400))
+            Me.columnColumn05.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291404), Global.Reports.ResourceStrings.StringTable.GetString2(291408))
+            Me.columnColumn05.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291412), Global.Reports.ResourceStrings.StringTable.GetString2(291416))
             MyBase.Columns.Add(Me.columnColumn05)
-            Me.columnColumn06 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291420), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn06 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291420), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn06)
-            Me.columnColumn07 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291424), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn07 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291424), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn07)
-            Me.columnColumn08 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291428), GetType(String), Nothing, Global.System.Data.MappingType.Element)
-            Me.columnColumn08.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291432), Global.Resources2.StringTable.GetString2(291436))
-            Me.columnColumn08.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291440), Global.Resources2.StringTable.GetString2(291444))
-            Me.columnColumn08.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291448), Global.Resources2.StringTable.GetString2(291452))
-            Me.columnColumn08.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291456), Global.Resources2.StringTable.GetString2(291460))
+            Me.columnColumn08 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291428), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn08.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291432), Global.Reports.ResourceStrings.StringTable.GetString2(291436))
+            Me.columnColumn08.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291440), Global.Reports.ResourceStrings.StringTable.GetString2(291444))
+            Me.columnColumn08.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291448), Global.Reports.ResourceStrings.StringTable.GetString2(291452))
+            Me.columnColumn08.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291456), Global.Reports.ResourceStrings.StringTable.GetString2(291460))
             MyBase.Columns.Add(Me.columnColumn08)
-            Me.columnColumn09 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291464), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn09 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291464), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn09)
-            Me.columnColumn10 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291468), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn10 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291468), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn10)
-            Me.columnColumn11 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291472), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn11 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291472), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn11)
-            Me.columnColumn12 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291476), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn12 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291476), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn12)
-            Me.columnColumn13 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291480), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn13 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291480), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn13)
-            Me.columnColumn14 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291484), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn14 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291484), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn14)
-            Me.columnColumn15 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291488), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn15 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291488), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn15)
-            Me.columnColumn16 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291492), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn16 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291492), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn16)
-            Me.columnColumn17 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291496), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn17 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291496), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn17)
-            Me.columnColumn18 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291500), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn18 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291500), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn18)
-            Me.columnColumn19 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291504), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn19 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291504), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn19)
-            Me.columnColumn20 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291508), GetType(Long), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn20 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291508), GetType(Long), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn20)
-            Me.columnColumn21 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291512), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn21 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291512), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn21)
         End Sub
         
@@ -934,7 +934,7 @@ Public Class ShiftDataSet
             Dim sequence As Global.System.Xml.Schema.XmlSchemaSequence = New Global.System.Xml.Schema.XmlSchemaSequence()
             Dim ds As ShiftDataSet = New ShiftDataSet()
             Dim any1 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any1.Namespace = Global.Resources2.StringTable.GetString2(291516)
+            any1.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(291516)
             ' MinOccurs 0 with MaxOccurs Decimal.MaxValue makes this wildcard optional and
             ' unbounded, so it accepts zero or more elements.
             any1.MinOccurs = New Decimal(0)
@@ -944,21 +944,21 @@ Public Class ShiftDataSet
             any1.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any1)
             Dim any2 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any2.Namespace = Global.Resources2.StringTable.GetString2(291520)
+            any2.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(291520)
             ' This second wildcard must occur exactly once. MinOccurs is 1, and MaxOccurs keeps
             ' its default of 1.
             any2.MinOccurs = New Decimal(1)
             any2.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any2)
             Dim attribute1 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute1.Name = Global.Resources2.StringTable.GetString2(291524)
+            attribute1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(291524)
             ' The fixed value follows the dataset namespace set in InitClass, so changing that
             ' namespace changes this attribute too.
             attribute1.FixedValue = ds.Namespace
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute2.Name = Global.Resources2.StringTable.GetString2(291528)
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(291532)
+            attribute2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(291528)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(291532)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             ' The dataset schema, not a table-only schema, is what gets registered in xs.
@@ -1036,7 +1036,7 @@ Public Class ShiftDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(291536)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(291536)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -1196,16 +1196,16 @@ Public Class ShiftDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub BindColumns()
-            Me.columnColumn01 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291540))
-            Me.columnColumn02 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291544))
-            Me.columnColumn03 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291548))
-            Me.columnColumn04 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291552))
-            Me.columnColumn05 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291556))
-            Me.columnColumn06 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291560))
-            Me.columnColumn07 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291564))
-            Me.columnColumn08 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291568))
-            Me.columnColumn09 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291572))
-            Me.columnColumn10 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291576))
+            Me.columnColumn01 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291540))
+            Me.columnColumn02 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291544))
+            Me.columnColumn03 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291548))
+            Me.columnColumn04 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291552))
+            Me.columnColumn05 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291556))
+            Me.columnColumn06 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291560))
+            Me.columnColumn07 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291564))
+            Me.columnColumn08 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291568))
+            Me.columnColumn09 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291572))
+            Me.columnColumn10 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291576))
         End Sub
         
         ''' <summary>
@@ -1214,29 +1214,29 @@ Public Class ShiftDataSet
         ''' </summary>
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
-            Me.columnColumn01 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291580), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn01 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291580), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn01)
-            Me.columnColumn02 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291584), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn02 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291584), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn02)
-            Me.columnColumn03 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291588), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn03 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291588), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn03)
-            Me.columnColumn04 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291592), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn04 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291592), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn04)
-            Me.columnColumn05 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291596), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn05 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291596), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn05)
-            Me.columnColumn06 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291600), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn06 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291600), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn06)
-            Me.columnColumn07 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291604), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn07 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291604), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn07)
-            Me.columnColumn08 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291608), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn08 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291608), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn08)
-            Me.columnColumn09 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291612), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn09 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291612), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn09)
-            Me.columnColumn10 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291616), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn10 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291616), GetType(Double), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn10)
             ' Caption affects only display. BindColumns still finds the column by the name given
             ' when it was created.
-            Me.columnColumn01.Caption = Global.Resources2.StringTable.GetString2(291620)
+            Me.columnColumn01.Caption = Global.Reports.ResourceStrings.StringTable.GetString2(291620)
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
@@ -1297,23 +1297,23 @@ Public Class ShiftDataSet
             Dim sequence As Global.System.Xml.Schema.XmlSchemaSequence = New Global.System.Xml.Schema.XmlSchemaSequence()
             Dim ds As ShiftDataSet = New ShiftDataSet()
             Dim any1 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any1.Namespace = Global.Resources2.StringTable.GetString2(291624)
+            any1.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(291624)
             any1.MinOccurs = New Decimal(0)
             any1.MaxOccurs = Decimal.MaxValue
             any1.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any1)
             Dim any2 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any2.Namespace = Global.Resources2.StringTable.GetString2(291628)
+            any2.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(291628)
             any2.MinOccurs = New Decimal(1)
             any2.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any2)
             Dim attribute1 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute1.Name = Global.Resources2.StringTable.GetString2(291632)
+            attribute1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(291632)
             attribute1.FixedValue = ds.Namespace
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute2.Name = Global.Resources2.StringTable.GetString2(291636)
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(291640)
+            attribute2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(291636)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(291640)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -1374,7 +1374,7 @@ Public Class ShiftDataSet
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Sub New()
             MyBase.New
-            Me.TableName = Global.Resources2.StringTable.GetString2(291644)
+            Me.TableName = Global.Reports.ResourceStrings.StringTable.GetString2(291644)
             Me.BeginInit
             Me.InitClass
             Me.EndInit
@@ -1499,8 +1499,8 @@ Public Class ShiftDataSet
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Friend Sub BindColumns()
-            Me.columnColumn01 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291648))
-            Me.columnColumn02 = MyBase.Columns(Global.Resources2.StringTable.GetString2(291652))
+            Me.columnColumn01 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291648))
+            Me.columnColumn02 = MyBase.Columns(Global.Reports.ResourceStrings.StringTable.GetString2(291652))
         End Sub
         
         ''' <summary>
@@ -1509,18 +1509,18 @@ Public Class ShiftDataSet
         ''' </summary>
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
-            Me.columnColumn01 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291656), GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291660), Global.Resources2.StringTable.GetString2(291664))
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291668), Global.Resources2.StringTable.GetString2(291672))
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291676), Global.Resources2.StringTable.GetString2(291680))
-            Me.columnColumn01.ExtendedProperties.Add(Global.Resources2.StringTable.GetString2(291684), Global.Resources2.StringTable.GetString2(291688))
+            Me.columnColumn01 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291656), GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291660), Global.Reports.ResourceStrings.StringTable.GetString2(291664))
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291668), Global.Reports.ResourceStrings.StringTable.GetString2(291672))
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291676), Global.Reports.ResourceStrings.StringTable.GetString2(291680))
+            Me.columnColumn01.ExtendedProperties.Add(Global.Reports.ResourceStrings.StringTable.GetString2(291684), Global.Reports.ResourceStrings.StringTable.GetString2(291688))
             MyBase.Columns.Add(Me.columnColumn01)
-            Me.columnColumn02 = New Global.System.Data.DataColumn(Global.Resources2.StringTable.GetString2(291692), GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnColumn02 = New Global.System.Data.DataColumn(Global.Reports.ResourceStrings.StringTable.GetString2(291692), GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnColumn02)
             ' The final True makes this unique constraint the table's primary key, which FindByKey
             ' depends on. With EnforceConstraints on, adding a second row with the same Column01
             ' raises a ConstraintException.
-            Me.Constraints.Add(New Global.System.Data.UniqueConstraint(Global.Resources2.StringTable.GetString2(291696), New Global.System.Data.DataColumn() {Me.columnColumn01}, true))
+            Me.Constraints.Add(New Global.System.Data.UniqueConstraint(Global.Reports.ResourceStrings.StringTable.GetString2(291696), New Global.System.Data.DataColumn() {Me.columnColumn01}, true))
             ' A row reaching Rows.Add with Column01 unset or DBNull is rejected by this rule. Only
             ' the row-object overload of AddRow can submit such a row, because the value overload
             ' takes an Integer.
@@ -1586,23 +1586,23 @@ Public Class ShiftDataSet
             Dim sequence As Global.System.Xml.Schema.XmlSchemaSequence = New Global.System.Xml.Schema.XmlSchemaSequence()
             Dim ds As ShiftDataSet = New ShiftDataSet()
             Dim any1 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any1.Namespace = Global.Resources2.StringTable.GetString2(291700)
+            any1.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(291700)
             any1.MinOccurs = New Decimal(0)
             any1.MaxOccurs = Decimal.MaxValue
             any1.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any1)
             Dim any2 As Global.System.Xml.Schema.XmlSchemaAny = New Global.System.Xml.Schema.XmlSchemaAny()
-            any2.Namespace = Global.Resources2.StringTable.GetString2(291704)
+            any2.Namespace = Global.Reports.ResourceStrings.StringTable.GetString2(291704)
             any2.MinOccurs = New Decimal(1)
             any2.ProcessContents = Global.System.Xml.Schema.XmlSchemaContentProcessing.Lax
             sequence.Items.Add(any2)
             Dim attribute1 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute1.Name = Global.Resources2.StringTable.GetString2(291708)
+            attribute1.Name = Global.Reports.ResourceStrings.StringTable.GetString2(291708)
             attribute1.FixedValue = ds.Namespace
             type.Attributes.Add(attribute1)
             Dim attribute2 As Global.System.Xml.Schema.XmlSchemaAttribute = New Global.System.Xml.Schema.XmlSchemaAttribute()
-            attribute2.Name = Global.Resources2.StringTable.GetString2(291712)
-            attribute2.FixedValue = Global.Resources2.StringTable.GetString2(291716)
+            attribute2.Name = Global.Reports.ResourceStrings.StringTable.GetString2(291712)
+            attribute2.FixedValue = Global.Reports.ResourceStrings.StringTable.GetString2(291716)
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Dim dsSchema As Global.System.Xml.Schema.XmlSchema = ds.GetSchemaSerializable
@@ -1673,7 +1673,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column01),Integer)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291720), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291720), e)
                 End Try
             End Get
             Set
@@ -1689,7 +1689,7 @@ Public Class ShiftDataSet
                     ' here, so an empty string never stands in for a null value.
                     Return CType(Me(Me.tableShift.Column02),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291724), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291724), e)
                 End Try
             End Get
             Set
@@ -1703,7 +1703,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column03),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291728), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291728), e)
                 End Try
             End Get
             Set
@@ -1717,7 +1717,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column04),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291732), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291732), e)
                 End Try
             End Get
             Set
@@ -1731,7 +1731,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column05),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291736), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291736), e)
                 End Try
             End Get
             Set
@@ -1745,7 +1745,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column06),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291740), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291740), e)
                 End Try
             End Get
             Set
@@ -1759,7 +1759,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column07),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291744), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291744), e)
                 End Try
             End Get
             Set
@@ -1773,7 +1773,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column08),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291748), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291748), e)
                 End Try
             End Get
             Set
@@ -1787,7 +1787,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column09),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291752), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291752), e)
                 End Try
             End Get
             Set
@@ -1801,7 +1801,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column10),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291756), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291756), e)
                 End Try
             End Get
             Set
@@ -1815,7 +1815,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column11),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291760), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291760), e)
                 End Try
             End Get
             Set
@@ -1829,7 +1829,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column12),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291764), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291764), e)
                 End Try
             End Get
             Set
@@ -1843,7 +1843,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column13),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291768), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291768), e)
                 End Try
             End Get
             Set
@@ -1857,7 +1857,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column14),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291772), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291772), e)
                 End Try
             End Get
             Set
@@ -1871,7 +1871,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column15),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291776), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291776), e)
                 End Try
             End Get
             Set
@@ -1885,7 +1885,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column16),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291780), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291780), e)
                 End Try
             End Get
             Set
@@ -1899,7 +1899,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column17),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291784), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291784), e)
                 End Try
             End Get
             Set
@@ -1913,7 +1913,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column18),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291788), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291788), e)
                 End Try
             End Get
             Set
@@ -1927,7 +1927,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column19),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291792), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291792), e)
                 End Try
             End Get
             Set
@@ -1941,7 +1941,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column20),Long)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291796), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291796), e)
                 End Try
             End Get
             Set
@@ -1955,7 +1955,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableShift.Column21),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291800), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291800), e)
                 End Try
             End Get
             Set
@@ -2202,7 +2202,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column01),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291804), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291804), e)
                 End Try
             End Get
             Set
@@ -2216,7 +2216,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column02),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291808), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291808), e)
                 End Try
             End Get
             Set
@@ -2230,7 +2230,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column03),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291812), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291812), e)
                 End Try
             End Get
             Set
@@ -2244,7 +2244,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column04),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291816), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291816), e)
                 End Try
             End Get
             Set
@@ -2258,7 +2258,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column05),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291820), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291820), e)
                 End Try
             End Get
             Set
@@ -2272,7 +2272,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column06),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291824), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291824), e)
                 End Try
             End Get
             Set
@@ -2286,7 +2286,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column07),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291828), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291828), e)
                 End Try
             End Get
             Set
@@ -2300,7 +2300,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column08),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291832), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291832), e)
                 End Try
             End Get
             Set
@@ -2314,7 +2314,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column09),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291836), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291836), e)
                 End Try
             End Get
             Set
@@ -2328,7 +2328,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableDetail.Column10),Double)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291840), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291840), e)
                 End Try
             End Get
             Set
@@ -2474,7 +2474,7 @@ Public Class ShiftDataSet
                 Try 
                     Return CType(Me(Me.tableLookup.Column02),String)
                 Catch e As Global.System.InvalidCastException
-                    Throw New Global.System.Data.StrongTypingException(Global.Resources2.StringTable.GetString2(291844), e)
+                    Throw New Global.System.Data.StrongTypingException(Global.Reports.ResourceStrings.StringTable.GetString2(291844), e)
                 End Try
             End Get
             Set

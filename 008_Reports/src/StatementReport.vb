@@ -525,7 +525,7 @@ Public Class StatementReport
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .Font = New Font(StringTable.GetString2(249676), .Font.Size, FontStyle.Regular)

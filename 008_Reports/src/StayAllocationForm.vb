@@ -1177,11 +1177,11 @@ Public Class StayAllocationForm
                         ' A new builder is configured per matched row with the same discount
                         ' state, per-day dictionaries and extra charge that calc_Default_Rate
                         ' uses.
-                        lu_Grid_Builder.Enabled(mb_Discount_Enabled)
-                        lu_Grid_Builder.ActiveFlag(CInt(mb_Discount_Applied))
-                        lu_Grid_Builder.AmountTotals(md_Selected_Dictionary_Rate)
-                        lu_Grid_Builder.CountsByKey(md_Selected_Dictionary_Currency)
-                        lu_Grid_Builder.Offset(mi_Extra_Charge)
+                        lu_Grid_Builder.Enabled = mb_Discount_Enabled
+                        lu_Grid_Builder.ActiveFlag = CInt(mb_Discount_Applied)
+                        lu_Grid_Builder.AmountTotals = md_Selected_Dictionary_Rate
+                        lu_Grid_Builder.CountsByKey = md_Selected_Dictionary_Currency
+                        lu_Grid_Builder.Offset = mi_Extra_Charge
 
                         li_Rate_Type_ID = CInt(lo_Data_Table_2.Rows(li_Rate_Row)(Resources2.StringTable.GetString2(189252)))
                         li_Room_Unit_Type_ID = CInt(lo_Data_Table.Rows(li_Row)(Resources2.StringTable.GetString2(189256)))

@@ -258,7 +258,7 @@ Public Class StaySelectionForm
                         sGuestInfo = Resources2.StringTable.GetString2(199012)
                         bAskToSave = zaldetiaMsgBox.Show(sGuestInfo, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
                         If bAskToSave <> vbNo Then
-                            oLstStay.ProcessRecords(Hosting.MyServices.Forms.ReservationForm.CuOrGpID, iRateID, iPartySize)
+                            oLstStay.ProcessRecords(Hosting.MyServices.Forms.ReservationForm.GetText3(), iRateID, iPartySize)
                         End If
                     End If
                     miQPartySize = iPartySize
@@ -323,7 +323,7 @@ Public Class StaySelectionForm
                 Hosting.MyServices.Forms.ReservationForm.EnableRateEvents(True)
                 mbGuestSelected = True
                 ' The audit receives the period total, not the per-night rate.
-                moResv.WriteAuditLog(nRate, iPartyLevelID, Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
+                moResv.WriteAuditLog(nRate, iPartyLevelID, Hosting.MyServices.Forms.ReservationForm.GetText3())
             End If
             ' This block runs whether or not the rate copy was accepted.
             If AppState.IsCloudEnabled Then
@@ -332,26 +332,26 @@ Public Class StaySelectionForm
                     sGuestInfo = Resources2.StringTable.GetString2(199052)
                     bAskToSave = zaldetiaMsgBox.Show(sGuestInfo, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
                     If bAskToSave <> vbNo Then
-                        oLstStay.RemoveRecord(Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
-                        oLstStay.SendNotice(Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
-                        oLstStay.SaveRecord(Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
+                        oLstStay.RemoveRecord(Hosting.MyServices.Forms.ReservationForm.GetText3())
+                        oLstStay.SendNotice(Hosting.MyServices.Forms.ReservationForm.GetText3())
+                        oLstStay.SaveRecord(Hosting.MyServices.Forms.ReservationForm.GetText3())
 
                         ' Log type 1 uses the guest's column 24 stay when no history id was
                         ' chosen, or else the booking's stay id. Type 2 uses the reservation's
                         ' rate id.
                         If iStayID <= 0 And iRateID <= 0 Then
-                            oLstStay.WriteLogEntry(1, dgList.Item(24, idx).Value, Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
-                            oLstStay.SyncItems(dgList.Item(24, idx).Value, Hosting.MyServices.Forms.ReservationForm.CuOrGpID, 1)
-                            oLstStay.WriteStatusLog(1, Val(dgList.Item(24, idx).Value), Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
+                            oLstStay.WriteLogEntry(1, dgList.Item(24, idx).Value, Hosting.MyServices.Forms.ReservationForm.GetText3())
+                            oLstStay.SyncItems(dgList.Item(24, idx).Value, Hosting.MyServices.Forms.ReservationForm.GetText3(), 1)
+                            oLstStay.WriteStatusLog(1, Val(dgList.Item(24, idx).Value), Hosting.MyServices.Forms.ReservationForm.GetText3())
                         Else
                             If Not bNoStay Then
-                                oLstStay.WriteLogEntry(1, iStayID, Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
-                                oLstStay.SyncItems(iStayID, Hosting.MyServices.Forms.ReservationForm.CuOrGpID, 1)
-                                oLstStay.WriteStatusLog(1, iStayID, Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
+                                oLstStay.WriteLogEntry(1, iStayID, Hosting.MyServices.Forms.ReservationForm.GetText3())
+                                oLstStay.SyncItems(iStayID, Hosting.MyServices.Forms.ReservationForm.GetText3(), 1)
+                                oLstStay.WriteStatusLog(1, iStayID, Hosting.MyServices.Forms.ReservationForm.GetText3())
                             Else
-                                oLstStay.WriteLogEntry(2, iRateID, Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
-                                oLstStay.SyncItems(iRateID, Hosting.MyServices.Forms.ReservationForm.CuOrGpID, 2)
-                                oLstStay.WriteStatusLog(2, iRateID, Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
+                                oLstStay.WriteLogEntry(2, iRateID, Hosting.MyServices.Forms.ReservationForm.GetText3())
+                                oLstStay.SyncItems(iRateID, Hosting.MyServices.Forms.ReservationForm.GetText3(), 2)
+                                oLstStay.WriteStatusLog(2, iRateID, Hosting.MyServices.Forms.ReservationForm.GetText3())
                             End If
                         End If
 
@@ -359,7 +359,7 @@ Public Class StaySelectionForm
                         dicSearch.Clear()
                         ' miID is the iSelectIdx passed to OpenStayPicker, which defaults to -1.
                         dicSearch.Add(Resources2.StringTable.GetString2(199060), miID)
-                        dicSearch.Add(Resources2.StringTable.GetString2(199064), Hosting.MyServices.Forms.ReservationForm.CuOrGpID)
+                        dicSearch.Add(Resources2.StringTable.GetString2(199064), Hosting.MyServices.Forms.ReservationForm.GetText3())
 
                         DatabaseModule.ExecuteNonQueryWithParameters(sPriceInfo, dicSearch)
                     End If

@@ -174,18 +174,18 @@ Partial Public Class SummaryReportForm
                 .Format = DateTimePickerFormat.Custom
                 .CustomFormat = AppState.dateFormat
 
-                ' Only the upper end is clamped. A date after AppState.reportDate is replaced by
+                ' Only the upper end is clamped. A date after AppState.ReferenceDate is replaced by
                 ' it before MaxDate is applied.
-                If Me._reportDate.Date > AppState.reportDate.Date Then
-                    .Value = AppState.reportDate.Date
+                If Me._reportDate.Date > AppState.ReferenceDate.Date Then
+                    .Value = AppState.ReferenceDate.Date
                 Else
                     .Value = Me._reportDate
                 End If
 
-                .MaxDate = AppState.reportDate
+                .MaxDate = AppState.ReferenceDate
                 .MinDate = AppState.LastClosedDate
 
-                .CalendarTodayDate = AppState.reportDate
+                .CalendarTodayDate = AppState.ReferenceDate
 
             End With
 
@@ -527,7 +527,7 @@ Partial Public Class SummaryReportForm
                 .Parameters.Clear()
                 ' The shared connection is neither opened nor closed here, so it must already be
                 ' open. Closing the reader in Finally frees the connection for the next command.
-                .Connection = AppState.connection
+                .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .CommandText = sqlStr
                 For Each key In dicParameter.Keys

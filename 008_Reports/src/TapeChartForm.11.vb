@@ -60,20 +60,20 @@ Partial Public Class TapeChartForm
 44:             ls_PreviousTabName = tabFloor.SelectedPage.Text
 45:             lcUnitList = New Collection
 46:             Call LoadDistinctEntries(lcUnitList)
-47:             If _chartRenderer.GetSetting(StringTable.GetString2(176044)) = 1 Then
+47:             If _chartRenderer.GetSchemaValue(StringTable.GetString2(176044)) = 1 Then
 48:                 Call AppState.LoadAnoCollection()
 49:             End If
-50:             If _chartRenderer.GetSetting(StringTable.GetString2(176048)) = 1 Then
+50:             If _chartRenderer.GetSchemaValue(StringTable.GetString2(176048)) = 1 Then
 51:                 Call AppState.LoadAnpCollection()
 52:             End If
-53:             If _chartRenderer.GetSetting(StringTable.GetString2(176052)) = 1 Then
+53:             If _chartRenderer.GetSchemaValue(StringTable.GetString2(176052)) = 1 Then
 54:                 Call AppState.LoadApnCollection()
 55:             End If
-56:             If _chartRenderer.GetSetting(StringTable.GetString2(176056)) = 1 Then
+56:             If _chartRenderer.GetSchemaValue(StringTable.GetString2(176056)) = 1 Then
 57:                 Call AppState.LoadApmCollection()
 58:             End If
-59:             li_BackColorText = CShort(_chartRenderer.GetSetting(StringTable.GetString2(176060)))
-60:             li_BackColor = CShort(_chartRenderer.GetSetting(StringTable.GetString2(176064)))
+59:             li_BackColorText = CShort(_chartRenderer.GetSchemaValue(StringTable.GetString2(176060)))
+60:             li_BackColor = CShort(_chartRenderer.GetSchemaValue(StringTable.GetString2(176064)))
 61:             Call LoadBuildingFloors()
 62:             If _isReady Then
 63:                 _pendingChanges = New Collection
@@ -87,7 +87,7 @@ Partial Public Class TapeChartForm
 71:                     .CommandType = CommandType.Text
 72:                     .Connection = AppState.DbConnection
 73:                     .CommandText = ls_SqlStatement
-74:                     .Parameters.AddWithValue(StringTable.GetString2(176112), AppState.PropertyCode)
+74:                     .Parameters.AddWithValue(StringTable.GetString2(176112), AppState.BranchName)
 75:                     .Parameters.AddWithValue(StringTable.GetString2(176116), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
 76:                     lcReader = .ExecuteReader
 77:                 End With
@@ -185,7 +185,7 @@ Partial Public Class TapeChartForm
 169:                    .CommandText = ls_SqlStatement
 170:                    .CommandType = CommandType.Text
 171:                    .Parameters.Clear()
-172:                    .Parameters.AddWithValue(StringTable.GetString2(176308), AppState.PropertyCode)
+172:                    .Parameters.AddWithValue(StringTable.GetString2(176308), AppState.BranchName)
 173:                    .Parameters.AddWithValue(StringTable.GetString2(176312), li_BldgId)
 174:                    lcReader = .ExecuteReader
 175:                End With
@@ -253,7 +253,7 @@ Partial Public Class TapeChartForm
 237:                lcPaymentDataAdapter.SelectCommand = New SqlCommand(ls_SqlStatement, AppState.DbConnection)
 238:                With lcPaymentDataAdapter.SelectCommand.Parameters
 239:                    .Clear()
-240:                    .AddWithValue(StringTable.GetString2(176456), AppState.PropertyCode)
+240:                    .AddWithValue(StringTable.GetString2(176456), AppState.BranchName)
 241:                    .AddWithValue(StringTable.GetString2(176460), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
 242:                    .AddWithValue(StringTable.GetString2(176464), li_BldgId)
 243:                End With
@@ -299,7 +299,7 @@ Partial Public Class TapeChartForm
 283:            lcPaymentDataAdapter.SelectCommand = New SqlCommand(ls_SqlStatement, AppState.DbConnection)
 284:            With lcPaymentDataAdapter.SelectCommand.Parameters
 285:                .Clear()
-286:                .AddWithValue(StringTable.GetString2(176500), AppState.PropertyCode)
+286:                .AddWithValue(StringTable.GetString2(176500), AppState.BranchName)
 287:                .AddWithValue(StringTable.GetString2(176504), li_BldgId)
 288:            End With
 289:            lcPaymentDataAdapter.Fill(ldts_FrameInfo)
@@ -338,7 +338,7 @@ Partial Public Class TapeChartForm
 322:            lcPaymentDataAdapter.SelectCommand = New SqlCommand(ls_SqlStatement, AppState.DbConnection)
 323:            With lcPaymentDataAdapter.SelectCommand.Parameters
 324:                .Clear()
-325:                .AddWithValue(StringTable.GetString2(176548), AppState.PropertyCode)
+325:                .AddWithValue(StringTable.GetString2(176548), AppState.BranchName)
 326:                .AddWithValue(StringTable.GetString2(176552), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
 327:            End With
 328:            lcPaymentDataAdapter.Fill(ldts_UnitInfo)
@@ -391,67 +391,67 @@ Partial Public Class TapeChartForm
 375:                        .BackgroundImage = Nothing
 376:                    End If
 377:                    If Val(tabFloor.SelectedPage.Tag) > 0 Then
-378:                        If _chartRenderer.GetSetting(StringTable.GetString2(176708)) = 1 Then
+378:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176708)) = 1 Then
 379:                            If AppState.OpenItems.Contains(lrw_Reader(StringTable.GetString2(176712))) Then
 380:                                .Image = _iconBitmap03
 381:                                .ImageAlign = ContentAlignment.BottomLeft
 382:                            End If
 383:                        End If
-384:                        If _chartRenderer.GetSetting(StringTable.GetString2(176716)) = 1 Then
+384:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176716)) = 1 Then
 385:                            If AppState.CompletedItems.Contains(lrw_Reader(StringTable.GetString2(176720))) Then
 386:                                .Image = _iconBitmap04
 387:                                .ImageAlign = ContentAlignment.BottomLeft
 388:                            End If
 389:                        End If
-390:                        If _chartRenderer.GetSetting(StringTable.GetString2(176724)) = 1 Then
+390:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176724)) = 1 Then
 391:                            If AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176728))) Then
 392:                                .Image = _iconBitmap05
 393:                                .ImageAlign = ContentAlignment.BottomLeft
 394:                            End If
 395:                        End If
-396:                        If _chartRenderer.GetSetting(StringTable.GetString2(176732)) = 1 Then
+396:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176732)) = 1 Then
 397:                            If AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176736))) Then
 398:                                .Image = _iconBitmap06
 399:                                .ImageAlign = ContentAlignment.BottomLeft
 400:                            End If
 401:                        End If
-402:                        If _chartRenderer.GetSetting(StringTable.GetString2(176740)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176744)) = 1 Then
+402:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176740)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176744)) = 1 Then
 403:                            If AppState.OpenItems.Contains(lrw_Reader(StringTable.GetString2(176748))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176752))) Then
 404:                                .Image = _iconBitmap07
 405:                                .ImageAlign = ContentAlignment.BottomLeft
 406:                            End If
 407:                        End If
-408:                        If _chartRenderer.GetSetting(StringTable.GetString2(176756)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176760)) = 1 Then
+408:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176756)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176760)) = 1 Then
 409:                            If AppState.CompletedItems.Contains(lrw_Reader(StringTable.GetString2(176764))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176768))) Then
 410:                                .Image = _iconBitmap09
 411:                                .ImageAlign = ContentAlignment.BottomLeft
 412:                            End If
 413:                        End If
-414:                        If _chartRenderer.GetSetting(StringTable.GetString2(176772)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176776)) = 1 Then
+414:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176772)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176776)) = 1 Then
 415:                            If AppState.OpenItems.Contains(lrw_Reader(StringTable.GetString2(176780))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176784))) Then
 416:                                .Image = _iconBitmap08
 417:                                .ImageAlign = ContentAlignment.BottomLeft
 418:                            End If
 419:                        End If
-420:                        If _chartRenderer.GetSetting(StringTable.GetString2(176788)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176792)) = 1 Then
+420:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176788)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176792)) = 1 Then
 421:                            If AppState.CompletedItems.Contains(lrw_Reader(StringTable.GetString2(176796))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176800))) Then
 422:                                .Image = _iconBitmap10
 423:                                .ImageAlign = ContentAlignment.BottomLeft
 424:                            End If
 425:                        End If
-426:                        If _chartRenderer.GetSetting(StringTable.GetString2(176804)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176808)) = 1 Then
+426:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176804)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176808)) = 1 Then
 427:                            If AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176812))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176816))) Then
 428:                                .Image = _iconBitmap11
 429:                                .ImageAlign = ContentAlignment.BottomLeft
 430:                            End If
 431:                        End If
-432:                        If _chartRenderer.GetSetting(StringTable.GetString2(176820)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176824)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176828)) = 1 Then
+432:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176820)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176824)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176828)) = 1 Then
 433:                            If AppState.OpenItems.Contains(lrw_Reader(StringTable.GetString2(176832))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176836))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176840))) Then
 434:                                .Image = _iconBitmap12
 435:                                .ImageAlign = ContentAlignment.BottomLeft
 436:                            End If
 437:                        End If
-438:                        If _chartRenderer.GetSetting(StringTable.GetString2(176844)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176848)) = 1 And _chartRenderer.GetSetting(StringTable.GetString2(176852)) = 1 Then
+438:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176844)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176848)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176852)) = 1 Then
 439:                            If AppState.CompletedItems.Contains(lrw_Reader(StringTable.GetString2(176856))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176860))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176864))) Then
 440:                                .Image = _iconBitmap13
 441:                                .ImageAlign = ContentAlignment.BottomLeft
@@ -537,7 +537,7 @@ Partial Public Class TapeChartForm
 521:            lcPaymentDataAdapter.SelectCommand = New SqlCommand(ls_SqlStatement, AppState.DbConnection)
 522:            With lcPaymentDataAdapter.SelectCommand.Parameters
 523:                .Clear()
-524:                .AddWithValue(StringTable.GetString2(176952), AppState.PropertyCode)
+524:                .AddWithValue(StringTable.GetString2(176952), AppState.BranchName)
 525:                .AddWithValue(StringTable.GetString2(176956), li_BldgId)
 526:                .AddWithValue(StringTable.GetString2(176960), li_FloorId)
 527:            End With
@@ -576,9 +576,9 @@ Partial Public Class TapeChartForm
 560:            Next
 561:            ldts_FrameInfo = Nothing
 562:        Catch ex As SqlException
-563:            Call AppState.HandleError(_errorPrefix & StringTable.GetString2(177048) & CStr(Erl()), ex.Message, ls_SqlStatement & StringTable.GetString2(177052) & AppState.PropertyCode & StringTable.GetString2(177056) & CStr(li_BldgId) & StringTable.GetString2(177060) & CStr(li_FloorId))
+563:            Call AppState.HandleError(_errorPrefix & StringTable.GetString2(177048) & CStr(Erl()), ex.Message, ls_SqlStatement & StringTable.GetString2(177052) & AppState.BranchName & StringTable.GetString2(177056) & CStr(li_BldgId) & StringTable.GetString2(177060) & CStr(li_FloorId))
 564:        Catch ex As Exception
-565:            Call AppState.HandleError(_errorPrefix & StringTable.GetString2(177064) & CStr(Erl()), ex.Message, ls_SqlStatement & StringTable.GetString2(177068) & AppState.PropertyCode & StringTable.GetString2(177072) & CStr(li_BldgId) & StringTable.GetString2(177076) & CStr(li_FloorId))
+565:            Call AppState.HandleError(_errorPrefix & StringTable.GetString2(177064) & CStr(Erl()), ex.Message, ls_SqlStatement & StringTable.GetString2(177068) & AppState.BranchName & StringTable.GetString2(177072) & CStr(li_BldgId) & StringTable.GetString2(177076) & CStr(li_FloorId))
 566:        Finally
 567:            lcButton2Draw = Nothing
 568:            lcButton = Nothing

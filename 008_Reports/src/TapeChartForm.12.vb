@@ -196,7 +196,7 @@ Partial Public Class TapeChartForm
                 ' The grid is found by its control name, which must equal the page's Tag.
                 dgv = DirectCast(tabFloor.SelectedPage.Controls(tabFloor.SelectedPage.Tag.ToString), KryptonDataGridView)
                 dgv.Visible = True
-                _chartRenderer.fpz(CInt(tsBuilding.Tag), CInt(tabFloor.SelectedPage.Tag), dgv, _status)
+                _chartRenderer.LoadUnitGrid(CInt(tsBuilding.Tag), CInt(tabFloor.SelectedPage.Tag), dgv, _status)
                 With dgv
                     .BringToFront()
                     .StateCommon.Background.Color1 = Color.White
@@ -208,7 +208,7 @@ Partial Public Class TapeChartForm
                         .StyleRow = GridStyle.List
                     End With
                     selectedFontStyle = CType(AppState.IconSize, FontStyle)
-                    .DefaultCellStyle.Font = New Font(AppState.aali, AppState.IconIndex, selectedFontStyle)
+                    .DefaultCellStyle.Font = New Font(AppState.IconName, AppState.IconIndex, selectedFontStyle)
 
                     ' Rows are made taller only from font size 15 upward, to the font height
                     ' plus 5 pixels.
@@ -238,7 +238,7 @@ Partial Public Class TapeChartForm
                     If CInt(DirectCast(tabFloor.SelectedPage, KryptonPage).Tag) = -1 Then
                         .Columns(3).Visible = True
                         .Columns(3).HeaderText = Localizer.bbev(720, Resources2.StringTable.GetString2(177220))
-                        .Columns(3).HeaderCell.Style.Font = New Font(AppState.aali, AppState.IconIndex, selectedFontStyle)
+                        .Columns(3).HeaderCell.Style.Font = New Font(AppState.IconName, AppState.IconIndex, selectedFontStyle)
                         ' The flag is raised only around this width assignment, in the same
                         ' way as in the width loop further down.
                         _isHighlighted = True
@@ -252,7 +252,7 @@ Partial Public Class TapeChartForm
                     For Each key In dicTemp.Keys
                         If dicTemp(key) = 1 Then
                             .Columns(key).Visible = True
-                            .Columns(key).HeaderCell.Style.Font = New Font(AppState.aali, AppState.IconIndex, selectedFontStyle)
+                            .Columns(key).HeaderCell.Style.Font = New Font(AppState.IconName, AppState.IconIndex, selectedFontStyle)
                         Else
                             .Columns(key).Visible = False
                         End If
@@ -322,7 +322,7 @@ Partial Public Class TapeChartForm
                     For ctr = 0 To dgv.RowCount - 1
                         ' Rows whose status cell equals 2 are drawn struck out.
                         If Val(dgv.Rows(ctr).Cells(Resources2.StringTable.GetString2(177244)).Value) = 2 Then
-                            dgv.Rows(ctr).DefaultCellStyle.Font = New Font(AppState.aali, AppState.IconIndex, FontStyle.Strikeout)
+                            dgv.Rows(ctr).DefaultCellStyle.Font = New Font(AppState.IconName, AppState.IconIndex, FontStyle.Strikeout)
                         End If
                     Next
                     .Columns(0).HeaderText = ""
@@ -419,7 +419,7 @@ Partial Public Class TapeChartForm
                 _flexGrid = DirectCast(tabFloor.SelectedPage.Controls(Resources2.StringTable.GetString2(177372) & tabFloor.SelectedPage.Tag.ToString), FlexCell.Grid)
                 If IsNothing(_flexGrid) = False Then
                     With _flexGrid
-                        .DefaultFont = New Font(AppState.aall, AppState.StatusCount, CType(AppState.ProgressValue, FontStyle))
+                        .DefaultFont = New Font(AppState.StatusName, AppState.StatusCount, CType(AppState.ProgressValue, FontStyle))
                         .Visible = True
                         .BringToFront()
                     End With

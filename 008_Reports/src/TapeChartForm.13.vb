@@ -27,7 +27,7 @@ Partial Public Class TapeChartForm
     Private Sub BindHoverHandlers(ByVal e As Object)
         Try
             AddHandler TryCast(e, Control).Click, AddressOf ApplyFloorSelection
-            AddHandler TryCast(e, Control).MouseLeave, AddressOf OnLoadComplete
+            AddHandler TryCast(e, Control).MouseLeave, AddressOf HideToolTip
             AddHandler TryCast(e, Control).MouseHover, AddressOf ShowToolTip
             AddHandler TryCast(e, Control).MouseDown, AddressOf HandleUnitMouseDown
             AddHandler TryCast(e, Control).MouseMove, AddressOf MoveToolTip
@@ -60,7 +60,7 @@ Partial Public Class TapeChartForm
             ' menus and buttons above are already set by then, but lblBCRMessage keeps its
             ' previous state.
             If (AppState.IsCrsLicensed And AppSettings.FeatureFlags.Substring(3, 1) = "0") Then
-                lblBCRMessage.Text = (Messages.ML_BCRMsg)
+                lblBCRMessage.Text = (My.Resources.Messages.ML_BCRMsg)
                 lblBCRMessage.Visible = True
             Else
                 lblBCRMessage.Visible = False
@@ -81,7 +81,7 @@ Partial Public Class TapeChartForm
         Dim colorMap As New Dictionary(Of Integer, Integer)
         Try
 
-            Dim colorSettingKey = (Messages.ML_TapeChartLinkLabels)
+            Dim colorSettingKey = (My.Resources.Messages.ML_TapeChartLinkLabels)
 
             DatabaseModule.LoadIntDictionary(colorSettingKey, colorMap)
 
@@ -107,7 +107,7 @@ Partial Public Class TapeChartForm
             ' In tape-chart mode the whole caption is a link, so the link colours apply. In any
             ' other mode, LinkArea(0, 0) leaves no linked text, and the label is drawn with
             ' ForeColor instead, which is why only that branch sets ForeColor from the map.
-            If AppState.ConfigValue102 = TapeChartType.TapeChart Then
+            If AppState.ConfigValue102 = ELTETIX.Libraries.Enumerations.enUnitView.conTapeLayout Then
 
                 ' Len returns 0 for empty or Nothing text, so an empty label ends up with no link
                 ' area.

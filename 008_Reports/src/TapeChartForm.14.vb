@@ -39,7 +39,7 @@ Partial Public Class TapeChartForm
             Me.lblBlankArea.BorderSides = ToolStripStatusLabelBorderSides.None
 
             Select Case AppState.ConfigValue102
-                Case TapeChartDisplayModes.IndividualList
+                Case ELTETIX.Libraries.Enumerations.enUnitView.conUnitLayout
                     Me.tabFlashViewInventory.Visible = False
                     Me.tabFloor.Visible = False
                     Me.pnlLeft_TapeChart.Visible = False
@@ -65,7 +65,7 @@ Partial Public Class TapeChartForm
                     Me.kcmEmailListView.Visible = False
                     Me.kcmEmailTapChartView.Visible = False
 
-                Case TapeChartDisplayModes.List
+                Case ELTETIX.Libraries.Enumerations.enUnitView.conListView
                     Me.tabFlashViewInventory.Visible = False
                     Me.tabFloor.Visible = False
                     Me.pnlLeft_TapeChart.Visible = False
@@ -101,7 +101,7 @@ Partial Public Class TapeChartForm
                     Me.kcmEmailTapChartView.Visible = False
                     Me.kcmExportTapChartView.Visible = False
 
-                Case TapeChartDisplayModes.TapeChart
+                Case ELTETIX.Libraries.Enumerations.enUnitView.conTapeLayout
                     Me.tabFloor.Visible = False
                     Me.pnlLeft.Visible = False
                     Me.tabRateView.Visible = False
@@ -152,7 +152,7 @@ Partial Public Class TapeChartForm
                         Me.lblTrackBarValue.Text = CStr(Me.zaldetiaTrackBar1.Value) & Resources2.StringTable.GetString2(177436)
                     End If
 
-                Case TapeChartDisplayModes.FlashInventory
+                Case ELTETIX.Libraries.Enumerations.enUnitView.conFlashView
                     Me.tabFloor.Visible = False
                     Me.pnlLeft.Visible = False
                     Me.pnlLeft_TapeChart.Visible = False
@@ -213,7 +213,7 @@ Partial Public Class TapeChartForm
                         Me.btnEmailMeUnitTypeInventory.Visible = False
                         Me.btnEmailMeAvailabilitySummary.Visible = False
                     End If
-                Case TapeChartDisplayModes.RateView
+                Case ELTETIX.Libraries.Enumerations.enUnitView.conRateView
                     Me.tabFloor.Visible = False
                     Me.pnlLeft.Visible = False
                     Me.pnlLeft_TapeChart.Visible = False
@@ -242,7 +242,7 @@ Partial Public Class TapeChartForm
                     Me.kcmEmailListView.Visible = False
                     Me.kcmEmailTapChartView.Visible = False
 
-                Case TapeChartDisplayModes.BookingControlRule
+                Case ELTETIX.Libraries.Enumerations.enUnitView.conBookingControlRule
 
                     'Setting the min date and max date + original date changed BCR To Date
                     'Based on from date and config amount of days Per View
@@ -325,7 +325,7 @@ Partial Public Class TapeChartForm
             ' Only the tape chart mode uses pnlLeft_TapeChart. Every other mode, including flash,
             ' rate and rule views, gets pnlLeft here even though ApplyViewState hides it in those
             ' modes.
-            If AppState.ConfigValue102 <> TapeChartDisplayModes.TapeChart Then
+            If AppState.ConfigValue102 <> ELTETIX.Libraries.Enumerations.enUnitView.conTapeLayout Then
                 Me.pnlLeft.Visible = True
                 Me.pnlLeft_TapeChart.Visible = False
             Else

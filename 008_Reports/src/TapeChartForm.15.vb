@@ -18,7 +18,7 @@ Partial Public Class TapeChartForm
                 mnuBackUp.Enabled = False
                 btnZALDETIAHomePagel.Enabled = False
                 btnOnlineSupport.Enabled = False
-                btnZALDETIAFrontDeskUpdates.Enabled = False
+                btnRaltaVioUpdates.Enabled = False
             End If
             If AppState.ConfigValue05 = 0 And AppState.ConfigValue06 = 0 Then
                 KryptonContextMenuSeparator1.Visible = False
@@ -94,7 +94,7 @@ Partial Public Class TapeChartForm
             trDisplayDays.ContextMenuStrip = mnuDeleteDayAndTrans
 
             ' tree view of the days displayed
-            _chartRenderer.LoadDisplayedDays(trDisplayDays, IconTreeView)
+            _chartRenderer.LoadCategoryTree(trDisplayDays, IconTreeView)
 
             LoadBuildingMenus()
             AppState.LoadLookupTables2()
@@ -104,9 +104,9 @@ Partial Public Class TapeChartForm
 
             InitializeFlashLayout()
 
-            InitializeUnitsTapeChart()
+            BuildFlashUnitMenu()
 
-            UpdateNBoxStatus()
+            UpdatePanelVisibility()
 
             ' All four view items are cleared first, so a mode outside 1 to 4 leaves none checked.
             mnuUnitView.Checked = False
@@ -149,7 +149,7 @@ Partial Public Class TapeChartForm
             _isLoadingData = True
 
             RefreshFloorView()
-            LoadBuildingTapeChart()
+            LoadFloorGrid()
             LoadMenus()
 
             btnReservation.Enabled = AppState.ShowReservation
@@ -173,7 +173,7 @@ Partial Public Class TapeChartForm
 
             ' The lock state fed to the flash service comes from the same query result as the
             ' combo selection below, so the two stay in step.
-            _flashUnitService.SetLockState(CInt(IIf(bolIsLocked = False, LockState.Unlocked, LockState.Locked)))
+            _flashUnitService.DisplayMode = CInt(IIf(bolIsLocked = False, LockState.Unlocked, LockState.Locked))
 
             With cboSortByUnitAndUnitType
                 .Items.Add(MessageCatalog.GetText(1963, ResourceStrings.StringTable.GetString2(178116)) _
@@ -186,7 +186,7 @@ Partial Public Class TapeChartForm
 
             ApplyReportVisibility()
 
-            LoadFlashViewGrid()
+            ReloadFlashGrids(Me, EventArgs.Empty)
 
             tabFlashViewInventory.SelectedIndex = 0
 
@@ -270,11 +270,11 @@ Partial Public Class TapeChartForm
             End Select
 20:
         Catch ex As Exception
-21:         AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178128), ex.Message, ResourceStrings.StringTable.GetString2(178132) & CStr(Erl()) & GetErrorTrace())
+21:         AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178128), ex.Message, ResourceStrings.StringTable.GetString2(178132) & CStr(Erl()) & GetScreenStateInfo())
 22:         Return True
         End Try
 24:     Try
-25:         If _chartRenderer.GetActiveCellInfo(ActiveDay, nUnitId, nBuildingid) = True Then
+25:         If _chartRenderer.TryLoadUnitAmounts(ActiveDay, nUnitId, nBuildingid) = True Then
 26:             If AppState.IsPrinterReady = True Then
 27:                 If (AppState.ConfigValue102 = 2 Or AppState.ConfigValue102 = 3) And _groupId > 0 Then
 28:                     If nStartDate > 0 Or nUnitId > 0 Or nBuildingid > 0 Then

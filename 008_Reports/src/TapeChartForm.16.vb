@@ -10,9 +10,9 @@ Partial Public Class TapeChartForm
     ''' The reference is cleared in Finally whether ShowReport succeeds or throws.
     ''' </summary>
     Private Sub OnRunDailyTaskClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyOtherChargesColumnWiseReport1.Click
-        Dim i As MonthlyReportForm5
+        Dim i As ReportForm5
         Try
-            i = New MonthlyReportForm5
+            i = New ReportForm5
             i.ShowReport(0)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178332), ex.Message, "")
@@ -336,7 +336,7 @@ Partial Public Class TapeChartForm
 
 #Region " Days Code Block Start"
 
-    Private Sub OnMainFormActivated(ByVal e As Object, ByVal as1 As System.EventArgs)
+    Private Sub OnMainFormActivated(ByVal e As Object, ByVal as1 As System.EventArgs) Handles MyBase.Activated
         Try
             ' Only the ConfigValue11 = 0 case pulls past stay dates forward. The AS range then
             ' spans seven days, so a ReferenceDate on the 10th ends the range on the 17th.
@@ -385,7 +385,7 @@ Partial Public Class TapeChartForm
 
 #Region " Inserting History in Log on Form Closing Code Block Start"
 
-    Private Sub OnMainFormClosing(ByVal e As Object, ByVal as1 As System.Windows.Forms.FormClosingEventArgs)
+    Public Sub OnMainFormClosing(ByVal e As Object, ByVal as1 As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         Dim frmBackgroundPermitted As DialogResult
         Dim exeMessage As String = ""
@@ -405,7 +405,7 @@ Partial Public Class TapeChartForm
                 frmBackgroundPermitted = zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(178504), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
                 If frmBackgroundPermitted = DialogResult.Yes Then
 
-                    Call FrontDesk_BackGroundWorker(e, as1)
+                    Call OnStatusTimerTick(e, as1)
                 End If
             End If
             If AppState.IsTariffFormOpen Then
@@ -459,7 +459,7 @@ Partial Public Class TapeChartForm
 
 #Region " Showing class instance And Form Main Variable In Form Load Code Block Start"
 
-    Private Sub OnMainFormLoad(ByVal e As Object, ByVal as1 As System.EventArgs)
+    Private Sub OnMainFormLoad(ByVal e As Object, ByVal as1 As System.EventArgs) Handles MyBase.Load
         Dim CurrentCreationDate As Date = DateTime.Now
         Dim dbCompact As Integer = 0
         Dim bg As CrystalDecisions.CrystalReports.Engine.ReportDocument
@@ -526,9 +526,9 @@ Partial Public Class TapeChartForm
 
             If AppState.ConfigValue102 = 3 Or AppState.ConfigValue102 = 4 Or AppState.ConfigValue102 = 5 Or AppState.ConfigValue102 = 6 Then
                 Me.SuspendLayout()
-                ' An unparsable LastBusinessDateText throws here. That ends the load with
+                ' An unparsable BusinessDateText throws here. That ends the load with
                 ' _isInitialized still False.
-                AppState.LastBusinessDate = CDate(DateFormatting.FormatDate(AppState.LastBusinessDateText, True, True, True))
+                AppState.LastBusinessDate = CDate(DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True))
                 lblRaltaVioDateValue.Text = DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(AppState.LastBusinessDate.DayOfWeek) _
                             & Format(AppState.LastBusinessDate, ResourceStrings.StringTable.GetString2(178636))
                 lblSystemDateValue.Text = DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(CurrentCreationDate.DayOfWeek) _
@@ -594,7 +594,7 @@ Partial Public Class TapeChartForm
 
 #Region " Resize And Notification Handling Code Block Start"
 
-    Private Sub OnRefreshActivePageGrid(ByVal e As System.Object, ByVal as1 As System.EventArgs)
+    Private Sub OnRefreshActivePageGrid(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles MyBase.Resize
 
         ' _isInitialized turns True only at the end of a load with no exception. If load fails
         ' anywhere, this handler does nothing for the life of the form.
@@ -621,7 +621,7 @@ Partial Public Class TapeChartForm
 
             ElseIf AppState.ConfigValue102 = 4 Then
                 If tabFlashViewInventory.SelectedIndex = 1 Then
-                    _availabilityLoader.FillSummaryGrid(flxFlashASGrid)
+                    _availabilityLoader.SetupGrid(flxFlashASGrid)
 
                 End If
             ElseIf AppState.ConfigValue102 = 5 Then

@@ -239,7 +239,7 @@ Partial Public Class TapeChartForm
                             End If
                         End If
 
-                    Case Enumerations.gEnumUnitStatus.Occupied_Clean, Enumerations.gEnumUnitStatus.Occupied_Dirty
+                    Case Enumerations.gEnumUnitStatus.OccupiedClean, Enumerations.gEnumUnitStatus.OccupiedDirty
                         kcmUnitOperation.Visible = True
                         kcmUnitProperties.Visible = True
                         Dim FixedContent As String = ""

@@ -76,9 +76,9 @@ Partial Public Class TapeChartForm
                 If _flexGrid.Cell(0, _activeCol).Tag = "" Then Exit Sub
                 ' Row 0 of each date column holds that column's date in its Tag. It becomes the
                 ' global business date and its formatted text, which the queries below read
-                ' through ActiveDateText.
+                ' through BusinessDateText.
                 AppState.LastBusinessDate = CDate(DateFormatting.FormatDate(_flexGrid.Cell(0, _activeCol).Tag, True, True, True))
-                AppState.ActiveDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+                AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
             End If
 
             ' Column 1's Tag is the unit ID. Zero or less means the row has no unit, so a new
@@ -140,10 +140,10 @@ Partial Public Class TapeChartForm
                         zaldetiaMsgBox.Show(tMsg, AppState.AppTitle, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
-                    If DatabaseModule.QueryInt(Resources2.StringTable.GetString2(179320), Resources2.StringTable.GetString2(179324) & AppState.ActiveDateText & Resources2.StringTable.GetString2(179328) & CStr(_groupId) & "") = 0 Then
+                    If DatabaseModule.QueryInt(Resources2.StringTable.GetString2(179320), Resources2.StringTable.GetString2(179324) & AppState.BusinessDateText & Resources2.StringTable.GetString2(179328) & CStr(_groupId) & "") = 0 Then
                         tMsg = Localizer.GetText(1023, Resources2.StringTable.GetString2(179332))
                         tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179336), LCase(AppState.PrinterQueue))
-                        tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179340), DateFormatting.FormatDate(AppState.ActiveDateText, True, True, True))
+                        tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179340), DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True))
                         zaldetiaMsgBox.Show(tMsg, AppState.AppTitle, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
@@ -157,10 +157,10 @@ Partial Public Class TapeChartForm
                         zaldetiaMsgBox.Show(tMsg, AppState.AppTitle, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
-                    If DatabaseModule.QueryInt(Resources2.StringTable.GetString2(179368), Resources2.StringTable.GetString2(179372) & AppState.ActiveDateText & Resources2.StringTable.GetString2(179376) & CStr(ActiveDay) & "") = 0 Then
+                    If DatabaseModule.QueryInt(Resources2.StringTable.GetString2(179368), Resources2.StringTable.GetString2(179372) & AppState.BusinessDateText & Resources2.StringTable.GetString2(179376) & CStr(ActiveDay) & "") = 0 Then
                         tMsg = Localizer.GetText(1024, Resources2.StringTable.GetString2(179380))
                         tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179384), LCase(AppState.AppName))
-                        tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179388), DateFormatting.FormatDate(AppState.ActiveDateText, True, True, True))
+                        tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179388), DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True))
                         zaldetiaMsgBox.Show(tMsg, AppState.AppTitle, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
@@ -174,7 +174,7 @@ Partial Public Class TapeChartForm
                         ' For a group, the cell's own status is kept in _bookingStatus and tStatus
                         ' is replaced by the group status from the query. Val turns empty query
                         ' text into 0.
-                        tQry = Resources2.StringTable.GetString2(179392) & AppState.ActiveDateText & Resources2.StringTable.GetString2(179396) & CStr(_groupId) & Resources2.StringTable.GetString2(179400)
+                        tQry = Resources2.StringTable.GetString2(179392) & AppState.BusinessDateText & Resources2.StringTable.GetString2(179396) & CStr(_groupId) & Resources2.StringTable.GetString2(179400)
                         _bookingStatus = tStatus
                         tStatus = CInt(Val(DatabaseModule.QueryString(tQry)))
                     End If
@@ -198,7 +198,7 @@ Partial Public Class TapeChartForm
                     End If
                     If UBound(tParts, 1) >= 3 Then
                         If tParts(5) = False Then
-                            tDateStr = AppState.ActiveDateText
+                            tDateStr = AppState.BusinessDateText
                         End If
                     End If
                 End If
@@ -225,7 +225,7 @@ Partial Public Class TapeChartForm
                     End If
                 End If
                 If tStatus = 2 Or tStatus = 3 Then
-                    tDateStr = AppState.ActiveDateText
+                    tDateStr = AppState.BusinessDateText
                 End If
             ElseIf _groupId <= 0 Then
                 If DatabaseModule.QueryInt(Resources2.StringTable.GetString2(179428), Resources2.StringTable.GetString2(179432) & CStr(ActiveDay) & Resources2.StringTable.GetString2(179436) & CStr(Val(gEnumUnitStatus.OutOfService)) & Resources2.StringTable.GetString2(179440)) > 0 Then
@@ -248,7 +248,7 @@ Partial Public Class TapeChartForm
             If tStatus = 0 Then
                 _flexGrid.Tag = tUnitID
                 ApplyFloorSelection(_flexGrid, e)
-            ElseIf tStatus = 7 And Not Val(tDateStr) = Val(AppState.ActiveDateText) Or tStatus = 7 And Val(tDateStr) = Val(AppState.ActiveDateText) Then
+            ElseIf tStatus = 7 And Not Val(tDateStr) = Val(AppState.BusinessDateText) Or tStatus = 7 And Val(tDateStr) = Val(AppState.BusinessDateText) Then
                 AppState.ActiveRequestCount = 3
                 Me.SetPageSize(CInt(tParts(2)))
                 Hosting.MyServices.Forms.GetGroupPanel().SetSelectedUnit(tUnitID)
@@ -377,7 +377,7 @@ Partial Public Class TapeChartForm
             If _activeRow >= 2 And _activeCol >= 4 Then
                 If _flexGrid.Cell(0, _activeCol).Tag = "" Then Exit Sub
                 AppState.LastBusinessDate = CDate(DateFormatting.FormatDate(_flexGrid.Cell(0, _activeCol).Tag, True, True, True))
-                AppState.ActiveDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+                AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
             End If
             tDate = AppState.LastBusinessDate
             ' Bounds are not recomputed when the active column is _flashViewEndDay.
@@ -399,7 +399,7 @@ Partial Public Class TapeChartForm
                 lnkOtherCharges.Enabled = SalesHelpers.ValidateAccessDate()
             End If
             If btnLock.Checked = ButtonCheckState.Unchecked Then
-                ShowLockedCellInfo(sender, e)
+                ShowToolTip(sender, e)
             End If
 
         Catch ex As Exception

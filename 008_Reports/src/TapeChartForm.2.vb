@@ -43,11 +43,10 @@ Partial Public Class TapeChartForm
     ''' <summary>
     ''' Field initializers run in declaration order, so _exportFolder must stay declared above
     ''' this line. The format is the trimmed text before the first match of the separator: if
-    ''' the separator starts at position 6, Mid takes characters 1 to 5. The folder string must
-    ''' contain the separator, since otherwise InStr gives 0, Mid gets length -1 and
-    ''' construction throws.
+    ''' the separator starts at position 6, Mid takes characters 1 to 5. Without the separator
+    ''' InStr gives 0 and the format is empty.
     ''' </summary>
-    Private _exportFormat As String = Trim(Mid(_exportFolder, 1, InStr(_exportFolder, Resources2.StringTable.GetString2(170952), CompareMethod.Binary) - 1))
+    Private _exportFormat As String = Trim(Mid(_exportFolder, 1, Math.Max(0, InStr(_exportFolder, Resources2.StringTable.GetString2(170952), CompareMethod.Binary) - 1)))
 
     Private _isInitialized2 As Boolean = False
 

@@ -75,11 +75,11 @@ Partial Public Class TapeChartForm
 
             lnkOtherCharges.Enabled = SalesHelpers.ValidateAccessDate()
             ' Resetting the active cell makes the link handlers reject input until a new cell is
-            ' selected. Callers that set StatusUpdateReason before calling this method lose it
+            ' selected. Callers that set ReservationUnitTypes before calling this method lose it
             ' here, after rendering.
             _activeRow = 0
             _activeCol = 0
-            AppState.StatusUpdateReason = ""
+            AppState.ReservationUnitTypes = ""
 
             If ViewMode = 1 Then
                 StopFlicker()
@@ -127,7 +127,7 @@ Partial Public Class TapeChartForm
             ' The checks run in order and the first match wins. Statuses 0 and 6 pass every
             ' message check and then do nothing, without telling the user.
             If btnLock.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                message = MessageCatalog.LangFileText(1019, "To") + " " + AllRes.ResDescLong + " " + MessageCatalog.LangFileText(1020, "you are not allowed to make changes to") + " " + AllUnit.unitDescLong + " " + MessageCatalog.LangFileText(1953, "or call log inquiries when it is locked. If you need to make changes please unlock this LMRM.")
+                message = MessageCatalog.LangFileText(1019, "To") + " " + AppState.ContactState + " " + MessageCatalog.LangFileText(1020, "you are not allowed to make changes to") + " " + AppState.AppName + " " + MessageCatalog.LangFileText(1953, "or call log inquiries when it is locked. If you need to make changes please unlock this LMRM.")
                 message = Replace(message, "/r/n/r/n", LCase(AppState.MessageTokenOne))
                 zaldetiaMsgBox.Show(message, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ElseIf _bookingStatus = 1 Then
@@ -203,19 +203,19 @@ Partial Public Class TapeChartForm
                     End If
                     paymentForm = Nothing
                     _bookingService.RunStatement(_fieldValues(175))
-                    ' StatusUpdateReason is set before RefreshRates so that it is present while
+                    ' ReservationUnitTypes is set before RefreshRates so that it is present while
                     ' the grid renders. RefreshRates clears it after rendering.
                     If AppState.IsAutoNumber <> True Then
                         If reason = "" Then
-                            AppState.StatusUpdateReason = ActiveDay
-                        Else : AppState.StatusUpdateReason = reason
+                            AppState.ReservationUnitTypes = ActiveDay
+                        Else : AppState.ReservationUnitTypes = reason
                         End If
                         _flashUnitService.FilteredView(True) ' Call here so the setting of the record on save does not trigger the status screen to be displayed.
                         ' When the refresh completes, the active cell and _selectedCell are
                         ' cleared before LoadGuestBilling runs.
                         RefreshRates(sender, e)
                         _flashUnitService.FilteredView(False)
-                        AppState.StatusUpdateReason = ""
+                        AppState.ReservationUnitTypes = ""
                     End If
 
                     ' Billing reloads even when the grid refresh is skipped.
@@ -235,7 +235,7 @@ Partial Public Class TapeChartForm
         Try
             Dim chargesForm As OtherChargesForm
             If btnLock.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                message = MessageCatalog.LangFileText(1019, "To") + " " + AllRes.ResDescLong + " " + MessageCatalog.LangFileText(1020, "you are not allowed to make changes to") + " " + AllUnit.unitDescLong + " " + MessageCatalog.LangFileText(1983, "or call log inquiries when it is locked. If you need to make changes please unlock this LMRM.")
+                message = MessageCatalog.LangFileText(1019, "To") + " " + AppState.ContactState + " " + MessageCatalog.LangFileText(1020, "you are not allowed to make changes to") + " " + AppState.AppName + " " + MessageCatalog.LangFileText(1983, "or call log inquiries when it is locked. If you need to make changes please unlock this LMRM.")
                 message = Replace(message, "/r/n/r/n", LCase(AppState.MessageTokenOne))
                 zaldetiaMsgBox.Show(message, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ElseIf (_activeCol <= 1 Or _activeRow <= 1) Then
@@ -284,13 +284,13 @@ Partial Public Class TapeChartForm
                 _bookingService.DeleteByCode(_fieldValues(175))
                 If AppState.IsAutoNumber <> True Then
                     If reason = "" Then
-                        AppState.StatusUpdateReason = ActiveDay
-                    Else : AppState.StatusUpdateReason = reason
+                        AppState.ReservationUnitTypes = ActiveDay
+                    Else : AppState.ReservationUnitTypes = reason
                     End If
                     _flashUnitService.FilteredView(True) ' Call here so the setting of the record on save does not trigger the status screen to be displayed.
                     RefreshRates(sender, e)
                     _flashUnitService.FilteredView(False)
-                    AppState.StatusUpdateReason = ""
+                    AppState.ReservationUnitTypes = ""
                 End If
 
                 LoadGuestBilling()
@@ -308,7 +308,7 @@ Partial Public Class TapeChartForm
         Dim ex As Exception
         Try
             If btnLock.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
-                message = MessageCatalog.LangFileText(1019, "To") + " " + AllRes.ResDescLong + " " + MessageCatalog.LangFileText(1020, "you are not allowed to make changes to") + " " + AllUnit.unitDescLong + " " + MessageCatalog.LangFileText(1953, "when it is locked. If you need to make changes please unlock this LMRM.")
+                message = MessageCatalog.LangFileText(1019, "To") + " " + AppState.ContactState + " " + MessageCatalog.LangFileText(1020, "you are not allowed to make changes to") + " " + AppState.AppName + " " + MessageCatalog.LangFileText(1953, "when it is locked. If you need to make changes please unlock this LMRM.")
                 message = Replace(message, "/r/n/r/n", LCase(AppState.MessageTokenOne))
                 zaldetiaMsgBox.Show(message, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ElseIf (_activeCol <= 1 Or _activeRow <= 1) Then
@@ -361,13 +361,13 @@ Partial Public Class TapeChartForm
                     Me.Cursor = Cursors.WaitCursor
                     If AppState.IsAutoNumber <> True Then
                         If reason = "" Then
-                            AppState.StatusUpdateReason = ActiveDay
-                        Else : AppState.StatusUpdateReason = reason
+                            AppState.ReservationUnitTypes = ActiveDay
+                        Else : AppState.ReservationUnitTypes = reason
                         End If
                     End If
                     _flashUnitService.RenderGrid(_flexGrid, dtpStay.Value, _cellValues, _cellKeys, _availabilityTable, _gridSortField, chkShowRate.Checked, _activeRow, _activeCol)
                     Me.Cursor = Cursors.Default
-                    AppState.StatusUpdateReason = ""
+                    AppState.ReservationUnitTypes = ""
                     LoadGuestBilling()
                     _flashUnitService.FilteredView(False)
                 End If

@@ -69,25 +69,25 @@ Partial Public Class TapeChartForm
 
                     IsRefreshNeeded = False
                     My.Forms.UnitAllocationForm = Nothing
-                    ' Without auto numbering, EditPanelMessage carries the allocation outcome, or
+                    ' Without auto numbering, ReservationUnitTypes carries the allocation outcome, or
                     ' ActiveDay when the outcome is empty, while RefreshRates runs. It is cleared
                     ' straight after.
                     If Not AppState.IsAutoNumber Then
                         If strAlloutcome = "" Then
-                            AppState.EditPanelMessage = CStr(ActiveDay)
+                            AppState.ReservationUnitTypes = CStr(ActiveDay)
                         Else
-                            AppState.EditPanelMessage = strAlloutcome
+                            AppState.ReservationUnitTypes = strAlloutcome
                         End If
                         ' The unit-type label is enabled only for the duration of RefreshRates and
                         ' then disabled again.
-                        _flashUnitService.pblnEnableUnitTypeLab(True)
+                        _flashUnitService.FilteredView(True)
                         RefreshRates(sender, e)
-                        _flashUnitService.pblnEnableUnitTypeLab(False)
-                        AppState.EditPanelMessage = ""
+                        _flashUnitService.FilteredView(False)
+                        AppState.ReservationUnitTypes = ""
                     Else
-                        _flashUnitService.pblnEnableUnitTypeLab(True)
+                        _flashUnitService.FilteredView(True)
                         RefreshRates(sender, e)
-                        _flashUnitService.pblnEnableUnitTypeLab(False)
+                        _flashUnitService.FilteredView(False)
                     End If
                     LoadGuestBilling()
                     LoadFloorStatusCounts()
@@ -346,7 +346,7 @@ Partial Public Class TapeChartForm
 
                 ' The abbreviated day name is joined straight to the formatted date with no
                 ' separator.
-                lblZALDETIAFrontDeskDateValue.Text = Globalization.DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(AppState.LastBusinessDate.DayOfWeek) & Format(AppState.LastBusinessDate, "d MMM yyyy")
+                lblRaltaVioDateValue.Text = Globalization.DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(AppState.LastBusinessDate.DayOfWeek) & Format(AppState.LastBusinessDate, "d MMM yyyy")
 
                 headerGroup2Blue.ValuesSecondary.Heading = Globalization.DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(AppState.LastBusinessDate.DayOfWeek) & Format(AppState.LastBusinessDate, "d MMM yyyy")
 
@@ -491,7 +491,7 @@ Partial Public Class TapeChartForm
                 .MaxDate = AppState.LastBackupDate
             End With
 
-            _availabilityLoader.ecbFillComboBoxUnitType(cboFlashASUnitType)
+            _availabilityLoader.FillElementCombo(cboFlashASUnitType)
 
             ' This grid repeats the flash view settings, but with no fixed columns.
             With flxFlashASGrid

@@ -31,14 +31,14 @@ Partial Public Class TapeChartForm
             ' This shared business date is set before loading so that code reading AppState during
             ' the fill sees the new date.
             AppState.LastBusinessDate = dtpFlashUnitTypeInvDate.Value
-            AppState.LastBusinessDateText = DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True)
+            AppState.BusinessDateText = DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True)
 
 
             With flxFlashView
                 .BackColorFixed = AppState.BackColorPrimary
                 .BackColorFixedSel = AppState.BackColorSecondary
-                .GridColor = AppState.GridLineColor
-                .CellBorderColorFixed = AppState.FixedCellBorderColor
+                .GridColor = AppState.BorderColorPrimary
+                .CellBorderColorFixed = AppState.BorderColorSecondary
                 .AllowUserResizing = FlexCell.ResizeEnum.Rows
             End With
 
@@ -190,7 +190,7 @@ Partial Public Class TapeChartForm
 
                 If flxFlashView.Cell(0, _activeCol).Tag = "" Then Exit Sub
                 AppState.LastBusinessDate = DateFormatting.FormatDate(flxFlashView.Cell(0, _activeCol).Tag, True, True, True)
-                AppState.LastBusinessDateText = DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True)
+                AppState.BusinessDateText = DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True)
             End If
 
             ' Val gives 0 for non-numeric text, so empty or text cells are treated as having no
@@ -268,7 +268,7 @@ Partial Public Class TapeChartForm
             If hitCell.Col > 1 Then
 
                 AppState.LastBusinessDate = DateFormatting.FormatDate(flxFlashView.Cell(0, hitCell.Col).Tag, True, True, True)
-                AppState.LastBusinessDateText = DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True)
+                AppState.BusinessDateText = DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True)
             End If
 
 
@@ -286,7 +286,7 @@ Partial Public Class TapeChartForm
 
                 ' The last grid row is flagged so GetUnitCounts can treat it differently from unit
                 ' type rows.
-                counts = _availabilityLoader.GetUnitCounts(unitTypeId, selectedDate, IIf(hitCell.Row = flxFlashView.Rows - 1, True, False))
+                counts = _availabilityLoader.GetElementBalance(unitTypeId, selectedDate, IIf(hitCell.Row = flxFlashView.Rows - 1, True, False))
 
                 ' Keys 0 to 5 must all be present. A missing key makes the Dictionary indexer
                 ' throw, which is reported through the Catch.
@@ -300,7 +300,7 @@ Partial Public Class TapeChartForm
                 lblFlashTotalAvailableUnitValue.Text = counts(5)
 
                 'Update Extra Plan Rate textbox
-                Dim ratePlan As String = _availabilityLoader.GetRatePlanText(unitTypeId, selectedDate)
+                Dim ratePlan As String = _availabilityLoader.GetElementPrices(unitTypeId, selectedDate)
                 lblFlashUnitTypePlanValue.Text = flxFlashView.Cell(hitCell.Row, 0).Text
                 lblFlashUnitTypePlanValue.ForeColor = flxFlashView.Cell(hitCell.Row, 0).ForeColor
                 lblFlashUnitTypePlan.ForeColor = flxFlashView.Cell(hitCell.Row, 0).ForeColor
@@ -595,13 +595,13 @@ Partial Public Class TapeChartForm
 
                 Else
                     ' Date settings are reloaded first, so accruals and daily totals use the
-                    ' reloaded ReferenceDate. RefreshInventoryForDate gets the date captured
+                    ' reloaded ReferenceDate. TryRefreshInventoryDate gets the date captured
                     ' before the post.
                     AppState.LoadDateSettings()
                     AppState.CalculateAccruals(AppState.ReferenceDate)
                     RefreshFloorView()
                     AppState.RunDailyTotalsProcedure(AppState.ReferenceDate)
-                    RefreshInventoryForDate(dtSystemDate)
+                    TryRefreshInventoryDate(dtSystemDate)
 
                 End If
 

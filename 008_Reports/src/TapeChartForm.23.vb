@@ -23,8 +23,8 @@ Partial Public Class TapeChartForm
             With _flexGrid
                 .BackColorFixed = AppState.BackColorPrimary
                 .BackColorFixedSel = AppState.BackColorSecondary
-                .GridColor = AppState.GridLineColor
-                .CellBorderColorFixed = AppState.FixedCellBorderColor
+                .GridColor = AppState.BorderColorPrimary
+                .CellBorderColorFixed = AppState.BorderColorSecondary
             End With
 
             ' Building and floor tags must hold integers. A non-numeric tag throws and is reported

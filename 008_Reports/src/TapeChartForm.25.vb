@@ -139,7 +139,7 @@ Partial Public Class TapeChartForm
 
             ' Every call also rewrites the status bar date. UpdateUnitLabels calls this once for
             ' each row.
-            lblZALDETIAFrontDeskDateValue.Text = DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(CalculatedDate.DayOfWeek) & Format(CalculatedDate, Resources2.StringTable.GetString2(180808))
+            lblRaltaVioDateValue.Text = DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(CalculatedDate.DayOfWeek) & Format(CalculatedDate, Resources2.StringTable.GetString2(180808))
 
             ' The result is positive while valueTime is still in the future.
             timeSpent = DateDiff(DateInterval.Minute, CalculatedDate, valueTime)

@@ -59,14 +59,14 @@ Partial Public Class TapeChartForm
             ' multi-word tokens below.
             lblFlashUnitType.Text = Replace(lblFlashUnitType.Text, "Unit Type", AppState.AppName)
             lblFlashTotalUnit.Text = Replace(lblFlashTotalUnit.Text, "Total Unit", AppState.AppName)
-            lblFlashCheckInUnit.Text = AppState.ContactPhone & ST(ASISTMSG.gmiMsgUnit)
+            lblFlashCheckInUnit.Text = AppState.ContactPhone & MessageCatalog.ST(ASISTMSG.gmiMsgUnit)
             ' The text is built first and the token replaced afterwards, so "Unit" in the
             ' catalog message is also swapped for AppState.AppName. The reserved and booked
             ' labels below follow the same order.
             lblFlashCheckInUnit.Text = Replace(lblFlashCheckInUnit.Text, "Unit", AppState.AppName)
-            lblFlashReserveUnit.Text = AppState.ContactZip & ST(ASISTMSG.gmiMsgUnit)
+            lblFlashReserveUnit.Text = AppState.ContactZip & MessageCatalog.ST(ASISTMSG.gmiMsgUnit)
             lblFlashReserveUnit.Text = Replace(lblFlashReserveUnit.Text, "Unit", AppState.AppName)
-            lblFlashBookedUnit.Text = AppState.ContactCountry & ST(ASISTMSG.gmiMsgUnit)
+            lblFlashBookedUnit.Text = AppState.ContactCountry & MessageCatalog.ST(ASISTMSG.gmiMsgUnit)
             lblFlashBookedUnit.Text = Replace(lblFlashBookedUnit.Text, "Unit", AppState.AppName)
             lblFlashWebUploadUnit.Text = Replace(lblFlashWebUploadUnit.Text, "Unit", AppState.AppName)
 
@@ -112,18 +112,18 @@ Partial Public Class TapeChartForm
             mnuUnitsSoldReport.Text = Replace(mnuUnitsSoldReport.Text, "Unit", AppState.AppName)
             tbpRate.Text = Replace(tbpRate.Text, "Unit", AppState.AppName)
             tbpMicroUnitRate.Text = Replace(tbpMicroUnitRate.Text, "Room", AppState.PrinterQueue)
-            btnCancelledResReport.TextLine1 = ST(ASISTMSG.gmiMsgCancelledReservation)
-            btnCancelledResReport.TextLine2 = ST(ASISTMSG.gmiMsgListReport)
+            btnCancelledResReport.TextLine1 = MessageCatalog.ST(ASISTMSG.gmiMsgCancelledReservation)
+            btnCancelledResReport.TextLine2 = MessageCatalog.ST(ASISTMSG.gmiMsgListReport)
             mnuGuestStaySummaryReport.Text = Replace(mnuGuestStaySummaryReport.Text, "Guest", AppState.MessageTokenOne)
             mnuUnitHistoryReport.Text = Replace(mnuUnitHistoryReport.Text, "Unit", AppState.AppName)
             btnMultiUnitSelection.TextLine2 = Replace(btnMultiUnitSelection.TextLine2, "Unit", AppState.AppName)
             btnRevPARChart.TextLine1 = Replace(btnRevPARChart.TextLine1, "Unit", AppState.AppName)
             mnuPlanTypeReport.Text = Replace(mnuPlanTypeReport.Text, "Type", AppState.ContactEmail)
-            _minZoomStep = GridLoader.GetMPMSettings(AppState.ReferenceDate)
+            _minZoomStep = _chartRenderer.CalculateTotal(AppState.ReferenceDate)
 
             ' _minZoomStep must be read on the line above before it is appended to this
             ' caption.
-            btnUnPostingBooking.Text = ST(ASISTMSG.gmiMsgUnpostingBooking) & CStr(_minZoomStep) & ""
+            btnUnPostingBooking.Text = MessageCatalog.ST(ASISTMSG.gmiMsgUnpostingBooking) & CStr(_minZoomStep) & ""
             mnuMonthlyUnitSoldReport.Text = Replace(mnuMonthlyUnitSoldReport.Text, "Unit", AppState.AppName)
             mnuGuestComplementaryReport.Text = Replace(mnuGuestComplementaryReport.Text, "Guest", AppState.MessageTokenOne)
             mnuDailyUnitStatusReport.Text = Replace(mnuDailyUnitStatusReport.Text, "Unit", AppState.AppName)
@@ -132,7 +132,7 @@ Partial Public Class TapeChartForm
         Catch ex As Exception
             ' A failure stops the remaining captions, and those already replaced keep their
             ' new text.
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLoadLanguageCaptionsError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLoadLanguageCaptionsError), ex.Message, "")
         End Try
     End Sub
     ''' <summary>
@@ -154,7 +154,7 @@ Partial Public Class TapeChartForm
             _flashStep = 3
             RefreshFloorGrid(_flashStep)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLnklblOccupiedDirtyClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblOccupiedDirtyClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OnPeriodLink1Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblVacant.LinkClicked
@@ -164,7 +164,7 @@ Partial Public Class TapeChartForm
             _flashStep = 1
             RefreshFloorGrid(_flashStep)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLnklblVacantClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblVacantClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OnPeriodLink2Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCheckIn.LinkClicked
@@ -174,12 +174,12 @@ Partial Public Class TapeChartForm
             _flashStep = 2
             RefreshFloorGrid(_flashStep)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLnklblCheckInClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblCheckInClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OpenFirstReportForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTaxDetailReport.Click
-        frmTaxDetailReport.ShowDialog()
-        frmTaxDetailReport = Nothing
+        My.Forms.frmTaxDetailReport.ShowDialog()
+        My.Forms.frmTaxDetailReport = Nothing
     End Sub
     Private Sub OnPeriodLink4Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblDirty.LinkClicked
         Try
@@ -188,7 +188,7 @@ Partial Public Class TapeChartForm
             _flashStep = 4
             RefreshFloorGrid(_flashStep)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLnklblDirtyClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblDirtyClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OnPeriodLink6Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblBlocked.LinkClicked
@@ -198,7 +198,7 @@ Partial Public Class TapeChartForm
             _flashStep = 6
             RefreshFloorGrid(_flashStep)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLnklblBlockClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblBlockClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OnPeriodLink5Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCleaned.LinkClicked
@@ -208,7 +208,7 @@ Partial Public Class TapeChartForm
             _flashStep = 5
             RefreshFloorGrid(_flashStep)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLnklblCleanClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblCleanClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OnPeriodLink7Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblReserved.LinkClicked
@@ -218,7 +218,7 @@ Partial Public Class TapeChartForm
             _flashStep = 7
             RefreshFloorGrid(_flashStep)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgLnklblReserveClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblReserveClickError), ex.Message, "")
         End Try
     End Sub
     ''' <summary>
@@ -230,8 +230,8 @@ Partial Public Class TapeChartForm
             If AppState.ConfigValue102 = 3 Then
                 _flexGrid.BackColorFixed = AppState.BackColorPrimary
                 _flexGrid.BackColorFixedSel = AppState.BackColorSecondary
-                _flexGrid.GridColor = AppState.g_clrGridColor
-                _flexGrid.CellBorderColorFixed = AppState.g_clrFixCellBorderColor
+                _flexGrid.GridColor = AppState.BorderColorPrimary
+                _flexGrid.CellBorderColorFixed = AppState.BorderColorSecondary
                 Dim lngEndRow As Integer
                 lngEndRow = _availabilityTable.Rows.Count - 1
                 ' Colours column 0 from row 2 down. The end row comes from _availabilityTable,
@@ -243,22 +243,22 @@ Partial Public Class TapeChartForm
                 flxFlashView.BackColorFixed = AppState.BackColorPrimary
             End If
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgColorTableProfessionalColorsSegmentColorsChangedError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgColorTableProfessionalColorsSegmentColorsChangedError), ex.Message, "")
         End Try
 
     End Sub
     Private Sub OpenSecondReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyTaxExemptClaimReport1.Click
-        frmMonthlyTaxExemptClaim.ShowDialog()
-        frmMonthlyTaxExemptClaim = Nothing
+        My.Forms.frmMonthlyTaxExemptClaim.ShowDialog()
+        My.Forms.frmMonthlyTaxExemptClaim = Nothing
     End Sub
     Private Sub LaunchWorkflow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyTaxExemptReport1.Click
-        Dim objFrmReport As MonthlyReportForm5
+        Dim objFrmReport As ReportForm5
         Try
             ' A new report form is created on every click rather than reused.
-            objFrmReport = New MonthlyReportForm5
+            objFrmReport = New ReportForm5
             objFrmReport.ShowReport(2)
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgReportMonthlyTaxExemptReportClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportMonthlyTaxExemptReportClickError), ex.Message, "")
         Finally
             objFrmReport = Nothing
         End Try
@@ -271,84 +271,84 @@ Partial Public Class TapeChartForm
             ' LastBusinessDate is reset to the reference date on every sort change, before the
             ' grid reloads.
             AppState.LastBusinessDate = AppState.ReferenceDate
-            AppState.g_strAllUnitTypeState = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+            AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
             If cboSortByUnitAndUnitType.SelectedIndex = 0 Then
-                _flashUnitService.SortOrder = 0
+                _flashUnitService.DisplayMode = 0
                 LoadFloorGrid()
                 RefreshRates(sender, e)
             ElseIf cboSortByUnitAndUnitType.SelectedIndex = 1 Then
-                _flashUnitService.SortOrder = 1
+                _flashUnitService.DisplayMode = 1
                 LoadFloorGrid()
                 RefreshRates(sender, e)
             End If
             ' Runs only after the reload succeeds, because an exception in LoadFloorGrid or
             ' RefreshRates goes to the catch and skips it. It runs for any index, including -1
             ' with nothing selected, although only 0 and 1 reload the grid.
-            DatabaseModule.ExecuteCommand(ST(ASISTMSG.gmiMsgSort) & CStr(cboSortByUnitAndUnitType.SelectedIndex) & ST(ASISTMSG.gmiMsgHotel) & CStr(AppState.ClientModuleId) & "")
+            DatabaseModule.ExecuteCommand(MessageCatalog.ST(ASISTMSG.gmiMsgSort) & CStr(cboSortByUnitAndUnitType.SelectedIndex) & MessageCatalog.ST(ASISTMSG.gmiMsgHotel) & CStr(AppState.ClientModuleId) & "")
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgComboBoxSortByPropertiskySelectedIndexChanged), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgComboBoxSortByPropertiskySelectedIndexChanged), ex.Message, "")
         End Try
     End Sub
     Private Sub RunSelectedReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMonthlyHotelStatatisticsReport.Click
-        frmGuestReport.LoadGuestReport(False, AppState.LastBusinessDate, False)
-        frmGuestReport = Nothing
+        My.Forms.frmGuestReport.LoadGuestReport(False, AppState.LastBusinessDate, False)
+        My.Forms.frmGuestReport = Nothing
     End Sub
     Private Sub OpenThirdReportForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuYearlyMTDYTDReport.Click
-        frmReportScheduleType.ShowDialog()
-        frmReportScheduleType = Nothing
+        My.Forms.frmReportScheduleType.ShowDialog()
+        My.Forms.frmReportScheduleType = Nothing
     End Sub
     Private Sub OpenFourthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyRefundReport1.Click
         Try
-            frmMonthlyRefunds.ShowDialog()
+            My.Forms.frmMonthlyRefunds.ShowDialog()
             ' If ShowDialog throws, the reference is not cleared because the assignment is
             ' skipped, and the error goes to HandleError instead.
-            frmMonthlyRefunds = Nothing
+            My.Forms.frmMonthlyRefunds = Nothing
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgReportMonthlyRefundClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportMonthlyRefundClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OpenFifthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyCreditCardCollectionReport1.Click
         Try
-            frmDailyCollectionReport.ShowDialog()
-            frmDailyCollectionReport = Nothing
+            My.Forms.frmDailyCollectionReport.ShowDialog()
+            My.Forms.frmDailyCollectionReport = Nothing
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgReportDailyCreditCardCollectionClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportDailyCreditCardCollectionClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OpenSixthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelledResReport.Click
         Try
-            frmVoidBookingDetailReport.ShowDialog()
-            frmVoidBookingDetailReport = Nothing
+            My.Forms.frmVoidBookingDetailReport.ShowDialog()
+            My.Forms.frmVoidBookingDetailReport = Nothing
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgReportCancelledResaervationReportError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportCancelledResaervationReportError), ex.Message, "")
         End Try
     End Sub
     Private Sub OpenSeventhReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyCreditCardReport1.Click
-        frmMonthlyCreditCardReport.ShowDialog()
-        frmMonthlyCreditCardReport = Nothing
+        My.Forms.frmMonthlyCreditCardReport.ShowDialog()
+        My.Forms.frmMonthlyCreditCardReport = Nothing
     End Sub
     Private Sub OpenEighthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdultChildDetailReport.Click
         Try
-            frmAdultChildDetailReport.ShowDialog()
-            frmAdultChildDetailReport = Nothing
+            My.Forms.frmAdultChildDetailReport.ShowDialog()
+            My.Forms.frmAdultChildDetailReport = Nothing
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgReportAdultChildDetailReportError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportAdultChildDetailReportError), ex.Message, "")
         End Try
     End Sub
     Private Sub OpenNinthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthltBadDebtsReport.Click
         Try
-            frmBadDebtsReportBrowser.ShowDialog()
-            frmBadDebtsReportBrowser = Nothing
+            My.Forms.frmBadDebtsReportBrowser.ShowDialog()
+            My.Forms.frmBadDebtsReportBrowser = Nothing
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgReportBadDebtsReportClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportBadDebtsReportClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OpenTenthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyOtherChargeSummaryReport1.Click
         Try
-            frmOtherChargeSummaryReport.ShowDialog()
-            frmOtherChargeSummaryReport = Nothing
+            My.Forms.frmOtherChargeSummaryReport.ShowDialog()
+            My.Forms.frmOtherChargeSummaryReport = Nothing
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgReportDailyOtherChargeSummaryClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportDailyOtherChargeSummaryClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub ActivateUnitView(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUnitView.Click, mnuUnitView.Click
@@ -379,7 +379,7 @@ Partial Public Class TapeChartForm
                 RefreshFlashUnits(sender, e)
             End If
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgMnuUnitViewClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgMnuUnitViewClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub ActivateListView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnListView.Click, mnuListView.Click
@@ -399,7 +399,7 @@ Partial Public Class TapeChartForm
             ApplyViewState()
             LoadUnitGrid()
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgMnuListViewClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgMnuListViewClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub ActivateFlashView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFlashView.Click, mnuFlashVIew.Click
@@ -444,7 +444,7 @@ Partial Public Class TapeChartForm
                 LoadAvailabilitySummary(sender, e)
             End If
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ST(ASISTMSG.gmiMsgMnuFlashViewClickError), ex.Message, "")
+            AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgMnuFlashViewClickError), ex.Message, "")
         End Try
     End Sub
     Private Sub OnGridKeyDown2(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)

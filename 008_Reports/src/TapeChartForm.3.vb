@@ -155,7 +155,7 @@ Partial Public Class TapeChartForm
                 sql = Resources2.StringTable.GetString2(174976) & sql & Resources2.StringTable.GetString2(174980)
             End If
 
-            parameters.Add(Resources2.StringTable.GetString2(174984), AppState.PropertyCode)
+            parameters.Add(Resources2.StringTable.GetString2(174984), AppState.BranchName)
 
             ' Val turns an empty or non-numeric result into 0 and reads only a leading number, so
             ' "12x" gives 12. CInt then rounds to even, so "3.5" gives 4 and "2.5" gives 2. A
@@ -191,7 +191,7 @@ Partial Public Class TapeChartForm
                 sql = Resources2.StringTable.GetString2(175004) & sql & Resources2.StringTable.GetString2(175008)
             End If
 
-            parameters.Add(Resources2.StringTable.GetString2(175012), AppState.PropertyCode)
+            parameters.Add(Resources2.StringTable.GetString2(175012), AppState.BranchName)
             ' The id is bound as its string form, since the parameter dictionary holds only
             ' strings.
             parameters.Add(Resources2.StringTable.GetString2(175016), CStr(id))

@@ -425,7 +425,7 @@ Partial Public Class TapeChartForm
     End Sub
 
     Private Sub ApplyDisplayOption(ByVal sender As Object, ByVal e As System.EventArgs) _
-            Handles btnZALDETIAFrontDeskUpdates.Click
+            Handles btnRaltaVioUpdates.Click
         If AppSettings.ShowParameters = True Then
             Exit Sub
         End If
@@ -534,10 +534,10 @@ Partial Public Class TapeChartForm
     Private Sub LaunchTaskRunner(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuMonthlyTaxDetailReport.Click
 
-        Dim report As MonthlyReportForm5
+        Dim report As ReportForm5
 
         Try
-            report = New MonthlyReportForm5
+            report = New ReportForm5
             report.ShowReport(1)
 
         Catch ex As System.Exception

@@ -132,7 +132,7 @@ Partial Public Class TapeChartForm
 
 					' All parts of this test are evaluated, because it uses And rather than
 					' AndAlso. Column 2 holds the key looked up in the three lists below.
-					If CurDGridView.Item(2, iRowindex).Value.ToString <> "" And (AppState.IsContactActive Or AppState.CanViewCurrent Or AppState.IsCodeVisible) And iTemp > 0 Then
+					If CurDGridView.Item(2, iRowindex).Value.ToString <> "" And (AppState.IsContactActive Or AppState.IsPartnerActive Or AppState.IsCodeVisible) And iTemp > 0 Then
 
 						' Each list is optional. When a list is Nothing, its icon keeps the
 						' default set at the start of the row.

@@ -73,7 +73,7 @@ Partial Public Class TapeChartForm
                 .Connection = AppState.DbConnection
             End With
             booked = CInt(s.ExecuteScalar())
-            If (AppState.IsContactActive Or AppState.IsGroupActive Or AppState.IsCodeVisible) And booked > 0 Then
+            If (AppState.IsContactActive Or AppState.IsPartnerActive Or AppState.IsCodeVisible) And booked > 0 Then
                 l = l + StringTable.GetString2(183788) + footerColor + StringTable.GetString2(183792)
             Else
                 l = l + StringTable.GetString2(183796)
@@ -120,7 +120,7 @@ Partial Public Class TapeChartForm
             Next
 
             l = l + StringTable.GetString2(183924)
-            If (AppState.IsContactActive Or AppState.IsGroupActive Or AppState.IsCodeVisible) And booked > 0 Then
+            If (AppState.IsContactActive Or AppState.IsPartnerActive Or AppState.IsCodeVisible) And booked > 0 Then
 
                 l = l + StringTable.GetString2(183928)
                 For i1 = 0 To k.Rows.Count - 2

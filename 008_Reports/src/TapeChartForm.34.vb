@@ -215,7 +215,7 @@ Partial Public Class TapeChartForm
                     If chkCurrentStatusInventory.Checked = False Or compDate = AppState.ReferenceDate Then
 
                         ' The last argument is True only for the grid's final row.
-                        dictinonDateBookAndOverDue = _availabilityLoader.GetDailyCounts(colIdx, compDate, IIf(newCell.Row = flxFlashView.Rows - 1, True, False))
+                        dictinonDateBookAndOverDue = _availabilityLoader.GetElementBalance(colIdx, compDate, IIf(newCell.Row = flxFlashView.Rows - 1, True, False))
 
                         ' Keys 0–5 must all be present. A missing key throws KeyNotFoundException,
                         ' which the catch below reports, and no tooltip is shown.

@@ -616,7 +616,7 @@ Partial Public Class TapeChartForm
             ' _minZoomStep holds the count of unposted bookings for ReferenceDate. It is recounted
             ' after the posting dialog closes so the button caption and the redrawn view show the
             ' new state.
-            _minZoomStep = _chartRenderer.GetUnPostedBooking(AppState.ReferenceDate)
+            _minZoomStep = _chartRenderer.CalculateTotal(AppState.ReferenceDate)
             Me.btnUnPostingBooking.Text = "Post/UnPost Bookings(" & CStr(_minZoomStep)
             RefreshByViewMode(sender, e)
         Catch ex As Exception

@@ -52,15 +52,15 @@ Partial Public Class TapeChartForm
 				' columns 0 and 1 are untouched.
 				.Range(2, 3, Me._flashGrid.Rows - 1, Me._flashGrid.Cols - 1).ClearAll()
 				.Range(2, 2, Me._flashGrid.Rows - 1, Me._flashGrid.Cols - 1).Locked = False
-				.BackColorFixed = AppState.BackColorPrimary : .BackColorFixedSel = AppState.BackColorSecondary : .GridColor = AppState.GridLineColor : .CellBorderColorFixed = AppState.CellBorderColor
+				.BackColorFixed = AppState.BackColorPrimary : .BackColorFixedSel = AppState.BackColorSecondary : .GridColor = AppState.BorderColorPrimary : .CellBorderColorFixed = AppState.BorderColorSecondary
 				.AllowUserResizing = CType(2, FlexCell.ResizeEnum)
 				.Tag = row		'Keep track of what type it is -- exact, minimum, etc
 			End With
 
 			' This overwrites the shared business date with the rule grid's from date. The status
-			' handlers build _cellValues keys and query parameters from LastBusinessDateText, so
+			' handlers build _cellValues keys and query parameters from BusinessDateText, so
 			' after this they work against the from date.
-			AppState.LastBusinessDate = Me.dtpBCRFromDate.Value : AppState.LastBusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
+			AppState.LastBusinessDate = Me.dtpBCRFromDate.Value : AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
 			Me.Cursor = Cursors.WaitCursor : Me._flashGrid.Focus()
 			Me._floorPlan.RefreshGrid(Me._flashGrid, Me.dtpBCRFromDate.Value, row)
 			' The autosize width of 10 is used only while the notice panel is visible with its
@@ -106,7 +106,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub HandleRuleKeyPress(ByVal e As Object, ByVal as1 As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub HandleRuleKeyPress(ByVal e As Object, ByVal as1 As System.Windows.Forms.KeyPressEventArgs) Handles _flashGrid.KeyPress
 		Try
 			' Filtering applies only to the five nights rule tabs; on other tabs Handled is left
 			' as it is and every key passes. Or evaluates every comparison, each late-bound
@@ -211,7 +211,7 @@ Partial Public Class TapeChartForm
 				If AppState.IsPrinterReady = True AndAlso AppState.ConfigValue102 = 2 Then
 					If Me._groupId > 0 Then
 						params = New Dictionary(Of String, String)
-						params.Add(Resources2.StringTable.GetString2(186476), AppState.LastBusinessDateText)
+						params.Add(Resources2.StringTable.GetString2(186476), AppState.BusinessDateText)
 						params.Add(Resources2.StringTable.GetString2(186480), Me._groupId)
 						Me._bookingStatus = DatabaseModule.ExecuteScalarString(Resources2.StringTable.GetString2(186484), params)
 					End If
@@ -238,12 +238,12 @@ Partial Public Class TapeChartForm
 				loader = New CheckInInfoLoader
 				' Skipped when the printer is ready and a group is set, so _bookingStatus keeps
 				' the value left by an earlier handler and that value decides the case below.
-				' Otherwise the key is ActiveDay followed by LastBusinessDateText.
+				' Otherwise the key is ActiveDay followed by BusinessDateText.
 				If (AppState.IsPrinterReady And Me._groupId > 0) Then
 					'	Nothing
 				Else
 					'Normal
-					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.LastBusinessDateText)
+					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.BusinessDateText)
 				End If
 				Select Case Me._bookingStatus
 					Case 3
@@ -277,7 +277,7 @@ Partial Public Class TapeChartForm
 				loader = New CheckInInfoLoader
 				Me._bookingStatus = Me._guestCollection.Item(CStr(Me.ActiveDay))
 				If AppState.IsPrinterReady = True AndAlso AppState.ConfigValue102 = 2 AndAlso Me._groupId > 0 Then
-					Me._bookingStatus = DatabaseModule.QueryString("Select Lookupid from Unit Where UnitRecordID=" & Me._groupId & " and UnitDate='" & AppState.LastBusinessDateText & "' and CleanStatusID < 3;")
+					Me._bookingStatus = DatabaseModule.QueryString("Select Lookupid from Unit Where UnitRecordID=" & Me._groupId & " and UnitDate='" & AppState.BusinessDateText & "' and CleanStatusID < 3;")
 				End If
 				' Only status 2 is changed, to 3 through ProcessCancellation.
 				Select Case Me._bookingStatus
@@ -299,7 +299,7 @@ Partial Public Class TapeChartForm
 				If (AppState.IsPrinterReady And Me._groupId > 0) Then
 					' nothing
 				Else
-					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.LastBusinessDateText)
+					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.BusinessDateText)
 				End If
 
 				Select Case Me._bookingStatus
@@ -332,7 +332,7 @@ Partial Public Class TapeChartForm
 				If AppState.IsPrinterReady = True AndAlso AppState.ConfigValue102 = 2 Then
 					If Me._groupId > 0 Then
 						params = New Dictionary(Of String, String)
-						params.Add(Resources2.StringTable.GetString2(186508), AppState.LastBusinessDateText)
+						params.Add(Resources2.StringTable.GetString2(186508), AppState.BusinessDateText)
 						Me._bookingStatus = DatabaseModule.ExecuteScalarString("SELECT     U.UnitClassID FROM         Unit AS U WHERE  (U.LookupID = " & Me._groupId & ") AND (U.UnitCleanID = 2) AND (U.UnitDate = @d1)", params)
 					End If
 				End If
@@ -356,7 +356,7 @@ Partial Public Class TapeChartForm
 				If (AppState.IsPrinterReady And Me._groupId > 0) Then
 					'Nothing
 				Else
-					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.LastBusinessDateText)
+					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.BusinessDateText)
 				End If
 
 				Select Case Me._bookingStatus
@@ -393,7 +393,7 @@ Partial Public Class TapeChartForm
 			' or non-numeric result into 0, which skips the reader.
 			If AppState.IsCrsLicensed = True Then
 				sql = "SELECT UnitDate as D, DepartureDate as DD, UnitClassID as C FROM UnitLedger WHERE UnitClassID <> " & 5 & " and " & 4 & " AND (@d1 BETWEEN UnitDate AND DepartureDate) AND LookupID = @i1"
-				params.Add(Resources2.StringTable.GetString2(186536), AppState.LastBusinessDateText)
+				params.Add(Resources2.StringTable.GetString2(186536), AppState.BusinessDateText)
 				params.Add(Resources2.StringTable.GetString2(186540), Me.ActiveDay)
 				lookupId = CInt(Val(DatabaseModule.ExecuteScalarString(sql, params)))
 				If lookupId > 0 Then
@@ -415,7 +415,7 @@ Partial Public Class TapeChartForm
 				Me._bookingStatus = Me._guestCollection.Item(CStr(Me.ActiveDay))
 				If AppState.IsPrinterReady = True AndAlso AppState.ConfigValue102 = 2 Then
 					If Me._groupId > 0 Then
-						params.Clear() : params.Add(Resources2.StringTable.GetString2(186564), AppState.LastBusinessDateText)
+						params.Clear() : params.Add(Resources2.StringTable.GetString2(186564), AppState.BusinessDateText)
 						params.Add(Resources2.StringTable.GetString2(186568), Me._groupId)
 						Me._bookingStatus = DatabaseModule.ExecuteScalarString(Resources2.StringTable.GetString2(186572), params)
 					End If
@@ -441,7 +441,7 @@ Partial Public Class TapeChartForm
 				If (AppState.IsPrinterReady And Me._groupId > 0) Then
 					'Nothing
 				Else
-					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.LastBusinessDateText)
+					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.BusinessDateText)
 				End If
 				Select Case Me._bookingStatus
 					Case 4, 5
@@ -478,7 +478,7 @@ Partial Public Class TapeChartForm
 				loader = New CheckInInfoLoader
 				Me._bookingStatus = Me._guestCollection.Item(CStr(Me.ActiveDay))
 				If AppState.IsPrinterReady = True AndAlso AppState.ConfigValue102 = 2 AndAlso Me._groupId > 0 Then
-					Me._bookingStatus = DatabaseModule.QueryString("Select Lookupid from Unit Where UnitRecordID=" & Me._groupId & " and UnitDate='" & AppState.LastBusinessDateText & "' and CleanStatusID <  3;")
+					Me._bookingStatus = DatabaseModule.QueryString("Select Lookupid from Unit Where UnitRecordID=" & Me._groupId & " and UnitDate='" & AppState.BusinessDateText & "' and CleanStatusID <  3;")
 				End If
 				' Only status 1 is changed. The group id falls back to 0 here rather than the -1
 				' used by the other handlers.
@@ -497,7 +497,7 @@ Partial Public Class TapeChartForm
 				If (AppState.IsPrinterReady And Me._groupId > 0) Then
 					'Nothing
 				Else
-					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.LastBusinessDateText)
+					Me._bookingStatus = Me._cellValues.Item(Me.ActiveDay & AppState.BusinessDateText)
 				End If
 				Select Case Me._bookingStatus
 					Case 1

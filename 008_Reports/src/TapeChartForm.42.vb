@@ -30,7 +30,7 @@ Partial Public Class TapeChartForm
             message = Localizer.GetText(1013, Resources2.StringTable.GetString2(186596))
             message = Replace(message, Resources2.StringTable.GetString2(186600), LCase(AppState.ContactState))
             message = Replace(message, Resources2.StringTable.GetString2(186604), LCase(AppState.AppName))
-            reason = My.Forms.ReasonPromptForm.ShowPrompt(message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0)
+            reason = CStr(CallByName(My.Forms.ReasonPromptForm, "ShowPrompt", CallType.Method, message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0))
             ' Clearing the My.Forms default instance makes the next access build a fresh prompt
             ' form.
             My.Forms.ReasonPromptForm = Nothing
@@ -99,11 +99,11 @@ Partial Public Class TapeChartForm
                 ' The unit filter stays set only for the duration of the filtered refresh. It is
                 ' cleared afterwards so that later refreshes are not narrowed to this unit. With
                 ' IsAutoNumber the filter is not set.
-                If Not AppState.IsAutoNumber Then AppState.SelectedUnitFilter = CStr(ActiveDay)
+                If Not AppState.IsAutoNumber Then AppState.ReservationUnitTypes = CStr(ActiveDay)
                 _flashUnitService.FilteredView(True)
                 RefreshRates(sender, e)
                 _flashUnitService.FilteredView(False)
-                AppState.SelectedUnitFilter = ""
+                AppState.ReservationUnitTypes = ""
 
                 LoadFloorStatusCounts()
 
@@ -151,12 +151,12 @@ Partial Public Class TapeChartForm
             unitRec = Nothing
 
             If (AppState.ConfigValue102 = 3) Then
-                If Not AppState.IsAutoNumber Then AppState.SelectedUnitFilter = CStr(ActiveDay)
+                If Not AppState.IsAutoNumber Then AppState.ReservationUnitTypes = CStr(ActiveDay)
                 _flashUnitService.FilteredView(True)
                 RefreshRates(sender, e)
                 _flashUnitService.FilteredView(False)
                 ' Cleared only under the same condition in which it was set above.
-                If Not AppState.IsAutoNumber Then AppState.SelectedUnitFilter = ""
+                If Not AppState.IsAutoNumber Then AppState.ReservationUnitTypes = ""
                 LoadFloorStatusCounts()
 
             ElseIf (AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2) Then
@@ -237,18 +237,18 @@ Partial Public Class TapeChartForm
             ' Late-bound property set on the menu item. It throws if sender has no such property.
             CallByName(sender, Resources2.StringTable.GetString2(186688), CallType.Let, ActiveDay)
             ' The id and open mode 7 are set on the edit form before ApplyFloorSelection runs.
-            My.Forms.ReservationEditForm.SetReservationId(_reservationId)
-            My.Forms.ReservationEditForm.SetOpenMode(7)
+            CallByName(My.Forms.ReservationEditForm, "SetReservationId", CallType.Method, _reservationId)
+            CallByName(My.Forms.ReservationEditForm, "SetOpenMode", CallType.Method, 7)
 
             ApplyFloorSelection(sender, e)
 
             If AppState.ConfigValue102 = 3 Then
                 ' Unlike the other handlers, the filter is set here regardless of IsAutoNumber.
-                AppState.SelectedUnitFilter = CStr(ActiveDay)
+                AppState.ReservationUnitTypes = CStr(ActiveDay)
                 _flashUnitService.FilteredView(True)
                 RefreshRates(sender, e)
                 _flashUnitService.FilteredView(False)
-                AppState.SelectedUnitFilter = ""
+                AppState.ReservationUnitTypes = ""
                 ApplyPendingUpdates()
             ElseIf (AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2) Then
                 RefreshFloorView()
@@ -287,22 +287,22 @@ Partial Public Class TapeChartForm
                     ' The name list is built before the dialog. If it is empty, the filter below
                     ' falls back to the single unit.
                     nameList = _bookingService.BuildNameList(CInt(Val(_fieldValues(89))), CInt(Val(_fieldValues(1))), "")
-                    My.Forms.CheckOutForm.ShowCheckOut(Resources2.StringTable.GetString2(186696), _fieldValues, AppState.SessionInfo)
+                    CallByName(My.Forms.CheckOutForm, "ShowCheckOut", CallType.Method, Resources2.StringTable.GetString2(186696), _fieldValues, AppState.SessionInfo)
                     IsRefreshNeeded = False
                     My.Forms.CheckOutForm = Nothing
 
                     If (AppState.ConfigValue102 = 3) Then
                         If Not AppState.IsAutoNumber Then
                             If (nameList = "") Then
-                                AppState.SelectedUnitFilter = CStr(ActiveDay)
+                                AppState.ReservationUnitTypes = CStr(ActiveDay)
                             Else
-                                AppState.SelectedUnitFilter = nameList
+                                AppState.ReservationUnitTypes = nameList
                             End If
                         End If
                         _flashUnitService.FilteredView(True)
                         RefreshRates(sender, e)
                         _flashUnitService.FilteredView(False)
-                        AppState.SelectedUnitFilter = ""
+                        AppState.ReservationUnitTypes = ""
                     End If
                 End If
 
@@ -355,15 +355,15 @@ Partial Public Class TapeChartForm
             If (AppState.ConfigValue102 = 3) Then
                 If Not AppState.IsAutoNumber Then
                     If (nameList = "") Then
-                        AppState.SelectedUnitFilter = CStr(ActiveDay)
+                        AppState.ReservationUnitTypes = CStr(ActiveDay)
                     Else
-                        AppState.SelectedUnitFilter = nameList
+                        AppState.ReservationUnitTypes = nameList
                     End If
                 End If
                 _flashUnitService.FilteredView(True)
                 RefreshRates(sender, e)
                 _flashUnitService.FilteredView(False)
-                AppState.SelectedUnitFilter = ""
+                AppState.ReservationUnitTypes = ""
             ElseIf (AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2) Then
                 RefreshFloorView()
             End If
@@ -446,15 +446,15 @@ Partial Public Class TapeChartForm
             If (AppState.ConfigValue102 = 3) Then
                 If Not AppState.IsAutoNumber Then
                     If (nameList = "") Then
-                        AppState.SelectedUnitFilter = CStr(ActiveDay)
+                        AppState.ReservationUnitTypes = CStr(ActiveDay)
                     Else
-                        AppState.SelectedUnitFilter = nameList
+                        AppState.ReservationUnitTypes = nameList
                     End If
                 End If
                 _flashUnitService.FilteredView(True)
                 RefreshRates(sender, e)
                 _flashUnitService.FilteredView(False)
-                AppState.SelectedUnitFilter = ""
+                AppState.ReservationUnitTypes = ""
             ElseIf (AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2) Then
                 RefreshFloorView()
             End If
@@ -525,15 +525,15 @@ Partial Public Class TapeChartForm
             If (AppState.ConfigValue102 = 3) Then
                 If Not AppState.IsAutoNumber Then
                     If (nameList = "") Then
-                        AppState.SelectedUnitFilter = CStr(ActiveDay)
+                        AppState.ReservationUnitTypes = CStr(ActiveDay)
                     Else
-                        AppState.SelectedUnitFilter = nameList
+                        AppState.ReservationUnitTypes = nameList
                     End If
                 End If
                 _flashUnitService.FilteredView(True)
                 RefreshRates(sender, e)
                 _flashUnitService.FilteredView(False)
-                AppState.SelectedUnitFilter = ""
+                AppState.ReservationUnitTypes = ""
             ElseIf (AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2) Then
                 RefreshFloorView()
             End If

@@ -9,7 +9,7 @@ Partial Public Class TapeChartForm
     ''' </summary>
     ''' <param name="e">The sender of the MouseMove event.</param>
     ''' <param name="as">The arguments for the MouseMove event.</param>
-    Private Sub OnChartMouseMove(ByVal e As Object, ByVal [as] As System.Windows.Forms.MouseEventArgs)
+    Private Sub OnChartMouseMove(ByVal e As Object, ByVal [as] As System.Windows.Forms.MouseEventArgs) Handles _flashGrid.MouseMove
         Dim myDate As Date
         Dim startRow As Integer = 2, myCell As FlexCell.Cell
         Dim myDateStr As String = "", lrString As String = "", leFrom As String = ""

@@ -6,7 +6,7 @@ Partial Public Class TapeChartForm
 
 #Region "CellEvents"
 
-    Public Sub HandleGridClick(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub HandleGridClick(ByVal sender As Object, ByVal e As EventArgs) Handles _flashGrid.Click
         Dim clickedCell As Cell
         Dim cellDate As DateTime
         Dim rowIndex, startRow, quantity, unitTypeId, status, clickedCol, clickedRow, unitId As Integer

@@ -9,7 +9,7 @@ Partial Public Class TapeChartForm
     Inherits Global.ComponentFactory.Krypton.Toolkit.KryptonForm
 
 #Region "Key Trap Part of Form "
-    Private Sub OnLockKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnLockKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         Try
             ' F9 only acts when ConfigValue102 is 3; other keys and modes fall through.

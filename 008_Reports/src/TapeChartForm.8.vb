@@ -274,7 +274,7 @@ Partial Public Class TapeChartForm
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
-            AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(175880) & Erl(), ex.Message, Me.GetErrorSource())
+            AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(175880) & Erl(), ex.Message, Me.GetScreenStateInfo())
         End Try
 
     End Sub

@@ -35,7 +35,7 @@ Partial Public Class TapeChartForm
             End If
 
             ApplyReportVisibility()
-            RefreshRuleControls()
+            ChartTabVisible()
 
             ' Start of code for Booking Control Rule feature
 
@@ -58,7 +58,7 @@ Partial Public Class TapeChartForm
 
             ' End of code for Booking Control Rule feature
 
-            RefreshNavigation()
+            ScreenView()
 
         Catch ex As System.Exception
             ' If _errorPrefix is Nothing, the & operator treats it as an empty string.

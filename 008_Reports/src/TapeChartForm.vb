@@ -14,7 +14,7 @@ Partial Public Class TapeChartForm
     ''' which control the handlers listen to. Friend makes all of them reachable from any code in
     ''' the assembly.
     ''' </summary>
-    Friend WithEvents _toolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents _toolTip2 As System.Windows.Forms.ToolTip
     Friend WithEvents _menuSeparatorFile2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _editUnitContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents _gridMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -42,7 +42,7 @@ Partial Public Class TapeChartForm
     Friend WithEvents _previewFolioMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _menuSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _unitPropertiesMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _kryptonManager As ComponentFactory.Krypton.Toolkit.KryptonManager
+    Friend WithEvents _kryptonManager2 As ComponentFactory.Krypton.Toolkit.KryptonManager
     Friend WithEvents _statusStripMain2 As System.Windows.Forms.StatusStrip
     Friend WithEvents _deskClerkLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents _deskClerkValueLabel As System.Windows.Forms.ToolStripStatusLabel
@@ -67,11 +67,11 @@ Partial Public Class TapeChartForm
     Friend WithEvents _navigationToolStrip As System.Windows.Forms.ToolStrip
     Friend WithEvents _amountPaidMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _otherChargesMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _pictureBox5 As System.Windows.Forms.PictureBox
-    Friend WithEvents _pictureBox4 As System.Windows.Forms.PictureBox
-    Friend WithEvents _pictureBox3 As System.Windows.Forms.PictureBox
-    Friend WithEvents _pictureBox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents _pictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents _pictureBox5b As System.Windows.Forms.PictureBox
+    Friend WithEvents _pictureBox4b As System.Windows.Forms.PictureBox
+    Friend WithEvents _pictureBox3b As System.Windows.Forms.PictureBox
+    Friend WithEvents _pictureBox2b As System.Windows.Forms.PictureBox
+    Friend WithEvents _pictureBox1b As System.Windows.Forms.PictureBox
     Friend WithEvents _firstButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents _previousButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents _nextButton As System.Windows.Forms.ToolStripButton
@@ -532,7 +532,7 @@ Partial Public Class TapeChartForm
     Friend WithEvents _multiUnitSelectionButton As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton
     Friend WithEvents _monthlyBalanceDueReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _dailyDepositReportMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _toolStripSeparator1b As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _planTypeReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _deskUserActivityReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _monthlyUnitSoldReportMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -589,7 +589,7 @@ Partial Public Class TapeChartForm
     Friend WithEvents _contextSeparator4 As ComponentFactory.Krypton.Toolkit.KryptonContextMenuSeparator
     Friend WithEvents _exportListViewContextMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
     Friend WithEvents _exportTapChartViewContextMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
-    Friend WithEvents _toolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _toolStripSeparator2b As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _guestComplementaryReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _dailyUnitStatusReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _emailListViewContextMenuItem As ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem
@@ -607,7 +607,7 @@ Partial Public Class TapeChartForm
     Friend WithEvents _facebookButtonSpec As ComponentFactory.Krypton.Toolkit.ButtonSpecAny
     Friend WithEvents _reservationAuthorizationButton As ComponentFactory.Krypton.Ribbon.KryptonRibbonGroupButton
     Friend WithEvents _maximumNightsPage As ComponentFactory.Krypton.Navigator.KryptonPage
-    Friend WithEvents _toolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _toolStripSeparator3b As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _businessSourceActivityReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents _emailAvailabilitySummaryButton As ComponentFactory.Krypton.Toolkit.KryptonButton
     Friend WithEvents _emailUnitTypeInventoryButton As ComponentFactory.Krypton.Toolkit.KryptonButton
@@ -620,7 +620,7 @@ Partial Public Class TapeChartForm
     Friend WithEvents _bcrTooltipButtonSpec As ComponentFactory.Krypton.Navigator.ButtonSpecNavigator
     Friend WithEvents _minimumNightsStayThroughPage As ComponentFactory.Krypton.Navigator.KryptonPage
     Friend WithEvents _maximumNightsStayThroughPage As ComponentFactory.Krypton.Navigator.KryptonPage
-    Friend WithEvents _toolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _toolStripSeparator4b As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents _guestVehicleReportMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 #End Region
@@ -793,7 +793,7 @@ Partial Public Class TapeChartForm
     Private _totalDiscount As Double
     Private _totalCharges As Double
     Private _totalPayment As Double
-    Private _flashGrid As FlexCell.Grid
+    Private WithEvents _flashGrid As New FlexCell.Grid
     Private _lastStatusMessage As String
     Private _isProcessing As Boolean
     Private _isLoadingRates As Boolean

@@ -170,9 +170,9 @@ Public Class UnitBlockForm
                     intBuildingIdValue = CInt(dgList.Item(1, intI).Value.ToString)
                     dtmFromDateValue = CDate(dgList.Item(8, intI).Value.ToString)
 
-                    objWKProfile.set_UnitNumber(CInt(Val(intBuildingIdValue)))
-                    objWKProfile.set_StartDate(dtmFromDateValue)
-                    objWKProfile.set_GroupId(CInt(dgList.Item(2, intI).Value.ToString))
+                    objWKProfile.UnitNumber = CInt(Val(intBuildingIdValue))
+                    objWKProfile.StartDate = dtmFromDateValue
+                    objWKProfile.GroupId = CInt(dgList.Item(2, intI).Value.ToString)
 
                     ' Each record is deleted as soon as it is read. An exception stops the loop:
                     ' rows deleted so far stay deleted, and no inventory request is sent, because

@@ -27,7 +27,7 @@ Public Class UnitDetailsForm
     Private Function zzSpecificUnitData() As Boolean
         Try
             With objUnitRecord
-                If .LoadLabels() = True Then
+                If .LoadLabels(False) = True Then
                     .LoadLabels(True)
 
                     ' Val turns the value into a number before it goes into the SQL text.

@@ -330,7 +330,7 @@ Public Class UnitTypeBookingForm
         End Try
     End Sub
 
-    Private Sub dgList_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgList_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles dgList.ColumnHeaderMouseClick
         If e.RowIndex = -1 Then Return
         Me.cboUnitType.SelectedIndex = 0
     End Sub

@@ -67,8 +67,8 @@ Public Class VehicleDetailsForm
             isLoadingLite = False
 
             header = New CustomerRecord()
-            header.set_Category(CaseFileType)
-            header.set_Code(VehicleID)
+            header.Category = CaseFileType
+            header.Code = VehicleID
 
             ' Reset Form
             mFormatFormText()
@@ -100,15 +100,15 @@ Public Class VehicleDetailsForm
                 If .Load() Then
                     Me.btnSave.Visible = False
 
-                    CitizenID = .get_Quantity()
-                    Me.cboVehicleMake.Text = .get_Name()
+                    CitizenID = .Quantity
+                    Me.cboVehicleMake.Text = .Name
                     mAddVehiclesModel()
-                    Me.cboVehicleModel.Text = .get_Address()
-                    Me.cboVehicleYear.Text = .get_Phone()
-                    Me.txtLicense.Text = .get_Email()
-                    Me.txtRemark.Text = .get_Reference()
-                    Me.txtState.Text = .get_Notes()
-                    Me.txtVehicleColor.Text = .get_City()
+                    Me.cboVehicleModel.Text = .Address
+                    Me.cboVehicleYear.Text = .Phone
+                    Me.txtLicense.Text = .Email
+                    Me.txtRemark.Text = .Reference
+                    Me.txtState.Text = .Notes
+                    Me.txtVehicleColor.Text = .City
 
                     ' Store OT values
                     mStoreFormOriginal()
@@ -189,7 +189,7 @@ Public Class VehicleDetailsForm
                 Me.cboVehicleMake.Focus()
 
                 With header
-                    .set_Code(0) ' Move to continuous save
+                    .Code = 0 ' Move to continuous save
                 End With
 
                 If CaseFileType = Resources2.StringTable.GetString2(221252) Then
@@ -229,23 +229,23 @@ Public Class VehicleDetailsForm
             End If
 
             With header
-                .set_Code(VehicleID)
+                .Code = VehicleID
 
-                .set_Quantity(CitizenID)
-                .set_Units(BusinessID)
-                .set_Batch(IncidentID)
+                .Quantity = CitizenID
+                .Units = BusinessID
+                .Batch = IncidentID
 
-                .set_Title(FormType)
-                .set_Category(CaseFileType)
+                .Title = FormType
+                .Category = CaseFileType
 
-                .set_Name(Trim(Me.cboVehicleMake.Text))
-                .set_Address(Trim(Me.cboVehicleModel.Text))
-                .set_Phone(Trim(Me.cboVehicleYear.Text))
-                .set_City(Trim(Me.txtVehicleColor.Text))
+                .Name = Trim(Me.cboVehicleMake.Text)
+                .Address = Trim(Me.cboVehicleModel.Text)
+                .Phone = Trim(Me.cboVehicleYear.Text)
+                .City = Trim(Me.txtVehicleColor.Text)
 
-                .set_Email(Trim(Me.txtLicense.Text))
-                .set_Notes(Trim(Me.txtState.Text))
-                .set_Reference(Trim(Me.txtRemark.Text))
+                .Email = Trim(Me.txtLicense.Text)
+                .Notes = Trim(Me.txtState.Text)
+                .Reference = Trim(Me.txtRemark.Text)
 
                 Return .Save(CaseFileID)
             End With

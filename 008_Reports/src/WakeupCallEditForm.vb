@@ -211,10 +211,10 @@ Public Class WakeupCallEditForm
         With mobjWakeupCall
 
           ' Combines the calendar date from dtpDate with the hour and minute from dtpTime.
-          .SetRecordDate(CDate(DateFormatting.FormatDateRange(dtpDate.Value, CDate(DateFormatting.FormatTime(CStr(dtpTime.Value), False)))))
+          .RecordDate = CDate(DateFormatting.FormatDateRange(dtpDate.Value, CDate(DateFormatting.FormatTime(CStr(dtpTime.Value), False))))
 
-          .SetRecordTitle(txtRemark.Text)
-          .SetRecordNo(mintWakeupCallNo)
+          .RecordTitle = txtRemark.Text
+          .RecordId = mintWakeupCallNo
 
           blnSuccess = .Save
 
@@ -401,7 +401,7 @@ Public Class WakeupCallEditForm
       Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
       Me.AllowFormChrome = AppState.allowFormChrome
       mobjWakeupCall = New RecordStore
-      mobjWakeupCall.SetUnitNo(mintUnitNo)
+      mobjWakeupCall.ParentId = mintUnitNo
 
       mblnIsLoaded = False
 
@@ -473,7 +473,7 @@ Public Class WakeupCallEditForm
 
       'Reinitialize data
       mintUnitNo = 0
-      mobjWakeupCall.SetUnitNo(mintUnitNo)
+      mobjWakeupCall.ParentId = mintUnitNo
       SetUnitCombo()
 
     Catch ex As Exception

@@ -236,7 +236,7 @@ Public Class WakeupCallForm
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
             ' An id of 0 marks a new call, where btnEdit_Click passes an existing id.
-            My.Forms.WakeupCallEditForm.WakeupCallId = 0
+            My.Forms.WakeupCallEditForm.ShowDialogFor(0)
             My.Forms.WakeupCallDetailForm = Nothing
 
             ' Once loading is done, setting the building index here also fires the change
@@ -258,7 +258,7 @@ Public Class WakeupCallForm
             iCol = 1
             ' With no row selected, SelectedRows(0) throws and the error goes to HandleError.
             iRow = dgWakeupCall.SelectedRows(0).Index
-            My.Forms.WakeupCallEditForm.WakeupCallId = CInt(dgWakeupCall(iCol, iRow).Value.ToString)
+            My.Forms.WakeupCallEditForm.ShowDialogFor(CInt(dgWakeupCall(iCol, iRow).Value.ToString))
             My.Forms.WakeupCallDetailForm = Nothing
             zfFlexGrid_Set(dgWakeupCall)
             ' The same row index is selected again after the reload. If the reload reorders rows,

@@ -76,7 +76,7 @@ Public Class WardDetail
 
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Try
-            My.Forms.ReportViewer.ShowReport(mvarGridOperation.get_Table())
+            My.Forms.ReportViewer.ShowReport(mvarGridOperation.Table)
             ' Clearing the default instance makes the next My.Forms.ReportViewer use create a new
             ' form.
             My.Forms.ReportViewer = Nothing
@@ -116,7 +116,7 @@ Public Class WardDetail
             ' Asks only when rows differ and OK has not saved them. Answering No closes without
             ' saving; closing is never cancelled.
             If Me.HasChanges() = True And blnSaved = False Then
-                Dim answer As Microsoft.VisualBasic.MsgBoxResult = CType(calriLia.Show(MessageCatalog.GetMessage(427, ResourceStrings.StringTable.GetString(206212)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question), Microsoft.VisualBasic.MsgBoxResult)
+                Dim answer As Microsoft.VisualBasic.MsgBoxResult = CType(zaldetiaMsgBox.Show(MessageCatalog.GetMessage(427, ResourceStrings.StringTable.GetString(206212)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question), Microsoft.VisualBasic.MsgBoxResult)
                 If answer = MsgBoxResult.Yes Then
                     Me.SaveChanges()
 

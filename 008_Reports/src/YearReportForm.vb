@@ -102,10 +102,10 @@ Public Class YearReportForm
             ' The report name, date and toolbar buttons are only replaced when this setting is on.
             If AppSettings.ShowParameters Then
                 With reportController
-                    .set_ReportName(Resources2.StringTable.GetString2(381988) & AppState.AppName & Resources2.StringTable.GetString2(381992))
-                    .set_ReportDate(cboYear.Text)
-                    .set_ReportKind(3)
-                    .set_ReportDocument(report)
+                    .ReportName = Resources2.StringTable.GetString2(381988) & AppState.AppName & Resources2.StringTable.GetString2(381992)
+                    .ReportDate = cboYear.Text
+                    .ReportKind = 3
+                    .ReportDocument = report
                     .ReplaceToolbarButtons(reportViewer)
                 End With
             End If

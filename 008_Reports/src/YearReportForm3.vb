@@ -82,10 +82,10 @@ Public Class YearReportForm3
         If AppSettings.ShowParameters Then
 
             With crf
-                .set_ReportName("ZALDETIAReports.ReportViewer")
-                .set_ReportDate(Me.cboYear.Text)
-                .set_ReportKind(3)
-                .set_ReportDocument(crs)
+                .ReportName = "ZALDETIAReports.ReportViewer"
+                .ReportDate = Me.cboYear.Text
+                .ReportKind = 3
+                .ReportDocument = crs
                 .ReplaceToolbarButtons(crvReport)
             End With
 

@@ -75,7 +75,7 @@ Public Class im
                 .Cols = 1
                 .NullText = ""
                 .BackColorBkg = System.Drawing.Color.White
-                .GridColor = AppState.GridLineColor
+                .GridColor = AppState.BorderColorPrimary
                 .AllowUserReorderColumn = False
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .Font = New Font("Tahoma", .Font.Size, FontStyle.Regular)
@@ -103,7 +103,7 @@ Public Class im
             End With
 
             ' Headers are written after the data, so the grid must already have these columns.
-            flxControl.Cell(0, 1).Text = AppState.AppName & Global.Resources2.StringTable.GetString2(131628)
+            flxControl.Cell(0, 1).Text = AppState.AppName & Global.Reports.ResourceStrings.StringTable.GetString2(131628)
             flxControl.Cell(0, 2).Text = "Item Name"
             flxControl.Cell(0, 3).Text = "Column #"
             flxControl.Cell(0, 4).Text = "Column Name"
@@ -214,18 +214,18 @@ Public Class im
 
             cExport = New ReportController
             With cExport
-                .set_ReportKind(4)
+                .ReportKind = 4
                 ' The report date and both subtitles use the same formatted reference date.
-                .set_ReportDate(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
+                .ReportDate = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
                 ' The exact caption "Inventory" picks the inventory grid. Any other caption
                 ' exports the rate grid.
                 If Me.tabCRSLog.SelectedPage.Text = "Inventory" Then
-                    .set_ReportName(Global.Resources2.StringTable.GetString2(131716))
-                    .set_ReportSubtitle(Global.Resources2.StringTable.GetString2(131720) & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
+                    .ReportName = Global.Reports.ResourceStrings.StringTable.GetString2(131716)
+                    .ReportSubtitle = Global.Reports.ResourceStrings.StringTable.GetString2(131720) & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
                     .PrintOrExportGrid(flxInventory, False, 100)
                 Else
-                    .set_ReportName(Global.Resources2.StringTable.GetString2(131724))
-                    .set_ReportSubtitle(Global.Resources2.StringTable.GetString2(131728) & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
+                    .ReportName = Global.Reports.ResourceStrings.StringTable.GetString2(131724)
+                    .ReportSubtitle = Global.Reports.ResourceStrings.StringTable.GetString2(131728) & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
                     .PrintOrExportGrid(flxRate, False, 100)
                 End If
             End With

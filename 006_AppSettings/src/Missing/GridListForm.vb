@@ -157,3 +157,11 @@ Public Class BusinessSourceCategory
         MyBase.New("SP_Select_All_BusinessSourceCategories", "Business source categories")
     End Sub
 End Class
+
+Public Class BusinessSourceRateForm
+    Inherits GridListForm
+
+    Public Sub New()
+        MyBase.New("SP_Select_All_BusinessSourceRates", "Business source rates")
+    End Sub
+End Class

@@ -1,0 +1,558 @@
+' The code's own My.Forms accessors under the names its callers use (also reached as
+' Hosting.MyServices.*, AppHost.MyServices.* and AppHost.Services.ApplicationHost): Get/Set pairs
+' over the default form instances. The main form is TapeChartForm.
+Namespace My
+
+    Partial Friend Module MyProject
+
+        Partial Friend NotInheritable Class MyForms
+
+            ' TapeChartForm, the main form, is not in the build yet: until it is, there is no main form
+            ' to hand out.
+            Public Function GetMainForm() As Object
+                Return Nothing
+            End Function
+
+            Public Property MainForm As Object
+
+            ' Other names of existing forms.
+            ' Forms that no class of this program has (the README lists them): there is no
+            ' instance to hand out, and clearing one does nothing.
+            Public Property AccessForm As Object
+            Public Property AccomodantList As Object
+            Public Property AccountStatementForm As Object
+            Public Property AgentEntryForm As Object
+            Public Property AlertForm As Object
+            Public Property AmendmentAuthorization As Object
+            Public Property APPaymentEntry As Object
+            Public Property APPaymentReport As Object
+            Public Property AreaOfApplicationEntry As Object
+            Public Property ArrivalsReport As Object
+            Public Property AuthorizationDialog As Object
+            Public Property BookingControlRuleBulkOperationForm As Object
+            Public Property BookingExpireReportForm As Object
+            Public Property BookingForm As Object
+            Public Property BusinessSourceActivityForm As Object
+            Public Property BusinessSourceDetailForm As Object
+            Public Property BusinessSourceDialog As Object
+            Public Property BusinessSourceFolioForm As Object
+            Public Property BusinessSourcePrintForm As Object
+            Public Property BusinessSourceStatementForm As Object
+            Public Property CallbackReportForm As Object
+            Public Property CategoryForm As Object
+            Public Property cfs As Object
+            Public Property ChangeUnitDialog As Object
+            Public Property ChargesForm As Object
+            Public Property CheckedOutRoomsForm As Object
+            Public Property CheckInCounter As Object
+            Public Property CheckOutForm As Object
+            Public Sub CleanPassThrough(ByVal value As Object)
+            End Sub
+            Public Sub ClearBusyState(ByVal value As Object)
+            End Sub
+            Public Property ClosingSummaryForm As Object
+            Public Property CMA As Object
+            Public Property ConfirmationReportViewer As Object
+            Public Property ContactCategoryDialog As Object
+            Public Property ContactCategoryEditor As Object
+            Public Property ContractorUnits As Object
+            Public Property CorrectionForm As Object
+            Public Property CrsInterfaceForm As Object
+            Public Property CrsLogForm As Object
+            Public ReadOnly Property CurrentComposer As Object
+            Public Property CurrentShiftSummaryForm As Object
+            Public Property CustomerSearch As Object
+            Public Property DailyCollectionReportForm As Object
+            Public Property DailyShiftReportForm As Object
+            Public Property DailySummaryReportForm As Object
+            Public Property DailyUnitStatusForm As Object
+            Public Property DayPreferenceForm As Object
+            Public Property DBRegister As Object
+            Public Property DetailsForm As Object
+            Public Property DnrReasonForm As Object
+            Public Property DocumentLoaderForm As Object
+            Public Property DocumentTypeForm As Object
+            Public Property DocumentWizardForm As Object
+            Public Property DoNotRentDialog As Object
+            Public Property DoNotRentEntryDialog As Object
+            Public Property EmailEditForm As Object
+            Public Property ExportReportForm As Object
+            Public Property ExternalRequestForm As Object
+            Public Property FacilityAddForm As Object
+            Public Property fmAppManager As Object
+            Public Property fmContactCategory As Object
+            Public Property fmDailyReport As Object
+            Public Property fmFrontEnd As Object
+            Public Property fmGroupWizard As Object
+            Public Property fmIAccountRec As Object
+            Public Property fmLostAndFound As Object
+            Public Property fmSegmentRep As Object
+            Public Property fmSpecialRequestReport As Object
+            Public Property fmUnitPlanTypeReport As Object
+            Public Property fmWalkInWizard As Object
+            Public Property FolioNoticeForm As Object
+            Public Property FolioPrintForm As Object
+            Public Property FolioReceiptForm As Object
+            Public Property FolioReportViewer As Object
+            Public Property FolioViewerForm As Object
+            Public Property ForwardReportForm As Object
+            Public Property FranchiseFolioForm As Object
+            Public Property frmAdultChildDetailReport As Object
+            Public Property frmBadDebtsReportBrowser As Object
+            Public Property frmBillingOptions As Object
+            Public Property frmBusinessSource As Object
+            Public Property frmChangeGlobalYear As Object
+            Public Property frmChangeUnitsStatus As Object
+            Public Property frmCheckInReport As Object
+            Public Property frmCollectionReport As Object
+            Public Property frmCRSBookingReport As Object
+            Public Property frmDailyBalanceReport As Object
+            Public Property frmDailyCollectionReport As Object
+            Public Property frmDailyDepositReport As Object
+            Public Property frmDailySheetRevenue As Object
+            Public Property frmDeskUserActivityReport As Object
+            Public Property frmExcludeServices As Object
+            Public Property frmExportData As Object
+            Public Property frmGuestListReport As Object
+            Public Property frmGuestReport As Object
+            Public Property frmGuestStaySummary As Object
+            Public Property frmISPCaseMgr As Object
+            Public Property frmMainMenu As Object
+            Public Property frmMonthlyBalanceReport As Object
+            Public Property frmMonthlyBusinessSourceReport As Object
+            Public Property frmMonthlyCommissionReport As Object
+            Public Property frmMonthlyCreditCardReport As Object
+            Public Property frmMonthlyRefunds As Object
+            Public Property frmMonthlySheetRevenueReport As Object
+            Public Property frmMonthlyTaxExemptClaim As Object
+            Public Property frmMonthlyUnitSoldReport As Object
+            Public Property frmOtherChargeSummaryReport As Object
+            Public Property frmPlanTypeReport As Object
+            Public Property frmPlanTypes As Object
+            Public Property frmPostingOperation As Object
+            Public Property frmProgress As Object
+            Public Property frmRangeRate As Object
+            Public Property frmReportOfAuthorizations As Object
+            Public Property frmReportOfBankReceipts As Object
+            Public Property frmReportOfCancellations As Object
+            Public Property frmReportOfCashReceipts As Object
+            Public Property frmReportOfCharges As Object
+            Public Property frmReportOfCreditDeleted As Object
+            Public Property frmReportOfPays As Object
+            Public Property frmReportScheduleType As Object
+            Public Property frmReservation As Object
+            Public Property frmSaveCreditCard As Object
+            Public Property frmSelectEmail As Object
+            Public Property frmTaxDetailReport As Object
+            Public Property frmUnitHistoryReport As Object
+            Public Property frmUnitProperties As Object
+            Public Property frmVoidBookingDetailReport As Object
+            Public Property frmWakeUpCallReport As Object
+            Public Property FrontPayments As Object
+            Public Property fwind As Object
+            Public Property GatewayForm As Object
+            Public ReadOnly Property GetAccountForm As Object
+            Public ReadOnly Property GetBlockUnitReportForm As Object
+            Public ReadOnly Property GetBookingForm As Object
+            Public ReadOnly Property GetCardTypeForm As Object
+            Public ReadOnly Property GetCaseFileIncidentSummaryPortlet As Object
+            Public ReadOnly Property GetCaseFileSummaryPortlet As Object
+            Public ReadOnly Property GetChangeDeskUserForm As Object
+            Public ReadOnly Property GetCreditCardActivityReportForm As Object
+            Public ReadOnly Property GetDailyPrint As Object
+            Public ReadOnly Property GetDailyRentalReportForm As Object
+            Public ReadOnly Property GetEntryForm As Object
+            Public ReadOnly Property GetFieldEditor As Object
+            Public ReadOnly Property GetGroupFolioForm As Object
+            Public ReadOnly Property GetGroupInfo As Object
+            Public ReadOnly Property GetGroupPanel As Object
+            Public ReadOnly Property GetGuestLookupForm As Object
+            Public ReadOnly Property GetHostDetailForm As Object
+            Public ReadOnly Property GetLeaseForm As Object
+            Public ReadOnly Property GetModuleForm As Object
+            Public ReadOnly Property GetMohelRabbiForm As Object
+            Public ReadOnly Property GetMohelRabbiReportForm As Object
+            Public ReadOnly Property GetMonthlyRentalReportForm As Object
+            Public ReadOnly Property GetOwnerForm As Object
+            Public ReadOnly Property GetPaymentListForm As Object
+            Public ReadOnly Property GetPlanningForm As Object
+            Public ReadOnly Property GetRatesForm As Object
+            Public ReadOnly Property GetRemainingGuestCheckOutReportForm As Object
+            Public ReadOnly Property GetRuleSetupForm As Object
+            Public ReadOnly Property GetSessionForm As Object
+            Public ReadOnly Property GetSettingWindow As Object
+            Public ReadOnly Property GetShiftCashiersReportForm As Object
+            Public ReadOnly Property GetSourceForm As Object
+            Public ReadOnly Property GetTargetForm As Object
+            Public ReadOnly Property GetUnitBlockEdit As Object
+            Public ReadOnly Property GetUnitChangeReportForm As Object
+            Public ReadOnly Property GetUnitsSoldReportForm As Object
+            Public ReadOnly Property GetUnpostedCallsForm As Object
+            Public ReadOnly Property GetUploadForm As Object
+            Public ReadOnly Property GetViewData As Object
+            Public ReadOnly Property GetYearlyRentalReportForm As Object
+            Public ReadOnly Property GlobalFilters As Object
+            Public ReadOnly Property GlobalReports As Object
+            Public Property GroupAssignmentForm As Object
+            Public Property GroupCheckInForm As Object
+            Public Property GroupEditForm As Object
+            Public Property GroupLockForm As Object
+            Public Property GroupReservationForm As Object
+            Public Property GuestCategoriesForm As Object
+            Public Property GuestComplementaryReportForm As Object
+            Public Property GuestCountDetails As Object
+            Public Property GuestDetail As Object
+            Public Property GuestDetailKeyWise As Object
+            Public Property GuestDetailState As Object
+            Public Property GuestEntryForm As Object
+            Public Property GuestFinancialsForm As Object
+            Public Property GuestLookupForm As Object
+            Public Property GuestMergeForm As Object
+            Public Property GuestMessagesForm As Object
+            Public Property GuestProfileForm As Object
+            Public Property GuestRegistrationForm As Object
+            Public Property GuestSearchForm As Object
+            Public Property GuestStayDetails As Object
+            Public Property GuestTypeMessageForm As Object
+            Public Property GuestVehicleReportForm As Object
+            Public Property HotelConfirmation As Object
+            Public Property HouseKeepingPara As Object
+            Public Property IndividualFolio As Object
+            Public Property InvoiceSelectionForm As Object
+            Public Property JewishCalendarAdd As Object
+            Public Property LedgerSequenceDialog As Object
+            Public Property LostFoundList As Object
+            Public Property MailEntryForm As Object
+            Public Property MainFrame As Object
+            Public Property MbrReportForm As Object
+            Public Property MessageEntryForm As Object
+            Public Property MessageReportForm As Object
+            Public Property MiniBarForm As Object
+            Public Property MinStayForm As Object
+            Public Property MohelAddForm As Object
+            Public Property MonthlyBusinessSourceSummaryForm As Object
+            Public Property MonthlyCollectionReportForm As Object
+            Public Property MonthlyOtherChargesReportForm As Object
+            Public Property MonthlySalesReportForm As Object
+            Public Property MonthlyStatisticsReportForm As Object
+            Public Property MonthlySummaryUndoReport As Object
+            Public Property MultiCurrencyReportForm As Object
+            Public Property NewGuestForm As Object
+            Public Property NotificationForm As Object
+            Public Property OtherCodeForm As Object
+            Public Property OutTimeForm As Object
+            Public Property PaymentGatewayForm As Object
+            Public Property PaymentList As Object
+            Public Property PenaltyCarForm As Object
+            Public Property PhoneEditForm As Object
+            Public Property PrimaryReportForm As Object
+            Public Property Print_Datagrid As Object
+            Public Property PrintPreviewForm As Object
+            Public Property PrintReportForm As Object
+            Public Property QueryForm As Object
+            Public Property RateRuleForm As Object
+            Public Property RateRuleListForm As Object
+            Public Property ReasonDialog As Object
+            Public Property ReasonPromptForm As Object
+            Public Property ReceiptDialog As Object
+            Public Property RefundOnBehalfDialog As Object
+            Public Property RegistrationForm As Object
+            Public Property RegistrationPrintForm As Object
+            Public Property RemoteCallForm As Object
+            Public Property ReportViewer As Object
+            Public Property ReportViewerForm11 As Object
+            Public Property ReservationAuthorizationForm As Object
+            Public Property ReservationEditForm As Object
+            Public Property ReservationListForm As Object
+            Public Property RevenueReportForm As Object
+            Public Property RoomRateChangeReportForm As Object
+            Public Property SearchForm As Object
+            Public Property SecondaryReportForm As Object
+            Public Sub SelectNextControlOnActiveChild(ByVal value As Object)
+            End Sub
+            Public Sub SetBlockUnitReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetCardTypeForm(ByVal value As Object)
+            End Sub
+            Public Sub SetChangeDeskUserForm(ByVal value As Object)
+            End Sub
+            Public Sub SetCreditCardActivityReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetDailyPrint(ByVal value As Object)
+            End Sub
+            Public Sub SetDailyRentalReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetEntryForm(ByVal value As Object)
+            End Sub
+            Public Sub SetFieldEditor(ByVal value As Object)
+            End Sub
+            Public Sub SetGroupInfo(ByVal value As Object)
+            End Sub
+            Public Sub SetGuestLookupForm(ByVal value As Object)
+            End Sub
+            Public Sub SetHostDetailForm(ByVal value As Object)
+            End Sub
+            Public Sub SetMohelRabbiForm(ByVal value As Object)
+            End Sub
+            Public Sub SetMohelRabbiReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetMonthlyRentalReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetPreviewForm(ByVal value As Object)
+            End Sub
+            Public Sub SetRemainingGuestCheckOutReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetRuleSetupForm(ByVal value As Object)
+            End Sub
+            Public Sub SetSettingWindow(ByVal value As Object)
+            End Sub
+            Public Sub SetShiftCashiersReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetStatus(ByVal value As Object)
+            End Sub
+            Public Property SettlementForm As Object
+            Public Sub SetUnitBlockEdit(ByVal value As Object)
+            End Sub
+            Public Sub SetUnitChangeReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetUnitsSoldReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetUnpostedCallsForm(ByVal value As Object)
+            End Sub
+            Public Sub SetViewData(ByVal value As Object)
+            End Sub
+            Public Sub SetYearlyRentalReportForm(ByVal value As Object)
+            End Sub
+            Public Property SharedGuestForm As Object
+            Public Property ShellForm As Object
+            Public Sub ShowBookingForm(ByVal value As Object)
+            End Sub
+            Public Sub ShowEntryForm(ByVal value As Object)
+            End Sub
+            Public Sub ShowUpgrade()
+            End Sub
+            Public Property SplitFolio As Object
+            Public Property StatusMessageForm As Object
+            Public Property StatusSnapshotForm As Object
+            Public Sub SubShowPrintPreview(ByVal value As Object)
+            End Sub
+            Public Property TechnicalSupportForm As Object
+            Public Property TertiaryReportForm As Object
+            Public Property TextFilterReportForm As Object
+            Public Property TransactionForm As Object
+            Public Property TransferForm As Object
+            Public Property TurnDownScheduleForm As Object
+            Public Property UnitHistoryForm As Object
+            Public Property UnpostedBookingForm As Object
+            Public Property UserAccessForm As Object
+            Public Property VehicleDetailDialog As Object
+            Public Property VehicleDetailForm As Object
+            Public Property VehicleEditDialog As Object
+            Public Property VehicleForm As Object
+            Public Property VehicleListDialog As Object
+            Public Property WakeupCallDetailForm As Object
+
+            ' Forms that are out of the build for now (the project's Compile Remove list): until they
+            ' come in, there is no instance of them to hand out.
+            Public Property CheckInForm As Object
+            Public Property deControl As Object
+            Public Property fmAdvGuestSearch As Object
+            Public Property fmBackup As Object
+            Public Property fmBlockUnit As Object
+            Public Property fmCategory As Object
+            Public Property fmContactMaster As Object
+            Public Property fmEditDeleteReservation As Object
+            Public Property fmEditGroupTransaction As Object
+            Public Property fmFindUnit As Object
+            Public Property fmGroup As Object
+            Public Property fmGroupBooking As Object
+            Public Property fmGroupOperation As Object
+            Public Property fmGroupTask As Object
+            Public Property fmGuestLedger As Object
+            Public Property fmGuestMessage As Object
+            Public Property fmLateCheckouts As Object
+            Public Property fmRedo As Object
+            Public Property fmReportHouseKeeping As Object
+            Public Property fmUndo As Object
+            Public Property fmUnitComment As Object
+            Public Property frmADRChart As Object
+            Public Property frmBadDebtAssignment As Object
+            Public Property frmCheckIn As Object
+            Public Property frmHouseKeepingSummaryReport As Object
+            Public Property frmRevPARChart As Object
+            Public Property frmSettings_New As Object
+            Public Property frmYearlySheet As Object
+            Public ReadOnly Property GetAboutForm As Object
+            Public ReadOnly Property GetAccountsPayableForm As Object
+            Public ReadOnly Property GetBackupForm As Object
+            Public ReadOnly Property GetCheckInForm As Object
+            Public ReadOnly Property GetFolioForm As Object
+            Public ReadOnly Property GetGuestArrivalReportForm As Object
+            Public ReadOnly Property GetGuestClassificationReportForm As Object
+            Public ReadOnly Property GetGuestDataBaseForm As Object
+            Public ReadOnly Property GetGuestDepartureReportForm As Object
+            Public ReadOnly Property GetGuestDocumentForm As Object
+            Public ReadOnly Property GetGuestListForm As Object
+            Public ReadOnly Property GetHouseKeepingUnitAssignmentForm As Object
+            Public ReadOnly Property GetMonthlyReportForm As Object
+            Public ReadOnly Property GetNetLockForm As Object
+            Public ReadOnly Property GetOtherChargesForm As Object
+            Public ReadOnly Property GetPaymentEntryForm As Object
+            Public ReadOnly Property GetPaymentForm As Object
+            Public ReadOnly Property GetRateEntryDialog As Object
+            Public ReadOnly Property GetReminderForm As Object
+            Public ReadOnly Property GetReportForm As Object
+            Public ReadOnly Property GetReservationForm As Object
+            Public ReadOnly Property GetStartupForm As Object
+            Public ReadOnly Property GetUnitAllocationForm As Object
+            Public ReadOnly Property GetYearlyReportForm As Object
+            Public Property GuestPrintForm As Object
+            Public Property OccupancyTaxCountForm As Object
+            Public Property OptionsForm As Object
+            Public Property ReceiptViewer As Object
+            Public Sub SetAboutForm(ByVal value As Object)
+            End Sub
+            Public Sub SetAccountsPayableForm(ByVal value As Object)
+            End Sub
+            Public Sub SetGuestArrivalReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetGuestClassificationReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetGuestDataBaseForm(ByVal value As Object)
+            End Sub
+            Public Sub SetGuestDepartureReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetGuestDocumentForm(ByVal value As Object)
+            End Sub
+            Public Sub SetHouseKeepingUnitAssignmentForm(ByVal value As Object)
+            End Sub
+            Public Sub SetMainForm(ByVal value As Object)
+            End Sub
+            Public Sub SetMonthlyReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetNetLockForm(ByVal value As Object)
+            End Sub
+            Public Sub SetOtherChargesForm(ByVal value As Object)
+            End Sub
+            Public Sub SetPaymentEntryForm(ByVal value As Object)
+            End Sub
+            Public Sub SetRateEntryDialog(ByVal value As Object)
+            End Sub
+            Public Sub SetReminderForm(ByVal value As Object)
+            End Sub
+            Public Sub SetReportForm(ByVal value As Object)
+            End Sub
+            Public Sub SetStartupForm(ByVal value As Object)
+            End Sub
+            Public Sub SetUnitAllocationForm(ByVal value As Object)
+            End Sub
+            Public Property SetupForm As Object
+            Public Sub SetYearlyReportForm(ByVal value As Object)
+            End Sub
+            Public Property UnitPropertiesForm As Object
+            Public Property VehicleEntryForm As Object
+            Public Property AllocationDialog As Object
+            Public Property BackupForm As Object
+            Public Property BusinessSourceForm As Object
+            Public Property BusinessSourceListForm As Object
+            Public Property CardPaymentForm As Object
+            Public Property ContactForm As Object
+            Public Property DailyReportForm6 As Object
+            Public Property DailySheetForm As Object
+            Public Property DateRangeReportForm As Object
+            Public Property DateReportForm As Object
+            Public Property DiscountDialog As Object
+            Public Property EmailSelectionForm As Object
+            Public Property FolioForm As Object
+            Public Property GuestDocumentForm As Object
+            Public Property GuestFolioForm As Object
+            Public Property GuestFolioForm2 As Object
+            Public Property GuestStatusForm As Object
+            Public Property ItemSelectionForm As Object
+            Public Property MonthlySheetForm As Object
+            Public Property OtherChargesForm As Object
+            Public Property PaymentAmountDialog As Object
+            Public Property PaymentDialog As Object
+            Public Property PaymentEntryForm3 As Object
+            Public Property PaymentForm2 As Object
+            Public Property ProcessingForm As Object
+            Public Property RateEditForm As Object
+            Public Property RateEntryDialog As Object
+            Public Property RefundForm As Object
+            Public Property ReportForm As Object
+            Public Property ReportPreviewForm As Object
+            Public Property ReportViewerForm As Object
+            Public Property ReservationForm As Object
+            Public Property ReservationSearchForm As Object
+            Public Property RoomStatusDialog As Object
+            Public Property RoomStatusForm As Object
+            Public Property SelectionDialog2 As Object
+            Public Property SettingsForm As Object
+            Public Property StayAllocationForm As Object
+            Public Property StaySelectionForm As Object
+            Public Property TapeChartForm As Object
+            Public Property UnitAllocationForm As Object
+            Public Property UnitAllocationForm2 As Object
+            Public Property UnitSelectionForm As Object
+            Public Property WakeupCallEditForm As Object
+        End Class
+
+    End Module
+
+End Namespace
+
+Namespace Global.Hosting
+
+    Friend Module MyServices
+
+        Friend ReadOnly Property Forms As Global.Reports.My.MyProject.MyForms
+            Get
+                Return Global.Reports.My.Forms
+            End Get
+        End Property
+
+        Friend ReadOnly Property MainFormProvider As Global.Reports.My.MyProject.MyForms
+            Get
+                Return Global.Reports.My.Forms
+            End Get
+        End Property
+
+    End Module
+
+End Namespace
+
+Namespace Global.AppHost
+
+    Friend Module MyServices
+
+        Friend ReadOnly Property Forms As Global.Reports.My.MyProject.MyForms
+            Get
+                Return Global.Reports.My.Forms
+            End Get
+        End Property
+
+        Friend ReadOnly Property MainFormProvider As Global.Reports.My.MyProject.MyForms
+            Get
+                Return Global.Reports.My.Forms
+            End Get
+        End Property
+
+        Friend ReadOnly Property ApplicationHost As Global.Reports.My.MyProject.MyForms
+            Get
+                Return Global.Reports.My.Forms
+            End Get
+        End Property
+
+    End Module
+
+    Friend Module Services
+
+        Friend ReadOnly Property ApplicationHost As Global.Reports.My.MyProject.MyForms
+            Get
+                Return Global.Reports.My.Forms
+            End Get
+        End Property
+
+    End Module
+
+End Namespace
