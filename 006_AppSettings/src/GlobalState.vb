@@ -555,10 +555,12 @@ Module GlobalState
             strCaption = MessageTitle
         End If
 
+        Try
+
         ' In read-only mode the business date in StartDate is joined to the current wall-clock
         ' time as text and converted back to a Date. The location offset is then applied to that
-        ' value and to Now. The text must parse under the current culture, or the conversion
-        ' throws before the try block starts.
+        ' value and to Now. Text that does not parse under the current culture ends in the Catch
+        ' below.
         If AppSettings.IsReadOnly Then
             ' Apply the server offset + location offset
             Dim offsetCurrentDateTime As DateTime = StartDate & ProcessMemoryHelper.ResolveName(69596) & Format(Now, TimeFormat)
@@ -575,8 +577,6 @@ Module GlobalState
             offsetDateTimeNow = RegionalFormats.BuildTimestamp(StartDate, Now)
             offsetDateNow = RegionalFormats.BuildTimestamp(Now, Now)
         End If
-
-        Try
 
             ' When DatabaseConnection is Nothing, nothing is written to the database, but the
             ' message box below is still shown.

@@ -14,6 +14,10 @@ Namespace FlexCell
             Friend Sub New(ByVal r As Integer, ByVal c As Integer, ByVal nr As Integer, ByVal nc As Integer)
                 Row = r : Col = c : NewRow = nr : NewCol = nc
             End Sub
+            Public Sub New(ByVal r As Integer, ByVal c As Integer, ByVal text As String, ByVal nr As Integer, ByVal nc As Integer, ByVal cancel As Boolean)
+                Me.New(r, c, nr, nc)
+                Me.Cancel = cancel
+            End Sub
         End Class
 
         Public Class EnterRowEventArgs
