@@ -146,7 +146,7 @@ Public Class CurrencyEntryForm
 
     Private Sub frmUOMEditor_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = frmMain.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             If Common.GetDPI(Me) > 96 Then
                 hdrTitle.StateCommon.Content.Padding = New Padding(-1, -2, -1, -2)
@@ -175,7 +175,7 @@ Public Class CurrencyEntryForm
     Private Sub btnSave_Click(sender As Object, e As System.EventArgs) Handles btnSave.Click
         Try
             If persistCurrency() Then
-                JunoGrid.dataToGrid(JunoGrid.dgList, False)
+                My.Forms.EntryListForm.ReloadGrid(My.Forms.EntryListForm.dgList, False)
                 ' Clearing also resets the saved state, so the emptied box does not count as a
                 ' change.
                 clearGridState()

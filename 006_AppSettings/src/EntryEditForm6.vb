@@ -223,7 +223,7 @@ Public Class EntryEditForm6
             If Me.m_IsDirty Then
                 sAns = ResourceHelper.GetLocalizedString(531, Global.App.Localization.ProcessMemoryHelper.ResolveName(53968))
                 ' No is the default button, so pressing Enter does not save.
-                Select Case zaldetiaMsgBox.Show(sAns, GlobalState.MessageTitle, zaldetiaMessageBox.MessageBoxButtons.YesNoCancel, zaldetiaMessageBox.MessageBoxIcon.Question, zaldetiaMessageBox.MessageBoxDefaultButton.Button2)
+                Select Case zaldetiaMsgBox.Show(sAns, GlobalState.MessageTitle, zaldetiaMessageBox.MessageBoxButtons.YesNoCancel, zaldetiaMessageBox.MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                     Case CType(MsgBoxResult.Yes, Integer)
                         ' If the save fails validation or throws, closing is cancelled so the
                         ' edits stay on screen.

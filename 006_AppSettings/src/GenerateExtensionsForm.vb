@@ -23,7 +23,7 @@ Public Class GenerateExtensionsForm
     '------------------------------------------------------------------------------------------------------------------------
     Private Sub GenerateExtensionsForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = masterView.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             Me.AllowFormChrome = GlobalState.IsInitialized
 

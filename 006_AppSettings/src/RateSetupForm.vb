@@ -164,11 +164,11 @@ Public Class RateSetupForm
             ' Joins the id column (1) of the rows ticked in the check column (0).
             t = UiHelpers.JoinCheckedValues(Me.dgList, 1, 0, True)
             With Me.rateFilter
-                .set_ConditionText(t)
+                .ConditionText = t
                 ' Val returns 0 for empty or non-numeric text, so an empty box sends an amount of
                 ' 0.
-                .set_Amount(Val(txtRate.Text))
-                .set_FilterMode(Me.cboRate_Perce.SelectedIndex)
+                .Amount = Val(txtRate.Text)
+                .FilterMode = Me.cboRate_Perce.SelectedIndex
                 .UpdateFilterAmount()
             End With
             Return True

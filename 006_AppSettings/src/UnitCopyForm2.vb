@@ -1284,7 +1284,7 @@ Public Class UnitCopyForm2
             s.UnitId = selectionId
 
             With s
-                If .LoadDetails() Then
+                If .LoadDetails(False) Then
                     ' Set these in this order: building, floor, unit type, smoke, unit. Each
                     ' assignment raises its handler, which reloads the combos below it, so a child
                     ' value set before its parent would be lost on reload.

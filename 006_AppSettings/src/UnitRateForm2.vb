@@ -168,7 +168,7 @@ Public Class UnitRateForm2
             ' still runs.
             If lsRateItem <> "" Then
                 With cai_Manage
-                    .s_Rate_ID_Selected(lsRateItem)
+                    .Target = lsRateItem
                     If chkRate.CheckState = CheckState.Checked Then
                         ' The first argument picks the rate: 0 base, 1 adult, 2 teen, 3 child, 4
                         ' infant, 5 pet. s_Rate_ID_Selected runs first on the same writer so these

@@ -95,6 +95,7 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public Property Palette As PaletteBase
         Public Property GroupBackStyle As PaletteBackStyle
         Public Property HeaderStyle As HeaderStyle
+        Public Property CustomCaptionArea As Rectangle
         Public ReadOnly Property ButtonSpecs As KryptonCollection(Of ButtonSpecAny)
         Public ReadOnly Property StateCommon As New PaletteContentRedirect
         Public ReadOnly Property StateActive As New PaletteContentRedirect

@@ -41,9 +41,3 @@ Partial Public Class FloorPlanForm
         Next
     End Sub
 End Class
-
-Partial Public Class FloorPlanForm
-    ' The designer sets the caption area that KryptonForm offers; the Krypton stand-in (stubs/Krypton)
-    ' does not hold it yet.
-    Friend Property CustomCaptionArea As Rectangle
-End Class

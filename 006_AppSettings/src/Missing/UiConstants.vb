@@ -39,4 +39,9 @@ Module UiConstants
     Public Const cErrorNameExist As String = ""
     Public Const cErrorTitleCreditLimit As String = ""
     Public Const cErrorTitleParam As String = ""
+    ' EntryListForm's list query and messages (their text is not in the repo) and its key separator.
+    Public Const gcSQLFacAppSELECT As String = ""
+    Public Const gcSelectSomeItem As String = ""
+    Public Const gcDeleteSelectedItems As String = ""
+    Public Const gcListSep As String = ","
 End Module

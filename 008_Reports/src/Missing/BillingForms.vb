@@ -2,12 +2,6 @@
 ' nowhere in the repo, in the plainest form their callers imply. Texts that are not in the repo
 ' (messages, SQL, captions, setting keys) are empty, like the hidden strings.
 
-' Enabled state of a button, as the forms assign it.
-Friend Enum ButtonEnabled
-    [False] = 0
-    [True] = 1
-End Enum
-
 ' An entry of a unit combo: shows the unit name and carries its type and id.
 Public Class UnitItem
     Public ReadOnly Property UnitName As String

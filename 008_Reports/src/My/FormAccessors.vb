@@ -16,6 +16,244 @@ Namespace My
             Public Property MainForm As Object
 
             ' Other names of existing forms.
+            Public Property fmBackup As BackupForm
+                Get
+                    Return Me.BackupForm
+                End Get
+                Set(ByVal value As BackupForm)
+                    Me.BackupForm = value
+                End Set
+            End Property
+
+            Public Property fmBlockUnit As UnitBlockForm
+                Get
+                    Return Me.UnitBlockForm
+                End Get
+                Set(ByVal value As UnitBlockForm)
+                    Me.UnitBlockForm = value
+                End Set
+            End Property
+
+            Public Property fmContactMaster As ContactSearchForm
+                Get
+                    Return Me.ContactSearchForm
+                End Get
+                Set(ByVal value As ContactSearchForm)
+                    Me.ContactSearchForm = value
+                End Set
+            End Property
+
+            Public Property fmEditGroupTransaction As GroupAssignForm
+                Get
+                    Return Me.GroupAssignForm
+                End Get
+                Set(ByVal value As GroupAssignForm)
+                    Me.GroupAssignForm = value
+                End Set
+            End Property
+
+            Public Property fmFindUnit As ResidentSearchForm
+                Get
+                    Return Me.ResidentSearchForm
+                End Get
+                Set(ByVal value As ResidentSearchForm)
+                    Me.ResidentSearchForm = value
+                End Set
+            End Property
+
+            Public Property fmGroup As HouseKeepingGroupForm
+                Get
+                    Return Me.HouseKeepingGroupForm
+                End Get
+                Set(ByVal value As HouseKeepingGroupForm)
+                    Me.HouseKeepingGroupForm = value
+                End Set
+            End Property
+
+            Public Property fmGroupTask As HouseKeepingTaskForm
+                Get
+                    Return Me.HouseKeepingTaskForm
+                End Get
+                Set(ByVal value As HouseKeepingTaskForm)
+                    Me.HouseKeepingTaskForm = value
+                End Set
+            End Property
+
+            Public Property fmGuestMessage As MessageBookForm
+                Get
+                    Return Me.MessageBookForm
+                End Get
+                Set(ByVal value As MessageBookForm)
+                    Me.MessageBookForm = value
+                End Set
+            End Property
+
+            Public Property fmUnitComment As UnitDetailsForm
+                Get
+                    Return Me.UnitDetailsForm
+                End Get
+                Set(ByVal value As UnitDetailsForm)
+                    Me.UnitDetailsForm = value
+                End Set
+            End Property
+
+            Public Property frmADRChart As ChartReportForm
+                Get
+                    Return Me.ChartReportForm
+                End Get
+                Set(ByVal value As ChartReportForm)
+                    Me.ChartReportForm = value
+                End Set
+            End Property
+
+            Public Property frmBadDebtAssignment As BadDebtsForm
+                Get
+                    Return Me.BadDebtsForm
+                End Get
+                Set(ByVal value As BadDebtsForm)
+                    Me.BadDebtsForm = value
+                End Set
+            End Property
+
+            Public Property frmRevPARChart As RevParChartForm
+                Get
+                    Return Me.RevParChartForm
+                End Get
+                Set(ByVal value As RevParChartForm)
+                    Me.RevParChartForm = value
+                End Set
+            End Property
+
+            Public Property frmSettings_New As SettingsForm
+                Get
+                    Return Me.SettingsForm
+                End Get
+                Set(ByVal value As SettingsForm)
+                    Me.SettingsForm = value
+                End Set
+            End Property
+
+            Public Property frmYearlySheet As YearReportForm
+                Get
+                    Return Me.YearReportForm
+                End Get
+                Set(ByVal value As YearReportForm)
+                    Me.YearReportForm = value
+                End Set
+            End Property
+
+            Public Function GetAccountsPayableForm() As AccountsPayableForm
+                Return Me.AccountsPayableForm
+            End Function
+
+            Public Function GetBackupForm() As BackupForm
+                Return Me.BackupForm
+            End Function
+
+            Public Function GetGuestArrivalReportForm() As GuestReportForm
+                Return Me.GuestReportForm
+            End Function
+
+            Public Function GetGuestClassificationReportForm() As ClassificationReportForm
+                Return Me.ClassificationReportForm
+            End Function
+
+            Public Function GetGuestDepartureReportForm() As GuestReportForm2
+                Return Me.GuestReportForm2
+            End Function
+
+            Public Function GetGuestListForm() As GuestListForm
+                Return Me.GuestListForm
+            End Function
+
+            Public Function GetMonthlyReportForm() As MonthlyReportForm
+                Return Me.MonthlyReportForm
+            End Function
+
+            Public Function GetNetLockForm() As NetworkLocksForm
+                Return Me.NetworkLocksForm
+            End Function
+
+            Public Function GetPaymentEntryForm() As PaymentEntryForm
+                Return Me.PaymentEntryForm
+            End Function
+
+            Public Function GetPaymentForm() As PaymentForm
+                Return Me.PaymentForm
+            End Function
+
+            Public Function GetYearlyReportForm() As YearReportForm
+                Return Me.YearReportForm
+            End Function
+
+            Public Property ReceiptViewer As PaymentReceiptForm
+                Get
+                    Return Me.PaymentReceiptForm
+                End Get
+                Set(ByVal value As PaymentReceiptForm)
+                    Me.PaymentReceiptForm = value
+                End Set
+            End Property
+
+            Public Sub SetAccountsPayableForm(ByVal value As AccountsPayableForm)
+                Me.AccountsPayableForm = value
+            End Sub
+
+            Public Sub SetGuestArrivalReportForm(ByVal value As GuestReportForm)
+                Me.GuestReportForm = value
+            End Sub
+
+            Public Sub SetGuestClassificationReportForm(ByVal value As ClassificationReportForm)
+                Me.ClassificationReportForm = value
+            End Sub
+
+            Public Sub SetGuestDepartureReportForm(ByVal value As GuestReportForm2)
+                Me.GuestReportForm2 = value
+            End Sub
+
+            Public Sub SetMonthlyReportForm(ByVal value As MonthlyReportForm)
+                Me.MonthlyReportForm = value
+            End Sub
+
+            Public Sub SetNetLockForm(ByVal value As NetworkLocksForm)
+                Me.NetworkLocksForm = value
+            End Sub
+
+            Public Sub SetPaymentEntryForm(ByVal value As PaymentEntryForm)
+                Me.PaymentEntryForm = value
+            End Sub
+
+            Public Property SetupForm As RestoreOptionsForm
+                Get
+                    Return Me.RestoreOptionsForm
+                End Get
+                Set(ByVal value As RestoreOptionsForm)
+                    Me.RestoreOptionsForm = value
+                End Set
+            End Property
+
+            Public Sub SetYearlyReportForm(ByVal value As YearReportForm)
+                Me.YearReportForm = value
+            End Sub
+
+            Public Property UnitPropertiesForm As UnitDetailsForm
+                Get
+                    Return Me.UnitDetailsForm
+                End Get
+                Set(ByVal value As UnitDetailsForm)
+                    Me.UnitDetailsForm = value
+                End Set
+            End Property
+
+            Public Property VehicleEntryForm As VehicleDetailsForm
+                Get
+                    Return Me.VehicleDetailsForm
+                End Get
+                Set(ByVal value As VehicleDetailsForm)
+                    Me.VehicleDetailsForm = value
+                End Set
+            End Property
+
             ' Forms that no class of this program has (the README lists them): there is no
             ' instance to hand out, and clearing one does nothing.
             Public Property AccessForm As Object
@@ -357,70 +595,36 @@ Namespace My
             Public Property CheckInForm As Object
             Public Property deControl As Object
             Public Property fmAdvGuestSearch As Object
-            Public Property fmBackup As Object
-            Public Property fmBlockUnit As Object
             Public Property fmCategory As Object
-            Public Property fmContactMaster As Object
             Public Property fmEditDeleteReservation As Object
-            Public Property fmEditGroupTransaction As Object
-            Public Property fmFindUnit As Object
-            Public Property fmGroup As Object
             Public Property fmGroupBooking As Object
             Public Property fmGroupOperation As Object
-            Public Property fmGroupTask As Object
             Public Property fmGuestLedger As Object
-            Public Property fmGuestMessage As Object
             Public Property fmLateCheckouts As Object
             Public Property fmRedo As Object
             Public Property fmReportHouseKeeping As Object
             Public Property fmUndo As Object
-            Public Property fmUnitComment As Object
-            Public Property frmADRChart As Object
-            Public Property frmBadDebtAssignment As Object
             Public Property frmCheckIn As Object
             Public Property frmHouseKeepingSummaryReport As Object
-            Public Property frmRevPARChart As Object
-            Public Property frmSettings_New As Object
-            Public Property frmYearlySheet As Object
             Public ReadOnly Property GetAboutForm As Object
-            Public ReadOnly Property GetAccountsPayableForm As Object
-            Public ReadOnly Property GetBackupForm As Object
             Public ReadOnly Property GetCheckInForm As Object
             Public ReadOnly Property GetFolioForm As Object
-            Public ReadOnly Property GetGuestArrivalReportForm As Object
-            Public ReadOnly Property GetGuestClassificationReportForm As Object
             Public ReadOnly Property GetGuestDataBaseForm As Object
-            Public ReadOnly Property GetGuestDepartureReportForm As Object
             Public ReadOnly Property GetGuestDocumentForm As Object
-            Public ReadOnly Property GetGuestListForm As Object
             Public ReadOnly Property GetHouseKeepingUnitAssignmentForm As Object
-            Public ReadOnly Property GetMonthlyReportForm As Object
-            Public ReadOnly Property GetNetLockForm As Object
             Public ReadOnly Property GetOtherChargesForm As Object
-            Public ReadOnly Property GetPaymentEntryForm As Object
-            Public ReadOnly Property GetPaymentForm As Object
             Public ReadOnly Property GetRateEntryDialog As Object
             Public ReadOnly Property GetReminderForm As Object
             Public ReadOnly Property GetReportForm As Object
             Public ReadOnly Property GetReservationForm As Object
             Public ReadOnly Property GetStartupForm As Object
             Public ReadOnly Property GetUnitAllocationForm As Object
-            Public ReadOnly Property GetYearlyReportForm As Object
             Public Property GuestPrintForm As Object
             Public Property OccupancyTaxCountForm As Object
             Public Property OptionsForm As Object
-            Public Property ReceiptViewer As Object
             Public Sub SetAboutForm(ByVal value As Object)
             End Sub
-            Public Sub SetAccountsPayableForm(ByVal value As Object)
-            End Sub
-            Public Sub SetGuestArrivalReportForm(ByVal value As Object)
-            End Sub
-            Public Sub SetGuestClassificationReportForm(ByVal value As Object)
-            End Sub
             Public Sub SetGuestDataBaseForm(ByVal value As Object)
-            End Sub
-            Public Sub SetGuestDepartureReportForm(ByVal value As Object)
             End Sub
             Public Sub SetGuestDocumentForm(ByVal value As Object)
             End Sub
@@ -428,13 +632,7 @@ Namespace My
             End Sub
             Public Sub SetMainForm(ByVal value As Object)
             End Sub
-            Public Sub SetMonthlyReportForm(ByVal value As Object)
-            End Sub
-            Public Sub SetNetLockForm(ByVal value As Object)
-            End Sub
             Public Sub SetOtherChargesForm(ByVal value As Object)
-            End Sub
-            Public Sub SetPaymentEntryForm(ByVal value As Object)
             End Sub
             Public Sub SetRateEntryDialog(ByVal value As Object)
             End Sub
@@ -446,54 +644,29 @@ Namespace My
             End Sub
             Public Sub SetUnitAllocationForm(ByVal value As Object)
             End Sub
-            Public Property SetupForm As Object
-            Public Sub SetYearlyReportForm(ByVal value As Object)
-            End Sub
-            Public Property UnitPropertiesForm As Object
-            Public Property VehicleEntryForm As Object
-            Public Property AllocationDialog As Object
-            Public Property BackupForm As Object
-            Public Property BusinessSourceForm As Object
             Public Property BusinessSourceListForm As Object
-            Public Property CardPaymentForm As Object
-            Public Property ContactForm As Object
-            Public Property DailyReportForm6 As Object
             Public Property DailySheetForm As Object
-            Public Property DateRangeReportForm As Object
-            Public Property DateReportForm As Object
-            Public Property DiscountDialog As Object
-            Public Property EmailSelectionForm As Object
             Public Property FolioForm As Object
             Public Property GuestDocumentForm As Object
             Public Property GuestFolioForm As Object
             Public Property GuestFolioForm2 As Object
-            Public Property GuestStatusForm As Object
-            Public Property ItemSelectionForm As Object
-            Public Property MonthlySheetForm As Object
             Public Property OtherChargesForm As Object
-            Public Property PaymentAmountDialog As Object
             Public Property PaymentDialog As Object
             Public Property PaymentEntryForm3 As Object
             Public Property PaymentForm2 As Object
             Public Property ProcessingForm As Object
             Public Property RateEditForm As Object
             Public Property RateEntryDialog As Object
-            Public Property RefundForm As Object
             Public Property ReportForm As Object
             Public Property ReportPreviewForm As Object
-            Public Property ReportViewerForm As Object
             Public Property ReservationForm As Object
             Public Property ReservationSearchForm As Object
             Public Property RoomStatusDialog As Object
             Public Property RoomStatusForm As Object
-            Public Property SelectionDialog2 As Object
-            Public Property SettingsForm As Object
             Public Property StayAllocationForm As Object
-            Public Property StaySelectionForm As Object
             Public Property TapeChartForm As Object
             Public Property UnitAllocationForm As Object
             Public Property UnitAllocationForm2 As Object
-            Public Property UnitSelectionForm As Object
             Public Property WakeupCallEditForm As Object
         End Class
 
