@@ -3,27 +3,67 @@ Imports App.Settings
 
 ''' <summary>
 ''' 006's main window: FloorPlanForm shows its ribbon, and its ribbon buttons open their forms.
+''' With no SQL Server here, the error logger puts up a message for each failed query; the tests
+''' close every other form as it comes up, and note which ones came.
 ''' </summary>
 Public Class AppSettingsTests
 
-    <Fact>
-    Public Sub FloorPlanFormShowsItsRibbonWithItsTabs()
-        Dim form As New FloorPlanForm
-        Dim tabs As String() = Nothing, visible As Boolean
-        Dim timer As New Timer With {.Interval = 500}
+    ' Makes and shows the form; once it is on screen, runs check on it from the message loop and
+    ' then closes it. Returns the types of the other forms that came up meanwhile (all closed).
+    Private Shared Function WhileShown(Of T As Form)(make As Func(Of T), check As Action(Of T)) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim timer As New Timer With {.Interval = 200}
+        Dim started As Boolean, form As T = Nothing
         AddHandler timer.Tick,
             Sub()
-                timer.Stop()
-                visible = form.ribbonFDC.Visible
-                tabs = form.ribbonFDC.RibbonTabs.Select(Function(t) t.Text).ToArray()
-                Dim p As New Diagnostics.Process
-                Diagnostics.Process.Start("import", "-window root /tmp/shots/floorplan.png").WaitForExit()
-                form.Close()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If open IsNot form Then
+                        seen.Add(open.GetType().Name)
+                        open.Close()
+                    End If
+                Next
+                If Not started AndAlso form IsNot Nothing AndAlso form.Visible Then
+                    started = True
+                    form.BeginInvoke(Sub()
+                                         check(form)
+                                         form.Close()
+                                     End Sub)
+                End If
             End Sub
         timer.Start()
+        form = make()
         form.ShowDialog()
+        timer.Stop()
+        Return seen
+    End Function
+
+    <Fact>
+    Public Sub FloorPlanFormShowsItsRibbonWithItsTabs()
+        Dim tabs As String() = Nothing, visible As Boolean
+        WhileShown(Function() New FloorPlanForm,
+            Sub(form)
+                visible = form.ribbonFDC.Visible
+                tabs = form.ribbonFDC.RibbonTabs.Select(Function(t) t.Text).ToArray()
+                For i As Integer = 1 To 20
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(50)
+                Next
+                Diagnostics.Process.Start("import", "-window root /tmp/shots/floorplan.png").WaitForExit()
+            End Sub)
         Assert.True(visible)
         Assert.Equal(5, tabs.Length)
+    End Sub
+
+    <Theory>
+    <InlineData("btnBuilding", "BuildingGridManager")>
+    <InlineData("btnOtherCharge", "ItemListForm")>
+    <InlineData("btnDenominations", "EntryListForm")>
+    <InlineData("btnExtension", "ExtensionManagerForm")>
+    <InlineData("btnAbout", "AboutForm")>
+    Public Sub RibbonButtonOpensItsForm(button As String, opened As String)
+        Dim seen = WhileShown(Function() New FloorPlanForm,
+            Sub(form) CType(CallByName(form, button, CallType.Get), KryptonRibbonGroupButton).PerformClick())
+        Assert.Contains(opened, seen)
     End Sub
 
 End Class

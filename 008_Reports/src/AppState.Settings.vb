@@ -147,6 +147,7 @@ Partial Module AppState
     Public CurrencyName As String = ""
     Public CurrencySymbol As String = ""
     Public CurrentContextId As Integer
+    Public CurrentUserId As Integer
     Public CurrentDate As String = ""
     Public CurrentDateString As String = ""
     Public CurrentDateStringFormat As String = ""
@@ -276,6 +277,7 @@ Partial Module AppState
     Public IsCustomGuestNamesUsed As Boolean
     Public IsDatabind As Boolean
     Public IsDisableCmbEvents As Boolean
+    Public IsDiscountAllowed As Boolean
     Public IsDiscountLocked As Boolean
     Public IsEditing As Boolean
     Public IsEnabledCheckInEntireFloor As Boolean
@@ -353,6 +355,7 @@ Partial Module AppState
     Public PaymentMethodKinds As Object
     Public PaymentsMerchantAccount As Integer
     Public PaymentStationId As Integer
+    Public PriceLevel As Integer
     Public PaymentTypeCodes As Object
     Public PaymentTypeList As Object
     Public PaymentTypeMap As Object

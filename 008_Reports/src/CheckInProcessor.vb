@@ -843,8 +843,8 @@ Public Class CheckInProcessor
             ' the value empty and leads to the fallback below.
             If intAddressCount > 1 Then
                 strToAddress = ""
-                My.Forms.frmSelectEmail.SelectAddress(strToAddress, dicCheckInInfo)
-                My.Forms.frmSelectEmail = Nothing
+                My.Forms.EmailSelectionForm.SelectEmails(strToAddress, dicCheckInInfo)
+                My.Forms.EmailSelectionForm = Nothing
             End If
 
             ' Falls back to the trimmed AppState.TimeFormat. If that is empty too, no mail is

@@ -516,8 +516,8 @@ Public Class CheckInRecorder
             ' picks. If the user picks none, the result stays empty and False is returned.
             If lNumAddresses > 1 Then
                 strSenderAddress = ""
-                Call frmMsgBox.GetAddressType(strSenderAddress, dicCheckInInfo)
-                frmContactInfo = Nothing
+                Call My.Forms.EmailSelectionForm.SelectEmails(strSenderAddress, dicCheckInInfo)
+                My.Forms.EmailSelectionForm = Nothing
             End If
 
             If strSenderAddress = "" Then

@@ -1,6 +1,9 @@
 Imports System.IO
 
 Friend Module FileArchiver
+    ' Whether the last MoveFileToArchive found a source file to move.
+    Public IsTransactionMoved As Boolean
+
     ''' <summary>
     ''' Moves NotesText &amp; trxFile &amp; ".tmp" into NotesText\tmp, e.g. trxFile "A1" gives
     ''' tmp\A1.tmp. The destination path is returned even when no source existed; IsTransactionMoved

@@ -60,8 +60,8 @@ Public Class GuestDetailsForm
     Private Sub LoadAddGuestDetailsItem()
         Dim iRowIndex As Integer
         Try
-            If LookupTable.Rows.Count = 0 Then
-                LoadLookupTable()
+            If SalesHelpers.LookupTable.Rows.Count = 0 Then
+                SalesHelpers.LoadLookupTable()
             End If
             ' Everything is hidden first so that only fields enabled for the Guest group end up
             ' visible; with no matching rows the form shows no fields.
@@ -71,10 +71,10 @@ Public Class GuestDetailsForm
             txtDesignation.Visible = False
             txtDepartmentName.Visible = False
             cboCompany.Visible = False
-            For iRowIndex = 0 To LookupTable.Rows.Count - 1
-                Select Case LookupTable.Rows(iRowIndex)(msg0751)
+            For iRowIndex = 0 To SalesHelpers.LookupTable.Rows.Count - 1
+                Select Case SalesHelpers.LookupTable.Rows(iRowIndex)(msg0751)
                     Case gEnumGuestDetailGroup.CompanyDetails
-                        Select Case LookupTable.Rows(iRowIndex)(msg0752)
+                        Select Case SalesHelpers.LookupTable.Rows(iRowIndex)(msg0752)
                             Case gEnumGuestSettings.Designation
                                 lblDesignation.Visible = True
                                 txtDesignation.Visible = True

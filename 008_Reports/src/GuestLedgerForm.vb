@@ -56,7 +56,7 @@ Public Class GuestLedgerForm
 
     Private Sub InhouseGuest_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = GetMainForm.Icon 'Change the form icon to the mdi form
+            Me.Icon = My.Forms.GetMainForm.Icon 'Change the form icon to the mdi form
 
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = MessageTokenOne & Helper.GetMessage(157504) & Format(ReferenceDate, dateFormat)
@@ -282,15 +282,15 @@ Public Class GuestLedgerForm
                     ActiveRequestCount = 7
             End Select
 
-            intRoomNo = CInt(Val(GetMainForm.GetRoomNo(intRoomId, 1)))
-            GetMainForm.SetReservationId(intReservationId)
-            GetMainForm.SetBookingId(intBookingId)
-            GetMainForm.SetBuildingId(intBuildingId)
-            GetMainForm.SetDuration(intDaysDiff)
-            GetMainForm.SetReservationType(intRsvType)
+            intRoomNo = CInt(Val(My.Forms.GetMainForm.GetRoomNo(intRoomId, 1)))
+            My.Forms.GetMainForm.SetReservationId(intReservationId)
+            My.Forms.GetMainForm.SetBookingId(intBookingId)
+            My.Forms.GetMainForm.SetBuildingId(intBuildingId)
+            My.Forms.GetMainForm.SetDuration(intDaysDiff)
+            My.Forms.GetMainForm.SetReservationType(intRsvType)
             ' The room id reaches ShowGuestDetails on the sender's Tag.
             sender.Tag = intRoomId
-            GetMainForm.ShowGuestDetails(sender, e)
+            My.Forms.GetMainForm.ShowGuestDetails(sender, e)
 
             ' Reloads every grid and then reselects by the old row index, not by id. If the reload
             ' changed the row order, a different row ends up selected.
@@ -338,12 +338,12 @@ Public Class GuestLedgerForm
             intReservationId = dgBooking.Item(0, intRow).Value
             intDaysDiff = CInt(Val(DatabaseModule.QueryString("00:" & dgBooking.Item(0, intRow).Value & "")))
 
-            GetMainForm.SetBookingId(intReservationId)
-            GetMainForm.SetReservationId(-1)
-            GetMainForm.SetBuildingId(-1)
-            GetMainForm.SetDuration(intDaysDiff)
+            My.Forms.GetMainForm.SetBookingId(intReservationId)
+            My.Forms.GetMainForm.SetReservationId(-1)
+            My.Forms.GetMainForm.SetBuildingId(-1)
+            My.Forms.GetMainForm.SetDuration(intDaysDiff)
             sender.Tag = -1
-            GetMainForm.ShowGuestDetails(sender, e)
+            My.Forms.GetMainForm.ShowGuestDetails(sender, e)
 
             SalesHelpers.ApplyGridLayout(dgBooking, gintBooking, CInt(cboBuildingName.SelectedValue), Me.Name)
             SalesHelpers.ApplyGridLayout(dgRes, gintRes, CInt(cboBuildingName.SelectedValue), Me.Name)
@@ -379,14 +379,14 @@ Public Class GuestLedgerForm
             If intGuestId > 0 Then
                 SalesHelpers.LoadRangeValues(intGuestId, intRoomId, intBuildingId, intReservationId, intBookingId)
 
-                intRoomNo = CInt(Val(GetMainForm.GetRoomNo(intRoomId, 1)))
+                intRoomNo = CInt(Val(My.Forms.GetMainForm.GetRoomNo(intRoomId, 1)))
 
-                GetMainForm.CurrentRoomId = intRoomId
-                GetMainForm.SetReservationId(intReservationId)
-                GetMainForm.SetBookingId(intBookingId)
-                GetMainForm.SetBuildingId(intBuildingId)
+                My.Forms.GetMainForm.CurrentRoomId = intRoomId
+                My.Forms.GetMainForm.SetReservationId(intReservationId)
+                My.Forms.GetMainForm.SetBookingId(intBookingId)
+                My.Forms.GetMainForm.SetBuildingId(intBuildingId)
                 sender.Tag = intRoomId
-                GetMainForm.ShowGuestDetails(sender, e)
+                My.Forms.GetMainForm.ShowGuestDetails(sender, e)
 
                 SalesHelpers.ApplyGridLayout(dgInHouse, gintInHouseGuest, CInt(cboBuildingName.SelectedValue), Me.Name)
                 SalesHelpers.ApplyGridLayout(dgToChkOut, gintToChkOut, CInt(cboBuildingName.SelectedValue), Me.Name)
@@ -429,12 +429,12 @@ Public Class GuestLedgerForm
             If intGuestId > 0 Then
                 SalesHelpers.LoadRangeValues(intGuestId, intRoomId, intBuildingId, intReservationId, intBookingId)
 
-                intRoomNo = CInt(Val(GetMainForm.GetRoomNo(intRoomId, 1)))
+                intRoomNo = CInt(Val(My.Forms.GetMainForm.GetRoomNo(intRoomId, 1)))
 
-                GetMainForm.CurrentRoomId = intRoomId
-                GetMainForm.SetReservationId(intReservationId)
-                GetMainForm.SetBookingId(intBookingId)
-                GetMainForm.SetBuildingId(intBuildingId)
+                My.Forms.GetMainForm.CurrentRoomId = intRoomId
+                My.Forms.GetMainForm.SetReservationId(intReservationId)
+                My.Forms.GetMainForm.SetBookingId(intBookingId)
+                My.Forms.GetMainForm.SetBuildingId(intBuildingId)
 
                 ' Compares the room's guest, looked up by room and building, with the guest in the
                 ' clicked row.
@@ -456,7 +456,7 @@ Public Class GuestLedgerForm
                 End If
 
                 sender.Tag = intRoomId
-                GetMainForm.ShowGuestDetails(sender, e)
+                My.Forms.GetMainForm.ShowGuestDetails(sender, e)
 
                 SalesHelpers.ApplyGridLayout(dgCheckedOut, gintCheckedOut, CInt(cboBuildingName.SelectedValue), Me.Name)
 

@@ -34,6 +34,14 @@ Friend NotInheritable Class MessageBoxCalls
         Return Z.zaldetiaMsgBox.Show(text, caption, CType(buttons, Z.MessageBoxButtons), CType(icon, Z.MessageBoxIcon), moreHeading, moreDetails)
     End Function
 
+    Public Overloads Shared Function Show(ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As Z.zaldetiaMsgBoxIcons) As DialogResult
+        Return Z.zaldetiaMsgBox.Show(text, caption, CType(buttons, Z.MessageBoxButtons), CType(icon, Z.MessageBoxIcon))
+    End Function
+
+    Public Overloads Shared Function Show(ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon, ByVal checkBoxText As String, ByVal isCheckBoxChecked As Boolean) As DialogResult
+        Return Z.zaldetiaMsgBox.Show(text, caption, CType(buttons, Z.MessageBoxButtons), CType(icon, Z.MessageBoxIcon), checkBoxText, isCheckBoxChecked)
+    End Function
+
     Public Overloads Shared Function Show(ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon, ByVal timerButton As Z.MessageBoxTimerButton, ByVal timerSeconds As Integer) As DialogResult
         Return Z.zaldetiaMsgBox.Show(text, caption, CType(buttons, Z.MessageBoxButtons), CType(icon, Z.MessageBoxIcon), timerButton, timerSeconds)
     End Function

@@ -343,7 +343,7 @@ Partial Public Class PaymentForm2
             Dim cbTmpTransaction As New ProcessGridManager
             ' The temporary process record is keyed by _cardNumber, the same value used as the
             ' record's user name at load.
-            cbTmpTransaction.SetProcessName(_cardNumber)
+            cbTmpTransaction.ProcessName = _cardNumber
             cbTmpTransaction.DeleteProcessRecord()
             cbTmpTransaction = Nothing
             ' An exception at any step, for example a table still Nothing after a failed load,

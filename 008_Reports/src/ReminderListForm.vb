@@ -175,7 +175,7 @@ Public Class ReminderListForm
             bIsFormLoaded = False
 
             'show the parent icon
-            Me.Icon = ApplicationHost.GetMainForm().Icon
+            Me.Icon = AppHost.Services.ApplicationHost.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'initialize the datatable
@@ -201,8 +201,8 @@ Public Class ReminderListForm
     Private Sub OnAddRecord(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
             'show the editor for a new reminder
-            ApplicationHost.GetReminderForm().ShowReminder(0)
-            ApplicationHost.SetReminderForm(Nothing)
+            My.Forms.ReminderEditForm.ShowForRecord(0)
+            My.Forms.ReminderEditForm = Nothing
             LoadReminders(dgList)
         Catch ex As Exception
             AppState.HandleError(frmReferrer + "OnAddRecord", ex.Message, "")
@@ -219,8 +219,8 @@ Public Class ReminderListForm
             ' This throws when no row is selected, and the handler below catches it.
             iRow = dgList.SelectedRows(0).Index
             ' Column 2 is the hidden AssignmentID.
-            ApplicationHost.GetReminderForm().ShowReminder(CInt(dgList.Item(iCell, iRow).Value.ToString))
-            ApplicationHost.SetReminderForm(Nothing)
+            My.Forms.ReminderEditForm.ShowForRecord(CInt(dgList.Item(iCell, iRow).Value.ToString))
+            My.Forms.ReminderEditForm = Nothing
             LoadReminders(dgList)
             ' Re-selects by position, not by ID, so after a re-sort a different reminder may sit
             ' at that index.

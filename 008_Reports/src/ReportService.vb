@@ -238,7 +238,7 @@ Public Class ReportService
         Try
             Dim rvDaily As DailyReportForm6
             Dim rvAgingDetails As ReportPreviewForm
-            Dim rvAging As ReportViewerForm11
+            Dim rvAging As GuestReportForm
             Dim rvAgingVert As ReportForm
             Dim rvByDate As DateReportForm
             dicReportsToEmail = New Dictionary(Of String, String)
@@ -356,7 +356,7 @@ Public Class ReportService
                                     End If
                                 End If
                             Case Enumerations.gEnumPrintReportAtNewDay.frmAgingConsolidated
-                                rvAging = New ReportViewerForm11
+                                rvAging = New GuestReportForm
                                 If AppState.ConfigValue94 = 1 Then
                                     rvAging.ShowReport(bReports_That_Print_The_Printer_Automatically, ReportDate, bReports_That_Export_To_File)
                                 End If
@@ -364,7 +364,7 @@ Public Class ReportService
                                     rvAging = Nothing
                                 End If
                                 If bReports_That_Export_To_File And AppState.DisplayLabel <> "" Then
-                                    rvAging = New ReportViewerForm11
+                                    rvAging = New GuestReportForm
                                     rvAging.ShowReport(False, ReportDate, True)
                                     AddReportToEmailList(rvAging.Text, dicReportsToEmail)
                                     If rvAging IsNot Nothing Then
@@ -1534,7 +1534,7 @@ Public Class ReportService
                     Case My.Forms.ReportPreviewForm.Text
                         strFileName = AppState.ServerHost & Resources2.StringTable.GetString2(52260) & AppState.BranchName & strExtension
                         strReportName = Resources2.StringTable.GetString2(52264)
-                    Case My.Forms.ReportViewerForm11.Text
+                    Case My.Forms.GuestReportForm.Text
                         strFileName = AppState.ServerHost & Resources2.StringTable.GetString2(52268) & AppState.BranchName & strExtension
                         strReportName = Resources2.StringTable.GetString2(52272)
                     Case My.Forms.ReportForm.Text
@@ -1573,7 +1573,7 @@ Public Class ReportService
                     Case My.Forms.ReportPreviewForm.Text
                         strFileName = AppState.ServerHost & Resources2.StringTable.GetString2(52356) & strExtension
                         strReportName = Resources2.StringTable.GetString2(52360)
-                    Case My.Forms.ReportViewerForm11.Text
+                    Case My.Forms.GuestReportForm.Text
                         strFileName = AppState.ServerHost & Resources2.StringTable.GetString2(52364) & strExtension
                         strReportName = Resources2.StringTable.GetString2(52368)
                     Case My.Forms.ReportForm.Text

@@ -146,13 +146,13 @@ Public Class SchedulerHost
                 Dim method As MethodInfo = loadedType.GetMethod(StringTable.GetString2(252320))
                 method.Invoke(instance, arLoad)
             Else
-                My.Forms.DateRangeReportForm.ShowReport(eventId, programEventId, areaEventEventId, startDate, endDate, firstAmount, secondAmount, thirdAmount, _
+                My.Forms.ReceiptReportForm2.ShowReport(eventId, programEventId, areaEventEventId, startDate, endDate, firstAmount, secondAmount, thirdAmount, _
                     firstOption, secondOption, thirdOption, isInitial, isReactive, jobCountId)
             End If
         Catch ex As Exception
             AppState.HandleError(sourceName & StringTable.GetString2(252324), ex.Message, "")
         Finally
-            My.Forms.DateRangeReportForm = Nothing
+            My.Forms.ReceiptReportForm2 = Nothing
         End Try
     End Sub
 

@@ -363,16 +363,16 @@ Partial Public Class TapeChartForm
 #Region " Choose a Restricted Pane Filter Context Menu "
 
     Private Sub OpenDetailsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBusinessSourceCategory.Click
-        Dim PF As DetailsForm
+        Dim PF As BusinessSourceForm
         Try
             ' The report click runs first so that its work is done before the modal dialog opens.
             HandleReportClick(sender, e)
-            PF = My.Forms.DetailsForm
+            PF = My.Forms.BusinessSourceForm
             PF.ShowDialog()
             ' Assigning Nothing to the My.Forms default instance disposes it, so the next open
-            ' gets a new DetailsForm. Forms shown with ShowDialog are not disposed when they
+            ' gets a new BusinessSourceForm. Forms shown with ShowDialog are not disposed when they
             ' close.
-            My.Forms.DetailsForm = Nothing
+            My.Forms.BusinessSourceForm = Nothing
             PF = Nothing
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(185468), ex.Message, "")

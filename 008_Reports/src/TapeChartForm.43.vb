@@ -471,7 +471,7 @@ Partial Public Class TapeChartForm
 
         Try
 
-            Dim axl As New ReportViewerForm11
+            Dim axl As New GuestReportForm
             Call axl.ShowReport(False, AppState.LastBusinessDate, False)
             If axl IsNot Nothing Then
                 axl = Nothing

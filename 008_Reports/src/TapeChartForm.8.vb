@@ -214,7 +214,7 @@ Partial Public Class TapeChartForm
                 ' A blocked unit opens the unit selection form instead, and the reservation form
                 ' is not opened.
                 If blockedByStatus Then
-                    Hosting.MyServices.Forms.UnitSelectionForm.ShowForUnit(Me.ActiveDay, unitTypeId, visitDate)
+                    Hosting.MyServices.Forms.RoomSelectionForm.ShowDialogFor(unitTypeId, Me.ActiveDay, visitDate)
                     Hosting.MyServices.Forms.GuestLookupForm = Nothing
                     Hosting.MyServices.Forms.ReservationListForm = Nothing
                     openReservation = False

@@ -494,7 +494,16 @@ Namespace My
             Public Property ReasonPromptForm As Object
             Public Property ReceiptDialog As Object
             Public Property RefundOnBehalfDialog As Object
+            ' The licence notice of AppSettings.LoadSettings (ChargeEditForm reads the same name as
+            ' the guest's registration card, which is not in the build).
             Public Property RegistrationForm As Object
+                Get
+                    Return Me.RegistrationNoticeForm
+                End Get
+                Set(ByVal value As Object)
+                    Me.RegistrationNoticeForm = value
+                End Set
+            End Property
             Public Property RegistrationPrintForm As Object
             Public Property RemoteCallForm As Object
             Public Property ReportViewer As Object
@@ -574,7 +583,14 @@ Namespace My
             Public Property StatusSnapshotForm As Object
             Public Sub SubShowPrintPreview(ByVal value As Object)
             End Sub
-            Public Property TechnicalSupportForm As Object
+            Public Property TechnicalSupportForm As SupportForm
+                Get
+                    Return Me.SupportForm
+                End Get
+                Set(ByVal value As SupportForm)
+                    Me.SupportForm = value
+                End Set
+            End Property
             Public Property TertiaryReportForm As Object
             Public Property TextFilterReportForm As Object
             Public Property TransactionForm As Object
@@ -599,7 +615,14 @@ Namespace My
             Public Property fmEditDeleteReservation As Object
             Public Property fmGroupBooking As Object
             Public Property fmGroupOperation As Object
-            Public Property fmGuestLedger As Object
+            Public Property fmGuestLedger As GuestLedgerForm
+                Get
+                    Return Me.GuestLedgerForm
+                End Get
+                Set(ByVal value As GuestLedgerForm)
+                    Me.GuestLedgerForm = value
+                End Set
+            End Property
             Public Property fmLateCheckouts As Object
             Public Property fmRedo As Object
             Public Property fmReportHouseKeeping As Object
@@ -610,11 +633,17 @@ Namespace My
             Public ReadOnly Property GetCheckInForm As Object
             Public ReadOnly Property GetFolioForm As Object
             Public ReadOnly Property GetGuestDataBaseForm As Object
-            Public ReadOnly Property GetGuestDocumentForm As Object
+            Public Function GetGuestDocumentForm() As GuestDocumentForm
+                Return Me.GuestDocumentForm
+            End Function
             Public ReadOnly Property GetHouseKeepingUnitAssignmentForm As Object
-            Public ReadOnly Property GetOtherChargesForm As Object
+            Public Function GetOtherChargesForm() As OtherChargesForm
+                Return Me.OtherChargesForm
+            End Function
             Public ReadOnly Property GetRateEntryDialog As Object
-            Public ReadOnly Property GetReminderForm As Object
+            Public Function GetReminderForm() As ReminderListForm
+                Return Me.ReminderListForm
+            End Function
             Public ReadOnly Property GetReportForm As Object
             Public ReadOnly Property GetReservationForm As Object
             Public ReadOnly Property GetStartupForm As Object
@@ -626,17 +655,20 @@ Namespace My
             End Sub
             Public Sub SetGuestDataBaseForm(ByVal value As Object)
             End Sub
-            Public Sub SetGuestDocumentForm(ByVal value As Object)
+            Public Sub SetGuestDocumentForm(ByVal value As GuestDocumentForm)
+                Me.GuestDocumentForm = value
             End Sub
             Public Sub SetHouseKeepingUnitAssignmentForm(ByVal value As Object)
             End Sub
             Public Sub SetMainForm(ByVal value As Object)
             End Sub
-            Public Sub SetOtherChargesForm(ByVal value As Object)
+            Public Sub SetOtherChargesForm(ByVal value As OtherChargesForm)
+                Me.OtherChargesForm = value
             End Sub
             Public Sub SetRateEntryDialog(ByVal value As Object)
             End Sub
-            Public Sub SetReminderForm(ByVal value As Object)
+            Public Sub SetReminderForm(ByVal value As ReminderListForm)
+                Me.ReminderListForm = value
             End Sub
             Public Sub SetReportForm(ByVal value As Object)
             End Sub
@@ -646,26 +678,21 @@ Namespace My
             End Sub
             Public Property BusinessSourceListForm As Object
             Public Property DailySheetForm As Object
-            Public Property FolioForm As Object
-            Public Property GuestDocumentForm As Object
             Public Property GuestFolioForm As Object
             Public Property GuestFolioForm2 As Object
-            Public Property OtherChargesForm As Object
             Public Property PaymentDialog As Object
             Public Property PaymentEntryForm3 As Object
             Public Property PaymentForm2 As Object
-            Public Property ProcessingForm As Object
             Public Property RateEditForm As Object
             Public Property RateEntryDialog As Object
             Public Property ReportForm As Object
             Public Property ReportPreviewForm As Object
             Public Property ReservationForm As Object
             Public Property ReservationSearchForm As Object
+            Public Property RoomSelectionForm As Object
             Public Property RoomStatusDialog As Object
-            Public Property RoomStatusForm As Object
             Public Property StayAllocationForm As Object
             Public Property TapeChartForm As Object
-            Public Property UnitAllocationForm As Object
             Public Property UnitAllocationForm2 As Object
             Public Property WakeupCallEditForm As Object
         End Class

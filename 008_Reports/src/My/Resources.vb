@@ -243,6 +243,8 @@ Namespace My.Resources
         Friend Const ErrorCustomFonts As String = ""
         Friend Const ErrorLoading As String = ""
         Friend Const ErrorOtherCodes As String = ""
+        Friend Const ML_BCRMsg As String = ""
+        Friend Const ML_TapeChartLinkLabels As String = ""
 
     End Class
 
