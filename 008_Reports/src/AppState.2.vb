@@ -133,6 +133,11 @@ Partial Module AppState
         Dim errorDate As DateTime
         Dim errorTime As DateTime
         Dim workDate As DateTime
+        Dim screenshotPath As String = ""
+
+        ' A date text that does not parse ends in the Catch below.
+        Try
+
         If AppSettings.ShowParameters Then
             ' With ShowParameters set, both the date and the time pass through ApplyTimeOffset
             ' before formatting.
@@ -148,15 +153,11 @@ Partial Module AppState
             errorTime = DateFormatting.FormatDateRange(Now, Now)
         End If
 
-        Dim screenshotPath As String = ""
-
         ' The screenshot is taken only for these two messages, and before the insert or any
         ' message box changes what is on screen.
         If (errorMessage = "Incident") Or (errorMessage = "ReportIncident") Then
             screenshotPath = CaptureScreenshot()
         End If
-
-        Try
 
             ' With no connection object, the insert is skipped but the user warning below is still
             ' shown. A connection that exists but is not open means the server was lost.
