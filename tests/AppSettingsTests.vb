@@ -4,12 +4,16 @@ Imports App.Settings
 ''' <summary>
 ''' 006's main window: FloorPlanForm shows its ribbon, and its ribbon buttons open their forms.
 ''' With no SQL Server here, the error logger puts up a message for each failed query; the tests
-''' close every other form as it comes up, and note which ones came.
+''' answer No to every other form as it comes up (a list with no rows opens its editor, whose
+''' close asks Yes/No/Cancel), and note which ones came. The answer is posted, not given inside
+''' the timer's Tick: a prompt shown from a Tick would block the timer under Mono, and nothing
+''' would close it.
 ''' </summary>
 Public Class AppSettingsTests
 
     ' Makes and shows the form; once it is on screen, runs check on it from the message loop and
-    ' then closes it. Returns the types of the other forms that came up meanwhile (all closed).
+    ' then closes it. Returns the types of the other forms that came up meanwhile (all answered
+    ' No).
     Private Shared Function WhileShown(Of T As Form)(make As Func(Of T), check As Action(Of T)) As List(Of String)
         Dim seen As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
@@ -19,7 +23,8 @@ Public Class AppSettingsTests
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
                     If open IsNot form Then
                         seen.Add(open.GetType().Name)
-                        open.Close()
+                        Dim other As Form = open
+                        other.BeginInvoke(Sub() If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
                     End If
                 Next
                 If Not started AndAlso form IsNot Nothing AndAlso form.Visible Then
@@ -49,12 +54,25 @@ Public Class AppSettingsTests
         Assert.Equal(5, tabs.Length)
     End Sub
 
+    ' One button of each ribbon tab: Property, Configuration, Setting, Miscellaneous, Help.
     <Theory>
     <InlineData("btnBuilding", "BuildingGridManager")>
+    <InlineData("btnBusinessSourceCategory", "BusinessSourceCategory")>
+    <InlineData("btnListViewSetting", "SortableListForm")>
+    <InlineData("btnDNRReason", "ReasonForm")>
+    <InlineData("btnAbout", "AboutForm")>
     Public Sub RibbonButtonOpensItsForm(button As String, opened As String)
         Dim seen = WhileShown(Function() New FloorPlanForm,
             Sub(form) CType(GetType(FloorPlanForm).GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), KryptonRibbonGroupButton).PerformClick())
         Assert.Contains(opened, seen)
+    End Sub
+
+    ' Closing the property details without saving still shows the typed name on the main window,
+    ' one word a line, while the copy is not activated.
+    <Fact>
+    Public Sub PropertyDetailsShowTheTypedNameOnTheMainWindowEvenUnsaved()
+        WhileShown(Function() New PropertyDetailsForm, Sub(form) form.txtPropertyName.Text = "Seaside Inn")
+        Assert.Equal("Seaside" & vbCrLf & "Inn", App.Core.AppAccessors.Forms.GetMainWindow().lblCompanyName.Text)
     End Sub
 
 End Class

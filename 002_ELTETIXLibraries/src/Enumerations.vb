@@ -2134,4 +2134,19 @@ Public Module Enumerations
         Excel = 1
     End Enum
 
+    ''' <summary>
+    ''' Setting names the unit-status filter is saved under (RoomStatusDialog writes them).
+    ''' </summary>
+    Public Const gstrUnitStatus As String = "N50_Status"
+    Public Const gstrNonRentalUnitEnable As String = "hmy_NonRentalUnit"
+
 End Module
+
+Namespace Base
+    ''' <summary>
+    ''' The framework's name, which front-desk error captions start with.
+    ''' </summary>
+    Public Module Enumerations
+        Public Const zaldetiaFramework As String = "ZALDETIA Framework"
+    End Module
+End Namespace

@@ -31,16 +31,16 @@ Public Class FontSettingsForm
     ''' </summary>
     Public Sub SaveButtonStyle()
         With Me.btnImage
-            Me._BoardingHouseManagerResponseObject.FontStyle = .Font.Style
+            Me._BoardingHouseManagerResponseObject.Project = .Font.Style
             ' CInt rounds to even, so a dialog size of 8.25 is stored as 8, 8.5 as 8 and 9.5 as
             ' 10.
-            Me._BoardingHouseManagerResponseObject.FontSize = CInt(.Font.Size)
-            Me._BoardingHouseManagerResponseObject.Height = .Height
-            Me._BoardingHouseManagerResponseObject.TextPosition = .TextAlign
-            Me._BoardingHouseManagerResponseObject.Width = .Width
-            Me._BoardingHouseManagerResponseObject.Font = .Font.FontFamily.Name
-            Me._BoardingHouseManagerResponseObject.BuildingId = Me.cboBuildingName.SelectedValue
-            Me._BoardingHouseManagerResponseObject.FloorId = Me.cboFloorName.SelectedValue
+            Me._BoardingHouseManagerResponseObject.Asset = CInt(.Font.Size)
+            Me._BoardingHouseManagerResponseObject.Service = .Height
+            Me._BoardingHouseManagerResponseObject.Wbs = .TextAlign
+            Me._BoardingHouseManagerResponseObject.Interim = .Width
+            Me._BoardingHouseManagerResponseObject.CostCenter = .Font.FontFamily.Name
+            Me._BoardingHouseManagerResponseObject.Activity = Me.cboBuildingName.SelectedValue
+            Me._BoardingHouseManagerResponseObject.Employee = Me.cboFloorName.SelectedValue
         End With
 
     End Sub
@@ -57,23 +57,23 @@ Public Class FontSettingsForm
             FillFloorComboBox()
             ' The ids are copied from the first listed building and floor before Refresh(). Its
             ' result decides whether OK saves unchanged values.
-            Me._BoardingHouseManagerResponseObject.BuildingId = Me.cboBuildingName.SelectedValue
-            Me._BoardingHouseManagerResponseObject.FloorId = Me.cboFloorName.SelectedValue
+            Me._BoardingHouseManagerResponseObject.Activity = Me.cboBuildingName.SelectedValue
+            Me._BoardingHouseManagerResponseObject.Employee = Me.cboFloorName.SelectedValue
             Me._EditingNonDefault = Me._BoardingHouseManagerResponseObject.Refresh()
-            mFontStyle = Me._BoardingHouseManagerResponseObject.FontStyle
-            mFont = New Font(Me._BoardingHouseManagerResponseObject.Font,
-                             Me._BoardingHouseManagerResponseObject.FontSize,
+            mFontStyle = Me._BoardingHouseManagerResponseObject.Project
+            mFont = New Font(Me._BoardingHouseManagerResponseObject.CostCenter,
+                             Me._BoardingHouseManagerResponseObject.Asset,
                              mFontStyle)
-            Me.txtFont.Text = Me._BoardingHouseManagerResponseObject.Font &
+            Me.txtFont.Text = Me._BoardingHouseManagerResponseObject.CostCenter &
                               ", " &
-                              Me._BoardingHouseManagerResponseObject.FontSize &
+                              Me._BoardingHouseManagerResponseObject.Asset &
                               ", " &
                                mFontStyle.ToString()
-            Me.txtHeight.Text = Me._BoardingHouseManagerResponseObject.Height
-            Me.txtWidth.Text = Me._BoardingHouseManagerResponseObject.Width
+            Me.txtHeight.Text = Me._BoardingHouseManagerResponseObject.Service
+            Me.txtWidth.Text = Me._BoardingHouseManagerResponseObject.Interim
             Me.btnImage.Width = Me.txtWidth.Text
             Me.btnImage.Height = Me.txtHeight.Text
-            Me.cboTextPosition.SelectedValue = Me._BoardingHouseManagerResponseObject.TextPosition
+            Me.cboTextPosition.SelectedValue = Me._BoardingHouseManagerResponseObject.Wbs
 
             Me.btnImage.Font = mFont
             Me.btnImage.TextAlign = Me.cboTextPosition.SelectedValue
@@ -262,14 +262,14 @@ Public Class FontSettingsForm
         Dim openFont As Font
         ' Opens with the last stored font, not one picked earlier in this session, because the
         ' object only changes on save.
-        Dim mFontStyle As FontStyle = Me._BoardingHouseManagerResponseObject.FontStyle
+        Dim mFontStyle As FontStyle = Me._BoardingHouseManagerResponseObject.Project
         Try
             With dlgFont
                 .ScriptsOnly = True
                 .ShowEffects = False
                 Try
-                    .Font = New Font(Me._BoardingHouseManagerResponseObject.Font,
-                                  Me._BoardingHouseManagerResponseObject.FontSize,
+                    .Font = New Font(Me._BoardingHouseManagerResponseObject.CostCenter,
+                                  Me._BoardingHouseManagerResponseObject.Asset,
                                   mFontStyle)
 
                 Catch Ex As Exception

@@ -19,12 +19,12 @@ Public Class RateEditForm
     Private Sub RateEditForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             mblnInUse = False
-            Me.Icon = StellarMDIForm.Icon
+            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' oRate must exist before FillControls, which calls DeleteEntry on it.
             oRate = New SheetController
-            oRate.DetailMode(True)
+            oRate.DetailMode = True
 
             SetMicroUnitType()
             FillControls()
@@ -53,6 +53,12 @@ Public Class RateEditForm
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
+    End Sub
+    ''' <summary>
+    ''' Starts the unit type filter on the default unit type.
+    ''' </summary>
+    Private Sub SetMicroUnitType()
+        cboMicroUnitType.SelectedValue = iDefaultMicroUnitTypeID
     End Sub
     Private Sub FillControls()
         Dim sSQL As String = ""

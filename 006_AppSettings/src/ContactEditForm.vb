@@ -176,7 +176,7 @@ Public Class ContactEditForm
             ' If validation fails, the record is not touched and nothing is saved.
             If Not (FormValid()) Then Return False
             With moWarehouse
-                .AddressBookNo = pWarehouseId
+                .RecordId = pWarehouseId
                 .FirstName = Trim(Me.txtName.Text)
                 .LastName = Trim(Me.txtDescription.Text)
                 .Address = Me.txtCity.Text
@@ -260,7 +260,7 @@ Public Class ContactEditForm
             Me.txtName.MaxLength = 50
             Me.txtDescription.MaxLength = 512
             moWarehouse = New UserRecord
-            moWarehouse.AddressBookNo = pWarehouseId
+            moWarehouse.RecordId = pWarehouseId
             ' ClearData comes before FillData so every Tag is set and a new record starts out
             ' active.
             Call ClearData()
@@ -294,7 +294,7 @@ Public Class ContactEditForm
                 'we only save/clear when adding
                 Call ClearData()
                 Me.txtName.Focus()
-                moWarehouse.AddressBookNo = 0
+                moWarehouse.RecordId = 0
                 Call GlobalState.LoadTrialDaysRemaining()
             End If
         Catch ex As Exception

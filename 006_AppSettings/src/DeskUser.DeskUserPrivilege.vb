@@ -568,10 +568,10 @@ Public Class DeskUserCategoryForm
             ' A new category is detected only by a change in item count after the editor
             ' closes.
             Dim nCountDeskUserCatagory As Integer = cboDeskUserCategory.Items.Count
-            My.Forms.DeskUserCategoryEditor.OpenCategory(0)
+            My.Forms.EntryEditForm5.ShowForRecord(0)
             ' Assigning Nothing disposes the default instance, so the next use of the editor
             ' starts fresh.
-            My.Forms.DeskUserCategoryEditor = Nothing
+            My.Forms.EntryEditForm5 = Nothing
 
             GetDeskUserCategory()
 

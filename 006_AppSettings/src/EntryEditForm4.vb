@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Windows.Forms
 Imports ELTETIX.Libraries
 Imports App.Core
 Partial Public Class EntryEditForm4
@@ -28,9 +27,9 @@ Partial Public Class EntryEditForm4
         Try
             With eQueue
                 If .Load() Then
-                    txtName.Text = .Name
-                    txtDescription.Text = .Description
-                    chkActive.Checked = .Active
+                    txtName.Text = .AccountName
+                    txtDescription.Text = .AccountNumber
+                    chkActive.Checked = .Category
                     ' A queue with a QueueTypeCode above 0 is a system queue. Its active flag is
                     ' locked only while it is checked, so an inactive system queue can still be
                     ' switched on but an active one cannot be switched off.
@@ -97,7 +96,7 @@ Partial Public Class EntryEditForm4
                 Return False
             Else
                 With eQueue
-                    .Name = txtName.Text
+                    .AccountName = txtName.Text
                     ' IsUnique works on the entity, so Name must be assigned first.
                     If Not .IsUnique() Then
                         zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(634, "Es gibt bereits eine Aufgabenwarteschlange mit diesem Namen."), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -117,9 +116,9 @@ Partial Public Class EntryEditForm4
             If Not Validated() Then Return False
             With eQueue
                 .ID = ID
-                .Name = Trim(txtName.Text)
-                .Description = Trim(txtDescription.Text)
-                .Active = chkActive.CheckState
+                .AccountName = Trim(txtName.Text)
+                .AccountNumber = Trim(txtDescription.Text)
+                .Category = chkActive.CheckState
                 Return .Save()
             End With
         Catch ex As Exception

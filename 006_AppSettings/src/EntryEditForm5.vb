@@ -146,7 +146,7 @@ Public Class EntryEditForm5
 
             tGroupObj = obj
 
-            tGroupObj.intGroupID = mode
+            tGroupObj.RecordId = mode
             tGroupObj.Title = Trim(txtAlias.Text)
             tGroupObj.Description = Trim(txtName.Text)
             tGroupObj.Remarks = Trim(txtDescription.Text)
@@ -211,7 +211,7 @@ Public Class EntryEditForm5
             txtDescription.MaxLength = 512
 
             obj = New Record
-            obj.intGroupID = mode
+            obj.RecordId = mode
 
             AttachHandlers()
             ' Clears the fields and takes a blank snapshot first. In edit mode, LoadRecord then
@@ -249,7 +249,7 @@ Public Class EntryEditForm5
             NewRecord()
             txtAlias.Focus()
 
-            obj.intGroupID = 0
+            obj.RecordId = 0
 
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")

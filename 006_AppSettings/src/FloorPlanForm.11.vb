@@ -142,7 +142,7 @@ Partial Public Class FloorPlanForm
         btnPromotion.Visible = GlobalState.IsCrsLicensed
     End Sub
 
-    Private Sub OpenManagedDialogOne(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub OpenManagedDialogOne(ByVal sender As Object, ByVal e As EventArgs) Handles btnBusinessSourceCategory.Click
         Try
             My.Forms.BusinessSourceCategory.ShowDialog()
             My.Forms.BusinessSourceCategory = Nothing

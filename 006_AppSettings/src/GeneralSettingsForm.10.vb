@@ -123,7 +123,7 @@ Partial Public Class GeneralSettingsForm
 #Region "Call logging"
     Private Sub OnCallLoggingToggled(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCallLoggingOn.Click
         If btnCallLoggingOn.Checked = ButtonCheckState.Checked Then
-            If My.Forms.AdminInfoForm.hasSpecialRights(RIGHT_CALL_LOGGING_ON) Then
+            If My.Forms.PasswordForm.ShowPrompt(RIGHT_CALL_LOGGING_ON) Then
                 cboCallLogging.Enabled = True
             Else
                 ' Without the right, the button is switched back off and the log choice stays
@@ -133,7 +133,7 @@ Partial Public Class GeneralSettingsForm
             End If
             ' Setting the default instance to Nothing disposes it, so the next rights check
             ' creates a new AdminInfoForm.
-            My.Forms.AdminInfoForm = Nothing
+            My.Forms.PasswordForm = Nothing
         Else
             btnCallLoggingOn.Checked = ButtonCheckState.Unchecked
             cboCallLogging.Enabled = False
@@ -542,7 +542,7 @@ Partial Public Class GeneralSettingsForm
             ElseIf Not Val(cboNoOfYear.Tag) = Val(cboNoOfYear.SelectedItem) Then
                 ' Raising the count needs the backdated-invoice right. Without it the selection is
                 ' set back, with no message from this method.
-                If Not My.Forms.AdminInfoForm.hasSpecialRights(RIGHT_BACKDATED_INVOICE_ALLOWED) Then
+                If Not My.Forms.PasswordForm.ShowPrompt(RIGHT_BACKDATED_INVOICE_ALLOWED) Then
                     _isActive = False
                     cboNoOfYear.SelectedItem = cboNoOfYear.Tag
                     _isActive = True
@@ -555,7 +555,7 @@ Partial Public Class GeneralSettingsForm
 
             ' The default AdminInfoForm instance is released on every path, so the next rights
             ' check starts from a new form.
-            My.Forms.AdminInfoForm = Nothing
+            My.Forms.PasswordForm = Nothing
         End Try
 
     End Sub

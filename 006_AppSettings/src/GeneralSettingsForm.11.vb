@@ -410,15 +410,15 @@ Partial Public Class GeneralSettingsForm
         Try
             Try
                 Dim obj_Font As FontPickerDialog = My.Forms.FontPickerDialog
-                obj_Font.set_FontFamilyName(_fontFamily)
-                obj_Font.set_FontStyleValue(_fontStyle)
-                obj_Font.set_FontSizeValue(_fontSize)
+                obj_Font.FontFamilyName = _fontFamily
+                obj_Font.FontStyleValue = _fontStyle
+                obj_Font.FontSizeValue = _fontSize
                 strFontStr = obj_Font.ShowFontDialog()
                 If Trim(strFontStr) <> "" Then
                     txtFont.Text = strFontStr
-                    _fontFamily = obj_Font.get_FontFamilyName()
-                    _fontStyle = obj_Font.get_FontStyleValue()
-                    _fontSize = obj_Font.get_FontSizeValue()
+                    _fontFamily = obj_Font.FontFamilyName
+                    _fontStyle = obj_Font.FontStyleValue
+                    _fontSize = obj_Font.FontSizeValue
                 End If
                 obj_Font = Nothing
             Catch ex As Exception

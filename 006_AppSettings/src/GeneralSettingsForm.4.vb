@@ -299,7 +299,7 @@ Partial Public Class GeneralSettingsForm
                     If intTimeDiff < 0 Then
                         cboSign.SelectedIndex = 1
                     End If
-                    cboTimeDifference.Text = FormatDateTime(CDate(TimeSpan.FromMinutes(Math.Abs(intTimeDiff)).ToString), DateFormat.ShortTime).ToString
+                    cboTimeDifference.Text = FormatDateTime(CDate(TimeSpan.FromMinutes(Math.Abs(intTimeDiff)).ToString), Microsoft.VisualBasic.DateFormat.ShortTime).ToString
                     cboTimeDifference.Tag = cboTimeDifference.Text
                 End If
                 ' The Tags keep the time offset as loaded.

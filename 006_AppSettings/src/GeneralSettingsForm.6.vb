@@ -20,7 +20,7 @@ Partial Public Class GeneralSettingsForm
         Try
             ' Validation runs before anything is written. A failure leaves the stored settings
             ' unchanged.
-            If pValidate() = False Then Return False
+            If fno() = False Then Return False
 
             With _settingsData
                 .Setting(GB.abi) = IIf(chkShowGuestSearchHistory.Checked, 1, 0)

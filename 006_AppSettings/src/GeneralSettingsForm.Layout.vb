@@ -722,6 +722,36 @@ Partial Class GeneralSettingsForm
         Me.ClientSize = New Size(900, 640)
         Me.tbGeneralSetting.Dock = DockStyle.Fill
         Me.Controls.Add(Me.tbGeneralSetting)
+        Me.tbpCRSSettings.Text = "tbpCRSSettings"
+        Me.tbpCRSSettings.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpCRSSettings", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpCRSSettings)
+        Me.tbpRental.Text = "tbpRental"
+        Me.tbpRental.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpRental", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpRental)
+        Me.tbpDisplay.Text = "tbpDisplay"
+        Me.tbpDisplay.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpDisplay", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpDisplay)
+        Me.tbpFeatures.Text = "tbpFeatures"
+        Me.tbpFeatures.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpFeatures", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpFeatures)
+        Me.tbpLacalization.Text = "tbpLacalization"
+        Me.tbpLacalization.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpLacalization", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpLacalization)
+        Me.tbpReport.Text = "tbpReport"
+        Me.tbpReport.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpReport", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpReport)
+        Me.tbpFolioNumber.Text = "tbpFolioNumber"
+        Me.tbpFolioNumber.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpFolioNumber", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpFolioNumber)
+        Me.tbpCreditCard.Text = "tbpCreditCard"
+        Me.tbpCreditCard.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpCreditCard", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpCreditCard)
+        Me.tbpVideo.Text = "tbpVideo"
+        Me.tbpVideo.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpVideo", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpVideo)
+        Me.tbpMessagePrompts.Text = "tbpMessagePrompts"
+        Me.tbpMessagePrompts.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpMessagePrompts", .Dock = DockStyle.Fill, .AutoScroll = True})
+        Me.tbGeneralSetting.Pages.Add(Me.tbpMessagePrompts)
         Me.hgFiscalYear.ValuesPrimary.Heading = "hgFiscalYear"
         Me.hgFiscalYear.Panel.Controls.Add(New FlowLayoutPanel With {.Name = "flowhgFiscalYear", .Dock = DockStyle.Fill})
         Me.tbpCRSSettings.Controls("flowtbpCRSSettings").Controls.Add(Me.hgFiscalYear)
@@ -871,9 +901,6 @@ Partial Class GeneralSettingsForm
         Me.hgCountUnitStatusToAvailableUnit.Panel.Controls("flowhgCountUnitStatusToAvailableUnit").Controls.Add(Me.chkVacantDirtyAsAvailableUnit)
         Me.chkVacantCleanAsAvailableUnit.Text = "chkVacantCleanAsAvailableUnit"
         Me.hgCountUnitStatusToAvailableUnit.Panel.Controls("flowhgCountUnitStatusToAvailableUnit").Controls.Add(Me.chkVacantCleanAsAvailableUnit)
-        Me.tbpCRSSettings.Text = "tbpCRSSettings"
-        Me.tbpCRSSettings.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpCRSSettings", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpCRSSettings)
         Me.hgCRSSettings.ValuesPrimary.Heading = "hgCRSSettings"
         Me.hgCRSSettings.Panel.Controls.Add(New FlowLayoutPanel With {.Name = "flowhgCRSSettings", .Dock = DockStyle.Fill})
         Me.tbpRental.Controls("flowtbpRental").Controls.Add(Me.hgCRSSettings)
@@ -1156,33 +1183,6 @@ Partial Class GeneralSettingsForm
         Me.hgReportOptions.Panel.Controls("flowhgReportOptions").Controls.Add(Me.cboGuestInvoiceOption)
         Me.lblGuestInvoiceOption.Text = "lblGuestInvoiceOption"
         Me.hgReportOptions.Panel.Controls("flowhgReportOptions").Controls.Add(Me.lblGuestInvoiceOption)
-        Me.tbpRental.Text = "tbpRental"
-        Me.tbpRental.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpRental", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpRental)
-        Me.tbpDisplay.Text = "tbpDisplay"
-        Me.tbpDisplay.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpDisplay", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpDisplay)
-        Me.tbpFeatures.Text = "tbpFeatures"
-        Me.tbpFeatures.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpFeatures", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpFeatures)
-        Me.tbpLacalization.Text = "tbpLacalization"
-        Me.tbpLacalization.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpLacalization", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpLacalization)
-        Me.tbpReport.Text = "tbpReport"
-        Me.tbpReport.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpReport", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpReport)
-        Me.tbpFolioNumber.Text = "tbpFolioNumber"
-        Me.tbpFolioNumber.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpFolioNumber", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpFolioNumber)
-        Me.tbpCreditCard.Text = "tbpCreditCard"
-        Me.tbpCreditCard.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpCreditCard", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpCreditCard)
-        Me.tbpVideo.Text = "tbpVideo"
-        Me.tbpVideo.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpVideo", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpVideo)
-        Me.tbpMessagePrompts.Text = "tbpMessagePrompts"
-        Me.tbpMessagePrompts.Controls.Add(New FlowLayoutPanel With {.Name = "flowtbpMessagePrompts", .Dock = DockStyle.Fill, .AutoScroll = True})
-        Me.tbGeneralSetting.Pages.Add(Me.tbpMessagePrompts)
         Me.hgReportOptions.Panel.Controls("flowhgReportOptions").Controls.Add(Me.dtpPropertyCheckInTime)
         Me.lblPropertyCheckInTime.Text = "lblPropertyCheckInTime"
         Me.hgReportOptions.Panel.Controls("flowhgReportOptions").Controls.Add(Me.lblPropertyCheckInTime)

@@ -42,7 +42,7 @@ Public Class NameEditForm
             With cStatus
                 If .Load() Then
 
-                    txtName.Text = .GetName()
+                    txtName.Text = .Name
 
                     ' Records the loaded name as the baseline for change detection.
                     SetValues()
@@ -100,7 +100,7 @@ Public Class NameEditForm
 
             'name not available
             With cStatus
-                .SetName(Trim(txtName.Text))
+                .Name = Trim(txtName.Text)
                 If Not .IsNameAvailable() Then
                     zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(988, "Sorry,the status: <") & Trim(txtName.Text) & ResourceHelper.GetLocalizedString(989, "> is not available, maybe it has already been assigned."), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -132,7 +132,7 @@ Public Class NameEditForm
 
             With cStatus
 
-                .SetName(Trim(txtName.Text))
+                .Name = Trim(txtName.Text)
 
                 Return .Save()
 
@@ -201,7 +201,7 @@ Public Class NameEditForm
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             cStatus = New Record4
-            cStatus.SetId(lCat)
+            cStatus.Id = lCat
 
             SetHandlers()
 
@@ -250,7 +250,7 @@ Public Class NameEditForm
 
                 ' Id 0 makes the next save create a new entry instead of overwriting the one just
                 ' saved.
-                cStatus.SetId(0)
+                cStatus.Id = 0
 
                 txtName.Focus()
 

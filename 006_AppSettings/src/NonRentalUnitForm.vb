@@ -85,7 +85,7 @@ Public Class NonRentalUnitForm
         objNonRentalUnit = Nothing
         NonRentalUnitInit = False
         ' The main tree is reloaded so it reflects units added, copied or deleted here.
-        My.Forms.FloorPlanForm.ReloadTree()
+        My.Forms.FloorPlanForm.LoadBuildingMenu()
     End Sub
 
     Private Sub UF_NonRentalUnit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -229,8 +229,8 @@ Public Class NonRentalUnitForm
 
     Private Sub btnCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCopy.Click
         Try
-            My.Forms.NonRentalUnitCopyForm.ShowDialog()
-            My.Forms.NonRentalUnitCopyForm = Nothing
+            My.Forms.UnitCopyForm.ShowDialog()
+            My.Forms.UnitCopyForm = Nothing
             LoadGrid()
         Catch ex As Exception
             GlobalState.LogError(Me.Name & " >> btnCopy_Click -> ", ex.Message, "")

@@ -491,8 +491,8 @@ Public Class PackageChargeForm
         Try
             Dim rowCount As Integer = cboOtherChargeCategory.Items.Count
 
-            My.Forms.frmSetupOtherChargesCategory.ShowSetup(0)
-            My.Forms.frmSetupOtherChargesCategory = Nothing
+            My.Forms.EntryEditForm2.ShowForEntry(0)
+            My.Forms.EntryEditForm2 = Nothing
             Call POPULATE_CBO_OTHER_CHARGES_CATEGORY()
 
             If rowCount = cboOtherChargeCategory.Items.Count Then

@@ -82,16 +82,16 @@ Public Class PromotionEditForm
             lcPromoData = New Record3
 
             With lcPromoData
-                .SetKey(miRecordId)
+                .Key = miRecordId
                 ' If the load fails, the fields keep their blank defaults and chkActive.Tag
                 ' stays unset.
                 If .Load() Then
-                    txtPromoName.Text = .GetTitle()
-                    txtDescription.Text = .GetDescription()
-                    chkActive.Checked = .GetIsActive()
+                    txtPromoName.Text = .Title
+                    txtDescription.Text = .Description
+                    chkActive.Checked = .IsActive
                     ' The stored active flag is kept here so that saving can tell when a
                     ' letter has just been activated.
-                    chkActive.Tag = .GetIsActive()
+                    chkActive.Tag = .IsActive
                 End If
             End With
 
@@ -122,10 +122,10 @@ Public Class PromotionEditForm
             lcPromoData = New Record3
 
             With lcPromoData
-                .SetKey(miRecordId)
-                .SetTitle(txtPromoName.Text)
-                .SetDescription(txtDescription.Text)
-                .SetIsActive(chkActive.Checked)
+                .Key = miRecordId
+                .Title = txtPromoName.Text
+                .Description = txtDescription.Text
+                .IsActive = chkActive.Checked
                 If miRecordId > 0 Then
                     iSaveSuccess = .Update()
                 Else
@@ -181,7 +181,7 @@ Public Class PromotionEditForm
     Private Sub PromotionEditForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
-            Me.Icon = xrMDI.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             LoadForm()
         Catch ex As Exception

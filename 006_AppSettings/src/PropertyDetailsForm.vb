@@ -216,7 +216,7 @@ Public Class PropertyDetailsForm
             If AppSettings.IsActivated And Not AppSettings.IsReadOnly Then
                 GlobalState.LicenseType = AppSettings.ProductVersion
                 GlobalState.LicenseCount = AppSettings.SerialNumber
-                GlobalState.LicenseExpiry = AppSettings.StateName
+                GlobalState.LicenseExpiry = AppSettings.SupportEmail
                 GlobalState.LicenseHolder = AppSettings.WebSite
                 GlobalState.LicenseProduct = AppSettings.SupportPhone
             End If

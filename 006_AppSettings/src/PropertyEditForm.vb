@@ -150,7 +150,7 @@ Public Class PropertyEditForm
             If Len(sMessage) Then
                 ' The message is the prefix text, two line feeds, the field message, then the
                 ' suffix text.
-                sMessage = ResourceHelper.GetLocalizedString(528, "") & sLF & sLF & sMessage & ResourceHelper.GetLocalizedString(529, "")
+                sMessage = ResourceHelper.GetLocalizedString(528, "") & vbLf & vbLf & sMessage & ResourceHelper.GetLocalizedString(529, "")
                 zaldetiaMsgBox.Show(sMessage, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtName.Focus()
                 Return False
@@ -192,7 +192,7 @@ Public Class PropertyEditForm
 
             With PaymentData
                 'Populate Field Values to be saved
-                .ID = PaymentID
+                .RecordId = PaymentID
                 .Name = Trim$(txtAlias.Text)
                 .Code = Trim$(txtName.Text)
                 .Remark = Trim$(txtDescription.Text)
@@ -317,7 +317,7 @@ Public Class PropertyEditForm
 
             'create new instance of the fee data class
             PaymentData = New PaymentRecord
-            PaymentData.ID = PaymentID    'Assign the Data ID to be retrieved if any
+            PaymentData.RecordId = PaymentID    'Assign the Data ID to be retrieved if any
 
             ' The alias is forced to upper case as it is typed.
             UiHelpers.SetUppercase(txtAlias)
@@ -359,12 +359,12 @@ Public Class PropertyEditForm
             If Not SaveData() Then Exit Sub
 
             'Refresh The List
-            My.Forms.PaymentMethodList.RefreshGrid(My.Forms.PaymentMethodList.dgList, False)
+            My.Forms.ItemListForm.RefreshGrid(My.Forms.ItemListForm.dgList, False)
 
             'Clears the data for Another Entry
             ClearData()
             ' This clears the loaded ID so the next entry is not tied to the record just saved.
-            PaymentData.ID = 0
+            PaymentData.RecordId = 0
             txtAlias.Focus()
 
         Catch ex As System.Exception

@@ -21,6 +21,13 @@ Public Class RateEntryForm2
 
     End Sub
 
+    ''' <summary>
+    ''' The tax list stays above the other windows while it is open.
+    ''' </summary>
+    Private Sub InitTopMost()
+        Me.TopMost = True
+    End Sub
+
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
             mdtpCurrent = GlobalState.StartDate.AddDays(1)
@@ -44,7 +51,7 @@ Public Class RateEntryForm2
 
                 ' The last two flags are False for a new day, where edit passes True and the
                 ' computed closed state.
-                AppAccessors.Forms.DailyCashDetail().CheckTrackingData(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, False, False)
+                AppAccessors.Forms.DailyCashDetail().ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, False, False)
                 AppAccessors.Forms.CashierDetailSetOK(Nothing)
                 mclsList.FillTaxSummaryGrid(dgList)
             End If
@@ -91,7 +98,7 @@ Public Class RateEntryForm2
             mintLastDrawerUsed = GlobalState.ReservationWindow
             mintLastDrawerReplenished = GlobalState.ReservationMargin
             mclsList.RecordTaxDate(mdtpCurrent)
-            AppAccessors.Forms.DailyCashDetail().CheckTrackingData(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, True, blnIsClosed)
+            AppAccessors.Forms.DailyCashDetail().ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, True, blnIsClosed)
             'Set the current index on OK
             Call AppAccessors.Forms.CashierDetailSetOK(Nothing)
             ' The grid is refilled after the detail dialog so saved changes show.

@@ -5,6 +5,19 @@ Partial Public Class RateForm
     Private cFlx As SheetController
     Private strGUID As String
     Private nCol As Integer
+    ' The name the grid layout is saved under, the row labels of column 13 and the error-source
+    ' separator: their texts are not in the repo.
+    Private Const FILE_GRID_LAYOUT As String = ""
+    Private Const lblBuildingSetting As String = ""
+    Private Const lblFloorSetting As String = ""
+    Private Const lblUnitTypeSetting As String = ""
+    Private Const lblUnitSetting As String = ""
+    Private Const lblMinUnitSetting As String = ""
+    Private Const lblMaxUnitSetting As String = ""
+    Private Const lblMonthlySetting As String = ""
+    Private Const lblWeeklySetting As String = ""
+    Private Const lblNightlySetting As String = ""
+    Private Const strFunctionName As String = "."
 
     Public Sub New()
         nCol = 20 ' Column Count
@@ -35,7 +48,7 @@ Partial Public Class RateForm
             ' Initialize FlexCell Grid
             cFlx = New SheetController()
             ' Detail mode is switched on before the grid is loaded.
-            cFlx.DetailMode(True)
+            cFlx.DetailMode = True
 
             'set up heading
             LoadHeading()
@@ -505,6 +518,13 @@ Partial Public Class RateForm
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fills the rate grid through the sheet controller, which the cell handlers write back to.
+    ''' </summary>
+    Private Sub LoadGrid()
+        cFlx.LoadPrimaryGrid(flxgdRate, strGUID)
     End Sub
 
     Private Sub LoadHeading()

@@ -55,6 +55,14 @@ Public Class RatePlanForm
 
     End Sub
 
+    ''' <summary>
+    ''' Fills the season filter: (All) with key 0, then each season, as RateSelectionForm fills its
+    ''' business sources.
+    ''' </summary>
+    Private Sub BuildSeasonCombo()
+        DataAccess.BindDataGridView("SELECT 0 'KeyValue', '(All)' 'DisplayValue' UNION SELECT DISTINCT BusinessSourceKeyValue 'KeyValue', BusinessSourceDisplayValue 'DisplayValue' FROM dbSeason", cboSeason, False, False)
+        If cboSeason.Items.Count > 0 Then cboSeason.SelectedIndex = 0
+    End Sub
 
     Private Sub BuildOurData()
         Dim sSQL As String = ""

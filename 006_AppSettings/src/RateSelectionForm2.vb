@@ -113,6 +113,13 @@ Partial Public Class RateSelectionForm2
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Fills the rate grid through the sheet controller, which the cell handlers write back to.
+    ''' </summary>
+    Private Sub FillDetailOfGrid()
+        m_temprate.LoadPrimaryGrid(flxgdRate, m_strParentInstance)
+    End Sub
+
     Private Sub FillFilteredCombos()
         Dim strbuildingSQL As String = ""
         Try

@@ -29,7 +29,7 @@ Public Class RateSelectorForm
             Me.Icon = MainFormHolder.GetMainForm().Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             TaskRate = New SheetController
-            TaskRate.DetailMode(True)
+            TaskRate.DetailMode = True
 
             SetText()
             SetGrid()
@@ -335,6 +335,13 @@ Public Class RateSelectorForm
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
+    ''' <summary>
+    ''' The grid starts with its header row only; LoadPrimaryGrid fills it for this session.
+    ''' </summary>
+    Private Sub SetGrid()
+        flxgdRate.Rows = 1
+    End Sub
+
     Private Sub SetText()
         Try
             ' The label's design-time text uses "1" as a placeholder for the configured property

@@ -21,14 +21,14 @@ Public Class RoomStatusForm
             With Me.adoHotelColors
                 ' Slots 1 to 8 each hold one packed ARGB integer. For example, the default Vacant
                 ' color 0,128,255 at full alpha is stored as -16744193 (&HFF0080FF).
-                lblVacantColor.SelectedColor = Color.FromArgb(.GetValueAt(1))
-                lblCheckInColor.SelectedColor = Color.FromArgb(.GetValueAt(2))
-                lblCheckInDirtyColor.SelectedColor = Color.FromArgb(.GetValueAt(3))
-                lblCheckOutColor.SelectedColor = Color.FromArgb(.GetValueAt(4))
-                lblCleanedColor.SelectedColor = Color.FromArgb(.GetValueAt(5))
-                lblBlockedColor.SelectedColor = Color.FromArgb(.GetValueAt(6))
-                lblReservedColor.SelectedColor = Color.FromArgb(.GetValueAt(7))
-                lblReservedBookingColor.SelectedColor = Color.FromArgb(.GetValueAt(8))
+                lblVacantColor.SelectedColor = Color.FromArgb(.ValueAt(1))
+                lblCheckInColor.SelectedColor = Color.FromArgb(.ValueAt(2))
+                lblCheckInDirtyColor.SelectedColor = Color.FromArgb(.ValueAt(3))
+                lblCheckOutColor.SelectedColor = Color.FromArgb(.ValueAt(4))
+                lblCleanedColor.SelectedColor = Color.FromArgb(.ValueAt(5))
+                lblBlockedColor.SelectedColor = Color.FromArgb(.ValueAt(6))
+                lblReservedColor.SelectedColor = Color.FromArgb(.ValueAt(7))
+                lblReservedBookingColor.SelectedColor = Color.FromArgb(.ValueAt(8))
             End With
 
             PopulateStatusTextFields()
@@ -69,35 +69,35 @@ Public Class RoomStatusForm
                 ' Only colors that differ from the baseline are written back. Slot numbers must
                 ' stay paired with the same buttons as in PopulateFields.
                 If CType(lblVacantColor.Tag, Color) <> lblVacantColor.SelectedColor Then
-                    .SetValueAt(1, lblVacantColor.SelectedColor.ToArgb)
+                    .ValueAt(1) = lblVacantColor.SelectedColor.ToArgb
                 End If
 
                 If CType(lblCheckInColor.Tag, Color) <> lblCheckInColor.SelectedColor Then
-                    .SetValueAt(2, lblCheckInColor.SelectedColor.ToArgb)
+                    .ValueAt(2) = lblCheckInColor.SelectedColor.ToArgb
                 End If
 
                 If CType(lblCheckInDirtyColor.Tag, Color) <> lblCheckInDirtyColor.SelectedColor Then
-                    .SetValueAt(3, lblCheckInDirtyColor.SelectedColor.ToArgb)
+                    .ValueAt(3) = lblCheckInDirtyColor.SelectedColor.ToArgb
                 End If
 
                 If CType(lblCheckOutColor.Tag, Color) <> lblCheckOutColor.SelectedColor Then
-                    .SetValueAt(4, lblCheckOutColor.SelectedColor.ToArgb)
+                    .ValueAt(4) = lblCheckOutColor.SelectedColor.ToArgb
                 End If
 
                 If CType(lblCleanedColor.Tag, Color) <> lblCleanedColor.SelectedColor Then
-                    .SetValueAt(5, lblCleanedColor.SelectedColor.ToArgb)
+                    .ValueAt(5) = lblCleanedColor.SelectedColor.ToArgb
                 End If
 
                 If CType(lblBlockedColor.Tag, Color) <> lblBlockedColor.SelectedColor Then
-                    .SetValueAt(6, lblBlockedColor.SelectedColor.ToArgb)
+                    .ValueAt(6) = lblBlockedColor.SelectedColor.ToArgb
                 End If
 
                 If CType(lblReservedColor.Tag, Color) <> lblReservedColor.SelectedColor Then
-                    .SetValueAt(7, lblReservedColor.SelectedColor.ToArgb)
+                    .ValueAt(7) = lblReservedColor.SelectedColor.ToArgb
                 End If
 
                 If CType(lblReservedBookingColor.Tag, Color) <> lblReservedBookingColor.SelectedColor Then
-                    .SetValueAt(8, lblReservedBookingColor.SelectedColor.ToArgb)
+                    .ValueAt(8) = lblReservedBookingColor.SelectedColor.ToArgb
                 End If
             End With
             ' Each title row is written under its own status number 1 to 8 with the same LANG_TEXT

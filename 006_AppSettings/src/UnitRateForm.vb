@@ -361,20 +361,20 @@ Public Class UnitRateForm
             If Me.IsDataOK = False Then Return False
 
             With Me.rateRecord
-                .SetId(id)
+                .Id = id
 
                 ' The validation step fills every field except the rate, so the whole record is
                 ' set again here, including the factor, before saving.
-                .SetColumn(CInt(Me.cboPlanType.SelectedValue))
-                .SetRow(CInt(Me.cboUnitType.SelectedValue))
-                .SetParentId(CInt(Me.cboUnit.SelectedValue))
-                .SetChildId(CInt(Me.cboMicroUnit.SelectedValue))
-                .SetStart(CInt(Val(Me.QtyFromBox.Text)))
-                .SetEnd(CInt(Val(Me.QtyToBox.Text)))
-                .SetFactor(Val(Me.txtRate.Text))
+                .Column = CInt(Me.cboPlanType.SelectedValue)
+                .Row = CInt(Me.cboUnitType.SelectedValue)
+                .ParentId = CInt(Me.cboUnit.SelectedValue)
+                .ChildId = CInt(Me.cboMicroUnit.SelectedValue)
+                .Start = CInt(Val(Me.QtyFromBox.Text))
+                .[End] = CInt(Val(Me.QtyToBox.Text))
+                .Factor = Val(Me.txtRate.Text)
                 ' The stored level is the list position: 0 for Unit and 1 for Room, as added in
                 ' Formatting. Reordering those items changes what is saved.
-                .SetLevel(Me.cboQuantityIn.SelectedIndex)
+                .Level = Me.cboQuantityIn.SelectedIndex
                 Return .Save
             End With
 
@@ -415,15 +415,15 @@ Public Class UnitRateForm
             ' Uniqueness and Verify are checked against the record as it would be saved. An id of
             ' -1 marks a new record.
             With Me.rateRecord
-                .SetId(id)
+                .Id = id
 
-                .SetColumn(CInt(Me.cboPlanType.SelectedValue))
-                .SetRow(CInt(Me.cboUnitType.SelectedValue))
-                .SetParentId(CInt(Me.cboUnit.SelectedValue))
-                .SetChildId(CInt(Me.cboMicroUnit.SelectedValue))
-                .SetStart(CInt(Val(Me.QtyFromBox.Text)))
-                .SetEnd(CInt(Val(Me.QtyToBox.Text)))
-                .SetLevel(Me.cboQuantityIn.SelectedIndex)
+                .Column = CInt(Me.cboPlanType.SelectedValue)
+                .Row = CInt(Me.cboUnitType.SelectedValue)
+                .ParentId = CInt(Me.cboUnit.SelectedValue)
+                .ChildId = CInt(Me.cboMicroUnit.SelectedValue)
+                .Start = CInt(Val(Me.QtyFromBox.Text))
+                .[End] = CInt(Val(Me.QtyToBox.Text))
+                .Level = Me.cboQuantityIn.SelectedIndex
 
                 If .IsUnique = False Then
                     zaldetiaMsgBox.Show("Quantity from " & Val(Me.QtyFromBox.Text) & " to " & Val(Me.QtyToBox.Text) & " already exists", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -33,13 +33,14 @@ pages = [n for n, t in fields if t.endswith('KryptonPage')]
 hgs = [n for n, t in fields if t.endswith('KryptonHeaderGroup')]
 group = None
 groups = {}
+# The pages (and their flow panels) come first, so every header group finds its page's panel.
+for n in pages:
+    out += ["        Me.%s.Text = \"%s\"" % (n, n),
+            "        Me.%s.Controls.Add(New FlowLayoutPanel With {.Name = \"flow%s\", .Dock = DockStyle.Fill, .AutoScroll = True})" % (n, n),
+            "        Me.%s.Pages.Add(Me.%s)" % (nav, n)]
 for n, t in fields:
     k = t.split('.')[-1]
-    if k == 'KryptonPage':
-        out += ["        Me.%s.Text = \"%s\"" % (n, n),
-                "        Me.%s.Controls.Add(New FlowLayoutPanel With {.Name = \"flow%s\", .Dock = DockStyle.Fill, .AutoScroll = True})" % (n, n),
-                "        Me.%s.Pages.Add(Me.%s)" % (nav, n)]
-    elif k == 'KryptonHeaderGroup':
+    if k == 'KryptonHeaderGroup':
         group = n
         groups[n] = 0
         out += ["        Me.%s.ValuesPrimary.Heading = \"%s\"" % (n, n),

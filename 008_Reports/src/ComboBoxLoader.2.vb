@@ -3,6 +3,62 @@ Partial Public Class ComboBoxLoader
 #End Region
 
     ''' <summary>
+    ''' Restores a session from the local database file (path, opened on connection) into the
+    ''' server database: every row of the session's tables, parents before children, is inserted
+    ''' with its values as they are. CopyPageFiles then reads the copied tblSesionDispositivo rows
+    ''' from the server, and CopyRecordTree deletes the local copies. False when the file is
+    ''' missing or a copy fails; the failure is reported.
+    ''' </summary>
+    Public Function CopyRecord(sessionId As Integer, connection As OleDb.OleDbConnection, path As String) As Boolean
+        Dim tables() As String = {"tblSesionDispositivo", "tblSesionProceso", "tblDetProcesoSesion", "tblMarcaproducto", _
+                                  "tblExhibicion", "tblExhibicionDetalle", "tblCombinacion", "tblCombinacionDetalle_Funcion", _
+                                  "tblCombinacionLocalizacionDetalle"}
+        Dim rows As DataTable
+        Try
+            If Not System.IO.File.Exists(path) Then Return False
+            For Each table As String In tables
+                rows = ReadLocalRows("SELECT * FROM " & table & " WHERE tblSesion_ID = ?", sessionId, connection)
+                CopyRowsToServer(table, rows)
+                If table = "tblExhibicion" Then
+                    For Each row As DataRow In rows.Rows
+                        CopyRowsToServer("tblFuncionExhibicion", ReadLocalRows("SELECT * FROM tblFuncionExhibicion WHERE tblExhibicion_ID = ?", row("tblExhibicion_ID"), connection))
+                    Next
+                End If
+            Next
+            Return True
+        Catch ex As Exception
+            AppState.HandleError(_errorCaption & "CopyRecord: ", ex.Message, path)
+            Return False
+        End Try
+    End Function
+
+    Private Function ReadLocalRows(sql As String, key As Object, connection As OleDb.OleDbConnection) As DataTable
+        Dim rows As New DataTable
+        Using adapter As New OleDb.OleDbDataAdapter(sql, connection)
+            adapter.SelectCommand.Parameters.AddWithValue("?", key)
+            adapter.Fill(rows)
+        End Using
+        Return rows
+    End Function
+
+    Private Sub CopyRowsToServer(table As String, rows As DataTable)
+        Dim names As New List(Of String)
+        Dim marks As New List(Of String)
+        For i As Integer = 0 To rows.Columns.Count - 1
+            names.Add("[" & rows.Columns(i).ColumnName & "]")
+            marks.Add("@p" & i)
+        Next
+        For Each row As DataRow In rows.Rows
+            Using command As New SqlClient.SqlCommand("INSERT INTO " & table & " (" & String.Join(", ", names) & ") VALUES (" & String.Join(", ", marks) & ")", AppState.DbConnection)
+                For i As Integer = 0 To rows.Columns.Count - 1
+                    command.Parameters.AddWithValue(marks(i), row(i))
+                Next
+                command.ExecuteNonQuery()
+            End Using
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Deletes every local record of the session, always removing child rows before their parent
     ''' rows. Exhibition functions go first, one exhibition at a time. Then details, then
     ''' exhibitions. Then brands. Combination function details are deleted per combination and again

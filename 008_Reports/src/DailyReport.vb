@@ -149,44 +149,44 @@ Public Class DailyReport
                 False, _
                 0, _
                 False)
-                ' A positive result is the charge key, which the payment record keeps through
-                ' SetChargeKey.
+                ' A positive result is the charge key, which the payment record keeps as
+                ' ProcessSeries.
                 If ResultKey > 0 Then
                     If PaymentOperations.QueueBatchProcess(JobKey, ResultKey, True, Nothing) Then
                         'Set payment info
                         oJob = New PaymentRecord7
                         With oJob
-                            .SetupNew(strImportKey)
-                            .SetPaymentKey(-1)
-                            .SetPaymentDate(Me._dtReportDate)
-                            .SetReference("")
-                            .SetCheckNumber("")
-                            .SetAuthCode("")
+                            .BuyerID = strImportKey
+                            .PaymentId = -1
+                            .PayDate = Me._dtReportDate
+                            .RefNum = ""
+                            .CheckNumber = ""
+                            .tsAuthorizeNumber("")
                             ' Amount and amount paid are both the balance.
-                            .SetAmount(CDbl(Format(Me._dblBalance, AppState.TempPath)))
+                            .PreviousBalance = CDbl(Format(Me._dblBalance, AppState.TempPath))
                             .SetQuantity(1)
-                            .SetExchangeRate(CDbl(Format(1, Resources2.StringTable.GetString2(64952))))
-                            .SetAmountPaid(CDbl(Format(Me._dblBalance, AppState.TempPath)))
+                            .PayBalance = CDbl(Format(1, Resources2.StringTable.GetString2(64952)))
+                            .PayAmount = CDbl(Format(Me._dblBalance, AppState.TempPath))
                             .SetNotes("")
-                            .SetCardHolder("")
-                            .SetCurrencyKey(1)
-                            .SetFolioKey(-1)
-                            .SetPaymentTypeKey(Me._intCategoryId)
-                            .SetAccountKey(-1)
-                            .SetReservationKey(-1)
-                            .SetComments("")
-                            .SetCustomerKey(Me._intCustomerId)
-                            .SetStatusKey(Me._intStatusCode)
-                            .SetIsPosted(True)
-                            .SetBatchKey(JobKey)
-                            .SetDocumentNo(Me._intDocumentNo)
-                            .SetChargeKey(ResultKey)
+                            .CompanyName = ""
+                            .PayApplicationType = 1
+                            .PayRevID = -1
+                            .CardIdentity = Me._intCategoryId
+                            .CheckAccountNumber = -1
+                            .BatchID = -1
+                            .ParkingReference = ""
+                            .cusID = Me._intCustomerId
+                            .StatusId = Me._intStatusCode
+                            .IsParking = True
+                            .ProcessCustomer = JobKey
+                            .ProcessDR = Me._intDocumentNo
+                            .ProcessSeries = ResultKey
                             ' The payment is restricted when its category id is a key in
                             ' AppState.CodeNames.
                             If AppState.CodeNames.ContainsKey(Me._intCategoryId) Then
-                                .SetIsRestricted(True)
+                                .ProcessInBatch = True
                             Else
-                                .SetIsRestricted(False)
+                                .ProcessInBatch = False
                             End If
 
                             ' The log entry is written before the batch check, so it exists even

@@ -66,7 +66,7 @@ Public Class DailySheetForm
             FillInitialData(dtSummery, dtmFromDate, dtmToDate)
 
             If intTyp = 2 Then
-                mdctSummery = qa.GetValueMap()
+                mdctSummery = qa.ValueMap
                 FillSummeryData2()
             Else
                 ' Grid row i shows table row i - 1, so this count is the grid row of the net total

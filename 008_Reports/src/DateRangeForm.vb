@@ -102,12 +102,12 @@ Public Class DateRangeForm
     Private Function CheckData() As Boolean
         Try
             If dtpFromDate.Value.Date > dtpToDate.Value.Date Then
-                zaldetiaMsgBox.Show(C.E3_S_Input_Err_Low_High_DAY, AppState.AppTitle, , MessageBoxIcon.Error)
+                zaldetiaMsgBox.Show(C.E3_S_Input_Err_Low_High_DAY, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
 
             If SalesHelpers.CountCheckedRows(dgList) = 0 Then
-                zaldetiaMsgBox.Show(C.E10_V_ValidateMsg, AppState.AppTitle, , MessageBoxIcon.Error)
+                zaldetiaMsgBox.Show(C.E10_V_ValidateMsg, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
 
@@ -116,9 +116,9 @@ Public Class DateRangeForm
                 If dgList.Rows(i).Cells(1).Value = CRSEngine.Galileo AndAlso dgList.Rows(i).Cells(0).Value = True Then
                     If DateDiff(DateInterval.Day, dtpFromDate.Value.Date, dtpToDate.Value.Date) > 90 Then
                         If VAction = C.E10_V_07_Label_Text_001 Then
-                            zaldetiaMsgBox.Show(C.E10_V_GalileoMsgGenerate, AppState.AppTitle, , MessageBoxIcon.Error)
+                            zaldetiaMsgBox.Show(C.E10_V_GalileoMsgGenerate, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Else
-                            zaldetiaMsgBox.Show(C.E10_V_GalileoMsgRemove, AppState.AppTitle, , MessageBoxIcon.Error)
+                            zaldetiaMsgBox.Show(C.E10_V_GalileoMsgRemove, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
                         Return False
                     End If
@@ -519,12 +519,12 @@ Public Class DateRangeForm
             'Process.
             If VAction = C.E10_V_07_Label_Text_001 Then
                 If BatchGenerateDaysOff() Then
-                    zaldetiaMsgBox.Show(C.E10_V_Msg_Ignore_Past, AppState.AppTitle, , MessageBoxIcon.Error)
+                    zaldetiaMsgBox.Show(C.E10_V_Msg_Ignore_Past, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.Close()
                 End If
             Else
                 If BatchRemoveDaysOff() Then
-                    zaldetiaMsgBox.Show(C.E10_V_03_Msg011, AppState.AppTitle, , MessageBoxIcon.Error)
+                    zaldetiaMsgBox.Show(C.E10_V_03_Msg011, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Me.Close()
                 End If
             End If

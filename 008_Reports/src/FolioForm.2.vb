@@ -36,6 +36,14 @@ Partial Public Class FolioForm
 
 
     ''' <summary>
+    ''' Sets the open folio that the form loads; the caller shows the form.
+    ''' </summary>
+    Public Sub OpenFolio(ByVal iFolioID As Int32)
+        _folioId = iFolioID
+    End Sub
+
+
+    ''' <summary>
     ''' Zeroes the counters and tags, then fills the header fields. It reads the values stored by
     ''' ShowFolio, so ShowFolio must run first.
     ''' </summary>

@@ -91,7 +91,7 @@ Partial Public Class GroupBookingForm
                 ' second argument.
                 If dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154520)).Value = gEnumUnitStatus.Container Then
 
-                    If _bookingData.ValidateSelection(dgUnits) = False Then
+                    If _bookingData.ConfirmSelection(dgUnits) = False Then
 
                         Exit Sub
 

@@ -267,7 +267,7 @@ Partial Public Class GuestCheckInForm
             End If
 
             _remark = cboPlanType.Text
-            _MasterTarifId = RateConverter.GetMasterTariffId(cboPlanType.SelectedValue)
+            _MasterTarifId = _booking.ComputeRoundedAmount(cboPlanType.SelectedValue)
 
             ' Plan days come from the tariff of the selected plan type at the reference date. The
             ' same lookup sets the day step on the stay panel.
@@ -582,7 +582,7 @@ Partial Public Class GuestCheckInForm
                 hgStay.Visible = True
                 hgStay.Dock = DockStyle.Fill
 
-                Dim _sDoubleTime As Integer = SalesHelpers.ResolveDateRangeDays(AppState.ReferenceDate, RateConverter.GetMasterTariffId(cboPlanType.SelectedValue))
+                Dim _sDoubleTime As Integer = SalesHelpers.ResolveDateRangeDays(AppState.ReferenceDate, _booking.ComputeRoundedAmount(cboPlanType.SelectedValue))
 
                 ' The day picker then moves in whole plan-length steps and cannot go below one
                 ' plan. For example, with a 7-day plan it starts at no less than 7 and steps by 7.

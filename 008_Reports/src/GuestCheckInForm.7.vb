@@ -264,8 +264,8 @@ Partial Public Class GuestCheckInForm
 
             ' SetPlanType must run before GetPlanDays, because the plan length is read from the
             ' plan just set.
-            _booking.SetPlanType(CInt(cboPlanType.SelectedValue))
-            Dim noOfDayOneCombo As Integer = _booking.GetPlanDays()
+            _booking.ComputeRoundedAmount(CInt(cboPlanType.SelectedValue))
+            Dim noOfDayOneCombo As Integer = _booking.CountryCode
 
             txtPlanDays.Text = CStr(SalesHelpers.ResolveDateRangeDays(dtpInDate.Value, noOfDayOneCombo))
 

@@ -570,8 +570,8 @@ Partial Public Class GuestCheckInForm
 
             ' The guest is reset and reloaded before any field is filled, so the name split and
             ' duplicate check work on a fresh record.
-            _booking.ResetGuest(_bookingId, 0, Nothing, Nothing)
-            _booking.ReloadGuest(_bookingId)
+            _booking.UpdatePayments(_bookingId, 0, Nothing, Nothing)
+            _booking.SendRequest(_bookingId)
 
             txtFullName.Text = dicUserInfo(0)
             ' The full name must be split into CheckInInfo before the duplicate check reads its

@@ -587,7 +587,7 @@ Partial Public Class GuestFolioForm2
         Dim strResult As String = CStr(False)
         Try
             zaldetiaMsgBox.SetCustomButtons(Localizer.GetMessage(338, Resources2.StringTable.GetString2(147984)), Localizer.GetMessage(338, Resources2.StringTable.GetString2(147988)), Localizer.GetMessage(1101, Resources2.StringTable.GetString2(147992)), Localizer.GetMessage(339, Resources2.StringTable.GetString2(147996)))
-            zaldetiaMsgBox.Show(strMessage, AppState.AppTitle, MessageBoxButtons.Custom, MessageBoxIcon.Information, MessageBoxTimerButton.Button1, 5)
+            zaldetiaMsgBox.Show(strMessage, AppState.AppTitle, zaldetiaMessageBox.MessageBoxButtons.Custom, zaldetiaMessageBox.MessageBoxIcon.Information, MessageBoxTimerButton.Button1, 5)
             strResult = zaldetiaMsgBox.CustomResult
             ' The choice is matched by button text, so this lookup must return the same string
             ' that labelled the button. Any other button, or an error, gives False.

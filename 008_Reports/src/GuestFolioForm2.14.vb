@@ -486,22 +486,22 @@ Partial Class GuestFolioForm2
                 lsDate = CDate(dgGroupMembers.Rows(liIndex).Cells("OutDate").Value)
 
                 Dim rcAttachRoomToReservation As StayAllocationForm = My.Forms.StayAllocationForm
-                rcAttachRoomToReservation.AssociateId = GuestId
-                rcAttachRoomToReservation.RoomNumber = dgGroupMembers.Rows(liIndex).Cells("RoomNumber").Value.ToString
-                rcAttachRoomToReservation.RoomTypeId = dgGroupMembers.Rows(liIndex).Cells("RoomTypeId").Value
-                rcAttachRoomToReservation.RoomId = DatabaseModule.QueryString("Select RoomId From Rooms where RoomNumber = " & rcAttachRoomToReservation.RoomTypeId)
-                rcAttachRoomToReservation.BedId = DatabaseModule.QueryString("Select BedId From Rooms where RoomNumber = " & rcAttachRoomToReservation.RoomTypeId)
-                rcAttachRoomToReservation.BedTypeId = dgGroupMembers.Rows(liIndex).Cells("BedTypeId").Value
-                rcAttachRoomToReservation.Status = 1
-                rcAttachRoomToReservation.GuestLedgerId = _selectedIndex
-                rcAttachRoomToReservation.LedgerNumber = -1
-                rcAttachRoomToReservation.RoomsId = _groupId
-                rcAttachRoomToReservation.SetRoomActualArrival = ldtOutDate
-                rcAttachRoomToReservation.SetRoomActualDeparture = lsDate
+                rcAttachRoomToReservation.SetUniqueId(GuestId)
+                rcAttachRoomToReservation.SetUnitText(dgGroupMembers.Rows(liIndex).Cells("RoomNumber").Value.ToString)
+                rcAttachRoomToReservation.SetUnitId(dgGroupMembers.Rows(liIndex).Cells("RoomTypeId").Value)
+                rcAttachRoomToReservation.SetAdults(DatabaseModule.QueryString("Select RoomId From Rooms where RoomNumber = " & rcAttachRoomToReservation.GetUnitId()))
+                rcAttachRoomToReservation.SetKids(DatabaseModule.QueryString("Select BedId From Rooms where RoomNumber = " & rcAttachRoomToReservation.GetUnitId()))
+                rcAttachRoomToReservation.SetChildren(dgGroupMembers.Rows(liIndex).Cells("BedTypeId").Value)
+                rcAttachRoomToReservation.SetStatus(1)
+                rcAttachRoomToReservation.SetPartyHasUnitId(_selectedIndex)
+                rcAttachRoomToReservation.SetPartyMainId(-1)
+                rcAttachRoomToReservation.SetReservationId(_groupId)
+                rcAttachRoomToReservation.SetArrivalDate(ldtOutDate)
+                rcAttachRoomToReservation.SetDepartureDate(lsDate)
                 ' AndAlso keeps fInsert from running when fValidate fails. liRoomId then stays 0
                 ' and is passed on as the sort order.
-                If rcAttachRoomToReservation.fValidate() AndAlso rcAttachRoomToReservation.fInsert Then
-                    liRoomId = rcAttachRoomToReservation.RoomTypeId
+                If rcAttachRoomToReservation.ValidateInput() AndAlso rcAttachRoomToReservation.SaveChanges() Then
+                    liRoomId = rcAttachRoomToReservation.GetUnitId()
                 End If
                 rcAttachRoomToReservation = Nothing
                 ' The folio is only rebuilt when CanAccessTable passes and the user answers Yes.
@@ -567,20 +567,20 @@ Partial Class GuestFolioForm2
                 lsDate = CDate(dgGroupMembers.Rows(liIndex).Cells("ToDate").Value)
 
                 Dim rcAttachRoomToReservation As StayAllocationForm = My.Forms.StayAllocationForm
-                rcAttachRoomToReservation.AssociateId = GuestId
-                rcAttachRoomToReservation.RoomNumber = dgGroupMembers.Rows(liIndex).Cells("RoomNumber").Value.ToString
-                rcAttachRoomToReservation.RoomTypeId = dgGroupMembers.Rows(liIndex).Cells("RoomTypeId").Value
-                rcAttachRoomToReservation.RoomId = DatabaseModule.QueryString("Select RoomId From Rooms where RoomNumber = " & rcAttachRoomToReservation.RoomTypeId)
-                rcAttachRoomToReservation.BedId = DatabaseModule.QueryString("Select BedId From Rooms where RoomNumber = " & rcAttachRoomToReservation.RoomTypeId)
-                rcAttachRoomToReservation.BedTypeId = dgGroupMembers.Rows(liIndex).Cells("BedTypeId").Value
-                rcAttachRoomToReservation.Status = 2
-                rcAttachRoomToReservation.GuestLedgerId = -1
-                rcAttachRoomToReservation.LedgerNumber = _selectedReservationId
-                rcAttachRoomToReservation.RoomsId = _groupId
-                rcAttachRoomToReservation.SetRoomActualArrival = ldtOutDate
-                rcAttachRoomToReservation.SetRoomActualDeparture = lsDate
-                If rcAttachRoomToReservation.fValidate() AndAlso rcAttachRoomToReservation.fInsert Then
-                    liRoomId = rcAttachRoomToReservation.RoomTypeId
+                rcAttachRoomToReservation.SetUniqueId(GuestId)
+                rcAttachRoomToReservation.SetUnitText(dgGroupMembers.Rows(liIndex).Cells("RoomNumber").Value.ToString)
+                rcAttachRoomToReservation.SetUnitId(dgGroupMembers.Rows(liIndex).Cells("RoomTypeId").Value)
+                rcAttachRoomToReservation.SetAdults(DatabaseModule.QueryString("Select RoomId From Rooms where RoomNumber = " & rcAttachRoomToReservation.GetUnitId()))
+                rcAttachRoomToReservation.SetKids(DatabaseModule.QueryString("Select BedId From Rooms where RoomNumber = " & rcAttachRoomToReservation.GetUnitId()))
+                rcAttachRoomToReservation.SetChildren(dgGroupMembers.Rows(liIndex).Cells("BedTypeId").Value)
+                rcAttachRoomToReservation.SetStatus(2)
+                rcAttachRoomToReservation.SetPartyHasUnitId(-1)
+                rcAttachRoomToReservation.SetPartyMainId(_selectedReservationId)
+                rcAttachRoomToReservation.SetReservationId(_groupId)
+                rcAttachRoomToReservation.SetArrivalDate(ldtOutDate)
+                rcAttachRoomToReservation.SetDepartureDate(lsDate)
+                If rcAttachRoomToReservation.ValidateInput() AndAlso rcAttachRoomToReservation.SaveChanges() Then
+                    liRoomId = rcAttachRoomToReservation.GetUnitId()
                 End If
                 rcAttachRoomToReservation = Nothing
 

@@ -307,43 +307,43 @@ Partial Public Class GuestFolioForm2
                     Exit Sub
                 End If
                 'start build 3592 081013
-                My.Forms.BusinessSourceForm.businessSourceCategoryId = CInt(cboBusinessSourceCategory.SelectedValue)
-                My.Forms.BusinessSourceForm.travelAgentId = CInt(Val(ContactData(117)))
-                My.Forms.BusinessSourceForm.GuestFolioIsInConfirmationFolio = CBool(ContactData(180))
-                My.Forms.BusinessSourceForm.discountPercent = _discountPercent
-                My.Forms.BusinessSourceForm.taxPercent = _taxPercent
+                My.Forms.CommissionForm.SetOwnerId(CInt(cboBusinessSourceCategory.SelectedValue))
+                My.Forms.CommissionForm.SetBusinessSourceId(CInt(Val(ContactData(117))))
+                My.Forms.CommissionForm.SetPrepaidRent(CBool(ContactData(180)))
+                My.Forms.CommissionForm.SetEditMode(_discountPercent)
+                My.Forms.CommissionForm.SetOtherMode(_taxPercent)
                 ' Travel agent details are passed only when an agent id above 0 is stored.
                 If Val(ContactData(117)) > 0 Then
-                    My.Forms.BusinessSourceForm.travelAgentReservationType = CShort(Val(ContactData(182)))
-                    My.Forms.BusinessSourceForm.travelAgentReservationTypeCategory = Val(ContactData(118))
-                    My.Forms.BusinessSourceForm.travelAgentReservationTypeDetail = Val(ContactData(184))
-                    My.Forms.BusinessSourceForm.travelAgentBusinessSourceCategory = Val(ContactData(186))
-                    My.Forms.BusinessSourceForm.travelAgentBusinessSourceDetail = Val(ContactData(185))
-                    My.Forms.BusinessSourceForm.travelAgentMarketCategory = Val(ContactData(187))
-                    My.Forms.BusinessSourceForm.travelAgentMarketCode = CInt(Val(ContactData(183)))
-                    My.Forms.BusinessSourceForm.travelAgentMemo = CBool(IIf(CInt(Val(ContactData(181))) = 1, True, False))
+                    My.Forms.CommissionForm.SetCommissionOnIndex(CShort(Val(ContactData(182))))
+                    My.Forms.CommissionForm.SetCommissionAmount(Val(ContactData(118)))
+                    My.Forms.CommissionForm.SetRentPercent(Val(ContactData(184)))
+                    My.Forms.CommissionForm.SetOtherChargePercent(Val(ContactData(186)))
+                    My.Forms.CommissionForm.SetOccupancyTaxPercent(Val(ContactData(185)))
+                    My.Forms.CommissionForm.SetSalesTaxPercent(Val(ContactData(187)))
+                    My.Forms.CommissionForm.SetDueDays(CInt(Val(ContactData(183))))
+                    My.Forms.CommissionForm.SetCommissionEnabled(CBool(IIf(CInt(Val(ContactData(181))) = 1, True, False)))
                     ' An empty agent title defaults to the formatted last business date.
-                    My.Forms.BusinessSourceForm.travelAgentTitle = CStr(IIf(ContactData(119) = "", DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True), ContactData(119)))
+                    My.Forms.CommissionForm.SetDueDateText(CStr(IIf(ContactData(119) = "", DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True), ContactData(119))))
                 End If
-                My.Forms.BusinessSourceForm.guestId = GuestId
-                My.Forms.BusinessSourceForm.reservationIndex = -1
-                My.Forms.BusinessSourceForm.bookingId = _bookingId
-                My.Forms.BusinessSourceForm.callerName = ResourceStrings.StringTable.GetString(144900)
-                My.Forms.BusinessSourceForm.GuestFolioIsInConfirmationFolio = _isSwiping
-                My.Forms.BusinessSourceForm.isReturnTrip = _isReturnTrip
+                My.Forms.CommissionForm.SetUserName(GuestId)
+                My.Forms.CommissionForm.SetUniqueId(-1)
+                My.Forms.CommissionForm.SetInvoiceId(_bookingId)
+                My.Forms.CommissionForm.SetActionMode(ResourceStrings.StringTable.GetString(144900))
+                My.Forms.CommissionForm.SetPrepaidRent(_isSwiping)
+                My.Forms.CommissionForm.SetIsTaxExempt(_isReturnTrip)
                 'finish build 3592 081013
-                If My.Forms.BusinessSourceForm.InsertReservation(0, 0, 0, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
-                    bsWasSet = My.Forms.BusinessSourceForm.GuestFolioIsInConfirmationFolio
-                    ContactData(182) = CStr(CInt(My.Forms.BusinessSourceForm.travelAgentReservationType))
-                    ContactData(118) = CStr(My.Forms.BusinessSourceForm.travelAgentReservationTypeCategory)
-                    ContactData(184) = CStr(My.Forms.BusinessSourceForm.travelAgentReservationTypeDetail)
-                    ContactData(186) = CStr(My.Forms.BusinessSourceForm.travelAgentBusinessSourceCategory)
-                    ContactData(185) = CStr(My.Forms.BusinessSourceForm.travelAgentBusinessSourceDetail)
-                    ContactData(187) = CStr(My.Forms.BusinessSourceForm.travelAgentMarketCategory)
-                    ContactData(183) = CStr(My.Forms.BusinessSourceForm.travelAgentMarketCode)
-                    ContactData(181) = CStr(IIf(My.Forms.BusinessSourceForm.travelAgentMemo, 1, 0))
-                    ContactData(119) = My.Forms.BusinessSourceForm.travelAgentTitle
-                    ContactData(117) = CStr(My.Forms.BusinessSourceForm.travelAgentId)
+                If My.Forms.CommissionForm.OpenForEdit(0, 0, 0, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
+                    bsWasSet = My.Forms.CommissionForm.GetPrepaidRent()
+                    ContactData(182) = CStr(CInt(My.Forms.CommissionForm.GetCommissionOnIndex()))
+                    ContactData(118) = CStr(My.Forms.CommissionForm.GetCommissionAmount())
+                    ContactData(184) = CStr(My.Forms.CommissionForm.GetRentPercent())
+                    ContactData(186) = CStr(My.Forms.CommissionForm.GetOtherChargePercent())
+                    ContactData(185) = CStr(My.Forms.CommissionForm.GetOccupancyTaxPercent())
+                    ContactData(187) = CStr(My.Forms.CommissionForm.GetSalesTaxPercent())
+                    ContactData(183) = CStr(My.Forms.CommissionForm.GetDueDays())
+                    ContactData(181) = CStr(IIf(My.Forms.CommissionForm.GetCommissionEnabled(), 1, 0))
+                    ContactData(119) = My.Forms.CommissionForm.GetDueDateText()
+                    ContactData(117) = CStr(My.Forms.CommissionForm.GetBusinessSourceId())
                     ' ContactData(180) is stored as "1" or "0" so that the CBool read above turns
                     ' it back into a Boolean.
                     If bsWasSet Then
@@ -351,17 +351,17 @@ Partial Public Class GuestFolioForm2
                     Else
                         ContactData(180) = CStr(0)
                     End If
-                    ReuseRoomFlag = My.Forms.BusinessSourceForm.reuseRoom
-                    DailyRates = My.Forms.BusinessSourceForm.dailyRates
-                    DailyCounts = My.Forms.BusinessSourceForm.dailyCounts
-                    cboPlanType.SelectedValue = My.Forms.BusinessSourceForm.planTypeID
+                    ReuseRoomFlag = My.Forms.CommissionForm.GetApplyRate()
+                    DailyRates = My.Forms.CommissionForm.GetLevelAmounts()
+                    DailyCounts = My.Forms.CommissionForm.GetLevelCounts()
+                    cboPlanType.SelectedValue = My.Forms.CommissionForm.GetRateTier()
                     _memberCount = CInt(cboPlanType.SelectedValue)
                     cboPlanType.Tag = cboPlanType.Text
                 End If
                 ' Assigning Nothing to a My.Forms entry disposes the default instance. The next
-                ' click then builds a new BusinessSourceForm with none of these values left over.
+                ' click then builds a new CommissionForm with none of these values left over.
                 ' This runs whether or not InsertReservation returned True.
-                My.Forms.BusinessSourceForm = Nothing
+                My.Forms.CommissionForm = Nothing
             End If
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(144904), ex.Message, "")

@@ -164,7 +164,7 @@ Partial Public Class GuestFolioForm2
                             System.IO.File.Move(AppState.ConfigFile & ResourceStrings.StringTable.GetString(145264) & GuestId & ResourceStrings.StringTable.GetString(145268), AppState.ConfigFile & ResourceStrings.StringTable.GetString(145272) & _bookingId & ResourceStrings.StringTable.GetString(145276))
                         End If
                     End If
-                    _planCalculator.RefreshGuest(GuestId) : RefreshDocumentGrid(False)
+                    _planCalculator.PersistEntry(GuestId) : RefreshDocumentGrid(False)
                     ' askToClose is False only after the stay was rolled back; _isPrinting then
                     ' decides at the end whether the form closes or reloads.
                     If askToClose Then _isPrinting = ShowCustomConfirm(ResourceStrings.StringTable.GetString(145280)) Else _isPrinting = False 'if "NO" is clicked then this dialog will not appear.
@@ -174,14 +174,14 @@ Partial Public Class GuestFolioForm2
                 End If
                 ' Read back on both paths; a positive id here is what lets the picture save and
                 ' the final reload run for a new record.
-                _bookingId = _planCalculator.GetBookingId()
-                If _bookingId > 0 Then SaveGuestPicture() : _planCalculator.RefreshGuest(GuestId) : RefreshDocumentGrid(False)
+                _bookingId = _planCalculator.RecordId
+                If _bookingId > 0 Then SaveGuestPicture() : _planCalculator.PersistEntry(GuestId) : RefreshDocumentGrid(False)
             End If
             SaveInputTags()
             ' In a single-line If, everything after the inner Then belongs to that inner If,
             ' colons included, so the contact reload, form reload and member refresh all run only
             ' when the form is not closing and a booking id exists.
-            If _isPrinting Then Me.Close() Else If _bookingId > 0 Then _planCalculator.LoadContact(ContactData) : LoadBookingIntoForm() : RefreshGroupMembers() 'Open the record again.
+            If _isPrinting Then Me.Close() Else If _bookingId > 0 Then _planCalculator.LoadGroupInfo(ContactData) : LoadBookingIntoForm() : RefreshGroupMembers() 'Open the record again.
 
         Catch ex As Exception
             ' Errors go to HandleError and are not rethrown; steps done before the failure, such

@@ -139,7 +139,7 @@ Partial Public Class GuestFolioForm2
             If FolioNumber = ResourceStrings.StringTable.GetString2(145388) Then
                 cboBusinessSourceCategory.SelectedIndex = _roomCount
             Else
-                _planCalculator.SetMembershipGroupID(GuestId, 0, Nothing, Nothing)
+                _planCalculator.SyncPayIds(GuestId, 0, Nothing, Nothing)
             End If
 
             'folio
@@ -287,9 +287,9 @@ Partial Public Class GuestFolioForm2
             ' GetListings fills ContactData before LoadBookingIntoForm reads it. The temp rows are
             ' deleted only after the form is loaded.
             If _bookingId > 0 Then
-                Call _planCalculator.GetListings(ContactData)
+                Call _planCalculator.LoadGroupInfo(ContactData)
                 Call LoadBookingIntoForm()
-                Call _planCalculator.DeleteTempRR(GuestId)
+                Call _planCalculator.DeleteRecord2(GuestId)
 
                 ' A positive value in slot 201 disables saving.
                 If Val(ContactData(201)) > 0 Then
@@ -300,9 +300,9 @@ Partial Public Class GuestFolioForm2
 
                 ' Date.MinValue means the reservation has no expiry date, so the picker is left
                 ' unchecked.
-                If System.DateTime.Compare(_planCalculator.GetExpiryDateOfReservation(), Date.MinValue) <> 0 Then
+                If System.DateTime.Compare(_planCalculator.LastDate, Date.MinValue) <> 0 Then
                     dtpExpiryDate.Checked = True
-                    dtpExpiryDate.Value = _planCalculator.GetExpiryDateOfReservation()
+                    dtpExpiryDate.Value = _planCalculator.LastDate
                 Else
                     dtpExpiryDate.Checked = False
                 End If

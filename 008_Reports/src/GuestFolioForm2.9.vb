@@ -129,7 +129,7 @@ Partial Public Class GuestFolioForm2
 					If btnReservation.Checked = ButtonCheckState.Unchecked Then
 						' A member refused by CanReserve is skipped silently and is neither
 						' counted nor listed.
-						If Not _planCalculator.CanReserve(CInt(Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146076)).Value)), CDate(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146080)).Value)) Then
+						If Not _planCalculator.ConfirmProceed(CInt(Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146076)).Value)), CDate(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146080)).Value)) Then
 							Continue For
 						End If
 						' This counts members that passed CanReserve, including ones later

@@ -20,7 +20,7 @@ Partial Public Class GuestLedgerForm2
     End Function
 
     ''' <summary>
-    ''' Runs three steps in order: the database command, the backup file, then the grid reloads. If
+    ''' Runs three steps in order: the database command, the schedule entries, then the grid reloads. If
     ''' any step throws, the later steps are skipped and the error is reported, so the grids keep
     ''' their earlier contents.
     ''' </summary>
@@ -29,9 +29,9 @@ Partial Public Class GuestLedgerForm2
             ' The command text is built by joining _selectedBuilding between two table strings, so
             ' the building value ends up inside the command.
             DatabaseModule.ExecuteCommand(Resources2.StringTable.GetString2(190588) & _selectedBuilding & Resources2.StringTable.GetString2(190592))
-            ' The backup is tagged with _lastNewDay, converted to text and then formatted, not
-            ' with the current date.
-            _chargeLoader.WriteBackup(_selectedBuilding, DateFormatting.FormatDate(CStr(_lastNewDay), False, True, True))
+            ' The schedule entries run up to _lastNewDay, converted to text and then formatted, not
+            ' up to the current date.
+            _chargeLoader.BuildScheduleEntries(_selectedBuilding, DateFormatting.FormatDate(CStr(_lastNewDay), False, True, True))
             ' The grids are reloaded only after the command and backup, so they show the data as
             ' those steps left it.
             LoadOtherCharges()

@@ -1177,7 +1177,7 @@ Public Class HousekeepingForm
             da.SelectCommand = New SqlClient.SqlCommand(strStoredProcedure, AppState.DbConnection)
             With da.SelectCommand
                 .Parameters.Clear()
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(125764), Libraries.Enumerations.gEnumAuthorizeStatus.Unauthorized)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(125764), Libraries.Enumerations.gEnumAuthorizeStatus.NotAuthorized)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(125768), iUnitID)
             End With
 
@@ -1190,7 +1190,7 @@ Public Class HousekeepingForm
             da.SelectCommand = New SqlClient.SqlCommand(strStoredProcedure, AppState.DbConnection)
             With da.SelectCommand
                 .Parameters.Clear()
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(125776), Libraries.Enumerations.gEnumAuthorizeStatus.Unauthorized)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(125776), Libraries.Enumerations.gEnumAuthorizeStatus.NotAuthorized)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(125780), iUnitID)
             End With
 

@@ -554,7 +554,7 @@ Partial Public Class PaymentEntryForm3
                 ' numbers save nothing on close.
                 If _batchNo = 1 Or _batchNo = 4 Or _batchNo = 5 Then
                     If AppState.IsWrapped AndAlso _currencyId2 <> intReceiptID Then
-                        _receiptModel.ShowWarningAndQueue(_amountPaidLoader.ReceiptTableName(), intReceiptID)
+                        _receiptModel.ShowWarningAndQueue(_amountPaidLoader.BuyerID, intReceiptID)
                         _receiptModel = Nothing
 
                     End If
@@ -562,7 +562,7 @@ Partial Public Class PaymentEntryForm3
                 ElseIf _batchNo = 2 Then
 
                     If AppState.IsWrapped AndAlso _currencyId2 <> intReceiptID Then
-                        _receiptModel.ShowWarningAndQueue(_amountPaidLoader.ReceiptTableName(), intReceiptID)
+                        _receiptModel.ShowWarningAndQueue(_amountPaidLoader.BuyerID, intReceiptID)
                     End If
                     _receiptModel = Nothing
                     _amountPaidLoader.SaveDetails(_currencyCode, _authCount, _lodgingKind, _sessionUserId, _paymentDate)
@@ -592,10 +592,10 @@ Partial Public Class PaymentEntryForm3
             ' table and load the payments.
             _amountPaidLoader = New PaymentRecord7
             With _amountPaidLoader
-                .SetResAddOnsIDMaster(_refundsBalance)
-                .SetResAddOnsIDTarget(_authCount)
-                .SetResAddOnsIDSource(_creditsBalance)
-                .SetPayPageSettingArray(_codeMap)
+                .ThirdStatusId = _refundsBalance
+                .SecondStatusId = _authCount
+                .FirstStatusId = _creditsBalance
+                .PayDistrictList = _codeMap
             End With
 
             txtSwipeCard.TextBoxType = ZALDETIAPaymentGateway.pgTextBox.TextBoxTypes.CreditCard_SwipeCard

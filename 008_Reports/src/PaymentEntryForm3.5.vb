@@ -156,23 +156,23 @@ Partial Public Class PaymentEntryForm3
 							strGuestCost = ""
 							strGuestCost = ResourceStrings.StringTable.GetFDString(109480) & CInt(dgAmtPaid.SelectedRows(0).Cells(0).Value)
 							If CBool(DatabaseModule.QueryString(strGuestCost)) = False Then
-								_amountPaidLoader.SuccessIsCostByPerson(False)
+								_amountPaidLoader.ProcessInBatch = False
 							Else
-								_amountPaidLoader.SuccessIsCostByPerson(True)
+								_amountPaidLoader.ProcessInBatch = True
 							End If
 						Else
-							_amountPaidLoader.SuccessIsCostByPerson(False)
+							_amountPaidLoader.ProcessInBatch = False
 						End If
 					ElseIf AppState.CodeNames.ContainsKey(CInt(Me.cboPayType.SelectedValue)) = True And _isOffline = False Then
-						_amountPaidLoader.SuccessIsCostByPerson(True)
+						_amountPaidLoader.ProcessInBatch = True
 					Else
-						_amountPaidLoader.SuccessIsCostByPerson(False)
+						_amountPaidLoader.ProcessInBatch = False
 					End If
 				Else
-					_amountPaidLoader.SuccessIsCostByPerson(False)
+					_amountPaidLoader.ProcessInBatch = False
 				End If
 				' If queuing fails, the save stops before anything is written to the payment log.
-				If PaymentOperations.QueueBatchProcess(_calendarRow, _authorizeRefId, _amountPaidLoader.IsCostByPerson(), txtAuthorizeNo) = False Then
+				If PaymentOperations.QueueBatchProcess(_calendarRow, _authorizeRefId, _amountPaidLoader.ProcessInBatch, txtAuthorizeNo) = False Then
 					Exit Sub
 				End If
 			End If
@@ -181,22 +181,22 @@ Partial Public Class PaymentEntryForm3
 		End Try
 		Try
 			With _amountPaidLoader
-				.AssignConnection(_currencyCode)
+				.BuyerID = _currencyCode
 				' -1 marks this as a new payment record rather than an edit.
-				.rsPayRecID(-1)
-				.rsPaymentDate(dtpPaymentDate.Value)
+				.PaymentId = -1
+				.PayDate = dtpPaymentDate.Value
 				If Me.tabPaymentType.SelectedIndex = _creditCardTabIndex And _currencyId = 3 Then
-					.tfdSetFDPaymentAuthDetails(_pendingReceipt)
-					.SetAuthTrxVersion(_previousValue)
-					.rsCardHolderID(_calendarColumn)
-					.rsArcNo(_calendarRow)
-					.rsAuthorizeID(_authorizeRefId)
+					.tsAuthorizeNumber(_pendingReceipt)
+					.CheckNumber = _previousValue
+					.ProcessDR = _calendarColumn
+					.ProcessCustomer = _calendarRow
+					.ProcessSeries = _authorizeRefId
 				Else
 					.tsAuthorizeNumber("")
-					.tsReconcileNumber("")
-					.rsCardHolderID(0)
-					.rsArcNo(0)
-					.rsAuthorizeID(0)
+					.CheckNumber = ""
+					.ProcessDR = 0
+					.ProcessCustomer = 0
+					.ProcessSeries = 0
 				End If
 				' Applying needs a selected grid row. Without one, the save ends before the log
 				' entry is written.
@@ -204,40 +204,40 @@ Partial Public Class PaymentEntryForm3
 					If Me.dgAmtPaid.SelectedRows.Count = 0 Then
 						Exit Sub
 					Else
-						.rsEditTransNumber(IIf(_selectedPayIndex > 0, _selectedPayIndex, -1))
+						.AddressID = IIf(_selectedPayIndex > 0, _selectedPayIndex, -1)
 					End If
 				Else
-					.rsEditTransNumber(-1)
+					.AddressID = -1
 				End If
 				If AppState.IsWrapped = False Then
-					.rsReceiptNo(Me.txtReceiptNo.Text)
+					.PayMethod = Me.txtReceiptNo.Text
 				Else
-					.rsReceiptNo(CStr(_currencyId2))
+					.PayMethod = CStr(_currencyId2)
 				End If
 				If _isApplyingPayment = True Then
 					' A payment being applied is stored with its sign reversed. For example, 50.00
 					' entered is recorded as -50.00, and the foreign and total amounts below are
 					' treated the same way.
-					.tsAmountPaid(-1 * CDbl(Format(Val(txtCurrencyAmtPaid.Text), AppState.numberFormat)))
+					.PreviousBalance = -1 * CDbl(Format(Val(txtCurrencyAmtPaid.Text), AppState.numberFormat))
 				Else
-					.tsAmountPaid(CDbl(Format(Val(txtCurrencyAmtPaid.Text), AppState.numberFormat)))
+					.PreviousBalance = CDbl(Format(Val(txtCurrencyAmtPaid.Text), AppState.numberFormat))
 				End If
-				.tsExchangeRate(CDbl(Format(Val(txtExchangeRate.Text), ResourceStrings.StringTable.GetFDString(109488))))
+				.PayBalance = CDbl(Format(Val(txtExchangeRate.Text), ResourceStrings.StringTable.GetFDString(109488)))
 				If _isApplyingPayment = True Then
-					.tsFdAmtPaid(-1 * CDbl(Format(Val(Me.txtTotalAmtPaid.Text), AppState.numberFormat)))
+					.PayAmount = -1 * CDbl(Format(Val(Me.txtTotalAmtPaid.Text), AppState.numberFormat))
 				Else
-					.tsFdAmtPaid(CDbl(Format(Val(Me.txtTotalAmtPaid.Text), AppState.numberFormat)))
+					.PayAmount = CDbl(Format(Val(Me.txtTotalAmtPaid.Text), AppState.numberFormat))
 				End If
-				.rsRemark(txtRemark.Text)
+				.RefNum = txtRemark.Text
 				' The authorization status is taken from the checkbox only on tab 0. Every other
 				' tab stores 0.
 				If Me.tabPaymentType.SelectedIndex = 0 Then
-					.rsAuthorizationStatus(IIf(chkAuthorize.CheckState = CheckState.Checked, gEnumAuthorizeStatus.Authorized, gEnumAuthorizeStatus.NotAuthorized))
+					.TypeId = IIf(chkAuthorize.CheckState = CheckState.Checked, gEnumAuthorizeStatus.Authorized, gEnumAuthorizeStatus.NotAuthorized)
 				Else
-					.rsAuthorizationStatus(0)
+					.TypeId = 0
 				End If
-				.rsDepositTAID(IIf(chkDeposit.Checked, Me.cboDeposit.SelectedValue, -1))
-				.tsForeignCurrencyID(cboCurrencySign.SelectedValue)
+				.PayRevID = IIf(chkDeposit.Checked, Me.cboDeposit.SelectedValue, -1)
+				.PayApplicationType = cboCurrencySign.SelectedValue
 				If Me.tabPaymentType.SelectedIndex = 0 Then
 					lngPayTypeID = CInt(Me.cboPayType.SelectedValue)
 				ElseIf Me.tabPaymentType.SelectedIndex = _businessSourceTabIndex Then
@@ -245,26 +245,26 @@ Partial Public Class PaymentEntryForm3
 				ElseIf Me.tabPaymentType.SelectedIndex = _defaultTabIndex Then
 					lngPayTypeReferenceID = _sourceId
 				End If
-				.rsPayTypeID(lngPayTypeID)
-				.rsPayTypeRefID(lngCardHolderID)
-				.rsPayTypeRefDetailID(lngPayTypeReferenceID)
+				.CardIdentity = lngPayTypeID
+				.CheckAccountNumber = lngCardHolderID
+				.BatchID = lngPayTypeReferenceID
 				If lngPayTypeReferenceID > 0 Then
-					.rsPaymentRemark(ResourceStrings.StringTable.GetFDString(109492))
+					.ParkingReference = ResourceStrings.StringTable.GetFDString(109492)
 				Else
-					.rsPaymentRemark("")
+					.ParkingReference = ""
 				End If
-				.tsExchangeSign(_sessionUserId)
+				.TransactionKey = _sessionUserId
 				' _batchNo decides which foreign-currency field is set: 0, 1 and 4 set the amount,
 				' 2 sets the equivalent, and 3 sets the default rate. Any other value sets none of
 				' them.
 				If _batchNo = 1 Or _batchNo = 4 Or _batchNo = 0 Then
-					.tsForeignCurrencyAmount(_creditsBalance)
+					.FirstStatusId = _creditsBalance
 				ElseIf _batchNo = 2 Then
-					.tsEquivalentforeignCurrency(_authCount)
+					.SecondStatusId = _authCount
 				ElseIf _batchNo = 3 Then
-					.tsDefaultRate(_refundsBalance)
+					.ThirdStatusId = _refundsBalance
 				End If
-				.rsIsPrintableOnFolio(IIf(chkIsDisplayOnFolio.CheckState = CheckState.Checked, True, False))
+				.IsParking = IIf(chkIsDisplayOnFolio.CheckState = CheckState.Checked, True, False)
 			End With
 			If Me.tabPaymentType.SelectedIndex = _businessSourceTabIndex Then
 				If _creditsBalance > 0 Then
@@ -281,7 +281,7 @@ Partial Public Class PaymentEntryForm3
 									My.Forms.SettlementForm = Nothing
 									Exit Sub
 								Else
-									_amountPaidLoader.SetTableReferenceID(lngPayTypeReferenceDetailID)
+									_amountPaidLoader.IsFromTaxReductionCredit = lngPayTypeReferenceDetailID
 									My.Forms.SettlementForm = Nothing
 								End If
 							End If
@@ -349,8 +349,8 @@ Partial Public Class PaymentEntryForm3
 					Exit Sub
 				End If
 				With _amountPaidLoader
-					.rsForceTransNumber(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value))
-					.AssignConnection(_currencyCode)
+					.ProcessCashier = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value)
+					.BuyerID = _currencyCode
 					.MarkAsSent()
 				End With
 				Me.ConfigureAmountGrid()
@@ -416,39 +416,39 @@ Partial Public Class PaymentEntryForm3
 				End If
 			End If
 			With _amountPaidLoader
-				.rsForceTransNumber(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value))
-				.AssignConnection(_currencyCode)
-				.rsPayRecID(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(26).Value))
-				.rsAuthorizationStatus(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(14).Value))
+				.ProcessCashier = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value)
+				.BuyerID = _currencyCode
+				.PaymentId = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(26).Value)
+				.TypeId = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(14).Value)
 				.ProcessingDate = _defaultDate
 				If AppState.ActivityLevel > 0 Then
 					If AppState.CodeNames.ContainsKey(CInt(dgAmtPaid.SelectedRows(0).Cells(19).Value)) = True Then
 						strGuestParkError = ""
 						strGuestParkError = ResourceStrings.StringTable.GetFDString(109580) & CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value)
 						If CBool(DatabaseModule.QueryString(strGuestParkError)) = False Then
-							.SuccessIsCostByPerson(False)
+							.ProcessInBatch = False
 						Else
-							.SuccessIsCostByPerson(True)
+							.ProcessInBatch = True
 						End If
 					Else
-						.SuccessIsCostByPerson(False)
+						.ProcessInBatch = False
 					End If
 				Else
-					.SuccessIsCostByPerson(False)
+					.ProcessInBatch = False
 				End If
 				' The amount is taken from cell 10 as stored in the grid, without sign reversal.
-				.tsFdAmtPaid(Val(Me.dgAmtPaid.SelectedRows(0).Cells(10).Value))
+				.PayAmount = Val(Me.dgAmtPaid.SelectedRows(0).Cells(10).Value)
 				If _currencyId = 3 Then
-					.rsCardHolderID(_calendarColumn)
-					.rsArcNo(_calendarRow)
-					.rsAuthorizeID(_authorizeRefId)
+					.ProcessDR = _calendarColumn
+					.ProcessCustomer = _calendarRow
+					.ProcessSeries = _authorizeRefId
 				End If
 			End With
 			lngParkActID = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(20).Value)
 			' Settlements are cleared only when there is a positive credit balance and a park
 			' account. A failed match aborts before SubmitPayment, so nothing is deleted.
 			If _creditsBalance > 0 And lngParkActID > 0 Then
-				_amountPaidLoader.rsPayTypeRefID(lngParkActID)
+				_amountPaidLoader.CheckAccountNumber = lngParkActID
 				If Me.dgAmtPaid.SelectedRows(0).Cells(26).Value > 0 Then
 					If _amountPaidLoader.LoadFirstMatch(strPayTypeRefDetailID, strParkErrorMsg, _creditsBalance, 0, CInt(Me.dgAmtPaid.SelectedRows(0).Cells(26).Value), Nothing) = True Then
 					Else
@@ -463,8 +463,8 @@ Partial Public Class PaymentEntryForm3
 			' different data.
 			If (_currencyId = 1 Or _currencyId = 2) And Val(Me.dgAmtPaid.SelectedRows(0).Cells(32).Value) > 0 Then
 				With _amountPaidLoader
-					.rsForceTransNumber(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value))
-					.AssignConnection(_currencyCode)
+					.ProcessCashier = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value)
+					.BuyerID = _currencyCode
 					.MarkAsSent()
 				End With
 			End If

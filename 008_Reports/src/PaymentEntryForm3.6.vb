@@ -223,24 +223,24 @@ Partial Public Class PaymentEntryForm3
 
                 Dim objFolio As PaymentRecord7 = _amountPaidLoader
                 With objFolio
-                    .SetFolioID(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(27).Value))
+                    .AddressID = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(27).Value)
                     .SetFolioSubID(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(28).Value))
-                    .SetFolioDetailID(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(26).Value))
-                    .SetSourceDocumentRefID(CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value))
-                    .SetPaymentDate(Me.dtpPaymentDate.Value)
-                    .SetUserID(_sessionUserId)
-                    .SetDepositID(CInt(Me.cboDeposit.SelectedValue))
-                    .SetReceiptNumber(Me.txtReceiptNo.Text)
+                    .PaymentId = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(26).Value)
+                    .ProcessCashier = CInt(Me.dgAmtPaid.SelectedRows(0).Cells(0).Value)
+                    .PayDate = Me.dtpPaymentDate.Value
+                    .TransactionKey = _sessionUserId
+                    .PayRevID = CInt(Me.cboDeposit.SelectedValue)
+                    .PayMethod = Me.txtReceiptNo.Text
                     ' Amounts are rounded through Format with AppState.TempPath as the pattern
                     ' before being stored as Double.
-                    .SetCurrencyAmtPaid(CType(Format(Val(Me.txtCurrencyAmtPaid.Text), AppState.TempPath), Double))
-                    .SetCurrencySignID(CInt(Me.cboCurrencySign.SelectedValue))
+                    .PreviousBalance = CType(Format(Val(Me.txtCurrencyAmtPaid.Text), AppState.TempPath), Double)
+                    .PayApplicationType = CInt(Me.cboCurrencySign.SelectedValue)
                     ' The exchange rate is kept to four decimals, for example 1.23456 is stored as
                     ' 1.2346.
-                    .SetExchangeRate(CType(Format(Val(Me.txtExchangeRate.Text), "#0.0000"), Double))
-                    .SetMainAmtPaid(CType(Format(Val(Me.txtTotalAmtPaid.Text), AppState.TempPath), Double))
-                    .SetRemark(Me.txtRemark.Text)
-                    .SetAuthorize(CInt(IIf(Me.chkAuthorize.CheckState = CheckState.Checked, ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.Authorized, ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.NotAuthorized)))
+                    .PayBalance = CType(Format(Val(Me.txtExchangeRate.Text), "#0.0000"), Double)
+                    .PayAmount = CType(Format(Val(Me.txtTotalAmtPaid.Text), AppState.TempPath), Double)
+                    .RefNum = Me.txtRemark.Text
+                    .TypeId = CInt(IIf(Me.chkAuthorize.CheckState = CheckState.Checked, ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.Authorized, ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.NotAuthorized))
                 End With
 
                 If Me.chkDeposit.Checked = True Then
@@ -251,7 +251,7 @@ Partial Public Class PaymentEntryForm3
 
                 ' This replaces the deposit ID set in the block above. It becomes -1 when the
                 ' deposit box is unticked.
-                objFolio.SetDepositID(intDepositDialIndex)
+                objFolio.PayRevID = intDepositDialIndex
                 ' The pay type ID is only sent when the tab at index 0 is active.
                 If Me.tabPaymentType.SelectedIndex = 0 Then
                     intPaymentTypeID = CInt(Me.cboPayType.SelectedValue)
@@ -260,15 +260,15 @@ Partial Public Class PaymentEntryForm3
                 ElseIf Me.tabPaymentType.SelectedIndex = _defaultTabIndex Then
                     intLoyaltyProgID = _sourceId
                 End If
-                objFolio.SetPaymentTypeID(intPaymentTypeID)
+                objFolio.CardIdentity = intPaymentTypeID
 
-                objFolio.SetSourceTypeID(intSourceTypeID)
-                objFolio.SetLoyaltyProgID(intLoyaltyProgID)
+                objFolio.CheckAccountNumber = intSourceTypeID
+                objFolio.BatchID = intLoyaltyProgID
 
-                objFolio.SetCurrencyCode(_currencyCode)
+                objFolio.BuyerID = _currencyCode
 
 
-                objFolio.SetDisplayOnFolio(CBool(IIf(Me.chkIsDisplayOnFolio.CheckState = CheckState.Checked, True, False)))
+                objFolio.IsParking = CBool(IIf(Me.chkIsDisplayOnFolio.CheckState = CheckState.Checked, True, False))
 
                 ' When credits remain, a saved row on the business source tab must pass
                 ' LoadFirstMatch before saving. On failure the message shows the category and

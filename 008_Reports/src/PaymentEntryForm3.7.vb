@@ -91,19 +91,19 @@ Partial Public Class PaymentEntryForm3
                 End If
 
                 Dim varFO As PaymentRecord7 = _amountPaidLoader
-                varFO.SetColumn(_calendarColumn)
-                varFO.SetRow(_calendarRow)
-                varFO.SetReference(_authorizeRefId)
+                varFO.ProcessDR = _calendarColumn
+                varFO.ProcessCustomer = _calendarRow
+                varFO.ProcessSeries = _authorizeRefId
                 ' The tax-included flag comes from cell 15 only when the access level is positive
                 ' and the cell 19 code is a key in CodeNames. Otherwise it is False.
                 If AppState.AccessLevel > 0 Then
                     If AppState.CodeNames.ContainsKey(dgAmtPaid.SelectedRows(0).Cells(19).Value) Then
-                        varFO.SetTaxIncluded(dgAmtPaid.SelectedRows(0).Cells(15).Value)
+                        varFO.ProcessInBatch = dgAmtPaid.SelectedRows(0).Cells(15).Value
                     Else
-                        varFO.SetTaxIncluded(False)
+                        varFO.ProcessInBatch = False
                     End If
                 Else
-                    varFO.SetTaxIncluded(False)
+                    varFO.ProcessInBatch = False
                 End If
                 varFO.LogAuthorization(_currencyCode, intTransID, dblAmount)
                 varFO = Nothing
@@ -245,7 +245,7 @@ Partial Public Class PaymentEntryForm3
                         ' When cell 20 is positive and a sale exists, the menu appears only if
                         ' LoadFirstMatch finds a record for cell 26. In every other case with cell
                         ' 20 positive, the menu is shown without that lookup.
-                        _amountPaidLoader.LoadById(dgAmtPaid.SelectedRows(0).Cells(20).Value)
+                        _amountPaidLoader.CheckAccountNumber = dgAmtPaid.SelectedRows(0).Cells(20).Value
                         If dgAmtPaid.SelectedRows(0).Cells(26).Value > 0 And _creditsBalance > 0 Then
                             If _amountPaidLoader.LoadFirstMatch("", "", _creditsBalance, 0, dgAmtPaid.SelectedRows(0).Cells(26).Value, Nothing) = False Then
                                 dgAmtPaid.ContextMenuStrip = Nothing

@@ -393,7 +393,7 @@ Partial Public Class PaymentForm2
             lblTotalAmt.Visible = AppState.IsCodeHidden
             txtExchangeRate.Visible = AppState.IsCodeHidden
             txtTotalAmtPaid.Visible = AppState.IsCodeHidden
-            Call _allocator.FillCreditCards(_cardNumber)
+            Call _allocator.LoadPayments(_cardNumber)
             If cboPayType.Items.Count > 0 Then
                 cboPayType.SelectedIndex = 0
             End If

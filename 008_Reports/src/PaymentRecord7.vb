@@ -7,7 +7,7 @@ Imports zaldetiaMessageBox
 ''' and reports them through AppState.HandleError instead of throwing. Subs give the caller no sign
 ''' of failure; functions return False or Nothing.
 ''' </summary>
-Public Class PaymentRecord7
+Partial Public Class PaymentRecord7
 
 #Region "Database Columns"
 

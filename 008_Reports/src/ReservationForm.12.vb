@@ -44,15 +44,15 @@ Partial Public Class ReservationForm
 
             If Val(FieldValues(180)) = 1 Then
 
-                _bookingService.SetReservation(True)
+                _bookingService.IsActive = True
 
             Else
 
-                _bookingService.SetReservation(False)
+                _bookingService.IsActive = False
 
             End If
 
-            _bookingService.SetRoomReservationID(CInt(Val(FieldValues(117))))
+            _bookingService.ChangeCount = CInt(Val(FieldValues(117)))
 
             _isBreakfastIncluded = IIf(Val(FieldValues(189)) = 1, True, False)
             HourlyRental = IIf(Val(FieldValues(190)) = 1, True, False)
@@ -92,11 +92,11 @@ Partial Public Class ReservationForm
                         carrChargeOnRate.Add(4, scnrSQLRdr(StringTable.GetString2(210536)))
                         carrChargeOnRate.Add(5, scnrSQLRdr(StringTable.GetString2(210540)))
 
-                        _bookingService.SetCreditCardValue(True)
-                        _bookingService.SetCreditCardAmountper(carrAmountPer)
-                        _bookingService.SetCreditCardIndate(carrChargeOnRate)
+                        _bookingService.IsBlocked = True
+                        _bookingService.Amounts = carrAmountPer
+                        _bookingService.Quantities = carrChargeOnRate
                     Else
-                        _bookingService.SetCreditCardValue(False)
+                        _bookingService.IsBlocked = False
                     End If
                 End If
 
@@ -282,12 +282,12 @@ Partial Public Class ReservationForm
 
             LoadPlanTypes(dtpInDate.Value.Date)
 
-            dblRatePeriod = Format(_bookingService.GetRatePeriod(), AppState.TempPath)
+            dblRatePeriod = Format(_bookingService.Discount, AppState.TempPath)
 
 
             If ConfirmationNo = StringTable.GetString2(210584) Then
 
-                cboPlanType.Text = _bookingService.PopulatePlanTypeToText(_primaryRateId, _reservationId, _extendedDays, ConfirmationNo)
+                cboPlanType.Text = _bookingService.BuildQueryText(_primaryRateId, _reservationId, _extendedDays, ConfirmationNo)
 
             ElseIf ConfirmationNo = StringTable.GetString2(210588) Then
 
@@ -295,11 +295,11 @@ Partial Public Class ReservationForm
 
             Else
 
-                cboPlanType.Text = _bookingService.PopulatePlanTypeToText(_primaryRateId, _reservationId, _tertiaryRateId, ConfirmationNo)
+                cboPlanType.Text = _bookingService.BuildQueryText(_primaryRateId, _reservationId, _tertiaryRateId, ConfirmationNo)
 
             End If
 
-            intRoomHoursOut = _bookingService.GetPlanDays()
+            intRoomHoursOut = _bookingService.CountryCode
             lblPlanDays.Text = SalesHelpers.ResolveDateRangeDays(AppState.LastBusinessDate, intRoomHoursOut)
 
             nduNoOfDays.Increment = Val(lblPlanDays.Text)
@@ -387,11 +387,11 @@ Partial Public Class ReservationForm
 
             End If
 
-            _bookingService.UpdateOriginalPlanTypeDayNoNew(_reservationNo, False)
+            _bookingService.SendStatusRequest(_reservationNo, False)
 
             If _bookingType = 1 Or _bookingType = 0 Then
 
-                _bookingService.UpdatePlanTypeDayGridNew(_primaryRateId, _reservationNo, CStr(_bookingType), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, False)
+                _bookingService.SaveRoomRecord(_primaryRateId, _reservationNo, CStr(_bookingType), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, False)
 
             ElseIf _bookingType = 2 Then
 
@@ -399,11 +399,11 @@ Partial Public Class ReservationForm
                     lnkUnit.Visible = False
                 End If
 
-                _bookingService.UpdatePlanTypeDayGridNew(_reservationId, _reservationNo, CStr(_bookingType), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, True)
+                _bookingService.SaveRoomRecord(_reservationId, _reservationNo, CStr(_bookingType), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, True)
 
             End If
 
-            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.CalculateTaxAmount(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
+            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
             IsFlagged = _bookingService.PopulatePlanTypeDetails(_reservationNo, _bookingType)
 
             If IsFlagged = True Then

@@ -304,7 +304,7 @@ Partial Public Class ReservationForm
                 RatesApplied = True
             End If
 
-            Dim oPayment As PaymentEntryForm3 = AppHost.Services.ApplicationHost.GetPaymentEntryForm()
+            Dim oPayment As PaymentEntryForm3 = My.Forms.PaymentEntryForm3
 
             ' The reservation values are rebuilt only when the collection count is positive.
             ' Otherwise FieldValues is sent as it stands.

@@ -297,7 +297,7 @@ Partial Public Class ReservationForm
 
                   Do While dr.Read
                     If ConflictCount > 0 Then
-                      dAmtPaid = _bookingService.CalculateRefund(dr(ResourceStrings.StringTable.GetString(214648)), dr(ResourceStrings.StringTable.GetString(214652)), _bookingType)
+                      dAmtPaid = _bookingService.CalculateRemainder(dr(ResourceStrings.StringTable.GetString(214648)), dr(ResourceStrings.StringTable.GetString(214652)), _bookingType)
                       If dAmtPaid > 0 Then
                         _errorCount = PaymentOperations.RecordRoomCharge(ConflictCount, dr(ResourceStrings.StringTable.GetString(214656)), Format(dAmtPaid, AppState.TempPath), 1, DateFormatting.FormatDate(FieldValues(96), False, True, True), DateFormatting.FormatDate(FieldValues(98), False, True, True), _
                                    FieldValues(100), FieldValues(178), Val(FieldValues(107)), Val(FieldValues(108)), Val(FieldValues(107)) + Val(FieldValues(107)), _
@@ -355,7 +355,7 @@ Partial Public Class ReservationForm
             i = _tertiaryRateId
           End If
 
-          _bookingService.RecalculateRates(GetText12(), nduNoOfDays.Value, _nightCount, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _
+          _bookingService.ApplyRoster(GetText12(), nduNoOfDays.Value, _nightCount, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _
                   _bookingType, False, i, ChargeCodeA, False, 0, 0)
           If ValidateBooking(False, Date.MinValue) = False Then
             dtpOutDate.Value = DateAdd(DateInterval.Day, _nightCount, dtpInDate.Value)
@@ -387,13 +387,13 @@ Partial Public Class ReservationForm
           Dim dtMainPara As Date = DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)
 
           If Not dtMainPara.Date = dtOutTime.Date Then
-            _bookingService.AdjustStayDates(_reservationNo, dtOutTime, dtMainPara, DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value), _primaryRateId, _reservationId)
+            _bookingService.SaveDailyReport(_reservationNo, dtOutTime, dtMainPara, DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value), _primaryRateId, _reservationId)
             If ValidateBooking(False, dtpInDate.Value) = False Then
               dtbl = New Dictionary(Of String, String)
               dtbl.Add(ResourceStrings.StringTable.GetString(214712), _reservationNo)
               sTemp = ResourceStrings.StringTable.GetString(214716)
               DatabaseModule.ExecuteNonQueryWithParameters(sTemp, dtbl)
-              _bookingService.RestoreStayDates(_reservationNo, dtpInDate.Value, dtpOutDate.Value, dtpInTime.Value, dtpOutTime.Value)
+              _bookingService.WriteOverlapEntries(_reservationNo, dtpInDate.Value, dtpOutDate.Value, dtpInTime.Value, dtpOutTime.Value)
               dtbl = Nothing
               Exit Sub
             End If
@@ -401,7 +401,7 @@ Partial Public Class ReservationForm
         End If
       End If
 
-      If _bookingService.UndoCheckIn(AppState.ReferenceDate, iPreviousPeriod, iCurrentPeriod, sFName, FieldValues(95), _primaryRateId, GuestCount2, _vehicleRow, _reservationNo) Then
+      If _bookingService.SaveRecord(AppState.ReferenceDate, iPreviousPeriod, iCurrentPeriod, sFName, FieldValues(95), _primaryRateId, GuestCount2, _vehicleRow, _reservationNo) Then
         If iVoidNch Then
           If FieldValues(114) Then FieldValues(114) = 0
           SaveReservation_Click(sender, e)
@@ -492,7 +492,7 @@ Partial Public Class ReservationForm
             zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString(214788) + AppState.AppName + ResourceStrings.StringTable.GetString(214792), AppState.AppTitle, MessageBoxButtons.OKCancel)
           Else
             If My.Forms.ChangeUnitDialog.ChangeUnit(_reservationNo, ChargeCodeA, ChargeCodeB, _primaryRateId, _reservationId, _checkInDate, _checkOutDate, cboBuilding.SelectedValue, cboFloor.SelectedValue, cboUnitType.SelectedValue) = True Then
-              _bookingService.UpdateUnit(ChargeCodeA)
+              _bookingService.SortOrder = ChargeCodeA
               _babyOrder = ChargeCodeA : Call ApplyUnitRecord() : _isLoaded = False : LoadFormData()
               OpenRecordDialog(_primaryRateId, 0)
               _isLoaded = True

@@ -162,9 +162,9 @@ Partial Public Class ReservationForm
             _isTwins = True
 
             LoadStayRecords(False)
-            _bookingService.LoadPlan(cboPlanType.SelectedValue, SelectedRoomIds, dtpInDate.Value)
+            _bookingService.CalculateTotal(cboPlanType.SelectedValue, SelectedRoomIds, dtpInDate.Value)
 
-            minOrMaxdays = _bookingService.GetPlanDays()
+            minOrMaxdays = _bookingService.CountryCode
             If _primaryRateId = -1 And _reservationId = -1 And _tertiaryRateId = -1 Then
                 lblPlanDays.Text = SalesHelpers.ResolveDateRangeDays(dtpInDate.Value, minOrMaxdays)
             Else
@@ -263,32 +263,32 @@ Partial Public Class ReservationForm
                 ' calculations. Otherwise the plan rate replaces it.
                 If PlanTypeId > 0 And Val(lblPlanDays.Text) = _mothersRow Then
                     baseR = Val(txtRatePeriod.Text)
-                    planR = _bookingService.GetPlanRate()
+                    planR = _bookingService.Discount
                     If RateChanged(-1, _newsPaperCount, PlanTypeId, _parentRecordId, baseR) = False Then
                         txtRatePeriod.Text = Format(planR, AppState.TempPath)
-                        _bookingService.SetPlanRate(planR)
+                        _bookingService.Discount = planR
                     Else
                         SuppressRecalc = True
                         txtRatePeriod.Text = Format(baseR, AppState.TempPath)
                         alertChanged = True
                     End If
                 Else
-                    txtRatePeriod.Text = Format(_bookingService.GetPlanRate(), AppState.TempPath)
+                    txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
                 End If
             Else
                 ' IIf evaluates both arguments, so GetPlanRate is always called. A positive
                 ' RateAmount is kept.
-                RateAmount = IIf(RateAmount > 0, RateAmount, _bookingService.GetPlanRate())
+                RateAmount = IIf(RateAmount > 0, RateAmount, _bookingService.Discount)
                 SuppressRecalc = False
 
                 If PlanTypeId > 0 And Val(lblPlanDays.Text) = _mothersRow Then
 
                     baseR = Val(txtRatePeriod.Text)
-                    planR = _bookingService.GetPlanRate()
+                    planR = _bookingService.Discount
                     If Me.ConfirmationNo <> ResourceStrings.StringTable.GetString(215168) Then
                         If RateChanged(-1, _newsPaperCount, PlanTypeId, _parentRecordId, baseR) = False Then
                             txtRatePeriod.Text = Format(planR, AppState.TempPath)
-                            _bookingService.SetPlanRate(planR)
+                            _bookingService.Discount = planR
                         Else
                             SuppressRecalc = True
                             txtRatePeriod.Text = Format(baseR, AppState.TempPath)
@@ -302,7 +302,7 @@ Partial Public Class ReservationForm
 
                 Else
                     If Me.ConfirmationNo <> ResourceStrings.StringTable.GetString(215172) Then
-                        txtRatePeriod.Text = Format(_bookingService.GetPlanRate(), AppState.TempPath)
+                        txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
                     End If
                 End If
                 If _hasPendingInsert = False And _isSwipeActive = False Then
@@ -361,16 +361,16 @@ Partial Public Class ReservationForm
             If _primaryRateId <= 0 And _reservationId <= 0 And _tertiaryRateId <= 0 And _isVehicleChecked = True Or _isDirtyForm = True Then 'if main record
 
                 If (btnHourlyRental.Checked = ButtonCheckState.Checked) Then isHourly = True
-                _bookingService.SetChargeCode(ChargeCodeA)
-                _bookingService.UpdateMainRoomDates(-1, _reservationNo, _bookingType, isHourly, dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, True)
+                _bookingService.SortOrder = ChargeCodeA
+                _bookingService.SaveRoomRecord(-1, _reservationNo, _bookingType, isHourly, dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, True)
             ElseIf _primaryRateId > 0 Then 'if transfer record
-                _bookingService.UpdateRoomAvailability(_reservationNo, nduNoOfDays.Value, _nightCount, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, _primaryRateId, ChargeCodeA, False, 0, 0)
+                _bookingService.ApplyRoster(_reservationNo, nduNoOfDays.Value, _nightCount, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, _primaryRateId, ChargeCodeA, False, 0, 0)
             Else 'if guest record
                 If btnHourlyRental.Checked = ButtonCheckState.Checked Then isHourly = True
                 If Me.ConfirmationNo = ResourceStrings.StringTable.GetString(215176) Then
-                    _bookingService.UpdateRoomAvailability(_reservationNo, nduNoOfDays.Value, 1, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, -1, ChargeCodeA, False, 0, 0)
+                    _bookingService.ApplyRoster(_reservationNo, nduNoOfDays.Value, 1, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, -1, ChargeCodeA, False, 0, 0)
                 Else
-                    _bookingService.UpdateRoomAvailability(_reservationNo, nduNoOfDays.Value, _deliveryType, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, -1, ChargeCodeA, False, 0, 0)
+                    _bookingService.ApplyRoster(_reservationNo, nduNoOfDays.Value, _deliveryType, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, -1, ChargeCodeA, False, 0, 0)
                 End If
 
             End If
@@ -378,10 +378,10 @@ Partial Public Class ReservationForm
             ' For a flagged transfer record only the conjoined rooms' dates are updated. In every
             ' other case rental charges are computed.
             If IsFlagged = True And _primaryRateId > 0 Then
-                _bookingService.UpdateConjoinedRoomDates(_primaryRateId, _reservationNo, _bookingType, btnHourlyRental.Checked = ButtonCheckState.Checked) 'nag ddagdag mga plandates sa roomoccupancy ng conjoined rms
+                _bookingService.UpdateStatus(_primaryRateId, _reservationNo, _bookingType, btnHourlyRental.Checked = ButtonCheckState.Checked) 'nag ddagdag mga plandates sa roomoccupancy ng conjoined rms
             Else
                 BuildReservationValues()
-                _bookingService.ComputeRentalCharges(_reservationNo, FieldValues, _primaryRateId, nduNoOfDays.Value, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, _bookingType, (btnHourlyRental.Checked = ButtonCheckState.Checked), cboPlanType.SelectedValue, _isBreakfastIncluded, alertChanged, (btnPrepaid.Checked = ButtonCheckState.Checked))
+                _bookingService.ProcessCheckIns(_reservationNo, FieldValues, _primaryRateId, nduNoOfDays.Value, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, _bookingType, (btnHourlyRental.Checked = ButtonCheckState.Checked), cboPlanType.SelectedValue, _isBreakfastIncluded, alertChanged, (btnPrepaid.Checked = ButtonCheckState.Checked))
             End If
 
             If Val(FieldValues(180)) = 0 Then
@@ -393,7 +393,7 @@ Partial Public Class ReservationForm
             ' Only the main record, with all three ids negative, builds a housekeeping schedule.
             ' Its existing rows are cleared before they are rebuilt.
             If _primaryRateId < 0 And _tertiaryRateId < 0 And _reservationId < 0 Then 'if main record only
-                _bookingService.ClearHousekeeping(_reservationNo)
+                _bookingService.DeleteByKey(_reservationNo)
                 Dim loopDate As Date = dtpInDate.Value
                 Dim filterDate As Date = dtpOutDate.Value
 
@@ -470,7 +470,7 @@ day1:
 
             ' A non-empty result ends the recalculation here, before taxes, plan charges and other
             ' charges are posted.
-            If _bookingService.UpdateRoomAvailability(GetText12(), nduNoOfDays.Value, _nightCount, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, -1, ChargeCodeA, False, 0, 0) <> "" Then
+            If _bookingService.ApplyRoster(GetText12(), nduNoOfDays.Value, _nightCount, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, isHourly, -1, ChargeCodeA, False, 0, 0) <> "" Then
                 zaldetiaMsgBox.Show(AppState.AppName & ResourceStrings.StringTable.GetString(215192) & dtpOutDate.Value.ToString, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Try
             End If
@@ -481,18 +481,18 @@ day1:
             ' string literal.
             If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetString(215196) & Replace(_reservationNo, "'", "''") & ResourceStrings.StringTable.GetString(215200)) = True Then
                 If _nightCount <= nduNoOfDays.Value Then
-                    _bookingService.UpdateCheckOutCharges(_reservationNo, DateFormatting.FormatDate(dtpOutDate.Value, False, True, True), planSdate, 0, "", -1)
+                    _bookingService.GenerateDailyEntries(_reservationNo, DateFormatting.FormatDate(dtpOutDate.Value, False, True, True), planSdate, 0, "", -1)
                 End If
             End If
 
 
             _bookingService.RecalculateTaxes(_reservationNo)
 
-            _bookingService.ApplyPlanCharges(_reservationNo, _bookingType, cboPlanType.SelectedValue, dtpInDate.Value)
-            _bookingService.UpdatePlanCharges(_reservationNo, DateFormatting.FormatDate(dtpOutDate.Value, False, True, True), planSdate, cboPlanType.SelectedValue, 0, "", -1)
+            _bookingService.PostChargeSummary(_reservationNo, _bookingType, cboPlanType.SelectedValue, dtpInDate.Value)
+            _bookingService.GenerateMonthlyEntries(_reservationNo, DateFormatting.FormatDate(dtpOutDate.Value, False, True, True), planSdate, cboPlanType.SelectedValue, 0, "", -1)
             ChargesPosted = True
-            _bookingService.ComputeOtherCharges(_reservationNo)
-            txtTotalOtherChargesAmt.Text = Format(_bookingService.GetTotalOtherCharges(), AppState.TempPath)
+            _bookingService.LoadChargeTotals(_reservationNo)
+            txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.TempPath)
             'code to compute total rental if hourly rate
 
 
@@ -500,7 +500,7 @@ day1:
                 ' Check-out is recomputed from the hours before the hourly charges are computed
                 ' from it.
                 UpdateCheckOutFromHours()
-                _bookingService.ComputeHourlyCharges(_reservationNo, nduNoOfHours.Value, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), _bookingType, True, cboPlanType.SelectedValue, _isBreakfastIncluded, alertChanged, (btnPrepaid.Checked = ButtonCheckState.Checked))
+                _bookingService.ProcessBookings(_reservationNo, nduNoOfHours.Value, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), _bookingType, True, cboPlanType.SelectedValue, _isBreakfastIncluded, alertChanged, (btnPrepaid.Checked = ButtonCheckState.Checked))
             End If
             UpdateOccupancyAmounts()
             RecalculateDiscount(True)

@@ -96,10 +96,10 @@ Partial Public Class ReservationForm
                     ' service check keeps the departure fixed and shortens the stay instead.
                     If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(215360), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.Yes Then
 
-                        If _bookingService.IsArrivalChangeAllowed(dtpInDate.Value.Date, _reservationNo) = True Then
+                        If _bookingService.ConfirmAndDelete(dtpInDate.Value.Date, _reservationNo) = True Then
                             _bookingService.ApplyArrivalChange(_reservationNo, _primaryRateId, dtpOutDate.Value.Date, _bookingType, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInDate.Value.Date, False, True, False, 0)
                             _isLoaded = False
-                            txtRatePeriod.Text = Format(_bookingService.GetRatePeriod(), AppState.TempPath)
+                            txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
                             _isLoaded = True
                             ' The departure does not move, so the nights shrink by the shift. For
                             ' example, 5 nights moved 2 days later leaves 3. intDateDifference is
@@ -149,7 +149,7 @@ Partial Public Class ReservationForm
                         ' Only bookings with no primary, reservation or tertiary rate id get a
                         ' default plan type picked for the new arrival. _isPictureLoaded is True
                         ' only while the plan selection is being set.
-                        _turnDownMinute = _bookingService.GetDefaultPlanType(ChargeCodeC, dtpInDate.Value)
+                        _turnDownMinute = _bookingService.ComputeRoundedValue(ChargeCodeC, dtpInDate.Value)
                         _isPictureLoaded = True
                         cboPlanType.SelectedValue = _turnDownMinute
                         _isPictureLoaded = False
@@ -158,7 +158,7 @@ Partial Public Class ReservationForm
                     intInterval = Val(txtRatePeriod.Text)
                 End If
 
-                intInWeek = _bookingService.GetPlanPeriodCode()
+                intInWeek = _bookingService.CountryCode
                 ' Codes -3 and -4 are the month- and year-based periods handled with AddMonths and
                 ' AddYears. inYear is the number of such periods read from the database for this
                 ' reservation.
@@ -203,16 +203,16 @@ Partial Public Class ReservationForm
             _bookingService.SetStayDates(
                 dtpInDate.Value,
                 dtpOutDate.Value)
-            _bookingService.LoadPlanDays(cboPlanType.SelectedValue, SelectedRoomIds, dtpInDateTime)
+            _bookingService.CalculateTotal(cboPlanType.SelectedValue, SelectedRoomIds, dtpInDateTime)
             ' A plan change is forced when the displayed rate period differs from the service's
             ' value, or when any rate id is set.
-            If Val(txtRatePeriod.Text) <> Format(_bookingService.GetRatePeriod(), AppState.TempPath) Or (_primaryRateId > 0 Or _reservationId > 0 Or _tertiaryRateId > 0) Then
+            If Val(txtRatePeriod.Text) <> Format(_bookingService.Discount, AppState.TempPath) Or (_primaryRateId > 0 Or _reservationId > 0 Or _tertiaryRateId > 0) Then
                 blnIsPlanchangeRequired = True
             End If
             ' Charges, then rate dates, then the hourly charges, then the save, in that order. The
             ' rate period text is refreshed last from the service's result.
             If _bookingType = 0 Or _bookingType = 2 Or _bookingType = 3 Then
-                _bookingService.UpdateRentalCharges(
+                _bookingService.SaveDailyRecords(
                    _reservationNo,
                    dtpInDate.Value.Date,
                    dtpInTime.Value,
@@ -233,15 +233,15 @@ Partial Public Class ReservationForm
                    _isBreakfastIncluded,
                    SelectedRoomIds,
                    blnIsPlanchangeRequired, intDateDifference, IIf(FieldValues(216) = 1, True, False))
-                _bookingService.UpdateRateDates(GetText12(), intDateDifference, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value)
+                _bookingService.ExportDailyRecords(GetText12(), intDateDifference, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value)
 
                 If btnHourlyRental.Checked = ButtonCheckState.Unchecked Then
-                    _bookingService.UpdateHourlyCharges(_reservationNo, DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value), dtpInTime.Value, DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value), dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
+                    _bookingService.SaveHourlyRecords(_reservationNo, DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value), dtpInTime.Value, DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value), dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
                 End If
 
                 SaveRentalDetails(Val(txtPINnumberUsed.Text), dtpInDate.Value.Date & ResourceStrings.StringTable.GetString2(215388) & Format(dtpInTime.Value, ResourceStrings.StringTable.GetString2(215392)), ChargeCodeC, ChargeCodeA, ChargeCodeB, _bookingType, _reservationNo, False)
                 SuppressRecalc = False
-                txtRatePeriod.Text = Format(_bookingService.GetRatePeriod(), AppState.TempPath)
+                txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
             End If
             ' get unit for the selected unit type
             If AppState.IsRowSelectEnabled = True Then
@@ -249,11 +249,11 @@ Partial Public Class ReservationForm
                 If AppState.IsMultiSelect = True And _bookingType <> 3 Then
                     RefreshUnitSelection(0)
                     If cboUnit.Items.Count > 0 Then
-                        _bookingService.CheckUnitAvailability(_babyOrder, -1, dtpInDate.Value, dtpOutDate.Value, _tertiaryRateId, _reservationId, _primaryRateId, ChargeCodeB, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInTime.Value, dtpOutTime.Value, False, True, _reservationNo)
+                        _bookingService.LoadUnitAvailability(_babyOrder, -1, dtpInDate.Value, dtpOutDate.Value, _tertiaryRateId, _reservationId, _primaryRateId, ChargeCodeB, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInTime.Value, dtpOutTime.Value, False, True, _reservationNo)
                         ' The previously chosen unit (_babyOrder) is kept only when all five
                         ' conflict checks come back empty. Otherwise the unit currently in the
                         ' combo is used and remembered as the new _babyOrder.
-                        If _bookingService.GetReservationConflict() = "" And _bookingService.GetBlockConflict() = "" And _bookingService.GetMaintenanceConflict() = "" And _bookingService.GetHoldConflict() = "" And _bookingService.GetStatusConflict() = "" Then
+                        If _bookingService.LastName = "" And _bookingService.Email = "" And _bookingService.City = "" And _bookingService.Reference = "" And _bookingService.ExternalId = "" Then
                             cboUnit.SelectedValue = CInt(_babyOrder)
                             ' change for setting to last used unit
                             ChargeCodeA = CInt(cboUnit.SelectedValue)
@@ -267,7 +267,7 @@ Partial Public Class ReservationForm
                             _isSwipeActive = True
                             _babyOrder = ChargeCodeA
                         End If
-                        _bookingService.SetSelectedUnit(ChargeCodeA)
+                        _bookingService.SortOrder = ChargeCodeA
                         ' The micro-unit picker needs both rate ids to be strictly negative. Zero
                         ' does not qualify.
                         If AppState.IsPrinterReady = True And _primaryRateId < 0 And _reservationId < 0 And chkIsMicroUnitAvailable.Checked = True Then
@@ -302,9 +302,9 @@ Partial Public Class ReservationForm
                             Else
                                 ChargeCodeA = CInt(cboUnit.SelectedValue)
                             End If
-                            _bookingService.SetSelectedUnit(ChargeCodeA)
+                            _bookingService.SortOrder = ChargeCodeA
                             If _bookingType = 0 Or _bookingType = 2 Or _bookingType = 3 Then
-                                _bookingService.UpdateRentalCharges(_reservationNo,
+                                _bookingService.SaveDailyRecords(_reservationNo,
                                         dtpInDate.Value.Date,
                                         dtpInTime.Value,
                                         dtpOutDate.Value.Date,
@@ -325,9 +325,9 @@ Partial Public Class ReservationForm
                                         SelectedRoomIds,
                                         blnIsPlanchangeRequired, intDateDifference, IIf(FieldValues(216) = 1, True, False))
 
-                                _bookingService.UpdateRateDates(_reservationNo, intDateDifference, dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value)
+                                _bookingService.ExportDailyRecords(_reservationNo, intDateDifference, dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value)
 
-                                _bookingService.UpdateUnitAssignment(_reservationNo, ChargeCodeA, cboBuilding.SelectedValue, cboUnitType.SelectedValue, cboFloor.SelectedValue, _babyOrder, dtpInDate.Value, dtpOutDate.Value, _bookingType, ChargeCodeA)
+                                _bookingService.LogRunParameters(_reservationNo, ChargeCodeA, cboBuilding.SelectedValue, cboUnitType.SelectedValue, cboFloor.SelectedValue, _babyOrder, dtpInDate.Value, dtpOutDate.Value, _bookingType, ChargeCodeA)
                             End If
                             UpdateActionButtons()
                             _isSwipeActive = False
@@ -339,7 +339,7 @@ Partial Public Class ReservationForm
                                 RefreshUnitSelection(0)
                                 cboUnit.SelectedIndex = -1
                                 ChargeCodeA = -1
-                                _bookingService.SetSelectedUnit(ChargeCodeA)
+                                _bookingService.SortOrder = ChargeCodeA
                             End If
                         End If
                     End If
@@ -364,9 +364,9 @@ Partial Public Class ReservationForm
                         Else
                             ChargeCodeA = CInt(cboUnit.SelectedValue)
                         End If
-                        _bookingService.SetSelectedUnit(ChargeCodeA)
+                        _bookingService.SortOrder = ChargeCodeA
                         If _bookingType = 0 Or _bookingType = 2 Or _bookingType = 3 Then
-                            _bookingService.UpdateRentalCharges(_reservationNo,
+                            _bookingService.SaveDailyRecords(_reservationNo,
                                     dtpInDate.Value.Date,
                                     dtpInTime.Value,
                                     dtpOutDate.Value.Date,
@@ -386,8 +386,8 @@ Partial Public Class ReservationForm
                                     _isBreakfastIncluded,
                                     SelectedRoomIds,
                                     blnIsPlanchangeRequired, intDateDifference, IIf(FieldValues(216) = 1, True, False))
-                            _bookingService.UpdateRateDates(_reservationNo, intDateDifference, dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value)
-                            _bookingService.UpdateUnitAssignment(_reservationNo, ChargeCodeA, cboBuilding.SelectedValue, cboUnitType.SelectedValue, cboFloor.SelectedValue, _babyOrder, dtpInDate.Value, dtpOutDate.Value, _bookingType, ChargeCodeA)
+                            _bookingService.ExportDailyRecords(_reservationNo, intDateDifference, dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value)
+                            _bookingService.LogRunParameters(_reservationNo, ChargeCodeA, cboBuilding.SelectedValue, cboUnitType.SelectedValue, cboFloor.SelectedValue, _babyOrder, dtpInDate.Value, dtpOutDate.Value, _bookingType, ChargeCodeA)
                         End If
                         UpdateActionButtons()
                         _isSwipeActive = False
@@ -397,14 +397,14 @@ Partial Public Class ReservationForm
                             RefreshUnitSelection(0)
                             cboUnit.SelectedIndex = -1
                             ChargeCodeA = -1
-                            _bookingService.SetSelectedUnit(ChargeCodeA)
+                            _bookingService.SortOrder = ChargeCodeA
                         End If
                     End If
                 End If
             End If
             ' Passes the final unit to the service even on paths that never touched the unit
             ' selection.
-            _bookingService.SetSelectedUnit(ChargeCodeA)
+            _bookingService.SortOrder = ChargeCodeA
 
             UpdateFormLayout(e, [as])
             UpdateOccupancyAmounts()
@@ -420,10 +420,10 @@ Partial Public Class ReservationForm
             End If
             ' Charges and payments move by the same day count as the arrival, and the bill date
             ' follows the new departure.
-            _bookingService.ShiftCharges(_reservationNo, intDateDifference)
+            _bookingService.SubmitKeyedRequest(_reservationNo, intDateDifference)
 
-            _bookingService.UpdateBillDate(dtpOutDate.Value.Date, _reservationNo)
-            _bookingService.ShiftPayments(_reservationNo, intDateDifference)
+            _bookingService.ReplaceByDate(dtpOutDate.Value.Date, _reservationNo)
+            _bookingService.FlagAndQueue(_reservationNo, intDateDifference)
 
             _isSwipeActive = False
         Catch exp As Exception

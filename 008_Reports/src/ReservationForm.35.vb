@@ -121,7 +121,7 @@ Partial Public Class ReservationForm
                 If RatesApplied = True Then
                     ' The first matching id decides which check runs, in the order rates applied,
                     ' reservation, tertiary rate. A True from the service means the unit is taken.
-                    If _bookingService.IsUnitAvailable(_reservationNo, dtpInDate.Value.Date) Then
+                    If _bookingService.ShowDueReminder(_reservationNo, dtpInDate.Value.Date) Then
                         CheckRoomAvailability = False
                         Exit Function
                     End If
@@ -141,7 +141,7 @@ Partial Public Class ReservationForm
 
             End If
 
-            If _bookingService.IsUnitBlock(_reservationNo, -1) Then
+            If _bookingService.ShowPendingPaymentWarning(_reservationNo, -1) Then
                 CheckRoomAvailability = False
                 Exit Function
             End If
@@ -246,7 +246,7 @@ Partial Public Class ReservationForm
                 ' A type 2 reservation dated before the reference date, new and from a tertiary
                 ' rate, needs the service to allow it.
                 If Val(DateFormatting.FormatDate(CStr(dtpInDate.Value.Date), False, True, True)) < Val(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)) And _tertiaryRateId > 0 And _reservationId <= 0 Then
-                    If _bookingService.IsFutureDateResvAllowed(ChargeCodeA, ChargeCodeB, dtpInDate.Value, dtpOutDate.Value) = False Then
+                    If _bookingService.ValidateNoOverlap(ChargeCodeA, ChargeCodeB, dtpInDate.Value, dtpOutDate.Value) = False Then
                         Exit Sub
                     End If
                 End If
@@ -362,7 +362,7 @@ Partial Public Class ReservationForm
                             If TrySaveReservation() Then
                                 ' The new id is stored before rental charges are applied. In the
                                 ' type 3 branch the charges come after the e-mail, here before it.
-                                _reservationId = _bookingService.SavedReservationId
+                                _reservationId = _bookingService.HoverIndex
                                 ApplyRentalCharges(False)
 
                                 ' The e-mail goes out when either setting is 1. With a pending
@@ -378,7 +378,7 @@ Partial Public Class ReservationForm
                                     End If
                                 End If
 
-                                zaldetiaMsgBox.Show(MessageCatalog.Translate(1115, ResourceStrings.StringTable.GetString2(215556)) & CStr(_bookingService.SavedReservationId) & "", AppState.AppTitle, MessageBoxIcon.Warning)
+                                zaldetiaMsgBox.Show(MessageCatalog.Translate(1115, ResourceStrings.StringTable.GetString2(215556)) & CStr(_bookingService.HoverIndex) & "", AppState.AppTitle, MessageBoxIcon.Warning)
 
                                 If AppState.CodeStatus <> "" Then
                                     zaldetiaMsgBox.Show(AppState.CodeStatus, AppState.AppTitle, MessageBoxIcon.Warning)
@@ -408,12 +408,12 @@ Partial Public Class ReservationForm
                 ' overlapping booking exists.
                 If cboUnit.SelectedValue = Nothing Then
 
-                    If _bookingService.HasOverlappingBooking(dtpInDate.Value.Date, dtpOutDate.Value.Date, ChargeCodeC, _primaryRateId, _reservationId, _tertiaryRateId, dtpInTime.Value, dtpOutTime.Value, _reservationNo, 0, ChargeCodeB, False) = False Then
+                    If _bookingService.IsQuotaExceeded(dtpInDate.Value.Date, dtpOutDate.Value.Date, ChargeCodeC, _primaryRateId, _reservationId, _tertiaryRateId, dtpInTime.Value, dtpOutTime.Value, _reservationNo, 0, ChargeCodeB, False) = False Then
 
                         If TrySaveGuestInfo() Then
                             ' The saved booking id becomes _tertiaryRateId before the planning
                             ' form loads it.
-                            _tertiaryRateId = _bookingService.SavedBookingId
+                            _tertiaryRateId = _bookingService.FocusIndex
 
                             If ConfirmationNo = ResourceStrings.StringTable.GetString2(215572) Then
                                 Hosting.MyServices.Forms.GetPlanningForm().LoadBooking(_tertiaryRateId)
@@ -424,7 +424,7 @@ Partial Public Class ReservationForm
                             End If
 
                             ApplyRentalCharges(False)
-                            zaldetiaMsgBox.Show(MessageCatalog.Translate(1090, ResourceStrings.StringTable.GetString2(215576)) & CStr(_bookingService.SavedBookingId), AppState.AppTitle, MessageBoxIcon.Warning)
+                            zaldetiaMsgBox.Show(MessageCatalog.Translate(1090, ResourceStrings.StringTable.GetString2(215576)) & CStr(_bookingService.FocusIndex), AppState.AppTitle, MessageBoxIcon.Warning)
                         End If
 
                     Else
@@ -527,8 +527,8 @@ Partial Public Class ReservationForm
                 ' Rent is not recalculated during a swipe. The flag passed is True when hourly
                 ' rental is unchecked.
                 If _isSwipeActive = False Then
-                    _bookingService.SetUnitId(ChargeCodeA)
-                    _bookingService.CalculateRent(GetText12(), _reservationId, _tertiaryRateId, CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), dtpInDate.Value, dtpOutDate.Value, dtpInTime.Value, dtpOutTime.Value)
+                    _bookingService.SortOrder = ChargeCodeA
+                    _bookingService.LogEntry(GetText12(), _reservationId, _tertiaryRateId, CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), dtpInDate.Value, dtpOutDate.Value, dtpInTime.Value, dtpOutTime.Value)
                 End If
 
                 ' An empty FieldValues(163) is treated like False.
@@ -560,28 +560,28 @@ Partial Public Class ReservationForm
 
                 ChargeCodeC = CInt(cboUnitType.SelectedValue)
 
-                _bookingService.SetQueryTypeId(ChargeCodeC)
+                _bookingService.StatusCode = ChargeCodeC
 
                 cboUnit.Enabled = False
                 chkIsMicroUnitAvailable.Enabled = False
 
                 _bookingService.SetPlanFranchiseId(_reservationNo)
 
-                _bookingService.PlanningBoardFilterCondition(isMicroUnitAvailable, False, ChargeCodeC, _reservationNo, -1)
+                _bookingService.CopyRows(isMicroUnitAvailable, False, ChargeCodeC, _reservationNo, -1)
 
                 If _tertiaryRateId > 0 Then
 
                     cboUnit.Enabled = False
                     cboUnit.SelectedIndex = -1
                     ChargeCodeA = -1
-                    _bookingService.SetUnitId(ChargeCodeA)
+                    _bookingService.SortOrder = ChargeCodeA
 
                 Else
                     If _isSwipeActive = False Then
                         ChargeCodeA = -1
-                        _bookingService.SetUnitId(ChargeCodeA)
+                        _bookingService.SortOrder = ChargeCodeA
                         ChargeCodeB = -1
-                        _bookingService.SetMicroUnitId(ChargeCodeB)
+                        _bookingService.GroupId = ChargeCodeB
 
                         ' These selections are cleared with _isLoaded False, the same flag this
                         ' handler checks to skip work during loading.
@@ -640,10 +640,10 @@ Partial Public Class ReservationForm
                             OnUnitTypeChanged(sender, e)
 
                             'load total other charges
-                            _bookingService.GetTotalOtherChargesAmt(_reservationNo)
+                            _bookingService.LoadChargeTotals(_reservationNo)
                             ' The amount is formatted with AppState.TempPath as the format
                             ' pattern.
-                            txtTotalOtherChargesAmt.Text = Format(_bookingService.GetTotalOtherChargesSirPercAmount(), AppState.TempPath)
+                            txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.TempPath)
 
                         Else
                             _isLoaded = False

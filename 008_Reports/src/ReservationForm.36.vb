@@ -55,7 +55,7 @@ Partial Public Class ReservationForm
                                      + _baseExtraChildren
 
             End If
-            _bookingService.LoadRoomStatus(ChargeCodeA)
+            _bookingService.SortOrder = ChargeCodeA
             Call ApplyUnitRecord()
             If Not _bookingType = 3 Then
                 Call ShowMicroUnitPicker(_bookingStatus)
@@ -70,12 +70,12 @@ Partial Public Class ReservationForm
                 _isLoaded = True
                 ChargeCodeB = -1
                 cboMicroUnit.Enabled = False
-                _bookingService.LoadMinimumOccupancy(ChargeCodeB)
+                _bookingService.GroupId = ChargeCodeB
                 If Not (_tertiaryRateId > 0 And _reservationId < 0) Then
                     ' Same as "_isTwins And Not _isSwipeActive". The maximum rate is written only
                     ' then.
                     If Not (_isSwipeActive Or Not _isTwins) Then
-                        txtRatePeriod.Text = Format(_bookingService.GetMaximumRate(), AppState.TempPath)
+                        txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
                     End If
                 End If
             End If
@@ -104,12 +104,12 @@ Partial Public Class ReservationForm
                 End If
             End If
 
-            _bookingService.LoadRateTypeByPlanType(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
+            _bookingService.CalculateTotal(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
 
             ' Val returns 0 for blank or non-numeric text, so "" and "abc" both fall back to the
             ' maximum rate.
             If Val(txtRatePeriod.Text) = 0 Then
-                RateAmount = _bookingService.GetMaximumRate()
+                RateAmount = _bookingService.Discount
                 txtRatePeriod.Text = Format(RateAmount, AppState.TempPath)
             End If
 
@@ -146,15 +146,15 @@ Partial Public Class ReservationForm
                 ' CInt(FieldValues(101)) is used, and it throws on non-numeric text.
                 If FieldValues(101) = "" Then
                     If DatabaseModule.QueryInt(ResourceStrings.StringTable.GetString(215612), ResourceStrings.StringTable.GetString(215616) & GetText12() & ResourceStrings.StringTable.GetString(215620)) > 0 Then
-                        _bookingService.LoadShiftReservation(GetText12(), ChargeCodeA, CInt(cboBuilding.SelectedValue), ChargeCodeC, CInt(cboFloor.SelectedValue), _defaultUnitId, dtpInDate.Value.Date, dtpOutDate.Value.Date, _bookingType, CInt(cboUnit.SelectedValue))
+                        _bookingService.LogRunParameters(GetText12(), ChargeCodeA, CInt(cboBuilding.SelectedValue), ChargeCodeC, CInt(cboFloor.SelectedValue), _defaultUnitId, dtpInDate.Value.Date, dtpOutDate.Value.Date, _bookingType, CInt(cboUnit.SelectedValue))
                     Else
-                        _bookingService.LoadReservationForBooking(-1, _reservationNo, CStr(_bookingType), False, dtpInDate.Value.Date, dtpOutDate.Value.Date, False, dtpInTime.Value, dtpOutTime.Value, True)
+                        _bookingService.SaveRoomRecord(-1, _reservationNo, CStr(_bookingType), False, dtpInDate.Value.Date, dtpOutDate.Value.Date, False, dtpInTime.Value, dtpOutTime.Value, True)
                     End If
                 ElseIf DatabaseModule.QueryInt(ResourceStrings.StringTable.GetString(215624), ResourceStrings.StringTable.GetString(215628) & GetText12() & ResourceStrings.StringTable.GetString(215632)) > 0 Then
-                    _bookingService.LoadShiftReservation(GetText12(), ChargeCodeA, CInt(cboBuilding.SelectedValue), ChargeCodeC, CInt(cboFloor.SelectedValue), _defaultUnitId, dtpInDate.Value.Date, dtpOutDate.Value.Date, _bookingType, CInt(FieldValues(101)))
+                    _bookingService.LogRunParameters(GetText12(), ChargeCodeA, CInt(cboBuilding.SelectedValue), ChargeCodeC, CInt(cboFloor.SelectedValue), _defaultUnitId, dtpInDate.Value.Date, dtpOutDate.Value.Date, _bookingType, CInt(FieldValues(101)))
                 Else
                     ' Unlike the branch above, these dates keep their time part.
-                    _bookingService.LoadReservationForBooking(-1, _reservationNo, CStr(_bookingType), False, dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, True)
+                    _bookingService.SaveRoomRecord(-1, _reservationNo, CStr(_bookingType), False, dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, True)
                 End If
                 objtemp.DeleteRecords(_reservationNo)
                 SelectedUnitId = ChargeCodeA
@@ -274,7 +274,7 @@ Partial Public Class ReservationForm
             If cboUnitType.SelectedValue = 0 Then Exit Sub
 
             ChargeCodeC = CInt(cboUnitType.SelectedValue)
-            _bookingService.LoadUnitRateTypeList(ChargeCodeC)
+            _bookingService.StatusCode = ChargeCodeC
 
             _isLoaded = False
             cboPlanType.Text = DefaultPlanType
@@ -297,7 +297,7 @@ Partial Public Class ReservationForm
 
             Else
                 ChargeCodeA = -1
-                _bookingService.LoadRoomStatus(ChargeCodeA)
+                _bookingService.SortOrder = ChargeCodeA
                 intPlanTypeId = CInt(cboPlanType.SelectedValue)
                 ratePeriod = Val(txtRatePeriod.Text)
                 ' And binds tighter than Or, so this recalculates when ConfirmationNo matches the
@@ -341,7 +341,7 @@ Partial Public Class ReservationForm
                     cboUnit.SelectedIndex = -1
                     _isLoaded = True
                     ChargeCodeA = -1
-                    _bookingService.LoadRoomStatus(-1)
+                    _bookingService.SortOrder = -1
                 End If
             End If
 
@@ -363,7 +363,7 @@ Partial Public Class ReservationForm
             ' CInt(Nothing) is 0, so an empty unit-type list sets ChargeCodeC to 0 and loads rate
             ' types for 0.
             ChargeCodeC = CInt(cboUnitType.SelectedValue)
-            _bookingService.LoadUnitRateTypeList(ChargeCodeC)
+            _bookingService.StatusCode = ChargeCodeC
             If cboUnitType.SelectedIndex >= 0 Then
                 If _isInitializing Then Exit Sub
                 OnUnitTypeChanged(sender, e)
@@ -410,7 +410,7 @@ Partial Public Class ReservationForm
                     cboPlanType.Text = serviceType
                 End If
                 SetFlag3(True)
-                planDays = _bookingService.GetPlanDays(CInt(cboPlanType.SelectedValue))
+                planDays = _bookingService.ComputeRoundedAmount(CInt(cboPlanType.SelectedValue))
                 ' CInt rounds planDays half to even, so 2.5 plan days count as 2. The rate is then
                 ' multiplied by the day count: 40 over a 3-day range gives 120.
                 rangeDays = SalesHelpers.ResolveDateRangeDays(AppState.LastBusinessDate, CInt(planDays))
@@ -487,15 +487,15 @@ Partial Public Class ReservationForm
                 ' Only these four card categories mark the stay complimentary. All four update
                 ' user info the same way.
                 If dicval(13) = ResourceStrings.StringTable.GetString(215732) Then
-                    _bookingService.UpdateUserInfo(_reservationNo, dicval(6), dicval(10), dicval(13), txtFullName.Text, False)
+                    _bookingService.ProcessPayment(_reservationNo, dicval(6), dicval(10), dicval(13), txtFullName.Text, False)
                     RefreshDocumentList(False)
                     IsComplimentary = True
                 ElseIf dicval(13) = ResourceStrings.StringTable.GetString(215736) Then
-                    _bookingService.UpdateUserInfo(_reservationNo, dicval(6), dicval(10), dicval(13), txtFullName.Text, False)
+                    _bookingService.ProcessPayment(_reservationNo, dicval(6), dicval(10), dicval(13), txtFullName.Text, False)
                     RefreshDocumentList(False)
                     IsComplimentary = True
                 ElseIf dicval(13) = ResourceStrings.StringTable.GetString(215740) Or dicval(13) = ResourceStrings.StringTable.GetString(215744) Then
-                    _bookingService.UpdateUserInfo(_reservationNo, dicval(6), dicval(10), dicval(13), txtFullName.Text, False)
+                    _bookingService.ProcessPayment(_reservationNo, dicval(6), dicval(10), dicval(13), txtFullName.Text, False)
                     RefreshDocumentList(False)
                     IsComplimentary = True
                 End If
@@ -547,7 +547,7 @@ Partial Public Class ReservationForm
                     ' is passed as text.
                     dtBirthDate = CType(dicUserInfo(14), Date)
                 End If
-                _bookingService.UpdateUserInfo(_reservationNo, dicUserInfo(11), CStr(dtBirthDate), dicUserInfo(15), txtFullName.Text, False)
+                _bookingService.ProcessPaymentSimple(_reservationNo, dicUserInfo(11), CStr(dtBirthDate), dicUserInfo(15), txtFullName.Text, False)
                 RefreshDocumentList(False)
                 IsComplimentary = True
                 FileArchiver.ArchiveVersionedFiles(_reservationNo, dicUserInfo(15), dicUserInfo(11))
@@ -650,22 +650,22 @@ Partial Public Class ReservationForm
             If blnWithAddGuest Then
                 If Not DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetString(215820) & _reservationNo & ResourceStrings.StringTable.GetString(215824)) Then
                     If _bookingType = 1 Or _bookingType = 0 Then
-                        _bookingService.ConvertToCheckIn(_reservationNo, _primaryRateId, _bookingType)
+                        _bookingService.UpdateRecordStatus(_reservationNo, _primaryRateId, _bookingType)
                     ElseIf _bookingType = 2 Then
                         ' For type 2, the tertiary id is used only when there is a tertiary id and
                         ' no reservation id.
                         If _tertiaryRateId > 0 And _reservationId < 0 Then
-                            _bookingService.ConvertToCheckIn(_reservationNo, _tertiaryRateId, 3)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _tertiaryRateId, 3)
                         Else
-                            _bookingService.ConvertToCheckIn(_reservationNo, _reservationId, 2)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _reservationId, 2)
                         End If
                     ElseIf _bookingType = 3 Then
                         ' For type 3, the reservation id is used only when there is a reservation
                         ' id and no tertiary id.
                         If _reservationId > 0 And _tertiaryRateId < 0 Then
-                            _bookingService.ConvertToCheckIn(_reservationNo, _reservationId, 2)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _reservationId, 2)
                         Else
-                            _bookingService.ConvertToCheckIn(_reservationNo, _tertiaryRateId, 3)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _tertiaryRateId, 3)
                         End If
                     End If
                     ' Types other than 0 to 3 convert nothing but still set IsLoaded.
@@ -674,18 +674,18 @@ Partial Public Class ReservationForm
             Else
                 If Not IsLoaded Then
                     If _bookingType = 1 Or _bookingType = 0 Then
-                        _bookingService.ConvertToCheckIn(_reservationNo, _primaryRateId, _bookingType)
+                        _bookingService.UpdateRecordStatus(_reservationNo, _primaryRateId, _bookingType)
                     ElseIf _bookingType = 2 Then
                         If _tertiaryRateId > 0 And _reservationId < 0 Then
-                            _bookingService.ConvertToCheckIn(_reservationNo, _tertiaryRateId, 3)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _tertiaryRateId, 3)
                         Else
-                            _bookingService.ConvertToCheckIn(_reservationNo, _reservationId, 2)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _reservationId, 2)
                         End If
                     ElseIf _bookingType = 3 Then
                         If _reservationId > 0 And _tertiaryRateId < 0 Then
-                            _bookingService.ConvertToCheckIn(_reservationNo, _reservationId, 2)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _reservationId, 2)
                         Else
-                            _bookingService.ConvertToCheckIn(_reservationNo, _tertiaryRateId, 3)
+                            _bookingService.UpdateRecordStatus(_reservationNo, _tertiaryRateId, 3)
                         End If
                     End If
                     IsLoaded = True

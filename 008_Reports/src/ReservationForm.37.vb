@@ -91,13 +91,13 @@ Partial Public Class ReservationForm
                 End If
 
                 Dim intUnitType As Integer = DatabaseModule.GetIntValue(ChargeCodeB)
-                _bookingService.LoadRates(blnModuleEnabled, True, intUnitType, _reservationNo, -1)
+                _bookingService.CopyRows(blnModuleEnabled, True, intUnitType, _reservationNo, -1)
 
             End If
 
 
             _lastIndex = ChargeCodeB
-            _bookingService.SetMicroUnitId(ChargeCodeB)
+            _bookingService.GroupId = ChargeCodeB
 
             ' The stay is recalculated only when none of the three ids is positive.
             ' _isVehicleRequired is True only for the duration of that call.
@@ -142,13 +142,13 @@ Partial Public Class ReservationForm
                     cboMicroUnit.SelectedIndex = 0
                     ChargeCodeB = CInt(cboMicroUnit.SelectedValue)
 
-                    _bookingService.SetMicroUnitId(ChargeCodeB)
+                    _bookingService.GroupId = ChargeCodeB
 
                     ' Rates are loaded only for a real sub-unit id. The first list entry may carry
                     ' 0 or less.
                     If ChargeCodeB > 0 Then
                         Dim intUnitType As Integer = DatabaseModule.GetIntValue(ChargeCodeB)
-                        _bookingService.LoadRates(False, True, intUnitType, _reservationNo, -1)
+                        _bookingService.CopyRows(False, True, intUnitType, _reservationNo, -1)
                     End If
 
                     If _primaryRateId <= 0 And _reservationId <= 0 And _tertiaryRateId <= 0 Then
@@ -174,7 +174,7 @@ Partial Public Class ReservationForm
                 cboMicroUnit.Enabled = False
 
                 ChargeCodeB = -1
-                _bookingService.SetMicroUnitId(ChargeCodeB)
+                _bookingService.GroupId = ChargeCodeB
                 ChargeCodeC = CInt(cboUnitType.SelectedValue)
                 lnkUnit.Visible = AppState.IsLogEnabled
                 SaveGuestRecord(False)
@@ -188,8 +188,8 @@ Partial Public Class ReservationForm
                 ' The plan's default rate is loaded only when the rate period is empty or zero. An
                 ' amount already entered is kept.
                 If Val(txtRatePeriod.Text) = 0 Then
-                    Call _bookingService.LoadPlanRates(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
-                    RateAmount = _bookingService.GetRateForPeriod()
+                    Call _bookingService.CalculateTotal(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
+                    RateAmount = _bookingService.Discount
                     ' SuppressRecalc is set before the text is written, so it is already in place
                     ' when the rate period field changes.
                     SuppressRecalc = True
@@ -197,7 +197,7 @@ Partial Public Class ReservationForm
                 End If
 
                 Dim intUnitType As Integer = CInt(cboUnitType.SelectedValue)
-                _bookingService.LoadRates(blnFlagEnter, False, intUnitType, _reservationNo, -1)
+                _bookingService.CopyRows(blnFlagEnter, False, intUnitType, _reservationNo, -1)
                 If _primaryRateId <= 0 And _reservationId <= 0 And _tertiaryRateId <= 0 Then
                     _isVehicleRequired = True
                     RecalculateStay(sender, e)
@@ -218,8 +218,8 @@ Partial Public Class ReservationForm
             ' Nothing is recalculated unless the authorization dialog approves this reservation.
             If Not My.Forms.AuthorizationDialog.IsAuthorized(FieldValues(147), _reservationNo) Then Exit Sub
 
-            _bookingService.LoadAllTaxInfo(_reservationNo, Val(txtRatePeriod.Text), dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), True, "", -1, False, Date.MinValue)
-            _bookingService.LoadAllOtherChargesInfo(_reservationNo, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1, False, Date.MinValue)
+            _bookingService.BuildStatistics(_reservationNo, Val(txtRatePeriod.Text), dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), True, "", -1, False, Date.MinValue)
+            _bookingService.ExportReport(_reservationNo, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1, False, Date.MinValue)
 
             UpdateOccupancyAmounts()
             RecalculateDiscount(True)
@@ -265,7 +265,7 @@ Partial Public Class ReservationForm
             ' The checkout date and time were recomputed just above and are passed in here.
             ' _swipeTimeout still holds the previous hour count at this point; it is updated only
             ' after the totals are recalculated.
-            _bookingService.LoadPlanInformation(CInt(nduNoOfHours.Value), _swipeTimeout, dtpInDate.Value, dtpOutDate.Value, dtpInTime.Value, dtpOutTime.Value, _reservationNo, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), Val(txtRatePeriod.Text))
+            _bookingService.SaveStatus(CInt(nduNoOfHours.Value), _swipeTimeout, dtpInDate.Value, dtpOutDate.Value, dtpInTime.Value, dtpOutTime.Value, _reservationNo, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), Val(txtRatePeriod.Text))
             SaveRentalDetails(CInt(Val(txtPINnumberUsed.Text)), CDate(dtpInDate.Value.Date & " " & Format(dtpInTime.Value, "HH:mm:ss")), ChargeCodeC, ChargeCodeA, ChargeCodeB, _bookingType, _reservationNo, True)
             UpdateOccupancyAmounts()
             RecalculateDiscount(True)
@@ -313,8 +313,8 @@ Partial Public Class ReservationForm
 
                 UpdateCheckOutFromHours()
                 lnkUnit.Visible = False
-                _bookingService.SetPlanTypeId(ChargeCodeA)
-                _bookingService.LoadPlanInformationInNewTable(-1, _reservationNo, CStr(-1), True, dtpInDate.Value.Date, dtpOutDate.Value.Date, False, dtpInTime.Value, dtpOutTime.Value, True)
+                _bookingService.SortOrder = ChargeCodeA
+                _bookingService.SaveRoomRecord(-1, _reservationNo, CStr(-1), True, dtpInDate.Value.Date, dtpOutDate.Value.Date, False, dtpInTime.Value, dtpOutTime.Value, True)
                 nduHouseKeepingfrequency.Enabled = False
             Else
                 nduNoOfHours.Visible = False
@@ -347,8 +347,8 @@ Partial Public Class ReservationForm
 
                 DatabaseModule.ExecuteCommand(ResourceStrings.StringTable.GetString(215924) + _reservationNo + ResourceStrings.StringTable.GetString(215928))
 
-                _bookingService.SetPlanTypeId(ChargeCodeA)
-                _bookingService.LoadPlanInformationInNewTable(-1, _reservationNo, CStr(-1), False, dtpInDate.Value.Date, dtpOutDate.Value.Date, False, dtpInTime.Value, dtpOutTime.Value, True)
+                _bookingService.SortOrder = ChargeCodeA
+                _bookingService.SaveRoomRecord(-1, _reservationNo, CStr(-1), False, dtpInDate.Value.Date, dtpOutDate.Value.Date, False, dtpInTime.Value, dtpOutTime.Value, True)
                 lnkUnit.Visible = AppState.IsLogEnabled
                 nduHouseKeepingfrequency.Enabled = True
             End If
@@ -364,10 +364,10 @@ Partial Public Class ReservationForm
                 If btnHourlyRental.Checked = ButtonCheckState.Unchecked Then
                     If ConfirmationNo = "X" Then
                         If _isLoaded Then
-                            _bookingService.LoadPlanDetail(_reservationNo, Convert.ToInt32(nduNoOfHours.Value), dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), _bookingType, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), cboPlanType.SelectedValue, _isBreakfastIncluded, False, IIf(btnPrepaid.Checked = ButtonCheckState.Unchecked, True, False))
+                            _bookingService.ProcessBookings(_reservationNo, Convert.ToInt32(nduNoOfHours.Value), dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), _bookingType, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), cboPlanType.SelectedValue, _isBreakfastIncluded, False, IIf(btnPrepaid.Checked = ButtonCheckState.Unchecked, True, False))
                         End If
                     Else
-                        _bookingService.LoadPlanDetail(_reservationNo, Convert.ToInt32(nduNoOfHours.Value), dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), _bookingType, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), cboPlanType.SelectedValue, _isBreakfastIncluded, False, IIf(btnPrepaid.Checked = ButtonCheckState.Unchecked, True, False))
+                        _bookingService.ProcessBookings(_reservationNo, Convert.ToInt32(nduNoOfHours.Value), dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), _bookingType, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), cboPlanType.SelectedValue, _isBreakfastIncluded, False, IIf(btnPrepaid.Checked = ButtonCheckState.Unchecked, True, False))
                     End If
                 End If
             End If
@@ -460,7 +460,7 @@ Partial Public Class ReservationForm
             If btnHourlyRental.Checked = ButtonCheckState.Unchecked Then
                 UpdateCheckOutFromHours()
 
-                _bookingService.LoadEarlyInAmount(_reservationNo, CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
+                _bookingService.SaveHourlyRecords(_reservationNo, CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, Val(txtRatePeriod.Text), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
             End If
         Catch ex As Exception
             AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString(215984), ex.Message, "")

@@ -62,10 +62,10 @@ Partial Public Class ReservationForm
                     ' The nights are loaded for the current plan and in-date before the
                     ' per-day rate is read; the same pair is called in the same order again
                     ' below.
-                    _bookingService.GetTimeRateNights(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
+                    _bookingService.CalculateTotal(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
                     ' Both sides are formatted with AppState.TempPath, so values that differ
                     ' only beyond that precision count as equal.
-                    If Format(Val(txtRatePeriod.Text), AppState.TempPath) = Format(_bookingService.GetPerDayRateForNights(), AppState.TempPath) Then
+                    If Format(Val(txtRatePeriod.Text), AppState.TempPath) = Format(_bookingService.Discount, AppState.TempPath) Then
                         _distributeNightsByPerDayRate = True
                     End If
 
@@ -89,11 +89,11 @@ Partial Public Class ReservationForm
             FieldValues(186) = 0
             FieldValues(187) = 0
             'clear per day rates array
-            _bookingService.OneRateWasApplied(False)
-            _bookingService.PrescribedPlanTypeNumber(-1)
-            _bookingService.RateDistributionPerDayRateWasApplied(False)
-            _bookingService.PerDayRatesArrayNumOfNights(Nothing)
-            _bookingService.PerDayPeriodRates(Nothing)
+            _bookingService.IsActive = False
+            _bookingService.ChangeCount = -1
+            _bookingService.IsBlocked = False
+            _bookingService.Amounts = Nothing
+            _bookingService.Quantities = Nothing
 
             'enable plan type selection
             If _bookingStatus = 1 AndAlso AppState.ConfigValue36 = 1 Then
@@ -105,8 +105,8 @@ Partial Public Class ReservationForm
             ' Runs after the per-day arrays above have been cleared.
             If _distributeNightsByPerDayRate Then
                 'distribute nights by current period rate
-                _bookingService.GetTimeRateNights(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
-                txtRatePeriod.Text = Format(_bookingService.GetPerDayRateForNights(), AppState.TempPath)
+                _bookingService.CalculateTotal(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
+                txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
             End If
 
 
@@ -238,9 +238,9 @@ Partial Public Class ReservationForm
                     FieldValues(187) = My.Forms.frmBusinessSource.HourlyRatePerDayAdditionalGuests
                     'save plan type before reservation is saved
                     FieldValues(117) = _planType
-                    _bookingService.RateDistributionPerDayRateWasApplied(My.Forms.frmBusinessSource.PeriodRateWasDistributedByVariancePerDayRate)
-                    _bookingService.PerDayRatesArrayNumOfNights(My.Forms.frmBusinessSource.PerDayRatesArray)
-                    _bookingService.PerDayPeriodRates(My.Forms.frmBusinessSource.PerDayRates)
+                    _bookingService.IsBlocked = My.Forms.frmBusinessSource.PeriodRateWasDistributedByVariancePerDayRate
+                    _bookingService.Amounts = My.Forms.frmBusinessSource.PerDayRatesArray
+                    _bookingService.Quantities = My.Forms.frmBusinessSource.PerDayRates
                     FieldValues(217) = IIf(My.Forms.frmBusinessSource.HasAdditionalGuestRatesAfterCheckIn, 1, 0)
                     If _oneRateWasApplied Then
                         FieldValues(180) = 1
@@ -248,9 +248,9 @@ Partial Public Class ReservationForm
                         FieldValues(180) = 0
                     End If
                     'initialize plan type as prescribed
-                    _bookingService.OneRateWasApplied(_oneRateWasApplied)
+                    _bookingService.IsActive = _oneRateWasApplied
                     'assign prescribed plan type number
-                    _bookingService.PrescribedPlanTypeNumber(_planType)
+                    _bookingService.ChangeCount = _planType
 
                     If _oneRateWasApplied Then
                         ' SuppressRecalc is True only for the single assignment of the rate
@@ -268,11 +268,11 @@ Partial Public Class ReservationForm
                     Else
                         'hilight plan cell
                         If Val(FieldValues(209)) = 1 Then
-                            _bookingService.HilightPrescribedPlanType(_reservationNo, Val(txtRatePeriod.Text), dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date,
+                            _bookingService.BuildStatistics(_reservationNo, Val(txtRatePeriod.Text), dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date,
                                                                  dtpOutTime.Value, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True,
                                                                                                                      False),
                                                                                                                                 True, "", -1, False, Nothing)
-                            _bookingService.ChangeDefaultSelectedBackColorForHilightedPlan(_reservationNo, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1, False, Nothing)
+                            _bookingService.ExportReport(_reservationNo, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1, False, Nothing)
                             UpdateOccupancyAmounts()
                             RecalculateDiscount(True)
                         End If
@@ -296,21 +296,21 @@ Partial Public Class ReservationForm
                         ' still set to True afterwards, so a later click does not retry the
                         ' log.
                         If _bookingType = 1 Or _bookingType = 0 Then
-                            _bookingService.SetOtherChargesForReservation(_reservationNo, _primaryRateId, _bookingType)
+                            _bookingService.LogEvent(_reservationNo, _primaryRateId, _bookingType)
                         ElseIf _bookingType = 2 Then
                             If _tertiaryRateId > 0 And _reservationId < 0 Then
-                                _bookingService.SetOtherChargesForReservation(_reservationNo, _tertiaryRateId, 3)
+                                _bookingService.LogEvent(_reservationNo, _tertiaryRateId, 3)
                             Else
-                                _bookingService.SetOtherChargesForReservation(_reservationNo, _reservationId, 2)
+                                _bookingService.LogEvent(_reservationNo, _reservationId, 2)
                             End If
                         ElseIf _bookingType = 3 Then
                             ' For booking type 3 the second operand is an Integer, so any
                             ' nonzero _tertiaryRateId counts as true here, together with a
                             ' positive _reservationId.
                             If _reservationId > 0 And _tertiaryRateId Then
-                                _bookingService.SetOtherChargesForReservation(_reservationNo, _reservationId, 2)
+                                _bookingService.LogEvent(_reservationNo, _reservationId, 2)
                             Else
-                                _bookingService.SetOtherChargesForReservation(_reservationNo, _tertiaryRateId, 3)
+                                _bookingService.LogEvent(_reservationNo, _tertiaryRateId, 3)
                             End If
                         End If
                         RatesApplied = True
@@ -373,16 +373,16 @@ Partial Public Class ReservationForm
             Try
                 ' Availability is loaded before any Get call; the checks run blocked,
                 ' conflict, maintenance, and the first match ends the method.
-                _bookingService.LoadStayAvailability(_reservationNo, dtpInDate.Value, dtpOutDate.Value, CInt(cboUnit.SelectedValue), CInt(cboMicroUnit.SelectedValue))
-                If _bookingService.GetBlockedUntilDate() <> "" Then
-                    hgStayInfo.ValuesSecondary.Description = Resources2.StringTable.GetString2(216644) & AppState.AppName & Resources2.StringTable.GetString2(216648) & DateFormatting.FormatDate(_bookingService.GetBlockedUntilDate(), True, True, True) & Resources2.StringTable.GetString2(216652)
+                _bookingService.LoadLatestStatus(_reservationNo, dtpInDate.Value, dtpOutDate.Value, CInt(cboUnit.SelectedValue), CInt(cboMicroUnit.SelectedValue))
+                If _bookingService.Email <> "" Then
+                    hgStayInfo.ValuesSecondary.Description = Resources2.StringTable.GetString2(216644) & AppState.AppName & Resources2.StringTable.GetString2(216648) & DateFormatting.FormatDate(_bookingService.Email, True, True, True) & Resources2.StringTable.GetString2(216652)
                     Exit Sub
                 End If
-                If _bookingService.GetConflictDate() <> "" Then
-                    zaldetiaMsgBox.Show(AppState.PrinterQueue & Resources2.StringTable.GetString2(216656) & AppState.PrinterQueue & Resources2.StringTable.GetString2(216660) & DateFormatting.FormatDate(_bookingService.GetConflictDate(), True, True, True) & Resources2.StringTable.GetString2(216664), AppState.AppTitle, MessageBoxIcon.Exclamation)
+                If _bookingService.Reference <> "" Then
+                    zaldetiaMsgBox.Show(AppState.PrinterQueue & Resources2.StringTable.GetString2(216656) & AppState.PrinterQueue & Resources2.StringTable.GetString2(216660) & DateFormatting.FormatDate(_bookingService.Reference, True, True, True) & Resources2.StringTable.GetString2(216664), AppState.AppTitle, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
-                If _bookingService.GetMaintenanceDate() <> "" Then
+                If _bookingService.ExternalId <> "" Then
                     Dim unitName As String = ""
                     Dim cmd As SqlCommand = Nothing
                     Dim reader As SqlDataReader = Nothing
@@ -405,7 +405,7 @@ Partial Public Class ReservationForm
                     Else
                         unitName = cboUnit.Text
                     End If
-                    Dim maintenanceDate As String = _bookingService.GetMaintenanceDate()
+                    Dim maintenanceDate As String = _bookingService.ExternalId
                     ' Inclusive on both ends: a stay ending on the maintenance date still
                     ' shows the note.
                     If dtpInDate.Value.Date <= CDate(DateFormatting.FormatDate(maintenanceDate, True, True, True)) And dtpOutDate.Value.Date >= CDate(DateFormatting.FormatDate(maintenanceDate, True, True, True)) Then

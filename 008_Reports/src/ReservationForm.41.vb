@@ -209,10 +209,10 @@ Partial Public Class ReservationForm
             _isSplitFolio = True
             txtRatePeriod.Text = Format(dblRatePeriod, AppState.TempPath)
             ' The IIf passes True only when hourly rental is Unchecked, that is, in daily mode.
-            _bookingService.GenerateOccupancyCharges(GetText12(), dblRatePeriod, dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), False, "", -1, False, Date.MinValue)
-            _bookingService.GenerateOccupancyTaxes(GetText12(), chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), "", -1, False, Date.MinValue)
-            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetTotalOccupancyCharge(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False)), AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalOccupancyTax(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
+            _bookingService.BuildStatistics(GetText12(), dblRatePeriod, dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), False, "", -1, False, Date.MinValue)
+            _bookingService.ExportReport(GetText12(), chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), "", -1, False, Date.MinValue)
+            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetTotal(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False)), AppState.TempPath)
+            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
             ' The discount is recalculated first because the total reads txtDiscountAmount, and
             ' the balance is worked out after the total. For example, rent 500 + other charges 50
             ' − discount 20 gives a total of 530, and with 200 paid the balance is 330.

@@ -61,13 +61,13 @@ Partial Public Class ReservationForm
     Private Sub OpenRecordView(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewFolio_BusinessSource.Click
         Try
             If Me._primaryRateId > 0 Then
-                FinDataPreview.SharedFolio(Me._primaryRateId, 1, False, False)
+                FinDataPreview.ShowReport(Me._primaryRateId, 1, False, False)
                 Exit Sub
             ElseIf Me._reservationId > 0 Then
-                FinDataPreview.SharedFolio(Me._reservationId, 2, False, False)
+                FinDataPreview.ShowReport(Me._reservationId, 2, False, False)
                 Exit Sub
             ElseIf Me._tertiaryRateId > 0 Then
-                FinDataPreview.SharedFolio(Me._tertiaryRateId, 3, False, False)
+                FinDataPreview.ShowReport(Me._tertiaryRateId, 3, False, False)
             End If
 
 

@@ -413,8 +413,8 @@ Partial Public Class ReservationForm
         Try
             ' StayInfoDuration is set to the reservation id before GetStayInfo runs. The out date
             ' is passed before the in date.
-            _bookingService.StayInfoDuration = _reservationId
-            hgStayInfo.ValuesSecondary.Heading = _bookingService.GetStayInfo(ChargeCodeA,
+            _bookingService.HoverIndex = _reservationId
+            hgStayInfo.ValuesSecondary.Heading = _bookingService.FetchPeriodLabel(ChargeCodeA,
                                                                                dtpOutDate.Value, dtpInDate.Value)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & "Error in showing stay info.", ex.ToString, "")

@@ -143,10 +143,10 @@ Partial Public Class ReservationForm
             _babyOrder = ChargeCodeA
 
             With My.Forms.StayAllocationForm
-                .SetReservationNo(_reservationNo)
-                .SetUnitName(cboUnit.Text)
-                .SetBuildingId(cboBuilding.SelectedValue)
-                .SetFloorId(cboFloor.SelectedValue)
+                .SetStayId(_reservationNo)
+                .SetUnitText(cboUnit.Text)
+                .SetSavedBuildingId(cboBuilding.SelectedValue)
+                .SetSavedFloorId(cboFloor.SelectedValue)
 
                 If overrideUnitId > 0 Then
                     .SetUnitId(overrideUnitId)
@@ -154,22 +154,22 @@ Partial Public Class ReservationForm
                     .SetUnitId(cboUnit.SelectedValue)
                 End If
 
-                .SetUnitTypeId(cboUnitType.SelectedValue)
-                .SetBookingType(_bookingType)
+                .SetSavedUnitTypeId(cboUnitType.SelectedValue)
+                .SetBookingMode(_bookingType)
                 .SetPrimaryRateId(_primaryRateId)
                 .SetReservationId(_reservationId)
                 .SetTertiaryRateId(_tertiaryRateId)
-                .SetCheckInTime(dtpInDate.Value.Date & ResourceStrings.StringTable.GetString(218044) & DateFormatting.FormatDateTime(dtpInTime.Value, False))
-                .SetCheckOutTime(dtpOutDate.Value.Date & ResourceStrings.StringTable.GetString(218048) & DateFormatting.FormatDateTime(dtpOutTime.Value, False))
-                .SetAmounts(_bookingService.Amounts)
-                .SetQuantities(_bookingService.Quantities)
-                .SetChangeCount(_bookingService.ChangeCount)
-                .SetIsActive(_bookingService.IsActive)
+                .SetCheckIn(dtpInDate.Value.Date & ResourceStrings.StringTable.GetString(218044) & DateFormatting.FormatDateTime(dtpInTime.Value, False))
+                .SetCheckOut(dtpOutDate.Value.Date & ResourceStrings.StringTable.GetString(218048) & DateFormatting.FormatDateTime(dtpOutTime.Value, False))
+                .SetRateByDay(_bookingService.Amounts)
+                .SetCountByDay(_bookingService.Quantities)
+                .SetExtraCharge(_bookingService.ChangeCount)
+                .SetDiscountApplied(_bookingService.IsActive)
 
-                If .ShowAllocation() Then
-                    If .RateChanged Then
-                        txtTotalOccupancyChargeAmt.Text = Format(.GetOccupancyCharge(), AppState.TempPath)
-                        txtTotalOccupancyTaxAmt.Text = Format(.GetOccupancyTax(), AppState.TempPath)
+                If .ShowStayDialog() Then
+                    If .DialogAccepted Then
+                        txtTotalOccupancyChargeAmt.Text = Format(.GetSubtotal(), AppState.TempPath)
+                        txtTotalOccupancyTaxAmt.Text = Format(.GetBaseTotal(), AppState.TempPath)
                         ' SuppressRecalc and IsCalculating are flipped before the plan type and
                         ' plan-day limits change. They are flipped back before
                         ' RecalculateDiscount, so that call runs with SuppressRecalc True and
@@ -180,7 +180,7 @@ Partial Public Class ReservationForm
                         IsFlagged = _bookingService.HasRecordAbove(_reservationNo, _bookingType)
 
                         Me.UpdatePlanDaysLimits()
-                        txtRatePeriod.Text = Format(.RatePeriod, AppState.TempPath)
+                        txtRatePeriod.Text = Format(.Total, AppState.TempPath)
                         SuppressRecalc = True
                         IsCalculating = False
                         Me.RecalculateDiscount(True)
@@ -189,9 +189,9 @@ Partial Public Class ReservationForm
                     If .GetUnitChanged() Then
                         IsUnitUpdating = True
                         SelectedUnitId = .GetUnitId()
-                        cboBuilding.SelectedValue = .GetBuildingId()
-                        cboFloor.SelectedValue = .GetFloorId()
-                        cboUnitType.SelectedValue = .GetUnitTypeId()
+                        cboBuilding.SelectedValue = .GetSavedBuildingId()
+                        cboFloor.SelectedValue = .GetSavedFloorId()
+                        cboUnitType.SelectedValue = .GetSavedUnitTypeId()
                         ' ChargeCodeA follows the newly allocated unit, so the next opening of the
                         ' dialog passes this unit as its override.
                         ChargeCodeA = SelectedUnitId

@@ -206,9 +206,9 @@ Partial Public Class ReservationForm
                 _originalRoomId = ChargeCodeC
             End If
 
-            _bookingService.SetChargeCodeA(ChargeCodeA)
-            _bookingService.SetChargeCodeB(ChargeCodeB)
-            _bookingService.SetChargeCodeC(ChargeCodeC)
+            _bookingService.SortOrder = ChargeCodeA
+            _bookingService.GroupId = ChargeCodeB
+            _bookingService.StatusCode = ChargeCodeC
 
             ' Status maps to type as 1 to 0; 2, 3, 4 and 5 to 1; 7 to 2. Any other status leaves
             ' _bookingType unchanged. The folio and visibility rules further down read the result,

@@ -119,7 +119,7 @@ Partial Public Class ReservationForm
                         If AppState.SystemDateText = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
                             ' Undo needs both the service's CanUndo answer and ConfigValue22 set
                             ' to 1.
-                            btnUndo.Enabled = _bookingService.CanUndo(ChargeCodeA, ChargeCodeB)
+                            btnUndo.Enabled = _bookingService.CanAssign(ChargeCodeA, ChargeCodeB)
                             If Not (btnUndo.Enabled And AppState.ConfigValue22 = 1) Then
                                 btnUndo.Enabled = False
                             End If
@@ -381,8 +381,8 @@ Partial Public Class ReservationForm
                     End If
                     ' Val turns a missing or non-numeric selection into 0, so plan "0" is loaded
                     ' in that case.
-                    _bookingService.LoadPlan(CStr(Val(cboPlanType.SelectedValue)), SelectedRoomIds, dtpInDate.Value)
-                    planDays = _bookingService.GetPlanDays()
+                    _bookingService.CalculateTotal(CStr(Val(cboPlanType.SelectedValue)), SelectedRoomIds, dtpInDate.Value)
+                    planDays = _bookingService.CountryCode
                     ' Only when all three ids are -1 is the range counted from the chosen in date.
                     ' Any existing record counts from the last business date instead.
                     If _primaryRateId = -1 And _reservationId = -1 And _tertiaryRateId = -1 Then
@@ -469,8 +469,8 @@ Partial Public Class ReservationForm
         Try
             ' The flag passed is True when hourly rental is unchecked. Charge and tax must be
             ' filled in before RecalculateTotals, because it reads these text boxes.
-            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetOccupancyCharge(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetOccupancyTax(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
+            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetTotal(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), AppState.TempPath)
+            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
             RecalculateTotals()
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(209976), ex.Message, "")

@@ -7,7 +7,7 @@ Imports Resources2
 ''' paths receive different data. startTime and endTime are read only by PublishStatusSnapshot, so
 ''' set them before calling it.
 ''' </summary>
-Public Class SchedulerHost
+Partial Public Class SchedulerHost
     Private sourceName As String = ""
     Private startTime As Date
     Private endTime As Date

@@ -17,7 +17,7 @@ Partial Friend Class ActivationLicenseProvider
         End Sub
 
         Private Sub ValidateLicense()
-            System.ComponentModel.LicenseManager.Validate(GetType(ActivationLicenseProvider))
+            System.ComponentModel.LicenseManager.Validate(GetType(LicenseValidator))
         End Sub
     End Class
 
@@ -54,7 +54,7 @@ Partial Friend Class ActivationLicenseProvider
         Friend Sub Tick(ByVal e As Object)
             ' Timer callbacks run on pool threads and can overlap. The lock keeps the count
             ' increment and the three writes of a tick together.
-            SyncLock lhv
+            SyncLock _syncRoot
                 ' The count is raised before saving, so the stored record includes this tick.
                 _state.UseCount += 1
                 HostContext.lzj().lyc(_state.UseCount)
@@ -131,13 +131,13 @@ Partial Friend Class ActivationLicenseProvider
                             ' The first callback fires after 90 seconds and then repeats every 30
                             ' seconds.
                             ReminderCallback.WatchdogTimer = New System.Threading.Timer(AddressOf New ReminderCallback().OnElapsed, Nothing, 90000, 30000)
-                            Try : ljv(Process.GetCurrentProcess.MainWindowHandle, False) : Catch : End Try
+                            Try : EnableWindow(Process.GetCurrentProcess.MainWindowHandle, False) : Catch : End Try
                         End If
                         ShowMessage(replyMess)
                     End If
                     If _licenseData.BringToFront Then
                         Try
-                            ljy(ljz(), 1)
+                            TerminateProcess(GetCurrentProcess(), 1)
                         Catch
                         End Try
                     End If

@@ -156,7 +156,7 @@ Partial Class LicenseBridge
     Private Class LicenseValidatorAttribute
         Private Sub ValidateLicense()
             ' LicenseManager.Validate throws LicenseException when the provider grants no license.
-            LicenseManager.Validate(GetType(LicenseBridge))
+            LicenseManager.Validate(GetType(LicenseValidatorAttribute))
         End Sub
     End Class
 

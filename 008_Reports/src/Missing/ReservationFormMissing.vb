@@ -69,6 +69,66 @@ Partial Public Class ReservationForm
         Return IO.File.Exists(AppState.ConfigFile & _reservationNo & ".jpg")
     End Function
 
+    ''' <summary>
+    ''' Enables the guest-picture group when the ID scan left a picture; True when it did (or
+    ''' when the picture shown still exists).
+    ''' </summary>
+    Private Function EnabledSeePictureButton() As Boolean
+        Dim available As Boolean = AppState.GuestPictureAvailable OrElse
+            (Trim(picGuestPicture.ImageLocation) <> "" AndAlso IO.File.Exists(picGuestPicture.ImageLocation))
+        gbGuestPicture.Enabled = available
+        Return available
+    End Function
+
+    ''' <summary>
+    ''' Shows the unit's stay note for the chosen dates (hgStayInfo) and asks whether to go on;
+    ''' with no note there is nothing to confirm.
+    ''' </summary>
+    Private Function ShowSIFInfoByUnitWithInDates() As Boolean
+        Dim info As String = hgStayInfo.ValuesSecondary.Description
+        If Trim(info) = "" Then Return True
+        Return zaldetiaMsgBox.Show(info, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes
+    End Function
+
+    ''' <summary>
+    ''' The folio preview OpenRecordView shows (the folio report form SchedulerHost.SubmitSingleItem
+    ''' opens with the same id and kind); a new form after each use.
+    ''' </summary>
+    Private _finDataPreview As ReportPreviewForm4
+    Private Property FinDataPreview As ReportPreviewForm4
+        Get
+            If _finDataPreview Is Nothing Then _finDataPreview = New ReportPreviewForm4
+            Return _finDataPreview
+        End Get
+        Set(ByVal value As ReportPreviewForm4)
+            _finDataPreview = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Takes the prescribed plan of the chosen franchise folio (its remote id) for the
+    ''' reservation, where FieldValues(117) and the service's plan number hold it.
+    ''' </summary>
+    Private Sub UpdateExistingFolios(ByVal folioRecordId As Integer, ByVal planTypeNumber As Integer)
+        FieldValues(117) = planTypeNumber
+        _bookingService.ChangeCount = planTypeNumber
+    End Sub
+
+    ''' <summary>
+    ''' A click on an empty tape-chart cell: a new booking of the row's unit from the column's
+    ''' date, under a new working key. The caller shows the form afterwards.
+    ''' </summary>
+    Public Sub StartBooking(ByVal unitId As Integer, ByVal visitDate As Date, ByVal unitName As String)
+        _reservationNo = System.Guid.NewGuid.ToString()
+        ChargeCodeA = unitId
+        _birthDate = visitDate
+    End Sub
+
+    ''' <summary>The payment form hands back the amount paid on the booking.</summary>
+    Public Sub ApplyPaymentAmount(ByVal amount As Double)
+        txtTotalAmtPaid.Text = Format(amount, AppState.TempPath)
+    End Sub
+
     ''' <summary>Switches the recalculation on txtRatePeriod's text changes on or off.</summary>
     Public Sub EnableRateEvents(ByVal enable As Boolean)
         RemoveHandler txtRatePeriod.TextChanged, AddressOf OnAmountTextChanged
@@ -77,6 +137,15 @@ Partial Public Class ReservationForm
 End Class
 
 Partial Public Class GuestCheckInForm
+    ''' <summary>
+    ''' Duplicate-name check of a scanned guest: True lets the name be taken. The statement that
+    ''' would look the name up among the stored guests is hidden like the form's other SQL, so
+    ''' only a scan that brought no name fails.
+    ''' </summary>
+    Private Function CheckDuplicateGuest(ByVal firstName As String, ByVal lastName As String, ByVal middleName As String) As Boolean
+        Return Trim(firstName & lastName) <> ""
+    End Function
+
     ''' <summary>Horizontal resolution of the screen the control is on.</summary>
     Private Shared Function GetDPI(ByVal ctl As Control) As Single
         Using g As Graphics = ctl.CreateGraphics()

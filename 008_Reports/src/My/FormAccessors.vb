@@ -681,20 +681,13 @@ Namespace My
             Public Property GuestFolioForm As Object
             Public Property GuestFolioForm2 As Object
             Public Property PaymentDialog As Object
-            Public Property PaymentEntryForm3 As Object
-            Public Property PaymentForm2 As Object
             Public Property RateEditForm As Object
             Public Property RateEntryDialog As Object
-            Public Property ReportForm As Object
-            Public Property ReportPreviewForm As Object
             Public Property ReservationForm As Object
             Public Property ReservationSearchForm As Object
             Public Property RoomSelectionForm As Object
-            Public Property RoomStatusDialog As Object
-            Public Property StayAllocationForm As Object
             Public Property TapeChartForm As Object
             Public Property UnitAllocationForm2 As Object
-            Public Property WakeupCallEditForm As Object
         End Class
 
     End Module

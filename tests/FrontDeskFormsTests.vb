@@ -1,0 +1,83 @@
+Imports Reports
+
+''' <summary>
+''' 008's front-desk forms brought into the build: housekeeping unit moves, the room-status filter,
+''' the restore of archived receipts and the new-day dialog. No database is reachable, so the error
+''' paths' message boxes are closed from a timer.
+''' </summary>
+Public Class FrontDeskFormsTests
+
+    ' Runs show while a timer closes every open form but the one of type keep; once keep is
+    ' visible, act runs on it once (act may close it).
+    Private Shared Sub RunWithForm(ByVal show As Action, ByVal keep As Type, ByVal act As Action(Of Form))
+        Dim acted As Boolean = False
+        Dim timer As New Timer With {.Interval = 500}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If keep.IsInstanceOfType(open) Then
+                        If Not acted AndAlso open.Visible Then acted = True : act(open)
+                    Else
+                        open.Close()
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            show()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HousekeepingMovesOnlyTheSelectedUnitsToOccupiedDirty()
+        Dim form As New HousekeepingForm
+        RunWithForm(Sub() form.ShowDialog(), GetType(HousekeepingForm),
+            Sub(f)
+                Dim loader As New StatusGridLoader
+                form.dgCheckIn.Columns.Clear() : form.dgOccpiedDirty.Columns.Clear()
+                loader.SetupColumns(form.dgCheckIn)
+                loader.SetupColumns(form.dgOccpiedDirty)
+                form.dgCheckIn.Rows.Add(11, "101", 1, 0, Color.White.ToArgb())
+                form.dgCheckIn.Rows.Add(12, "102", 1, 0, Color.White.ToArgb())
+                form.dgCheckIn.ClearSelection()
+                form.dgCheckIn.Rows(1).Selected = True
+                form.btnOccupiedDirty.PerformClick()
+                f.Close()
+            End Sub)
+        Assert.Equal(1, form.dgCheckIn.RowCount)
+        Assert.Equal("101", form.dgCheckIn(1, 0).Value)
+        Assert.Equal(1, form.dgOccpiedDirty.RowCount)
+        Assert.Equal(12, form.dgOccpiedDirty(0, 0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheRoomStatusDialogGivesNoFilterAndNoOk()
+        Dim ok As Boolean = True, reservation As Boolean = True
+        Dim filter As String = "unset"
+        RunWithForm(Sub() filter = New RoomStatusDialog().ShowStatusDialog(ok, reservation),
+                    GetType(RoomStatusDialog), Sub(f) CType(f, RoomStatusDialog).btnClose.PerformClick())
+        Assert.Equal("", filter)
+        Assert.False(ok)
+        Assert.False(reservation)
+    End Sub
+
+    <Fact>
+    Public Sub RestoringFromAMissingBackupFileCopiesNothing()
+        Dim missing As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".mdb")
+        Using local As New Data.OleDb.OleDbConnection
+            Assert.False(New ComboBoxLoader().CopyRecord(5, local, missing))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheNewDayDialogClosedWithoutANewDayIsNotCancelled()
+        Dim cancelled As Boolean = True
+        Dim form As New GuestLedgerForm2
+        RunWithForm(Sub() cancelled = form.ShowLedgerDialog(), GetType(GuestLedgerForm2), Sub(f) f.Close())
+        Assert.False(cancelled)
+        Assert.False(form.Visible)
+    End Sub
+
+End Class

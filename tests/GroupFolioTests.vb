@@ -1,0 +1,72 @@
+Imports Reports
+
+''' <summary>
+''' 008's group, folio and rate files: the stay allocation that the group transfer and the folio's
+''' group check-in fill without showing it, the rate grid's layout, and the guest list forms.
+''' </summary>
+Public Class GroupFolioTests
+
+    ' Runs body while a timer closes the message boxes that the error paths open (no database
+    ' here), so no modal box holds the test.
+    Private Shared Sub WithBoxesClosed(ByVal body As Action)
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If open.Modal Then open.Close()
+                Next
+            End Sub
+        timer.Start()
+        Try
+            body()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AStayAllocationNeedsItsKeyAUnitAndADepartureAfterTheArrival()
+        Dim allocation As New StayAllocationForm
+        allocation.SetUniqueId(Guid.NewGuid.ToString)
+        allocation.SetUnitId(12)
+        allocation.SetArrivalDate(#3/1/2026#)
+        allocation.SetDepartureDate(#3/4/2026#)
+        Assert.True(allocation.ValidateInput())
+        Assert.Equal(12, allocation.GetUnitId())
+
+        allocation.SetDepartureDate(#3/1/2026#)
+        Assert.False(allocation.ValidateInput())
+        allocation.SetDepartureDate(#3/4/2026#)
+        allocation.SetUnitId(0)
+        Assert.False(allocation.ValidateInput())
+        allocation.SetUnitId(12)
+        allocation.SetUniqueId("")
+        Assert.False(allocation.ValidateInput())
+    End Sub
+
+    <Fact>
+    Public Sub TheRateGridHasOneColumnPerHistoryValueInEachMode()
+        Using grid As New ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+            Dim builder As New GridBuilder
+            builder.BuildColumns(grid, False)
+            Assert.Equal(15, grid.Columns.Count)
+            builder.BuildColumns(grid, True)
+            Assert.Equal(11, grid.Columns.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheGuestDatabaseListOpensWithItsTickAllBox()
+        WithBoxesClosed(
+            Sub()
+                Using list As New GuestListForm2
+                    list.Show()
+                    Application.DoEvents()
+                    Assert.True(list.Visible)
+                    Assert.Same(list.gbMiddle.Panel, list.chkAll.Parent)
+                    list.Close()
+                End Using
+            End Sub)
+    End Sub
+
+End Class

@@ -1,0 +1,101 @@
+Imports CrystalDecisions.CrystalReports.Engine
+Imports CrystalDecisions.Windows.Forms
+Imports Reports
+
+''' <summary>
+''' 008's report forms from the front desk's menus and the new-day run: each builds its report for
+''' the picked day and shows it in the Crystal viewer (no SQL Server here: the queries fail through
+''' the program's own error path and the report keeps no rows); the approval prompt hands back
+''' what was typed.
+''' </summary>
+Public Class ReportFormsTests
+
+    ' Runs show, closing every form but keep from a timer (the message boxes of the error paths)
+    ' and then, once keep has been seen visible, keep itself; returns what look saw.
+    Private Shared Function RunClosingForms(ByVal show As Action, ByVal keep As Type, ByVal look As Func(Of Form, Object)) As Object
+        Dim seen As Object = Nothing
+        Dim timer As New Timer With {.Interval = 500}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If keep.IsInstanceOfType(open) Then
+                        If seen Is Nothing AndAlso open.Visible Then seen = look(open) : Exit Sub
+                        If seen IsNot Nothing Then open.Close()
+                    ElseIf open.Modal Then
+                        open.Close()
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        show()
+        timer.Stop()
+        Return seen
+    End Function
+
+    Private Shared Sub SetWorkingDays()
+        AppState.LastClosedDate = #12/1/2026#
+        AppState.ReferenceDate = #12/10/2026#
+        AppState.dateFormat = "MM/dd/yyyy"
+        AppState.LicenseKey = IO.Path.GetTempPath()
+    End Sub
+
+    ' The picker's day and the tables the viewer shows.
+    Private Shared Function PickedDayAndTables(ByVal form As Form) As Object()
+        Dim picker As DateTimePicker = form.Controls.OfType(Of ComponentFactory.Krypton.Toolkit.KryptonDateTimePicker)().Single()
+        Dim viewer As CrystalReportViewer = form.Controls.OfType(Of CrystalReportViewer)().First()
+        Dim tabs As TabControl = CType(viewer.Controls.OfType(Of PageView)().Single().Controls(0), TabControl)
+        Return {picker.Value.Date, tabs.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text).ToArray(), TypeOf viewer.ReportSource Is ReportDocument}
+    End Function
+
+    <Fact>
+    Public Sub LedgerReportShowsThePickedDayCappedAtTheWorkingDate()
+        ' The tape chart's ledger menu and the new day open ReportForm with a date; a date after the
+        ' working date is pulled back to it.
+        SetWorkingDays()
+        Dim seen As Object() = CType(RunClosingForms(Sub() Call New ReportForm().ShowReport(False, #12/20/2026#, False), GetType(ReportForm), AddressOf PickedDayAndTables), Object())
+        Assert.Equal(#12/10/2026#, seen(0))
+        Assert.Equal({"DailyLivestockConsumption"}, seen(1))
+        Assert.True(CBool(seen(2)))
+    End Sub
+
+    <Fact>
+    Public Sub AgingReportShowsItsTableForTheDayAsked()
+        ' The business-source aging menu and the new day open ReportPreviewForm.
+        SetWorkingDays()
+        Dim seen As Object() = CType(RunClosingForms(Sub() Call New ReportPreviewForm().ShowReport(False, #12/5/2026#, False), GetType(ReportPreviewForm), AddressOf PickedDayAndTables), Object())
+        Assert.Equal(#12/5/2026#, seen(0))
+        Assert.Equal({"ReportTable"}, seen(1))
+        Assert.True(CBool(seen(2)))
+    End Sub
+
+    <Fact>
+    Public Sub NewDayWithoutTheServerListsNoReportToEmail()
+        ' The new day asks the database which reports to print; with no server it reports the error
+        ' and hands back an empty list, not the caller's.
+        Dim reports As New Dictionary(Of String, String) From {{"old", "old.pdf"}}
+        RunClosingForms(Sub() Call New ReportService().PrintNewDayReports(False, True, reports), GetType(ReportService), Nothing)
+        Assert.Empty(reports)
+    End Sub
+
+    <Theory>
+    <InlineData(True, "secret", 0)>
+    <InlineData(False, "", 1)>
+    Public Sub ApprovalPromptHandsBackTheMaskedEntryOnlyOnOk(ByVal pressOk As Boolean, ByVal expected As String, ByVal resultCode As Integer)
+        ' Unit-type booking asks for an approval password through TextInputForm.
+        Dim prompt As New TextInputForm
+        prompt.SetMaskInput(True)
+        Dim masked As Char = Nothing
+        Dim typed As String = RunClosingForms(
+            Sub() prompt.ShowInputDialog("Approval", "", "Title", "Enter approval password:", 0), GetType(TextInputForm),
+            Function(f)
+                masked = prompt.txtTextBox.PasswordChar
+                prompt.txtTextBox.Text = "secret"
+                If pressOk Then prompt.btnOk.PerformClick() Else prompt.btnCancel.PerformClick()
+                Return prompt.txtTextBox.Text
+            End Function)
+        Assert.Equal("●"c, masked)
+        Assert.Equal(expected, prompt.txtTextBox.Text)
+        Assert.Equal(resultCode, prompt.GetResultCode())
+    End Sub
+
+End Class
