@@ -61,10 +61,35 @@ Public Class AppSettingsTests
     <InlineData("btnListViewSetting", "SortableListForm")>
     <InlineData("btnDNRReason", "ReasonForm")>
     <InlineData("btnAbout", "AboutForm")>
+    <InlineData("btnNonRentalUnit", "NonRentalUnitForm")>
+    <InlineData("btnLanguage", "LanguageForm")>
     Public Sub RibbonButtonOpensItsForm(button As String, opened As String)
         Dim seen = WhileShown(Function() New FloorPlanForm,
             Sub(form) CType(GetType(FloorPlanForm).GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), KryptonRibbonGroupButton).PerformClick())
         Assert.Contains(opened, seen)
+    End Sub
+
+    ' The non-rental unit list opens its editor: with no units listed, straight away for a new one.
+    <Fact>
+    Public Sub NonRentalUnitListOpensItsEditor()
+        Dim seen = WhileShown(Function() New NonRentalUnitForm, Sub(form) form.btnAdd.PerformClick())
+        Assert.Contains("RoomEditForm", seen)
+    End Sub
+
+    ' The users list opens the user editor for a new user.
+    <Fact>
+    Public Sub UserListOpensTheUserEditor()
+        Dim seen = WhileShown(Function() New frmUser, Sub(form) form.btnAdd.PerformClick())
+        Assert.Contains("UserEditForm", seen)
+    End Sub
+
+    ' A saved unit that can't be read (here, with no database) does not load, so its editor closes
+    ' instead of editing an empty unit.
+    <Fact>
+    Public Sub NonRentalUnitThatCannotBeReadDoesNotLoad()
+        Dim loaded As Boolean = True
+        WhileShown(Function() New Form, Sub(form) loaded = New NonRentalUnit(7).Load())
+        Assert.False(loaded)
     End Sub
 
     ' Closing the property details without saving still shows the typed name on the main window,

@@ -2,7 +2,7 @@ Imports Reports
 
 ''' <summary>
 ''' 008's group, folio and rate files: the stay allocation that the group transfer and the folio's
-''' group check-in fill without showing it, the rate grid's layout, and the guest list forms.
+''' group check-in fill without showing it, the rate grid's layout, the group unit check and the guest list forms.
 ''' </summary>
 Public Class GroupFolioTests
 
@@ -52,6 +52,14 @@ Public Class GroupFolioTests
             Assert.Equal(15, grid.Columns.Count)
             builder.BuildColumns(grid, True)
             Assert.Equal(11, grid.Columns.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AGroupUnitIsOnlyTakenWhenARowIsSelected()
+        Using grid As New ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+            grid.Columns.Add("unit", "")
+            Assert.False(New RateImporter().ConfirmSelection(grid))
         End Using
     End Sub
 

@@ -1,16 +1,16 @@
 Imports Reports
 
 ''' <summary>
-''' 008's payment entry (PaymentEntryForm3), opened the way the tape chart and the check-out folio
-''' open it. There is no database here, so its lookups take their error paths (message boxes that a
-''' timer closes).
+''' 008's payment entry (PaymentEntryForm3), opened the way the check-out folio opens it, and the
+''' payment record it saves through. There is no database here, so the lookups take their error
+''' paths (message boxes that a timer answers).
 ''' </summary>
 Public Class PaymentTests
 
-    ' Opens the payment entry as CheckOutFolioForm does (batch 4) for an amount due of amountDue,
-    ' answers every other form (the error paths' message boxes) with its first button from a timer,
-    ' and runs look on the payment form once it is the only form open; returns look's result.
-    Private Shared Function OpenPaymentEntry(ByVal amountDue As Double, ByVal look As Func(Of PaymentEntryForm3, Object)) As Object
+    ' Opens the payment entry as CheckOutFolioForm does (batch 4), answers every other form (the
+    ' error paths' message boxes) with its first button from a timer, and runs look on the payment
+    ' form once it is the only form open; returns look's result.
+    Private Shared Function OpenPaymentEntry(ByVal look As Func(Of PaymentEntryForm3, Object)) As Object
         Dim seen As Object = Nothing
         Dim paymentForm As PaymentEntryForm3 = Reports.My.MyProject.Forms.PaymentEntryForm3
         Dim codeMap As New Dictionary(Of Integer, String)
@@ -20,7 +20,6 @@ Public Class PaymentTests
         Dim timer As New Timer With {.Interval = 300}
         AddHandler timer.Tick,
             Sub()
-                IO.File.AppendAllText("/tmp/h2/tick.txt", String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(x) x.GetType().Name & ":" & x.Visible.ToString)) & vbLf)
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
                     If open IsNot paymentForm Then
                         Dim answer As Button = FirstButton(open)
@@ -35,7 +34,7 @@ Public Class PaymentTests
         timer.Start()
         paymentForm._guestName = ""
         paymentForm.SetCodeMap(codeMap)
-        paymentForm.SetAmountPaid(amountDue)
+        paymentForm.SetAmountPaid(180)
         paymentForm.SetReservationId(0)
         paymentForm.SetFirstLoad(False)
         paymentForm.ShowPaymentDialog("F100", 4, 1, 2, 0, 0, "", Date.Today, False, 0, Date.Today, Date.MinValue, Date.MinValue)
@@ -54,10 +53,23 @@ Public Class PaymentTests
     End Function
 
     <Fact>
-    Public Sub PaymentEntryOpensWithTheAmountDueToPay()
-        Dim shown As Object() = CType(OpenPaymentEntry(180, Function(f) New Object() {f.txtCurrencyAmtPaid.Text, f.dgAmtPaid.ColumnCount, f.btnAdd.Enabled}), Object())
-        Assert.Equal("180", shown(0))
-        Assert.Equal(-1, shown(1))
+    Public Sub AnAmountPaidInAForeignCurrencyIsConvertedAtTheExchangeRate()
+        Dim total As Object = OpenPaymentEntry(
+            Function(f)
+                f.txtExchangeRate.Text = "1.5"
+                f.txtCurrencyAmtPaid.Text = "150"
+                Return f.txtTotalAmtPaid.Text
+            End Function)
+        Assert.Equal("100", total)
+    End Sub
+
+    <Fact>
+    Public Sub ARowWithNoSettlementReferenceNeedsNoLookupAndLeavesTheNamesAsTheyAre()
+        ' The delete and edit paths go ahead when LoadFirstMatch answers True.
+        Dim name As String = "unchanged", code As String = "unchanged"
+        Assert.True(New PaymentRecord7().LoadFirstMatch(name, code, 0, 0, 7, Nothing))
+        Assert.Equal("unchanged", name)
+        Assert.Equal("unchanged", code)
     End Sub
 
 End Class

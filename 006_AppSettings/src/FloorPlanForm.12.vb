@@ -478,6 +478,24 @@ Partial Public Class FloorPlanForm
         End Try
     End Sub
 
+    Private Sub OpenLanguageDialog(sender As System.Object, e As System.EventArgs) Handles btnLanguage.Click
+        Try
+            My.Forms.LanguageForm.ShowDialog()
+            My.Forms.LanguageForm = Nothing
+        Catch EX As Exception
+            GlobalState.LogError(Me.Name & " >> " & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
+        End Try
+    End Sub
+
+    Private Sub OpenNonRentalUnitDialog(sender As System.Object, e As System.EventArgs) Handles btnNonRentalUnit.Click
+        Try
+            My.Forms.NonRentalUnitForm.ShowDialog()
+            My.Forms.NonRentalUnitForm = Nothing
+        Catch EX As Exception
+            GlobalState.LogError(Me.Name & " >> " & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Hides two entries in the quick-access toolbar customize menu each time it opens.
     ''' </summary>

@@ -471,7 +471,7 @@ Partial Public Class RoomEditForm
 
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = Wheel.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             ' While mbLoaded is False, the change handlers exit early. This stops them from firing
             ' while the combos are filled and stored values are set.
@@ -523,9 +523,9 @@ Partial Public Class RoomEditForm
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             If SaveAttraction() Then
-                ToolBox.RefreshToLoad()
+                My.Forms.NonRentalUnitForm.LoadGrid()
                 SetupForm()
-                Wheel.LoadCalendar()
+                My.Forms.FloorPlanForm.LoadBuildingMenu()
             End If
         Catch ex As Exception
             GlobalState.LogError(Me.Name & MethodBase.GetCurrentMethod.Name.ToString, ex.Message, "")
@@ -533,7 +533,7 @@ Partial Public Class RoomEditForm
     End Sub
     Private Sub btnSaveClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveClose.Click
         Try
-            If SaveAttraction() Then btnCancel_Click(sender, e) : Wheel.LoadCalendar()
+            If SaveAttraction() Then btnCancel_Click(sender, e) : My.Forms.FloorPlanForm.LoadBuildingMenu()
         Catch ex As Exception
             GlobalState.LogError(Me.Name & MethodBase.GetCurrentMethod.Name.ToString, ex.Message, "")
         End Try

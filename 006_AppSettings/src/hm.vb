@@ -7,7 +7,7 @@ Imports App.Localization
 ''' Object edited in a PropertyGrid. Properties marked Browsable(False) stay hidden from the
 ''' grid, and the rest are grouped by the category constants below.
 ''' </summary>
-<System.ComponentModel.TypeConverterAttribute(GetType(System.Windows.Forms.PropertyGrid)), System.ComponentModel.DefaultProperty("Non Rental Unit Property"), System.ComponentModel.Description("Change Non Rental Unit Settings")> Public Class NonRentalUnit
+<System.ComponentModel.TypeConverterAttribute(GetType(System.Windows.Forms.PropertyGrid)), System.ComponentModel.DefaultProperty("Non Rental Unit Property"), System.ComponentModel.Description("Change Non Rental Unit Settings")> Partial Public Class NonRentalUnit
 
 #Region "Define Class Instance Variables"
 

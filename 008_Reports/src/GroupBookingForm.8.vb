@@ -124,10 +124,10 @@ Partial Public Class GroupBookingForm
                         .Item(128) = CStr(mOriginalBalance + mPaidAmount + CDbl(.Item(109)) + CDbl(.Item(110)))
                         .Item(128) = CStr(CDbl(.Item(128)) - CDbl(.Item(112)) - CDbl(.Item(113)))
                     End With
-                    My.Forms.BusinessSourceForm.SelectBusinessSource(-1)
-                    My.Forms.BusinessSourceForm.SelectReservation(mPartyMainID)
-                    My.Forms.BusinessSourceForm.SelectedBusinessSources = mFieldsExempt
-                    My.Forms.BusinessSourceForm.RefreshDisplay()
+                    Hosting.MyServices.Forms.ReportForm().SetReportType(-1)
+                    Hosting.MyServices.Forms.ReportForm().SetRecordId(mPartyMainID)
+                    Hosting.MyServices.Forms.ReportForm().Fields = mFieldsExempt
+                    Hosting.MyServices.Forms.ReportForm().PrintReport()
                     mTransferSuccess = mFunctionParameters.SaveCheckInRecord(mFieldsExempt, Me._reportTemplate, 7)
                 End If
 
@@ -200,10 +200,10 @@ Partial Public Class GroupBookingForm
                         .Item(128) = CStr(CDbl(.Item(128)) - CDbl(.Item(112)) - CDbl(.Item(113)))
                     End With
 
-                    My.Forms.BusinessSourceForm.SelectBusinessSource(-1)
-                    My.Forms.BusinessSourceForm.SelectReservation(mPartyMainID)
-                    My.Forms.BusinessSourceForm.SelectedBusinessSources = mFieldsExempt
-                    My.Forms.BusinessSourceForm.RefreshDisplay()
+                    Hosting.MyServices.Forms.ReportForm().SetReportType(-1)
+                    Hosting.MyServices.Forms.ReportForm().SetRecordId(mPartyMainID)
+                    Hosting.MyServices.Forms.ReportForm().Fields = mFieldsExempt
+                    Hosting.MyServices.Forms.ReportForm().PrintReport()
                     mTransferSuccess = mFunctionParameters.SaveRecord(mFieldsExempt, Me._reportTemplate, 10)
                 End If
 

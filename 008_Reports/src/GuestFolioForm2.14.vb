@@ -532,12 +532,12 @@ Partial Class GuestFolioForm2
                             .Item(128) = CStr(CDbl(.Item(128)) - CDbl(.Item(112)) - CDbl(.Item(113)))
                         End With
 
-                        ' CheckInCounter receives the updated data and moves on before the record
+                        ' The report form receives the updated data and prints it before the record
                         ' is saved.
-                        My.Forms.CheckInCounter.GuestLedgerId = -1
-                        My.Forms.CheckInCounter.LedgerNumber = _selectedReservationId
-                        My.Forms.CheckInCounter.GuestData = lcData
-                        My.Forms.CheckInCounter.MoveNextGuest()
+                        Hosting.MyServices.Forms.ReportForm().SetReportType(-1)
+                        Hosting.MyServices.Forms.ReportForm().SetRecordId(_selectedReservationId)
+                        Hosting.MyServices.Forms.ReportForm().Fields = lcData
+                        Hosting.MyServices.Forms.ReportForm().PrintReport()
                         ' The check-in path saves with code 10; the reservation path uses
                         ' SaveCheckInRecord with code 7.
                         lbStatus = lcOperations.SaveRecord(lcData, GuestId, 10)
@@ -613,10 +613,10 @@ Partial Class GuestFolioForm2
                             .Item(128) = CStr(CDbl(.Item(128)) - CDbl(.Item(112)) - CDbl(.Item(113)))
                         End With
 
-                        My.Forms.CheckInCounter.GuestLedgerId = -1
-                        My.Forms.CheckInCounter.LedgerNumber = _selectedReservationId
-                        My.Forms.CheckInCounter.GuestData = lcData
-                        My.Forms.CheckInCounter.MoveNextGuest()
+                        Hosting.MyServices.Forms.ReportForm().SetReportType(-1)
+                        Hosting.MyServices.Forms.ReportForm().SetRecordId(_selectedReservationId)
+                        Hosting.MyServices.Forms.ReportForm().Fields = lcData
+                        Hosting.MyServices.Forms.ReportForm().PrintReport()
                         lbStatus = lcOperations.SaveCheckInRecord(lcData, GuestId, 7)
                         Call RefreshGroupMembers()
                     End If

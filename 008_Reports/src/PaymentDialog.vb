@@ -4,7 +4,7 @@ Imports ZALDETIAPaymentGateway
 ''' Dialog for one reservation's payment lines. SetReservationId and SetGuestName must be called
 ''' before it is shown, because Load copies both into the transaction record and the header.
 ''' </summary>
-Public Class PaymentDialog
+Partial Public Class PaymentDialog
     '*********************************************************************************
     '*********************************************************************************
     '*********************************************************************************

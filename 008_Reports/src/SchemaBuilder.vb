@@ -189,4 +189,63 @@ Partial Public Class SchemaBuilder
 24:
         End Try
     End Sub
+    ''' <summary>
+    ''' Reads the stored location of the backup database (the value CreateDatabase writes), with the
+    ''' same query the receipt list reads it by. False when none is stored.
+    ''' </summary>
+    Public Function TryReadValue(ByRef CurrentName As String) As Boolean
+        Try
+            CurrentName = DatabaseModule.QueryString(StringTable.GetString2(195332))
+            Return CurrentName <> ""
+        Catch ex As Exception
+            Call AppState.HandleError(_logPrefix & "TryReadValue: ", ex.Message, "")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Brings the opened backup database's schema up to date, as ComboBoxLoader.Initialize does.
+    ''' </summary>
+    Public Sub ExecuteOnConnection(ByVal connection As OleDb.OleDbConnection)
+        Try
+            Call New SchemaInstaller().EnsureSchema(connection)
+        Catch ex As Exception
+            Call AppState.HandleError(_logPrefix & "ExecuteOnConnection: ", ex.Message, "")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Copies the transactions whose ids are listed (comma-separated) from the server into the
+    ''' backup database on connection, column by column as they are. False when a copy fails.
+    ''' </summary>
+    Public Function CopyRecordsToBackup(ByVal ids As String, ByVal connection As OleDb.OleDbConnection, ByVal dirBackup As String) As Boolean
+        Dim rows As DataTable
+        Try
+            For Each id As String In Split(ids, ",")
+                If Trim(id) = "" Then Continue For
+                rows = New DataTable
+                Using adapter As New SqlDataAdapter("SELECT * FROM transactions WHERE id = @id", AppState.DbConnection)
+                    adapter.SelectCommand.Parameters.AddWithValue("@id", CInt(id))
+                    adapter.Fill(rows)
+                End Using
+                For Each row As DataRow In rows.Rows
+                    Dim names As New List(Of String), marks As New List(Of String)
+                    For Each column As DataColumn In rows.Columns
+                        names.Add("[" & column.ColumnName & "]")
+                        marks.Add("?")
+                    Next
+                    Using command As New OleDb.OleDbCommand("INSERT INTO transactions (" & String.Join(", ", names) & ") VALUES (" & String.Join(", ", marks) & ")", connection)
+                        For Each column As DataColumn In rows.Columns
+                            command.Parameters.AddWithValue("?", row(column))
+                        Next
+                        command.ExecuteNonQuery()
+                    End Using
+                Next
+            Next
+            Return True
+        Catch ex As Exception
+            Call AppState.HandleError(_logPrefix & "CopyRecordsToBackup: ", ex.Message, dirBackup)
+            Return False
+        End Try
+    End Function
 End Class

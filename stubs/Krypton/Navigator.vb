@@ -292,6 +292,9 @@ Namespace ComponentFactory.Krypton.Navigator
         ''' <summary>Puts the visible pages into the tabs, in order, with their small images.</summary>
         Friend Sub ShowPages()
             Dim selected As TabPage = SelectedTab
+            ' The tabs are rebuilt without page-change events; one follows when the selected page
+            ' is another one afterwards.
+            _rebuilding = True
             _images.Images.Clear()
             TabPages.Clear()
             For Each p As KryptonPage In Pages
@@ -302,7 +305,10 @@ Namespace ComponentFactory.Krypton.Navigator
                 If p.Visible Then TabPages.Add(p)
             Next
             If selected IsNot Nothing AndAlso TabPages.Contains(selected) Then SelectedTab = selected
+            _rebuilding = False
+            If SelectedTab IsNot selected AndAlso SelectedTab IsNot Nothing Then RaiseEvent SelectedPageChanged(Me, EventArgs.Empty)
         End Sub
+        Private _rebuilding As Boolean
         ''' <summary>Selects the next visible page; after the last one, the first when wrap is set.</summary>
         Public Function SelectNextPage(wrap As Boolean) As Boolean
             If TabCount = 0 Then Return False
@@ -321,7 +327,7 @@ Namespace ComponentFactory.Krypton.Navigator
         End Sub
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
-            RaiseEvent SelectedPageChanged(Me, e)
+            If Not _rebuilding Then RaiseEvent SelectedPageChanged(Me, e)
         End Sub
         Protected Overrides Sub Dispose(disposing As Boolean)
             KryptonPage.Navigators.Remove(Me)

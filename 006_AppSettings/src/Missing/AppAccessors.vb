@@ -96,20 +96,20 @@ Namespace Global.App.Core
                 Return GetOther("NewsPaperList")
             End Function
 
-            Public Shared Function DailyCashDetail() As Object
-                Return GetOther("CashierDetail")
+            Public Shared Function DailyCashDetail() As Global.App.Settings.OccupancyTaxForm
+                Return Global.App.Settings.My.Forms.OccupancyTaxForm
             End Function
 
-            Public Shared Sub CashierDetailSetOK(ByVal value As Object)
-                SetOther("CashierDetail", value)
+            Public Shared Sub CashierDetailSetOK(ByVal value As Global.App.Settings.OccupancyTaxForm)
+                Global.App.Settings.My.Forms.OccupancyTaxForm = value
             End Sub
 
-            Public Shared Function ReportSettings() As Object
-                Return GetOther("ReportsForm")
+            Public Shared Function ReportSettings() As Global.App.Settings.TaxDetailForm
+                Return Global.App.Settings.My.Forms.TaxDetailForm
             End Function
 
-            Public Shared Sub SetReportsFrom(ByVal value As Object)
-                SetOther("ReportsForm", value)
+            Public Shared Sub SetReportsFrom(ByVal value As Global.App.Settings.TaxDetailForm)
+                Global.App.Settings.My.Forms.TaxDetailForm = value
             End Sub
 
             Public Shared Function GetProductionForm() As Object

@@ -142,7 +142,7 @@ Public Class frmOtherChargeUnit
     End Sub
 End Class
 
-Public Class frmUser
+Partial Public Class frmUser
     Inherits GridListForm
 
     Public Sub New()

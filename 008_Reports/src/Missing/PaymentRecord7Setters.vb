@@ -1,6 +1,7 @@
 ' Setters of PaymentRecord7 under the names ReservationForm (PostRoomCharges), DailyReport and
-' PaymentEntryForm3 call. Each stores into the record field that the payment form fills at the same
-' place before InsertLogEntry; the last three keep values that no query of the record writes.
+' PaymentEntryForm3 call. Each stores into the record field that the payment form fills at the
+' same place before InsertLogEntry. No query of the record writes the three fields added here (nor
+' Title or PostMarkDate).
 Partial Public Class PaymentRecord7
 
     Private mAuthorizeNumber As String = ""

@@ -7,15 +7,30 @@ Namespace My
 
         Partial Friend NotInheritable Class MyForms
 
-            ' TapeChartForm, the main form, is not in the build yet: until it is, there is no main form
-            ' to hand out.
+            ' The main form is TapeChartForm.
             Public Function GetMainForm() As Object
-                Return Nothing
+                Return Me.TapeChartForm
             End Function
 
             Public Property MainForm As Object
+                Get
+                    Return Me.TapeChartForm
+                End Get
+                Set(ByVal value As Object)
+                    Me.TapeChartForm = CType(value, TapeChartForm)
+                End Set
+            End Property
 
             ' Other names of existing forms.
+            Public Property fmEditDeleteReservation As ReservationSearchForm
+                Get
+                    Return Me.ReservationSearchForm
+                End Get
+                Set(ByVal value As ReservationSearchForm)
+                    Me.ReservationSearchForm = value
+                End Set
+            End Property
+
             Public Property fmBackup As BackupForm
                 Get
                     Return Me.BackupForm
@@ -219,8 +234,8 @@ Namespace My
                 Me.NetworkLocksForm = value
             End Sub
 
-            Public Sub SetPaymentEntryForm(ByVal value As PaymentEntryForm)
-                Me.PaymentEntryForm = value
+            Public Sub SetPaymentEntryForm(ByVal value As PaymentEntryForm3)
+                Me.PaymentEntryForm3 = value
             End Sub
 
             Public Property SetupForm As RestoreOptionsForm
@@ -254,6 +269,265 @@ Namespace My
                 End Set
             End Property
 
+            Public Property fmGroupBooking As GroupListForm
+                Get
+                    Return Me.GroupListForm
+                End Get
+                Set(ByVal value As GroupListForm)
+                    Me.GroupListForm = value
+                End Set
+            End Property
+
+            Public Property fmCategory As GuestCategoryForm
+                Get
+                    Return Me.GuestCategoryForm
+                End Get
+                Set(ByVal value As GuestCategoryForm)
+                    Me.GuestCategoryForm = value
+                End Set
+            End Property
+
+            Public Function GetGuestDataBaseForm() As GuestListForm2
+                Return Me.GuestListForm2
+            End Function
+
+            Public Sub SetGuestDataBaseForm(ByVal value As GuestListForm2)
+                Me.GuestListForm2 = value
+            End Sub
+
+            Public Property frmChangeUnitsStatus As HousekeepingForm
+                Get
+                    Return Me.HousekeepingForm
+                End Get
+                Set(ByVal value As HousekeepingForm)
+                    Me.HousekeepingForm = value
+                End Set
+            End Property
+
+            Public Property deControl As ReminderListForm
+                Get
+                    Return Me.ReminderListForm
+                End Get
+                Set(ByVal value As ReminderListForm)
+                    Me.ReminderListForm = value
+                End Set
+            End Property
+
+            Public Property fmRedo As ReceiptListForm
+                Get
+                    Return Me.ReceiptListForm
+                End Get
+                Set(ByVal value As ReceiptListForm)
+                    Me.ReceiptListForm = value
+                End Set
+            End Property
+
+            Public Property GuestComplementaryReportForm As ComplimentarySheetForm
+                Get
+                    Return Me.ComplimentarySheetForm
+                End Get
+                Set(ByVal value As ComplimentarySheetForm)
+                    Me.ComplimentarySheetForm = value
+                End Set
+            End Property
+
+            Public Property frmBadDebtsReportBrowser As BadDebtsReportForm
+                Get
+                    Return Me.BadDebtsReportForm
+                End Get
+                Set(ByVal value As BadDebtsReportForm)
+                    Me.BadDebtsReportForm = value
+                End Set
+            End Property
+
+            Public Property frmMonthlyCreditCardReport As MonthlyCreditCardForm
+                Get
+                    Return Me.MonthlyCreditCardForm
+                End Get
+                Set(ByVal value As MonthlyCreditCardForm)
+                    Me.MonthlyCreditCardForm = value
+                End Set
+            End Property
+
+            Public Property frmWakeUpCallReport As WakeupCallForm
+                Get
+                    Return Me.WakeupCallForm
+                End Get
+                Set(ByVal value As WakeupCallForm)
+                    Me.WakeupCallForm = value
+                End Set
+            End Property
+
+            Public Property fmDailyReport As DailyReportForm
+                Get
+                    Return Me.DailyReportForm
+                End Get
+                Set(ByVal value As DailyReportForm)
+                    Me.DailyReportForm = value
+                End Set
+            End Property
+
+            Public Property MonthlyCollectionReportForm As MonthlyReportForm3
+                Get
+                    Return Me.MonthlyReportForm3
+                End Get
+                Set(ByVal value As MonthlyReportForm3)
+                    Me.MonthlyReportForm3 = value
+                End Set
+            End Property
+
+            Public Property MonthlyOtherChargesReportForm As MonthlyReportForm6
+                Get
+                    Return Me.MonthlyReportForm6
+                End Get
+                Set(ByVal value As MonthlyReportForm6)
+                    Me.MonthlyReportForm6 = value
+                End Set
+            End Property
+
+            Public Property MonthlyBusinessSourceSummaryForm As BusinessSourceReportForm
+                Get
+                    Return Me.BusinessSourceReportForm
+                End Get
+                Set(ByVal value As BusinessSourceReportForm)
+                    Me.BusinessSourceReportForm = value
+                End Set
+            End Property
+
+            Public Property frmCRSBookingReport As EngineReportForm
+                Get
+                    Return Me.EngineReportForm
+                End Get
+                Set(ByVal value As EngineReportForm)
+                    Me.EngineReportForm = value
+                End Set
+            End Property
+
+            Public Property frmDeskUserActivityReport As DeskUserReportForm3
+                Get
+                    Return Me.DeskUserReportForm3
+                End Get
+                Set(ByVal value As DeskUserReportForm3)
+                    Me.DeskUserReportForm3 = value
+                End Set
+            End Property
+
+            Public Property MbrReportForm As BabyBirthReportForm
+                Get
+                    Return Me.BabyBirthReportForm
+                End Get
+                Set(ByVal value As BabyBirthReportForm)
+                    Me.BabyBirthReportForm = value
+                End Set
+            End Property
+
+            Public Property frmChangeGlobalYear As YearSelectionForm
+                Get
+                    Return Me.YearSelectionForm
+                End Get
+                Set(ByVal value As YearSelectionForm)
+                    Me.YearSelectionForm = value
+                End Set
+            End Property
+
+            Public Property frmDailyCollectionReport As DailyPaymentReportForm
+                Get
+                    Return Me.DailyPaymentReportForm
+                End Get
+                Set(ByVal value As DailyPaymentReportForm)
+                    Me.DailyPaymentReportForm = value
+                End Set
+            End Property
+
+            Public Property frmDailySheetRevenue As DailySheetForm3
+                Get
+                    Return Me.DailySheetForm3
+                End Get
+                Set(ByVal value As DailySheetForm3)
+                    Me.DailySheetForm3 = value
+                End Set
+            End Property
+
+            Public Property MonthlyStatisticsReportForm As OccupancyReportForm
+                Get
+                    Return Me.OccupancyReportForm
+                End Get
+                Set(ByVal value As OccupancyReportForm)
+                    Me.OccupancyReportForm = value
+                End Set
+            End Property
+
+            Public Property WakeupCallDetailForm As WakeupCallEditForm
+                Get
+                    Return Me.WakeupCallEditForm
+                End Get
+                Set(ByVal value As WakeupCallEditForm)
+                    Me.WakeupCallEditForm = value
+                End Set
+            End Property
+
+            Public Property GuestCategoriesForm As GuestCategoryForm
+                Get
+                    Return Me.GuestCategoryForm
+                End Get
+                Set(ByVal value As GuestCategoryForm)
+                    Me.GuestCategoryForm = value
+                End Set
+            End Property
+
+            Public Function GetStartupForm() As LoginForm3
+                Return Me.LoginForm3
+            End Function
+
+            Public Sub SetStartupForm(ByVal value As LoginForm3)
+                Me.LoginForm3 = value
+            End Sub
+
+            Public Property ArrivalsReport As GuestReportForm
+                Get
+                    Return Me.GuestReportForm
+                End Get
+                Set(ByVal value As GuestReportForm)
+                    Me.GuestReportForm = value
+                End Set
+            End Property
+
+            Public Property frmTaxDetailReport As MonthlyReportForm2
+                Get
+                    Return Me.MonthlyReportForm2
+                End Get
+                Set(ByVal value As MonthlyReportForm2)
+                    Me.MonthlyReportForm2 = value
+                End Set
+            End Property
+
+            Public Property frmMonthlyBusinessSourceReport As MonthlyReportForm4
+                Get
+                    Return Me.MonthlyReportForm4
+                End Get
+                Set(ByVal value As MonthlyReportForm4)
+                    Me.MonthlyReportForm4 = value
+                End Set
+            End Property
+
+            Public Property frmMonthlySheetRevenueReport As MonthlyReportForm9
+                Get
+                    Return Me.MonthlyReportForm9
+                End Get
+                Set(ByVal value As MonthlyReportForm9)
+                    Me.MonthlyReportForm9 = value
+                End Set
+            End Property
+
+            Public Property CurrentShiftSummaryForm As PaymentReportForm3
+                Get
+                    Return Me.PaymentReportForm3
+                End Get
+                Set(ByVal value As PaymentReportForm3)
+                    Me.PaymentReportForm3 = value
+                End Set
+            End Property
+
             ' Forms that no class of this program has (the README lists them): there is no
             ' instance to hand out, and clearing one does nothing.
             Public Property AccessForm As Object
@@ -265,7 +539,6 @@ Namespace My
             Public Property APPaymentEntry As Object
             Public Property APPaymentReport As Object
             Public Property AreaOfApplicationEntry As Object
-            Public Property ArrivalsReport As Object
             Public Property AuthorizationDialog As Object
             Public Property BookingControlRuleBulkOperationForm As Object
             Public Property BookingExpireReportForm As Object
@@ -298,7 +571,6 @@ Namespace My
             Public Property CrsInterfaceForm As Object
             Public Property CrsLogForm As Object
             Public ReadOnly Property CurrentComposer As Object
-            Public Property CurrentShiftSummaryForm As Object
             Public Property CustomerSearch As Object
             Public Property DailyCollectionReportForm As Object
             Public Property DailyShiftReportForm As Object
@@ -319,7 +591,6 @@ Namespace My
             Public Property FacilityAddForm As Object
             Public Property fmAppManager As Object
             Public Property fmContactCategory As Object
-            Public Property fmDailyReport As Object
             Public Property fmFrontEnd As Object
             Public Property fmGroupWizard As Object
             Public Property fmIAccountRec As Object
@@ -336,19 +607,12 @@ Namespace My
             Public Property ForwardReportForm As Object
             Public Property FranchiseFolioForm As Object
             Public Property frmAdultChildDetailReport As Object
-            Public Property frmBadDebtsReportBrowser As Object
             Public Property frmBillingOptions As Object
             Public Property frmBusinessSource As Object
-            Public Property frmChangeGlobalYear As Object
-            Public Property frmChangeUnitsStatus As Object
             Public Property frmCheckInReport As Object
             Public Property frmCollectionReport As Object
-            Public Property frmCRSBookingReport As Object
             Public Property frmDailyBalanceReport As Object
-            Public Property frmDailyCollectionReport As Object
             Public Property frmDailyDepositReport As Object
-            Public Property frmDailySheetRevenue As Object
-            Public Property frmDeskUserActivityReport As Object
             Public Property frmExcludeServices As Object
             Public Property frmExportData As Object
             Public Property frmGuestListReport As Object
@@ -357,11 +621,8 @@ Namespace My
             Public Property frmISPCaseMgr As Object
             Public Property frmMainMenu As Object
             Public Property frmMonthlyBalanceReport As Object
-            Public Property frmMonthlyBusinessSourceReport As Object
             Public Property frmMonthlyCommissionReport As Object
-            Public Property frmMonthlyCreditCardReport As Object
             Public Property frmMonthlyRefunds As Object
-            Public Property frmMonthlySheetRevenueReport As Object
             Public Property frmMonthlyTaxExemptClaim As Object
             Public Property frmMonthlyUnitSoldReport As Object
             Public Property frmOtherChargeSummaryReport As Object
@@ -381,11 +642,9 @@ Namespace My
             Public Property frmReservation As Object
             Public Property frmSaveCreditCard As Object
             Public Property frmSelectEmail As Object
-            Public Property frmTaxDetailReport As Object
             Public Property frmUnitHistoryReport As Object
             Public Property frmUnitProperties As Object
             Public Property frmVoidBookingDetailReport As Object
-            Public Property frmWakeUpCallReport As Object
             Public Property FrontPayments As Object
             Public Property fwind As Object
             Public Property GatewayForm As Object
@@ -436,8 +695,6 @@ Namespace My
             Public Property GroupEditForm As Object
             Public Property GroupLockForm As Object
             Public Property GroupReservationForm As Object
-            Public Property GuestCategoriesForm As Object
-            Public Property GuestComplementaryReportForm As Object
             Public Property GuestCountDetails As Object
             Public Property GuestDetail As Object
             Public Property GuestDetailKeyWise As Object
@@ -456,23 +713,17 @@ Namespace My
             Public Property HotelConfirmation As Object
             Public Property HouseKeepingPara As Object
             Public Property IndividualFolio As Object
-            Public Property InvoiceSelectionForm As Object
             Public Property JewishCalendarAdd As Object
             Public Property LedgerSequenceDialog As Object
             Public Property LostFoundList As Object
             Public Property MailEntryForm As Object
             Public Property MainFrame As Object
-            Public Property MbrReportForm As Object
             Public Property MessageEntryForm As Object
             Public Property MessageReportForm As Object
             Public Property MiniBarForm As Object
             Public Property MinStayForm As Object
             Public Property MohelAddForm As Object
-            Public Property MonthlyBusinessSourceSummaryForm As Object
-            Public Property MonthlyCollectionReportForm As Object
-            Public Property MonthlyOtherChargesReportForm As Object
             Public Property MonthlySalesReportForm As Object
-            Public Property MonthlyStatisticsReportForm As Object
             Public Property MonthlySummaryUndoReport As Object
             Public Property MultiCurrencyReportForm As Object
             Public Property NewGuestForm As Object
@@ -572,7 +823,10 @@ Namespace My
             End Sub
             Public Property SharedGuestForm As Object
             Public Property ShellForm As Object
+            ' The booking form that StartBooking has set up, shown modally; value is its owner.
             Public Sub ShowBookingForm(ByVal value As Object)
+                Me.ReservationForm.ShowDialog(CType(value, IWin32Window))
+                Me.ReservationForm = Nothing
             End Sub
             Public Sub ShowEntryForm(ByVal value As Object)
             End Sub
@@ -604,16 +858,11 @@ Namespace My
             Public Property VehicleEditDialog As Object
             Public Property VehicleForm As Object
             Public Property VehicleListDialog As Object
-            Public Property WakeupCallDetailForm As Object
 
             ' Forms that are out of the build for now (the project's Compile Remove list): until they
             ' come in, there is no instance of them to hand out.
             Public Property CheckInForm As Object
-            Public Property deControl As Object
             Public Property fmAdvGuestSearch As Object
-            Public Property fmCategory As Object
-            Public Property fmEditDeleteReservation As Object
-            Public Property fmGroupBooking As Object
             Public Property fmGroupOperation As Object
             Public Property fmGuestLedger As GuestLedgerForm
                 Get
@@ -624,7 +873,6 @@ Namespace My
                 End Set
             End Property
             Public Property fmLateCheckouts As Object
-            Public Property fmRedo As Object
             Public Property fmReportHouseKeeping As Object
             Public Property fmUndo As Object
             Public Property frmCheckIn As Object
@@ -632,7 +880,6 @@ Namespace My
             Public ReadOnly Property GetAboutForm As Object
             Public ReadOnly Property GetCheckInForm As Object
             Public ReadOnly Property GetFolioForm As Object
-            Public ReadOnly Property GetGuestDataBaseForm As Object
             Public Function GetGuestDocumentForm() As GuestDocumentForm
                 Return Me.GuestDocumentForm
             End Function
@@ -640,20 +887,23 @@ Namespace My
             Public Function GetOtherChargesForm() As OtherChargesForm
                 Return Me.OtherChargesForm
             End Function
-            Public ReadOnly Property GetRateEntryDialog As Object
+            Public Function GetRateEntryDialog() As RateEntryDialog
+                Return Me.RateEntryDialog
+            End Function
             Public Function GetReminderForm() As ReminderListForm
                 Return Me.ReminderListForm
             End Function
             Public ReadOnly Property GetReportForm As Object
-            Public ReadOnly Property GetReservationForm As Object
-            Public ReadOnly Property GetStartupForm As Object
-            Public ReadOnly Property GetUnitAllocationForm As Object
+            Public Function GetReservationForm() As ReservationForm
+                Return Me.ReservationForm
+            End Function
+            Public Function GetUnitAllocationForm() As UnitAllocationForm2
+                Return Me.UnitAllocationForm2
+            End Function
             Public Property GuestPrintForm As Object
             Public Property OccupancyTaxCountForm As Object
             Public Property OptionsForm As Object
             Public Sub SetAboutForm(ByVal value As Object)
-            End Sub
-            Public Sub SetGuestDataBaseForm(ByVal value As Object)
             End Sub
             Public Sub SetGuestDocumentForm(ByVal value As GuestDocumentForm)
                 Me.GuestDocumentForm = value
@@ -661,33 +911,26 @@ Namespace My
             Public Sub SetHouseKeepingUnitAssignmentForm(ByVal value As Object)
             End Sub
             Public Sub SetMainForm(ByVal value As Object)
+                Me.TapeChartForm = CType(value, TapeChartForm)
             End Sub
             Public Sub SetOtherChargesForm(ByVal value As OtherChargesForm)
                 Me.OtherChargesForm = value
             End Sub
-            Public Sub SetRateEntryDialog(ByVal value As Object)
+            Public Sub SetRateEntryDialog(ByVal value As RateEntryDialog)
+                Me.RateEntryDialog = value
             End Sub
             Public Sub SetReminderForm(ByVal value As ReminderListForm)
                 Me.ReminderListForm = value
             End Sub
             Public Sub SetReportForm(ByVal value As Object)
             End Sub
-            Public Sub SetStartupForm(ByVal value As Object)
+            Public Sub SetUnitAllocationForm(ByVal value As UnitAllocationForm2)
+                Me.UnitAllocationForm2 = value
             End Sub
-            Public Sub SetUnitAllocationForm(ByVal value As Object)
-            End Sub
-            Public Property BusinessSourceListForm As Object
             Public Property DailySheetForm As Object
             Public Property GuestFolioForm As Object
             Public Property GuestFolioForm2 As Object
-            Public Property PaymentDialog As Object
             Public Property RateEditForm As Object
-            Public Property RateEntryDialog As Object
-            Public Property ReservationForm As Object
-            Public Property ReservationSearchForm As Object
-            Public Property RoomSelectionForm As Object
-            Public Property TapeChartForm As Object
-            Public Property UnitAllocationForm2 As Object
         End Class
 
     End Module
