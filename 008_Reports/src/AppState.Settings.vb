@@ -128,7 +128,7 @@ Partial Module AppState
     Public CleanStatusText As String = ""
     Public ClickedRow As Object
     Public ClientCode As String = ""
-    Public ColumnHeaderFont As Object
+    Public ColumnHeaderFont As Font
     Public CommandAreaID As Integer
     Public commandObject As Object
     Public CompanyCode As String = ""
@@ -163,7 +163,7 @@ Partial Module AppState
     Public DatabaseProvider As String = ""
     Public DatabaseType As Integer
     Public DateDisplayFormat As String = ""
-    Public DateRangeFont As Object
+    Public DateRangeFont As Font
     Public DayTypes As Object
     Public DbPassword As String = ""
     Public DefaultAddonRate As Object
@@ -235,7 +235,7 @@ Partial Module AppState
     Public gintCanChangeFolioNumber As Integer
     Public gintEditDiscAmt As Object
     Public gPaymentType As Object
-    Public GridCellFont As Object
+    Public GridCellFont As Font
     Public GridFontHeight As Object
     Public GridFontName As String = ""
     Public GrossLabel As String = ""
@@ -247,9 +247,9 @@ Partial Module AppState
     Public HasCustomReceipt As Boolean
     Public HasCustomTitle As Boolean
     Public HasNewPicture As Boolean
-    Public HeaderLine2Font As Object
-    Public HeaderLine3Font As Object
-    Public HeaderLine4Font As Object
+    Public HeaderLine2Font As Font
+    Public HeaderLine3Font As Font
+    Public HeaderLine4Font As Font
     Public headerText2 As String = ""
     Public headerText3 As String = ""
     Public headerText4 As String = ""
@@ -444,9 +444,9 @@ Partial Module AppState
     Public TempUnitName As Object
     Public TenantCaption As String = ""
     Public TerminalId As Integer
-    Public TitleFont As Object
+    Public TitleFont As Font
     Public TodayText As String = ""
-    Public TotalsFont As Object
+    Public TotalsFont As Font
     Public TrackUsage As Boolean
     Public TransStatusValue As String = ""
     Public TranTypeStatus As Object

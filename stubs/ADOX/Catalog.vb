@@ -7,6 +7,7 @@ Namespace ADOX
     End Enum
 
     Public Enum ColumnAttributesEnum
+        adColFixed = 1
         adColNullable = 2
     End Enum
 
@@ -37,6 +38,11 @@ Namespace ADOX
     Public Class Table
         Public Property Name As String
         Public ReadOnly Property Columns As New Columns
+    End Class
+
+    ''' <summary>The creatable class behind Table, as in the COM interop assembly.</summary>
+    Public Class TableClass
+        Inherits Table
     End Class
 
     Public Class Columns

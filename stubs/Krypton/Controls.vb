@@ -882,6 +882,13 @@ Namespace ComponentFactory.Krypton.Toolkit
         End Sub
     End Class
 
+    Public Class KryptonSplitterPanel
+        Inherits KryptonPanel
+        Public Sub New()
+            Dock = DockStyle.Fill
+        End Sub
+    End Class
+
     Public Enum HeaderLocation
         PrimaryHeader
         SecondaryHeader
@@ -889,6 +896,13 @@ Namespace ComponentFactory.Krypton.Toolkit
 
     Public Class KryptonSplitContainer
         Inherits SplitContainer
+        ' Each side is a KryptonPanel filling the base panel, as the code's designers use them.
+        Public Shadows ReadOnly Property Panel1 As New KryptonSplitterPanel
+        Public Shadows ReadOnly Property Panel2 As New KryptonSplitterPanel
+        Public Sub New()
+            MyBase.Panel1.Controls.Add(Panel1)
+            MyBase.Panel2.Controls.Add(Panel2)
+        End Sub
         Public Property PaletteMode As PaletteMode
         Public Property ContainerBackStyle As PaletteBackStyle
         Public Property SeparatorStyle As Integer

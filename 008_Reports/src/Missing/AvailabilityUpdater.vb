@@ -33,4 +33,28 @@ Partial Public Class AvailabilityUpdater
         params.Add("@AssociateId", CStr(bookingId))
         Return Val(DatabaseModule.ExecuteScalarString("SELECT COUNT(*) FROM vGuestStayInformation WHERE AssociateId = @AssociateId AND ReservationStatusId <> 4", params)) = 0
     End Function
+
+    ''' <summary>
+    ''' The default stay that covers the reference date (or today): its days, its in date as text,
+    ''' no extra criteria, and a step of its days. False when no default stay covers the date.
+    ''' </summary>
+    Public Function GetDefaultDates(ByRef days As Integer, ByRef inDate As String, ByRef criteria As String, ByRef dayStep As Integer, ByVal onReferenceDate As Boolean) As Boolean
+        Dim params As New Dictionary(Of String, String)
+        Dim table As DataTable = Nothing
+        params.Add("@Date", DateFormatting.FormatDate(CStr(If(onReferenceDate, AppState.ReferenceDate, DateTime.Now.Date)), False, True, True))
+        DatabaseModule.FillDataTable(table, "SELECT TOP 1 dtDateStart, nDefaultDays FROM DefaultPlanType WHERE @Date BETWEEN dtDateStart AND dtDateEnd", params, "")
+        If table Is Nothing OrElse table.Rows.Count = 0 Then Return False
+        days = CInt(Val(table.Rows(0)("nDefaultDays").ToString()))
+        inDate = DateFormatting.FormatDate(CStr(table.Rows(0)("dtDateStart")), False, True, True)
+        criteria = ""
+        dayStep = If(days > 0, days, 1)
+        Return True
+    End Function
+
+    ''' <summary>Deletes the booking's stay dates other than its default stay, before new ones are made.</summary>
+    Public Sub DeleteOtherEocDates(ByVal bookingId As Integer)
+        Dim params As New Dictionary(Of String, String)
+        params.Add("@AssociateId", CStr(bookingId))
+        DatabaseModule.ExecuteNonQueryWithParameters("DELETE FROM OtherEocDate WHERE AssociateId = @AssociateId", params)
+    End Sub
 End Class

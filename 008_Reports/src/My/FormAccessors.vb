@@ -877,7 +877,9 @@ Namespace My
             Public Property fmUndo As Object
             Public Property frmCheckIn As Object
             Public Property frmHouseKeepingSummaryReport As Object
-            Public ReadOnly Property GetAboutForm As Object
+            Public Function GetAboutForm() As AboutForm
+                Return Me.AboutForm
+            End Function
             Public ReadOnly Property GetCheckInForm As Object
             Public ReadOnly Property GetFolioForm As Object
             Public Function GetGuestDocumentForm() As GuestDocumentForm
@@ -903,7 +905,8 @@ Namespace My
             Public Property GuestPrintForm As Object
             Public Property OccupancyTaxCountForm As Object
             Public Property OptionsForm As Object
-            Public Sub SetAboutForm(ByVal value As Object)
+            Public Sub SetAboutForm(ByVal value As AboutForm)
+                Me.AboutForm = value
             End Sub
             Public Sub SetGuestDocumentForm(ByVal value As GuestDocumentForm)
                 Me.GuestDocumentForm = value
@@ -928,9 +931,6 @@ Namespace My
                 Me.UnitAllocationForm2 = value
             End Sub
             Public Property DailySheetForm As Object
-            Public Property GuestFolioForm As Object
-            Public Property GuestFolioForm2 As Object
-            Public Property RateEditForm As Object
         End Class
 
     End Module
