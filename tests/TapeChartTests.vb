@@ -51,12 +51,13 @@ Public Class TapeChartTests
         Assert.Equal(7, tabs.Length)
     End Sub
 
-    ' A button of the Front Desk, CRM, Charts and Help tabs. The House Keeping, Report and Tools
+    ' A button of the Front Desk, CRM, Report, Charts and Help tabs. The House Keeping and Tools
     ' buttons run the seat check (AppState.EnforceLicense) first, which with no database here ends
     ' the program, as it should; so does nearly every other button.
     <Theory>
     <InlineData("btnBadDebtAssignment", "BadDebtsForm")>
     <InlineData("btnWakeupCall", "WakeupCallForm")>
+    <InlineData("btnMBRRepoprt", "BabyBirthReportForm")>
     <InlineData("btnADRChart", "ChartReportForm")>
     <InlineData("btnTechnicalSupport", "SupportForm")>
     Public Sub RibbonButtonOpensItsForm(button As String, opened As String)

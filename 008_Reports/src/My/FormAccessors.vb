@@ -22,6 +22,42 @@ Namespace My
             End Property
 
             ' Other names of existing forms.
+            Public Property fmGroupOperation As GroupBookingForm
+                Get
+                    Return Me.GroupBookingForm
+                End Get
+                Set(ByVal value As GroupBookingForm)
+                    Me.GroupBookingForm = value
+                End Set
+            End Property
+
+            Public Property fmUndo As GuestPaymentForm
+                Get
+                    Return Me.GuestPaymentForm
+                End Get
+                Set(ByVal value As GuestPaymentForm)
+                    Me.GuestPaymentForm = value
+                End Set
+            End Property
+
+            Public Property frmHouseKeepingSummaryReport As HouseKeepingSummaryForm
+                Get
+                    Return Me.HouseKeepingSummaryForm
+                End Get
+                Set(ByVal value As HouseKeepingSummaryForm)
+                    Me.HouseKeepingSummaryForm = value
+                End Set
+            End Property
+
+            Public Property fmReportHouseKeeping As HouseKeepingSummaryForm
+                Get
+                    Return Me.HouseKeepingSummaryForm
+                End Get
+                Set(ByVal value As HouseKeepingSummaryForm)
+                    Me.HouseKeepingSummaryForm = value
+                End Set
+            End Property
+
             Public Property fmEditDeleteReservation As ReservationSearchForm
                 Get
                     Return Me.ReservationSearchForm
@@ -863,7 +899,6 @@ Namespace My
             ' come in, there is no instance of them to hand out.
             Public Property CheckInForm As Object
             Public Property fmAdvGuestSearch As Object
-            Public Property fmGroupOperation As Object
             Public Property fmGuestLedger As GuestLedgerForm
                 Get
                     Return Me.GuestLedgerForm
@@ -873,10 +908,7 @@ Namespace My
                 End Set
             End Property
             Public Property fmLateCheckouts As Object
-            Public Property fmReportHouseKeeping As Object
-            Public Property fmUndo As Object
             Public Property frmCheckIn As Object
-            Public Property frmHouseKeepingSummaryReport As Object
             Public Function GetAboutForm() As AboutForm
                 Return Me.AboutForm
             End Function
