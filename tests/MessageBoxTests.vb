@@ -9,10 +9,14 @@ Public Class MessageBoxTests
             Sub()
                 For i As Integer = 1 To 100
                     Threading.Thread.Sleep(100)
-                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                        If f.Text = caption AndAlso f.IsHandleCreated AndAlso
-                           CBool(f.Invoke(Function() Press(f, buttonText))) Then Return
-                    Next
+                    Try
+                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                            If f.Text = caption AndAlso f.IsHandleCreated AndAlso
+                               CBool(f.Invoke(Function() Press(f, buttonText))) Then Return
+                        Next
+                    Catch ex As InvalidOperationException
+                        ' The open forms changed while they were read from this thread: look again.
+                    End Try
                 Next
             End Sub)
     End Function
