@@ -3,23 +3,20 @@ Imports zaldetiaMessageBox
 Public Class MessageBoxTests
 
     ''' <summary>Presses the button with this text on the box with this caption once it is open,
-    ''' from another thread through the box's own message loop.</summary>
-    Private Shared Function PressWhenOpen(caption As String, buttonText As String) As Task
-        Return Task.Run(
+    ''' from a timer that ticks in the box's own message loop.</summary>
+    Private Shared Sub PressWhenOpen(caption As String, buttonText As String)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
             Sub()
-                For i As Integer = 1 To 100
-                    Threading.Thread.Sleep(100)
-                    Try
-                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                            If f.Text = caption AndAlso f.IsHandleCreated AndAlso
-                               CBool(f.Invoke(Function() Press(f, buttonText))) Then Return
-                        Next
-                    Catch ex As InvalidOperationException
-                        ' The open forms changed while they were read from this thread: look again.
-                    End Try
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.Text = caption AndAlso Press(f, buttonText) Then
+                        timer.Stop()
+                        Return
+                    End If
                 Next
-            End Sub)
-    End Function
+            End Sub
+        timer.Start()
+    End Sub
 
     Private Shared Function Press(f As Form, buttonText As String) As Boolean
         Dim b As Button = FindButton(f, buttonText)
