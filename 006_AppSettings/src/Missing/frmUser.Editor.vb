@@ -12,24 +12,23 @@ Partial Public Class frmUser
     End Sub
 
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdd.Click
-        Try
-            My.Forms.UserEditForm.ShowForMode(0)
-            My.Forms.UserEditForm = Nothing
-            LoadGrid(dgList, True)
-        Catch ex As Exception
-            GlobalState.LogError(Me.Name & " >> btnAdd_Click -> ", ex.Message, "")
-        End Try
+        OpenEditor(0)
     End Sub
 
     ' The list's second column holds the user id, which is the editor's mode.
     Private Sub btnEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEdit.Click, dgList.DoubleClick
         If dgList.SelectedRows.Count = 0 Then Exit Sub
+        OpenEditor(CInt(dgList.Item(1, dgList.SelectedRows(0).Index).Value))
+    End Sub
+
+    ' Opens the user editor in the given mode (0 for a new user) and then refreshes the list.
+    Private Sub OpenEditor(ByVal mode As Integer)
         Try
-            My.Forms.UserEditForm.ShowForMode(CInt(dgList.Item(1, dgList.SelectedRows(0).Index).Value))
+            My.Forms.UserEditForm.ShowForMode(mode)
             My.Forms.UserEditForm = Nothing
             LoadGrid(dgList, True)
         Catch ex As Exception
-            GlobalState.LogError(Me.Name & " >> btnEdit_Click -> ", ex.Message, "")
+            GlobalState.LogError(Me.Name & " >> OpenEditor -> ", ex.Message, "")
         End Try
     End Sub
 End Class
