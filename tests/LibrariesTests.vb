@@ -49,15 +49,38 @@ Public Class LibrariesTests
         Assert.False(mail.isEmailAddressValid("guest@hotel.com,"))
     End Sub
 
+    ''' <summary>
+    ''' Opens a connection while this machine answers as the SQL Server Browser and as a server
+    ''' that speaks no TDS, so the open fails after the network step; returns the instance asked for.
+    ''' </summary>
+    Private Shared Function ConnectThroughABrowserHere(ByVal db As DatabaseConnection) As String
+        Using browser As New Net.Sockets.UdpClient(1434)
+            Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Any, 0)
+            server.Start()
+            Dim opening = Task.Run(Function() db.getSQLConnection())
+            Dim asked = browser.ReceiveAsync()
+            Assert.True(asked.Wait(20000), "the connection string never reached the network step")
+            Dim reply = Text.Encoding.ASCII.GetBytes("   ServerName;X;InstanceName;X;IsClustered;No;Version;10.0;tcp;" & CType(server.LocalEndpoint, Net.IPEndPoint).Port & ";;")
+            reply(0) = 5 : reply(1) = CByte(reply.Length - 3) : reply(2) = 0
+            browser.Send(reply, reply.Length, asked.Result.RemoteEndPoint)
+            Dim called = server.AcceptTcpClientAsync()
+            Assert.True(called.Wait(20000), "the client never came to the port the browser named")
+            called.Result.Close()
+            server.Stop()
+            Assert.True(opening.Wait(20000))
+            Assert.Null(opening.Result)
+            Return Text.Encoding.ASCII.GetString(asked.Result.Buffer, 1, asked.Result.Buffer.Length - 2)
+        End Using
+    End Function
+
     <Fact>
     Public Sub ConnectionPointsAtThisMachineWhenTheRegistrySaysFoxpro()
         SetServerKey("FOXPRO", "")
         Dim db As New DatabaseConnection
         ' No SQL Server runs here, so the connection fails along the code's own path.
-        Assert.Null(db.getSQLConnection())
+        Assert.Equal("SQLEXPRESS", ConnectThroughABrowserHere(db), ignoreCase:=True)
         Assert.Equal(101, db.ErrorCode)
         Assert.Equal(Environment.MachineName, db.ServerName, ignoreCase:=True)
-        Assert.Equal("SQLEXPRESS", db.InstanceName)
     End Sub
 
     <Fact>
@@ -65,9 +88,8 @@ Public Class LibrariesTests
         SetServerKey("localhost", "HOTEL")
         Try
             Dim db As New DatabaseConnection
-            Assert.Null(db.getSQLConnection())
+            Assert.Equal("HOTEL", ConnectThroughABrowserHere(db), ignoreCase:=True)
             Assert.Equal("localhost", db.ServerName)
-            Assert.Equal("HOTEL", db.InstanceName)
         Finally
             SetServerKey("FOXPRO", "")
         End Try

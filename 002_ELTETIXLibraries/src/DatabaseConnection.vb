@@ -203,7 +203,7 @@ Public Class DatabaseConnection
             ' This fixed name stays in use unless a cloud lookup replaces it.
             Globals.gstrDatabaseName = strDatabaseName
             ' The 13 pieces join into, for example, "...;Data Source=SRV\SQLEXPRESS;Application
-            ' Name=IG;Pooling=0;Connect Timeout=120". With pooling off, every Close ends the
+            ' Name=IG;Pooling=False;Connect Timeout=120". With pooling off, every Close ends the
             ' physical connection.
             ReDim arrConnectionString(12)
             arrConnectionString(0) = "User ID="
@@ -218,7 +218,7 @@ Public Class DatabaseConnection
             arrConnectionString(9) = Globals.gstrInstanceName
             arrConnectionString(10) = ";Application Name="
             arrConnectionString(11) = mstrApplicationName
-            arrConnectionString(12) = ";Pooling=0;Connect Timeout=120"
+            arrConnectionString(12) = ";Pooling=False;Connect Timeout=120"
             strDatabaseConnection = String.Concat(arrConnectionString)
             sqlDatabase = New SqlConnection(strDatabaseConnection)
             sqlDatabase.Open()
