@@ -109,6 +109,30 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub CalenderStringDatesTakeNothingAndKeepARealDate()
+        Dim cal As New Calender With {.MinDate = New Date(2020, 1, 1), .Value = New Date(2020, 5, 5)}
+        cal.StringMinDate = Nothing
+        cal.StringValue = Nothing
+        cal.WeekEnds = Nothing
+        Assert.Equal(New Date(2020, 1, 1), cal.MinDate)
+        Assert.Equal(New Date(2020, 5, 5), cal.Value)
+        Assert.Equal("1000000", cal.WeekEnds)
+        cal.StringValue = "20210303"
+        Assert.Equal(New Date(2021, 3, 3), cal.Value)
+    End Sub
+
+    ' Their designers read combo items from blank placeholder .resx files, give the date pickers
+    ' New Date(0) and the new-day calendar Nothing for its string dates.
+    <Fact>
+    Public Sub FormsWithBlankResourcesAndDesignerDatesOpen()
+        Dim forms As Form() = {New Reports.BusinessSourceForm, New Reports.MaskedInputDialog, New Reports.PhoneNumberForm,
+                               New Reports.DateRangeReportForm6, New Reports.GuestLedgerForm2}
+        For Each f As Form In forms
+            f.Dispose()
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TrackBarRaisesValueChangedWithTheNewValue()
         Dim bar As New TrackBar With {.Minimum = 1, .Maximum = 5, .Steps = 1}
         Dim seen As New List(Of Integer)

@@ -1053,6 +1053,7 @@ Public Class Calender
             Return convertDate(CStr(mdtMinDate), False)
         End Get
         Set(ByVal Value As String)
+            If Value = "" Then Exit Property
             ' Value must be "yyyyMMdd". It is formatted to culture text and converted to a Date on
             ' assignment.
             mdtMinDate = convertDate(Value)
@@ -1087,6 +1088,7 @@ Public Class Calender
             Return convertDate(CStr(mdtMaxDate), False)
         End Get
         Set(ByVal Value As String)
+            If Value = "" Then Exit Property
             ' Value must be "yyyyMMdd". In both modes a maximum earlier than MinDate is replaced
             ' by MinDate.
             mdtMaxDate = convertDate(Value)
@@ -1120,6 +1122,7 @@ Public Class Calender
             Return convertDate(CStr(mdtSelectedDate), False)
         End Get
         Set(ByVal Value As String)
+            If Value = "" Then Exit Property
             ' Value must be "yyyyMMdd". Dates outside MinDate to MaxDate become MinDate.
             mdtSelectedDate = convertDate(Value)
             If mdtMaxDate.Date < mdtSelectedDate.Date Or mdtMinDate.Date > mdtSelectedDate.Date Then
@@ -1138,9 +1141,10 @@ Public Class Calender
             Return mstrWeekEnds
         End Get
         Set(ByVal Value As String)
-            ' Value must not be Nothing. Shorter strings are padded with "0" to seven characters,
+            ' Nothing keeps the current days. Shorter strings are padded with "0" to seven characters,
             ' and only the first seven are read. Example: "01" becomes "0100000", marking Monday
             ' only.
+            If Value Is Nothing Then Exit Property
             mstrWeekEnds = Value
             Dim intCount As Integer
             If mstrWeekEnds.Length < 7 Then

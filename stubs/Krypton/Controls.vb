@@ -493,7 +493,7 @@ Namespace ComponentFactory.Krypton.Toolkit
         Public Property PaletteMode As PaletteMode
         Public Property AlwaysActive As Boolean = True
         Public Property CalendarTodayDate As Date = Date.Today
-        ''' <summary>The value, or Nothing (DBNull) when the check box is shown and cleared.</summary>
+        ''' <summary>The value, or Nothing (DBNull) when the check box is shown and cleared. A date outside MinDate to MaxDate (the designer's New Date(0)) is held at the nearer bound.</summary>
         Public Property ValueNullable As Object
             Get
                 Return If(ShowCheckBox AndAlso Not Checked, CObj(DBNull.Value), Value)
@@ -502,7 +502,7 @@ Namespace ComponentFactory.Krypton.Toolkit
                 If value Is Nothing OrElse TypeOf value Is DBNull Then
                     If ShowCheckBox Then Checked = False
                 Else
-                    Me.Value = CDate(value)
+                    Me.Value = If(CDate(value) < MinDate, MinDate, If(CDate(value) > MaxDate, MaxDate, CDate(value)))
                     If ShowCheckBox Then Checked = True
                 End If
             End Set
