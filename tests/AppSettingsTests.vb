@@ -54,7 +54,8 @@ Public Class AppSettingsTests
         Assert.Equal(5, tabs.Length)
     End Sub
 
-    ' One button of each ribbon tab: Property, Configuration, Setting, Miscellaneous, Help.
+    ' One button of each ribbon tab: Property, Configuration, Setting, Miscellaneous, Help; and the
+    ' occupancy %, CRS unit-type and promotion buttons.
     <Theory>
     <InlineData("btnBuilding", "BuildingGridManager")>
     <InlineData("btnBusinessSourceCategory", "BusinessSourceCategory")>
@@ -63,10 +64,61 @@ Public Class AppSettingsTests
     <InlineData("btnAbout", "AboutForm")>
     <InlineData("btnNonRentalUnit", "NonRentalUnitForm")>
     <InlineData("btnLanguage", "LanguageForm")>
+    <InlineData("btnOccupancyRate", "OccupancyRateForm")>
+    <InlineData("btnCRSUnitTypeAssignment", "UnitEngineForm")>
+    <InlineData("btnPromotion", "UnitActiveListForm")>
     Public Sub RibbonButtonOpensItsForm(button As String, opened As String)
         Dim seen = WhileShown(Function() New FloorPlanForm,
             Sub(form) CType(GetType(FloorPlanForm).GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), KryptonRibbonGroupButton).PerformClick())
         Assert.Contains(opened, seen)
+    End Sub
+
+    ' Unblock User opens no form whose close ends the program: the floor plan stays up.
+    <Fact>
+    Public Sub UnblockUserLeavesTheFloorPlanRunning()
+        Dim stillShown As Boolean
+        Dim seen = WhileShown(Function() New FloorPlanForm,
+            Sub(form)
+                form.btnUnblockUser.PerformClick()
+                stillShown = form.Visible
+            End Sub)
+        Assert.True(stillShown)
+        Assert.DoesNotContain("NetLocksForm", seen)
+    End Sub
+
+    ' Ticking Detailed Tax, once the switches are loaded (as the Settings button reloads them), goes
+    ' to the settings save, which sets the shared command's text (here the hidden, empty SQL)
+    ' before it fails for want of a database.
+    <Fact>
+    Public Sub DetailedTaxTickGoesToTheSettingsSave()
+        Dim before = GlobalState.DatabaseCommand, text As String = Nothing
+        WhileShown(Function() New FloorPlanForm,
+            Sub(form)
+                form.LoadSettings()
+                GlobalState.DatabaseCommand = New SqlClient.SqlCommand("not saved")
+                form.chkDetailedTax.Checked = Not form.chkDetailedTax.Checked
+                text = GlobalState.DatabaseCommand.CommandText
+            End Sub)
+        GlobalState.DatabaseCommand = before
+        Assert.Equal("", text)
+    End Sub
+
+    ' A double click on a row of a floor's list goes to the unit read (RefreshUnitData); its
+    ' member names are hidden strings, so here it ends in its own error path, which resets the
+    ' cursor.
+    <Fact>
+    Public Sub DoubleClickOnAListRowReadsTheUnit()
+        Dim cursor As Cursor = Nothing
+        WhileShown(Function() New FloorPlanForm,
+            Sub(form)
+                Dim grid As New ComponentFactory.Krypton.Toolkit.KryptonDataGridView With {.ColumnCount = 10}
+                grid.Rows.Add(0, 42, "", "", "", "", "", "", "", 0)
+                GetType(FloorPlanForm).GetMethod("WireGridEvents", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {grid})
+                form.Cursor = Cursors.WaitCursor
+                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {EventArgs.Empty})
+                cursor = form.Cursor
+            End Sub)
+        Assert.Equal(Cursors.Default, cursor)
     End Sub
 
     ' The non-rental unit list opens its editor: with no units listed, straight away for a new one.

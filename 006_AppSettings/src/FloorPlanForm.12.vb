@@ -174,8 +174,8 @@ Partial Public Class FloorPlanForm
 
     Private Sub OpenVoucherDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnblockUser.Click
         Try
-            My.Forms.NetLocksForm.ShowDialog()
-            My.Forms.NetLocksForm = Nothing
+            My.Forms.frmUnblockUser.ShowDialog()
+            My.Forms.frmUnblockUser = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46004) & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try
@@ -412,6 +412,14 @@ Partial Public Class FloorPlanForm
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46168) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
         End Try
     End Sub
+    Private Sub OnDetailedTaxChanged(sender As Object, e As System.EventArgs) Handles chkDetailedTax.CheckedChanged
+        Try
+            ' Saved under the key LoadSettings reads it from.
+            _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46088)) = chkDetailedTax.CheckState
+        Catch ex As Exception
+            GlobalState.LogError(Me.Name & " >> " & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
+        End Try
+    End Sub
     Private Sub OnShiftChanged(sender As Object, e As System.EventArgs) Handles chkShift.CheckedChanged
         Try
             ' Unlike the other switches, this one is stored as an explicit 1 or 0.
@@ -491,6 +499,33 @@ Partial Public Class FloorPlanForm
         Try
             My.Forms.NonRentalUnitForm.ShowDialog()
             My.Forms.NonRentalUnitForm = Nothing
+        Catch EX As Exception
+            GlobalState.LogError(Me.Name & " >> " & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
+        End Try
+    End Sub
+
+    Private Sub OpenOccupancyRateDialog(sender As System.Object, e As System.EventArgs) Handles btnOccupancyRate.Click
+        Try
+            My.Forms.OccupancyRateForm.ShowDialog()
+            My.Forms.OccupancyRateForm = Nothing
+        Catch EX As Exception
+            GlobalState.LogError(Me.Name & " >> " & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
+        End Try
+    End Sub
+
+    Private Sub OpenUnitEngineDialog(sender As System.Object, e As System.EventArgs) Handles btnCRSUnitTypeAssignment.Click
+        Try
+            My.Forms.UnitEngineForm.ShowDialog()
+            My.Forms.UnitEngineForm = Nothing
+        Catch EX As Exception
+            GlobalState.LogError(Me.Name & " >> " & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
+        End Try
+    End Sub
+
+    Private Sub OpenPromotionList(sender As System.Object, e As System.EventArgs) Handles btnPromotion.Click
+        Try
+            My.Forms.UnitActiveListForm.ShowDialog()
+            My.Forms.UnitActiveListForm = Nothing
         Catch EX As Exception
             GlobalState.LogError(Me.Name & " >> " & System.Reflection.MethodInfo.GetCurrentMethod.Name, EX.Message, "")
         End Try

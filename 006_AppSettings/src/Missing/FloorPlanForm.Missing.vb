@@ -18,10 +18,12 @@ Partial Public Class FloorPlanForm
     End Sub
 
     ''' <summary>
-    ''' A double click on a unit row of a floor's list opens that unit, as the grid menu's Edit does.
+    ''' A double click on a unit row of a floor's list makes it the current unit and opens it, as a
+    ''' unit button's double click does; a new selection takes the colour of the row's status.
     ''' </summary>
     Private Sub WireGridEvents(ByVal grid As KryptonDataGridView)
-        AddHandler grid.DoubleClick, AddressOf SelectUnitRow
+        AddHandler grid.DoubleClick, AddressOf RefreshUnitData
+        AddHandler grid.SelectionChanged, AddressOf ApplyStatusColors
     End Sub
 
     ''' <summary>
