@@ -370,9 +370,10 @@ Partial Public Class TapeChartForm
 
             If blnAllowNewDay = True Then
 
-                ' In multi-user mode only the day tree and the two plan combo boxes are rebound,
-                ' for the current ReferenceDate. Otherwise the whole view is refreshed by mode.
-                If My.Forms.fmAppManager.IsMultiUserMode() Then
+                ' When the new-day dialog moved the date, only the day tree and the two plan combo
+                ' boxes are rebound, for the new ReferenceDate. Otherwise the whole view is
+                ' refreshed by mode.
+                If My.Forms.fmAppManager.ShowLedgerDialog() Then
                     _chartRenderer.LoadCategoryTree(trDisplayDays, IconTreeView)
 
                     _availabilityLoader.BindComboBox(cboRatePlanType, DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
@@ -388,7 +389,7 @@ Partial Public Class TapeChartForm
             End If
 
             ' This releases the default fmAppManager instance that was created by the
-            ' IsMultiUserMode check above.
+            ' new-day dialog above.
             My.Forms.fmAppManager = Nothing
             ' The tooltip is rewritten whether or not the new day was allowed.
             btnGoMaxDate.ToolTipText = Resources2.StringTable.GetString2(182752) & Format(AppState.ReferenceDate, Resources2.StringTable.GetString2(182756))

@@ -564,6 +564,15 @@ Namespace My
                 End Set
             End Property
 
+            Public Property fmAppManager As GuestLedgerForm2
+                Get
+                    Return Me.GuestLedgerForm2
+                End Get
+                Set(ByVal value As GuestLedgerForm2)
+                    Me.GuestLedgerForm2 = value
+                End Set
+            End Property
+
             ' Forms that no class of this program has (the README lists them): there is no
             ' instance to hand out, and clearing one does nothing.
             Public Property AccessForm As Object
@@ -625,7 +634,6 @@ Namespace My
             Public Property ExportReportForm As Object
             Public Property ExternalRequestForm As Object
             Public Property FacilityAddForm As Object
-            Public Property fmAppManager As Object
             Public Property fmContactCategory As Object
             Public Property fmFrontEnd As Object
             Public Property fmGroupWizard As Object
