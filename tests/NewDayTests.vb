@@ -49,4 +49,77 @@ Public Class NewDayTests
         Assert.False(moved)
     End Sub
 
+    <Fact>
+    Public Sub TheMultiCurrencyMenuOpensItsReport()
+        Dim chart As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
+        Dim seen = FormsOpenedBy(Sub() chart.mnuMultiCurrencyReport.PerformClick())
+        Reports.My.MyProject.Forms.TapeChartForm = Nothing
+        Assert.Contains("ReportForm6", seen)
+    End Sub
+
+    <Fact>
+    Public Sub ThePreviousCheckInMenuListsTheUnitsStays()
+        Dim shown As Integer = AppState.ConfigValue11
+        AppState.ConfigValue11 = 1
+        Try
+            Dim booking As New ReservationForm
+            Dim seen = FormsOpenedBy(Sub() booking.tsPreviousCheckIn.PerformClick())
+            Assert.Contains("PreCheckinListForm", seen)
+        Finally
+            AppState.ConfigValue11 = shown
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickingTheCardNumberOfAPaymentShowsTheCardsDetails()
+        Dim cards As Integer = AppState.ConfigValue07
+        AppState.ConfigValue07 = 1
+        Try
+            Dim payments As New CardPaymentForm
+            payments.dgList.Columns.Clear()
+            For column As Integer = 0 To 27
+                payments.dgList.Columns.Add("c" & column, "c" & column)
+            Next
+            payments.dgList.Rows.Add()
+            payments.dgList.Rows(0).Cells(25).Value = 7
+            payments.dgList.Rows(0).Selected = True
+            Dim seen = FormsOpenedBy(Sub() Raise(payments.txtCardNo, "OnDoubleClick", EventArgs.Empty))
+            Assert.Contains("CardDetailsForm", seen)
+        Finally
+            AppState.ConfigValue07 = cards
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ASecondClickOnThePaymentEntrysCardShowsTheCardsDetails()
+        Dim cards As Integer = AppState.ConfigValue07
+        AppState.ConfigValue07 = 1
+        Try
+            Dim entry As New PaymentEntryForm3
+            entry.cboCreditCard.Tag = 7
+            Dim click As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
+            Raise(entry.cboCreditCard, "OnMouseClick", click)
+            Dim seen = FormsOpenedBy(Sub() Raise(entry.cboCreditCard, "OnMouseClick", click))
+            Assert.Contains("CardDetailsForm", seen)
+        Finally
+            AppState.ConfigValue07 = cards
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheRentalChargesPreviewOpensTheChargesReportForTheStaysKind()
+        ' The booking form's rental-charges preview (ReservationForm.42) hands the stay and its kind
+        ' to SchedulerHost; with no add-on library it opens the built-in report.
+        Dim seen = FormsOpenedBy(Sub() Call New SchedulerHost().QueueRemoteCall(5, 2, False))
+        Assert.Contains("ReportViewerForm15", seen)
+    End Sub
+
+    <Fact>
+    Public Sub TheCancellationFolioOpensTheLetterForTheBooking()
+        ' The booking form's cancellation menu (ReservationForm.46) hands the booking to
+        ' SchedulerHost; with no add-on library it opens the built-in letter.
+        Dim seen = FormsOpenedBy(Sub() Call New SchedulerHost().RequestCallback(5, 0, False))
+        Assert.Contains("ReportViewerForm6", seen)
+    End Sub
+
 End Class

@@ -1435,7 +1435,7 @@ Public Class CardPaymentForm
                 intPayID2 = CInt(Val(dgList.SelectedRows(0).Cells(27).Value))
 
                 If intPayID > 0 Then
-                    My.Forms.CorrectionForm.ShowCorrection(intPayID, intPayID2)
+                    My.Forms.CorrectionForm.ShowForIds(intPayID, intPayID2)
                     My.Forms.CorrectionForm = Nothing
                 End If
             End If
@@ -1549,7 +1549,7 @@ Public Class CardPaymentForm
                     intCreditCardID = CInt(dgList.SelectedRows(0).Cells(25).Value)
                     ' Uses the row's card ID when it has one, and falls back to the combo's Tag
                     ' otherwise.
-                    My.Forms.CorrectionForm.ShowCorrection(CInt(IIf(intCreditCardID > 0, intCreditCardID, Val(cboCreditCard.Tag))), intFolioID)
+                    My.Forms.CorrectionForm.ShowForIds(CInt(IIf(intCreditCardID > 0, intCreditCardID, Val(cboCreditCard.Tag))), intFolioID)
                     My.Forms.CorrectionForm = Nothing
                     intCardClickCount = 0
                 End If

@@ -461,7 +461,7 @@ Partial Public Class PaymentEntryForm3
         If AppState.ConfigValue07 = 1 Then
             _clickCount += 1
             If _clickCount = 2 AndAlso (_calendarColumn > 0 Or Val(cboCreditCard.Tag) > 0) Then
-                Hosting.MyServices.Forms.OtherCodeForm.LoadOtherCode(CInt(IIf(_calendarColumn > 0, _calendarColumn, Val(cboCreditCard.Tag))), _authorizeRefId)
+                Hosting.MyServices.Forms.OtherCodeForm.ShowForIds(CInt(IIf(_calendarColumn > 0, _calendarColumn, Val(cboCreditCard.Tag))), _authorizeRefId)
                 Hosting.MyServices.Forms.OtherCodeForm = Nothing
                 _clickCount = 0
             End If

@@ -319,7 +319,7 @@ Partial Public Class ReservationForm
                 Return
             End If
 
-            Dim CheckedOutRoomID As Integer = My.Forms.CheckedOutRoomsForm.SelectRoom(ChargeCodeA, ChargeCodeB)
+            Dim CheckedOutRoomID As Integer = My.Forms.CheckedOutRoomsForm.PickUnit(ChargeCodeA, ChargeCodeB)
             If CheckedOutRoomID > 0 Then
                 If Not IsNothing(picGuestPicture.Image) Then
                     picGuestPicture.Image = Nothing

@@ -573,6 +573,60 @@ Namespace My
                 End Set
             End Property
 
+            Public Property RemoteCallForm As ReportViewerForm15
+                Get
+                    Return Me.ReportViewerForm15
+                End Get
+                Set(ByVal value As ReportViewerForm15)
+                    Me.ReportViewerForm15 = value
+                End Set
+            End Property
+
+            Public Property CallbackReportForm As ReportViewerForm6
+                Get
+                    Return Me.ReportViewerForm6
+                End Get
+                Set(ByVal value As ReportViewerForm6)
+                    Me.ReportViewerForm6 = value
+                End Set
+            End Property
+
+            Public Property CheckedOutRoomsForm As PreCheckinListForm
+                Get
+                    Return Me.PreCheckinListForm
+                End Get
+                Set(ByVal value As PreCheckinListForm)
+                    Me.PreCheckinListForm = value
+                End Set
+            End Property
+
+            Public Property CorrectionForm As CardDetailsForm
+                Get
+                    Return Me.CardDetailsForm
+                End Get
+                Set(ByVal value As CardDetailsForm)
+                    Me.CardDetailsForm = value
+                End Set
+            End Property
+
+            Public Property OtherCodeForm As CardDetailsForm
+                Get
+                    Return Me.CardDetailsForm
+                End Get
+                Set(ByVal value As CardDetailsForm)
+                    Me.CardDetailsForm = value
+                End Set
+            End Property
+
+            Public Property MultiCurrencyReportForm As ReportForm6
+                Get
+                    Return Me.ReportForm6
+                End Get
+                Set(ByVal value As ReportForm6)
+                    Me.ReportForm6 = value
+                End Set
+            End Property
+
             ' Forms that no class of this program has (the README lists them): there is no
             ' instance to hand out, and clearing one does nothing.
             Public Property AccessForm As Object
@@ -594,12 +648,10 @@ Namespace My
             Public Property BusinessSourceFolioForm As Object
             Public Property BusinessSourcePrintForm As Object
             Public Property BusinessSourceStatementForm As Object
-            Public Property CallbackReportForm As Object
             Public Property CategoryForm As Object
             Public Property cfs As Object
             Public Property ChangeUnitDialog As Object
             Public Property ChargesForm As Object
-            Public Property CheckedOutRoomsForm As Object
             Public Property CheckInCounter As Object
             Public Property CheckOutForm As Object
             Public Sub CleanPassThrough(ByVal value As Object)
@@ -612,7 +664,6 @@ Namespace My
             Public Property ContactCategoryDialog As Object
             Public Property ContactCategoryEditor As Object
             Public Property ContractorUnits As Object
-            Public Property CorrectionForm As Object
             Public Property CrsInterfaceForm As Object
             Public Property CrsLogForm As Object
             Public ReadOnly Property CurrentComposer As Object
@@ -769,10 +820,8 @@ Namespace My
             Public Property MohelAddForm As Object
             Public Property MonthlySalesReportForm As Object
             Public Property MonthlySummaryUndoReport As Object
-            Public Property MultiCurrencyReportForm As Object
             Public Property NewGuestForm As Object
             Public Property NotificationForm As Object
-            Public Property OtherCodeForm As Object
             Public Property OutTimeForm As Object
             Public Property PaymentGatewayForm As Object
             Public Property PaymentList As Object
@@ -800,7 +849,6 @@ Namespace My
                 End Set
             End Property
             Public Property RegistrationPrintForm As Object
-            Public Property RemoteCallForm As Object
             Public Property ReportViewer As Object
             Public Property ReportViewerForm11 As Object
             Public Property ReservationAuthorizationForm As Object
