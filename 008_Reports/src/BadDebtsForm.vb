@@ -412,7 +412,7 @@ Public Class BadDebtsForm
 
                 ' Prints the combo texts as displayed, along with the date-only parts of the
                 ' range.
-                My.Forms.Print_Datagrid.PrintDatagridBadDebtsRefund(dgBadDebts, dFrom, dTo, strBuildingName, strFloorName)
+                My.Forms.Print_Datagrid.ShowGridReport(dgBadDebts, dFrom, dTo, strBuildingName, strFloorName)
 
                 ' Drops the default instance so the next print creates a fresh form.
                 My.Forms.Print_Datagrid = Nothing

@@ -754,7 +754,7 @@ Public Class BusinessSourceListForm
         Try
             ' Both flags keep the values from the last SearchFee run. Reset and a category of 0 do
             ' not clear them.
-            My.Forms.BusinessSourcePrintForm.PrintList(dgList, m_bSearch, m_bPaymentReceivable, m_bCommission)
+            My.Forms.BusinessSourcePrintForm.ShowFromGrid(dgList, m_bSearch, m_bPaymentReceivable, m_bCommission)
             My.Forms.BusinessSourcePrintForm = Nothing
         Catch ex As Exception
             AppState.HandleError(sModuleName & "daccount_Click", ex.Message, "")

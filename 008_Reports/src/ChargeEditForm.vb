@@ -251,7 +251,7 @@ Public Class ChargeEditForm
 
         Try
 
-            If Not My.Forms.RegistrationForm.OtherChargesChanged Then
+            If Not My.Forms.ReservationForm.ChargesPosted Then
                 mblnOCchanged = False
             Else
                 mblnOCchanged = True
@@ -520,7 +520,7 @@ Public Class ChargeEditForm
                 Or mintOtherChargeSubType = 2 _
                 Or mintOtherChargeSubType = 0 _
                 Or mintOtherChargeSubType = 3 Then
-                My.Forms.RegistrationForm.txtTotalOtherChargesAmt.Text = Format(dblTotal, AppState.TempPath)
+                My.Forms.ReservationForm.txtTotalOtherChargesAmt.Text = Format(dblTotal, AppState.TempPath)
             ElseIf mintOtherChargeSubType = 4 Then
                 My.Forms.MiniBarForm.SetMiniBarAmount(CDbl(Format(dblTotal, AppState.TempPath)))
             End If

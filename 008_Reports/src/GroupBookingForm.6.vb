@@ -53,19 +53,19 @@ Partial Public Class GroupBookingForm
 
                 End If
 
-                ' An on-hire unit needs a contractor unit picked first. If GetData returns False,
+                ' An on-hire unit needs a contractor unit picked first. If SelectUnit returns False,
                 ' the method stops without saving.
                 If gEnumUnitStatus.OnHire = dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154492)).Value Then
 
-                    ' Extra filter for GetData. Single quotes in the unit number are doubled so
+                    ' Extra filter for SelectUnit. Single quotes in the unit number are doubled so
                     ' the value stays inside the quoted literal.
                     Dim wh As String = "and CONTRACTOR_UNITNO = '" & Replace(Convert.ToString(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154500)).Value), "'", "''") & "'"
 
-                    If My.Forms.ContractorUnits.GetData(CInt(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154508)).Value), wh) Then
+                    If My.Forms.ContractorUnits.SelectUnit(CInt(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154508)).Value), wh) Then
 
                         Dim contractorVals As Dictionary(Of Integer, Integer)
 
-                        contractorVals = My.Forms.ContractorUnits.GetValues()
+                        contractorVals = My.Forms.ContractorUnits.GetUnitMap()
 
                         ' Writes the mapped contractor value back into the grid cell, so later
                         ' reads of that column see the mapped value. Val turns a non-numeric cell

@@ -773,8 +773,8 @@ Public Class GuestListForm2
             v_iRowIndex = dgList.SelectedRows(0).Index
             v_iRecordID = CInt(dgList.SelectedRows(0).Cells(1).Value)
 
-            My.Forms.GuestEntryForm.SetPermittedAction(1)
-            My.Forms.GuestEntryForm.LoadRecord(Resources2.StringTable.GetString2(162716), v_iRecordID, -1, -1, -1, -1, -1, -1)
+            My.Forms.GuestEntryForm.SetMode(1)
+            My.Forms.GuestEntryForm.ShowGuestDialog(Resources2.StringTable.GetString2(162716), v_iRecordID, -1, -1, -1, -1, -1, -1)
             ' Setting the default instance to Nothing makes the next access create a fresh form.
             ' The same applies after each print in the loops.
             My.Forms.GuestEntryForm = Nothing
@@ -835,8 +835,8 @@ Public Class GuestListForm2
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
-            My.Forms.GuestEntryForm.SetPermittedAction(0)
-            My.Forms.GuestEntryForm.LoadRecord(Resources2.StringTable.GetString2(162692), -1, -1, -1, -1, -1, -1, -1)
+            My.Forms.GuestEntryForm.SetMode(0)
+            My.Forms.GuestEntryForm.ShowGuestDialog(Resources2.StringTable.GetString2(162692), -1, -1, -1, -1, -1, -1, -1)
             My.Forms.GuestEntryForm = Nothing
             RefreshControls()
         Catch v_oException As Exception

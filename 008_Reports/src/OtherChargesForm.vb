@@ -1357,7 +1357,7 @@ Public Class OtherChargesForm
 
     Private Sub lblUnpostedcall_LinkClicked(sender As Object, e As EventArgs) Handles lblUnpostedcall.LinkClicked
         Try
-            If MyServices.MainFormProvider.GetUnpostedCallsForm().PostCalls(aszmFolioId, aszmSplitId, aszmRoomId, aszmMessage) Then
+            If MyServices.MainFormProvider.GetUnpostedCallsForm().ShowForPosting(aszmFolioId, aszmSplitId, aszmRoomId, aszmMessage) Then
                 LoadChargesGrid()
                 aszmIsChargesChanged = True
             End If

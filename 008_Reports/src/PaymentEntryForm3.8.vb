@@ -283,7 +283,7 @@ Partial Public Class PaymentEntryForm3
     ''' is cleared either way.
     ''' </summary>
     Private Sub SavePayment2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
-        If Hosting.MyServices.Forms.SearchForm.DisplayGuestName(Resources2.StringTable.GetString2(109940), dtpPaymentDate.Value, _creditsBalance, _sourceId, _refUnitName, _cardNumber, _refGuestCode, _accountName) Then
+        If Hosting.MyServices.Forms.SearchForm.ShowSearch(Resources2.StringTable.GetString2(109940), dtpPaymentDate.Value, _creditsBalance, _sourceId, _refUnitName, _cardNumber, _refGuestCode, _accountName) Then
             RefreshReferenceDisplay()
         End If
         Hosting.MyServices.Forms.SearchForm = Nothing

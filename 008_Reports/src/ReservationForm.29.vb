@@ -263,9 +263,9 @@ Partial Public Class ReservationForm
         End If
       End If
 
-      My.Forms.ReasonDialog.SetCaption(ResourceStrings.StringTable.GetString(214624))
-      sFName = My.Forms.ReasonDialog.PromptReason(MessageCatalog.GetMessage(1103, ResourceStrings.StringTable.GetString(214628)), "", AppState.AppTitle, ResourceStrings.StringTable.GetString(214632), _primaryRateId)
-      _vehicleRow = My.Forms.ReasonDialog.GetSelectedVehicle()
+      My.Forms.ReasonDialog.SetMode(ResourceStrings.StringTable.GetString(214624))
+      sFName = My.Forms.ReasonDialog.ShowInputDialog(MessageCatalog.GetMessage(1103, ResourceStrings.StringTable.GetString(214628)), "", AppState.AppTitle, ResourceStrings.StringTable.GetString(214632), _primaryRateId)
+      _vehicleRow = My.Forms.ReasonDialog.GetSelectedStatus()
       My.Forms.ReasonDialog = Nothing
       If Trim(sFName) = "" Then Exit Sub
       If Len(sFName) > 255 Then
@@ -491,7 +491,7 @@ Partial Public Class ReservationForm
           If DateFormatting.FormatDate(dtpOutDate.Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
             zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString(214788) + AppState.AppName + ResourceStrings.StringTable.GetString(214792), AppState.AppTitle, MessageBoxButtons.OKCancel)
           Else
-            If My.Forms.ChangeUnitDialog.ChangeUnit(_reservationNo, ChargeCodeA, ChargeCodeB, _primaryRateId, _reservationId, _checkInDate, _checkOutDate, cboBuilding.SelectedValue, cboFloor.SelectedValue, cboUnitType.SelectedValue) = True Then
+            If My.Forms.ChangeUnitDialog.ShowUnitDialog(_reservationNo, ChargeCodeA, ChargeCodeB, _primaryRateId, _reservationId, _checkInDate, _checkOutDate, cboBuilding.SelectedValue, cboFloor.SelectedValue, cboUnitType.SelectedValue) = True Then
               _bookingService.SortOrder = ChargeCodeA
               _babyOrder = ChargeCodeA : Call ApplyUnitRecord() : _isLoaded = False : LoadFormData()
               OpenRecordDialog(_primaryRateId, 0)

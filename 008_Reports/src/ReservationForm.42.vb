@@ -137,11 +137,11 @@ Partial Public Class ReservationForm
             ' Only the DUE_OUT status reads key 136 as the third date. Every other case reads key
             ' 148.
             If _bookingStatus = Enumerations.gEnumUnitStatus.DUE_OUT Then
-                dueOutDate = My.Forms.TurnDownScheduleForm.CalculateDueOutDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(136)))
+                dueOutDate = My.Forms.TurnDownScheduleForm.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(136)))
             ElseIf _bookingType = 3 And _tertiaryRateId > 0 Then
-                dueOutDate = My.Forms.TurnDownScheduleForm.CalculateDueOutDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
+                dueOutDate = My.Forms.TurnDownScheduleForm.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
             Else
-                dueOutDate = My.Forms.TurnDownScheduleForm.CalculateDueOutDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
+                dueOutDate = My.Forms.TurnDownScheduleForm.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
             End If
             ' A Date.MinValue result equals Nothing here and clears key 192. Any other result is
             ' stored as its string form and resets cboConfirm to its first item.

@@ -288,9 +288,9 @@ Partial Public Class ReservationForm
     Private Sub SaveNewReservation(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles btnAddShared.Click
 
         Try
-            My.Forms.SharedGuestForm.SetReservationNo(_reservationNo)
+            My.Forms.SharedGuestForm.SetReference(_reservationNo)
             My.Forms.SharedGuestForm.SetMode(0)
-            My.Forms.SharedGuestForm.SetMasterInfo(StringTable.GetString2(217568), -1, -1, -1, _primaryRateId, _reservationId, _tertiaryRateId, -1)
+            My.Forms.SharedGuestForm.ShowGuestDialog(StringTable.GetString2(217568), -1, -1, -1, _primaryRateId, _reservationId, _tertiaryRateId, -1)
             My.Forms.SharedGuestForm = Nothing
             DatabaseModule.ExecuteCommand(StringTable.GetString2(217572) & _reservationNo & StringTable.GetString2(217576))
             RefreshSharedGuests()
@@ -311,8 +311,8 @@ Partial Public Class ReservationForm
             Dim intGuestCategoryId As Integer = CInt(dgShared.SelectedRows(0).Cells(5).Value)
             Dim intRegistrantId As Integer = CInt(Val(dgShared.SelectedRows(0).Cells(4).Value))
             My.Forms.SharedGuestForm.SetMode(1)
-            My.Forms.SharedGuestForm.SetReservationNo(_reservationNo)
-            My.Forms.SharedGuestForm.SetMasterInfo(StringTable.GetString2(217584), CInt(Val(dgShared.SelectedRows(0).Cells(3).Value)), -1, intGuestCategoryId, _primaryRateId, _reservationId, _tertiaryRateId, intRegistrantId)
+            My.Forms.SharedGuestForm.SetReference(_reservationNo)
+            My.Forms.SharedGuestForm.ShowGuestDialog(StringTable.GetString2(217584), CInt(Val(dgShared.SelectedRows(0).Cells(3).Value)), -1, intGuestCategoryId, _primaryRateId, _reservationId, _tertiaryRateId, intRegistrantId)
             My.Forms.SharedGuestForm = Nothing
             DatabaseModule.ExecuteCommand(StringTable.GetString2(217588) & _reservationNo & StringTable.GetString2(217592))
             RefreshSharedGuests()

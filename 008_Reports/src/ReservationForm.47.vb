@@ -312,7 +312,7 @@ Partial Public Class ReservationForm
 
             If needsLookup Then
                 Dim cancelled As Boolean = False
-                AppHost.MyServices.ApplicationHost.GetGuestLookupForm().LookupGuest(FieldValues(4), FieldValues(5), FieldValues(6), guestId, cancelled)
+                AppHost.MyServices.ApplicationHost.GetGuestLookupForm().ShowGuestDialog(FieldValues(4), FieldValues(5), FieldValues(6), guestId, cancelled)
 
                 AppHost.MyServices.ApplicationHost.SetGuestLookupForm(Nothing)
                 If cancelled = True Then

@@ -361,7 +361,7 @@ Partial Public Class SchedulerHost
             End If
             ' The built-in form takes recipient first, ahead of eventId, unlike this routine's own
             ' parameter order.
-            My.Forms.NotificationForm.ShowReport(recipient, eventId, subject, message, isInitial, isReactive)
+            My.Forms.NotificationForm.ShowReceipt(recipient, eventId, subject, message, isInitial, isReactive)
         Catch ex As Exception
             AppState.HandleError(Me.ToString & StringTable.GetString2(252468) & System.Reflection.MethodBase.GetCurrentMethod().ToString(), ex.Message, "")
         Finally
@@ -439,7 +439,7 @@ Partial Public Class SchedulerHost
                     AppState.headerText1, AppState.CurrentUser, AppState.ContactInfo, AppState.CurrentModule, AppState.Email, isInitial, isReactive}
                 method.Invoke(instance, arLoad)
             Else
-                My.Forms.ExportReportForm.ExportReport(eventId, programEventId, isInitial, isReactive, fileName)
+                My.Forms.ExportReportForm.ShowReport(eventId, programEventId, isInitial, isReactive, fileName)
             End If
         Catch ex As Exception
             AppState.HandleError(Me.ToString & StringTable.GetString2(252520) & System.Reflection.MethodBase.GetCurrentMethod().ToString(), ex.Message, "")

@@ -30,7 +30,7 @@ Partial Public Class TapeChartForm
             message = Localizer.GetText(1013, Resources2.StringTable.GetString2(186596))
             message = Replace(message, Resources2.StringTable.GetString2(186600), LCase(AppState.ContactState))
             message = Replace(message, Resources2.StringTable.GetString2(186604), LCase(AppState.AppName))
-            reason = CStr(CallByName(My.Forms.ReasonPromptForm, "ShowPrompt", CallType.Method, message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0))
+            reason = CStr(CallByName(My.Forms.ReasonPromptForm, "ShowInputDialog", CallType.Method, message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0))
             ' Clearing the My.Forms default instance makes the next access build a fresh prompt
             ' form.
             My.Forms.ReasonPromptForm = Nothing
@@ -287,7 +287,7 @@ Partial Public Class TapeChartForm
                     ' The name list is built before the dialog. If it is empty, the filter below
                     ' falls back to the single unit.
                     nameList = _bookingService.BuildNameList(CInt(Val(_fieldValues(89))), CInt(Val(_fieldValues(1))), "")
-                    CallByName(My.Forms.CheckOutForm, "ShowCheckOut", CallType.Method, Resources2.StringTable.GetString2(186696), _fieldValues, AppState.SessionInfo)
+                    CallByName(My.Forms.CheckOutForm, "ShowFolioDialog", CallType.Method, Resources2.StringTable.GetString2(186696), _fieldValues, AppState.SessionInfo)
                     IsRefreshNeeded = False
                     My.Forms.CheckOutForm = Nothing
 

@@ -564,6 +564,211 @@ Namespace My
                 End Set
             End Property
 
+            Public Property AuthorizationDialog As TaxExemptForm2
+                Get
+                    Return Me.TaxExemptForm2
+                End Get
+                Set(ByVal value As TaxExemptForm2)
+                    Me.TaxExemptForm2 = value
+                End Set
+            End Property
+
+            Public Property BusinessSourcePrintForm As GridReportForm3
+                Get
+                    Return Me.GridReportForm3
+                End Get
+                Set(ByVal value As GridReportForm3)
+                    Me.GridReportForm3 = value
+                End Set
+            End Property
+
+            Public Property ChangeUnitDialog As UnitChangeForm
+                Get
+                    Return Me.UnitChangeForm
+                End Get
+                Set(ByVal value As UnitChangeForm)
+                    Me.UnitChangeForm = value
+                End Set
+            End Property
+
+            Public Property CheckOutForm As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+                Set(ByVal value As CheckOutFolioForm)
+                    Me.CheckOutFolioForm = value
+                End Set
+            End Property
+
+            Public Property CMA As StayHistorySearchForm
+                Get
+                    Return Me.StayHistorySearchForm
+                End Get
+                Set(ByVal value As StayHistorySearchForm)
+                    Me.StayHistorySearchForm = value
+                End Set
+            End Property
+
+            Public Property ContractorUnits As UnitSelectionForm
+                Get
+                    Return Me.UnitSelectionForm
+                End Get
+                Set(ByVal value As UnitSelectionForm)
+                    Me.UnitSelectionForm = value
+                End Set
+            End Property
+
+            Public Property EmailEditForm As EmailEditDialog
+                Get
+                    Return Me.EmailEditDialog
+                End Get
+                Set(ByVal value As EmailEditDialog)
+                    Me.EmailEditDialog = value
+                End Set
+            End Property
+
+            Public Property ExportReportForm As ReportViewerForm7
+                Get
+                    Return Me.ReportViewerForm7
+                End Get
+                Set(ByVal value As ReportViewerForm7)
+                    Me.ReportViewerForm7 = value
+                End Set
+            End Property
+
+            Public Property GroupLockForm As ChargeEditForm
+                Get
+                    Return Me.ChargeEditForm
+                End Get
+                Set(ByVal value As ChargeEditForm)
+                    Me.ChargeEditForm = value
+                End Set
+            End Property
+
+            Public Property GuestEntryForm As GuestDetailsForm3
+                Get
+                    Return Me.GuestDetailsForm3
+                End Get
+                Set(ByVal value As GuestDetailsForm3)
+                    Me.GuestDetailsForm3 = value
+                End Set
+            End Property
+
+            Public Property HouseKeepingPara As HouseKeepingTaskDialog
+                Get
+                    Return Me.HouseKeepingTaskDialog
+                End Get
+                Set(ByVal value As HouseKeepingTaskDialog)
+                    Me.HouseKeepingTaskDialog = value
+                End Set
+            End Property
+
+            Public Property IndividualFolio As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+                Set(ByVal value As CheckOutFolioForm)
+                    Me.CheckOutFolioForm = value
+                End Set
+            End Property
+
+            Public Property NotificationForm As ReceiptReportForm3
+                Get
+                    Return Me.ReceiptReportForm3
+                End Get
+                Set(ByVal value As ReceiptReportForm3)
+                    Me.ReceiptReportForm3 = value
+                End Set
+            End Property
+
+            Public Property PhoneEditForm As PhoneNumberForm
+                Get
+                    Return Me.PhoneNumberForm
+                End Get
+                Set(ByVal value As PhoneNumberForm)
+                    Me.PhoneNumberForm = value
+                End Set
+            End Property
+
+            Public Property Print_Datagrid As GridReportForm
+                Get
+                    Return Me.GridReportForm
+                End Get
+                Set(ByVal value As GridReportForm)
+                    Me.GridReportForm = value
+                End Set
+            End Property
+
+            Public Property QueryForm As ReportViewerForm2
+                Get
+                    Return Me.ReportViewerForm2
+                End Get
+                Set(ByVal value As ReportViewerForm2)
+                    Me.ReportViewerForm2 = value
+                End Set
+            End Property
+
+            Public Property ReasonDialog As TextInputForm
+                Get
+                    Return Me.TextInputForm
+                End Get
+                Set(ByVal value As TextInputForm)
+                    Me.TextInputForm = value
+                End Set
+            End Property
+
+            Public Property ReasonPromptForm As TextInputForm
+                Get
+                    Return Me.TextInputForm
+                End Get
+                Set(ByVal value As TextInputForm)
+                    Me.TextInputForm = value
+                End Set
+            End Property
+
+            Public Property SearchForm As StayHistorySearchForm
+                Get
+                    Return Me.StayHistorySearchForm
+                End Get
+                Set(ByVal value As StayHistorySearchForm)
+                    Me.StayHistorySearchForm = value
+                End Set
+            End Property
+
+            Public Property SharedGuestForm As GuestDetailsForm3
+                Get
+                    Return Me.GuestDetailsForm3
+                End Get
+                Set(ByVal value As GuestDetailsForm3)
+                    Me.GuestDetailsForm3 = value
+                End Set
+            End Property
+
+            Public Property TurnDownScheduleForm As ExpireDateDialog
+                Get
+                    Return Me.ExpireDateDialog
+                End Get
+                Set(ByVal value As ExpireDateDialog)
+                    Me.ExpireDateDialog = value
+                End Set
+            End Property
+
+            Public Function GetGuestLookupForm() As GuestListDialog
+                Return Me.GuestListDialog
+            End Function
+
+            Public Sub SetGuestLookupForm(ByVal value As GuestListDialog)
+                Me.GuestListDialog = value
+            End Sub
+
+            Public Function GetUnpostedCallsForm() As PostingDialog
+                Return Me.PostingDialog
+            End Function
+
+            Public Sub SetUnpostedCallsForm(ByVal value As PostingDialog)
+                Me.PostingDialog = value
+            End Sub
+
             ' Forms that no class of this program has (the README lists them): there is no
             ' instance to hand out, and clearing one does nothing.
             Public Property AccessForm As Object
@@ -575,7 +780,6 @@ Namespace My
             Public Property APPaymentEntry As Object
             Public Property APPaymentReport As Object
             Public Property AreaOfApplicationEntry As Object
-            Public Property AuthorizationDialog As Object
             Public Property BookingControlRuleBulkOperationForm As Object
             Public Property BookingExpireReportForm As Object
             Public Property BookingForm As Object
@@ -583,26 +787,21 @@ Namespace My
             Public Property BusinessSourceDetailForm As Object
             Public Property BusinessSourceDialog As Object
             Public Property BusinessSourceFolioForm As Object
-            Public Property BusinessSourcePrintForm As Object
             Public Property BusinessSourceStatementForm As Object
             Public Property CallbackReportForm As Object
             Public Property CategoryForm As Object
             Public Property cfs As Object
-            Public Property ChangeUnitDialog As Object
             Public Property ChargesForm As Object
             Public Property CheckedOutRoomsForm As Object
             Public Property CheckInCounter As Object
-            Public Property CheckOutForm As Object
             Public Sub CleanPassThrough(ByVal value As Object)
             End Sub
             Public Sub ClearBusyState(ByVal value As Object)
             End Sub
             Public Property ClosingSummaryForm As Object
-            Public Property CMA As Object
             Public Property ConfirmationReportViewer As Object
             Public Property ContactCategoryDialog As Object
             Public Property ContactCategoryEditor As Object
-            Public Property ContractorUnits As Object
             Public Property CorrectionForm As Object
             Public Property CrsInterfaceForm As Object
             Public Property CrsLogForm As Object
@@ -621,10 +820,9 @@ Namespace My
             Public Property DocumentWizardForm As Object
             Public Property DoNotRentDialog As Object
             Public Property DoNotRentEntryDialog As Object
-            Public Property EmailEditForm As Object
-            Public Property ExportReportForm As Object
             Public Property ExternalRequestForm As Object
             Public Property FacilityAddForm As Object
+            Public Property fmAdvGuestSearch As Object
             Public Property fmAppManager As Object
             Public Property fmContactCategory As Object
             Public Property fmFrontEnd As Object
@@ -699,8 +897,8 @@ Namespace My
             Public ReadOnly Property GetGroupFolioForm As Object
             Public ReadOnly Property GetGroupInfo As Object
             Public ReadOnly Property GetGroupPanel As Object
-            Public ReadOnly Property GetGuestLookupForm As Object
             Public ReadOnly Property GetHostDetailForm As Object
+            Public ReadOnly Property GetHouseKeepingUnitAssignmentForm As Object
             Public ReadOnly Property GetLeaseForm As Object
             Public ReadOnly Property GetModuleForm As Object
             Public ReadOnly Property GetMohelRabbiForm As Object
@@ -720,7 +918,6 @@ Namespace My
             Public ReadOnly Property GetUnitBlockEdit As Object
             Public ReadOnly Property GetUnitChangeReportForm As Object
             Public ReadOnly Property GetUnitsSoldReportForm As Object
-            Public ReadOnly Property GetUnpostedCallsForm As Object
             Public ReadOnly Property GetUploadForm As Object
             Public ReadOnly Property GetViewData As Object
             Public ReadOnly Property GetYearlyRentalReportForm As Object
@@ -729,13 +926,11 @@ Namespace My
             Public Property GroupAssignmentForm As Object
             Public Property GroupCheckInForm As Object
             Public Property GroupEditForm As Object
-            Public Property GroupLockForm As Object
             Public Property GroupReservationForm As Object
             Public Property GuestCountDetails As Object
             Public Property GuestDetail As Object
             Public Property GuestDetailKeyWise As Object
             Public Property GuestDetailState As Object
-            Public Property GuestEntryForm As Object
             Public Property GuestFinancialsForm As Object
             Public Property GuestLookupForm As Object
             Public Property GuestMergeForm As Object
@@ -747,8 +942,6 @@ Namespace My
             Public Property GuestTypeMessageForm As Object
             Public Property GuestVehicleReportForm As Object
             Public Property HotelConfirmation As Object
-            Public Property HouseKeepingPara As Object
-            Public Property IndividualFolio As Object
             Public Property JewishCalendarAdd As Object
             Public Property LedgerSequenceDialog As Object
             Public Property LostFoundList As Object
@@ -763,26 +956,19 @@ Namespace My
             Public Property MonthlySummaryUndoReport As Object
             Public Property MultiCurrencyReportForm As Object
             Public Property NewGuestForm As Object
-            Public Property NotificationForm As Object
             Public Property OtherCodeForm As Object
             Public Property OutTimeForm As Object
             Public Property PaymentGatewayForm As Object
             Public Property PaymentList As Object
             Public Property PenaltyCarForm As Object
-            Public Property PhoneEditForm As Object
             Public Property PrimaryReportForm As Object
-            Public Property Print_Datagrid As Object
             Public Property PrintPreviewForm As Object
             Public Property PrintReportForm As Object
-            Public Property QueryForm As Object
             Public Property RateRuleForm As Object
             Public Property RateRuleListForm As Object
-            Public Property ReasonDialog As Object
-            Public Property ReasonPromptForm As Object
             Public Property ReceiptDialog As Object
             Public Property RefundOnBehalfDialog As Object
-            ' The licence notice of AppSettings.LoadSettings (ChargeEditForm reads the same name as
-            ' the guest's registration card, which is not in the build).
+            ' The licence notice of AppSettings.LoadSettings.
             Public Property RegistrationForm As Object
                 Get
                     Return Me.RegistrationNoticeForm
@@ -800,7 +986,6 @@ Namespace My
             Public Property ReservationListForm As Object
             Public Property RevenueReportForm As Object
             Public Property RoomRateChangeReportForm As Object
-            Public Property SearchForm As Object
             Public Property SecondaryReportForm As Object
             Public Sub SelectNextControlOnActiveChild(ByVal value As Object)
             End Sub
@@ -822,9 +1007,9 @@ Namespace My
             End Sub
             Public Sub SetGroupInfo(ByVal value As Object)
             End Sub
-            Public Sub SetGuestLookupForm(ByVal value As Object)
-            End Sub
             Public Sub SetHostDetailForm(ByVal value As Object)
+            End Sub
+            Public Sub SetHouseKeepingUnitAssignmentForm(ByVal value As Object)
             End Sub
             Public Sub SetMohelRabbiForm(ByVal value As Object)
             End Sub
@@ -851,13 +1036,10 @@ Namespace My
             End Sub
             Public Sub SetUnitsSoldReportForm(ByVal value As Object)
             End Sub
-            Public Sub SetUnpostedCallsForm(ByVal value As Object)
-            End Sub
             Public Sub SetViewData(ByVal value As Object)
             End Sub
             Public Sub SetYearlyRentalReportForm(ByVal value As Object)
             End Sub
-            Public Property SharedGuestForm As Object
             Public Property ShellForm As Object
             ' The booking form that StartBooking has set up, shown modally; value is its owner.
             Public Sub ShowBookingForm(ByVal value As Object)
@@ -885,7 +1067,6 @@ Namespace My
             Public Property TextFilterReportForm As Object
             Public Property TransactionForm As Object
             Public Property TransferForm As Object
-            Public Property TurnDownScheduleForm As Object
             Public Property UnitHistoryForm As Object
             Public Property UnpostedBookingForm As Object
             Public Property UserAccessForm As Object
@@ -898,7 +1079,6 @@ Namespace My
             ' Forms that are out of the build for now (the project's Compile Remove list): until they
             ' come in, there is no instance of them to hand out.
             Public Property CheckInForm As Object
-            Public Property fmAdvGuestSearch As Object
             Public Property fmGuestLedger As GuestLedgerForm
                 Get
                     Return Me.GuestLedgerForm
@@ -917,7 +1097,6 @@ Namespace My
             Public Function GetGuestDocumentForm() As GuestDocumentForm
                 Return Me.GuestDocumentForm
             End Function
-            Public ReadOnly Property GetHouseKeepingUnitAssignmentForm As Object
             Public Function GetOtherChargesForm() As OtherChargesForm
                 Return Me.OtherChargesForm
             End Function
@@ -942,8 +1121,6 @@ Namespace My
             End Sub
             Public Sub SetGuestDocumentForm(ByVal value As GuestDocumentForm)
                 Me.GuestDocumentForm = value
-            End Sub
-            Public Sub SetHouseKeepingUnitAssignmentForm(ByVal value As Object)
             End Sub
             Public Sub SetMainForm(ByVal value As Object)
                 Me.TapeChartForm = CType(value, TapeChartForm)
