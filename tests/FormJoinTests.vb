@@ -1,0 +1,63 @@
+Imports Reports
+
+''' <summary>
+''' 008's jobs whose form the code names under another name: each starts from the handler of the
+''' button or link the user presses and reaches its form. No database is reachable here, so a timer
+''' answers the error paths' message boxes and notes every other form that comes up.
+''' </summary>
+Public Class FormJoinTests
+
+    ' Runs body while a timer answers every form that comes up (posted, not inside the tick, which
+    ' a modal form would block under Mono) and notes its type name.
+    Private Shared Function Seen(body As Action) As List(Of String)
+        Dim found As New List(Of String)
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If open.Visible Then
+                        found.Add(open.GetType().Name)
+                        Dim other As Form = open
+                        other.BeginInvoke(Sub() If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            body()
+        Finally
+            timer.Stop()
+        End Try
+        Return found
+    End Function
+
+    ' Presses a button of form: the handler that its Click runs.
+    Private Shared Sub Press(form As Form, handler As String, button As Object)
+        form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {button, EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub RoomMoveFromTheBookingOpensTheUnitChangeForm()
+        Dim booking As New ReservationForm
+        booking.SetInt4(2)
+        Dim found = Seen(Sub() Press(booking, "ChangeRoom", booking.btnChangeUnit))
+        Assert.Contains("UnitChangeForm", found)
+    End Sub
+
+    ' A link or button of a form, its handler, and the form it opens.
+    <Theory>
+    <InlineData("ReservationForm", "lnkHKFreq", "OnSubmitBooking", "HouseKeepingTaskDialog")>
+    <InlineData("ReservationForm", "btnAddShared", "SaveNewReservation", "GuestDetailsForm3")>
+    <InlineData("GuestListForm2", "btnAdd", "btnAdd_Click", "GuestDetailsForm3")>
+    <InlineData("AddressEditForm2", "btnAddEmail", "btnAddEmail_Click", "EmailEditDialog")>
+    <InlineData("OtherChargesForm", "lblUnpostedcall", "lblUnpostedcall_LinkClicked", "PostingDialog")>
+    <InlineData("PaymentEntryForm3", "btnSearch", "SavePayment2", "StayHistorySearchForm")>
+    <InlineData("ContactSearchForm", "tsPreviewContactInfo", "tsPreviewContactInfo_Click", "ReportViewerForm2")>
+    Public Sub TheButtonOpensItsForm(formName As String, button As String, handler As String, opened As String)
+        Dim form As Form = CType(Activator.CreateInstance(GetType(ReservationForm).Assembly.GetType("Reports." & formName)), Form)
+        Dim control As Object = form.GetType().GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form)
+        Dim found = Seen(Sub() Press(form, handler, control))
+        Assert.Contains(opened, found)
+    End Sub
+
+End Class
