@@ -53,6 +53,7 @@ Public Class FormJoinTests
     <InlineData("OtherChargesForm", "lblUnpostedcall", "lblUnpostedcall_LinkClicked", "PostingDialog")>
     <InlineData("PaymentEntryForm3", "btnSearch", "SavePayment2", "StayHistorySearchForm")>
     <InlineData("ContactSearchForm", "tsPreviewContactInfo", "tsPreviewContactInfo_Click", "ReportViewerForm2")>
+    <InlineData("BusinessSourceListForm", "btnBusinessSourcePrintList", "daccount_Click", "GridReportForm3")>
     Public Sub TheButtonOpensItsForm(formName As String, button As String, handler As String, opened As String)
         Dim form As Form = CType(Activator.CreateInstance(GetType(ReservationForm).Assembly.GetType("Reports." & formName)), Form)
         Dim control As Object = form.GetType().GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form)
