@@ -1132,8 +1132,8 @@ Namespace My
             Public Property VehicleForm As Object
             Public Property VehicleListDialog As Object
 
-            ' Forms that are out of the build for now (the project's Compile Remove list): until they
-            ' come in, there is no instance of them to hand out.
+            ' Forms that were out of the build once: those typed here came in; those still As Object
+            ' have no class (the README lists them), and DailySheetForm stays on the Compile Remove list.
             Public Property CheckInForm As Object
             Public Property fmGuestLedger As GuestLedgerForm
                 Get
