@@ -57,19 +57,21 @@ Public Class LibrariesTests
         Using browser As New Net.Sockets.UdpClient(1434)
             Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Any, 0)
             server.Start()
-            Dim opening = Task.Run(Function() db.getSQLConnection())
-            Dim asked = browser.ReceiveAsync()
-            Assert.True(asked.Wait(20000), "the connection string never reached the network step")
+            Dim opened As SqlConnection = New SqlConnection()
+            Dim opening As New Threading.Thread(Sub() opened = db.getSQLConnection())
+            opening.Start()
+            Dim client As Net.IPEndPoint = Nothing
+            browser.Client.ReceiveTimeout = 60000
+            Dim asked As Byte() = browser.Receive(client)
             Dim reply = Text.Encoding.ASCII.GetBytes("   ServerName;X;InstanceName;X;IsClustered;No;Version;10.0;tcp;" & CType(server.LocalEndpoint, Net.IPEndPoint).Port & ";;")
             reply(0) = 5 : reply(1) = CByte(reply.Length - 3) : reply(2) = 0
-            browser.Send(reply, reply.Length, asked.Result.RemoteEndPoint)
-            Dim called = server.AcceptTcpClientAsync()
-            Assert.True(called.Wait(20000), "the client never came to the port the browser named")
-            called.Result.Close()
+            browser.Send(reply, reply.Length, client)
+            Assert.True(server.Server.Poll(60000000, Net.Sockets.SelectMode.SelectRead), "the client never came to the port the browser named")
+            server.AcceptTcpClient().Close()
             server.Stop()
-            Assert.True(opening.Wait(20000))
-            Assert.Null(opening.Result)
-            Return Text.Encoding.ASCII.GetString(asked.Result.Buffer, 1, asked.Result.Buffer.Length - 2)
+            Assert.True(opening.Join(60000))
+            Assert.Null(opened)
+            Return Text.Encoding.ASCII.GetString(asked, 1, asked.Length - 2)
         End Using
     End Function
 

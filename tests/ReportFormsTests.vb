@@ -9,6 +9,15 @@ Imports Reports
 ''' what was typed.
 ''' </summary>
 Public Class ReportFormsTests
+    Implements IDisposable
+
+    ' The working days that SetWorkingDays sets, given back after each test for the other classes.
+    Private ReadOnly mSaved As Object() = {AppState.LastClosedDate, AppState.ReferenceDate, AppState.dateFormat, AppState.LicenseKey}
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AppState.LastClosedDate = CDate(mSaved(0)) : AppState.ReferenceDate = CDate(mSaved(1))
+        AppState.dateFormat = CStr(mSaved(2)) : AppState.LicenseKey = CStr(mSaved(3))
+    End Sub
 
     ' Runs show, closing every form but keep from a timer (the message boxes of the error paths)
     ' and then, once keep has been seen on its own, keep itself; returns what look saw.
