@@ -15,8 +15,8 @@ Public Class FormJoinTests
         AddHandler timer.Tick,
             Sub()
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    found.Add(open.GetType().Name)
                     If open.Visible Then
+                        found.Add(open.GetType().Name)
                         Dim other As Form = open
                         other.BeginInvoke(Sub() If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
                     End If
