@@ -54,7 +54,7 @@ Partial Module AppState
                     MessageBox.Show(Hosting.MyServices.Forms.GetMainForm(), """[AppName]"" is either being used by another computer or due to an unexpected shutdown, an unknown error occured. Consult Contoso Technical Help Desk to resolve this issue.".Replace("[AppName]", AppTitle), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End
                 End If
-                Hosting.MyServices.Forms.GetMainForm().mnuExit_Click(New Object(), New EventArgs())
+                Hosting.MyServices.Forms.GetMainForm().CloseButtonClick(New Object(), New EventArgs())
 
                 Hosting.MyServices.Forms.GetMainForm().Close()
                 Exit Function

@@ -193,10 +193,10 @@ Partial Public Class AvailabilityUpdater
 
                     dcDirectiveElements(153) = CStr(dtSheets.Rows(i).Item(Resources2.StringTable.GetString2(29312)))
 
-                    Hosting.MyServices.Forms.MainForm.SetMode(0)
-                    Hosting.MyServices.Forms.MainForm.LoadRecord(nWorkID)
-                    Hosting.MyServices.Forms.MainForm.DirectiveValues = dcDirectiveElements
-                    Hosting.MyServices.Forms.MainForm.RefreshView()
+                    CType(Hosting.MyServices.Forms.MainForm, Object).SetMode(0)
+                    CType(Hosting.MyServices.Forms.MainForm, Object).LoadRecord(nWorkID)
+                    Hosting.MyServices.Forms.MainForm.SetLabelMap(dcDirectiveElements)
+                    Hosting.MyServices.Forms.MainForm.RefreshFloorView()
                     bSuccess = loader.SaveCheckIn(dcDirectiveElements, RecNum, 3)
 
                 End If

@@ -874,7 +874,7 @@ Public Class BookingSelectForm
             ' Rebinding clears every unit picked in the unbound column, so a second OK needs fresh
             ' choices.
             LoadList()
-            My.Forms.GetMainForm.tma()
+            My.Forms.GetMainForm.RefreshFloorView()
         Catch Ex As Exception
             AppState.HandleError(mFormName & StringTable.GetString2(117188), Ex.Message, "")
         Finally
@@ -917,10 +917,10 @@ Public Class BookingSelectForm
             ' gives 1042. Text that is still not numeric raises and ends in the Catch.
             lpReservationID = Mid(dgList.SelectedRows(0).Cells(StringTable.GetString2(117192)).Value.ToString, 3)
             lpGuestID = dgList.SelectedRows(0).Cells(StringTable.GetString2(117196)).Value
-            My.Forms.GetMainForm.tlm(lpReservationID)
-            My.Forms.GetMainForm.tli(-1)
-            My.Forms.GetMainForm.tlq(-1)
-            My.Forms.GetMainForm.tlo(mRoomID)
+            My.Forms.GetMainForm.SetColumnCount(lpReservationID)
+            My.Forms.GetMainForm.SetPageSize(-1)
+            My.Forms.GetMainForm.SetTimeoutSeconds(-1)
+            My.Forms.GetMainForm.SetMaxRetries(mRoomID)
             CallByName(sender, StringTable.GetString2(117200), CallType.Set, -1)
 
 
@@ -934,13 +934,13 @@ Public Class BookingSelectForm
                 End If
 
                 If lpLine > 0 Then
-                    My.Forms.GetMainForm.tlu(True)
+                    My.Forms.GetMainForm.SetIsDirty(True)
                 Else
-                    My.Forms.GetMainForm.tlu(False)
+                    My.Forms.GetMainForm.SetIsDirty(False)
                 End If
             End If
 
-            My.Forms.GetMainForm.tmi(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
             ' Reloaded after the main form calls, then the old row index is selected again. After
             ' the reload, that index is the same booking only if the name ordering still puts it

@@ -388,7 +388,7 @@ Partial Public Class CheckInInfoLoader
                     End If
                     hs = Nothing
                 ElseIf by = 10 Then
-                    If My.Forms.MainForm.UsesInventory() Then
+                    If My.Forms.MainForm.UsesInventory Then
                         Dim inventoryService As New CrsRequestService
                         Dim lastDate As Date
                         If DateFormatting.FormatDate(junkDate, False, True, True) > DateFormatting.FormatDate(CDate(e(98)), False, True, True) Then

@@ -470,7 +470,7 @@ Partial Public Class CheckInInfoLoader
                         ' on 3 March and item 98 on 7 March request 3 to 6 March.
                         objRequestService.RequestInventory(CDate(dicCheckInInfo.Item(96)), DateAdd(DateInterval.Day, -1, CDate(dicCheckInInfo.Item(98))), CInt(dicCheckInInfo.Item(153)), "")
                         objRequestService = Nothing
-                    ElseIf intCheckInType = 7 AndAlso (My.Forms.MainForm.IsRequestModeActive() Or AppState.ActiveRequestCount = 2) Then
+                    ElseIf intCheckInType = 7 AndAlso (My.Forms.MainForm.IsRequestModeActive Or AppState.ActiveRequestCount = 2) Then
                         With New CrsRequestService
                             ' When the check-in belongs to the same request as the existing
                             ' record, one merged range is requested, from the earlier start to the

@@ -84,7 +84,7 @@ Public Class CheckoutService
                     ' An Upgrade result also closes all open child forms before the upgrade screen
                     ' is shown.
                     If result.ErrorCode = ZALDETIAPaymentGateway.ASIPG.Results.Upgrade Then
-                        My.Forms.MainForm.CloseAllChildren()
+                        My.Forms.MainForm.CloseAllForms()
                         My.Forms.ShowUpgrade()
                     End If
                     Return False

@@ -435,7 +435,7 @@ Partial Public Class SettingsForm
                     ' selection changed.
                     If (Not cboPalette.Tag = cboPalette.Text) Then
                         AppState.SetPaletteMode(AppState.ContactPriority)
-                        Hosting.MyServices.Forms.GetMainForm().ResetPalette()
+                        Hosting.MyServices.Forms.GetMainForm().ApplyGridColors()
                     End If
                 End If
                 ' HasChanges is set even when InsertRecord fails.
@@ -710,7 +710,7 @@ Partial Public Class SettingsForm
             ' before storing.
             AppState.SetPaletteMode(cboPalette.SelectedIndex)
 
-            Hosting.MyServices.Forms.GetMainForm().ResetPalette()
+            Hosting.MyServices.Forms.GetMainForm().ApplyGridColors()
         Catch ex As Exception
             AppState.HandleError(ConfigValue & StringTable.GetString2(202124), ex.Message, "")
         End Try

@@ -298,7 +298,7 @@ Partial Public Class GroupBookingForm
         Try
 
             If AppState.ConfigValue102 = 3 Then
-                Hosting.MyServices.MainFormProvider.GetMainForm().MainNavButtonLoadInitialization()
+                Hosting.MyServices.MainFormProvider.GetMainForm().ApplyPendingUpdates()
             End If
 
             ' Drops the form's reference to the RateImporter created at load.

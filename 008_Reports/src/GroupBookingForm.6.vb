@@ -635,7 +635,7 @@ Partial Public Class GroupBookingForm
                 ' still runs the Finally block.
                 ims.SubmitRequest(_reportTemplate)
 
-                My.Forms.MainForm.RefreshView()
+                My.Forms.MainForm.RefreshFloorView()
 
                 Exit Sub
 

@@ -83,7 +83,7 @@ Partial Public Class GroupBookingForm
     End Sub
 
     Private Sub RefreshGroupView(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGroupAdd.Click
-        AppHost.MyServices.ApplicationHost.GetMainForm().AddGroupClick(sender, e)
+        AppHost.MyServices.ApplicationHost.GetMainForm().ApplyCatalogChanges(sender, e)
 
         ' The reload passes the stored group id, so the view returns to the same group after the
         ' add.

@@ -147,7 +147,7 @@ Partial Public Class GuestFolioForm
                 ' The group path takes its range from the detail id and skips the resolved-id
                 ' check done for reservations.
                 SalesHelpers.LoadRangeBounds(_groupId, startValue, endValue, extraValue)
-                My.Forms.GetMainForm.SetDateMode(7)
+                My.Forms.GetMainForm.SetRowCount(7)
                 ' This count is only raised on the group path and is always reset to 0 in the
                 ' Finally block.
                 AppState.ActiveRequestCount = 3
@@ -160,15 +160,15 @@ Partial Public Class GuestFolioForm
                 AppState.LastBusinessDate = CDate(dgMainGuest.SelectedRows(0).Cells(5).Value).Date
                 AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
 
-                My.Forms.GetMainForm.RangeStart = startValue
-                My.Forms.GetMainForm.SetDetailId(_groupId)
-                My.Forms.GetMainForm.SetRangeExtra(extraValue)
-                My.Forms.GetMainForm.SetRangeEnd(endValue)
+                My.Forms.GetMainForm.ActiveDay = startValue
+                My.Forms.GetMainForm.SetPageSize(_groupId)
+                My.Forms.GetMainForm.SetColumnCount(extraValue)
+                My.Forms.GetMainForm.SetTimeoutSeconds(endValue)
                 ' The sender must expose the property named by this string, because CallByName
                 ' sets it before the sender is forwarded to the dialog. A missing property throws
                 ' into the Catch below.
                 CallByName(e, Resources2.StringTable.GetString2(108132), CallType.Let, startValue)
-                My.Forms.GetMainForm.OpenChargeRateDialog(e, as_)
+                My.Forms.GetMainForm.ApplyFloorSelection(e, as_)
             End If
 
         Catch ex As Exception

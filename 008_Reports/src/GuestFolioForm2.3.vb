@@ -90,9 +90,9 @@ Partial Public Class GuestFolioForm2
             End If
             'build 4163
             If AppState.ConfigValue102 = 3 Then
-                My.Forms.GetMainForm.RefreshReservationTotals()
+                My.Forms.GetMainForm.ApplyPendingUpdates()
             Else
-                My.Forms.GetMainForm.RefreshRegistrationTotals()
+                My.Forms.GetMainForm.RefreshFloorView()
             End If
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ".frmGroup_FormClosed()", ex.ToString, "")

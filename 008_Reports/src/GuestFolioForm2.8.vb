@@ -72,8 +72,8 @@ Partial Public Class GuestFolioForm2
 
             ' Both ids reach the main form before the early exit, so the main form always gets
             ' them, even for a member row.
-            My.Forms.MainForm.SetGuestsBookingId(nGuestsBookingID)
-            My.Forms.MainForm.SetRegistrationId(nRegistrationID)
+            My.Forms.MainForm.SetColumnCount(nGuestsBookingID)
+            My.Forms.MainForm.SetPageSize(nRegistrationID)
             ' A positive member id, which only the check-in/out branch reads, ends the method
             ' here. The room booking id and the active window are left as they are.
             If nMemberID > 0 Then
@@ -84,10 +84,10 @@ Partial Public Class GuestFolioForm2
             ' window 7. If not, it gets the confirmation id. That id stays 0 outside booking mode,
             ' because Nothing for an Integer is 0.
             If nRegistrationID > 0 Then
-                My.Forms.MainForm.RoomBookingId = prRoomBookingID
-                My.Forms.MainForm.SetActiveWindow(7)
+                My.Forms.MainForm.ActiveDay = prRoomBookingID
+                My.Forms.MainForm.SetRowCount(7)
             Else
-                My.Forms.MainForm.SetConfirmationId(nConfirmationID)
+                My.Forms.MainForm.SetMaxRetries(nConfirmationID)
             End If
 
         Catch ex2 As Exception
@@ -344,7 +344,7 @@ Partial Public Class GuestFolioForm2
             End If
             ' CurrentInDate is set before the main form loads the member.
             AppState.CurrentInDate = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
-            My.Forms.MainForm.LoadSelectedMember(sender, e)
+            My.Forms.MainForm.ApplyFloorSelection(sender, e)
 
             RefreshGroupMembers()
 

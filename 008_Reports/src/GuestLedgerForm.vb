@@ -282,15 +282,15 @@ Public Class GuestLedgerForm
                     ActiveRequestCount = 7
             End Select
 
-            intRoomNo = CInt(Val(My.Forms.GetMainForm.GetRoomNo(intRoomId, 1)))
-            My.Forms.GetMainForm.SetReservationId(intReservationId)
-            My.Forms.GetMainForm.SetBookingId(intBookingId)
-            My.Forms.GetMainForm.SetBuildingId(intBuildingId)
-            My.Forms.GetMainForm.SetDuration(intDaysDiff)
-            My.Forms.GetMainForm.SetReservationType(intRsvType)
+            intRoomNo = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRoomId, 1)))
+            My.Forms.GetMainForm.SetPageSize(intReservationId)
+            My.Forms.GetMainForm.SetColumnCount(intBookingId)
+            My.Forms.GetMainForm.SetTimeoutSeconds(intBuildingId)
+            My.Forms.GetMainForm.SetMaxRetries(intDaysDiff)
+            My.Forms.GetMainForm.SetRowCount(intRsvType)
             ' The room id reaches ShowGuestDetails on the sender's Tag.
             sender.Tag = intRoomId
-            My.Forms.GetMainForm.ShowGuestDetails(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
             ' Reloads every grid and then reselects by the old row index, not by id. If the reload
             ' changed the row order, a different row ends up selected.
@@ -338,12 +338,12 @@ Public Class GuestLedgerForm
             intReservationId = dgBooking.Item(0, intRow).Value
             intDaysDiff = CInt(Val(DatabaseModule.QueryString("00:" & dgBooking.Item(0, intRow).Value & "")))
 
-            My.Forms.GetMainForm.SetBookingId(intReservationId)
-            My.Forms.GetMainForm.SetReservationId(-1)
-            My.Forms.GetMainForm.SetBuildingId(-1)
-            My.Forms.GetMainForm.SetDuration(intDaysDiff)
+            My.Forms.GetMainForm.SetColumnCount(intReservationId)
+            My.Forms.GetMainForm.SetPageSize(-1)
+            My.Forms.GetMainForm.SetTimeoutSeconds(-1)
+            My.Forms.GetMainForm.SetMaxRetries(intDaysDiff)
             sender.Tag = -1
-            My.Forms.GetMainForm.ShowGuestDetails(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
             SalesHelpers.ApplyGridLayout(dgBooking, gintBooking, CInt(cboBuildingName.SelectedValue), Me.Name)
             SalesHelpers.ApplyGridLayout(dgRes, gintRes, CInt(cboBuildingName.SelectedValue), Me.Name)
@@ -379,14 +379,14 @@ Public Class GuestLedgerForm
             If intGuestId > 0 Then
                 SalesHelpers.LoadRangeValues(intGuestId, intRoomId, intBuildingId, intReservationId, intBookingId)
 
-                intRoomNo = CInt(Val(My.Forms.GetMainForm.GetRoomNo(intRoomId, 1)))
+                intRoomNo = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRoomId, 1)))
 
-                My.Forms.GetMainForm.CurrentRoomId = intRoomId
-                My.Forms.GetMainForm.SetReservationId(intReservationId)
-                My.Forms.GetMainForm.SetBookingId(intBookingId)
-                My.Forms.GetMainForm.SetBuildingId(intBuildingId)
+                My.Forms.GetMainForm.ActiveDay = intRoomId
+                My.Forms.GetMainForm.SetPageSize(intReservationId)
+                My.Forms.GetMainForm.SetColumnCount(intBookingId)
+                My.Forms.GetMainForm.SetTimeoutSeconds(intBuildingId)
                 sender.Tag = intRoomId
-                My.Forms.GetMainForm.ShowGuestDetails(sender, e)
+                My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
                 SalesHelpers.ApplyGridLayout(dgInHouse, gintInHouseGuest, CInt(cboBuildingName.SelectedValue), Me.Name)
                 SalesHelpers.ApplyGridLayout(dgToChkOut, gintToChkOut, CInt(cboBuildingName.SelectedValue), Me.Name)
@@ -429,12 +429,12 @@ Public Class GuestLedgerForm
             If intGuestId > 0 Then
                 SalesHelpers.LoadRangeValues(intGuestId, intRoomId, intBuildingId, intReservationId, intBookingId)
 
-                intRoomNo = CInt(Val(My.Forms.GetMainForm.GetRoomNo(intRoomId, 1)))
+                intRoomNo = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRoomId, 1)))
 
-                My.Forms.GetMainForm.CurrentRoomId = intRoomId
-                My.Forms.GetMainForm.SetReservationId(intReservationId)
-                My.Forms.GetMainForm.SetBookingId(intBookingId)
-                My.Forms.GetMainForm.SetBuildingId(intBuildingId)
+                My.Forms.GetMainForm.ActiveDay = intRoomId
+                My.Forms.GetMainForm.SetPageSize(intReservationId)
+                My.Forms.GetMainForm.SetColumnCount(intBookingId)
+                My.Forms.GetMainForm.SetTimeoutSeconds(intBuildingId)
 
                 ' Compares the room's guest, looked up by room and building, with the guest in the
                 ' clicked row.
@@ -456,7 +456,7 @@ Public Class GuestLedgerForm
                 End If
 
                 sender.Tag = intRoomId
-                My.Forms.GetMainForm.ShowGuestDetails(sender, e)
+                My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
                 SalesHelpers.ApplyGridLayout(dgCheckedOut, gintCheckedOut, CInt(cboBuildingName.SelectedValue), Me.Name)
 

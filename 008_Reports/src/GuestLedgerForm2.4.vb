@@ -457,7 +457,7 @@ Partial Public Class GuestLedgerForm2
                 ' When no day succeeded, only the main window's statistics are refreshed. Nothing
                 ' is printed or e-mailed.
                 System.Windows.Forms.Application.DoEvents()
-                My.Forms.GetMainForm().UpdateStatistics()
+                My.Forms.GetMainForm().LoadFloorStatusCounts()
                 System.Windows.Forms.Application.DoEvents()
             End If
 
@@ -516,7 +516,7 @@ Partial Public Class GuestLedgerForm2
             End With
             My.Forms.GetMainForm().dtpFlashRateToDate.MaxDate = AppState.LastBackupDate
             ' The handler is called directly so the end date is validated against the new limits.
-            My.Forms.GetMainForm().dtpFlashRateToDate_Validating(sender, e)
+            My.Forms.GetMainForm().FlashRateFromDateChanged(sender, e)
 
             If My.Forms.GetMainForm().tbpMicroUnitRate.Visible Then
                 My.Forms.GetMainForm().dtpMicroFromDate.Value = AppState.ReferenceDate
@@ -524,12 +524,12 @@ Partial Public Class GuestLedgerForm2
                 ' that is 30 days earlier.
                 My.Forms.GetMainForm().dtpMicroFromDate.MaxDate = AppState.LastBackupDate.AddDays(AppState.VisibleColumns * -1)
                 My.Forms.GetMainForm().dtpMicroToDate.MaxDate = AppState.LastBackupDate
-                My.Forms.GetMainForm().dtpMicroToDate_Validating(sender, e)
+                My.Forms.GetMainForm().MicroFromDateChanged(sender, e)
             End If
             My.Forms.GetMainForm().dtpStay.MaxDate = AppState.LastBackupDate
             My.Forms.GetMainForm().dtpStay.Value = AppState.ReferenceDate
 
-            My.Forms.GetMainForm().UpdateSystemDateControls()
+            My.Forms.GetMainForm().RefreshFloorView()
 
             Application.DoEvents()
             ' Closing the form does not stop this method. The CRS requests and file cleanup below
@@ -576,7 +576,7 @@ Partial Public Class GuestLedgerForm2
                 Next
             End If
 
-            My.Forms.GetMainForm().ResetMaxGainView()
+            My.Forms.GetMainForm().RefreshFloorView()
             ' Leaving here still passes through the Finally block.
             Exit Sub
 

@@ -213,7 +213,7 @@ Public Class GuestPaymentForm
     Private Sub frm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Lets the main form refresh its list of open forms before this one goes. cls_reports is
         ' released with the form.
-        My.Forms.MainForm.RefreshOpenForms()
+        My.Forms.MainForm.RefreshFloorView()
         cls_reports = Nothing
     End Sub
 

@@ -244,9 +244,9 @@ Public Class HousekeepingForm
             ' Values 1 and 2 refresh the unit status view, 3 refreshes housekeeping, and any other
             ' value refreshes nothing. This runs on every close, including cancel.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                Hosting.MyServices.Forms.GetMainForm().RefreshUnitStatus()
+                Hosting.MyServices.Forms.GetMainForm().RefreshFloorView()
             ElseIf AppState.ConfigValue102 = 3 Then
-                Hosting.MyServices.Forms.GetMainForm().RefreshHousekeeping()
+                Hosting.MyServices.Forms.GetMainForm().ApplyPendingUpdates()
             End If
             ' The loader created in Load is released when the form closes.
             If Not statusLoader Is Nothing Then
@@ -607,7 +607,7 @@ Public Class HousekeepingForm
         ' On False the form stays open with the grids as edited.
         If SaveChanges() = True Then
             ' FormClosed then runs its own refresh as well, chosen by ConfigValue102.
-            Hosting.MyServices.Forms.GetMainForm().RefreshUnitBoard()
+            Hosting.MyServices.Forms.GetMainForm().RefreshFloorView()
             Me.Close()
         End If
     End Sub

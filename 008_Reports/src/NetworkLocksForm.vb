@@ -133,7 +133,7 @@ Public Class NetworkLocksForm
             Next
 
             ' The main window's client list is refreshed before this form closes.
-            Hosting.MyServices.MainFormProvider.GetMainForm().ReloadformClients()
+            Hosting.MyServices.MainFormProvider.GetMainForm().RefreshFloorView()
 
             Me.Close()
 

@@ -417,11 +417,11 @@ Public Class ReceiptListForm
             ' Values 1 and 2 refresh the main view and 3 refreshes the secondary view. Other
             ' values refresh nothing.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.GetMainForm().RefreshMainView()
+                My.Forms.GetMainForm().RefreshFloorView()
                 System.Windows.Forms.Application.DoEvents()
 
             ElseIf AppState.ConfigValue102 = 3 Then
-                My.Forms.GetMainForm().RefreshSecondaryView()
+                My.Forms.GetMainForm().ApplyPendingUpdates()
                 System.Windows.Forms.Application.DoEvents()
 
             End If

@@ -78,12 +78,12 @@ Public Class ReportPromptForm
                     oReport.SetIsLocked(False)
                     oReport = Nothing
                 End If
-                Hosting.MyServices.Forms.GetMainForm().RunDayClose(mdStartDate)
+                Hosting.MyServices.Forms.GetMainForm().TryPostInventoryDate(mdStartDate)
                 ' For a start date D this processes D-1 through D, with D-1 as the third argument.
                 dpd.ProcessDateRange(mdStartDate.AddDays(-1), mdStartDate, mdStartDate.AddDays(-1))
                 dpd.LogUserAction(mdStartDate)
             Else
-                Hosting.MyServices.Forms.GetMainForm().SkipDayClose(mdStartDate)
+                Hosting.MyServices.Forms.GetMainForm().TryRefreshInventoryDate(mdStartDate)
                 ' When the closing is skipped, only day D itself is processed.
                 dpd.ProcessDateRange(mdStartDate, mdStartDate, mdStartDate)
             End If

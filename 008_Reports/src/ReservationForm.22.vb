@@ -368,7 +368,7 @@ Partial Public Class ReservationForm
             _emailSender = Nothing
             _dataAccess = Nothing
 
-            My.Forms.MainForm.IsReservationOpen = False
+            My.Forms.MainForm.IsLoaded = False
             If Not _isChecked Then
                 My.Forms.MainForm.IsCheckInOpen = False
             End If
@@ -426,10 +426,10 @@ Partial Public Class ReservationForm
             ' ConfigValue102 chooses which main-form list is refreshed. Other values refresh
             ' neither.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.MainForm.RefreshReservationList()
+                My.Forms.MainForm.RefreshFloorView()
                 System.Windows.Forms.Application.DoEvents()
             ElseIf AppState.ConfigValue102 = 3 Then
-                My.Forms.MainForm.RefreshCheckInList()
+                My.Forms.MainForm.ApplyPendingUpdates()
                 System.Windows.Forms.Application.DoEvents()
             End If
 
@@ -560,7 +560,7 @@ Partial Public Class ReservationForm
             _isLateCheckOut = False
 
             If _isNoRoomCharge Then
-                My.Forms.MainForm.EnableRoomCharges(False)
+                My.Forms.MainForm.SetIsDirty(False)
             End If
 
             ApplyRemarkColours()

@@ -272,7 +272,7 @@ Partial Public Class ReservationForm
             ' date. Result 4 or 5 asks the user, and No aborts.
             If AppState.IsCodeChanged And DateFormatting.FormatDate(CStr(dtpInDate.Value), False, True, True) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
 
-                isValid = Hosting.MyServices.Forms.GetMainForm().CheckifCardCreditDay(ChargeCodeA, 2)
+                isValid = Hosting.MyServices.Forms.GetMainForm().QueryReportValue(ChargeCodeA, 2)
 
                 If isValid = 4 Or isValid = 5 Then
                     Message = MessageCatalog.Translate(1978, " The secure credit card on file is due for deletion as old card has been used for purchases. Kindly collect new credit card details from the claim")
@@ -439,7 +439,7 @@ Partial Public Class ReservationForm
 
             ' Close does not end this handler, so the usage submission below still runs after the
             ' form has closed.
-            Hosting.MyServices.Forms.GetMainForm().RefreshReservations(sender, e)
+            Hosting.MyServices.Forms.GetMainForm().RefreshByViewMode(sender, e)
             Me.Close()
 
             If AppState.IsUsageTracking And RatesApplied And ExchangeRate > 0 Then

@@ -172,23 +172,23 @@ Partial Public Class ReservationForm
                         If AppState.ActiveRequestCount = 0 Then
                             If ChargeCodeB > 0 Then
                                 If AppState.BusinessDateText <= DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                                    _bookingStatus = CInt(Val(My.Forms.GetMainForm.GetStatusTextByRate(ChargeCodeB, 2)))
+                                    _bookingStatus = CInt(Val(My.Forms.GetMainForm.QueryReportTotal(ChargeCodeB, 2)))
                                 End If
                             ElseIf AppState.BusinessDateText <= DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                                _bookingStatus = My.Forms.GetMainForm.GetStatusByRate(ChargeCodeA, 2)
+                                _bookingStatus = My.Forms.GetMainForm.QueryReportValue(ChargeCodeA, 2)
                             End If
                         End If
                     ElseIf _bookingStatus = 0 Then
                         If ChargeCodeB > 0 Then
-                            _bookingStatus = CInt(Val(My.Forms.GetMainForm.GetStatusTextByRate(ChargeCodeB, 2)))
+                            _bookingStatus = CInt(Val(My.Forms.GetMainForm.QueryReportTotal(ChargeCodeB, 2)))
                         Else
-                            _bookingStatus = My.Forms.GetMainForm.GetStatusByRate(ChargeCodeA, 2)
+                            _bookingStatus = My.Forms.GetMainForm.QueryReportValue(ChargeCodeA, 2)
                         End If
                     ElseIf AppState.BusinessDateText <= DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) And _primaryRateId <= -1 And _reservationId <= -1 And _tertiaryRateId <= -1 Then
                         If ChargeCodeB > 0 Then
-                            _bookingStatus = CInt(Val(My.Forms.GetMainForm.GetStatusTextByRate(ChargeCodeB, 2)))
+                            _bookingStatus = CInt(Val(My.Forms.GetMainForm.QueryReportTotal(ChargeCodeB, 2)))
                         Else
-                            _bookingStatus = My.Forms.GetMainForm.GetStatusByRate(ChargeCodeA, 2)
+                            _bookingStatus = My.Forms.GetMainForm.QueryReportValue(ChargeCodeA, 2)
                         End If
                     End If
                 End If

@@ -58,18 +58,18 @@ Public Class ReservationSearchForm
         ' ConfigValue102 values 3 and 4 reset the main form's reservation view; every other value
         ' resets the room view.
         If AppState.ConfigValue102 = 3 Or AppState.ConfigValue102 = 4 Then
-            My.Forms.GetMainForm.ResetReservation()
+            My.Forms.GetMainForm.ApplyPendingUpdates()
         Else
-            My.Forms.GetMainForm.ResetRoom()
+            My.Forms.GetMainForm.RefreshFloorView()
         End If
         ' Closing the form hands the main form back a neutral state: request code 0, unit filter
         ' 1, and -1 for the booking, reservation, unit and folio ids.
         AppState.ActiveRequestCount = 0
-        My.Forms.GetMainForm.SetStatusUnitFilter(1)
-        My.Forms.GetMainForm.SetStatusBookingID(-1)
-        My.Forms.GetMainForm.SetStatusReservationID(-1)
-        My.Forms.GetMainForm.SetStatusUnitID(-1)
-        My.Forms.GetMainForm.StatusFolioID = -1
+        My.Forms.GetMainForm.SetRowCount(1)
+        My.Forms.GetMainForm.SetColumnCount(-1)
+        My.Forms.GetMainForm.SetPageSize(-1)
+        My.Forms.GetMainForm.SetTimeoutSeconds(-1)
+        My.Forms.GetMainForm.SetMaxRetries(-1)
 
     End Sub
     Private Sub ReservationManager_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -690,13 +690,13 @@ Public Class ReservationSearchForm
             If AppState.ActiveRequestCount = 4 Then
 
                 If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetString2(136768) & intResID & ResourceStrings.StringTable.GetString2(136772)) Then
-                    My.Forms.GetMainForm.Reservation(sender, e)
+                    My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
                 Else
                     zaldetiaMsgBox.Show("There is no reservation exist for the selected registration." & vbCrLf & "Please Select the reservation which you want to delete.", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             Else
                 If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetString2(136780) & intBookID & ResourceStrings.StringTable.GetString2(136784)) Then
-                    My.Forms.GetMainForm.Reservation(sender, e)
+                    My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
                 Else
                     zaldetiaMsgBox.Show(MessageCatalog.GetText(396, "There is no booking exist for the selected registration."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
@@ -755,7 +755,7 @@ Public Class ReservationSearchForm
             End If
 
             ' The request code, status ids and sender property are all set before this call.
-            My.Forms.GetMainForm.Reservation(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
             FillReservationGrid()
             ' The row is reselected by position, not by id, after the refill.
@@ -792,9 +792,9 @@ Public Class ReservationSearchForm
                 End If
 
                 If dgReservation.SelectedRows(0).Cells(ColBookUnitTypeID).Value > 0 Then
-                    My.Forms.GetMainForm.SetStatusArrivalTransport(True)
+                    My.Forms.GetMainForm.SetIsDirty(True)
                 Else
-                    My.Forms.GetMainForm.SetStatusArrivalTransport(False)
+                    My.Forms.GetMainForm.SetIsDirty(False)
                 End If
 
                 intRegis = dgReservation.SelectedRows(0).Cells(ColResFolioID).Value
@@ -808,9 +808,9 @@ Public Class ReservationSearchForm
                 End If
 
                 If dgReservation.SelectedRows(0).Cells(ColBookUnitTypeID).Value > 0 Then
-                    My.Forms.GetMainForm.SetStatusArrivalTransport(True)
+                    My.Forms.GetMainForm.SetIsDirty(True)
                 Else
-                    My.Forms.GetMainForm.SetStatusArrivalTransport(False)
+                    My.Forms.GetMainForm.SetIsDirty(False)
                 End If
 
 
@@ -818,19 +818,19 @@ Public Class ReservationSearchForm
                 intUnitID = dgReservation.SelectedRows(0).Cells(ColUnitID).Value
             End If
 
-            My.Forms.GetMainForm.SetStatusBookingID(intBookID)
-            My.Forms.GetMainForm.SetStatusReservationID(intResID)
-            My.Forms.GetMainForm.SetStatusUnitID(intUnitID)
+            My.Forms.GetMainForm.SetColumnCount(intBookID)
+            My.Forms.GetMainForm.SetPageSize(intResID)
+            My.Forms.GetMainForm.SetTimeoutSeconds(intUnitID)
 
             ' intSelstatus is decided here from intResID: 2 when it is positive, otherwise 3. The
             ' status folio comes from glBookID in the first case and from intRegis in the second.
             If intResID > 0 Then
                 intSelstatus = 2
-                My.Forms.GetMainForm.StatusFolioID = glBookID
-                My.Forms.GetMainForm.SetStatusUnitFilter(7)
+                My.Forms.GetMainForm.SetMaxRetries(glBookID)
+                My.Forms.GetMainForm.SetRowCount(7)
             Else
                 intSelstatus = 3
-                My.Forms.GetMainForm.SetStatusFolioID(intRegis)
+                My.Forms.GetMainForm.SetMaxRetries(intRegis)
             End If
 
         Catch ex As Exception
@@ -905,7 +905,7 @@ Public Class ReservationSearchForm
                 FillSelectedReservationAndBookingInformation()
             End If
 
-            My.Forms.GetMainForm.Reservation(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
             FillReservationGrid()
 
         Catch ex As Exception
@@ -1087,7 +1087,7 @@ Public Class ReservationSearchForm
                 CallByName(sender, ResourceStrings.StringTable.GetString2(136908), CallType.Let, -1)
             End If
 
-            My.Forms.GetMainForm.Reservation(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
             FillReservationGrid()
             SalesHelpers.SelectRowAndCell(dgReservation, rowid)

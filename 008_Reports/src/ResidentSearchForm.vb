@@ -402,7 +402,7 @@ Public Class ResidentSearchForm
             intIndexOfSelectedRow = dgList.SelectedRows.Item(0).Index
             mintUnitLoad = dgList.Rows(intIndexOfSelectedRow).Cells(0).Value
             sender.Tag = mintUnitLoad
-            My.Forms.GetMainForm.CallRentalInfoPage(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
             AppState.MicroUnitNoSearch = ""
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & ": btnOpen_Click", ex.ToString, "")

@@ -149,7 +149,7 @@ Public Class RoomSelectionForm
             With dgList
                 iRow = .CurrentRow.Index
                 iUnitID = CInt(.Item(0, iRow).Value)
-                My.Forms.GetMainForm.SetSelectedUnit(iUnitID)
+                My.Forms.GetMainForm.ActiveDay = iUnitID
 
                 dicParams.Add("", AppState.SelectedMenuID)
                 dicParams.Add("", CStr(iUnitID))
@@ -161,7 +161,7 @@ Public Class RoomSelectionForm
                     Exit Sub
                 End If
 
-                iCurrentStatus = My.Forms.GetMainForm.GetUnitStatus(iUnitID, 2)
+                iCurrentStatus = My.Forms.GetMainForm.QueryReportValue(iUnitID, 2)
 
                 If iCurrentStatus = 6 Then
                     sErrorMessage = MessageCatalog.GetTerm(1026, "The <unit_name> is currently blocked from booking and cannot be assigned at this time.")
@@ -210,7 +210,7 @@ Public Class RoomSelectionForm
                         My.Forms.GuestProfileForm.LoadObject("ShortCode/Post", mdicExtraValues, AppState.ProfileSavedStatus)
                         mbPendingNotification = False ' the guest has been added so set it back to false in case someone re-assigns a current reservation
                         My.Forms.NewGuestForm = Nothing
-                        My.Forms.GetMainForm.RefreshView()
+                        My.Forms.GetMainForm.RefreshFloorView()
                     End If
                 End If
             End With
@@ -222,13 +222,13 @@ Public Class RoomSelectionForm
             Call SetGridStatusColors()
             Call SalesHelpers.SelectRowAndCell(dgList, iRow) ' re-select the currently selected row
 
-            miUnitID = CInt(Val(My.Forms.GetMainForm.GetUnitValue(miRoomTypeID, 1)))
+            miUnitID = CInt(Val(My.Forms.GetMainForm.QueryReportValue(miRoomTypeID, 1)))
 
         Catch oExcept As Exception
             AppState.HandleError(moModuleName & "SelectUnit", oExcept.Message, "")
         Finally
             Me.Cursor = Cursors.Default
-            My.Forms.GetMainForm.SetSelectedUnit(0)
+            My.Forms.GetMainForm.ActiveDay = 0
             My.Forms.TransactionForm = Nothing
             dicParams = Nothing
         End Try

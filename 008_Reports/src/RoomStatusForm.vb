@@ -483,19 +483,19 @@ Partial Public Class RoomStatusForm
 
             intRowIdx = CInt(CallByName(CallByName(sender, ResourceStrings.StringTable.GetString2(168560), CallType.Get, 0), ResourceStrings.StringTable.GetString2(168564), CallType.Get))
             intRecID = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(168568) & CallByName(CallByName(sender, ResourceStrings.StringTable.GetString2(168572), CallType.Get, 1, intRowIdx), ResourceStrings.StringTable.GetString2(168576), CallType.Get) & "")))
-            intGUI = CInt(Val(My.Forms.GetMainForm.Get_Record_Value(intRecID, 1)))
+            intGUI = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRecID, 1)))
             intRowNum = CInt(dgList.Item(1, intRowIdx).Value)
             intSelRes = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(168580) & CType(intRowNum, String))))
             ' When intSelRes is not positive, intMasterRes stays 0.
             If intSelRes > 0 Then
                 intMasterRes = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(168584) & CType(intRowNum, String))))
             End If
-            My.Forms.GetMainForm.SetSelectedGroup(intSelRes)
-            My.Forms.GetMainForm.SetGroupMaster(intMasterRes)
-            My.Forms.GetMainForm.SetSelectedFolio(-1)
+            My.Forms.GetMainForm.SetTimeoutSeconds(intSelRes)
+            My.Forms.GetMainForm.SetPageSize(intMasterRes)
+            My.Forms.GetMainForm.SetMaxRetries(-1)
             CallByName(sender, ResourceStrings.StringTable.GetString2(168588), CallType.Let, intRecID)
 
-            My.Forms.GetMainForm.ShowReservationFromGrid(sender, e)
+            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
 
             ' After the reservation closes, the list is refilled and the same row index is
             ' selected again.

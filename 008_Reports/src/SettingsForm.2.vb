@@ -158,7 +158,7 @@ Partial Public Class SettingsForm
         ' set first, then the main form repaints with it.
         If Not cboPalette.Tag = cboPalette.Text Then
             AppState.SetPaletteMode(AppState.ContactPriority)
-            Hosting.MyServices.MainFormProvider.GetMainForm().ApplyPalette()
+            Hosting.MyServices.MainFormProvider.GetMainForm().ApplyGridColors()
         End If
     End Sub
 

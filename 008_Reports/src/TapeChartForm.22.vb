@@ -209,7 +209,7 @@ Partial Public Class TapeChartForm
                 ' The tab and unit type are selected before the floor selection and pending
                 ' updates are applied, because those steps run against the selected view.
                 Hosting.MyServices.Forms.GetMainForm().SelectTab(3)
-                Hosting.MyServices.Forms.GetMainForm().SelectUnitType(_lastVisibleRow)
+                Hosting.MyServices.Forms.GetMainForm().SetMaxRetries(_lastVisibleRow)
 
                 ApplyFloorSelection(sender, e)
                 ApplyPendingUpdates()

@@ -88,7 +88,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ApplyCatalogChanges(ByVal sender As Object, ByVal e As EventArgs) Handles btnWizardGroup.Click
+    Friend Sub ApplyCatalogChanges(ByVal sender As Object, ByVal e As EventArgs) Handles btnWizardGroup.Click
 
         Try
 
@@ -283,7 +283,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub RefreshByViewMode(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefreshUnits.Click
+    Friend Sub RefreshByViewMode(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefreshUnits.Click
 
         Try
             HandleReportClick(sender, e)

@@ -104,7 +104,7 @@ Partial Public Class TapeChartForm
         _groupId = value
     End Sub
 
-    Public Function GetLabelMap() As Dictionary(Of Integer, String)
+    Public Function ProfileValues() As Dictionary(Of Integer, String)
         Return _fieldValues
     End Function
 

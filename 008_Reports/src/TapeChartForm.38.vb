@@ -259,7 +259,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub FlashRateFromDateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpFlashRateFromDate.ValueChanged
+    Friend Sub FlashRateFromDateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpFlashRateFromDate.ValueChanged
         Try
 
             ' This check runs before the initialized test, so an early from date is turned back
@@ -402,7 +402,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub MicroFromDateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpMicroFromDate.ValueChanged
+    Friend Sub MicroFromDateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpMicroFromDate.ValueChanged
         Try
 
             If dtpMicroFromDate.Value < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then

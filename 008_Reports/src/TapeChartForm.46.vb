@@ -63,7 +63,7 @@ Partial Public Class TapeChartForm
 
 #Region "Close All Forms "
 
-    Private Sub CloseAllForms()
+    Friend Sub CloseAllForms()
         Try
             SalesHelpers.PrintSummaryHeader(False)
 

@@ -1618,7 +1618,7 @@ Public Class UnitAllocationForm2
             End If
 
             ' Runs after either tab's work, but not when a check above exits early.
-            My.Forms.GetMainForm.tma()
+            My.Forms.GetMainForm.RefreshFloorView()
         Catch ex As Exception
             AppState.HandleError(pstrProgName & Resources2.StringTable.GetString2(151196), ex.Message, "")
         End Try

@@ -145,7 +145,7 @@ Partial Public Class UnitSelectionForm2
                 Next
             End If
             ' The main window is refreshed once, after all ticked rows are processed.
-            My.Forms.GetMainForm.drFolio()
+            My.Forms.GetMainForm.RefreshFloorView()
 
             Me.Close()
 

@@ -275,11 +275,11 @@ Public Class WakeupCallForm
             ' Values 1 and 2 show the doorway and 3 shows the unit view. Any other value only
             ' closes the form.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.GetMainForm.ShowDoorway()
+                My.Forms.GetMainForm.RefreshFloorView()
             Else
                 If AppState.ConfigValue102 = 3 Then
                     CallByName(sender, zaldetiaResXRM.GetString("FDFunUnit_Click"), CallType.Let, My.Forms.GetMainForm.btnTapChartViewUnit.Tag)
-                    My.Forms.GetMainForm.ShowUnitView(sender, e)
+                    My.Forms.GetMainForm.HandleUnitItemClick(sender, e)
                 End If
             End If
 

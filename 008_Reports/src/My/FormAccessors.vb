@@ -8,15 +8,15 @@ Namespace My
         Partial Friend NotInheritable Class MyForms
 
             ' The main form is TapeChartForm.
-            Public Function GetMainForm() As Object
+            Public Function GetMainForm() As TapeChartForm
                 Return Me.TapeChartForm
             End Function
 
-            Public Property MainForm As Object
+            Public Property MainForm As TapeChartForm
                 Get
                     Return Me.TapeChartForm
                 End Get
-                Set(ByVal value As Object)
+                Set(ByVal value As TapeChartForm)
                     Me.TapeChartForm = CType(value, TapeChartForm)
                 End Set
             End Property
