@@ -34,6 +34,8 @@ Public Class FrontDeskFormsTests
     <Fact>
     Public Sub HousekeepingMovesOnlyTheSelectedUnitsToOccupiedDirty()
         Dim form As New HousekeepingForm
+        Dim checkIn As Object() = Nothing, occupiedDirty As Object() = Nothing
+        ' The grids are read before the close: closing reloads them from the database.
         RunWithForm(Sub() form.ShowDialog(), GetType(HousekeepingForm),
             Sub(f)
                 Dim loader As New StatusGridLoader
@@ -45,12 +47,12 @@ Public Class FrontDeskFormsTests
                 form.dgCheckIn.ClearSelection()
                 form.dgCheckIn.Rows(1).Selected = True
                 form.btnOccupiedDirty.PerformClick()
+                checkIn = form.dgCheckIn.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).Value).ToArray()
+                occupiedDirty = form.dgOccpiedDirty.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value).ToArray()
                 f.Close()
             End Sub)
-        Assert.Equal(1, form.dgCheckIn.RowCount)
-        Assert.Equal("101", form.dgCheckIn(1, 0).Value)
-        Assert.Equal(1, form.dgOccpiedDirty.RowCount)
-        Assert.Equal(12, form.dgOccpiedDirty(0, 0).Value)
+        Assert.Equal(New Object() {"101"}, checkIn)
+        Assert.Equal(New Object() {12}, occupiedDirty)
     End Sub
 
     <Fact>
