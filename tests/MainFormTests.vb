@@ -10,6 +10,9 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub ClosingEditDeleteReservationReturnsToTheMainForm()
+        ' The unit view (mode 1): closing the search form refreshes the floor view.
+        Dim mode As Integer = AppState.ConfigValue102
+        AppState.ConfigValue102 = 1
         Dim main As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
         Dim errors As New List(Of Exception)
         Dim opened, closed, mainStillShown As Boolean
@@ -48,6 +51,7 @@ Public Class MainFormTests
             timer.Stop()
             RemoveHandler Application.ThreadException, onError
             Reports.My.MyProject.Forms.TapeChartForm = Nothing
+            AppState.ConfigValue102 = mode
         End Try
         Assert.True(closed)
         Assert.Empty(errors)
