@@ -368,7 +368,7 @@ Partial Public Class ReservationForm
             _emailSender = Nothing
             _dataAccess = Nothing
 
-            My.Forms.MainForm.IsLoaded = False
+            CType(My.Forms.MainForm, Object).IsReservationOpen = False
             If Not _isChecked Then
                 My.Forms.MainForm.IsCheckInOpen = False
             End If
