@@ -564,6 +564,15 @@ Namespace My
                 End Set
             End Property
 
+            Public Property frmMainMenu As GuestLedgerForm2
+                Get
+                    Return Me.GuestLedgerForm2
+                End Get
+                Set(ByVal value As GuestLedgerForm2)
+                    Me.GuestLedgerForm2 = value
+                End Set
+            End Property
+
             Public Property fmAppManager As GuestLedgerForm2
                 Get
                     Return Me.GuestLedgerForm2
@@ -912,7 +921,6 @@ Namespace My
             Public Property frmGuestReport As Object
             Public Property frmGuestStaySummary As Object
             Public Property frmISPCaseMgr As Object
-            Public Property frmMainMenu As Object
             Public Property frmMonthlyBalanceReport As Object
             Public Property frmMonthlyCommissionReport As Object
             Public Property frmMonthlyRefunds As Object
