@@ -7,30 +7,6 @@ Imports Reports
 ''' </summary>
 Public Class FormJoinTests
 
-    ' Runs body while a timer answers every form that comes up (posted, not inside the tick, which
-    ' a modal form would block under Mono) and notes its type name.
-    Private Shared Function Seen(body As Action) As List(Of String)
-        Dim found As New List(Of String)
-        Dim timer As New Timer With {.Interval = 300}
-        AddHandler timer.Tick,
-            Sub()
-                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If open.Visible Then
-                        found.Add(open.GetType().Name)
-                        Dim other As Form = open
-                        other.BeginInvoke(Sub() If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
-                    End If
-                Next
-            End Sub
-        timer.Start()
-        Try
-            body()
-        Finally
-            timer.Stop()
-        End Try
-        Return found
-    End Function
-
     ' Presses a button of form: the handler that its Click runs.
     Private Shared Sub Press(form As Form, handler As String, button As Object)
         form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {button, EventArgs.Empty})
@@ -40,7 +16,7 @@ Public Class FormJoinTests
     Public Sub RoomMoveFromTheBookingOpensTheUnitChangeForm()
         Dim booking As New ReservationForm
         booking.SetInt4(2)
-        Dim found = Seen(Sub() Press(booking, "ChangeRoom", booking.btnChangeUnit))
+        Dim found = NewDayTests.FormsOpenedBy(Sub() Press(booking, "ChangeRoom", booking.btnChangeUnit))
         Assert.Contains("UnitChangeForm", found)
     End Sub
 
@@ -57,7 +33,7 @@ Public Class FormJoinTests
     Public Sub TheButtonOpensItsForm(formName As String, button As String, handler As String, opened As String)
         Dim form As Form = CType(Activator.CreateInstance(GetType(ReservationForm).Assembly.GetType("Reports." & formName)), Form)
         Dim control As Object = form.GetType().GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form)
-        Dim found = Seen(Sub() Press(form, handler, control))
+        Dim found = NewDayTests.FormsOpenedBy(Sub() Press(form, handler, control))
         Assert.Contains(opened, found)
     End Sub
 

@@ -57,6 +57,8 @@ Public Class LibrariesTests
         Using browser As New Net.Sockets.UdpClient(1434)
             Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Any, 0)
             server.Start()
+            ' A program's start may have left the shared cloud flag on, which connects nowhere.
+            db.IsCloudClient = False
             Dim opened As SqlConnection = New SqlConnection()
             Dim opening As New Threading.Thread(Sub() opened = db.getSQLConnection())
             opening.Start()

@@ -10,7 +10,7 @@ Public Class NewDayTests
 
     ' Runs act while a timer notes the type of each form that comes up and answers it (No for a
     ' modal one, posted, not inside the Tick, which a modal box would block under Mono).
-    Private Shared Function FormsOpenedBy(ByVal act As Action) As List(Of String)
+    Friend Shared Function FormsOpenedBy(ByVal act As Action) As List(Of String)
         Dim seen As New List(Of String)
         Dim before As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
         Dim timer As New Timer With {.Interval = 300}
