@@ -5,7 +5,9 @@ Imports Reports
 ''' 008's main window: TapeChartForm shows its ribbon with its tabs, and a button of each tab opens
 ''' its form through the accessors. With no SQL Server here, the load's error paths put up their
 ''' messages; the tests answer each other form as it comes up (posted, not inside the timer's Tick,
-''' which a modal box would block under Mono) and note which ones came.
+''' which a modal box would block under Mono) and note which ones came. The chart's handlers and the
+''' booking form's room move hand their values to the booking form (ReservationForm's default
+''' instance, which the chart opens).
 ''' </summary>
 Public Class TapeChartTests
 
@@ -63,6 +65,103 @@ Public Class TapeChartTests
     Public Sub RibbonButtonOpensItsForm(button As String, opened As String)
         Dim seen = WhileShown(Sub(form) CType(GetType(TapeChartForm).GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form), KryptonRibbonGroupButton).PerformClick())
         Assert.Contains(opened, seen)
+    End Sub
+
+    ' A private field or method of a form.
+    Private Shared Function Member(type As Type, name As String) As Reflection.MemberInfo
+        Return type.GetMember(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)(0)
+    End Function
+
+    <Fact>
+    Public Sub DoubleClickingAGroupsCellPutsTheGroupAndUnitOnTheBookingForm()
+        ' The lease view's cell double-click in group mode (IsPrinterReady): a row whose column 2
+        ' holds a group hands the group and the unit to the booking form first; with no database
+        ' here the group's availability check then stops it with its message, before any booking opens.
+        Dim printerReady As Boolean = AppState.IsPrinterReady, backup As Date = AppState.LastBackupDate
+        Dim business As Date = AppState.LastBusinessDate, businessText As String = AppState.BusinessDateText, reference As Date = AppState.ReferenceDate
+        Dim chart As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
+        Try
+            AppState.IsPrinterReady = True
+            AppState.LastBackupDate = Date.MaxValue
+            AppState.ReferenceDate = Date.Today
+            Dim grid As New FlexCell.Grid With {.Rows = 4, .Cols = 6}
+            grid.Cell(0, 4).Tag = Date.Today.ToString("yyyyMMdd")
+            grid.Cell(2, 1).Tag = "12"
+            grid.Cell(2, 2).Tag = "5"
+            grid.Cell(2, 4).Tag = "7"
+            CType(Member(GetType(TapeChartForm), "_flexGrid"), Reflection.FieldInfo).SetValue(chart, grid)
+            CType(Member(GetType(TapeChartForm), "_activeRow"), Reflection.FieldInfo).SetValue(chart, 2)
+            CType(Member(GetType(TapeChartForm), "_activeCol"), Reflection.FieldInfo).SetValue(chart, 4)
+            chart.btnLock.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked
+            chart.ActiveDay = 12
+            NewDayTests.FormsOpenedBy(Sub() CType(Member(GetType(TapeChartForm), "ValidateAndCommitCell"), Reflection.MethodInfo).Invoke(chart, {grid, EventArgs.Empty}))
+            Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
+            Assert.Equal(5, booking.GetInt2())
+            Assert.True(booking.GetFlag1())
+            Assert.Equal(12, booking.GetInt1())
+        Finally
+            AppState.IsPrinterReady = printerReady
+            AppState.LastBackupDate = backup
+            AppState.LastBusinessDate = business
+            AppState.BusinessDateText = businessText
+            AppState.ReferenceDate = reference
+            Reports.My.MyProject.Forms.TapeChartForm = Nothing
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheDiscountMenuHandsTheStaysLastDiscountToTheBookingForm()
+        ' The unit menu's Discount (kcmDiscount) loads the stay from the database and then hands its
+        ' last discount (slots 156, 111, 157, 158) to the booking form (RecalculateTotals). No
+        ' database is reachable here, so this runs that step on a loaded stay.
+        Dim chart As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
+        Try
+            Dim stay = CType(CType(Member(GetType(TapeChartForm), "_fieldValues"), Reflection.FieldInfo).GetValue(chart), Dictionary(Of Integer, String))
+            For Each slot As Integer In {107, 108, 109, 110, 112}
+                stay(slot) = "0"
+            Next
+            stay(156) = "R---"
+            stay(111) = "10"
+            stay(157) = "True"
+            stay(158) = "Returning guest"
+            NewDayTests.FormsOpenedBy(Sub() CType(Member(GetType(TapeChartForm), "RecalculateTotals"), Reflection.MethodInfo).Invoke(chart, Nothing))
+            Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
+            Assert.Equal("R---", booking.GetText1())
+            Assert.Equal(10.0, booking.GetAmount1())
+            Assert.True(booking.GetFlag2())
+            Assert.Equal("Returning guest", booking.GetText2())
+        Finally
+            Reports.My.MyProject.Forms.TapeChartForm = Nothing
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ChangingTheUnitPutsTheNewUnitOnTheBookingForm()
+        ' The booking form's room move (UnitChangeForm): picking a unit and pressing Change Unit
+        ' gives the booking form the new unit, its customer and its unit type before the lease is
+        ' saved; with no database here the save's steps then fail.
+        Dim unitTypes As Dictionary(Of Integer, Integer) = AppState.IndexMap
+        Try
+            AppState.IndexMap = New Dictionary(Of Integer, Integer) From {{21, 3}}
+            Dim change As New UnitChangeForm
+            change.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked
+            change.dgSelectUnits.Columns.Clear()
+            For column As Integer = 0 To 10
+                change.dgSelectUnits.Columns.Add("c" & column, "c" & column)
+            Next
+            change.dgSelectUnits.Rows.Add(21, "", "", 1, 0, 0, "", "", "", 7, 0)
+            change.dgSelectUnits.Rows(0).Selected = True
+            NewDayTests.FormsOpenedBy(Sub() CType(Member(GetType(UnitChangeForm), "btnChangeUnit_Click"), Reflection.MethodInfo).Invoke(change, {change.btnChangeUnit, EventArgs.Empty}))
+            Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
+            Assert.Equal(21, booking.GetInt1())
+            Assert.Equal(7, booking.GetInt2())
+            Assert.Equal(3, booking.GetInt6())
+        Finally
+            AppState.IndexMap = unitTypes
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
     End Sub
 
 End Class

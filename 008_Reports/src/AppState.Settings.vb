@@ -386,7 +386,6 @@ Partial Module AppState
     Public ReportHeading As String = ""
     Public reportNumber As Integer
     Public ReportTitle As String = ""
-    Public Reservations As Object
     Public ReservationUnitTypes As String = ""
     Public ReturnOriginatorId As Integer
     Public ReverseMode As Integer
@@ -403,7 +402,6 @@ Partial Module AppState
     Public serverdate As String = ""
     Public ServiceBaseUrl As String = ""
     Public ServiceState As Integer
-    Public SessionInfo As Object
     Public setbuildid As Integer
     Public ShiftReportEnabled As Object
     Public ShowActivityColor As Boolean

@@ -157,7 +157,7 @@ Partial Public Class RoomStatusForm
                     ' A row with an open balance opens the folio instead of saving a check-in.
                     ' blUpdate is still set, so the list is rebuilt afterwards.
                     If Val(dgList.Rows(intIndex).Cells(11).Value) = 1 Then
-                        My.Forms.IndividualFolio.ShowFolioDialog(ResourceStrings.StringTable.GetString2(168252), dicArrivalInfo, AppState.Reservations)
+                        My.Forms.IndividualFolio.ShowFolioDialog(ResourceStrings.StringTable.GetString2(168252), dicArrivalInfo, AppState.ViewFlags)
                         ' Setting a My.Forms instance to Nothing disposes it, so the next use
                         ' creates a new form.
                         My.Forms.IndividualFolio = Nothing

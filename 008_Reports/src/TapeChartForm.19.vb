@@ -102,9 +102,9 @@ Partial Public Class TapeChartForm
             If AppState.IsPrinterReady Then
                 If _flexGrid.Cell(_activeRow, 2).Tag <> "" Then
                     _groupId = CInt(_flexGrid.Cell(_activeRow, 2).Tag)
-                    Hosting.MyServices.Forms.GetGroupPanel().SetGroupId(_groupId)
-                    Hosting.MyServices.Forms.GetGroupPanel().SetGroupMode(True)
-                    Hosting.MyServices.Forms.GetGroupPanel().SetSelectedUnit(ActiveDay)
+                    Hosting.MyServices.Forms.GetGroupPanel().SetInt2(_groupId)
+                    Hosting.MyServices.Forms.GetGroupPanel().SetFlag1(True)
+                    Hosting.MyServices.Forms.GetGroupPanel().SetInt1(ActiveDay)
                 Else
                     _groupId = -1
                     tUnitStatus = GetUnitStatus(tUnitID)
@@ -251,7 +251,7 @@ Partial Public Class TapeChartForm
             ElseIf tStatus = 7 And Not Val(tDateStr) = Val(AppState.BusinessDateText) Or tStatus = 7 And Val(tDateStr) = Val(AppState.BusinessDateText) Then
                 AppState.ActiveRequestCount = 3
                 Me.SetPageSize(CInt(tParts(2)))
-                Hosting.MyServices.Forms.GetGroupPanel().SetSelectedUnit(tUnitID)
+                Hosting.MyServices.Forms.GetGroupPanel().SetInt1(tUnitID)
                 _bookingStatus = tStatus
                 _flexGrid.Tag = tUnitID
                 ApplyFloorSelection(_flexGrid, e)

@@ -392,13 +392,13 @@ Partial Public Class TapeChartForm
         Try
             ' A failure in this block is logged with the four discount fields, and the
             ' recalculation below still runs.
-            My.Forms.GuestFinancialsForm.SetLastDiscountCode(_fieldValues(156))
-            My.Forms.GuestFinancialsForm.SetLastDiscountPercent(Val(_fieldValues(111)))
+            My.Forms.GuestFinancialsForm.SetText1(_fieldValues(156))
+            My.Forms.GuestFinancialsForm.SetAmount1(Val(_fieldValues(111)))
             If _fieldValues(157) <> "" Then
-                My.Forms.GuestFinancialsForm.SetLastDiscountIsPercent(CBool(_fieldValues(157)))
-            Else : My.Forms.GuestFinancialsForm.SetLastDiscountIsPercent(False)
+                My.Forms.GuestFinancialsForm.SetFlag2(CBool(_fieldValues(157)))
+            Else : My.Forms.GuestFinancialsForm.SetFlag2(False)
             End If
-            My.Forms.GuestFinancialsForm.SetLastDiscountReason(_fieldValues(158))
+            My.Forms.GuestFinancialsForm.SetText2(_fieldValues(158))
         Catch ex As Exception
             Dim errorLocation As String = _errorPrefix + "ms_Preserve_Last_Discount_Entered"
             Dim errorDescription As String = ex.Message

@@ -183,9 +183,9 @@ Partial Public Class TapeChartForm
 								Me._bookingStatus = Me.QueryReportValue(Me.ActiveDay, 2)
 								If Me._bookingStatus <> 1 Then Exit Sub
 						End Select
-						My.Forms.GroupAssignmentForm.SetGroupId(Me._groupId)
-						My.Forms.GroupAssignmentForm.SetAssignMode(True)
-						My.Forms.GroupAssignmentForm.AssignUnit(Me.ActiveDay)
+						My.Forms.GroupAssignmentForm.SetInt2(Me._groupId)
+						My.Forms.GroupAssignmentForm.SetFlag1(True)
+						My.Forms.GroupAssignmentForm.SetInt1(Me.ActiveDay)
 					End If
 				End If
 				Me.ApplyFloorSelection(e, as1)

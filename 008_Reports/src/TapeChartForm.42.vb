@@ -30,7 +30,7 @@ Partial Public Class TapeChartForm
             message = Localizer.GetText(1013, Resources2.StringTable.GetString2(186596))
             message = Replace(message, Resources2.StringTable.GetString2(186600), LCase(AppState.ContactState))
             message = Replace(message, Resources2.StringTable.GetString2(186604), LCase(AppState.AppName))
-            reason = CStr(CallByName(My.Forms.ReasonPromptForm, "ShowInputDialog", CallType.Method, message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0))
+            reason = My.Forms.ReasonPromptForm.ShowInputDialog(message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0)
             ' Clearing the My.Forms default instance makes the next access build a fresh prompt
             ' form.
             My.Forms.ReasonPromptForm = Nothing
@@ -237,8 +237,8 @@ Partial Public Class TapeChartForm
             ' Late-bound property set on the menu item. It throws if sender has no such property.
             CallByName(sender, Resources2.StringTable.GetString2(186688), CallType.Let, ActiveDay)
             ' The id and open mode 7 are set on the edit form before ApplyFloorSelection runs.
-            CallByName(My.Forms.ReservationEditForm, "SetReservationId", CallType.Method, _reservationId)
-            CallByName(My.Forms.ReservationEditForm, "SetOpenMode", CallType.Method, 7)
+            My.Forms.ReservationEditForm.SetInt3(_reservationId)
+            My.Forms.ReservationEditForm.SetInt4(7)
 
             ApplyFloorSelection(sender, e)
 
@@ -287,7 +287,7 @@ Partial Public Class TapeChartForm
                     ' The name list is built before the dialog. If it is empty, the filter below
                     ' falls back to the single unit.
                     nameList = _bookingService.BuildNameList(CInt(Val(_fieldValues(89))), CInt(Val(_fieldValues(1))), "")
-                    CallByName(My.Forms.CheckOutForm, "ShowFolioDialog", CallType.Method, Resources2.StringTable.GetString2(186696), _fieldValues, AppState.SessionInfo)
+                    My.Forms.CheckOutForm.ShowFolioDialog(Resources2.StringTable.GetString2(186696), _fieldValues, AppState.ViewFlags)
                     IsRefreshNeeded = False
                     My.Forms.CheckOutForm = Nothing
 

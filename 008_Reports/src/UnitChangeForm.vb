@@ -246,11 +246,11 @@ Public Class UnitChangeForm
         Dim f_iNewType, f_iOldType As Integer
         Try
 
-            ' The lease form's unit, customer and unit type are captured before SetUnitID and the
+            ' The lease form's unit, customer and unit type are captured before SetInt1 and the
             ' related calls change them. The failure paths below restore these captured values.
-            f_iSavedUnitID = Hosting.MyServices.Forms.GetLeaseForm().GetUnitID()
-            f_iSavedCustomerID = Hosting.MyServices.Forms.GetLeaseForm().GetCustomerID()
-            f_iSavedUnitType = Hosting.MyServices.Forms.GetLeaseForm().GetUnitType()
+            f_iSavedUnitID = Hosting.MyServices.Forms.GetReservationForm().GetInt1()
+            f_iSavedCustomerID = Hosting.MyServices.Forms.GetReservationForm().GetInt2()
+            f_iSavedUnitType = Hosting.MyServices.Forms.GetReservationForm().GetInt6()
 
             ' Every selected row overwrites the same variables, so the last row in SelectedRows
             ' decides. With no selected rows the locals stay 0, and m_iNewUnitID keeps its earlier
@@ -284,9 +284,9 @@ Public Class UnitChangeForm
             End If
 
             If Me.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked Then
-                Hosting.MyServices.Forms.GetLeaseForm().SetUnitID(m_iNewUnitID)
-                Hosting.MyServices.Forms.GetLeaseForm().SetCustomerID(m_iNewCustomerID)
-                Hosting.MyServices.Forms.GetLeaseForm().SetUnitType(f_iUnitType)
+                Hosting.MyServices.Forms.GetReservationForm().SetInt1(m_iNewUnitID)
+                Hosting.MyServices.Forms.GetReservationForm().SetInt2(m_iNewCustomerID)
+                Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iUnitType)
 
                 ' The lease-status warning is shown only when AppState.IsCodeChanged is set.
                 ' Status 4 or 5 asks the user, and No leaves before any record is written.
@@ -406,9 +406,9 @@ Public Class UnitChangeForm
                     f_objLease.SendFailureNotice(m_sLeaseNo)
                     f_objLease.UpdateStatus(m_iLeaseID, m_sLeaseNo, 1, False)
 
-                    Hosting.MyServices.Forms.GetLeaseForm().SetUnitID(f_iSavedUnitID)
-                    Hosting.MyServices.Forms.GetLeaseForm().SetCustomerID(f_iSavedCustomerID)
-                    Hosting.MyServices.Forms.GetLeaseForm().SetUnitType(f_iSavedUnitType)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
 
                     Exit Sub
                 End If
@@ -444,9 +444,9 @@ Public Class UnitChangeForm
                 Else
                     f_objLease = New CheckInInfoLoader
                     f_objLease.SaveRoomRecord(m_iLeaseID, m_sLeaseNo, 1, False, m_dtStart, m_dtEnd, False, m_dtStart, m_dtEnd, True)
-                    Hosting.MyServices.Forms.GetLeaseForm().SetUnitID(f_iSavedUnitID)
-                    Hosting.MyServices.Forms.GetLeaseForm().SetCustomerID(f_iSavedCustomerID)
-                    Hosting.MyServices.Forms.GetLeaseForm().SetUnitType(f_iSavedUnitType)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                 End If
             Else
                 Dim f_objLease As New CheckInInfoLoader

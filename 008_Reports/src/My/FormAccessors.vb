@@ -963,7 +963,11 @@ Namespace My
             Public ReadOnly Property GetFieldEditor As Object
             Public ReadOnly Property GetGroupFolioForm As Object
             Public ReadOnly Property GetGroupInfo As Object
-            Public ReadOnly Property GetGroupPanel As Object
+            Public ReadOnly Property GetGroupPanel As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+            End Property
             Public ReadOnly Property GetHostDetailForm As Object
             Public ReadOnly Property GetHouseKeepingUnitAssignmentForm As Object
             Public ReadOnly Property GetLeaseForm As Object
@@ -990,7 +994,14 @@ Namespace My
             Public ReadOnly Property GetYearlyRentalReportForm As Object
             Public ReadOnly Property GlobalFilters As Object
             Public ReadOnly Property GlobalReports As Object
-            Public Property GroupAssignmentForm As Object
+            Public Property GroupAssignmentForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
             Public Property GroupCheckInForm As Object
             Public Property GroupEditForm As Object
             Public Property GroupReservationForm As Object
@@ -998,7 +1009,14 @@ Namespace My
             Public Property GuestDetail As Object
             Public Property GuestDetailKeyWise As Object
             Public Property GuestDetailState As Object
-            Public Property GuestFinancialsForm As Object
+            Public Property GuestFinancialsForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
             Public Property GuestLookupForm As Object
             Public Property GuestMergeForm As Object
             Public Property GuestMessagesForm As Object
@@ -1046,7 +1064,14 @@ Namespace My
             Public Property ReportViewer As Object
             Public Property ReportViewerForm11 As Object
             Public Property ReservationAuthorizationForm As Object
-            Public Property ReservationEditForm As Object
+            Public Property ReservationEditForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
             Public Property ReservationListForm As Object
             Public Property RevenueReportForm As Object
             Public Property RoomRateChangeReportForm As Object
@@ -1142,7 +1167,14 @@ Namespace My
 
             ' Forms that were out of the build once: those typed here came in; those still As Object
             ' have no class (the README lists them), and DailySheetForm stays on the Compile Remove list.
-            Public Property CheckInForm As Object
+            Public Property CheckInForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
             Public Property fmGuestLedger As GuestLedgerForm
                 Get
                     Return Me.GuestLedgerForm
@@ -1152,11 +1184,22 @@ Namespace My
                 End Set
             End Property
             Public Property fmLateCheckouts As Object
-            Public Property frmCheckIn As Object
+            Public Property frmCheckIn As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
             Public Function GetAboutForm() As AboutForm
                 Return Me.AboutForm
             End Function
-            Public ReadOnly Property GetCheckInForm As Object
+            Public ReadOnly Property GetCheckInForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+            End Property
             Public ReadOnly Property GetFolioForm As Object
             Public Function GetGuestDocumentForm() As GuestDocumentForm
                 Return Me.GuestDocumentForm
