@@ -46,6 +46,32 @@ Public Class BookingTests
     End Sub
 
     <Fact>
+    Public Sub APastStaysRatePeriodStaysEditableWithTheRateEditRight()
+        ' The hourly-rental button's handler (ReservationForm.37) locks the rate period of a stay
+        ' already past unless ConfigValue24, the right to edit rates, is 1. ItemCount (the default
+        ' hours) comes from the start-up's settings file, the plan's days from the database.
+        Dim saved As Object() = {AppState.ConfigValue23, AppState.ConfigValue24, AppState.ReferenceDate, AppState.ItemCount}
+        AppState.ConfigValue23 = 1 : AppState.ConfigValue24 = 1 : AppState.ReferenceDate = #12/10/2026# : AppState.ItemCount = 3
+        Dim editable As Boolean = False
+        Try
+            Dim form As New ReservationForm
+            RunWithForm(Sub() form.OpenWithVisitDate(#12/1/2026#, 7), GetType(ReservationForm),
+                Sub(f)
+                    form.dtpInDate.Value = #12/1/2026#
+                    form.lblPlanDays.Text = "1"
+                    form.btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked
+                    form.GetType().GetMethod("OnHourlyRentalChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form.btnHourlyRental, EventArgs.Empty})
+                    editable = form.txtRatePeriod.Enabled
+                    f.Close()
+                End Sub)
+            Assert.True(editable)
+        Finally
+            AppState.ConfigValue23 = CInt(saved(0)) : AppState.ConfigValue24 = CInt(saved(1))
+            AppState.ReferenceDate = CDate(saved(2)) : AppState.ItemCount = CInt(saved(3))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OnlyAPlanWithItsPerDayRatesFixesThePlan()
         Dim loader As New CheckInInfoLoader
         loader.IsBlocked = True

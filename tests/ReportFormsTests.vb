@@ -74,6 +74,22 @@ Public Class ReportFormsTests
     End Sub
 
     <Fact>
+    Public Sub AReportsSecondHeaderLineIsTheHotelsAddress()
+        ' ReportForm2's Show (run by its Load) heads the report with the address line that the
+        ' start-up (AppState.2.vb) puts in CurrentUser, as the other reports do.
+        Dim address As String = AppState.CurrentUser
+        AppState.CurrentUser = "Main Road : Harbour - 4100"
+        Try
+            SetWorkingDays()
+            Dim seen As Object = RunClosingForms(Sub() Call New ReportForm2().ShowReport(False), GetType(ReportForm2),
+                Function(f) CType(f.Controls.OfType(Of CrystalReportViewer)().First().ReportSource, ReportDocument).ReportDefinition.ReportObjects("312532").Text)
+            Assert.Equal("Main Road : Harbour - 4100", seen)
+        Finally
+            AppState.CurrentUser = address
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AgingReportOpensOnTheDayAsked()
         ' The business-source aging menu and the new day open ReportPreviewForm on a day in the
         ' open range. (Its heading needs the stored date format, a hidden string, so the report

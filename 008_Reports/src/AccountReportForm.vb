@@ -456,7 +456,7 @@ Public Class AccountReportForm
 
             With dtpFromDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.LocalDateFormat
+                .CustomFormat = AppState.dateFormat
                 ' The selectable range runs from LastClosedDate to ReferenceDate. Value is set
                 ' after both bounds so it is checked against the new range.
                 .MaxDate = AppState.ReferenceDate
@@ -466,7 +466,7 @@ Public Class AccountReportForm
 
             With dtpToDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.LocalDateFormat
+                .CustomFormat = AppState.dateFormat
                 .MaxDate = AppState.ReferenceDate
                 .MinDate = AppState.LastClosedDate
                 .Value = AppState.ReferenceDate
@@ -514,7 +514,7 @@ Public Class AccountReportForm
             crReportDoc = New ReportDocument
             crReportDoc.Load(reportPath)
             ' These strings go to the query parameters. The visible report headers format the
-            ' picker values separately with LocalDateFormat.
+            ' picker values separately with dateFormat.
             fromDate = DateFormatting.FormatDate(CStr(dtpFromDate.Value), False, True, True)
             toDate = DateFormatting.FormatDate(CStr(dtpToDate.Value), False, True, True)
 
@@ -536,7 +536,7 @@ Public Class AccountReportForm
                 .FindTextObject("legl", crReportDoc).Text = AppState.ContactInfo
                 .FindTextObject("alegl", crReportDoc).Text = AppState.CurrentModule
                 If intStatementType = 0 Then
-                    .FindTextObject("acous", crReportDoc).Text = "FROM: " & Format(dtpFromDate.Value, AppState.LocalDateFormat) & " TO: " & Format(dtpToDate.Value, AppState.LocalDateFormat)
+                    .FindTextObject("acous", crReportDoc).Text = "FROM: " & Format(dtpFromDate.Value, AppState.dateFormat) & " TO: " & Format(dtpToDate.Value, AppState.dateFormat)
                     Me.Text = "REPORT PAY&PENALTY SERVICEPROVIDER"
                     ' Swapping the Left positions of the two fields swaps their columns, and the
                     ' header texts below are set to match the new order, so change both together.
@@ -545,14 +545,14 @@ Public Class AccountReportForm
                     .FindTextObject("txttile", crReportDoc).Text = "FINANCE CODE"
                     .FindTextObject("txttile2", crReportDoc).Text = "PAY POSTING DATE"
                 ElseIf intStatementType = 1 Then
-                    .FindTextObject("acous", crReportDoc).Text = "REPORT PAY&PENALTY FROM: " & Format(dtpFromDate.Value, AppState.LocalDateFormat) & " TO: " & Format(dtpToDate.Value, AppState.LocalDateFormat)
+                    .FindTextObject("acous", crReportDoc).Text = "REPORT PAY&PENALTY FROM: " & Format(dtpFromDate.Value, AppState.dateFormat) & " TO: " & Format(dtpToDate.Value, AppState.dateFormat)
                     Me.Text = "REPORT PAY&PENALTY PHARMACY"
                     .FindFieldObject("txttile", crReportDoc).Left = 2550
                     .FindFieldObject("txttile2", crReportDoc).Left = 75
                     .FindTextObject("txttile", crReportDoc).Text = "PAY POSTING DATE"
                     .FindTextObject("txttile2", crReportDoc).Text = "FINANCE CODE"
                 ElseIf intStatementType = 2 Then
-                    .FindTextObject("acous", crReportDoc).Text = "REPORT EXPEDIENTS DISCOUNTS " & Format(dtpFromDate.Value, AppState.LocalDateFormat)
+                    .FindTextObject("acous", crReportDoc).Text = "REPORT EXPEDIENTS DISCOUNTS " & Format(dtpFromDate.Value, AppState.dateFormat)
                     Me.Text = "REPORT EXPEDIENTS DISCOUNTS"
                     .FindFieldObject("txttile", crReportDoc).Left = 75
                     .FindFieldObject("txttile2", crReportDoc).Left = 2580
@@ -568,7 +568,7 @@ Public Class AccountReportForm
                     dtpFromDate.Location = New Point(664, 3)
 
                 ElseIf intStatementType = 3 Then
-                    .FindTextObject("acous", crReportDoc).Text = "FROM: " & Format(dtpFromDate.Value, AppState.LocalDateFormat) & " TO: " & Format(dtpToDate.Value, AppState.LocalDateFormat)
+                    .FindTextObject("acous", crReportDoc).Text = "FROM: " & Format(dtpFromDate.Value, AppState.dateFormat) & " TO: " & Format(dtpToDate.Value, AppState.dateFormat)
                     Me.Text = "PAY & PENALITY PHARMACY SERVICEPROVIDER ANDI-D"
                     .FindFieldObject("txttile", crReportDoc).Left = 75
                     .FindFieldObject("txttile2", crReportDoc).Left = 2580
@@ -576,7 +576,7 @@ Public Class AccountReportForm
                     .FindTextObject("txttile2", crReportDoc).Text = "VALIDATION DATE"
 
                 ElseIf intStatementType = 4 Then
-                    .FindTextObject("acous", crReportDoc).Text = "FROM: " & Format(dtpFromDate.Value, AppState.LocalDateFormat) & " TO: " & Format(dtpToDate.Value, AppState.LocalDateFormat)
+                    .FindTextObject("acous", crReportDoc).Text = "FROM: " & Format(dtpFromDate.Value, AppState.dateFormat) & " TO: " & Format(dtpToDate.Value, AppState.dateFormat)
                     Me.Text = "PAY & PENALITY NETWORK SERVICEPROVIDER"
                     .FindFieldObject("txttile", crReportDoc).Left = 2580
                     .FindFieldObject("txttile2", crReportDoc).Left = 75

@@ -101,7 +101,6 @@ Partial Module AppState
     Public BaseUri As String = ""
     Public blnCBLoading As Boolean
     Public blnCoreCFFlag As Boolean
-    Public blnLoading As Boolean
     Public blnLookupReLoad As Boolean
     Public blnPayOfline As Boolean
     Public BlockUnitRight As Integer
@@ -162,7 +161,6 @@ Partial Module AppState
     Public DatabasePasswordSuffix As String = ""
     Public DatabaseProvider As String = ""
     Public DatabaseType As Integer
-    Public DateDisplayFormat As String = ""
     Public DateRangeFont As Font
     Public DayTypes As Object
     Public DbPassword As String = ""
@@ -240,7 +238,6 @@ Partial Module AppState
     Public GridFontName As String = ""
     Public GrossLabel As String = ""
     Public gsTermID As Integer
-    Public gstrSystemDateFormat As String = ""
     Public gstrVacant_Ready As String = ""
     Public gstrVaccant_Not_Ready As String = ""
     Public GuestPictureAvailable As Object
@@ -250,9 +247,6 @@ Partial Module AppState
     Public HeaderLine2Font As Font
     Public HeaderLine3Font As Font
     Public HeaderLine4Font As Font
-    Public headerText2 As String = ""
-    Public headerText3 As String = ""
-    Public headerText4 As String = ""
     Public HideCancelledItems As Boolean
     Public HotelKey As String = ""
     Public HotelName As String = ""
@@ -306,7 +300,6 @@ Partial Module AppState
     Public IsRangeCheckEnabled As Boolean
     Public IsReadOnly As Boolean
     Public IsRecalculating As Boolean
-    Public IsReloading As Boolean
     Public IsResetFromGuestEdit As Boolean
     Public IsSignatureRequired As Boolean
     Public IsTariffFormOpen As Boolean
@@ -320,7 +313,6 @@ Partial Module AppState
     Public LedgerStartDate As Object
     Public LineHouseCode As String = ""
     Public LoadIdImage As Object
-    Public LocalDateFormat As String = ""
     Public LockUnitSelection As Boolean
     Public MakeCleanRight As Integer
     Public MakeVacantRight As Integer
@@ -371,8 +363,6 @@ Partial Module AppState
     Public PricingActive As Boolean
     Public PricingMode As Integer
     Public ProfileSavedStatus As Boolean
-    Public RateAccessInReservation As Object
-    Public RateEditability As Object
     Public RatePermissions As Object
     Public RateSuffix As String = ""
     Public RecurrenceType As Object
@@ -400,7 +390,6 @@ Partial Module AppState
     Public Separator As Object
     Public ServerAddress As String = ""
     Public ServerComputerName As String = ""
-    Public serverdate As String = ""
     Public ServiceBaseUrl As String = ""
     Public ServiceState As Integer
     Public SessionInfo As Object

@@ -262,7 +262,7 @@ Partial Public Class BusinessSourceForm
 
             With dtpCreationDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.DateDisplayFormat
+                .CustomFormat = AppState.dateFormat
                 ' MaxDate is set before MinDate, so AppState.LastClosedDate must not be after
                 ' AppState.ReferenceDate. Otherwise the picker throws and the catch below reports
                 ' it. Value is assigned only after both bounds are set, so it always lands inside

@@ -182,9 +182,9 @@ Partial Public Class DateReportForm
     Private Sub SetTxtFiledValue()
         Try
             objController.FindTextObject(Resources2.StringTable.GetString2(295396), gMainReport).Text = AppState.headerText1
-            objController.FindTextObject(Resources2.StringTable.GetString2(295400), gMainReport).Text = AppState.headerText2
-            objController.FindTextObject(Resources2.StringTable.GetString2(295404), gMainReport).Text = AppState.headerText3
-            objController.FindTextObject(Resources2.StringTable.GetString2(295408), gMainReport).Text = AppState.headerText4
+            objController.FindTextObject(Resources2.StringTable.GetString2(295400), gMainReport).Text = AppState.CurrentUser
+            objController.FindTextObject(Resources2.StringTable.GetString2(295404), gMainReport).Text = AppState.ContactInfo
+            objController.FindTextObject(Resources2.StringTable.GetString2(295408), gMainReport).Text = AppState.CurrentModule
         Catch ex As Exception
             AppState.HandleError(strFormName & Resources2.StringTable.GetString2(295412), ex.Message, "")
         End Try

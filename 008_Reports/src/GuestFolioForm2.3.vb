@@ -370,7 +370,7 @@ Partial Public Class GuestFolioForm2
 
     Private Sub OnBusinessSourceChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBusinessSourceCategory.SelectedIndexChanged
         Try
-            If _isLoaded = False Or AppState.IsReloading Then Exit Sub
+            If _isLoaded = False Or AppState.SuppressEvents Then Exit Sub
             'start build 3798 020914
             If _rowIndex = cboBusinessSourceCategory.SelectedValue Then Exit Sub
             'end build 3798 020914

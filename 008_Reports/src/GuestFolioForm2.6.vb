@@ -155,7 +155,7 @@ Partial Public Class GuestFolioForm2
             'Date
             With dtpInDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.gstrSystemDateFormat
+                .CustomFormat = AppState.dateFormat
                 ' Only a negative id sets MinDate here. For zero, the later branch still sets it
                 ' to the last business date.
                 If _bookingId < 0 Then .MinDate = AppState.LastBusinessDate 'When adding then allow me to change the dates and the earliest date should be todays date
@@ -171,14 +171,14 @@ Partial Public Class GuestFolioForm2
 
             With dtpOutDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.gstrSystemDateFormat
+                .CustomFormat = AppState.dateFormat
             End With
 
             Call SetCheckOutTime()
 
             With dtpExpiryDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.gstrSystemDateFormat
+                .CustomFormat = AppState.dateFormat
                 .Value = AppState.LastBusinessDate
                 .Checked = False
                 ' The expiry date is shown only for BB properties.

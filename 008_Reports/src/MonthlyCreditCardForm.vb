@@ -107,15 +107,15 @@ Public Class MonthlyCreditCardForm
             dt.Rows.Add(drSpace)
 
             drSpace = dt.NewRow
-            drSpace.Item(Resources2.StringTable.GetString2(367268)) = AppState.headerText2
+            drSpace.Item(Resources2.StringTable.GetString2(367268)) = AppState.CurrentUser
             dt.Rows.Add(drSpace)
 
             drSpace = dt.NewRow
-            drSpace.Item(Resources2.StringTable.GetString2(367272)) = AppState.headerText3
+            drSpace.Item(Resources2.StringTable.GetString2(367272)) = AppState.ContactInfo
             dt.Rows.Add(drSpace)
 
             drSpace = dt.NewRow
-            drSpace.Item(Resources2.StringTable.GetString2(367276)) = AppState.headerText4
+            drSpace.Item(Resources2.StringTable.GetString2(367276)) = AppState.CurrentModule
             dt.Rows.Add(drSpace)
 
             drSpace = dt.NewRow

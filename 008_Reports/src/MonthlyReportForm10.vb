@@ -744,9 +744,9 @@ Public Class MonthlyReportForm10
     Private Sub SetReportHeaders()
         Try
             objCrystalCtrls.FindTextObject(GetString2(372972), myReportDoc).Text = AppState.headerText1
-            objCrystalCtrls.FindTextObject(GetString2(372976), myReportDoc).Text = AppState.headerText2
-            objCrystalCtrls.FindTextObject(GetString2(372980), myReportDoc).Text = AppState.headerText3
-            objCrystalCtrls.FindTextObject(GetString2(372984), myReportDoc).Text = AppState.headerText4
+            objCrystalCtrls.FindTextObject(GetString2(372976), myReportDoc).Text = AppState.CurrentUser
+            objCrystalCtrls.FindTextObject(GetString2(372980), myReportDoc).Text = AppState.ContactInfo
+            objCrystalCtrls.FindTextObject(GetString2(372984), myReportDoc).Text = AppState.CurrentModule
         Catch ex As Exception
             AppState.HandleError(strModuleName & GetString2(372988), ex.Message, "")
         End Try

@@ -57,11 +57,11 @@ Public Class MonthlyReportForm2
 
             mrclsRepFuncs.FindTextObject("txtCoName", mrptDoc).Text = AppState.headerText1
 
-            mrclsRepFuncs.FindTextObject("txtCoAdd", mrptDoc).Text = AppState.headerText2
+            mrclsRepFuncs.FindTextObject("txtCoAdd", mrptDoc).Text = AppState.CurrentUser
 
-            mrclsRepFuncs.FindTextObject("txtCoCntctPer", mrptDoc).Text = AppState.headerText3
+            mrclsRepFuncs.FindTextObject("txtCoCntctPer", mrptDoc).Text = AppState.ContactInfo
 
-            mrclsRepFuncs.FindTextObject("txtCoPhone", mrptDoc).Text = AppState.headerText4
+            mrclsRepFuncs.FindTextObject("txtCoPhone", mrptDoc).Text = AppState.CurrentModule
 
             ' This replaces the "#CoRegNo" marker inside the template's own text. It only works on
             ' a freshly loaded document that still contains the marker.

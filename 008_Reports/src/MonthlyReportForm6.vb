@@ -95,9 +95,9 @@ Public Class MonthlyReportForm6
 			'Set Custom Report Fields (Set In Report Designer)
 			With mSettings
 				.FindTextObject(My.Resources.Reports.TextField1, mreportDocument).Text = AppState.headerText1
-				.FindTextObject(My.Resources.Reports.TextField2, mreportDocument).Text = AppState.headerText2
-				.FindTextObject(My.Resources.Reports.TextField3, mreportDocument).Text = AppState.headerText3
-				.FindTextObject(My.Resources.Reports.TextField4, mreportDocument).Text = AppState.headerText4
+				.FindTextObject(My.Resources.Reports.TextField2, mreportDocument).Text = AppState.CurrentUser
+				.FindTextObject(My.Resources.Reports.TextField3, mreportDocument).Text = AppState.ContactInfo
+				.FindTextObject(My.Resources.Reports.TextField4, mreportDocument).Text = AppState.CurrentModule
 				.FindTextObject(My.Resources.Reports.TextField5, mreportDocument).Text = cboMonth.Text & ", " & CStr(intYear)
 				.FindTextObject(My.Resources.Reports.TextField6, mreportDocument).Text = AppState.AppName
 				.FindTextObject(My.Resources.Reports.TextField7, mreportDocument).Text = AppState.DisabledMessage

@@ -169,13 +169,13 @@ Public Class MonthlySheetForm
             nrows("slNo") = AppState.headerText1
             monthTable.Rows.Add(nrows)
             nrows = monthTable.NewRow()
-            nrows("slNo") = AppState.headerText2
+            nrows("slNo") = AppState.CurrentUser
             monthTable.Rows.Add(nrows)
             nrows = monthTable.NewRow()
-            nrows("slNo") = AppState.headerText3
+            nrows("slNo") = AppState.ContactInfo
             monthTable.Rows.Add(nrows)
             nrows = monthTable.NewRow()
-            nrows("slNo") = AppState.headerText4
+            nrows("slNo") = AppState.CurrentModule
             monthTable.Rows.Add(nrows)
             nrows = monthTable.NewRow()
             monthTable.Rows.Add(nrows)

@@ -945,9 +945,9 @@ Public Class PaymentReportForm3
             ' If any text object is missing, the first failed assignment stops the rest of this
             ' method.
             fedsb.FindTextObject(StringTable.GetString2(378812), cReport).Text = AppState.headerText1
-            fedsb.FindTextObject(StringTable.GetString2(378816), cReport).Text = AppState.headerText2
-            fedsb.FindTextObject(StringTable.GetString2(378820), cReport).Text = AppState.headerText3
-            fedsb.FindTextObject(StringTable.GetString2(378824), cReport).Text = AppState.headerText4
+            fedsb.FindTextObject(StringTable.GetString2(378816), cReport).Text = AppState.CurrentUser
+            fedsb.FindTextObject(StringTable.GetString2(378820), cReport).Text = AppState.ContactInfo
+            fedsb.FindTextObject(StringTable.GetString2(378824), cReport).Text = AppState.CurrentModule
         Catch ex As Exception
             AppState.HandleError(strModule & StringTable.GetString2(378828), ex.Message, "")
         End Try

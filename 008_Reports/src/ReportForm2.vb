@@ -53,9 +53,9 @@ Public Class ReportForm2
             ' object, so it must be created first.
             Me.reportData = New ReportData2
             Me.reportFunctions.FindTextObject("312528", Me.reportDocument).Text = AppState.headerText1
-            Me.reportFunctions.FindTextObject("312532", Me.reportDocument).Text = AppState.headerText2
-            Me.reportFunctions.FindTextObject("312536", Me.reportDocument).Text = AppState.headerText3
-            Me.reportFunctions.FindTextObject("312540", Me.reportDocument).Text = AppState.headerText4
+            Me.reportFunctions.FindTextObject("312532", Me.reportDocument).Text = AppState.CurrentUser
+            Me.reportFunctions.FindTextObject("312536", Me.reportDocument).Text = AppState.ContactInfo
+            Me.reportFunctions.FindTextObject("312540", Me.reportDocument).Text = AppState.CurrentModule
             Me.reportFunctions.FindTextObject("312544", Me.reportDocument).Text = AppState.DisabledMessage
             Me.reportFunctions.SetReportDates(Me.reportDocument, "312548", "312552")
             ' LoadData reports its own errors and does not rethrow, so the report still appears,

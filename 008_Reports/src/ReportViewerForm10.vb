@@ -219,9 +219,9 @@ Public Class ReportViewerForm10
             ' objects come from the loaded layout.
             _oReportDocument.Load(ReportPath) 'loads the rpt file
             _oLayout.FindTextObject(Resources2.StringTable.GetString2(355136), _oReportDocument).Text = AppState.headerText1
-            _oLayout.FindTextObject(Resources2.StringTable.GetString2(355140), _oReportDocument).Text = AppState.headerText2
-            _oLayout.FindTextObject(Resources2.StringTable.GetString2(355144), _oReportDocument).Text = AppState.headerText3
-            _oLayout.FindTextObject(Resources2.StringTable.GetString2(355148), _oReportDocument).Text = AppState.headerText4
+            _oLayout.FindTextObject(Resources2.StringTable.GetString2(355140), _oReportDocument).Text = AppState.CurrentUser
+            _oLayout.FindTextObject(Resources2.StringTable.GetString2(355144), _oReportDocument).Text = AppState.ContactInfo
+            _oLayout.FindTextObject(Resources2.StringTable.GetString2(355148), _oReportDocument).Text = AppState.CurrentModule
             _oLayout.FindTextObject(Resources2.StringTable.GetString2(355152), _oReportDocument).Text = _sortDescription '                     SortDescription
             _oLayout.FindTextObject(Resources2.StringTable.GetString2(355156), _oReportDocument).Text = AppState.DisabledMessage
 

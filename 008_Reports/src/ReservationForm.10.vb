@@ -91,7 +91,7 @@ Partial Public Class ReservationForm
             End If
             With dtpInDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.DateDisplayFormat
+                .CustomFormat = AppState.dateFormat
                 .Value = AppState.LastBusinessDate
                 .Enabled = True
                 ' MaxDate is one day before LastBackupDate. The available-date search further down
@@ -120,7 +120,7 @@ Partial Public Class ReservationForm
             ' OUTDATE
             With dtpOutDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.DateDisplayFormat
+                .CustomFormat = AppState.dateFormat
             End With
             ' Runs after both in and out pickers have their custom formats.
             RefreshInTime()
@@ -154,7 +154,7 @@ Partial Public Class ReservationForm
 
             With dtpMBRDate
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.DateDisplayFormat
+                .CustomFormat = AppState.dateFormat
                 .Value = AppState.LastBusinessDate
                 .Enabled = True
             End With

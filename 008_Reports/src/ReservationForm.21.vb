@@ -256,12 +256,12 @@ Partial Public Class ReservationForm
 
   Private Sub OnDeliveryTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboTypeOfDelivery.SelectedIndexChanged
     ' Skipped during loading so that filling the combo does not overwrite the loaded cell.
-    If Not _isLoaded Or AppState.blnLoading Then Exit Sub
+    If Not _isLoaded Or AppState.SuppressEvents Then Exit Sub
     dgMonther.Cell(28, 2).Text = IIf(cboTypeOfDelivery.Text = "Select", "", cboTypeOfDelivery.Text)
   End Sub
 
   Private Sub OnFeedingTypeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboTypeofFeeding.SelectedIndexChanged
-    If Not _isLoaded Or AppState.blnLoading Then Exit Sub
+    If Not _isLoaded Or AppState.SuppressEvents Then Exit Sub
     dgBaby.Cell(23, 2).Text = IIf(cboTypeofFeeding.Text = "Select", "", cboTypeofFeeding.Text)
   End Sub
 
@@ -294,7 +294,7 @@ Partial Public Class ReservationForm
   ''' The sect combo serves mother rows 16 and 25; any other active row is left untouched.
   ''' </summary>
   Private Sub OnJewishSectChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboJewishSects.SelectedIndexChanged
-    If Not _isLoaded Or AppState.blnLoading Then Exit Sub
+    If Not _isLoaded Or AppState.SuppressEvents Then Exit Sub
 
     Select Case dgMonther.ActiveCell.Row
       Case 16

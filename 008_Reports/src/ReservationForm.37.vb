@@ -384,20 +384,20 @@ Partial Public Class ReservationForm
 
             ' this rule rate period should be readonly on the Vacant Stay Rate (Future)
 
-            If AppState.RateEditability = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
+            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
                 lnkRatePeriod.Enabled = False : txtRatePeriod.Enabled = False
                 txtTotalRentAmt.Enabled = False
             End If
 
             ' this rule rate amount should be readonly on the Vacant Stay Rate (Past)
 
-            If AppState.RateEditability = 0 And AppState.ConfigValue23 = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled = True Then
+            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled = True Then
                 txtTotalRentAmt.Enabled = False
             End If
 
             ' this rule rate period should be editable on the Vacant Stay Rate (checkin date future - stay move past)
 
-            If AppState.RateEditability = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And txtRatePeriod.Enabled = False Then
+            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And txtRatePeriod.Enabled = False Then
                 lnkRatePeriod.Enabled = True : txtRatePeriod.Enabled = True
             End If
 

@@ -114,7 +114,7 @@ Public Class SalesReportForm
 
       With dtpReportDate
         .Format = DateTimePickerFormat.Custom
-        .CustomFormat = AppState.DateDisplayFormat
+        .CustomFormat = AppState.dateFormat
         .Value = AppState.ReferenceDate
         .MinDate = AppState.LastClosedDate
       End With
@@ -152,7 +152,7 @@ Public Class SalesReportForm
       m_Controller.FindTextObject("app_assayprotocolid", m_ReportDocument).Text = AppState.CurrentUser
       m_Controller.FindTextObject("app_eula", m_ReportDocument).Text = AppState.ContactInfo
       m_Controller.FindTextObject("app_envision", m_ReportDocument).Text = AppState.CurrentModule
-      m_Controller.FindTextObject("rpt_title", m_ReportDocument).Text = AppState.MessageTokenOne & " - Assay Method Blank Recovery Report " & Format(dtpReportDate.Value, AppState.DateDisplayFormat)
+      m_Controller.FindTextObject("rpt_title", m_ReportDocument).Text = AppState.MessageTokenOne & " - Assay Method Blank Recovery Report " & Format(dtpReportDate.Value, AppState.dateFormat)
       m_Controller.FindTextObject("rpt_date", m_ReportDocument).Text = AppState.DisabledMessage
       m_Controller.FindTextObject("app_project", m_ReportDocument).Text = "Project: {0}".Replace("{0}", AppState.AppName)
       m_Controller.FindTextObject("app_version", m_ReportDocument).Text = "Application: {0}".Replace("{0}", AppState.MessageTokenOne)

@@ -308,9 +308,9 @@ Partial Public Class SummaryReportForm
             BuildDetailedRows()
 
             Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316736), Me._reportDocument).Text = AppState.headerText1
-            Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316740), Me._reportDocument).Text = AppState.headerText2
-            Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316744), Me._reportDocument).Text = AppState.headerText3
-            Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316748), Me._reportDocument).Text = AppState.headerText4
+            Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316740), Me._reportDocument).Text = AppState.CurrentUser
+            Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316744), Me._reportDocument).Text = AppState.ContactInfo
+            Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316748), Me._reportDocument).Text = AppState.CurrentModule
             Me._calculator.FindTextObject(Resources2.StringTable.GetString2(316752), Me._reportDocument).Text = Format(Me.dtpDate.Value.Date, AppState.dateFormat)
             ApplyReportFonts()
             Me._calculator.SetFieldFont("IMGPHOTO", Me._reportDocument)

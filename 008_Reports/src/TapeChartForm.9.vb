@@ -73,8 +73,8 @@ Partial Public Class TapeChartForm
                         kcmMakeOccupiedClean.Visible = False
 
                         ' This is a string comparison, so the action shows only when the formatted
-                        ' reference date matches serverdate character for character.
-                        If DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) = AppState.serverdate Then
+                        ' reference date matches CurrentDateString character for character.
+                        If DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) = AppState.CurrentDateString Then
                             kcmMakeVacantDirty.Visible = True
 
                         Else
@@ -104,7 +104,7 @@ Partial Public Class TapeChartForm
 
                         ' Both @unitID and @groupID are always added, so whichever query text was
                         ' picked finds its parameter.
-                        dnh.Add("@roomid", AppState.serverdate)
+                        dnh.Add("@roomid", AppState.CurrentDateString)
                         dnh.Add("@unitID", CStr(ActiveDay))
                         dnh.Add("@groupID", CStr(_groupId))
                         ' Check-out and money actions are offered only when the reference date is
@@ -152,7 +152,7 @@ Partial Public Class TapeChartForm
                         kcmMakeVacantDirty.Visible = False
 
                     Case 4 'is dirty or cleaned
-                        If DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) = AppState.serverdate Then
+                        If DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) = AppState.CurrentDateString Then
                             If AppState.nmaRoomCleaned = 1 Then
 
                                 kcmMakeClean.Visible = True
@@ -313,7 +313,7 @@ Partial Public Class TapeChartForm
                 End If
                 ' Val compares the formatted dates as numbers. This orders them correctly only
                 ' when both use the same all-digit, most-significant-first layout.
-                If (_bookingStatus = 7) And ((Val(AppState.serverdate) >= Val(DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)))) Then
+                If (_bookingStatus = 7) And ((Val(AppState.CurrentDateString) >= Val(DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)))) Then
                     kcmCancelReservation.Visible = True
 
                     ' The item stays visible without the right but is disabled.

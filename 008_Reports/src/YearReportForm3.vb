@@ -96,9 +96,9 @@ Public Class YearReportForm3
             ' These lookups are outside any Try. A text object missing from the .rpt file raises
             ' out of the click handler, and on first show out of Load.
             .FindTextObject("ptxtREF_PATR0A", crs).Text = AppState.headerText1
-            .FindTextObject("ptxtREF_PATR0B", crs).Text = AppState.headerText2
-            .FindTextObject("ptxtREF_PATR0C", crs).Text = AppState.headerText3
-            .FindTextObject("ptxtREF_PATR0D", crs).Text = AppState.headerText4
+            .FindTextObject("ptxtREF_PATR0B", crs).Text = AppState.CurrentUser
+            .FindTextObject("ptxtREF_PATR0C", crs).Text = AppState.ContactInfo
+            .FindTextObject("ptxtREF_PATR0D", crs).Text = AppState.CurrentModule
             ' The integer year is converted to text on assignment.
             .FindTextObject("ptxtyr", crs).Text = fy
             .FindTextObject("ptxtSPS", crs).Text = AppState.DisabledMessage
