@@ -30,11 +30,51 @@ Public Class FormJoinTests
     <InlineData("PaymentEntryForm3", "btnSearch", "SavePayment2", "StayHistorySearchForm")>
     <InlineData("ContactSearchForm", "tsPreviewContactInfo", "tsPreviewContactInfo_Click", "ReportViewerForm2")>
     <InlineData("BusinessSourceListForm", "btnBusinessSourcePrintList", "daccount_Click", "GridReportForm3")>
+    <InlineData("ReservationForm", "btnUnitProperties", "ApplyInDateChange", "UnitDetailsForm")>
+    <InlineData("GuestCheckInForm", "btnUnitProperties", "OnCheckInDateChanged", "UnitDetailsForm")>
+    <InlineData("ReservationForm", "btnVehicleAdd", "DeleteVehicle", "VehicleDetailsForm")>
+    <InlineData("GuestDetailsForm3", "btnVehicleAdd", "OnDeleteClick", "VehicleDetailsForm")>
     Public Sub TheButtonOpensItsForm(formName As String, button As String, handler As String, opened As String)
         Dim form As Form = CType(Activator.CreateInstance(GetType(ReservationForm).Assembly.GetType("Reports." & formName)), Form)
         Dim control As Object = form.GetType().GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form)
         Dim found = NewDayTests.FormsOpenedBy(Sub() Press(form, handler, control))
         Assert.Contains(opened, found)
+    End Sub
+
+    ' A guest's fields as the forms keep them, every key empty.
+    Private Shared Function NoFields() As Dictionary(Of Integer, String)
+        Dim fields As New Dictionary(Of Integer, String)
+        For key As Integer = 0 To 217
+            fields(key) = ""
+        Next
+        Return fields
+    End Function
+
+    <Fact>
+    Public Sub TheGuestFormsSharedGuestSearchOpensTheStayPicker()
+        Dim guest As New GuestDetailsForm3
+        guest.FieldValues = NoFields()
+        guest.txtFullName.Text = "John Smith"
+        Dim found = NewDayTests.FormsOpenedBy(Sub() Press(guest, "SearchAndSaveGuest", guest.btnGuestSearchShared))
+        Assert.Contains("StaySelectionForm", found)
+    End Sub
+
+    <Fact>
+    Public Sub TheGroupFoliosGroupSearchOpensTheGroupPicker()
+        Dim folio As New GuestFolioForm2
+        folio.ContactData = NoFields()
+        folio.txtGroupName.Text = "Smith party"
+        Dim found = NewDayTests.FormsOpenedBy(Sub() Press(folio, "HandleSaveGroupClick", folio.btnGuestSearch))
+        Assert.Contains("StayHistoryDialog", found)
+    End Sub
+
+    <Fact>
+    Public Sub TheGroupGuestFormsGroupSearchOpensTheGroupPicker()
+        Dim guest As New GuestDetailsForm2
+        guest.GetType().GetField("_choicesByIndex", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(guest, NoFields())
+        guest.txtGroupName.Text = "Smith party"
+        Dim found = NewDayTests.FormsOpenedBy(Sub() Press(guest, "LoadGuestRecord", guest.btnGuestSearch))
+        Assert.Contains("StayHistoryDialog", found)
     End Sub
 
 End Class

@@ -262,7 +262,6 @@ Partial Module AppState
     Public IncludeExcludedTenders As Boolean
     Public InMultipleEnter As Boolean
     Public intEditLevelPayment As Boolean
-    Public IsAnalyzingMode As Integer
     Public IsAutoPlanEnabled As Boolean
     Public IsBindingList As Object
     Public IsBookingEnabled As Boolean
@@ -465,7 +464,6 @@ Partial Module AppState
     Public VACANT_CLN As Object
     Public VacantOptionMode As Integer
     Public VacantStatusText As String = ""
-    Public ValidationInProcess As Boolean
     Public VehicleDeleteAccess As Integer
     Public VehicleDeleteMode As Integer
     Public VehicleStatusCaption As String = ""

@@ -204,57 +204,57 @@ Last:
                 '----------------------------------------------------------------------------------------------
                 With My.Forms.BusinessSourceDialog
                     ' Important Information
-                    .BusinessSourceId = CType(cboBusinessSourceCategory.SelectedValue, Integer)
+                    .SetOwnerId(CType(cboBusinessSourceCategory.SelectedValue, Integer))
                     ' Val gives 0 for empty or non-numeric text, so a blank slot passes zero
                     ' guests.
-                    .NumberOfGuests = CInt(Val(_choicesByIndex(117)))
-                    .BookStatus = CType(_choicesByIndex(180), Boolean)
-                    .CursorPosition = _cursorPosition
-                    .GuestCount = _guestCount
+                    .SetBusinessSourceId(CInt(Val(_choicesByIndex(117))))
+                    .SetPrepaidRent(CType(_choicesByIndex(180), Boolean))
+                    .SetEditMode(_cursorPosition)
+                    .SetOtherMode(_guestCount)
 
                     ' Minor Information Built On Important Information
                     If Val(_choicesByIndex(117)) > 0 Then
-                        .GuestNo = CShort(Val(_choicesByIndex(182)))
-                        .BasicDiscount = Val(_choicesByIndex(118))
-                        .OptionalBasicDiscount = Val(_choicesByIndex(184))
-                        .FoodDiscount = Val(_choicesByIndex(186))
-                        .OptionalFoodDiscount = Val(_choicesByIndex(185))
-                        .AmenityDiscount = Val(_choicesByIndex(187))
-                        .NoOfPersons = CInt(Val(_choicesByIndex(183)))
-                        .HasChild = IIf(CInt(Val(_choicesByIndex(181))) = 1, True, False)
+                        .SetCommissionOnIndex(CShort(Val(_choicesByIndex(182))))
+                        .SetCommissionAmount(Val(_choicesByIndex(118)))
+                        .SetRentPercent(Val(_choicesByIndex(184)))
+                        .SetOtherChargePercent(Val(_choicesByIndex(186)))
+                        .SetOccupancyTaxPercent(Val(_choicesByIndex(185)))
+                        .SetSalesTaxPercent(Val(_choicesByIndex(187)))
+                        .SetDueDays(CInt(Val(_choicesByIndex(183))))
+                        .SetCommissionEnabled(IIf(CInt(Val(_choicesByIndex(181))) = 1, True, False))
                         ' IIf evaluates both branches, so FormatDate runs even when slot 119
                         ' already holds text. An empty slot is filled with the last business date.
-                        .AdditionalInfo = IIf(_choicesByIndex(119) = "", DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True), _choicesByIndex(119))
+                        .SetDueDateText(IIf(_choicesByIndex(119) = "", DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True), _choicesByIndex(119)))
                     End If
 
                     ' For Discount and Account
-                    .LastValue = _lastValue
+                    .SetUserName(_lastValue)
 
                     ' For Call Detail Report
-                    .CallDetailId = -1       ' No Call included
+                    .SetUniqueId(-1)       ' No Call included
 
-                    .GuestId = _guestId
+                    .SetInvoiceId(_guestId)
 
-                    .UserName = ""
+                    .SetActionMode("")
 
                     '---------------------------------------------------------------------------------
                     ' Calling the Book() function
                     ' Giving All Parameter and Cheeking the Availability
                     '---------------------------------------------------------------------------------
-                    If My.Forms.BusinessSourceDialog.Book(0, 0, 0, dtpInDate.Value.Date, dtpOutDate.Value.Date) = True Then
-                        blBookStatus = My.Forms.BusinessSourceDialog.BookStatus
+                    If My.Forms.BusinessSourceDialog.OpenForEdit(0, 0, 0, dtpInDate.Value.Date, dtpOutDate.Value.Date) = True Then
+                        blBookStatus = My.Forms.BusinessSourceDialog.GetPrepaidRent()
 
-                        _choicesByIndex(182) = CInt(.GuestNo)
-                        _choicesByIndex(118) = Format(.BasicDiscount, AppState.TempPath)
-                        _choicesByIndex(184) = .OptionalBasicDiscount
-                        _choicesByIndex(186) = .FoodDiscount
-                        _choicesByIndex(185) = .OptionalFoodDiscount
-                        _choicesByIndex(187) = .AmenityDiscount
-                        _choicesByIndex(183) = .NoOfPersons
-                        _choicesByIndex(181) = IIf(.HasChild, 1, 0)
+                        _choicesByIndex(182) = CInt(.GetCommissionOnIndex())
+                        _choicesByIndex(118) = Format(.GetCommissionAmount(), AppState.TempPath)
+                        _choicesByIndex(184) = .GetRentPercent()
+                        _choicesByIndex(186) = .GetOtherChargePercent()
+                        _choicesByIndex(185) = .GetOccupancyTaxPercent()
+                        _choicesByIndex(187) = .GetSalesTaxPercent()
+                        _choicesByIndex(183) = .GetDueDays()
+                        _choicesByIndex(181) = IIf(.GetCommissionEnabled(), 1, 0)
 
-                        _choicesByIndex(119) = .AdditionalInfo
-                        _choicesByIndex(117) = .NumberOfGuests
+                        _choicesByIndex(119) = .GetDueDateText()
+                        _choicesByIndex(117) = .GetBusinessSourceId()
 
                         ' Stored as 1 or 0 so that the CType to Boolean above reads it back as
                         ' True or False next time.
@@ -337,12 +337,12 @@ Last:
     ''' Slot 116 takes the new category. Slots 117, 118 and 180 to 187 are reset to "0" so that
     ''' guest count, booking status and discounts from the previous source are not passed to the
     ''' dialog for the new one. Nothing happens while _isDirty is False or in
-    ''' AppState.IsAnalyzingMode.
+    ''' AppState.SuppressEvents.
     ''' </summary>
     Private Sub OnBusinessSourceCategoryChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboBusinessSourceCategory.SelectedIndexChanged
 
         Try
-            If Not _isDirty Or AppState.IsAnalyzingMode Then Exit Sub
+            If Not _isDirty Or AppState.SuppressEvents Then Exit Sub
 
             _choicesByIndex(116) = cboBusinessSourceCategory.SelectedValue
             _choicesByIndex(117) = CStr(0)

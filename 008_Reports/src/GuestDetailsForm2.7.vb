@@ -154,14 +154,14 @@ Partial Public Class GuestDetailsForm2
 
 
             ' The group name is required; an empty value warns and leaves through Exit Try, so
-            ' Finally still runs but the GuestSearchForm reset below is skipped.
+            ' Finally still runs but the StayHistoryDialog reset below is skipped.
             Me._choicesByIndex(188) = Trim(txtGroupName.Text)             'Group Name
             If _choicesByIndex(188) = "" Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetMessage(633, ResourceStrings.StringTable.GetString2(157220)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Try
             End If
             ' Zero or less means no guest was chosen and no query runs.
-            ioGuestSearch = My.Forms.GuestSearchForm.FindGuest(Me._choicesByIndex)
+            ioGuestSearch = My.Forms.StayHistoryDialog.ShowForGroups(Me._choicesByIndex)
             If ioGuestSearch > 0 Then
 
                 ' The id is an Integer above zero, so CStr yields digits only.
@@ -191,7 +191,7 @@ Partial Public Class GuestDetailsForm2
             End If
             ' Assigning Nothing to a My.Forms entry disposes the default instance, so the next
             ' search builds a fresh form.
-            My.Forms.GuestSearchForm = Nothing
+            My.Forms.StayHistoryDialog = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(157236), ex.Message, "")
         Finally

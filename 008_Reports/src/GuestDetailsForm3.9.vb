@@ -364,7 +364,7 @@ Partial Public Class GuestDetailsForm3
                 zaldetiaMsgBox.Show(Localizer.GetMessage(646, Resources2.StringTable.GetString2(159752)) & Resources2.StringTable.GetString2(159756) & Localizer.GetMessage(647, Resources2.StringTable.GetString2(159760)), AppState.AppTitle, MessageBoxIcon.Error)
                 Exit Sub
             End If
-            VisitorID = My.Forms.GuestSearchForm.LookupVisitorID(FieldValues, 2, "", -1)
+            VisitorID = My.Forms.StaySelectionForm.OpenStayPicker(FieldValues, 2, "", -1)
             If VisitorID > 0 Then
                 objCompleteAddress = New CheckInInfoLoader
                 Dim strReturnedAddress As String
@@ -409,7 +409,7 @@ Partial Public Class GuestDetailsForm3
                 LoadDocuments(False)
                 LoadContactDetails()
             End If
-            My.Forms.GuestSearchForm = Nothing
+            My.Forms.StaySelectionForm = Nothing
             Exit Sub
         Catch ex As Exception
             AppState.HandleError(CaptionPrefix & Resources2.StringTable.GetString2(159812), ex.Message, "")

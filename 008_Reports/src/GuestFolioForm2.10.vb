@@ -235,7 +235,7 @@ Partial Public Class GuestFolioForm2
                 zaldetiaMsgBox.Show(Localizer.GetMessage(581, Resources2.StringTable.GetString2(146892)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             Else
-                intGuestID = My.Forms.GuestSearchForm.FindGuest(ContactData)
+                intGuestID = My.Forms.StayHistoryDialog.ShowForGroups(ContactData)
 
                 ' Only an ID above zero loads a guest; zero or a negative result leaves the form's
                 ' data unchanged.
@@ -266,7 +266,7 @@ Partial Public Class GuestFolioForm2
             End If
 
             ' Releases the search form so the next search opens a fresh one.
-            My.Forms.GuestSearchForm = Nothing
+            My.Forms.StayHistoryDialog = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(146908), ex.Message, "")
         Finally

@@ -48,7 +48,7 @@ Partial Public Class ReservationForm
         Dim oRatePlan As Double = 0.0
         Try
             'do not run event if initialization not complete or validation in process
-            If Not _isLoaded Or AppState.ValidationInProcess Then Exit Sub
+            If Not _isLoaded Or AppState.SuppressEvents Then Exit Sub
             'Do not run event if this business source is already selected
             If _maxValue = cboBusinessSourceCategory.SelectedValue Then Exit Sub
 
@@ -153,38 +153,28 @@ Partial Public Class ReservationForm
                 End If
 
                 'store business source rule id
-                My.Forms.frmBusinessSource.BusinessSourceRuleID = CInt(cboBusinessSourceCategory.SelectedValue)
-                My.Forms.frmBusinessSource.PrescribedPlanTypeNumber = CInt(Val(FieldValues(117)))
-                My.Forms.frmBusinessSource.OneRateWasApplied = CBool(FieldValues(180))
-                My.Forms.frmBusinessSource.SourceFormName = Resources2.StringTable.GetString2(216548)
-                My.Forms.frmBusinessSource.BookingType = _bookingType
-                My.Forms.frmBusinessSource.BreakfastIncluded = _isBreakfastIncluded
-                My.Forms.frmBusinessSource.HourlyRental = HourlyRental
-                My.Forms.frmBusinessSource.TaxExempt = TaxExempt
-                My.Forms.frmBusinessSource.ReservationNo = _reservationNo
-                My.Forms.frmBusinessSource.OtherChargesApplied = CBool(FieldValues(209))
+                My.Forms.frmBusinessSource.SetOwnerId(CInt(cboBusinessSourceCategory.SelectedValue))
+                My.Forms.frmBusinessSource.SetBusinessSourceId(CInt(Val(FieldValues(117))))
+                My.Forms.frmBusinessSource.SetPrepaidRent(CBool(FieldValues(180)))
+                My.Forms.frmBusinessSource.SetActionMode(Resources2.StringTable.GetString2(216548))
+                My.Forms.frmBusinessSource.SetIsTaxExempt(TaxExempt)
+                My.Forms.frmBusinessSource.SetUserName(_reservationNo)
                 ' Other charges are loaded into the service only when the total shown is above
                 ' zero.
                 If Val(txtTotalOtherChargesAmt.Text) > 0 Then
                     _bookingService.SetOtherCharges(_reservationNo)
                 End If
-                'set occupancy, tax and total rent charges
-                My.Forms.frmBusinessSource.SumOccupancyChargeForRateAmt = Val(txtTotalOccupancyChargeAmt.Text)
-                My.Forms.frmBusinessSource.SumOccupancyTaxForRateAmt = Val(txtTotalOccupancyTaxAmt.Text)
-
-                My.Forms.frmBusinessSource.OccupancyTotalsForRateAmt = Val(_bookingService.GetSumOccupancyTotalForRateAmt())
-                My.Forms.frmBusinessSource.TotalRentAmt = Val(_bookingService.GetSumTotalRentAmt())
                 If Val(FieldValues(117)) > 0 Then
-                    My.Forms.frmBusinessSource.CheckInStatus = CShort(Val(FieldValues(182)))
-                    My.Forms.frmBusinessSource.HourlyMaxOverdueChargeAmt = Val(FieldValues(118))
-                    My.Forms.frmBusinessSource.AdditionalGuestCount = Val(FieldValues(184))
-                    My.Forms.frmBusinessSource.MaxNumOfAdditionalGuests = Val(FieldValues(185))
-                    My.Forms.frmBusinessSource.PricingMethodCode = CInt(Val(FieldValues(183)))
-                    My.Forms.frmBusinessSource.HasAdditionalGuestsPerDayRate = CBool(IIf(CInt(Val(FieldValues(181))) = 1, True, False))
+                    My.Forms.frmBusinessSource.SetCommissionOnIndex(CShort(Val(FieldValues(182))))
+                    My.Forms.frmBusinessSource.SetCommissionAmount(Val(FieldValues(118)))
+                    My.Forms.frmBusinessSource.SetRentPercent(Val(FieldValues(184)))
+                    My.Forms.frmBusinessSource.SetOccupancyTaxPercent(Val(FieldValues(185)))
+                    My.Forms.frmBusinessSource.SetDueDays(CInt(Val(FieldValues(183))))
+                    My.Forms.frmBusinessSource.SetCommissionEnabled(CBool(IIf(CInt(Val(FieldValues(181))) = 1, True, False)))
                     ' An empty stored check-out date falls back to the formatted in-date.
-                    My.Forms.frmBusinessSource.CheckOutDateAsString = CStr(IIf(FieldValues(119) = "", DateFormatting.FormatDate(CStr(dtpInDate.Value), False, True, True), FieldValues(119)))
-                    My.Forms.frmBusinessSource.HourlyRatePerPeriod = Val(FieldValues(186))
-                    My.Forms.frmBusinessSource.HourlyRatePerDayAdditionalGuests = Val(FieldValues(187))
+                    My.Forms.frmBusinessSource.SetDueDateText(CStr(IIf(FieldValues(119) = "", DateFormatting.FormatDate(CStr(dtpInDate.Value), False, True, True), FieldValues(119))))
+                    My.Forms.frmBusinessSource.SetOtherChargePercent(Val(FieldValues(186)))
+                    My.Forms.frmBusinessSource.SetSalesTaxPercent(Val(FieldValues(187)))
 
                 End If
                 ' CurrentDateText is switched to the out date while the rate dialog runs; the
@@ -195,11 +185,9 @@ Partial Public Class ReservationForm
                     AppState.CurrentDateText = DateFormatting.FormatDate(CStr(dtpOutDate.Value), False, True, True)
                 End If
                 'call rate paramater validation
-                If My.Forms.frmBusinessSource.VerifyPropertyRate(ChargeCodeA, ChargeCodeB, ChargeCodeC, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
-                    _oneRateWasApplied = My.Forms.frmBusinessSource.OneRateWasApplied
-                    _isBreakfastIncluded = My.Forms.frmBusinessSource.BreakfastIncluded
-                    HourlyRental = My.Forms.frmBusinessSource.HourlyRental
-                    TaxExempt = My.Forms.frmBusinessSource.TaxExempt
+                If My.Forms.frmBusinessSource.OpenForEdit(ChargeCodeA, ChargeCodeB, ChargeCodeC, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
+                    _oneRateWasApplied = My.Forms.frmBusinessSource.GetPrepaidRent()
+                    TaxExempt = My.Forms.frmBusinessSource.GetIsTaxExempt()
 
                     'select prepaid box if needed
                     If _isBreakfastIncluded And HourlyRental And TaxExempt Then
@@ -211,11 +199,10 @@ Partial Public Class ReservationForm
                         btnPrepaid.Enabled = ButtonEnabled.[True]
                     End If
 
-                    FieldValues(209) = IIf(My.Forms.frmBusinessSource.HasOtherCharges, 1, 0)
                     'get rate period and plan type
-                    _planTypeId = My.Forms.frmBusinessSource.PlanTypeID
-                    _ratePlanByPerDayPerDayRate = My.Forms.frmBusinessSource.PerDayRate
-                    _planType = My.Forms.frmBusinessSource.PrescribedPlanTypeNumber
+                    _planTypeId = My.Forms.frmBusinessSource.GetRateTier()
+                    _ratePlanByPerDayPerDayRate = My.Forms.frmBusinessSource.GetRentAmount()
+                    _planType = My.Forms.frmBusinessSource.GetBusinessSourceId()
                     ' This compares against the plan type still stored in FieldValues(117);
                     ' the assignment further down overwrites it, so moving that write above
                     ' this check would stop records from ever being copied.
@@ -226,22 +213,21 @@ Partial Public Class ReservationForm
                         End If
                     End If
 
-                    FieldValues(182) = My.Forms.frmBusinessSource.CheckInStatus
-                    FieldValues(118) = Format(My.Forms.frmBusinessSource.HourlyMaxOverdueChargeAmt, AppState.TempPath)
-                    FieldValues(184) = My.Forms.frmBusinessSource.AdditionalGuestCount
-                    FieldValues(185) = My.Forms.frmBusinessSource.MaxNumOfAdditionalGuests
-                    FieldValues(183) = My.Forms.frmBusinessSource.PricingMethodCode
-                    FieldValues(181) = IIf(My.Forms.frmBusinessSource.HasAdditionalGuestsPerDayRate, 1, 0)
+                    FieldValues(182) = My.Forms.frmBusinessSource.GetCommissionOnIndex()
+                    FieldValues(118) = Format(My.Forms.frmBusinessSource.GetCommissionAmount(), AppState.TempPath)
+                    FieldValues(184) = My.Forms.frmBusinessSource.GetRentPercent()
+                    FieldValues(185) = My.Forms.frmBusinessSource.GetOccupancyTaxPercent()
+                    FieldValues(183) = My.Forms.frmBusinessSource.GetDueDays()
+                    FieldValues(181) = IIf(My.Forms.frmBusinessSource.GetCommissionEnabled(), 1, 0)
 
-                    FieldValues(119) = My.Forms.frmBusinessSource.CheckOutDateAsString
-                    FieldValues(186) = My.Forms.frmBusinessSource.HourlyRatePerPeriod
-                    FieldValues(187) = My.Forms.frmBusinessSource.HourlyRatePerDayAdditionalGuests
+                    FieldValues(119) = My.Forms.frmBusinessSource.GetDueDateText()
+                    FieldValues(186) = My.Forms.frmBusinessSource.GetOtherChargePercent()
+                    FieldValues(187) = My.Forms.frmBusinessSource.GetSalesTaxPercent()
                     'save plan type before reservation is saved
                     FieldValues(117) = _planType
-                    _bookingService.IsBlocked = My.Forms.frmBusinessSource.PeriodRateWasDistributedByVariancePerDayRate
-                    _bookingService.Amounts = My.Forms.frmBusinessSource.PerDayRatesArray
-                    _bookingService.Quantities = My.Forms.frmBusinessSource.PerDayRates
-                    FieldValues(217) = IIf(My.Forms.frmBusinessSource.HasAdditionalGuestRatesAfterCheckIn, 1, 0)
+                    _bookingService.IsBlocked = My.Forms.frmBusinessSource.GetApplyRate()
+                    _bookingService.Amounts = My.Forms.frmBusinessSource.GetLevelAmounts()
+                    _bookingService.Quantities = My.Forms.frmBusinessSource.GetLevelCounts()
                     If _oneRateWasApplied Then
                         FieldValues(180) = 1
                     Else
@@ -345,7 +331,7 @@ Partial Public Class ReservationForm
     'Unit properties
     Private Sub ApplyInDateChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnitProperties.Click
         Try
-            My.Forms.frmUnitProperties.ViewUnitPropertySet(ChargeCodeA, dtpInDate.Value)
+            My.Forms.UnitPropertiesForm.ShowUnit(ChargeCodeA, dtpInDate.Value)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(216636), ex.Message, "")
 

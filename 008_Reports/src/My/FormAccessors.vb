@@ -305,6 +305,33 @@ Namespace My
                 End Set
             End Property
 
+            Public Property frmBusinessSource As CommissionForm
+                Get
+                    Return Me.CommissionForm
+                End Get
+                Set(ByVal value As CommissionForm)
+                    Me.CommissionForm = value
+                End Set
+            End Property
+
+            Public Property BusinessSourceDialog As CommissionForm
+                Get
+                    Return Me.CommissionForm
+                End Get
+                Set(ByVal value As CommissionForm)
+                    Me.CommissionForm = value
+                End Set
+            End Property
+
+            Public Property GuestRegistrationForm As GuestCheckInForm
+                Get
+                    Return Me.GuestCheckInForm
+                End Get
+                Set(ByVal value As GuestCheckInForm)
+                    Me.GuestCheckInForm = value
+                End Set
+            End Property
+
             Public Property fmGroupBooking As GroupListForm
                 Get
                     Return Me.GroupListForm
@@ -857,15 +884,12 @@ Namespace My
             Public Property BookingForm As Object
             Public Property BusinessSourceActivityForm As Object
             Public Property BusinessSourceDetailForm As Object
-            Public Property BusinessSourceDialog As Object
             Public Property BusinessSourceFolioForm As Object
             Public Property BusinessSourceStatementForm As Object
             Public Property CategoryForm As Object
             Public Property cfs As Object
             Public Property ChargesForm As Object
             Public Property CheckInCounter As Object
-            Public Sub CleanPassThrough(ByVal value As Object)
-            End Sub
             Public Sub ClearBusyState(ByVal value As Object)
             End Sub
             Public Property ClosingSummaryForm As Object
@@ -874,7 +898,6 @@ Namespace My
             Public Property ContactCategoryEditor As Object
             Public Property CrsInterfaceForm As Object
             Public Property CrsLogForm As Object
-            Public ReadOnly Property CurrentComposer As Object
             Public Property CustomerSearch As Object
             Public Property DailyCollectionReportForm As Object
             Public Property DailyShiftReportForm As Object
@@ -910,7 +933,6 @@ Namespace My
             Public Property FranchiseFolioForm As Object
             Public Property frmAdultChildDetailReport As Object
             Public Property frmBillingOptions As Object
-            Public Property frmBusinessSource As Object
             Public Property frmCheckInReport As Object
             Public Property frmCollectionReport As Object
             Public Property frmDailyBalanceReport As Object
@@ -944,7 +966,6 @@ Namespace My
             Public Property frmSaveCreditCard As Object
             Public Property frmSelectEmail As Object
             Public Property frmUnitHistoryReport As Object
-            Public Property frmUnitProperties As Object
             Public Property frmVoidBookingDetailReport As Object
             Public Property FrontPayments As Object
             Public Property fwind As Object
@@ -1003,8 +1024,6 @@ Namespace My
             Public Property GuestMergeForm As Object
             Public Property GuestMessagesForm As Object
             Public Property GuestProfileForm As Object
-            Public Property GuestRegistrationForm As Object
-            Public Property GuestSearchForm As Object
             Public Property GuestStayDetails As Object
             Public Property GuestTypeMessageForm As Object
             Public Property GuestVehicleReportForm As Object
@@ -1130,12 +1149,9 @@ Namespace My
             Public Property TertiaryReportForm As Object
             Public Property TextFilterReportForm As Object
             Public Property TransactionForm As Object
-            Public Property TransferForm As Object
             Public Property UnitHistoryForm As Object
             Public Property UnpostedBookingForm As Object
             Public Property UserAccessForm As Object
-            Public Property VehicleDetailDialog As Object
-            Public Property VehicleDetailForm As Object
             Public Property VehicleEditDialog As Object
             Public Property VehicleForm As Object
             Public Property VehicleListDialog As Object
