@@ -14,7 +14,7 @@ Public Class AppSettingsTests
     ' Makes and shows the form; once it is on screen, runs check on it from the message loop and
     ' then closes it. Returns the types of the other forms that came up meanwhile (all answered
     ' No).
-    Private Shared Function WhileShown(Of T As Form)(make As Func(Of T), check As Action(Of T)) As List(Of String)
+    Friend Shared Function WhileShown(Of T As Form)(make As Func(Of T), check As Action(Of T)) As List(Of String)
         Dim seen As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
         Dim started As Boolean, form As T = Nothing
@@ -133,6 +133,13 @@ Public Class AppSettingsTests
     Public Sub UserListOpensTheUserEditor()
         Dim seen = WhileShown(Function() New frmUser, Sub(form) form.btnAdd.PerformClick())
         Assert.Contains("UserEditForm", seen)
+    End Sub
+
+    ' The other-charge editor's add button opens the charge editor for a new charge.
+    <Fact>
+    Public Sub OtherChargeEditorsAddOpensTheChargeEditor()
+        Dim seen = WhileShown(Function() New OtherChargeEditForm, Sub(form) form.btnAddOtherCharge.PerformClick())
+        Assert.Contains("ChargeEditForm", seen)
     End Sub
 
     ' A saved unit that can't be read (here, with no database) does not load, so its editor closes

@@ -2,8 +2,8 @@ Imports Reports
 
 ''' <summary>
 ''' 008's front-desk forms brought into the build: housekeeping unit moves, the room-status filter,
-''' and the restore of archived receipts. No database is reachable, so the error
-''' paths' message boxes are closed from a timer.
+''' and the restore of archived receipts; and jobs that reach their forms under the callers' other
+''' names. No database is reachable, so the error paths' message boxes are closed from a timer.
 ''' </summary>
 Public Class FrontDeskFormsTests
 
@@ -64,6 +64,44 @@ Public Class FrontDeskFormsTests
         Assert.Equal("", filter)
         Assert.False(ok)
         Assert.False(reservation)
+    End Sub
+
+    ' The business source list's Add opens the business source form for a new record.
+    <Fact>
+    Public Sub TheBusinessSourceListsAddOpensTheBusinessSourceForm()
+        Dim right As Integer = AppState.ConfigValue99
+        AppState.ConfigValue99 = 1
+        Try
+            Dim seen = AppSettingsTests.WhileShown(Function() New BusinessSourceListForm, Sub(list) list.btnAdd.PerformClick())
+            Assert.Contains("BusinessSourceForm", seen)
+        Finally
+            AppState.ConfigValue99 = right
+        End Try
+    End Sub
+
+    ' A button of a form, its handler (run as the button's Click), and the form it opens: the group
+    ' list's Add asks for the new group's name; the guest payment report's Find searches the guests.
+    <Theory>
+    <InlineData("GroupAssignForm", "btnAdd", "btnAdd_Click", "TextInputForm")>
+    <InlineData("GuestReportForm2", "btnFind", "btnFind_Click", "GuestListForm")>
+    Public Sub TheButtonOpensItsForm(formName As String, button As String, handler As String, opened As String)
+        Dim form As Form = CType(Activator.CreateInstance(GetType(ReservationForm).Assembly.GetType("Reports." & formName)), Form)
+        Dim control As Object = form.GetType().GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form)
+        Dim found = NewDayTests.FormsOpenedBy(Sub() form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {control, EventArgs.Empty}))
+        Assert.Contains(opened, found)
+    End Sub
+
+    ' The folio's report menu puts its notice (a hidden string, so "") on the main window's
+    ' status bar before it reads the stay.
+    <Fact>
+    Public Sub TheFolioReportMenuPutsItsNoticeOnTheMainWindow()
+        Dim chart As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
+        chart.lblBlankArea.Text = "unset"
+        Dim folio As New GuestFolioForm
+        NewDayTests.FormsOpenedBy(Sub() GetType(GuestFolioForm).GetMethod("OnFolioMenuThreeSelected", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(folio, {folio.kcmFolio2, EventArgs.Empty}))
+        Dim status As String = chart.lblBlankArea.Text
+        Reports.My.MyProject.Forms.TapeChartForm = Nothing
+        Assert.Equal("", status)
     End Sub
 
     <Fact>

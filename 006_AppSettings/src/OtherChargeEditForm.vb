@@ -332,7 +332,7 @@ Public Class OtherChargeEditForm
             Dim intpreviousrowcount As Integer = cboOtherCharge.Items.Count
 
             '   Set incomingID so the add dialog is actually used
-            AppAccessors.Forms.GetOtherChargeWindow().SetIncomingId(0)
+            AppAccessors.Forms.GetOtherChargeWindow().OpenForRecord(0)
             AppAccessors.Forms.SetLookupWindow(Nothing)
 
             LoadOtherCharges()

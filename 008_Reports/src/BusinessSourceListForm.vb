@@ -424,7 +424,7 @@ Public Class BusinessSourceListForm
             ' button.
             If Not btnAdd.Enabled Or Not btnAdd.Visible Then Exit Sub
 
-            My.Forms.BusinessSourceDetailForm.ShowRecord(0)
+            My.Forms.BusinessSourceDetailForm.ShowForSelection(0)
             ' Assigning Nothing to a My.Forms default instance disposes it, so the next open
             ' starts with a fresh form. The same applies after each dialog below.
             My.Forms.BusinessSourceDetailForm = Nothing
@@ -449,7 +449,7 @@ Public Class BusinessSourceListForm
         Try
             iCol = 1
             iRow = dgList.SelectedRows(0).Index
-            My.Forms.BusinessSourceDetailForm.ShowRecord(CInt(dgList.Item(iCol, iRow).Value.ToString))
+            My.Forms.BusinessSourceDetailForm.ShowForSelection(CInt(dgList.Item(iCol, iRow).Value.ToString))
             My.Forms.BusinessSourceDetailForm = Nothing
             LoadList(dgList, False)
 

@@ -238,9 +238,9 @@ Public Class GroupAssignForm
             vFields = New Dictionary(Of String, String)
 
             ' prompts for the description of the new item
-            mstr = Hosting.MyServices.Forms.GetEntryForm().AddMessage(MessageCatalog.GetMessage(335, Resources2.StringTable.GetString2(133608)), "", AppState.AppTitle, MessageCatalog.GetMessage(344, Resources2.StringTable.GetString2(133612)), 0)
+            mstr = Hosting.MyServices.Forms.TextInputForm.ShowInputDialog(MessageCatalog.GetMessage(335, Resources2.StringTable.GetString2(133608)), "", AppState.AppTitle, MessageCatalog.GetMessage(344, Resources2.StringTable.GetString2(133612)), 0)
 
-            Hosting.MyServices.Forms.SetEntryForm(Nothing)
+            Hosting.MyServices.Forms.TextInputForm = Nothing
 
             ' Entries longer than 100 characters are rejected before the character check runs.
             If Len(mstr) > 100 Then

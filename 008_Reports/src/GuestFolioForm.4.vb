@@ -414,7 +414,7 @@ Partial Public Class GuestFolioForm
         rateValue = 0 : extraRate = 0 : taxValue = 0
 
         Try
-            My.Forms.ShellForm.SetStatusText(Resources2.StringTable.GetString2(108168))
+            My.Forms.MainForm.SetStatusText(Resources2.StringTable.GetString2(108168))
 
             ' With neither id above zero the command text stays empty, and the query fails into
             ' the Catch below.

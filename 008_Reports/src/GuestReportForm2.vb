@@ -328,7 +328,7 @@ Public Class GuestReportForm2
 
         Try
             'Guest picked in the customer search form
-            _guestID = My.Forms.CustomerSearch.GetCustomerID()
+            _guestID = My.Forms.CustomerSearch.SelectGuest()
             ' Setting a My.Forms default instance to Nothing disposes it, so the next search opens
             ' a fresh form.
             My.Forms.CustomerSearch = Nothing

@@ -64,12 +64,12 @@ Namespace Global.App.Core
                 Return GetOther("ListWindow")
             End Function
 
-            Public Shared Function GetOtherChargeWindow() As Object
-                Return GetOther("LookupWindow")
+            Public Shared Function GetOtherChargeWindow() As Global.App.Settings.ChargeEditForm
+                Return Global.App.Settings.My.Forms.ChargeEditForm
             End Function
 
-            Public Shared Sub SetLookupWindow(ByVal value As Object)
-                SetOther("LookupWindow", value)
+            Public Shared Sub SetLookupWindow(ByVal value As Global.App.Settings.ChargeEditForm)
+                Global.App.Settings.My.Forms.ChargeEditForm = value
             End Sub
 
             Public Shared Function GetMainParent() As Object

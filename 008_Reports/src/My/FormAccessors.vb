@@ -645,6 +645,15 @@ Namespace My
                 End Set
             End Property
 
+            Public Property BusinessSourceDetailForm As BusinessSourceForm
+                Get
+                    Return Me.BusinessSourceForm
+                End Get
+                Set(ByVal value As BusinessSourceForm)
+                    Me.BusinessSourceForm = value
+                End Set
+            End Property
+
             Public Property BusinessSourcePrintForm As GridReportForm3
                 Get
                     Return Me.GridReportForm3
@@ -687,6 +696,15 @@ Namespace My
                 End Get
                 Set(ByVal value As UnitSelectionForm)
                     Me.UnitSelectionForm = value
+                End Set
+            End Property
+
+            Public Property CustomerSearch As GuestListForm
+                Get
+                    Return Me.GuestListForm
+                End Get
+                Set(ByVal value As GuestListForm)
+                    Me.GuestListForm = value
                 End Set
             End Property
 
@@ -856,7 +874,6 @@ Namespace My
             Public Property BookingExpireReportForm As Object
             Public Property BookingForm As Object
             Public Property BusinessSourceActivityForm As Object
-            Public Property BusinessSourceDetailForm As Object
             Public Property BusinessSourceDialog As Object
             Public Property BusinessSourceFolioForm As Object
             Public Property BusinessSourceStatementForm As Object
@@ -875,7 +892,6 @@ Namespace My
             Public Property CrsInterfaceForm As Object
             Public Property CrsLogForm As Object
             Public ReadOnly Property CurrentComposer As Object
-            Public Property CustomerSearch As Object
             Public Property DailyCollectionReportForm As Object
             Public Property DailyShiftReportForm As Object
             Public Property DailySummaryReportForm As Object
@@ -1013,7 +1029,6 @@ Namespace My
             Public Property LedgerSequenceDialog As Object
             Public Property LostFoundList As Object
             Public Property MailEntryForm As Object
-            Public Property MainFrame As Object
             Public Property MessageEntryForm As Object
             Public Property MessageReportForm As Object
             Public Property MiniBarForm As Object
@@ -1065,8 +1080,6 @@ Namespace My
             End Sub
             Public Sub SetDailyRentalReportForm(ByVal value As Object)
             End Sub
-            Public Sub SetEntryForm(ByVal value As Object)
-            End Sub
             Public Sub SetFieldEditor(ByVal value As Object)
             End Sub
             Public Sub SetGroupInfo(ByVal value As Object)
@@ -1104,7 +1117,6 @@ Namespace My
             End Sub
             Public Sub SetYearlyRentalReportForm(ByVal value As Object)
             End Sub
-            Public Property ShellForm As Object
             ' The booking form that StartBooking has set up, shown modally; value is its owner.
             Public Sub ShowBookingForm(ByVal value As Object)
                 Me.ReservationForm.ShowDialog(CType(value, IWin32Window))
