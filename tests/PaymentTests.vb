@@ -2,8 +2,10 @@ Imports Reports
 
 ''' <summary>
 ''' 008's payment entry (PaymentEntryForm3), opened the way the check-out folio opens it, and the
-''' payment record it saves through. There is no database here, so the lookups take their error
-''' paths (message boxes that a timer answers).
+''' payment record it saves through; and the amounts that the payment, other-charges, rate and
+''' discount dialogs hand back to the open booking (ReservationForm), check-out folio
+''' (CheckOutFolioForm) or guest folio (GuestFolioForm2). There is no database here, so the lookups
+''' take their error paths (message boxes that a timer answers).
 ''' </summary>
 Public Class PaymentTests
 
@@ -43,6 +45,38 @@ Public Class PaymentTests
         Return seen
     End Function
 
+    ' Runs act while a timer answers every other form that comes up (the error paths' message
+    ' boxes) with answer and, once a form of type T is up with nothing over it (its Load has run to
+    ' the end), runs look on it once; it closes the form if look leaves it open.
+    Private Shared Sub WithDialog(Of T As Form)(ByVal act As Action, ByVal look As Action(Of T), Optional ByVal answer As DialogResult = DialogResult.No)
+        Dim looked As Boolean = False
+        Dim before As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                Dim open As List(Of Form) = Application.OpenForms.Cast(Of Form)().Except(before).Where(Function(f) f.Visible).ToList()
+                Dim other As Form = open.FirstOrDefault(Function(f) Not TypeOf f Is T)
+                If other IsNot Nothing Then
+                    other.BeginInvoke(Sub() If other.Modal Then other.DialogResult = answer Else other.Close())
+                    Exit Sub
+                End If
+                Dim dialog As T = open.OfType(Of T)().FirstOrDefault()
+                If dialog Is Nothing Then Exit Sub
+                If looked Then dialog.BeginInvoke(New Action(AddressOf dialog.Close)) Else looked = True : dialog.BeginInvoke(look, dialog)
+            End Sub
+        timer.Start()
+        Try
+            act()
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
+    ' Presses a link of form: the handler that its click runs.
+    Private Shared Sub Press(ByVal form As Form, ByVal handler As String, ByVal link As Object)
+        form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(Object), GetType(EventArgs)}, Nothing).Invoke(form, {link, EventArgs.Empty})
+    End Sub
+
     Private Shared Function FirstButton(ByVal parent As Control) As Button
         For Each c As Control In parent.Controls
             If TypeOf c Is Button AndAlso c.Visible Then Return DirectCast(c, Button)
@@ -70,6 +104,156 @@ Public Class PaymentTests
         Assert.True(New PaymentRecord7().LoadFirstMatch(name, code, 0, 0, 7, Nothing))
         Assert.Equal("unchanged", name)
         Assert.Equal("unchanged", code)
+    End Sub
+
+    <Fact>
+    Public Sub TheBookingsPaymentsPutTheirTotalsInTheBookingsAmountPaidBoxes()
+        Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
+        Try
+            ' The booking's Load sets the booking service up; the link does nothing without it.
+            GetType(ReservationForm).GetField("_bookingService", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(booking, New CheckInInfoLoader)
+            booking.FieldValues = New Dictionary(Of Integer, String)
+            For Each key As Integer In {1, 2, 91, 96, 98, 100, 107, 108, 109, 117, 159, 178, 190, 201, 211, 216}
+                booking.FieldValues(key) = "0"
+            Next
+            booking.txtTotalAmtPaid.Text = "55"
+            booking.txtAuthorizePayment.Text = "5"
+            ' The payments grid takes its size from resources under hidden names; at its default
+            ' width the grid's last column would get a negative width.
+            Reports.My.MyProject.Forms.PaymentEntryForm3.dgAmtPaid.Width = 1000
+            WithDialog(Of PaymentEntryForm3)(Sub() Press(booking, "OnApplyBookingClick", booking.lnkAmountPaid), Sub(f) f.Close())
+            Assert.Equal(Format(0, AppState.TempPath), booking.txtTotalAmtPaid.Text)
+            Assert.Equal(Format(0, AppState.TempPath), booking.txtAuthorizePayment.Text)
+        Finally
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheFoliosPaymentsPutTheirTotalInTheFoliosAmountPaid()
+        ' The folio's summary links are built only once its report is read from the database
+        ' (CheckOutFolioForm.RefreshReport); this is the step under its amount-paid link
+        ' (ApplyDailyCharge): the payment entry opened as that link opens it.
+        Dim folio As CheckOutFolioForm = Reports.My.MyProject.Forms.CheckOutFolioForm
+        Try
+            folio.SetTotalAmountPaid(55)
+            Reports.My.MyProject.Forms.PaymentEntryForm3.dgAmtPaid.Width = 1000 ' as above
+            OpenPaymentEntry(Function(f) f)
+            Assert.Equal(0.0, folio.GetTotalAmountPaid())
+        Finally
+            Reports.My.MyProject.Forms.CheckOutFolioForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheBookingsOtherChargesPutTheirTotalInTheBookingsOtherChargesBox()
+        Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
+        Try
+            booking.FieldValues = New Dictionary(Of Integer, String) From {{216, "0"}}
+            booking.txtTotalOtherChargesAmt.Text = "55"
+            WithDialog(Of OtherChargesForm)(Sub() Press(booking, "OnSubmitClick", booking.lnkOtherCharges), Sub(f) f.Close())
+            Assert.Equal(Format(0, AppState.TempPath), booking.txtTotalOtherChargesAmt.Text)
+        Finally
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheFoliosOtherChargesPutTheirTotalInTheFoliosOtherCharges()
+        ' The folio's summary links are built only once its report is read from the database; this
+        ' is the step under its other-charges link (ApplyRentalCharge): the dialog opened as that
+        ' link opens it (type 4).
+        Dim folio As CheckOutFolioForm = Reports.My.MyProject.Forms.CheckOutFolioForm
+        Try
+            folio.SetOtherChargesAmount(55)
+            WithDialog(Of OtherChargesForm)(Sub() Reports.My.MyProject.Forms.OtherChargesForm.OpenForCharge("F100", 4, 1, 2, 0, 0, "", Date.Today, Date.Today, False), Sub(f) f.Close())
+            Assert.Equal(0.0, folio.GetOtherChargesAmount())
+        Finally
+            Reports.My.MyProject.Forms.OtherChargesForm = Nothing
+            Reports.My.MyProject.Forms.CheckOutFolioForm = Nothing
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheFoliosRatesPutTheirTotalInTheFoliosRent()
+        ' The folio's summary links are built only once its report is read from the database, and
+        ' its rate link (RecalculateRoomRate) then sets the rent itself from the dialog's totals;
+        ' this is the dialog's own hand-back: the dialog opened as that link opens it (action 4)
+        ' and its OK pressed.
+        Dim folio As CheckOutFolioForm = Reports.My.MyProject.Forms.CheckOutFolioForm
+        Dim info As New Dictionary(Of Integer, String)
+        For Each key As Integer In {1, 89, 90, 112, 117, 153, 159, 172, 180, 211}
+            info(key) = "0"
+        Next
+        info(96) = CStr(Date.Today)
+        info(98) = CStr(Date.Today.AddDays(1))
+        Try
+            folio.SetTotalRentAmount(55)
+            WithDialog(Of RateEntryDialog)(Sub() Reports.My.MyProject.Forms.RateEntryDialog.EditRates("F100", 4, info, False, False, False, False, Nothing, ""), Sub(f) f.btnOK.PerformClick())
+            Assert.Equal(0.0, folio.GetTotalRentAmount())
+        Finally
+            Reports.My.MyProject.Forms.RateEntryDialog = Nothing
+            Reports.My.MyProject.Forms.CheckOutFolioForm = Nothing
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheBookingsDiscountDialogShowsAndKeepsTheBookingsDiscount()
+        Dim cap As Double = AppState.RefreshInterval
+        Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
+        Dim shown As String = "", remark As String = ""
+        Try
+            AppState.RefreshInterval = 100
+            booking.SetAmount1(12.5)
+            booking.SetText1("R-C-")
+            booking.SetFlag2(True)
+            booking.SetText2("last")
+            WithDialog(Of DiscountDialog)(Sub() Press(booking, "RecalculateTotals", booking.lnkDiscount),
+                Sub(f)
+                    shown = f.txtDiscountPercentage.Text
+                    remark = f.txtRemarkDiscount.Text
+                    f.txtDiscountPercentage.Text = "10"
+                    f.txtRemarkDiscount.Text = "new"
+                    f.btnOK.PerformClick()
+                End Sub)
+            Assert.Equal("12.5", shown)
+            Assert.Equal("last", remark)
+            Assert.Equal(10.0, booking.GetAmount1())
+            Assert.Equal("new", booking.GetText2())
+        Finally
+            AppState.RefreshInterval = cap
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+            Reports.My.MyProject.Forms.DiscountDialog = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ACoPayersDiscountReachesTheGuestFoliosDiscountBox()
+        ' The guest folio's discount link sets the dialog's type from a hidden string, which is
+        ' empty here, so it never takes the co-payer ("C") branch; this is the dialog opened as that
+        ' link opens it, with the type "C", and its question answered Yes.
+        Dim cap As Double = AppState.RefreshInterval
+        Dim folio As GuestFolioForm2 = Reports.My.MyProject.Forms.GuestFolioForm2
+        Try
+            AppState.RefreshInterval = 100
+            Dim dialog As DiscountDialog = Reports.My.MyProject.Forms.DiscountDialog
+            dialog.DiscountType = "C"
+            dialog.Quantity = 1
+            WithDialog(Of DiscountDialog)(Sub() dialog.ShowTotals(100, 0, 100, 0, 0, 0, 0),
+                Sub(f)
+                    f.chkRent.Checked = True
+                    f.rdbtnAmount.Checked = True
+                    f.txtDiscountAmount.Text = "25"
+                    f.btnOK.PerformClick()
+                End Sub, DialogResult.Yes)
+            Assert.Equal(Format(25, AppState.TempPath), folio.txtDiscountAmount.Text)
+        Finally
+            AppState.RefreshInterval = cap
+            Reports.My.MyProject.Forms.DiscountDialog = Nothing
+            Reports.My.MyProject.Forms.GuestFolioForm2 = Nothing
+        End Try
     End Sub
 
 End Class

@@ -317,7 +317,6 @@ Partial Module AppState
     Public IsWarningActive As Boolean
     Public KeepNameCasing As Boolean
     Public KeyInDetectInterval As String = ""
-    Public LedgerStartDate As Object
     Public LineHouseCode As String = ""
     Public LoadIdImage As Object
     Public LocalDateFormat As String = ""
@@ -438,7 +437,6 @@ Partial Module AppState
     Public SystemDate As Object
     Public SystemDateText As String = ""
     Public TaxClaimable As Object
-    Public TaxEffectiveDate As Object
     Public TaxInclusiveEffectiveDate As Object
     Public TemplateId As Integer
     Public TempUnitName As Object

@@ -68,22 +68,22 @@ Public Class DiscountDialog
                 txtDiscountPercentage.Text = ""
                 txtDiscountAmount.Text = Format(0, AppState.TempPath)
             Else
-                txtDiscountPercentage.Text = My.Forms.frmExcludeServices.DiscountPercentage
+                txtDiscountPercentage.Text = My.Forms.frmExcludeServices.GetAmount1()
                 txtDiscountAmount.Text = Format(dbDiscAmount, AppState.TempPath)
             End If
 
             If DiscountType = "C" Then
                 mstrChargeType = AppState.PreviewText
             Else
-                mstrChargeType = My.Forms.frmExcludeServices.ChargeType
+                mstrChargeType = My.Forms.frmExcludeServices.GetText1()
             End If
 
             If DiscountType = "C" Then
                 txtDiscountPercentage.Enabled = AppState.DefaultDiscountIsPercent
                 txtRemarkDiscount.Text = ""
             Else
-                txtDiscountPercentage.Enabled = My.Forms.frmExcludeServices.IsPercentage
-                txtRemarkDiscount.Text = My.Forms.frmExcludeServices.DiscountRemark
+                txtDiscountPercentage.Enabled = My.Forms.frmExcludeServices.GetFlag2()
+                txtRemarkDiscount.Text = My.Forms.frmExcludeServices.GetText2()
             End If
             pSel_ISP_Tran_Type_Charge()
 
@@ -151,7 +151,7 @@ Public Class DiscountDialog
             If DiscountType = "C" Then
                 rdbtnPercentage.Checked = IIf(AppState.DefaultDiscountIsPercent, True, False)
             Else
-                rdbtnPercentage.Checked = IIf(My.Forms.frmExcludeServices.IsPercentage, True, False)
+                rdbtnPercentage.Checked = IIf(My.Forms.frmExcludeServices.GetFlag2(), True, False)
             End If
             ' Forces exactly one mode to be selected, and mcalForeColor then enables only that
             ' mode's text box.
@@ -371,10 +371,10 @@ Public Class DiscountDialog
                 ' ShowTotals reads these values back the next time the dialog opens with a type
                 ' other than "C".
                 My.Forms.frmExcludeServices.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
-                My.Forms.frmExcludeServices.DiscountPercentage = Val(txtDiscountPercentage.Text)
-                My.Forms.frmExcludeServices.ChargeType = mstrChargeType
-                My.Forms.frmExcludeServices.IsPercentage = rdbtnPercentage.Checked
-                My.Forms.frmExcludeServices.DiscountRemark = txtRemarkDiscount.Text
+                My.Forms.frmExcludeServices.SetAmount1(Val(txtDiscountPercentage.Text))
+                My.Forms.frmExcludeServices.SetText1(mstrChargeType)
+                My.Forms.frmExcludeServices.SetFlag2(rdbtnPercentage.Checked)
+                My.Forms.frmExcludeServices.SetText2(txtRemarkDiscount.Text)
             End If
             Me.Close()
 

@@ -255,7 +255,7 @@ Public Class OtherChargesForm
         Try
             ' Snapshot of the folio's changed flag; a close with the first ClosingAction value
             ' puts it back.
-            If Not MyServices.MainFormProvider.GetFolioForm().ChargesModified Then
+            If Not MyServices.MainFormProvider.GetFolioForm().ChargesPosted Then
                 aszmIsChargesChanged = False
             Else
                 aszmIsChargesChanged = True
@@ -362,12 +362,12 @@ Public Class OtherChargesForm
             Dim aszmDateType As String
             ' Val compares the two dates as numbers, so this orders them correctly only if
             ' both are digit-only strings in the same most-significant-first layout.
-            If Val(AppState.TaxEffectiveDate) > Val(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)) Then
+            If Val(AppState.CurrentDateStringFormat) > Val(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)) Then
                 aszmDateType = StringTable.GetString2(193004)
             Else
                 aszmDateType = StringTable.GetString2(193008)
             End If
-            aszmSearchOption.Add(StringTable.GetString2(193012), AppState.TaxEffectiveDate)
+            aszmSearchOption.Add(StringTable.GetString2(193012), AppState.CurrentDateStringFormat)
             aszmSearchOption.Add(StringTable.GetString2(193016), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
             ' The charge type list is filtered by the selected category, so categories must be
             ' bound first.
@@ -480,7 +480,7 @@ Public Class OtherChargesForm
             If aszmInterLockType = 1 Or aszmInterLockType = 2 Or aszmInterLockType = 0 Or aszmInterLockType = 3 Then
                 MyServices.MainFormProvider.GetFolioForm().txtTotalOtherChargesAmt.Text = Format(aszmTotalCharges, AppState.TempPath) ' To Update total charges textbox caption.
             ElseIf aszmInterLockType = 4 Then
-                MyServices.MainFormProvider.GetGroupFolioForm().ChargeTotal(CDbl(Format(aszmTotalCharges, AppState.TempPath)))
+                MyServices.MainFormProvider.GetGroupFolioForm().SetOtherChargesAmount(CDbl(Format(aszmTotalCharges, AppState.TempPath)))
             End If
         Catch ex As Exception
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193076), ex.Message, "")
@@ -508,7 +508,7 @@ Public Class OtherChargesForm
             ' flag; the other two post the charges, when changed, by create for types 1, 4 and
             ' 5 or by amend for type 2.
             If ClosingAction = StringTable.GetString2(193080) Then
-                MyServices.MainFormProvider.GetFolioForm().ChargesModified = aszmIsChargesChanged
+                MyServices.MainFormProvider.GetFolioForm().ChargesPosted = aszmIsChargesChanged
             ElseIf ClosingAction = StringTable.GetString2(193084) Or ClosingAction = StringTable.GetString2(193088) Then
                 If aszmIsChargesChanged Then
                     If aszmInterLockType = 1 Or aszmInterLockType = 4 Or aszmInterLockType = 5 Then

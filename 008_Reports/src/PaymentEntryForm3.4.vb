@@ -347,10 +347,10 @@ Partial Public Class PaymentEntryForm3
             ' to the save-credit form. Any other value updates neither form. My.Forms returns
             ' the default instance and creates it if it is not open.
             If _batchNo = 1 Or _batchNo = 2 Or _batchNo = 0 Or _batchNo = 3 Then
-                My.Forms.frmReservation.txtTotalAmtPaid.Text = Format(dblSelectedAmtTotal, AppState.TempPath)
-                My.Forms.frmReservation.txtAuthorizePayment.Text = Format(strSelectedAuthorizePayment, AppState.TempPath)
+                My.Forms.ReservationForm.txtTotalAmtPaid.Text = Format(dblSelectedAmtTotal, AppState.TempPath)
+                My.Forms.ReservationForm.txtAuthorizePayment.Text = Format(strSelectedAuthorizePayment, AppState.TempPath)
             ElseIf _batchNo = 4 Then
-                My.Forms.frmSaveCreditCard.refreshPaymentToFrmSaveCredit(Format(dblSelectedAmtTotal, AppState.TempPath))
+                My.Forms.frmSaveCreditCard.SetTotalAmountPaid(Format(dblSelectedAmtTotal, AppState.TempPath))
             End If
             'to avoid transfer amount to be payment amount.
             txtCurrencyAmtPaid.Focus()

@@ -380,13 +380,13 @@ Partial Public Class PaymentEntryForm3
             mv_Ind_where = New Dictionary(Of String, String)
             ' Both values go through Val, so they order correctly only as digit-only strings with
             ' the most significant part first.
-            If Val(AppState.LedgerStartDate) > Val(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)) Then
+            If Val(AppState.CurrentDateStringFormat) > Val(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)) Then
                 ls_Temp = Resources2.StringTable.GetString2(110036)
                 mv_Ind_where.Add(Resources2.StringTable.GetString2(110040), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
             Else
                 ls_Temp = Resources2.StringTable.GetString2(110044)
                 mv_Ind_where.Add(Resources2.StringTable.GetString2(110048), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
-                mv_Ind_where.Add(Resources2.StringTable.GetString2(110052), AppState.LedgerStartDate)
+                mv_Ind_where.Add(Resources2.StringTable.GetString2(110052), AppState.CurrentDateStringFormat)
             End If
             ' This parameter is added for both query choices.
             mv_Ind_where.Add(Resources2.StringTable.GetString2(110056), CStr(4))

@@ -278,14 +278,14 @@ Public Class RateEntryDialog
                     objclass = Nothing
                 Else
                     If intAction = 4 Then
-                        Call My.Forms.ChargesForm.setAllowedAmount(dblAmount)
+                        Call My.Forms.ChargesForm.SetTotalRentAmount(dblAmount)
                     End If
                 End If
 
             End If
             ' Action 4 also saves the record after the charges.
             If intAction = 4 Then
-                Call My.Forms.ChargesForm.setAllowedAmount(dblAmount)
+                Call My.Forms.ChargesForm.SetTotalRentAmount(dblAmount)
                 Call objplans.SaveRecord(intID_Rooms, blnIsMove)
             End If
             IsOK = True

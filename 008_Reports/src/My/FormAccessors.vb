@@ -841,6 +841,72 @@ Namespace My
                 Me.PostingDialog = value
             End Sub
 
+            Public ReadOnly Property GetFolioForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+            End Property
+
+            Public ReadOnly Property GetGroupFolioForm As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+            End Property
+
+            Public Property frmSaveCreditCard As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+                Set(ByVal value As CheckOutFolioForm)
+                    Me.CheckOutFolioForm = value
+                End Set
+            End Property
+
+            Public Property ChargesForm As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+                Set(ByVal value As CheckOutFolioForm)
+                    Me.CheckOutFolioForm = value
+                End Set
+            End Property
+
+            Public Property frmExcludeServices As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
+
+            Public Property frmISPCaseMgr As GuestFolioForm2
+                Get
+                    Return Me.GuestFolioForm2
+                End Get
+                Set(ByVal value As GuestFolioForm2)
+                    Me.GuestFolioForm2 = value
+                End Set
+            End Property
+
+            Public Property OutTimeForm As GuestFolioForm2
+                Get
+                    Return Me.GuestFolioForm2
+                End Get
+                Set(ByVal value As GuestFolioForm2)
+                    Me.GuestFolioForm2 = value
+                End Set
+            End Property
+
+            Public Property OccupancyTaxCountForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
+
             ' Forms that no class of this program has (the README lists them): there is no
             ' instance to hand out, and clearing one does nothing.
             Public Property AccessForm As Object
@@ -862,7 +928,6 @@ Namespace My
             Public Property BusinessSourceStatementForm As Object
             Public Property CategoryForm As Object
             Public Property cfs As Object
-            Public Property ChargesForm As Object
             Public Property CheckInCounter As Object
             Public Sub CleanPassThrough(ByVal value As Object)
             End Sub
@@ -915,12 +980,10 @@ Namespace My
             Public Property frmCollectionReport As Object
             Public Property frmDailyBalanceReport As Object
             Public Property frmDailyDepositReport As Object
-            Public Property frmExcludeServices As Object
             Public Property frmExportData As Object
             Public Property frmGuestListReport As Object
             Public Property frmGuestReport As Object
             Public Property frmGuestStaySummary As Object
-            Public Property frmISPCaseMgr As Object
             Public Property frmMonthlyBalanceReport As Object
             Public Property frmMonthlyCommissionReport As Object
             Public Property frmMonthlyRefunds As Object
@@ -941,7 +1004,6 @@ Namespace My
             Public Property frmReportOfPays As Object
             Public Property frmReportScheduleType As Object
             Public Property frmReservation As Object
-            Public Property frmSaveCreditCard As Object
             Public Property frmSelectEmail As Object
             Public Property frmUnitHistoryReport As Object
             Public Property frmUnitProperties As Object
@@ -961,7 +1023,6 @@ Namespace My
             Public ReadOnly Property GetDailyRentalReportForm As Object
             Public ReadOnly Property GetEntryForm As Object
             Public ReadOnly Property GetFieldEditor As Object
-            Public ReadOnly Property GetGroupFolioForm As Object
             Public ReadOnly Property GetGroupInfo As Object
             Public ReadOnly Property GetGroupPanel As Object
             Public ReadOnly Property GetHostDetailForm As Object
@@ -1022,7 +1083,6 @@ Namespace My
             Public Property MonthlySalesReportForm As Object
             Public Property MonthlySummaryUndoReport As Object
             Public Property NewGuestForm As Object
-            Public Property OutTimeForm As Object
             Public Property PaymentGatewayForm As Object
             Public Property PaymentList As Object
             Public Property PenaltyCarForm As Object
@@ -1157,7 +1217,6 @@ Namespace My
                 Return Me.AboutForm
             End Function
             Public ReadOnly Property GetCheckInForm As Object
-            Public ReadOnly Property GetFolioForm As Object
             Public Function GetGuestDocumentForm() As GuestDocumentForm
                 Return Me.GuestDocumentForm
             End Function
@@ -1178,7 +1237,6 @@ Namespace My
                 Return Me.UnitAllocationForm2
             End Function
             Public Property GuestPrintForm As Object
-            Public Property OccupancyTaxCountForm As Object
             Public Property OptionsForm As Object
             Public Sub SetAboutForm(ByVal value As AboutForm)
                 Me.AboutForm = value
