@@ -309,7 +309,6 @@ Partial Module AppState
     Public IsWarningActive As Boolean
     Public KeepNameCasing As Boolean
     Public KeyInDetectInterval As String = ""
-    Public LedgerStartDate As Object
     Public LineHouseCode As String = ""
     Public LoadIdImage As Object
     Public LockUnitSelection As Boolean
@@ -424,7 +423,6 @@ Partial Module AppState
     Public SystemDate As Object
     Public SystemDateText As String = ""
     Public TaxClaimable As Object
-    Public TaxEffectiveDate As Object
     Public TaxInclusiveEffectiveDate As Object
     Public TemplateId As Integer
     Public TempUnitName As Object

@@ -886,6 +886,72 @@ Namespace My
                 Me.PostingDialog = value
             End Sub
 
+            Public ReadOnly Property GetFolioForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+            End Property
+
+            Public ReadOnly Property GetGroupFolioForm As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+            End Property
+
+            Public Property frmSaveCreditCard As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+                Set(ByVal value As CheckOutFolioForm)
+                    Me.CheckOutFolioForm = value
+                End Set
+            End Property
+
+            Public Property ChargesForm As CheckOutFolioForm
+                Get
+                    Return Me.CheckOutFolioForm
+                End Get
+                Set(ByVal value As CheckOutFolioForm)
+                    Me.CheckOutFolioForm = value
+                End Set
+            End Property
+
+            Public Property frmExcludeServices As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
+
+            Public Property frmISPCaseMgr As GuestFolioForm2
+                Get
+                    Return Me.GuestFolioForm2
+                End Get
+                Set(ByVal value As GuestFolioForm2)
+                    Me.GuestFolioForm2 = value
+                End Set
+            End Property
+
+            Public Property OutTimeForm As GuestFolioForm2
+                Get
+                    Return Me.GuestFolioForm2
+                End Get
+                Set(ByVal value As GuestFolioForm2)
+                    Me.GuestFolioForm2 = value
+                End Set
+            End Property
+
+            Public Property OccupancyTaxCountForm As ReservationForm
+                Get
+                    Return Me.ReservationForm
+                End Get
+                Set(ByVal value As ReservationForm)
+                    Me.ReservationForm = value
+                End Set
+            End Property
+
             ' Forms that no class of this program has (the README lists them): there is no
             ' instance to hand out, and clearing one does nothing.
             Public Property AccessForm As Object
@@ -905,7 +971,6 @@ Namespace My
             Public Property BusinessSourceStatementForm As Object
             Public Property CategoryForm As Object
             Public Property cfs As Object
-            Public Property ChargesForm As Object
             Public Property CheckInCounter As Object
             Public Sub ClearBusyState(ByVal value As Object)
             End Sub
@@ -953,12 +1018,10 @@ Namespace My
             Public Property frmCollectionReport As Object
             Public Property frmDailyBalanceReport As Object
             Public Property frmDailyDepositReport As Object
-            Public Property frmExcludeServices As Object
             Public Property frmExportData As Object
             Public Property frmGuestListReport As Object
             Public Property frmGuestReport As Object
             Public Property frmGuestStaySummary As Object
-            Public Property frmISPCaseMgr As Object
             Public Property frmMonthlyBalanceReport As Object
             Public Property frmMonthlyCommissionReport As Object
             Public Property frmMonthlyRefunds As Object
@@ -979,7 +1042,6 @@ Namespace My
             Public Property frmReportOfPays As Object
             Public Property frmReportScheduleType As Object
             Public Property frmReservation As Object
-            Public Property frmSaveCreditCard As Object
             Public Property frmSelectEmail As Object
             Public Property frmUnitHistoryReport As Object
             Public Property frmVoidBookingDetailReport As Object
@@ -998,7 +1060,6 @@ Namespace My
             Public ReadOnly Property GetDailyRentalReportForm As Object
             Public ReadOnly Property GetEntryForm As Object
             Public ReadOnly Property GetFieldEditor As Object
-            Public ReadOnly Property GetGroupFolioForm As Object
             Public ReadOnly Property GetGroupInfo As Object
             Public ReadOnly Property GetGroupPanel As ReservationForm
                 Get
@@ -1074,7 +1135,6 @@ Namespace My
             Public Property MonthlySalesReportForm As Object
             Public Property MonthlySummaryUndoReport As Object
             Public Property NewGuestForm As Object
-            Public Property OutTimeForm As Object
             Public Property PaymentGatewayForm As Object
             Public Property PaymentList As Object
             Public Property PenaltyCarForm As Object
@@ -1228,7 +1288,6 @@ Namespace My
                     Return Me.ReservationForm
                 End Get
             End Property
-            Public ReadOnly Property GetFolioForm As Object
             Public Function GetGuestDocumentForm() As GuestDocumentForm
                 Return Me.GuestDocumentForm
             End Function
@@ -1249,7 +1308,6 @@ Namespace My
                 Return Me.UnitAllocationForm2
             End Function
             Public Property GuestPrintForm As Object
-            Public Property OccupancyTaxCountForm As Object
             Public Property OptionsForm As Object
             Public Sub SetAboutForm(ByVal value As AboutForm)
                 Me.AboutForm = value
