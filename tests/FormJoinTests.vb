@@ -34,6 +34,8 @@ Public Class FormJoinTests
     <InlineData("GuestCheckInForm", "btnUnitProperties", "OnCheckInDateChanged", "UnitDetailsForm")>
     <InlineData("ReservationForm", "btnVehicleAdd", "DeleteVehicle", "VehicleDetailsForm")>
     <InlineData("GuestDetailsForm3", "btnVehicleAdd", "OnDeleteClick", "VehicleDetailsForm")>
+    <InlineData("GroupAssignForm", "btnAdd", "btnAdd_Click", "TextInputForm")>
+    <InlineData("GuestReportForm2", "btnFind", "btnFind_Click", "GuestListForm")>
     Public Sub TheButtonOpensItsForm(formName As String, button As String, handler As String, opened As String)
         Dim form As Form = CType(Activator.CreateInstance(GetType(ReservationForm).Assembly.GetType("Reports." & formName)), Form)
         Dim control As Object = form.GetType().GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form)

@@ -79,18 +79,6 @@ Public Class FrontDeskFormsTests
         End Try
     End Sub
 
-    ' A button of a form, its handler (run as the button's Click), and the form it opens: the group
-    ' list's Add asks for the new group's name; the guest payment report's Find searches the guests.
-    <Theory>
-    <InlineData("GroupAssignForm", "btnAdd", "btnAdd_Click", "TextInputForm")>
-    <InlineData("GuestReportForm2", "btnFind", "btnFind_Click", "GuestListForm")>
-    Public Sub TheButtonOpensItsForm(formName As String, button As String, handler As String, opened As String)
-        Dim form As Form = CType(Activator.CreateInstance(GetType(ReservationForm).Assembly.GetType("Reports." & formName)), Form)
-        Dim control As Object = form.GetType().GetProperty(button, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(form)
-        Dim found = NewDayTests.FormsOpenedBy(Sub() form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {control, EventArgs.Empty}))
-        Assert.Contains(opened, found)
-    End Sub
-
     ' The folio's report menu puts its notice (a hidden string, so "") on the main window's
     ' status bar before it reads the stay.
     <Fact>
