@@ -72,6 +72,49 @@ Public Class BookingTests
     End Sub
 
     <Fact>
+    Public Sub SwitchingHourlyRentalOffPutsTheConfiguredCheckOutTimeInTheOutTime()
+        ' Switched to daily (Checked), the hourly-rental button's handler takes the out time's
+        ' time from the check-out time that the start-up's settings loader (AppState.3.vb) sets
+        ' from the option's value, here its text.
+        Dim saved As Date = AppState.DefaultCheckOutTime
+        AppState.DefaultCheckOutTime = "11:30"
+        Dim outTime As TimeSpan
+        Try
+            Dim form As New ReservationForm
+            RunWithForm(Sub() form.OpenWithVisitDate(#12/1/2026#, 7), GetType(ReservationForm),
+                Sub(f)
+                    form.btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked
+                    form.GetType().GetMethod("OnHourlyRentalChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form.btnHourlyRental, EventArgs.Empty})
+                    outTime = form.dtpOutTime.Value.TimeOfDay
+                    f.Close()
+                End Sub)
+            Assert.Equal(New TimeSpan(11, 30, 0), outTime)
+        Finally
+            AppState.DefaultCheckOutTime = saved
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheBusinessSourceDialogsOkAnswersTrueWithTheChosenSource()
+        ' The booking, guest details and folio open CommissionForm's default instance and read
+        ' the source back from it once OpenForEdit answers True.
+        Dim dialog As CommissionForm = Reports.My.MyProject.Forms.frmBusinessSource
+        Dim ok As Boolean
+        Try
+            dialog.SetBusinessSourceId(5)
+            RunWithForm(Sub() ok = dialog.OpenForEdit(0, 0, 0, #12/1/2026#, #12/3/2026#), GetType(CommissionForm),
+                Sub(f)
+                    dialog.btnOk.PerformClick()
+                    f.Close()
+                End Sub)
+            Assert.True(ok)
+            Assert.Equal(5, dialog.GetBusinessSourceId())
+        Finally
+            Reports.My.MyProject.Forms.CommissionForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub OnlyAPlanWithItsPerDayRatesFixesThePlan()
         Dim loader As New CheckInInfoLoader
         loader.IsBlocked = True

@@ -90,6 +90,23 @@ Public Class ReportFormsTests
     End Sub
 
     <Fact>
+    Public Sub TheFeesReportLeavesTheSharedCommandWithoutParameters()
+        ' Show refuses a range that starts after it ends; on every way out it clears the
+        ' parameters of the program's shared command (CurrentCommand, made at the start).
+        Dim command As SqlClient.SqlCommand = AppState.CurrentCommand
+        AppState.CurrentCommand = New SqlClient.SqlCommand
+        AppState.CurrentCommand.Parameters.AddWithValue("@left", 1)
+        Try
+            Dim report As New PaymentReportForm3
+            report.dtpFrom.Value = report.dtpTo.Value.AddDays(1)
+            NewDayTests.FormsOpenedBy(Sub() GetType(PaymentReportForm3).GetMethod("btnShow_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(report, {report.btnShow, EventArgs.Empty}))
+            Assert.Equal(0, AppState.CurrentCommand.Parameters.Count)
+        Finally
+            AppState.CurrentCommand = command
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AgingReportOpensOnTheDayAsked()
         ' The business-source aging menu and the new day open ReportPreviewForm on a day in the
         ' open range. (Its heading needs the stored date format, a hidden string, so the report

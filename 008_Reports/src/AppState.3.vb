@@ -410,7 +410,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226384))
                             EndTime = rdLoadINI(StringTable.GetString2(226388))
                         Case UCase(StringTable.GetString2(226392))
-                            LastSyncTime = rdLoadINI(StringTable.GetString2(226396))
+                            DefaultCheckOutTime = rdLoadINI(StringTable.GetString2(226396))
                         Case UCase(StringTable.GetString2(226400))
                             LastBackupTime = rdLoadINI(StringTable.GetString2(226404))
                         Case UCase(StringTable.GetString2(226408))

@@ -27,7 +27,6 @@ Partial Module AppState
     Public DefaultNumberFormat As String = ""
     Public IsBatchMode As Boolean
     Public IsArchiveMode As Boolean
-    Public LastSyncTime As String = ""
     Public SyncInterval As Integer
     Public IsSyncEnabled As Boolean
     Public CodeLimit As Integer
@@ -63,7 +62,6 @@ Partial Module AppState
     Public aaig As Object
     Public aalt As Object
     Public aams As Object
-    Public aano As Object
     Public aany As Object
     Public aape As Object
     Public aapl As Object
@@ -129,9 +127,7 @@ Partial Module AppState
     Public ClientCode As String = ""
     Public ColumnHeaderFont As Font
     Public CommandAreaID As Integer
-    Public commandObject As Object
     Public CompanyCode As String = ""
-    Public CompanyDateTime As Object
     Public CompanyID As Integer
     Public CompanyText As String = ""
     Public ConfigCaption As String = ""
@@ -166,7 +162,6 @@ Partial Module AppState
     Public DbPassword As String = ""
     Public DefaultAddonRate As Object
     Public DefaultBuildingId As Integer
-    Public DefaultCheckOutTime As Object
     Public DefaultDailyTax As Object
     Public DefaultDiscountIsPercent As Object
     Public DefaultExtraRate As String = ""
@@ -203,7 +198,6 @@ Partial Module AppState
     Public FranchiseCaption As String = ""
     Public FranchiseFolioCaption As String = ""
     Public FranchiseFolioText As String = ""
-    Public Frequency As Object
     Public g_blnHasCRMModule As Boolean
     Public GatewayAccount As Integer
     Public GatewayAddress As String = ""
@@ -317,7 +311,7 @@ Partial Module AppState
     Public MessageBoxIsOpen As Boolean
     Public MessageTokenTwo As Boolean
     Public MicroUnitNoSearch As String = ""
-    Public MySetting As Object
+    Public MySetting As String = ""
     Public NameList As String = ""
     Public NewServiceEnabled As Boolean
     Public nmaCancelBooking As Object
@@ -329,8 +323,7 @@ Partial Module AppState
     Public NotifyMode As Integer
     Public NumberOfValuesInCollection As Object
     Public OfflinePaymentEnabled As Boolean
-    Public OpenItems As Object
-    Public OptionFlags As Object
+    Public OptionFlags As String = ""
     Public OrganizationType As Integer
     Public ParameterCheck As Object
     Public PassCount As Integer
@@ -363,7 +356,6 @@ Partial Module AppState
     Public ProfileSavedStatus As Boolean
     Public RatePermissions As Object
     Public RateSuffix As String = ""
-    Public RecurrenceType As Object
     Public ReferenceCaption As String = ""
     Public ReferenceDateText As String = ""
     Public ReferenceTimeText As String = ""

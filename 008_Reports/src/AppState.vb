@@ -108,7 +108,7 @@ Partial Module AppState
     Public CurrentForm As String
     Public StartTime As Date
     Public EndTime As Date
-    Public LastLoginTime As Date
+    Public DefaultCheckOutTime As Date
     Public LastBackupTime As Date
     Public ItemCount As Integer
     Public UserLevel As Integer

@@ -396,10 +396,10 @@ Partial Public Class CheckInInfoLoader
                                 isDue = False
 
                                 Select Case reader.Item(Resources2.StringTable.GetString2(91432))
-                                    Case AppState.Frequency.Daily
+                                    Case ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.Daily
                                         isDue = True
 
-                                    Case AppState.Frequency.Monthly
+                                    Case ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.Monthly
                                         If DateDiff(DateInterval.Month, scheduleStart, currentDate) >= 1 Then
                                             If scheduleStart.Day = Date.DaysInMonth(Year(scheduleStart), Month(scheduleStart)) Then
                                                 If currentDate.Day = Date.DaysInMonth(Year(currentDate), Month(currentDate)) Then
@@ -412,7 +412,7 @@ Partial Public Class CheckInInfoLoader
                                             End If
                                         End If
 
-                                    Case AppState.Frequency.Yearly
+                                    Case ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.Yearly
                                         If DateDiff(DateInterval.Year, scheduleStart, currentDate) >= 1 And scheduleStart.Month = currentDate.Month Then
                                             If scheduleStart.Day = Date.DaysInMonth(Year(scheduleStart), Month(scheduleStart)) Then
                                                 If currentDate.Day = Date.DaysInMonth(Year(currentDate), Month(currentDate)) Then

@@ -476,7 +476,7 @@ Partial Public Class GuestFolioForm2
     End Sub
 
     ''' <summary>
-    ''' The check-out time always uses today's date with the time part of CompanyDateTime, whatever
+    ''' The check-out time always uses today's date with the time part of DefaultCheckOutTime, whatever
     ''' check-in date is chosen.
     ''' </summary>
     Private Sub SetCheckOutTime()
@@ -500,7 +500,7 @@ Partial Public Class GuestFolioForm2
             End If
             ' Same separator rule as check-in: a missing separator throws, and the catch leaves
             ' the picker unchanged.
-            _bookingReference = _bookingReference & Resources2.StringTable.GetString2(145720) & AppState.CompanyDateTime.ToString.Substring(AppState.CompanyDateTime.ToString.IndexOf(Resources2.StringTable.GetString2(145724)))
+            _bookingReference = _bookingReference & Resources2.StringTable.GetString2(145720) & AppState.DefaultCheckOutTime.ToString.Substring(AppState.DefaultCheckOutTime.ToString.IndexOf(Resources2.StringTable.GetString2(145724)))
             dtpOutTime.Value = CDate(_bookingReference)
         Catch ex As Exception
             objException = ex

@@ -254,7 +254,7 @@ Public Class PaymentReportForm3
         Finally
             ' Runs on every path, including the early Exit Sub above, so the shared command object
             ' starts the next use with no parameters.
-            AppState.commandObject.Parameters.Clear()
+            AppState.CurrentCommand.Parameters.Clear()
         End Try
 
     End Sub

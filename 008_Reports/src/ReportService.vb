@@ -151,9 +151,9 @@ Public Class ReportService
                                     End If
                                 End If
                                 Select Case reader(Resources2.StringTable.GetString2(50264))
-                                    Case AppState.RecurrenceType.Daily
+                                    Case ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.Daily
                                         isActive = True
-                                    Case AppState.RecurrenceType.Monthly
+                                    Case ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.Monthly
                                         If DateDiff(DateInterval.Month, dayToReview, dateToReview) >= 1 Then
                                             If dayToReview.Day = Date.DaysInMonth(Year(dayToReview), Month(dayToReview)) Then
                                                 If dateToReview.Day = Date.DaysInMonth(Year(dateToReview), Month(dateToReview)) Then
@@ -163,7 +163,7 @@ Public Class ReportService
                                                 isActive = True
                                             End If
                                         End If
-                                    Case AppState.RecurrenceType.Annual
+                                    Case ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.Annual
                                         If DateDiff(DateInterval.Year, dayToReview, dateToReview) >= 1 And dayToReview.Month = dateToReview.Month Then
                                             If dayToReview.Day = Date.DaysInMonth(Year(dayToReview), Month(dayToReview)) Then
                                                 If dateToReview.Day = Date.DaysInMonth(Year(dateToReview), Month(dateToReview)) Then

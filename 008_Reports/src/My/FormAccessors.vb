@@ -1050,7 +1050,9 @@ Namespace My
             Public Property GatewayForm As Object
             Public ReadOnly Property GetAccountForm As Object
             Public ReadOnly Property GetBlockUnitReportForm As Object
-            Public ReadOnly Property GetBookingForm As Object
+            Public Function GetBookingForm() As CommissionForm
+                Return Me.CommissionForm
+            End Function
             Public ReadOnly Property GetCardTypeForm As Object
             Public ReadOnly Property GetCaseFileIncidentSummaryPortlet As Object
             Public ReadOnly Property GetCaseFileSummaryPortlet As Object
