@@ -256,4 +256,41 @@ Public Class PaymentTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub APaymentTypeOfTheCardKindOpensTheCardFieldsAndColoursItsRow()
+        ' The start-up's node tables map payment type 5 to kind 3 (card) and 6 to kind 1 (cash).
+        Dim saved As Dictionary(Of Integer, Integer) = AppState.NodeParentMap
+        AppState.NodeParentMap = New Dictionary(Of Integer, Integer) From {{-1, 0}, {0, 0}, {5, 3}, {6, 1}}
+        Try
+            Dim cardFields As New List(Of Boolean)
+            WithDialog(Of PaymentEntryForm)(Sub() Call New PaymentEntryForm().ShowForPayment(0),
+                Sub(f)
+                    f.cboPayType.DisplayMember = "Value" : f.cboPayType.ValueMember = "Key"
+                    f.cboPayType.DataSource = New Dictionary(Of Integer, String) From {{5, "Card"}, {6, "Cash"}}.ToList()
+                    cardFields.Add(f.txtCardNo.Enabled)
+                    f.cboPayType.SelectedIndex = 1
+                    cardFields.Add(f.txtCardNo.Enabled)
+                    f.Close()
+                End Sub)
+            Assert.Equal({True, False}, cardFields)
+
+            ' The folio's payments grid colours a payment row (column 14 = 0) by the kind of its
+            ' payment type (column 19).
+            Reports.My.MyProject.Forms.PaymentEntryForm3.dgAmtPaid.Width = 1000 ' as above
+            Dim colour As Object = OpenPaymentEntry(
+                Function(f)
+                    f.dgAmtPaid.DataSource = Nothing
+                    f.dgAmtPaid.ColumnCount = 40
+                    f.dgAmtPaid.Rows.Add()
+                    f.dgAmtPaid.Rows(0).SetValues(New Object(39) {})
+                    f.dgAmtPaid.Rows(0).Cells(14).Value = 0 : f.dgAmtPaid.Rows(0).Cells(19).Value = 5 : f.dgAmtPaid.Rows(0).Cells(31).Value = False
+                    GetType(PaymentEntryForm3).GetMethod("ColorizePaymentRows", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+                    Return f.dgAmtPaid.Rows(0).DefaultCellStyle.ForeColor
+                End Function)
+            Assert.Equal(Color.FromArgb(45, 216, 35), colour)
+        Finally
+            AppState.NodeParentMap = saved
+        End Try
+    End Sub
+
 End Class

@@ -48,7 +48,7 @@ Partial Friend Module AppState
 
             DateFormatting.InitRegionalFormats()
 
-            reportFolder = DataDirectory & StringTable.GetString2(225612)
+            LicenseKey = DataDirectory & StringTable.GetString2(225612)
 
             Dim strActualPath As String = ""
             Dim objDI As DirectoryInfo
@@ -65,7 +65,7 @@ Partial Friend Module AppState
                     objFI = objDI.GetFiles(StringTable.GetString2(225624))
 
                     If objFI.Length > 0 Then
-                        reportFolder = strActualPath
+                        LicenseKey = strActualPath
                     End If
                     objFI = Nothing
                     objDI = Nothing

@@ -292,8 +292,8 @@ Partial Module AppState
             ' rows in the collection.
             sTemp = Resources2.StringTable.GetString2(228932)
 
-1:          gcolRefTabSeq = New Collection
-2:          gcolRefTabSeq.Clear()              'Clear existing collection -- did we previously create it?
+1:          PendingItems = New Collection
+2:          PendingItems.Clear()              'Clear existing collection -- did we previously create it?
 
 3:          cmdTPV = New SqlClient.SqlCommand
 4:          With cmdTPV
@@ -306,7 +306,7 @@ Partial Module AppState
 
 10:         If rs.HasRows = True Then
 11:             While rs.Read = True
-12:                 gcolRefTabSeq.Add(rs(Resources2.StringTable.GetString2(228936)), CStr(rs(Resources2.StringTable.GetString2(228940))))
+12:                 PendingItems.Add(rs(Resources2.StringTable.GetString2(228936)), CStr(rs(Resources2.StringTable.GetString2(228940))))
 13:
                 End While               'read data
             End If

@@ -2,7 +2,6 @@
 ''' Settings that AppState's own loaders fill and read but that no piece of the module declared.
 ''' </summary>
 Partial Module AppState
-    Public reportFolder As String = ""
     Public FileNameLength As Integer
     Public PrintRange As String = ""
     Public DisplayFormat As String = ""
@@ -46,7 +45,6 @@ Partial Module AppState
     Public dtRefTab As DataTable
     Public dtCodeSign As DataTable
     Public gblnBetaVersion As Boolean
-    Public gcolRefTabSeq As Collection
     Public IsLookupBinding As Boolean
     Public StoredValues As New Dictionary(Of Integer, String)
     Public PrinterIndex As Integer
@@ -71,7 +69,6 @@ Partial Module AppState
     Public AccessLevel As Integer
     Public AccessLevels As Object
     Public AccessPassword As String = ""
-    Public AccountCodes As Object
     Public AccountGroup As Object
     Public ActivityLevel As Integer
     Public ActivityStyle As Object
@@ -91,7 +88,6 @@ Partial Module AppState
     Public ArrivalDateKey As String = ""
     Public AutoFolioNumbering As Boolean
     Public AutoProperCase As Boolean
-    Public AvailableRooms As Object
     Public BackupMode As Integer
     Public BankType As Integer
     Public BaseCurrencySign As String = ""
@@ -125,7 +121,6 @@ Partial Module AppState
     Public CleanStatusText As String = ""
     Public ClickedRow As Object
     Public ClientCode As String = ""
-    Public ColumnHeaderFont As Font
     Public CommandAreaID As Integer
     Public CompanyCode As String = ""
     Public CompanyID As Integer
@@ -157,7 +152,6 @@ Partial Module AppState
     Public DatabasePasswordSuffix As String = ""
     Public DatabaseProvider As String = ""
     Public DatabaseType As Integer
-    Public DateRangeFont As Font
     Public DayTypes As Object
     Public DbPassword As String = ""
     Public DefaultAddonRate As Object
@@ -226,8 +220,6 @@ Partial Module AppState
     Public gintCanAmendFolioNumber As String = ""
     Public gintCanChangeFolioNumber As Integer
     Public gintEditDiscAmt As Object
-    Public gPaymentType As Object
-    Public GridCellFont As Font
     Public GridFontHeight As Object
     Public GridFontName As String = ""
     Public GrossLabel As String = ""
@@ -238,9 +230,6 @@ Partial Module AppState
     Public HasCustomReceipt As Boolean
     Public HasCustomTitle As Boolean
     Public HasNewPicture As Boolean
-    Public HeaderLine2Font As Font
-    Public HeaderLine3Font As Font
-    Public HeaderLine4Font As Font
     Public HideCancelledItems As Boolean
     Public HotelKey As String = ""
     Public HotelName As String = ""
@@ -335,15 +324,9 @@ Partial Module AppState
     Public PaymentGatewayName As String = ""
     Public PaymentGatewayType As Integer
     Public PaymentGatewayUrl As String = ""
-    Public PaymentMethodKinds As Object
     Public PaymentsMerchantAccount As Integer
     Public PaymentStationId As Integer
     Public PriceLevel As Integer
-    Public PaymentTypeCodes As Object
-    Public PaymentTypeList As Object
-    Public PaymentTypeMap As Object
-    Public PaymentTypes As Object
-    Public PayModeTypes As Object
     Public PendingUpdateText As String = ""
     Public Permission As Integer
     Public Phone As String = ""
@@ -420,9 +403,7 @@ Partial Module AppState
     Public TempUnitName As Object
     Public TenantCaption As String = ""
     Public TerminalId As Integer
-    Public TitleFont As Font
     Public TodayText As String = ""
-    Public TotalsFont As Font
     Public TrackUsage As Boolean
     Public TransStatusValue As String = ""
     Public TranTypeStatus As Object

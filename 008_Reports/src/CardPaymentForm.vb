@@ -552,7 +552,7 @@ Public Class CardPaymentForm
             With dgList
                 For intRow = 0 To .Rows.Count - 1
 
-                    intPayType = AppState.PaymentTypeList(CInt(Val(.Rows(intRow).Cells(16).Value)))
+                    intPayType = AppState.NodeParentMap(CInt(Val(.Rows(intRow).Cells(16).Value)))
 
                     If intPayType = 3 Then
                         .Rows(intRow).DefaultCellStyle.ForeColor = Color.FromArgb(45, 216, 35)
@@ -966,7 +966,7 @@ Public Class CardPaymentForm
 
                 ' The path is chosen from the pay type in the form's combo, which
                 ' dgList_SelectionChanged filled from the selected row.
-                intFormPayType = AppState.PaymentTypeList(CInt(Val(cboPayType.SelectedValue)))
+                intFormPayType = AppState.NodeParentMap(CInt(Val(cboPayType.SelectedValue)))
                 Select Case intFormPayType
                     Case 3
                         If AppState.IsLocked Then

@@ -330,7 +330,7 @@ Partial Public Class CheckOutFolioForm
                                 ' from column 7 decides, and type 3 is green. Values outside 0 to
                                 ' 2 leave the existing ForeColor.
                                 If Val(.Rows(lc_Row).Cells(6).Value) = 0 Then
-                                    lc_Status = AppState.PaymentTypes(CInt(Val(.Rows(lc_Row).Cells(7).Value)))
+                                    lc_Status = AppState.NodeParentMap(CInt(Val(.Rows(lc_Row).Cells(7).Value)))
                                     If lc_Status = 3 Then
                                         .Rows(lc_Row).DefaultCellStyle.ForeColor = Color.FromArgb(45, 216, 35)
                                         .Rows(lc_Row).DefaultCellStyle.SelectionForeColor = Color.FromArgb(45, 216, 35)

@@ -97,7 +97,7 @@ Partial Public Class DateReportForm
             '---- Report Processing Start ---
 
             ' Set main report path
-            strMainReportPath = AppState.reportFolder & Resources2.StringTable.GetString2(295376)
+            strMainReportPath = AppState.LicenseKey & Resources2.StringTable.GetString2(295376)
             ' Objct for main report
             gMainReport = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             ' Load main report

@@ -261,7 +261,7 @@ Public Class HouseKeepingSummaryForm
                     For iFlxCol = 1 To reportTable.Columns.Count
 
                         .Cell(iFlxRow, iFlxCol).Text = IIf(IsDBNull(reportTable.Rows(iFlxRow - 1).Item(iFlxCol - 1)), "", reportTable.Rows(iFlxRow - 1).Item(iFlxCol - 1))
-                        .Cell(iFlxRow, iFlxCol).Font = New Font(AppState.GridCellFont.Name, AppState.PrimaryFont.Size, FontStyle.Regular)
+                        .Cell(iFlxRow, iFlxCol).Font = New Font(AppState.PrimaryFont.Name, AppState.PrimaryFont.Size, FontStyle.Regular)
                         .Cell(iFlxRow, iFlxCol).Alignment = CType(10, FlexCell.AlignmentEnum)
 
                     Next iFlxCol
@@ -286,11 +286,11 @@ Public Class HouseKeepingSummaryForm
                 .Range(7, 1, 7, .Cols - 1).Merge()
 
                 .Row(1).Height = 35
-                .Range(1, 1, 1, .Cols - 2).Font = New Font(AppState.TitleFont.Name, 15, FontStyle.Bold)
-                .Range(2, 1, 2, .Cols - 2).Font = New Font(AppState.HeaderLine2Font.Name, 10, FontStyle.Regular)
-                .Range(3, 1, 3, .Cols - 2).Font = New Font(AppState.HeaderLine3Font.Name, 10, FontStyle.Regular)
-                .Range(4, 1, 4, .Cols - 2).Font = New Font(AppState.HeaderLine4Font.Name, 10, FontStyle.Regular)
-                .Range(6, 1, 6, .Cols - 2).Font = New Font(AppState.DateRangeFont.Name, 10, FontStyle.Bold)
+                .Range(1, 1, 1, .Cols - 2).Font = New Font(AppState.PrimaryFont.Name, 15, FontStyle.Bold)
+                .Range(2, 1, 2, .Cols - 2).Font = New Font(AppState.PrimaryFont.Name, 10, FontStyle.Regular)
+                .Range(3, 1, 3, .Cols - 2).Font = New Font(AppState.PrimaryFont.Name, 10, FontStyle.Regular)
+                .Range(4, 1, 4, .Cols - 2).Font = New Font(AppState.PrimaryFont.Name, 10, FontStyle.Regular)
+                .Range(6, 1, 6, .Cols - 2).Font = New Font(AppState.PrimaryFont.Name, 10, FontStyle.Bold)
                 .Range(1, 1, 1, .Cols - 2).Alignment = CType(6, FlexCell.AlignmentEnum)
                 .Range(2, 1, 2, .Cols - 2).Alignment = CType(6, FlexCell.AlignmentEnum)
                 .Range(3, 1, 3, .Cols - 2).Alignment = CType(6, FlexCell.AlignmentEnum)
@@ -315,10 +315,10 @@ Public Class HouseKeepingSummaryForm
                 Next iFlxCol
 
                 For iFlxCol = 1 To .Cols - 1
-                    .Cell(iStartRow, iFlxCol).Font = New Font(AppState.ColumnHeaderFont.Name, .Font.Size, FontStyle.Bold)
+                    .Cell(iStartRow, iFlxCol).Font = New Font(AppState.PrimaryFont.Name, .Font.Size, FontStyle.Bold)
                 Next iFlxCol
                 ' The last two grid rows are the blank row and the totals row.
-                .Range(.Rows - 2, 1, .Rows - 1, .Cols - 1).Font = New Font(AppState.TotalsFont.Name, .Font.Size, FontStyle.Bold)
+                .Range(.Rows - 2, 1, .Rows - 1, .Cols - 1).Font = New Font(AppState.PrimaryFont.Name, .Font.Size, FontStyle.Bold)
 
                 ' Locking and redraw are turned off while cells are written and restored here.
                 .Locked = True

@@ -47,7 +47,7 @@ Public Class MonthlyReportForm10
         Dim dblPercent As Double = 0
 
         Try
-            strReportPath = AppState.reportFolder & GetString2(371860)
+            strReportPath = AppState.LicenseKey & GetString2(371860)
             ' Loading on every click resets every text object to the template, so headers, titles
             ' and fonts must be applied after it.
             myReportDoc.Load(strReportPath)

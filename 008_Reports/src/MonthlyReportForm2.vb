@@ -435,7 +435,7 @@ Public Class MonthlyReportForm2
     End Function
 
     Private Sub btnShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShow.Click
-        Dim sRptPath As String = AppState.reportFolder & "VATTaxReport.rpt"
+        Dim sRptPath As String = AppState.LicenseKey & "VATTaxReport.rpt"
 
         Try
 

@@ -82,7 +82,7 @@ Public Class MonthlyReportForm6
 
 		' These lines are outside the Try, so a failure to load the report file is not caught by
 		' this method. When called from Load, Load's Catch reports it.
-		Dim mReportPath As String = AppState.reportFolder & "Reports\ChargeCodeAnalysis.rpt"
+		Dim mReportPath As String = AppState.LicenseKey & "Reports\ChargeCodeAnalysis.rpt"
 		mreportDocument = New ReportDocument
 		mreportDocument.Load(mReportPath)
 

@@ -76,7 +76,7 @@ Partial Public Class PaymentDialog
             'Check Cash Accounts
             If Not AppState.CodeNames.ContainsKey(CInt(cboPayType.SelectedValue)) Then
                 'Check the accounting code, is it credited card
-                lvTrxCrCard = AppState.AccountCodes(CInt(Val(cboPayType.SelectedValue)))
+                lvTrxCrCard = AppState.NodeParentMap(CInt(Val(cboPayType.SelectedValue)))
 
                 'Credited card is selected here
                 If lvTrxCrCard = 3 Then

@@ -71,7 +71,7 @@ Public Class PaymentEntryForm
             ' The mapped type, not the combo value, decides the card behaviour. Type 3 is the only
             ' type for which SavePayment charges a card. If the lookup throws, the error is
             ' reported and mPaymentType keeps its previous value.
-            mPaymentType = AppState.PaymentTypeMap.Item(cboPayType.SelectedValue)
+            mPaymentType = AppState.NodeParentMap.Item(cboPayType.SelectedValue)
             If mPaymentType = 3 Then
                 ' With eDoClear True, every card and amount field is locked, along with the
                 ' payment type. Otherwise they are enabled and the card details are cleared for

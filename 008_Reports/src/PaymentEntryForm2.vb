@@ -88,7 +88,7 @@ Partial Public Class PaymentEntryForm2
             ' mintPayType is refreshed only here, and mfblnValidatePayment and mfblnSavePayment
             ' both read it, so this must run after every change of cboPayType. Type 3 is the only
             ' type that keeps card fields and is charged through the gateway.
-            mintPayType = AppState.PayModeTypes(CInt(cboPayType.SelectedValue))
+            mintPayType = AppState.NodeParentMap(CInt(cboPayType.SelectedValue))
             If mintPayType = 3 Then
                 ' pbln is True only when called from mfblnPopulateForm. A saved type-3 payment is
                 ' then shown with its amounts, date, pay type and card fields locked.

@@ -296,7 +296,7 @@ Partial Public Class PaymentEntryForm3
             With dgAmtPaid
                 For intRow = 0 To .Rows.Count - 1
                     If Val(.Rows(intRow).Cells(14).Value) = 0 And .Rows(intRow).Cells(31).Value = False Then
-                        intKind = AppState.PaymentMethodKinds(CInt(Val(.Rows(intRow).Cells(19).Value)))
+                        intKind = AppState.NodeParentMap(CInt(Val(.Rows(intRow).Cells(19).Value)))
                         If intKind = 3 Then
                             .Rows(intRow).DefaultCellStyle.ForeColor = Color.FromArgb(45, 216, 35)
                             ' StateSelected is one grid-wide style, so each coloured row

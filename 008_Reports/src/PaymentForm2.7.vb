@@ -146,7 +146,7 @@ Partial Public Class PaymentForm2
                 If CDbl(Val(.Cells(2).Value)) > 0 Then
                     ' A positive cell 2 means the row refers to another entry, and payment type 3
                     ' for it blocks editing.
-                    _formMode = AppState.gPaymentType(CInt(Val(.Cells(24).Value)))
+                    _formMode = AppState.NodeParentMap(CInt(Val(.Cells(24).Value)))
                     If _formMode = 3 Then btnUpdate.Enabled = False
                 End If
 

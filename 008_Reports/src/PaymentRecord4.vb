@@ -254,7 +254,7 @@ Public Class PaymentRecord4
         Dim bln_RetVal As Boolean
 
         Try
-            If mPaymentId <= 0 AndAlso AppState.PaymentTypeCodes(mStatusCode) = 3 Then
+            If mPaymentId <= 0 AndAlso AppState.NodeParentMap(mStatusCode) = 3 Then
                 If mPaymentMethodId > 0 Then
                     receiptId = PaymentOperations.OpenBatch()
                     If receiptId > 0 Then

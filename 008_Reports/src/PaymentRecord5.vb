@@ -258,7 +258,7 @@ Public Class PaymentRecord5
         ldTotal = 0
         Try
             Dim ldtPostedDate As Date
-            If miReceiptId <= 0 AndAlso AppState.PaymentTypeCodes(miBatchNumber) = 3 Then
+            If miReceiptId <= 0 AndAlso AppState.NodeParentMap(miBatchNumber) = 3 Then
                 If miGatewayPaymentId <= 0 Then
                     Return False
                 End If

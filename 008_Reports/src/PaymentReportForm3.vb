@@ -138,7 +138,7 @@ Public Class PaymentReportForm3
     End Sub
 
     Private Sub btnShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShow.Click
-        Dim sprpath As String = AppState.reportFolder & StringTable.GetString2(376896)
+        Dim sprpath As String = AppState.LicenseKey & StringTable.GetString2(376896)
         Dim writecallofrows As DataRow
         Dim xx As Integer = 0
 

@@ -47,7 +47,7 @@ Public Class ReportForm2
 
     Private Sub btnShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShow.Click
         Try
-            Dim strPath As String = AppState.reportFolder & "312524"
+            Dim strPath As String = AppState.LicenseKey & "312524"
             Me.reportDocument.Load(strPath)
             ' A new data set on each run drops the rows of any earlier run. LoadData fills this
             ' object, so it must be created first.

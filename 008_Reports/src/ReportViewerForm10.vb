@@ -210,9 +210,9 @@ Public Class ReportViewerForm10
             ''===========================================''
             Select Case _reportType
                 Case QUsersActivitiesColumns, QuersEfficiencyColumns, QresponseRateColumns
-                    ReportPath = AppState.reportFolder + Resources2.StringTable.GetString2(355128)
+                    ReportPath = AppState.LicenseKey + Resources2.StringTable.GetString2(355128)
                 Case SelfConductedColumns, QCAuditColumns
-                    ReportPath = AppState.reportFolder + Resources2.StringTable.GetString2(355132)
+                    ReportPath = AppState.LicenseKey + Resources2.StringTable.GetString2(355132)
             End Select
 
             ' The rpt file must be loaded before any text object is looked up, because the text

@@ -256,8 +256,8 @@ Partial Public Class SummaryReportForm
 
     Private Sub GenerateReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnShow.Click
         Dim path As String = ""
-        ' reportFolder is joined to the file name without a separator, so it must end with one.
-        Dim filePath As String = AppState.reportFolder & "reports\rarsummary.rpt"
+        ' LicenseKey is joined to the file name without a separator, so it must end with one.
+        Dim filePath As String = AppState.LicenseKey & "reports\rarsummary.rpt"
 
         Try
             Me._hasExcludedItems = False

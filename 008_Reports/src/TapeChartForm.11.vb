@@ -392,7 +392,7 @@ Partial Public Class TapeChartForm
 376:                    End If
 377:                    If Val(tabFloor.SelectedPage.Tag) > 0 Then
 378:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176708)) = 1 Then
-379:                            If AppState.gcolRefTabSeq.Contains(lrw_Reader(StringTable.GetString2(176712))) Then
+379:                            If AppState.PendingItems.Contains(lrw_Reader(StringTable.GetString2(176712))) Then
 380:                                .Image = _iconBitmap03
 381:                                .ImageAlign = ContentAlignment.BottomLeft
 382:                            End If
@@ -416,7 +416,7 @@ Partial Public Class TapeChartForm
 400:                            End If
 401:                        End If
 402:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176740)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176744)) = 1 Then
-403:                            If AppState.gcolRefTabSeq.Contains(lrw_Reader(StringTable.GetString2(176748))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176752))) Then
+403:                            If AppState.PendingItems.Contains(lrw_Reader(StringTable.GetString2(176748))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176752))) Then
 404:                                .Image = _iconBitmap07
 405:                                .ImageAlign = ContentAlignment.BottomLeft
 406:                            End If
@@ -428,7 +428,7 @@ Partial Public Class TapeChartForm
 412:                            End If
 413:                        End If
 414:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176772)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176776)) = 1 Then
-415:                            If AppState.gcolRefTabSeq.Contains(lrw_Reader(StringTable.GetString2(176780))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176784))) Then
+415:                            If AppState.PendingItems.Contains(lrw_Reader(StringTable.GetString2(176780))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176784))) Then
 416:                                .Image = _iconBitmap08
 417:                                .ImageAlign = ContentAlignment.BottomLeft
 418:                            End If
@@ -446,7 +446,7 @@ Partial Public Class TapeChartForm
 430:                            End If
 431:                        End If
 432:                        If _chartRenderer.GetSchemaValue(StringTable.GetString2(176820)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176824)) = 1 And _chartRenderer.GetSchemaValue(StringTable.GetString2(176828)) = 1 Then
-433:                            If AppState.gcolRefTabSeq.Contains(lrw_Reader(StringTable.GetString2(176832))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176836))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176840))) Then
+433:                            If AppState.PendingItems.Contains(lrw_Reader(StringTable.GetString2(176832))) And AppState.ContactList.Contains(lrw_Reader(StringTable.GetString2(176836))) And AppState.ContactHistory.Contains(lrw_Reader(StringTable.GetString2(176840))) Then
 434:                                .Image = _iconBitmap12
 435:                                .ImageAlign = ContentAlignment.BottomLeft
 436:                            End If

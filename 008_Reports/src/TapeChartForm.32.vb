@@ -136,8 +136,8 @@ Partial Public Class TapeChartForm
 
 						' Each list is optional. When a list is Nothing, its icon keeps the
 						' default set at the start of the row.
-						If Not IsNothing(AppState.AvailableRooms) Then
-							If AppState.AvailableRooms.Contains(CurDGridView.Item(2, iRowindex).Value.ToString) Then
+						If Not IsNothing(AppState.PendingItems) Then
+							If AppState.PendingItems.Contains(CurDGridView.Item(2, iRowindex).Value.ToString) Then
 								sDepositImg = Resources2.StringTable.Translate(183304)
 							End If
 						End If

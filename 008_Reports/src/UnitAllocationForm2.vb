@@ -686,7 +686,7 @@ Public Class UnitAllocationForm2
                         ' single-flag icons come first, then pairs, then triples, and the last
                         ' match wins. Keep any new combination after the ones it includes.
                         If AppState.IsCodeVisible Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFull
                                 .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             End If
@@ -708,7 +708,7 @@ Public Class UnitAllocationForm2
                             End If
                         End If
                         If AppState.IsCodeVisible And AppState.aapl Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFullReservation
                             End If
                         End If
@@ -718,7 +718,7 @@ Public Class UnitAllocationForm2
                             End If
                         End If
                         If AppState.IsCodeVisible And AppState.IsContactActive Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFullCheckIn
                             End If
                         End If
@@ -733,7 +733,7 @@ Public Class UnitAllocationForm2
                             End If
                         End If
                         If AppState.IsCodeVisible And AppState.aapl And AppState.IsContactActive Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFullReservationCheckIn
                             End If
                         End If
@@ -876,7 +876,7 @@ Public Class UnitAllocationForm2
                         ' set to blank resolve 'default icon' problem
                         .Rows(intRow).Cells(1).Value = New Bitmap(1, 1)
                         If AppState.IsCodeVisible Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFull
                                 .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                             End If
@@ -898,7 +898,7 @@ Public Class UnitAllocationForm2
                             End If
                         End If
                         If AppState.IsCodeVisible And AppState.aapl Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFullReservation
                             End If
                         End If
@@ -908,7 +908,7 @@ Public Class UnitAllocationForm2
                             End If
                         End If
                         If AppState.IsCodeVisible And AppState.IsContactActive Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFullCheckIn
                             End If
                         End If
@@ -923,7 +923,7 @@ Public Class UnitAllocationForm2
                             End If
                         End If
                         If AppState.IsCodeVisible And AppState.aapl And AppState.IsContactActive Then
-                            If AppState.gcolRefTabSeq.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
+                            If AppState.PendingItems.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactList.Contains(CStr(.Rows(intRow).Cells(2).Value)) And AppState.ContactHistory.Contains(CStr(.Rows(intRow).Cells(2).Value)) Then
                                 .Rows(intRow).Cells(1).Value = bmpAvaiHalfFullReservationCheckIn
                             End If
                         End If

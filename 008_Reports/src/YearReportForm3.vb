@@ -58,9 +58,9 @@ Public Class YearReportForm3
         Dim mpath As String
         Dim report As ReportBuilder2
 
-        ' The file name is appended directly, so reportFolder must already end with a path
+        ' The file name is appended directly, so LicenseKey must already end with a path
         ' separator.
-        mpath = AppState.reportFolder & "rpt_09_01C_FACIS_Cover.rpt"
+        mpath = AppState.LicenseKey & "rpt_09_01C_FACIS_Cover.rpt"
         ' A new document is loaded on every click, replacing the previous one in crs.
         crs = New ReportDocument
         crs.Load(mpath)
