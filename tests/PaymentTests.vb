@@ -279,10 +279,8 @@ Public Class PaymentTests
             Reports.My.MyProject.Forms.PaymentEntryForm3.dgAmtPaid.Width = 1000 ' as above
             Dim colour As Object = OpenPaymentEntry(
                 Function(f)
-                    f.dgAmtPaid.DataSource = Nothing
                     f.dgAmtPaid.ColumnCount = 40
                     f.dgAmtPaid.Rows.Add()
-                    f.dgAmtPaid.Rows(0).SetValues(New Object(39) {})
                     f.dgAmtPaid.Rows(0).Cells(14).Value = 0 : f.dgAmtPaid.Rows(0).Cells(19).Value = 5 : f.dgAmtPaid.Rows(0).Cells(31).Value = False
                     GetType(PaymentEntryForm3).GetMethod("ColorizePaymentRows", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
                     Return f.dgAmtPaid.Rows(0).DefaultCellStyle.ForeColor
