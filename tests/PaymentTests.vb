@@ -87,6 +87,25 @@ Public Class PaymentTests
     End Function
 
     <Fact>
+    Public Sub TheFolioPaymentEntryEnablesUpdateOnlyWithTheUsersUpdateRight()
+        Dim enabled As New List(Of Object)
+        AppState.ConfigValue41 = 1
+        For Each right As Integer In {1, 0}
+            AppState.ConfigValue38 = right
+            enabled.Add(OpenPaymentEntry(
+                Function(f)
+                    f.dgAmtPaid.ColumnCount = 40
+                    f.dgAmtPaid.Rows.Add()
+                    f.dgAmtPaid.Rows(0).Selected = True
+                    GetType(PaymentEntryForm3).GetMethod("UpdateButtonStates", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+                    Return f.btnUpdate.Enabled
+                End Function))
+        Next
+        AppState.ConfigValue41 = 0
+        Assert.Equal(New Object() {True, False}, enabled)
+    End Sub
+
+    <Fact>
     Public Sub AnAmountPaidInAForeignCurrencyIsConvertedAtTheExchangeRate()
         Dim total As Object = OpenPaymentEntry(
             Function(f)

@@ -531,7 +531,7 @@ Public Class AccountReportForm
             End If
 
             With svoReportViewer
-                .FindTextObject("txlccrpfrmt", crReportDoc).Text = AppState.ReportHeader
+                .FindTextObject("txlccrpfrmt", crReportDoc).Text = AppState.headerText1
                 .FindTextObject("cpro", crReportDoc).Text = AppState.CurrentUser
                 .FindTextObject("legl", crReportDoc).Text = AppState.ContactInfo
                 .FindTextObject("alegl", crReportDoc).Text = AppState.CurrentModule

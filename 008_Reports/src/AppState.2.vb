@@ -485,7 +485,7 @@ Partial Module AppState
                 If reader.HasRows Then
                     reader.Read()
 
-                    AgencyType = reader.Item("type")
+                    headerText1 = reader.Item("type")
                     AddressLine1 = reader.Item("SubDiv1")
                     AddressLine2 = reader.Item("SubDiv2")
                     City = reader.Item("SubDiv3")
@@ -499,7 +499,7 @@ Partial Module AppState
                     ' For a registered copy not showing parameters, these fields come from
                     ' AppSettings. AddressLine1 is never overridden.
                     If AppSettings.IsRegistered = True And AppSettings.ShowParameters = False Then
-                        AgencyType = AppSettings.RegisteredType
+                        headerText1 = AppSettings.RegisteredType
                         AddressLine2 = AppSettings.RegisteredAddressLine2
                         City = AppSettings.RegisteredCity
                         PostalCode = AppSettings.RegisteredPostalCode
@@ -569,7 +569,7 @@ Partial Module AppState
 
             ' Only these fields are cleared. AddressLine1, Country, SubDivisionName, Email and
             ' CultureName keep whatever was set before the failure.
-            AgencyType = ""
+            headerText1 = ""
             AddressLine2 = ""
             City = ""
             PostalCode = ""

@@ -124,9 +124,7 @@ Partial Module AppState
     Public CommandAreaID As Integer
     Public CompanyCode As String = ""
     Public CompanyID As Integer
-    Public CompanyText As String = ""
     Public ConfigCaption As String = ""
-    Public ConnectionDate As Object
     Public ConnectionMode As Integer
     Public ContactLine As String = ""
     Public CreditCardCheck As Object
@@ -164,12 +162,9 @@ Partial Module AppState
     Public DefaultNoOfDays As Integer
     Public DefaultStayTax As Object
     Public DefaultTaxValue As String = ""
-    Public DiscountPermission As Integer
     Public DisplayArrivalDate As String = ""
     Public DisplayDeletedCardPayment As Boolean
     Public DisplayFlags As Boolean
-    Public DocumentDeleteAccess As Integer
-    Public DocumentDeleteMode As Integer
     Public eAllowFormChrome As Boolean
     Public EditMenuRight As String = ""
     Public EmployeeType As Integer
@@ -181,7 +176,6 @@ Partial Module AppState
     Public FDConStr As String = ""
     Public FileNameMode As Integer
     Public FinCatTypes As Object
-    Public flagModiFlag As Boolean
     Public FocusDay As String = ""
     Public FolioLabel As String = ""
     Public FolioNumberingMode As Integer
@@ -216,10 +210,8 @@ Partial Module AppState
     Public gblnUseProperCase As Boolean
     Public gCreditCardinCash As Object
     Public GetSwipePeriod As Object
-    Public gintAllowChangeRateWithReservation As Object
     Public gintCanAmendFolioNumber As String = ""
     Public gintCanChangeFolioNumber As Integer
-    Public gintEditDiscAmt As Object
     Public GridFontHeight As Object
     Public GridFontName As String = ""
     Public GrossLabel As String = ""
@@ -238,7 +230,6 @@ Partial Module AppState
     Public IncludeAllItems As Boolean
     Public IncludeExcludedTenders As Boolean
     Public InMultipleEnter As Boolean
-    Public intEditLevelPayment As Boolean
     Public IsAutoPlanEnabled As Boolean
     Public IsBindingList As Object
     Public IsBookingEnabled As Boolean
@@ -344,7 +335,6 @@ Partial Module AppState
     Public ReferenceTimeText As String = ""
     Public reportCode As String = ""
     Public ReportFooterText As String = ""
-    Public ReportHeader As String = ""
     Public ReportHeaderLine As String = ""
     Public ReportHeading As String = ""
     Public reportNumber As Integer
@@ -395,7 +385,6 @@ Partial Module AppState
     Public SuppressEvents As Boolean
     Public SwipeStringInterval As String = ""
     Public SwipeStringProcInterval As String = ""
-    Public SystemDate As Object
     Public SystemDateText As String = ""
     Public TaxClaimable As Object
     Public TaxInclusiveEffectiveDate As Object
@@ -422,8 +411,6 @@ Partial Module AppState
     Public VACANT_CLN As Object
     Public VacantOptionMode As Integer
     Public VacantStatusText As String = ""
-    Public VehicleDeleteAccess As Integer
-    Public VehicleDeleteMode As Integer
     Public VehicleStatusCaption As String = ""
     Public WebServiceUrl As String = ""
     Public WorkingDate As String = ""

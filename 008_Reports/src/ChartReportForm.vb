@@ -247,7 +247,7 @@ Public Class ChartReportForm
                 .GridColor = AppState.BorderColorPrimary
                 .CellBorderColorFixed = AppState.BorderColorSecondary
 
-                .Cell(1, 1).Text = AppState.ReportHeader
+                .Cell(1, 1).Text = AppState.headerText1
                 .Cell(2, 1).Text = AppState.CurrentUser
                 .Cell(3, 1).Text = AppState.ContactInfo
                 .Cell(4, 1).Text = AppState.CurrentModule

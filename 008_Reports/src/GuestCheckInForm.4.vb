@@ -404,18 +404,18 @@ Partial Public Class GuestCheckInForm
             End If
 
             ' Values other than 0 and 1 leave the designed visibility.
-            If AppState.DocumentDeleteMode = 0 Then
+            If AppState.ConfigValue27 = 0 Then
                 btnDocumentDelete.Visible = False
-            ElseIf AppState.DocumentDeleteMode = 1 Then
+            ElseIf AppState.ConfigValue27 = 1 Then
                 btnDocumentDelete.Visible = True
             End If
 
             ' The vehicle delete button is shown only when the vehicle mode is non-zero and the
             ' document delete mode is 1.
-            If AppState.VehicleDeleteMode = 0 Then
+            If AppState.ConfigValue28 = 0 Then
                 btnVehicleDelete.Visible = False
             Else
-                If AppState.DocumentDeleteMode = 1 Then
+                If AppState.ConfigValue27 = 1 Then
                     btnVehicleDelete.Visible = True
                 End If
             End If

@@ -91,7 +91,7 @@ Partial Public Class GuestCheckInForm
 
                 If AppSettings.ShowParameters = True Then
 
-                    Dim checkStamp As Date = DateFormatting.FormatDate(AppState.SystemDate, True, True, True) & Resources2.StringTable.GetString2(223660) & Format(Now, AppState.ImportPath)
+                    Dim checkStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223660) & Format(Now, AppState.ImportPath)
                     checkStamp = AppState.ApplyTimeOffset(checkStamp)
                     .Item(136) = DateFormatting.FormatDate(checkStamp, False, True, True) & Resources2.StringTable.GetString2(223664) & Format(checkStamp, AppState.ExportPath)
                 Else
@@ -105,12 +105,12 @@ Partial Public Class GuestCheckInForm
                     ' Uses the same pattern as the check stamp above: build date and time text,
                     ' convert it to Date, apply the time offset, then format it back to text for
                     ' the record.
-                    Dim cancelStamp As Date = DateFormatting.FormatDate(AppState.SystemDate, True, True, True) & Resources2.StringTable.GetString2(223668) & Format(Now, AppState.ImportPath)
+                    Dim cancelStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223668) & Format(Now, AppState.ImportPath)
                     cancelStamp = AppState.ApplyTimeOffset(cancelStamp)
                     .Item(148) = DateFormatting.FormatDate(cancelStamp, False, True, True) & Resources2.StringTable.GetString2(223672) & Format(cancelStamp, AppState.ExportPath)
                 Else
 
-                    .Item(148) = AppState.SystemDate & Resources2.StringTable.GetString2(223676) & Format(Now, Resources2.StringTable.GetString2(223680))
+                    .Item(148) = AppState.ReferenceTimeText & Resources2.StringTable.GetString2(223676) & Format(Now, Resources2.StringTable.GetString2(223680))
                 End If
                 .Item(149) = False
                 .Item(153) = _adultCount

@@ -392,7 +392,7 @@ Partial Public Class GuestFolioForm2
             ' Rate editing is locked once the whole stay is before the reference date. For
             ' example, with a reference date of the 15th and out on the 15th, the last night is
             ' the 14th.
-            If AppState.gintAllowChangeRateWithReservation = 0 And _
+            If AppState.ConfigValue24 = 0 And _
                     dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
                 lnkRatePeriod.Enabled = False
                 txtRatePeriod.Enabled = False
@@ -400,7 +400,7 @@ Partial Public Class GuestFolioForm2
             End If
 
             ' A check-in in the past locks only the rent amount. The rate period stays editable.
-            If AppState.gintAllowChangeRateWithReservation = 0 And _
+            If AppState.ConfigValue24 = 0 And _
                    dtpInDate.Value.Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
                 txtTotalRentAmt.Enabled = False
             End If
@@ -409,7 +409,7 @@ Partial Public Class GuestFolioForm2
                 cboPlanType.Enabled = False
             End If
 
-            If AppState.gintEditDiscAmt = 1 Then
+            If AppState.ConfigValue26 = 1 Then
                 lnkDiscount.Enabled = True
             Else
                 lnkDiscount.Enabled = False

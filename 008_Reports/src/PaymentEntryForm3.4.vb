@@ -210,7 +210,7 @@ Partial Public Class PaymentEntryForm3
                 btnRefund.Enabled = False
             End If
 
-            If AppState.intEditLevelPayment = 1 Then
+            If AppState.ConfigValue38 = 1 Then
                 btnUpdate.Enabled = True
                 If AppState.ConfigValue41 <> 1 Then
                     If dtpPaymentDate.Value < AppState.ReferenceDate Then
@@ -445,7 +445,7 @@ Partial Public Class PaymentEntryForm3
             'Update can see only if row is selected.
             If dgAmtPaid.SelectedRows.Count > 0 Then
 
-                If AppState.intEditLevelPayment = 1 Then
+                If AppState.ConfigValue38 = 1 Then
                     btnUpdate.Enabled = True
                     ' With ConfigValue41 at 0, Update needs both the row date and the picker
                     ' date to be on or after ReferenceDate. Delete checks only the row date.

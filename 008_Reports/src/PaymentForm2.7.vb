@@ -274,7 +274,7 @@ Partial Public Class PaymentForm2
         If AppState.ConfigValue41 <> 1 Then
             If dtpPaymentDate.Value < AppState.ReferenceDate Then
                 btnUpdate.Enabled = False
-            ElseIf AppState.flagModiFlag = 1 Then
+            ElseIf AppState.ConfigValue38 = 1 Then
                 btnUpdate.Enabled = True
             Else
                 btnUpdate.Enabled = False

@@ -184,7 +184,7 @@ Partial Public Class TapeChartForm
             Me.lnkCheckOut.Enabled = False
 
             ' The discount link follows the permission alone, whatever the dirty state.
-            If AppState.DiscountPermission = 1 Then
+            If AppState.ConfigValue26 = 1 Then
                 Me.lnkDiscount.Enabled = True
             Else
                 Me.lnkDiscount.Enabled = False
@@ -198,7 +198,7 @@ Partial Public Class TapeChartForm
             Me.lnkAmountPaid.Enabled = True
             Me.lnkCheckOut.Enabled = True
 
-            If AppState.DiscountPermission = 1 Then
+            If AppState.ConfigValue26 = 1 Then
                 Me.lnkDiscount.Enabled = True
             Else
                 Me.lnkDiscount.Enabled = False
@@ -245,7 +245,7 @@ Partial Public Class TapeChartForm
         objParameters(0) = AppState.DbConnection
         objParameters(1) = AppState.LastBusinessDate
         objParameters(2) = AppState.ClientModuleId
-        objParameters(3) = AppState.ReportHeader
+        objParameters(3) = AppState.headerText1
         objParameters(4) = AppState.CurrentUser
         objParameters(5) = AppState.ContactInfo
         objParameters(6) = AppState.CurrentModule

@@ -30,13 +30,13 @@ Partial Public Class TapeChartForm
 				' The date and time are joined as text and then parsed back with CDate, so parsing
 				' follows the current culture. A string it cannot read throws and goes to the
 				' Catch.
-				Dim dtTemp As DateTime = CDate(DateFormatting.FormatDate(AppState.ConnectionDate, True, True, True) + Resources2.StringTable.Translate(183124) + Format(Now, AppState.ImportPath))
+				Dim dtTemp As DateTime = CDate(DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True) + Resources2.StringTable.Translate(183124) + Format(Now, AppState.ImportPath))
 				dtTemp = AppState.ApplyTimeOffset(dtTemp)
 				' The parts are not zero-padded, so 09:05:03 appears as 9, 5 and 3.
 				CurDate = CStr(dtTemp.Date) + Resources2.StringTable.Translate(183128) + dtTemp.Hour.ToString + Resources2.StringTable.Translate(183132) + dtTemp.Minute.ToString + Resources2.StringTable.Translate(183136) + dtTemp.Second.ToString
 			Else
 				' This branch uses the local clock with no time offset applied.
-				CurDate = DateFormatting.FormatDate(AppState.ConnectionDate, True, True, True).ToString + Resources2.StringTable.Translate(183140) + Now.Hour.ToString + Resources2.StringTable.Translate(183144) + Now.Minute.ToString + Resources2.StringTable.Translate(183148) + Now.Second.ToString
+				CurDate = DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True).ToString + Resources2.StringTable.Translate(183140) + Now.Hour.ToString + Resources2.StringTable.Translate(183144) + Now.Minute.ToString + Resources2.StringTable.Translate(183148) + Now.Second.ToString
 			End If
 
 			' The colours come from the legend labels, so the report matches the legend on screen.
@@ -51,7 +51,7 @@ Partial Public Class TapeChartForm
 
 			sTableHTML += Resources2.StringTable.Translate(183152)
 			sTableHTML += Resources2.StringTable.Translate(183156)
-			sTableHTML += Resources2.StringTable.Translate(183160) + AppState.CompanyText + Resources2.StringTable.Translate(183164)
+			sTableHTML += Resources2.StringTable.Translate(183160) + AppState.headerText1 + Resources2.StringTable.Translate(183164)
 			sTableHTML += Resources2.StringTable.Translate(183168) + AppState.CurrentUser + Resources2.StringTable.Translate(183172)
 			sTableHTML += Resources2.StringTable.Translate(183176) + AppState.ContactInfo + Resources2.StringTable.Translate(183180)
 			sTableHTML += Resources2.StringTable.Translate(183184) + AppState.CurrentModule + Resources2.StringTable.Translate(183188)
