@@ -136,7 +136,7 @@ internal partial class frmMessageBox : KryptonForm
         //if the form timeout is specified
         if (ShowTimerButton)
         {
-            tmrButton.Enabled = true;
+            tmrButton.Enabled = TimerSeconds > 0;
             TmrBtn = TimerButton;
             intTimerSeconds = TimerSeconds;            
         }
