@@ -98,7 +98,11 @@ namespace IdDemo
             }
 
             FileStream fileStream = new FileStream(filePath, FileMode.Open);
-            Image img = Image.FromStream(fileStream);
+            Image img;
+            using (Image streamImage = Image.FromStream(fileStream))
+            {
+                img = new Bitmap(streamImage);
+            }
             fileStream.Close();
             fileStream = null;
             return img;
