@@ -333,7 +333,9 @@ namespace IdDemo
             // The stream is closed after the image is built, so the file is not held open. Later
             // rotation or reformatting can then overwrite the same path.
             FileStream mFs = new FileStream(filePath, FileMode.Open);
-            Image mImage = Image.FromStream(mFs);
+            Image mTemp = Image.FromStream(mFs);
+            Image mImage = new Bitmap(mTemp);
+            mTemp.Dispose();
             mFs.Close();
             return mImage;
         }
