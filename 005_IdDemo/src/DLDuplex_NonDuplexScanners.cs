@@ -584,7 +584,9 @@ namespace IdDemo
             }
 
             FileStream fileStream = new FileStream(filePath, FileMode.Open);
-            Image image = Image.FromStream(fileStream);
+            Image loaded = Image.FromStream(fileStream);
+            Image image = new Bitmap(loaded);
+            loaded.Dispose();
             fileStream.Close();
             fileStream = null;
 
@@ -1060,13 +1062,20 @@ namespace IdDemo
                     MessageBox.Show("Please load the Card to start scanning");
                 }
 
+                int ret = 0;
                 if (cardSide.Equals("front"))
                 {
-                    _sLib.ScanToFileEx(filepath);
+                    ret = _sLib.ScanToFileEx(filepath);
                 }
                 else if (cardSide.Equals("back"))
                 {
-                    _sLibEx.ScanToFileExBack(filepath);
+                    ret = _sLibEx.ScanToFileExBack(filepath);
+                }
+
+                if (ret < 0)
+                {
+                    Alert(OBBETROCore.GetScannerClassError(ret));
+                    File.Delete(filepath);
                 }
 
                 if (cardSide.Equals("front"))
