@@ -94,7 +94,9 @@ namespace IdDemo
                 return null;
             }
             FileStream fs = new FileStream(filePath, FileMode.Open);
-            Image image = Image.FromStream(fs);
+            Image loaded = Image.FromStream(fs);
+            Image image = new Bitmap(loaded);
+            loaded.Dispose();
             fs.Close();
             fs = null;
             return image;
