@@ -300,6 +300,7 @@ namespace IdDemo
             this.cboCountry.Name = "cboCountry";
             this.cboCountry.Size = new System.Drawing.Size(149, 21);
             this.cboCountry.TabIndex = 13;
+            this.cboCountry.SelectedIndexChanged += new System.EventHandler(this.cboCountry_SelectedIndexChanged);
             // 
             // lbCountry
             // 
@@ -318,6 +319,7 @@ namespace IdDemo
             this.cboRegion.Name = "cboRegion";
             this.cboRegion.Size = new System.Drawing.Size(149, 21);
             this.cboRegion.TabIndex = 11;
+            this.cboRegion.SelectedIndexChanged += new System.EventHandler(this.cboRegion_SelectedIndexChanged);
             // 
             // lbRegion
             // 
@@ -542,19 +544,21 @@ namespace IdDemo
             }
             else if (result == ErrNoData)
             {
-                // If the first call returns ErrNoData, deviceName is still added as it stands.
-                this.cmbTwainDevicesList.Items.Add(deviceName);
+                // If the first call returns ErrNoData, deviceName is added only when it is set.
+                if (deviceName != null)
+                    this.cmbTwainDevicesList.Items.Add(deviceName);
             }
             else
             {
                 // Each pass adds the name from the previous call and then fetches the next one.
-                // The first source comes from GetFirstTwainSource, and the loop stops only when
-                // GetNextTwainSource returns ErrNoData.
+                // The first source comes from GetFirstTwainSource, and the loop stops when
+                // GetNextTwainSource returns ErrNoData with the last source, which is added after it.
                 while (result != ErrNoData)
                 {
                     this.cmbTwainDevicesList.Items.Add(deviceName);
                     result = _sLibEx.GetNextTwainSource(ref deviceName);
                 }
+                this.cmbTwainDevicesList.Items.Add(deviceName);
             }
             // Setting SelectedIndex raises SelectedIndexChanged, so SetTwainScanner runs for the
             // first device as soon as the list is built.
