@@ -598,7 +598,11 @@ namespace IdDemo
             }
             //use the FileStream to avoid locking the file.
             FileStream stream = new FileStream(filePath, FileMode.Open);
-            Image img = Image.FromStream(stream);
+            Image img;
+            using (Image loaded = Image.FromStream(stream))
+            {
+                img = new Bitmap(loaded);
+            }
             stream.Close();
             stream = null;
             return img;
