@@ -109,7 +109,9 @@ namespace IdDemo
 			
 			// If no issues, then load the image and return it
 			FileStream fStream = new FileStream(filePath, System.IO.FileMode.Open);
-			Image image = System.Drawing.Image.FromStream(fStream);
+			Image loaded = System.Drawing.Image.FromStream(fStream);
+			Image image = new Bitmap(loaded);
+			loaded.Dispose();
 			fStream.Close();
 			fStream = null;
 			return image;
