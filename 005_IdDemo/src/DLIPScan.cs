@@ -1002,8 +1002,14 @@ namespace IdDemo
             }
 
             
+            ushort port;
+            if (!ushort.TryParse(this.textBoxPortNumber.Text.ToString().Trim(), out port))
+            {
+                MessageBox.Show("Invalid port number");
+                return;
+            }
             _sLibEx.UseFixedModel = 24;
-            _sLibEx.SetRemoteIP(this.textBoxIPAddress.Text.ToString().Trim(), (short)Convert.ToInt32(this.textBoxPortNumber.Text.ToString().Trim()), 0);
+            _sLibEx.SetRemoteIP(this.textBoxIPAddress.Text.ToString().Trim(), (short)port, 0);
             retval = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "Utility");
             if (retval < 0)
             {
