@@ -168,7 +168,9 @@ namespace IdDemo
                 return null;
             }
             FileStream fs = new FileStream(filePath, FileMode.Open);
-            Image img = Image.FromStream(fs);
+            Image src = Image.FromStream(fs);
+            Image img = new Bitmap(src);
+            src.Dispose();
             fs.Close();
             fs = null;
             return img;
@@ -273,7 +275,7 @@ namespace IdDemo
             // browsed image on disk is replaced before the preview is reloaded from it.
             int ret = _imageEx.GetImageBufferData("JPG", ref imageBuffer);
             byte[] bytes = _GetImageBuffer(imageBuffer);
-            if (bytes != null)
+            if (ret >= 0 && bytes != null && bytes.Length > 0)
             {
                 File.WriteAllBytes(txtFileName.Text, bytes);
             }
