@@ -67,7 +67,8 @@ namespace IdDemo
             string sourceName = null;
             int retVal = _sLibEx.GetFirstTwainSource(ref sourceName);
             // -204 means no TWAIN support is available and the list is left empty; -205 on the
-            // first call means this is the last (and only) source, so it is added directly.
+            // first call means this is the last (and only) source, so it is added directly when
+            // one is named.
             if (retVal == -204)
             {
                 MessageBox.Show("Please install twain device drivers support.");
@@ -75,11 +76,12 @@ namespace IdDemo
             }
             else if (retVal == -205)
             {
-                cmbTwainDevicesList.Items.Add(sourceName);
+                if (sourceName != null)
+                    cmbTwainDevicesList.Items.Add(sourceName);
                 return;
             }
-            // The loop keeps adding the name from the previous call until a call returns -205, so
-            // the name delivered with -205 is never listed here, unlike the single-source branch
+            // The loop keeps adding the name from the previous call until a call returns -205; the
+            // name delivered with -205 is then added after the loop, as in the single-source branch
             // above.
             while (retVal != -205)
             {
@@ -87,6 +89,7 @@ namespace IdDemo
                 retVal = _sLibEx.GetNextTwainSource(ref sourceName);
 
             }
+            cmbTwainDevicesList.Items.Add(sourceName);
             if (cmbTwainDevicesList.Items.Count > 0)
             {
                 cmbTwainDevicesList.SelectedIndex = 0;
@@ -194,9 +197,13 @@ namespace IdDemo
             if (filePath.Contains(".ejpg")) return null;
             //open the file (this method will not lock the file) 
             FileStream fileStream = new FileStream(filePath, FileMode.Open);
-            // The stream is closed straight after decoding, so the scan file is not held open
+            // The decoded image is copied and the stream closed, so the scan file is not held open
             // while the image is shown, and the SDK can overwrite it on the next scan or rotate.
-            Image image = Image.FromStream(fileStream);
+            Image image;
+            using (Image streamImage = Image.FromStream(fileStream))
+            {
+                image = new Bitmap(streamImage);
+            }
             fileStream.Close();
             fileStream = null;
             return image;
