@@ -538,14 +538,14 @@ namespace IdDemo
             if (filePath.Contains(".ejpg"))
                 return null;
 
-            // The stream is closed right after Image.FromStream. That keeps the file unlocked for
-            // the next scan's overwrite, but GDI+ can need the stream while it decodes the image
-            // later.
-            FileStream fs = new FileStream(filePath, FileMode.Open);
-            Image image = Image.FromStream(fs);
-            fs.Close();
-            fs = null;
-            return image;
+            // The decoded image is copied into a new bitmap and the stream is then closed. That
+            // keeps the file unlocked for the next scan's overwrite, and the returned image does
+            // not depend on the stream.
+            using (FileStream fs = new FileStream(filePath, FileMode.Open))
+            using (Image image = Image.FromStream(fs))
+            {
+                return new Bitmap(image);
+            }
         }
 
         private void _ClearLastScanData()
