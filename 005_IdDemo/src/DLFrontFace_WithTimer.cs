@@ -652,11 +652,12 @@ namespace IdDemo
             }
             gbFileSelection.Enabled = true;
             
-             // Extraction is called directly once the scanner check passes, even when ScanToFileEx
-             // failed. It then works on whatever file is already at the path in txtFilePath.
+             // Extraction runs only when ScanToFileEx succeeded, so a failed scan does not process
+             // the file a previous scan left at the path in txtFilePath.
              object sender1 = new object();
             EventArgs e1 = new EventArgs();
-            btnExtractData_Click(sender1, e1);
+            if (retval >= 0)
+                btnExtractData_Click(sender1, e1);
         }
 
         /// <summary>
