@@ -245,6 +245,7 @@ namespace IdDemo
             this.cboCountry.Name = "cboCountry";
             this.cboCountry.Size = new System.Drawing.Size(149, 21);
             this.cboCountry.TabIndex = 13;
+            this.cboCountry.SelectedIndexChanged += new System.EventHandler(this.cboCountry_SelectedIndexChanged);
             // 
             // lbCountry
             // 
@@ -263,6 +264,7 @@ namespace IdDemo
             this.cboRegion.Name = "cboRegion";
             this.cboRegion.Size = new System.Drawing.Size(149, 21);
             this.cboRegion.TabIndex = 11;
+            this.cboRegion.SelectedIndexChanged += new System.EventHandler(this.cboRegion_SelectedIndexChanged);
             // 
             // lbRegion
             // 
