@@ -189,7 +189,9 @@ namespace IdDemo
             // The file is read through a stream that is closed before returning, so the file is
             // not held open. Later scans and the rotate step write to this same path.
             FileStream fs = new FileStream(filePath, FileMode.Open, FileAccess.Read);            
-            Image returnImage = Image.FromStream(fs);
+            Image loaded = Image.FromStream(fs);
+            Image returnImage = new Bitmap(loaded);
+            loaded.Dispose();
             fs.Close();
             fs = null;
             return returnImage;

@@ -781,7 +781,9 @@ namespace IdDemo
                 return null;
             
             FileStream fileStream = new FileStream(filePath, FileMode.Open);
-            Image image = System.Drawing.Image.FromStream(fileStream);
+            Image loaded = System.Drawing.Image.FromStream(fileStream);
+            Image image = new Bitmap(loaded);
+            loaded.Dispose();
             fileStream.Close();
 
             return image;

@@ -57,9 +57,11 @@ namespace IdDemo
                 return null;
             }
 
-            // The image is decoded from a stream, and the stream is closed straight afterwards.
+            // The image decoded from a stream is copied, and the stream is closed straight afterwards.
             FileStream fs = new FileStream(filePath, FileMode.Open);
-            Image img = Image.FromStream(fs);
+            Image loaded = Image.FromStream(fs);
+            Image img = new Bitmap(loaded);
+            loaded.Dispose();
             fs.Close();
             fs = null;
 

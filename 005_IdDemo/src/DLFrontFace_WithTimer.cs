@@ -72,7 +72,9 @@ namespace IdDemo
 
             //Get image from file
             FileStream fs = new FileStream(filePath, FileMode.Open);
-            Image img = Image.FromStream(fs);
+            Image loaded = Image.FromStream(fs);
+            Image img = new Bitmap(loaded);
+            loaded.Dispose();
             fs.Close();
             fs = null;
 

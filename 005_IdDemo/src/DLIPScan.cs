@@ -98,7 +98,9 @@ namespace IdDemo
                 return null;
             }
             System.IO.FileStream fs = new System.IO.FileStream(filePath, System.IO.FileMode.Open);
-            Image img = Image.FromStream(fs);
+            Image loaded = Image.FromStream(fs);
+            Image img = new Bitmap(loaded);
+            loaded.Dispose();
             fs.Close();
 
             return img;
