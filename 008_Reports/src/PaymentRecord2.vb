@@ -1360,7 +1360,7 @@ Public Class PaymentRecord2
 
             If File.Exists(strUploadPhoto) Then
                 PhotoStream = New FileStream(strUploadPhoto, FileMode.Open)
-                PhotoImage = System.Drawing.Image.FromStream(PhotoStream)
+                PhotoImage = New Bitmap(System.Drawing.Image.FromStream(PhotoStream))
                 mCardImage = PhotoImage
                 PhotoStream.Close()
                 PhotoStream = Nothing

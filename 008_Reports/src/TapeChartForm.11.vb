@@ -211,10 +211,10 @@ Partial Public Class TapeChartForm
 195:                                Dim mybyteArray As Byte() = CType(lcReader(StringTable.GetString2(176380)), Byte())
 196:                                Dim mymemorystream As New MemoryStream(mybyteArray)
 197:                                If lcReader(StringTable.GetString2(176384)) = 0 Then
-198:                                    .Image = Image.FromStream(mymemorystream)
+198:                                    .Image = New Bitmap(Image.FromStream(mymemorystream))
 199:                                    .ImageAlign = Val(lcReader(StringTable.GetString2(176388)))
 200:                                Else
-201:                                    .BackgroundImage = Image.FromStream(mymemorystream)
+201:                                    .BackgroundImage = New Bitmap(Image.FromStream(mymemorystream))
 202:                                    .BackgroundImageLayout = Val(lcReader(StringTable.GetString2(176392)))
 203:                                End If
 204:                                mymemorystream.Close()
