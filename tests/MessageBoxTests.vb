@@ -3,9 +3,9 @@ Imports zaldetiaMessageBox
 Public Class MessageBoxTests
 
     ''' <summary>Presses the button with this text on the box with this caption once it is open,
-    ''' from a timer that ticks in the box's own message loop.</summary>
-    Private Shared Sub PressWhenOpen(caption As String, buttonText As String)
-        Dim timer As New Timer With {.Interval = 100}
+    ''' from a timer that ticks in the box's own message loop every interval milliseconds.</summary>
+    Private Shared Sub PressWhenOpen(caption As String, buttonText As String, Optional interval As Integer = 100)
+        Dim timer As New Timer With {.Interval = interval}
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -53,5 +53,11 @@ Public Class MessageBoxTests
         PressWhenOpen("Folio", "&OK")
         zaldetiaMsgBox.Show("Folio sent.", "Folio", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Assert.Equal("OK", zaldetiaMsgBox.CustomResult)
+    End Sub
+
+    <Fact>
+    Public Sub ATimerOfZeroSecondsCountsNothingDownAndTheBoxWaitsForItsButton()
+        PressWhenOpen("Saved", "&OK", 1500)
+        Assert.Equal(DialogResult.OK, zaldetiaMsgBox.Show("Unit saved.", "Saved", 0))
     End Sub
 End Class

@@ -74,4 +74,18 @@ Public Class ScannerTests
             Assert.Contains(shown, Function(s) s.Contains("SDK message: Scanner not found"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub IpScanConnectRefusesAPortThatIsNoNumberAndPassesAnyTcpPortToTheScanner()
+        Using dialog As New IdDemo.DLIPScan()
+            RunClosingWindows(Sub() dialog.Show(), dialog)
+            dialog.Controls.Find("textBoxIPAddress", True)(0).Text = "127.0.0.1"
+            Dim port = dialog.Controls.Find("textBoxPortNumber", True)(0)
+            Dim connect = CType(dialog.Controls.Find("ScannerConnect", True)(0), Button)
+            port.Text = "80a"
+            Assert.Contains(RunClosingWindows(Sub() connect.PerformClick(), dialog), Function(s) s.Contains("Invalid port number"))
+            port.Text = "40000"
+            Assert.Contains(RunClosingWindows(Sub() connect.PerformClick(), dialog), Function(s) s.Contains("SDK message:"))
+        End Using
+    End Sub
 End Class
