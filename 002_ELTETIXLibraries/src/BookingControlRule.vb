@@ -169,10 +169,10 @@ Public Class BookingControlRule
         Dim rstEntry As SqlClient.SqlDataReader = Nothing
         Dim intTempUnitIDClosedOut As Integer = 0
         Dim intDay As Integer = 0
-        Dim intCount53 As Integer = 0
-        Dim intCount54 As Integer = 0
-        Dim intCount55 As Integer = 0
-        Dim intCount56 As Integer = 0
+        Dim intMinimumNights As Integer = 0
+        Dim intMaximumNights As Integer = 0
+        Dim intExactNights As Integer = 0
+        Dim intMinNightStay As Integer = 0
         Dim intMaxNightStay As Integer = 0
         Dim dtb As SqlClient.SqlDataAdapter = Nothing
         Dim hasRecord As Boolean = False
@@ -403,15 +403,15 @@ Public Class BookingControlRule
                 If mintProductType > 0 Then dicParameter.Add(StringDecryptor.DecryptString2(660), mintProductType)
 
                 ' Val turns an empty or missing result into 0, and 0 means no minimum applies.
-                intCount53 = CInt(Val(Globals.getParameterIDValue(strSQL, dicParameter, gdbConn)))
+                intMinimumNights = CInt(Val(Globals.getParameterIDValue(strSQL, dicParameter, gdbConn)))
                 ' Nights are the day difference between check-in and check-out. For example, the
                 ' 1st to the 4th is 3 nights.
                 intDay = DateDiff(DateInterval.Day, mdtNewDateIn, mdtNewDateOut)
 
-                If intCount53 > 0 Then
-                    If intDay < intCount53 Then
+                If intMinimumNights > 0 Then
+                    If intDay < intMinimumNights Then
                         strMessage = StringDecryptor.DecryptString2(664)
-                        strMessage = strMessage & StringDecryptor.DecryptString2(668) & intCount53 & StringDecryptor.DecryptString2(672) & mdtNewDateIn
+                        strMessage = strMessage & StringDecryptor.DecryptString2(668) & intMinimumNights & StringDecryptor.DecryptString2(672) & mdtNewDateIn
                         mstrErrorMessage = strMessage
 
                         isBookingControlRuleExist = True
@@ -441,15 +441,15 @@ Public Class BookingControlRule
                 dicParameter.Add(StringDecryptor.DecryptString2(700), CStr(5))
                 If mintProductType > 0 Then dicParameter.Add(StringDecryptor.DecryptString2(704), mintProductType)
 
-                intCount54 = CInt(Val(Globals.getParameterIDValue(strSQL, dicParameter, gdbConn)))
+                intMaximumNights = CInt(Val(Globals.getParameterIDValue(strSQL, dicParameter, gdbConn)))
                 intDay = DateDiff(DateInterval.Day, mdtNewDateIn, mdtNewDateOut)
 
-                If intCount54 > 0 Then
+                If intMaximumNights > 0 Then
                     ' Breaks only when the stay is longer than the maximum. For example, a 5-night
                     ' stay fails a maximum of 4.
-                    If intDay > intCount54 Then
+                    If intDay > intMaximumNights Then
                         strMessage = StringDecryptor.DecryptString2(708)
-                        strMessage = strMessage & StringDecryptor.DecryptString2(712) & intCount54 & StringDecryptor.DecryptString2(716) & CStr(mdtNewDateIn)
+                        strMessage = strMessage & StringDecryptor.DecryptString2(712) & intMaximumNights & StringDecryptor.DecryptString2(716) & CStr(mdtNewDateIn)
                         mstrErrorMessage = strMessage
 
                         isBookingControlRuleExist = True
@@ -477,15 +477,15 @@ Public Class BookingControlRule
                 dicParameter.Add(StringDecryptor.DecryptString2(744), CStr(6)) 'exact night stay
                 If mintProductType > 0 Then dicParameter.Add(StringDecryptor.DecryptString2(748), mintProductType)
 
-                intCount55 = CInt(Val(Globals.getParameterIDValue(strSQL, dicParameter, gdbConn)))
+                intExactNights = CInt(Val(Globals.getParameterIDValue(strSQL, dicParameter, gdbConn)))
                 intDay = DateDiff(DateInterval.Day, mdtNewDateIn, mdtNewDateOut)
 
-                If intCount55 > 0 Then
+                If intExactNights > 0 Then
                     ' Any stay length other than the configured number breaks the rule. For
                     ' example, 2 or 4 nights both fail a rule of 3.
-                    If intDay <> intCount55 Then
+                    If intDay <> intExactNights Then
                         strMessage = StringDecryptor.DecryptString2(752)
-                        strMessage = strMessage & StringDecryptor.DecryptString2(756) & intCount55 & StringDecryptor.DecryptString2(760) & mdtNewDateIn
+                        strMessage = strMessage & StringDecryptor.DecryptString2(756) & intExactNights & StringDecryptor.DecryptString2(760) & mdtNewDateIn
                         mstrErrorMessage = strMessage
 
                         isBookingControlRuleExist = True
@@ -541,7 +541,7 @@ Public Class BookingControlRule
                 ' message.
                 If rstEntry.HasRows Then
                     rstEntry.Read()
-                    intCount56 = CInt(Val(rstEntry.Item(StringDecryptor.DecryptString2(804))))
+                    intMinNightStay = CInt(Val(rstEntry.Item(StringDecryptor.DecryptString2(804))))
                     dtmDateOut = CDate(rstEntry.Item(StringDecryptor.DecryptString2(808)))
                     hasRecord = True
                 End If
@@ -551,7 +551,7 @@ Public Class BookingControlRule
 
                 If hasRecord = True Then
                     strMessage = StringDecryptor.DecryptString2(812)
-                    strMessage = strMessage & StringDecryptor.DecryptString2(816) & intCount56 & StringDecryptor.DecryptString2(820) & dtmDateOut.Date
+                    strMessage = strMessage & StringDecryptor.DecryptString2(816) & intMinNightStay & StringDecryptor.DecryptString2(820) & dtmDateOut.Date
                     mstrErrorMessage = strMessage
 
                     isBookingControlRuleExist = True
