@@ -496,7 +496,7 @@ Public Class BookingControlRule
 
             'minimum number of nights stay through
             If dicBookingControlRuleChecking.Item(7) = True Then
-                '#1154 [Release 3.2.5.0] Booking control rule extension (Thru) 
+                '[Release 3.2.5.0] Booking control rule extension (Thru) 
                 For intRow7 = 0 To dtResult.Rows.Count - 1
 
                     If dtResult.Rows(intRow7).Item(StringDecryptor.DecryptString2(764)) = mobjLocalization.convertDate(mdtNewDateIn, False, True, True) Then
@@ -561,7 +561,7 @@ Public Class BookingControlRule
 
             'maximum number of nights stay through
             If dicBookingControlRuleChecking.Item(8) = True Then
-                '#1154 [Release 3.2.5.0] Booking control rule extension (Thru) 
+                '[Release 3.2.5.0] Booking control rule extension (Thru) 
                 For intRow8 = 0 To dtResult.Rows.Count - 1
                     If dtResult.Rows(intRow8).Item(StringDecryptor.DecryptString2(824)) = mobjLocalization.convertDate(CStr(mdtNewDateIn), False, True, True) Then
                         intTempUnitIDClosedOut = dtResult.Rows(intRow8).Item(StringDecryptor.DecryptString2(828))
