@@ -30,7 +30,7 @@ Public Class VersionInformation
         ' GetExecutingAssembly is this library's assembly, so the version reported is the
         ' library's file version, not the calling program's.
         objVersionInfo = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        m_strFrontEndVersion = CStr(objVersionInfo.FileVersion)
+        m_strFrontEndVersion = objVersionInfo.FileVersion
         objVersionInfo = Nothing
         m_dtFrontEndCompiledDateTime = Me.compiledDateTime()
     End Sub
