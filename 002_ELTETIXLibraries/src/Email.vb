@@ -103,7 +103,7 @@ Public Class Email
     ''' </summary>
     Public Function SendEmail(Optional ByVal strAttechedFilePath As String = "", Optional ByVal dicMultipleFilePath As Dictionary(Of String, String) = Nothing) As Boolean
         Dim strSMPTHost As String = ""
-        Dim intSMPTPort As String = ""
+        Dim strSMPTPort As String = ""
         Dim strSMPTUserName As String = ""
         Dim strSMPTPassword As String = ""
         Dim strSMPTDomain As String = ""
@@ -119,7 +119,7 @@ Public Class Email
         ' Settings are read before the address checks, so a database error shows its own message
         ' before the checks below run.
         strSMPTHost = getParameter(SMTP_KEY_HOST)
-        intSMPTPort = getParameter(SMTP_KEY_PORT)
+        strSMPTPort = getParameter(SMTP_KEY_PORT)
         strSMPTUserName = getParameter(SMTP_KEY_USERNAME)
         strSMPTPassword = getParameter(SMTP_KEY_PASSWORD)
         strSMPTDomain = getParameter(SMTP_KEY_DOMAIN)
@@ -203,10 +203,10 @@ Public Class Email
                 ' Port, SSL, timeout and credentials are applied only when user name, password and
                 ' port are all non-empty; otherwise the client sends to the host with its default
                 ' port and no credentials.
-                If strSMPTUserName <> "" And strSMPTPassword <> "" And intSMPTPort <> "" Then
+                If strSMPTUserName <> "" And strSMPTPassword <> "" And strSMPTPort <> "" Then
                     ' The port text is converted to Integer here, so the stored value must be
                     ' numeric.
-                    .Port = Trim(intSMPTPort)
+                    .Port = Trim(strSMPTPort)
                     .EnableSsl = blnIsEnableSsl
                     ' The value is in milliseconds: 600000 ms is 10 minutes.
                     .Timeout = 600000
@@ -329,7 +329,7 @@ Public Class Email
     Public Function isEmailAddressValid(ByVal strEmailAddress As String) As Boolean
         Dim objemailSpliter As Object = Nothing
         Dim strEmailAddressData As String = ""
-        Dim intConflit As Integer = 0
+        Dim intIndex As Integer = 0
         Try
             If strEmailAddress.Trim = "" Then
                 Return True
@@ -337,8 +337,8 @@ Public Class Email
                 objemailSpliter = Split(strEmailAddress, EMAIL_ADDRESS_SPLITER)
 
                 If Not IsNothing(objemailSpliter) Then
-                    For intConflit = 0 To UBound(objemailSpliter)
-                        strEmailAddressData = objemailSpliter(intConflit).ToString.Trim
+                    For intIndex = 0 To UBound(objemailSpliter)
+                        strEmailAddressData = objemailSpliter(intIndex).ToString.Trim
                         If Not (System.Text.RegularExpressions.Regex.IsMatch(strEmailAddressData, REGULAR_EXPRESSION_VALIDATE_EMAIL_ADDRESS)) Then
                             Return False
                         End If
