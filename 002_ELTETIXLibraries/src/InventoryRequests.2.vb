@@ -346,7 +346,7 @@ Partial Public Class InventoryRequests
 213:                                        tbRequest.Rows.Add(objNewRow)
 214:
                                     Else
-215:                                        strPlanFlags7 = strPlanFlags7.Substring(0, 10) & StringDecryptor.DecryptString2(1272) & strPlanFlags7.Substring(mintPlanTypeID_CRS, strPlanFlags7.Length - strPlanFlags7.Substring(0, mintPlanTypeID_CRS).Length)
+215:                                        strPlanFlags7 = strPlanFlags7.Substring(0, 10) & StringDecryptor.DecryptString2(1272) & strPlanFlags7.Substring(11, strPlanFlags7.Length - strPlanFlags7.Substring(0, 11).Length)
 216:                                        objFoundRow = tbRequest.Rows.Find(strPlanKey7)
 217:                                        objFoundRow(2) = strPlanFlags7
 218:                                        tbRequest.AcceptChanges()
@@ -368,7 +368,7 @@ Partial Public Class InventoryRequests
                                         ' the row. Later cases change only column 2.
                                         tbRequest.Rows.Add(objNewRow)
                                     Else
-                                        strPlanFlags4 = strPlanFlags4.Substring(0, mintPlanTypeID_CRS) & StringDecryptor.DecryptString2(1284) & strPlanFlags4.Substring(12, strPlanFlags4.Length - strPlanFlags4.Substring(0, 12).Length)
+                                        strPlanFlags4 = strPlanFlags4.Substring(0, 11) & StringDecryptor.DecryptString2(1284) & strPlanFlags4.Substring(12, strPlanFlags4.Length - strPlanFlags4.Substring(0, 12).Length)
                                         ' Always found, because strPlanKey4 never changes and
                                         ' the row was added when strPlanFlags4 was first set
                                         ' for this unit type.

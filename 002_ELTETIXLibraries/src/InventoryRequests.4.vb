@@ -339,7 +339,7 @@ Partial Public Class InventoryRequests
                                         drwNewRate(2) = strCode11
                                         dtbRates.Rows.Add(drwNewRate)
                                     ElseIf intPlanTypeIdUpdate = 0 Or intPlanTypeIdUpdate = strPlanType11 Then
-                                        strCode11 = strCode11.Substring(0, 10) & StringDecryptor.DecryptString2(1612) & strCode11.Substring(mintPlanTypeID_CRS, strCode11.Length - strCode11.Substring(0, mintPlanTypeID_CRS).Length)
+                                        strCode11 = strCode11.Substring(0, 10) & StringDecryptor.DecryptString2(1612) & strCode11.Substring(11, strCode11.Length - strCode11.Substring(0, 11).Length)
                                         drwCurrentRate = dtbRates.Rows.Find(strPlanType11)
                                         drwCurrentRate(2) = strCode10
                                         dtbRates.AcceptChanges()
@@ -356,10 +356,10 @@ Partial Public Class InventoryRequests
                                         drwNewRate(2) = strCrsCode
                                         dtbRates.Rows.Add(drwNewRate)
                                     ElseIf intPlanTypeIdUpdate = 0 Or intPlanTypeIdUpdate = strCrsPlanType Then
-                                        ' The first part keeps mintPlanTypeID_CRS characters
+                                        ' The first part keeps 11 characters
                                         ' and the tail starts at index 12. The code must be
                                         ' long enough for both Substring calls.
-                                        strCrsCode = strCrsCode.Substring(0, mintPlanTypeID_CRS) & StringDecryptor.DecryptString2(1624) & strCrsCode.Substring(12, strCrsCode.Length - strCrsCode.Substring(0, 12).Length)
+                                        strCrsCode = strCrsCode.Substring(0, 11) & StringDecryptor.DecryptString2(1624) & strCrsCode.Substring(12, strCrsCode.Length - strCrsCode.Substring(0, 12).Length)
                                         drwCurrentRate = dtbRates.Rows.Find(strCrsPlanType)
                                         drwCurrentRate(2) = strCrsCode
                                         dtbRates.AcceptChanges()
