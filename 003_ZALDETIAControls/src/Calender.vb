@@ -229,8 +229,8 @@ Public Class Calender
                                     ' Keeps the selected day number, clamped to the new month's
                                     ' length. Example: 31 March stepping back to February 2024
                                     ' selects 29 February.
-                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= CDate(mdtSelectedDate).Day Then
-                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, CDate(mdtSelectedDate).Day)
+                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= mdtSelectedDate.Day Then
+                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, mdtSelectedDate.Day)
                                     Else
                                         mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth))
                                     End If
@@ -260,8 +260,8 @@ Public Class Calender
                                     ' If the selected day number does not exist in the new month,
                                     ' the 1st is selected instead. Example: 31 January stepping
                                     ' forward selects 1 February.
-                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= CDate(mdtSelectedDate).Day Then
-                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, CDate(mdtSelectedDate).Day)
+                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= mdtSelectedDate.Day Then
+                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, mdtSelectedDate.Day)
                                     Else
                                         mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, 1)
                                     End If
@@ -344,8 +344,8 @@ Public Class Calender
             mintDisplay = 0
             mdtSelectedDate = Today.Date
             With mobjCalender
-                mintCurrrentMonth = CDate(mdtSelectedDate).Month
-                mintCurrrentYear = CDate(mdtSelectedDate).Year
+                mintCurrrentMonth = mdtSelectedDate.Month
+                mintCurrrentYear = mdtSelectedDate.Year
                 fillGrid()
                 ' Set only after the first fill, so Resize and the property setters cannot redraw
                 ' a grid that has not been built.
@@ -492,20 +492,20 @@ Public Class Calender
                                     mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth))
                                     blnSelectedDFirstDate = True
                                 End If
-                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) <= convertDate(CStr(mdtMinDate), False) And CDate(mdtSelectedDate).Day < CDate(mdtMaxDate).Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = CDate(mdtSelectedDate).Day Then
+                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) <= convertDate(CStr(mdtMinDate), False) And mdtSelectedDate.Day < mdtMaxDate.Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = mdtSelectedDate.Day Then
                                 .Cell(intRow, intCol).BackColor = m_SelectDateColor
                                 .Cell(intRow, intCol).FontBold = True
                                 .Cell(intRow, intCol).Border(FlexCell.EdgeEnum.DiagonalUp Or FlexCell.EdgeEnum.DiagonalDown) = FlexCell.LineStyleEnum.None
                                 mdtSelectedDate = mdtMinDate
 
                                 blnSelectedDFirstDate = True
-                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) >= convertDate(CStr(mdtMaxDate), False) And CDate(mdtSelectedDate).Day > CDate(mdtMaxDate).Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = CDate(mdtSelectedDate).Day Then
+                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) >= convertDate(CStr(mdtMaxDate), False) And mdtSelectedDate.Day > mdtMaxDate.Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = mdtSelectedDate.Day Then
                                 .Cell(intRow, intCol).BackColor = m_SelectDateColor
                                 .Cell(intRow, intCol).FontBold = True
                                 .Cell(intRow, intCol).Border(FlexCell.EdgeEnum.DiagonalUp Or FlexCell.EdgeEnum.DiagonalDown) = FlexCell.LineStyleEnum.None
                                 mdtSelectedDate = mdtMaxDate
                                 blnSelectedDFirstDate = True
-                            ElseIf dtFirstDateOfMonth.Day = CDate(mdtSelectedDate).Day And mintCurrrentMonth = dtFirstDateOfMonth.Month And mintCurrrentYear = dtFirstDateOfMonth.Year Then
+                            ElseIf dtFirstDateOfMonth.Day = mdtSelectedDate.Day And mintCurrrentMonth = dtFirstDateOfMonth.Month And mintCurrrentYear = dtFirstDateOfMonth.Year Then
                                 .Cell(intRow, intCol).BackColor = m_SelectDateColor
                                 .Cell(intRow, intCol).FontBold = True
                                 .Cell(intRow, intCol).Border(FlexCell.EdgeEnum.DiagonalUp Or FlexCell.EdgeEnum.DiagonalDown) = FlexCell.LineStyleEnum.None
@@ -1060,12 +1060,12 @@ Public Class Calender
             ' At design time a later minimum raises MaxDate; at run time the minimum is lowered to
             ' MaxDate instead.
             If Not mblnRunTime Then
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Maxdate to mindate if mindate is greater
                     mdtMaxDate = mdtMinDate
                 End If
             Else
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Mindate to maxdate if mindate is greater
                     mdtMinDate = mdtMaxDate
                 End If
@@ -1093,12 +1093,12 @@ Public Class Calender
             ' by MinDate.
             mdtMaxDate = convertDate(Value)
             If Not mblnRunTime Then
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Maxdate to mindate if mindate is greater
                     mdtMaxDate = mdtMinDate
                 End If
             Else
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Maxdate to mindate if mindate is greater
                     mdtMaxDate = mdtMinDate
                 End If
