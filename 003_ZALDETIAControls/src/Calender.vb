@@ -72,15 +72,14 @@ Public Class Calender
             ' setGridHeightWidth subtracts from them while it sizes columns and rows.
             mintCalenderWidth = Me.Size.Width - 0
             mintCalenderHeight = Me.Size.Height - 0
-            ' The values 0, 1 and 2 follow the Display enum: day, month and year views.
             Select Case mintDisplay
-                Case 0
+                Case Display.Day
 
                     setDaysInGrid()
-                Case 1
+                Case Display.Month
 
                     setMonthsInGrid()
-                Case 2
+                Case Display.Year
 
                     setYearsInGrid()
             End Select
@@ -126,7 +125,7 @@ Public Class Calender
                     Case 5
                         mintCurrrentYear = CDate(convertDate(flxCalender.Cell(iRow, iCol).Tag)).Year
                         mintCurrrentMonth = CDate(convertDate(flxCalender.Cell(iRow, iCol).Tag)).Month
-                        mintDisplay = 0
+                        mintDisplay = Display.Day
                         mdtSelectedDate = CDate(convertDate((flxCalender.Cell(iRow, iCol).Tag)))
                         fillGrid()
                         Exit Sub
@@ -136,14 +135,14 @@ Public Class Calender
                     ' True is -1. That gives 1 in the header row and 0 elsewhere, so this case
                     ' matches only the "<" cell in column 1 of row 1.
                     Case 1 And iRow = 1
-                        If mintDisplay = 1 Then
+                        If mintDisplay = Display.Month Then
                             ' The month view's "<" steps back one year, but never below the
                             ' MinDate year.
                             If mintCurrrentYear - 1 >= mdtMinDate.Year Then
                                 mintCurrrentYear = mintCurrrentYear - 1
                                 fillGrid()
                             End If
-                        ElseIf mintDisplay = 2 Then
+                        ElseIf mintDisplay = Display.Year Then
                             ' The year view pages back twelve years; if fewer remain, it stops at
                             ' the MinDate year. Example: a page starting at 1960 with a 1957
                             ' minimum moves to 1957.
@@ -157,12 +156,12 @@ Public Class Calender
                     ' Same evaluation as the back arrow: "4 And iRow = 1" is 4 only in the header
                     ' row, so only the ">" cell in column 4 matches.
                     Case 4 And iRow = 1
-                        If mintDisplay = 1 Then
+                        If mintDisplay = Display.Month Then
                             If mintCurrrentYear + 1 <= mdtMaxDate.Year Then
                                 mintCurrrentYear = mintCurrrentYear + 1
                                 fillGrid()
                             End If
-                        ElseIf mintDisplay = 2 Then
+                        ElseIf mintDisplay = Display.Year Then
                             ' Pages forward twelve years only when the new first year is no later
                             ' than the MaxDate year; otherwise the page stays.
                             If mintCurrrentYear + 12 <= mdtMaxDate.Year Then
@@ -172,7 +171,7 @@ Public Class Calender
                         End If
                     Case Else
                         With mobjCalender
-                            If mintDisplay = 1 Then
+                            If mintDisplay = Display.Month Then
                                 If iRow > 1 Then
                                     ' Grey months before MinDate or after MaxDate in the boundary
                                     ' years are ignored.
@@ -180,7 +179,7 @@ Public Class Calender
                                         Exit Sub
                                     End If
                                     mintCurrrentMonth = CInt(flxCalender.Cell(iRow, iCol).Tag)
-                                    mintDisplay = 0
+                                    mintDisplay = Display.Day
                                     fillGrid()
                                     Exit Sub
                                 Else
@@ -190,13 +189,13 @@ Public Class Calender
                                     fillGrid()
                                     Exit Sub
                                 End If
-                            ElseIf mintDisplay = 2 And iRow > 1 Then
+                            ElseIf mintDisplay = Display.Year And iRow > 1 Then
                                 ' Years after the MaxDate year are shown grey and ignored here.
                                 If CInt(flxCalender.Cell(iRow, iCol).Tag) > mdtMaxDate.Year Then
                                     Exit Sub
                                 End If
                                 mintCurrrentYear = CInt(flxCalender.Cell(iRow, iCol).Tag)
-                                mintDisplay = 1
+                                mintDisplay = Display.Month
                                 fillGrid()
                                 Exit Sub
                             End If
@@ -206,7 +205,7 @@ Public Class Calender
                 If iRow = 1 Then
                     Select Case oCell.Col
                         Case 1
-                            If mintDisplay = 0 Then
+                            If mintDisplay = Display.Day Then
                                 With mobjCalender
                                     ' Steps back one month, wrapping January to December of the
                                     ' previous year.
@@ -238,7 +237,7 @@ Public Class Calender
                                 End With
                             End If
                         Case 7
-                            If mintDisplay = 0 Then
+                            If mintDisplay = Display.Day Then
                                 With mobjCalender
                                     If mintCurrrentMonth = 12 Then
                                         mintCurrrentMonth = 1
@@ -341,7 +340,7 @@ Public Class Calender
             ' Today passes through "yyyyMMdd" and back through the culture's short date text,
             ' giving today at midnight.
             mdtSystemDate = CDate(convertDate(convertDate(CStr(Today.Date), False)))
-            mintDisplay = 0
+            mintDisplay = Display.Day
             mdtSelectedDate = Today.Date
             With mobjCalender
                 mintCurrrentMonth = mdtSelectedDate.Month
@@ -743,7 +742,7 @@ Public Class Calender
                     iNumVisibleRows += 1
                 End If
             Next iNRows
-            If mintDisplay = 0 Then
+            If mintDisplay = Display.Day Then
                 ' Example: width 250 in the day view gives CInt(35.71) = 36 per column. Six
                 ' columns take 216 and the seventh gets 34.
                 iWidthP = CInt(mintCalenderWidth / 7)
@@ -780,7 +779,7 @@ Public Class Calender
                 End If
             Next iNRows
             'Set Row height and Column Widths
-            If mintDisplay = 0 Then
+            If mintDisplay = Display.Day Then
                 iWidthP = CInt(mintCalenderWidth / 7)
             Else
                 iWidthP = CInt(mintCalenderWidth / 4)
