@@ -369,7 +369,7 @@ Public Class TrackButton
     ''' </summary>
     Private Sub InitColors()
         ' Set Default Colors
-        m_innerColor = CType(_palette.ColorTable, ProfessionalColorTable).GripDark
-        m_outerColor = CType(_palette.ColorTable, ProfessionalColorTable).GripLight
+        m_innerColor = _palette.ColorTable.GripDark
+        m_outerColor = _palette.ColorTable.GripLight
     End Sub
 End Class
