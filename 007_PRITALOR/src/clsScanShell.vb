@@ -858,7 +858,7 @@ ErrorModule:
                         .GetRawData(m_strBarcodeRawData)
                         ' ID_ERR_NO_NEXT_COUNTRY goes in as the starting value, and the call's
                         ' return replaces it.
-                        lngBCResult = CInt(ID_ERR_NO_NEXT_COUNTRY)
+                        lngBCResult = ID_ERR_NO_NEXT_COUNTRY
                         Dim ID_ERR_NO_NEXT_STATE_val As Integer = 0
                         Dim intStateID As Integer = 0
                         Dim intDocClass As Integer = 0
@@ -937,7 +937,7 @@ ErrorModule:
 
         Try
             Select Case intMaintenanceType
-                Case CInt(MaintenanceType.Calibrate)
+                Case MaintenanceType.Calibrate
                     objScannerMaintenance.CalibrateScannerEx()
                 Case MaintenanceType.CleanTray
                     Select Case lngShowDialog
