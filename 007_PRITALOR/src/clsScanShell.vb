@@ -193,7 +193,7 @@ Friend Class clsScanShell
     ''' Holds the decimal text of the value passed to CardScanner, so 5 is kept as "5". All checks
     ''' compare against CStr of a ScannerType value or convert back with CDbl.
     ''' </summary>
-    Private m_intCardScanner As String
+    Private m_strCardScanner As String
     Private m_strCardScannerFolder As String
     Private m_strIDFileName As String
     Private m_strFaceScannerFolder As String
@@ -229,7 +229,7 @@ Friend Class clsScanShell
     ''' </summary>
     Public WriteOnly Property CardScanner() As Integer
         Set(ByVal Value As Integer)
-            m_intCardScanner = CStr(Value)
+            m_strCardScanner = CStr(Value)
         End Set
     End Property
 
@@ -481,10 +481,10 @@ Friend Class clsScanShell
         Dim lngResult As Integer
         ' A CardScanner value outside the five ScannerType values skips all setup, and the
         ' function still returns True.
-        If m_intCardScanner = CStr(ScannerType.ScanShell_800) OrElse m_intCardScanner = CStr(ScannerType.ScanShell_1000) OrElse m_intCardScanner = CStr(ScannerType.Snapshell) OrElse _
-                                  m_intCardScanner = CStr(ScannerType.Snapshell_Passport) OrElse m_intCardScanner = CStr(ScannerType.ScanShell_800DXN) Then
+        If m_strCardScanner = CStr(ScannerType.ScanShell_800) OrElse m_strCardScanner = CStr(ScannerType.ScanShell_1000) OrElse m_strCardScanner = CStr(ScannerType.Snapshell) OrElse _
+                                  m_strCardScanner = CStr(ScannerType.Snapshell_Passport) OrElse m_strCardScanner = CStr(ScannerType.ScanShell_800DXN) Then
             Try
-                Select Case m_intCardScanner
+                Select Case m_strCardScanner
                     Case CStr(ScannerType.ScanShell_800)
                         mObjScanLibEx.DefaultScanner = CSSN_800
                     Case CStr(ScannerType.ScanShell_800DXN)
@@ -544,7 +544,7 @@ Friend Class clsScanShell
             End Try
             ' The passport module is set up only for ScanShell_1000 and Snapshell_Passport, the
             ' same two models ScanID sends to mObjPassport.
-            If CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_1000) Or CDbl(m_intCardScanner) = CDbl(ScannerType.Snapshell_Passport) Then
+            If CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_1000) Or CDbl(m_strCardScanner) = CDbl(ScannerType.Snapshell_Passport) Then
                 Try
                     lngResult = mObjPassport.Init(LICENSE_VALUE)
                     If lngResult <> 0 Then
@@ -559,7 +559,7 @@ Friend Class clsScanShell
             End If
             ' The barcode module is set up only for ScanShell_800DXN. An already-initialized
             ' result is not treated as an error here.
-            If CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
+            If CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
                 Try
                     lngResult = mObjBarCode.InitLibrary(LICENSE_VALUE)
                     If lngResult < 0 And Not lngResult = SLIB_LIBRARY_ALREADY_INITIALIZED Then
@@ -595,8 +595,8 @@ Friend Class clsScanShell
             strScanID = m_strCardScannerFolder & m_strIDFileName
 
             'analize if scanner is valid
-            If m_intCardScanner = CStr(ScannerType.ScanShell_800) OrElse m_intCardScanner = CStr(ScannerType.ScanShell_1000) OrElse m_intCardScanner = CStr(ScannerType.Snapshell) OrElse _
-                    m_intCardScanner = CStr(ScannerType.Snapshell_Passport) OrElse m_intCardScanner = CStr(ScannerType.ScanShell_800DXN) Then
+            If m_strCardScanner = CStr(ScannerType.ScanShell_800) OrElse m_strCardScanner = CStr(ScannerType.ScanShell_1000) OrElse m_strCardScanner = CStr(ScannerType.Snapshell) OrElse _
+                    m_strCardScanner = CStr(ScannerType.Snapshell_Passport) OrElse m_strCardScanner = CStr(ScannerType.ScanShell_800DXN) Then
                 ' Only SLIB_ERR_INVALID_SCANNER stops the scan here. The jump skips setting
                 ' blnResult, so the function returns False.
                 lngResult = mObjScanLib.IsScannerValid
@@ -604,7 +604,7 @@ Friend Class clsScanShell
                     displayScanShellError(lngResult)
                     GoTo ErrorModule
                 End If
-                If CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_800) Or CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
+                If CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_800) Or CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
                     ' Only ScanShell_800 and ScanShell_800DXN check calibration before a scan.
                     lngResult = mObjScanLib.IsNeedCalibration
                     If mObjScanLib.IsNeedCalibration = SLIB_TRUE Then
@@ -612,12 +612,12 @@ Friend Class clsScanShell
                     End If
                 End If
                 With mObjScanLib
-                    If CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_1000) Or CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
+                    If CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_1000) Or CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
                         ' this parameters allow SCANShell 1000 to put automatically the size of ID1
                         .ScanHeight = -1
                         .ScanWidth = -1
                     End If
-                    If CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
+                    If CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
                         ' The 800DXN scans duplex at 600 dpi and leaves ScannerColorScheme as it
                         ' was. Every other model scans at 300 dpi in TRUECOLOR and resets the
                         ' IdData fields.
@@ -637,7 +637,7 @@ Friend Class clsScanShell
                         blnResult = False
                     End If
                 End With
-                If CDbl(m_intCardScanner) = CDbl(ScannerType.Snapshell) Then
+                If CDbl(m_strCardScanner) = CDbl(ScannerType.Snapshell) Then
                     ' Snapshell images are turned 180 degrees and written back over the same file.
                     lngResult = mObjImage.RotateImage(strScanID, ANGLE_180, SAVE_TO_FILE, strScanID)
                     Application.DoEvents()
@@ -672,7 +672,7 @@ ErrorModule:
             ' ScanShell_800 and Snapshell read through the IdData state templates. ScanShell_1000
             ' and Snapshell_Passport go through the passport module, and ScanShell_800DXN through
             ' the barcode module.
-            If m_intCardScanner = CStr(ScannerType.ScanShell_800) OrElse m_intCardScanner = CStr(ScannerType.Snapshell) Then
+            If m_strCardScanner = CStr(ScannerType.ScanShell_800) OrElse m_strCardScanner = CStr(ScannerType.Snapshell) Then
                 Try
                     Dim intActualID As Integer = -1
                     ' Auto-detection needs both values blank; if either is given, strState alone
@@ -773,7 +773,7 @@ ErrorModule:
                     blnResult = True
                     Call displayError("clsScanShell -> ScanID -> ID -> " & errID.Source, errID.Message, errID.ToString)
                 End Try
-            ElseIf m_intCardScanner = CStr(ScannerType.ScanShell_1000) OrElse m_intCardScanner = CStr(ScannerType.Snapshell_Passport) Then
+            ElseIf m_strCardScanner = CStr(ScannerType.ScanShell_1000) OrElse m_strCardScanner = CStr(ScannerType.Snapshell_Passport) Then
                 Try
                     ' The passport branch blanks address, city, state and zip, and leaves
                     ' IDIssueDate as it was.
@@ -816,7 +816,7 @@ ErrorModule:
                     blnResult = True
                     Call displayError("clsScanShell -> ScanID -> Passport -> " & errID.Source, errID.Message, errID.ToString)
                 End Try
-            ElseIf CDbl(m_intCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
+            ElseIf CDbl(m_strCardScanner) = CDbl(ScannerType.ScanShell_800DXN) Then
                 Try
                     lngResult = mObjBarCode.ProcImage("")
                     Application.DoEvents()
