@@ -152,8 +152,7 @@ Public Class TrackButton
             Using context As New RenderContext(Me, e.Graphics, Rect, renderer)
 
                 ' The first pass paints the standalone button background, using only Normal or
-                ' Disabled state; the style is then switched to VisualLook for the stateful pass
-                ' at 220.
+                ' Disabled state; the style is then switched to VisualLook for the stateful pass.
                 m_paletteBack.Style = PaletteBackStyle.ButtonStandalone
 
                 ' Draw Initial Background Onto Container
@@ -283,13 +282,13 @@ Public Class TrackButton
 
     'Events
     Private Sub zaldetiaTrackButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Click
-        ' A click raises the event exactly once; the timer at 362 raises the same event once per
+        ' A click raises the event exactly once; the timer raises the same event once per
         ' Interval while it runs.
         RaiseEvent TrackButtonFire(Me, New EventArgs)
         Me.Invalidate()
     End Sub
     Private Sub zaldetiaTrackButton_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown
-        ' Any mouse button sets the pressed state, and MouseUp at 331 clears it.
+        ' Any mouse button sets the pressed state, and MouseUp clears it.
         m_down = True
         Me.Invalidate()
     End Sub
