@@ -162,7 +162,7 @@ Partial Public Class InventoryRequests
         Dim dtView As DataTable
         Dim strSQL As String
         Dim objGuid As Guid
-        Dim intDate As Integer, intRow As Integer, intPos As Integer, intPromo As Integer
+        Dim intUnitType As Integer, intRow As Integer, intPos As Integer, intPromo As Integer
 
         ' Rule types 6, 7 and 8 are never requested; the call returns before any date handling
         ' or database work.
@@ -197,11 +197,11 @@ Partial Public Class InventoryRequests
         strAgent = objGuid.ToString()
 
         Try
-            For intDate = 0 To dtUnitType.Rows.Count - 1
+            For intUnitType = 0 To dtUnitType.Rows.Count - 1
                 strFromDate = mobjLocalization.convertDate(CStr(dtFromDate), False, True, True)
                 strToDate = mobjLocalization.convertDate(CStr(dtToDate), False, True, True)
-                strUnitTypeName = CStr(dtUnitType.Rows(intDate)("UnitTypeName"))
-                intUnitTypeID = CInt(dtUnitType.Rows(intDate)(""))
+                strUnitTypeName = CStr(dtUnitType.Rows(intUnitType)("UnitTypeName"))
+                intUnitTypeID = CInt(dtUnitType.Rows(intUnitType)(""))
 
                 Dim strVal As String = ""
                 Dim strEng As String = ""
