@@ -18,7 +18,7 @@ Partial Public Class InventoryRequests
         Dim strSQL As String = ""
         Dim cmd As SqlCommand = Nothing
         Dim record As SqlDataReader = Nothing
-        Dim intCount As Integer = 0
+        Dim intRateID As Integer = 0
 
         Try
             strSQL = "CRS_CheckDuplicateRateRequest"
@@ -34,17 +34,17 @@ Partial Public Class InventoryRequests
                 record = .ExecuteReader()
             End With
 
-            ' Only the first row's RateID is used. With no rows, intCount stays 0 and an
+            ' Only the first row's RateID is used. With no rows, intRateID stays 0 and an
             ' insert follows.
             If record.HasRows Then
                 record.Read()
-                intCount = record("RateID")
+                intRateID = record("RateID")
             End If
 
             record.Close()
 
             ' A RateID of 0 or less is treated the same as no match.
-            If intCount > 0 Then
+            If intRateID > 0 Then
                 strSQL = "CRS_UpdateRateRequest"
             Else
                 strSQL = "CRS_InsertRateRequest"
@@ -55,13 +55,13 @@ Partial Public Class InventoryRequests
                 .Connection = gdbConn
                 .CommandType = CommandType.Text
                 .CommandText = strSQL
-                If intCount > 0 Then
+                If intRateID > 0 Then
                     .Parameters.AddWithValue("@BaseAmount", dblBaseRate)
                     .Parameters.AddWithValue("@AdultAmount", dblAdultRate)
                     .Parameters.AddWithValue("@ChildAmount", dblChildRate)
                     .Parameters.AddWithValue("@BaseAdult", intBaseAdult)
                     .Parameters.AddWithValue("@EngineName", strEngineName)
-                    .Parameters.AddWithValue("@RateID", intCount)
+                    .Parameters.AddWithValue("@RateID", intRateID)
                 Else
                     .Parameters.AddWithValue("@BookingFromDate", strDate)
                     .Parameters.AddWithValue("@PlanTypeName", strPlanTypeName)
