@@ -13,7 +13,7 @@ Partial Public Class InventoryRequests
         Dim cmd As SqlCommand = Nothing
         Dim dtr As SqlDataReader = Nothing
 
-        Dim executeSP As Integer = 0
+        Dim intRowCount As Integer = 0
 
 
         Try
@@ -39,13 +39,13 @@ Partial Public Class InventoryRequests
 
             If Not dtr Is Nothing Then
                 dtr.Read()
-                executeSP = CType(dtr("Count"), Integer)
+                intRowCount = CType(dtr("Count"), Integer)
             End If
             ' The reader has to be closed before the same connection runs the next statement.
             ' Without MARS, a SqlConnection allows only one open reader.
             dtr.Close()
 
-            If executeSP > 0 Then
+            If intRowCount > 0 Then
                 strSQL = "Update tblCRSLog " & _
                 "Set CRS_INVENTORY=@CRS_INVENTORY " & _
                 "Where CRS_DATE=@CRS_DATE AND UNITTYPE_NAME=@UNITTYPE_NAME AND ENGINE_NAME=@ENGINE_NAME "
@@ -61,7 +61,7 @@ Partial Public Class InventoryRequests
 
                 ' SqlClient binds parameters by name, so the order of these Add calls does not
                 ' matter.
-                If executeSP > 0 Then
+                If intRowCount > 0 Then
                     .Parameters.AddWithValue("@CRS_INVENTORY", intAvailableInventory)
                     .Parameters.AddWithValue("@CRS_DATE", strDate)
                     .Parameters.AddWithValue("@UNITTYPE_NAME", strUnitTypeName)
