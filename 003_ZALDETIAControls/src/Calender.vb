@@ -72,15 +72,14 @@ Public Class Calender
             ' setGridHeightWidth subtracts from them while it sizes columns and rows.
             mintCalenderWidth = Me.Size.Width - 0
             mintCalenderHeight = Me.Size.Height - 0
-            ' The values 0, 1 and 2 follow the Display enum: day, month and year views.
             Select Case mintDisplay
-                Case 0
+                Case Display.Day
 
                     setDaysInGrid()
-                Case 1
+                Case Display.Month
 
                     setMonthsInGrid()
-                Case 2
+                Case Display.Year
 
                     setYearsInGrid()
             End Select
@@ -126,7 +125,7 @@ Public Class Calender
                     Case 5
                         mintCurrrentYear = CDate(convertDate(flxCalender.Cell(iRow, iCol).Tag)).Year
                         mintCurrrentMonth = CDate(convertDate(flxCalender.Cell(iRow, iCol).Tag)).Month
-                        mintDisplay = 0
+                        mintDisplay = Display.Day
                         mdtSelectedDate = CDate(convertDate((flxCalender.Cell(iRow, iCol).Tag)))
                         fillGrid()
                         Exit Sub
@@ -136,14 +135,14 @@ Public Class Calender
                     ' True is -1. That gives 1 in the header row and 0 elsewhere, so this case
                     ' matches only the "<" cell in column 1 of row 1.
                     Case 1 And iRow = 1
-                        If mintDisplay = 1 Then
+                        If mintDisplay = Display.Month Then
                             ' The month view's "<" steps back one year, but never below the
                             ' MinDate year.
                             If mintCurrrentYear - 1 >= mdtMinDate.Year Then
                                 mintCurrrentYear = mintCurrrentYear - 1
                                 fillGrid()
                             End If
-                        ElseIf mintDisplay = 2 Then
+                        ElseIf mintDisplay = Display.Year Then
                             ' The year view pages back twelve years; if fewer remain, it stops at
                             ' the MinDate year. Example: a page starting at 1960 with a 1957
                             ' minimum moves to 1957.
@@ -157,12 +156,12 @@ Public Class Calender
                     ' Same evaluation as the back arrow: "4 And iRow = 1" is 4 only in the header
                     ' row, so only the ">" cell in column 4 matches.
                     Case 4 And iRow = 1
-                        If mintDisplay = 1 Then
+                        If mintDisplay = Display.Month Then
                             If mintCurrrentYear + 1 <= mdtMaxDate.Year Then
                                 mintCurrrentYear = mintCurrrentYear + 1
                                 fillGrid()
                             End If
-                        ElseIf mintDisplay = 2 Then
+                        ElseIf mintDisplay = Display.Year Then
                             ' Pages forward twelve years only when the new first year is no later
                             ' than the MaxDate year; otherwise the page stays.
                             If mintCurrrentYear + 12 <= mdtMaxDate.Year Then
@@ -172,7 +171,7 @@ Public Class Calender
                         End If
                     Case Else
                         With mobjCalender
-                            If mintDisplay = 1 Then
+                            If mintDisplay = Display.Month Then
                                 If iRow > 1 Then
                                     ' Grey months before MinDate or after MaxDate in the boundary
                                     ' years are ignored.
@@ -180,7 +179,7 @@ Public Class Calender
                                         Exit Sub
                                     End If
                                     mintCurrrentMonth = CInt(flxCalender.Cell(iRow, iCol).Tag)
-                                    mintDisplay = 0
+                                    mintDisplay = Display.Day
                                     fillGrid()
                                     Exit Sub
                                 Else
@@ -190,13 +189,13 @@ Public Class Calender
                                     fillGrid()
                                     Exit Sub
                                 End If
-                            ElseIf mintDisplay = 2 And iRow > 1 Then
+                            ElseIf mintDisplay = Display.Year And iRow > 1 Then
                                 ' Years after the MaxDate year are shown grey and ignored here.
                                 If CInt(flxCalender.Cell(iRow, iCol).Tag) > mdtMaxDate.Year Then
                                     Exit Sub
                                 End If
                                 mintCurrrentYear = CInt(flxCalender.Cell(iRow, iCol).Tag)
-                                mintDisplay = 1
+                                mintDisplay = Display.Month
                                 fillGrid()
                                 Exit Sub
                             End If
@@ -206,7 +205,7 @@ Public Class Calender
                 If iRow = 1 Then
                     Select Case oCell.Col
                         Case 1
-                            If mintDisplay = 0 Then
+                            If mintDisplay = Display.Day Then
                                 With mobjCalender
                                     ' Steps back one month, wrapping January to December of the
                                     ' previous year.
@@ -229,8 +228,8 @@ Public Class Calender
                                     ' Keeps the selected day number, clamped to the new month's
                                     ' length. Example: 31 March stepping back to February 2024
                                     ' selects 29 February.
-                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= CDate(mdtSelectedDate).Day Then
-                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, CDate(mdtSelectedDate).Day)
+                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= mdtSelectedDate.Day Then
+                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, mdtSelectedDate.Day)
                                     Else
                                         mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth))
                                     End If
@@ -238,7 +237,7 @@ Public Class Calender
                                 End With
                             End If
                         Case 7
-                            If mintDisplay = 0 Then
+                            If mintDisplay = Display.Day Then
                                 With mobjCalender
                                     If mintCurrrentMonth = 12 Then
                                         mintCurrrentMonth = 1
@@ -260,8 +259,8 @@ Public Class Calender
                                     ' If the selected day number does not exist in the new month,
                                     ' the 1st is selected instead. Example: 31 January stepping
                                     ' forward selects 1 February.
-                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= CDate(mdtSelectedDate).Day Then
-                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, CDate(mdtSelectedDate).Day)
+                                    If DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth) >= mdtSelectedDate.Day Then
+                                        mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, mdtSelectedDate.Day)
                                     Else
                                         mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, 1)
                                     End If
@@ -341,11 +340,11 @@ Public Class Calender
             ' Today passes through "yyyyMMdd" and back through the culture's short date text,
             ' giving today at midnight.
             mdtSystemDate = CDate(convertDate(convertDate(CStr(Today.Date), False)))
-            mintDisplay = 0
+            mintDisplay = Display.Day
             mdtSelectedDate = Today.Date
             With mobjCalender
-                mintCurrrentMonth = CDate(mdtSelectedDate).Month
-                mintCurrrentYear = CDate(mdtSelectedDate).Year
+                mintCurrrentMonth = mdtSelectedDate.Month
+                mintCurrrentYear = mdtSelectedDate.Year
                 fillGrid()
                 ' Set only after the first fill, so Resize and the property setters cannot redraw
                 ' a grid that has not been built.
@@ -492,20 +491,20 @@ Public Class Calender
                                     mdtSelectedDate = DateSerial(mintCurrrentYear, mintCurrrentMonth, DateTime.DaysInMonth(mintCurrrentYear, mintCurrrentMonth))
                                     blnSelectedDFirstDate = True
                                 End If
-                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) <= convertDate(CStr(mdtMinDate), False) And CDate(mdtSelectedDate).Day < CDate(mdtMaxDate).Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = CDate(mdtSelectedDate).Day Then
+                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) <= convertDate(CStr(mdtMinDate), False) And mdtSelectedDate.Day < mdtMaxDate.Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = mdtSelectedDate.Day Then
                                 .Cell(intRow, intCol).BackColor = m_SelectDateColor
                                 .Cell(intRow, intCol).FontBold = True
                                 .Cell(intRow, intCol).Border(FlexCell.EdgeEnum.DiagonalUp Or FlexCell.EdgeEnum.DiagonalDown) = FlexCell.LineStyleEnum.None
                                 mdtSelectedDate = mdtMinDate
 
                                 blnSelectedDFirstDate = True
-                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) >= convertDate(CStr(mdtMaxDate), False) And CDate(mdtSelectedDate).Day > CDate(mdtMaxDate).Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = CDate(mdtSelectedDate).Day Then
+                            ElseIf convertDate(CStr(dtFirstDateOfMonth), False) >= convertDate(CStr(mdtMaxDate), False) And mdtSelectedDate.Day > mdtMaxDate.Day And dtFirstDateOfMonth.Month = mintCurrrentMonth And dtFirstDateOfMonth.Day = mdtSelectedDate.Day Then
                                 .Cell(intRow, intCol).BackColor = m_SelectDateColor
                                 .Cell(intRow, intCol).FontBold = True
                                 .Cell(intRow, intCol).Border(FlexCell.EdgeEnum.DiagonalUp Or FlexCell.EdgeEnum.DiagonalDown) = FlexCell.LineStyleEnum.None
                                 mdtSelectedDate = mdtMaxDate
                                 blnSelectedDFirstDate = True
-                            ElseIf dtFirstDateOfMonth.Day = CDate(mdtSelectedDate).Day And mintCurrrentMonth = dtFirstDateOfMonth.Month And mintCurrrentYear = dtFirstDateOfMonth.Year Then
+                            ElseIf dtFirstDateOfMonth.Day = mdtSelectedDate.Day And mintCurrrentMonth = dtFirstDateOfMonth.Month And mintCurrrentYear = dtFirstDateOfMonth.Year Then
                                 .Cell(intRow, intCol).BackColor = m_SelectDateColor
                                 .Cell(intRow, intCol).FontBold = True
                                 .Cell(intRow, intCol).Border(FlexCell.EdgeEnum.DiagonalUp Or FlexCell.EdgeEnum.DiagonalDown) = FlexCell.LineStyleEnum.None
@@ -743,7 +742,7 @@ Public Class Calender
                     iNumVisibleRows += 1
                 End If
             Next iNRows
-            If mintDisplay = 0 Then
+            If mintDisplay = Display.Day Then
                 ' Example: width 250 in the day view gives CInt(35.71) = 36 per column. Six
                 ' columns take 216 and the seventh gets 34.
                 iWidthP = CInt(mintCalenderWidth / 7)
@@ -780,7 +779,7 @@ Public Class Calender
                 End If
             Next iNRows
             'Set Row height and Column Widths
-            If mintDisplay = 0 Then
+            If mintDisplay = Display.Day Then
                 iWidthP = CInt(mintCalenderWidth / 7)
             Else
                 iWidthP = CInt(mintCalenderWidth / 4)
@@ -1060,12 +1059,12 @@ Public Class Calender
             ' At design time a later minimum raises MaxDate; at run time the minimum is lowered to
             ' MaxDate instead.
             If Not mblnRunTime Then
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Maxdate to mindate if mindate is greater
                     mdtMaxDate = mdtMinDate
                 End If
             Else
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Mindate to maxdate if mindate is greater
                     mdtMinDate = mdtMaxDate
                 End If
@@ -1093,12 +1092,12 @@ Public Class Calender
             ' by MinDate.
             mdtMaxDate = convertDate(Value)
             If Not mblnRunTime Then
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Maxdate to mindate if mindate is greater
                     mdtMaxDate = mdtMinDate
                 End If
             Else
-                If CDate(mdtMinDate).Date > CDate(mdtMaxDate).Date Then
+                If mdtMinDate.Date > mdtMaxDate.Date Then
                     ' Setting Maxdate to mindate if mindate is greater
                     mdtMaxDate = mdtMinDate
                 End If
