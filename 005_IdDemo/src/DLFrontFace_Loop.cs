@@ -1176,10 +1176,6 @@ namespace IdDemo
             // Disabling the timer
             timer_loop.Enabled = false;
 
-            // Creating the objects for calling the event handlers
-            Object obj = new object();
-            EventArgs e1 = new EventArgs();
-
             // Code for displaying the loop count
             label1.Visible = true;
             // The count goes up before the scan because btnScan_Click builds the output file name
@@ -1190,10 +1186,10 @@ namespace IdDemo
 
             // The scan must run first, because btnExtractData_Click reads the path that the scan
             // has just written into txtFilePath.
-            btnScan_Click(obj, e1);
+            btnScan_Click(sender, EventArgs.Empty);
             // Processing starts even when the scan failed. It then works on whatever the SDK still
             // holds from the previous pass.
-            btnExtractData_Click(obj, e1);
+            btnExtractData_Click(sender, EventArgs.Empty);
             timer_loop.Enabled = true;
         }
 

@@ -656,10 +656,8 @@ namespace IdDemo
             
              // Extraction runs only when ScanToFileEx succeeded, so a failed scan does not process
              // the file a previous scan left at the path in txtFilePath.
-             object sender1 = new object();
-            EventArgs e1 = new EventArgs();
             if (retval >= 0)
-                btnExtractData_Click(sender1, e1);
+                btnExtractData_Click(sender, EventArgs.Empty);
         }
 
         /// <summary>

@@ -971,10 +971,8 @@ namespace IdDemo
             }
 
             gbFileSelection.Enabled = true;
-            object Ob = new object();
-            EventArgs Ev = new EventArgs();
             // Extraction always follows a scan attempt, so one click both scans and processes.
-            btnExtractData_Click(Ob, Ev);
+            btnExtractData_Click(sender, EventArgs.Empty);
         }
 
         private void _LoadIRUVImages()
