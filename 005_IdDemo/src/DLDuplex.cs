@@ -135,7 +135,7 @@ namespace IdDemo
         {
             // The default scanner type is set before InitLibraryEx so that initialisation picks it
             // up.
-            _sLibEx.DefaultScanner = (short)14;
+            _sLibEx.DefaultScanner = 14;
             ////Get License
             int retVal = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "OBBETRO's Test Utility");
             // InitLibraryEx results below zero are reported as errors, except -13, which falls
@@ -506,13 +506,13 @@ namespace IdDemo
                 }
                 // Duplex mode makes the scan also produce scannedImage-back.jpg next to the front
                 // image, and that file is shown in pictureBox1.
-                _sLibEx.Duplex = (short)1;
+                _sLibEx.Duplex = 1;
                 _sLib.ScanHeight = -1;
                 _sLib.ScanWidth = -1;
                 gbFileSelection.Enabled = false;
                 // The resolution is set to 600 on every scan, just before scanning, as are the
                 // width and height of -1 above.
-                _sLib.Resolution = (short)600;
+                _sLib.Resolution = 600;
                 int res = _sLib.ScanToFileEx(OBBETROCore.tempFolderPath + "scannedImage.jpg");
                 if (res < 0)
                 {

@@ -618,7 +618,7 @@ namespace IdDemo
 
         private void _InitSDK()
         {
-            _sLibEx.DefaultScanner = (short)13;
+            _sLibEx.DefaultScanner = 13;
             int ret = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "Utility");
             // Any negative result except -13 is reported, and the image, OCR and barcode libraries
             // are then left uninitialised. A result of -13 is treated like success.
@@ -673,7 +673,7 @@ namespace IdDemo
             int detectRotateAngle = 0;
 
             //process images
-            int ret = _idDataEx.DetectProcessDuplexEX("", "", state, ref detectRotateAngle, ref alignAngleIDImage, ref alignAngleBarCodeImage, (short)0);
+            int ret = _idDataEx.DetectProcessDuplexEX("", "", state, ref detectRotateAngle, ref alignAngleIDImage, ref alignAngleBarCodeImage, 0);
 
             //align images
             if (alignAngleIDImage > 0)

@@ -736,7 +736,7 @@ namespace IdDemo
         void btnRotate_Click(object sender, EventArgs e)
         {
             int retval = 1;
-            retval = _image.RotateImage(txtFilePath.Text, (int)1, (int)0, txtFilePath.Text);
+            retval = _image.RotateImage(txtFilePath.Text, 1, 0, txtFilePath.Text);
             if (retval >= 0)
             {
                 picScannedImage.Image = _GetImage(txtFilePath.Text);
