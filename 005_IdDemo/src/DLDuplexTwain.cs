@@ -85,7 +85,7 @@ namespace IdDemo
             // The fixed model and the scanner name are set before InitLibraryEx, which starts the
             // library with them.
             _sLibEx.UseFixedModel = 11;
-            _sLibEx.SetTwainScanner(cmbTwainDevicesList.Text.ToString());
+            _sLibEx.SetTwainScanner(cmbTwainDevicesList.Text);
 
             int lResult = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "OBBETRO's Test Utility");
 

@@ -572,7 +572,7 @@ namespace IdDemo
             _sLibEx.UseFixedModel = 11;
 
             //Set twain source
-            _sLibEx.SetTwainScanner(this.cmbTwainDevicesList.Text.ToString());
+            _sLibEx.SetTwainScanner(this.cmbTwainDevicesList.Text);
 
             //Initialize driver
             int statusCode = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "OBBETRO's Test Utility");

@@ -997,7 +997,7 @@ namespace IdDemo
         private void ScannerConnect_Click(object sender, EventArgs e)
         {
             int retval;
-            if (String.IsNullOrEmpty(this.textBoxIPAddress.Text.ToString().Trim()) || String.IsNullOrEmpty(this.textBoxPortNumber.Text.ToString().Trim()))
+            if (String.IsNullOrEmpty(this.textBoxIPAddress.Text.Trim()) || String.IsNullOrEmpty(this.textBoxPortNumber.Text.Trim()))
             {
                 MessageBox.Show("IP Address/Port number missing");
                 return;
@@ -1005,13 +1005,13 @@ namespace IdDemo
 
             
             ushort port;
-            if (!ushort.TryParse(this.textBoxPortNumber.Text.ToString().Trim(), out port))
+            if (!ushort.TryParse(this.textBoxPortNumber.Text.Trim(), out port))
             {
                 MessageBox.Show("Invalid port number");
                 return;
             }
             _sLibEx.UseFixedModel = 24;
-            _sLibEx.SetRemoteIP(this.textBoxIPAddress.Text.ToString().Trim(), (short)port, 0);
+            _sLibEx.SetRemoteIP(this.textBoxIPAddress.Text.Trim(), (short)port, 0);
             retval = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "Utility");
             if (retval < 0)
             {

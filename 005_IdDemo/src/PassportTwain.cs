@@ -101,7 +101,7 @@ namespace IdDemo
         private void btnInitScanner_Click(object sender, EventArgs e)
         {
             _sLibEx.UseFixedModel = 11;
-            _sLibEx.SetTwainScanner(cmbTwainDevicesList.Text.ToString());
+            _sLibEx.SetTwainScanner(cmbTwainDevicesList.Text);
 
 
             int ret = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "OBBETRO Test Utility");
