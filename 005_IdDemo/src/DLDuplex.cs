@@ -424,13 +424,13 @@ namespace IdDemo
         {
             this.Cursor = Cursors.WaitCursor;
             cboCountry.Items.Clear();
-            int retVal, countryId = 0;
+            int retVal, regionId = 0;
             string value = null;
             try
             {
-                // A failed name lookup leaves countryId at 0, which is then used as the region id.
-                _idDataEx.RegionGetIdByName(cboRegion.Text, ref countryId);
-                retVal = _idDataEx.RegionGetFirstCountry(countryId);
+                // A failed name lookup leaves regionId at 0, and that value is then used.
+                _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
+                retVal = _idDataEx.RegionGetFirstCountry(regionId);
                 // The country list uses the same -9 end marker as the region list.
                 while (retVal != -9)
                 {
@@ -438,7 +438,7 @@ namespace IdDemo
                     {
                         cboCountry.Items.Add(value);
                     }
-                    retVal = _idDataEx.RegionGetNextCountry(countryId);
+                    retVal = _idDataEx.RegionGetNextCountry(regionId);
                 }
                 // As with regions, this assignment raises SelectedIndexChanged and so builds the
                 // states, and the next line builds them once more.
