@@ -204,7 +204,7 @@ namespace IdDemo
 
         private void btnExtractData_Click(object sender, EventArgs e)
         {
-            string szLicense = string.Empty;
+            string szFileName = string.Empty;
             // The group stays disabled for the whole extraction and is re-enabled at the end on
             // every non-throwing path.
             gbScanAndExtract.Enabled = false;
@@ -214,7 +214,7 @@ namespace IdDemo
                 // Only the region is set here; the other six arguments are -1. An unknown region
                 // name maps to -1 through GetRegionIntValue.
                 _idDataEx.RegionSetDetectionSequence(GetRegionIntValue(cboRegion.Text), -1, -1, -1, -1, -1, -1);
-                lState = _idData.AutoDetectState(szLicense);
+                lState = _idData.AutoDetectState(szFileName);
                 if (lState < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(lState));
@@ -255,7 +255,7 @@ namespace IdDemo
                 _AlignIDImage(angle);
             }
 
-            string sTest = null;
+            string szRawData = null;
 
             if (lResult >= 0)
             {
@@ -267,7 +267,7 @@ namespace IdDemo
 
                 _faceImage = OBBETROCore.tempFolderPath + @"faceImage" + OBBETROCore.imageSuffix;
 
-                lResult = _idData.GetFaceImage(szLicense, _faceImage, lState);
+                lResult = _idData.GetFaceImage(szFileName, _faceImage, lState);
 
                 if (lResult < 0)
                 {
@@ -286,7 +286,7 @@ namespace IdDemo
                 }
 
                 _signImage = OBBETROCore.tempFolderPath + @"signImage" + OBBETROCore.imageSuffix;
-                lResult = _idData.GetSignImage(szLicense, _signImage, lState);
+                lResult = _idData.GetSignImage(szFileName, _signImage, lState);
                 // The signature result is not reported when it is negative; any non-positive
                 // result just clears the picture.
                 if (lResult > 0)
@@ -299,8 +299,8 @@ namespace IdDemo
                 }
 
                 _barCode.RefreshData();
-                _barCode.GetRawData(ref sTest);
-                textBox1.Text = "Name - " + _barCode.Name + Environment.NewLine + "Name First - " + _barCode.NameFirst + Environment.NewLine + "Name Middle - " + _barCode.NameMiddle + Environment.NewLine + "Name Suffix - " + _barCode.NameSuffix + Environment.NewLine + "Name Last - " + _barCode.NameLast + Environment.NewLine + "License - " + _barCode.license + Environment.NewLine + "Issue Date - " + _barCode.IssueDate + Environment.NewLine + "Date Of Birth- " + _barCode.DateOfBirth + Environment.NewLine + "Address - " + _barCode.Address + Environment.NewLine + "City - " + _barCode.City + Environment.NewLine + "State - " + _barCode.State + Environment.NewLine + "Zip - " + _barCode.Zip + Environment.NewLine + "Expiration Date - " + _barCode.ExpirationDate + Environment.NewLine + "Class - " + _barCode.Class + Environment.NewLine + "Sex - " + _barCode.Sex + Environment.NewLine + "Social Security - " + _barCode.SocialSecurity + Environment.NewLine + "-------------------------------------" + Environment.NewLine + "Raw Data - " + sTest;
+                _barCode.GetRawData(ref szRawData);
+                textBox1.Text = "Name - " + _barCode.Name + Environment.NewLine + "Name First - " + _barCode.NameFirst + Environment.NewLine + "Name Middle - " + _barCode.NameMiddle + Environment.NewLine + "Name Suffix - " + _barCode.NameSuffix + Environment.NewLine + "Name Last - " + _barCode.NameLast + Environment.NewLine + "License - " + _barCode.license + Environment.NewLine + "Issue Date - " + _barCode.IssueDate + Environment.NewLine + "Date Of Birth- " + _barCode.DateOfBirth + Environment.NewLine + "Address - " + _barCode.Address + Environment.NewLine + "City - " + _barCode.City + Environment.NewLine + "State - " + _barCode.State + Environment.NewLine + "Zip - " + _barCode.Zip + Environment.NewLine + "Expiration Date - " + _barCode.ExpirationDate + Environment.NewLine + "Class - " + _barCode.Class + Environment.NewLine + "Sex - " + _barCode.Sex + Environment.NewLine + "Social Security - " + _barCode.SocialSecurity + Environment.NewLine + "-------------------------------------" + Environment.NewLine + "Raw Data - " + szRawData;
 
                 // With manual state selection the scanned file is re-saved through ReformatImage,
                 // with empty source and zero options, and the preview is reloaded.
