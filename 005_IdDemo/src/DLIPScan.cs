@@ -638,13 +638,13 @@ namespace IdDemo
         void btnExtractData_Click(object sender, EventArgs e)
         {
             this.gbFileSelection.Enabled = false;
-            string passwordString = String.Empty;
+            string filePath = String.Empty;
             int stateId = -1;
             if (cbAutoDetectState.Checked)
             {
                 _idDataEx.RegionSetDetectionSequence(GetRegionIntValue(cboRegion.Text), -1, -1, -1, -1, -1, -1);
 
-                stateId = _idData.AutoDetectState(passwordString);
+                stateId = _idData.AutoDetectState(filePath);
                 if (stateId < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(stateId));
@@ -658,7 +658,7 @@ namespace IdDemo
                     Alert(OBBETROCore.GetIdDataClassError(stateId));
                 }
             }
-            int retval = _idData.ProcState(passwordString, stateId);
+            int retval = _idData.ProcState(filePath, stateId);
             if (retval < 0)
             {
                 Alert(OBBETROCore.GetIdDataClassError(retval));
@@ -681,7 +681,7 @@ namespace IdDemo
                     "Audit - " + _idData.Audit + Environment.NewLine + "Endorsements -" + _idData.Endorsements + Environment.NewLine + "Fee -" + _idData.Fee + Environment.NewLine + "Social Security -" + _idData.SocialSecurity + Environment.NewLine;
 
                 _faceImage = OBBETROCore.tempFolderPath + "faceImage" + OBBETROCore.imageSuffix;
-                retval = _idData.GetFaceImage(passwordString, _faceImage, stateId);
+                retval = _idData.GetFaceImage(filePath, _faceImage, stateId);
                 if (retval < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(retval));
@@ -695,7 +695,7 @@ namespace IdDemo
                     picFaceImage.Image = null;
                 }
                 _signImage = OBBETROCore.tempFolderPath + "signImage" + OBBETROCore.imageSuffix;
-                retval = _idData.GetSignImage(passwordString, _signImage, stateId);
+                retval = _idData.GetSignImage(filePath, _signImage, stateId);
                 if (retval > 0)
                 {
                     picSign.Image = _GetImage(_signImage);
@@ -776,7 +776,7 @@ namespace IdDemo
 
             this.cboRegion.Items.Clear();
 
-            int retval, id;
+            int retval, lookupResult;
 
             String name = String.Empty;
 
@@ -785,8 +785,8 @@ namespace IdDemo
                 retval = _idDataEx.RegionGetFirst();
                 while (retval != -9)
                 {
-                    id = _idDataEx.RegionGetNameById(retval, ref name);
-                    if (id == 1)
+                    lookupResult = _idDataEx.RegionGetNameById(retval, ref name);
+                    if (lookupResult == 1)
                     {
                         // Add the region to the comboBox
                         cboRegion.Items.Add(name);
@@ -813,7 +813,7 @@ namespace IdDemo
 
             this.cboCountry.Items.Clear();
 
-            int retval, id;
+            int retval, lookupResult;
             int regionId = 0;
             String name = String.Empty;
 
@@ -825,8 +825,8 @@ namespace IdDemo
                 retval = _idDataEx.RegionGetFirstCountry(regionId);
                 while (retval != -9)
                 {
-                    id = _idData.Id2Country(retval, ref name);
-                    if (id == 1)
+                    lookupResult = _idData.Id2Country(retval, ref name);
+                    if (lookupResult == 1)
                     {
                         // Add the country to the comboBox
                         cboCountry.Items.Add(name);
@@ -858,27 +858,27 @@ namespace IdDemo
             // Clear the state combobox
             cboState.Items.Clear();
 
-            int retval, id;
-            int country2Id;
+            int retval, lookupResult;
+            int countryId;
             String name = String.Empty;
 
             try
             {
-                country2Id = _idDataEx.Country2Id(cboCountry.Text);
-                if (country2Id != -4)
+                countryId = _idDataEx.Country2Id(cboCountry.Text);
+                if (countryId != -4)
                 {
-                    retval = _idData.GetFirstStateByCountry(country2Id);
+                    retval = _idData.GetFirstStateByCountry(countryId);
                     while (retval != -11)
                     {
                         // Convert the id to the state name
-                        id = _idData.Id2State(retval, ref name);
-                        if (id == 1)
+                        lookupResult = _idData.Id2State(retval, ref name);
+                        if (lookupResult == 1)
                         {
                             // Add the state to the combobox
                             cboState.Items.Add(name);
                         }
                         // Get the next state
-                        retval = _idData.GetNextStateByCountry(country2Id);
+                        retval = _idData.GetNextStateByCountry(countryId);
                     }
 
                     // Select the first state in the combo box
