@@ -654,31 +654,31 @@ namespace IdDemo
 
         private void btnExtractData_Click(object sender, EventArgs e)
         {
-        	string str = string.Empty;
+        	string fileName = string.Empty;
             
             // The scan group stays disabled while processing, so Scan and Process cannot be
             // pressed again mid-run. It is enabled again at the end.
             gbScanAndExtract.Enabled = false;
             
-            int result=-1;
+            int stateId=-1;
             if (this.cbAutoDetectState.Checked)
             {
             	// The region number comes from GetRegionIntValue; for example "Canada" gives 1,
             	// and an unknown name gives -1. The other six slots are passed as -1.
             	_idDataEx.RegionSetDetectionSequence(GetRegionIntValue(this.cboRegion.Text),-1,-1,-1,-1,-1,-1);
-            	result = _idData.AutoDetectState(str);
-            	if(result<0)
-            		Alert(OBBETROCore.GetIdDataClassError(result));
+            	stateId = _idData.AutoDetectState(fileName);
+            	if(stateId<0)
+            		Alert(OBBETROCore.GetIdDataClassError(stateId));
             }
             else
             {
-                result = _idData.State2Id(this.cboState.Text);
-            	if(result<0)
-            		Alert(OBBETROCore.GetIdDataClassError(result));
+                stateId = _idData.State2Id(this.cboState.Text);
+            	if(stateId<0)
+            		Alert(OBBETROCore.GetIdDataClassError(stateId));
             }
-            // ProcState runs on either branch with whatever result holds: a state id, or the
+            // ProcState runs on either branch with whatever stateId holds: a state id, or the
             // negative error code already alerted above.
-            int statusCode = _idData.ProcState(str, result);
+            int statusCode = _idData.ProcState(fileName, stateId);
             if (statusCode < 0)
                 Alert(OBBETROCore.GetIdDataClassError(statusCode));
 
@@ -719,7 +719,7 @@ namespace IdDemo
                 // Fixed file names, so each run overwrites the face and signature files from the
                 // last one. The View buttons open whatever file is there.
                 _faceImage = OBBETROCore.tempFolderPath + "faceImage" + OBBETROCore.imageSuffix;
-                statusCode = _idData.GetFaceImage(str, _faceImage, result);
+                statusCode = _idData.GetFaceImage(fileName, _faceImage, stateId);
 
                 if (statusCode < 0)
                     Alert(OBBETROCore.GetIdDataClassError(statusCode));
@@ -734,7 +734,7 @@ namespace IdDemo
                 _signImage = OBBETROCore.tempFolderPath + "signImage" + OBBETROCore.imageSuffix;
                 // The signature status is not alerted; any non-positive value just clears the
                 // picture.
-                statusCode = _idData.GetSignImage(str, _signImage, result);
+                statusCode = _idData.GetSignImage(fileName, _signImage, stateId);
 
                 if (statusCode > 0)
                     picSign.Image = _GetImage(_signImage);
