@@ -898,12 +898,12 @@ namespace IdDemo
             cboState.Items.Clear();
             try
             {
-                int idx = _idDataEx.Country2Id(cboCountry.Text);
+                int countryId = _idDataEx.Country2Id(cboCountry.Text);
                 // -4 means the country name was not recognized. The state list is then left empty
                 // and nothing is selected.
-                if (idx != -4)
+                if (countryId != -4)
                 {
-                    int Id = _idData.GetFirstStateByCountry(idx);
+                    int Id = _idData.GetFirstStateByCountry(countryId);
 
                     // The state iterator ends at -11, unlike the region and country iterators,
                     // which end at -9.
@@ -913,7 +913,7 @@ namespace IdDemo
                         if (_idData.Id2State(Id, ref stateName) == 1)
                             cboState.Items.Add(stateName);
 
-                        Id = _idData.GetNextStateByCountry(idx);
+                        Id = _idData.GetNextStateByCountry(countryId);
                     }
                     cboState.SelectedIndex = 0;
                 }
