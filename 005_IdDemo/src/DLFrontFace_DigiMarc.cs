@@ -670,36 +670,36 @@ namespace IdDemo
             // The file/scan panel is disabled while the SDK works so that Scan or Process cannot
             // be started again mid-run. It is re-enabled on every path at the end.
             gbFileSelection.Enabled = false;
-            int iRetVal = -1;
+            int iStateId = -1;
             if (cbAutoDetectState.Checked)
             {
                 // The first argument is the region picked in the combo, mapped by
                 // GetRegionIntValue; the remaining slots are -1. Text that maps to nothing passes
                 // RegionUnsupported (-1) as the first slot too.
                 _idDataEx.RegionSetDetectionSequence(GetRegionIntValue(cboRegion.Text), -1, -1, -1, -1, -1, -1);
-                // In auto-detect mode iRetVal holds either the detected state id or a negative
+                // In auto-detect mode iStateId holds either the detected state id or a negative
                 // error code. The same value is passed to ProcState, GetFaceImage and
                 // GetSignImage.
-                iRetVal = _idData.AutoDetectState(filePath);
-                if (iRetVal < 0)
+                iStateId = _idData.AutoDetectState(filePath);
+                if (iStateId < 0)
                 {
-                    Alert(OBBETROCore.GetIdDataClassError(iRetVal));
+                    Alert(OBBETROCore.GetIdDataClassError(iStateId));
                 }
             }
             else
             {
                 // In manual mode the state id comes from the name in cboState, so that text must
                 // match a name the SDK knows.
-                iRetVal = _idData.State2Id(cboState.Text);
-                if (iRetVal < 0)
+                iStateId = _idData.State2Id(cboState.Text);
+                if (iStateId < 0)
                 {
-                    Alert(OBBETROCore.GetIdDataClassError(iRetVal));
+                    Alert(OBBETROCore.GetIdDataClassError(iStateId));
                 }
             }
 
             // ProcState runs even after a negative detection result. In that case the error code
             // is passed through as the state argument, and any failure is reported through ret.
-            int ret = _idData.ProcState(filePath, iRetVal);
+            int ret = _idData.ProcState(filePath, iStateId);
             if (ret < 0)
             {
                 Alert(OBBETROCore.GetIdDataClassError(ret));
@@ -805,7 +805,7 @@ namespace IdDemo
                 // The face and signature files are written into the shared temp folder under fixed
                 // names, so each run overwrites the previous output.
                 _faceImage = OBBETROCore.tempFolderPath + "faceImage" + OBBETROCore.imageSuffix;
-                ret = _idData.GetFaceImage(filePath, _faceImage, iRetVal);
+                ret = _idData.GetFaceImage(filePath, _faceImage, iStateId);
                 if (ret < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(ret));
@@ -823,7 +823,7 @@ namespace IdDemo
                 }
 
                 _signImage = OBBETROCore.tempFolderPath + "signImage" + OBBETROCore.imageSuffix;
-                ret = _idData.GetSignImage(filePath, _signImage, iRetVal);
+                ret = _idData.GetSignImage(filePath, _signImage, iStateId);
                 if (ret < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(ret));
