@@ -396,7 +396,7 @@ namespace IdDemo
                 retVal = _idDataEx.RegionGetFirst();
                 // RegionGetFirst/RegionGetNext return ids until -9 ends the list. Ids whose name
                 // lookup does not return 1 are skipped.
-                while (retVal != -9)
+                while (retVal != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     if (_idDataEx.RegionGetNameById(retVal, ref value) == 1)
                     {
@@ -432,7 +432,7 @@ namespace IdDemo
                 _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
                 retVal = _idDataEx.RegionGetFirstCountry(regionId);
                 // The country list uses the same -9 end marker as the region list.
-                while (retVal != -9)
+                while (retVal != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     if (_idData.Id2Country(retVal, ref value) == 1)
                     {
@@ -465,11 +465,11 @@ namespace IdDemo
             {
                 countryID = _idDataEx.Country2Id(cboCountry.Text);
                 // A result of -4 leaves the state list empty and skips selecting any entry.
-                if (countryID != -4)
+                if (countryID != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     state = _idData.GetFirstStateByCountry(countryID);
                     // Iteration over states by country stops at -11.
-                    while (state != -11)
+                    while (state != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         if (_idData.Id2State(state, ref value) == 1)
                         {

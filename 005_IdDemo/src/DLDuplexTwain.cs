@@ -372,7 +372,7 @@ namespace IdDemo
                 // -9 ends region enumeration. A name is added only when lookup returns exactly 1.
                 // If no region is added, SelectedIndex = 0 throws, and the catch shows the
                 // message.
-                while (lId != -9)
+                while (lId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string szRegionName = "";
                     if (_idDataEx.RegionGetNameById(lId, ref szRegionName) == 1)
@@ -408,7 +408,7 @@ namespace IdDemo
                 int lId = _idDataEx.RegionGetFirstCountry(lRegionId);
                 // -9 ends country enumeration for the region id resolved from the region box's
                 // current text.
-                while (lId != -9)
+                while (lId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string szCountryName = "";
                     if (_idData.Id2Country(lId, ref szCountryName) == 1)
@@ -437,11 +437,11 @@ namespace IdDemo
                 int lCountryId = _idDataEx.Country2Id(cboCountry.Text);
                 // -4 means the country name is unknown. The state list then stays empty and no
                 // index is selected.
-                if (lCountryId != -4)
+                if (lCountryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     int lId = _idData.GetFirstStateByCountry(lCountryId);
                     // -11 ends state enumeration for the chosen country.
-                    while (lId != -11)
+                    while (lId != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string szStateName = string.Empty;
                         if (_idData.Id2State(lId, ref szStateName) == 1)

@@ -947,7 +947,7 @@ namespace IdDemo
                 int regionID = this._idDataEx.RegionGetFirst();
                 // -9 marks the end of the region enumeration. Ids whose name lookup does not
                 // return 1 are skipped.
-                while (regionID != -9)
+                while (regionID != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string regionString = null;
                     if (this._idDataEx.RegionGetNameById(regionID, ref regionString) == 1)
@@ -981,7 +981,7 @@ namespace IdDemo
                 this._idDataEx.RegionGetIdByName(this.cboRegion.Text, ref iregion);
                 int countryID = this._idDataEx.RegionGetFirstCountry(iregion);
                 // -9 also ends the country enumeration for a region.
-                while (countryID != -9)
+                while (countryID != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string countryString = null;
                     if (this._idData.Id2Country(countryID, ref countryString) == 1)
@@ -1011,11 +1011,11 @@ namespace IdDemo
             {
                 int countryCode = this._idDataEx.Country2Id(this.cboCountry.Text);
                 // Country2Id returning -4 leaves the state list empty and selects nothing.
-                if (countryCode != -4)
+                if (countryCode != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     int stateID = this._idData.GetFirstStateByCountry(countryCode);
                     // -11 ends the state enumeration for a country.
-                    while (stateID != -11)
+                    while (stateID != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string stateString = null;
                         if (this._idData.Id2State(stateID, ref stateString) == 1)

@@ -913,7 +913,7 @@ namespace IdDemo
 				int retCode = _idDataEx.RegionGetFirst();
 				// Every call to RegionGetNext must happen inside the loop. Leaving one out means
 				// -9 is never reached and the loop never ends.
-				while (retCode != -9)
+				while (retCode != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
 				{
 					string regName = null;
 					if (_idDataEx.RegionGetNameById(retCode, ref regName) == 1)
@@ -954,7 +954,7 @@ namespace IdDemo
 				_idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
 
 				int retCode = _idDataEx.RegionGetFirstCountry(regionId);
-				while (retCode != -9)
+				while (retCode != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
 				{
 					string cName = null;
 					if (_idData.Id2Country(retCode, ref cName) == 1)
@@ -993,12 +993,12 @@ namespace IdDemo
 
 				// -4 is the value checked here for a country name that did not resolve to an id,
 				// such as an empty list. In that case the state list stays empty.
-				if(countryId != -4)
+				if(countryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
 				{
 					int retCode = _idData.GetFirstStateByCountry(countryId);
 					// The state enumeration ends on -11, not on the -9 used by the region and
 					// country loops.
-					while (retCode != -11)
+					while (retCode != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
 					{
 						string stName = null;
 						if (_idData.Id2State(retCode, ref stName) == 1)

@@ -346,7 +346,7 @@ namespace IdDemo
             try
             {
                 int nId = this._idDataEx.RegionGetFirst();
-                while (nId != -9)
+                while (nId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     String regionName = String.Empty;
                     if (this._idDataEx.RegionGetNameById(nId, ref regionName) == 1)
@@ -383,7 +383,7 @@ namespace IdDemo
                 this._idDataEx.RegionGetIdByName(this.cboRegion.Text, ref regionId);
                 int countryId = this._idDataEx.RegionGetFirstCountry(regionId);
                 // The country walk also ends on -9.
-                while (countryId != -9)
+                while (countryId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     String countryName = String.Empty;
                     if (this._idData.Id2Country(countryId, ref countryName) == 1)
@@ -420,11 +420,11 @@ namespace IdDemo
                 int countryId = this._idDataEx.Country2Id(this.cboCountry.Text);
                 // A result of -4 means the country name did not resolve. The state list is then
                 // left empty.
-                if (countryId != -4)
+                if (countryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     int stateId = this._idData.GetFirstStateByCountry(countryId);
                     // The state walk ends on -11, not -9.
-                    while (stateId != -11)
+                    while (stateId != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         String stateName = String.Empty;
                         if (this._idData.Id2State(stateId, ref stateName) == 1)

@@ -465,7 +465,7 @@ namespace IdDemo
             {
                 //Build all regions
                 ret = _idDataEx.RegionGetFirst();
-                while (ret != -9)
+                while (ret != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     // Regions whose name lookup does not return 1 are skipped. The combo index
                     // therefore does not always match the order in which the SDK enumerates
@@ -513,7 +513,7 @@ namespace IdDemo
                 //Build all countries of the region
                 _idDataEx.RegionGetIdByName(cboRegion.Text, ref iREgionID);
                 ret = _idDataEx.RegionGetFirstCountry(iREgionID);
-                while (ret != -9)
+                while (ret != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     if (_idData.Id2Country(ret, ref sVal) == 1)
                     {
@@ -558,10 +558,10 @@ namespace IdDemo
                 country = _idDataEx.Country2Id(cboCountry.Text);
                 // When the country text cannot be resolved, the state list stays empty and no
                 // index is selected.
-                if (country != -4)
+                if (country != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     ret = _idData.GetFirstStateByCountry(country);
-                    while (ret != -11)
+                    while (ret != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         if (_idData.Id2State(ret, ref sVal) == 1)
                         {

@@ -783,7 +783,7 @@ namespace IdDemo
             try
             {
                 retval = _idDataEx.RegionGetFirst();
-                while (retval != -9)
+                while (retval != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     lookupResult = _idDataEx.RegionGetNameById(retval, ref name);
                     if (lookupResult == 1)
@@ -823,7 +823,7 @@ namespace IdDemo
                 _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
 
                 retval = _idDataEx.RegionGetFirstCountry(regionId);
-                while (retval != -9)
+                while (retval != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     lookupResult = _idData.Id2Country(retval, ref name);
                     if (lookupResult == 1)
@@ -865,10 +865,10 @@ namespace IdDemo
             try
             {
                 countryId = _idDataEx.Country2Id(cboCountry.Text);
-                if (countryId != -4)
+                if (countryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     retval = _idData.GetFirstStateByCountry(countryId);
-                    while (retval != -11)
+                    while (retval != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         // Convert the id to the state name
                         lookupResult = _idData.Id2State(retval, ref name);

@@ -838,7 +838,7 @@ namespace IdDemo
 
                 // -9 is the end-of-list value from the region iterator. Ids whose name lookup does
                 // not return 1 are skipped.
-                while (Id != -9)
+                while (Id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string regionName = "";
                     if (_idDataEx.RegionGetNameById(Id, ref regionName) == 1)
@@ -873,7 +873,7 @@ namespace IdDemo
                 _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
 
                 int Id = _idDataEx.RegionGetFirstCountry(regionId);
-                while (Id != -9)
+                while (Id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string countryName = "";
                     if (_idData.Id2Country(Id, ref countryName) == 1)
@@ -901,13 +901,13 @@ namespace IdDemo
                 int countryId = _idDataEx.Country2Id(cboCountry.Text);
                 // -4 means the country name was not recognized. The state list is then left empty
                 // and nothing is selected.
-                if (countryId != -4)
+                if (countryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     int Id = _idData.GetFirstStateByCountry(countryId);
 
                     // The state iterator ends at -11, unlike the region and country iterators,
                     // which end at -9.
-                    while (Id != -11)
+                    while (Id != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string stateName = "";
                         if (_idData.Id2State(Id, ref stateName) == 1)
