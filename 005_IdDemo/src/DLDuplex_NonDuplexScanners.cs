@@ -1156,21 +1156,21 @@ namespace IdDemo
             switch (region)
             {
                 case "United States":
-                    return 0;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
                 case "Australia":
-                    return 4;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
                 case "Asia":
-                    return 5;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
                 case "Canada":
-                    return 1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
                 case "America":
-                    return 2;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
                 case "Europe":
-                    return 3;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
                 case "Africa":
-                    return 7;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
             }
-            return -1;
+            return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
         }
     }
 }
