@@ -260,7 +260,7 @@ namespace IdDemo
                 }
 
 
-                timeOne = System.DateTime.Now;
+                extractionEndTime = System.DateTime.Now;
                 //Show scanned image
                 _DumpImage();
                
@@ -268,11 +268,12 @@ namespace IdDemo
             }
 
 
-            // time is set only in btnScan_Click when the scanner is valid. timeOne is set after
-            // the face and signature images are extracted and before _DumpImage. The span shown
+            // scanStartTime is set only in btnScan_Click when the scanner is valid.
+            // extractionEndTime is set after the face and signature images are extracted and
+            // before _DumpImage. The span shown
             // therefore runs from the start of the scan through extraction, and does not include
             // the image reformat.
-            TimeSpan diff = timeOne.Subtract(time);
+            TimeSpan diff = extractionEndTime.Subtract(scanStartTime);
 
             System.Windows.Forms.MessageBox.Show("ID Scan and Processed in - " + diff.TotalSeconds.ToString() + " seconds");
 
@@ -284,8 +285,8 @@ namespace IdDemo
         /// <summary>
         /// These are static, so every instance of this form shares one pair of timestamps.
         /// </summary>
-        static System.DateTime time;
-        static System.DateTime timeOne;
+        static System.DateTime scanStartTime;
+        static System.DateTime extractionEndTime;
 
         /// <summary>
         /// Dump image to the screen
@@ -604,7 +605,7 @@ namespace IdDemo
             //Check scanner first
             if (_sLib.IsScannerValid == 1)
             {
-                time = System.DateTime.Now;
+                scanStartTime = System.DateTime.Now;
 
                 // MessageBox blocks, so after a calibration the scan only starts once the user
                 // dismisses the prompt.
