@@ -13,15 +13,15 @@ namespace IdDemo
     public class DLFrontFaceTwain : Form
     {
         /// <summary>
-        /// Status codes compared against SDK return values. The country loop ends on ErrRegionEof,
-        /// not RcCountryEof; RcCountryEof is only checked against the result of Country2Id.
+        /// Status codes compared against SDK return values. The country loop ends on ErrRegionEof
+        /// too; RcUnknownCountry is only checked against the result of Country2Id.
         /// </summary>
         private const int ErrNotLoaded = -204;
         private const int ErrNoData = -205;
         private const int ErrStillRunning = -13;
         private const int ErrRegionEof = -9;
         private const int ErrStateEof = -11;
-        private const int RcCountryEof = -4;
+        private const int RcUnknownCountry = -4;
         private const int RcDataSet = 1;
 
         private System.ComponentModel.IContainer components;
@@ -894,8 +894,8 @@ namespace IdDemo
             try
             {
                 countryId = this._idDataEx.Country2Id(this.cboCountry.Text);
-                // An unknown country name gives RcCountryEof, which leaves the state list empty.
-                if (countryId != RcCountryEof)
+                // An unknown country name gives RcUnknownCountry, which leaves the state list empty.
+                if (countryId != RcUnknownCountry)
                 {
                 	stateId = _idData.GetFirstStateByCountry(countryId);
                     while(stateId!= ErrStateEof)
