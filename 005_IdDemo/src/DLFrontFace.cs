@@ -372,7 +372,7 @@ namespace IdDemo
             string str = "";
             try
             {
-                int result = _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
+                _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
                 for (int id = _idDataEx.RegionGetFirstCountry(regionId); id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO; id = _idDataEx.RegionGetNextCountry(regionId))
                 {
                     if (_idData.Id2Country(id, ref str) == (int)NetScanW._eIdData.eID_COMMAND_OK)

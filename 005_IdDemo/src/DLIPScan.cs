@@ -621,8 +621,7 @@ namespace IdDemo
         #region _DumpImage
         void _DumpImage()
         {
-            int retval = 1;
-            retval = _image.ReformatImage("", 0, 0, txtFilePath.Text);
+            int retval = _image.ReformatImage("", 0, 0, txtFilePath.Text);
             if (retval >= 0)
             {
                 picScannedImage.Image = _GetImage(txtFilePath.Text);
@@ -735,8 +734,7 @@ namespace IdDemo
 
         void btnRotate_Click(object sender, EventArgs e)
         {
-            int retval = 1;
-            retval = _image.RotateImage(txtFilePath.Text, 1, 0, txtFilePath.Text);
+            int retval = _image.RotateImage(txtFilePath.Text, 1, 0, txtFilePath.Text);
             if (retval >= 0)
             {
                 picScannedImage.Image = _GetImage(txtFilePath.Text);
