@@ -34,7 +34,7 @@ public partial class zaldetiaMsgBox
     /// Never given an initial value, so it starts as the enum's zero value until
     /// MessageBoxesFontSize is set.
     /// </summary>
-    private static MessageBoxFontSize intFontSize;
+    private static MessageBoxFontSize enumFontSize;
     private static string strCustomButtonResult;
 
     /// <summary>
@@ -82,7 +82,7 @@ public partial class zaldetiaMsgBox
 
     public static MessageBoxFontSize MessageBoxesFontSize
     {
-        set { intFontSize = value; }
+        set { enumFontSize = value; }
     }
 
     /// <summary>
@@ -308,7 +308,7 @@ public partial class zaldetiaMsgBox
         // FontSize is set on the form type before the form is constructed, so it is in place by
         // the time the constructor runs. The other shared settings are assigned to the instance
         // afterwards.
-        frmMessageBox.FontSize = intFontSize;
+        frmMessageBox.FontSize = enumFontSize;
         frmMessageBox frmMsgBox = new frmMessageBox(ShowDetails, strMoreHeading, strMoreText, ShowCheckBox, CheckBoxText, IsCheckBoxChecked, ShowTimerButton, TimerButton, TimerSeconds, Text, Caption, Buttons, Icon, DefaultButton);
 
         frmMsgBox.MessageForeColor = clrMessageForeColor;
