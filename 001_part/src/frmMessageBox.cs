@@ -41,7 +41,7 @@ internal partial class frmMessageBox : KryptonForm
     Color clrMessageBoxBackColor;
 
     MessageBoxButtonsAlignment baButtonsAlignment;
-    MessageBoxButtonsStyle baButtonsStyle;
+    MessageBoxButtonsStyle bsButtonsStyle;
 
     int intNoOfCustomButtons;
     string[] straCustomButtons;
@@ -70,7 +70,7 @@ internal partial class frmMessageBox : KryptonForm
     public MessageBoxButtonsAlignment ButtonsAlignment
     { set { baButtonsAlignment = value; } }
     public MessageBoxButtonsStyle ButtonsStyle
-    { set { baButtonsStyle = value; } }
+    { set { bsButtonsStyle = value; } }
     public int NoOfCustomButtons
     {
         set { intNoOfCustomButtons = value; }
@@ -186,7 +186,7 @@ internal partial class frmMessageBox : KryptonForm
     private void SetButtons(MessageBoxButtons Buttons)
     {
         //set the buttons styles first
-        SetButtonsStyle(baButtonsStyle);
+        SetButtonsStyle(bsButtonsStyle);
 
         //set the custom buttons
         if (intNoOfCustomButtons > 0)
