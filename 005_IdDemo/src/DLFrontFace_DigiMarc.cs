@@ -945,20 +945,20 @@ namespace IdDemo
             Cursor = Cursors.WaitCursor;
             cboRegion.Items.Clear();
 
-            int iRetVal;
+            int iRegionId;
             string sBuffer = default;
 
             try
             {
-                iRetVal = _idDataEx.RegionGetFirst();
-                while (iRetVal != StateConstatntsEX.STATE_UNSUPPORTED)
+                iRegionId = _idDataEx.RegionGetFirst();
+                while (iRegionId != StateConstatntsEX.STATE_UNSUPPORTED)
                 {
-                    if (_idDataEx.RegionGetNameById(iRetVal, ref sBuffer) == 1)
+                    if (_idDataEx.RegionGetNameById(iRegionId, ref sBuffer) == 1)
                     {
                         cboRegion.Items.Add(sBuffer);
                     }
 
-                    iRetVal = _idDataEx.RegionGetNext();
+                    iRegionId = _idDataEx.RegionGetNext();
                 }
 
                 // If the SDK returns no regions, index 0 is out of range and throws. The catch
@@ -980,23 +980,23 @@ namespace IdDemo
             Cursor = Cursors.WaitCursor;
             cboCountry.Items.Clear();
 
-            int iRetVal, iId = default;
+            int iCountryId, iRegionId = default;
             string sBuffer = default;
 
             try
             {
-                _idDataEx.RegionGetIdByName(cboRegion.Text, ref iId);
-                iRetVal = _idDataEx.RegionGetFirstCountry(iId);
-                while (iRetVal != StateConstatntsEX.STATE_UNSUPPORTED)
+                _idDataEx.RegionGetIdByName(cboRegion.Text, ref iRegionId);
+                iCountryId = _idDataEx.RegionGetFirstCountry(iRegionId);
+                while (iCountryId != StateConstatntsEX.STATE_UNSUPPORTED)
                 {
                     // Country names come from the non-ex library through Id2Country, while the ids
                     // are enumerated by the ex library.
-                    if (_idData.Id2Country(iRetVal, ref sBuffer) == 1)
+                    if (_idData.Id2Country(iCountryId, ref sBuffer) == 1)
                     {
                         cboCountry.Items.Add(sBuffer);
                     }
 
-                    iRetVal = _idDataEx.RegionGetNextCountry(iId);
+                    iCountryId = _idDataEx.RegionGetNextCountry(iRegionId);
                 }
 
                 cboCountry.SelectedIndex = 0;
@@ -1014,25 +1014,25 @@ namespace IdDemo
             Cursor = Cursors.WaitCursor;
             cboState.Items.Clear();
 
-            int iRetVal, iId;
+            int iStateId, iCountryId;
             string sBuffer = default;
 
             try
             {
-                iId = _idDataEx.Country2Id(cboCountry.Text);
+                iCountryId = _idDataEx.Country2Id(cboCountry.Text);
                 // States are listed only for a country the SDK recognises; otherwise cboState
                 // stays empty.
-                if (iId != StateConstatnts.STATE_BAD_COUNTRY)
+                if (iCountryId != StateConstatnts.STATE_BAD_COUNTRY)
                 {
-                    iRetVal = _idData.GetFirstStateByCountry(iId);
-                    while (iRetVal != StateConstatnts.STATE_BAD_STATE)
+                    iStateId = _idData.GetFirstStateByCountry(iCountryId);
+                    while (iStateId != StateConstatnts.STATE_BAD_STATE)
                     {
-                        if (_idData.Id2State(iRetVal, ref sBuffer) == 1)
+                        if (_idData.Id2State(iStateId, ref sBuffer) == 1)
                         {
                             cboState.Items.Add(sBuffer);
                         }
 
-                        iRetVal = _idData.GetNextStateByCountry(iId);
+                        iStateId = _idData.GetNextStateByCountry(iCountryId);
                     }
 
                     // This throws if the country has no states, and the exception is caught below.
