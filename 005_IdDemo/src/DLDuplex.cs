@@ -135,7 +135,7 @@ namespace IdDemo
         {
             // The default scanner type is set before InitLibraryEx so that initialisation picks it
             // up.
-            _sLibEx.DefaultScanner = (short)14;
+            _sLibEx.DefaultScanner = 14;
             ////Get License
             int retVal = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "OBBETRO's Test Utility");
             // InitLibraryEx results below zero are reported as errors, except -13, which falls
@@ -396,7 +396,7 @@ namespace IdDemo
                 retVal = _idDataEx.RegionGetFirst();
                 // RegionGetFirst/RegionGetNext return ids until -9 ends the list. Ids whose name
                 // lookup does not return 1 are skipped.
-                while (retVal != -9)
+                while (retVal != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     if (_idDataEx.RegionGetNameById(retVal, ref value) == 1)
                     {
@@ -424,21 +424,21 @@ namespace IdDemo
         {
             this.Cursor = Cursors.WaitCursor;
             cboCountry.Items.Clear();
-            int retVal, countryId = 0;
+            int retVal, regionId = 0;
             string value = null;
             try
             {
-                // A failed name lookup leaves countryId at 0, which is then used as the region id.
-                _idDataEx.RegionGetIdByName(cboRegion.Text, ref countryId);
-                retVal = _idDataEx.RegionGetFirstCountry(countryId);
+                // A failed name lookup leaves regionId at 0, and that value is then used.
+                _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
+                retVal = _idDataEx.RegionGetFirstCountry(regionId);
                 // The country list uses the same -9 end marker as the region list.
-                while (retVal != -9)
+                while (retVal != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     if (_idData.Id2Country(retVal, ref value) == 1)
                     {
                         cboCountry.Items.Add(value);
                     }
-                    retVal = _idDataEx.RegionGetNextCountry(countryId);
+                    retVal = _idDataEx.RegionGetNextCountry(regionId);
                 }
                 // As with regions, this assignment raises SelectedIndexChanged and so builds the
                 // states, and the next line builds them once more.
@@ -465,11 +465,11 @@ namespace IdDemo
             {
                 countryID = _idDataEx.Country2Id(cboCountry.Text);
                 // A result of -4 leaves the state list empty and skips selecting any entry.
-                if (countryID != -4)
+                if (countryID != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     state = _idData.GetFirstStateByCountry(countryID);
                     // Iteration over states by country stops at -11.
-                    while (state != -11)
+                    while (state != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         if (_idData.Id2State(state, ref value) == 1)
                         {
@@ -506,13 +506,13 @@ namespace IdDemo
                 }
                 // Duplex mode makes the scan also produce scannedImage-back.jpg next to the front
                 // image, and that file is shown in pictureBox1.
-                _sLibEx.Duplex = (short)1;
+                _sLibEx.Duplex = 1;
                 _sLib.ScanHeight = -1;
                 _sLib.ScanWidth = -1;
                 gbFileSelection.Enabled = false;
                 // The resolution is set to 600 on every scan, just before scanning, as are the
                 // width and height of -1 above.
-                _sLib.Resolution = (short)600;
+                _sLib.Resolution = 600;
                 int res = _sLib.ScanToFileEx(OBBETROCore.tempFolderPath + "scannedImage.jpg");
                 if (res < 0)
                 {
@@ -583,21 +583,21 @@ namespace IdDemo
             switch (region)
             {
                 case "United States":
-                    return 0;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
                 case "Australia":
-                    return 4;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
                 case "Asia":
-                    return 5;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
                 case "Canada":
-                    return 1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
                 case "America":
-                    return 2;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
                 case "Europe":
-                    return 3;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
                 case "Africa":
-                    return 7;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
                 default:
-                    return -1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
             }
         }
     }

@@ -85,7 +85,7 @@ namespace IdDemo
             // The fixed model and the scanner name are set before InitLibraryEx, which starts the
             // library with them.
             _sLibEx.UseFixedModel = 11;
-            _sLibEx.SetTwainScanner(cmbTwainDevicesList.Text.ToString());
+            _sLibEx.SetTwainScanner(cmbTwainDevicesList.Text);
 
             int lResult = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "OBBETRO's Test Utility");
 
@@ -204,7 +204,7 @@ namespace IdDemo
 
         private void btnExtractData_Click(object sender, EventArgs e)
         {
-            string szLicense = string.Empty;
+            string szFileName = string.Empty;
             // The group stays disabled for the whole extraction and is re-enabled at the end on
             // every non-throwing path.
             gbScanAndExtract.Enabled = false;
@@ -214,7 +214,7 @@ namespace IdDemo
                 // Only the region is set here; the other six arguments are -1. An unknown region
                 // name maps to -1 through GetRegionIntValue.
                 _idDataEx.RegionSetDetectionSequence(GetRegionIntValue(cboRegion.Text), -1, -1, -1, -1, -1, -1);
-                lState = _idData.AutoDetectState(szLicense);
+                lState = _idData.AutoDetectState(szFileName);
                 if (lState < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(lState));
@@ -255,7 +255,7 @@ namespace IdDemo
                 _AlignIDImage(angle);
             }
 
-            string sTest = null;
+            string szRawData = null;
 
             if (lResult >= 0)
             {
@@ -267,7 +267,7 @@ namespace IdDemo
 
                 _faceImage = OBBETROCore.tempFolderPath + @"faceImage" + OBBETROCore.imageSuffix;
 
-                lResult = _idData.GetFaceImage(szLicense, _faceImage, lState);
+                lResult = _idData.GetFaceImage(szFileName, _faceImage, lState);
 
                 if (lResult < 0)
                 {
@@ -286,7 +286,7 @@ namespace IdDemo
                 }
 
                 _signImage = OBBETROCore.tempFolderPath + @"signImage" + OBBETROCore.imageSuffix;
-                lResult = _idData.GetSignImage(szLicense, _signImage, lState);
+                lResult = _idData.GetSignImage(szFileName, _signImage, lState);
                 // The signature result is not reported when it is negative; any non-positive
                 // result just clears the picture.
                 if (lResult > 0)
@@ -299,8 +299,8 @@ namespace IdDemo
                 }
 
                 _barCode.RefreshData();
-                _barCode.GetRawData(ref sTest);
-                textBox1.Text = "Name - " + _barCode.Name + Environment.NewLine + "Name First - " + _barCode.NameFirst + Environment.NewLine + "Name Middle - " + _barCode.NameMiddle + Environment.NewLine + "Name Suffix - " + _barCode.NameSuffix + Environment.NewLine + "Name Last - " + _barCode.NameLast + Environment.NewLine + "License - " + _barCode.license + Environment.NewLine + "Issue Date - " + _barCode.IssueDate + Environment.NewLine + "Date Of Birth- " + _barCode.DateOfBirth + Environment.NewLine + "Address - " + _barCode.Address + Environment.NewLine + "City - " + _barCode.City + Environment.NewLine + "State - " + _barCode.State + Environment.NewLine + "Zip - " + _barCode.Zip + Environment.NewLine + "Expiration Date - " + _barCode.ExpirationDate + Environment.NewLine + "Class - " + _barCode.Class + Environment.NewLine + "Sex - " + _barCode.Sex + Environment.NewLine + "Social Security - " + _barCode.SocialSecurity + Environment.NewLine + "-------------------------------------" + Environment.NewLine + "Raw Data - " + sTest;
+                _barCode.GetRawData(ref szRawData);
+                textBox1.Text = "Name - " + _barCode.Name + Environment.NewLine + "Name First - " + _barCode.NameFirst + Environment.NewLine + "Name Middle - " + _barCode.NameMiddle + Environment.NewLine + "Name Suffix - " + _barCode.NameSuffix + Environment.NewLine + "Name Last - " + _barCode.NameLast + Environment.NewLine + "License - " + _barCode.license + Environment.NewLine + "Issue Date - " + _barCode.IssueDate + Environment.NewLine + "Date Of Birth- " + _barCode.DateOfBirth + Environment.NewLine + "Address - " + _barCode.Address + Environment.NewLine + "City - " + _barCode.City + Environment.NewLine + "State - " + _barCode.State + Environment.NewLine + "Zip - " + _barCode.Zip + Environment.NewLine + "Expiration Date - " + _barCode.ExpirationDate + Environment.NewLine + "Class - " + _barCode.Class + Environment.NewLine + "Sex - " + _barCode.Sex + Environment.NewLine + "Social Security - " + _barCode.SocialSecurity + Environment.NewLine + "-------------------------------------" + Environment.NewLine + "Raw Data - " + szRawData;
 
                 // With manual state selection the scanned file is re-saved through ReformatImage,
                 // with empty source and zero options, and the preview is reloaded.
@@ -372,7 +372,7 @@ namespace IdDemo
                 // -9 ends region enumeration. A name is added only when lookup returns exactly 1.
                 // If no region is added, SelectedIndex = 0 throws, and the catch shows the
                 // message.
-                while (lId != -9)
+                while (lId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string szRegionName = "";
                     if (_idDataEx.RegionGetNameById(lId, ref szRegionName) == 1)
@@ -408,7 +408,7 @@ namespace IdDemo
                 int lId = _idDataEx.RegionGetFirstCountry(lRegionId);
                 // -9 ends country enumeration for the region id resolved from the region box's
                 // current text.
-                while (lId != -9)
+                while (lId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string szCountryName = "";
                     if (_idData.Id2Country(lId, ref szCountryName) == 1)
@@ -437,11 +437,11 @@ namespace IdDemo
                 int lCountryId = _idDataEx.Country2Id(cboCountry.Text);
                 // -4 means the country name is unknown. The state list then stays empty and no
                 // index is selected.
-                if (lCountryId != -4)
+                if (lCountryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     int lId = _idData.GetFirstStateByCountry(lCountryId);
                     // -11 ends state enumeration for the chosen country.
-                    while (lId != -11)
+                    while (lId != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string szStateName = string.Empty;
                         if (_idData.Id2State(lId, ref szStateName) == 1)
@@ -548,27 +548,27 @@ namespace IdDemo
             switch (region)
             {
                 case "United States":
-                    return 0;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
                     
                 case "Australia":
-                    return 4;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
                 case "Asia":
-                    return 5;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
                 case "Canada":
-                    return 1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
 
                 case "America":
-                    return 2;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
 
                 case "Europe":
-                    return 3;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
 
                 case "Africa":
-                    return 7;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
                 
 
                 default:
-                    return -1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
                    
             }
         }

@@ -372,7 +372,7 @@ namespace IdDemo
             string str = "";
             try
             {
-                int result = _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
+                _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
                 for (int id = _idDataEx.RegionGetFirstCountry(regionId); id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO; id = _idDataEx.RegionGetNextCountry(regionId))
                 {
                     if (_idData.Id2Country(id, ref str) == (int)NetScanW._eIdData.eID_COMMAND_OK)
@@ -511,21 +511,21 @@ namespace IdDemo
             switch (region)
             {
                 case "United States":
-                    return 0;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
                 case "Australia":
-                    return 4;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
                 case "Asia":
-                    return 5;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
                 case "Canada":
-                    return 1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
                 case "America":
-                    return 2;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
                 case "Europe":
-                    return 3;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
                 case "Africa":
-                    return 7;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
                 default:
-                    return -1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
             }
         }
     }

@@ -13,15 +13,15 @@ namespace IdDemo
     public class DLFrontFaceTwain : Form
     {
         /// <summary>
-        /// Status codes compared against SDK return values. The country loop ends on ErrRegionEof,
-        /// not RcCountryEof; RcCountryEof is only checked against the result of Country2Id.
+        /// Status codes compared against SDK return values. The country loop ends on ErrRegionEof
+        /// too; RcUnknownCountry is only checked against the result of Country2Id.
         /// </summary>
         private const int ErrNotLoaded = -204;
         private const int ErrNoData = -205;
         private const int ErrStillRunning = -13;
         private const int ErrRegionEof = -9;
         private const int ErrStateEof = -11;
-        private const int RcCountryEof = -4;
+        private const int RcUnknownCountry = -4;
         private const int RcDataSet = 1;
 
         private System.ComponentModel.IContainer components;
@@ -572,7 +572,7 @@ namespace IdDemo
             _sLibEx.UseFixedModel = 11;
 
             //Set twain source
-            _sLibEx.SetTwainScanner(this.cmbTwainDevicesList.Text.ToString());
+            _sLibEx.SetTwainScanner(this.cmbTwainDevicesList.Text);
 
             //Initialize driver
             int statusCode = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "OBBETRO's Test Utility");
@@ -654,31 +654,31 @@ namespace IdDemo
 
         private void btnExtractData_Click(object sender, EventArgs e)
         {
-        	string str = string.Empty;
+        	string fileName = string.Empty;
             
             // The scan group stays disabled while processing, so Scan and Process cannot be
             // pressed again mid-run. It is enabled again at the end.
             gbScanAndExtract.Enabled = false;
             
-            int result=-1;
+            int stateId=-1;
             if (this.cbAutoDetectState.Checked)
             {
             	// The region number comes from GetRegionIntValue; for example "Canada" gives 1,
             	// and an unknown name gives -1. The other six slots are passed as -1.
             	_idDataEx.RegionSetDetectionSequence(GetRegionIntValue(this.cboRegion.Text),-1,-1,-1,-1,-1,-1);
-            	result = _idData.AutoDetectState(str);
-            	if(result<0)
-            		Alert(OBBETROCore.GetIdDataClassError(result));
+            	stateId = _idData.AutoDetectState(fileName);
+            	if(stateId<0)
+            		Alert(OBBETROCore.GetIdDataClassError(stateId));
             }
             else
             {
-                result = _idData.State2Id(this.cboState.Text);
-            	if(result<0)
-            		Alert(OBBETROCore.GetIdDataClassError(result));
+                stateId = _idData.State2Id(this.cboState.Text);
+            	if(stateId<0)
+            		Alert(OBBETROCore.GetIdDataClassError(stateId));
             }
-            // ProcState runs on either branch with whatever result holds: a state id, or the
+            // ProcState runs on either branch with whatever stateId holds: a state id, or the
             // negative error code already alerted above.
-            int statusCode = _idData.ProcState(str, result);
+            int statusCode = _idData.ProcState(fileName, stateId);
             if (statusCode < 0)
                 Alert(OBBETROCore.GetIdDataClassError(statusCode));
 
@@ -719,7 +719,7 @@ namespace IdDemo
                 // Fixed file names, so each run overwrites the face and signature files from the
                 // last one. The View buttons open whatever file is there.
                 _faceImage = OBBETROCore.tempFolderPath + "faceImage" + OBBETROCore.imageSuffix;
-                statusCode = _idData.GetFaceImage(str, _faceImage, result);
+                statusCode = _idData.GetFaceImage(fileName, _faceImage, stateId);
 
                 if (statusCode < 0)
                     Alert(OBBETROCore.GetIdDataClassError(statusCode));
@@ -734,7 +734,7 @@ namespace IdDemo
                 _signImage = OBBETROCore.tempFolderPath + "signImage" + OBBETROCore.imageSuffix;
                 // The signature status is not alerted; any non-positive value just clears the
                 // picture.
-                statusCode = _idData.GetSignImage(str, _signImage, result);
+                statusCode = _idData.GetSignImage(fileName, _signImage, stateId);
 
                 if (statusCode > 0)
                     picSign.Image = _GetImage(_signImage);
@@ -894,8 +894,8 @@ namespace IdDemo
             try
             {
                 countryId = this._idDataEx.Country2Id(this.cboCountry.Text);
-                // An unknown country name gives RcCountryEof, which leaves the state list empty.
-                if (countryId != RcCountryEof)
+                // An unknown country name gives RcUnknownCountry, which leaves the state list empty.
+                if (countryId != RcUnknownCountry)
                 {
                 	stateId = _idData.GetFirstStateByCountry(countryId);
                     while(stateId!= ErrStateEof)
@@ -1005,21 +1005,21 @@ namespace IdDemo
         	switch(region)
             {
         		case "United States":
-              		return 0;
+              		return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
         		case "Australia":
-          			return 4;
+          			return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
         		case "Asia":
-          			return 5;
+          			return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
         		case "Canada":
-          			return 1;
+          			return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
         		case "America":
-          			return 2;
+          			return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
         		case "Europe":
-          			return 3;
+          			return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
         		case "Africa":
-          			return 7;
+          			return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
         		default:
-        			return -1;
+        			return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
         	}
         }
     }

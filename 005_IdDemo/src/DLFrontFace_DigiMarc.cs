@@ -670,36 +670,36 @@ namespace IdDemo
             // The file/scan panel is disabled while the SDK works so that Scan or Process cannot
             // be started again mid-run. It is re-enabled on every path at the end.
             gbFileSelection.Enabled = false;
-            int iRetVal = -1;
+            int iStateId = -1;
             if (cbAutoDetectState.Checked)
             {
                 // The first argument is the region picked in the combo, mapped by
                 // GetRegionIntValue; the remaining slots are -1. Text that maps to nothing passes
                 // RegionUnsupported (-1) as the first slot too.
                 _idDataEx.RegionSetDetectionSequence(GetRegionIntValue(cboRegion.Text), -1, -1, -1, -1, -1, -1);
-                // In auto-detect mode iRetVal holds either the detected state id or a negative
+                // In auto-detect mode iStateId holds either the detected state id or a negative
                 // error code. The same value is passed to ProcState, GetFaceImage and
                 // GetSignImage.
-                iRetVal = _idData.AutoDetectState(filePath);
-                if (iRetVal < 0)
+                iStateId = _idData.AutoDetectState(filePath);
+                if (iStateId < 0)
                 {
-                    Alert(OBBETROCore.GetIdDataClassError(iRetVal));
+                    Alert(OBBETROCore.GetIdDataClassError(iStateId));
                 }
             }
             else
             {
                 // In manual mode the state id comes from the name in cboState, so that text must
                 // match a name the SDK knows.
-                iRetVal = _idData.State2Id(cboState.Text);
-                if (iRetVal < 0)
+                iStateId = _idData.State2Id(cboState.Text);
+                if (iStateId < 0)
                 {
-                    Alert(OBBETROCore.GetIdDataClassError(iRetVal));
+                    Alert(OBBETROCore.GetIdDataClassError(iStateId));
                 }
             }
 
             // ProcState runs even after a negative detection result. In that case the error code
             // is passed through as the state argument, and any failure is reported through ret.
-            int ret = _idData.ProcState(filePath, iRetVal);
+            int ret = _idData.ProcState(filePath, iStateId);
             if (ret < 0)
             {
                 Alert(OBBETROCore.GetIdDataClassError(ret));
@@ -805,7 +805,7 @@ namespace IdDemo
                 // The face and signature files are written into the shared temp folder under fixed
                 // names, so each run overwrites the previous output.
                 _faceImage = OBBETROCore.tempFolderPath + "faceImage" + OBBETROCore.imageSuffix;
-                ret = _idData.GetFaceImage(filePath, _faceImage, iRetVal);
+                ret = _idData.GetFaceImage(filePath, _faceImage, iStateId);
                 if (ret < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(ret));
@@ -823,7 +823,7 @@ namespace IdDemo
                 }
 
                 _signImage = OBBETROCore.tempFolderPath + "signImage" + OBBETROCore.imageSuffix;
-                ret = _idData.GetSignImage(filePath, _signImage, iRetVal);
+                ret = _idData.GetSignImage(filePath, _signImage, iStateId);
                 if (ret < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(ret));
@@ -945,20 +945,20 @@ namespace IdDemo
             Cursor = Cursors.WaitCursor;
             cboRegion.Items.Clear();
 
-            int iRetVal;
+            int iRegionId;
             string sBuffer = default;
 
             try
             {
-                iRetVal = _idDataEx.RegionGetFirst();
-                while (iRetVal != StateConstatntsEX.STATE_UNSUPPORTED)
+                iRegionId = _idDataEx.RegionGetFirst();
+                while (iRegionId != StateConstatntsEX.STATE_UNSUPPORTED)
                 {
-                    if (_idDataEx.RegionGetNameById(iRetVal, ref sBuffer) == 1)
+                    if (_idDataEx.RegionGetNameById(iRegionId, ref sBuffer) == 1)
                     {
                         cboRegion.Items.Add(sBuffer);
                     }
 
-                    iRetVal = _idDataEx.RegionGetNext();
+                    iRegionId = _idDataEx.RegionGetNext();
                 }
 
                 // If the SDK returns no regions, index 0 is out of range and throws. The catch
@@ -980,23 +980,23 @@ namespace IdDemo
             Cursor = Cursors.WaitCursor;
             cboCountry.Items.Clear();
 
-            int iRetVal, iId = default;
+            int iCountryId, iRegionId = default;
             string sBuffer = default;
 
             try
             {
-                _idDataEx.RegionGetIdByName(cboRegion.Text, ref iId);
-                iRetVal = _idDataEx.RegionGetFirstCountry(iId);
-                while (iRetVal != StateConstatntsEX.STATE_UNSUPPORTED)
+                _idDataEx.RegionGetIdByName(cboRegion.Text, ref iRegionId);
+                iCountryId = _idDataEx.RegionGetFirstCountry(iRegionId);
+                while (iCountryId != StateConstatntsEX.STATE_UNSUPPORTED)
                 {
                     // Country names come from the non-ex library through Id2Country, while the ids
                     // are enumerated by the ex library.
-                    if (_idData.Id2Country(iRetVal, ref sBuffer) == 1)
+                    if (_idData.Id2Country(iCountryId, ref sBuffer) == 1)
                     {
                         cboCountry.Items.Add(sBuffer);
                     }
 
-                    iRetVal = _idDataEx.RegionGetNextCountry(iId);
+                    iCountryId = _idDataEx.RegionGetNextCountry(iRegionId);
                 }
 
                 cboCountry.SelectedIndex = 0;
@@ -1014,25 +1014,25 @@ namespace IdDemo
             Cursor = Cursors.WaitCursor;
             cboState.Items.Clear();
 
-            int iRetVal, iId;
+            int iStateId, iCountryId;
             string sBuffer = default;
 
             try
             {
-                iId = _idDataEx.Country2Id(cboCountry.Text);
+                iCountryId = _idDataEx.Country2Id(cboCountry.Text);
                 // States are listed only for a country the SDK recognises; otherwise cboState
                 // stays empty.
-                if (iId != StateConstatnts.STATE_BAD_COUNTRY)
+                if (iCountryId != StateConstatnts.STATE_BAD_COUNTRY)
                 {
-                    iRetVal = _idData.GetFirstStateByCountry(iId);
-                    while (iRetVal != StateConstatnts.STATE_BAD_STATE)
+                    iStateId = _idData.GetFirstStateByCountry(iCountryId);
+                    while (iStateId != StateConstatnts.STATE_BAD_STATE)
                     {
-                        if (_idData.Id2State(iRetVal, ref sBuffer) == 1)
+                        if (_idData.Id2State(iStateId, ref sBuffer) == 1)
                         {
                             cboState.Items.Add(sBuffer);
                         }
 
-                        iRetVal = _idData.GetNextStateByCountry(iId);
+                        iStateId = _idData.GetNextStateByCountry(iCountryId);
                     }
 
                     // This throws if the country has no states, and the exception is caught below.

@@ -913,7 +913,7 @@ namespace IdDemo
 				int retCode = _idDataEx.RegionGetFirst();
 				// Every call to RegionGetNext must happen inside the loop. Leaving one out means
 				// -9 is never reached and the loop never ends.
-				while (retCode != -9)
+				while (retCode != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
 				{
 					string regName = null;
 					if (_idDataEx.RegionGetNameById(retCode, ref regName) == 1)
@@ -954,7 +954,7 @@ namespace IdDemo
 				_idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
 
 				int retCode = _idDataEx.RegionGetFirstCountry(regionId);
-				while (retCode != -9)
+				while (retCode != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
 				{
 					string cName = null;
 					if (_idData.Id2Country(retCode, ref cName) == 1)
@@ -993,12 +993,12 @@ namespace IdDemo
 
 				// -4 is the value checked here for a country name that did not resolve to an id,
 				// such as an empty list. In that case the state list stays empty.
-				if(countryId != -4)
+				if(countryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
 				{
 					int retCode = _idData.GetFirstStateByCountry(countryId);
 					// The state enumeration ends on -11, not on the -9 used by the region and
 					// country loops.
-					while (retCode != -11)
+					while (retCode != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
 					{
 						string stName = null;
 						if (_idData.Id2State(retCode, ref stName) == 1)
@@ -1148,22 +1148,22 @@ namespace IdDemo
             switch (region)
             {
                 case "United States":
-                    return 0;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
                 case "Australia":
-                    return 4;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
                 case "Asia":
-                    return 5;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
                 case "Canada":
-                    return 1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
                 case "America":
-                    return 2;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
                 case "Europe":
-                    return 3;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
                 case "Africa":
-                    return 7;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
             }
 
-            return -1;
+            return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
         }
 
         /// <summary>
@@ -1176,10 +1176,6 @@ namespace IdDemo
             // Disabling the timer
             timer_loop.Enabled = false;
 
-            // Creating the objects for calling the event handlers
-            Object obj = new object();
-            EventArgs e1 = new EventArgs();
-
             // Code for displaying the loop count
             label1.Visible = true;
             // The count goes up before the scan because btnScan_Click builds the output file name
@@ -1190,10 +1186,10 @@ namespace IdDemo
 
             // The scan must run first, because btnExtractData_Click reads the path that the scan
             // has just written into txtFilePath.
-            btnScan_Click(obj, e1);
+            btnScan_Click(sender, EventArgs.Empty);
             // Processing starts even when the scan failed. It then works on whatever the SDK still
             // holds from the previous pass.
-            btnExtractData_Click(obj, e1);
+            btnExtractData_Click(sender, EventArgs.Empty);
             timer_loop.Enabled = true;
         }
 

@@ -260,7 +260,7 @@ namespace IdDemo
                 }
 
 
-                timeOne = System.DateTime.Now;
+                extractionEndTime = System.DateTime.Now;
                 //Show scanned image
                 _DumpImage();
                
@@ -268,11 +268,12 @@ namespace IdDemo
             }
 
 
-            // time is set only in btnScan_Click when the scanner is valid. timeOne is set after
-            // the face and signature images are extracted and before _DumpImage. The span shown
+            // scanStartTime is set only in btnScan_Click when the scanner is valid.
+            // extractionEndTime is set after the face and signature images are extracted and
+            // before _DumpImage. The span shown
             // therefore runs from the start of the scan through extraction, and does not include
             // the image reformat.
-            TimeSpan diff = timeOne.Subtract(time);
+            TimeSpan diff = extractionEndTime.Subtract(scanStartTime);
 
             System.Windows.Forms.MessageBox.Show("ID Scan and Processed in - " + diff.TotalSeconds.ToString() + " seconds");
 
@@ -284,8 +285,8 @@ namespace IdDemo
         /// <summary>
         /// These are static, so every instance of this form shares one pair of timestamps.
         /// </summary>
-        static System.DateTime time;
-        static System.DateTime timeOne;
+        static System.DateTime scanStartTime;
+        static System.DateTime extractionEndTime;
 
         /// <summary>
         /// Dump image to the screen
@@ -465,7 +466,7 @@ namespace IdDemo
             {
                 //Build all regions
                 ret = _idDataEx.RegionGetFirst();
-                while (ret != -9)
+                while (ret != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     // Regions whose name lookup does not return 1 are skipped. The combo index
                     // therefore does not always match the order in which the SDK enumerates
@@ -513,7 +514,7 @@ namespace IdDemo
                 //Build all countries of the region
                 _idDataEx.RegionGetIdByName(cboRegion.Text, ref iREgionID);
                 ret = _idDataEx.RegionGetFirstCountry(iREgionID);
-                while (ret != -9)
+                while (ret != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     if (_idData.Id2Country(ret, ref sVal) == 1)
                     {
@@ -558,10 +559,10 @@ namespace IdDemo
                 country = _idDataEx.Country2Id(cboCountry.Text);
                 // When the country text cannot be resolved, the state list stays empty and no
                 // index is selected.
-                if (country != -4)
+                if (country != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
                     ret = _idData.GetFirstStateByCountry(country);
-                    while (ret != -11)
+                    while (ret != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         if (_idData.Id2State(ret, ref sVal) == 1)
                         {
@@ -604,7 +605,7 @@ namespace IdDemo
             //Check scanner first
             if (_sLib.IsScannerValid == 1)
             {
-                time = System.DateTime.Now;
+                scanStartTime = System.DateTime.Now;
 
                 // MessageBox blocks, so after a calibration the scan only starts once the user
                 // dismisses the prompt.
@@ -656,10 +657,8 @@ namespace IdDemo
             
              // Extraction runs only when ScanToFileEx succeeded, so a failed scan does not process
              // the file a previous scan left at the path in txtFilePath.
-             object sender1 = new object();
-            EventArgs e1 = new EventArgs();
             if (retval >= 0)
-                btnExtractData_Click(sender1, e1);
+                btnExtractData_Click(sender, EventArgs.Empty);
         }
 
         /// <summary>

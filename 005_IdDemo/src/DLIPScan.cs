@@ -621,8 +621,7 @@ namespace IdDemo
         #region _DumpImage
         void _DumpImage()
         {
-            int retval = 1;
-            retval = _image.ReformatImage("", 0, 0, txtFilePath.Text);
+            int retval = _image.ReformatImage("", 0, 0, txtFilePath.Text);
             if (retval >= 0)
             {
                 picScannedImage.Image = _GetImage(txtFilePath.Text);
@@ -638,13 +637,13 @@ namespace IdDemo
         void btnExtractData_Click(object sender, EventArgs e)
         {
             this.gbFileSelection.Enabled = false;
-            string passwordString = String.Empty;
+            string filePath = String.Empty;
             int stateId = -1;
             if (cbAutoDetectState.Checked)
             {
                 _idDataEx.RegionSetDetectionSequence(GetRegionIntValue(cboRegion.Text), -1, -1, -1, -1, -1, -1);
 
-                stateId = _idData.AutoDetectState(passwordString);
+                stateId = _idData.AutoDetectState(filePath);
                 if (stateId < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(stateId));
@@ -658,7 +657,7 @@ namespace IdDemo
                     Alert(OBBETROCore.GetIdDataClassError(stateId));
                 }
             }
-            int retval = _idData.ProcState(passwordString, stateId);
+            int retval = _idData.ProcState(filePath, stateId);
             if (retval < 0)
             {
                 Alert(OBBETROCore.GetIdDataClassError(retval));
@@ -681,7 +680,7 @@ namespace IdDemo
                     "Audit - " + _idData.Audit + Environment.NewLine + "Endorsements -" + _idData.Endorsements + Environment.NewLine + "Fee -" + _idData.Fee + Environment.NewLine + "Social Security -" + _idData.SocialSecurity + Environment.NewLine;
 
                 _faceImage = OBBETROCore.tempFolderPath + "faceImage" + OBBETROCore.imageSuffix;
-                retval = _idData.GetFaceImage(passwordString, _faceImage, stateId);
+                retval = _idData.GetFaceImage(filePath, _faceImage, stateId);
                 if (retval < 0)
                 {
                     Alert(OBBETROCore.GetIdDataClassError(retval));
@@ -695,7 +694,7 @@ namespace IdDemo
                     picFaceImage.Image = null;
                 }
                 _signImage = OBBETROCore.tempFolderPath + "signImage" + OBBETROCore.imageSuffix;
-                retval = _idData.GetSignImage(passwordString, _signImage, stateId);
+                retval = _idData.GetSignImage(filePath, _signImage, stateId);
                 if (retval > 0)
                 {
                     picSign.Image = _GetImage(_signImage);
@@ -735,8 +734,7 @@ namespace IdDemo
 
         void btnRotate_Click(object sender, EventArgs e)
         {
-            int retval = 1;
-            retval = _image.RotateImage(txtFilePath.Text, (int)1, (int)0, txtFilePath.Text);
+            int retval = _image.RotateImage(txtFilePath.Text, 1, 0, txtFilePath.Text);
             if (retval >= 0)
             {
                 picScannedImage.Image = _GetImage(txtFilePath.Text);
@@ -776,17 +774,17 @@ namespace IdDemo
 
             this.cboRegion.Items.Clear();
 
-            int retval, id;
+            int retval, lookupResult;
 
             String name = String.Empty;
 
             try
             {
                 retval = _idDataEx.RegionGetFirst();
-                while (retval != -9)
+                while (retval != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
-                    id = _idDataEx.RegionGetNameById(retval, ref name);
-                    if (id == 1)
+                    lookupResult = _idDataEx.RegionGetNameById(retval, ref name);
+                    if (lookupResult == 1)
                     {
                         // Add the region to the comboBox
                         cboRegion.Items.Add(name);
@@ -813,7 +811,7 @@ namespace IdDemo
 
             this.cboCountry.Items.Clear();
 
-            int retval, id;
+            int retval, lookupResult;
             int regionId = 0;
             String name = String.Empty;
 
@@ -823,10 +821,10 @@ namespace IdDemo
                 _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
 
                 retval = _idDataEx.RegionGetFirstCountry(regionId);
-                while (retval != -9)
+                while (retval != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
-                    id = _idData.Id2Country(retval, ref name);
-                    if (id == 1)
+                    lookupResult = _idData.Id2Country(retval, ref name);
+                    if (lookupResult == 1)
                     {
                         // Add the country to the comboBox
                         cboCountry.Items.Add(name);
@@ -858,27 +856,27 @@ namespace IdDemo
             // Clear the state combobox
             cboState.Items.Clear();
 
-            int retval, id;
-            int country2Id;
+            int retval, lookupResult;
+            int countryId;
             String name = String.Empty;
 
             try
             {
-                country2Id = _idDataEx.Country2Id(cboCountry.Text);
-                if (country2Id != -4)
+                countryId = _idDataEx.Country2Id(cboCountry.Text);
+                if (countryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
-                    retval = _idData.GetFirstStateByCountry(country2Id);
-                    while (retval != -11)
+                    retval = _idData.GetFirstStateByCountry(countryId);
+                    while (retval != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         // Convert the id to the state name
-                        id = _idData.Id2State(retval, ref name);
-                        if (id == 1)
+                        lookupResult = _idData.Id2State(retval, ref name);
+                        if (lookupResult == 1)
                         {
                             // Add the state to the combobox
                             cboState.Items.Add(name);
                         }
                         // Get the next state
-                        retval = _idData.GetNextStateByCountry(country2Id);
+                        retval = _idData.GetNextStateByCountry(countryId);
                     }
 
                     // Select the first state in the combo box
@@ -905,28 +903,28 @@ namespace IdDemo
             switch (region)
             {
                 case "United States":
-                    return 0;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
 
                 case "Australia":
-                    return 4;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
 
                 case "Asia":
-                    return 5;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
 
                 case "Canada":
-                    return 1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
 
                 case "America":
-                    return 2;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
 
                 case "Europe":
-                    return 3;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
 
                 case "Africa":
-                    return 7;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
 
                 default:
-                    return -1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
             }
         }
         #endregion
@@ -997,7 +995,7 @@ namespace IdDemo
         private void ScannerConnect_Click(object sender, EventArgs e)
         {
             int retval;
-            if (String.IsNullOrEmpty(this.textBoxIPAddress.Text.ToString().Trim()) || String.IsNullOrEmpty(this.textBoxPortNumber.Text.ToString().Trim()))
+            if (String.IsNullOrEmpty(this.textBoxIPAddress.Text.Trim()) || String.IsNullOrEmpty(this.textBoxPortNumber.Text.Trim()))
             {
                 MessageBox.Show("IP Address/Port number missing");
                 return;
@@ -1005,13 +1003,13 @@ namespace IdDemo
 
             
             ushort port;
-            if (!ushort.TryParse(this.textBoxPortNumber.Text.ToString().Trim(), out port))
+            if (!ushort.TryParse(this.textBoxPortNumber.Text.Trim(), out port))
             {
                 MessageBox.Show("Invalid port number");
                 return;
             }
             _sLibEx.UseFixedModel = 24;
-            _sLibEx.SetRemoteIP(this.textBoxIPAddress.Text.ToString().Trim(), (short)port, 0);
+            _sLibEx.SetRemoteIP(this.textBoxIPAddress.Text.Trim(), (short)port, 0);
             retval = _sLibEx.InitLibraryEx(OBBETROCore.license, 1, "Utility");
             if (retval < 0)
             {

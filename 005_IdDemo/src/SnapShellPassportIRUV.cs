@@ -838,7 +838,7 @@ namespace IdDemo
 
                 // -9 is the end-of-list value from the region iterator. Ids whose name lookup does
                 // not return 1 are skipped.
-                while (Id != -9)
+                while (Id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string regionName = "";
                     if (_idDataEx.RegionGetNameById(Id, ref regionName) == 1)
@@ -873,7 +873,7 @@ namespace IdDemo
                 _idDataEx.RegionGetIdByName(cboRegion.Text, ref regionId);
 
                 int Id = _idDataEx.RegionGetFirstCountry(regionId);
-                while (Id != -9)
+                while (Id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string countryName = "";
                     if (_idData.Id2Country(Id, ref countryName) == 1)
@@ -898,22 +898,22 @@ namespace IdDemo
             cboState.Items.Clear();
             try
             {
-                int idx = _idDataEx.Country2Id(cboCountry.Text);
+                int countryId = _idDataEx.Country2Id(cboCountry.Text);
                 // -4 means the country name was not recognized. The state list is then left empty
                 // and nothing is selected.
-                if (idx != -4)
+                if (countryId != (int)NetScanWex._eIdEx.eIE_WRONG_COUNTRY_NAME)
                 {
-                    int Id = _idData.GetFirstStateByCountry(idx);
+                    int Id = _idData.GetFirstStateByCountry(countryId);
 
                     // The state iterator ends at -11, unlike the region and country iterators,
                     // which end at -9.
-                    while (Id != -11)
+                    while (Id != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string stateName = "";
                         if (_idData.Id2State(Id, ref stateName) == 1)
                             cboState.Items.Add(stateName);
 
-                        Id = _idData.GetNextStateByCountry(idx);
+                        Id = _idData.GetNextStateByCountry(countryId);
                     }
                     cboState.SelectedIndex = 0;
                 }
@@ -971,10 +971,8 @@ namespace IdDemo
             }
 
             gbFileSelection.Enabled = true;
-            object Ob = new object();
-            EventArgs Ev = new EventArgs();
             // Extraction always follows a scan attempt, so one click both scans and processes.
-            btnExtractData_Click(Ob, Ev);
+            btnExtractData_Click(sender, EventArgs.Empty);
         }
 
         private void _LoadIRUVImages()
@@ -1097,34 +1095,34 @@ namespace IdDemo
             {
                 // US ID's
                 case "United States":
-                    return 0;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_UnitedStates;
 
                 // Australia ID's
                 case "Australia":
-                    return 4;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Australia;
 
                 // Asia ID's
                 case "Asia":
-                    return 5;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Asia;
 
                 // Canada ID's
                 case "Canada":
-                    return 1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Canada;
 
                 // America ID's
                 case "America":
-                    return 2;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Central_America;
 
                 // Europe ID's
                 case "Europe":
-                    return 3;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Europe;
 
                 // Africa ID's
                 case "Africa":
-                    return 7;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Africa;
 
                 default:
-                    return -1;
+                    return (int)NetScanW.ENUM_REGION_IDS.RGNID_Unknown;
             }
         }
 
