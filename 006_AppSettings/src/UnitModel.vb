@@ -82,7 +82,7 @@ Imports App.Localization
 
 #End Region
 
-' The constructors are missing from the first commit: the floor plan makes a unit by its id.
+' The constructors: the floor plan makes a unit by its id.
     Public Sub New()
     End Sub
 

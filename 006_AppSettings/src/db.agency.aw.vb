@@ -10,7 +10,7 @@ Public Class RecordGateway
 #Region "Move Functions"
     ''' <summary>
     ''' The floors of a building as the floor plan's tab pages: the text is the floor's name and the
-    ''' Tag its id. Missing from the first commit; errors are logged like the methods above.
+    ''' Tag its id. Errors are logged like the methods above.
     ''' </summary>
     Public Sub FillFloorTabs(ByVal tabs As System.Windows.Forms.TabControl, ByVal buildingId As Object)
 

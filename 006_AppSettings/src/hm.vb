@@ -262,7 +262,7 @@ Imports App.Localization
 #End Region
 
 #Region "Define Class Methods"
-    ' The constructors are missing from the first commit: the unit forms make a non-rental unit by
+    ' The constructors: the unit forms make a non-rental unit by
     ' its id. No loader of its fields is in the class.
     Public Sub New()
     End Sub

@@ -1,4 +1,4 @@
-' The resource manager of the MultiLang strings, missing from the first commit. Its table
+' The resource manager of the MultiLang strings. Its table
 ' (MultiLang.resx) holds no texts, so each property returns Nothing.
 Namespace Global.GALVIREL
     Partial Friend Class MultiLang

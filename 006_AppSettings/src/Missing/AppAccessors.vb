@@ -1,4 +1,4 @@
-' The code's own renamed My.Forms accessors (App.Core), missing from the first commit: Get/Set
+' The code's own renamed My.Forms accessors (App.Core): Get/Set
 ' pairs over the default form instances. The main window is FloorPlanForm. A form that no class of
 ' the project stands for is held as an Object that nothing sets, so its callers take their own
 ' error path.

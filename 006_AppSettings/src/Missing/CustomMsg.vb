@@ -1,4 +1,4 @@
-' ZALDETIAFramework.CustomMsg, which LanguageForm imports and the first commit does not hold: its
+' ZALDETIAFramework.CustomMsg, which LanguageForm imports: its
 ' messages (c.Instance), the SQL text builder and the columns of tblLanguages. Values always go in
 ' as parameters: a condition names the column's parameter, never the value.
 Namespace Global.ZALDETIAFramework.CustomMsg

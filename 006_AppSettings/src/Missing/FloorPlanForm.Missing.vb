@@ -1,4 +1,4 @@
-' Members of the floor plan that its other pieces call and the first commit does not hold: the
+' Members of the floor plan that its other pieces call: the
 ' unit button's MouseDown (it picks the button and keeps the grab offset that BeginButtonMove
 ' subtracts on release), the list-view grid wiring and the ribbon tool-tip titles.
 Imports ComponentFactory.Krypton.Toolkit

@@ -1,5 +1,5 @@
-' The names that GeneralSettingsForm, RoomStatusForm, FontSettingsForm and RateEditForm read and the
-' first commit does not hold. The setting keys that are written under one name and read under
+' The names that GeneralSettingsForm, RoomStatusForm, FontSettingsForm and RateEditForm read.
+' The setting keys that are written under one name and read under
 ' another point at the gEnumSettingCode member the form reads them with. The SQL texts, message
 ' texts and the names of the program's hidden table are not in the repo: they are empty.
 Module GeneralSettingsNames

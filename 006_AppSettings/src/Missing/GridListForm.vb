@@ -1,4 +1,4 @@
-' The list forms that the first commit names and does not hold (buildings, floors, unit types,
+' The list forms that the code names (buildings, floors, unit types,
 ' units, micro-unit types, plan types): a list of records filled by the project's own
 ' DataAccess.FillCheckedGrid from the list's stored procedure, with All/Active/Inactive buttons
 ' like UnitActiveListForm's. The set-up wizard fills its own grids through LoadGrid.

@@ -1,4 +1,4 @@
-' Two small forms that the first commit opens and does not hold: the notice printed on folios
+' Two small forms that the code opens: the notice printed on folios
 ' (kept in the settings table like the other settings) and the notice shown at sign-in while the
 ' copy is not activated (it only informs; the activation check stays in PaymentManager).
 Imports ComponentFactory.Krypton.Toolkit

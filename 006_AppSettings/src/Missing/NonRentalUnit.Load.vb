@@ -1,4 +1,4 @@
-' The loader of a non-rental unit, missing from the first commit: the unit editor (RoomEditForm)
+' The loader of a non-rental unit: the unit editor (RoomEditForm)
 ' reads a saved unit back by its Id before editing it. It reads the list's table,
 ' Owner_NonRentalUnit, one column for each field that Save writes.
 

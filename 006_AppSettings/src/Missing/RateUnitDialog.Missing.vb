@@ -1,4 +1,4 @@
-' The names the unit-type rate dialog reads and the first commit does not hold: its field, filter
+' The names the unit-type rate dialog reads: its field, filter
 ' and caption texts are hidden like the project's other strings (""), and the rounding setting it
 ' loads at start is named nowhere in the repo, so nothing is loaded.
 Friend NotInheritable Class ModuleConstants

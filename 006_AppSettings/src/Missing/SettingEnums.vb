@@ -1,4 +1,4 @@
-' The setting enums that GeneralSettingsForm reads with, missing from the first commit: they
+' The setting enums that GeneralSettingsForm reads with: they
 ' follow 002's gEnum* style (a stored flag "1" is Yes).
 Public Enum gEnumSettingCode
     OccupancyTaxCode

@@ -1,4 +1,4 @@
-' Globals of the set-up forms that the first commit reads and does not hold: the program's folder
+' Globals that the set-up forms read: the program's folder
 ' (PrivilegeGrid names its errors by it); the guest data items that the guest data collection
 ' keeps required (GridFiller locks both their rights): the guest's names; the list-view column
 ' list's query, procedure and parameters, and the error sources of its form (SortableListForm);

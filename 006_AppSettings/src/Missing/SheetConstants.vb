@@ -1,4 +1,4 @@
-' The names SheetController reads and the first commit does not hold: its column, parameter and
+' The names SheetController reads: its column, parameter and
 ' query texts. Their text is hidden like the rest of the project's strings: every one is ""; the
 ' value columns are numbered 1 to 6.
 Friend NotInheritable Class CATConstantes

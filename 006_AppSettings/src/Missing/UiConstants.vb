@@ -1,4 +1,4 @@
-' The constants that UiHelpers reads and the first commit does not hold: the keys its numeric-key
+' The constants that UiHelpers reads: the keys its numeric-key
 ' check compares with, and the default texts of its error messages (their text is not in the
 ' repo: empty, so the localized lookup gives the message).
 Module UiConstants

@@ -1,4 +1,4 @@
-' The users list's Add and Edit buttons, missing from the first commit: the user editor
+' The users list's Add and Edit buttons: the user editor
 ' (UserEditForm) is opened from the users list, whose grid it refreshes after a save.
 Partial Public Class frmUser
 

@@ -1,5 +1,5 @@
-' The generated part of the application class (constructor and start form), missing from the
-' first commit: shutdown after all forms close, start form LoginForm.
+' The generated part of the application class (constructor and start form):
+' shutdown after all forms close, start form LoginForm.
 Option Strict On
 Option Explicit On
 

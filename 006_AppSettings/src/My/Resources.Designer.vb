@@ -1,4 +1,4 @@
-' The project's My.Resources, missing from the first commit: strings of My/Resources.resx, and the
+' The project's My.Resources: strings of My/Resources.resx, and the
 ' Shared and SQL_Queries tables (My/Shared.resx, My/SQL_Queries.resx). Texts that the repo does not
 ' hold (messages, the SQL text) are empty.
 Namespace My.Resources
