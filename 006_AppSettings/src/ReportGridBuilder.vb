@@ -162,13 +162,13 @@ Public Class ReportGridBuilder
     ''' </summary>
     Public Sub LoadData(ByVal associationId As String)
         Dim daq As SqlClient.SqlDataAdapter
-        Dim zzz As String = ""
+        Dim sqlText As String = ""
         Try
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             '   Create command to select dataset, from procedure or query, using current or passed in parameters
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-            zzz = ProcessMemoryHelper.ResolveName(12740)
-            zzz += ProcessMemoryHelper.ResolveName(12744)
+            sqlText = ProcessMemoryHelper.ResolveName(12740)
+            sqlText += ProcessMemoryHelper.ResolveName(12744)
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             ' Get if dataset will contain any rows
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
@@ -176,7 +176,7 @@ Public Class ReportGridBuilder
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             ' Have the adapter select the data
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-            daq.SelectCommand = New SqlClient.SqlCommand(zzz, GlobalState.DatabaseConnection)
+            daq.SelectCommand = New SqlClient.SqlCommand(sqlText, GlobalState.DatabaseConnection)
             With daq.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue(ProcessMemoryHelper.ResolveName(12748), associationId)
@@ -196,12 +196,12 @@ Public Class ReportGridBuilder
     ''' The value is stored before the delete runs; if storing fails, nothing is deleted.
     ''' </summary>
     Public Sub RemoveRecords(ByVal associationId As String)
-        Dim zzz As String
+        Dim sqlText As String
         Try
             Call DataAccess.SaveValue(ProcessMemoryHelper.ResolveName(12752), associationId)
-            zzz = ProcessMemoryHelper.ResolveName(12756)
+            sqlText = ProcessMemoryHelper.ResolveName(12756)
             With GlobalState.DatabaseCommand
-                .CommandText = zzz
+                .CommandText = sqlText
                 .CommandType = CommandType.Text
                 .Connection = GlobalState.DatabaseConnection
                 .Parameters.Clear()
@@ -220,16 +220,16 @@ Public Class ReportGridBuilder
     ''' rows already saved and skips RunUpdateQuery.
     ''' </summary>
     Public Sub SaveGridValues(ByVal associationId As String, ByVal gComboEntriesList As FlexCell.Grid)
-        Dim zzz As String
+        Dim sqlText As String
         Dim row As Integer
         Try
-            zzz = ProcessMemoryHelper.ResolveName(12764)
+            sqlText = ProcessMemoryHelper.ResolveName(12764)
             For row = 0 To gComboEntriesList.Rows - 1
                 ' Val gives 0 for empty or non-numeric text, so heading, sub-heading and blank
                 ' rows are never saved.
                 If Val(gComboEntriesList.Cell(row, 0).Text) > 0 Then
                     With GlobalState.DatabaseCommand
-                        .CommandText = zzz
+                        .CommandText = sqlText
                         .CommandType = CommandType.Text
                         .Connection = GlobalState.DatabaseConnection
                         With .Parameters
@@ -264,11 +264,11 @@ Public Class ReportGridBuilder
     ''' Runs on the shared command and connection, so the connection must already be open.
     ''' </summary>
     Public Sub RunUpdateQuery(ByVal associationId As String)
-        Dim zzz As String
+        Dim sqlText As String
         Try
-            zzz = ProcessMemoryHelper.ResolveName(12800)
+            sqlText = ProcessMemoryHelper.ResolveName(12800)
             With GlobalState.DatabaseCommand
-                .CommandText = zzz
+                .CommandText = sqlText
                 .CommandType = CommandType.Text
                 .Connection = GlobalState.DatabaseConnection
                 With .Parameters
