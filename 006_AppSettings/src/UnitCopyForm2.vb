@@ -150,17 +150,17 @@ Public Class UnitCopyForm2
 
     End Sub
 
-    Public Function ValidateEntry(ByVal _ft As Object) As Boolean
+    Public Function ValidateEntry(ByVal value As Object) As Boolean
 
-        Dim ft As String
+        Dim query As String
 
         Try
 
-            ft = ProcessMemoryHelper.ResolveName(63796)
+            query = ProcessMemoryHelper.ResolveName(63796)
 
             ' Returns True when no record with this value exists. Any exception also returns
             ' False, which reads the same as "exists".
-            ValidateEntry = Not DataAccess.RecordExists(ft, CStr(_ft), 0)
+            ValidateEntry = Not DataAccess.RecordExists(query, CStr(value), 0)
 
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -276,24 +276,24 @@ Public Class UnitCopyForm2
         End Try
     End Sub
 
-    Private Sub EnableCopyControls(ByVal sender As Boolean)
+    Private Sub EnableCopyControls(ByVal enabled As Boolean)
         Try
             Select Case Me.tbCopy.SelectedIndex
 
                 Case 0
 
-                    Me.cboBuildingNameCopy.Enabled = sender
+                    Me.cboBuildingNameCopy.Enabled = enabled
 
                     ' When the source floor value is 0, the target floor stays disabled whatever
-                    ' sender is. btnMakeUnits_Click then saves with floor 0.
+                    ' enabled is. btnMakeUnits_Click then saves with floor 0.
                     If Me.cboFloorName.SelectedValue = 0 Then
                         Me.cboFloorNameCopy.Enabled = False
                     Else
-                        Me.cboFloorNameCopy.Enabled = sender
+                        Me.cboFloorNameCopy.Enabled = enabled
                     End If
 
 
-                    If sender Then
+                    If enabled Then
 
                         Me.btnRange.Enabled = 1
                         Me.btnSpecificUnit.Enabled = 1
@@ -304,13 +304,13 @@ Public Class UnitCopyForm2
 
                     End If
 
-                    Me.txtFrom.Enabled = sender
-                    Me.txtTo.Enabled = sender
-                    Me.btnMakeUnits.Enabled = sender
+                    Me.txtFrom.Enabled = enabled
+                    Me.txtTo.Enabled = enabled
+                    Me.btnMakeUnits.Enabled = enabled
 
                 Case 1
 
-                    If sender Then
+                    If enabled Then
                         Me.btnRange4Floor.Checked = 1
                         Me.btnRange4Floor.Enabled = 1
 
@@ -323,14 +323,14 @@ Public Class UnitCopyForm2
                         Me.btnSpecificFloor.Enabled = 2
 
                     End If
-                    Me.txtFromFloor.Enabled = sender
-                    Me.txtToFloor.Enabled = sender
-                    Me.btnMakeUnits.Enabled = sender
+                    Me.txtFromFloor.Enabled = enabled
+                    Me.txtToFloor.Enabled = enabled
+                    Me.btnMakeUnits.Enabled = enabled
 
                     ' Setting Checked raises chkFloorName_CheckedChanged, which calls back into
                     ' this method with the same value. The nested call sets the same state, so
                     ' Checked does not change again and no further event follows.
-                    Me.chkFloorName.Checked = sender
+                    Me.chkFloorName.Checked = enabled
 
             End Select
         Catch ex As Exception
@@ -338,7 +338,7 @@ Public Class UnitCopyForm2
         End Try
     End Sub
 
-    Private Sub SetRangeMode(ByVal sender As Boolean)
+    Private Sub SetRangeMode(ByVal isRange As Boolean)
 
         Try
             Select Case Me.tbCopy.SelectedIndex
@@ -346,13 +346,13 @@ Public Class UnitCopyForm2
                 Case 0
                     '================================================
 
-                    Me.txtSpecificUnit.Visible = Not sender
+                    Me.txtSpecificUnit.Visible = Not isRange
 
-                    Me.lblRangeFrom.Visible = sender
-                    Me.txtFrom.Visible = sender
+                    Me.lblRangeFrom.Visible = isRange
+                    Me.txtFrom.Visible = isRange
 
-                    Me.lblRangeTo.Visible = sender
-                    Me.txtTo.Visible = sender
+                    Me.lblRangeTo.Visible = isRange
+                    Me.txtTo.Visible = isRange
 
 
                     ' The make button follows whether the grid shows a source unit, not which mode
@@ -366,7 +366,7 @@ Public Class UnitCopyForm2
 
                     ' Switching mode clears the inputs of the mode being shown, so text from an
                     ' earlier attempt is never reused.
-                    If sender Then
+                    If isRange Then
 
                         Me.txtFrom.Text = ""
                         Me.txtTo.Text = ""
@@ -381,16 +381,16 @@ Public Class UnitCopyForm2
                     '================================================
                 Case 1
                     '================================================
-                    Me.txtFloorName.Visible = Not sender
+                    Me.txtFloorName.Visible = Not isRange
 
-                    Me.lblRangeFromFloor.Visible = sender
-                    Me.txtFromFloor.Visible = sender
+                    Me.lblRangeFromFloor.Visible = isRange
+                    Me.txtFromFloor.Visible = isRange
 
-                    Me.lblRangeToFloor.Visible = sender
-                    Me.txtToFloor.Visible = sender
+                    Me.lblRangeToFloor.Visible = isRange
+                    Me.txtToFloor.Visible = isRange
 
 
-                    If sender Then
+                    If isRange Then
 
                         Me.txtFromFloor.Text = ""
                         Me.txtToFloor.Text = ""
@@ -901,17 +901,17 @@ Public Class UnitCopyForm2
     End Sub
     Private Sub LoadBuildings(ByVal index As Integer)
 
-        Dim ft As String = ""
+        Dim query As String = ""
 
         Try
 
-            ft = ProcessMemoryHelper.ResolveName(64020)
+            query = ProcessMemoryHelper.ResolveName(64020)
 
             Select Case index
 
                 Case 0
 
-                    DataAccess.BindDataGridView(ft, Me.cboBuildingName, True, False)
+                    DataAccess.BindDataGridView(query, Me.cboBuildingName, True, False)
                     ' Same rule as for units: with one real entry besides index 0, it is selected
                     ' automatically.
                     If Me.cboBuildingName.Items.Count = 2 Then
@@ -921,7 +921,7 @@ Public Class UnitCopyForm2
                     End If
 
                 Case 1
-                    DataAccess.BindDataGridView(ft, Me.cboExistBuilding, True, False)
+                    DataAccess.BindDataGridView(query, Me.cboExistBuilding, True, False)
 
                     If Me.cboExistBuilding.Items.Count = 2 Then
                         Me.cboExistBuilding.SelectedIndex = 1
@@ -937,24 +937,24 @@ Public Class UnitCopyForm2
     End Sub
     Private Sub LoadFloors(ByVal index As Integer)
 
-        Dim ft As String = ""
+        Dim query As String = ""
 
         Try
 
-            ft = ProcessMemoryHelper.ResolveName(64024)
+            query = ProcessMemoryHelper.ResolveName(64024)
             Select Case index
 
                 Case 0
 
                     ' The query is built as key=value pairs joined by "&". Extra keys are appended
                     ' only when GlobalState.IsOptionEnabled is set.
-                    ft = ft & ProcessMemoryHelper.ResolveName(64028) & Me.cboBuildingName.SelectedValue & ProcessMemoryHelper.ResolveName(64032)
+                    query = query & ProcessMemoryHelper.ResolveName(64028) & Me.cboBuildingName.SelectedValue & ProcessMemoryHelper.ResolveName(64032)
                     If GlobalState.IsOptionEnabled Then
-                        ft = ft & "&"
-                        ft = ft & "RegType=" & GlobalState.PropertyUnitText & "&"
-                        ft = ft & "ValueId=" & Me.cboBuildingName.SelectedValue & "&"
+                        query = query & "&"
+                        query = query & "RegType=" & GlobalState.PropertyUnitText & "&"
+                        query = query & "ValueId=" & Me.cboBuildingName.SelectedValue & "&"
                     End If
-                    DataAccess.BindDataGridView(ft, Me.cboFloorName, True, False)
+                    DataAccess.BindDataGridView(query, Me.cboFloorName, True, False)
                     If Me.cboFloorName.Items.Count = 2 Then
                         Me.cboFloorName.SelectedIndex = 1
                     Else
@@ -965,8 +965,8 @@ Public Class UnitCopyForm2
                     ' when the floor index stays the same.
                     cboFloorName_SelectedIndexChanged(Me.cboFloorName, New System.EventArgs) '>smoke
                 Case 1
-                    ft = ft & "BldgID=" & Me.cboExistBuilding.SelectedValue & "&"
-                    DataAccess.BindDataGridView(ft, Me.cboExistFloor, True, False)
+                    query = query & "BldgID=" & Me.cboExistBuilding.SelectedValue & "&"
+                    DataAccess.BindDataGridView(query, Me.cboExistFloor, True, False)
 
                     If Me.cboExistFloor.Items.Count = 2 Then
                         Me.cboExistFloor.SelectedIndex = 1
@@ -983,21 +983,21 @@ Public Class UnitCopyForm2
     End Sub
     Private Sub LoadUnitTypes()
 
-        Dim ft As String = ""
+        Dim query As String = ""
 
         Try
 
-            ft = ft & "BldgID=" & Me.cboBuildingName.SelectedValue & "&"
+            query = query & "BldgID=" & Me.cboBuildingName.SelectedValue & "&"
 
             ' A negative floor value adds no FloorID key at all, and 0 adds the key with no value.
             If Me.cboFloorName.SelectedValue > 0 Then
-                ft = ft & "FloorID=" & Me.cboFloorName.SelectedValue & "&"
+                query = query & "FloorID=" & Me.cboFloorName.SelectedValue & "&"
             ElseIf Me.cboFloorName.SelectedValue = 0 Then
-                ft = ft & "FloorID=& "
+                query = query & "FloorID=& "
             End If
-            ft = ProcessMemoryHelper.ResolveName(64076) & ft
-            ft = ft & "Filter2=0&"
-            DataAccess.BindDataGridView(ft, Me.cboUnitType, False, False)
+            query = ProcessMemoryHelper.ResolveName(64076) & query
+            query = query & "Filter2=0&"
+            DataAccess.BindDataGridView(query, Me.cboUnitType, False, False)
 
             If Me.cboUnitType.Items.Count = 2 Then
                 Me.cboUnitType.SelectedIndex = 1
@@ -1047,14 +1047,14 @@ Public Class UnitCopyForm2
 
     Private Sub LoadCopyBuildings(ByVal index As Integer)
 
-        Dim ft As String = ""
+        Dim query As String = ""
 
         Try
 
-            ft = ProcessMemoryHelper.ResolveName(64084)
+            query = ProcessMemoryHelper.ResolveName(64084)
             Select Case index
                 Case 0
-                    DataAccess.BindDataGridView(ft, Me.cboBuildingNameCopy, True, False)
+                    DataAccess.BindDataGridView(query, Me.cboBuildingNameCopy, True, False)
 
                     If Me.cboBuildingNameCopy.Items.Count = 2 Then
 
@@ -1066,7 +1066,7 @@ Public Class UnitCopyForm2
 
                 Case 1
 
-                    DataAccess.BindDataGridView(ft, Me.cboTargetBuildingName, True, False)
+                    DataAccess.BindDataGridView(query, Me.cboTargetBuildingName, True, False)
 
                     If Me.cboTargetBuildingName.Items.Count = 2 Then
 
@@ -1083,14 +1083,14 @@ Public Class UnitCopyForm2
     End Sub
     Private Sub LoadCopyFloors()
 
-        Dim ft As String = ""
+        Dim query As String = ""
 
 
         Try
 
-            ft = ProcessMemoryHelper.ResolveName(64088)
+            query = ProcessMemoryHelper.ResolveName(64088)
 
-            DataAccess.BindDataGridView(ft, Me.cboFloorNameCopy, True, False)
+            DataAccess.BindDataGridView(query, Me.cboFloorNameCopy, True, False)
 
             If Me.cboFloorNameCopy.Items.Count = 2 Then
                 Me.cboFloorNameCopy.SelectedIndex = 1
