@@ -10,7 +10,7 @@ Public Class ReasonForm
 #Region "   - Fields / Handles / Properties / Subroutines / Functions   "
    ' Declarations.
    Private dgID As Integer      ' Keep record of the seleted Row in the datagrid.
-   Private ft As Account
+   Private _account As Account
    Private _timestamp() As Byte = {0, 0, 0, 0, 0, 0, 0, 0}
 
    ''' <summary>
@@ -26,7 +26,7 @@ Public Class ReasonForm
       ' requested data to the input form.
 
       Try
-         With ft
+         With _account
             If .Load() Then
                txtReason.Text = .GetAccountName()
                SetControlTags()
@@ -45,10 +45,10 @@ Public Class ReasonForm
       ' This Function saves the active input form data.
 
       Try
-         ' Nothing is copied into ft until the text passes validation.
+         ' Nothing is copied into _account until the text passes validation.
          If Not ValidateFormData() Then Return False ' Validate current form data.
 
-         With ft
+         With _account
             .SetAccountId(dgID)
             .SetAccountName(Trim(txtReason.Text))
             ' CByte throws an OverflowException outside 0 to 255; the Catch below then logs it and
@@ -81,8 +81,8 @@ Public Class ReasonForm
          End If
 
          ' Check that there are no duplicate entries.
-         With ft
-            ' CheckAvailability tests the name held in ft, so the trimmed name must be set before
+         With _account
+            ' CheckAvailability tests the name held in _account, so the trimmed name must be set before
             ' the check.
             .SetAccountName(Trim(txtReason.Text))
             If Not .CheckAvailability() Then
@@ -191,9 +191,9 @@ Public Class ReasonForm
       Try
          Icon = AppAccessors.Forms.GetMainWindow().Icon
          Me.AllowFormChrome = GlobalState.IsInitialized
-         ' ft is created only here, so ShowForItem must set dgID before ShowDialog triggers Load.
-         ft = New Account
-         ft.SetAccountId(dgID)
+         ' _account is created only here, so ShowForItem must set dgID before ShowDialog triggers Load.
+         _account = New Account
+         _account.SetAccountId(dgID)
          AddHandlers()
 
          If dgID = 0 Then ' Add new mode
@@ -225,9 +225,9 @@ Public Class ReasonForm
             ' raises no save prompt.
             ClearFormData()
             txtReason.Focus()
-            ' SaveData sets the id from dgID again before each save, so this reset only affects ft
+            ' SaveData sets the id from dgID again before each save, so this reset only affects _account
             ' until the next save.
-            ft.SetAccountId(0)
+            _account.SetAccountId(0)
          End If
       Catch ex As Exception
          GlobalState.LogError(ex.Source, ex.Message, "")
