@@ -9,20 +9,20 @@ Imports App.Localization
 ''' </summary>
 Public Class CurrencyEntryForm
 
-    Private _Length As Integer
-    Private mLen As Invoice
+    Private _recordId As Integer
+    Private _record As Invoice
 
     ''' <summary>
-    ''' _Length must be set before ShowDialog because Load reads it to choose between add and edit.
+    ''' _recordId must be set before ShowDialog because Load reads it to choose between add and edit.
     ''' </summary>
-    Public Sub OpenForIndex(ByVal aLength As Integer)
-        _Length = aLength
+    Public Sub OpenForIndex(ByVal recordId As Integer)
+        _recordId = recordId
         Me.ShowDialog()
     End Sub
 
     Private Function fetchCurrency() As Boolean
         Try
-            With mLen
+            With _record
                 If .Load() Then
                     ' Marking the loaded value as saved right away keeps an unchanged edit from
                     ' triggering the close prompt.
@@ -43,8 +43,8 @@ Public Class CurrencyEntryForm
         Try
             If Not validateCurrency() Then Return False
 
-            With mLen
-                .Id = _Length
+            With _record
+                .Id = _recordId
                 ' Val reads only a leading number with '.' as the decimal point, e.g. Val("12.5x")
                 ' = 12.5 and Val("1,5") = 1.
                 .Total = Val(txtCurrency.Text)
@@ -65,7 +65,7 @@ Public Class CurrencyEntryForm
                 txtCurrency.Focus()
                 Return False
             End If
-            With mLen
+            With _record
                 .Total = Val(txtCurrency.Text)
                 ' The entry passes only when Exists reports True; otherwise the message shows the
                 ' amount formatted as on load.
@@ -110,7 +110,7 @@ Public Class CurrencyEntryForm
 
     Private Sub frmAnyCurrencyEditor_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) _
         Handles Me.FormClosed
-        mLen = Nothing
+        _record = Nothing
     End Sub
 
     Private Sub frmAnyCurrencyEditor_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) _
@@ -152,10 +152,10 @@ Public Class CurrencyEntryForm
                 hdrTitle.StateCommon.Content.Padding = New Padding(-1, -2, -1, -2)
             End If
 
-            mLen = New Invoice
-            mLen.Id = _Length
+            _record = New Invoice
+            _record.Id = _recordId
             attachEvents()
-            If _Length = 0 Then
+            If _recordId = 0 Then
                 hdrTitle.Text = ResourceHelper.GetLocalizedString(650, ProcessMemoryHelper.ResolveName(27912))
             Else
                 hdrTitle.Text = ResourceHelper.GetLocalizedString(651, ProcessMemoryHelper.ResolveName(27916))
@@ -180,7 +180,7 @@ Public Class CurrencyEntryForm
                 ' change.
                 clearGridState()
                 txtCurrency.Focus()
-                mLen.Id = 0
+                _record.Id = 0
             End If
         Catch ex As Exception
             GlobalState.LogError(Name & ProcessMemoryHelper.ResolveName(27924), ex.Message, "")
