@@ -14,7 +14,7 @@ Partial Public Class ConfigWizardForm
             _gridReady = False
 
             '--- Add an icon to the form
-            Me.Icon = CType(MainFormHolder.GetMainForm(), Form).Icon
+            Me.Icon = MainFormHolder.GetMainForm().Icon
 
             '--- Set the form caption style
             Me.AllowFormChrome = GlobalState.IsInitialized

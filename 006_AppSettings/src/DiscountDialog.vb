@@ -141,7 +141,7 @@ Public Class DiscountDialog
     End Sub
 
     Private Sub DiscountDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = CType(AppAccessors.Forms.GetMainWindow(), Form).Icon
+        Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
         Me.AllowFormChrome = GlobalState.IsInitialized
         RegisterComponents()
         ' The list must be filled before InitializeParameters selects index 1 in it; otherwise

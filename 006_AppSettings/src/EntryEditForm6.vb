@@ -248,7 +248,7 @@ Public Class EntryEditForm6
         Try
 
             ' Get main form icon
-            Me.Icon = CType(Global.App.Core.AppAccessors.Forms.MainForm, System.Windows.Forms.Form).Icon
+            Me.Icon = Global.App.Core.AppAccessors.Forms.MainForm.Icon
 
             ' Format form
             Me.AllowFormChrome = GlobalState.IsInitialized

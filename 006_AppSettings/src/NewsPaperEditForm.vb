@@ -181,7 +181,7 @@ Public Class NewsPaperEditForm
 
     Private Sub formLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(AppAccessors.Forms.GetMainWindow(), Form).Icon
+            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
             AllowFormChrome = GlobalState.IsInitialized
             ' Variable Initialization
             oNewsPaper = New ItemRecord

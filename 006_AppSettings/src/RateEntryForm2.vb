@@ -118,7 +118,7 @@ Public Class RateEntryForm2
 
     Private Sub RateEntryForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(AppAccessors.Forms.POSDayForm(), Form).Icon
+            Me.Icon = AppAccessors.Forms.POSDayForm().Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             mblnFinish = False
             mclsList = New TaxCalculator
@@ -152,7 +152,7 @@ Public Class RateEntryForm2
     End Sub
 
     Private Sub lnkDetailTax_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDetailTax.LinkClicked
-        CType(AppAccessors.Forms.ReportSettings(), Form).ShowDialog()
+        AppAccessors.Forms.ReportSettings().ShowDialog()
         ' This runs only after the modal dialog closes.
         AppAccessors.Forms.SetReportsFrom(Nothing)
 

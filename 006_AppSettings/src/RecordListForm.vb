@@ -80,7 +80,7 @@ Public Class RecordListForm
         Try
 
             'Set the form's iocn to be the same as the main form
-            Me.Icon = CType(AppAccessors.MainFormProvider.GetMainWindow(), Form).Icon
+            Me.Icon = AppAccessors.MainFormProvider.GetMainWindow().Icon
             'Get the form chrome
             Me.AllowFormChrome = GlobalState.IsInitialized
 

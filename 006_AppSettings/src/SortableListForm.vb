@@ -38,7 +38,7 @@ Public Class SortableListForm
 
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.FloorPlanForm, Form).Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' Above 96 DPI, negative padding tightens the header and its buttons.

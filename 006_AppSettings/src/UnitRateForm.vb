@@ -501,7 +501,7 @@ Public Class UnitRateForm
             ' cascade during load.
             isLoaded = False
 
-            Me.Icon = CType(App.Core.AppAccessors.Forms.rr(), Form).Icon
+            Me.Icon = App.Core.AppAccessors.Forms.rr().Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' The record object must exist before any Save or IsDataOK call.
