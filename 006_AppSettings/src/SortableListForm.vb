@@ -218,7 +218,6 @@ Public Class SortableListForm
         Dim drTemp As DataGridViewRow
         Dim SelectedTick As Integer
         Dim Count As Integer
-        Dim j As Integer
         Try
             If dgList.SelectedRows.Item(0).Index = dgList.RowCount - 1 Then
                 Exit Sub

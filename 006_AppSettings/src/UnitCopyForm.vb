@@ -182,7 +182,6 @@ Public Class UnitCopyForm
     Private Sub SetTextBoxEntryFilter(ByVal TextBox As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         'verify the control is a textbox
         If TypeOf TextBox Is KryptonTextBox Then
-            Dim txtObje As KryptonTextBox = DirectCast(TextBox, KryptonTextBox)
             ' When the helper returns True the key press is suppressed. The text boxes above are
             ' the only sources wired to this handler.
             e.Handled = UiHelpers.IsValidKeyForObject(e.KeyChar, TextBox, False, False, False)
