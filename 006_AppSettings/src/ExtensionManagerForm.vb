@@ -53,7 +53,7 @@ Public Class ExtensionManagerForm
             LoadExtensions(False)
 
             'Display record details in fields
-            dgList_CellClick(sender, New System.Windows.Forms.DataGridViewCellEventArgs(1, 0))
+            dgList_CellClick(sender, New System.Windows.Forms.DataGridViewCellEventArgs(CI_ID, 0))
             subLoadDGRecord()
 
             'Set other controls properties
@@ -114,8 +114,8 @@ Public Class ExtensionManagerForm
 
                 Case CI_EXT
                     txtExtensionSystemChange = True ' Marks the following text change as made by the system
-                    txtExtension.Tag = dgList.Item(2, dgList.CurrentRow.Index).Value
-                    txtExtension.Text = dgList.Item(2, dgList.CurrentRow.Index).Value
+                    txtExtension.Tag = dgList.Item(CI_EXT, dgList.CurrentRow.Index).Value
+                    txtExtension.Text = dgList.Item(CI_EXT, dgList.CurrentRow.Index).Value
                     txtExtensionSystemChange = False
                     Exit Select
 
@@ -203,7 +203,7 @@ Public Class ExtensionManagerForm
         Try
 
             For intRowIndex As Integer = 0 To dgList.RowCount - 1 Step 1
-                strExtension_Databases = Trim(dgList.Item(2, intRowIndex).Value)
+                strExtension_Databases = Trim(dgList.Item(CI_EXT, intRowIndex).Value)
                 If UCase(strExtension) = UCase(strExtension_Databases) Then
                     Return True 'Exist
                 End If
@@ -339,8 +339,8 @@ Public Class ExtensionManagerForm
     Private Sub subLoadDGRecord()
         If dgList.RowCount > 0 Then
             txtExtensionSystemChange = True
-            txtExtension.Tag = dgList.Item(2, dgList.SelectedRows(0).Index).Value
-            txtExtension.Text = dgList.Item(2, dgList.SelectedRows(0).Index).Value
+            txtExtension.Tag = dgList.Item(CI_EXT, dgList.SelectedRows(0).Index).Value
+            txtExtension.Text = dgList.Item(CI_EXT, dgList.SelectedRows(0).Index).Value
             txtExtensionSystemChange = False
         Else
             ' Tag is cleared before Text, so TextChanged sees equal values and leaves Update

@@ -15,10 +15,6 @@ Public Class ItemSelectionForm
     Private Const COL_KEY As Integer = 0 ' Key.
     Private Const COL_LIST_TYPE As Integer = 1
     Private Const COL_DESCRIPTION As Integer = 2
-    ''' <summary>
-    ''' Save and validation read list type, Selected and Forced by the literal indexes 1, 3 and 4,
-    ''' so moving a column means changing those too.
-    ''' </summary>
     Private Const COL_SELECTED As Integer = 3
     Private Const COL_FORCED As Integer = 4
 
@@ -191,11 +187,11 @@ Public Class ItemSelectionForm
 
                 ' Val turns blank or non-numeric keys into 0, so those rows are never written;
                 ' StoreOriginalValues and HasChanges use the same filter.
-                If Val(dgList.Rows(i).Cells(0).Value) > 0 Then
+                If Val(dgList.Rows(i).Cells(COL_KEY).Value) > 0 Then
 
-                    selected = dgList.Rows(i).Cells(3).Value
+                    selected = dgList.Rows(i).Cells(COL_SELECTED).Value
 
-                    forced = dgList.Rows(i).Cells(4).Value
+                    forced = dgList.Rows(i).Cells(COL_FORCED).Value
 
                     ' A forced row is always saved as selected, even with its Selected cell
                     ' unticked.
@@ -215,7 +211,7 @@ Public Class ItemSelectionForm
 
                     parameters.Add(ProcessMemoryHelper.ResolveName(42080), forced)
 
-                    parameters.Add(ProcessMemoryHelper.ResolveName(42084), dgList.Rows(i).Cells(0).Value)
+                    parameters.Add(ProcessMemoryHelper.ResolveName(42084), dgList.Rows(i).Cells(COL_KEY).Value)
 
                     DataAccess.ExecuteNonQueryWithParams(sql, parameters)
 
@@ -256,13 +252,13 @@ Public Class ItemSelectionForm
 
             For i = 0 To (dgList.Rows.Count - 1)
 
-                Select Case dgList.Rows(i).Cells(1).Value
+                Select Case dgList.Rows(i).Cells(COL_LIST_TYPE).Value
 
                     Case 2
 
                         If Not hasType2 Then
 
-                            If dgList.Rows(i).Cells(3).Value = True Then
+                            If dgList.Rows(i).Cells(COL_SELECTED).Value = True Then
 
                                 hasType2 = True
 
@@ -274,7 +270,7 @@ Public Class ItemSelectionForm
 
                         If Not hasType3 Then
 
-                            If dgList.Rows(i).Cells(3).Value = True Then
+                            If dgList.Rows(i).Cells(COL_SELECTED).Value = True Then
 
                                 hasType3 = True
 
@@ -286,7 +282,7 @@ Public Class ItemSelectionForm
 
                         If Not hasType4 Then
 
-                            If dgList.Rows(i).Cells(3).Value = True Then
+                            If dgList.Rows(i).Cells(COL_SELECTED).Value = True Then
 
                                 hasType4 = True
 
@@ -298,7 +294,7 @@ Public Class ItemSelectionForm
 
                         If Not hasType5 Then
 
-                            If dgList.Rows(i).Cells(3).Value = True Then
+                            If dgList.Rows(i).Cells(COL_SELECTED).Value = True Then
 
                                 hasType5 = True
 
@@ -310,7 +306,7 @@ Public Class ItemSelectionForm
 
                         If Not hasType6 Then
 
-                            If dgList.Rows(i).Cells(3).Value = True Then
+                            If dgList.Rows(i).Cells(COL_SELECTED).Value = True Then
 
                                 hasType6 = True
 

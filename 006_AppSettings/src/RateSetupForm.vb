@@ -17,8 +17,7 @@ Public Class RateSetupForm
     Private isLoaded As Boolean
     Private seasonDays As Dictionary(Of Integer, String)
     ''' <summary>
-    ''' Grid column order. LoadList and UpdateRates use the same positions as literals, so both must
-    ''' change with these.
+    ''' Grid column order.
     ''' </summary>
     Private Const ColCheck As Integer = 0
     Private Const ColId As Integer = 1
@@ -61,11 +60,11 @@ Public Class RateSetupForm
             ElseIf Me.btnAll.Checked Then
                 rateFilter.DisplayGridInfo(2, Me.dgList, CType(Me.cboUnit.SelectedValue, Int32), CType(Me.cboRateType.SelectedValue, Int32), CType(Me.cboBusinessSource.SelectedValue, Int32))
             End If
-            Me.dgList.Columns.Item(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            Me.dgList.Columns.Item(3).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-            Me.dgList.Columns.Item(2).Width = 200
-            Me.dgList.Columns.Item(3).Width = 75
-            Me.dgList.Columns.Item(4).Width = UiHelpers.GetRemainingWidth(Me.dgList, 4, 8, False)
+            Me.dgList.Columns.Item(ColAmount).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+            Me.dgList.Columns.Item(ColAmount).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
+            Me.dgList.Columns.Item(ColName).Width = 200
+            Me.dgList.Columns.Item(ColAmount).Width = 75
+            Me.dgList.Columns.Item(ColDescription).Width = UiHelpers.GetRemainingWidth(Me.dgList, ColDescription, 8, False)
             '////////////////////////////
             Me.chkAll.Checked = False
             ' The division gives a Double that is rounded into Top. For example, with the grid at
@@ -162,7 +161,7 @@ Public Class RateSetupForm
         Try
             Dim t As String = ""
             ' Joins the id column (1) of the rows ticked in the check column (0).
-            t = UiHelpers.JoinCheckedValues(Me.dgList, 1, 0, True)
+            t = UiHelpers.JoinCheckedValues(Me.dgList, ColId, ColCheck, True)
             With Me.rateFilter
                 .ConditionText = t
                 ' Val returns 0 for empty or non-numeric text, so an empty box sends an amount of
@@ -235,7 +234,7 @@ Public Class RateSetupForm
             ' This guard only applies while suppressCheck is True. Setting chkAll.Checked in
             ' LoadList also runs SetColumnValues on the current rows.
             If Me.suppressCheck Then Exit Sub
-            UiHelpers.SetColumnValues(Me.dgList, Me.chkAll.CheckState, 0)
+            UiHelpers.SetColumnValues(Me.dgList, Me.chkAll.CheckState, ColCheck)
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try

@@ -80,7 +80,7 @@ Public Class TaxDetailForm
                 ' TaxRow = -1 checks every row, as Add does. Otherwise the row being updated is
                 ' skipped, so keeping its own name is not a duplicate. Names are compared after
                 ' trimming.
-                If Trim(TaxName) = Trim(dgList.Rows(i).Cells(1).Value) And (i <> TaxRow Or TaxRow = -1) Then
+                If Trim(TaxName) = Trim(dgList.Rows(i).Cells(COL_TAX_NAME).Value) And (i <> TaxRow Or TaxRow = -1) Then
                     zaldetiaMsgBox.Show(Replace("", "<PH1>", TaxName), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return True
                 End If
@@ -117,7 +117,7 @@ Public Class TaxDetailForm
                     ' 50 entered, the total is 40 + 50 = 90 and passes. Adding the same 50 gives
                     ' 40 + 30 + 50 = 120, which is rejected.
                     If IsUpdateMode = False Or intCurrentSelectedRow <> i Then
-                        intSum += dgList.Item(2, i).Value
+                        intSum += dgList.Item(COL_TAX_RATE, i).Value
                     End If
                 Next
 
@@ -337,7 +337,7 @@ Public Class TaxDetailForm
             If dgList.RowCount = 0 Then Exit Sub
             iCurrentRow = dgList.SelectedRows(0).Index
             ' Column 3 holds the row's ID. Val turns a blank cell into 0.
-            lDeleteDetailedTaxID = Microsoft.VisualBasic.Val(dgList.Item(3, iCurrentRow).Value)
+            lDeleteDetailedTaxID = Microsoft.VisualBasic.Val(dgList.Item(COL_TAX_ID, iCurrentRow).Value)
             ' Answering No leaves the grid and the flag untouched.
             If zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(524, ""), GlobalState.MessageTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.No Then Exit Sub
             ' The grid and names reload only when LogTaxEvent returns True. The summary and input
@@ -372,7 +372,7 @@ Public Class TaxDetailForm
             iCurrentRow = dgList.SelectedRows(0).Index
             ' The selected row's ID is held in lDeleteDetailedTaxID and passed to InsertTaxRecord
             ' as the record being replaced.
-            lDeleteDetailedTaxID = Microsoft.VisualBasic.Val(dgList.Item(3, iCurrentRow).Value)
+            lDeleteDetailedTaxID = Microsoft.VisualBasic.Val(dgList.Item(COL_TAX_ID, iCurrentRow).Value)
             cName = cboDetailTaxName.Text.Trim
             ' The selected row is excluded, so an unchanged name passes.
             If DetailedTaxNameExists(cName, iCurrentRow) Then Exit Sub
@@ -406,13 +406,13 @@ Public Class TaxDetailForm
             ' A row loads into the inputs and enables Update and Delete only when its column 0 tag
             ' equals lTaxMode and its column 5 tag equals mTaxFieldMode. Any other row disables
             ' both buttons.
-            If lTaxMode = dgList.Item(0, iCurrentRow).Tag And mTaxFieldMode = dgList.Item(5, iCurrentRow).Tag Then
+            If lTaxMode = dgList.Item(COL_TAX_MODE, iCurrentRow).Tag And mTaxFieldMode = dgList.Item(COL_FIELD_MODE, iCurrentRow).Tag Then
                 strSQL = ""
-                dicParams.Add("", dgList.Item(1, iCurrentRow).Value.ToString.Trim)
+                dicParams.Add("", dgList.Item(COL_TAX_NAME, iCurrentRow).Value.ToString.Trim)
                 cboDetailTaxName.SelectedValue = CInt(DataAccess.ExecuteScalarWithParams(strSQL, dicParams))
-                txtDetailedTaxRate.Text = dgList.Item(2, iCurrentRow).Value.ToString.Trim
-                btnSpecTaxRate.Text = dgList.Item(4, iCurrentRow).Value.ToString.Trim
-                txtExemptAfterDays.Text = dgList.Item(6, iCurrentRow).Value.ToString.Trim
+                txtDetailedTaxRate.Text = dgList.Item(COL_TAX_RATE, iCurrentRow).Value.ToString.Trim
+                btnSpecTaxRate.Text = dgList.Item(COL_RATE_UNIT, iCurrentRow).Value.ToString.Trim
+                txtExemptAfterDays.Text = dgList.Item(COL_EXEMPT_DAYS, iCurrentRow).Value.ToString.Trim
                 btnDelete.Enabled = True
                 btnUpdate.Enabled = True
             Else

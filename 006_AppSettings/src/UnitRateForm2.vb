@@ -22,9 +22,7 @@ Public Class UnitRateForm2
     Private mcolRateType As Dictionary(Of Integer, String)
 #Region "Const - SortList"
     ''' <summary>
-    ''' These indexes must match the column order ConfigureGridView builds. s_ShowGridData and
-    ''' ValidateGridRates also use the literals 0 and 4 to 9 for the same columns, so a change here
-    ''' must be made there too.
+    ''' These indexes must match the column order ConfigureGridView builds.
     ''' </summary>
     Private Const SL_CheckBox As Integer = 0
     Private Const SL_RateName As Integer = 1
@@ -75,30 +73,30 @@ Public Class UnitRateForm2
                 ' When BusinessType is 2 the per-person columns 5 to 9 are hidden and only the
                 ' base price shows.
                 If GlobalState.BusinessType = 2 Then
-                    .Columns(5).Visible = False
-                    .Columns(6).Visible = False
-                    .Columns(7).Visible = False
-                    .Columns(8).Visible = False
-                    .Columns(9).Visible = False
+                    .Columns(SL_AdultPrice).Visible = False
+                    .Columns(SL_ChildPrice).Visible = False
+                    .Columns(SL_TeenPrice).Visible = False
+                    .Columns(SL_BabyPrice).Visible = False
+                    .Columns(SL_PetPrice).Visible = False
                 End If
                 .Columns(SL_RoomForSale).HeaderText = Replace(.Columns(SL_RoomForSale).HeaderText, "{41}", GlobalState.PropertyUnitText)
-                With .Columns(5)
+                With .Columns(SL_AdultPrice)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
-                With .Columns(6)
+                With .Columns(SL_ChildPrice)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
-                With .Columns(7)
+                With .Columns(SL_TeenPrice)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
-                With .Columns(8)
+                With .Columns(SL_BabyPrice)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
-                With .Columns(9)
+                With .Columns(SL_PetPrice)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
@@ -598,61 +596,61 @@ Public Class UnitRateForm2
                 For i As Integer = 0 To .RowCount - 1
                     ' Cells 4 to 9 hold the base, adult, child, teen, infant and pet prices
                     ' (SL_BasePrice to SL_PetPrice).
-                    If .Rows(i).Cells(0).Value = True Then
+                    If .Rows(i).Cells(SL_CheckBox).Value = True Then
                         If chkRate.CheckState = CheckState.Checked Then
                             Select Case cboBaseRate_Perce.SelectedIndex
                                 Case 1
                                     ' Mode 1 takes the entered amount off the current price. A
                                     ' base of 120 with 150 entered gives -30, so the whole update
                                     ' is refused, not just this row.
-                                    If Val(.Rows(i).Cells(4).Value) - Val(txtBaseRate.Text) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_BasePrice).Value) - Val(txtBaseRate.Text) < 0 Then Return False
                                 Case 3
                                     ' Mode 3 takes a percentage off. A base of 200 with 150
                                     ' entered gives 200 - 300 = -100 and is refused; any entry of
                                     ' 100 or less keeps the price at zero or above.
-                                    If Val(.Rows(i).Cells(4).Value) - (Val(.Rows(i).Cells(4).Value) * Val(txtBaseRate.Text) / 100) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_BasePrice).Value) - (Val(.Rows(i).Cells(SL_BasePrice).Value) * Val(txtBaseRate.Text) / 100) < 0 Then Return False
                             End Select
                         End If
                         If chkAdultRate.CheckState = CheckState.Checked Then
                             Select Case cboAdultRate.SelectedIndex
                                 Case 1
-                                    If Val(.Rows(i).Cells(5).Value) - Val(txtAdultRate.Text) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_AdultPrice).Value) - Val(txtAdultRate.Text) < 0 Then Return False
                                 Case 3
-                                    If Val(.Rows(i).Cells(5).Value) - (Val(.Rows(i).Cells(5).Value) * Val(txtAdultRate.Text) / 100) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_AdultPrice).Value) - (Val(.Rows(i).Cells(SL_AdultPrice).Value) * Val(txtAdultRate.Text) / 100) < 0 Then Return False
                             End Select
                         End If
                         If chkTeenRate.CheckState = CheckState.Checked Then
                             If chkTeenRate.CheckState = CheckState.Checked Then
                                 Select Case cboTeenRate.SelectedIndex
                                     Case 1
-                                        If Val(.Rows(i).Cells(7).Value) - Val(txtTeenRate.Text) < 0 Then Return False
+                                        If Val(.Rows(i).Cells(SL_TeenPrice).Value) - Val(txtTeenRate.Text) < 0 Then Return False
                                     Case 3
-                                        If Val(.Rows(i).Cells(7).Value) - (Val(.Rows(i).Cells(7).Value) * Val(txtTeenRate.Text) / 100) < 0 Then Return False
+                                        If Val(.Rows(i).Cells(SL_TeenPrice).Value) - (Val(.Rows(i).Cells(SL_TeenPrice).Value) * Val(txtTeenRate.Text) / 100) < 0 Then Return False
                                 End Select
                             End If
                         End If
                         If chkChildRate.CheckState = CheckState.Checked Then
                             Select Case cboChildRate.SelectedIndex
                                 Case 1
-                                    If Val(.Rows(i).Cells(6).Value) - Val(txtChildRate.Text) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_ChildPrice).Value) - Val(txtChildRate.Text) < 0 Then Return False
                                 Case 3
-                                    If Val(.Rows(i).Cells(6).Value) - (Val(.Rows(i).Cells(6).Value) * Val(txtChildRate.Text) / 100) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_ChildPrice).Value) - (Val(.Rows(i).Cells(SL_ChildPrice).Value) * Val(txtChildRate.Text) / 100) < 0 Then Return False
                             End Select
                         End If
                         If chkInfantRate.CheckState = CheckState.Checked Then
                             Select Case cboInfantRate.SelectedIndex
                                 Case 1
-                                    If Val(.Rows(i).Cells(8).Value) - Val(txtInfantRate.Text) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_BabyPrice).Value) - Val(txtInfantRate.Text) < 0 Then Return False
                                 Case 3
-                                    If Val(.Rows(i).Cells(8).Value) - (Val(.Rows(i).Cells(8).Value) * Val(txtInfantRate.Text) / 100) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_BabyPrice).Value) - (Val(.Rows(i).Cells(SL_BabyPrice).Value) * Val(txtInfantRate.Text) / 100) < 0 Then Return False
                             End Select
                         End If
                         If chkPetRate.CheckState = CheckState.Checked Then
                             Select Case cboPetRate.SelectedIndex
                                 Case 1
-                                    If Val(.Rows(i).Cells(9).Value) - Val(txtPetRate.Text) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_PetPrice).Value) - Val(txtPetRate.Text) < 0 Then Return False
                                 Case 3
-                                    If Val(.Rows(i).Cells(9).Value) - (Val(.Rows(i).Cells(9).Value) * Val(txtPetRate.Text) / 100) < 0 Then Return False
+                                    If Val(.Rows(i).Cells(SL_PetPrice).Value) - (Val(.Rows(i).Cells(SL_PetPrice).Value) * Val(txtPetRate.Text) / 100) < 0 Then Return False
                             End Select
                         End If
                     End If
