@@ -48,7 +48,7 @@ Public Class NetLocksForm
                 .Columns(cchkBoxColumn).Width = 20
                 .Columns(cLoginColumn).Width = 100
                 .Columns(cIDColumn).Visible = False
-                .Columns(cActiveColumn).Width = UiHelpers.GetRemainingWidth(dgUsers, 2, 7, False)
+                .Columns(cActiveColumn).Width = UiHelpers.GetRemainingWidth(dgUsers, cActiveColumn, 7, False)
             End With
 
             ' This only changes the displayed grid values; nothing is written back.
@@ -159,13 +159,13 @@ Public Class NetLocksForm
             ' Header clicks arrive with RowIndex -1.
             If e.RowIndex = -1 Then Exit Sub
             Select Case e.ColumnIndex
-                Case 0
+                Case cchkBoxColumn
                     ' Set while chkAll is changed here so that chkAll_CheckedChanged does not
                     ' rewrite every row.
                     AllCheckLock = True
                     ' The code treats EditedFormattedValue as the state before this click, so True
                     ' means the row is being unchecked.
-                    If dgNetLocks.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                    If dgNetLocks.Item(cchkBoxColumn, e.RowIndex).EditedFormattedValue = True Then
                         chkAll.Checked = False
                     Else
                         ' The +1 counts the row this click is checking; with 4 rows and 3 already

@@ -68,7 +68,7 @@ Public Class SortableListForm
             strSQL = gSQL_SEL_EXCEL_LISTITEM
             DataAccess.FillCheckedGrid(strSQL, dgList)
             If blnSearch = False Then
-                dgList.Columns(2).SortMode = DataGridViewColumnSortMode.NotSortable
+                dgList.Columns(ListQuestions).SortMode = DataGridViewColumnSortMode.NotSortable
                 dgList.Columns(ListSection).Visible = False
                 dgList.Columns(ListCategoryID).Visible = False
                 For i = 0 To dgList.Rows.Count - 1
@@ -354,9 +354,9 @@ Public Class SortableListForm
                 Case ListCheck
                     ' Uses fixed indexes (row 10, rows 11 to 16), not the current position of the
                     ' ID 11 row.
-                    If dgList.Rows(10).Cells(0).EditedFormattedValue = True And dgList.Item(ListID, e.RowIndex).Value = 11 Then
+                    If dgList.Rows(10).Cells(ListCheck).EditedFormattedValue = True And dgList.Item(ListID, e.RowIndex).Value = 11 Then
                         For X = 11 To 16
-                            dgList.Rows(X).Cells(0).Value = False
+                            dgList.Rows(X).Cells(ListCheck).Value = False
                         Next
                     End If
                     ' A sub-item can be ticked only while the ID 11 row is ticked; otherwise its
@@ -368,7 +368,7 @@ Public Class SortableListForm
                                 Exit For
                             End If
                         Next
-                        If dgList.Rows(DeputyID).Cells(0).EditedFormattedValue = True Then
+                        If dgList.Rows(DeputyID).Cells(ListCheck).EditedFormattedValue = True Then
                             dgList.Item(ListCheck, e.RowIndex).ReadOnly = False
                         Else
                             dgList.Item(ListCheck, e.RowIndex).ReadOnly = True
