@@ -26,7 +26,7 @@ Partial Class FloorPlanForm
                         End If
                     End If
                     If GlobalState.ShowDeposits Then
-                        If _buildingCollection.Contains(.Row(h).Cell(1).text) Then
+                        If _flagCKeys.Contains(.Row(h).Cell(1).text) Then
                             .Row(h).Cell(0).Text = _cachedBitmap3
                         End If
                     End If
@@ -39,13 +39,13 @@ Partial Class FloorPlanForm
                     If GlobalState.ShowRates And GlobalState.ShowDeposits Then
                         ' The And operator does not short-circuit, so both Contains lookups always
                         ' run.
-                        If _flagAKeys.Contains(.Row(h).Cell(1).text) And _buildingCollection.Contains(.Row(h).Cell(1).text) Then
+                        If _flagAKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) Then
                             .Row(h).Cell(0).Text = _cachedBitmap5
                         End If
 
                     End If
                     If GlobalState.ShowTaxes And GlobalState.ShowDeposits Then
-                        If _flagBKeys.Contains(.Row(h).Cell(1).text) And _buildingCollection.Contains(.Row(h).Cell(1).text) Then
+                        If _flagBKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) Then
                             .Row(h).Cell(0).Text = _cachedBitmap7
                         End If
 
@@ -63,19 +63,19 @@ Partial Class FloorPlanForm
 
                     End If
                     If GlobalState.ShowDiscounts And GlobalState.ShowDeposits Then
-                        If _flagDKeys.Contains(.Row(h).Cell(1).text) And _buildingCollection.Contains(.Row(h).Cell(1).text) Then
+                        If _flagDKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) Then
                             .Row(h).Cell(0).Text = _cachedBitmap9
                         End If
                     End If
 
                     If GlobalState.ShowRates And GlobalState.ShowDeposits And GlobalState.ShowDiscounts Then
-                        If _flagAKeys.Contains(.Row(h).Cell(1).text) And _buildingCollection.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
+                        If _flagAKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
                             .Row(h).Cell(0).Text = _cachedBitmap10
                         End If
 
                     End If
                     If GlobalState.ShowTaxes And GlobalState.ShowDeposits And GlobalState.ShowDiscounts Then
-                        If _flagBKeys.Contains(.Row(h).Cell(1).text) And _buildingCollection.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
+                        If _flagBKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
                             .Row(h).Cell(0).Text = _cachedBitmap11
                         End If
 

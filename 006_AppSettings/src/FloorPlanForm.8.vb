@@ -128,8 +128,8 @@ Partial Public Class FloorPlanForm
             If GlobalState.ShowRates Then GlobalState.FillLookupOne(_flagAKeys)
             _flagBKeys = New Collection
             If GlobalState.ShowTaxes Then GlobalState.FillLookupTwo(_flagBKeys)
-            _buildingCollection = New Collection
-            If GlobalState.ShowDeposits Then GlobalState.FillLookupThree(_buildingCollection)
+            _flagCKeys = New Collection
+            If GlobalState.ShowDeposits Then GlobalState.FillLookupThree(_flagCKeys)
             _flagDKeys = New Collection
             If GlobalState.ShowDiscounts Then GlobalState.FillLookupFour(_flagDKeys)
 
@@ -225,16 +225,16 @@ Partial Public Class FloorPlanForm
                         .Rows(i).Cells(0).Value = _cachedBitmap2
                         .Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                     End If
-                    If GlobalState.ShowDeposits AndAlso _buildingCollection.Contains(CStr(.Rows(i).Cells(1).Value)) Then
+                    If GlobalState.ShowDeposits AndAlso _flagCKeys.Contains(CStr(.Rows(i).Cells(1).Value)) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap3
                     End If
                     If GlobalState.ShowDiscounts AndAlso _flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value)) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap4
                     End If
-                    If GlobalState.ShowRates And GlobalState.ShowDeposits AndAlso (_flagAKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _buildingCollection.Contains(CStr(.Rows(i).Cells(1).Value))) Then
+                    If GlobalState.ShowRates And GlobalState.ShowDeposits AndAlso (_flagAKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagCKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap5
                     End If
-                    If GlobalState.ShowTaxes And GlobalState.ShowDeposits AndAlso (_flagBKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _buildingCollection.Contains(CStr(.Rows(i).Cells(1).Value))) Then
+                    If GlobalState.ShowTaxes And GlobalState.ShowDeposits AndAlso (_flagBKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagCKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap7
                     End If
                     If GlobalState.ShowRates And GlobalState.ShowDiscounts AndAlso (_flagAKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
@@ -243,13 +243,13 @@ Partial Public Class FloorPlanForm
                     If GlobalState.ShowTaxes And GlobalState.ShowDiscounts AndAlso (_flagBKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap8
                     End If
-                    If GlobalState.ShowDiscounts And GlobalState.ShowDeposits AndAlso (_flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _buildingCollection.Contains(CStr(.Rows(i).Cells(1).Value))) Then
+                    If GlobalState.ShowDiscounts And GlobalState.ShowDeposits AndAlso (_flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagCKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap9
                     End If
-                    If GlobalState.ShowRates And GlobalState.ShowDeposits And GlobalState.ShowDiscounts AndAlso (_flagAKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _buildingCollection.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
+                    If GlobalState.ShowRates And GlobalState.ShowDeposits And GlobalState.ShowDiscounts AndAlso (_flagAKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagCKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap10
                     End If
-                    If GlobalState.ShowTaxes And GlobalState.ShowDeposits And GlobalState.ShowDiscounts AndAlso (_flagBKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _buildingCollection.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
+                    If GlobalState.ShowTaxes And GlobalState.ShowDeposits And GlobalState.ShowDiscounts AndAlso (_flagBKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagCKeys.Contains(CStr(.Rows(i).Cells(1).Value)) And _flagDKeys.Contains(CStr(.Rows(i).Cells(1).Value))) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap11
                     End If
                     'print in blue edited unit

@@ -20,8 +20,8 @@ Partial Public Class FloorPlanForm
             GlobalState.FillLookupTwo(_flagBKeys)
         End If
         If GlobalState.ShowDeposits Then
-            _buildingCollection = New Collection
-            GlobalState.FillLookupThree(_buildingCollection)
+            _flagCKeys = New Collection
+            GlobalState.FillLookupThree(_flagCKeys)
         End If
         If GlobalState.ShowDiscounts Then
             _flagDKeys = New Collection
@@ -197,15 +197,15 @@ Partial Public Class FloorPlanForm
                         .Image = _cachedBitmap4
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If
-                    If GlobalState.ShowDeposits AndAlso _buildingCollection.Contains(row(0).ToString()) Then
+                    If GlobalState.ShowDeposits AndAlso _flagCKeys.Contains(row(0).ToString()) Then
                         .Image = _cachedBitmap3
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If
-                    If (GlobalState.ShowRates And GlobalState.ShowDeposits) AndAlso (_flagAKeys.Contains(row(0).ToString()) And _buildingCollection.Contains(row(0).ToString())) Then
+                    If (GlobalState.ShowRates And GlobalState.ShowDeposits) AndAlso (_flagAKeys.Contains(row(0).ToString()) And _flagCKeys.Contains(row(0).ToString())) Then
                         .Image = _cachedBitmap5
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If
-                    If (GlobalState.ShowTaxes And GlobalState.ShowDeposits) AndAlso (_flagBKeys.Contains(row(0).ToString()) And _buildingCollection.Contains(row(0).ToString())) Then
+                    If (GlobalState.ShowTaxes And GlobalState.ShowDeposits) AndAlso (_flagBKeys.Contains(row(0).ToString()) And _flagCKeys.Contains(row(0).ToString())) Then
                         .Image = _cachedBitmap7
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If
@@ -217,15 +217,15 @@ Partial Public Class FloorPlanForm
                         .Image = _cachedBitmap8
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If
-                    If (GlobalState.ShowDiscounts And GlobalState.ShowDeposits) AndAlso (_flagDKeys.Contains(row(0).ToString()) And _buildingCollection.Contains(row(0).ToString())) Then
+                    If (GlobalState.ShowDiscounts And GlobalState.ShowDeposits) AndAlso (_flagDKeys.Contains(row(0).ToString()) And _flagCKeys.Contains(row(0).ToString())) Then
                         .Image = _cachedBitmap9
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If
-                    If (GlobalState.ShowRates And GlobalState.ShowDeposits And GlobalState.ShowDiscounts) AndAlso (_flagAKeys.Contains(row(0).ToString()) And _buildingCollection.Contains(row(0).ToString()) And _flagDKeys.Contains(row(0).ToString())) Then
+                    If (GlobalState.ShowRates And GlobalState.ShowDeposits And GlobalState.ShowDiscounts) AndAlso (_flagAKeys.Contains(row(0).ToString()) And _flagCKeys.Contains(row(0).ToString()) And _flagDKeys.Contains(row(0).ToString())) Then
                         .Image = _cachedBitmap10
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If
-                    If (GlobalState.ShowTaxes And GlobalState.ShowDeposits And GlobalState.ShowDiscounts) AndAlso (_flagBKeys.Contains(row(0).ToString()) And _buildingCollection.Contains(row(0).ToString()) And _flagDKeys.Contains(row(0).ToString())) Then
+                    If (GlobalState.ShowTaxes And GlobalState.ShowDeposits And GlobalState.ShowDiscounts) AndAlso (_flagBKeys.Contains(row(0).ToString()) And _flagCKeys.Contains(row(0).ToString()) And _flagDKeys.Contains(row(0).ToString())) Then
                         .Image = _cachedBitmap11
                         .ImageAlign = ContentAlignment.BottomLeft
                     End If

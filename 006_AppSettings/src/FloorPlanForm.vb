@@ -148,7 +148,7 @@ Partial Public Class FloorPlanForm
     ''' </summary>
     Private _flagAKeys As Collection
     Private _flagBKeys As Collection
-    Private _buildingCollection As Collection
+    Private _flagCKeys As Collection
     Private _flagDKeys As Collection
     ''' <summary>
     ''' _currentFloorId2 is a separate Integer from _currentFloorId. Writing one never updates the
