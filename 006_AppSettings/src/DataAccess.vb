@@ -714,8 +714,7 @@ Module DataAccess
 
         Try
 
-            Dim str1 As String = ProcessMemoryHelper.ResolveName(70984)
-            HasPendingRows = HasRows(str1)
+            HasPendingRows = HasRows(ProcessMemoryHelper.ResolveName(70984))
 
         Catch ex As Exception
 
@@ -730,8 +729,7 @@ Module DataAccess
 
         Try
 
-            Dim str1 As String = ProcessMemoryHelper.ResolveName(70988)
-            HasActiveRows = HasRows(str1)
+            HasActiveRows = HasRows(ProcessMemoryHelper.ResolveName(70988))
 
         Catch ex As Exception
 
@@ -746,8 +744,7 @@ Module DataAccess
 
         Try
 
-            Dim str1 As String = ProcessMemoryHelper.ResolveName(70992)
-            HasStoredRows = HasRows(str1)
+            HasStoredRows = HasRows(ProcessMemoryHelper.ResolveName(70992))
 
         Catch ex As Exception
 
