@@ -27,7 +27,7 @@ Public Class CurrencyEntryForm
                     ' Marking the loaded value as saved right away keeps an unchanged edit from
                     ' triggering the close prompt.
                     txtCurrency.Text = Format$(.Total, GlobalState.PendingValue)
-                    storeUoMState()
+                    markSaved()
                 Else
                     Return False
                 End If
@@ -89,13 +89,13 @@ Public Class CurrencyEntryForm
         Return False
     End Function
 
-    Private Sub storeUoMState()
+    Private Sub markSaved()
         txtCurrency.Tag = txtCurrency.Text
     End Sub
 
-    Private Sub clearGridState()
+    Private Sub clearEntry()
         txtCurrency.Text = ""
-        storeUoMState()
+        markSaved()
     End Sub
 
     Private Sub attachEvents()
@@ -178,7 +178,7 @@ Public Class CurrencyEntryForm
                 My.Forms.EntryListForm.ReloadGrid(My.Forms.EntryListForm.dgList, False)
                 ' Clearing also resets the saved state, so the emptied box does not count as a
                 ' change.
-                clearGridState()
+                clearEntry()
                 txtCurrency.Focus()
                 _record.Id = 0
             End If
@@ -192,7 +192,7 @@ Public Class CurrencyEntryForm
             If persistCurrency() Then
                 ' Marking the state as saved first keeps FormClosing from asking again after a
                 ' successful save.
-                storeUoMState()
+                markSaved()
                 btnCancel_Click(sender, e)
             End If
         Catch ex As Exception
