@@ -6,16 +6,16 @@ Partial Public Class ConfigWizardForm
 #Region "Windows Form Designer generated code"
 	
 	<System.Diagnostics.DebuggerNonUserCode()> _
-	Protected Overloads Overrides Sub Dispose(ByVal e As Boolean)
-		' Owned components are released only on an explicit Dispose (e True). During finalization
+	Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+		' Owned components are released only on an explicit Dispose (disposing True). During finalization
 		' they may already have been collected.
-		If e Then
+		If disposing Then
 			If Not (_components Is Nothing) Then
 				_components.Dispose()
 			End If
 		End If
-		' Base disposal always runs, even when e is False.
-		MyBase.Dispose(e)
+		' Base disposal always runs, even when disposing is False.
+		MyBase.Dispose(disposing)
 	End Sub
 #End Region
     ''' <summary>

@@ -29,14 +29,14 @@ Partial Class FloorPlanForm
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal e As Boolean)
-        ' Components are released only when e is True, meaning an explicit dispose. On the
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' Components are released only when disposing is True, meaning an explicit dispose. On the
         ' finalizer path other managed objects may already be gone.
-        If e AndAlso _components IsNot Nothing Then
+        If disposing AndAlso _components IsNot Nothing Then
             _components.Dispose()
         End If
         ' Runs on both paths, so the base form always releases its own resources.
-        MyBase.Dispose(e)
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class

@@ -4,13 +4,13 @@ Partial Class RateUnitDialog
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal e As Boolean)
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If e AndAlso components IsNot Nothing Then
+            If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
         Finally
-            MyBase.Dispose(e)
+            MyBase.Dispose(disposing)
         End Try
     End Sub
 
