@@ -231,10 +231,10 @@ Partial Public Class ConfigWizardForm
     ''' <summary>
     ''' Scans _dataTable and returns False while blnCheck ends True. Each row that meets the
     ''' condition overwrites blnCheck, so the result follows the last such row. With no rows, or no
-    ''' matching row, blnCheck stays True and the page is refused. e = 0 shows a warning; other
+    ''' matching row, blnCheck stays True and the page is refused. quiet = 0 shows a warning; other
     ''' values stay silent.
     ''' </summary>
-    Private Function ValidateUnitOperations(Optional ByVal e As Integer = 0) As Boolean
+    Private Function ValidateUnitOperations(Optional ByVal quiet As Integer = 0) As Boolean
         Dim strMsg As String = ""
         Try
             Dim blnCheck As Boolean = True
@@ -249,7 +249,7 @@ Partial Public Class ConfigWizardForm
                 End If
             Next
             If blnCheck Then
-                If e = 0 Then
+                If quiet = 0 Then
                     strMsg = Replace(ProcessMemoryHelper.ResolveName(25224), ProcessMemoryHelper.ResolveName(25228), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary)
                     zaldetiaMsgBox.Show(strMsg, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
@@ -264,7 +264,7 @@ Partial Public Class ConfigWizardForm
     ''' Same scan as ValidateUnitOperations, run over _microRateTable, with a warning worded for
     ''' micro units.
     ''' </summary>
-    Private Function ValidateMicroUnitOperations(Optional ByVal e As Integer = 0) As Boolean
+    Private Function ValidateMicroUnitOperations(Optional ByVal quiet As Integer = 0) As Boolean
         Dim blnCheck As Boolean = True
         Try
             Dim i As Integer = 0
@@ -275,7 +275,7 @@ Partial Public Class ConfigWizardForm
                 End If
             Next
             If blnCheck Then
-                If e = 0 Then zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(617, ProcessMemoryHelper.ResolveName(25248)) & GlobalState.MicroUnitLabel & ResourceHelper.GetLocalizedString(618, ProcessMemoryHelper.ResolveName(25252)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                If quiet = 0 Then zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(617, ProcessMemoryHelper.ResolveName(25248)) & GlobalState.MicroUnitLabel & ResourceHelper.GetLocalizedString(618, ProcessMemoryHelper.ResolveName(25252)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
             End If
             Return True
@@ -294,8 +294,8 @@ Partial Public Class ConfigWizardForm
             If txtBuildingName.Text <> "" Or txtBuidingDescription.Text <> "" Then  '-19/01/2012 sửa chỗ này để lưu tòa nhà
                 ' The second button is the default, so pressing Enter does not drop the typed
                 ' text.
-                Dim e As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) '19/1/2013 add frm OR MSGBox.SHOW
-                If e = DialogResult.Yes Then
+                Dim answer As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) '19/1/2013 add frm OR MSGBox.SHOW
+                If answer = DialogResult.Yes Then
                     '+++++++++++++++ luu tam++++++++++++++++++++++++++++++++++++ 5/1/2012
                     If dgBuildingSettings.Rows.Count = 0 And Not _isBusy Then
                         zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(619, ProcessMemoryHelper.ResolveName(25256)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -334,8 +334,8 @@ Partial Public Class ConfigWizardForm
     Private Function ValidateFloorChanges() As Boolean
         Try
             If txtFloorName.Text <> "" Or txtFloorDescription.Text <> "" Then ' 17/01/2013 xóa ô mô tả
-                Dim e As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) '19/1/2013 add frm OR MSGBox.SHOW
-                If e = DialogResult.Yes Then
+                Dim answer As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) '19/1/2013 add frm OR MSGBox.SHOW
+                If answer = DialogResult.Yes Then
                     '+++++++++++++++ luu tam++++++++++++++++++++++++++++++++++++ 5/1/2012
                     If dgFloorSettings.Rows.Count = 0 And Not _isBusy Then
                         zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(620, ProcessMemoryHelper.ResolveName(25264)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -372,13 +372,13 @@ Partial Public Class ConfigWizardForm
     ''' using GlobalState.PropertyUnitText.
     ''' </summary>
     Private Function ValidateUnitChanges() As Boolean
-        Dim e As Integer = 0
+        Dim answer As Integer = 0
         Dim strMsg As String = ""
         Try
             If txtUnitTypeName.Text <> "" Or txtUnitTypeAlias.Text <> "" Then
 
-                e = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-                If e = DialogResult.Yes Then
+                answer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                If answer = DialogResult.Yes Then
                     '+++++++++++++++ luu tam++++++++++++++++++++++++++++++++++++ 5/1/2012
                     If dgUnitOperation.Rows.Count = 0 And Not _isBusy Then
                         strMsg = Replace(ProcessMemoryHelper.ResolveName(25272), ProcessMemoryHelper.ResolveName(25276), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary)
@@ -419,8 +419,8 @@ Partial Public Class ConfigWizardForm
     Private Function ValidateMicroUnitChanges() As Boolean
         Try
             If txtMicroUnitTypeName.Text <> "" Or txtMicroUnitTypeAlias.Text <> "" Then
-                Dim e As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-                If e = DialogResult.Yes Then
+                Dim answer As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                If answer = DialogResult.Yes Then
                     If dgMicroUnitOperation.Rows.Count = 0 And Not _isBusy Then
                         zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(617, ProcessMemoryHelper.ResolveName(25288)) & GlobalState.MicroUnitLabel & ResourceHelper.GetLocalizedString(616, ProcessMemoryHelper.ResolveName(25292)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         btnAddMicroUnit.Focus()
@@ -460,8 +460,8 @@ Partial Public Class ConfigWizardForm
             ' Tag holds Val of the text at reset, so comparing it with Val of the current text
             ' ignores formatting and reacts only to a different number.
             If (txtPlanAlias.Text.Length > 0 Or txtPlanName.Text.Length > 0) Or txtBindWithRack.Tag <> Val(txtBindWithRack.Text) Then
-                Dim e As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
-                If e = DialogResult.Yes Then
+                Dim answer As Integer = zaldetiaMsgBox.Show(_baseText, GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                If answer = DialogResult.Yes Then
                     If dgPlanType.Rows.Count = 0 And Not _isBusy Then
                         zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(25304).Replace(ProcessMemoryHelper.ResolveName(25308), GlobalState.UnitTypeText), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         btnPlanAdd.Focus()

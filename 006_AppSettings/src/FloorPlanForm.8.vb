@@ -313,17 +313,17 @@ Partial Public Class FloorPlanForm
     End Sub
 
     ''' <summary>
-    ''' Hooks the drag, handle and double-click handlers to a unit button. If e is not a Control,
+    ''' Hooks the drag, handle and double-click handlers to a unit button. If button is not a Control,
     ''' the first AddHandler throws and the error is logged, so nothing is attached.
     ''' </summary>
-    Private Sub AttachGridEvents(ByVal e As Object)
+    Private Sub AttachButtonEvents(ByVal button As Object)
         Try
-            AddHandler TryCast(e, Windows.Forms.Control).MouseDown, AddressOf HandleButtonMouseDown
-            AddHandler TryCast(e, Windows.Forms.Control).MouseMove, AddressOf StartDragDrop
-            AddHandler TryCast(e, Windows.Forms.Control).MouseUp, AddressOf BeginButtonMove
-            AddHandler TryCast(e, Windows.Forms.Control).LostFocus, AddressOf HideHandles
-            AddHandler TryCast(e, Windows.Forms.Control).DoubleClick, AddressOf HandleSelectionChanged
-            e.ContextMenuStrip = Me.mnuUnitFunction
+            AddHandler TryCast(button, Windows.Forms.Control).MouseDown, AddressOf HandleButtonMouseDown
+            AddHandler TryCast(button, Windows.Forms.Control).MouseMove, AddressOf StartDragDrop
+            AddHandler TryCast(button, Windows.Forms.Control).MouseUp, AddressOf BeginButtonMove
+            AddHandler TryCast(button, Windows.Forms.Control).LostFocus, AddressOf HideHandles
+            AddHandler TryCast(button, Windows.Forms.Control).DoubleClick, AddressOf HandleSelectionChanged
+            button.ContextMenuStrip = Me.mnuUnitFunction
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(44836), ex.Message, "")
         End Try

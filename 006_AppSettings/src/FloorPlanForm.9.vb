@@ -232,7 +232,7 @@ Partial Public Class FloorPlanForm
                 End If
                 .BringToFront()
             End With
-            AttachGridEvents(button)
+            AttachButtonEvents(button)
             ' The button is added to the tab page first; its final location and size are then
             ' saved through _floorLayoutStore.
             tabFloor.TabPages(tabFloor.SelectedTab.Tag.ToString()).Controls.Add(button)
