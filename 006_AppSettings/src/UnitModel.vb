@@ -1072,7 +1072,7 @@ Imports App.Localization
         Dim iCol As Integer = 0
         iUnused = 0
         iHeaderRow = 0
-        Dim e As String
+        Dim caption As String
         Dim stNextRowIDX As String = ""
 
         Try
@@ -1115,8 +1115,8 @@ Imports App.Localization
                         oRow = .NewRow
 
                         oRow(1) = ResourceHelper.GetLocalizedString(330, ProcessMemoryHelper.ResolveName(17684))
-                        e = Replace(ProcessMemoryHelper.ResolveName(17688), ProcessMemoryHelper.ResolveName(17692), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary)
-                        oRow(6) = e
+                        caption = Replace(ProcessMemoryHelper.ResolveName(17688), ProcessMemoryHelper.ResolveName(17692), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary)
+                        oRow(6) = caption
                         oRow(8) = dt.Rows(i)(ProcessMemoryHelper.ResolveName(17696))
                         oRow(9) = ProcessMemoryHelper.ResolveName(17700)
                     End If
