@@ -923,7 +923,7 @@ Public Class UserEditForm
                     idxResult = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(671, "The selected desktop user set determines the Desktop privileges granted. Click ""yes"" to set these privileges for this User or ""No"" to edit them individually."), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
 
                     'Clicking on YES initializes all user privileges to that of desktop user category.
-                    If idxResult = 6 Then 'User Answer as Yes 
+                    If idxResult = Windows.Forms.DialogResult.Yes Then 'User Answer as Yes 
                         mdNumberOfAllowableUnitsLeft = moUserModule.ReadValueAndFlag(miSelectedDeskUserCatID, mbPrivsEstablished)
 
                         SetDeskPrivileges(miSelectedDeskUserCatID, 0)
