@@ -80,7 +80,7 @@ Public Class SortableListForm
                         dgList.Rows(i).Cells(ListCheck).Value = False
                     End If
 
-                    If CInt(dgList.Item(ListID, i).Value) = 1 Or CInt(dgList.Item(ListID, i).Value) = 31 Or CInt(dgList.Item(ListID, i).Value) = 3 Or CInt(dgList.Item(ListID, i).Value) = 2 Then
+                    If CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitType Or CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitShortType Or CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitName Or CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitShortName Then
                         dgList.Rows(i).Cells(ListQuestions).Value = GlobalState.PropertyUnitText & gTicklerSpace & dgList.Rows(i).Cells(ListQuestions).Value
                     End If
                     ' Rows in this ID range are indented by eight spaces to show them as
