@@ -16,8 +16,8 @@ Public Class ReasonForm
    ''' <summary>
    ''' 0 opens the form in add mode; any other value loads that record for editing.
    ''' </summary>
-   Public Sub ShowForItem(ByVal NewPerformanceID As Integer)
-      dgID = NewPerformanceID
+   Public Sub ShowForItem(ByVal recordId As Integer)
+      dgID = recordId
       ShowDialog()
    End Sub
 

@@ -14,10 +14,10 @@ Public Class RoomStatusLegendForm
     ''' Opening the dialog another way leaves it at 0, which Color.FromArgb turns into fully
     ''' transparent black. Errors are logged, not rethrown.
     ''' </summary>
-    Public Sub ShowWithBackColor(ByVal getClrUnit As Integer)
+    Public Sub ShowWithBackColor(ByVal argb As Integer)
 
         Try
-            Me.BackColorArgb = getClrUnit
+            Me.BackColorArgb = argb
             Me.ShowDialog()
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
