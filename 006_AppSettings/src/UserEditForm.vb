@@ -35,7 +35,7 @@ Public Class UserEditForm
     ''' <summary>
     ''' Read with GetRoleId and written back unchanged with SetRoleId.
     ''' </summary>
-    Private miAttorneyDeskUserCatId As Integer = 0
+    Private miRoleId As Integer = 0
     Private msFormName As String = ""
 
     'used for deterimining where in the list we are
@@ -84,7 +84,7 @@ Public Class UserEditForm
                     ' GetPaymentType holds the category id that the combo is bound to.
                     cboDeskUserCategory.SelectedValue = .GetPaymentType()
                     miSelectedDeskUserCatID = .GetPaymentType()
-                    miAttorneyDeskUserCatId = .GetRoleId()
+                    miRoleId = .GetRoleId()
                     txtUserName.Text = .GetUserName()
 
                     ' Setting Checked raises chkAdmin_CheckedChanged. Outside mode 1 it rewrites
@@ -573,7 +573,7 @@ Public Class UserEditForm
                 .SetFax(txtPassword.Text)
                 ' The stored date is 90 days after GlobalState.StartDate.
                 .SetCreatedDate(DateAdd(DateInterval.Day, 90, GlobalState.StartDate))
-                .SetRoleId(miAttorneyDeskUserCatId)
+                .SetRoleId(miRoleId)
                 If chkShowUnitType.CheckState = CheckState.Unchecked Then
                     .SetLevel(0)
                 ElseIf chkShowUnitType.CheckState = CheckState.Checked And cboSelectType.SelectedIndex = 0 Then
