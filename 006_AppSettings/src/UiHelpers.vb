@@ -142,18 +142,18 @@ Module UiHelpers
     ''' <summary>
     ''' Same rules, applied to the text itself rather than a control.
     ''' </summary>
-    Function IsValidKeyForText(ByVal e As Char, ByVal sender As String, Optional ByVal NotMinus As Boolean = True, Optional ByVal ExceptZero As Boolean = True, Optional ByVal ExceptEmpty As Boolean = False) As Boolean
+    Function IsValidKeyForText(ByVal e As Char, ByVal text As String, Optional ByVal NotMinus As Boolean = True, Optional ByVal ExceptZero As Boolean = True, Optional ByVal ExceptEmpty As Boolean = False) As Boolean
         Try
             If NotMinus = False Then
                 If Convert.ToString(e) = cDataMinus Then Return True
             End If
             If ExceptZero Then
-                If Len(CStr(sender)) = 0 And Convert.ToString(e) = cDataReturn Then Return False
+                If Len(CStr(text)) = 0 And Convert.ToString(e) = cDataReturn Then Return False
             End If
             If ExceptEmpty Then
-                If Len(CStr(sender)) = 0 And Convert.ToString(e) = cDataReturn Then Return False
+                If Len(CStr(text)) = 0 And Convert.ToString(e) = cDataReturn Then Return False
             End If
-            If Convert.ToString(e) = cDataMinus And InStr((sender), ".") Then Return True
+            If Convert.ToString(e) = cDataMinus And InStr((text), ".") Then Return True
             If Convert.ToString(e) <> cDataReturn And CStr(e) <> cDataBack Then
                 Return IIf(IsNumeric(e), False, True)
             Else
