@@ -148,10 +148,10 @@ Module UiHelpers
                 If Convert.ToString(e) = cDataMinus Then Return True
             End If
             If ExceptZero Then
-                If Len(CStr(text)) = 0 And Convert.ToString(e) = cDataReturn Then Return False
+                If Len(text) = 0 And Convert.ToString(e) = cDataReturn Then Return False
             End If
             If ExceptEmpty Then
-                If Len(CStr(text)) = 0 And Convert.ToString(e) = cDataReturn Then Return False
+                If Len(text) = 0 And Convert.ToString(e) = cDataReturn Then Return False
             End If
             If Convert.ToString(e) = cDataMinus And InStr((text), ".") Then Return True
             If Convert.ToString(e) <> cDataReturn And CStr(e) <> cDataBack Then
