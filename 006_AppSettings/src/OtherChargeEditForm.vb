@@ -333,7 +333,7 @@ Public Class OtherChargeEditForm
 
             '   Set incomingID so the add dialog is actually used
             AppAccessors.Forms.GetOtherChargeWindow().OpenForRecord(0)
-            AppAccessors.Forms.SetLookupWindow(Nothing)
+            AppAccessors.Forms.SetOtherChargeWindow(Nothing)
 
             LoadOtherCharges()
 

@@ -52,7 +52,7 @@ Public Class RateEntryForm2
                 ' The last two flags are False for a new day, where edit passes True and the
                 ' computed closed state.
                 AppAccessors.Forms.DailyCashDetail().ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, False, False)
-                AppAccessors.Forms.CashierDetailSetOK(Nothing)
+                AppAccessors.Forms.SetDailyCashDetail(Nothing)
                 mclsList.FillTaxSummaryGrid(dgList)
             End If
 
@@ -100,7 +100,7 @@ Public Class RateEntryForm2
             mclsList.RecordTaxDate(mdtpCurrent)
             AppAccessors.Forms.DailyCashDetail().ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, True, blnIsClosed)
             'Set the current index on OK
-            Call AppAccessors.Forms.CashierDetailSetOK(Nothing)
+            Call AppAccessors.Forms.SetDailyCashDetail(Nothing)
             ' The grid is refilled after the detail dialog so saved changes show.
             mclsList.FillTaxSummaryGrid(dgList)
         Catch ex As Exception
@@ -154,7 +154,7 @@ Public Class RateEntryForm2
     Private Sub lnkDetailTax_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDetailTax.LinkClicked
         AppAccessors.Forms.ReportSettings().ShowDialog()
         ' This runs only after the modal dialog closes.
-        AppAccessors.Forms.SetReportsFrom(Nothing)
+        AppAccessors.Forms.SetReportSettings(Nothing)
 
     End Sub
 

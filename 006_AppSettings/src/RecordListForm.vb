@@ -115,7 +115,7 @@ Public Class RecordListForm
             'Reset this to zero to allow adding a record
             AppAccessors.MainFormProvider.ChoiceEditor().SetChoiceID(0)
             'Make sure the ID is cleared
-            AppAccessors.MainFormProvider.SetChoiceRecord(Nothing)
+            AppAccessors.MainFormProvider.SetChoiceEditor(Nothing)
             'Build the grid
             buildGrid(dgList)
 
@@ -137,7 +137,7 @@ Public Class RecordListForm
             'Get the choice ID
             AppAccessors.MainFormProvider.ChoiceEditor().SetChoiceID(CInt(dgList(col, row).Value.ToString))
             'Make sure the ID is cleared
-            AppAccessors.MainFormProvider.SetChoiceRecord(Nothing)
+            AppAccessors.MainFormProvider.SetChoiceEditor(Nothing)
             'Display the grid
             buildGrid(dgList)
 

@@ -381,11 +381,11 @@ Public Class UnitEngineForm
     Private Sub OnClickSave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ' Without the right, the save is dropped silently apart from resetting the status text.
         If Not AppAccessors.MainFormProvider.GetPermissions().HasPermission(ProcessMemoryHelper.ResolveName(27480)) Then
-            AppAccessors.MainFormProvider.SetStatusText(Nothing)
+            AppAccessors.MainFormProvider.SetPermissions(Nothing)
             Exit Sub
         End If
 
-        AppAccessors.MainFormProvider.SetStatusText(Nothing)
+        AppAccessors.MainFormProvider.SetPermissions(Nothing)
 
         Dim success As Boolean = False
         Dim iRSID As Integer

@@ -68,7 +68,7 @@ Namespace Global.App.Core
                 Return Global.App.Settings.My.Forms.ChargeEditForm
             End Function
 
-            Public Shared Sub SetLookupWindow(ByVal value As Global.App.Settings.ChargeEditForm)
+            Public Shared Sub SetOtherChargeWindow(ByVal value As Global.App.Settings.ChargeEditForm)
                 Global.App.Settings.My.Forms.ChargeEditForm = value
             End Sub
 
@@ -100,7 +100,7 @@ Namespace Global.App.Core
                 Return Global.App.Settings.My.Forms.OccupancyTaxForm
             End Function
 
-            Public Shared Sub CashierDetailSetOK(ByVal value As Global.App.Settings.OccupancyTaxForm)
+            Public Shared Sub SetDailyCashDetail(ByVal value As Global.App.Settings.OccupancyTaxForm)
                 Global.App.Settings.My.Forms.OccupancyTaxForm = value
             End Sub
 
@@ -108,7 +108,7 @@ Namespace Global.App.Core
                 Return Global.App.Settings.My.Forms.TaxDetailForm
             End Function
 
-            Public Shared Sub SetReportsFrom(ByVal value As Global.App.Settings.TaxDetailForm)
+            Public Shared Sub SetReportSettings(ByVal value As Global.App.Settings.TaxDetailForm)
                 Global.App.Settings.My.Forms.TaxDetailForm = value
             End Sub
 
@@ -166,7 +166,7 @@ Namespace Global.App.Core
                 Return GetOther("ChoiceEditor")
             End Function
 
-            Public Shared Sub SetChoiceRecord(ByVal value As Object)
+            Public Shared Sub SetChoiceEditor(ByVal value As Object)
                 _others("ChoiceEditor") = value
             End Sub
 
@@ -174,7 +174,7 @@ Namespace Global.App.Core
                 Return GetOther("Permissions")
             End Function
 
-            Public Shared Sub SetStatusText(ByVal value As Object)
+            Public Shared Sub SetPermissions(ByVal value As Object)
                 _others("Permissions") = value
             End Sub
 
