@@ -44,10 +44,6 @@ Namespace Global.App.Core
                 End Get
             End Property
 
-            Public Shared Function rr() As Global.App.Settings.FloorPlanForm
-                Return Global.App.Settings.My.Forms.FloorPlanForm
-            End Function
-
             Public Shared Function POSDayForm() As Global.App.Settings.FloorPlanForm
                 Return Global.App.Settings.My.Forms.FloorPlanForm
             End Function
