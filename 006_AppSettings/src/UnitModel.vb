@@ -1068,9 +1068,8 @@ Imports App.Localization
         Dim oRow As DataRow
         Dim dt As DataTable
         Dim i As Integer = 0
-        Dim iUnused, iHeaderRow As Integer
+        Dim iHeaderRow As Integer
         Dim iCol As Integer = 0
-        iUnused = 0
         iHeaderRow = 0
         Dim caption As String
         Dim stNextRowIDX As String = ""
