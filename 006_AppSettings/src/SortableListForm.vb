@@ -38,7 +38,7 @@ Public Class SortableListForm
 
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.FloorPlanForm, Form).Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' Above 96 DPI, negative padding tightens the header and its buttons.
@@ -68,7 +68,7 @@ Public Class SortableListForm
             strSQL = gSQL_SEL_EXCEL_LISTITEM
             DataAccess.FillCheckedGrid(strSQL, dgList)
             If blnSearch = False Then
-                dgList.Columns(2).SortMode = DataGridViewColumnSortMode.NotSortable
+                dgList.Columns(ListQuestions).SortMode = DataGridViewColumnSortMode.NotSortable
                 dgList.Columns(ListSection).Visible = False
                 dgList.Columns(ListCategoryID).Visible = False
                 For i = 0 To dgList.Rows.Count - 1
@@ -80,7 +80,7 @@ Public Class SortableListForm
                         dgList.Rows(i).Cells(ListCheck).Value = False
                     End If
 
-                    If CInt(dgList.Item(ListID, i).Value) = 1 Or CInt(dgList.Item(ListID, i).Value) = 31 Or CInt(dgList.Item(ListID, i).Value) = 3 Or CInt(dgList.Item(ListID, i).Value) = 2 Then
+                    If CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitType Or CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitShortType Or CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitName Or CInt(dgList.Item(ListID, i).Value) = gEnumListViewColumn.UnitShortName Then
                         dgList.Rows(i).Cells(ListQuestions).Value = GlobalState.PropertyUnitText & gTicklerSpace & dgList.Rows(i).Cells(ListQuestions).Value
                     End If
                     ' Rows in this ID range are indented by eight spaces to show them as
@@ -218,7 +218,6 @@ Public Class SortableListForm
         Dim drTemp As DataGridViewRow
         Dim SelectedTick As Integer
         Dim Count As Integer
-        Dim j As Integer
         Try
             If dgList.SelectedRows.Item(0).Index = dgList.RowCount - 1 Then
                 Exit Sub
@@ -355,9 +354,9 @@ Public Class SortableListForm
                 Case ListCheck
                     ' Uses fixed indexes (row 10, rows 11 to 16), not the current position of the
                     ' ID 11 row.
-                    If dgList.Rows(10).Cells(0).EditedFormattedValue = True And dgList.Item(ListID, e.RowIndex).Value = 11 Then
+                    If dgList.Rows(10).Cells(ListCheck).EditedFormattedValue = True And dgList.Item(ListID, e.RowIndex).Value = 11 Then
                         For X = 11 To 16
-                            dgList.Rows(X).Cells(0).Value = False
+                            dgList.Rows(X).Cells(ListCheck).Value = False
                         Next
                     End If
                     ' A sub-item can be ticked only while the ID 11 row is ticked; otherwise its
@@ -369,7 +368,7 @@ Public Class SortableListForm
                                 Exit For
                             End If
                         Next
-                        If dgList.Rows(DeputyID).Cells(0).EditedFormattedValue = True Then
+                        If dgList.Rows(DeputyID).Cells(ListCheck).EditedFormattedValue = True Then
                             dgList.Item(ListCheck, e.RowIndex).ReadOnly = False
                         Else
                             dgList.Item(ListCheck, e.RowIndex).ReadOnly = True

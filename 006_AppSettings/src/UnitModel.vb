@@ -82,7 +82,7 @@ Imports App.Localization
 
 #End Region
 
-' The constructors are missing from the first commit: the floor plan makes a unit by its id.
+' The constructors: the floor plan makes a unit by its id.
     Public Sub New()
     End Sub
 
@@ -1068,11 +1068,10 @@ Imports App.Localization
         Dim oRow As DataRow
         Dim dt As DataTable
         Dim i As Integer = 0
-        Dim iUnused, iHeaderRow As Integer
+        Dim iHeaderRow As Integer
         Dim iCol As Integer = 0
-        iUnused = 0
         iHeaderRow = 0
-        Dim e As String
+        Dim caption As String
         Dim stNextRowIDX As String = ""
 
         Try
@@ -1115,8 +1114,8 @@ Imports App.Localization
                         oRow = .NewRow
 
                         oRow(1) = ResourceHelper.GetLocalizedString(330, ProcessMemoryHelper.ResolveName(17684))
-                        e = Replace(ProcessMemoryHelper.ResolveName(17688), ProcessMemoryHelper.ResolveName(17692), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary)
-                        oRow(6) = e
+                        caption = Replace(ProcessMemoryHelper.ResolveName(17688), ProcessMemoryHelper.ResolveName(17692), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary)
+                        oRow(6) = caption
                         oRow(8) = dt.Rows(i)(ProcessMemoryHelper.ResolveName(17696))
                         oRow(9) = ProcessMemoryHelper.ResolveName(17700)
                     End If

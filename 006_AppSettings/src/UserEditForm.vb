@@ -35,7 +35,7 @@ Public Class UserEditForm
     ''' <summary>
     ''' Read with GetRoleId and written back unchanged with SetRoleId.
     ''' </summary>
-    Private miAttorneyDeskUserCatId As Integer = 0
+    Private miRoleId As Integer = 0
     Private msFormName As String = ""
 
     'used for deterimining where in the list we are
@@ -84,7 +84,7 @@ Public Class UserEditForm
                     ' GetPaymentType holds the category id that the combo is bound to.
                     cboDeskUserCategory.SelectedValue = .GetPaymentType()
                     miSelectedDeskUserCatID = .GetPaymentType()
-                    miAttorneyDeskUserCatId = .GetRoleId()
+                    miRoleId = .GetRoleId()
                     txtUserName.Text = .GetUserName()
 
                     ' Setting Checked raises chkAdmin_CheckedChanged. Outside mode 1 it rewrites
@@ -573,7 +573,7 @@ Public Class UserEditForm
                 .SetFax(txtPassword.Text)
                 ' The stored date is 90 days after GlobalState.StartDate.
                 .SetCreatedDate(DateAdd(DateInterval.Day, 90, GlobalState.StartDate))
-                .SetRoleId(miAttorneyDeskUserCatId)
+                .SetRoleId(miRoleId)
                 If chkShowUnitType.CheckState = CheckState.Unchecked Then
                     .SetLevel(0)
                 ElseIf chkShowUnitType.CheckState = CheckState.Checked And cboSelectType.SelectedIndex = 0 Then
@@ -923,7 +923,7 @@ Public Class UserEditForm
                     idxResult = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(671, "The selected desktop user set determines the Desktop privileges granted. Click ""yes"" to set these privileges for this User or ""No"" to edit them individually."), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
 
                     'Clicking on YES initializes all user privileges to that of desktop user category.
-                    If idxResult = 6 Then 'User Answer as Yes 
+                    If idxResult = Windows.Forms.DialogResult.Yes Then 'User Answer as Yes 
                         mdNumberOfAllowableUnitsLeft = moUserModule.ReadValueAndFlag(miSelectedDeskUserCatID, mbPrivsEstablished)
 
                         SetDeskPrivileges(miSelectedDeskUserCatID, 0)

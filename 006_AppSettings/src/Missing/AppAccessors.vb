@@ -1,4 +1,4 @@
-' The code's own renamed My.Forms accessors (App.Core), missing from the first commit: Get/Set
+' The code's own renamed My.Forms accessors (App.Core): Get/Set
 ' pairs over the default form instances. The main window is FloorPlanForm. A form that no class of
 ' the project stands for is held as an Object that nothing sets, so its callers take their own
 ' error path.
@@ -44,10 +44,6 @@ Namespace Global.App.Core
                 End Get
             End Property
 
-            Public Shared Function rr() As Global.App.Settings.FloorPlanForm
-                Return Global.App.Settings.My.Forms.FloorPlanForm
-            End Function
-
             Public Shared Function POSDayForm() As Global.App.Settings.FloorPlanForm
                 Return Global.App.Settings.My.Forms.FloorPlanForm
             End Function
@@ -68,7 +64,7 @@ Namespace Global.App.Core
                 Return Global.App.Settings.My.Forms.ChargeEditForm
             End Function
 
-            Public Shared Sub SetLookupWindow(ByVal value As Global.App.Settings.ChargeEditForm)
+            Public Shared Sub SetOtherChargeWindow(ByVal value As Global.App.Settings.ChargeEditForm)
                 Global.App.Settings.My.Forms.ChargeEditForm = value
             End Sub
 
@@ -100,7 +96,7 @@ Namespace Global.App.Core
                 Return Global.App.Settings.My.Forms.OccupancyTaxForm
             End Function
 
-            Public Shared Sub CashierDetailSetOK(ByVal value As Global.App.Settings.OccupancyTaxForm)
+            Public Shared Sub SetDailyCashDetail(ByVal value As Global.App.Settings.OccupancyTaxForm)
                 Global.App.Settings.My.Forms.OccupancyTaxForm = value
             End Sub
 
@@ -108,7 +104,7 @@ Namespace Global.App.Core
                 Return Global.App.Settings.My.Forms.TaxDetailForm
             End Function
 
-            Public Shared Sub SetReportsFrom(ByVal value As Global.App.Settings.TaxDetailForm)
+            Public Shared Sub SetReportSettings(ByVal value As Global.App.Settings.TaxDetailForm)
                 Global.App.Settings.My.Forms.TaxDetailForm = value
             End Sub
 
@@ -166,7 +162,7 @@ Namespace Global.App.Core
                 Return GetOther("ChoiceEditor")
             End Function
 
-            Public Shared Sub SetChoiceRecord(ByVal value As Object)
+            Public Shared Sub SetChoiceEditor(ByVal value As Object)
                 _others("ChoiceEditor") = value
             End Sub
 
@@ -174,7 +170,7 @@ Namespace Global.App.Core
                 Return GetOther("Permissions")
             End Function
 
-            Public Shared Sub SetStatusText(ByVal value As Object)
+            Public Shared Sub SetPermissions(ByVal value As Object)
                 _others("Permissions") = value
             End Sub
 
