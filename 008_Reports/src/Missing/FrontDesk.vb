@@ -1,4 +1,4 @@
-' Missing pieces of the start chain and the main window (issue 10): names that their callers use
+' Missing pieces of the start chain and the main window: names that their callers use
 ' and that exist nowhere in the repo, in the plainest form the callers imply.
 
 ' The notice AppSettings.LoadSettings shows (as My.Forms.RegistrationForm) while the copy is not

@@ -1,6 +1,5 @@
 ' Missing pieces of the reservation form and of the check-in form and housekeeping dialog that
-' it opens (moved here from GuestMissing.vb so that the guest and document forms build without
-' ReservationForm). Written in the plainest form the callers imply.
+' it opens. Written in the plainest form the callers imply.
 
 Partial Public Class ReservationForm
     Private blnGuestPictureUpdated As Boolean

@@ -1,4 +1,4 @@
-' Missing pieces of small groups of files (issue 9): names that their callers use and that exist
+' Missing pieces of small groups of files: names that their callers use and that exist
 ' nowhere in the repo, in the plainest form the callers imply.
 
 Partial Public Class BookingChart

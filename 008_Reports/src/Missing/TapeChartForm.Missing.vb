@@ -1,4 +1,4 @@
-' Missing members of the main form (issue 16): names the other forms call on it that it holds
+' Missing members of the main form: names the other forms call on it that it holds
 ' under no name, in the plainest form the callers imply. The flags are read (and a few set) by
 ' their callers only; nothing else in the repo sets them, so they keep their defaults.
 Partial Public Class TapeChartForm

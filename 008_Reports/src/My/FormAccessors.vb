@@ -1255,8 +1255,8 @@ Namespace My
             Public Property VehicleForm As Object
             Public Property VehicleListDialog As Object
 
-            ' Forms that were out of the build once: those typed here came in; those still As Object
-            ' have no class (the README lists them), and DailySheetForm stays on the Compile Remove list.
+            ' More names of forms: those typed here are existing forms; those still As Object have no
+            ' class (the README lists them), and DailySheetForm stays on the Compile Remove list.
             Public Property CheckInForm As ReservationForm
                 Get
                     Return Me.ReservationForm
