@@ -206,7 +206,7 @@ Partial Public Class GuestCheckInForm
                 ' Here the IIf always yields False, as this branch is the hourly one.
                 _booking.LoadDailyStats(_bookingId,
                                         _childCount,
-                                        CDate(dtpOutDate.Value),
+                                        dtpOutDate.Value,
                                         0,
                                         IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False),
                                         Nothing,

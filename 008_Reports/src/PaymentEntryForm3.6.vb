@@ -41,7 +41,7 @@ Partial Public Class PaymentEntryForm3
     Private Sub OnAmountTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCurrencyAmtPaid.TextChanged
         Try
             'delete text just type 
-            If CInt(Me.txtCurrencyAmtPaid.Text.Length) > 1 Then
+            If Me.txtCurrencyAmtPaid.Text.Length > 1 Then
                 If Me.txtCurrencyAmtPaid.Text(Me.txtCurrencyAmtPaid.Text.Length - 1).Equals(Resources2.StringTable.GetString2(109616)) Then
                     Me.txtCurrencyAmtPaid.Text = Mid(Me.txtCurrencyAmtPaid.Text, 1, Me.txtCurrencyAmtPaid.Text.Length - 1)
                 ElseIf Me.txtCurrencyAmtPaid.Text.IndexOf(Resources2.StringTable.GetString2(109620)) > 0 Then

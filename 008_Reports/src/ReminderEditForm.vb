@@ -573,7 +573,7 @@ Public Class ReminderEditForm
         Try
 
             If e.RowIndex = -1 Then Exit Sub
-            Dim colIndex As Integer = CInt(e.ColumnIndex)
+            Dim colIndex As Integer = e.ColumnIndex
             Select Case colIndex
                 Case 0
                     ' Keeps chkAll_CheckedChanged from rewriting the whole column while chkAll is

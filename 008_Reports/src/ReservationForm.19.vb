@@ -110,7 +110,7 @@ Partial Public Class ReservationForm
                 Case 9
                     ColName = StringTable.GetString2(212156)
 
-                    If cboMohilName.SelectedIndex > 0 Then dgBaby.Cell(e.Row, e.Col).Text = CType(cboMohilName.Text, String)
+                    If cboMohilName.SelectedIndex > 0 Then dgBaby.Cell(e.Row, e.Col).Text = cboMohilName.Text
 
                     If cboMohilName.SelectedIndex > 0 Then
                         If _bookingType = 1 Or _bookingType = 4 Or _bookingType = 0 Then

@@ -343,22 +343,22 @@ Partial Public Class ReservationForm
                 ' Both trailing dates are MinValue here. Among the other branches, only type 2 on
                 ' its reservation id passes LastCheckIn; the rest pass LastCheckOut in the last
                 ' slot.
-                oPayment.ShowPaymentDialog(_reservationNo, _bookingType, _primaryRateId, GuestCount2, ChargeCodeA, ChargeCodeB, CStr(txtFullName.Text), dtpOutDate.Value.Date, ConflictFound, ConflictCount, dtpInDate.Value, System.DateTime.MinValue, System.DateTime.MinValue)
+                oPayment.ShowPaymentDialog(_reservationNo, _bookingType, _primaryRateId, GuestCount2, ChargeCodeA, ChargeCodeB, txtFullName.Text, dtpOutDate.Value.Date, ConflictFound, ConflictCount, dtpInDate.Value, System.DateTime.MinValue, System.DateTime.MinValue)
 
                 If UseDateFormat Then
                     AppState.CurrentDateStringFormat = SavedDateFormat
                 End If
             ElseIf _bookingType = 2 Then
                 If _tertiaryRateId > 0 And _reservationId < 0 Then
-                    oPayment.ShowPaymentDialog(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeA, -1, CStr(txtFullName.Text), dtpOutDate.Value.Date, ConflictFound, ConflictCount, CDate(dtpInDate.Value.Date), System.DateTime.MinValue, LastCheckOut)
+                    oPayment.ShowPaymentDialog(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeA, -1, txtFullName.Text, dtpOutDate.Value.Date, ConflictFound, ConflictCount, dtpInDate.Value.Date, System.DateTime.MinValue, LastCheckOut)
                 Else
-                    oPayment.ShowPaymentDialog(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeA, -1, CStr(txtFullName.Text), dtpOutDate.Value.Date, ConflictFound, ConflictCount, CDate(dtpInDate.Value.Date), LastCheckIn, System.DateTime.MinValue)
+                    oPayment.ShowPaymentDialog(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeA, -1, txtFullName.Text, dtpOutDate.Value.Date, ConflictFound, ConflictCount, dtpInDate.Value.Date, LastCheckIn, System.DateTime.MinValue)
                 End If
             ElseIf _bookingType = 3 Then
                 If _reservationId > 0 And _tertiaryRateId < 0 Then
-                    oPayment.ShowPaymentDialog(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeC, -1, CStr(txtFullName.Text), dtpOutDate.Value.Date, ConflictFound, ConflictCount, CDate(dtpInDate.Value.Date), System.DateTime.MinValue, LastCheckOut)
+                    oPayment.ShowPaymentDialog(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeC, -1, txtFullName.Text, dtpOutDate.Value.Date, ConflictFound, ConflictCount, dtpInDate.Value.Date, System.DateTime.MinValue, LastCheckOut)
                 Else
-                    oPayment.ShowPaymentDialog(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeC, -1, CStr(txtFullName.Text), dtpOutDate.Value.Date, ConflictFound, ConflictCount, CDate(dtpInDate.Value.Date), System.DateTime.MinValue, LastCheckOut)
+                    oPayment.ShowPaymentDialog(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeC, -1, txtFullName.Text, dtpOutDate.Value.Date, ConflictFound, ConflictCount, dtpInDate.Value.Date, System.DateTime.MinValue, LastCheckOut)
                 End If
             End If
 
@@ -407,18 +407,18 @@ Partial Public Class ReservationForm
                 End If
 
                 ' The last argument is True when the hourly-rental button is unchecked.
-                oOtherCharges.OpenForCharge(_reservationNo, _bookingType, _primaryRateId, GuestCount2, ChargeCodeA, ChargeCodeB, CStr(txtFullName.Text), CDate(dtpInDate.Value.Date), CDate(dtpOutDate.Value.Date), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
+                oOtherCharges.OpenForCharge(_reservationNo, _bookingType, _primaryRateId, GuestCount2, ChargeCodeA, ChargeCodeB, txtFullName.Text, dtpInDate.Value.Date, dtpOutDate.Value.Date, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
             ElseIf _bookingType = 2 Then
                 If _tertiaryRateId > 0 And _reservationId < 0 Then
-                    oOtherCharges.OpenForCharge(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeA, ChargeCodeB, CStr(txtFullName.Text), CDate(dtpInDate.Value.Date), CDate(dtpOutDate.Value.Date), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
+                    oOtherCharges.OpenForCharge(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeA, ChargeCodeB, txtFullName.Text, dtpInDate.Value.Date, dtpOutDate.Value.Date, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
                 Else
-                    oOtherCharges.OpenForCharge(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeA, ChargeCodeB, CStr(txtFullName.Text), CDate(dtpInDate.Value.Date), CDate(dtpOutDate.Value.Date), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
+                    oOtherCharges.OpenForCharge(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeA, ChargeCodeB, txtFullName.Text, dtpInDate.Value.Date, dtpOutDate.Value.Date, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
                 End If
             ElseIf _bookingType = 3 Then
                 If _reservationId > 0 And _tertiaryRateId < 0 Then
-                    oOtherCharges.OpenForCharge(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeC, ChargeCodeB, CStr(txtFullName.Text), CDate(dtpInDate.Value.Date), CDate(dtpOutDate.Value.Date), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
+                    oOtherCharges.OpenForCharge(_reservationNo, 2, _reservationId, GuestCount2, ChargeCodeC, ChargeCodeB, txtFullName.Text, dtpInDate.Value.Date, dtpOutDate.Value.Date, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
                 Else
-                    oOtherCharges.OpenForCharge(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeC, ChargeCodeB, CStr(txtFullName.Text), CDate(dtpInDate.Value.Date), CDate(dtpOutDate.Value.Date), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
+                    oOtherCharges.OpenForCharge(_reservationNo, 3, _tertiaryRateId, GuestCount2, ChargeCodeC, ChargeCodeB, txtFullName.Text, dtpInDate.Value.Date, dtpOutDate.Value.Date, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False))
                 End If
             End If
 

@@ -17,7 +17,7 @@ Namespace My
                     Return Me.TapeChartForm
                 End Get
                 Set(ByVal value As TapeChartForm)
-                    Me.TapeChartForm = CType(value, TapeChartForm)
+                    Me.TapeChartForm = value
                 End Set
             End Property
 
