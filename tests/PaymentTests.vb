@@ -89,9 +89,9 @@ Public Class PaymentTests
     <Fact>
     Public Sub TheFolioPaymentEntryEnablesUpdateOnlyWithTheUsersUpdateRight()
         Dim enabled As New List(Of Object)
-        AppState.ConfigValue41 = 1
+        AppState.UpdateBackDatedPaymentRight = 1
         For Each right As Integer In {1, 0}
-            AppState.ConfigValue38 = right
+            AppState.UpdatePaymentRight = right
             enabled.Add(OpenPaymentEntry(
                 Function(f)
                     f.dgAmtPaid.ColumnCount = 40
@@ -101,7 +101,7 @@ Public Class PaymentTests
                     Return f.btnUpdate.Enabled
                 End Function))
         Next
-        AppState.ConfigValue41 = 0
+        AppState.UpdateBackDatedPaymentRight = 0
         Assert.Equal(New Object() {True, False}, enabled)
     End Sub
 

@@ -109,12 +109,12 @@ Partial Module AppState
                 IndentLevel = 1
                 MarginLeft = 1
                 MarginRight = 1
-                ConfigValue37 = 1
-                ConfigValue38 = 1
-                ConfigValue39 = 1
-                ConfigValue40 = 1
-                ConfigValue41 = 1
-                ConfigValue42 = 1
+                AddPaymentRight = 1
+                UpdatePaymentRight = 1
+                DeletePaymentRight = 1
+                AddBackDatedPaymentRight = 1
+                UpdateBackDatedPaymentRight = 1
+                DeleteBackDatedPaymentRight = 1
                 ConfigValue43 = 1
                 ConfigValue44 = 1
                 ConfigValue45 = 1
@@ -188,12 +188,12 @@ Partial Module AppState
                 IndentLevel = 0
                 MarginLeft = 0
                 MarginRight = 0
-                ConfigValue37 = 0
-                ConfigValue38 = 0
-                ConfigValue39 = 0
-                ConfigValue40 = 0
-                ConfigValue41 = 0
-                ConfigValue42 = 0
+                AddPaymentRight = 0
+                UpdatePaymentRight = 0
+                DeletePaymentRight = 0
+                AddBackDatedPaymentRight = 0
+                UpdateBackDatedPaymentRight = 0
+                DeleteBackDatedPaymentRight = 0
                 ConfigValue43 = 0
                 ConfigValue44 = 0
                 ConfigValue45 = 0
@@ -323,17 +323,17 @@ Partial Module AppState
                         Case gEnumPrivileges.ptMenu_UpgradeDatabase
                             MarginRight = 1
                         Case gEnumPrivileges.ptConfigurationls_Integration
-                            ConfigValue37 = 1
+                            AddPaymentRight = 1
                         Case gEnumPrivileges.ptAddQuestionMark
-                            ConfigValue38 = 1
+                            UpdatePaymentRight = 1
                         Case gEnumPrivileges.ptEditQuestionMark
-                            ConfigValue39 = 1
+                            DeletePaymentRight = 1
                         Case gEnumPrivileges.ptViewPatientQuestionMark
-                            ConfigValue40 = 1
+                            AddBackDatedPaymentRight = 1
                         Case gEnumPrivileges.ptAddScratchPad
-                            ConfigValue41 = 1
+                            UpdateBackDatedPaymentRight = 1
                         Case gEnumPrivileges.ptEditScratchPad
-                            ConfigValue42 = 1
+                            DeleteBackDatedPaymentRight = 1
                         Case gEnumPrivileges.ptViewPatientScratchPad
                             ConfigValue43 = 1
                         Case gEnumPrivileges.ptAddAttachment

@@ -527,12 +527,12 @@ Partial Module AppState
     Public ConfigValue34 As Integer
     Public ConfigValue35 As Integer
     Public ConfigValue36 As Integer
-    Public ConfigValue37 As Integer
-    Public ConfigValue38 As Integer
-    Public ConfigValue39 As Integer
-    Public ConfigValue40 As Integer
-    Public ConfigValue41 As Integer
-    Public ConfigValue42 As Integer
+    Public AddPaymentRight As Integer
+    Public UpdatePaymentRight As Integer
+    Public DeletePaymentRight As Integer
+    Public AddBackDatedPaymentRight As Integer
+    Public UpdateBackDatedPaymentRight As Integer
+    Public DeleteBackDatedPaymentRight As Integer
     Public ConfigValue43 As Integer
     Public ConfigValue44 As Integer
     Public ConfigValue45 As Integer

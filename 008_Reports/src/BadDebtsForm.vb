@@ -468,11 +468,11 @@ Public Class BadDebtsForm
 
     Private Sub EnableOK()
         Try
-            ' ConfigValue37 = 1 allows refunds. When ConfigValue40 = 1, dates before ReferenceDate
+            ' AddPaymentRight = 1 allows refunds. When AddBackDatedPaymentRight = 1, dates before ReferenceDate
             ' are also allowed; otherwise they disable OK.
-            If AppState.ConfigValue37 = 1 Then
+            If AppState.AddPaymentRight = 1 Then
                 btnOk.Enabled = True
-                If AppState.ConfigValue40 = 1 Then Exit Sub
+                If AppState.AddBackDatedPaymentRight = 1 Then Exit Sub
                 If dtpTransactionDate.Value < AppState.ReferenceDate Then btnOk.Enabled = False
             Else
                 btnOk.Enabled = False

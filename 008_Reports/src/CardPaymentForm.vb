@@ -789,7 +789,7 @@ Public Class CardPaymentForm
         Dim strMsg As String
 
         Try
-            If AppState.ConfigValue40 = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
+            If AppState.AddBackDatedPaymentRight = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
                 If zaldetiaMsgBox.Show("Confirm to proceed with the past date " & CStr(dtpPaymentDate.Value.Date) & "?", AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then Exit Sub
             End If
 
@@ -1085,7 +1085,7 @@ Public Class CardPaymentForm
                 Exit Sub
             End If
 
-            If AppState.ConfigValue41 = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date And DatabaseModule.ParseStoredValue(CInt(Val(dgList.SelectedRows(0).Cells(19).Value))) <> 3 Then
+            If AppState.UpdateBackDatedPaymentRight = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date And DatabaseModule.ParseStoredValue(CInt(Val(dgList.SelectedRows(0).Cells(19).Value))) <> 3 Then
                 If zaldetiaMsgBox.Show("Confirm to proceed with the past date " & CStr(dtpPaymentDate.Value.Date) & "?", AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then Exit Sub
             End If
 
@@ -1316,14 +1316,14 @@ Public Class CardPaymentForm
                             Exit Sub
                         End If
 
-                        ' Refunds follow the delete permission (ConfigValue39) and its past-date
-                        ' rule (ConfigValue42).
-                        If AppState.ConfigValue39 = 0 Then
+                        ' Refunds follow the delete permission (DeletePaymentRight) and its past-date
+                        ' rule (DeleteBackDatedPaymentRight).
+                        If AppState.DeletePaymentRight = 0 Then
                             dgList.ContextMenuStrip = Nothing
                             Exit Sub
                         End If
 
-                        If AppState.ConfigValue42 = 0 AndAlso dtpPaymentDate.Value < AppState.ReferenceDate Then
+                        If AppState.DeleteBackDatedPaymentRight = 0 AndAlso dtpPaymentDate.Value < AppState.ReferenceDate Then
                             btnDelete.Enabled = False
                             dgList.ContextMenuStrip = Nothing
                             Exit Sub
@@ -1608,15 +1608,15 @@ Public Class CardPaymentForm
     End Sub
 
     ''' <summary>
-    ''' Per-action permissions: ConfigValue37 and 40 allow adding and adding with a past date.
-    ''' ConfigValue38 and 41 do the same for updating, and 39 and 42 for deleting. Dates are
+    ''' Per-action permissions: AddPaymentRight and AddBackDatedPaymentRight allow adding and adding
+    ''' with a past date. The Update and Delete rights do the same for updating and deleting. Dates are
     ''' compared in their formatted text form.
     ''' </summary>
     Private Sub EnableGuestFolioEntryForm()
         Try
-            If AppState.ConfigValue37 = 1 Then
+            If AppState.AddPaymentRight = 1 Then
                 btnAdd.Enabled = True
-                If AppState.ConfigValue40 = 0 Then
+                If AppState.AddBackDatedPaymentRight = 0 Then
                     If DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True) < DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
                         btnAdd.Enabled = False
                     End If
@@ -1626,9 +1626,9 @@ Public Class CardPaymentForm
             End If
 
             If dgList.SelectedRows.Count > 0 Then
-                If AppState.ConfigValue38 = 1 Then
+                If AppState.UpdatePaymentRight = 1 Then
                     btnUpdate.Enabled = True
-                    If AppState.ConfigValue41 = 0 Then
+                    If AppState.UpdateBackDatedPaymentRight = 0 Then
                         If DateFormatting.FormatDate(CStr(dgList.SelectedRows(0).Cells(0).Value), False, True, True) < DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
                             btnUpdate.Enabled = False
                         End If
@@ -1637,9 +1637,9 @@ Public Class CardPaymentForm
                     btnUpdate.Enabled = False
                 End If
 
-                If AppState.ConfigValue39 = 1 Then
+                If AppState.DeletePaymentRight = 1 Then
                     btnDelete.Enabled = True
-                    If AppState.ConfigValue42 = 0 Then
+                    If AppState.DeleteBackDatedPaymentRight = 0 Then
                         If DateFormatting.FormatDate(CStr(dgList.SelectedRows(0).Cells(0).Value), False, True, True) < DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
                             btnDelete.Enabled = False
                         End If

@@ -192,12 +192,12 @@ Partial Public Class PaymentEntryForm3
 
             'user permission
             'Add
-            If AppState.ConfigValue37 = 1 Then
+            If AppState.AddPaymentRight = 1 Then
                 btnAdd.Enabled = True
                 btnRefund.Enabled = True
                 'not change payment day that less than last arrangement day
-                If AppState.ConfigValue40 <> 1 Then
-                    ' Unless ConfigValue40 is 1, adding and refunding stop for any payment
+                If AppState.AddBackDatedPaymentRight <> 1 Then
+                    ' Unless AddBackDatedPaymentRight is 1, adding and refunding stop for any payment
                     ' date before ReferenceDate.
                     If dtpPaymentDate.Value < AppState.ReferenceDate Then
                         btnAdd.Enabled = False
@@ -210,9 +210,9 @@ Partial Public Class PaymentEntryForm3
                 btnRefund.Enabled = False
             End If
 
-            If AppState.ConfigValue38 = 1 Then
+            If AppState.UpdatePaymentRight = 1 Then
                 btnUpdate.Enabled = True
-                If AppState.ConfigValue41 <> 1 Then
+                If AppState.UpdateBackDatedPaymentRight <> 1 Then
                     If dtpPaymentDate.Value < AppState.ReferenceDate Then
                         btnUpdate.Enabled = False
                     End If
@@ -221,9 +221,9 @@ Partial Public Class PaymentEntryForm3
                 btnUpdate.Enabled = False
             End If
 
-            If AppState.ConfigValue39 = 1 Then
+            If AppState.DeletePaymentRight = 1 Then
                 btnDelete.Enabled = True
-                If AppState.ConfigValue42 <> 1 Then
+                If AppState.DeleteBackDatedPaymentRight <> 1 Then
                     If dtpPaymentDate.Value < AppState.ReferenceDate Then
                         btnDelete.Enabled = False
                     End If
@@ -428,10 +428,10 @@ Partial Public Class PaymentEntryForm3
         Try
             'user permission
             'Add
-            If AppState.ConfigValue37 = 1 Then
+            If AppState.AddPaymentRight = 1 Then
                 btnAdd.Enabled = True
                 btnRefund.Enabled = True
-                If AppState.ConfigValue40 = 0 Then
+                If AppState.AddBackDatedPaymentRight = 0 Then
                     If DateFormatting.FormatDate(dtpPaymentDate.Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
                         btnAdd.Enabled = False
                         btnRefund.Enabled = False
@@ -445,11 +445,11 @@ Partial Public Class PaymentEntryForm3
             'Update can see only if row is selected.
             If dgAmtPaid.SelectedRows.Count > 0 Then
 
-                If AppState.ConfigValue38 = 1 Then
+                If AppState.UpdatePaymentRight = 1 Then
                     btnUpdate.Enabled = True
-                    ' With ConfigValue41 at 0, Update needs both the row date and the picker
+                    ' With UpdateBackDatedPaymentRight at 0, Update needs both the row date and the picker
                     ' date to be on or after ReferenceDate. Delete checks only the row date.
-                    If AppState.ConfigValue41 = 0 Then
+                    If AppState.UpdateBackDatedPaymentRight = 0 Then
                         If DateFormatting.FormatDate(dgAmtPaid.SelectedRows(0).Cells(1).Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
                             btnUpdate.Enabled = False
                         End If
@@ -462,9 +462,9 @@ Partial Public Class PaymentEntryForm3
                 End If
                 'Delete can see only if row is selected.
 
-                If AppState.ConfigValue39 = 1 Then
+                If AppState.DeletePaymentRight = 1 Then
                     btnDelete.Enabled = True
-                    If AppState.ConfigValue42 = 0 Then
+                    If AppState.DeleteBackDatedPaymentRight = 0 Then
                         If DateFormatting.FormatDate(dgAmtPaid.SelectedRows(0).Cells(1).Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
                             btnDelete.Enabled = False
                         End If

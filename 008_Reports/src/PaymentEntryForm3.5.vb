@@ -21,8 +21,8 @@ Partial Public Class PaymentEntryForm3
 		' Each Try block handles its own errors, and the save then moves on to the next block. An
 		' Exit Sub inside any block ends the whole save, so later blocks are skipped.
 		Try
-			' Backdating before the report date needs confirmation only when ConfigValue40 is 1.
-			If AppState.ConfigValue40 = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
+			' Backdating before the report date needs confirmation only when AddBackDatedPaymentRight is 1.
+			If AppState.AddBackDatedPaymentRight = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
 				If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetFDString(109340) & CStr(dtpPaymentDate.Value.Date) & ResourceStrings.StringTable.GetFDString(109344), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
 					Exit Sub
 				End If

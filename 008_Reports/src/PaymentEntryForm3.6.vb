@@ -73,7 +73,7 @@ Partial Public Class PaymentEntryForm3
 
             ' This step runs last and sets refund availability from the config value alone,
             ' whatever the checks above decided.
-            If AppState.ConfigValue37 = 1 Then
+            If AppState.AddPaymentRight = 1 Then
                 btnRefund.Enabled = True
             Else
                 btnRefund.Enabled = False
@@ -146,7 +146,7 @@ Partial Public Class PaymentEntryForm3
                 ' Asks for confirmation when the date falls before the reference date. This only
                 ' happens with config value 41 set to 1 and when the row's pay type (column 19)
                 ' does not map to 3. Answering No cancels the save.
-                If (AppState.ConfigValue41 = 1 And Me.dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date And DatabaseModule.ParseStoredValue(CInt(Val(Me.dgAmtPaid.SelectedRows(0).Cells(19).Value))) <> 3) Then
+                If (AppState.UpdateBackDatedPaymentRight = 1 And Me.dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date And DatabaseModule.ParseStoredValue(CInt(Val(Me.dgAmtPaid.SelectedRows(0).Cells(19).Value))) <> 3) Then
                     If zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(109688) & CStr(Me.dtpPaymentDate.Value.Date) & Resources2.StringTable.GetString2(109692), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                         Exit Sub
                     End If

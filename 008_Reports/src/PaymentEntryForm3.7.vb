@@ -203,13 +203,13 @@ Partial Public Class PaymentEntryForm3
                     End If
 
                     'Can't have Credit Card Refund if User Role does not have Credit Card Refund Rights
-                    If AppState.ConfigValue39 = 0 Then
+                    If AppState.DeletePaymentRight = 0 Then
                         dgAmtPaid.ContextMenuStrip = Nothing
                         Exit Sub
                     End If
 
                     'Can't have Credit Card Refund if User Role does not have Payment Date Control rights AND the Payment Date is before the system date
-                    If AppState.ConfigValue42 = 0 AndAlso dtpPaymentDate.Value < AppState.ReferenceDate Then
+                    If AppState.DeleteBackDatedPaymentRight = 0 AndAlso dtpPaymentDate.Value < AppState.ReferenceDate Then
                         ' Delete is turned off along with the menu, so a back-dated payment cannot
                         ' be deleted by a user without date control rights.
                         btnDelete.Enabled = False : dgAmtPaid.ContextMenuStrip = Nothing : Exit Sub

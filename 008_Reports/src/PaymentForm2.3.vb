@@ -352,13 +352,13 @@ Partial Public Class PaymentForm2
                 End If
             End If
             gbTop.ValuesPrimary.Description = MessageCatalog.GetMessage(477, ResourceStrings.StringTable.GetString2(141112)) & _currencyCode
-            ' ConfigValue37, 38 and 39 grant add, update and delete; ConfigValue40, 41 and 42
-            ' allow the same on a back-dated payment. Without the back-date right the button is
+            ' AddPaymentRight, UpdatePaymentRight and DeletePaymentRight grant add, update and delete;
+            ' the three BackDated rights allow the same on a back-dated payment. Without the back-date right the button is
             ' off when the picker is before the reference date, so ConfigurePaymentDatePicker must
             ' run first.
-            If AppState.ConfigValue37 = 1 Then
+            If AppState.AddPaymentRight = 1 Then
                 btnAdd.Enabled = True
-                If AppState.ConfigValue40 <> 1 Then
+                If AppState.AddBackDatedPaymentRight <> 1 Then
                     If dtpPaymentDate.Value < AppState.ReferenceDate Then
                         btnAdd.Enabled = False
                     End If
@@ -368,9 +368,9 @@ Partial Public Class PaymentForm2
             End If
             ' These blocks set the final state of btnUpdate and btnDelete, overriding the False
             ' set above.
-            If AppState.ConfigValue38 = 1 Then
+            If AppState.UpdatePaymentRight = 1 Then
                 btnUpdate.Enabled = True
-                If AppState.ConfigValue41 <> 1 Then
+                If AppState.UpdateBackDatedPaymentRight <> 1 Then
                     If dtpPaymentDate.Value < AppState.ReferenceDate Then
                         btnUpdate.Enabled = False
                     End If
@@ -378,9 +378,9 @@ Partial Public Class PaymentForm2
             Else
                 btnUpdate.Enabled = False
             End If
-            If AppState.ConfigValue39 = 1 Then
+            If AppState.DeletePaymentRight = 1 Then
                 btnDelete.Enabled = True
-                If AppState.ConfigValue42 <> 1 Then
+                If AppState.DeleteBackDatedPaymentRight <> 1 Then
                     If dtpPaymentDate.Value < AppState.ReferenceDate Then
                         btnDelete.Enabled = False
                     End If

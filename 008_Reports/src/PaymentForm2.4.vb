@@ -457,9 +457,9 @@ Partial Public Class PaymentForm2
                 Exit Sub
             End If
 
-            ' When ConfigValue40 is 1, a payment dated before the reference date needs
+            ' When AddBackDatedPaymentRight is 1, a payment dated before the reference date needs
             ' confirmation.
-            If AppState.ConfigValue40 = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
+            If AppState.AddBackDatedPaymentRight = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date Then
                 If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(141292) & CStr(dtpPaymentDate.Value.Date) & ResourceStrings.StringTable.GetString2(141296), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If

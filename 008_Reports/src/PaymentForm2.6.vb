@@ -34,9 +34,9 @@ Partial Public Class PaymentForm2
                 Exit Sub
             End If
             ' VB's And does not short-circuit, so column 19 of the selected row is read even when
-            ' ConfigValue41 is off. Comparing .Date ignores the time of day, so only an earlier
+            ' UpdateBackDatedPaymentRight is off. Comparing .Date ignores the time of day, so only an earlier
             ' calendar date prompts.
-            If AppState.ConfigValue41 = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date And DatabaseModule.ParseStoredValue(Val(dgAmtPaid.SelectedRows(0).Cells(19).Value)) <> 3 Then
+            If AppState.UpdateBackDatedPaymentRight = 1 And dtpPaymentDate.Value.Date < AppState.ReferenceDate.Date And DatabaseModule.ParseStoredValue(Val(dgAmtPaid.SelectedRows(0).Cells(19).Value)) <> 3 Then
                 If zaldetiaMsgBox.Show("You have Selected the back date. " & vbCrLf & "The application voucher dated " & dtpPaymentDate.Value.Date & " will be modified. " & vbCrLf & "Do you want to update ?", AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
@@ -357,10 +357,10 @@ Partial Public Class PaymentForm2
                         If dgAmtPaid.SelectedRows(0).Cells(22).Value = 1 Then
                             dgAmtPaid.ContextMenuStrip = Nothing
                             Exit Sub
-                        ElseIf AppState.ConfigValue39 = 0 Then
+                        ElseIf AppState.DeletePaymentRight = 0 Then
                             dgAmtPaid.ContextMenuStrip = Nothing
                             Exit Sub
-                        ElseIf (AppState.ConfigValue42 = 0 And dtpPaymentDate.Value < AppState.ReferenceDate) Then
+                        ElseIf (AppState.DeleteBackDatedPaymentRight = 0 And dtpPaymentDate.Value < AppState.ReferenceDate) Then
                             btnDelete.Enabled = False
                             dgAmtPaid.ContextMenuStrip = Nothing
                             Exit Sub

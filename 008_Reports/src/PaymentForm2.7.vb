@@ -261,30 +261,30 @@ Partial Public Class PaymentForm2
 
     Private Sub ApplyButtonPermissions(sender As System.Object, e As System.EventArgs) Handles dtpPaymentDate.ValueChanged
         'check historycal entry
-        If AppState.ConfigValue40 <> 1 Then
+        If AppState.AddBackDatedPaymentRight <> 1 Then
             If dtpPaymentDate.Value < AppState.ReferenceDate Then
                 btnAdd.Enabled = False
-            ElseIf AppState.ConfigValue37 = 1 Then
+            ElseIf AppState.AddPaymentRight = 1 Then
                 btnAdd.Enabled = True
             Else
                 btnAdd.Enabled = False
             End If
         End If
 
-        If AppState.ConfigValue41 <> 1 Then
+        If AppState.UpdateBackDatedPaymentRight <> 1 Then
             If dtpPaymentDate.Value < AppState.ReferenceDate Then
                 btnUpdate.Enabled = False
-            ElseIf AppState.ConfigValue38 = 1 Then
+            ElseIf AppState.UpdatePaymentRight = 1 Then
                 btnUpdate.Enabled = True
             Else
                 btnUpdate.Enabled = False
             End If
         End If
 
-        If AppState.ConfigValue42 <> 1 Then
+        If AppState.DeleteBackDatedPaymentRight <> 1 Then
             If dtpPaymentDate.Value < AppState.ReferenceDate Then
                 btnDelete.Enabled = False
-            ElseIf AppState.ConfigValue39 = 1 Then
+            ElseIf AppState.DeletePaymentRight = 1 Then
                 btnDelete.Enabled = True
             Else
                 btnDelete.Enabled = False

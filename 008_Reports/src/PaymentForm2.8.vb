@@ -8,22 +8,22 @@ Partial Public Class PaymentForm2
 #Region "Form Load"
 
     ''' <summary>
-    ''' Add depends on ConfigValue37 and the payment date picker. Update and Delete depend on
-    ''' ConfigValue38 and ConfigValue39 and on the date in column 3 of the selected row. With
+    ''' Add depends on AddPaymentRight and the payment date picker. Update and Delete depend on
+    ''' UpdatePaymentRight and DeletePaymentRight and on the date in column 3 of the selected row. With
     ''' nothing selected, both are disabled.
     ''' </summary>
     Private Sub RefreshButtonStates()
 
         Try
             '   Update the State of next controls:
-            '       -   AppState.ConfigValue37 'btnAdd
-            '       -   AppState.ConfigValue38 'btnUpdate
-            '       -   AppState.ConfigValue39 'btnDelete
+            '       -   AppState.AddPaymentRight 'btnAdd
+            '       -   AppState.UpdatePaymentRight 'btnUpdate
+            '       -   AppState.DeletePaymentRight 'btnDelete
 
-            If AppState.ConfigValue37 = 1 Then 'btnAdd
+            If AppState.AddPaymentRight = 1 Then 'btnAdd
                 btnAdd.Enabled = True
-                If AppState.ConfigValue40 = 0 Then
-                    ' When ConfigValue40 is 0, a payment date earlier than the reference date
+                If AppState.AddBackDatedPaymentRight = 0 Then
+                    ' When AddBackDatedPaymentRight is 0, a payment date earlier than the reference date
                     ' blocks Add. Both dates pass through the same FormatDate call so they are
                     ' compared in the same form.
                     If DateFormatting.FormatDate(dtpPaymentDate.Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
@@ -36,10 +36,10 @@ Partial Public Class PaymentForm2
 
             If dgAmtPaid.SelectedRows.Count > 0 Then
 
-                If AppState.ConfigValue38 = 1 Then 'btnUpdate
+                If AppState.UpdatePaymentRight = 1 Then 'btnUpdate
                     btnUpdate.Enabled = True
-                    If AppState.ConfigValue41 = 0 Then
-                        ' Same reference date rule for Update, switched off when ConfigValue41 is
+                    If AppState.UpdateBackDatedPaymentRight = 0 Then
+                        ' Same reference date rule for Update, switched off when UpdateBackDatedPaymentRight is
                         ' not 0.
                         If DateFormatting.FormatDate(dgAmtPaid.SelectedRows.Item(0).Cells(3).Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
                             btnUpdate.Enabled = False
@@ -49,10 +49,10 @@ Partial Public Class PaymentForm2
                     btnUpdate.Enabled = False
                 End If
 
-                If AppState.ConfigValue39 = 1 Then 'btnDelete
+                If AppState.DeletePaymentRight = 1 Then 'btnDelete
                     btnDelete.Enabled = True
-                    If AppState.ConfigValue42 = 0 Then
-                        ' Same reference date rule for Delete, switched off when ConfigValue42 is
+                    If AppState.DeleteBackDatedPaymentRight = 0 Then
+                        ' Same reference date rule for Delete, switched off when DeleteBackDatedPaymentRight is
                         ' not 0.
                         If DateFormatting.FormatDate(dgAmtPaid.SelectedRows.Item(0).Cells(3).Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
                             btnDelete.Enabled = False
