@@ -1,15 +1,15 @@
 Partial Public Class ReportForm7
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
-    Private bacd As String
+    Private _errorPrefix As String
 
     Private ReportData As ReportDataSet7
-    Private bacn As String
-    Private baco As String
-    Private bacp As String
-    Private bacq As String
-    Private bacr As String
-    Private bacs As String
+    Private _thisYearFractionsColumn As String
+    Private _lastYearFractionsColumn As String
+    Private _thisYearTwigsColumn As String
+    Private _thisYearPeriod As String
+    Private _lastYearTwigsColumn As String
+    Private _lastYearPeriod As String
 
     ''' <summary>
     ''' Fills ReportData.SummaryTable with one row per group that has a non-zero first measure, then
@@ -69,45 +69,45 @@ Partial Public Class ReportForm7
             AppState.SqlAdapter.Fill(groups)
             AppState.SqlAdapter.Dispose()
 
-            ' bacp and bacq are each spliced into the query text three times. The year-to-date
-            ' query below reuses bacq as its second value, and the two prior queries share bacs in
+            ' _thisYearTwigsColumn and _thisYearPeriod are each spliced into the query text three times. The year-to-date
+            ' query below reuses _thisYearPeriod as its second value, and the two prior queries share _lastYearPeriod in
             ' the same way.
-            sql = ResourceStrings.StringTable.GetString(383228) & bacp & ResourceStrings.StringTable.GetString(383232) & bacq & ResourceStrings.StringTable.GetString(383236)
+            sql = ResourceStrings.StringTable.GetString(383228) & _thisYearTwigsColumn & ResourceStrings.StringTable.GetString(383232) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383236)
             sql = sql & ResourceStrings.StringTable.GetString(383240)
-            sql = sql & ResourceStrings.StringTable.GetString(383244) & bacp & ResourceStrings.StringTable.GetString(383248) & bacq & ResourceStrings.StringTable.GetString(383252)
+            sql = sql & ResourceStrings.StringTable.GetString(383244) & _thisYearTwigsColumn & ResourceStrings.StringTable.GetString(383248) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383252)
             sql = sql & ResourceStrings.StringTable.GetString(383256)
-            sql = sql & ResourceStrings.StringTable.GetString(383260) & bacp & ResourceStrings.StringTable.GetString(383264) & bacq & ResourceStrings.StringTable.GetString(383268)
+            sql = sql & ResourceStrings.StringTable.GetString(383260) & _thisYearTwigsColumn & ResourceStrings.StringTable.GetString(383264) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383268)
 
             currentTable = New DataTable
             AppState.SqlAdapter = New SqlClient.SqlDataAdapter(sql, AppState.DbConnection)
             AppState.SqlAdapter.Fill(currentTable)
             AppState.SqlAdapter.Dispose()
 
-            sql = ResourceStrings.StringTable.GetString(383272) & bacr & ResourceStrings.StringTable.GetString(383276) & bacs & ResourceStrings.StringTable.GetString(383280)
+            sql = ResourceStrings.StringTable.GetString(383272) & _lastYearTwigsColumn & ResourceStrings.StringTable.GetString(383276) & _lastYearPeriod & ResourceStrings.StringTable.GetString(383280)
             sql = sql & ResourceStrings.StringTable.GetString(383284)
-            sql = sql & ResourceStrings.StringTable.GetString(383288) & bacr & ResourceStrings.StringTable.GetString(383292) & bacs & ResourceStrings.StringTable.GetString(383296)
+            sql = sql & ResourceStrings.StringTable.GetString(383288) & _lastYearTwigsColumn & ResourceStrings.StringTable.GetString(383292) & _lastYearPeriod & ResourceStrings.StringTable.GetString(383296)
             sql = sql & ResourceStrings.StringTable.GetString(383300)
-            sql = sql & ResourceStrings.StringTable.GetString(383304) & bacr & ResourceStrings.StringTable.GetString(383308) & bacs & ResourceStrings.StringTable.GetString(383312)
+            sql = sql & ResourceStrings.StringTable.GetString(383304) & _lastYearTwigsColumn & ResourceStrings.StringTable.GetString(383308) & _lastYearPeriod & ResourceStrings.StringTable.GetString(383312)
             priorTable = New DataTable
             AppState.SqlAdapter = New SqlClient.SqlDataAdapter(sql, AppState.DbConnection)
             AppState.SqlAdapter.Fill(priorTable)
             AppState.SqlAdapter.Dispose()
 
-            sql = ResourceStrings.StringTable.GetString(383316) & bacn & ResourceStrings.StringTable.GetString(383320) & bacq & ResourceStrings.StringTable.GetString(383324)
+            sql = ResourceStrings.StringTable.GetString(383316) & _thisYearFractionsColumn & ResourceStrings.StringTable.GetString(383320) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383324)
             sql = sql & ResourceStrings.StringTable.GetString(383328)
-            sql = sql & ResourceStrings.StringTable.GetString(383332) & bacn & ResourceStrings.StringTable.GetString(383336) & bacq & ResourceStrings.StringTable.GetString(383340)
+            sql = sql & ResourceStrings.StringTable.GetString(383332) & _thisYearFractionsColumn & ResourceStrings.StringTable.GetString(383336) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383340)
             sql = sql & ResourceStrings.StringTable.GetString(383344)
-            sql = sql & ResourceStrings.StringTable.GetString(383348) & bacn & ResourceStrings.StringTable.GetString(383352) & bacq & ResourceStrings.StringTable.GetString(383356)
+            sql = sql & ResourceStrings.StringTable.GetString(383348) & _thisYearFractionsColumn & ResourceStrings.StringTable.GetString(383352) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383356)
             yearTable = New DataTable
             AppState.SqlAdapter = New SqlClient.SqlDataAdapter(sql, AppState.DbConnection)
             AppState.SqlAdapter.Fill(yearTable)
             AppState.SqlAdapter.Dispose()
 
-            sql = ResourceStrings.StringTable.GetString(383360) & baco & ResourceStrings.StringTable.GetString(383364) & bacs & ResourceStrings.StringTable.GetString(383368)
+            sql = ResourceStrings.StringTable.GetString(383360) & _lastYearFractionsColumn & ResourceStrings.StringTable.GetString(383364) & _lastYearPeriod & ResourceStrings.StringTable.GetString(383368)
             sql = sql & ResourceStrings.StringTable.GetString(383372)
-            sql = sql & ResourceStrings.StringTable.GetString(383376) & baco & ResourceStrings.StringTable.GetString(383380) & bacs & ResourceStrings.StringTable.GetString(383384)
+            sql = sql & ResourceStrings.StringTable.GetString(383376) & _lastYearFractionsColumn & ResourceStrings.StringTable.GetString(383380) & _lastYearPeriod & ResourceStrings.StringTable.GetString(383384)
             sql = sql & ResourceStrings.StringTable.GetString(383388)
-            sql = sql & ResourceStrings.StringTable.GetString(383392) & baco & ResourceStrings.StringTable.GetString(383396) & bacs & ResourceStrings.StringTable.GetString(383400)
+            sql = sql & ResourceStrings.StringTable.GetString(383392) & _lastYearFractionsColumn & ResourceStrings.StringTable.GetString(383396) & _lastYearPeriod & ResourceStrings.StringTable.GetString(383400)
             priorYearTable = New DataTable
             AppState.SqlAdapter = New SqlClient.SqlDataAdapter(sql, AppState.DbConnection)
             AppState.SqlAdapter.Fill(priorYearTable)
@@ -232,8 +232,8 @@ Partial Public Class ReportForm7
 
         Catch ex As Exception
             ' Any failure stops the build at that point. Rows added before it stay in
-            ' SummaryTable, and the error is passed to HandleError with bacd as the prefix.
-            AppState.HandleError(bacd & ResourceStrings.StringTable.GetString(383572), ex.Message, ResourceStrings.StringTable.GetString(303))
+            ' SummaryTable, and the error is passed to HandleError with _errorPrefix as the prefix.
+            AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(383572), ex.Message, ResourceStrings.StringTable.GetString(303))
         End Try
     End Sub
 

@@ -2,10 +2,10 @@ Partial Public Class ReportForm7
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
     Dim bacf As CrystalDecisions.CrystalReports.Engine.ReportDocument
-    Dim bach As Double
-    Dim baci As Double
-    Dim back As Double
-    Dim bacl As Double
+    Dim _thisYearTwigsNetSales As Double
+    Dim _lastYearTwigsNetSales As Double
+    Dim _thisYearMulchNetSales As Double
+    Dim _lastYearMulchNetSales As Double
     Dim bacu As ReportController
 
     ''' <summary>
@@ -32,7 +32,7 @@ Partial Public Class ReportForm7
             lcl_query_criteria = "Production.BatchDate IS NOT NULL"
             '
             ' twigs produced, this year
-            lcl_sql_string = "SELECT SUM (" & bacp & ") AS [This Year Twigs] FROM Production WHERE BatchPeriod = '" & bacq & "'"
+            lcl_sql_string = "SELECT SUM (" & _thisYearTwigsColumn & ") AS [This Year Twigs] FROM Production WHERE BatchPeriod = '" & _thisYearPeriod & "'"
             ' Every query, including the gross profit ones, gets the same BatchDate filter, so the
             ' numerators and denominators count the same batches.
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
@@ -42,37 +42,37 @@ Partial Public Class ReportForm7
             lcl_this_twigs = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
             ' twigs produced, last year
-            lcl_sql_string = "SELECT SUM (" & bacr & ") AS [Last Year Twigs] FROM Production WHERE BatchPeriod = '" & bacs & "'"
+            lcl_sql_string = "SELECT SUM (" & _lastYearTwigsColumn & ") AS [Last Year Twigs] FROM Production WHERE BatchPeriod = '" & _lastYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_last_twigs = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
             ' fractions packaged, this year
-            lcl_sql_string = "SELECT SUM (" & bacn & ") AS [This Year Fractions] FROM Production WHERE BatchPeriod = '" & bacq & "'"
+            lcl_sql_string = "SELECT SUM (" & _thisYearFractionsColumn & ") AS [This Year Fractions] FROM Production WHERE BatchPeriod = '" & _thisYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_this_fracs = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
             ' fractions packaged, last year
-            lcl_sql_string = "SELECT SUM (" & baco & ") AS [Last Year Fractions] FROM Production WHERE BatchPeriod = '" & bacs & "'"
+            lcl_sql_string = "SELECT SUM (" & _lastYearFractionsColumn & ") AS [Last Year Fractions] FROM Production WHERE BatchPeriod = '" & _lastYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_last_fracs = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
             ' yard twigs, this year
-            lcl_sql_string = "SELECT SUM (" & bacp & ") AS [This Year Yard Twigs] FROM YardProduction WHERE BatchPeriod = '" & bacq & "'"
+            lcl_sql_string = "SELECT SUM (" & _thisYearTwigsColumn & ") AS [This Year Yard Twigs] FROM YardProduction WHERE BatchPeriod = '" & _thisYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_this_twigs_yard = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
             ' yard twigs, last year
-            lcl_sql_string = "SELECT SUM (" & bacr & ") AS [Last Year Yard Twigs] FROM YardProduction WHERE BatchPeriod = '" & bacs & "'"
+            lcl_sql_string = "SELECT SUM (" & _lastYearTwigsColumn & ") AS [Last Year Yard Twigs] FROM YardProduction WHERE BatchPeriod = '" & _lastYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_last_twigs_yard = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
             ' yard fractions, this year
-            lcl_sql_string = "SELECT SUM (" & bacn & ") AS [This Year Yard Fractions] FROM YardProduction WHERE BatchPeriod = '" & bacq & "'"
+            lcl_sql_string = "SELECT SUM (" & _thisYearFractionsColumn & ") AS [This Year Yard Fractions] FROM YardProduction WHERE BatchPeriod = '" & _thisYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_this_fracs_yard = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
             ' yard fractions, last year
-            lcl_sql_string = "SELECT SUM (" & baco & ") AS [Last Year Yard Fractions] FROM YardProduction WHERE BatchPeriod = '" & bacs & "'"
+            lcl_sql_string = "SELECT SUM (" & _lastYearFractionsColumn & ") AS [Last Year Yard Fractions] FROM YardProduction WHERE BatchPeriod = '" & _lastYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_last_fracs_yard = CInt(Val(DatabaseModule.QueryString(lcl_sql_string)))
             '
@@ -126,21 +126,21 @@ Partial Public Class ReportForm7
             Dim lcl_last_mulch_gp_amt As Double
 
             ' Gross Profits ---------------------------------------------------
-            lcl_sql_string = "SELECT SUM (" & bacp & ") AS [This Year Twigs] FROM GrossProfit WHERE BatchPeriod = '" & bacq & "'"
+            lcl_sql_string = "SELECT SUM (" & _thisYearTwigsColumn & ") AS [This Year Twigs] FROM GrossProfit WHERE BatchPeriod = '" & _thisYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             ' CDbl converts the query result as it comes back. Unlike the counts above, it does
             ' not go through Val.
             lcl_twigs_gp_amt = CDbl(DatabaseModule.QueryString(lcl_sql_string))
 
-            lcl_sql_string = "SELECT SUM (" & bacr & ") AS [Last Year Twigs] FROM GrossProfit WHERE BatchPeriod = '" & bacs & "'"
+            lcl_sql_string = "SELECT SUM (" & _lastYearTwigsColumn & ") AS [Last Year Twigs] FROM GrossProfit WHERE BatchPeriod = '" & _lastYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_last_twigs_gp_amt = CDbl(DatabaseModule.QueryString(lcl_sql_string))
 
-            lcl_sql_string = "SELECT SUM (" & bacn & ") AS [This Year Fractions] FROM GrossProfit WHERE BatchPeriod = '" & bacq & "'"
+            lcl_sql_string = "SELECT SUM (" & _thisYearFractionsColumn & ") AS [This Year Fractions] FROM GrossProfit WHERE BatchPeriod = '" & _thisYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_mulch_gp_amt = CDbl(DatabaseModule.QueryString(lcl_sql_string))
 
-            lcl_sql_string = "SELECT SUM (" & baco & ") AS [Last Year Fractions] FROM GrossProfit WHERE BatchPeriod = '" & bacs & "'"
+            lcl_sql_string = "SELECT SUM (" & _lastYearFractionsColumn & ") AS [Last Year Fractions] FROM GrossProfit WHERE BatchPeriod = '" & _lastYearPeriod & "'"
             lcl_sql_string = lcl_sql_string & " AND " & lcl_query_criteria
             lcl_last_mulch_gp_amt = CDbl(DatabaseModule.QueryString(lcl_sql_string))
 
@@ -197,22 +197,22 @@ Partial Public Class ReportForm7
             Dim lcl_twigs_ns As Double = 0
             Dim lcl_last_twigs_ns As Double = 0
             '
-            If bach > 0 And lcl_this_twigs_yard > 0 Then
+            If _thisYearTwigsNetSales > 0 And lcl_this_twigs_yard > 0 Then
                 ' Net sales per unit divide by the yard totals, unlike gross profit. For example,
                 ' 12000 over 600 yard twigs gives 20. A non-positive total or count leaves 0.
-                lcl_twigs_ns = bach / lcl_this_twigs_yard
+                lcl_twigs_ns = _thisYearTwigsNetSales / lcl_this_twigs_yard
             End If
 
-            If baci > 0 And lcl_last_twigs_yard > 0 Then
-                lcl_last_twigs_ns = baci / lcl_last_twigs_yard
+            If _lastYearTwigsNetSales > 0 And lcl_last_twigs_yard > 0 Then
+                lcl_last_twigs_ns = _lastYearTwigsNetSales / lcl_last_twigs_yard
             End If
 
-            If back > 0 And lcl_this_fracs_yard > 0 Then
-                lcl_mulch_ns = back / lcl_this_fracs_yard
+            If _thisYearMulchNetSales > 0 And lcl_this_fracs_yard > 0 Then
+                lcl_mulch_ns = _thisYearMulchNetSales / lcl_this_fracs_yard
             End If
 
-            If bacl > 0 And lcl_last_fracs_yard > 0 Then
-                lcl_last_mulch_ns = bacl / lcl_last_fracs_yard
+            If _lastYearMulchNetSales > 0 And lcl_last_fracs_yard > 0 Then
+                lcl_last_mulch_ns = _lastYearMulchNetSales / lcl_last_fracs_yard
             End If
             '
             Dim lcl_delta_ns_twigs As Double = (lcl_twigs_ns) - lcl_last_twigs_ns
@@ -235,8 +235,8 @@ Partial Public Class ReportForm7
             ReportData.SummaryTable.Rows.Add(dtrNew)
 
         Catch ex As Exception
-            ' bacd is prefixed to the section name in the error report.
-            AppState.HandleError(bacd & "Monthly Sales", ex.Message, "")
+            ' _errorPrefix is prefixed to the section name in the error report.
+            AppState.HandleError(_errorPrefix & "Monthly Sales", ex.Message, "")
         Finally
             ' This runs on both success and failure, so the last added row is released either way.
             dtrNew = Nothing
@@ -255,7 +255,7 @@ Partial Public Class ReportForm7
             bacu.FindFieldObject("lblPTonsMulch", bacf).ApplyFont(AppState.PrimaryFont)
             bacu.FindFieldObject("lblLYTonsMulch", bacf).ApplyFont(AppState.PrimaryFont)
         Catch ex As Exception
-            AppState.HandleError(bacd & "Fit Fonts to Available Space", ex.Message, "")
+            AppState.HandleError(_errorPrefix & "Fit Fonts to Available Space", ex.Message, "")
         End Try
     End Sub
 
