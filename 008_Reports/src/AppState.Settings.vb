@@ -63,7 +63,7 @@ Partial Module AppState
     Public aany As Object
     Public aape As Object
     Public aapl As Object
-    Public aapr As Object
+    Public ColumnSortOrder As Object
     Public aaut As Object
     Public AccessDbPassword As String = ""
     Public AccessLevel As Integer

@@ -468,7 +468,7 @@ Partial Module AppState
     Public ContactHistory As Microsoft.VisualBasic.Collection
     Public SearchPattern As String = ""
     Public IsSearchActive As Boolean = False
-    Public SelectedRow As Integer = -1
+    Public ClickedColumn As Integer = -1
     Public SearchResultCount As Integer = 0
     Public SearchText As String = ""
     Public SearchDelayMs As Integer = 2000

@@ -384,13 +384,13 @@ Partial Public Class TapeChartForm
                             LoadUnitGrid()
                         End If
                         ' This sort runs after the one above, so when both apply, the saved
-                        ' column decides the final order; aapr 0 or 2 sorts descending and 1
+                        ' column decides the final order; ColumnSortOrder 0 or 2 sorts descending and 1
                         ' sorts ascending.
-                        If AppState.SelectedRow > 0 Then
-                            If AppState.aapr = 0 Or AppState.aapr = 2 Then
-                                .Sort(dgv.Columns(AppState.SelectedRow), System.ComponentModel.ListSortDirection.Descending)
-                            ElseIf AppState.aapr = 1 Then
-                                .Sort(dgv.Columns(AppState.SelectedRow), System.ComponentModel.ListSortDirection.Ascending)
+                        If AppState.ClickedColumn > 0 Then
+                            If AppState.ColumnSortOrder = 0 Or AppState.ColumnSortOrder = 2 Then
+                                .Sort(dgv.Columns(AppState.ClickedColumn), System.ComponentModel.ListSortDirection.Descending)
+                            ElseIf AppState.ColumnSortOrder = 1 Then
+                                .Sort(dgv.Columns(AppState.ClickedColumn), System.ComponentModel.ListSortDirection.Ascending)
                             End If
                             LoadUnitGrid()
                         End If

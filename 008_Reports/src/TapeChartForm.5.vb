@@ -145,8 +145,7 @@ Partial Public Class TapeChartForm
 
             'Assign row and column user has clicked
             AppState.ClickedRow = CInt(CallByName(sender, Resources2.StringTable.GetString2(175300), CallType.Get))
-            ' SelectedRow receives the column index, not a row.
-            AppState.SelectedRow = e.ColumnIndex
+            AppState.ClickedColumn = e.ColumnIndex
 
             ' Runs only after both values above are stored.
             LoadUnitGrid()
