@@ -360,7 +360,7 @@ Public Class AllocationForm
         Dim i As Integer = 0
         Try
             If gridSync.SaveGridRows(seatNameBoxes, seatGrids, memberCount, CInt(cboGroup.SelectedValue)) Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(668, Resources2.StringTable.GetString2(165632)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(668, Resources2.StringTable.GetString2(165632)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         Catch ex As Exception
             AppState.HandleError(moduleName & Resources2.StringTable.GetString2(165636), ex.Message, "")
@@ -533,7 +533,7 @@ Public Class AllocationForm
             If Trim(txtNoOfGroupMember.Text) = "" Then Exit Sub
             'number of group members can not exceed 15
             If Val(txtNoOfGroupMember.Text) > 15 Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(669, Resources2.StringTable.GetString2(165660)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(669, Resources2.StringTable.GetString2(165660)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 ' Resetting the text raises this handler again. memberCount now equals the text,
                 ' so that second call leaves at the equality check.
                 txtNoOfGroupMember.Text = CStr(memberCount)
@@ -547,7 +547,7 @@ Public Class AllocationForm
                 ' checking from the highest panel down. Hidden panels keep their rows.
                 For i = memberCount To CType(Val(txtNoOfGroupMember.Text) + 1, Integer) Step -1
                     If seatGrids(i).Rows.Count > 0 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(670, Resources2.StringTable.GetString2(165664)) & Resources2.StringTable.GetString2(165668) & CStr(memberCount - CType(Trim(txtNoOfGroupMember.Text), Double)) & Resources2.StringTable.GetString2(165672), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(670, Resources2.StringTable.GetString2(165664)) & Resources2.StringTable.GetString2(165668) & CStr(memberCount - CType(Trim(txtNoOfGroupMember.Text), Double)) & Resources2.StringTable.GetString2(165672), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         txtNoOfGroupMember.Text = CStr(memberCount)
                         Exit Sub
                     End If
@@ -916,7 +916,7 @@ Public Class AllocationForm
                 ' Only an exactly empty name is refused here. A name of only spaces passes and is
                 ' checked below in trimmed form.
                 If seatNameBoxes(i).Text = "" Then
-                    zaldetiaMsgBox.Show(MessageCatalog.bbev(671, Resources2.StringTable.GetString2(165844)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    zaldetiaMsgBox.Show(MessageCatalog.GetMessage(671, Resources2.StringTable.GetString2(165844)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     run_accept_input = False
                     Exit Function
                 End If
@@ -926,7 +926,7 @@ Public Class AllocationForm
                         names.Add(Trim(seatNameBoxes(i).Text),
                                Trim(seatNameBoxes(i).Text))
                     Else
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(672, Resources2.StringTable.GetString2(165848)) & Trim(seatNameBoxes(i).Text) & Resources2.StringTable.GetString2(165852), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(672, Resources2.StringTable.GetString2(165848)) & Trim(seatNameBoxes(i).Text) & Resources2.StringTable.GetString2(165852), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         run_accept_input = False
                         Exit Function
                     End If
@@ -952,7 +952,7 @@ Public Class AllocationForm
             ' or dropped by clearing the panels and reloading the stored plan. Either way the free
             ' lists are rebuilt below.
             If btnSave.Enabled = True Then
-                If zaldetiaMsgBox.Show(MessageCatalog.bbev(673, Resources2.StringTable.GetString2(165860)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                If zaldetiaMsgBox.Show(MessageCatalog.GetMessage(673, Resources2.StringTable.GetString2(165860)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                     btnSave_Click(sender, e)
                 Else
                     For i = 1 To Val(txtNoOfGroupMember.Text)
@@ -981,7 +981,7 @@ Public Class AllocationForm
             buildingId = CInt(cboBuilding.SelectedValue)
             floorId = CInt(cboFloor.SelectedValue)
             If btnSave.Enabled = True Then
-                If zaldetiaMsgBox.Show(MessageCatalog.bbev(673, Resources2.StringTable.GetString2(165868)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                If zaldetiaMsgBox.Show(MessageCatalog.GetMessage(673, Resources2.StringTable.GetString2(165868)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                     btnSave_Click(sender, e)
                 Else
                     For i = 1 To Val(txtNoOfGroupMember.Text)

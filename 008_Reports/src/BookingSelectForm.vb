@@ -107,7 +107,7 @@ Public Class BookingSelectForm
             Next k
 
             Dim bmTier As New DataGridViewTextBoxColumn
-            bmTier.HeaderText = Replace(MessageCatalog.bbev(3, StringTable.GetString2(115992)), StringTable.GetString2(115996), AppState.AppName)
+            bmTier.HeaderText = Replace(MessageCatalog.GetMessage(3, StringTable.GetString2(115992)), StringTable.GetString2(115996), AppState.AppName)
             bmTier.Name = StringTable.GetString2(116000)
             bmTier.Width = 80
             ' The unit column is inserted at index 10, and dgList_CellClick opens the combo only
@@ -117,19 +117,19 @@ Public Class BookingSelectForm
             dgList.Columns(StringTable.GetString2(116004)).Width = SalesHelpers.CalculateGridRemainingWidth(dgList, 9, 13)
 
 
-            dgList.Columns(StringTable.GetString2(116008)).HeaderText = MessageCatalog.bbev(171, StringTable.GetString2(116012))
+            dgList.Columns(StringTable.GetString2(116008)).HeaderText = MessageCatalog.GetMessage(171, StringTable.GetString2(116012))
             dgList.Columns(StringTable.GetString2(116016)).HeaderText = StringTable.GetString2(116020)
-            dgList.Columns(StringTable.GetString2(116024)).HeaderText = Replace(MessageCatalog.bbev(1963, StringTable.GetString2(116028)), StringTable.GetString2(116032), AppState.AppName)
-            dgList.Columns(StringTable.GetString2(116036)).HeaderText = Replace(MessageCatalog.bbev(1980, StringTable.GetString2(116040)), StringTable.GetString2(116044), AppState.MessageTokenOne)
+            dgList.Columns(StringTable.GetString2(116024)).HeaderText = Replace(MessageCatalog.GetMessage(1963, StringTable.GetString2(116028)), StringTable.GetString2(116032), AppState.AppName)
+            dgList.Columns(StringTable.GetString2(116036)).HeaderText = Replace(MessageCatalog.GetMessage(1980, StringTable.GetString2(116040)), StringTable.GetString2(116044), AppState.MessageTokenOne)
             dgList.Columns(StringTable.GetString2(116048)).HeaderText = StringTable.GetString2(116052)
-            dgList.Columns(StringTable.GetString2(116056)).HeaderText = MessageCatalog.bbev(60, StringTable.GetString2(116060))
-            dgList.Columns(StringTable.GetString2(116064)).HeaderText = MessageCatalog.bbev(61, StringTable.GetString2(116068))
-            dgList.Columns(StringTable.GetString2(116072)).HeaderText = MessageCatalog.bbev(111, StringTable.GetString2(116076))
+            dgList.Columns(StringTable.GetString2(116056)).HeaderText = MessageCatalog.GetMessage(60, StringTable.GetString2(116060))
+            dgList.Columns(StringTable.GetString2(116064)).HeaderText = MessageCatalog.GetMessage(61, StringTable.GetString2(116068))
+            dgList.Columns(StringTable.GetString2(116072)).HeaderText = MessageCatalog.GetMessage(111, StringTable.GetString2(116076))
             dgList.Columns(StringTable.GetString2(116080)).HeaderText = StringTable.GetString2(116084)
 
             dgList.Columns(StringTable.GetString2(116088)).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
-            hgMain.ValuesSecondary.Heading = dgList.Rows.Count & MessageCatalog.bbev(173, StringTable.GetString2(116092))
+            hgMain.ValuesSecondary.Heading = dgList.Rows.Count & MessageCatalog.GetMessage(173, StringTable.GetString2(116092))
 
             ' Hidden after every reload because the combo sits over a cell that may no longer hold
             ' the same booking.
@@ -224,7 +224,7 @@ Public Class BookingSelectForm
             Next
 
             If lpValid = False Then
-                Dim lpCriteria As String = MessageCatalog.bbev(174, StringTable.GetString2(116176))
+                Dim lpCriteria As String = MessageCatalog.GetMessage(174, StringTable.GetString2(116176))
                 lpCriteria = Replace(lpCriteria, StringTable.GetString2(116180), AppState.AppName)
                 zaldetiaMsgBox.Show(lpCriteria, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
@@ -238,7 +238,7 @@ Public Class BookingSelectForm
                     If Val(dgList(StringTable.GetString2(116184), n).Tag) > 0 Then
                         If Val(dgList.Rows(n).Cells(StringTable.GetString2(116188)).Tag) = Val(dgList.Rows(k).Cells(StringTable.GetString2(116192)).Tag) Then
                             'Duplicate Row
-                            Dim lpCriteria As String = MessageCatalog.bbev(175, StringTable.GetString2(116196))
+                            Dim lpCriteria As String = MessageCatalog.GetMessage(175, StringTable.GetString2(116196))
                             lpCriteria = Replace(lpCriteria, StringTable.GetString2(116200), AppState.AppName)
                             zaldetiaMsgBox.Show(lpCriteria, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Return False
@@ -348,7 +348,7 @@ Public Class BookingSelectForm
         ' Load having run.
         mCheckInLoader = New CheckInInfoLoader
 
-        lpMessage = MessageCatalog.bbev(176, StringTable.GetString2(116288))
+        lpMessage = MessageCatalog.GetMessage(176, StringTable.GetString2(116288))
         lpMessage = Replace(lpMessage, StringTable.GetString2(116292), AppState.AppName)
         lpMessage = Replace(lpMessage, StringTable.GetString2(116296), mRoomName)
         lpMessage = Replace(lpMessage, StringTable.GetString2(116300), Format(mServiceDate, StringTable.GetString2(116304)))
@@ -496,7 +496,7 @@ Public Class BookingSelectForm
                     ' they must stay after that call. Every one of them stops the whole batch
                     ' except the get_Email case, which only warns.
                     If lpCheckIn.IsPrimary = True Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(20, StringTable.GetString2(116388)) & StringTable.GetString2(116392) & MessageCatalog.bbev(1014, StringTable.GetString2(116396)), AppState.AppTitle, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(20, StringTable.GetString2(116388)) & StringTable.GetString2(116392) & MessageCatalog.GetMessage(1014, StringTable.GetString2(116396)), AppState.AppTitle, MessageBoxIcon.Warning)
                         Exit Sub
                     End If
 
@@ -509,7 +509,7 @@ Public Class BookingSelectForm
                         lpRefMessage = lpCheckIn.LastName
                         lpAgentCheckinBlocked = lpCheckIn.MiddleName
                         lpReferralCheckinBlocked = lpCheckIn.FirstName
-                        lpMessage = MessageCatalog.bbev(1956, StringTable.GetString2(116416))
+                        lpMessage = MessageCatalog.GetMessage(1956, StringTable.GetString2(116416))
                         If lpCheckIn.IsVerified = True Then
                             lpMessage = Replace(lpMessage, StringTable.GetString2(116420), AppState.PrinterQueue)
                         Else
@@ -525,7 +525,7 @@ Public Class BookingSelectForm
                     ' after the message is closed.
                     If lpCheckIn.Email <> "" Then
                         lpGroupsBlocked = lpCheckIn.Email
-                        lpMessage = MessageCatalog.bbev(1195, StringTable.GetString2(116436))
+                        lpMessage = MessageCatalog.GetMessage(1195, StringTable.GetString2(116436))
                         lpMessage = Replace(lpMessage, StringTable.GetString2(116440), LCase(AppState.AppName))
                         lpMessage = Replace(lpMessage, StringTable.GetString2(116444), lpTest)
                         lpMessage = Replace(lpMessage, StringTable.GetString2(116448), LCase(AppState.ContactState))
@@ -537,7 +537,7 @@ Public Class BookingSelectForm
                         lpSchedulerMessage = lpCheckIn.City
                         lpSchedulerAgent = lpCheckIn.State
                         lpSchedulerReferral = lpCheckIn.Street
-                        lpMessage = MessageCatalog.bbev(1057, StringTable.GetString2(116456))
+                        lpMessage = MessageCatalog.GetMessage(1057, StringTable.GetString2(116456))
                         If lpCheckIn.IsVerified = True Then
                             lpMessage = Replace(lpMessage, StringTable.GetString2(116460), AppState.PrinterQueue)
                         Else
@@ -870,7 +870,7 @@ Public Class BookingSelectForm
                 End If
             Next k
 
-            zaldetiaMsgBox.Show(MessageCatalog.bbev(177, StringTable.GetString2(117184)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            zaldetiaMsgBox.Show(MessageCatalog.GetMessage(177, StringTable.GetString2(117184)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             ' Rebinding clears every unit picked in the unbound column, so a second OK needs fresh
             ' choices.
             LoadList()

@@ -410,10 +410,10 @@ Public Class HouseKeepingTaskDialog
       ' btnShowAllDays_Click reuses it as an accumulator.
       If dgList.Rows.Count > 0 Then
         miRowCountNotVisible = dgList.RowCount - miRowCountNotVisible
-        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(miRowCountNotVisible) & MessageCatalog.bbev(105, "-2655")
+        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(miRowCountNotVisible) & MessageCatalog.GetMessage(105, "-2655")
         miRowCountNotVisible = 0
       Else
-        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(dgList.RowCount) & MessageCatalog.bbev(105, "-2656")
+        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(dgList.RowCount) & MessageCatalog.GetMessage(105, "-2656")
       End If
 
       ' This snapshots the cell values after ShowDatesInGrid has filled them. WarningisDataChanged
@@ -786,12 +786,12 @@ Public Class HouseKeepingTaskDialog
 
       If mbShowAllGroups Or miRowCountNotVisible = 0 Then
         'Show total day count 
-        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(dgList.RowCount) & MessageCatalog.bbev(105, "-2657")
+        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(dgList.RowCount) & MessageCatalog.GetMessage(105, "-2657")
         dgList.Rows(0).Selected = True
       Else
         miRowCountNotVisible = dgList.RowCount - miRowCountNotVisible
         dgList.Rows(miRowCountNotVisible).Selected = True 'Change the selection so that scroll bar auto scroll down
-        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(miRowCountNotVisible) & MessageCatalog.bbev(105, "-2658")
+        Me.hgHKTaskSetting.ValuesSecondary.Heading = CStr(miRowCountNotVisible) & MessageCatalog.GetMessage(105, "-2658")
         miRowCountNotVisible = 0
       End If
 
@@ -841,7 +841,7 @@ Public Class HouseKeepingTaskDialog
         Return iReturn
       End If
 
-      result = zaldetiaMsgBox.Show(MessageCatalog.bbev(427, "-2659"), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+      result = zaldetiaMsgBox.Show(MessageCatalog.GetMessage(427, "-2659"), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
 
       If result = MsgBoxResult.Yes Then
         iReturn = 1

@@ -237,7 +237,7 @@ Public Class StatusGridLoader
 				'-- Add 5 columns to the DGV in order of appearance
 				.Columns.Add(Resources2.StringTable.GetString2(10236), Resources2.StringTable.GetString2(10240))
 				' The localized header has its placeholder replaced by the application name.
-				header = Localizer.bbev(3, Resources2.StringTable.GetString2(10244))
+				header = Localizer.GetMessage(3, Resources2.StringTable.GetString2(10244))
 				header = Replace(header, Resources2.StringTable.GetString2(10248), AppState.AppName)
 				.Columns.Add(Resources2.StringTable.GetString2(10252), header)
 				.Columns.Add(Resources2.StringTable.GetString2(10256), Resources2.StringTable.GetString2(10260))
@@ -409,7 +409,7 @@ Public Class StatusGridLoader
 			End If
 
 			If mismatch = True Then
-				zaldetiaMsgBox.Show(Localizer.bbev(299, Resources2.StringTable.GetString2(10416)) & Resources2.StringTable.GetString2(10420) & Localizer.bbev(300, Resources2.StringTable.GetString2(10424)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+				zaldetiaMsgBox.Show(Localizer.GetMessage(299, Resources2.StringTable.GetString2(10416)) & Resources2.StringTable.GetString2(10420) & Localizer.GetMessage(300, Resources2.StringTable.GetString2(10424)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 			End If
 
 			Return mismatch

@@ -237,7 +237,7 @@ Partial Public Class TapeChartForm
                     ' width below.
                     If CInt(DirectCast(tabFloor.SelectedPage, KryptonPage).Tag) = -1 Then
                         .Columns(3).Visible = True
-                        .Columns(3).HeaderText = Localizer.bbev(720, Resources2.StringTable.GetString2(177220))
+                        .Columns(3).HeaderText = Localizer.GetMessage(720, Resources2.StringTable.GetString2(177220))
                         .Columns(3).HeaderCell.Style.Font = New Font(AppState.IconName, AppState.IconIndex, selectedFontStyle)
                         ' The flag is raised only around this width assignment, in the same
                         ' way as in the width loop further down.
@@ -328,17 +328,17 @@ Partial Public Class TapeChartForm
                     .Columns(0).HeaderText = ""
                     .Columns(1).HeaderText = ""
                     .Columns(2).HeaderText = Resources2.StringTable.GetString2(177248)
-                    .Columns(Resources2.StringTable.GetString2(177252)).HeaderText = Localizer.bbev(1963, Resources2.StringTable.GetString2(177256)).Replace(Resources2.StringTable.GetString2(177260), AppState.AppName)
-                    .Columns(Resources2.StringTable.GetString2(177264)).HeaderText = Localizer.bbev(1963, Resources2.StringTable.GetString2(177268)).Replace(Resources2.StringTable.GetString2(177272), AppState.AppName) & Resources2.StringTable.GetString2(177276) & Localizer.bbev(316, Resources2.StringTable.GetString2(177280))
-                    .Columns(Resources2.StringTable.GetString2(177284)).HeaderText = Localizer.bbev(316, Resources2.StringTable.GetString2(177288))
-                    .Columns(Resources2.StringTable.GetString2(177292)).HeaderText = Localizer.bbev(42, Resources2.StringTable.GetString2(177296))
-                    .Columns(Resources2.StringTable.GetString2(177300)).HeaderText = Localizer.bbev(44, Resources2.StringTable.GetString2(177304))
-                    .Columns(Resources2.StringTable.GetString2(177308)).HeaderText = Localizer.bbev(60, Resources2.StringTable.GetString2(177312))
-                    .Columns(Resources2.StringTable.GetString2(177316)).HeaderText = Localizer.bbev(61, Resources2.StringTable.GetString2(177320))
-                    .Columns(Resources2.StringTable.GetString2(177324)).HeaderText = Localizer.bbev(526, Resources2.StringTable.GetString2(177328))
-                    .Columns(Resources2.StringTable.GetString2(177332)).HeaderText = Localizer.bbev(111, Resources2.StringTable.GetString2(177336))
-                    .Columns(Resources2.StringTable.GetString2(177340)).HeaderText = Localizer.bbev(1003, Resources2.StringTable.GetString2(177344))
-                    .Columns(Resources2.StringTable.GetString2(177348)).HeaderText = Localizer.bbev(162, Resources2.StringTable.GetString2(177352))
+                    .Columns(Resources2.StringTable.GetString2(177252)).HeaderText = Localizer.GetMessage(1963, Resources2.StringTable.GetString2(177256)).Replace(Resources2.StringTable.GetString2(177260), AppState.AppName)
+                    .Columns(Resources2.StringTable.GetString2(177264)).HeaderText = Localizer.GetMessage(1963, Resources2.StringTable.GetString2(177268)).Replace(Resources2.StringTable.GetString2(177272), AppState.AppName) & Resources2.StringTable.GetString2(177276) & Localizer.GetMessage(316, Resources2.StringTable.GetString2(177280))
+                    .Columns(Resources2.StringTable.GetString2(177284)).HeaderText = Localizer.GetMessage(316, Resources2.StringTable.GetString2(177288))
+                    .Columns(Resources2.StringTable.GetString2(177292)).HeaderText = Localizer.GetMessage(42, Resources2.StringTable.GetString2(177296))
+                    .Columns(Resources2.StringTable.GetString2(177300)).HeaderText = Localizer.GetMessage(44, Resources2.StringTable.GetString2(177304))
+                    .Columns(Resources2.StringTable.GetString2(177308)).HeaderText = Localizer.GetMessage(60, Resources2.StringTable.GetString2(177312))
+                    .Columns(Resources2.StringTable.GetString2(177316)).HeaderText = Localizer.GetMessage(61, Resources2.StringTable.GetString2(177320))
+                    .Columns(Resources2.StringTable.GetString2(177324)).HeaderText = Localizer.GetMessage(526, Resources2.StringTable.GetString2(177328))
+                    .Columns(Resources2.StringTable.GetString2(177332)).HeaderText = Localizer.GetMessage(111, Resources2.StringTable.GetString2(177336))
+                    .Columns(Resources2.StringTable.GetString2(177340)).HeaderText = Localizer.GetMessage(1003, Resources2.StringTable.GetString2(177344))
+                    .Columns(Resources2.StringTable.GetString2(177348)).HeaderText = Localizer.GetMessage(162, Resources2.StringTable.GetString2(177352))
                     .Columns(29).HeaderText = Resources2.StringTable.GetString2(177356)
                     .Columns(30).HeaderText = Resources2.StringTable.GetString2(177360)
                     .Columns(31).HeaderText = Resources2.StringTable.GetString2(177364)

@@ -631,16 +631,16 @@ Public Class UnitAllocationForm2
                     .Columns(8).Width = SalesHelpers.CalculateGridRemainingWidth(dgAvailableList, 8, 9)
                 End If
 
-                .Columns(4).HeaderText = MessageCatalog.bbev(60, Resources2.StringTable.GetString2(150836))
-                .Columns(5).HeaderText = MessageCatalog.bbev(93, Resources2.StringTable.GetString2(150840))
-                .Columns(6).HeaderText = MessageCatalog.bbev(61, Resources2.StringTable.GetString2(150844))
+                .Columns(4).HeaderText = MessageCatalog.GetMessage(60, Resources2.StringTable.GetString2(150836))
+                .Columns(5).HeaderText = MessageCatalog.GetMessage(93, Resources2.StringTable.GetString2(150840))
+                .Columns(6).HeaderText = MessageCatalog.GetMessage(61, Resources2.StringTable.GetString2(150844))
                 .Columns(7).HeaderText = Replace(Resources2.StringTable.GetString2(150848), Resources2.StringTable.GetString2(150852), AppState.AppName)
                 .Columns(8).HeaderText = AppState.AppName
                 .Columns(11).HeaderText = AppState.ContactEmail
-                .Columns(12).HeaderText = MessageCatalog.bbev(25, Resources2.StringTable.GetString2(150856))
-                .Columns(14).HeaderText = MessageCatalog.bbev(596, Resources2.StringTable.GetString2(150860))
-                .Columns(9).HeaderText = MessageCatalog.bbev(597, Resources2.StringTable.GetString2(150864))
-                .Columns(10).HeaderText = MessageCatalog.bbev(598, Resources2.StringTable.GetString2(150868))
+                .Columns(12).HeaderText = MessageCatalog.GetMessage(25, Resources2.StringTable.GetString2(150856))
+                .Columns(14).HeaderText = MessageCatalog.GetMessage(596, Resources2.StringTable.GetString2(150860))
+                .Columns(9).HeaderText = MessageCatalog.GetMessage(597, Resources2.StringTable.GetString2(150864))
+                .Columns(10).HeaderText = MessageCatalog.GetMessage(598, Resources2.StringTable.GetString2(150868))
 
                 With .Columns(12)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
@@ -858,16 +858,16 @@ Public Class UnitAllocationForm2
                 .Columns(8).Width = 140
                 .Columns(4).Width = SalesHelpers.CalculateGridRemainingWidth(dgOccupiedList, 4, 9)
 
-                .Columns(5).HeaderText = MessageCatalog.bbev(60, Resources2.StringTable.GetString2(150924))
-                .Columns(6).HeaderText = MessageCatalog.bbev(61, Resources2.StringTable.GetString2(150928))
+                .Columns(5).HeaderText = MessageCatalog.GetMessage(60, Resources2.StringTable.GetString2(150924))
+                .Columns(6).HeaderText = MessageCatalog.GetMessage(61, Resources2.StringTable.GetString2(150928))
                 If pintCheckType = 3 Then
                     .Columns(4).HeaderText = Replace(Resources2.StringTable.GetString2(150932), Resources2.StringTable.GetString2(150936), AppState.AppName)
                 Else
                     .Columns(4).HeaderText = AppState.AppName
                 End If
                 .Columns(1).HeaderText = ""
-                .Columns(7).HeaderText = MessageCatalog.bbev(42, Resources2.StringTable.GetString2(150940))
-                .Columns(8).HeaderText = MessageCatalog.bbev(44, Resources2.StringTable.GetString2(150944))
+                .Columns(7).HeaderText = MessageCatalog.GetMessage(42, Resources2.StringTable.GetString2(150940))
+                .Columns(8).HeaderText = MessageCatalog.GetMessage(44, Resources2.StringTable.GetString2(150944))
                 .Columns(4).HeaderText = Replace(.Columns(4).HeaderText, Resources2.StringTable.GetString2(150948), AppState.AppName)
 
                 ' Same icon rules as in LoadAvailableUnit; keep the two loops in step.
@@ -975,14 +975,14 @@ Public Class UnitAllocationForm2
     Private Sub LoadTotalCount()
         'its the tab available unit
         If tbMain.SelectedIndex = 0 Then
-            hgCenter.ValuesSecondary.Heading = dgAvailableList.RowCount & MessageCatalog.bbev(105, Resources2.StringTable.GetString2(150976))
+            hgCenter.ValuesSecondary.Heading = dgAvailableList.RowCount & MessageCatalog.GetMessage(105, Resources2.StringTable.GetString2(150976))
             If dgAvailableList.RowCount = 0 Then
                 btnOk.Enabled = False
             Else
                 btnOk.Enabled = True
             End If
         ElseIf tbMain.SelectedIndex = 1 Then
-            hgCenter.ValuesSecondary.Heading = dgOccupiedList.RowCount & MessageCatalog.bbev(105, Resources2.StringTable.GetString2(150980))
+            hgCenter.ValuesSecondary.Heading = dgOccupiedList.RowCount & MessageCatalog.GetMessage(105, Resources2.StringTable.GetString2(150980))
             If dgOccupiedList.RowCount = 0 Then
                 btnOk.Enabled = False
             Else
@@ -1005,17 +1005,17 @@ Public Class UnitAllocationForm2
 
     Private Sub LoadFormTitleBtnText()
         If pintCheckType = 3 Then
-            Me.Text = MessageCatalog.bbev(600, Resources2.StringTable.GetString2(151000))
-            btnOk.Text = MessageCatalog.bbev(601, Resources2.StringTable.GetString2(151004))
-            tbMain.Pages(1).Text = MessageCatalog.bbev(602, Resources2.StringTable.GetString2(151008))
+            Me.Text = MessageCatalog.GetMessage(600, Resources2.StringTable.GetString2(151000))
+            btnOk.Text = MessageCatalog.GetMessage(601, Resources2.StringTable.GetString2(151004))
+            tbMain.Pages(1).Text = MessageCatalog.GetMessage(602, Resources2.StringTable.GetString2(151008))
         ElseIf pintCheckType = 2 Then
-            Me.Text = MessageCatalog.bbev(603, Resources2.StringTable.GetString2(151012))
-            btnOk.Text = MessageCatalog.bbev(486, Resources2.StringTable.GetString2(151016))
-            tbMain.Pages(1).Text = MessageCatalog.bbev(604, Resources2.StringTable.GetString2(151020))
+            Me.Text = MessageCatalog.GetMessage(603, Resources2.StringTable.GetString2(151012))
+            btnOk.Text = MessageCatalog.GetMessage(486, Resources2.StringTable.GetString2(151016))
+            tbMain.Pages(1).Text = MessageCatalog.GetMessage(604, Resources2.StringTable.GetString2(151020))
         ElseIf pintCheckType = 1 Then
-            Me.Text = MessageCatalog.bbev(605, Resources2.StringTable.GetString2(151024))
-            btnOk.Text = MessageCatalog.bbev(95, Resources2.StringTable.GetString2(151028))
-            tbMain.Pages(1).Text = MessageCatalog.bbev(606, Resources2.StringTable.GetString2(151032))
+            Me.Text = MessageCatalog.GetMessage(605, Resources2.StringTable.GetString2(151024))
+            btnOk.Text = MessageCatalog.GetMessage(95, Resources2.StringTable.GetString2(151028))
+            tbMain.Pages(1).Text = MessageCatalog.GetMessage(606, Resources2.StringTable.GetString2(151032))
         End If
     End Sub
 
@@ -1031,7 +1031,7 @@ Public Class UnitAllocationForm2
             If pintCheckType = 3 Then
                 For rowCounter = 0 To dgAvailableList.RowCount - 1
                     If Val(dgAvailableList.Item(10, rowCounter).Value) < 0 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(609, Resources2.StringTable.GetString2(151096)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(609, Resources2.StringTable.GetString2(151096)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         CheckGridValue = False
                         Exit Function
                     End If
@@ -1043,13 +1043,13 @@ Public Class UnitAllocationForm2
                     End If
                 Next
                 If intIndex = 0 Then
-                    zaldetiaMsgBox.Show(MessageCatalog.bbev(610, Resources2.StringTable.GetString2(151100)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    zaldetiaMsgBox.Show(MessageCatalog.GetMessage(610, Resources2.StringTable.GetString2(151100)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     CheckGridValue = False
                     Exit Function
                 End If
                 For rowCounter = 0 To dgAvailableList.RowCount - 1
                     If Val(dgAvailableList.Item(10, rowCounter).Value) > Val(dgAvailableList.Item(9, rowCounter).Value) Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(611, Resources2.StringTable.GetString2(151104)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(611, Resources2.StringTable.GetString2(151104)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         CheckGridValue = False
                         Exit Function
                     End If
@@ -1059,16 +1059,16 @@ Public Class UnitAllocationForm2
                     ' grid loaded. A count that was valid then but no longer is still gets
                     ' rejected.
                     If Val(dgAvailableList.Item(10, rowCounter).Value) > _objRateManagement.CalculateRemainingRooms(dgAvailableList(16, rowCounter).Value, dgAvailableList(4, rowCounter).Value, dtpInTime.Value, dgAvailableList(6, rowCounter).Value, dtpOutTime.Value, cboBuilding.SelectedValue, cboFloor.SelectedValue) Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(611, Resources2.StringTable.GetString2(151108)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(611, Resources2.StringTable.GetString2(151108)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         CheckGridValue = False
                         Exit Function
                     End If
                 Next
             ElseIf SalesHelpers.CountCheckedRows(dgAvailableList) = 0 Then
                 If pintCheckType = 2 Then
-                    strMsg = MessageCatalog.bbev(612, Resources2.StringTable.GetString2(151112))
+                    strMsg = MessageCatalog.GetMessage(612, Resources2.StringTable.GetString2(151112))
                 ElseIf pintCheckType = 1 Then
-                    strMsg = MessageCatalog.bbev(613, Resources2.StringTable.GetString2(151116))
+                    strMsg = MessageCatalog.GetMessage(613, Resources2.StringTable.GetString2(151116))
                 End If
                 strMsg = Replace(strMsg, Resources2.StringTable.GetString2(151120), LCase(AppState.AppName))
                 zaldetiaMsgBox.Show(strMsg, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1426,7 +1426,7 @@ Public Class UnitAllocationForm2
                     ' Rows the query didn't offer as 24-hour were made read-only in
                     ' LoadAvailableUnit; clicking them only warns.
                     If dgAvailableList.Rows(intSelRowIndex).Cells(14).ReadOnly Then
-                        strMsg = MessageCatalog.bbev(607, Resources2.StringTable.GetString2(151064))
+                        strMsg = MessageCatalog.GetMessage(607, Resources2.StringTable.GetString2(151064))
                         strMsg = Replace(strMsg, Resources2.StringTable.GetString2(151068), LCase(AppState.AppName))
                         zaldetiaMsgBox.Show(strMsg, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Exit Sub
@@ -1463,7 +1463,7 @@ Public Class UnitAllocationForm2
             ' the 15th, 6 nights gives the 16th, so the value reverts. blnLoading is dropped
             ' around the revert so this handler doesn't run again.
             If DateAdd(DateInterval.Day, CDbl(nduNoOfDays.Value), dtpInDate.Value.Date) > pdtmOutDate Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(608, Resources2.StringTable.GetString2(151088)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(608, Resources2.StringTable.GetString2(151088)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 blnLoading = False
                 nduNoOfDays.Value = intMaxNoOfDays
                 blnLoading = True
@@ -1521,7 +1521,7 @@ Public Class UnitAllocationForm2
                     ' discount, and Yes passes the discount values on. Without the prompt the
                     ' discount is never applied.
                     If pblnHasDiscount AndAlso pblnAskConfirm Then
-                        dlgResult = zaldetiaMsgBox.Show(MessageCatalog.bbev(614, Resources2.StringTable.GetString2(151128)), AppState.AppTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+                        dlgResult = zaldetiaMsgBox.Show(MessageCatalog.GetMessage(614, Resources2.StringTable.GetString2(151128)), AppState.AppTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                         If dlgResult = MsgBoxResult.Cancel Then
                             Exit Sub
                         End If
@@ -1555,11 +1555,11 @@ Public Class UnitAllocationForm2
 
                 If _objRateManagement.SaveGridRates(dgAvailableList) Then
                     If pintCheckType = 3 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(615, Resources2.StringTable.GetString2(151132)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(615, Resources2.StringTable.GetString2(151132)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     ElseIf pintCheckType = 2 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(616, Resources2.StringTable.GetString2(151136)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(616, Resources2.StringTable.GetString2(151136)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     ElseIf pintCheckType = 1 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(617, Resources2.StringTable.GetString2(151140)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(617, Resources2.StringTable.GetString2(151140)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
                 End If
                 ' Reloaded after every save attempt, successful or not. The overlays are
@@ -1607,11 +1607,11 @@ Public Class UnitAllocationForm2
                 Next
                 If DatabaseModule.ExecuteCommand(strSQL) Then
                     If pintCheckType = 3 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(615, Resources2.StringTable.GetString2(151184)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(615, Resources2.StringTable.GetString2(151184)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     ElseIf pintCheckType = 2 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(616, Resources2.StringTable.GetString2(151188)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(616, Resources2.StringTable.GetString2(151188)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     ElseIf pintCheckType = 1 Then
-                        zaldetiaMsgBox.Show(MessageCatalog.bbev(617, Resources2.StringTable.GetString2(151192)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        zaldetiaMsgBox.Show(MessageCatalog.GetMessage(617, Resources2.StringTable.GetString2(151192)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
                 End If
                 LoadOccupiedUnit()
@@ -1633,7 +1633,7 @@ Public Class UnitAllocationForm2
                 btnCheckIn.Enabled = ButtonEnabled.True
             End If
             If DateAdd(DateInterval.Day, CDbl(nduNoOfDays.Value), dtpInDate.Value.Date) > pdtmOutDate.Date Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(618, Resources2.StringTable.GetString2(151200)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(618, Resources2.StringTable.GetString2(151200)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 blnLoading = False
                 dtpInDate.Value = dtmCurrCheckInDate
                 blnLoading = True
@@ -1672,7 +1672,7 @@ Public Class UnitAllocationForm2
             ' A plan must fit before the stay's end. In on the 10th with a 7-day plan and out
             ' on the 15th gives the 17th, which is rejected.
             If dtmCheckInDate.AddDays(intPlanDays) > dtpOutDate.Value.Date Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(19, Resources2.StringTable.GetString2(151216)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(19, Resources2.StringTable.GetString2(151216)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 cboPlanType.Visible = False
                 Exit Sub
             End If
@@ -1681,7 +1681,7 @@ Public Class UnitAllocationForm2
             ' while 10 nights leave 3 over and are rejected. An intPlanDays of 0 makes Mod
             ' throw, which ends in the Catch with the row unchanged.
             If intStayDays Mod intPlanDays <> 0 Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(19, Resources2.StringTable.GetString2(151220)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(19, Resources2.StringTable.GetString2(151220)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 cboPlanType.Visible = False
                 Exit Sub
             End If
@@ -1806,7 +1806,7 @@ Public Class UnitAllocationForm2
             ' At least one night must fit before pdtmOutDate; otherwise the previous date is
             ' restored.
             If DateAdd(DateInterval.Day, 1, dtpGridDateIn.Value.Date) > pdtmOutDate Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(608, Resources2.StringTable.GetString2(151284)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(608, Resources2.StringTable.GetString2(151284)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 blnLoading = False
                 dtpGridDateIn.Value = dtpGridCurrDateIn
                 blnLoading = True
@@ -1844,7 +1844,7 @@ Public Class UnitAllocationForm2
             ' Same rule per row: the row's in-date plus nights may not pass pdtmOutDate, and
             ' the last accepted value is restored otherwise.
             If DateAdd(DateInterval.Day, CDbl(ndugridNoOfDays.Value), DtDays) > pdtmOutDate Then
-                zaldetiaMsgBox.Show(MessageCatalog.bbev(1181, Resources2.StringTable.GetString2(151308)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1181, Resources2.StringTable.GetString2(151308)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 blnLoading = False
                 ndugridNoOfDays.Value = intMaxNoOfDaysGrid
                 blnLoading = True
@@ -1927,7 +1927,7 @@ Public Class UnitAllocationForm2
             If nduGridNoOfHours.Value = nduGridNoOfHours.Maximum And nduGridNoOfHours.Maximum <> 24 Then
                 ToolTip1.IsBalloon = True
                 ToolTip1.InitialDelay = 0
-                ToolTip1.Show(MessageCatalog.bbev(619, Resources2.StringTable.GetString2(151316)) & Resources2.StringTable.GetString2(151320) & MessageCatalog.bbev(620, Resources2.StringTable.GetString2(151324)), nduGridNoOfHours, New Point(20, -50), 5000)
+                ToolTip1.Show(MessageCatalog.GetMessage(619, Resources2.StringTable.GetString2(151316)) & Resources2.StringTable.GetString2(151320) & MessageCatalog.GetMessage(620, Resources2.StringTable.GetString2(151324)), nduGridNoOfHours, New Point(20, -50), 5000)
             End If
         Catch ex As Exception
             AppState.HandleError(pstrProgName & Resources2.StringTable.GetString2(151328), ex.Message, "")

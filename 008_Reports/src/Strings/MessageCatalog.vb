@@ -10,10 +10,6 @@ Public NotInheritable Class MessageCatalog
         Return defaultText
     End Function
 
-    Public Shared Function bbev(ByVal id As Integer, ByVal defaultText As String) As String
-        Return defaultText
-    End Function
-
     Public Shared Function Translate(ByVal id As Integer, ByVal defaultText As String) As String
         Return defaultText
     End Function
