@@ -12,7 +12,7 @@ Public Class CrsRequestService
 
         Dim ThisTable As DataTable
         Dim TUT As ELTETIX.Libraries.UnitTypeInventory
-        Dim ATMFE As ELTETIX.Libraries.InventoryRequests
+        Dim requests As ELTETIX.Libraries.InventoryRequests
 
         Try
             ' Build Dates - Datasource Table
@@ -29,8 +29,8 @@ Public Class CrsRequestService
             TUT = Nothing
 
             If AppSettings.CrsEnabled Then
-                ATMFE = New ELTETIX.Libraries.InventoryRequests
-                With ATMFE
+                requests = New ELTETIX.Libraries.InventoryRequests
+                With requests
                     .ApplicationName = AppState.AppTitle
                     .DatabaseConnection = AppState.DbConnection
                     .MaxDate = AppState.ReferenceDate
@@ -41,7 +41,7 @@ Public Class CrsRequestService
                     ' trimmed fromDate is sent, not the caller's original.
                     .MakeInventoryRequest(fromDate, toDate, unitTypeId, requestSource)
                 End With
-                ATMFE = Nothing
+                requests = Nothing
             End If
 
         Catch ex As Exception
@@ -58,12 +58,12 @@ Public Class CrsRequestService
         If toDate < AppState.ReferenceDate Then Exit Sub
         If fromDate < AppState.ReferenceDate Then fromDate = AppState.ReferenceDate
 
-        Dim ATMFE As ELTETIX.Libraries.InventoryRequests
+        Dim requests As ELTETIX.Libraries.InventoryRequests
 
         Try
             If AppSettings.CrsEnabled Then
-                ATMFE = New ELTETIX.Libraries.InventoryRequests
-                With ATMFE
+                requests = New ELTETIX.Libraries.InventoryRequests
+                With requests
                     .ApplicationName = AppState.AppTitle
                     .DatabaseConnection = AppState.DbConnection
                     .MaxDate = AppState.ReferenceDate
@@ -71,7 +71,7 @@ Public Class CrsRequestService
                     .UnitTypeCRSEngineTable = AppState.ConfigTable
                     .MakeUnitTypeRateRequest(fromDate, toDate, unitTypeId, rateId, allRates, requestSource, comment)
                 End With
-                ATMFE = Nothing
+                requests = Nothing
             End If
 
         Catch ex As Exception
@@ -83,12 +83,12 @@ Public Class CrsRequestService
         If toDate < AppState.ReferenceDate Then Exit Sub
         If fromDate < AppState.ReferenceDate Then fromDate = AppState.ReferenceDate
 
-        Dim ATMFE As ELTETIX.Libraries.InventoryRequests
+        Dim requests As ELTETIX.Libraries.InventoryRequests
 
         Try
             If AppSettings.CrsEnabled Then
-                ATMFE = New ELTETIX.Libraries.InventoryRequests
-                With ATMFE
+                requests = New ELTETIX.Libraries.InventoryRequests
+                With requests
                     .ApplicationName = AppState.AppTitle
                     .DatabaseConnection = AppState.DbConnection
                     .MaxDate = AppState.ReferenceDate
@@ -98,7 +98,7 @@ Public Class CrsRequestService
                     ' parameter order, so keep the argument positions as they are.
                     .MakeBookingControlRuleRequest(fromDate, toDate, unitTypeId, ruleId, requestSource, ruleValue, comment)
                 End With
-                ATMFE = Nothing
+                requests = Nothing
             End If
 
         Catch ex As Exception

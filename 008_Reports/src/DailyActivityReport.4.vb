@@ -398,23 +398,23 @@ Partial Public Class DailyActivityReport
 
                 rw(Resources2.StringTable.GetString2(19736)) = Resources2.StringTable.GetString2(19740)
 
-                Dim clftl As Double = 0
-                Dim clflr As String = ""
-                Dim clfn As Integer = 0
-                Dim clfcn As String = ""
-                Dim clfcs As String = ""
-                Dim clfcp As Dictionary(Of String, String) = Nothing
+                Dim columnTotal As Double = 0
+                Dim queryText As String = ""
+                Dim valueCount As Integer = 0
+                Dim fromDateText As String = ""
+                Dim toDateText As String = ""
+                Dim queryParameters As Dictionary(Of String, String) = Nothing
 
-                clfcp = New Dictionary(Of String, String)
+                queryParameters = New Dictionary(Of String, String)
 
 
-                ' clf2 is the grid column, and rw(clf2 - 1) is the matching table column. Columns
+                ' colIndex is the grid column, and rw(colIndex - 1) is the matching table column. Columns
                 ' 3 to 9 are left blank, and totals start at column 10.
-                For clf2 As Integer = 3 To 20
+                For colIndex As Integer = 3 To 20
 
-                    clfn = 0
+                    valueCount = 0
 
-                    If clf2 >= 10 Then
+                    If colIndex >= 10 Then
                         ' And binds tighter than Or, so this reads as: range mode, or the
                         ' reference date within the range. These Val comparisons order dates
                         ' correctly only if this FormatDate output is numeric with the year first.
@@ -422,72 +422,72 @@ Partial Public Class DailyActivityReport
 
                             ' Column 14 is averaged from two database scalars, a sum and a count.
                             ' In single-day mode both bounds are the reference date.
-                            If clf2 = 14 Then
-                                clfcn = DateFormatting.FormatDate(fromDate, False, True, True)
-                                clfcs = DateFormatting.FormatDate(toDate, False, True, True)
+                            If colIndex = 14 Then
+                                fromDateText = DateFormatting.FormatDate(fromDate, False, True, True)
+                                toDateText = DateFormatting.FormatDate(toDate, False, True, True)
                                 If singleDay = False Then
-                                    clfcn = DateFormatting.FormatDate(fromDate, False, True, True)
-                                    clfcs = DateFormatting.FormatDate(toDate, False, True, True)
+                                    fromDateText = DateFormatting.FormatDate(fromDate, False, True, True)
+                                    toDateText = DateFormatting.FormatDate(toDate, False, True, True)
                                 ElseIf Val(DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)) >= Val(DateFormatting.FormatDate(fromDate, False, True, True)) And Val(DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)) <= Val(DateFormatting.FormatDate(toDate, False, True, True)) Then
-                                    clfcn = DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)
-                                    clfcs = clfcn
+                                    fromDateText = DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)
+                                    toDateText = fromDateText
                                 End If
                                 ' Dictionary.Add throws on a duplicate key, so the parameters must
                                 ' be cleared before each query.
-                                clfcp.Clear()
-                                clfcp.Add(Resources2.StringTable.GetString2(19744), clfcn)
-                                clfcp.Add(Resources2.StringTable.GetString2(19748), clfcs)
-                                clfcp.Add(Resources2.StringTable.GetString2(19752), unitId)
-                                clflr = Resources2.StringTable.GetString2(19756)
+                                queryParameters.Clear()
+                                queryParameters.Add(Resources2.StringTable.GetString2(19744), fromDateText)
+                                queryParameters.Add(Resources2.StringTable.GetString2(19748), toDateText)
+                                queryParameters.Add(Resources2.StringTable.GetString2(19752), unitId)
+                                queryText = Resources2.StringTable.GetString2(19756)
                                 ' A unitId of zero or less leaves the query without the appended
                                 ' clause.
                                 If unitId > 0 Then
-                                    clflr = clflr & Resources2.StringTable.GetString2(19760)
+                                    queryText = queryText & Resources2.StringTable.GetString2(19760)
                                 End If
 
-                                clftl = Val(DatabaseModule.ExecuteScalarString(clflr, clfcp))
+                                columnTotal = Val(DatabaseModule.ExecuteScalarString(queryText, queryParameters))
 
-                                clflr = Resources2.StringTable.GetString2(19764)
-                                If unitId > 0 Then clflr = clflr & Resources2.StringTable.GetString2(19768)
+                                queryText = Resources2.StringTable.GetString2(19764)
+                                If unitId > 0 Then queryText = queryText & Resources2.StringTable.GetString2(19768)
 
-                                clfn = Val(DatabaseModule.ExecuteScalarString(clflr, clfcp))
+                                valueCount = Val(DatabaseModule.ExecuteScalarString(queryText, queryParameters))
 
-                            ElseIf clf2 = 18 Then
+                            ElseIf colIndex = 18 Then
 
 
-                                clfcn = DateFormatting.FormatDate(fromDate.Date.AddYears(-1).Date, False, True, True)
-                                clfcs = DateFormatting.FormatDate(toDate.Date.AddYears(-1).Date, False, True, True)
-                                clfcp.Clear()
-                                clfcp.Add(Resources2.StringTable.GetString2(19772), clfcn)
-                                clfcp.Add(Resources2.StringTable.GetString2(19776), clfcs)
-                                clfcp.Add(Resources2.StringTable.GetString2(19780), unitId)
-                                clflr = Resources2.StringTable.GetString2(19784)
+                                fromDateText = DateFormatting.FormatDate(fromDate.Date.AddYears(-1).Date, False, True, True)
+                                toDateText = DateFormatting.FormatDate(toDate.Date.AddYears(-1).Date, False, True, True)
+                                queryParameters.Clear()
+                                queryParameters.Add(Resources2.StringTable.GetString2(19772), fromDateText)
+                                queryParameters.Add(Resources2.StringTable.GetString2(19776), toDateText)
+                                queryParameters.Add(Resources2.StringTable.GetString2(19780), unitId)
+                                queryText = Resources2.StringTable.GetString2(19784)
                                 If unitId > 0 Then
-                                    clflr = clflr & Resources2.StringTable.GetString2(19788)
+                                    queryText = queryText & Resources2.StringTable.GetString2(19788)
                                 End If
 
-                                clftl = Val(DatabaseModule.ExecuteScalarString(clflr, clfcp))
+                                columnTotal = Val(DatabaseModule.ExecuteScalarString(queryText, queryParameters))
 
-                                clflr = Resources2.StringTable.GetString2(19792)
-                                If unitId > 0 Then clflr = clflr & Resources2.StringTable.GetString2(19796)
+                                queryText = Resources2.StringTable.GetString2(19792)
+                                If unitId > 0 Then queryText = queryText & Resources2.StringTable.GetString2(19796)
 
-                                clfn = Val(DatabaseModule.ExecuteScalarString(clflr, clfcp))
+                                valueCount = Val(DatabaseModule.ExecuteScalarString(queryText, queryParameters))
 
-                            ElseIf clf2 <> 15 And clf2 <> 19 Then
+                            ElseIf colIndex <> 15 And colIndex <> 19 Then
 
                                 ' Only day rows are summed, because the totals row is added to dt
                                 ' after this loop. Columns 15 and 19 are never summed and stay
                                 ' blank.
-                                For clf1 As Integer = 0 To dt.Rows.Count - 1
+                                For rowIndex As Integer = 0 To dt.Rows.Count - 1
 
-                                    clftl = clftl + Val(dt.Rows(clf1).Item(clf2 - 1))
+                                    columnTotal = columnTotal + Val(dt.Rows(rowIndex).Item(colIndex - 1))
 
                                     ' For columns 16 and 20, only days with a positive value count
                                     ' toward the average.
-                                    If clf2 = 16 Or clf2 = 20 Then
+                                    If colIndex = 16 Or colIndex = 20 Then
 
-                                        If Val(dt.Rows(clf1).Item(clf2 - 1)) > 0 Then
-                                            clfn = clfn + 1
+                                        If Val(dt.Rows(rowIndex).Item(colIndex - 1)) > 0 Then
+                                            valueCount = valueCount + 1
                                         End If
 
                                     End If
@@ -499,36 +499,36 @@ Partial Public Class DailyActivityReport
                             ' Columns 14, 16, 18 and 20 are averages. For example, values 20, 0
                             ' and 30 in column 16 give a sum of 50 over 2 counted days, which is
                             ' 25. A count of 0 leaves the sum as it stands.
-                            If (clf2 = 14 Or clf2 = 16 Or clf2 = 18 Or clf2 = 20) Then
-                                If clfn > 0 Then
-                                    clftl = clftl / clfn
+                            If (colIndex = 14 Or colIndex = 16 Or colIndex = 18 Or colIndex = 20) Then
+                                If valueCount > 0 Then
+                                    columnTotal = columnTotal / valueCount
                                 End If
                             End If
 
-                            If clf2 = 15 Or clf2 = 19 Then
-                                rw(clf2 - 1) = ""
+                            If colIndex = 15 Or colIndex = 19 Then
+                                rw(colIndex - 1) = ""
 
 
 
                             Else
-                                ' clftl must be zeroed after each written column, or the next
+                                ' columnTotal must be zeroed after each written column, or the next
                                 ' column's sum would start from this one.
-                                rw(clf2 - 1) = Format(clftl, AppState.TempPath)
-                                clftl = 0
+                                rw(colIndex - 1) = Format(columnTotal, AppState.TempPath)
+                                columnTotal = 0
                             End If
                         Else
                             ' In single-day mode with the reference date outside the range, fixed
                             ' text replaces every total from column 10 on.
-                            rw(clf2 - 1) = Resources2.StringTable.GetString2(19800)
+                            rw(colIndex - 1) = Resources2.StringTable.GetString2(19800)
                         End If
                     Else
-                        rw(clf2 - 1) = ""
+                        rw(colIndex - 1) = ""
                     End If
                 Next
 
                 dt.Rows.Add(rw)
 
-                clfcp = Nothing
+                queryParameters = Nothing
                 'Total and average row.
 
                 i2 += 1

@@ -394,7 +394,7 @@ Partial Public Class GuestDocumentForm
                                          AppState.DatabaseUser,
                                          AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
 
-                    Dim ttt As Boolean = AppState.IsCloudOffline
+                    Dim cloudOffline As Boolean = AppState.IsCloudOffline
 
                     Dim _paymentIDs As List(Of ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse)
 
@@ -405,13 +405,13 @@ Partial Public Class GuestDocumentForm
                                                   Me.txtDocumentNoCC, Me.cboCardType, Me.txtCCValidTill, _
                                                   Me.txtCCname, "", Me.txtCCBillingAddress.Text, "", Me.txtCCCity.Text, _
                                                   Me.txtCCState.Text, Trim(Me.txtCCCountry.Text), Me.CardZipTextBox.Text, "", _
-                                                  "", "", Me.chkCardPresent.Checked, AppState.IsCloudOffline, AppState.ReferenceDate, ttt)
+                                                  "", "", Me.chkCardPresent.Checked, AppState.IsCloudOffline, AppState.ReferenceDate, cloudOffline)
                     Else
                         resu = APass.EditPaymentID(oTrCom.GetAmount(), AppState.PaymentStationId, Me.txtSwipeCardCC, _
                                                    Nothing, Me.cboCardType, Me.txtCCValidTill, _
                                                    Me.txtCCname, "", Me.txtCCBillingAddress.Text, "", Me.txtCCCity.Text, _
                                                    Me.txtCCState.Text, Trim(Me.txtCCCountry.Text), Me.CardZipTextBox.Text, "", _
-                                                   "", "", Me.chkCardPresent.Checked, AppState.IsCloudOffline, AppState.ReferenceDate, ttt)
+                                                   "", "", Me.chkCardPresent.Checked, AppState.IsCloudOffline, AppState.ReferenceDate, cloudOffline)
                     End If
                     If resu.ErrorCode = 0 Then
                         ' The gateway ID is kept in the record's amount field. EditPaymentID reads

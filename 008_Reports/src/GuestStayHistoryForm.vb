@@ -59,10 +59,10 @@ Public Class GuestStayHistoryForm
 
     Private Sub btnReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnReport.Click
         Try
-            Dim agh As New ReportPreviewForm6
+            Dim reportPreview As New ReportPreviewForm6
             'Report Flow
-            agh.ShowReport(Me.affStartTime, Me.affEndTime, CInt(Me.nduNoOfStay.Value))
-            agh = Nothing
+            reportPreview.ShowReport(Me.affStartTime, Me.affEndTime, CInt(Me.nduNoOfStay.Value))
+            reportPreview = Nothing
         Catch ex As Exception
             AppState.HandleError(gvcMeg & StringTable.GetString2(165100), ex.Message, "")
         End Try

@@ -78,12 +78,12 @@ Partial Public Class ReservationForm
                     End If
                 End If
                 If Temp > 0 Then
-                    Dim blj As ItemSelectionForm
+                    Dim itemSelection As ItemSelectionForm
                     If Temp <> 1 Then
-                        blj = My.Forms.ItemSelectionForm
-                        blj.ShowItems(dgDocumentType)
-                        RoomtBlockID = blj.GetSelectedId()
-                        blj = Nothing
+                        itemSelection = My.Forms.ItemSelectionForm
+                        itemSelection.ShowItems(dgDocumentType)
+                        RoomtBlockID = itemSelection.GetSelectedId()
+                        itemSelection = Nothing
                         My.Forms.ItemSelectionForm = Nothing
                     End If
                     If isCheckIn = True Then
@@ -221,12 +221,12 @@ Partial Public Class ReservationForm
                                 StrTranDate = Format(DatePart(DateInterval.Month, CDate(StrTranDate), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1), Resources2.StringTable.GetString2(214888)) & "/" & DatePart(DateInterval.Year, CDate(StrTranDate), FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
                             End If
                         Else
-                            Dim bljj As ItemSelectionForm
-                            bljj = My.Forms.ItemSelectionForm
-                            bljj.ShowItems(dgDocumentType)
-                            strNewTranNo = bljj.GetSelectedCode()
-                            StrTranDate = bljj.GetSelectedName()
-                            bljj = Nothing
+                            Dim itemSelection As ItemSelectionForm
+                            itemSelection = My.Forms.ItemSelectionForm
+                            itemSelection.ShowItems(dgDocumentType)
+                            strNewTranNo = itemSelection.GetSelectedCode()
+                            StrTranDate = itemSelection.GetSelectedName()
+                            itemSelection = Nothing
                             My.Forms.ItemSelectionForm = Nothing
                         End If
                         If AppState.CodeOffset = 0 Then

@@ -1042,7 +1042,7 @@ Public Class ReservationSearchForm
     Private Sub btnCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopy.Click
         Dim blnResBooksuccess As Boolean = False
         Dim rowid As Integer
-        Dim ures As New CheckInInfoLoader
+        Dim checkInLoader As New CheckInInfoLoader
         Dim strggGUID As String = ""
         rowid = 0
         Try
@@ -1061,12 +1061,12 @@ Public Class ReservationSearchForm
                 ' Copy is only pre-checked for rows with a ColBookingID. SaveRoomRecord tags its
                 ' records with a fresh GUID, HasRecords reads them back under that GUID, and
                 ' SendStatusRequest runs whether or not the copy is then refused.
-                ures.SortOrder = CInt(dgReservation.SelectedRows(0).Cells(ColBookFolioID).Value)
-                ures.HoverIndex = CInt(dgReservation.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(136892)).Value)
+                checkInLoader.SortOrder = CInt(dgReservation.SelectedRows(0).Cells(ColBookFolioID).Value)
+                checkInLoader.HoverIndex = CInt(dgReservation.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(136892)).Value)
 
-                ures.SaveRoomRecord(CInt(dgReservation.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(136896)).Value), strggGUID, CStr(2), False, DateTime.MinValue, DateTime.MinValue, False, DateTime.MinValue, DateTime.MinValue, False)
-                blnResBooksuccess = ures.HasRecords(strggGUID)
-                ures.SendStatusRequest(strggGUID, False)
+                checkInLoader.SaveRoomRecord(CInt(dgReservation.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(136896)).Value), strggGUID, CStr(2), False, DateTime.MinValue, DateTime.MinValue, False, DateTime.MinValue, DateTime.MinValue, False)
+                blnResBooksuccess = checkInLoader.HasRecords(strggGUID)
+                checkInLoader.SendStatusRequest(strggGUID, False)
 
                 ' A refused copy returns with request code 9 still set. FormClosed resets it to 0.
                 If blnResBooksuccess Then
@@ -1096,7 +1096,7 @@ Public Class ReservationSearchForm
         Catch ex As Exception
             AppState.HandleError(intModuleName & ResourceStrings.StringTable.GetString2(136912), ex.Message, "")
         Finally
-            ures = Nothing
+            checkInLoader = Nothing
         End Try
     End Sub
     Private Sub SetModeContextMenu()

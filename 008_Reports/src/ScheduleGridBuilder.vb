@@ -336,7 +336,7 @@ Public Class ScheduleGridBuilder
         Dim _blnIsMerge As Boolean
         Dim _intUnitBreak As Integer
         Dim _intLastR As Integer
-        Dim _fomnt As FontStyle
+        Dim _fontStyle As FontStyle
 
         Try
 
@@ -422,7 +422,7 @@ Public Class ScheduleGridBuilder
                 ' _intLastR starts at 1, so the first merged group begins at row 2.
                 _intLastR = 1
                 ' The integer in AppState.ProgressValue is used as FontStyle flags.
-                _fomnt = CType(AppState.ProgressValue, FontStyle)
+                _fontStyle = CType(AppState.ProgressValue, FontStyle)
 
                 For _intLoopRow = 2 To _intSum
 
@@ -485,7 +485,7 @@ Public Class ScheduleGridBuilder
                                 End If
                                 .Locked = True
                                 .BackColor = AppState.BackColorPrimary
-                                .Font = New Font(AppState.GridFontName, AppState.StatusCount, _fomnt)
+                                .Font = New Font(AppState.GridFontName, AppState.StatusCount, _fontStyle)
                             End With
                             _intLastR = _intUnitBreak
                             _blnIsMerge = False
@@ -564,10 +564,10 @@ Public Class ScheduleGridBuilder
         Dim _dateLoop As Date
         Dim _intloop As Integer
         Dim _intWidth As Integer
-        Dim _fomnt As FontStyle
+        Dim _fontStyle As FontStyle
         Dim _strWorkDay As String = ""
 
-        _fomnt = CType(AppState.ProgressValue, FontStyle)
+        _fontStyle = CType(AppState.ProgressValue, FontStyle)
 
         Try
             _dateBegin = dateBegin
@@ -682,8 +682,8 @@ Public Class ScheduleGridBuilder
                 End If
 
                 'Set font
-                grdCalendar.Cell(0, _intloop).Font = New Font(AppState.GridFontName, AppState.StatusCount, _fomnt)
-                grdCalendar.Cell(1, _intloop).Font = New Font(AppState.GridFontName, AppState.StatusCount, _fomnt)
+                grdCalendar.Cell(0, _intloop).Font = New Font(AppState.GridFontName, AppState.StatusCount, _fontStyle)
+                grdCalendar.Cell(1, _intloop).Font = New Font(AppState.GridFontName, AppState.StatusCount, _fontStyle)
 
 
                 'Check if Today

@@ -135,7 +135,7 @@ Partial Public Class TapeChartForm
         Dim liFolioID As Integer = 0
         Dim liResNumber As Integer = 0
         Dim moDBParam As Generic.Dictionary(Of String, String) = Nothing
-        Dim aslf As CheckInInfoLoader = Nothing
+        Dim checkInLoader As CheckInInfoLoader = Nothing
 
         Try
 
@@ -229,17 +229,17 @@ Partial Public Class TapeChartForm
                     Call _currentUser.InvokeExternalPrimary(liResNumber, liFolioID, 0, False, False, 1)
 
                 Case 2
-                    aslf = New CheckInInfoLoader
+                    checkInLoader = New CheckInInfoLoader
                     Dim zaldetiaFol1 As ReservationForm = My.Forms.ReservationForm
                     zaldetiaFol1.FieldValues = New Generic.Dictionary(Of Integer, String)
 
                     If liResNumber > 0 Then
-                        Call aslf.LoadCheckInInfo(liResNumber, zaldetiaFol1.FieldValues)
+                        Call checkInLoader.LoadCheckInInfo(liResNumber, zaldetiaFol1.FieldValues)
                     Else
                         If _reservationId > 0 Then
-                            Call aslf.LoadCheckInInfo2(_reservationId, zaldetiaFol1.FieldValues)
+                            Call checkInLoader.LoadCheckInInfo2(_reservationId, zaldetiaFol1.FieldValues)
                         Else
-                            Call aslf.LoadCheckInInfo(liResNumber, zaldetiaFol1.FieldValues)
+                            Call checkInLoader.LoadCheckInInfo(liResNumber, zaldetiaFol1.FieldValues)
                         End If
                     End If
 
@@ -259,7 +259,7 @@ Partial Public Class TapeChartForm
             Call AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(186832), ex.Message, "")
         Finally
             moDBParam = Nothing
-            aslf = Nothing
+            checkInLoader = Nothing
             My.Forms.ReservationForm = Nothing
         End Try
 
@@ -471,10 +471,10 @@ Partial Public Class TapeChartForm
 
         Try
 
-            Dim axl As New GuestReportForm
-            Call axl.ShowReport(False, AppState.LastBusinessDate, False)
-            If axl IsNot Nothing Then
-                axl = Nothing
+            Dim guestReport As New GuestReportForm
+            Call guestReport.ShowReport(False, AppState.LastBusinessDate, False)
+            If guestReport IsNot Nothing Then
+                guestReport = Nothing
             End If
         Catch ex As Exception
             Call AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(186868), ex.Message, "")

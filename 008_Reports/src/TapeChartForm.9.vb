@@ -9,7 +9,7 @@ Partial Public Class TapeChartForm
     ''' visibility it had before.
     ''' </summary>
     Private Sub UpdateContextMenuVisibility()
-        Dim dnh As Dictionary(Of String, String) = Nothing
+        Dim queryParameters As Dictionary(Of String, String) = Nothing
         Dim checkNull As Integer
         Dim activeBookingID As String = ""
 
@@ -92,7 +92,7 @@ Partial Public Class TapeChartForm
                     Case 2, 3 'is occupied 
                         kcmUnitOperation.Visible = True
                         kcmUnitProperties.Visible = True
-                        dnh = New Dictionary(Of String, String)
+                        queryParameters = New Dictionary(Of String, String)
 
                         ' Both query texts return one row, with -1 when no booking has resstatusid
                         ' 1.
@@ -104,13 +104,13 @@ Partial Public Class TapeChartForm
 
                         ' Both @unitID and @groupID are always added, so whichever query text was
                         ' picked finds its parameter.
-                        dnh.Add("@roomid", AppState.CurrentDateString)
-                        dnh.Add("@unitID", CStr(ActiveDay))
-                        dnh.Add("@groupID", CStr(_groupId))
+                        queryParameters.Add("@roomid", AppState.CurrentDateString)
+                        queryParameters.Add("@unitID", CStr(ActiveDay))
+                        queryParameters.Add("@groupID", CStr(_groupId))
                         ' Check-out and money actions are offered only when the reference date is
                         ' the last business date. Any other date hides them all.
                         If AppState.LastBusinessDate = AppState.ReferenceDate Then
-                            If DatabaseModule.ExecuteScalarString(activeBookingID, dnh) <> "" Then
+                            If DatabaseModule.ExecuteScalarString(activeBookingID, queryParameters) <> "" Then
                                 kcmCheckOut.Visible = True
                                 ' Each occupied status offers only the opposite housekeeping
                                 ' action. Status 2 shows make-dirty, and status 3 shows
@@ -176,7 +176,7 @@ Partial Public Class TapeChartForm
                         kcmMakeOccupiedClean.Visible = False
                         kcmMakeVacantDirty.Visible = False
 
-                        dnh = New Dictionary(Of String, String)
+                        queryParameters = New Dictionary(Of String, String)
 
                         activeBookingID = "select isnull(max(resbookingid),-1) as bkID from roombookingtable where roomid= @unitID and resstatusid =1"
 
@@ -184,14 +184,14 @@ Partial Public Class TapeChartForm
                             activeBookingID = "select isnull(max(resbookingid),-1) as bkID from roombookingtable where groupmasterid = @groupID and resstatusid =1"
                         End If
 
-                        dnh.Add("@rdate", DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True))
-                        dnh.Add("@unitID", CStr(ActiveDay))
-                        dnh.Add("@groupID", CStr(_groupId))
+                        queryParameters.Add("@rdate", DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True))
+                        queryParameters.Add("@unitID", CStr(ActiveDay))
+                        queryParameters.Add("@groupID", CStr(_groupId))
 
                         ' Val gives 0 for an empty result and -1 for the isnull default. Only a
                         ' positive booking id counts as an active booking here and in the discount
                         ' rule below.
-                        checkNull = Val(DatabaseModule.ExecuteScalarString(activeBookingID, dnh))
+                        checkNull = Val(DatabaseModule.ExecuteScalarString(activeBookingID, queryParameters))
 
 
                         If (checkNull > 0) Then
@@ -231,7 +231,7 @@ Partial Public Class TapeChartForm
                         kcmMakeOccupiedClean.Visible = False
                         kcmMakeVacantDirty.Visible = False
 
-                        dnh = New Dictionary(Of String, String)
+                        queryParameters = New Dictionary(Of String, String)
 
                         activeBookingID = "select isnull(max(resbookingid),-1) as bkID from roombookingtable where roomid= @unitID and resstatusid =1"
 
@@ -239,11 +239,11 @@ Partial Public Class TapeChartForm
                             activeBookingID = "select isnull(max(resbookingid),-1) as bkID from roombookingtable where groupmasterid = @groupID and resstatusid =1"
                         End If
 
-                        dnh.Add("@rdate", DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True))
-                        dnh.Add("@unitID", CStr(ActiveDay))
-                        dnh.Add("@groupID", CStr(_groupId))
+                        queryParameters.Add("@rdate", DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True))
+                        queryParameters.Add("@unitID", CStr(ActiveDay))
+                        queryParameters.Add("@groupID", CStr(_groupId))
 
-                        checkNull = Val(DatabaseModule.ExecuteScalarString(activeBookingID, dnh))
+                        checkNull = Val(DatabaseModule.ExecuteScalarString(activeBookingID, queryParameters))
 
                         If (checkNull > 0) Then
 
