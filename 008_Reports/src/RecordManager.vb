@@ -467,16 +467,16 @@ Public Class RecordManager
                         .Rows(iRow).Cells(NBC_NOTICENO).ReadOnly = True
 
                         Dim Cell0 As New KryptonDataGridViewLinkCell
-                        .Rows(iRow).Cells(6) = Cell0
-                        .Rows(iRow).Cells(6).ReadOnly = False
-                        .Rows(iRow).Cells(6).Value = Resources2.StringTable.GetString2(7212)
-                        .Rows(iRow).Cells(6).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        .Rows(iRow).Cells(NBC_MORE_INFO) = Cell0
+                        .Rows(iRow).Cells(NBC_MORE_INFO).ReadOnly = False
+                        .Rows(iRow).Cells(NBC_MORE_INFO).Value = Resources2.StringTable.GetString2(7212)
+                        .Rows(iRow).Cells(NBC_MORE_INFO).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                         Dim Cell7 As New KryptonDataGridViewLinkCell
-                        .Rows(iRow).Cells(7) = Cell7
-                        .Rows(iRow).Cells(7).ReadOnly = False
-                        .Rows(iRow).Cells(7).Value = Resources2.StringTable.GetString2(7216)
-                        .Rows(iRow).Cells(7).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        .Rows(iRow).Cells(NBC_SELECT) = Cell7
+                        .Rows(iRow).Cells(NBC_SELECT).ReadOnly = False
+                        .Rows(iRow).Cells(NBC_SELECT).Value = Resources2.StringTable.GetString2(7216)
+                        .Rows(iRow).Cells(NBC_SELECT).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                     Next
                 End If
@@ -501,16 +501,16 @@ Public Class RecordManager
                         .Rows(iRow).Cells(NBC_NOTICENO).ReadOnly = True
 
                         Dim Cell0 As New KryptonDataGridViewLinkCell
-                        .Rows(iRow).Cells(6) = Cell0
-                        .Rows(iRow).Cells(6).ReadOnly = False
-                        .Rows(iRow).Cells(6).Value = Resources2.StringTable.GetString2(7232)
-                        .Rows(iRow).Cells(6).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        .Rows(iRow).Cells(NBC_MORE_INFO) = Cell0
+                        .Rows(iRow).Cells(NBC_MORE_INFO).ReadOnly = False
+                        .Rows(iRow).Cells(NBC_MORE_INFO).Value = Resources2.StringTable.GetString2(7232)
+                        .Rows(iRow).Cells(NBC_MORE_INFO).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                         Dim Cell7 As New KryptonDataGridViewLinkCell
-                        .Rows(iRow).Cells(7) = Cell7
-                        .Rows(iRow).Cells(7).ReadOnly = False
-                        .Rows(iRow).Cells(7).Value = Resources2.StringTable.GetString2(7236)
-                        .Rows(iRow).Cells(7).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        .Rows(iRow).Cells(NBC_SELECT) = Cell7
+                        .Rows(iRow).Cells(NBC_SELECT).ReadOnly = False
+                        .Rows(iRow).Cells(NBC_SELECT).Value = Resources2.StringTable.GetString2(7236)
+                        .Rows(iRow).Cells(NBC_SELECT).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                     Next
                 End If
@@ -537,22 +537,22 @@ Public Class RecordManager
                         .Rows(iRow).Cells(NBC_NOTICENO).ReadOnly = True
 
                         Dim Cell0 As New KryptonDataGridViewLinkCell
-                        .Rows(iRow).Cells(6) = Cell0
-                        .Rows(iRow).Cells(6).ReadOnly = False
-                        .Rows(iRow).Cells(6).Value = Resources2.StringTable.GetString2(7252)
-                        .Rows(iRow).Cells(6).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        .Rows(iRow).Cells(NBC_MORE_INFO) = Cell0
+                        .Rows(iRow).Cells(NBC_MORE_INFO).ReadOnly = False
+                        .Rows(iRow).Cells(NBC_MORE_INFO).Value = Resources2.StringTable.GetString2(7252)
+                        .Rows(iRow).Cells(NBC_MORE_INFO).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                         Dim Cell7 As New KryptonDataGridViewLinkCell
-                        .Rows(iRow).Cells(7) = Cell7
-                        .Rows(iRow).Cells(7).ReadOnly = False
-                        .Rows(iRow).Cells(7).Value = Resources2.StringTable.GetString2(7256)
-                        .Rows(iRow).Cells(7).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        .Rows(iRow).Cells(NBC_SELECT) = Cell7
+                        .Rows(iRow).Cells(NBC_SELECT).ReadOnly = False
+                        .Rows(iRow).Cells(NBC_SELECT).Value = Resources2.StringTable.GetString2(7256)
+                        .Rows(iRow).Cells(NBC_SELECT).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 
                     Next
                 End If
 
-                .Columns(6).Width = 40
-                .Columns(7).Width = 60
+                .Columns(NBC_MORE_INFO).Width = 40
+                .Columns(NBC_SELECT).Width = 60
                 .Columns(NBC_NOTICENO).Width = SalesHelpers.CalculateGridRemainingWidth(grid_browser, NBC_NOTICENO, 6)
 
             End With
