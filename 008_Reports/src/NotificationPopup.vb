@@ -292,8 +292,7 @@ Partial Public Class NotificationPopup
             If GetIcon() IsNot Nothing Then
                 Return GetIcon().Size
             End If
-            Dim defaultSize As Size = New Size(32, 32)
-            Return defaultSize
+            Return New Size(32, 32)
         End If
         Return _iconSize
     End Function
@@ -528,8 +527,7 @@ Partial Public Class NotificationPopup
     ''' </summary>
     Private Function getDefOpacity() As Single
         Dim intBottom As Integer = Screen.PrimaryScreen.WorkingArea.Height - fNotifier.Top
-        Dim sngTemp As Single = (((intBottom * 100) / (Me._popupSize.Height + 10)) / 100)
-        Return sngTemp
+        Return (((intBottom * 100) / (Me._popupSize.Height + 10)) / 100)
     End Function
 
     ''' <summary>

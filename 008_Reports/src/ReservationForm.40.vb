@@ -344,8 +344,7 @@ Partial Public Class ReservationForm
     ''' DayNames(1).
     ''' </summary>
     Private Function GetDayName(ByVal day As DateTime) As String
-        Dim dayName As String = System.Globalization.DateTimeFormatInfo.CurrentInfo.DayNames(day.DayOfWeek)
-        Return dayName
+        Return System.Globalization.DateTimeFormatInfo.CurrentInfo.DayNames(day.DayOfWeek)
     End Function
 
     Private Sub UpdateStayHeader(ByVal note As String)
