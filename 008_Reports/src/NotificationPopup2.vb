@@ -126,7 +126,7 @@ Partial Public Class NotificationPopup2
             ' Classic reaches the ElseIf below. At the designer width of 260 the box here is
             ' (237, 6, 16, 16).
             If Not GetSettings().GetTheme() = NotificationPopup.ThemeKind.Classic Or GetSettings().GetTheme() = NotificationPopup.ThemeKind.ModernAndGradientTitle Then
-                Return New Rectangle(CInt(Width - 5 - 12 - 6), CInt(6), 16, 16)
+                Return New Rectangle(CInt(Width - 5 - 12 - 6), 6, 16, 16)
             ElseIf GetSettings().GetTheme() = NotificationPopup.ThemeKind.ModernAndGradientTitle Or GetSettings().GetTheme() = NotificationPopup.ThemeKind.Classic Then
                 ' Classic puts the box 5 pixels in from the right edge and below the header:
                 ' at width 260 and spacing 30 it is (239, 42, 16, 16).
@@ -265,7 +265,7 @@ Partial Public Class NotificationPopup2
                 ' The gradient runs vertically, so its width does not affect the colors; the
                 ' same brush shades both 3-pixel strips at the left and right edges of the
                 ' body.
-                Dim windowBrushLemiter As Brush = New Drawing2D.LinearGradientBrush(New Rectangle(bgRect2.X, bgRect2.Y, CInt(2), bgRect2.Height), Color.White, Color.White, LinearGradientMode.Vertical)
+                Dim windowBrushLemiter As Brush = New Drawing2D.LinearGradientBrush(New Rectangle(bgRect2.X, bgRect2.Y, 2, bgRect2.Height), Color.White, Color.White, LinearGradientMode.Vertical)
                 Dim windowBrushLeminterCast As Drawing2D.LinearGradientBrush = CType(windowBrushLemiter, Drawing2D.LinearGradientBrush)
                 Dim cblendGradientAndTitleBrushLeftInterLemiter As Drawing2D.ColorBlend = New Drawing2D.ColorBlend(3)
                 ' Set the positions
@@ -280,8 +280,8 @@ Partial Public Class NotificationPopup2
                 ' Set the color blend for our brush
                 windowBrushLeminterCast.InterpolationColors = cblendGradientAndTitleBrushLeftInterLemiter
                 windowBrushLeminterCast = Nothing
-                .FillRectangle(windowBrushLemiter, New Rectangle(bgRect2.X, bgRect2.Y, CInt(3), bgRect2.Height))
-                .FillRectangle(windowBrushLemiter, New Rectangle(bgRect2.X + bgRect2.Width - 3, bgRect2.Y, CInt(3), bgRect2.Height))
+                .FillRectangle(windowBrushLemiter, New Rectangle(bgRect2.X, bgRect2.Y, 3, bgRect2.Height))
+                .FillRectangle(windowBrushLemiter, New Rectangle(bgRect2.X + bgRect2.Width - 3, bgRect2.Y, 3, bgRect2.Height))
 
                 ' Draw in the border for our form background
                 .DrawLine(New Pen(Color.FromArgb(150, 0, 0, 0), 2), bgRect2.X, bgRect2.Y, bgRect2.X + bgRect2.Width, bgRect2.Y)

@@ -81,8 +81,8 @@ Public Class ReservationSearchForm
 
             ' Above 96 DPI (100% scaling), the header content and buttons get negative padding.
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
-                Me.gbTop.StateCommon.HeaderPrimary.Content.Padding = New Padding(CInt(-1), CInt(-2), CInt(-1), CInt(-2))
-                Me.gbTop.StateCommon.HeaderPrimary.ButtonPadding = New Padding(CInt(-1), CInt(-2), CInt(-1), CInt(-2))
+                Me.gbTop.StateCommon.HeaderPrimary.Content.Padding = New Padding(-1, -2, -1, -2)
+                Me.gbTop.StateCommon.HeaderPrimary.ButtonPadding = New Padding(-1, -2, -1, -2)
             End If
 
             ' While false, the combo SelectedIndexChanged handlers return at once, so binding the
@@ -543,11 +543,11 @@ Public Class ReservationSearchForm
 
             ' A building value of 0 loads floors for all buildings, a positive value filters by
             ' BuildingID, and a negative value leaves the floor list untouched.
-            If cboBuildingName.SelectedValue < CInt(0) Then
+            If cboBuildingName.SelectedValue < 0 Then
                 Exit Sub
             End If
             sSQLstring = "SELECT  Floor_id, Floor_Name  FROM Floor_Master"
-            If cboBuildingName.SelectedValue > CInt(0) Then
+            If cboBuildingName.SelectedValue > 0 Then
                 sSQLstring = sSQLstring + " where  BuildingID  = " & cboBuildingName.SelectedValue & ""
             End If
             If AppState.IsPrintPreview Then
@@ -566,13 +566,13 @@ Public Class ReservationSearchForm
         Dim sSQLstring As String = ""
         Try
 
-            If cboBuildingName.SelectedValue < CInt(0) Or cboFloorName.SelectedValue < CInt(0) Then
+            If cboBuildingName.SelectedValue < 0 Or cboFloorName.SelectedValue < 0 Then
                 Exit Sub
             End If
 
             sSQLstring = ResourceStrings.StringTable.GetString2(136664)
 
-            If cboBuildingName.SelectedValue > CInt(0) Then
+            If cboBuildingName.SelectedValue > 0 Then
                 sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136668) & cboBuildingName.SelectedValue & ResourceStrings.StringTable.GetString2(136672)
             End If
 
@@ -597,13 +597,13 @@ Public Class ReservationSearchForm
         Try
 
             ' Any negative parent selection leaves the unit list as it was.
-            If cboBuildingName.SelectedValue < CInt(0) Or cboFloorName.SelectedValue < CInt(0) Or cboUnitType.SelectedValue < CInt(0) Then
+            If cboBuildingName.SelectedValue < 0 Or cboFloorName.SelectedValue < 0 Or cboUnitType.SelectedValue < 0 Then
                 Exit Sub
             End If
 
             sSQLstring = ResourceStrings.StringTable.GetString2(136696)
 
-            If cboBuildingName.SelectedValue > CInt(0) Then
+            If cboBuildingName.SelectedValue > 0 Then
                 sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136700) & cboBuildingName.SelectedValue & ResourceStrings.StringTable.GetString2(136704)
             End If
 
@@ -611,16 +611,16 @@ Public Class ReservationSearchForm
                 sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136708) + cboFloorName.Text + ResourceStrings.StringTable.GetString2(136712)
             End If
 
-            If cboUnitType.SelectedValue > CInt(0) Then
+            If cboUnitType.SelectedValue > 0 Then
                 sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136716) & cboUnitType.SelectedValue & ResourceStrings.StringTable.GetString2(136720)
             End If
 
             If AppState.IsPrintPreview Then
                 sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136724)
-                If cboBuildingName.SelectedValue > CInt(0) Then
+                If cboBuildingName.SelectedValue > 0 Then
                     sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136728) & cboBuildingName.SelectedValue & ResourceStrings.StringTable.GetString2(136732)
                 End If
-                If cboUnitType.SelectedValue > CInt(0) Then
+                If cboUnitType.SelectedValue > 0 Then
                     sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136736) & cboUnitType.SelectedValue & ResourceStrings.StringTable.GetString2(136740)
                 End If
             End If
