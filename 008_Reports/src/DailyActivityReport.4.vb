@@ -326,7 +326,7 @@ Partial Public Class DailyActivityReport
                         rw(Resources2.StringTable.GetString2(19532)) = Format(clm7 + clm8 + clm9, AppState.TempPath)
 
                         rw(Resources2.StringTable.GetString2(19536)) = Format(clm14a, AppState.TempPath)
-                        rw(Resources2.StringTable.GetString2(19540)) = CInt(cloanped)
+                        rw(Resources2.StringTable.GetString2(19540)) = cloanped
                         rw(Resources2.StringTable.GetString2(19544)) = Format(clm2, AppState.TempPath)
 
                         rw(Resources2.StringTable.GetString2(19548)) = Format(clm10a + clm11a + clm12a, AppState.TempPath)
@@ -376,7 +376,7 @@ Partial Public Class DailyActivityReport
                     ' Advances one day and one progress step, so the day loop uses exactly xday
                     ' steps.
                     dt.Rows.Add(rw)
-                    d = CDate(d).AddDays(1)
+                    d = d.AddDays(1)
                     i2 += 1
                     progress.Value = i2
 

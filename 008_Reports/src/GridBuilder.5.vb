@@ -77,7 +77,7 @@ Partial Public Class GridBuilder
 
                 ' With useAllRows, each period overwrites currentRate, so the last period's rate
                 ' wins.
-                If CBool(useAllRows) Then
+                If useAllRows Then
                     currentRate = grid(1, index).Value
                 Else
 

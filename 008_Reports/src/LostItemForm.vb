@@ -819,8 +819,8 @@ Public Class LostItemForm
                 End If
 
                 ' Add to Dictionary for Claimant
-                If CStr(_formMode) = GetString2(170584) Or _
-                      CStr(_formMode) = GetString2(170588) And nType > 0 Then
+                If _formMode = GetString2(170584) Or _
+                      _formMode = GetString2(170588) And nType > 0 Then
                     .Add(17, Trim(txtName.Text))
                     .Add(18, Trim(txtAddress.Text))
                     .Add(19, Trim(txtCity.Text))

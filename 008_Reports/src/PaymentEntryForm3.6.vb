@@ -206,7 +206,7 @@ Partial Public Class PaymentEntryForm3
                     ' date. Both dates pass through the same FormatDate call and are compared as
                     ' numbers.
                     If IsDate(strArrivalPickUpGroupDate) Then
-                        If Val(DateFormatting.FormatDate(CStr(Me.dtpPaymentDate.Value.Date), False, True, True)) < Val(DateFormatting.FormatDate(CStr(strArrivalPickUpGroupDate), False, True, True)) Then
+                        If Val(DateFormatting.FormatDate(CStr(Me.dtpPaymentDate.Value.Date), False, True, True)) < Val(DateFormatting.FormatDate(strArrivalPickUpGroupDate, False, True, True)) Then
                             zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(109740).Replace(Resources2.StringTable.GetString2(109744), Format(CDate(strArrivalPickUpGroupDate), AppState.dateFormat)), AppState.AppTitle, MessageBoxIcon.Error)
                             Exit Sub
                         End If

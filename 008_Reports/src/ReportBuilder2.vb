@@ -389,7 +389,7 @@ Partial Public Class ReportBuilder2
 
             For index = 0 To targetTable.Rows.Count - 1
 
-                row = targetTable.Rows(CInt(index))
+                row = targetTable.Rows(index)
 
                 ' Val reads the leading number of the text and gives 0 when there is none. Storing
                 ' the result in Int32 rounds to even, so 2.5 becomes 2 and 3.5 becomes 4.

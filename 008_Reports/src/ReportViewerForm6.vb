@@ -200,7 +200,7 @@ Partial Public Class ReportViewerForm6
                 ' salutationText uses whatever Salutation and FirstNames hold after
                 ' LoadInvoiceTotals; the separator goes in only when FirstNames is not empty.
                 If FirstNames = "" Then
-                    salutationText = CStr(Salutation)
+                    salutationText = Salutation
                 Else
                     salutationText = CStr(Salutation & StringTable.GetString2(342996) & FirstNames)
                 End If

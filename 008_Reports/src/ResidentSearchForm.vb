@@ -57,7 +57,7 @@ Public Class ResidentSearchForm
         Try
             strSQL = ELTETIX.Resources.RES_ELTETIX.SQL_6
             If pintBuildingId > 0 Then
-                strSQL &= ELTETIX.Resources.RES_ELTETIX.SQL_7 & CInt(pintBuildingId) & ELTETIX.Resources.RES_ELTETIX.SQL_8
+                strSQL &= ELTETIX.Resources.RES_ELTETIX.SQL_7 & pintBuildingId & ELTETIX.Resources.RES_ELTETIX.SQL_8
             End If
             If pintFloorId > 0 Then
                 strSQL &= ELTETIX.Resources.RES_ELTETIX.SQL_9 & pintFloorId & ""
