@@ -701,13 +701,13 @@ Partial Friend Module AppState
                             IconSize = Split(rdLoadINI(StringTable.GetString2(227252)), StringTable.GetString2(227256))(2)
                         Case UCase(StringTable.GetString2(227260))
                             StatusName = Split(rdLoadINI(StringTable.GetString2(227264)), StringTable.GetString2(227268))(0)
-                            StatusCount = Split(rdLoadINI(StringTable.GetString2(227272)), StringTable.GetString2(227276))(1)
-                            ProgressValue = Split(rdLoadINI(StringTable.GetString2(227280)), StringTable.GetString2(227284))(2)
-                            ' Below 16 the height stays at 19. Above 15 it follows the count plus
+                            GridFontSize = Split(rdLoadINI(StringTable.GetString2(227272)), StringTable.GetString2(227276))(1)
+                            GridFontStyle = Split(rdLoadINI(StringTable.GetString2(227280)), StringTable.GetString2(227284))(2)
+                            ' Below 16 the height stays at 19. Above 15 it follows the font size plus
                             ' 9. For example, 15 gives 19, 16 gives 25 and 20 gives 29, so the
                             ' height jumps at the threshold.
-                            If StatusCount > 15 Then
-                                StatusHeight = StatusCount + 9
+                            If GridFontSize > 15 Then
+                                StatusHeight = GridFontSize + 9
                             Else
                                 StatusHeight = 19
                             End If

@@ -351,8 +351,8 @@ Partial Module AppState
     Public IconIndex As Integer
     Public IconSize As Integer
     Public StatusMessage As String = ""
-    Public StatusCount As Integer
-    Public ProgressValue As Integer
+    Public GridFontSize As Integer
+    Public GridFontStyle As Integer
     Public ProgressMaximum As Integer
     Public ProgressLabel As String
     Public IsProgressVisible As Boolean = False

@@ -357,8 +357,8 @@ Public Class ScheduleGridBuilder
                 .Cell(1, 0).Alignment = AlignmentEnum.CenterCenter
 
                 'Check font size
-                If AppState.StatusCount > 15 Then
-                    ' StatusCount is also the font size used across this class. Above 15, rows
+                If AppState.GridFontSize > 15 Then
+                    ' GridFontSize is the font size used across this class. Above 15, rows
                     ' take the configured height; otherwise a fixed 20.
                     .Row(0).Height = AppState.GridFontHeight
                     .Row(1).Height = AppState.GridFontHeight
@@ -421,13 +421,13 @@ Public Class ScheduleGridBuilder
                 _blnIsMerge = False
                 ' _intLastR starts at 1, so the first merged group begins at row 2.
                 _intLastR = 1
-                ' The integer in AppState.ProgressValue is used as FontStyle flags.
-                _fontStyle = CType(AppState.ProgressValue, FontStyle)
+                ' The integer in AppState.GridFontStyle is used as FontStyle flags.
+                _fontStyle = CType(AppState.GridFontStyle, FontStyle)
 
                 For _intLoopRow = 2 To _intSum
 
                     'Check font size
-                    If AppState.StatusCount > 15 Then
+                    If AppState.GridFontSize > 15 Then
                         grdCalendar.Row(_intLoopRow).Height = AppState.GridFontHeight
                     Else
                         grdCalendar.Row(_intLoopRow).Height = 20
@@ -485,7 +485,7 @@ Public Class ScheduleGridBuilder
                                 End If
                                 .Locked = True
                                 .BackColor = AppState.BackColorPrimary
-                                .Font = New Font(AppState.GridFontName, AppState.StatusCount, _fontStyle)
+                                .Font = New Font(AppState.GridFontName, AppState.GridFontSize, _fontStyle)
                             End With
                             _intLastR = _intUnitBreak
                             _blnIsMerge = False
@@ -567,7 +567,7 @@ Public Class ScheduleGridBuilder
         Dim _fontStyle As FontStyle
         Dim _strWorkDay As String = ""
 
-        _fontStyle = CType(AppState.ProgressValue, FontStyle)
+        _fontStyle = CType(AppState.GridFontStyle, FontStyle)
 
         Try
             _dateBegin = dateBegin
@@ -682,8 +682,8 @@ Public Class ScheduleGridBuilder
                 End If
 
                 'Set font
-                grdCalendar.Cell(0, _intloop).Font = New Font(AppState.GridFontName, AppState.StatusCount, _fontStyle)
-                grdCalendar.Cell(1, _intloop).Font = New Font(AppState.GridFontName, AppState.StatusCount, _fontStyle)
+                grdCalendar.Cell(0, _intloop).Font = New Font(AppState.GridFontName, AppState.GridFontSize, _fontStyle)
+                grdCalendar.Cell(1, _intloop).Font = New Font(AppState.GridFontName, AppState.GridFontSize, _fontStyle)
 
 
                 'Check if Today
@@ -1513,7 +1513,7 @@ Public Class ScheduleGridBuilder
                                                         Else
                                                             _gCurrentFontStyle = _gCurrentFontStyle Or FontStyle.Italic Or FontStyle.Underline
                                                         End If
-                                                        .Font = New Font(AppState.GridFontName, AppState.StatusCount, _gCurrentFontStyle)
+                                                        .Font = New Font(AppState.GridFontName, AppState.GridFontSize, _gCurrentFontStyle)
                                                     End With
                                                 End If
                                                 Exit For
@@ -1532,7 +1532,7 @@ Public Class ScheduleGridBuilder
                                                             Else
                                                                 _gCurrentFontStyle = _gCurrentFontStyle Or FontStyle.Italic Or FontStyle.Underline
                                                             End If
-                                                            .Font = New Font(AppState.GridFontName, AppState.StatusCount, _gCurrentFontStyle)
+                                                            .Font = New Font(AppState.GridFontName, AppState.GridFontSize, _gCurrentFontStyle)
                                                         End If
                                                     End With
                                                 End If
@@ -1554,7 +1554,7 @@ Public Class ScheduleGridBuilder
                                             ' render in the Catch below and leaves the remaining
                                             ' rows undrawn.
                                             .BackColor = Drawing.Color.FromArgb(_mUnitTypeRGBColor(CInt(_tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24224)))))
-                                            .Font = New Font(AppState.GridFontName, AppState.StatusCount, FontStyle.Regular)
+                                            .Font = New Font(AppState.GridFontName, AppState.GridFontSize, FontStyle.Regular)
                                             'Change strike
                                             If (_tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24228)) = gEnumUnitStatus.Hold Or _tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24232)) = gEnumUnitStatus.OUT) And _tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24236)) > 0 Then
                                                 If _strToday >= DateFormatting.FormatDate(CType(_tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24240)), String), False, True, True) Then
@@ -1567,7 +1567,7 @@ Public Class ScheduleGridBuilder
                                             Else
                                                 If _tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24244)) = gEnumUnitStatus.OFFLEASE Then
                                                     If Val(_tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24248))) = 0 Or Val(_tblReservationGridData.Rows(_intIn).Item(ResourceStrings.StringTable.GetString(24252))) = 2 Then
-                                                        .Font = New Font(AppState.GridFontName, AppState.StatusCount, FontStyle.Strikeout)
+                                                        .Font = New Font(AppState.GridFontName, AppState.GridFontSize, FontStyle.Strikeout)
                                                     End If
                                                 End If
                                             End If

@@ -419,7 +419,7 @@ Partial Public Class TapeChartForm
                 _flexGrid = DirectCast(tabFloor.SelectedPage.Controls(Resources2.StringTable.GetString2(177372) & tabFloor.SelectedPage.Tag.ToString), FlexCell.Grid)
                 If IsNothing(_flexGrid) = False Then
                     With _flexGrid
-                        .DefaultFont = New Font(AppState.StatusName, AppState.StatusCount, CType(AppState.ProgressValue, FontStyle))
+                        .DefaultFont = New Font(AppState.StatusName, AppState.GridFontSize, CType(AppState.GridFontStyle, FontStyle))
                         .Visible = True
                         .BringToFront()
                     End With
