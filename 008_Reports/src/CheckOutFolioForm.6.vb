@@ -348,7 +348,7 @@ Partial Public Class CheckOutFolioForm
     End Sub
 
     Private Sub OnFolioMenuItemSelected(ByVal e As Object, ByVal s As EventArgs) Handles kcmFolio.SelectedIndexChanged
-        Dim fncFolio As CheckInInfoLoader = Nothing
+        Dim checkInLoader As CheckInInfoLoader = Nothing
 
         Try
             ' Indexes 0 and 1 differ only in the fourth argument of the print call. Index 2 emails
@@ -358,21 +358,21 @@ Partial Public Class CheckOutFolioForm
             ElseIf kcmFolio.SelectedIndex = 1 Then
                 _reportPrinter.InvokeExternalSecondary(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), False, False, 1)
             ElseIf kcmFolio.SelectedIndex = 2 Then
-                fncFolio = New CheckInInfoLoader
-                Dim fncProps As ReservationForm = My.Forms.ReservationForm
-                fncProps.FieldValues = New Dictionary(Of Integer, String)
+                checkInLoader = New CheckInInfoLoader
+                Dim bookingForm As ReservationForm = My.Forms.ReservationForm
+                bookingForm.FieldValues = New Dictionary(Of Integer, String)
 
                 ' When the id is not positive, the email form gets an empty dictionary.
                 If CDbl(_fieldValues(1)) > 0 Then
-                    fncFolio.LoadCheckInInfo(CInt(_fieldValues(1)), fncProps.FieldValues)
+                    checkInLoader.LoadCheckInInfo(CInt(_fieldValues(1)), bookingForm.FieldValues)
                 End If
 
-                fncProps.SetSelectedRow(CInt(_fieldValues(1)))
-                fncProps.SetInt3(CInt(_fieldValues(89)))
-                fncProps.SetInt5(CInt(_fieldValues(90)))
-                fncProps.SendReservationEmail(0, False)
+                bookingForm.SetSelectedRow(CInt(_fieldValues(1)))
+                bookingForm.SetInt3(CInt(_fieldValues(89)))
+                bookingForm.SetInt5(CInt(_fieldValues(90)))
+                bookingForm.SendReservationEmail(0, False)
 
-                fncProps = Nothing
+                bookingForm = Nothing
             End If
 
             ' Resetting to -1 lets the same item raise SelectedIndexChanged again. The reset
@@ -382,13 +382,13 @@ Partial Public Class CheckOutFolioForm
         Catch ex As Exception
             AppState.HandleError(_caption & Resources2.StringTable.GetString2(128036), ex.Message, "")
         Finally
-            fncFolio = Nothing
+            checkInLoader = Nothing
         End Try
 
     End Sub
 
     Private Sub OnFolioMenu1ItemSelected(ByVal e As Object, ByVal s As EventArgs) Handles kcmFolio1.SelectedIndexChanged
-        Dim fncFolio As CheckInInfoLoader = Nothing
+        Dim checkInLoader As CheckInInfoLoader = Nothing
 
         Try
             If kcmFolio1.SelectedIndex = 0 Then
@@ -396,32 +396,32 @@ Partial Public Class CheckOutFolioForm
             ElseIf kcmFolio1.SelectedIndex = 1 Then
                 _reportPrinter.InvokeExternalPrimary(CInt(_fieldValues(1)), CInt(_fieldValues(89)), CInt(_fieldValues(90)), False, False, 1)
             ElseIf kcmFolio1.SelectedIndex = 2 Then
-                fncFolio = New CheckInInfoLoader
+                checkInLoader = New CheckInInfoLoader
 
-                Dim fncProps As ReservationForm = My.Forms.ReservationForm
-                fncProps.FieldValues = New Dictionary(Of Integer, String)
+                Dim bookingForm As ReservationForm = My.Forms.ReservationForm
+                bookingForm.FieldValues = New Dictionary(Of Integer, String)
 
                 If CDbl(_fieldValues(1)) > 0 Then
-                    fncFolio.LoadCheckInInfo(CInt(_fieldValues(1)), fncProps.FieldValues)
+                    checkInLoader.LoadCheckInInfo(CInt(_fieldValues(1)), bookingForm.FieldValues)
                 End If
 
-                fncProps.SetSelectedRow(CInt(_fieldValues(1)))
-                fncProps.SetInt3(CInt(_fieldValues(89)))
-                fncProps.SetInt5(CInt(_fieldValues(90)))
-                fncProps.SendReservationEmail(1, False)
-                fncProps = Nothing
+                bookingForm.SetSelectedRow(CInt(_fieldValues(1)))
+                bookingForm.SetInt3(CInt(_fieldValues(89)))
+                bookingForm.SetInt5(CInt(_fieldValues(90)))
+                bookingForm.SendReservationEmail(1, False)
+                bookingForm = Nothing
             End If
 
             kcmFolio1.SelectedIndex = -1
         Catch ex As Exception
             AppState.HandleError(_caption & Resources2.StringTable.GetString2(128040), ex.Message, "")
         Finally
-            fncFolio = Nothing
+            checkInLoader = Nothing
         End Try
     End Sub
 
     Private Sub OnFolioMenu2ItemSelected(ByVal e As Object, ByVal s As EventArgs) Handles kcmFolio2.SelectedIndexChanged
-        Dim fncFolio As CheckInInfoLoader = Nothing
+        Dim checkInLoader As CheckInInfoLoader = Nothing
 
         Try
             My.Forms.MainForm.SetStatusText(_paymentStatus)
@@ -445,16 +445,16 @@ Partial Public Class CheckOutFolioForm
                 End If
 
             ElseIf kcmFolio2.SelectedIndex = 2 Then
-                fncFolio = New CheckInInfoLoader
-                Dim fncProps As ReservationForm = My.Forms.ReservationForm
+                checkInLoader = New CheckInInfoLoader
+                Dim bookingForm As ReservationForm = My.Forms.ReservationForm
 
-                With fncProps
+                With bookingForm
                     .FieldValues = New Dictionary(Of Integer, String)
 
                     ' Val is used here, so an empty field 1 gives 0 and skips the load. The guest
                     ' folio handlers use CDbl and CInt instead, which throw on an empty value.
                     If Val(_fieldValues(1)) > 0 Then
-                        fncFolio.LoadCheckInInfo(CInt(Val(_fieldValues(1))), .FieldValues)
+                        checkInLoader.LoadCheckInInfo(CInt(Val(_fieldValues(1))), .FieldValues)
                     End If
 
                     .SetSelectedRow(CInt(Val(_fieldValues(1))))
@@ -467,7 +467,7 @@ Partial Public Class CheckOutFolioForm
                     .SendReservationEmail(2, False)
                 End With
 
-                fncProps = Nothing
+                bookingForm = Nothing
             End If
             ' _includeEmpty applies to a single print and is cleared after every selection,
             ' including the -1 reset.
@@ -477,7 +477,7 @@ Partial Public Class CheckOutFolioForm
             AppState.HandleError(_caption & Resources2.StringTable.GetString2(128044), ex.Message, "")
         Finally
             My.Forms.FolioViewerForm = Nothing
-            fncFolio = Nothing
+            checkInLoader = Nothing
         End Try
 
     End Sub
@@ -495,9 +495,9 @@ Partial Public Class CheckOutFolioForm
             ElseIf kcmBusinessSourceFolio.SelectedIndex = 1 Then
                 _reportPrinter.SubmitSingleItem(CInt(_fieldValues(1)), 0, 0, False, False, 1)
             ElseIf kcmBusinessSourceFolio.SelectedIndex = 2 Then
-                Dim fncProps As ReservationForm = My.Forms.ReservationForm
+                Dim bookingForm As ReservationForm = My.Forms.ReservationForm
 
-                With fncProps
+                With bookingForm
                     .SetSelectedRow(CInt(_fieldValues(1)))
                     ' A business source folio passes 0 where the guest folios pass fields 89 and
                     ' 90.
@@ -505,7 +505,7 @@ Partial Public Class CheckOutFolioForm
                     .SetInt5(0)
                     .SendReservationEmail(3, False)
                 End With
-                fncProps = Nothing
+                bookingForm = Nothing
             End If
 
             kcmBusinessSourceFolio.SelectedIndex = -1

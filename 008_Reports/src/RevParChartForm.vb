@@ -458,10 +458,10 @@ Public Class RevParChartForm
 
 #Region "Export"
     Private Sub btnExportToExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportToExcel.Click
-        Dim He As ReportController
+        Dim controller As ReportController
         Try
-            He = New ReportController
-            With He
+            controller = New ReportController
+            With controller
                 .ReportDate = cboMonth.Text & "" & cboYear.Text
                 .ReportKind = 17
                 .ReportName = ""
@@ -470,15 +470,15 @@ Public Class RevParChartForm
         Catch ex As Exception
             AppState.HandleError(thisComponent & "", ex.Message, "")
         Finally
-            He = Nothing
+            controller = Nothing
         End Try
     End Sub
 
     Private Sub btnExportToHtml_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportToHtml.Click
-        Dim He As ReportController = Nothing
+        Dim controller As ReportController = Nothing
         Try
-            He = New ReportController
-            With He
+            controller = New ReportController
+            With controller
                 .ReportDate = cboMonth.Text & "" & cboYear.Text
                 .ReportName = ""
                 .ReportKind = 17
@@ -487,15 +487,15 @@ Public Class RevParChartForm
         Catch ex As Exception
             AppState.HandleError(thisComponent & "", ex.Message, "")
         Finally
-            He = Nothing
+            controller = Nothing
         End Try
     End Sub
 
     Private Sub btnExportToPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExportToPDF.Click
-        Dim He As ReportController
+        Dim controller As ReportController
         Try
-            He = New ReportController
-            With He
+            controller = New ReportController
+            With controller
                 .ReportDate = cboMonth.Text & "" & cboYear.Text
                 .ReportName = ""
                 .ReportKind = 17
@@ -509,7 +509,7 @@ Public Class RevParChartForm
         Catch ex As Exception
             AppState.HandleError(thisComponent & "", ex.Message, "")
         Finally
-            He = Nothing
+            controller = Nothing
         End Try
     End Sub
 #End Region
