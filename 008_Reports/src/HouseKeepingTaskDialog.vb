@@ -65,21 +65,21 @@ Public Class HouseKeepingTaskDialog
       ' In weekday mode, btnOK_Click has already disabled the caller's frequency control and set
       ' it to 1, so only the weekday pattern is passed on. The other modes pass an empty pattern.
       If mblnFormOK Then
-        mfrmHouseKeeping.ykz(cboHKFreqType.SelectedIndex)
+        mfrmHouseKeeping.SetHousekeepingMode(cboHKFreqType.SelectedIndex)
         If cboHKFreqType.SelectedIndex = 0 Then
           mfrmHouseKeeping.nduHouseKeepingfrequency.Enabled = False
           mfrmHouseKeeping.nduHouseKeepingfrequency.Value = 0
           mfrmHouseKeeping.nduHouseKeepingfrequency.Enabled = True
 
-          mfrmHouseKeeping.ykx("")
+          mfrmHouseKeeping.SetHousekeepingWeekDays("")
         ElseIf cboHKFreqType.SelectedIndex = 1 Then
           mfrmHouseKeeping.nduHouseKeepingfrequency.Enabled = False
           mfrmHouseKeeping.nduHouseKeepingfrequency.Value = FrequencyCount.Value
           mfrmHouseKeeping.nduHouseKeepingfrequency.Enabled = True
 
-          mfrmHouseKeeping.ykx("")
+          mfrmHouseKeeping.SetHousekeepingWeekDays("")
         ElseIf cboHKFreqType.SelectedIndex = 2 Then
-          mfrmHouseKeeping.ykx(msOrgWeekDayChecked)
+          mfrmHouseKeeping.SetHousekeepingWeekDays(msOrgWeekDayChecked)
         End If
       End If
       mbOK = mblnFormOK

@@ -48,12 +48,12 @@ Partial Public Class ReservationForm
         ASIPH As String = " ", g_Tab As String = "{TAB}"
 
     ''' <summary>HouseKeepingTaskDialog hands back the housekeeping mode (0 none, 1 every N days, 2 weekdays).</summary>
-    Friend Sub ykz(ByVal mode As Integer)
+    Friend Sub SetHousekeepingMode(ByVal mode As Integer)
         _housekeepingMode = mode
     End Sub
 
     ''' <summary>HouseKeepingTaskDialog hands back the seven-character weekday pattern.</summary>
-    Friend Sub ykx(ByVal weekDays As String)
+    Friend Sub SetHousekeepingWeekDays(ByVal weekDays As String)
         _messageText = weekDays
     End Sub
 
