@@ -1,5 +1,5 @@
 ''' <summary>
-''' Settings that AppState's own loaders fill and read but that no piece of the module declared.
+''' Settings that AppState's own loaders fill and read, and state the forms share through AppState.
 ''' </summary>
 Partial Module AppState
     Public FileNameLength As Integer
