@@ -353,9 +353,9 @@ Partial Public Class PaymentForm2
             End If
             gbTop.ValuesPrimary.Description = MessageCatalog.GetMessage(477, ResourceStrings.StringTable.GetString2(141112)) & _currencyCode
             ' AddPaymentRight, UpdatePaymentRight and DeletePaymentRight grant add, update and delete;
-            ' the three BackDated rights allow the same on a back-dated payment. Without the back-date right the button is
-            ' off when the picker is before the reference date, so ConfigurePaymentDatePicker must
-            ' run first.
+            ' the three BackDated rights allow the same on a back-dated payment. Without the
+            ' back-date right the button is off when the picker is before the reference date, so
+            ' ConfigurePaymentDatePicker must run first.
             If AppState.AddPaymentRight = 1 Then
                 btnAdd.Enabled = True
                 If AppState.AddBackDatedPaymentRight <> 1 Then

@@ -69,9 +69,9 @@ Partial Public Class ReportForm7
             AppState.SqlAdapter.Fill(groups)
             AppState.SqlAdapter.Dispose()
 
-            ' _thisYearTwigsColumn and _thisYearPeriod are each spliced into the query text three times. The year-to-date
-            ' query below reuses _thisYearPeriod as its second value, and the two prior queries share _lastYearPeriod in
-            ' the same way.
+            ' _thisYearTwigsColumn and _thisYearPeriod are each spliced into the query text three
+            ' times. The year-to-date query below reuses _thisYearPeriod as its second value, and
+            ' the two prior queries share _lastYearPeriod in the same way.
             sql = ResourceStrings.StringTable.GetString(383228) & _thisYearTwigsColumn & ResourceStrings.StringTable.GetString(383232) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383236)
             sql = sql & ResourceStrings.StringTable.GetString(383240)
             sql = sql & ResourceStrings.StringTable.GetString(383244) & _thisYearTwigsColumn & ResourceStrings.StringTable.GetString(383248) & _thisYearPeriod & ResourceStrings.StringTable.GetString(383252)
