@@ -1,5 +1,5 @@
 ''' <summary>
-''' Settings that AppState's own loaders fill and read but that no piece of the module declared.
+''' Settings that AppState's own loaders fill and read, and state the forms share through AppState.
 ''' </summary>
 Partial Module AppState
     Public FileNameLength As Integer
@@ -63,7 +63,7 @@ Partial Module AppState
     Public aany As Object
     Public aape As Object
     Public aapl As Object
-    Public aapr As Object
+    Public ColumnSortOrder As Object
     Public aaut As Object
     Public AccessDbPassword As String = ""
     Public AccessLevel As Integer

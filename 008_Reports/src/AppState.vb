@@ -351,8 +351,8 @@ Partial Module AppState
     Public IconIndex As Integer
     Public IconSize As Integer
     Public StatusMessage As String = ""
-    Public StatusCount As Integer
-    Public ProgressValue As Integer
+    Public GridFontSize As Integer
+    Public GridFontStyle As Integer
     Public ProgressMaximum As Integer
     Public ProgressLabel As String
     Public IsProgressVisible As Boolean = False
@@ -468,7 +468,7 @@ Partial Module AppState
     Public ContactHistory As Microsoft.VisualBasic.Collection
     Public SearchPattern As String = ""
     Public IsSearchActive As Boolean = False
-    Public SelectedRow As Integer = -1
+    Public ClickedColumn As Integer = -1
     Public SearchResultCount As Integer = 0
     Public SearchText As String = ""
     Public SearchDelayMs As Integer = 2000
@@ -527,12 +527,12 @@ Partial Module AppState
     Public ConfigValue34 As Integer
     Public ConfigValue35 As Integer
     Public ConfigValue36 As Integer
-    Public ConfigValue37 As Integer
-    Public ConfigValue38 As Integer
-    Public ConfigValue39 As Integer
-    Public ConfigValue40 As Integer
-    Public ConfigValue41 As Integer
-    Public ConfigValue42 As Integer
+    Public AddPaymentRight As Integer
+    Public UpdatePaymentRight As Integer
+    Public DeletePaymentRight As Integer
+    Public AddBackDatedPaymentRight As Integer
+    Public UpdateBackDatedPaymentRight As Integer
+    Public DeleteBackDatedPaymentRight As Integer
     Public ConfigValue43 As Integer
     Public ConfigValue44 As Integer
     Public ConfigValue45 As Integer
