@@ -9,7 +9,7 @@ Partial Module AppState
 
     Public AllPrivilegesGranted As Boolean
 
-    Public Privilege70Held As Integer
+    Public DeleteGuestRight As Integer
 
     'Licensed Privileges ---------------
 
@@ -145,12 +145,12 @@ Partial Module AppState
                 PageIndex = 1
                 LineNumber = 1
                 ParagraphCount = 1
-                ConfigValue09 = 1
+                PrintGuestDataRight = 1
 
-                Privilege68Held = 1
-                CharCount = 1
-                Privilege70Held = 1
-                Privilege71Held = 1
+                AddGuestRight = 1
+                EditGuestRight = 1
+                DeleteGuestRight = 1
+                MergeGuestsRight = 1
             Else
                 ConfigValue01 = 0
                 ConfigValue02 = 0
@@ -224,12 +224,12 @@ Partial Module AppState
                 PageIndex = 0
                 LineNumber = 0
                 ParagraphCount = 0
-                ConfigValue09 = 0
+                PrintGuestDataRight = 0
 
-                Privilege68Held = 0
-                CharCount = 0
-                Privilege70Held = 0
-                Privilege71Held = 0
+                AddGuestRight = 0
+                EditGuestRight = 0
+                DeleteGuestRight = 0
+                MergeGuestsRight = 0
             End If
 
             cmd = New SqlCommand
@@ -268,7 +268,7 @@ Partial Module AppState
                         Case gEnumPrivileges.ptViewAssessmentsandFields
                             MaxWidth = 1
                         Case gEnumPrivileges.ptForms_ViewFlowsheet
-                            ConfigValue09 = 1
+                            PrintGuestDataRight = 1
                         Case gEnumPrivileges.ptAddForm
                             ConfigValue10 = 1
                         Case gEnumPrivileges.ptEditForm
@@ -390,13 +390,13 @@ Partial Module AppState
                         Case gEnumPrivileges.tbOpenPatient
                             ParagraphCount = 1
                         Case gEnumPrivileges.mPreviewPaperform
-                            Privilege68Held = 1
+                            AddGuestRight = 1
                         Case gEnumPrivileges.mDataPrint
-                            CharCount = 1
+                            EditGuestRight = 1
                         Case gEnumPrivileges.mPaperForms
-                            Privilege70Held = 1
+                            DeleteGuestRight = 1
                         Case gEnumPrivileges.ptMenu_Reports_CaseloadforAllProgram
-                            Privilege71Held = 1
+                            MergeGuestsRight = 1
                         Case gEnumPrivileges.ptMenu_Reports_CaseloadforGarvoVo
                             IndentLevel = 1
                         Case gEnumPrivileges.ptMenu_Reports_Collection

@@ -329,10 +329,10 @@ Partial Module AppState
     Public PageIndex As Integer
     Public LineNumber As Integer
     Public ParagraphCount As Integer
-    Public Privilege68Held As Integer
-    Public CharCount As Integer
+    Public AddGuestRight As Integer
+    Public EditGuestRight As Integer
     Public WordCount As Integer
-    Public Privilege71Held As Integer
+    Public MergeGuestsRight As Integer
     Public IndentLevel As Integer
     Public MarginLeft As Integer
     Public MarginRight As Integer
@@ -499,7 +499,7 @@ Partial Module AppState
     Public ConfigValue06 As Integer
     Public ConfigValue07 As Integer
     Public ConfigValue08 As Integer
-    Public ConfigValue09 As Integer
+    Public PrintGuestDataRight As Integer
     Public ConfigValue10 As Integer
     Public ConfigValue11 As Integer
     Public ConfigValue12 As Integer

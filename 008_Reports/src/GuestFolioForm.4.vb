@@ -266,9 +266,9 @@ Partial Public Class GuestFolioForm
 
     Private Sub OnTabSelectionChanged(e As Object, as_ As EventArgs) Handles tabGrid.SelectedPageChanged
         Try
-            ' With ConfigValue09 at 0, printing and export stay off on every tab, and the selected
-            ' ids are left as they were.
-            If AppState.ConfigValue09 = 0 Then
+            ' With PrintGuestDataRight at 0, printing and export stay off on every tab, and the
+            ' selected ids are left as they were.
+            If AppState.PrintGuestDataRight = 0 Then
                 btnPrint.Enabled = False
                 btnExport.Enabled = False
                 Exit Sub

@@ -418,9 +418,9 @@ Public Class GuestListForm2
 
     Private Sub dgList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgList.DoubleClick
         Try
-            ' Double-click editing follows the same CharCount rule that ControlButtons uses to
+            ' Double-click editing follows the same EditGuestRight rule that ControlButtons uses to
             ' enable btnEdit.
-            If AppState.CharCount = 0 Then Exit Sub
+            If AppState.EditGuestRight = 0 Then Exit Sub
             btnEdit_Click(sender, e)
         Catch v_oException As Exception
             AppState.HandleError(msFN & Resources2.StringTable.GetString2(162824), v_oException.Message, "")
@@ -845,21 +845,21 @@ Public Class GuestListForm2
     End Sub
 
     ''' <summary>
-    ''' Add follows only Privilege68Held. With rows present, Edit follows CharCount, Delete follows
-    ''' Privilege70Held, Merge follows Privilege71Held, and Print is disabled when ConfigValue09 is
-    ''' 0. An empty grid disables every row action.
+    ''' Add follows only AddGuestRight. With rows present, Edit follows EditGuestRight, Delete
+    ''' follows DeleteGuestRight, Merge follows MergeGuestsRight, and Print is disabled when
+    ''' PrintGuestDataRight is 0. An empty grid disables every row action.
     ''' </summary>
     Private Sub ControlButtons()
         Try
             btnAdd.Enabled = True
             If dgList.RowCount > 0 Then
-                If AppState.Privilege68Held = 0 Then btnAdd.Enabled = False
-                If AppState.CharCount = 0 Then btnEdit.Enabled = False Else btnEdit.Enabled = True
-                If AppState.Privilege70Held = 0 Then btnDelete.Enabled = False Else btnDelete.Enabled = True
-                If AppState.Privilege71Held = 0 Then lnkGuestConsolidate.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.False Else lnkGuestConsolidate.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.True
-                If AppState.ConfigValue09 = 0 Then btnPrint.Enabled = False
+                If AppState.AddGuestRight = 0 Then btnAdd.Enabled = False
+                If AppState.EditGuestRight = 0 Then btnEdit.Enabled = False Else btnEdit.Enabled = True
+                If AppState.DeleteGuestRight = 0 Then btnDelete.Enabled = False Else btnDelete.Enabled = True
+                If AppState.MergeGuestsRight = 0 Then lnkGuestConsolidate.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.False Else lnkGuestConsolidate.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.True
+                If AppState.PrintGuestDataRight = 0 Then btnPrint.Enabled = False
             Else
-                If AppState.Privilege68Held = 0 Then btnAdd.Enabled = False
+                If AppState.AddGuestRight = 0 Then btnAdd.Enabled = False
                 btnDelete.Enabled = False
                 btnEdit.Enabled = False
                 btnPrint.Enabled = False
