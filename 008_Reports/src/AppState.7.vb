@@ -115,12 +115,12 @@ Partial Module AppState
                 AddBackDatedPaymentRight = 1
                 UpdateBackDatedPaymentRight = 1
                 DeleteBackDatedPaymentRight = 1
-                ConfigValue43 = 1
-                ConfigValue44 = 1
-                ConfigValue45 = 1
-                ConfigValue46 = 1
-                ConfigValue47 = 1
-                ConfigValue48 = 1
+                AddChargeRight = 1
+                UpdateChargeRight = 1
+                DeleteChargeRight = 1
+                AddBackDatedChargeRight = 1
+                UpdateBackDatedChargeRight = 1
+                DeleteBackDatedChargeRight = 1
                 ConfigValue99 = 1
                 ConfigValue100 = 1
                 ConfigValue101 = 1
@@ -194,12 +194,12 @@ Partial Module AppState
                 AddBackDatedPaymentRight = 0
                 UpdateBackDatedPaymentRight = 0
                 DeleteBackDatedPaymentRight = 0
-                ConfigValue43 = 0
-                ConfigValue44 = 0
-                ConfigValue45 = 0
-                ConfigValue46 = 0
-                ConfigValue47 = 0
-                ConfigValue48 = 0
+                AddChargeRight = 0
+                UpdateChargeRight = 0
+                DeleteChargeRight = 0
+                AddBackDatedChargeRight = 0
+                UpdateBackDatedChargeRight = 0
+                DeleteBackDatedChargeRight = 0
                 ConfigValue99 = 0
                 ConfigValue100 = 0
                 ConfigValue101 = 0
@@ -335,17 +335,17 @@ Partial Module AppState
                         Case gEnumPrivileges.ptEditScratchPad
                             DeleteBackDatedPaymentRight = 1
                         Case gEnumPrivileges.ptViewPatientScratchPad
-                            ConfigValue43 = 1
+                            AddChargeRight = 1
                         Case gEnumPrivileges.ptAddAttachment
-                            ConfigValue44 = 1
+                            UpdateChargeRight = 1
                         Case gEnumPrivileges.ptEditAttachment
-                            ConfigValue45 = 1
+                            DeleteChargeRight = 1
                         Case gEnumPrivileges.ptViewAttachment
-                            ConfigValue46 = 1
+                            AddBackDatedChargeRight = 1
                         Case gEnumPrivileges.ptAddBillingData
-                            ConfigValue47 = 1
+                            UpdateBackDatedChargeRight = 1
                         Case gEnumPrivileges.ptEditBillingData
-                            ConfigValue48 = 1
+                            DeleteBackDatedChargeRight = 1
                         Case gEnumPrivileges.ptViewBillingData
                             ConfigValue99 = 1
                         Case gEnumPrivileges.ptAddNarratice

@@ -533,12 +533,12 @@ Partial Module AppState
     Public AddBackDatedPaymentRight As Integer
     Public UpdateBackDatedPaymentRight As Integer
     Public DeleteBackDatedPaymentRight As Integer
-    Public ConfigValue43 As Integer
-    Public ConfigValue44 As Integer
-    Public ConfigValue45 As Integer
-    Public ConfigValue46 As Integer
-    Public ConfigValue47 As Integer
-    Public ConfigValue48 As Integer
+    Public AddChargeRight As Integer
+    Public UpdateChargeRight As Integer
+    Public DeleteChargeRight As Integer
+    Public AddBackDatedChargeRight As Integer
+    Public UpdateBackDatedChargeRight As Integer
+    Public DeleteBackDatedChargeRight As Integer
     Public ConfigValue49 As Integer
     Public ConfigValue50 As Integer
     Public ConfigValue51 As Integer

@@ -1017,7 +1017,7 @@ Public Class ChargeEditForm
         Try
             If Not mblnLoaded Or AppState.IsNoneSelected Or dgOtherCharges.Rows.Count = 0 Then Exit Sub
 
-            If AppState.ConfigValue44 = 1 Then
+            If AppState.UpdateChargeRight = 1 Then
                 btnUpdate.Enabled = True
             Else
                 btnUpdate.Enabled = False
@@ -1539,12 +1539,12 @@ Public Class ChargeEditForm
 
         Try
 
-            ' Each button needs its own flag: ConfigValue43 for add, 44 for update, 45 for delete.
-            ' For dates before ReferenceDate it also needs the second flag (46, 47 or 48) to equal
-            ' 1.
-            If AppState.ConfigValue43 = 1 Then
+            ' Each button needs its own right: AddChargeRight, UpdateChargeRight or
+            ' DeleteChargeRight. For dates before ReferenceDate it also needs the matching BackDated
+            ' right to equal 1.
+            If AppState.AddChargeRight = 1 Then
                 btnAdd.Enabled = True
-                If AppState.ConfigValue46 <> 1 Then
+                If AppState.AddBackDatedChargeRight <> 1 Then
                     If dtpChargeDate.Value < AppState.ReferenceDate Then
                         btnAdd.Enabled = False
                     End If
@@ -1553,9 +1553,9 @@ Public Class ChargeEditForm
                 btnAdd.Enabled = False
             End If
 
-            If AppState.ConfigValue44 = 1 Then
+            If AppState.UpdateChargeRight = 1 Then
                 btnUpdate.Enabled = True
-                If AppState.ConfigValue47 <> 1 Then
+                If AppState.UpdateBackDatedChargeRight <> 1 Then
                     If dtpChargeDate.Value < AppState.ReferenceDate Then
                         btnUpdate.Enabled = False
                     End If
@@ -1564,9 +1564,9 @@ Public Class ChargeEditForm
                 btnUpdate.Enabled = False
             End If
 
-            If AppState.ConfigValue45 = 1 Then
+            If AppState.DeleteChargeRight = 1 Then
                 btnDelete.Enabled = True
-                If AppState.ConfigValue48 <> 1 Then
+                If AppState.DeleteBackDatedChargeRight <> 1 Then
                     If dtpChargeDate.Value < AppState.ReferenceDate Then
                         btnDelete.Enabled = False
                     End If

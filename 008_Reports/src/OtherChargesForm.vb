@@ -305,12 +305,12 @@ Public Class OtherChargesForm
             End If
             LoadChargeTypeDetails()
             btnUpdate.Enabled = False
-            ' ConfigValue43, 44 and 45 switch add, update and delete on. Unless the matching
-            ' ConfigValue46, 47 or 48 is 1, each is turned off when the charge date is before
-            ' the business date.
-            If AppState.ConfigValue43 = 1 Then
+            ' AddChargeRight, UpdateChargeRight and DeleteChargeRight switch add, update and delete
+            ' on. Unless the matching BackDated right is 1, each is turned off when the charge date
+            ' is before the business date.
+            If AppState.AddChargeRight = 1 Then
                 btnAdd.Enabled = True
-                If AppState.ConfigValue46 <> 1 Then
+                If AppState.AddBackDatedChargeRight <> 1 Then
                     If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                         btnAdd.Enabled = False
                     End If
@@ -318,9 +318,9 @@ Public Class OtherChargesForm
             Else
                 btnAdd.Enabled = False
             End If
-            If AppState.ConfigValue44 = 1 Then
+            If AppState.UpdateChargeRight = 1 Then
                 btnUpdate.Enabled = True
-                If AppState.ConfigValue47 <> 1 Then
+                If AppState.UpdateBackDatedChargeRight <> 1 Then
                     If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                         btnUpdate.Enabled = False
                     End If
@@ -328,9 +328,9 @@ Public Class OtherChargesForm
             Else
                 btnUpdate.Enabled = False
             End If
-            If AppState.ConfigValue45 = 1 Then
+            If AppState.DeleteChargeRight = 1 Then
                 btnDelete.Enabled = True
-                If AppState.ConfigValue48 <> 1 Then
+                If AppState.DeleteBackDatedChargeRight <> 1 Then
                     If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                         btnDelete.Enabled = False
                     End If
@@ -947,9 +947,9 @@ Public Class OtherChargesForm
             ' again.
             If Not aszmLoading Or AppState.IsNoneSelected Or dgOtherCharges.Rows.Count = 0 Then Exit Sub
             If dgOtherCharges.SelectedRows.Count = 0 Then Exit Sub
-            If AppState.ConfigValue44 = 1 Then 'Update charge
+            If AppState.UpdateChargeRight = 1 Then 'Update charge
                 btnUpdate.Enabled = True
-                If AppState.ConfigValue47 <> 1 Then
+                If AppState.UpdateBackDatedChargeRight <> 1 Then
                     If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                         btnUpdate.Enabled = False
                     End If
@@ -958,9 +958,9 @@ Public Class OtherChargesForm
                 btnUpdate.Enabled = False
             End If
 
-            If AppState.ConfigValue45 = 1 Then 'Delete charge
+            If AppState.DeleteChargeRight = 1 Then 'Delete charge
                 btnDelete.Enabled = True
-                If AppState.ConfigValue48 <> 1 Then
+                If AppState.DeleteBackDatedChargeRight <> 1 Then
                     If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                         btnDelete.Enabled = False
                     End If
@@ -1120,32 +1120,32 @@ Public Class OtherChargesForm
     End Sub
 
     ''' <summary>
-    ''' Where ConfigValue46, 47 or 48 is 1, the matching button is left as it is, so past dates
-    ''' do not disable it.
+    ''' Where a BackDated charge right is 1, the matching button is left as it is, so past dates do
+    ''' not disable it.
     ''' </summary>
     Private Sub SetButtonState()
-        If AppState.ConfigValue46 <> 1 Then
+        If AppState.AddBackDatedChargeRight <> 1 Then
             If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                 btnAdd.Enabled = False
-            ElseIf AppState.ConfigValue43 = 1 Then
+            ElseIf AppState.AddChargeRight = 1 Then
                 btnAdd.Enabled = True
             Else
                 btnAdd.Enabled = False
             End If
         End If
-        If AppState.ConfigValue47 <> 1 Then
+        If AppState.UpdateBackDatedChargeRight <> 1 Then
             If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                 btnUpdate.Enabled = False
-            ElseIf AppState.ConfigValue44 = 1 Then
+            ElseIf AppState.UpdateChargeRight = 1 Then
                 btnUpdate.Enabled = True
             Else
                 btnUpdate.Enabled = False
             End If
         End If
-        If AppState.ConfigValue48 <> 1 Then
+        If AppState.DeleteBackDatedChargeRight <> 1 Then
             If Date.Compare(dtpChargeDate.Value, AppState.ReferenceDate) < 0 Then
                 btnDelete.Enabled = False
-            ElseIf AppState.ConfigValue45 = 1 Then
+            ElseIf AppState.DeleteChargeRight = 1 Then
                 btnDelete.Enabled = True
             Else
                 btnDelete.Enabled = False
