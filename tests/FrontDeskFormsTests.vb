@@ -69,13 +69,13 @@ Public Class FrontDeskFormsTests
     ' The business source list's Add opens the business source form for a new record.
     <Fact>
     Public Sub TheBusinessSourceListsAddOpensTheBusinessSourceForm()
-        Dim right As Integer = AppState.ConfigValue99
-        AppState.ConfigValue99 = 1
+        Dim right As Integer = AppState.AddBusinessSourceRight
+        AppState.AddBusinessSourceRight = 1
         Try
             Dim seen = AppSettingsTests.WhileShown(Function() New BusinessSourceListForm, Sub(list) list.btnAdd.PerformClick())
             Assert.Contains("BusinessSourceForm", seen)
         Finally
-            AppState.ConfigValue99 = right
+            AppState.AddBusinessSourceRight = right
         End Try
     End Sub
 

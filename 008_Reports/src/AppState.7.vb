@@ -121,12 +121,12 @@ Partial Module AppState
                 AddBackDatedChargeRight = 1
                 UpdateBackDatedChargeRight = 1
                 DeleteBackDatedChargeRight = 1
-                ConfigValue99 = 1
+                AddBusinessSourceRight = 1
                 ConfigValue100 = 1
-                ConfigValue101 = 1
-                ConfigValue49 = 1
-                ConfigValue50 = 1
-                ConfigValue51 = 1
+                DeleteBusinessSourceRight = 1
+                ManageCommissionRight = 1
+                ReceiveBusinessSourcePaymentRight = 1
+                CreateInvoiceRight = 1
                 ConfigValue35 = 1
                 Privilege54Held = 1
                 MaxWidth = 1
@@ -200,12 +200,12 @@ Partial Module AppState
                 AddBackDatedChargeRight = 0
                 UpdateBackDatedChargeRight = 0
                 DeleteBackDatedChargeRight = 0
-                ConfigValue99 = 0
+                AddBusinessSourceRight = 0
                 ConfigValue100 = 0
-                ConfigValue101 = 0
-                ConfigValue49 = 0
-                ConfigValue50 = 0
-                ConfigValue51 = 0
+                DeleteBusinessSourceRight = 0
+                ManageCommissionRight = 0
+                ReceiveBusinessSourcePaymentRight = 0
+                CreateInvoiceRight = 0
                 ConfigValue35 = 0
                 Privilege54Held = 0
                 MinWidth = 0
@@ -347,17 +347,17 @@ Partial Module AppState
                         Case gEnumPrivileges.ptEditBillingData
                             DeleteBackDatedChargeRight = 1
                         Case gEnumPrivileges.ptViewBillingData
-                            ConfigValue99 = 1
+                            AddBusinessSourceRight = 1
                         Case gEnumPrivileges.ptAddNarratice
                             ConfigValue100 = 1
                         Case gEnumPrivileges.ptEditNarratice
-                            ConfigValue101 = 1
+                            DeleteBusinessSourceRight = 1
                         Case gEnumPrivileges.ptViewNarratice
-                            ConfigValue49 = 1
+                            ManageCommissionRight = 1
                         Case gEnumPrivileges.ptPatientSignOn
-                            ConfigValue50 = 1
+                            ReceiveBusinessSourcePaymentRight = 1
                         Case gEnumPrivileges.ptPrintForms
-                            ConfigValue51 = 1
+                            CreateInvoiceRight = 1
                         Case gEnumPrivileges.ptConfigurationls_DorlaTor
                             ConfigValue35 = 1
                         Case gEnumPrivileges.ptConfigurationls_BELBEMEX

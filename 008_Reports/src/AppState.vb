@@ -539,9 +539,9 @@ Partial Module AppState
     Public AddBackDatedChargeRight As Integer
     Public UpdateBackDatedChargeRight As Integer
     Public DeleteBackDatedChargeRight As Integer
-    Public ConfigValue49 As Integer
-    Public ConfigValue50 As Integer
-    Public ConfigValue51 As Integer
+    Public ManageCommissionRight As Integer
+    Public ReceiveBusinessSourcePaymentRight As Integer
+    Public CreateInvoiceRight As Integer
     Public ConfigValue52 As Integer
     Public ConfigValue53 As Integer
     Public ConfigValue54 As Integer
@@ -592,9 +592,9 @@ Partial Module AppState
     Public ConfigValue96 As Integer = 0
     Public CanRead As Integer
     Public CanWrite As Integer
-    Public ConfigValue99 As Integer
+    Public AddBusinessSourceRight As Integer
     Public ConfigValue100 As Integer
-    Public ConfigValue101 As Integer
+    Public DeleteBusinessSourceRight As Integer
     Public Const MaxConfigItems = 44
     Public Const MinConfigItems = 14
     Public ConfigValue102 As Integer

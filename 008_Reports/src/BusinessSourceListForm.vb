@@ -185,7 +185,7 @@ Public Class BusinessSourceListForm
                 End If
                 ' Delete copies Edit's state at this moment, so it depends on the Edit right as
                 ' well as on the row count.
-                If AppState.ConfigValue101 = 1 Then                                                 ' if records is deletable
+                If AppState.DeleteBusinessSourceRight = 1 Then                                      ' if records is deletable
                     btnDelete.Enabled = btnEdit.Enabled
                 End If
 
@@ -228,7 +228,7 @@ Public Class BusinessSourceListForm
         If dgList.RowCount = 0 Or AppState.IsNoneSelected Then Exit Sub
         If dgList.SelectedRows.Count = 0 Then Exit Sub
         If dgList.SelectedRows.Item(0).Cells(8).Value = "Yes" Then
-            If AppState.ConfigValue50 = 1 Then
+            If AppState.ReceiveBusinessSourcePaymentRight = 1 Then
                 btnPaymentReceive.Enabled = True
             Else
                 btnPaymentReceive.Enabled = False
@@ -237,7 +237,7 @@ Public Class BusinessSourceListForm
             btnPaymentReceive.Enabled = False
         End If
         If dgList.SelectedRows.Item(0).Cells(7).Value = "Payment" Then
-            If AppState.ConfigValue49 = 1 Then
+            If AppState.ManageCommissionRight = 1 Then
                 btnCommissionPayment.Enabled = True
             Else
                 btnCommissionPayment.Enabled = False
@@ -375,7 +375,7 @@ Public Class BusinessSourceListForm
             LoadList(dgList, False)
 
             'Set the menu Right
-            If AppState.ConfigValue99 = 1 Then
+            If AppState.AddBusinessSourceRight = 1 Then
                 ' The rights are set after LoadList, so on first load Edit and Delete follow the
                 ' right alone, even when the list is empty.
                 btnAdd.Enabled = True
@@ -389,7 +389,7 @@ Public Class BusinessSourceListForm
                 btnEdit.Enabled = False
             End If
 
-            If AppState.ConfigValue101 = 1 Then
+            If AppState.DeleteBusinessSourceRight = 1 Then
                 btnDelete.Enabled = True
             Else
                 btnDelete.Enabled = False
@@ -397,7 +397,7 @@ Public Class BusinessSourceListForm
 
             Call SetActionForPaymentNCommision()
 
-            If AppState.ConfigValue51 = 1 Then
+            If AppState.CreateInvoiceRight = 1 Then
                 btnCreateInvoice.Enabled = True
             Else
                 btnCreateInvoice.Enabled = False
@@ -591,7 +591,7 @@ Public Class BusinessSourceListForm
         Try
 
             If dgList.Rows.Count = 0 Then
-                If AppState.ConfigValue99 = 1 Then
+                If AppState.AddBusinessSourceRight = 1 Then
                     btnAdd_Click(sender, e)
                 End If
             End If

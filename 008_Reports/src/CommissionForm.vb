@@ -1451,9 +1451,9 @@ Public Class CommissionForm
 
     ' Enables the commission controls according to the commission settings.
     Private Sub EnableCommissionControls()
-        ' There are three states. Commission off disables every field. When AppState.ConfigValue49
-        ' is 1, Commission On decides between the fixed amount box and the four percentage boxes.
-        ' Any other value disables the commission button itself.
+        ' There are three states. Commission off disables every field. When
+        ' AppState.ManageCommissionRight is 1, Commission On decides between the fixed amount box
+        ' and the four percentage boxes. Any other value disables the commission button itself.
         If btnCommissionApply.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
             txtPercentageOnRent.Enabled = False
             txtPercentageOnOtherCharge.Enabled = False
@@ -1462,7 +1462,7 @@ Public Class CommissionForm
             dtpDueDate.Enabled = False
             txtPercentageOccupancyTax.Enabled = False
             txtPercentageSalesTax.Enabled = False
-        ElseIf AppState.ConfigValue49 = 1 Then
+        ElseIf AppState.ManageCommissionRight = 1 Then
             cboCommissionOn.Enabled = True
             dtpDueDate.Enabled = True
             If cboCommissionOn.SelectedIndex = 0 Then

@@ -211,9 +211,9 @@ Public Class LoginForm2
 
             End If
 
-            If AppState.ConfigValue99 = 1 Or AppState.ConfigValue100 = 1 Or _
-               AppState.ConfigValue101 = 1 Or AppState.ConfigValue49 = 1 Or _
-               AppState.ConfigValue51 = 1 Or AppState.ConfigValue50 = 1 Then
+            If AppState.AddBusinessSourceRight = 1 Or AppState.ConfigValue100 = 1 Or _
+               AppState.DeleteBusinessSourceRight = 1 Or AppState.ManageCommissionRight = 1 Or _
+               AppState.CreateInvoiceRight = 1 Or AppState.ReceiveBusinessSourcePaymentRight = 1 Then
                 .btnBusinessSourceCategory.Visible = True
                 .btnBusinessSourcePayment.Visible = True
             Else
