@@ -131,9 +131,9 @@ Partial Module AppState
                 Privilege54Held = 1
                 MaxWidth = 1
                 MinWidth = 1
-                ConfigValue52 = 1
-                ConfigValue53 = 1
-                ConfigValue54 = 1
+                AddListEntryRight = 1
+                EditListEntryRight = 1
+                DeleteListEntryRight = 1
                 ConfigValue36 = 1
                 ConfigValue24 = 1
 
@@ -210,9 +210,9 @@ Partial Module AppState
                 Privilege54Held = 0
                 MinWidth = 0
                 MaxWidth = 0
-                ConfigValue52 = 0
-                ConfigValue53 = 0
-                ConfigValue54 = 0
+                AddListEntryRight = 0
+                EditListEntryRight = 0
+                DeleteListEntryRight = 0
                 ConfigValue36 = 0
                 ConfigValue24 = 0
 
@@ -363,11 +363,11 @@ Partial Module AppState
                         Case gEnumPrivileges.ptConfigurationls_BELBEMEX
                             Privilege54Held = 1
                         Case gEnumPrivileges.ptRequireModifydata
-                            ConfigValue52 = 1
+                            AddListEntryRight = 1
                         Case gEnumPrivileges.ptRequireSendData
-                            ConfigValue53 = 1
+                            EditListEntryRight = 1
                         Case gEnumPrivileges.ptRequireIntegratedData
-                            ConfigValue54 = 1
+                            DeleteListEntryRight = 1
                         Case gEnumPrivileges.ptRPTDisplayBRIVAVIOMambersnCO
                             ConfigValue36 = 1
                         Case gEnumPrivileges.ptDisplaytherapy

@@ -542,9 +542,9 @@ Partial Module AppState
     Public ManageCommissionRight As Integer
     Public ReceiveBusinessSourcePaymentRight As Integer
     Public CreateInvoiceRight As Integer
-    Public ConfigValue52 As Integer
-    Public ConfigValue53 As Integer
-    Public ConfigValue54 As Integer
+    Public AddListEntryRight As Integer
+    Public EditListEntryRight As Integer
+    Public DeleteListEntryRight As Integer
     Public ConfigValue55 As Integer
     Public ConfigValue56 As Integer
     Public ConfigValue57 As Integer

@@ -66,20 +66,20 @@ Public Class ListEditorForm
                 If DGV.RowCount >= 8 Then
                     btnAdd.Enabled = False
                 Else
-                    If AppState.ConfigValue52 = 1 Then
+                    If AppState.AddListEntryRight = 1 Then
                         btnAdd.Enabled = True
                     Else
                         btnAdd.Enabled = False
                     End If
                 End If
 
-                If AppState.ConfigValue53 = 1 Then
+                If AppState.EditListEntryRight = 1 Then
                     btnEdit.Enabled = (DGV.RowCount <> 0)
                 Else
                     btnEdit.Enabled = False
                 End If
 
-                If AppState.ConfigValue54 = 1 Then
+                If AppState.DeleteListEntryRight = 1 Then
                     ' Delete follows Edit, so it also needs at least one row.
                     btnDelete.Enabled = btnEdit.Enabled
                 Else
@@ -259,7 +259,7 @@ Public Class ListEditorForm
         Try
             If dgList.Rows.Count = 0 Then Exit Sub
             ' Checked here because the double-click path does not look at btnEdit.Enabled.
-            If AppState.ConfigValue53 = 0 Then Exit Sub
+            If AppState.EditListEntryRight = 0 Then Exit Sub
             btnEdit_Click(sender, e)
         Catch ex As Exception
             AppState.HandleError(FMSG & Resources2.StringTable.GetString2(166520), ex.Message, "")
@@ -434,13 +434,13 @@ Public Class ListEditorForm
     ''' replacing the row-count checks made there.
     ''' </summary>
     Private Sub InitializeButtonState()
-        If AppState.ConfigValue53 = 1 Then
+        If AppState.EditListEntryRight = 1 Then
             btnEdit.Enabled = True
         Else
             btnEdit.Enabled = False
         End If
 
-        If AppState.ConfigValue54 = 1 Then
+        If AppState.DeleteListEntryRight = 1 Then
             btnDelete.Enabled = True
         Else
             btnDelete.Enabled = False
