@@ -48,10 +48,11 @@ Public Class BookingTests
     <Fact>
     Public Sub APastStaysRatePeriodStaysEditableWithTheRateEditRight()
         ' The hourly-rental button's handler (ReservationForm.37) locks the rate period of a stay
-        ' already past unless ConfigValue24, the right to edit rates, is 1. ItemCount (the default
-        ' hours) comes from the start-up's settings file, the plan's days from the database.
-        Dim saved As Object() = {AppState.ConfigValue23, AppState.ConfigValue24, AppState.ReferenceDate, AppState.ItemCount}
-        AppState.ConfigValue23 = 1 : AppState.ConfigValue24 = 1 : AppState.ReferenceDate = #12/10/2026# : AppState.ItemCount = 3
+        ' already past unless EditPastRateRight, the right to edit a past stay's rates, is 1.
+        ' ItemCount (the default hours) comes from the start-up's settings file, the plan's days
+        ' from the database.
+        Dim saved As Object() = {AppState.EditRateRight, AppState.EditPastRateRight, AppState.ReferenceDate, AppState.ItemCount}
+        AppState.EditRateRight = 1 : AppState.EditPastRateRight = 1 : AppState.ReferenceDate = #12/10/2026# : AppState.ItemCount = 3
         Dim editable As Boolean = False
         Try
             Dim form As New ReservationForm
@@ -66,7 +67,7 @@ Public Class BookingTests
                 End Sub)
             Assert.True(editable)
         Finally
-            AppState.ConfigValue23 = CInt(saved(0)) : AppState.ConfigValue24 = CInt(saved(1))
+            AppState.EditRateRight = CInt(saved(0)) : AppState.EditPastRateRight = CInt(saved(1))
             AppState.ReferenceDate = CDate(saved(2)) : AppState.ItemCount = CInt(saved(3))
         End Try
     End Sub

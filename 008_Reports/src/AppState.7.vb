@@ -92,11 +92,11 @@ Partial Module AppState
                 ConfigValue18 = 1
                 ConfigValue19 = 1
                 ConfigValue20 = 1
-                ConfigValue21 = 1
+                ExemptOccupancyTaxRight = 1
                 ConfigValue22 = 1
-                ConfigValue23 = 1
+                EditRateRight = 1
                 ConfigValue25 = 1
-                ConfigValue26 = 1
+                EditDiscountRight = 1
                 ConfigValue30 = 1
                 ConfigValue31 = 1
                 ConfigValue32 = 1
@@ -134,8 +134,8 @@ Partial Module AppState
                 AddListEntryRight = 1
                 EditListEntryRight = 1
                 DeleteListEntryRight = 1
-                ConfigValue36 = 1
-                ConfigValue24 = 1
+                ChangePlanTypeRight = 1
+                EditPastRateRight = 1
 
                 MapVersion = 1
                 Privilege65Held = 1
@@ -171,11 +171,11 @@ Partial Module AppState
                 ConfigValue18 = 0
                 ConfigValue19 = 0
                 ConfigValue20 = 0
-                ConfigValue21 = 0
+                ExemptOccupancyTaxRight = 0
                 ConfigValue22 = 0
-                ConfigValue23 = 0
+                EditRateRight = 0
                 ConfigValue25 = 0
-                ConfigValue26 = 0
+                EditDiscountRight = 0
                 ConfigValue30 = 0
                 ConfigValue31 = 0
                 ConfigValue32 = 0
@@ -213,8 +213,8 @@ Partial Module AppState
                 AddListEntryRight = 0
                 EditListEntryRight = 0
                 DeleteListEntryRight = 0
-                ConfigValue36 = 0
-                ConfigValue24 = 0
+                ChangePlanTypeRight = 0
+                EditPastRateRight = 0
 
                 MapVersion = 0
                 Privilege65Held = 0
@@ -293,15 +293,15 @@ Partial Module AppState
                         Case gEnumPrivileges.ptDeleteReference
                             ConfigValue20 = 1
                         Case gEnumPrivileges.ptModifyListData
-                            ConfigValue21 = 1
+                            ExemptOccupancyTaxRight = 1
                         Case gEnumPrivileges.ptVersionUpdate
                             ConfigValue22 = 1
                         Case gEnumPrivileges.ptDeleteForm
-                            ConfigValue23 = 1
+                            EditRateRight = 1
                         Case gEnumPrivileges.ptReporting_DesignCustomData
                             ConfigValue25 = 1
                         Case gEnumPrivileges.ptReporting_DesignCustomDataWithCode
-                            ConfigValue26 = 1
+                            EditDiscountRight = 1
                         Case gEnumPrivileges.ptReporting_Fields
                             ConfigValue30 = 1
                         Case gEnumPrivileges.ptReporting_DynaForms
@@ -369,9 +369,9 @@ Partial Module AppState
                         Case gEnumPrivileges.ptRequireIntegratedData
                             DeleteListEntryRight = 1
                         Case gEnumPrivileges.ptRPTDisplayBRIVAVIOMambersnCO
-                            ConfigValue36 = 1
+                            ChangePlanTypeRight = 1
                         Case gEnumPrivileges.ptDisplaytherapy
-                            ConfigValue24 = 1
+                            EditPastRateRight = 1
 
                         Case gEnumPrivileges.ptMenu_File
                             MapVersion = 1

@@ -511,12 +511,12 @@ Partial Module AppState
     Public ConfigValue18 As Integer
     Public ConfigValue19 As Integer
     Public ConfigValue20 As Integer
-    Public ConfigValue21 As Integer
+    Public ExemptOccupancyTaxRight As Integer
     Public ConfigValue22 As Integer
-    Public ConfigValue23 As Integer
-    Public ConfigValue24 As Integer
+    Public EditRateRight As Integer
+    Public EditPastRateRight As Integer
     Public ConfigValue25 As Integer
-    Public ConfigValue26 As Integer
+    Public EditDiscountRight As Integer
     Public ConfigValue27 As Integer
     Public ConfigValue28 As Integer
     Public ConfigValue29 As Integer
@@ -526,7 +526,7 @@ Partial Module AppState
     Public ConfigValue33 As Integer
     Public ConfigValue34 As Integer
     Public ConfigValue35 As Integer
-    Public ConfigValue36 As Integer
+    Public ChangePlanTypeRight As Integer
     Public AddPaymentRight As Integer
     Public UpdatePaymentRight As Integer
     Public DeletePaymentRight As Integer

@@ -59,14 +59,14 @@ Partial Public Class CheckOutFolioForm
                     ' rate dialog result is formatted with.
                     .Cells(2).Value = Format(_otherAmount, AppState.TempPath)
 
-                    ' The rate link is locked when ConfigValue24 is 0 and the day before check-out
-                    ' falls before ReferenceDate. It is also locked whenever ConfigValue23 is 0.
-                    ' And evaluates both sides every time.
-                    If AppState.ConfigValue24 = 0 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate Then
+                    ' The rate link is locked when EditPastRateRight is 0 and the day before
+                    ' check-out falls before ReferenceDate. It is also locked whenever EditRateRight
+                    ' is 0. And evaluates both sides every time.
+                    If AppState.EditPastRateRight = 0 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate Then
                         .Cells(1).ReadOnly = True
                     End If
 
-                    If AppState.ConfigValue23 = 0 Then
+                    If AppState.EditRateRight = 0 Then
                         .Cells(1).ReadOnly = True
                     End If
                 End With

@@ -261,8 +261,8 @@ Partial Public Class GuestCheckInForm
 
             LoadPlanTypes()
 
-            ' A ConfigValue36 of 0 locks the plan type to the one loaded by default.
-            If AppState.ConfigValue36 = 0 Then
+            ' A ChangePlanTypeRight of 0 locks the plan type to the one loaded by default.
+            If AppState.ChangePlanTypeRight = 0 Then
                 cboPlanType.Enabled = False
             End If
 

@@ -372,13 +372,13 @@ Partial Public Class GuestFolioForm2
 
             SaveInputTags()
 
-            If AppState.ConfigValue21 = 1 Then
+            If AppState.ExemptOccupancyTaxRight = 1 Then
                 chkOccupancyTaxCount.Enabled = True
             Else
                 chkOccupancyTaxCount.Enabled = False
             End If
 
-            If AppState.ConfigValue23 = 1 Then
+            If AppState.EditRateRight = 1 Then
                 lnkRatePeriod.Enabled = True
                 txtRatePeriod.Enabled = True
                 txtTotalRentAmt.Enabled = True
@@ -392,7 +392,7 @@ Partial Public Class GuestFolioForm2
             ' Rate editing is locked once the whole stay is before the reference date. For
             ' example, with a reference date of the 15th and out on the 15th, the last night is
             ' the 14th.
-            If AppState.ConfigValue24 = 0 And _
+            If AppState.EditPastRateRight = 0 And _
                     dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
                 lnkRatePeriod.Enabled = False
                 txtRatePeriod.Enabled = False
@@ -400,16 +400,16 @@ Partial Public Class GuestFolioForm2
             End If
 
             ' A check-in in the past locks only the rent amount. The rate period stays editable.
-            If AppState.ConfigValue24 = 0 And _
+            If AppState.EditPastRateRight = 0 And _
                    dtpInDate.Value.Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
                 txtTotalRentAmt.Enabled = False
             End If
 
-            If AppState.ConfigValue36 = 0 Then
+            If AppState.ChangePlanTypeRight = 0 Then
                 cboPlanType.Enabled = False
             End If
 
-            If AppState.ConfigValue26 = 1 Then
+            If AppState.EditDiscountRight = 1 Then
                 lnkDiscount.Enabled = True
             Else
                 lnkDiscount.Enabled = False

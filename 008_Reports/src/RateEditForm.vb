@@ -397,9 +397,9 @@ Public Class RateEditForm
             If Me.dgRate.CurrentRow.Index = -1 Then Exit Sub
 
             ' The plan-type combo is laid over a column 2 cell only outside edit mode and when
-            ' ConfigValue36 is 1. It is not shown for rows whose cell 11 or 12 is True, or whose
-            ' column 3 is read-only.
-            If mblnIsEdit = False And AppState.ConfigValue36 = 1 Then
+            ' ChangePlanTypeRight is 1. It is not shown for rows whose cell 11 or 12 is True, or
+            ' whose column 3 is read-only.
+            If mblnIsEdit = False And AppState.ChangePlanTypeRight = 1 Then
                 If Me.dgRate.CurrentCell.ColumnIndex = 2 Then
                     If Me.dgRate.Rows(e.RowIndex).Cells(11).Value = True Then Exit Sub
                     If Me.dgRate.Rows(e.RowIndex).Cells(12).Value = True Then Exit Sub

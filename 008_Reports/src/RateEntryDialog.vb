@@ -337,8 +337,8 @@ Public Class RateEntryDialog
             If blnisExistIsFix = True Then
                 Exit Sub
             End If
-            ' The picker overlays column 1 only outside move mode and when ConfigValue36 is 1.
-            If blnIsMove = False And AppState.ConfigValue36 = 1 Then
+            ' The picker overlays column 1 only outside move mode and when ChangePlanTypeRight is 1.
+            If blnIsMove = False And AppState.ChangePlanTypeRight = 1 Then
                 If dgRate.CurrentCell.ColumnIndex = 1 Then
                     Dim rectangle As System.Drawing.Rectangle = Me.dgRate.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
                     ' The grid and the picker share gbMain.Panel, so the grid offset plus the cell

@@ -980,14 +980,14 @@ Partial Public Class ReservationForm
             ' line.
             _isLoaded = True
 
-            If AppState.ConfigValue21 = 1 Then
+            If AppState.ExemptOccupancyTaxRight = 1 Then
                 lnklblTaxRemark.Enabled = True
             Else
                 lnklblTaxRemark.Enabled = False
             End If
 
-            ' Rate period and total rent are editable only when ConfigValue23 is 1.
-            If AppState.ConfigValue23 <> 1 Then
+            ' Rate period and total rent are editable only when EditRateRight is 1.
+            If AppState.EditRateRight <> 1 Then
                 lnkRatePeriod.Enabled = False
                 txtRatePeriod.Enabled = False
 
@@ -995,10 +995,10 @@ Partial Public Class ReservationForm
 
             End If
 
-            ' With ConfigValue24 at 0, a stay whose last night is before ReferenceDate locks both
-            ' fields. Example: ReferenceDate on the 10th and out on the 10th locks them, because
-            ' the last night is the 9th.
-            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
+            ' With EditPastRateRight at 0, a stay whose last night is before ReferenceDate locks
+            ' both fields. Example: ReferenceDate on the 10th and out on the 10th locks them,
+            ' because the last night is the 9th.
+            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
                 lnkRatePeriod.Enabled = False
                 txtRatePeriod.Enabled = False
                 txtTotalRentAmt.Enabled = False
@@ -1006,7 +1006,7 @@ Partial Public Class ReservationForm
             End If
 
             ' A past in date locks total rent only.
-            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled = True Then
+            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled = True Then
 
                 txtTotalRentAmt.Enabled = False
 
@@ -1014,18 +1014,18 @@ Partial Public Class ReservationForm
 
 
             ' An out date after ReferenceDate unlocks the rate period again, but not total rent.
-            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And txtRatePeriod.Enabled = False Then
+            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And txtRatePeriod.Enabled = False Then
                 lnkRatePeriod.Enabled = True
                 txtRatePeriod.Enabled = True
 
             End If
 
-            If AppState.ConfigValue36 = 0 Then
+            If AppState.ChangePlanTypeRight = 0 Then
                 cboPlanType.Enabled = False
             End If
 
 
-            If AppState.ConfigValue26 = 1 Then
+            If AppState.EditDiscountRight = 1 Then
                 lnkDiscount.Enabled = True
             Else
                 lnkDiscount.Enabled = False

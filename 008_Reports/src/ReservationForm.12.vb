@@ -243,7 +243,7 @@ Partial Public Class ReservationForm
             ComputeGuestDeltas(False)
             chkOccupancyTaxCount.Checked = True
 
-            If AppState.ConfigValue21 = 1 Then
+            If AppState.ExemptOccupancyTaxRight = 1 Then
                 chkOccupancyTaxCount.Enabled = True
             Else
                 chkOccupancyTaxCount.Enabled = False

@@ -591,7 +591,7 @@ Partial Public Class ReservationForm
                         _isLoaded = True
 
                         If _bookingStatus = 1 Then
-                            If AppState.ConfigValue23 = 1 Then
+                            If AppState.EditRateRight = 1 Then
                                 lnkRatePeriod.Enabled = True 'Rate Period
                                 txtRatePeriod.Enabled = True 'Rate Period
                                 txtTotalRentAmt.Enabled = True 'Rate 
@@ -601,7 +601,7 @@ Partial Public Class ReservationForm
                                 txtTotalRentAmt.Enabled = False 'Rate 
                             End If
 
-                            If AppState.ConfigValue36 = 0 Then
+                            If AppState.ChangePlanTypeRight = 0 Then
                                 cboPlanType.Enabled = False
                             End If
 
@@ -609,19 +609,19 @@ Partial Public Class ReservationForm
                             ' the 9th, which is earlier, so period and rent are locked. An out
                             ' date of the 11th gives the 10th, which is not earlier, so they stay
                             ' as set above.
-                            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled Then
+                            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled Then
                                 lnkRatePeriod.Enabled = False 'Rate Period
                                 txtRatePeriod.Enabled = False 'Rate Period
                                 txtTotalRentAmt.Enabled = False 'Rate 
                             End If
 
-                            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled Then
+                            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled Then
                                 txtTotalRentAmt.Enabled = False 'Rate 
                             End If
 
                             ' This only re-enables the period, not txtTotalRentAmt, so a rent
                             ' locked by the in-date test above stays locked.
-                            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And Not txtRatePeriod.Enabled Then
+                            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And Not txtRatePeriod.Enabled Then
                                 lnkRatePeriod.Enabled = True 'Rate Period
                                 txtRatePeriod.Enabled = True 'Rate Period
                             End If

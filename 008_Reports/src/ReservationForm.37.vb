@@ -374,30 +374,30 @@ Partial Public Class ReservationForm
 
             UpdateOccupancyAmounts()
             RecalculateDiscount(True)
-            ' Unless ConfigValue23 is 1, rate period and rent amount editing stay disabled. The
+            ' Unless EditRateRight is 1, rate period and rent amount editing stay disabled. The
             ' rules below apply only when it is 1.
-            If AppState.ConfigValue23 <> 1 Then
+            If AppState.EditRateRight <> 1 Then
                 lnkRatePeriod.Enabled = False : txtRatePeriod.Enabled = False
                 txtTotalRentAmt.Enabled = False
             End If
-            If AppState.ConfigValue36 = 0 Then cboPlanType.Enabled = False
+            If AppState.ChangePlanTypeRight = 0 Then cboPlanType.Enabled = False
 
             ' this rule rate period should be readonly on the Vacant Stay Rate (Future)
 
-            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
+            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled = True Then
                 lnkRatePeriod.Enabled = False : txtRatePeriod.Enabled = False
                 txtTotalRentAmt.Enabled = False
             End If
 
             ' this rule rate amount should be readonly on the Vacant Stay Rate (Past)
 
-            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled = True Then
+            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled = True Then
                 txtTotalRentAmt.Enabled = False
             End If
 
             ' this rule rate period should be editable on the Vacant Stay Rate (checkin date future - stay move past)
 
-            If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And txtRatePeriod.Enabled = False Then
+            If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And txtRatePeriod.Enabled = False Then
                 lnkRatePeriod.Enabled = True : txtRatePeriod.Enabled = True
             End If
 

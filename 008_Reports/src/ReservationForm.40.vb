@@ -96,7 +96,7 @@ Partial Public Class ReservationForm
             _bookingService.Quantities = Nothing
 
             'enable plan type selection
-            If _bookingStatus = 1 AndAlso AppState.ConfigValue36 = 1 Then
+            If _bookingStatus = 1 AndAlso AppState.ChangePlanTypeRight = 1 Then
                 cboPlanType.Enabled = True
             End If
 

@@ -412,36 +412,36 @@ Partial Public Class ReservationForm
                         lnkRatePeriod.Enabled = False
                     End If
                 End If
-                ' This block runs whenever hourly rental is not unchecked. ConfigValue23 and
-                ' ConfigValue24 decide whether rate fields stay editable around the reference
+                ' This block runs whenever hourly rental is not unchecked. EditRateRight and
+                ' EditPastRateRight decide whether rate fields stay editable around the reference
                 ' date.
                 If btnHourlyRental.Checked <> ButtonCheckState.Unchecked Then
                     If cboPlanType.Enabled Then
                         cboPlanType.Enabled = Not IsFlagged
                     End If
-                    If AppState.ConfigValue23 <> 1 Then
+                    If AppState.EditRateRight <> 1 Then
                         lnkRatePeriod.Enabled = False
                         txtRatePeriod.Enabled = False
                         txtTotalRentAmt.Enabled = False
                     End If
                     ' If the night before check-out is already before the reference date, the rate
                     ' and total fields are locked.
-                    If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled Then
+                    If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.AddDays(-1).Date < AppState.ReferenceDate And txtRatePeriod.Enabled Then
                         lnkRatePeriod.Enabled = False
                         txtRatePeriod.Enabled = False
                         txtTotalRentAmt.Enabled = False
                     End If
-                    If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled Then
+                    If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpInDate.Value.Date < AppState.ReferenceDate And txtTotalRentAmt.Enabled Then
                         txtTotalRentAmt.Enabled = False
                     End If
                     ' This runs after the locks above. When the out date is after the reference
                     ' date, it can re-enable the rate period even though an earlier rule disabled
                     ' it.
-                    If AppState.ConfigValue24 = 0 And AppState.ConfigValue23 = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And Not txtRatePeriod.Enabled Then
+                    If AppState.EditPastRateRight = 0 And AppState.EditRateRight = 1 And dtpOutDate.Value.Date > AppState.ReferenceDate And Not txtRatePeriod.Enabled Then
                         lnkRatePeriod.Enabled = True
                         txtRatePeriod.Enabled = True
                     End If
-                    If AppState.ConfigValue36 = 0 Then
+                    If AppState.ChangePlanTypeRight = 0 Then
                         cboPlanType.Enabled = False
                     End If
                     If Val(FieldValues(180)) = 1 Then

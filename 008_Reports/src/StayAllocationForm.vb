@@ -280,8 +280,8 @@ Public Class StayAllocationForm
             cboUnitType.Visible = False
             cboUnit.Visible = False
             txtRemark.Visible = False
-            ' With AppState.ConfigValue23 at 0, the default-rate save cannot be used.
-            If AppState.ConfigValue23 = 0 Then
+            ' With AppState.EditRateRight at 0, the default-rate save cannot be used.
+            If AppState.EditRateRight = 0 Then
                 btnOkDefaultRate.Enabled = False
             End If
 
@@ -1076,7 +1076,7 @@ Public Class StayAllocationForm
 
     ''' <summary>
     ''' Saves the allocation, then recalculates the default rate, tax and charge totals for each
-    ''' night of the stay. It is disabled at load when AppState.ConfigValue23 is 0.
+    ''' night of the stay. It is disabled at load when AppState.EditRateRight is 0.
     ''' </summary>
     Private Sub btnOkDefaultRate_Click(sender As Object, e As EventArgs) Handles btnOkDefaultRate.Click
         Dim lb_Dialog_Result As Boolean

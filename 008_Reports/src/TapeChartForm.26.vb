@@ -184,7 +184,7 @@ Partial Public Class TapeChartForm
             Me.lnkCheckOut.Enabled = False
 
             ' The discount link follows the permission alone, whatever the dirty state.
-            If AppState.ConfigValue26 = 1 Then
+            If AppState.EditDiscountRight = 1 Then
                 Me.lnkDiscount.Enabled = True
             Else
                 Me.lnkDiscount.Enabled = False
@@ -198,7 +198,7 @@ Partial Public Class TapeChartForm
             Me.lnkAmountPaid.Enabled = True
             Me.lnkCheckOut.Enabled = True
 
-            If AppState.ConfigValue26 = 1 Then
+            If AppState.EditDiscountRight = 1 Then
                 Me.lnkDiscount.Enabled = True
             Else
                 Me.lnkDiscount.Enabled = False

@@ -660,7 +660,7 @@ Public Class UnitAllocationForm2
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
-                If AppState.ConfigValue23 = 1 Then
+                If AppState.EditRateRight = 1 Then
                     .Columns(12).ReadOnly = False 'Charge
                 Else
                     .Columns(12).ReadOnly = True
@@ -1322,9 +1322,9 @@ Public Class UnitAllocationForm2
                     intSetChk = 0
                     Exit Sub
                 Case 11
-                    ' Plan editing is off when ConfigValue36 is 0, and it is never offered on
+                    ' Plan editing is off when ChangePlanTypeRight is 0, and it is never offered on
                     ' 24-hour rows.
-                    If AppState.ConfigValue36 = 0 Then Exit Sub
+                    If AppState.ChangePlanTypeRight = 0 Then Exit Sub
                     If dgAvailableList.Rows(e.RowIndex).Cells(14).Value = True Then Exit Sub
                     'assign edit location
                     Dim ordRectangle As Rectangle
