@@ -84,7 +84,7 @@ Partial Module AppState
                 ConfigValue10 = 1
                 ConfigValue11 = 1
                 ConfigValue12 = 1
-                ConfigValue13 = 1
+                CheckInGuestRight = 1
                 ConfigValue14 = 1
                 ConfigValue15 = 1
                 ConfigValue16 = 1
@@ -103,11 +103,11 @@ Partial Module AppState
                 ConfigValue33 = 1
                 ConfigValue34 = 1
                 ConfigValue55 = 1
-                ConfigValue27 = 1
-                ConfigValue28 = 1
-                ConfigValue29 = 1
+                DeleteDocumentRight = 1
+                DeleteVehicleRight = 1
+                DeleteSharedGuestRight = 1
                 IndentLevel = 1
-                MarginLeft = 1
+                SplitFolioRight = 1
                 MarginRight = 1
                 AddPaymentRight = 1
                 UpdatePaymentRight = 1
@@ -128,7 +128,7 @@ Partial Module AppState
                 ReceiveBusinessSourcePaymentRight = 1
                 CreateInvoiceRight = 1
                 ConfigValue35 = 1
-                Privilege54Held = 1
+                LockReservationRight = 1
                 MaxWidth = 1
                 MinWidth = 1
                 AddListEntryRight = 1
@@ -163,7 +163,7 @@ Partial Module AppState
                 ConfigValue10 = 0
                 ConfigValue11 = 0
                 ConfigValue12 = 0
-                ConfigValue13 = 0
+                CheckInGuestRight = 0
                 ConfigValue14 = 0
                 ConfigValue15 = 0
                 ConfigValue16 = 0
@@ -182,11 +182,11 @@ Partial Module AppState
                 ConfigValue33 = 0
                 ConfigValue34 = 0
                 ConfigValue55 = 0
-                ConfigValue27 = 0
-                ConfigValue28 = 0
-                ConfigValue29 = 0
+                DeleteDocumentRight = 0
+                DeleteVehicleRight = 0
+                DeleteSharedGuestRight = 0
                 IndentLevel = 0
-                MarginLeft = 0
+                SplitFolioRight = 0
                 MarginRight = 0
                 AddPaymentRight = 0
                 UpdatePaymentRight = 0
@@ -207,7 +207,7 @@ Partial Module AppState
                 ReceiveBusinessSourcePaymentRight = 0
                 CreateInvoiceRight = 0
                 ConfigValue35 = 0
-                Privilege54Held = 0
+                LockReservationRight = 0
                 MinWidth = 0
                 MaxWidth = 0
                 AddListEntryRight = 0
@@ -276,7 +276,7 @@ Partial Module AppState
                         Case gEnumPrivileges.ptForms_ViewDischarge
                             ConfigValue12 = 1
                         Case gEnumPrivileges.ptAddSection
-                            ConfigValue13 = 1
+                            CheckInGuestRight = 1
                         Case gEnumPrivileges.ptAddField
                             ConfigValue14 = 1
                         Case gEnumPrivileges.ptEditField
@@ -315,11 +315,11 @@ Partial Module AppState
                         Case gEnumPrivileges.ptMenu_ToolsBar
                             ConfigValue55 = 1
                         Case gEnumPrivileges.ptMenu_EditPatientData
-                            ConfigValue27 = 1
+                            DeleteDocumentRight = 1
                         Case gEnumPrivileges.ptMenu_ViewPatientHistory
-                            ConfigValue28 = 1
+                            DeleteVehicleRight = 1
                         Case gEnumPrivileges.ptMenu_RemovePatientSession
-                            ConfigValue29 = 1
+                            DeleteSharedGuestRight = 1
                         Case gEnumPrivileges.ptMenu_UpgradeDatabase
                             MarginRight = 1
                         Case gEnumPrivileges.ptConfigurationls_Integration
@@ -361,7 +361,7 @@ Partial Module AppState
                         Case gEnumPrivileges.ptConfigurationls_DorlaTor
                             ConfigValue35 = 1
                         Case gEnumPrivileges.ptConfigurationls_BELBEMEX
-                            Privilege54Held = 1
+                            LockReservationRight = 1
                         Case gEnumPrivileges.ptRequireModifydata
                             AddListEntryRight = 1
                         Case gEnumPrivileges.ptRequireSendData
@@ -400,7 +400,7 @@ Partial Module AppState
                         Case gEnumPrivileges.ptMenu_Reports_CaseloadforGarvoVo
                             IndentLevel = 1
                         Case gEnumPrivileges.ptMenu_Reports_Collection
-                            MarginLeft = 1
+                            SplitFolioRight = 1
 
                     End Select
                 End While

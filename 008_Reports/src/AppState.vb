@@ -334,7 +334,7 @@ Partial Module AppState
     Public WordCount As Integer
     Public MergeGuestsRight As Integer
     Public IndentLevel As Integer
-    Public MarginLeft As Integer
+    Public SplitFolioRight As Integer
     Public MarginRight As Integer
     Public IsHeaderRepeated As Boolean = True
     Public IsFooterRepeated As Boolean = True
@@ -474,7 +474,7 @@ Partial Module AppState
     Public SearchDelayMs As Integer = 2000
     Public IsSearchCaseSensitive As Boolean = False
     Public IsSearchRegex As Boolean = False
-    Public Privilege54Held As Integer
+    Public LockReservationRight As Integer
     Public SearchMaxResults As Integer = 15
     Public ReportTable As System.Data.DataTable
     Public SearchScope As String = ""
@@ -503,7 +503,7 @@ Partial Module AppState
     Public ConfigValue10 As Integer
     Public ConfigValue11 As Integer
     Public ConfigValue12 As Integer
-    Public ConfigValue13 As Integer
+    Public CheckInGuestRight As Integer
     Public ConfigValue14 As Integer
     Public ConfigValue15 As Integer
     Public ConfigValue16 As Integer
@@ -517,9 +517,9 @@ Partial Module AppState
     Public EditPastRateRight As Integer
     Public ConfigValue25 As Integer
     Public EditDiscountRight As Integer
-    Public ConfigValue27 As Integer
-    Public ConfigValue28 As Integer
-    Public ConfigValue29 As Integer
+    Public DeleteDocumentRight As Integer
+    Public DeleteVehicleRight As Integer
+    Public DeleteSharedGuestRight As Integer
     Public ConfigValue30 As Integer
     Public ConfigValue31 As Integer
     Public ConfigValue32 As Integer

@@ -404,18 +404,18 @@ Partial Public Class GuestCheckInForm
             End If
 
             ' Values other than 0 and 1 leave the designed visibility.
-            If AppState.ConfigValue27 = 0 Then
+            If AppState.DeleteDocumentRight = 0 Then
                 btnDocumentDelete.Visible = False
-            ElseIf AppState.ConfigValue27 = 1 Then
+            ElseIf AppState.DeleteDocumentRight = 1 Then
                 btnDocumentDelete.Visible = True
             End If
 
             ' The vehicle delete button is shown only when the vehicle mode is non-zero and the
             ' document delete mode is 1.
-            If AppState.ConfigValue28 = 0 Then
+            If AppState.DeleteVehicleRight = 0 Then
                 btnVehicleDelete.Visible = False
             Else
-                If AppState.ConfigValue27 = 1 Then
+                If AppState.DeleteDocumentRight = 1 Then
                     btnVehicleDelete.Visible = True
                 End If
             End If

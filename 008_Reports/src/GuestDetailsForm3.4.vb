@@ -244,15 +244,15 @@ Partial Public Class GuestDetailsForm3
 
             ' Values other than 0 or 1 leave the button's visibility as the designer set it. The
             ' same applies to the vehicle flag below.
-            If AppState.ConfigValue27 = 0 Then
+            If AppState.DeleteDocumentRight = 0 Then
                 btnDocumentDelete.Visible = False
-            ElseIf AppState.ConfigValue27 = 1 Then
+            ElseIf AppState.DeleteDocumentRight = 1 Then
                 btnDocumentDelete.Visible = True
             End If
 
-            If AppState.ConfigValue28 = 0 Then
+            If AppState.DeleteVehicleRight = 0 Then
                 btnVehicleDelete.Visible = False
-            ElseIf AppState.ConfigValue28 = 1 Then
+            ElseIf AppState.DeleteVehicleRight = 1 Then
                 btnVehicleDelete.Visible = True
             End If
 

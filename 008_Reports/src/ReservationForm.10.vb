@@ -658,9 +658,9 @@ Partial Public Class ReservationForm
 
             If _bookingType = 0 Or _bookingType = 2 Or _bookingType = 3 Then
 
-                ' The lock button is shown only for types 0, 2 and 3, and only when privilege 54
-                ' is held.
-                If AppState.Privilege54Held = 1 Then
+                ' The lock button is shown only for types 0, 2 and 3, and only when
+                ' LockReservationRight is 1.
+                If AppState.LockReservationRight = 1 Then
                     btnLock.Visible = True
                 Else
                     btnLock.Visible = False
@@ -1157,19 +1157,19 @@ Partial Public Class ReservationForm
             btnAddMohelName.Visible = AppState.IsEnabledJewishGuest
             ' Values other than 0 and 1 leave the button's visibility unchanged. The same applies
             ' to the two checks below.
-            If AppState.ConfigValue27 = 0 Then
+            If AppState.DeleteDocumentRight = 0 Then
                 btnDocumentDelete.Visible = False
-            ElseIf AppState.ConfigValue27 = 1 Then
+            ElseIf AppState.DeleteDocumentRight = 1 Then
                 btnDocumentDelete.Visible = True
             End If
-            If AppState.ConfigValue28 = 0 Then
+            If AppState.DeleteVehicleRight = 0 Then
                 btnVehicleDelete.Visible = False
-            ElseIf AppState.ConfigValue28 = 1 Then
+            ElseIf AppState.DeleteVehicleRight = 1 Then
                 btnVehicleDelete.Visible = True
             End If
-            If AppState.ConfigValue29 = 0 Then
+            If AppState.DeleteSharedGuestRight = 0 Then
                 btnDeleteShared.Visible = False
-            ElseIf AppState.ConfigValue29 = 1 Then
+            ElseIf AppState.DeleteSharedGuestRight = 1 Then
                 btnDeleteShared.Visible = True
             End If
 
@@ -1353,9 +1353,9 @@ Partial Public Class ReservationForm
             ' MENU POPUP CONTEXT SPLIT FOLIO
 
             If _primaryRateId > 0 Or _reservationId > 0 Or _tertiaryRateId > 0 Then
-                ' Split folio follows MarginLeft only when some id exists. Otherwise its state is
-                ' left as it is.
-                kcmSplitFolio.Enabled = IIf(AppState.MarginLeft = 1, True, False)
+                ' Split folio follows SplitFolioRight only when some id exists. Otherwise its state
+                ' is left as it is.
+                kcmSplitFolio.Enabled = IIf(AppState.SplitFolioRight = 1, True, False)
             End If
         Catch lexp As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(210208), lexp.Message, ResourceStrings.StringTable.GetString(210212) & Erl() & BuildBookingStateKey())

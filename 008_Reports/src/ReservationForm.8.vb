@@ -42,7 +42,7 @@ Partial Public Class ReservationForm
                 Select Case _bookingStatus
                     Case 1
                         tbGuestInfo.Enabled = True
-                        If AppState.ConfigValue13 = 1 Then
+                        If AppState.CheckInGuestRight = 1 Then
                             btnChkIn.Enabled = True
                         Else
                             btnChkIn.Enabled = False
@@ -77,7 +77,7 @@ Partial Public Class ReservationForm
                             cboPlanType.Enabled = False
                         End If
                     Case 7
-                        If AppState.ConfigValue13 = 1 Then
+                        If AppState.CheckInGuestRight = 1 Then
                             If dtpInDate.Value.Date < AppState.ReferenceDate Then
                                 btnChkIn.Enabled = True
                             End If
