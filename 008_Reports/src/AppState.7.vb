@@ -74,23 +74,23 @@ Partial Module AppState
         Try
             If (AllPrivilegesGranted) Then
                 ConfigValue01 = 1
-                ConfigValue02 = 1
+                RunNewDayRight = 1
                 ConfigValue03 = 1
                 ConfigValue04 = 1
-                ConfigValue05 = 1
-                ConfigValue06 = 1
+                MakeBackupRight = 1
+                RestoreBackupRight = 1
                 ConfigValue07 = 1
                 ConfigValue08 = 1
                 ConfigValue10 = 1
                 ConfigValue11 = 1
-                ConfigValue12 = 1
+                ViewAvailabilitySummaryRight = 1
                 CheckInGuestRight = 1
-                ConfigValue14 = 1
-                ConfigValue15 = 1
-                ConfigValue16 = 1
-                ConfigValue17 = 1
+                UndoTransactionRight = 1
+                RedoTransactionRight = 1
+                ViewAccountsRight = 1
+                ViewLateCheckOutsRight = 1
                 ConfigValue18 = 1
-                ConfigValue19 = 1
+                OpenNetLockRight = 1
                 ConfigValue20 = 1
                 ExemptOccupancyTaxRight = 1
                 ConfigValue22 = 1
@@ -129,7 +129,7 @@ Partial Module AppState
                 CreateInvoiceRight = 1
                 ConfigValue35 = 1
                 LockReservationRight = 1
-                MaxWidth = 1
+                AssignBadDebtRight = 1
                 MinWidth = 1
                 AddListEntryRight = 1
                 EditListEntryRight = 1
@@ -153,23 +153,23 @@ Partial Module AppState
                 MergeGuestsRight = 1
             Else
                 ConfigValue01 = 0
-                ConfigValue02 = 0
+                RunNewDayRight = 0
                 ConfigValue03 = 0
                 ConfigValue04 = 0
-                ConfigValue05 = 0
-                ConfigValue06 = 0
+                MakeBackupRight = 0
+                RestoreBackupRight = 0
                 ConfigValue07 = 0
                 ConfigValue08 = 0
                 ConfigValue10 = 0
                 ConfigValue11 = 0
-                ConfigValue12 = 0
+                ViewAvailabilitySummaryRight = 0
                 CheckInGuestRight = 0
-                ConfigValue14 = 0
-                ConfigValue15 = 0
-                ConfigValue16 = 0
-                ConfigValue17 = 0
+                UndoTransactionRight = 0
+                RedoTransactionRight = 0
+                ViewAccountsRight = 0
+                ViewLateCheckOutsRight = 0
                 ConfigValue18 = 0
-                ConfigValue19 = 0
+                OpenNetLockRight = 0
                 ConfigValue20 = 0
                 ExemptOccupancyTaxRight = 0
                 ConfigValue22 = 0
@@ -209,7 +209,7 @@ Partial Module AppState
                 ConfigValue35 = 0
                 LockReservationRight = 0
                 MinWidth = 0
-                MaxWidth = 0
+                AssignBadDebtRight = 0
                 AddListEntryRight = 0
                 EditListEntryRight = 0
                 DeleteListEntryRight = 0
@@ -250,15 +250,15 @@ Partial Module AppState
                         Case gEnumPrivileges.ptAddPatient
                             ConfigValue01 = 1
                         Case gEnumPrivileges.ptEditPatient
-                            ConfigValue02 = 1
+                            RunNewDayRight = 1
                         Case gEnumPrivileges.ptViewPatient
                             ConfigValue03 = 1
                         Case gEnumPrivileges.ptAddAdmission
                             ConfigValue04 = 1
                         Case gEnumPrivileges.ptEditAdmission
-                            ConfigValue05 = 1
+                            MakeBackupRight = 1
                         Case gEnumPrivileges.ptViewAdmission
-                            ConfigValue06 = 1
+                            RestoreBackupRight = 1
                         Case gEnumPrivileges.ptAddCaseManager
                             ConfigValue07 = 1
                         Case gEnumPrivileges.ptListCaseManagers
@@ -266,7 +266,7 @@ Partial Module AppState
                         Case gEnumPrivileges.ptViewOutcomes
                             MinWidth = 1
                         Case gEnumPrivileges.ptViewAssessmentsandFields
-                            MaxWidth = 1
+                            AssignBadDebtRight = 1
                         Case gEnumPrivileges.ptForms_ViewFlowsheet
                             PrintGuestDataRight = 1
                         Case gEnumPrivileges.ptAddForm
@@ -274,22 +274,22 @@ Partial Module AppState
                         Case gEnumPrivileges.ptEditForm
                             ConfigValue11 = 1
                         Case gEnumPrivileges.ptForms_ViewDischarge
-                            ConfigValue12 = 1
+                            ViewAvailabilitySummaryRight = 1
                         Case gEnumPrivileges.ptAddSection
                             CheckInGuestRight = 1
                         Case gEnumPrivileges.ptAddField
-                            ConfigValue14 = 1
+                            UndoTransactionRight = 1
                         Case gEnumPrivileges.ptEditField
-                            ConfigValue15 = 1
+                            RedoTransactionRight = 1
                         Case gEnumPrivileges.ptDeleteField
-                            ConfigValue16 = 1
+                            ViewAccountsRight = 1
                         Case gEnumPrivileges.ptEditFieldProperty
-                            ConfigValue17 = 1
+                            ViewLateCheckOutsRight = 1
                         Case gEnumPrivileges.ptAddReference
                             ConfigValue18 = 1
                         Case gEnumPrivileges.ptDeleteSection
                         Case gEnumPrivileges.ptEditReference
-                            ConfigValue19 = 1
+                            OpenNetLockRight = 1
                         Case gEnumPrivileges.ptDeleteReference
                             ConfigValue20 = 1
                         Case gEnumPrivileges.ptModifyListData

@@ -296,7 +296,7 @@ Partial Module AppState
     Public IsBorderVisible As Boolean = False
     Public Const DecimalFormat As String = "0.0000"
     Public MinWidth As Integer
-    Public MaxWidth As Integer
+    Public AssignBadDebtRight As Integer
     Public NumberFormat As String = ""
     Public DateFormat As String = ""
     Public TimeFormat As String = ""
@@ -492,24 +492,24 @@ Partial Module AppState
     Public Const MaxDisplayLength = 91
     Public Const MinDisplayLength = 23
     Public ConfigValue01 As Integer
-    Public ConfigValue02 As Integer
+    Public RunNewDayRight As Integer
     Public ConfigValue03 As Integer
     Public ConfigValue04 As Integer
-    Public ConfigValue05 As Integer
-    Public ConfigValue06 As Integer
+    Public MakeBackupRight As Integer
+    Public RestoreBackupRight As Integer
     Public ConfigValue07 As Integer
     Public ConfigValue08 As Integer
     Public PrintGuestDataRight As Integer
     Public ConfigValue10 As Integer
     Public ConfigValue11 As Integer
-    Public ConfigValue12 As Integer
+    Public ViewAvailabilitySummaryRight As Integer
     Public CheckInGuestRight As Integer
-    Public ConfigValue14 As Integer
-    Public ConfigValue15 As Integer
-    Public ConfigValue16 As Integer
-    Public ConfigValue17 As Integer
+    Public UndoTransactionRight As Integer
+    Public RedoTransactionRight As Integer
+    Public ViewAccountsRight As Integer
+    Public ViewLateCheckOutsRight As Integer
     Public ConfigValue18 As Integer
-    Public ConfigValue19 As Integer
+    Public OpenNetLockRight As Integer
     Public ConfigValue20 As Integer
     Public ExemptOccupancyTaxRight As Integer
     Public ConfigValue22 As Integer

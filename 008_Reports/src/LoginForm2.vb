@@ -143,42 +143,42 @@ Public Class LoginForm2
                 .mnuChangeYear.Visible = True
             End If
 
-            If AppState.ConfigValue02 <> 1 Then
+            If AppState.RunNewDayRight <> 1 Then
                 .btnNewDay.Visible = False
                 .KryptonRibbonGroupSeparator1.Visible = False
             Else
                 .btnNewDay.Visible = True
             End If
 
-            If AppState.ConfigValue05 <> 1 Then
+            If AppState.MakeBackupRight <> 1 Then
                 .mnuBackUp.Visible = False
 
             Else
                 .mnuBackUp.Visible = True
             End If
 
-            If AppState.ConfigValue06 <> 1 Then
+            If AppState.RestoreBackupRight <> 1 Then
                 .mnuRestore.Visible = False
 
             Else
                 .mnuRestore.Visible = True
             End If
 
-            If AppState.ConfigValue14 <> 1 Then
+            If AppState.UndoTransactionRight <> 1 Then
                 .btnUndoTransaction.Visible = False
 
             Else
                 .btnUndoTransaction.Visible = True
             End If
 
-            If AppState.ConfigValue15 <> 1 Then
+            If AppState.RedoTransactionRight <> 1 Then
                 .btnRedoTransaction.Visible = False
 
             Else
                 .btnRedoTransaction.Visible = True
             End If
 
-            If AppState.ConfigValue16 <> 1 Then
+            If AppState.ViewAccountsRight <> 1 Then
                 .btnAccountReceivable.Visible = False
                 .btnAccountsPayable.Visible = False
             Else
@@ -193,7 +193,7 @@ Public Class LoginForm2
                 .btnFolioNotice.Visible = True
             End If
 
-            If AppState.MaxWidth = 0 Then
+            If AppState.AssignBadDebtRight = 0 Then
                 .btnBadDebtAssignment.Visible = False
 
 
@@ -222,7 +222,7 @@ Public Class LoginForm2
 
             End If
 
-            If AppState.ConfigValue17 <> 1 Then
+            If AppState.ViewLateCheckOutsRight <> 1 Then
                 .btnLateCheckOuts.Enabled = False
 
             Else
@@ -237,7 +237,7 @@ Public Class LoginForm2
                 .btnBlockUnits.Visible = True
             End If
 
-            If AppState.ConfigValue19 <> 1 Then
+            If AppState.OpenNetLockRight <> 1 Then
                 .mnuNetLock.Enabled = False
 
             Else

@@ -201,7 +201,7 @@ Partial Public Class TapeChartForm
                     End If
 
 
-                    If AppState.ConfigValue12 = SystemParamFlag.Yes Then
+                    If AppState.ViewAvailabilitySummaryRight = SystemParamFlag.Yes Then
                         Me.tbpAvailabilitySummary.Visible = True
                     Else
                         Me.tbpAvailabilitySummary.Visible = False

@@ -20,7 +20,7 @@ Partial Public Class TapeChartForm
                 btnOnlineSupport.Enabled = False
                 btnRaltaVioUpdates.Enabled = False
             End If
-            If AppState.ConfigValue05 = 0 And AppState.ConfigValue06 = 0 Then
+            If AppState.MakeBackupRight = 0 And AppState.RestoreBackupRight = 0 Then
                 KryptonContextMenuSeparator1.Visible = False
             End If
             lnkOpenUnitData.Text = ""

@@ -544,8 +544,8 @@ Partial Public Class TapeChartForm
             OnHourlyTick(e, as1)
             If AppState.IsSequenceEnabled Then
                 ' The transaction group shows only when sequencing is on and at least one of
-                ' ConfigValue14 or ConfigValue15 is nonzero.
-                If AppState.ConfigValue14 = 0 And AppState.ConfigValue15 = 0 Then
+                ' UndoTransactionRight or RedoTransactionRight is nonzero.
+                If AppState.UndoTransactionRight = 0 And AppState.RedoTransactionRight = 0 Then
                     rGroupTransaction.Visible = False
                 Else
                     rGroupTransaction.Visible = True
