@@ -59,14 +59,14 @@ Public Class NewDayTests
 
     <Fact>
     Public Sub ThePreviousCheckInMenuListsTheUnitsStays()
-        Dim shown As Integer = AppState.ConfigValue11
-        AppState.ConfigValue11 = 1
+        Dim shown As Integer = AppState.AccessPastDatesRight
+        AppState.AccessPastDatesRight = 1
         Try
             Dim booking As New ReservationForm
             Dim seen = FormsOpenedBy(Sub() booking.tsPreviousCheckIn.PerformClick())
             Assert.Contains("PreCheckinListForm", seen)
         Finally
-            AppState.ConfigValue11 = shown
+            AppState.AccessPastDatesRight = shown
         End Try
     End Sub
 

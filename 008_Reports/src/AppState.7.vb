@@ -76,13 +76,13 @@ Partial Module AppState
                 ConfigValue01 = 1
                 RunNewDayRight = 1
                 ConfigValue03 = 1
-                ConfigValue04 = 1
+                SetAutoBackupRight = 1
                 MakeBackupRight = 1
                 RestoreBackupRight = 1
                 ConfigValue07 = 1
-                ConfigValue08 = 1
-                ConfigValue10 = 1
-                ConfigValue11 = 1
+                EditRateGridRight = 1
+                LockUnlockDayRight = 1
+                AccessPastDatesRight = 1
                 ViewAvailabilitySummaryRight = 1
                 CheckInGuestRight = 1
                 UndoTransactionRight = 1
@@ -155,13 +155,13 @@ Partial Module AppState
                 ConfigValue01 = 0
                 RunNewDayRight = 0
                 ConfigValue03 = 0
-                ConfigValue04 = 0
+                SetAutoBackupRight = 0
                 MakeBackupRight = 0
                 RestoreBackupRight = 0
                 ConfigValue07 = 0
-                ConfigValue08 = 0
-                ConfigValue10 = 0
-                ConfigValue11 = 0
+                EditRateGridRight = 0
+                LockUnlockDayRight = 0
+                AccessPastDatesRight = 0
                 ViewAvailabilitySummaryRight = 0
                 CheckInGuestRight = 0
                 UndoTransactionRight = 0
@@ -254,7 +254,7 @@ Partial Module AppState
                         Case gEnumPrivileges.ptViewPatient
                             ConfigValue03 = 1
                         Case gEnumPrivileges.ptAddAdmission
-                            ConfigValue04 = 1
+                            SetAutoBackupRight = 1
                         Case gEnumPrivileges.ptEditAdmission
                             MakeBackupRight = 1
                         Case gEnumPrivileges.ptViewAdmission
@@ -262,7 +262,7 @@ Partial Module AppState
                         Case gEnumPrivileges.ptAddCaseManager
                             ConfigValue07 = 1
                         Case gEnumPrivileges.ptListCaseManagers
-                            ConfigValue08 = 1
+                            EditRateGridRight = 1
                         Case gEnumPrivileges.ptViewOutcomes
                             MinWidth = 1
                         Case gEnumPrivileges.ptViewAssessmentsandFields
@@ -270,9 +270,9 @@ Partial Module AppState
                         Case gEnumPrivileges.ptForms_ViewFlowsheet
                             PrintGuestDataRight = 1
                         Case gEnumPrivileges.ptAddForm
-                            ConfigValue10 = 1
+                            LockUnlockDayRight = 1
                         Case gEnumPrivileges.ptEditForm
-                            ConfigValue11 = 1
+                            AccessPastDatesRight = 1
                         Case gEnumPrivileges.ptForms_ViewDischarge
                             ViewAvailabilitySummaryRight = 1
                         Case gEnumPrivileges.ptAddSection

@@ -494,14 +494,14 @@ Partial Module AppState
     Public ConfigValue01 As Integer
     Public RunNewDayRight As Integer
     Public ConfigValue03 As Integer
-    Public ConfigValue04 As Integer
+    Public SetAutoBackupRight As Integer
     Public MakeBackupRight As Integer
     Public RestoreBackupRight As Integer
     Public ConfigValue07 As Integer
-    Public ConfigValue08 As Integer
+    Public EditRateGridRight As Integer
     Public PrintGuestDataRight As Integer
-    Public ConfigValue10 As Integer
-    Public ConfigValue11 As Integer
+    Public LockUnlockDayRight As Integer
+    Public AccessPastDatesRight As Integer
     Public ViewAvailabilitySummaryRight As Integer
     Public CheckInGuestRight As Integer
     Public UndoTransactionRight As Integer

@@ -552,7 +552,7 @@ NextItem:
             'End Holiday weekend
 
 
-            If AppState.ConfigValue08 = 0 Then
+            If AppState.EditRateGridRight = 0 Then
                 ' A value of 0 makes the whole grid read-only and disables the range rate button
                 ' on the main form.
                 pobjGrid.Locked = True

@@ -341,9 +341,9 @@ Partial Public Class DailyActivityReport
                     Next
                 End If
 
-                ' A ConfigValue08 of 0 makes the whole grid read-only and disables the main form's
-                ' button.
-                If AppState.ConfigValue08 = 0 Then
+                ' An EditRateGridRight of 0 makes the whole grid read-only and disables the main
+                ' form's button.
+                If AppState.EditRateGridRight = 0 Then
                     .Locked = True
                     My.Forms.GetMainForm.btnMicroUnitRangeRate.Enabled = ButtonEnabled.False
                 Else

@@ -114,10 +114,10 @@ Partial Public Class GuestFolioForm
             _groupId = Val(dgMainGuest.SelectedRows(0).Cells(11).Value)
             arrivalDate = CDate(dgMainGuest.SelectedRows(0).Cells(5).Value).Date
             departureDate = CDate(dgMainGuest.SelectedRows(0).Cells(6).Value).Date
-            ' With ConfigValue11 at 0, a stay that both arrived and departed before ReferenceDate
-            ' is refused. With ReferenceDate on the 10th, a stay from the 5th to the 8th is
-            ' refused; one from the 5th to the 12th goes ahead.
-            If AppState.ConfigValue11 = 0 And arrivalDate.Date < AppState.ReferenceDate.Date And departureDate.Date < AppState.ReferenceDate.Date Then
+            ' With AccessPastDatesRight at 0, a stay that both arrived and departed before
+            ' ReferenceDate is refused. With ReferenceDate on the 10th, a stay from the 5th to the
+            ' 8th is refused; one from the 5th to the 12th goes ahead.
+            If AppState.AccessPastDatesRight = 0 And arrivalDate.Date < AppState.ReferenceDate.Date And departureDate.Date < AppState.ReferenceDate.Date Then
                 zaldetiaMsgBox.Show(Localizer.GetMessage(1029, Resources2.StringTable.GetString2(108108)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If

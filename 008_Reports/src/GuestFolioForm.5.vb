@@ -255,11 +255,11 @@ Partial Public Class GuestFolioForm
             dtpArrivalDate = CDate(dgMainGuest.SelectedRows(0).Cells(5).Value).Date
             dtpDepartureDate = CDate(dgMainGuest.SelectedRows(0).Cells(6).Value).Date
 
-            ' When ConfigValue11 is 0, a stay that both arrived and departed before the reference
-            ' date is refused. Example: with a reference date of the 10th, a stay from the 3rd to
-            ' the 7th is blocked, but one from the 8th to the 12th is allowed because its
+            ' When AccessPastDatesRight is 0, a stay that both arrived and departed before the
+            ' reference date is refused. Example: with a reference date of the 10th, a stay from the
+            ' 3rd to the 7th is blocked, but one from the 8th to the 12th is allowed because its
             ' departure is not earlier.
-            If AppState.ConfigValue11 = 0 And dtpArrivalDate.Date < AppState.ReferenceDate.Date And dtpDepartureDate.Date < AppState.ReferenceDate.Date Then
+            If AppState.AccessPastDatesRight = 0 And dtpArrivalDate.Date < AppState.ReferenceDate.Date And dtpDepartureDate.Date < AppState.ReferenceDate.Date Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1029, ResourceStrings.StringTable.GetString2(108244)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If

@@ -130,7 +130,7 @@ Partial Public Class GuestLedgerForm2
             Else
                 chkUploadBackup.Checked = False
             End If
-            If AppState.ConfigValue04 = 1 Then
+            If AppState.SetAutoBackupRight = 1 Then
                 chkAutomaticBackup.Enabled = True
                 txtPath.Enabled = True
             Else
@@ -392,8 +392,8 @@ Partial Public Class GuestLedgerForm2
 
             ' Both dates are compared as formatted strings, not as dates. The order is right only
             ' when FormatDate puts the year first in fixed-width fields. An earlier date is
-            ' refused only while ConfigValue11 is 0.
-            If DateFormatting.FormatDate(CStr(calNewDay.Value), False, True, True) < DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) And AppState.ConfigValue11 = 0 Then
+            ' refused only while AccessPastDatesRight is 0.
+            If DateFormatting.FormatDate(CStr(calNewDay.Value), False, True, True) < DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) And AppState.AccessPastDatesRight = 0 Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetText(1029, ResourceStrings.StringTable.GetString(191592)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If

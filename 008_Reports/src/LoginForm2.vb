@@ -137,7 +137,7 @@ Public Class LoginForm2
 
         With My.Forms.TapeChartForm
             'disable the back and forward of date selection if hotel parametrer pernitted is 0
-            If AppState.ConfigValue11 = 0 Then
+            If AppState.AccessPastDatesRight = 0 Then
                 .mnuChangeYear.Visible = False
             Else
                 .mnuChangeYear.Visible = True

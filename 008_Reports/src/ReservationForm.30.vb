@@ -314,7 +314,7 @@ Partial Public Class ReservationForm
 
     Private Sub HandleRoomSelectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPreviousCheckIn.Click, tsPreviousCheckIn_Checkout.Click
         Try
-            If AppState.ConfigValue11 = 0 Then
+            If AppState.AccessPastDatesRight = 0 Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetText(1029, "Show checked-out rooms icon is unchecked"), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return
             End If

@@ -176,7 +176,7 @@ Partial Public Class ReservationForm
                             End If
                             btnUpdate.Enabled = True
                             btnPrint.Enabled = True
-                            tsPreviousCheckIn.Visible = IIf(AppState.ConfigValue11 = 1, True, False)
+                            tsPreviousCheckIn.Visible = IIf(AppState.AccessPastDatesRight = 1, True, False)
                             tsVacant.Visible = True
                             tsClean.Visible = True
                             tsExpressCheckOut.Visible = False
@@ -229,7 +229,7 @@ Partial Public Class ReservationForm
                         End If
                         btnUpdate.Enabled = True
                         btnPrint.Enabled = True
-                        tsPreviousCheckIn.Visible = IIf(AppState.ConfigValue11 = 1, True, False)
+                        tsPreviousCheckIn.Visible = IIf(AppState.AccessPastDatesRight = 1, True, False)
                         tsVacant.Visible = True
                         tsClean.Visible = False
                         tsExpressCheckOut.Visible = False

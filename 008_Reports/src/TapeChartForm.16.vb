@@ -338,9 +338,9 @@ Partial Public Class TapeChartForm
 
     Private Sub OnMainFormActivated(ByVal e As Object, ByVal as1 As System.EventArgs) Handles MyBase.Activated
         Try
-            ' Only the ConfigValue11 = 0 case pulls past stay dates forward. The AS range then
-            ' spans seven days, so a ReferenceDate on the 10th ends the range on the 17th.
-            If AppState.ConfigValue11 = 0 And dtpStay.Value.Date < AppState.ReferenceDate Then
+            ' Only the AccessPastDatesRight = 0 case pulls past stay dates forward. The AS range
+            ' then spans seven days, so a ReferenceDate on the 10th ends the range on the 17th.
+            If AppState.AccessPastDatesRight = 0 And dtpStay.Value.Date < AppState.ReferenceDate Then
                 dtpStay.Value = AppState.ReferenceDate
                 dtpFlashRateFromDate.Value = AppState.ReferenceDate
                 dtpFlashUnitTypeInvDate.Value = AppState.ReferenceDate

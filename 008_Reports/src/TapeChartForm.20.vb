@@ -15,9 +15,9 @@ Partial Public Class TapeChartForm
 
         Try
 
-            ' Dates before ReferenceDate are refused only when ConfigValue11 is 0. The picker
+            ' Dates before ReferenceDate are refused only when AccessPastDatesRight is 0. The picker
             ' keeps the refused value, but the AppState dates and the grid stay as they were.
-            If dtpStay.Value < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+            If dtpStay.Value < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
                 Call zaldetiaMsgBox.Show(MessageCatalog.LangFileText(1029, "You cannot select a stay date beyond the maximum date allowed."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             Else

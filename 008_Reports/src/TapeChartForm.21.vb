@@ -124,9 +124,9 @@ Partial Public Class TapeChartForm
         Dim strLine4 As String = ""
         Try
             If e.Node.Tag <> Nothing Then
-                ' When ConfigValue11 is 0, dates before ReferenceDate are rejected. The Tag text
-                ' is normalised by FormatDate before the comparison.
-                If CDate(DateFormatting.FormatDate(CStr(e.Node.Tag), True, True, True)) < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+                ' When AccessPastDatesRight is 0, dates before ReferenceDate are rejected. The Tag
+                ' text is normalised by FormatDate before the comparison.
+                If CDate(DateFormatting.FormatDate(CStr(e.Node.Tag), True, True, True)) < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
                     zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1029, Resources2.StringTable.GetString2(179836)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.None)
                     Exit Sub
                 End If
@@ -193,9 +193,9 @@ Partial Public Class TapeChartForm
                             mnuDeleteTransaction.Visible = False
                         End If
                         ' Image 4 marks a locked day. It can only be unlocked, and only when
-                        ' ConfigValue10 is 1.
+                        ' LockUnlockDayRight is 1.
                         If e.Node.SelectedImageIndex = 4 Then
-                            If AppState.ConfigValue10 = 1 Then
+                            If AppState.LockUnlockDayRight = 1 Then
                                 mnuUnlockDay.Visible = True
                             Else
                                 mnuUnlockDay.Visible = False
@@ -204,7 +204,7 @@ Partial Public Class TapeChartForm
                             mnuDeleteTransaction.Visible = False
                             mnuUnlockDay.Text = MessageCatalog.GetMessage(948, Resources2.StringTable.GetString2(179848))
                         Else
-                            If AppState.ConfigValue10 = 1 Then
+                            If AppState.LockUnlockDayRight = 1 Then
                                 mnuLockDay.Visible = True
                             Else
                                 mnuLockDay.Visible = False
@@ -254,14 +254,14 @@ Partial Public Class TapeChartForm
                 If e.Button = Windows.Forms.MouseButtons.Right And AppState.ConfigValue03 = 1 Then
                     If e.Node.SelectedImageIndex = 5 Then
                         mnuUnlockDay.Text = MessageCatalog.GetMessage(1032, Resources2.StringTable.GetString2(179860))
-                        If AppState.ConfigValue10 = 1 Then
+                        If AppState.LockUnlockDayRight = 1 Then
                             mnuUnlockDay.Visible = True
                         Else
                             mnuUnlockDay.Visible = False
                         End If
                     Else
                         mnuLockDay.Text = MessageCatalog.GetMessage(1031, Resources2.StringTable.GetString2(179864))
-                        If AppState.ConfigValue10 = 1 Then
+                        If AppState.LockUnlockDayRight = 1 Then
                             mnuLockDay.Visible = True
                         Else
                             mnuLockDay.Visible = False
@@ -315,7 +315,7 @@ Partial Public Class TapeChartForm
             End If
             If trDisplayDays.SelectedNode.Tag <> Nothing Then
                 ' Rejected selections go back to _rootNode, which is the last node accepted below.
-                If ((_isTreeLoaded And _isTreeExpanded) Or (CDate(DateFormatting.FormatDate(CStr(trDisplayDays.SelectedNode.Tag), True, True, True)) < AppState.ReferenceDate And AppState.ConfigValue11 = 0)) Then
+                If ((_isTreeLoaded And _isTreeExpanded) Or (CDate(DateFormatting.FormatDate(CStr(trDisplayDays.SelectedNode.Tag), True, True, True)) < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0)) Then
                     Me.trDisplayDays.SelectedNode = _rootNode
                     Exit Sub
                 End If

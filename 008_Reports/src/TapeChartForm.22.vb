@@ -13,9 +13,10 @@ Partial Public Class TapeChartForm
         If Not _isLoaded Then Exit Sub
 
         Try
-            ' Dates before ReferenceDate are blocked only when ConfigValue11 is 0. When blocked,
-            ' the grids keep the previous date's data, and Exit Sub still passes through Finally.
-            If dtpFlashUnitTypeInvDate.Value < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+            ' Dates before ReferenceDate are blocked only when AccessPastDatesRight is 0. When
+            ' blocked, the grids keep the previous date's data, and Exit Sub still passes through
+            ' Finally.
+            If dtpFlashUnitTypeInvDate.Value < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
                 zaldetiaMsgBox.Show(Localizer.GetMessage(1029, Resources2.StringTable.GetString2(179964)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Exit Sub
             End If

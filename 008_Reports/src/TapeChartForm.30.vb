@@ -322,8 +322,8 @@ Partial Public Class TapeChartForm
                 trDisplayDays.SelectedNode = trDisplayDays.Nodes.Item(trDisplayDays.Nodes.Count - 1).LastNode.LastNode
                 RefreshFloorView()
             ElseIf AppState.ConfigValue102 = 5 Then
-                If AppState.ConfigValue08 = 0 Then
-                    ' A zero ConfigValue08 makes the rate grid read-only and disables the range
+                If AppState.EditRateGridRight = 0 Then
+                    ' A zero EditRateGridRight makes the rate grid read-only and disables the range
                     ' operation button. Any other value allows both.
                     flxRate.Locked = True
                     btnRangeRateOperation.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.False

@@ -265,7 +265,7 @@ Partial Public Class TapeChartForm
             ' This check runs before the initialized test, so an early from date is turned back
             ' even while the form is loading. Setting Value here raises this handler again with
             ' the reference date.
-            If dtpFlashRateFromDate.Value < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+            If dtpFlashRateFromDate.Value < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1029, String.Concat(Me.Name, ", From Date")), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 dtpFlashRateFromDate.Value = AppState.ReferenceDate
                 Exit Sub
@@ -405,7 +405,7 @@ Partial Public Class TapeChartForm
     Friend Sub MicroFromDateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtpMicroFromDate.ValueChanged
         Try
 
-            If dtpMicroFromDate.Value < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+            If dtpMicroFromDate.Value < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1029, String.Concat(Me.Name, ", From Date")), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 dtpMicroFromDate.Value = AppState.ReferenceDate
                 Exit Sub

@@ -88,7 +88,7 @@ Partial Public Class TapeChartForm
 
     Private Sub dtpFlashASFromDate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpFlashASFromDate.ValueChanged
         '..Validate that Flash View Unit Availability Start Datefrom Info & it is not less than hotel date
-        If Me.dtpFlashASFromDate.Value < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+        If Me.dtpFlashASFromDate.Value < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
             zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1029, StringTable.GetString2(186120)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' Setting Value raises this handler again, but ReferenceDate is not earlier than
             ' itself, so the second call passes straight through.
@@ -99,7 +99,7 @@ Partial Public Class TapeChartForm
     End Sub
     Private Sub dtpFlashASToDate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpFlashASToDate.ValueChanged
         '..Validate that Flash View Unit Availability Start Date To Info & it is not less than hotel date
-        If dtpFlashASToDate.Value < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+        If dtpFlashASToDate.Value < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
             zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1029, StringTable.GetString2(186124)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             dtpFlashASToDate.Value = AppState.ReferenceDate
             Exit Sub
@@ -564,10 +564,10 @@ Partial Public Class TapeChartForm
         Try
             ' And binds tighter than Or, so the selection goes back to the root whenever
             ' _isTreeLoaded is True, or when the selected date is before ReferenceDate while
-            ' ConfigValue11 is 0. Or does not short-circuit, so the node tag is parsed even when
-            ' _isTreeLoaded is True; with no selected node this raises and goes to the handler
+            ' AccessPastDatesRight is 0. Or does not short-circuit, so the node tag is parsed even
+            ' when _isTreeLoaded is True; with no selected node this raises and goes to the handler
             ' below.
-            If _isTreeLoaded Or CDate(DateFormatting.FormatDate(CStr(trDisplayDays.SelectedNode.Tag), True, True, True)) < AppState.ReferenceDate And AppState.ConfigValue11 = 0 Then
+            If _isTreeLoaded Or CDate(DateFormatting.FormatDate(CStr(trDisplayDays.SelectedNode.Tag), True, True, True)) < AppState.ReferenceDate And AppState.AccessPastDatesRight = 0 Then
                 trDisplayDays.SelectedNode = _rootNode
             End If
         Catch ex As Exception
