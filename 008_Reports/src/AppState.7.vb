@@ -137,14 +137,14 @@ Partial Module AppState
                 ChangePlanTypeRight = 1
                 EditPastRateRight = 1
 
-                MapVersion = 1
-                Privilege65Held = 1
-                ColumnOffset = 1
-                PageNumber = 1
+                ViewCloseToArrivalRuleRight = 1
+                ViewCloseToDepartureRuleRight = 1
+                ViewSoldOutRuleRight = 1
+                ViewMinimumNightsRuleRight = 1
                 PageCount = 1
-                PageIndex = 1
-                LineNumber = 1
-                ParagraphCount = 1
+                ViewExactNightsRuleRight = 1
+                ViewMinimumNightsStayThroughRuleRight = 1
+                ViewMaximumNightsStayThroughRuleRight = 1
                 PrintGuestDataRight = 1
 
                 AddGuestRight = 1
@@ -216,14 +216,14 @@ Partial Module AppState
                 ChangePlanTypeRight = 0
                 EditPastRateRight = 0
 
-                MapVersion = 0
-                Privilege65Held = 0
-                ColumnOffset = 0
-                PageNumber = 0
+                ViewCloseToArrivalRuleRight = 0
+                ViewCloseToDepartureRuleRight = 0
+                ViewSoldOutRuleRight = 0
+                ViewMinimumNightsRuleRight = 0
                 PageCount = 0
-                PageIndex = 0
-                LineNumber = 0
-                ParagraphCount = 0
+                ViewExactNightsRuleRight = 0
+                ViewMinimumNightsStayThroughRuleRight = 0
+                ViewMaximumNightsStayThroughRuleRight = 0
                 PrintGuestDataRight = 0
 
                 AddGuestRight = 0
@@ -374,21 +374,21 @@ Partial Module AppState
                             EditPastRateRight = 1
 
                         Case gEnumPrivileges.ptMenu_File
-                            MapVersion = 1
+                            ViewCloseToArrivalRuleRight = 1
                         Case gEnumPrivileges.ptMenu_Tools
-                            Privilege65Held = 1
+                            ViewCloseToDepartureRuleRight = 1
                         Case gEnumPrivileges.ptMenu_Reports
-                            ColumnOffset = 1
+                            ViewSoldOutRuleRight = 1
                         Case gEnumPrivileges.ptMenu_Import
-                            PageNumber = 1
+                            ViewMinimumNightsRuleRight = 1
                         Case gEnumPrivileges.ptMenu_Export
                             PageCount = 1
                         Case gEnumPrivileges.ptMenu_Send
-                            PageIndex = 1
+                            ViewExactNightsRuleRight = 1
                         Case gEnumPrivileges.ptMenu_QuickLink
-                            LineNumber = 1
+                            ViewMinimumNightsStayThroughRuleRight = 1
                         Case gEnumPrivileges.tbOpenPatient
-                            ParagraphCount = 1
+                            ViewMaximumNightsStayThroughRuleRight = 1
                         Case gEnumPrivileges.mPreviewPaperform
                             AddGuestRight = 1
                         Case gEnumPrivileges.mDataPrint

@@ -321,14 +321,14 @@ Partial Module AppState
     Public IsMapVisible As Boolean = False
     Public NameMap As System.Collections.Generic.Dictionary(Of Integer, String)
     Public MapFilePath As String = ""
-    Public MapVersion As Integer
-    Public Privilege65Held As Integer
-    Public ColumnOffset As Integer
-    Public PageNumber As Integer
+    Public ViewCloseToArrivalRuleRight As Integer
+    Public ViewCloseToDepartureRuleRight As Integer
+    Public ViewSoldOutRuleRight As Integer
+    Public ViewMinimumNightsRuleRight As Integer
     Public PageCount As Integer
-    Public PageIndex As Integer
-    Public LineNumber As Integer
-    Public ParagraphCount As Integer
+    Public ViewExactNightsRuleRight As Integer
+    Public ViewMinimumNightsStayThroughRuleRight As Integer
+    Public ViewMaximumNightsStayThroughRuleRight As Integer
     Public AddGuestRight As Integer
     Public EditGuestRight As Integer
     Public WordCount As Integer

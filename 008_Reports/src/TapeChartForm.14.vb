@@ -283,14 +283,14 @@ Partial Public Class TapeChartForm
                     Me.hgBookingControlRule.Visible = True
                     ' Each rule page is looked up by its page Name. It is hidden only when its
                     ' flag equals No; any other value shows it.
-                    Me.tabBookingControlRule.Pages(Me.tbpCloseTOArrival.Name).Visible = IIf(AppState.MapVersion = SystemParamFlag.No, False, True)
-                    Me.tabBookingControlRule.Pages(Me.tbpCloseToDeparture.Name).Visible = IIf(AppState.Privilege65Held = SystemParamFlag.No, False, True)
-                    Me.tabBookingControlRule.Pages(Me.tbpSoldOut.Name).Visible = IIf(AppState.ColumnOffset = SystemParamFlag.No, False, True)
-                    Me.tabBookingControlRule.Pages(Me.tbpMinimumNights.Name).Visible = IIf(AppState.PageNumber = SystemParamFlag.No, False, True)
+                    Me.tabBookingControlRule.Pages(Me.tbpCloseTOArrival.Name).Visible = IIf(AppState.ViewCloseToArrivalRuleRight = SystemParamFlag.No, False, True)
+                    Me.tabBookingControlRule.Pages(Me.tbpCloseToDeparture.Name).Visible = IIf(AppState.ViewCloseToDepartureRuleRight = SystemParamFlag.No, False, True)
+                    Me.tabBookingControlRule.Pages(Me.tbpSoldOut.Name).Visible = IIf(AppState.ViewSoldOutRuleRight = SystemParamFlag.No, False, True)
+                    Me.tabBookingControlRule.Pages(Me.tbpMinimumNights.Name).Visible = IIf(AppState.ViewMinimumNightsRuleRight = SystemParamFlag.No, False, True)
                     Me.tabBookingControlRule.Pages(Me.tbpMaximumNights.Name).Visible = IIf(AppState.PageCount = SystemParamFlag.No, False, True)
-                    Me.tabBookingControlRule.Pages(Me.tbpExactNights.Name).Visible = IIf(AppState.PageIndex = SystemParamFlag.No, False, True)
-                    Me.tabBookingControlRule.Pages(Me.tbpMinimumNightsStayThrough.Name).Visible = IIf(AppState.LineNumber = SystemParamFlag.No, False, True)
-                    Me.tabBookingControlRule.Pages(Me.tbpMaximumNightsStayThrough.Name).Visible = IIf(AppState.ParagraphCount = SystemParamFlag.No, False, True)
+                    Me.tabBookingControlRule.Pages(Me.tbpExactNights.Name).Visible = IIf(AppState.ViewExactNightsRuleRight = SystemParamFlag.No, False, True)
+                    Me.tabBookingControlRule.Pages(Me.tbpMinimumNightsStayThrough.Name).Visible = IIf(AppState.ViewMinimumNightsStayThroughRuleRight = SystemParamFlag.No, False, True)
+                    Me.tabBookingControlRule.Pages(Me.tbpMaximumNightsStayThrough.Name).Visible = IIf(AppState.ViewMaximumNightsStayThroughRuleRight = SystemParamFlag.No, False, True)
                     Me.hgBookingControlRule.Dock = DockStyle.Fill
 
                     Me.kcmSeperator3.Visible = False

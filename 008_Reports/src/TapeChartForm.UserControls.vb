@@ -42,7 +42,7 @@ Partial Public Class TapeChartForm
             ' If there are no booking control rules set up, hide that button and menu item.
             ' Otherwise show them.
 
-            If AppState.MapVersion = 0 And AppState.Privilege65Held = 0 And AppState.ColumnOffset = 0 And AppState.PageNumber = 0 And AppState.PageCount = 0 Then
+            If AppState.ViewCloseToArrivalRuleRight = 0 And AppState.ViewCloseToDepartureRuleRight = 0 And AppState.ViewSoldOutRuleRight = 0 And AppState.ViewMinimumNightsRuleRight = 0 And AppState.PageCount = 0 Then
                 ' If the navigation level is already "View Data", revert it to "Data Entry"
                 If AppState.ConfigValue102 = 6 Then
                     AppState.ConfigValue102 = 3
