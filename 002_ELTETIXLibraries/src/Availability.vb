@@ -169,17 +169,17 @@ Public Class Availability
                      "AND UNIT_ID = " & CStr(mintUnitID) & " "
         End If
 
-        If mintUnitID > 0 Then
+        If mintUnitTypeID > 0 Then
             strSQL = strSQL & _
                      "AND UNIT_TYPE_ID = " & CStr(mintUnitTypeID) & " "
         End If
 
-        If mintUnitID > 0 Then
+        If mintBuildingID > 0 Then
             strSQL = strSQL & _
                      "AND BUILDING_ID = " & CStr(mintBuildingID) & " "
         End If
 
-        If mintUnitID > 0 Then
+        If mintFloorID > 0 Then
             strSQL = strSQL & _
                      "AND FLOOR_ID = " & CStr(mintFloorID) & " "
         End If
