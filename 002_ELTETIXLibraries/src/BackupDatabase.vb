@@ -131,6 +131,9 @@ Public Class BackupDatabase
         Dim strInitialCatalog As String = ""
 
         Try
+            mintErrorCode = 0
+            mstrErrorMessage = Nothing
+            mstrBackupFile = Nothing
             'Check inputs
             If isValidate() = False Then
                 Return 0
@@ -183,6 +186,10 @@ Public Class BackupDatabase
             mintErrorCode = -1
             mstrErrorMessage = ex.Message
             Return mintErrorCode
+        Finally
+            If mdbConn IsNot Nothing Then
+                mdbConn.Close()
+            End If
         End Try
     End Function
 
@@ -345,9 +352,9 @@ Public Class BackupDatabase
 
                 mstrBackupFile = strAS400BackupFile
             Else
-                ' A missing module only sets ErrorCode. Execution continues to the support copy,
-                ' and the return value stays 0 unless an exception follows.
+                ' A missing module sets ErrorCode and returns it, skipping the support copy.
                 mintErrorCode = 3
+                Return mintErrorCode
             End If
 
             'Copy backup file to Supportpath
@@ -376,6 +383,7 @@ Public Class BackupDatabase
         Dim strBackupFileName As String
         Dim strDBFile() As String
         Dim strBackupFile() As String
+        Dim dtNow As Date = Date.Now
         Try
             strBackupFileName = ""
 
@@ -399,15 +407,15 @@ Public Class BackupDatabase
             'Database Version
             strBackupFile(0) = strBackupFileName
             strBackupFile(1) = "_"
-            strBackupFile(2) = Format(Date.Now.Date, "yyyyMMdd")
+            strBackupFile(2) = Format(dtNow.Date, "yyyyMMdd")
             strBackupFile(3) = "-"
-            strBackupFile(4) = String.Format("h{0:00}", Date.Now.Hour)
-            strBackupFile(5) = String.Format("m{0:00}", Date.Now.Minute)
-            strBackupFile(6) = String.Format("s{0:00}", Date.Now.Second)
+            strBackupFile(4) = String.Format("h{0:00}", dtNow.Hour)
+            strBackupFile(5) = String.Format("m{0:00}", dtNow.Minute)
+            strBackupFile(6) = String.Format("s{0:00}", dtNow.Second)
             strBackupFile(7) = ".bak"
 
             ' At 09:05:03 the name ends "_" + yyyyMMdd + "-h09m05s03.bak". Date.Now is read once
-            ' per part.
+            ' for all parts.
             Return String.Concat(strBackupFile)
         Catch ex As Exception
             ReDim strBackupFile(6)
@@ -415,11 +423,11 @@ Public Class BackupDatabase
             ' The fallback name ends in ".zip" and the time is unpadded, e.g. "h9m5s3" for
             ' 09:05:03.
             strBackupFile(0) = "UnknownSource_"
-            strBackupFile(1) = Format(Date.Now.Date, "yyyyMMdd")
+            strBackupFile(1) = Format(dtNow.Date, "yyyyMMdd")
             strBackupFile(2) = "-"
-            strBackupFile(3) = String.Format("h{0}", Date.Now.Hour)
-            strBackupFile(4) = String.Format("m{0}", Date.Now.Minute)
-            strBackupFile(5) = String.Format("s{0}", Date.Now.Second)
+            strBackupFile(3) = String.Format("h{0}", dtNow.Hour)
+            strBackupFile(4) = String.Format("m{0}", dtNow.Minute)
+            strBackupFile(5) = String.Format("s{0}", dtNow.Second)
             strBackupFile(6) = ".zip"
             Return String.Concat(strBackupFile)
         End Try
