@@ -91,10 +91,14 @@ Public Class BackupRestore
         Catch err As SqlException
             m_intError = -201
             MsgBox("Failed to connect to the specified database server because " & err.Message, MsgBoxStyle.Critical, gstrApplicationTitle)
+            blnRetVal = False
+            Return blnRetVal
 
         Catch err As Exception
             m_intError = -210
             MsgBox("Unable to connect to the server because " & err.Message, MsgBoxStyle.Critical, gstrApplicationTitle)
+            blnRetVal = False
+            Return blnRetVal
         End Try
 
         strFileName = ""
@@ -121,6 +125,8 @@ Public Class BackupRestore
             ' doBackup has already set -301. This overwrites it, so callers see -220 for the
             ' system database and -230 for the second one.
             m_intError = -220
+            dbConn.Close()
+            zipPatientData.Dispose()
             blnRetVal = False
             Return blnRetVal
         End If
@@ -139,6 +145,8 @@ Public Class BackupRestore
 
         If Not doBackup(dbConn, "", strFullFileName) Then
             m_intError = -230
+            dbConn.Close()
+            zipPatientData.Dispose()
             blnRetVal = False
             Return blnRetVal
         End If
