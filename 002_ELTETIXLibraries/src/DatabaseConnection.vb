@@ -276,6 +276,7 @@ Public Class DatabaseConnection
                     sqlDR.Close()
                     mintErrorCode = 108
                     mstrErrorMessage = "Unable to establish connection with Online Services, failed to retrive Database name."
+                    sqlDatabase.Close()
                     sqlDatabase = Nothing
                     Return (sqlDatabase)
                 End If
@@ -288,6 +289,7 @@ Public Class DatabaseConnection
             Catch e As Exception
                 mintErrorCode = 109
                 mstrErrorMessage = "Error in the getSQLConnection2 function."
+                sqlDatabase.Close()
                 sqlDatabase = Nothing
                 Return (sqlDatabase)
             Finally
@@ -317,6 +319,7 @@ Public Class DatabaseConnection
         Catch e As Exception
             mintErrorCode = 110
             mstrErrorMessage = "Error in the getSQLConnection3 function."
+            sqlDatabase.Close()
             sqlDatabase = Nothing
             Return (sqlDatabase)
         Finally
@@ -384,12 +387,16 @@ Public Class DatabaseConnection
                 gstrInstanceName = "SQLEXPRESS"
             End If
 
+            objRegkey.Close()
             objRegkey = Nothing
 
         Catch e As Exception
             mintErrorCode = 107
             mstrErrorMessage = "Error in the RegistryValue function."
         Finally
+            If objRegkey IsNot Nothing Then
+                objRegkey.Close()
+            End If
             objRegkey = Nothing
         End Try
 
