@@ -123,9 +123,12 @@ Public Class Email
         strSMPTUserName = getParameter(SMTP_KEY_USERNAME)
         strSMPTPassword = getParameter(SMTP_KEY_PASSWORD)
         strSMPTDomain = getParameter(SMTP_KEY_DOMAIN)
-        ' This relies on VB converting the stored text to Boolean outside the Try, so the
-        ' parameter must hold text that converts, such as True or False.
-        blnIsEnableSsl = getParameter(SMTP_KEY_ENABLE_SSL)
+        ' This relies on VB converting the stored text to Boolean outside the Try, so a non-empty
+        ' parameter must hold text that converts, such as True or False; empty text leaves SSL off.
+        Dim strEnableSsl As String = getParameter(SMTP_KEY_ENABLE_SSL)
+        If Trim(strEnableSsl) <> "" Then
+            blnIsEnableSsl = strEnableSsl
+        End If
 
         If Trim(mstrFrom) = "" Then
             MsgBox("Please specify email from address", MsgBoxStyle.Critical, Globals.gstrApplicationTitle)
@@ -156,7 +159,7 @@ Public Class Email
                     ' Streams stay open until after Send because each attachment reads its content
                     ' from the stream while the message is sent, so they are only closed after
                     ' Send returns or in Finally.
-                    fileStreams.Add(strParaName, New IO.FileStream(dicMultipleFilePath(strParaName), IO.FileMode.Open))
+                    fileStreams.Add(strParaName, New IO.FileStream(dicMultipleFilePath(strParaName), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
                     AttachedFileInfo = New Net.Mail.Attachment(fileStreams(strParaName), System.IO.Path.GetFileName(dicMultipleFilePath(strParaName)))
                     attchDictionary.Add(strParaName, AttachedFileInfo)
                     AttachedFileInfo = Nothing
@@ -165,7 +168,7 @@ Public Class Email
 
             If strAttechedFilePath <> "" Then
                 strEmbededImageClause = My.Application.Info.DirectoryPath + (SLASH_SYMBOL + CHART_IMAGE_NAME)
-                filestrem = New IO.FileStream(strAttechedFilePath, IO.FileMode.Open)
+                filestrem = New IO.FileStream(strAttechedFilePath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
 
                 AttachedFileInfo = New Net.Mail.Attachment(filestrem, System.IO.Path.GetFileName(strAttechedFilePath))
             End If
