@@ -193,6 +193,7 @@ Module Globals
             Return False
         Finally
             dbCmd = Nothing
+            If rsData IsNot Nothing Then rsData.Close()
             rsData = Nothing
         End Try
     End Function
@@ -253,6 +254,7 @@ Module Globals
             Return ""
         Finally
             dbCmd = Nothing
+            If rsData IsNot Nothing Then rsData.Close()
             rsData = Nothing
         End Try
     End Function
