@@ -245,7 +245,7 @@ Partial Public Class InventoryRequests
 136:                                        objNewRow(0) = strPlanKey5
 137:                                        objNewRow(1) = strPlanText5
 138:                                        objNewRow(2) = strPlanFlags5
-139:                                        tbRequest.Rows.Add(objNewRow)
+139:                                        If Not tbRequest.Rows.Contains(strPlanKey5) Then tbRequest.Rows.Add(objNewRow)
 140:
                                     Else
 141:                                        strPlanFlags5 = strPlanFlags5.Substring(0, 4) & StringDecryptor.DecryptString2(1216) & strPlanFlags5.Substring(5, strPlanFlags5.Length - strPlanFlags5.Substring(0, 5).Length)
