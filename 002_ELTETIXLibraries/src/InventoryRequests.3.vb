@@ -178,7 +178,7 @@ Partial Public Class InventoryRequests
             With cmd
                 .CommandText = strSQL
                 .Connection = gdbConn
-                .CommandType = CommandType.Text
+                .CommandType = CommandType.StoredProcedure
                 With .Parameters
                     .Clear()
                     .AddWithValue("@ENGINEID", intEngineID)
