@@ -28,6 +28,9 @@ Partial Public Class InventoryRequests
                     strWhere = strWhere & "," & dtPromoTable.Rows(I).Item(mstrPromoID)
                 End If
             Next
+            If strWhere = "" Then
+                strWhere = "NULL"
+            End If
             dtTable = New DataTable()
             strSQL = "select * from CRS_PromoOnBCR where UnitTypeID=" & intUnitTypeID & " and RuleTypeID=" & intRuleTypeID & " and ProductType=" & intProductType & " and PromoID in (" & strWhere & ")"
 
