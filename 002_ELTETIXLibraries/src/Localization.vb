@@ -105,12 +105,12 @@ Public Class Localization
                 objCurrentNumberFormat = Nothing
 
                 ' Format string without fixed decimal digits
-                m_strNumberFormat = "G" & strNumberDecimalSeparator & "####################################"
+                m_strNumberFormat = "0.####################################"
 
                 If (intNumberDecimalDigits > 0) Then
 
                     ' First part of string
-                    m_strNumberFormat = "G" & strNumberDecimalSeparator
+                    m_strNumberFormat = "0."
 
                     For intCounter = 1 To intNumberDecimalDigits
                         m_strNumberFormat &= "0"
