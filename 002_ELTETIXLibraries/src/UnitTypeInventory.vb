@@ -198,14 +198,14 @@ Public Class UnitTypeInventory
                         If dtTemp.Rows(intCount)("ReservDate") = strMaxDate And dtTemp.Rows(intCount)("CheckOutStatus") = False Then
                             If dtTemp.Rows(intCount)("ReservDate") <= strWorkingDate And dtTemp.Rows(intCount)("EffectiveToDate") > strWorkingDate Then
                                 intNoOfCheckIn += 1
-                            ElseIf dtTemp.Rows(intCount)("ReservDate") = strWorkingDate And dtTemp.Rows(intCount)("CheckInStatus") = False And blnIsCheckOutStatusCount And dtTemp.Rows(intCount)("UpdateName") <> "" Then
+                            ElseIf dtTemp.Rows(intCount)("ReservDate") = strWorkingDate And dtTemp.Rows(intCount)("CheckInStatus").ToString() <> "True" And blnIsCheckOutStatusCount And dtTemp.Rows(intCount)("UpdateName") <> "" Then
                                 intNoOfCheckIn += 1
                             ElseIf dtTemp.Rows(intCount)("ReservDate") < strWorkingDate And strWorkingDate = strMaxDate And dtTemp.Rows(intCount)("CheckOutStatus") = False And blnIsCheckOutStatusCount And dtTemp.Rows(intCount)("UpdateName") <> "" Then
                                 intNoOfCheckIn += 1
                             End If
                         ElseIf dtTemp.Rows(intCount)("ReservDate") <= strWorkingDate And dtTemp.Rows(intCount)("EffectiveToDate") > strWorkingDate And dtTemp.Rows(intCount)("CheckOutStatus") = False Then
                             intNoOfCheckIn += 1
-                        ElseIf dtTemp.Rows(intCount)("ReservDate") = strWorkingDate And dtTemp.Rows(intCount)("CheckInStatus") = False And blnIsCheckOutStatusCount And dtTemp.Rows(intCount)("UpdateName") <> "" Then
+                        ElseIf dtTemp.Rows(intCount)("ReservDate") = strWorkingDate And dtTemp.Rows(intCount)("CheckInStatus").ToString() <> "True" And blnIsCheckOutStatusCount And dtTemp.Rows(intCount)("UpdateName") <> "" Then
                             intNoOfCheckIn += 1
                         ElseIf dtTemp.Rows(intCount)("ReservDate") < strWorkingDate And strWorkingDate = strMaxDate And dtTemp.Rows(intCount)("CheckOutStatus") = False And blnIsCheckOutStatusCount And dtTemp.Rows(intCount)("UpdateName") <> "" Then
                             intNoOfCheckIn += 1
@@ -432,6 +432,8 @@ Public Class UnitTypeInventory
                         If Not IsNothing(dr) Then
                             intCheckInCount = CInt(dr("NoOfRooms"))
                             If intCheckInCount > 0 Then
+                                intStatusChangeCount = 0
+                                intVacantCleanCount = 0
                                 dvUnitStatusChange = dtUnitStatusChange.DefaultView
                                 dvUnitStatusChange.RowFilter = "TypeId=" & intUnitTypeId
                                 If dvUnitStatusChange.Count > 0 Then ' for checkingIn (Unit Status Change)
