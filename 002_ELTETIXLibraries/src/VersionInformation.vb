@@ -27,9 +27,9 @@ Public Class VersionInformation
     Public Sub New()
 
         Dim objVersionInfo As FileVersionInfo
-        ' GetExecutingAssembly is this library's assembly, so the version reported is the
-        ' library's file version, not the calling program's.
-        objVersionInfo = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location)
+        ' GetEntryAssembly is the calling program's assembly, so the version reported is the
+        ' program's file version; this library's assembly is used only when there is none.
+        objVersionInfo = FileVersionInfo.GetVersionInfo(If(System.Reflection.Assembly.GetEntryAssembly(), System.Reflection.Assembly.GetExecutingAssembly()).Location)
         m_strFrontEndVersion = objVersionInfo.FileVersion
         objVersionInfo = Nothing
         m_dtFrontEndCompiledDateTime = Me.compiledDateTime()
@@ -66,7 +66,7 @@ Public Class VersionInformation
         Dim dtmTemp, dtmBuiltTime As Date
 
         'Get the version, according to the format specified in Properties:
-        objVersion = System.Reflection.Assembly.GetExecutingAssembly.GetName.Version
+        objVersion = If(System.Reflection.Assembly.GetEntryAssembly(), System.Reflection.Assembly.GetExecutingAssembly()).GetName.Version
 
         'Based on the scheme of the Build and Revision number creation,
         ' calculate the date and time of when the build occurred:
