@@ -37,6 +37,7 @@ Module Globals
         Catch ex As Exception
             MsgBox("QUATAZA -> RunScript -> Globals -> getValueFromRegistry -> Error while reading registry..." & vbCrLf & ex.Message, MsgBoxStyle.Critical, Nothing)
         Finally
+            If RegistryUser IsNot Nothing Then RegistryUser.Close()
             RegistryUser = Nothing
         End Try
     End Sub
