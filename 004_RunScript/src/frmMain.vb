@@ -88,6 +88,10 @@ Public Class frmMain
             Finally
                 Application.DoEvents()
 
+                If myReader IsNot Nothing AndAlso myReader.IsClosed = False Then
+                    myReader.Close()
+                End If
+
                 myReader = Nothing
 
                 Application.DoEvents()
