@@ -84,7 +84,7 @@ Public Class AccountProfile
             GlobalState.LogError(ex.Source, ex.Message, "")
             Return False
         Finally
-            GlobalState.DatabaseReader.Close()
+            If GlobalState.DatabaseReader IsNot Nothing Then GlobalState.DatabaseReader.Close()
             GlobalState.DatabaseCommand.Parameters.Clear()
         End Try
     End Function
