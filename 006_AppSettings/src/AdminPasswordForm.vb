@@ -27,7 +27,7 @@ Public Class AdminPasswordForm
                 zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(541, ""), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtNewPassword.Focus()
                 Return False
-            ElseIf Len(txtNewPassword.Text) < 7 Then
+            ElseIf Len(Trim(txtNewPassword.Text)) < 7 Then
                 zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(542, "") & msg, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtNewPassword.Focus()
                 Return False
@@ -202,7 +202,7 @@ Public Class AdminPasswordForm
                 End Try
             Next
             ci = New System.Globalization.CultureInfo("EN-US")
-            cboLanguage.Text = ci.NativeName.ToString()
+            cboLanguage.Text = ci.TwoLetterISOLanguageName
             ci = Nothing
             SelectSetFocus()
             SetFocus()
