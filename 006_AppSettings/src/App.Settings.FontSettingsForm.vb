@@ -296,6 +296,8 @@ Public Class FontSettingsForm
 
         Catch ex As Exception
             GlobalState.LogError(Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name.ToString, ex.Message, "")
+        Finally
+            dlgFont.Dispose()
         End Try
     End Sub
 
