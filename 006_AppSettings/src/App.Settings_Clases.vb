@@ -804,6 +804,8 @@ Public Class InvoiceRecord
 
         Finally
 
+            If id IsNot Nothing Then id.Close()
+            If icm IsNot Nothing Then icm.Dispose()
             GlobalState.DatabaseReader.Close()
             GlobalState.DatabaseCommand.Parameters.Clear()
 
