@@ -191,7 +191,7 @@ Public Class ChargeEditForm
             Or Me.cboFrequency.Tag <> Me.cboFrequency.SelectedIndex _
             Or Me.cboCategory.Tag <> Me.cboCategory.SelectedIndex _
             Or Me.cboMeasurement.Tag <> Me.cboMeasurement.SelectedIndex _
-            Or Me.chkActive.Tag <> Me.chkActive.Checked Then
+            Or Me.chkCRSCharge.Tag <> Me.chkCRSCharge.Checked Then
                 Return True
             Else
                 Return False
