@@ -30,6 +30,7 @@ Public Class ReportGridController
                 .AllowUserResizing = FlexCell.ResizeEnum.None
                 .ScrollBars = FlexCell.ScrollBarsEnum.Vertical
                 .Range(0, 0, .Rows - 1, .Cols - 1).ClearText()
+                If dt Is Nothing Then Exit Sub
 
                 .Cols = columncount
                 .Column(0).visible = False
@@ -40,10 +41,16 @@ Public Class ReportGridController
                 lastr = CInt(DataAccess.GetStringValue(ProcessMemoryHelper.ResolveName(19884))) 'ambil settingan row
 
                 ' The grid needs one header row, two caption rows per position and 2n-1 rows for a
-                ' position with n rules, so 1 + 2N + G rows for N rules in G positions. Only N + 1
-                ' come from the data, so the stored setting must cover the other N + G. For
-                ' example, 3 rules in 2 positions need 9 rows, so the setting must be at least 5.
+                ' position with n rules, so 1 + 2N + G rows for N rules in G positions. The stored
+                ' setting adds rows on top of N + 1, and the grid is never made smaller than
+                ' 1 + 2N + G. For example, 3 rules in 2 positions need 9 rows.
                 lastr = lastr + dt.Rows.Count + 1
+                For m = 0 To dt.Rows.Count - 1
+                    If LastPOEID <> dt.Rows(m)("POEID") Then i = i + 1
+                    LastPOEID = dt.Rows(m)("POEID")
+                Next
+                lastr = Math.Max(lastr, 1 + 2 * dt.Rows.Count + i)
+                LastPOEID = ""
 
                 .Rows = lastr
 
@@ -188,15 +195,17 @@ Public Class ReportGridController
             prm.AddWithValue(ProcessMemoryHelper.ResolveName(20000), categoryid)
             prm = Nothing
 
-            ' On failure dt keeps its previous table, or Nothing before the first load. The error
-            ' is only logged, so RenderGrid then draws stale data or fails and logs.
+            ' On failure the error is logged and dt is set to Nothing, so RenderGrid only clears
+            ' the grid.
             dt = New DataTable
             SQLAdapt.Fill(dt)
 
         Catch ex As SqlClient.SqlException
             GlobalState.LogError(ex.Source, ex.Message, "")
+            dt = Nothing
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+            dt = Nothing
         Finally
 
 
