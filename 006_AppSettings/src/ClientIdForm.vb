@@ -50,6 +50,8 @@ Public Class ClientIdForm
     ''' ShowDialog form, returns True when confirmed with OK
     ''' </summary>
     Public Function ShowAndConfirm() As Boolean
+        bOk = False
+        txtClientID.Text = sClientID
         Me.ShowDialog()
         Return bOk
     End Function
