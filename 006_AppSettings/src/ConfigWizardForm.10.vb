@@ -453,7 +453,7 @@ Partial Public Class ConfigWizardForm
                 OnMicroUnitRateLeaveCell(Me.flxgdMicroUnitTypeRate, New FlexCell.Grid.LeaveCellEventArgs(Me.flxgdMicroUnitTypeRate.ActiveCell.Row, Me.flxgdMicroUnitTypeRate.ActiveCell.Col, Me.flxgdMicroUnitTypeRate.ActiveCell.Text, Me.flxgdMicroUnitTypeRate.ActiveCell.Row, Me.flxgdMicroUnitTypeRate.ActiveCell.Col + 1, False))
             End If
 
-            Me._gridFormatter.CommitSecondaryRows(Me._sessionKey, flxgdRate)
+            Me._gridFormatter.CommitSecondaryRows(Me._sessionKey, flxgdMicroUnitTypeRate)
             DataAccess.SaveValue(ProcessMemoryHelper.ResolveName(26176), Me._sessionKey)
             Me._gridFormatter = Nothing
         Catch ex As Exception
