@@ -49,7 +49,7 @@ Partial Public Class ConfigWizardForm
                 For i As Integer = 0 To dgUnitOperation.RowCount - 1
                     cClr2 = Color.FromArgb(CInt(dgUnitOperation.Item(6, i).Value.ToString))
                     If cClr2.ToArgb = cClr1.ToArgb Then
-                        i = 0
+                        i = -1
                         cClr1 = Color.FromArgb(_random.Next(0, 256), _random.Next(0, 256), _random.Next(0, 256))
                     End If
                 Next
@@ -567,6 +567,7 @@ Partial Public Class ConfigWizardForm
                     .SaveTaxSettings(0, 0, DateTime.MinValue)
                 End With
             End With
+            Return True
 
         Catch ex As System.Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
