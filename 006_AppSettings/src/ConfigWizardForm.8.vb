@@ -155,9 +155,9 @@ Partial Public Class ConfigWizardForm
             Call RunSetupSteps()
 
             If picboxImage.Image Is Nothing Then
-                lnkRemove.Text = ResourceHelper.GetLocalizedString(80, "Remove Picture")
+                lnkRemove.Text = ResourceHelper.GetLocalizedString(80, "Picture")
             Else
-                lnkRemove.Text = ResourceHelper.GetLocalizedString(142, "Picture")
+                lnkRemove.Text = ResourceHelper.GetLocalizedString(142, "Remove Picture")
             End If
 
             ' Alias fields are forced to upper case.
