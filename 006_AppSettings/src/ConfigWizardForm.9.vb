@@ -393,6 +393,9 @@ Partial Public Class ConfigWizardForm
                     SelectedIndex -= 2
                 Else
                     SelectedIndex -= 1
+                    If SelectedIndex = 12 Then
+                        btnNext.Enabled = True
+                    End If
                 End If
 
                 Dim strSql As String = ""
