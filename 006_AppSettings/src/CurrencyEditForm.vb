@@ -91,7 +91,7 @@ Public Class CurrencyEditForm
             txtCurrencySign.Tag = txtCurrencySign.Text
             ' The rate is kept as a number, so a reformatted value is not a change: "12.50" and
             ' "12.5" both give 12.5.
-            txtExchangeRate.Tag = Val(txtExchangeRate.Text)
+            txtExchangeRate.Tag = ParseRate(txtExchangeRate.Text)
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
@@ -102,7 +102,7 @@ Public Class CurrencyEditForm
             If cboCountry.Tag <> cboCountry.Text Or _
                TxtCurrency.Tag <> TxtCurrency.Text Or _
                txtCurrencySign.Tag <> txtCurrencySign.Text Or _
-               Not (Val(txtExchangeRate.Tag) = Val(txtExchangeRate.Text)) Then
+               Not (CDbl(txtExchangeRate.Tag) = ParseRate(txtExchangeRate.Text)) Then
                 Return True
             Else
                 Return False
@@ -111,6 +111,12 @@ Public Class CurrencyEditForm
             GlobalState.LogError(ex.Source, ex.Message, "")
             Return False
         End Try
+    End Function
+
+    Private Function ParseRate(ByVal sText As String) As Double
+        Dim dValue As Double
+        If Double.TryParse(sText, Globalization.NumberStyles.Number, Globalization.CultureInfo.CurrentCulture, dValue) Then Return dValue
+        Return Val(sText)
     End Function
 
     Private Function ValidateUIInput() As Boolean
