@@ -206,6 +206,7 @@ Public Class Customer
             End With
         Catch ex As Exception
             LogError(ex.Source, ex.Message, "")
+            Return False
         End Try
         Return True
     End Function
