@@ -132,20 +132,22 @@ Public Class DailyReportBuilder
                 GlobalState.DatabaseReader = .ExecuteReader
             End With
 
-            If GlobalState.DatabaseReader.HasRows = True Then
+            Try
+                If GlobalState.DatabaseReader.HasRows = True Then
 
-                Do Until GlobalState.DatabaseReader.Read = False
+                    Do Until GlobalState.DatabaseReader.Read = False
 
-                    ' Add throws on a repeated machine, so the open-balance query must return one
-                    ' row per machine. Val turns non-numeric text into 0.
-                    dic_Open.Add(CInt(Val(GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(3504)))), CInt(Val(GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(3508)))))
+                        ' Add throws on a repeated machine, so the open-balance query must return one
+                        ' row per machine. Val turns non-numeric text into 0.
+                        dic_Open.Add(CInt(Val(GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(3504)))), CInt(Val(GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(3508)))))
 
-                Loop
+                    Loop
 
-            End If
-
-            'Close the Reader
-            GlobalState.DatabaseReader.Close()
+                End If
+            Finally
+                'Close the Reader
+                GlobalState.DatabaseReader.Close()
+            End Try
 
             '-------------------------- Get Units Filled -------------------------
             strSQLQuery = ProcessMemoryHelper.ResolveName(3512)
