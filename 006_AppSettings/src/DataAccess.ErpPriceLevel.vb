@@ -64,7 +64,7 @@ Public Class Record4
 
             With lcmCommand
                 .Connection = GlobalState.DatabaseConnection
-                .CommandType = System.Data.CommandType.Text
+                .CommandType = System.Data.CommandType.StoredProcedure
                 .CommandText = lstrSQLString
 
                 .Parameters.Clear()
@@ -111,7 +111,7 @@ Public Class Record4
 
             With lcmCommand
                 .Connection = GlobalState.DatabaseConnection
-                .CommandType = System.Data.CommandType.Text
+                .CommandType = System.Data.CommandType.StoredProcedure
                 .CommandText = lstrSQLString
 
                 .Parameters.Clear()
@@ -228,7 +228,7 @@ Public Class Record4
                 .Parameters.AddWithValue("@Error", 0).Direction = ParameterDirection.Output
                 .ExecuteNonQuery()
                 If .Parameters("@Error").Value <> 0 Then
-                    GlobalState.LogError(Err.Source, ProcessMemoryHelper.ResolveName(15308) & .Parameters("@Message").Value, "")
+                    GlobalState.LogError(Err.Source, ProcessMemoryHelper.ResolveName(15308) & .Parameters("@Error").Value, "")
                 End If
 
                 lblnStatus = .Parameters("@State").Value
