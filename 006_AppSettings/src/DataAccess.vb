@@ -1140,6 +1140,7 @@ Module DataAccess
 
         Finally
 
+            If sqlReader IsNot Nothing Then sqlReader.Close()
             sqlCmd = Nothing
             sqlReader = Nothing
 
