@@ -342,7 +342,7 @@ Public Class Statistics
                 .SelectCommand = command
                 .Fill(data)
             End With
-            If data.Tables.Item(0).Rows.Count > 1 Then
+            If data.Tables.Item(0).Rows.Count <> 1 Then
                 _service = 65
                 result = False
             Else
@@ -357,7 +357,7 @@ Public Class Statistics
                 .SelectCommand = command
                 .Fill(data)
             End With
-            If data.Tables.Item(0).Rows.Count > 1 Then
+            If data.Tables.Item(0).Rows.Count <> 1 Then
                 _interim = 65
                 result = False
             Else
@@ -371,7 +371,7 @@ Public Class Statistics
                 .SelectCommand = command
                 .Fill(data)
             End With
-            If data.Tables(0).Rows.Count > 1 Then
+            If data.Tables(0).Rows.Count <> 1 Then
                 _asset = 16
                 result = False
             Else
@@ -385,7 +385,7 @@ Public Class Statistics
                 .SelectCommand = command
                 .Fill(data)
             End With
-            If data.Tables(0).Rows.Count > 1 Then
+            If data.Tables(0).Rows.Count <> 1 Then
                 _wbs = 2
                 result = False
             Else
@@ -399,7 +399,7 @@ Public Class Statistics
                 .SelectCommand = command
                 .Fill(data)
             End With
-            If data.Tables(0).Rows.Count > 1 Then
+            If data.Tables(0).Rows.Count <> 1 Then
                 _project = 2
                 result = False
             Else
@@ -413,7 +413,7 @@ Public Class Statistics
                 .SelectCommand = command
                 .Fill(data)
             End With
-            If data.Tables(0).Rows.Count > 1 Then
+            If data.Tables(0).Rows.Count <> 1 Then
                 _costCenter = ProcessMemoryHelper.ResolveName(5708)
                 result = False
             Else
