@@ -196,7 +196,7 @@ Public Class DeskUserCategoryForm
                 ' A deduction is kept only while the allocate-deduction privilege is in the
                 ' list. Otherwise it is cleared to -1 and the reporting flag is turned off
                 ' before being written.
-                If Not sListing.Contains(CStr(Enumerations.gEnumPrivileges.PRIV_ALLOCATE_DEDUCTION)) Then
+                If Not ("," & sListing & ",").Contains("," & CStr(Enumerations.gEnumPrivileges.PRIV_ALLOCATE_DEDUCTION) & ",") Then
                     nNilaiDeduction = -1
                     bIsAllocateReportDeduction = False
                 End If
