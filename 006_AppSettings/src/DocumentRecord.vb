@@ -64,6 +64,8 @@ Public Class DocumentRecord
                     .AddWithValue("sales_order_IsUsed", _columns)
                     .AddWithValue("orderline_IsUsed", _sheets)
                     .AddWithValue("error_number_output", 0).Direction = ParameterDirection.Output
+                    .Add("operator_name_output", SqlDbType.NVarChar, -1).Direction = ParameterDirection.Output
+                    .Add("error_message_output", SqlDbType.NVarChar, -1).Direction = ParameterDirection.Output
                 End With
 
                 .ExecuteNonQuery()
@@ -105,7 +107,7 @@ Public Class DocumentRecord
         Try
             With _command
                 sql = "get_JobHours"
-                .CommandType = CommandType.Text
+                .CommandType = CommandType.StoredProcedure
                 .CommandText = sql
                 .Connection = GlobalState.DatabaseConnection
                 .Parameters.Clear()
@@ -326,6 +328,7 @@ Public Class DocumentRecord
                     .Clear()
                     .AddWithValue("part_No", id)
                     .AddWithValue("error_number_output", 0).Direction = ParameterDirection.Output
+                    .Add("error_message_output", SqlDbType.NVarChar, -1).Direction = ParameterDirection.Output
                     .AddWithValue("route_start", 0).Direction = ParameterDirection.Output
                 End With
                 .ExecuteNonQuery()
@@ -351,10 +354,10 @@ Public Class DocumentRecord
             For i = 0 To grid.RowCount - 1
                 GlobalState.DatabaseCommand = New SqlCommand
                 ' Statement names are numbered from 1: row 0 runs update_JobHours_Cust1.
-                sql = "update_JobHours_Cust" & i + 1 & ";"
+                sql = "update_JobHours_Cust" & i + 1
                 With GlobalState.DatabaseCommand
                     .CommandText = sql
-                    .CommandType = CommandType.Text
+                    .CommandType = CommandType.StoredProcedure
                     .Connection = GlobalState.DatabaseConnection
                     ' Only the value in column index 1 of the row is sent.
                     .Parameters.AddWithValue("work_Desc", grid(1, i).Value)
