@@ -96,7 +96,7 @@ Public Class EntryEditForm3
     'Saves the control values for later comparison
     'for identifying whether or not a change was made
     Private Sub SaveControlValues()
-        ' chkIsDefault is not recorded, so toggling only that flag never triggers the
+        ' chkIsDefault is recorded too, so toggling only that flag also triggers the
         ' unsaved-changes prompt.
         Try
             txtAlias.Tag = txtAlias.Text
@@ -104,6 +104,7 @@ Public Class EntryEditForm3
             txtDescription.Tag = txtDescription.Text
             txtFormat.Tag = txtFormat.Text
             chkActive.Tag = chkActive.CheckState
+            chkIsDefault.Tag = chkIsDefault.CheckState
 
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -118,7 +119,8 @@ Public Class EntryEditForm3
         Or (txtName.Tag <> txtName.Text) _
         Or (txtDescription.Tag <> txtDescription.Text) _
         Or (txtFormat.Tag <> txtFormat.Text) _
-        Or (chkActive.Tag <> chkActive.CheckState) Then
+        Or (chkActive.Tag <> chkActive.CheckState) _
+        Or (chkIsDefault.Tag <> chkIsDefault.CheckState) Then
             Return True
         Else
             Return False
