@@ -156,10 +156,10 @@ Public Class EntryEditForm6
             '*** EXIT POINT
 
             ' Data validation business rules
-            .FirstName = txtAlias.Text
-            .LastName = txtName.Text
+            .FirstName = Trim(txtAlias.Text)
+            .LastName = Trim(txtName.Text)
             ' Alias and name are copied into the record first, so the uniqueness check tests the
-            ' values typed in the form.
+            ' values that will be stored.
             If Not .CheckUnique() Then
                 zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(913, Global.App.Localization.ProcessMemoryHelper.ResolveName(53964)), GlobalState.MessageTitle, zaldetiaMessageBox.MessageBoxButtons.OK, zaldetiaMessageBox.MessageBoxIcon.Exclamation)
                 txtName.Focus()
