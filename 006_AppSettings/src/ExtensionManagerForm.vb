@@ -266,14 +266,16 @@ Public Class ExtensionManagerForm
 
     Private Sub btnFONTClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Try
-            ' An enabled Update button marks unsaved edits. Any answer other than Yes closes
-            ' without saving.
+            ' An enabled Update button marks unsaved edits. No closes without saving; Cancel or a
+            ' refused save keeps the form open.
             If btnUpdate.Enabled = True Then
                 Dim dlgResult As MsgBoxResult = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(531, "Extension record has been modified.  Would you like to save or discard changes that have been made?"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 
+                If dlgResult = MsgBoxResult.Cancel Then Exit Sub
                 If dlgResult = MsgBoxResult.Yes Then
                     'save changes
                     btnUpdate_Click(sender, e)
+                    If btnUpdate.Enabled = True Then Exit Sub
                 End If
             End If
 
