@@ -1,6 +1,8 @@
 Partial Class FloorPlanForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
+    Private Shared ReadOnly _blankRowBitmap As New Bitmap(1, 1)
+
     Private Sub ApplyRowFormatting(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' The sender is late-bound, so Rows, Row, Columns and Col are resolved only at run
@@ -9,30 +11,30 @@ Partial Class FloorPlanForm
                 Dim h As Integer
 
                 For h = 0 To .Rows.Count - 1
-                    .Row(h).Cell(0).Bitmap = New Bitmap(1, 1)
+                    .Row(h).Cell(0).Bitmap = _blankRowBitmap
 
                     ' Each later match overwrites the icon from an earlier one, so the order of
                     ' these checks sets which icon wins.
                     If GlobalState.ShowRates Then
                         If _flagAKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap1
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap1
                         End If
                     End If
                     ' A room in both rates and taxes ends up with the taxes icon, because no icon
                     ' covers that pair.
                     If GlobalState.ShowTaxes Then
                         If _flagBKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap2
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap2
                         End If
                     End If
                     If GlobalState.ShowDeposits Then
                         If _flagCKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap3
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap3
                         End If
                     End If
                     If GlobalState.ShowDiscounts Then
                         If _flagDKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap4
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap4
                         End If
                     End If
                     'combinations of categories / fields
@@ -40,43 +42,43 @@ Partial Class FloorPlanForm
                         ' The And operator does not short-circuit, so both Contains lookups always
                         ' run.
                         If _flagAKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap5
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap5
                         End If
 
                     End If
                     If GlobalState.ShowTaxes And GlobalState.ShowDeposits Then
                         If _flagBKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap7
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap7
                         End If
 
                     End If
                     If GlobalState.ShowRates And GlobalState.ShowDiscounts Then
                         If _flagAKeys.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap6
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap6
                         End If
 
                     End If
                     If GlobalState.ShowTaxes And GlobalState.ShowDiscounts Then
                         If _flagBKeys.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap8
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap8
                         End If
 
                     End If
                     If GlobalState.ShowDiscounts And GlobalState.ShowDeposits Then
                         If _flagDKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap9
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap9
                         End If
                     End If
 
                     If GlobalState.ShowRates And GlobalState.ShowDeposits And GlobalState.ShowDiscounts Then
                         If _flagAKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap10
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap10
                         End If
 
                     End If
                     If GlobalState.ShowTaxes And GlobalState.ShowDeposits And GlobalState.ShowDiscounts Then
                         If _flagBKeys.Contains(.Row(h).Cell(1).text) And _flagCKeys.Contains(.Row(h).Cell(1).text) And _flagDKeys.Contains(.Row(h).Cell(1).text) Then
-                            .Row(h).Cell(0).Text = _cachedBitmap11
+                            .Row(h).Cell(0).Bitmap = _cachedBitmap11
                         End If
 
                     End If
