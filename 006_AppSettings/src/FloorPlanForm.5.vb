@@ -89,6 +89,9 @@ Partial Public Class FloorPlanForm
     Private Sub StartCrossCursorMode(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Try
             AddHandler pnlMain.Paint, AddressOf OnFloorPaint
+            _buttonLocation = _selectedButton.Location
+            _buttonSize.Width = _selectedButton.Width
+            _buttonSize.Height = _selectedButton.Height
             ' Saved so CommitButtonBounds can restore the cursor.
             _previousCursor = sender.Cursor
             sender.Cursor = System.Windows.Forms.Cursors.Cross
@@ -261,7 +264,7 @@ Partial Public Class FloorPlanForm
     Private Sub StartDragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Dim mp As Point
         Try
-            mp = sender.PointToClient(New Point(e.X, e.Y))
+            mp = sender.PointToScreen(New Point(e.X, e.Y))
 
             If CanDropAt(mp) Then
                 ' Unhooking first means one press starts only one drag; DoDragDrop blocks until
