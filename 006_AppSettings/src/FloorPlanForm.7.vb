@@ -164,6 +164,9 @@ Partial Public Class FloorPlanForm
             End With
 
         Catch ex As Exception
+            If GlobalState.DatabaseReader IsNot Nothing AndAlso Not GlobalState.DatabaseReader.IsClosed Then
+                GlobalState.DatabaseReader.Close()
+            End If
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(44360), ex.Message, "")
         End Try
     End Sub
