@@ -5,6 +5,7 @@ Partial Public Class FloorPlanForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
 #Region " Member Declaration "
+    Private ReadOnly _blankCellImage As New Bitmap(1, 1)
 
 #End Region
 
@@ -202,20 +203,23 @@ Partial Public Class FloorPlanForm
                 .Columns(3).HeaderText = Replace("<Customer> No.", "<Customer>", GlobalState.PropertyUnitText)
                 .Columns(4).HeaderText = Replace("<CoBuyer> No.", "<CoBuyer>", GlobalState.PropertyUnitText)
                 .Columns(5).HeaderText = Replace("<Customer> Name", "<Customer>", GlobalState.PropertyUnitText)
+                Dim oldHeaderFont As Font = .Columns(3).HeaderCell.Style.Font
+                Dim headerFont As New Font(GlobalState.ThemeName, GlobalState.ThemeMajorVersion, style)
                 If Val(tabFloor.SelectedTab.Tag) = -1 Then
-                    .Columns(2).HeaderCell.Style.Font = New Font(GlobalState.ThemeName, GlobalState.ThemeMajorVersion, style)
+                    .Columns(2).HeaderCell.Style.Font = headerFont
                 End If
-                .Columns(3).HeaderCell.Style.Font = New Font(GlobalState.ThemeName, GlobalState.ThemeMajorVersion, style)
-                .Columns(4).HeaderCell.Style.Font = New Font(GlobalState.ThemeName, GlobalState.ThemeMajorVersion, style)
-                .Columns(6).HeaderCell.Style.Font = New Font(GlobalState.ThemeName, GlobalState.ThemeMajorVersion, style)
-                .Columns(5).HeaderCell.Style.Font = New Font(GlobalState.ThemeName, GlobalState.ThemeMajorVersion, style)
+                .Columns(3).HeaderCell.Style.Font = headerFont
+                .Columns(4).HeaderCell.Style.Font = headerFont
+                .Columns(6).HeaderCell.Style.Font = headerFont
+                .Columns(5).HeaderCell.Style.Font = headerFont
+                If oldHeaderFont IsNot Nothing AndAlso oldHeaderFont IsNot headerFont Then oldHeaderFont.Dispose()
                 .ColumnHeadersHeight = .Columns(5).HeaderCell.Style.Font.Height + 10
                 ' Every row first gets a blank 1x1 image, so rows that match no filter show
                 ' nothing in column 0. Each later match overwrites the one before it. Two-filter
                 ' images therefore replace single ones, and three-filter images replace both, so
                 ' the order of these checks decides the icon.
                 For i = 0 To .Rows.Count - 1
-                    .Rows(i).Cells(0).Value = New Bitmap(1, 1)
+                    .Rows(i).Cells(0).Value = _blankCellImage
                     ' Filter keys are matched against column 1 converted to a string.
                     If GlobalState.ShowRates AndAlso _flagAKeys.Contains(CStr(.Rows(i).Cells(1).Value)) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap1
@@ -295,16 +299,20 @@ Partial Public Class FloorPlanForm
             If Not tabFloor Is Nothing Then
                 With tabFloor.TabPages(tabFloor.SelectedTab.Tag.ToString)
                     e = .CreateGraphics
-                    'print vertical line every grid size
-                    If _gridVisible Then
-                        For iGapX = at.X To .Width - 1 Step at.X
-                            e.DrawLine(New Pen(Color.LightGray), iGapX, 0, iGapX, .Height)
-                        Next
+                    Using e
+                        'print vertical line every grid size
+                        If _gridVisible Then
+                            Using gridPen As New Pen(Color.LightGray)
+                                For iGapX = at.X To .Width - 1 Step at.X
+                                    e.DrawLine(gridPen, iGapX, 0, iGapX, .Height)
+                                Next
 
-                        For iGapY = at.Y To .Height - 1 Step at.Y
-                            e.DrawLine(New Pen(Color.LightGray), 0, iGapY, .Width, iGapY)
-                        Next
-                    End If
+                                For iGapY = at.Y To .Height - 1 Step at.Y
+                                    e.DrawLine(gridPen, 0, iGapY, .Width, iGapY)
+                                Next
+                            End Using
+                        End If
+                    End Using
                 End With
             End If
         Catch ex As Exception
