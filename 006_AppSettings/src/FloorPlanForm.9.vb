@@ -77,7 +77,9 @@ Partial Public Class FloorPlanForm
                         .Tag = layoutTable.Rows(rowIndex)(0)
                         .Size = New Size(CInt(layoutTable.Rows(rowIndex)(6)), CInt(layoutTable.Rows(rowIndex)(5)))
                         .TextAlign = ContentAlignment.TopCenter
+                        Dim previousFont As Font = .Font
                         .Font = New Font(ProcessMemoryHelper.ResolveName(44936), CSng(layoutTable.Rows(rowIndex)(7)), style)
+                        If rowIndex > 0 Then previousFont.Dispose()
                         ' With MaxGuests 1 and MinGuests 0, the row colour goes behind the text
                         ' and the mapped colour onto it. Any other combination swaps them, and
                         ' CreateRoomButton follows the same rule.
@@ -323,6 +325,7 @@ Partial Public Class FloorPlanForm
         End If
         ' Stays True from the confirmation until the tabs are rebuilt.
         IsRefreshing = True
+        Try
         FloorTabIndex = CInt(tabFloor.SelectedIndex.ToString())
         Dim nonRental As NonRentalUnit
         ' MinimumVersion 2 to 4 act on _currentRoomId and _currentLabel rather than on
@@ -381,8 +384,10 @@ Partial Public Class FloorPlanForm
             End With
             BuildFloorTabs()
         End If
-        Me.ResumeLayout()
-        IsRefreshing = False
+        Finally
+            Me.ResumeLayout()
+            IsRefreshing = False
+        End Try
     End Sub
 
 End Class
