@@ -136,7 +136,7 @@ Public Class FontPickerDialog
         Try
             With cboFontStyle
                 .Items.Clear()
-                .Items.Add(My.Resources.Shared.FontStylesNormal)
+                .Items.Add(My.Resources.Shared.FontStyleRegular)
                 .Items.Add(My.Resources.Shared.FontStylesBold)
                 ' The enum name is matched against the resource texts, so the style box is
                 ' selected only if one of them equals it.
