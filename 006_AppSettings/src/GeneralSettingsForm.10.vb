@@ -40,11 +40,11 @@ Partial Public Class GeneralSettingsForm
             chkMailSSL.Checked = True
             txtMailServerName.Focus()
 
-            If (Trim(txtMailUserName.Text) = "FromAddress") Then
+            If (Trim(txtMailUserName.Text) = "EmailAddress") Then
                 txtMailUserName.Focus()
-                ' "FromAddress" is 11 characters, so the whole placeholder is selected and the
+                ' "EmailAddress" is 12 characters, so the whole placeholder is selected and the
                 ' first keystroke replaces it.
-                txtMailUserName.Select(0, 11)
+                txtMailUserName.Select(0, 12)
             End If
             ' In read-only mode the fixed server and the blank fields overwrite the defaults set
             ' above, so this block must stay after them.
@@ -362,7 +362,7 @@ Partial Public Class GeneralSettingsForm
                         oTmpStartDate = oTmpStartDate.AddYears(1)
                     Next
                 End If
-                DataAccess.ExecuteNonQuery("Yearly insertion Batch Id: " + oBatchID + "Finished Successfully")
+                GlobalState.LogError(_caption + MSG_START_ACTION_PREFIX, "Yearly insertion Batch Id: " + oBatchID + "Finished Successfully", "")
             End If
 
             ' This returns True whether or not years were added. An exception is logged and the
