@@ -194,6 +194,8 @@ Partial Public Class GeneralSettingsForm
                 Return False
             End If
             If obj_Email.isEmailAddressValid(txtReportEmailAddress.Text.ToString().Trim()) = False Then
+                Call zaldetiaMsgBox.Show("Please enter a valid report e-mail address.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                txtReportEmailAddress.Focus()
                 Return False
             End If
             obj_Email = Nothing
