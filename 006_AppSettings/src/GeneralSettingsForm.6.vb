@@ -8,7 +8,7 @@ Partial Public Class GeneralSettingsForm
 #Region "Support Functions"
     ''' <summary>
     ''' Saves every field of the screen to the profile store and refreshes shared state. Returns
-    ''' True only when the end is reached. Validation failure, Cancel on a blank-number prompt, an
+    ''' True only when the end is reached. Validation failure, Yes or Cancel on a blank-number prompt, an
     ''' invalid report e-mail and any exception all return False. A Boolean function left by Exit
     ''' Function returns False. Values written before such an exit are not undone.
     ''' </summary>
@@ -95,13 +95,13 @@ Partial Public Class GeneralSettingsForm
                     .Setting(GB.abI) = 1 'User Entry
                 Else
                     If Val(txtLastFolioNo.Text) = 0 Then
-                        ' Cancel leaves with False and keeps the keys written above. No closes the
-                        ' form but does not stop the save, so execution goes on and stores Val of
-                        ' the blank text, which is 0.
+                        ' Yes and Cancel leave with False and keep the keys written above, so the
+                        ' number can be edited. No closes the form but does not stop the save, so
+                        ' execution goes on and stores Val of the blank text, which is 0.
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(737, "LastFolioNumber_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
@@ -119,7 +119,7 @@ Partial Public Class GeneralSettingsForm
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(738, "LastCompliFolioNumber_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
@@ -135,7 +135,7 @@ Partial Public Class GeneralSettingsForm
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(739, "LastFolioNumberRes_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
@@ -151,7 +151,7 @@ Partial Public Class GeneralSettingsForm
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(740, "LastCompliFolioNumberRes_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
@@ -167,7 +167,7 @@ Partial Public Class GeneralSettingsForm
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(741, "LastFolioNumberBk_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
@@ -183,7 +183,7 @@ Partial Public Class GeneralSettingsForm
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(742, "LastCompliFolioNumberBk_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
@@ -206,7 +206,7 @@ Partial Public Class GeneralSettingsForm
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(743, "LastGroupFolioNumber_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
@@ -220,7 +220,7 @@ Partial Public Class GeneralSettingsForm
                         vAnswer = zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(744, "LastBusinessSourceInvoiceNumber_Found_Blank_") & Chr(13) & Chr(10) & ResourceHelper.GetLocalizedString(729, "Do_You_Want_To_Modify_It"), GlobalState.MessageTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information)
                         If vAnswer = Microsoft.VisualBasic.MsgBoxResult.No Then
                             Me.Close()
-                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Then
+                        ElseIf vAnswer = Microsoft.VisualBasic.MsgBoxResult.Cancel Or vAnswer = Microsoft.VisualBasic.MsgBoxResult.Yes Then
                             Exit Function
                         End If
                     End If
