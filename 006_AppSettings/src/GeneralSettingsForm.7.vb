@@ -85,6 +85,7 @@ Partial Public Class GeneralSettingsForm
                     m_SAString = ProcessMemoryHelper.ResolveName(39928)
 
                     cmd = New SqlClient.SqlCommand
+                    Try
                     With cmd
                         'Set connection
                         .Connection = GlobalState.DatabaseConnection
@@ -102,6 +103,9 @@ Partial Public Class GeneralSettingsForm
                         .ExecuteNonQuery()
                         .Parameters.Clear()
                     End With
+                    Finally
+                        cmd.Dispose()
+                    End Try
 
                     m_SAString = ProcessMemoryHelper.ResolveName(39952)
                     DataAccess.ExecuteNonQueryWithParams(m_SAString, m_Parameters)
