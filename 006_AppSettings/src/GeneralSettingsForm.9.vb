@@ -261,9 +261,8 @@ Partial Public Class GeneralSettingsForm
         Try
             r = My.Forms.FloorPlanForm
             r.mnuStatusColor.Text = Replace(r.mnuStatusColor.Text, GlobalState.PropertyUnitText, txtUnitTitle.Text)
-            ' This line differs from the rest by searching for the fixed words "View Units"
-            ' and writing the current stored term, not the typed one.
-            r.mnuUnitView.Text = Replace(r.mnuUnitView.Text, "View Units", GlobalState.PropertyUnitText)
+            ' The view menu caption follows the same swap as the rest.
+            r.mnuUnitView.Text = Replace(r.mnuUnitView.Text, GlobalState.PropertyUnitText, txtUnitTitle.Text)
 
             r.rgroupPropertyUnit.TextLine1 = Replace(r.rgroupPropertyUnit.TextLine1, GlobalState.PropertyUnitText, txtUnitTitle.Text)
             r.btnUnitAmenities.TextLine1 = Replace(r.btnUnitAmenities.TextLine1, GlobalState.PropertyUnitText, txtUnitTitle.Text)
@@ -333,8 +332,6 @@ Partial Public Class GeneralSettingsForm
             chkCapitalizeGuestInfo.Text = Replace(chkCapitalizeGuestInfo.Text, "Guest", GlobalState.GuestDataText)
             chkAllowExpCredicardPayment.Text = Replace(chkAllowExpCredicardPayment.Text, "Guest", GlobalState.GuestDataText)
             hgRoomViewColorPalette.Text = Replace(hgRoomViewColorPalette.Text, ProcessMemoryHelper.ResolveName(40732), GlobalState.PropertyUnitText)
-
-            chkCapitalizeGuestInfo.Text = Replace(chkCapitalizeGuestInfo.Text, "Guest", GlobalState.GuestDataText)
 
             lblDefaultPlanType.Text = Replace(lblDefaultPlanType.Text, "Plan Type", GlobalState.UnitTypeText)
 
@@ -417,7 +414,7 @@ Partial Public Class GeneralSettingsForm
         ' already holds one.
         If ((Convert.ToString(KeyAscii) = Chr(45)) And (InStr(ctl.text, Chr(45)))) <> 0 Then
             Return True
-        ElseIf (Convert.ToString(KeyAscii) = Chr(46)) Or (CStr(KeyAscii) = Chr(8)) Or (Convert.ToString(KeyAscii) = Chr(45)) Then
+        ElseIf (Convert.ToString(KeyAscii) = Chr(46)) Or (CStr(KeyAscii) = Chr(8)) Or (Convert.ToString(KeyAscii) = Chr(45)) Or Char.IsDigit(KeyAscii) Then
             Return False
         Else
             Return True
