@@ -177,6 +177,9 @@ NextLoop:
 
                 ' *** Text Specific Split To Array
                 strAddress = Split(Trim(txtSpecific.Text), ",")
+                For iLoop = 0 To UBound(strAddress)
+                    strAddress(iLoop) = Trim(strAddress(iLoop))
+                Next
 
                 ' *** check extension exisit or duplicate
                 For iLoop = 0 To UBound(strAddress)
@@ -217,7 +220,7 @@ NextLoop2:
                 'Please remove the extension(s) has existed 1,2,3.
                 'There are only created another extension(s) to Panel.
 
-                strExtendExist = strExtendExist.Substring(0, Len(strExtendExist) - 1)
+                strExtendExist = strExtendExist.Substring(0, Len(strExtendExist) - 2)
                 If Me.btnRange.Checked = ButtonCheckState.Checked Then
 
                     zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(698, "Please remove the extension(s) has existed") + ": " + strExtendExist + "." + vbNewLine + ResourceHelper.GetLocalizedString(707, "There are only created another extension(s) to Panel."), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
@@ -285,8 +288,10 @@ NextLoop2:
 
         Catch err As SqlException
             GlobalState.LogError(err.Source, err.Message, "")
+            Throw
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+            Throw
 
         Finally
             GlobalState.DatabaseReader.Close()
@@ -321,8 +326,10 @@ NextLoop2:
 
         Catch err As SqlException
             GlobalState.LogError(err.Source, err.Message, "")
+            Throw
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+            Throw
 
         Finally
             GlobalState.DatabaseCommand.Parameters.Clear()
