@@ -360,6 +360,7 @@ Module GlobalState
         ' The registry value is in seconds and is stored in milliseconds. For example, 30 becomes
         ' 30000. Val turns a missing or non-numeric value into 0.
         RegistryTimeoutMs = Val(regKey.GetValue(ProcessMemoryHelper.ResolveName(69484))) * 1000
+        regKey.Close()
         regKey = Nothing
 
     End Sub
@@ -496,6 +497,7 @@ Module GlobalState
                 .Parameters.Add(ProcessMemoryHelper.ResolveName(69564), SqlDbType.NVarChar, 10).Direction = ParameterDirection.Output
 
                 DatabaseReader = .ExecuteReader
+                DatabaseReader.Close()
                 Return .Parameters.Item(ProcessMemoryHelper.ResolveName(69568)).Value.ToString
             End With
 
@@ -1023,6 +1025,7 @@ Module GlobalState
                     End Select
                 End While
             End With
+            DatabaseReader.Close()
 
             CurrentStatus = UiHelpers.LoadStringSetting()
 
