@@ -12,7 +12,7 @@ Public Class GridReportLoader
     ''' Column 0 holds the activity id, column 1 the name, and columns 2 to 7 the six month amounts.
     ''' Columns 8 to 13 hold hidden per-row data.
     ''' </summary>
-    Dim columnCount As Int32 = 15
+    Dim columnCount As Int32 = 14
 
     ''' <summary>
     ''' Reloads reportTable for the key, then redraws the whole grid from it.
@@ -59,9 +59,14 @@ Public Class GridReportLoader
 
                 ' The grid needs one header row plus rows for every unit heading, unit summary and
                 ' activity. Each data row moves gridRow on twice, at the lock step and after the
-                ' activity row. The stored count read above must cover the rest. For example, a
-                ' stored 10 and 25 data rows give 36.
-                totalRows = totalRows + reportTable.Rows.Count + 1
+                ' activity row, and each unit group adds one more. The stored count read above is
+                ' added on top. For example, a stored 10, 25 data rows and 3 units give 64.
+                Dim countUnit As String = ""
+                For dataRowIndex = 0 To reportTable.Rows.Count - 1
+                    If countUnit <> reportTable.Rows(dataRowIndex)("Unit_Name") Then totalRows = totalRows + 1
+                    countUnit = CStr(reportTable.Rows(dataRowIndex).Item("Unit_Name"))
+                Next
+                totalRows = totalRows + 2 * reportTable.Rows.Count + 1
 
                 .Rows = totalRows
                 ' The header row is unlocked only while its texts are written, then locked again
@@ -249,8 +254,9 @@ Public Class GridReportLoader
             End With
 
             ' A fresh table is used on each load, because Fill appends to existing rows.
-            reportTable = New System.Data.DataTable()
-            DataAdapter.Fill(reportTable)
+            Dim loadedTable As New System.Data.DataTable()
+            DataAdapter.Fill(loadedTable)
+            reportTable = loadedTable
 
         Catch sqlex As SqlClient.SqlException
             GlobalState.LogError(sqlex.Source, sqlex.Message, "")
