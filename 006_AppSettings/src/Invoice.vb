@@ -71,7 +71,7 @@ Public Class Invoice
     Public Function Exists() As Boolean
         Dim SQLStr As String = ""
         Try
-            SQLStr = ProcessMemoryHelper.ResolveName(2248) & _Sellrate & ProcessMemoryHelper.ResolveName(2252)
+            SQLStr = ProcessMemoryHelper.ResolveName(2248) & _Sellrate.ToString(System.Globalization.CultureInfo.InvariantCulture) & ProcessMemoryHelper.ResolveName(2252)
             If _ID <> 0 Then
                 SQLStr = SQLStr & ProcessMemoryHelper.ResolveName(2256)
             End If
@@ -90,7 +90,7 @@ Public Class Invoice
         Dim SQLStr As String = ""
         Try
             If message <> "" Then
-                message = ProcessMemoryHelper.ResolveName(2264) & Mid(message, 1, Len(message) - 1) & ProcessMemoryHelper.ResolveName(2268)
+                message = ProcessMemoryHelper.ResolveName(2264) & Mid(message, 1, Len(message) - 1).Replace("'", "''") & ProcessMemoryHelper.ResolveName(2268)
                 SQLStr = ProcessMemoryHelper.ResolveName(2272) & message
                 DataAccess.ExecuteNonQuery(SQLStr)
             End If
