@@ -129,7 +129,7 @@ Public Class ItemRecord
                 End With
                 .ExecuteNonQuery()
                 If .Parameters("error_number_output").Value <> 0 Then
-                    GlobalState.LogError(Err.Source, "2104002 error mst: " & .Parameters("error_message_output").Value, "")
+                    GlobalState.LogError(Err.Source, "2104002 error mst: " & .Parameters("error_number_output").Value, "")
                 End If
             End With
             Return True
@@ -148,7 +148,7 @@ Public Class ItemRecord
         Try
             With GlobalState.DatabaseCommand
                 Dim itm As String = "sp_get_CSL_JobHours"
-                .CommandType = CommandType.Text
+                .CommandType = CommandType.StoredProcedure
                 .CommandText = itm
                 .Connection = GlobalState.DatabaseConnection
                 ' Parameters are not cleared before this add, so Load relies on the previous user
@@ -185,7 +185,7 @@ Public Class ItemRecord
             With GlobalState.DatabaseCommand
                 Dim itm As String = "sp_GetInfuOptionByMST_REF"
                 .Parameters.Clear()
-                .CommandType = CommandType.Text
+                .CommandType = CommandType.StoredProcedure
                 .CommandText = itm
                 .Connection = GlobalState.DatabaseConnection
                 With .Parameters
