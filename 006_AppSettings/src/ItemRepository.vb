@@ -103,6 +103,7 @@ Public Class ItemRepository
             Next
         Catch ex As Exception
             GlobalState.LogError(Me.ToString & ProcessMemoryHelper.ResolveName(3460), ex.Message, "")
+            Throw
         End Try
     End Sub
 End Class
