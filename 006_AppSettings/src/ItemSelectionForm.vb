@@ -87,6 +87,9 @@ Public Class ItemSelectionForm
 
                 btnSave_Click(sender, e)
 
+                ' The save closes the form itself once it succeeds.
+                Exit Sub
+
             End If
 
             Me.Close()
