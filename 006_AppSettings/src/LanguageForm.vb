@@ -26,11 +26,11 @@ Public Class LanguageForm
 		Dim sqlText As String = ""
 		Dim str As String = ""
 		Try
-			sqlText = SQL.Select("tblLanguages", "Id", "Code", "Language", "EnglishName", "NativeName").Where("null").Order_by("EnglishName", 0).Query_String
+			sqlText = SQL.Select("tblLanguages", "Id", "EnglishName", "Language", "IsEnabled", "Code", "NativeName").Where("null").Order_by("EnglishName", 0).Query_String
 			DataAccess.FillCheckedGrid(sqlText, dgLaunguage)
 
 			With dgLaunguage
-				.Rows(0).Cells(0).ReadOnly = True
+				If .RowCount > 0 Then .Rows(0).Cells(0).ReadOnly = True
 
 				.Columns(2).HeaderText = tblLanguages.EnglishName.GetDescription
 				.Columns(3).HeaderText = tblLanguages.NativeName.GetDescription
@@ -55,14 +55,16 @@ Public Class LanguageForm
 			'------------------ Location of checkbox-------------------------------
 			chkAll.Top = dgLaunguage.Location.Y + (dgLaunguage.ColumnHeadersHeight / 2) - 5
 			chkAll.Left = dgLaunguage.Location.X + 3
+			isChecking = True
 			chkAll.Checked = False
 			chkAll.Enabled = IIf(dgLaunguage.Rows.Count = 0, False, True)
 
-			If CountCheckedRows(dgLaunguage) + 1 >= dgLaunguage.Rows.Count Then
+			If CountCheckedRows(dgLaunguage) >= dgLaunguage.Rows.Count Then
 				chkAll.Checked = True
 			Else
 				chkAll.Checked = False
 			End If
+			isChecking = False
 			If dgLaunguage.RowCount > 0 Then
 				' Guarded because an empty grid has no selected row to index.
 				dgLaunguage.SelectedRows(0).Selected = False
