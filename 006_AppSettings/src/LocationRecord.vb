@@ -45,7 +45,7 @@ Public Class LocationRecord
 
             'Define our command
             With GlobalState.DatabaseCommand
-                .CommandType = CommandType.Text
+                .CommandType = CommandType.StoredProcedure
                 .CommandText = strSQL
                 .Connection = GlobalState.DatabaseConnection
                 With .Parameters
