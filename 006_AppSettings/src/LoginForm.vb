@@ -242,17 +242,20 @@ Public Class LoginForm
             Me.cboLanguage.DisplayMember = ProcessMemoryHelper.ResolveName(42712)
 
             sCmd2 = New SqlCommand(stms, GlobalState.DatabaseConnection)
-            sCmd2.CommandType = CommandType.Text
-            Dim oRd2 As SqlDataReader = sCmd2.ExecuteReader()
-            Dim sTime As String
-            If (oRd2.HasRows) Then
-                Do While oRd2.Read()
-                    sTime = oRd2.Item(1)
-                    Dim ci As New CultureInfo(sTime)
-                    Me.cboLanguage.Items.Add(ci)
-                    ci = Nothing
-                Loop
-            End If
+            Using sCmd2
+                sCmd2.CommandType = CommandType.Text
+                Using oRd2 As SqlDataReader = sCmd2.ExecuteReader()
+                    Dim sTime As String
+                    If (oRd2.HasRows) Then
+                        Do While oRd2.Read()
+                            sTime = oRd2.Item(1)
+                            Dim ci As New CultureInfo(sTime)
+                            Me.cboLanguage.Items.Add(ci)
+                            ci = Nothing
+                        Loop
+                    End If
+                End Using
+            End Using
             Dim m_UserId As Integer
             Dim m_Language As String = ""
             Dim m_lnhan As CultureInfo
