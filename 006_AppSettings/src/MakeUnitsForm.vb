@@ -134,7 +134,7 @@ Public Class MakeUnitsForm
             ' step.
             StrSql = ProcessMemoryHelper.ResolveName(48680) & 2 & ProcessMemoryHelper.ResolveName(48684) & 3 & ProcessMemoryHelper.ResolveName(48688)
             If cboBuilding.SelectedValue > 0 Then
-                StrSql = StrSql & ") AND ((tblMUnitDetails.MU_Lookup2)=" & cboBuilding.SelectedValue & ")"
+                StrSql = StrSql & ") AND ((tblMUnitDetails.MU_Lookup2)=" & cboBuilding.SelectedValue
             End If
             If cboFloor.SelectedValue > 0 Then
                 StrSql = StrSql & ") AND ((tblMUnitDetails.MUnit_ID)=" & cboFloor.SelectedValue & ")"
@@ -233,10 +233,13 @@ Public Class MakeUnitsForm
                     Exit Sub
                 End If
                 Dim strtmp() As String
-                ' Pieces are not trimmed, so "5, 5" holds "5" and " 5", which the duplicate check
-                ' and the ExistingUnits lookup treat as different.
+                ' Pieces are trimmed, so "5, 5" holds "5" twice, which the duplicate check
+                ' and the ExistingUnits lookup treat as the same.
                 strtmp = Split(Trim(txtSpecificUnit.Text), ",")
                 Dim c As Integer = 0
+                For c = 0 To UBound(strtmp)
+                    strtmp(c) = Trim(strtmp(c))
+                Next
                 Dim d As Integer
                 For c = 0 To UBound(strtmp)
                     ' A single entry has nothing to compare against.
@@ -269,7 +272,7 @@ Public Class MakeUnitsForm
             ' Any number that already exists aborts the save; nothing is inserted, and the dialog
             ' stays open so the list can be corrected.
             If ErrNCW <> "" Then
-                ErrNCW = ErrNCW.Substring(0, Len(ErrNCW) - 1)
+                ErrNCW = ErrNCW.Substring(0, Len(ErrNCW) - 2)
                 If btnRange.Checked = ButtonCheckState.Checked Then
                     zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(832, ProcessMemoryHelper.ResolveName(48768)) & GlobalState.MicroUnitLabel & ResourceHelper.GetLocalizedString(833, ProcessMemoryHelper.ResolveName(48772)) & ProcessMemoryHelper.ResolveName(48776) & ErrNCW & ProcessMemoryHelper.ResolveName(48780) & ResourceHelper.GetLocalizedString(707, ProcessMemoryHelper.ResolveName(48784)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Else
