@@ -268,9 +268,9 @@ Public Class NameEditForm
         Try
 
             If SaveData() Then
-                ' Resets the baseline to the saved text so the closing check that follows sees no
+                ' Resets the baseline to the current text so the closing check that follows sees no
                 ' unsaved changes and does not prompt again.
-                SetValues()
+                txtName.Tag = txtName.Text
                 Close()
             End If
 
