@@ -1,7 +1,7 @@
 Public Class NetLocksForm
 
     ''' <summary>
-    ''' Grid column positions used by every handler below; LogApp reads the login ID from cIDColumn.
+    ''' Grid column positions used by every handler below; LogApp is given the login ID read from cLoginColumn.
     ''' </summary>
     Const cchkBoxColumn As Integer = 0
     Const cLoginColumn As Integer = 1
@@ -125,7 +125,7 @@ Public Class NetLocksForm
                 End If
 
                 For i = 0 To dgNetLocks.Rows.Count - 1
-                    If dgNetLocks.Item(cchkBoxColumn, i).Value = True Then LogApp(dgNetLocks.Rows(i).Cells(cIDColumn).Value.ToString)
+                    If dgNetLocks.Item(cchkBoxColumn, i).Value = True Then LogApp(dgNetLocks.Rows(i).Cells(cLoginColumn).Value.ToString)
                 Next
                 ' Reloads so unlocked users drop out; an empty result closes the form without
                 ' ending the application.
