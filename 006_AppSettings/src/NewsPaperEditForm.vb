@@ -97,7 +97,7 @@ Public Class NewsPaperEditForm
     ''' </summary>
     Private Function checkDuplication() As Boolean
         Try
-            If oNewsPaper.Exists(txtNewsPaperName.Text) Then
+            If oNewsPaper.Exists(Trim(txtNewsPaperName.Text)) Then
                 zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(850, ProcessMemoryHelper.ResolveName(50892)) & ProcessMemoryHelper.ResolveName(50896) & ResourceHelper.GetLocalizedString(851, ProcessMemoryHelper.ResolveName(50900)), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
@@ -119,7 +119,7 @@ Public Class NewsPaperEditForm
                 Return False
             End If
             ' Check duplication
-            If iNewsPaperID = 0 Then
+            If iNewsPaperID = 0 OrElse StrComp(Trim(txtNewsPaperName.Text), Trim(CStr(txtNewsPaperName.Tag)), CompareMethod.Text) <> 0 Then
                 If Not checkDuplication() Then
                     Return False
                 End If
