@@ -131,7 +131,7 @@ Public Class NonRentalUnitForm
             Select Case e.ColumnIndex
                 Case 0
                     CheckAllInited = True
-                    If Me.dgList.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                    If Me.dgList.Item(0, e.RowIndex).EditedFormattedValue = False Then
                         Me.chkAll.Checked = False
 
                     Else
