@@ -113,10 +113,10 @@ Public Class OccupancyEditForm
             Return False
         End If
         With _TourFileRate
-            ' Set untrimmed so CheckAvailability checks the current input; SaveInfo then
-            ' overwrites both with trimmed values.
-            .Title = txtAlias.Text
-            .Code = txtName.Text
+            ' Set trimmed so CheckAvailability checks the same values that SaveInfo then
+            ' stores.
+            .Title = Trim(txtAlias.Text)
+            .Code = Trim(txtName.Text)
             If Not .CheckAvailability() Then
                 zaldetiaMsgBox.Show(Replace(GetLocalizedString(4105), _
                                "\", GlobalState.MicroUnitLabel), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
