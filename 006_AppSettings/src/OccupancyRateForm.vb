@@ -181,8 +181,8 @@ Public Class OccupancyRateForm
     End Sub
     '------------------------------
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
-        ' Row 0 is never loaded back into the editor.
-        If dgOccupancy.SelectedRows(0).Index = 0 Then Exit Sub
+        ' Nothing is loaded into the editor when no row is selected.
+        If dgOccupancy.SelectedRows.Count = 0 Then Exit Sub
 
         Try
             Dim RowNo As Integer = dgOccupancy.SelectedRows(0).Index
