@@ -156,7 +156,7 @@ Public Class OtherChargeEditForm
                 .LastName = Trim(txtName.Text)
                 .Email = Trim(txtDescription.Text)
                 .Level = cboOtherCharge.SelectedValue
-                .Address = cboOtherCharge.SelectedText
+                .Address = cboOtherCharge.Text
                 .Type = chkActive.CheckState
                 Return .Save()
             End With
