@@ -92,7 +92,7 @@ Public Class PackageChargeForm
             ' cboOtherCharges, so the charge text can only be matched after the list holds that
             ' category's charges.
             cboOtherChargeCategory.SelectedValue = CInt(dgList.SelectedRows(0).Cells(8).Value)
-            cboOtherCharges.Text = dgList.SelectedRows(0).Cells(2).Value.ToString
+            cboOtherCharges.SelectedValue = CInt(dgList.SelectedRows(0).Cells(9).Value)
             QtyFromBox.Text = CStr(dgList.SelectedRows(0).Cells(3).Value)
             QtyToBox.Text = CStr(dgList.SelectedRows(0).Cells(4).Value)
             txtRate.Text = Format(dgList.SelectedRows(0).Cells(5).Value, "##,##0.00")
@@ -297,7 +297,7 @@ Public Class PackageChargeForm
                 .Top = cboOtherCharges.SelectedValue
                 .Width = Val(QtyFromBox.Text)
                 .Height = Val(QtyToBox.Text)
-                .Scale = Val(txtRate.Text)
+                .Scale = Val(Replace(txtRate.Text, System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator, ""))
                 ' The frequency index is saved, 0 for Monthly and 1 for Yearly.
                 .Order = cboFrenquency.SelectedIndex
                 .Enabled = chkAutoCharge.Checked
