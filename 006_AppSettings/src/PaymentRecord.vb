@@ -310,7 +310,7 @@ Public Class PaymentRecord
 
         Catch nGeneralException As Exception
             GlobalState.LogError(nGeneralException.Source, nGeneralException.Message, "")
-            Return CStr(True)
+            Return ""
         End Try
 
     End Function
