@@ -275,6 +275,8 @@ Public Class PricePlan
                     mintMinimum = CInt(GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(12000)))
                     mintMaximum = CInt(GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(12004)))
 
+                Else
+                    Return False
                 End If
                 cmdSelect = Nothing
                 ValidateEntry()
@@ -427,7 +429,7 @@ Public Class PricePlan
 
     Private Sub LoadGroupValues()
         Dim cmdSelect As SqlCommand
-        Dim sdrSelect As SqlDataReader
+        Dim sdrSelect As SqlDataReader = Nothing
         Dim strQuery As String = ""
         cmdSelect = New SqlCommand
         Try
@@ -451,6 +453,12 @@ Public Class PricePlan
             End If
         Catch Excepcion As Exception
             GlobalState.LogError(Me.ToString() + ProcessMemoryHelper.ResolveName(12172), Excepcion.Message, "")
+            Throw
+        Finally
+            If sdrSelect IsNot Nothing AndAlso Not sdrSelect.IsClosed Then
+                sdrSelect.Close()
+            End If
+            cmdSelect.Dispose()
         End Try
     End Sub
 
