@@ -339,6 +339,7 @@ Public Class PrivilegeGrid
             GlobalState.LogError(ex.Source, ex.Message, "")
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+            Throw
         End Try
 
     End Sub
@@ -396,7 +397,7 @@ Public Class PrivilegeGrid
 
         Try
 
-            strSQL = "SELECT ISNULL(Status, 0 )Status,Percent FROM tblMaxUndLim WHERE PrivilegeID = " & intpriv
+            strSQL = "SELECT ISNULL(Status, 0 )Status,[Percent] FROM tblMaxUndLim WHERE PrivilegeID = " & intpriv
             With comCheckDup
                 .CommandType = CommandType.Text
                 .CommandText = strSQL
