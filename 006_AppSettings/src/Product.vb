@@ -85,6 +85,8 @@ Public Class Product
                     _Description = DatabaseReader(ProcessMemoryHelper.ResolveName(2356)) & ""
                     _Price = CDbl(Format(CDbl(DatabaseReader(ProcessMemoryHelper.ResolveName(2360))), ProcessMemoryHelper.ResolveName(2364)) & "")
                     _Active = CBool(DatabaseReader(ProcessMemoryHelper.ResolveName(2368)) & "")
+                Else
+                    Return False
                 End If
             End With
             Return True
