@@ -299,11 +299,14 @@ Public Class PropertyEditForm2
                     ofdImage.FileName = ""
                     ofdImage.Filter = "Ảnh (*.jpg,*.png,*.gif)|*.jpg;*.png;*.gif;*.jpeg|Tất cả các tập tin (*.*)|*.*"
                     If ofdImage.ShowDialog = DialogResult.OK Then
-                        ' Image.FromFile keeps the file open for as long as the image lives. The
+                        ' The picked file is read into memory first, so it is not kept open. The
                         ' cell then shows the type name, which differs from its Tag. mbl_Modified
                         ' makes the next LeaveCell commit, and _imageChanged makes the next save
                         ' write the image.
-                        mgImage = System.Drawing.Image.FromFile(ofdImage.FileName)
+                        If Not IsNothing(mgImage) AndAlso mgImage IsNot x_graph_entity.Image Then
+                            mgImage.Dispose()
+                        End If
+                        mgImage = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ofdImage.FileName)))
                         flxProperties.ActiveCell.Text = mgImage.ToString
                         mbl_Modified = True
                         _imageChanged = True
@@ -330,11 +333,12 @@ Public Class PropertyEditForm2
 
     ''' <summary>
     ''' Fills the shared combo editor for the row being opened, chosen by the key in that row's
-    ''' label Tag. Items are added on every drop-down. LeaveCell maps the chosen text back through
+    ''' label Tag. Items are cleared and added again on every drop-down. LeaveCell maps the chosen text back through
     ''' the same dictionaries.
     ''' </summary>
     Private Sub flxProperties_ComboDropDown(ByVal sender As Object, ByVal e As FlexCell.Grid.ComboDropDownEventArgs) Handles flxProperties.ComboDropDown
         Try
+            flxProperties.ComboBox(0).Items.Clear()
             If mstFormName = ProcessMemoryHelper.ResolveName(65588) Then
                 Dim _intEvalType As String
                 _intEvalType = flxProperties.Cell(e.Row, 2).Tag
@@ -459,6 +463,7 @@ Public Class PropertyEditForm2
             btnExpandAll.Checked = ButtonCheckState.Checked
             btnCategorized.Checked = True
             btnSort.Checked = False
+            mbL_Edited = True
             ' Must run before any table build, because the unit rows look up m_boolen_display.
             Initializes_childForm()
             If mstFormName = ProcessMemoryHelper.ResolveName(65684) Then
@@ -560,6 +565,8 @@ Public Class PropertyEditForm2
             If mstFormName = ProcessMemoryHelper.ResolveName(65760) Then
                 x_graph_entity = New UnitModel(rgID)
                 mpoint_Description = x_graph_entity.Location
+                miUnit_ID = rgID
+                mgImage = Nothing
             End If
             ' The flag is False during the rebuild so the baselines are taken from the newly
             ' loaded unit.
@@ -1365,6 +1372,7 @@ Public Class PropertyEditForm2
         Dim str_value As String
         Dim l_intRow As Integer
         Dim eval_Type As Object
+        Dim l_rowEdited As DataRow
         Try
             ' The commit runs only when the text differs from the cell's Tag, which holds the last
             ' accepted value, or when mbl_Modified was set by an image pick. When nothing changed,
@@ -1378,11 +1386,8 @@ Public Class PropertyEditForm2
                     ' after sorting.
                     begin_map = mdtProperties.Rows.Find(eval_Type)
                     If Not IsNothing(begin_map) Then
-                        begin_map(ProcessMemoryHelper.ResolveName(66772)) = flxProperties.Cell(e.Row, 3).Text
-                        ' Accepting at once keeps this row Unchanged, the same state every row of
-                        ' mdtProperties is left in after it is built.
-                        begin_map.AcceptChanges()
-                        mdtProperties.AcceptChanges()
+                        ' The row takes the text only after the value is accepted below.
+                        l_rowEdited = begin_map
                         str_value = flxProperties.Cell(e.Row, 3).Text
                         Dim n As String = flxProperties.Cell(e.Row, 2).Tag
                         Select Case n
@@ -1413,11 +1418,17 @@ Public Class PropertyEditForm2
                                 ' key number alone equals the grid row only in the grouped view.
                                 l_intRow = mdtProperties.Rows.IndexOf(begin_map) + 1
                                 ' For a saved record (id above 0), a False result from
-                                ' HasConflicts for the current TypeId rejects the change. The text
+                                ' HasConflicts for the chosen type id rejects the change. The text
                                 ' reverts to the Tag, focus returns to the type cell, and the bold
                                 ' refresh below is skipped. Records with id 0 or less skip this
                                 ' check.
-                                If miUnit_ID > 0 AndAlso Not x_graph_entity.HasConflicts(miUnit_ID, x_graph_entity.TypeId) Then
+                                Dim l_intTypeId As Integer = x_graph_entity.TypeId
+                                For Each NumberInstance As Integer In m_boder.Keys
+                                    If m_boder(NumberInstance) = str_value Then
+                                        l_intTypeId = NumberInstance
+                                    End If
+                                Next
+                                If miUnit_ID > 0 AndAlso Not x_graph_entity.HasConflicts(miUnit_ID, l_intTypeId) Then
                                     flxProperties.Cell(l_intRow, 3).Text = flxProperties.Cell(l_intRow, 3).Tag
                                     flxProperties.Cell(l_intRow, 3).SetFocus()
                                     Exit Sub
@@ -1443,8 +1454,8 @@ Public Class PropertyEditForm2
                                 ' the separator is absent), but CInt converts the whole text. CInt
                                 ' rounds to the nearest even integer, so 12.5 becomes 12 and 13.5
                                 ' becomes 14. A number outside the Integer range passes IsNumeric,
-                                ' makes CInt throw, and the Catch logs it; by then the table row
-                                ' already holds the new text.
+                                ' makes CInt throw, and the Catch logs it; the table row keeps its
+                                ' old text.
                                 If Not IsNumeric(Split(str_value, ProcessMemoryHelper.ResolveName(66776))(0)) Then
                                     zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(66780), GlobalState.MessageTitle, CType(4, MessageBoxIcon))
                                     flxProperties.Cell(l_intRow, 3).Text = flxProperties.Cell(l_intRow, 3).Tag
@@ -1654,6 +1665,11 @@ Public Class PropertyEditForm2
                                 x_graph_entity.Location = New Point(mpoint_Description.X, CInt(str_value))
                                 mpoint_Description.Y = CInt(str_value)
                         End Select
+                        ' Accepting at once keeps this row Unchanged, the same state every row of
+                        ' mdtProperties is left in after it is built.
+                        l_rowEdited(ProcessMemoryHelper.ResolveName(66772)) = str_value
+                        l_rowEdited.AcceptChanges()
+                        mdtProperties.AcceptChanges()
                     End If
                 Else
                     stValue = "" 'lưu giá trị trường này
@@ -1938,6 +1954,7 @@ Public Class PropertyEditForm2
             End If
             _closeRequested = False
             mbl_Modified = False
+            _imageChanged = False
             zaldetiaMsgBox.Show("Thông số đã được lưu thành công.", GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
         Catch ex As Exception
             GlobalState.LogError(Me.Name & "_btnSave_Click: ", ex.Message, "")
@@ -2441,7 +2458,8 @@ Public Class PropertyEditForm2
     ''' <summary>
     ''' Asks whether to save before closing when an editable row differs from its baseline in
     ''' Cell(key, 1).Tag, or when a new image was picked. Returns False to keep the dialog open;
-    ''' Cancel and an exception both do that. Yes saves, No discards, and both return True.
+    ''' Cancel, a failed unit save and an exception do that. Yes saves, No discards, and both
+    ''' otherwise return True.
     ''' </summary>
     Private Function flxPropertiesGroup() As Boolean
         Dim inti As Integer
@@ -2474,9 +2492,13 @@ Public Class PropertyEditForm2
                     str_text = ResourceHelper.GetLocalizedString(531, "Do bạn đã thay đổi dữ liệu, bạn có muốn lưu nó không?")
                     result = CInt(zaldetiaMsgBox.Show(str_text, GlobalState.MessageTitle, CType(5, MessageBoxButtons), CType(6, MessageBoxIcon), CType(2, MessageBoxDefaultButton)))
                     If result = MsgBoxResult.Yes Then
+                        flxProperties_LeaveCell(Me, _
+                            New FlexCell.Grid.LeaveCellEventArgs(flxProperties.ActiveCell.Row, flxProperties.ActiveCell.Col, flxProperties.ActiveCell.Text, 1, 1, False))
                         x_graph_entity.ImageDirty = _imageChanged
                         x_graph_entity.Image = mgImage
-                        x_graph_entity.SaveUnit(mstProperties_Name, False)
+                        If Not x_graph_entity.SaveUnit(mstProperties_Name, False) Then
+                            Return False
+                        End If
                         _closeRequested = False
                         mbl_Modified = _imageChanged
                     ElseIf result = MsgBoxResult.Cancel Then
