@@ -221,8 +221,8 @@ Partial Public Class RateForm
                     End If
 
 
-                    ' The floor filter is applied only when the selected floor value is not 0.
-                    If cboFloor.SelectedValue <> 0 Then
+                    ' The floor filter is applied only when the selected floor value is not the All row (-1).
+                    If cboFloor.SelectedValue <> -1 Then
 
 
                         If IDValue = cboFloor.SelectedValue Then
@@ -280,9 +280,8 @@ Partial Public Class RateForm
     Private Sub flxgdRate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles flxgdRate.KeyPress
         Try
             e.Handled = UiHelpers.IsValidKeyForText(e.KeyChar, flxgdRate.ActiveCell.Text, True, False, False)
-            ' The cell text is not yet updated during KeyPress, so the pressed key is appended to
-            ' form the value being saved. Typing 1 then 5 stores 1, then 15.
-            cFlx.SetPrimaryValue(flxgdRate.ActiveCell.Row, flxgdRate.ActiveCell.Col, Val(flxgdRate.ActiveCell.Text & e.KeyChar))
+            ' The cell text is not yet updated during KeyPress, so the value is saved when the
+            ' cell is left, once the text holds the finished edit.
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
@@ -300,6 +299,7 @@ Partial Public Class RateForm
                     Exit Sub
                 Case Else
 
+                    cFlx.SetPrimaryValue(flxgdRate.ActiveCell.Row, flxgdRate.ActiveCell.Col, Val(flxgdRate.ActiveCell.Text))
                     ' Only rows with a positive value in column 0 are reformatted. Other rows keep
                     ' the text as typed.
                     If Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0 Then
