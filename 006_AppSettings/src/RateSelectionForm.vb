@@ -148,15 +148,14 @@ Public Class RateSelectionForm
                     lBuildingKeyValue = CType(Val(.Cell(i, 12).Text), Integer)
                     lBusinessSourceKeyValue = CType(Val(.Cell(i, 13).Text), Integer)
 
-                    ' Each check below can only clear bShow. Building is compared without a "> 0"
-                    ' exemption, unlike floor and unit type, so key 0 matches only rows whose
-                    ' building cell is 0.
+                    ' Each check below can only clear bShow. Building, like floor and unit type,
+                    ' treats key 0 as no filter.
                     bShow = True
 
                     ' Filter here, to Show or Hide.
 
                     'Building
-                    If lBuildingKeyValue <> cboBuilding.SelectedValue Then bShow = False
+                    If cboBuilding.SelectedValue > 0 AndAlso lBuildingKeyValue <> cboBuilding.SelectedValue Then bShow = False
 
                     If cboFloor.SelectedValue > 0 Then
                         If lFloorKeyValue <> cboFloor.SelectedValue Then
@@ -186,7 +185,7 @@ Public Class RateSelectionForm
                         ' business-source check, so only the location filters decide whether they
                         ' show.
                         If sSeasonKeyValue = ProcessMemoryHelper.ResolveName(48260) Or sSeasonKeyValue = ProcessMemoryHelper.ResolveName(48264) Or sSeasonKeyValue = ProcessMemoryHelper.ResolveName(48268) Then
-                        ElseIf lBusinessSourceKeyValue <> cboBusinessSource.SelectedValue Then
+                        ElseIf cboBusinessSource.SelectedValue > 0 AndAlso lBusinessSourceKeyValue <> cboBusinessSource.SelectedValue Then
                             bShow = False
                         End If
                     End If
