@@ -133,10 +133,16 @@ Public Class RateSelectorForm
         Try
             e.Handled = UiHelpers.IsValidKeyForText(e.KeyChar, flxgdRate.ActiveCell.Text, True, False, False)
 
-            ' The grid text does not yet include the pressed key, so the key is appended before
-            ' converting. For example, "12" then "5" gives 125. Val stops at the first non-numeric
-            ' character, so "12" then "." gives 12.
-            Dim dblTValue As Double = Val(flxgdRate.ActiveCell.Text & CStr(e.KeyChar))
+            ' The grid text does not yet include the pressed key, so an accepted key is appended
+            ' before converting, and backspace drops the last character. For example, "12" then
+            ' "5" gives 125. Val stops at the first non-numeric character, so "12" then "." gives 12.
+            Dim strNewText As String = flxgdRate.ActiveCell.Text
+            If e.KeyChar = ControlChars.Back Then
+                If strNewText.Length > 0 Then strNewText = strNewText.Substring(0, strNewText.Length - 1)
+            ElseIf Not e.Handled Then
+                strNewText = strNewText & CStr(e.KeyChar)
+            End If
+            Dim dblTValue As Double = Val(strNewText)
             TaskRate.SetPrimaryValue(flxgdRate.ActiveCell.Row, flxgdRate.ActiveCell.Col, dblTValue)
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
