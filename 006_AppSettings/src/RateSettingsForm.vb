@@ -333,12 +333,12 @@ Public Class RateSettingsForm
                     dicParamterValue.Add("@EndDate", RegionalFormats.FormatDisplayDate(CStr(dtpToDate.Value.Date), False))
                     dicParamterValue.Add("@RATEUNITCODE", cboUnitType.SelectedValue)
                     If _inst.ExecuteCommand(sFieldName, dicParamterValue, _tran) Then
-                        zaldetiaMsgBox.Show("The rate cache has been updated.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        zaldetiaMsgBox.Show("The rate cache has been updated.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
                         zaldetiaMsgBox.Show("The rate cache could not be updated.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 Else
-                    zaldetiaMsgBox.Show("The rates have been saved.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    zaldetiaMsgBox.Show("The rates have been saved.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             Else
                 zaldetiaMsgBox.Show("The rates could not be saved.", GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -359,12 +359,12 @@ Public Class RateSettingsForm
         End Try
     End Sub
     ''' <summary>
-    ''' Joins day names with " AND "; Sunday then Monday gives "Sunday AND Monday".
+    ''' Joins day names with " OR "; Sunday then Monday gives "Sunday OR Monday".
     ''' </summary>
     Private Sub CreateDaysString(ByRef sFields As String, ByVal sNewValue As String)
         Try
             If sFields <> "" Then
-                sFields = sFields & " AND " & sNewValue
+                sFields = sFields & " OR " & sNewValue
             Else
                 sFields = sNewValue
             End If
@@ -620,6 +620,7 @@ Public Class RateSettingsForm
             iRange = DateDiff(DateInterval.Day, _prevFromDate, dtpToDate.Value.Date)
             _prevFromDate = dtpFromDate.Value.Date
             If iRange < 0 Then iRange = -1 * iRange
+            If dtpToDate.MinDate > _prevFromDate Then dtpToDate.MinDate = _prevFromDate
             dtpToDate.Value = dtpFromDate.Value.AddDays(iRange)
             ' Set after the to date, so its value is already at or above the new minimum.
             dtpToDate.MinDate = _prevFromDate
@@ -636,7 +637,7 @@ Public Class RateSettingsForm
         End Try
     End Sub
 
-    Private Sub cbo_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboBaseRate_Perce.SelectedIndexChanged, cboTeenRate.SelectedIndexChanged, cboTeenRate.SelectedIndexChanged, cboAdultRate.SelectedIndexChanged, cboPetRate.SelectedIndexChanged, cboChildRate.SelectedIndexChanged
+    Private Sub cbo_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboBaseRate_Perce.SelectedIndexChanged, cboTeenRate.SelectedIndexChanged, cboInfantRate.SelectedIndexChanged, cboAdultRate.SelectedIndexChanged, cboPetRate.SelectedIndexChanged, cboChildRate.SelectedIndexChanged
         Dim cboCombo As Object = Nothing
         Try
             ' Only the first non-zero selection after a reset is kept, and selecting index 0
