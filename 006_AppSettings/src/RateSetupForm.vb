@@ -293,7 +293,7 @@ Public Class RateSetupForm
             If UpdateRates() Then
                 LoadList()
                 '///
-                zaldetiaMsgBox.Show(Replace(ProcessMemoryHelper.ResolveName(47936), ProcessMemoryHelper.ResolveName(47940), GlobalState.MicroUnitLabel), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                zaldetiaMsgBox.Show(Replace(ProcessMemoryHelper.ResolveName(47936), ProcessMemoryHelper.ResolveName(47940), GlobalState.MicroUnitLabel), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             End If
         Catch ex As Exception
