@@ -65,10 +65,9 @@ Public Class RateUnitDialog
 
             _keyTable = New DataTable
             _keyTable.Columns.Add(ModuleConstants.gcClsExchangeRate)
-            ' The primary key is looked up by cgcFIELD_UnitTypeId, while the one column added here
-            ' is named by gcClsExchangeRate.
+            ' The primary key is the one column added here, named by gcClsExchangeRate.
             Dim keys(0) As DataColumn
-            keys(0) = _keyTable.Columns(cgcFIELD_UnitTypeId)
+            keys(0) = _keyTable.Columns(ModuleConstants.gcClsExchangeRate)
             _keyTable.PrimaryKey = keys
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -88,9 +87,10 @@ Public Class RateUnitDialog
             strSQLStatement &= vbNewLine & ",@UserId = "
             strSQLStatement &= ""
 
-            ' The combo is filled from the result of the procedure that creates the temp tables.
-            ' It is not filled from the unit type list.
+            ' The procedure that creates the temp tables runs first. The combo is then filled
+            ' from the unit type list.
             Call DataAccess.BindDataGridView(strSQLStatement, cboUnitType, False, False)
+            Call Form_LoadComboBox(cboUnitType)
 
             lobjExchangeRate.SaveEntry(lstrPopupId)
             ' The business-source rate link is enabled only when the permission lookup returns
@@ -155,9 +155,10 @@ Public Class RateUnitDialog
             ' and the dialog stays open.
             lobjExchangeRate.CommitPrimaryRows(lstrPopupId, flxgdRate)
             Me.Close()
-            Me.Cursor = Cursors.Default
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
