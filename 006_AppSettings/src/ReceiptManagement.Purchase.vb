@@ -228,11 +228,14 @@ Public Class ReportGridService
     Public Sub SaveGridValues(ByVal strPONumber As String, ByVal grdPODetails As FlexCell.Grid)
         Dim strSQL As String
         Dim i As Integer
+        Dim objTrans As SqlTransaction = Nothing
         Try
             'Build the SQL
             strSQL = ProcessMemoryHelper.ResolveName(12484)
-            ' Each row runs as its own statement with no enclosing transaction. A failure
-            ' partway through leaves earlier rows saved, and ClearSavedValues is then skipped.
+            ' All rows run in one transaction. A failure partway through rolls back every
+            ' row, and ClearSavedValues is then skipped.
+            objTrans = GlobalState.DatabaseConnection.BeginTransaction()
+            GlobalState.DatabaseCommand.Transaction = objTrans
             For i = 0 To grdPODetails.Rows - 1
                 ' Val reads leading digits and returns 0 for blank or non-numeric text.
                 ' "12abc" gives 12 and "" gives 0, so header, caption and spare rows are
@@ -257,15 +260,31 @@ Public Class ReportGridService
                     End With
                 End If
             Next
+            objTrans.Commit()
+            GlobalState.DatabaseCommand.Transaction = Nothing
             ' Saved values are cleared only after every row has been written. An exception
             ' above jumps past this call.
             ClearSavedValues(strPONumber)
 
         Catch exSQL As SqlException
             GlobalState.LogError(exSQL.Source, exSQL.Message, "")
+            RollbackSave(objTrans)
+            Throw
+        Catch ex As Exception
+            GlobalState.LogError(ex.Source, ex.Message, "")
+            RollbackSave(objTrans)
+            Throw
+        End Try
+    End Sub
+
+    Private Sub RollbackSave(ByVal objTrans As SqlTransaction)
+        If objTrans Is Nothing Then Return
+        Try
+            If objTrans.Connection IsNot Nothing Then objTrans.Rollback()
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
+        GlobalState.DatabaseCommand.Transaction = Nothing
     End Sub
 
     Public Sub ClearSavedValues(ByVal strPONumber As String)
