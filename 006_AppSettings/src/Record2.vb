@@ -247,7 +247,7 @@ Public Class Record2
 
     ''' <summary>
     ''' The output value is returned and converted implicitly to Boolean. A nonzero error output is
-    ''' only logged and does not change the result. After an exception the method returns True.
+    ''' only logged and does not change the result. After an exception the method returns False.
     ''' </summary>
     Public Function CanAccess(ByVal con As Integer) As Boolean
 
@@ -279,7 +279,7 @@ Public Class Record2
 
         End Try
 
-        Return True
+        Return False
 
     End Function
 
