@@ -71,7 +71,7 @@ Public Class RecordRepository
                 ' A non-zero output error code is logged and reported as False, even though the
                 ' procedure itself did not throw.
                 If .Parameters("@P_Error").Value <> 0 Then
-                    GlobalState.LogError(Err.Source, "Error Número: " & .Parameters("@P_Codigo_Error").Value, "")
+                    GlobalState.LogError(Err.Source, "Error Número: " & .Parameters("@P_Error").Value, "")
                     Return False
                 End If
             End With
@@ -108,7 +108,7 @@ Public Class RecordRepository
             n_v1_fecha_Fin = DateAdd(DateInterval.Day, -1, n_v1_fecha_Fin)
 
             ' Both ends are inclusive. A failure on any day stops the remaining days, and the
-            ' error is only logged.
+            ' error is logged and passed on to the caller.
             While n_v1_fecha_Inicio <= n_v1_fecha_Fin
                 N_query = "Sp_creacion_Candidatos_por_DiaRango"
                 ' The dictionary is reused for every day, so it must be emptied before the keys
@@ -117,12 +117,12 @@ Public Class RecordRepository
                 ' The date goes through the regional display format, not as a Date value.
                 N_lista.Add("@P_fecha_registro", RegionalFormats.FormatDisplayDate(CStr(n_v1_fecha_Inicio), False))
                 N_lista.Add("@P_ConsultaVC", P_ConsultaVC)
-                DataAccess.ExecuteNonQueryWithParams(N_query, N_lista)
+                If Not DataAccess.ExecuteNonQueryWithParams(N_query, N_lista) Then Throw New ApplicationException(N_query)
                 n_v1_fecha_Inicio = DateAdd(DateInterval.Day, 1, n_v1_fecha_Inicio)
             End While
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
-
+            Throw
         Finally
             N_lista = Nothing
         End Try
