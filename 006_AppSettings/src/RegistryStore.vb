@@ -11,21 +11,21 @@ Module RegistryStore
     ''' </summary>
     Public Function ReadRegistryValue(ByVal key As String) As Object
 
-        With Registry.LocalMachine.CreateSubKey(GlobalState.RegistryKeyPath)
+        Using regKey As RegistryKey = Registry.LocalMachine.CreateSubKey(GlobalState.RegistryKeyPath)
 
-            Return .GetValue(key)
+            Return regKey.GetValue(key)
 
-        End With
+        End Using
 
     End Function
 
     Public Sub WriteRegistryValue(ByVal key As String, ByVal value As Object)
 
-        With Registry.LocalMachine.CreateSubKey(GlobalState.RegistryKeyPath)
+        Using regKey As RegistryKey = Registry.LocalMachine.CreateSubKey(GlobalState.RegistryKeyPath)
 
-            .SetValue(key, value)
+            regKey.SetValue(key, value)
 
-        End With
+        End Using
 
     End Sub
 
