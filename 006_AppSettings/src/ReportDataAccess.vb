@@ -333,16 +333,18 @@ Public Class ReportDataAccess
                     sdr_r = .ExecuteReader
                 End With
 
-                While sdr_r.Read
+                Try
+                    While sdr_r.Read
 
-                    Dim rstement As New InventoryService
+                        Dim rstement As New InventoryService
 
-                    Call rstement.RefreshInventory(GlobalState.StartDate, GlobalState.StartDate.AddYears(1).AddDays(-1), CInt(sdr_r(ProcessMemoryHelper.ResolveName(18988))))
+                        Call rstement.RefreshInventory(GlobalState.StartDate, GlobalState.StartDate.AddYears(1).AddDays(-1), CInt(sdr_r(ProcessMemoryHelper.ResolveName(18988))))
 
-                End While
-
-                cmd.Dispose()
-                sdr_r.Close()
+                    End While
+                Finally
+                    sdr_r.Close()
+                    cmd.Dispose()
+                End Try
 
             End If
 
