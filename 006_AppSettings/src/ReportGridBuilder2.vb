@@ -43,12 +43,11 @@ Public Class ReportGridBuilder2
                 .Column(12).Visible = False
                 .Column(1).Locked = False
 
-                ' The loop fills 1 + 2N + G rows for N table rows in G groups, and the count here
-                ' adds N + 1 to the looked-up value. That value must therefore be at least N + G.
-                ' Example: 10 rows in 3 groups fill 24 rows, so the lookup must return 13 or more.
-                ' A non-numeric result throws on conversion.
+                ' The loop fills 1 + N + 2G rows for N table rows in G groups, which is at most
+                ' 1 + 3N. The count here adds N + 1 to the looked-up value and is raised to 1 + 3N
+                ' when that is fewer. A non-numeric result throws on conversion.
                 rowCount = DataAccess.GetStringValue(ProcessMemoryHelper.ResolveName(19256))
-                rowCount = rowCount + mTable.Rows.Count + 1
+                rowCount = Math.Max(rowCount + mTable.Rows.Count + 1, 1 + 3 * mTable.Rows.Count)
                 .Rows = rowCount
                 ' gridRow starts at 0, so the header goes in row 0. The row is unlocked for
                 ' writing and locked again once its text is set.
@@ -120,11 +119,10 @@ Public Class ReportGridBuilder2
                         .Cell(gridRow, 10).Text = mTable.Rows(Row)(ProcessMemoryHelper.ResolveName(19360))
                         .Cell(gridRow, 11).Text = mTable.Rows(Row)(ProcessMemoryHelper.ResolveName(19364))
                         .Cell(gridRow, 12).Text = ProcessMemoryHelper.ResolveName(19368)
+                        ' This locks the second summary row before the detail row.
+                        .Range(gridRow, 0, gridRow, .Cols - 1).Locked = True
+                        gridRow = gridRow + 1
                     End If
-                    ' After a new group, this locks the second summary row. Within a group, it
-                    ' locks and passes over one unused row before the next detail row.
-                    .Range(gridRow, 0, gridRow, .Cols - 1).Locked = True
-                    gridRow = gridRow + 1
                     .Range(gridRow, 0, gridRow, .Cols - 1).Locked = False
                     .Range(gridRow, 1, gridRow, .Cols - 1).MergeCells = False
 
