@@ -126,8 +126,8 @@ Partial Public Class RoomEditForm
     ''' </summary>
     Private Function SaveAttraction() As Boolean
         Try
-            ' ValidateInput sets .Name to the untrimmed text for the uniqueness check. The trimmed
-            ' name assigned next is what gets saved.
+            ' ValidateInput sets .Name to the trimmed text for the uniqueness check. The same trimmed
+            ' name is assigned next and is what gets saved.
             If ValidateInput() = False Then Return False
             With owPracticeArea
                 .Name = Trim(txtName.Text)
@@ -200,7 +200,7 @@ Partial Public Class RoomEditForm
                 Return False
             End If
             With owPracticeArea
-                .Name = txtName.Text
+                .Name = Trim(txtName.Text)
                 If Not .IsUniqueName Then
                     zaldetiaMsgBox.Show("There is already a " & GlobalState.PropertyUnitText & " with that name. Please give this a unique name to save.", GlobalState.MessageTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Warning)
                     txtName.Focus()
@@ -371,10 +371,10 @@ Partial Public Class RoomEditForm
                 cboBuilding.Tag <> cboBuilding.SelectedIndex Or
                 cboFloor.Tag <> cboFloor.SelectedIndex Or
                 cboSize.Tag <> cboSize.Text Or
-                chkPosition.Tag <> chkPosition.CheckState Or
+                chkPosition.Tag <> chkPosition.Checked Or
                 cboPosition.Tag <> cboPosition.SelectedValue _
-                Or (CType(btnBackColor.Tag, Color) <> btnBackColor.SelectedColor) _
-                Or (CType(btnForeColor.Tag, Color) <> btnForeColor.SelectedColor) _
+                Or (btnBackColor.Tag <> btnBackColor.SelectedColor.ToArgb) _
+                Or (btnForeColor.Tag <> btnForeColor.SelectedColor.ToArgb) _
                 Or mbImageChanged Then Return True
 
             Return False
@@ -590,13 +590,13 @@ Partial Public Class RoomEditForm
             If openImage.ShowDialog() = DialogResult.OK Then
                 With (btnImage)
                     If optImage.Checked() Then
-                        ' Image.FromFile keeps the file open until the image is disposed.
-                        .Image = Image.FromFile(openImage.FileName)
+                        ' The file is read into memory first, so it is not kept open.
+                        .Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(openImage.FileName)))
                         ' A newly added foreground image starts centred. A background image takes
                         ' its layout from the current combo index.
                         .ImageAlign = ContentAlignment.MiddleCenter
                     Else
-                        .BackgroundImage = Image.FromFile(openImage.FileName)
+                        .BackgroundImage = Image.FromStream(New MemoryStream(File.ReadAllBytes(openImage.FileName)))
                         .BackgroundImageLayout = cboImageAlign.SelectedIndex
                     End If
 
