@@ -74,6 +74,7 @@ Public Class RoomStatusLegendForm
             lblOccupiedCleanUnit.Text = LabelTexts(2)
             lblOccupiedDirtyUnit.Text = LabelTexts(3)
             lblVacantDirty.Text = LabelTexts(4)
+            lblVacantClean.Text = LabelTexts(5)
             lblVacantMaint.Text = LabelTexts(6)
             lblReservedReadyUnit.Text = LabelTexts(7)
             lblReservedBookingUnit.Text = LabelTexts(8)
