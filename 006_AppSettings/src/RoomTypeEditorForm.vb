@@ -123,7 +123,7 @@ Public Class RoomTypeEditorForm
                     ' Color.FromArgb with three parts gives an opaque colour, and Next(0, 256)
                     ' yields 0 to 255 for each channel.
                     cc1 = Color.FromArgb(rnd.Next(0, 256), rnd.Next(0, 256), rnd.Next(0, 256))
-                    iRow = 0
+                    iRow = -1
                 End If
             Next
             btnColor.SelectedColor = Color.FromArgb(cc1.ToArgb())
@@ -209,7 +209,7 @@ Public Class RoomTypeEditorForm
 
             If Trim(txtName.Text) = "NEW" Then
                 msg = "You cannot use NEW as the new Property Type description."
-                zaldetiaMsgBox.Show(Replace(msg, "NEW", GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                zaldetiaMsgBox.Show(msg, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 txtName.Focus()
                 Return False
             End If
@@ -536,7 +536,7 @@ Public Class RoomTypeEditorForm
                     ' so the caller goes on to save.
                     If zaldetiaMsgBox.Show("ír _color_already _exists. Selectír another color" & "ír?ír",
                                          GlobalState.MessageTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
-                        iRow = 0
+                        iRow = -1
 
                         ChangingColor = True
                         cc1 = Color.FromArgb(rnd.Next(0, 256), rnd.Next(0, 256), rnd.Next(0, 256))
