@@ -147,6 +147,7 @@ Public Class SavedRecord
             Return False
         Finally
             command = Nothing
+            If reader IsNot Nothing Then reader.Close()
             reader = Nothing
         End Try
     End Function
@@ -289,8 +290,8 @@ Public Class SavedRecord
     End Property
 
     ''' <summary>
-    ''' Returns True when a row for recordId already exists or when any step throws. Returns False
-    ''' only after the insert has run.
+    ''' Returns True when a row for recordId already exists. Returns False only after the insert
+    ''' has run. Any exception is logged and thrown again.
     ''' </summary>
     Public Function RegisterCode(ByVal recordId As Integer) As Boolean
         Dim Sql As String = ""
@@ -322,7 +323,7 @@ Public Class SavedRecord
             End With
         Catch sqlEx
             GlobalState.LogError(mModuleName + ProcessMemoryHelper.ResolveName(19220), sqlEx.Message, "")
-            Return True
+            Throw
         End Try
 
     End Function
