@@ -115,7 +115,7 @@ Public Class SheetController
                 ' The new row gets only the account code.
                 If GlobalState.IsCrsLicensed And Not IsNothing(My.Forms.RateUnitDialog._keyTable) Then
                     With My.Forms.RateUnitDialog
-                        If Not ._keyTable.Rows.Contains(Me.dtOrigen.Rows(lintFila - 1).Item(CATConstantes.gstrIdCuenta)) Then
+                        If Not ._keyTable.Rows.Contains(Me.dtOrigen.Rows(lintFila - 1).Item(CATConstantes.gstrCodigoCuenta)) Then
                             ldrFila = ._keyTable.NewRow()
                             ldrFila.Item(CATConstantes.gstrCodigoCuenta) = Me.dtOrigen.Rows(lintFila - 1).Item(CATConstantes.gstrCodigoCuenta)
                             ._keyTable.Rows.Add(ldrFila)
@@ -818,7 +818,7 @@ Public Class SheetController
         Dim lstrConsulta As String = ""
         Dim i As Integer
         Dim ldcCuentas As SqlClient.SqlCommand
-        Dim ldrDataReader As SqlDataReader
+        Dim ldrDataReader As SqlDataReader = Nothing
         Dim dctAuxiliar As Dictionary(Of String, Integer)
         Dim ldt As DataTable
         Dim lcolColumnas() As DataColumn
@@ -951,6 +951,10 @@ Public Class SheetController
             GlobalState.LogError(ex.Source, ex.Message, "")
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+        Finally
+            If Not IsNothing(ldrDataReader) AndAlso Not ldrDataReader.IsClosed Then
+                ldrDataReader.Close()
+            End If
         End Try
     End Sub
 
