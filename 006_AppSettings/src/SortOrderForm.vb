@@ -529,8 +529,12 @@ Public Class SortOrderForm
 
                 cboSortOn.Enabled = True
                 ' Selecting the first field raises cboSortOn_SelectedIndexChanged, which reloads
-                ' and renumbers. It does not run if index 0 was already selected.
-                cboSortOn.SelectedIndex = 0
+                ' and renumbers. If index 0 was already selected, the handler is called directly.
+                If cboSortOn.SelectedIndex = 0 Then
+                    cboSortOn_SelectedIndexChanged(cboSortOn, e)
+                Else
+                    cboSortOn.SelectedIndex = 0
+                End If
                 btnReset.Enabled = ButtonEnabled.True
                 btnSave.Enabled = True
 
