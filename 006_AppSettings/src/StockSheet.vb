@@ -43,9 +43,12 @@ Public Class StockSheet
 
                 ' Row capacity is the jbm_ClassLipOp count plus one row per loaded line plus the
                 ' header row. For example, 20 + 5 + 1 gives 26 rows. The two heading rows per date
-                ' also come out of this total.
+                ' are added on top of this total.
                 tmpCnt = CInt(DataAccess.GetStringValue("Select Count(CLO_ID) as 'Count' from jbm_ClassLipOp"))
                 tmpCnt += dt.Rows.Count + 1
+                For i = 0 To dt.Rows.Count - 1
+                    If i = 0 OrElse CStr(dt.Rows(i)("Date_Created")) <> CStr(dt.Rows(i - 1)("Date_Created")) Then tmpCnt += 2
+                Next
                 .Rows = tmpCnt
 
 
@@ -116,11 +119,10 @@ Public Class StockSheet
                         .Cell(row, 8).Text = CStr(dt.Rows(i)("Date_Created"))
                         .Cell(row, 9).Text = CStr(dt.Rows(i)("EstimateID"))
                         .Cell(row, 10).Text = "-999"
+                        .Range(row, 0, row, .Cols - 1).Locked = True
+                        row += 1
 
                     End If
-
-                    .Range(row, 0, row, .Cols - 1).Locked = True
-                    row += 1
 
                     .Range(row, 0, row, .Cols - 1).Locked = False
                     .Range(row, 1, row, .Cols - 1).MergeCells = False
@@ -218,18 +220,22 @@ Public Class StockSheet
             End With
         Catch Sx As SqlException
             GlobalState.LogError(Sx.Source, Sx.Message, "")
+            Throw
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+            Throw
         End Try
     End Sub
 
     Public Sub SaveQuantities(ByVal Est_ID As String, ByVal EstGrid As Grid)
         Dim strSql As String
         Dim i As Integer
+        Dim tx As SqlTransaction = Nothing
 
         Try
 
             strSql = "Insert into jbm_EstimateLine (EstimateID , JOB_CATEGORY_CODE, CLASSIFICATION_CODE, LP_CODE, OP_CODE, HOURS_REG, HOURS_OT, Est_Line) Values (@Est_ID, @Job_Category, @Classification, @LP_Code, @OP_Code, @HOURS_REG, @HOURS_OT, @Est_Line)"
+            tx = GlobalState.DatabaseConnection.BeginTransaction()
 
 
             ' Each qualifying row is inserted as a new line. This method deletes nothing, so
@@ -243,6 +249,7 @@ Public Class StockSheet
                         .CommandText = strSql
                         .CommandType = CommandType.Text
                         .Connection = GlobalState.DatabaseConnection
+                        .Transaction = tx
                         With .Parameters
                             .Clear()
                             .AddWithValue("@Job_Category", Val(EstGrid.Cell(i, 2).Text))
@@ -252,21 +259,32 @@ Public Class StockSheet
                             .AddWithValue("@HOURS_REG", Val(EstGrid.Cell(i, 6).Text))
                             .AddWithValue("@HOURS_OT", Val(EstGrid.Cell(i, 7).Text))
                             .AddWithValue("@Est_ID", Est_ID)
-                            .AddWithValue("@Est_Line", Val(EstGrid.Cell(i, 0).Text))
+                            .AddWithValue("@Est_Line", Val(EstGrid.Cell(i, 1).Text))
                         End With
                         .ExecuteNonQuery()
                     End With
                 End If
             Next
-            ' This runs only when every insert succeeded. An exception jumps to the catch, and
-            ' inserts already executed stay in the table because no transaction wraps them.
+            ' This runs only when every insert succeeded. An exception jumps to the catch, which
+            ' rolls back the inserts already executed and passes the exception on.
+            tx.Commit()
+            GlobalState.DatabaseCommand.Transaction = Nothing
             ClearPending(Est_ID)
         Catch Sx As SqlException
+            RollbackSave(tx)
             GlobalState.LogError(Sx.Source, Sx.Message, "")
+            Throw
         Catch ex As Exception
+            RollbackSave(tx)
             GlobalState.LogError(ex.Source, ex.Message, "")
+            Throw
         End Try
 
+    End Sub
+
+    Private Sub RollbackSave(ByVal tx As SqlTransaction)
+        If tx IsNot Nothing AndAlso tx.Connection IsNot Nothing Then tx.Rollback()
+        GlobalState.DatabaseCommand.Transaction = Nothing
     End Sub
 
     Public Sub ClearPending(ByVal Est_ID As String)
