@@ -214,6 +214,8 @@ Public Class TaxCalculator
                 .Parameters.AddWithValue(ResolveName(15392), tmp).Direction = ParameterDirection.Output
 
                 .ExecuteNonQuery()
+
+                If Not IsDBNull(.Parameters(ResolveName(15392)).Value) Then tmp = CInt(.Parameters(ResolveName(15392)).Value)
             End With
 
             If tmp <> 0 Then
@@ -313,7 +315,9 @@ Public Class TaxCalculator
             LoadTaxRates = False
 
         Finally
-            objRdr.Close()
+            If Not objRdr Is Nothing Then
+                objRdr.Close()
+            End If
             myCmd.Parameters.Clear()
             myCmd = Nothing
         End Try
@@ -525,9 +529,7 @@ Public Class TaxCalculator
 
                                 ' A row continuing the same ID keeps counting nights from where
                                 ' the previous row stopped.
-                                If iLoopRID = iLastRID Then
-                                    iStayCount = iStayCount + 1
-                                Else
+                                If iLoopRID <> iLastRID Then
                                     iStayCount = 1
                                 End If
 
@@ -546,6 +548,7 @@ Public Class TaxCalculator
                                     dbOccRate = CDbl(m_OccFlatTax(CInt(RegionalFormats.FormatDisplayDate(CStr(GlobalState.StartDate), False))))
                                 End If
 
+                                dbSalesRate = 0
                                 If dicTaxHistoryData.ContainsKey(-2) Then
                                     sStayExemptDates = CStr(dtFromTaxDate)
                                 ElseIf m_SalesFlatTax.ContainsKey(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))) Then
@@ -559,6 +562,7 @@ Public Class TaxCalculator
                                 ' The per-stay sales-on-occupancy amount is charged only on the
                                 ' first row of an ID; later rows of the same stay get 0.
                                 If iLoopRID <> iLastRID Then
+                                    dbSalesOnOccRate = 0
                                     If dicTaxHistoryData.ContainsKey(-3) Then
                                         sStayExemptDates = CStr(dtFromTaxDate)
                                     ElseIf m_SalesTaxOnOccTax.ContainsKey(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))) Then
@@ -607,6 +611,7 @@ Public Class TaxCalculator
                                 For iDay = 1 To iDayCount
                                     dbOccTaxRate = 0
                                     dbOccRate = 0
+                                    dbTaxRate = 0
                                     dbSalesRate = 0
                                     dbSalesOnOccRate = 0
 
@@ -854,6 +859,7 @@ Public Class TaxCalculator
                             For iDay = 1 To iDayCount
                                 dbOccTaxRate = 0
                                 dbOccRate = 0
+                                dbTaxRate = 0
                                 dbSalesRate = 0
                                 dbSalesOnOccRate = 0
 
@@ -1151,7 +1157,9 @@ Public Class TaxCalculator
         Finally
             ' Closing a reader that is already closed has no effect, so this is harmless after the
             ' close inside the loop.
-            taxDataRdr.Close()
+            If Not taxDataRdr Is Nothing Then
+                taxDataRdr.Close()
+            End If
             If Not workDataRdr Is Nothing Then
                 workDataRdr.Close()
             End If
@@ -1377,7 +1385,9 @@ Public Class TaxCalculator
             TryLoadTaxRate = False
 
         Finally
-            dr1.Close()
+            If Not dr1 Is Nothing Then
+                dr1.Close()
+            End If
             m_Cmd1.Parameters.Clear()
             m_Cmd1 = Nothing
         End Try
@@ -1444,8 +1454,8 @@ Public Class TaxCalculator
     End Function
 
     ''' <summary>
-    ''' Fills m_OccFlatTax, m_SalesFlatTax and m_SalesTaxOnOccTax for one tax kind. Errors are only
-    ''' logged, so the caller carries on with whatever the dictionaries already held.
+    ''' Fills m_OccFlatTax, m_SalesFlatTax and m_SalesTaxOnOccTax for one tax kind. Errors are logged
+    ''' and then passed on to the caller.
     ''' </summary>
     Private Sub LoadTaxTableRates(ByVal iTaxKind As Integer)
 
@@ -1561,6 +1571,7 @@ Public Class TaxCalculator
 
         Catch ex As Exception
             GlobalState.LogError(ToString() & ResolveName(16156) & MethodBase.GetCurrentMethod.Name.ToString, ex.Message, "")
+            Throw
 
         Finally
             GlobalState.DatabaseReader.Close()
