@@ -105,7 +105,7 @@ Public Class TaxDetailForm
             ' The 100% total check runs only in Add (0) and View (3) modes, so Update and Delete
             ' modes skip it.
             If lTaxActivityMode = 0 Or lTaxActivityMode = 3 Then  'check sum of all tax values for this fee, if > 100, throw error and exit.
-                Dim intSum As Integer = 0
+                Dim intSum As Double = 0
                 Dim i As Integer
                 Dim intCurrentSelectedRow As Integer = 0
                 If dgList.RowCount > 0 Then
@@ -425,11 +425,11 @@ Public Class TaxDetailForm
     End Sub
 
     Private Sub txtExemptAfterDays_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExemptAfterDays.TextChanged
-        ' Keeps the checkbox in step with the days: any positive value checks it, and zero or
-        ' blank unchecks it.
+        ' Keeps the checkbox in step with the days: any positive value checks it, and zero
+        ' unchecks it. Blank text leaves it as it is.
         If Val(txtExemptAfterDays.Text.Trim) > 0 Then
             chkOccTaxExemptDays.CheckState = CheckState.Checked
-        Else
+        ElseIf txtExemptAfterDays.Text.Trim <> "" Then
             chkOccTaxExemptDays.CheckState = CheckState.Unchecked
         End If
     End Sub
