@@ -63,8 +63,8 @@ Public Class UnitActiveListForm
                     dgList.Rows.Add()
                     With dgList.Rows(dgList.RowCount - 1)
                         .Cells(0).Value = dr("CODE")
-                        .Cells(2).Value = dr("NOTE")
-                        .Cells(3).Value = dr("DESC")
+                        .Cells(2).Value = dr("DESC")
+                        .Cells(3).Value = dr("NOTE")
                         .Cells(4).Value = dr("ACTIVE")
                         ' Maps the module id to the label shown in column 1. Unknown ids get an
                         ' empty label, and strActive is reset on every row so no value carries
@@ -210,6 +210,7 @@ Public Class UnitActiveListForm
         Catch ex As Exception
             GlobalState.LogError(mstrModuleName & ".xEdit", ex.Message, "")
         Finally
+            If f IsNot Nothing Then f.Dispose()
             f = Nothing
             xSetGridViewData()
             UiHelpers.SelectRow(dgList, nSelectedIdx)
