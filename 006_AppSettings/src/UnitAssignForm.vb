@@ -47,10 +47,10 @@ Public Class UnitAssignForm
 
       SetFormLabels()
       LoadGrids()
-      ' SelectedIndexChanged fires only when the index actually changes. Moving to 1 while
-      ' bolFormLoading is False and then back to 0 after it is True raises the event that first
-      ' fills dgRemove.
-      cboUnit.SelectedIndex = 1
+      ' SelectedIndexChanged fires only when the index actually changes. Moving to 1 (or to -1
+      ' when there is only one unit) while bolFormLoading is False and then back to 0 after it is
+      ' True raises the event that first fills dgRemove.
+      cboUnit.SelectedIndex = If(cboUnit.Items.Count > 1, 1, -1)
       bolFormLoading = True
       If cboUnit.Items.Count > 0 Then cboUnit.SelectedIndex = 0
     Catch ex As Exception
@@ -283,7 +283,7 @@ Public Class UnitAssignForm
         .Columns.Add("intPK_ID", ResourceHelper.GetLocalizedString(713, "ID"))
         .Columns.Add("subName", ResourceHelper.GetLocalizedString(378, "Unit"))
 
-        .DataSource = Me.Disposing
+        .DataSource = Nothing
 
         ' Binding names are set before the real data source is assigned. With AutoGenerateColumns
         ' off, only these three columns appear.
@@ -382,7 +382,7 @@ Public Class UnitAssignForm
             ' the first match, so each unassigned row is paired at most once.
             If MyProvDeletes.UpdateQuantity(dtAssigned.Rows(intAssignedLoopCtr)(ProcessMemoryHelper.ResolveName(32160)), dtUnassigned.Rows(intUnAssignedLoopCtr)(ProcessMemoryHelper.ResolveName(32164))) Then
               rwFind = Nothing
-              intRowFindID = dtAssigned.Rows(intAssignedLoopCtr)("intPK_ID")
+              intRowFindID = dtAssigned.Rows(intAssignedLoopCtr)("intAutoIncrement")
               rwFind = dtAssigned.Rows.Find(intRowFindID)
               rwFind.Item("intAutoIncrement") = 1
               dtAssigned.AcceptChanges()
