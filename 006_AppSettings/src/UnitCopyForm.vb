@@ -867,7 +867,7 @@ Public Class UnitCopyForm
             Else 'Copy just the floor
                 btnMakeUnits.Text = ResourceHelper.GetLocalizedString(897, "Copy Building")
                 cboExistFloor.Enabled = False
-                btnMakeUnits.Enabled = True
+                btnMakeUnits.Enabled = False
                 ArrangeTargetControlsLayout(False)
 
                 If cboExistBuilding.SelectedIndex > 0 Then
