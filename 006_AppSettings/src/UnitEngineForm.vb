@@ -57,7 +57,7 @@ Public Class UnitEngineForm
     ''' stays set while chkAll is changed here.
     ''' </summary>
     Private Sub ReadUnitEngine(ByVal iID As Integer)
-        Dim dr As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader = Nothing
         Dim blnCont As Boolean
         Dim iUnitType As Integer
         Dim strDefUnitTyp As String = ""
@@ -165,6 +165,9 @@ Public Class UnitEngineForm
 
         Catch exErr As Exception
             GlobalState.LogError(exErr.Source, exErr.Message, "")
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            inCheckall = False
         End Try
     End Sub
     ''' <summary>
@@ -427,7 +430,10 @@ Public Class UnitEngineForm
             ' confirmation follow only a successful write, which may be the fallback.
             success = ExecuteSQL(iRSID, strTag)
 
-            If Not success Then success = ExecuteSQL(iRSID, ProcessMemoryHelper.ResolveName(27568))
+            If Not success Then
+                strTag = ProcessMemoryHelper.ResolveName(27568)
+                success = ExecuteSQL(iRSID, strTag)
+            End If
             If success Then doSaveLog(iRSID, strTag)
 
             If success Then
