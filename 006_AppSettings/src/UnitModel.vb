@@ -881,6 +881,8 @@ Imports App.Localization
             End With
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+        Finally
+            GlobalState.IsLocked = False
         End Try
     End Sub
 
@@ -987,7 +989,7 @@ Imports App.Localization
             End With
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
-            Return True
+            Return False
         End Try
     End Function
 
@@ -1019,6 +1021,10 @@ Imports App.Localization
             GlobalState.DatabaseReader.Close()
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+        Finally
+            If GlobalState.DatabaseReader IsNot Nothing AndAlso Not GlobalState.DatabaseReader.IsClosed Then
+                GlobalState.DatabaseReader.Close()
+            End If
         End Try
     End Sub
 
@@ -1400,7 +1406,7 @@ Imports App.Localization
                     .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(17924), mvarFloorIdx)
                 End If
                 If mvarBuildingID > 0 Then
-                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(17928), mvarFloorIdx)
+                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(17928), mvarBuildingID)
                 End If
                 oReader = .ExecuteReader
 
@@ -1445,7 +1451,7 @@ Imports App.Localization
             'Check if unit locate outside the floor
             If mvarPosition.X + mvarSize.Width > AppAccessors.MainFormProvider.GetMainForm().tabFloor.Width Then
                 mvarPosition.X = GlobalState.TableStartRow
-                mvarPosition.Y = yCoord + mvarSize.Width + GlobalState.TableEndRow
+                mvarPosition.Y = yCoord + mvarSize.Height + GlobalState.TableEndRow
 
                 If mvarPosition.Y Mod GlobalState.TableEndRow <> 0 Then
                     mvarPosition.Y = mvarPosition.Y - mvarPosition.Y Mod GlobalState.TableEndRow
@@ -1663,7 +1669,7 @@ Imports App.Localization
 
         Catch ex As Exception
             GlobalState.LogError(ProcessMemoryHelper.ResolveName(18164), ex.Message, "")
-            Return bResult
+            Return False
         Finally
             If Not IsNothing(oReader) Then
                 If Not oReader.IsClosed Then
