@@ -223,7 +223,7 @@ Public Class UnitRateForm
                 .Columns(7).Width = 60 'To
                 .Columns(8).Width = 60 'Rate
                 .Columns(9).Width = 40 'Per
-                .Columns(4).HeaderText = Replace(.Columns(4).HeaderText, "Unit Type Prefix", GlobalState.PropertyUnitText)
+                .Columns(3).HeaderText = Replace(.Columns(3).HeaderText, "Unit Type Prefix", GlobalState.PropertyUnitText)
                 .Columns(3).HeaderText = Replace(.Columns(3).HeaderText, "facility.prefix", GlobalState.PropertyUnitText)
 
                 .Columns(10).Visible = False
@@ -469,9 +469,9 @@ Public Class UnitRateForm
             Me.QtyToBox.Text = Me.dgList.SelectedRows(0).Cells(7).Value
             Me.txtRate.Text = Format(Me.dgList.SelectedRows(0).Cells(8).Value, GlobalState.PendingValue)
 
-            ' This maps the Per text back to a position: the localized "Room" gives 1, anything
+            ' This maps the stored Per level back to a position: 1 (Room) gives 1, anything
             ' else gives 0.
-            Me.cboQuantityIn.SelectedIndex = IIf(Me.dgList.SelectedRows(0).Cells(9).Value.ToString = ResourceHelper.GetLocalizedString(497, "Room"), 1, 0)
+            Me.cboQuantityIn.SelectedIndex = IIf(Val(Me.dgList.SelectedRows(0).Cells(9).Value.ToString) = 1, 1, 0)
 
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
