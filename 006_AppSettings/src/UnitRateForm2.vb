@@ -468,7 +468,7 @@ Public Class UnitRateForm2
                 ' Setting chkAll from here would otherwise fire s_StateChangedAllCheckBox and tick
                 ' or untick the whole column.
                 mb_Initial = True
-                If (dgList.Item(SL_CheckBox, e.RowIndex).EditedFormattedValue = True) Then
+                If (dgList.Item(SL_CheckBox, e.RowIndex).EditedFormattedValue = False) Then
                     chkAll.Checked = False
                 Else
                     ' The +1 counts the row being ticked now, so ticking the last unticked row
