@@ -169,6 +169,7 @@ Public Class UnitSettingsForm
     End Sub
 
     Private Sub pgSettings_PropertyValueChanged(ByVal s As Object, ByVal e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles pgSettings.PropertyValueChanged
+        If m_eUnitCategory Is Nothing Then Exit Sub
         If e.ChangedItem.Label = ProcessMemoryHelper.ResolveName(67788) Then
             m_eUnitCategory.ImageDirty = True
         ElseIf e.ChangedItem.Label = ProcessMemoryHelper.ResolveName(67792) AndAlso Not GlobalState.IsMicroUnitEnabled Then
