@@ -487,6 +487,8 @@ Public Class UserAccount
 
                 If .Parameters(ProcessMemoryHelper.ResolveName(2852)).Value <> 0 Then
                     GlobalState.LogError(Err.Source, ProcessMemoryHelper.ResolveName(2856) & .Parameters(ProcessMemoryHelper.ResolveName(2860)).Value, "")
+                    objTrans.Rollback()
+                    Return True
 
                 Else
                     Dim intNoOfChild As Integer = 0
