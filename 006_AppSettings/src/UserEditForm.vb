@@ -24,8 +24,8 @@ Public Class UserEditForm
 
     Private mbOkayToOperate As Boolean
     ''' <summary>
-    ''' -1 means no amount is set. The label then shows text 444. Opening the discount dialog turns
-    ''' -1 into 0 after passing -1 to the dialog.
+    ''' -1 means no amount is set. The label then shows text 444. The discount dialog is given -1
+    ''' as it is and returns -1 when no amount is chosen.
     ''' </summary>
     Private mdNumberOfAllowableUnitsLeft As Double = -1
     Private moTickImage As Bitmap
@@ -568,9 +568,11 @@ Public Class UserEditForm
                 .SetPrimaryType(1)
                 .SetAmount(mdNumberOfAllowableUnitsLeft)
                 .SetIsActive(mbPrivsEstablished)
-                .SetPhone(txtPassword.Text)
-                .SetMobile(txtPassword.Text)
-                .SetFax(txtPassword.Text)
+                If miMode = 0 Then
+                    .SetPhone("")
+                    .SetMobile("")
+                    .SetFax("")
+                End If
                 ' The stored date is 90 days after GlobalState.StartDate.
                 .SetCreatedDate(DateAdd(DateInterval.Day, 90, GlobalState.StartDate))
                 .SetRoleId(miRoleId)
@@ -1041,9 +1043,6 @@ Public Class UserEditForm
                     .SetCustomerId(miMode)
                     .SetCustomerName(Trim(txtUserName.Text))
                     .SetDiscountValue(mdNumberOfAllowableUnitsLeft)
-                    If mdNumberOfAllowableUnitsLeft = -1 Then
-                        mdNumberOfAllowableUnitsLeft = 0
-                    End If
                     .SetIsPercentage(mbPrivsEstablished)
                     If Val(dgList.Rows(dgList.SelectedCells(0).RowIndex).Cells(miEnumIndex).Value) > 0 Then
                         iFormMode = CInt(Val(dgList.Rows(dgList.SelectedCells(0).RowIndex).Cells(miEnumIndex).Value))
