@@ -87,6 +87,8 @@ Public Class UserRecord
                     Me.iNotes = GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(900)) & ""
                     Me.iStatus = GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(904))
                     Me.iRecordType = GlobalState.DatabaseReader(ProcessMemoryHelper.ResolveName(908))
+                Else
+                    Return False
                 End If
             End With
             Return True
