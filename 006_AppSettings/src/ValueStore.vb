@@ -82,7 +82,7 @@ Public Class ValueStore
 
     ''' <summary>
     ''' The statement text comes from ResolveName, with the value bound before the user key. Errors
-    ''' are logged and not reported to the caller, so a failed write looks like a successful one.
+    ''' are logged and then passed on to the caller.
     ''' </summary>
     Private Sub setApprovalNavId(ByVal iUserKey As Integer, ByVal iApprovalNavId As Integer)
         Dim sSqlStmt As String = ""
@@ -109,8 +109,10 @@ Public Class ValueStore
 
         Catch ex As SqlException
             GlobalState.LogError(ClsName & "->setApprovalNavId", ex.Message(), "")
+            Throw
         Catch ex As Exception
             GlobalState.LogError(ClsName & "->setApprovalNavId", ex.Message(), "")
+            Throw
         Finally
             If Not IsNothing(adoCommand) Then
                 adoCommand.Parameters.Clear()
