@@ -106,6 +106,7 @@ Public Class ValueTable
         Catch ex As SqlException
 
             GlobalState.LogError(ex.Source, ex.Message, "")
+            Throw
 
         Catch ex As Exception
 
