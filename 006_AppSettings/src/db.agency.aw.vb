@@ -98,7 +98,7 @@ Public Class RecordGateway
         Finally
 
             DatabaseCommand.Parameters.Clear()
-            DatabaseReader.Close()
+            If DatabaseReader IsNot Nothing Then DatabaseReader.Close()
 
         End Try
     End Sub
@@ -251,7 +251,7 @@ Public Class RecordGateway
 
         Finally
 
-            DatabaseReader.Close()
+            If DatabaseReader IsNot Nothing Then DatabaseReader.Close()
             DatabaseCommand.Parameters.Clear()
 
         End Try
@@ -308,7 +308,7 @@ Public Class RecordGateway
 
         Finally
 
-            DatabaseReader.Close()
+            If DatabaseReader IsNot Nothing Then DatabaseReader.Close()
             DatabaseCommand.Parameters.Clear()
 
         End Try
