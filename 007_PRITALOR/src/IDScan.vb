@@ -232,12 +232,12 @@ Public Class IDScan
                 m_strZip = "95000"
                 m_strCountry = "USA"
                 m_byteGender = 0
-                ' CDate parses with the current culture. These month-first strings convert
-                ' only where that culture accepts month/day order.
-                m_dtDOB = CDate("3/14/1960")
+                ' Dates are built from year, month and day, so they do not depend on the
+                ' current culture.
+                m_dtDOB = New DateTime(1960, 3, 14)
                 m_strIDNumber = "12345"
-                m_dtIssueDate = CDate("1/1/2001")
-                m_dtIDExpireDate = CDate("1/1/2025")
+                m_dtIssueDate = New DateTime(2001, 1, 1)
+                m_dtIDExpireDate = New DateTime(2025, 1, 1)
                 ' Fixed sample barcode text. It is built as CRLF-separated lines that start
                 ' with "@" and a blank line.
                 m_strBarcodeRawData = "@" & vbCrLf & vbCrLf
@@ -285,7 +285,7 @@ Public Class IDScan
                     S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.OpenOrCreate)
+                    F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
                     ' Copies one byte at a time, with the count taken from the resource
                     ' length.
                     For intA = 1 To S.Length
@@ -293,8 +293,16 @@ Public Class IDScan
                     Next
                     F.Close()
                     F = Nothing
+                    S.Close()
                     S = Nothing
                 Catch ex As Exception
+                    ' Close writes out what is left and fails again on the same error; the
+                    ' file is released either way.
+                    Try
+                        If F IsNot Nothing Then F.Close()
+                    Catch
+                    End Try
+                    If S IsNot Nothing Then S.Close()
                     ' An image failure is only shown to the user. The simulator still returns
                     ' True below.
                     MsgBox("ID Image: " & ex.Message)
