@@ -131,7 +131,7 @@ Friend Class frmScanShell_StateSelection
         Me.ShowDialog()
         mObjIdDataEx = Nothing
 
-        If m_intStateID = 0 Then
+        If m_intStateID = 0 OrElse m_intStateID = -1 OrElse m_intStateID = ID_ERR_NO_MATCH Then
             Return False
         End If
 
