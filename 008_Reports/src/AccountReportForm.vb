@@ -152,7 +152,7 @@ Public Class AccountReportForm
                         ' with digits, skips the gateway and leaves ICARDNumber unset. Each
                         ' positive code costs one gateway call per row, and paymentIDResponse is
                         ' overwritten each time.
-                        If Val(reader.Item("CardIdentificationCode")) > 0 Then
+                        If Not IsDBNull(reader.Item("CardIdentificationCode")) AndAlso Val(reader.Item("CardIdentificationCode")) > 0 Then
                             paymentIDResponse = paymentGateway.GetPaymentID(CInt(Val(reader.Item("CardIdentificationCode"))), Nothing)
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                         End If
@@ -221,7 +221,7 @@ Public Class AccountReportForm
                         newRow("TPAMNT") = reader.Item("TotalPayments")
                         newRow("DCTORNAME") = reader.Item("DoctorName")
                         newRow("TRID") = reader.Item("TransactionID")
-                        If Val(reader.Item("CardIdentificationCode")) > 0 Then
+                        If Not IsDBNull(reader.Item("CardIdentificationCode")) AndAlso Val(reader.Item("CardIdentificationCode")) > 0 Then
                             paymentIDResponse = paymentGateway.GetPaymentID(CInt(Val(reader.Item("CardIdentificationCode"))), Nothing)
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                         End If
@@ -283,7 +283,7 @@ Public Class AccountReportForm
                         newRow("FCODE") = reader.Item("FinanceCode")
                         newRow("TPAMNT") = reader.Item("TotalPayments")
                         newRow("TRID") = reader.Item("TransactionID")
-                        If Val(reader.Item("CardIdentificationCode")) > 0 Then
+                        If Not IsDBNull(reader.Item("CardIdentificationCode")) AndAlso Val(reader.Item("CardIdentificationCode")) > 0 Then
                             paymentIDResponse = paymentGateway.GetPaymentID(CInt(Val(reader.Item("CardIdentificationCode"))), Nothing)
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                             newRow("SECODE") = paymentIDResponse.AuthenticationCode
@@ -347,7 +347,7 @@ Public Class AccountReportForm
                         newRow("FCODE") = reader.Item("FinanceCode")
                         newRow("TPAMNT") = reader.Item("TotalPayments")
                         newRow("TRID") = reader.Item("TransactionID")
-                        If Val(reader.Item("CardIdentificationCode")) > 0 Then
+                        If Not IsDBNull(reader.Item("CardIdentificationCode")) AndAlso Val(reader.Item("CardIdentificationCode")) > 0 Then
                             paymentIDResponse = paymentGateway.GetPaymentID(CInt(Val(reader.Item("CardIdentificationCode"))), Nothing)
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                             newRow("SECODE") = paymentIDResponse.AuthenticationCode
@@ -406,7 +406,7 @@ Public Class AccountReportForm
                         newRow("FCODE") = reader.Item("FinanceCode")
                         newRow("TPAMNT") = reader.Item("TotalPayments")
                         newRow("TRID") = reader.Item("TransactionID")
-                        If Val(reader.Item("CardIdentificationCode")) > 0 Then
+                        If Not IsDBNull(reader.Item("CardIdentificationCode")) AndAlso Val(reader.Item("CardIdentificationCode")) > 0 Then
                             paymentIDResponse = paymentGateway.GetPaymentID(CInt(Val(reader.Item("CardIdentificationCode"))), Nothing)
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                             newRow("SECODE") = paymentIDResponse.AuthenticationCode
@@ -429,9 +429,17 @@ Public Class AccountReportForm
 
 
     ''' <summary>
-    ''' Drops references when the dialog closes. The next Load creates a new dataset and controller.
+    ''' Drops references when the dialog closes. The next Load creates a new dataset, controller and viewer.
     ''' </summary>
     Private Sub frmAccountStatement_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If crvReportViewer IsNot Nothing Then
+            Me.Controls.Remove(crvReportViewer)
+            crvReportViewer.Dispose()
+        End If
+        If crReportDoc IsNot Nothing Then
+            crReportDoc.Close()
+            crReportDoc.Dispose()
+        End If
 
         ds = Nothing
         crReportDoc = Nothing
@@ -446,6 +454,7 @@ Public Class AccountReportForm
 
             ds = New ReportDataSet
             svoReportViewer = New ReportController
+            If crvReportViewer Is Nothing Then crvReportViewer = New CrystalDecisions.Windows.Forms.CrystalReportViewer
 
             ' The gateway is created once per dialog. Every Fill method calls it for card lookups,
             ' so it must exist before btnShow_Click runs.
@@ -511,6 +520,10 @@ Public Class AccountReportForm
                 reportPath = AppState.LicenseKey & "rptPayMasterDistributor.rpt"
             End If
 
+            If crReportDoc IsNot Nothing Then
+                crReportDoc.Close()
+                crReportDoc.Dispose()
+            End If
             crReportDoc = New ReportDocument
             crReportDoc.Load(reportPath)
             ' These strings go to the query parameters. The visible report headers format the
