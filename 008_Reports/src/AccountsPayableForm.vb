@@ -263,6 +263,8 @@ Public Class AccountsPayableForm
                             End With
                         End If
                     Else
+                        cardNumber = 0
+                        targetCardSwipeID = 0
                         ' A positive column 13 marks a card payment, which is reversed for the
                         ' column 10 amount before the payment is archived.
                         If Val(dgList.Item(13, i).Value) > 0 Then
@@ -431,7 +433,7 @@ Public Class AccountsPayableForm
                     synchChkHeader = True
                     ' synchChkHeader stays True while the header box is set to match the rows, so
                     ' chkAll_CheckedChanged does not push that state back onto every row.
-                    If dgList.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                    If dgList.Item(0, e.RowIndex).EditedFormattedValue = False Then
                         chkAll.Checked = False
                     Else
                         If SalesHelpers.CountCheckedRows(dgList) + 1 >= dgList.Rows.Count Then
