@@ -239,13 +239,12 @@ Public Class AddressEditForm2
         Try
 
             If Not SaveData() = False Then
+                blnRetValue = True
                 ClearControls()
                 txtStreet.Focus()
                 mcAddress.SetParentId(0)
                 mcAddress.PopulateGrid(dgList)
             End If
-
-            blnRetValue = True
 
         Catch ex As Exception
             AppState.HandleError(strModuleName & ResourceStrings.StringTable.GetString2(120208), ex.Message, "")
@@ -257,11 +256,10 @@ Public Class AddressEditForm2
     Private Sub btnSaveClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveClose.Click
         Try
             If Not SaveData() = False Then
+                blnRetValue = True
                 SetModificationDate()
                 btnCancel_Click(sender, e)
             End If
-
-            blnRetValue = True
 
         Catch ex As Exception
             AppState.HandleError(strModuleName & ResourceStrings.StringTable.GetString2(120212), ex.Message, "")
