@@ -264,7 +264,7 @@ Public Class AllocationDialog
                                 ' payment, which btnOK then rejects as unallocated.
                                 subAllocate = dblAmount1 / intCountRestock
                                 For k = 0 To .RowCount - 1
-                                    If Val(.Rows(k).Cells(8).Value) >= 0 Then .Rows(k).Cells(9).Value = Format(subAllocate, AppState.TempPath)
+                                    If Val(.Rows(k).Cells(8).Value) > 0 Then .Rows(k).Cells(9).Value = Format(subAllocate, AppState.TempPath)
                                 Next
                             End If
                         End With
@@ -528,6 +528,7 @@ Public Class AllocationDialog
     Private Sub dgList_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs)
         ' The grid raises this each time an editor is shown, so the filter is attached to
         ' whichever control is doing the editing.
+        RemoveHandler e.Control.KeyPress, AddressOf EditingControl_KeyPress
         AddHandler e.Control.KeyPress, AddressOf EditingControl_KeyPress
     End Sub
 
