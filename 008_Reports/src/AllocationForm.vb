@@ -223,6 +223,7 @@ Public Class AllocationForm
         Catch ex As Exception
             AppState.HandleError(moduleName & Resources2.StringTable.GetString2(165484), ex.Message, "")
         Finally
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             If Not dr Is Nothing Then dr = Nothing
             If Not cmd Is Nothing Then cmd = Nothing
         End Try
@@ -351,6 +352,7 @@ Public Class AllocationForm
         Catch ex As Exception
             AppState.HandleError(moduleName & Resources2.StringTable.GetString2(165628), ex.Message, "")
         Finally
+            If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
             If Not dr Is Nothing Then dr = Nothing
             If Not cmd Is Nothing Then cmd = Nothing
         End Try
@@ -704,8 +706,9 @@ Public Class AllocationForm
         Dim n As Integer
         If (dgList.RowCount = 0) And (dgNonRentalUnitList.RowCount = 0) Then Exit Sub
 
-        ' The unit info of every row, rental list first and in row order, is appended to whatever
-        ' dragUnitInfo already holds, then handed to SplitRowsAcrossGrids.
+        ' The unit info of every row, rental list first and in row order, is collected into
+        ' dragUnitInfo, then handed to SplitRowsAcrossGrids.
+        dragUnitInfo = ""
         For i = 0 To dgList.Rows.Count - 1
             If dragUnitInfo <> "" Then
                 dragUnitInfo = dragUnitInfo & Resources2.StringTable.GetString2(165744)
@@ -750,6 +753,7 @@ Public Class AllocationForm
                         ' panel can pass it on.
                         .Rows(.RowCount - 1).Cells(2).Tag = unitInfos(index)
                     End With
+                    index = index + 1
                 Next
             End If
             ' Indexing part 1 requires the drag text to contain the section separator. Every
@@ -769,6 +773,7 @@ Public Class AllocationForm
                         .Rows(.RowCount - 1).Cells(2).Tag = unitInfos(index)
                         .Rows(.RowCount - 1).Cells(0).Value = 0
                     End With
+                    index = index + 1
                 Next
             End If
             ' With dropTarget 1, a source panel loses all its selected rows, and a source list
@@ -821,7 +826,6 @@ Public Class AllocationForm
                         dragSourceList = 2
                     End If
                 End If
-                dragUnitInfo = dragUnitInfo & seatGrids(dragSourceIndex).SelectedRows(i).Cells(2).Tag
             Next
             ' Rental ids, then the section separator, then non-rental ids; either side may be
             ' empty.
