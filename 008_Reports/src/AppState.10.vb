@@ -78,7 +78,9 @@ Partial Friend Module AppState
             f.Locked = True
             f.AutoRedraw = True
         Catch ex As Exception
-
+            f.Locked = True
+            f.AutoRedraw = True
+            HandleError(_errorPrefix & "->CopyGridWithHeader", ex.Message, "")
         End Try
     End Sub
 
