@@ -191,6 +191,7 @@ Partial Module AppState
                             .AddWithValue("@Error_Time", errorTime)
                             .AddWithValue("@Error_App_Module", "Alberta_FD (" & errorSource)
                             .AddWithValue("@Error_Details", errorMessage)
+                            .AddWithValue("@Error_Type", DBNull.Value)
                             .AddWithValue("@System_Message", errorDetail)
                             .AddWithValue("@Error_Code", ClientModuleId)
                         End With
