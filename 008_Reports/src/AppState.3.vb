@@ -18,7 +18,7 @@ Partial Friend Module AppState
         Dim strSql As String = ""
         Dim rsLoadINI As SqlCommand = Nothing
         Dim rdLoadINI As SqlDataReader = Nothing
-        Dim osRegistry As Microsoft.Win32.RegistryKey
+        Dim osRegistry As Microsoft.Win32.RegistryKey = Nothing
 
         Try
 
@@ -1009,6 +1009,10 @@ Partial Friend Module AppState
             If Not IsNothing(rsLoadINI) Then
                 rsLoadINI.Parameters.Clear()
                 rsLoadINI = Nothing
+            End If
+            If Not IsNothing(osRegistry) Then
+                osRegistry.Close()
+                osRegistry = Nothing
             End If
         End Try
     End Sub
