@@ -260,7 +260,7 @@ Partial Module AppState
 
             sSQL = Resources2.StringTable.GetString2(227816) & CStr(ClientModuleId) &
                    Resources2.StringTable.GetString2(227820) & CurrentUserName &
-                   Resources2.StringTable.GetString2(227824) & sEntryText &
+                   Resources2.StringTable.GetString2(227824) & Replace(sEntryText, "'", "''") &
                    Resources2.StringTable.GetString2(227828) & CStr(nRecordId) &
                    Resources2.StringTable.GetString2(227832) & CStr(nSecondKey) &
                    Resources2.StringTable.GetString2(227836) & CStr(nThirdKey) &
@@ -279,7 +279,7 @@ Partial Module AppState
     Public Sub LogMessage(ByVal sMessage As String)
 
         Try
-            DatabaseModule.ExecuteCommand(Resources2.StringTable.GetString2(227852) & sMessage & Resources2.StringTable.GetString2(227856))
+            DatabaseModule.ExecuteCommand(Resources2.StringTable.GetString2(227852) & Replace(sMessage, "'", "''") & Resources2.StringTable.GetString2(227856))
         Catch oExp As Exception
             HandleError(_errorPrefix & Resources2.StringTable.GetString2(227860), oExp.Message, "")
         End Try
@@ -301,8 +301,8 @@ Partial Module AppState
                    Resources2.StringTable.GetString2(227876) & CStr(nSecondKey) &
                    Resources2.StringTable.GetString2(227880) & CStr(nThirdKey) &
                    Resources2.StringTable.GetString2(227884) & CStr(nFourthKey) &
-                   Resources2.StringTable.GetString2(227888) & CurrentUserName &
-                   Resources2.StringTable.GetString2(227892) & sEntryText &
+                   Resources2.StringTable.GetString2(227888) & Replace(CurrentUserName, "'", "''") &
+                   Resources2.StringTable.GetString2(227892) & Replace(sEntryText, "'", "''") &
                    Resources2.StringTable.GetString2(227896)
             DatabaseModule.ExecuteCommand(sSQL)
             LogRecordChange = True
@@ -321,7 +321,7 @@ Partial Module AppState
         Try
             sSQL = Resources2.StringTable.GetString2(227904) & CStr(nRecordId) &
                    Resources2.StringTable.GetString2(227908) & CurrentUserName &
-                   Resources2.StringTable.GetString2(227912) & sStatus &
+                   Resources2.StringTable.GetString2(227912) & Replace(sStatus, "'", "''") &
                    Resources2.StringTable.GetString2(227916)
             DatabaseModule.ExecuteCommand(sSQL)
         Catch oExp As Exception
