@@ -272,7 +272,7 @@ Partial Module AppState
                 IsDeviceBusy = False
             End If
 
-        Catch eSQL As SqlClient.SqlException
+        Catch eSQL As OleDbException
             HandleError(_errorPrefix + Resources2.StringTable.GetString2(228924), eSQL.Message, sTemp)
 
         Catch eGen As Exception
@@ -506,10 +506,10 @@ Partial Module AppState
             Return Nothing
         End If
 
+        Dim fs As FileStream = Nothing
         Try
             Dim reader As BinaryReader
             Dim info As New FileInfo(sPath)
-            Dim fs As FileStream
             Dim lLength As Long = info.Length
             fs = New FileStream(sPath, FileMode.Open, FileAccess.Read)
             reader = New BinaryReader(fs)
@@ -526,6 +526,8 @@ Partial Module AppState
 
         Catch eGen As Exception
             ReadFileBytes = Nothing
+        Finally
+            If fs IsNot Nothing Then fs.Dispose()
         End Try
 
     End Function
