@@ -643,7 +643,8 @@ Partial Module AppState
                 Else
                     Dim vmtxt As String = ""
                     vmtxt = "This installation has been modified without your association.  Please contact Example Software Co. @ %%PHONE1%%  E-mail: %%PHONE2%%.  Installation has been modified."
-                    vmtxt = vmtxt.Replace("%%PHONE1%%", AppTitle)
+                    vmtxt = vmtxt.Replace("%%PHONE1%%", SupportPhone)
+                    vmtxt = vmtxt.Replace("%%PHONE2%%", SupportEmail)
                     zaldetiaMsgBox.Show(vmtxt, AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
                 End If
                 End
@@ -709,6 +710,7 @@ Partial Module AppState
         ' This read sits outside the Try. A failure here is not turned into the install message
         ' but goes to the handler in RunApplication.
         _platformType = Val(reg.GetValue("CheckUpdate"))
+        reg.Close()
         reg = Nothing
 
         rg = New Network()
