@@ -205,8 +205,8 @@ Partial Public Class AvailabilityUpdater
             ' if the failure came before it was set.
             Call AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(27636), ex.Message, "")
         Finally
-            If Not oReader Is Nothing Then oReader = Nothing
-            If Not oCmd Is Nothing Then oCmd = Nothing
+            If Not oReader Is Nothing Then oReader.Close() : oReader = Nothing
+            If Not oCmd Is Nothing Then oCmd.Dispose() : oCmd = Nothing
         End Try
     End Sub
 
