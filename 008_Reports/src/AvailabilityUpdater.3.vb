@@ -23,8 +23,8 @@ Partial Public Class AvailabilityUpdater
                     .CommandType = CommandType.Text
                     .CommandText = strSQL
                     .Parameters.Clear()
-                    .Parameters.AddWithValue("@BenefitPayID", RecordId)
-                    .Parameters.AddWithValue("@EditUserID", BenefitPayID)
+                    .Parameters.AddWithValue("@BenefitPayID", BenefitPayID)
+                    .Parameters.AddWithValue("@EditUserID", RecordId)
 
                     .ExecuteNonQuery()
                 End With
