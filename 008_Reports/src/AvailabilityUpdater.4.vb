@@ -500,6 +500,9 @@ Partial Public Class AvailabilityUpdater
         Finally
             ' This cleanup runs after a failure as well, so the loader's per-user work is finished
             ' and the report form is released either way.
+            If Not reader Is Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
             sourceTable = Nothing
             Hosting.MyServices.Forms.SetReportForm(Nothing)
 
