@@ -250,6 +250,7 @@ Partial Public Class AvailabilityUpdater
             pSuccess = False
             AppState.HandleError(Resources2.StringTable.GetString2(29016), ex.Message, "")
         Finally
+            If dr IsNot Nothing Then dr.Close()
             masterTable = Nothing
             dataAdapter = Nothing
             Hosting.MyServices.Forms.SetPreviewForm(Nothing)
@@ -411,10 +412,10 @@ Partial Public Class AvailabilityUpdater
                 While hourStart < hourEnd
                     If pMode = 2 Then
                         sql = Resources2.StringTable.GetString2(29180)
+                    Else
+                        sql = ""
                     End If
-                    ' sql is not reset before this point. Outside mode 2 it keeps the last
-                    ' text set in the daily loop, and only when that text is empty is nothing
-                    ' executed.
+                    ' Outside mode 2 sql is empty at this point, so nothing is executed.
                     If sql <> "" Then
                         With cmd
                             .CommandText = sql
