@@ -6,6 +6,7 @@ Partial Public Class AvailabilityUpdater
     Public Sub BuildSchedule(ByVal nUID As Integer, ByVal nPeriodID As Integer, ByVal sSDate As String, ByVal sEDate As String, ByVal nTotDays As Integer, ByVal RecNum As String, ByRef bSuccess As Boolean)
         Dim bIsCurrentDay As Boolean = False
         Dim bIsPartialDay As Boolean
+        Dim bAllSaved As Boolean = True
         Dim sqlAdapter As SqlDataAdapter
         Dim nOTTotalForWeek As Double = 0
         Dim nTotalForDay As Double = 0
@@ -197,7 +198,8 @@ Partial Public Class AvailabilityUpdater
                     CType(Hosting.MyServices.Forms.MainForm, Object).LoadRecord(nWorkID)
                     Hosting.MyServices.Forms.MainForm.SetLabelMap(dcDirectiveElements)
                     Hosting.MyServices.Forms.MainForm.RefreshFloorView()
-                    bSuccess = loader.SaveCheckIn(dcDirectiveElements, RecNum, 3)
+                    bSuccess = loader.SaveCheckIn(dcDirectiveElements, RecNum, 3) AndAlso bAllSaved
+                    bAllSaved = bSuccess
 
                 End If
 
@@ -207,6 +209,7 @@ Partial Public Class AvailabilityUpdater
             bSuccess = False
             AppState.HandleError(Resources2.StringTable.GetString2(29316), Ex.Message, "")
         Finally
+            If Not sqlReader Is Nothing AndAlso Not sqlReader.IsClosed Then sqlReader.Close()
             loader.SendFailureNotice(RecNum)
             loader.RunStatement(RecNum)
             loader.SendRequest(RecNum)
@@ -518,6 +521,8 @@ Partial Public Class AvailabilityUpdater
         Dim reader As SqlDataReader
         Dim sqlString As String = ""
         reader = Nothing
+        nJobID = 0
+        nCodeID = 0
 
         Try
             sqlString = Resources2.StringTable.GetString2(29536)
