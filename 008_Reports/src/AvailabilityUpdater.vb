@@ -308,8 +308,10 @@ Partial Public Class AvailabilityUpdater
             Return False
         Finally
             If cmdCoomand IsNot Nothing Then
+                cmdCoomand.Dispose()
                 cmdCoomand = Nothing
             End If
+            If daAdapter IsNot Nothing Then daAdapter.Dispose()
 
         End Try
 
