@@ -312,7 +312,7 @@ Public Class IDScan
                     S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id_back.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strCardScannerFolder & Path.GetFileNameWithoutExtension(m_strIDFileName) & "_back.jpg", FileMode.OpenOrCreate)
+                    F = New FileStream(m_strCardScannerFolder & Path.GetFileNameWithoutExtension(m_strIDFileName) & "_back.jpg", FileMode.Create)
                     For intA = 1 To S.Length
                         F.WriteByte(CByte(S.ReadByte))
                     Next
@@ -327,7 +327,7 @@ Public Class IDScan
                     S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.face.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strFaceScannerFolder & m_strFaceFileName, FileMode.OpenOrCreate)
+                    F = New FileStream(m_strFaceScannerFolder & m_strFaceFileName, FileMode.Create)
                     For intA = 1 To S.Length
                         F.WriteByte(CByte(S.ReadByte))
                     Next
@@ -352,7 +352,7 @@ Public Class IDScan
                     S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.OpenOrCreate)
+                    F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
                     For intA = 1 To S.Length
                         F.WriteByte(CByte(S.ReadByte))
                     Next
