@@ -238,8 +238,7 @@ Partial Public Class InventoryRequests
                                 Case 5
                                     ' A non-positive id from getPlanTypeID falls back to
                                     ' plan type 8. That is the same key as position 2, so if
-                                    ' both flags are set Rows.Add throws ConstraintException
-                                    ' and the outer Catch stops all remaining unit types.
+                                    ' both flags are set only the row of position 2 is kept.
                                     strPlanType5 = CStr(getPlanTypeID(5))
                                     If strPlanType5 > 0 Then
                                         strName5 = StringDecryptor.DecryptString2(1544)
@@ -253,7 +252,7 @@ Partial Public Class InventoryRequests
                                         drwNewRate(0) = strPlanType5
                                         drwNewRate(1) = strName5
                                         drwNewRate(2) = strCode5
-                                        dtbRates.Rows.Add(drwNewRate)
+                                        If Not dtbRates.Rows.Contains(strPlanType5) Then dtbRates.Rows.Add(drwNewRate)
                                     ElseIf intPlanTypeIdUpdate = 0 Or intPlanTypeIdUpdate = strPlanType5 Then
                                         strCode5 = strCode5.Substring(0, 4) & StringDecryptor.DecryptString2(1556) & strCode5.Substring(5, strCode5.Length - strCode5.Substring(0, 5).Length)
                                         drwCurrentRate = dtbRates.Rows.Find(strPlanType5)
