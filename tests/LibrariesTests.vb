@@ -42,6 +42,12 @@ Public Class LibrariesTests
     End Sub
 
     <Fact>
+    Public Sub SendingMailWithoutItsSettingsReturnsFalse()
+        Dim mail As New Email
+        Assert.False(ClosingMessageBoxes(Function() mail.SendEmail()))
+    End Sub
+
+    <Fact>
     Public Sub EmailValidationRejectsAListWithOneMalformedAddress()
         Dim mail As New Email
         Assert.False(mail.isEmailAddressValid("guest@hotel.com,not-an-address"))

@@ -65,6 +65,24 @@ Public Class ScannerTests
     End Sub
 
     <Fact>
+    Public Sub SimulatorScanWorksWhereDatesAreDayFirstAndReplacesAnOlderLargerImage()
+        Dim folder = NewFolder()
+        IO.File.WriteAllBytes(folder & "id.jpg", New Byte(999999) {})
+        Dim scan As New PRITALOR.IDScan With {.CardScanner = PRITALOR.IDScan.ScannerType.Simulator, .CardScannerFolder = folder, .IDFileName = "id.jpg", .FaceScannerFolder = folder, .FaceFileName = "face.jpg"}
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Empty(RunClosingWindows(Sub() Assert.True(scan.ProcessIDCard("", ""))))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(New Date(1960, 3, 14), scan.DOB)
+        Using resource = GetType(PRITALOR.IDScan).Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
+            Assert.Equal(resource.Length, New IO.FileInfo(folder & "id.jpg").Length)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IdDemoFrontFaceButtonOpensItsDialogWhichReportsNoScanner()
         Using main As New IdDemo.MainForm()
             main.Show()
