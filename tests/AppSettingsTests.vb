@@ -159,4 +159,41 @@ Public Class AppSettingsTests
         Assert.Equal("Seaside" & vbCrLf & "Inn", App.Core.AppAccessors.Forms.GetMainWindow().lblCompanyName.Text)
     End Sub
 
+    ' A password that reaches seven characters only with spaces around it is too short: the
+    ' trimmed value is the one kept.
+    <Fact>
+    Public Sub AdminPasswordPaddedWithSpacesToSevenIsTooShort()
+        Dim form As New AdminPasswordForm
+        WhileShown(Function() form,
+            Sub(f)
+                f.txtAdminName.Text = "Admin"
+                f.txtNewPassword.Text = " abc12  "
+                f.txtVerifyPassword.Text = " abc12  "
+                f.btnOk.PerformClick()
+            End Sub)
+        Assert.Equal("", CStr(GetType(AdminPasswordForm).GetField("newPwd", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)))
+    End Sub
+
+    ' Changing only the CRS charge box is a change that the charge editor's close asks to save.
+    <Fact>
+    Public Sub ChargeEditorSeesACrsChargeChange()
+        Dim form As New ChargeEditForm
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(ChargeEditForm).GetMethod("SetControlTags", flags).Invoke(form, Nothing)
+        form.chkCRSCharge.Checked = Not form.chkCRSCharge.Checked
+        Assert.True(CBool(GetType(ChargeEditForm).GetMethod("CheckForFieldChanges", flags).Invoke(form, Nothing)))
+    End Sub
+
+    ' An exchange rate of a thousand or more, shown with group separators, changed by the user is
+    ' a change.
+    <Fact>
+    Public Sub CurrencyEditorSeesARateChangeAboveAThousand()
+        Dim form As New CurrencyEditForm
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        form.txtExchangeRate.Text = Format(1234.5, "###,###,##0.00")
+        GetType(CurrencyEditForm).GetMethod("SaveUIControlValue", flags).Invoke(form, Nothing)
+        form.txtExchangeRate.Text = Format(1299, "###,###,##0.00")
+        Assert.True(CBool(GetType(CurrencyEditForm).GetMethod("IsDataChanged", flags).Invoke(form, Nothing)))
+    End Sub
+
 End Class
