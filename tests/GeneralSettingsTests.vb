@@ -95,4 +95,22 @@ Public Class GeneralSettingsTests
         Assert.Contains("Check at least one item.", shown.Select(Function(t) t.Trim()))
     End Sub
 
+    <Fact>
+    Public Sub FontPickerPlainStyleIsWhatOkReturns()
+        Dim picker As New FontPickerDialog With {.FontStyleValue = CInt(FontStyle.Bold), .FontSizeValue = 10}
+        WhileShown(Function() picker,
+            Sub(form)
+                form.cboFontStyle.SelectedIndex = 0
+                form.btnOK.PerformClick()
+            End Sub)
+        Assert.Equal(CInt(FontStyle.Regular), picker.FontStyleValue)
+    End Sub
+
+    <Fact>
+    Public Sub NumberFormatKeyFilterLetsDigitsThrough()
+        Using form As New GeneralSettingsForm
+            Assert.False(CBool(form.IsAllowedCharacter("5"c, New TextBox)))
+        End Using
+    End Sub
+
 End Class
