@@ -196,4 +196,36 @@ Public Class AppSettingsTests
         Assert.True(CBool(GetType(CurrencyEditForm).GetMethod("IsDataChanged", flags).Invoke(form, Nothing)))
     End Sub
 
+    ' Update with no rate row selected (here the list is empty) loads nothing and throws nothing.
+    <Fact>
+    Public Sub OccupancyRateUpdateWithNoRowSelectedThrowsNothing()
+        Dim failure As Exception = Nothing
+        WhileShown(Function() New OccupancyRateForm,
+            Sub(form)
+                Try
+                    form.btnUpdate.PerformClick()
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        Assert.Null(failure)
+    End Sub
+
+    ' Ticking the one unticked row of the non-rental unit list ticks the select-all box. The
+    ' check may run while the load's error messages are up, so the list is marked loaded here.
+    <Fact>
+    Public Sub TickingTheLastNonRentalUnitTicksSelectAll()
+        Dim all As Boolean
+        WhileShown(Function() New NonRentalUnitForm,
+            Sub(form)
+                GetType(NonRentalUnitForm).GetField("NonRentalUnitInit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, True)
+                form.dgList.Rows.Add(2)
+                form.dgList.Item(0, 1).Value = True
+                form.dgList.CurrentCell = form.dgList.Item(0, 0)
+                GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.dgList, {New DataGridViewCellEventArgs(0, 0)})
+                all = form.chkAll.Checked
+            End Sub)
+        Assert.True(all)
+    End Sub
+
 End Class
