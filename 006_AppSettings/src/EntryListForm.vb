@@ -172,7 +172,7 @@ Public Class EntryListForm
                 ' The flag stops chkAll_CheckedChanged from overwriting every row while chkAll is
                 ' set here.
                 mSettingUp = True
-                If dgList.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                If dgList.Item(0, e.RowIndex).EditedFormattedValue = False Then
                     chkAll.Checked = False
                 Else
                     ' The +1 counts the clicked row as becoming checked. For example, with 4 rows
