@@ -436,7 +436,7 @@ Public Class BadDebtsForm
                     ' Keeps CheckedChanged from copying chkAll onto every row while it is set
                     ' here.
                     bCheckAllEventCalled = True
-                    If dgBadDebts.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                    If dgBadDebts.Item(0, e.RowIndex).EditedFormattedValue = False Then
                         chkAll.Checked = False
                     Else
                         ' The +1 adds this row to the checked count, so chkAll ticks when this

@@ -605,7 +605,7 @@ Public Class DateRangeForm
             Select Case e.ColumnIndex
                 Case 0
                     CheckAll = True
-                    If dgList(0, e.RowIndex).EditedFormattedValue = True Then
+                    If dgList(0, e.RowIndex).EditedFormattedValue = False Then
                         chkAll.Checked = False
                     Else
                         If SalesHelpers.CountCheckedRows(dgList) + 1 >= dgList.Rows.Count Then

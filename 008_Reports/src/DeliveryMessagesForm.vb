@@ -610,7 +610,7 @@ Public Class DeliveryMessagesForm
                 ' Raising this flag stops chkAll_CheckedChanged from pushing the header state back
                 ' onto every row while the header box is set to match the rows.
                 lFlagRePopSelectedIndex = True
-                If dgMsg(0, e.RowIndex).EditedFormattedValue = True Then
+                If dgMsg(0, e.RowIndex).EditedFormattedValue = False Then
                     chkAll.Checked = False
                 ElseIf (SalesHelpers.CountCheckedRows(dgMsg) + 1) >= dgMsg.Rows.Count Then
                     chkAll.Checked = True

@@ -334,7 +334,7 @@ Public Class GuestPaymentForm
                 ' Raised while chkAll is set from a row click. chkAll_CheckChanged then leaves the
                 ' other rows' checkboxes alone.
                 chk_CellCheckBoxClick = True
-                If Me.dgList.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                If Me.dgList.Item(0, e.RowIndex).EditedFormattedValue = False Then
                     chkAll.Checked = False
                 Else
                     ' chkAll is ticked when the checked count plus one reaches the row count. For

@@ -571,10 +571,10 @@ Public Class ReceiptListForm
                     ' header box is set here.
                     bHasRegionSettings = True
 
-                    ' If this row reads as ticked, the header box is cleared. Otherwise it is
+                    ' If this row reads as unticked, the header box is cleared. Otherwise it is
                     ' ticked when the count plus this row reaches the row count: 4 ticked of 5
                     ' gives 4 + 1 = 5.
-                    If dgList.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                    If dgList.Item(0, e.RowIndex).EditedFormattedValue = False Then
                         chkAll.Checked = False
                     ElseIf SalesHelpers.CountCheckedRows(dgList) + 1 >= dgList.Rows.Count Then
                         chkAll.Checked = True
