@@ -125,10 +125,10 @@ Public Class OtherChargeEditForm
 
         'ensure the details aren't already taken
         With productdefinition
-            ' Alias and Name are copied onto the object first so Exists checks the values on
-            ' screen.
-            .FirstName = txtAlias.Text
-            .LastName = txtName.Text
+            ' Alias and Name are copied onto the object trimmed, as the save stores them, so
+            ' Exists checks the values that would be saved.
+            .FirstName = Trim(txtAlias.Text)
+            .LastName = Trim(txtName.Text)
             If Not .Exists Then
                 zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(662, "The Alias and/or Name you have entered already exist."), GlobalState.MessageTitle, _
                            MessageBoxButtons.OK, MessageBoxIcon.Warning)
