@@ -596,11 +596,14 @@ Public Class UnitCopyForm2
                         End If
 
                         Dim aryUnit() As String = Split(Trim(Me.txtSpecificUnit.Text), ProcessMemoryHelper.ResolveName(63892))
+                        For p = 0 To UBound(aryUnit)
+                            aryUnit(p) = Trim(aryUnit(p))
+                        Next
 
                         ' Every pair of entries is compared, so any repeated number stops the copy
                         ' before anything is saved. The last index skips the inner loop because
                         ' its pairs were already compared from the other side. Entries are
-                        ' compared and looked up exactly as split, without trimming each piece.
+                        ' compared and looked up trimmed.
                         For p = 0 To UBound(aryUnit)
                             If aryUnit.Length > 1 Then
                                 If p < aryUnit.Length - 1 Then
