@@ -319,7 +319,10 @@ Public Class PropertyEditForm2
                     ofdImage.FileName = ""
                     ofdImage.Filter = "Ảnh (*.jpg,*.png,*.gif)|*.jpg;*.png;*.gif;*.jpeg|Tất cả các tập tin (*.*)|*.*"
                     If ofdImage.ShowDialog = DialogResult.OK Then
-                        mgImage = System.Drawing.Image.FromFile(ofdImage.FileName)
+                        If Not IsNothing(mgImage) AndAlso mgImage IsNot x_entity.Image Then
+                            mgImage.Dispose()
+                        End If
+                        mgImage = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(ofdImage.FileName)))
                         flxProperties.ActiveCell.Text = mgImage.ToString
                         mbl_Modified = True
                         _imageChanged = True
