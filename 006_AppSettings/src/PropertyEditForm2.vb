@@ -2461,7 +2461,7 @@ Public Class PropertyEditForm2
     ''' <summary>
     ''' Asks whether to save before closing when an editable row differs from its baseline in
     ''' Cell(key, 1).Tag, or when a new image was picked. Returns False to keep the dialog open;
-    ''' Cancel, a failed unit save and an exception do that. Yes saves, No discards, and both
+    ''' Cancel, a failed save and an exception do that. Yes saves, No discards, and both
     ''' otherwise return True.
     ''' </summary>
     Private Function flxPropertiesGroup() As Boolean
@@ -2527,9 +2527,13 @@ Public Class PropertyEditForm2
                     str_text = ResourceHelper.GetLocalizedString(531, "Do bạn đã thay đổi dữ liệu, bạn có muốn lưu nó không?")
                     result = CInt(zaldetiaMsgBox.Show(str_text, GlobalState.MessageTitle, CType(5, MessageBoxButtons), CType(6, MessageBoxIcon), CType(2, MessageBoxDefaultButton)))
                     If result = MsgBoxResult.Yes Then
+                        flxProperties_LeaveCell(Me, _
+                            New FlexCell.Grid.LeaveCellEventArgs(flxProperties.ActiveCell.Row, flxProperties.ActiveCell.Col, flxProperties.ActiveCell.Text, 1, 1, False))
                         x_entity.SavesImage = _imageChanged
                         x_entity.Image = mgImage
-                        x_entity.Save(mstProperties_Name, False)
+                        If Not x_entity.Save(mstProperties_Name, False) Then
+                            Return False
+                        End If
                         _closeRequested = False
                         mbl_Modified = _imageChanged
                     ElseIf result = MsgBoxResult.Cancel Then
