@@ -1679,9 +1679,7 @@ Public Class PropertyEditForm2
                     eval_Type = flxProperties.Cell(e.Row, 2).Tag
                     begin_map = mdtProperties.Rows.Find(eval_Type)
                     If Not IsNothing(begin_map) Then
-                        begin_map(ProcessMemoryHelper.ResolveName(66988)) = flxProperties.Cell(e.Row, 3).Text
-                        begin_map.AcceptChanges()
-                        mdtProperties.AcceptChanges()
+                        l_rowEdited = begin_map
                         stValue = flxProperties.Cell(e.Row, 3).Text
                         Dim n As String = flxProperties.Cell(e.Row, 2).Tag
                         Select Case n
@@ -1693,7 +1691,7 @@ Public Class PropertyEditForm2
                             Case CStr(6)
                                 ' Font size is converted here without a numeric check. Only
                                 ' KeyPress filters the typed keys. A failed CInt is logged by the
-                                ' Catch after the table row already holds the text.
+                                ' Catch, and the table row keeps its old text.
                                 x_entity.FontSize = CInt(stValue)
                             Case CStr(13)
                                 x_entity.FloorName = stValue
@@ -1856,6 +1854,9 @@ Public Class PropertyEditForm2
                                 x_entity.Location = New Point(mpoint_Description.X, CInt(stValue))
                                 mpoint_Description.Y = CInt(stValue)
                         End Select
+                        l_rowEdited(ProcessMemoryHelper.ResolveName(66988)) = stValue
+                        l_rowEdited.AcceptChanges()
+                        mdtProperties.AcceptChanges()
                     End If
                 End If
             End If
