@@ -228,4 +228,36 @@ Public Class AppSettingsTests
         Assert.True(all)
     End Sub
 
+    ' Erasing the exemption days to type a new number leaves the box ticked and the days open.
+    <Fact>
+    Public Sub TaxDetailErasedExemptDaysStayOpenForANewNumber()
+        Dim ticked, open As Boolean
+        WhileShown(Function() New TaxDetailForm,
+            Sub(form)
+                form.chkOccTaxExemptDays.Checked = True
+                form.txtExemptAfterDays.Text = "5"
+                form.txtExemptAfterDays.Text = ""
+                ticked = form.chkOccTaxExemptDays.Checked
+                open = form.txtExemptAfterDays.Enabled
+            End Sub)
+        Assert.True(ticked)
+        Assert.True(open)
+    End Sub
+
+    ' A tax rate that can't be read (here, with no database) is reported as not found.
+    <Fact>
+    Public Sub TaxRateThatCannotBeReadIsNotFound()
+        Dim found As Boolean = True, rate As Double, thrown As Exception = Nothing
+        WhileShown(Function() New Form,
+            Sub(form)
+                Try
+                    found = New TaxCalculator().TryLoadTaxRate(True, 1, 0, 0, rate)
+                Catch ex As Exception
+                    thrown = ex
+                End Try
+            End Sub)
+        Assert.Null(thrown)
+        Assert.False(found)
+    End Sub
+
 End Class
