@@ -310,4 +310,19 @@ Public Class PaymentTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TheProportionateSplitSharesThePaymentOnlyAmongRowsWithABalance()
+        ' The allocation dialog's Proportionate button splits the payment evenly over the rows with
+        ' a balance (column 8) and writes the shares to column 9; a row with nothing due gets none.
+        Using dialog As New AllocationDialog
+            dialog.dgList.ColumnCount = 10
+            For Each balance As Integer In {60, 0, 30}
+                dialog.dgList.Rows.Add(0, 0, 0, 0, 0, 0, 0, 0, balance, 0)
+            Next
+            dialog.txtAmount.Text = "90"
+            GetType(AllocationDialog).GetMethod("AllocateAmount", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dialog, {1})
+            Assert.Equal({45.0, 0.0, 45.0}, dialog.dgList.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Val(r.Cells(9).Value)).ToArray())
+        End Using
+    End Sub
+
 End Class
