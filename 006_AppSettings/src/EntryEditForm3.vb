@@ -141,10 +141,9 @@ Public Class EntryEditForm3
 
             'Test data-entry integrity of the current object
             Dim varRecord As AccountProfile = varProfile
-            ' CheckAvailability tests the untrimmed typed values; SaveRecord later stores the
-            ' trimmed ones.
-            varRecord.SetFirstName(txtAlias.Text)
-            varRecord.SetLastName(txtName.Text)
+            ' CheckAvailability tests the trimmed values that SaveRecord stores.
+            varRecord.SetFirstName(Trim(txtAlias.Text))
+            varRecord.SetLastName(Trim(txtName.Text))
 
             If varRecord.CheckAvailability() = False Then
                 Dim varButtons As MessageBoxButtons = MessageBoxButtons.OK
