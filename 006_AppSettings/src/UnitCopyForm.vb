@@ -551,11 +551,13 @@ Public Class UnitCopyForm
 
                         ' Split always returns at least one item, even for text without commas.
                         pItems = Split(Trim(Me.txtSpecificUnit.Text), ",")
+                        For pI As Integer = 0 To UBound(pItems)
+                            pItems(pI) = Trim(pItems(pI))
+                        Next
 
                         ' Each item is checked against every other item. The last item is skipped
                         ' as the outer item because any duplicate involving it was already found
-                        ' from the other side. Items are not trimmed, so "101" and " 101" count as
-                        ' different.
+                        ' from the other side. Items are trimmed, so "101" and " 101" are the same.
                         For pI As Integer = 0 To UBound(pItems)
                             If pItems.Length > 1 Then
                                 If pI < (pItems.Length - 1) Then
