@@ -1154,4 +1154,17 @@ Module DataAccess
 #End Region
 
 
+    ''' <summary>
+    ''' Rolls back a save's transaction that is still open and detaches it from the shared
+    ''' command. A failing rollback is logged, so the caller can pass on the original error.
+    ''' </summary>
+    Public Sub RollbackTransaction(ByVal transaction As SqlTransaction)
+        If transaction Is Nothing Then Return
+        Try
+            If transaction.Connection IsNot Nothing Then transaction.Rollback()
+        Catch ex As Exception
+            GlobalState.LogError(ex.Source, ex.Message, "")
+        End Try
+        GlobalState.DatabaseCommand.Transaction = Nothing
+    End Sub
 End Module

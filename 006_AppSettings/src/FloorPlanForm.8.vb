@@ -5,7 +5,6 @@ Partial Public Class FloorPlanForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
 #Region " Member Declaration "
-    Private ReadOnly _blankCellImage As New Bitmap(1, 1)
 
 #End Region
 
@@ -219,7 +218,7 @@ Partial Public Class FloorPlanForm
                 ' images therefore replace single ones, and three-filter images replace both, so
                 ' the order of these checks decides the icon.
                 For i = 0 To .Rows.Count - 1
-                    .Rows(i).Cells(0).Value = _blankCellImage
+                    .Rows(i).Cells(0).Value = _blankRowBitmap
                     ' Filter keys are matched against column 1 converted to a string.
                     If GlobalState.ShowRates AndAlso _flagAKeys.Contains(CStr(.Rows(i).Cells(1).Value)) Then
                         .Rows(i).Cells(0).Value = _cachedBitmap1

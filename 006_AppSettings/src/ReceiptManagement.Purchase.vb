@@ -268,23 +268,13 @@ Public Class ReportGridService
 
         Catch exSQL As SqlException
             GlobalState.LogError(exSQL.Source, exSQL.Message, "")
-            RollbackSave(objTrans)
+            DataAccess.RollbackTransaction(objTrans)
             Throw
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
-            RollbackSave(objTrans)
+            DataAccess.RollbackTransaction(objTrans)
             Throw
         End Try
-    End Sub
-
-    Private Sub RollbackSave(ByVal objTrans As SqlTransaction)
-        If objTrans Is Nothing Then Return
-        Try
-            If objTrans.Connection IsNot Nothing Then objTrans.Rollback()
-        Catch ex As Exception
-            GlobalState.LogError(ex.Source, ex.Message, "")
-        End Try
-        GlobalState.DatabaseCommand.Transaction = Nothing
     End Sub
 
     Public Sub ClearSavedValues(ByVal strPONumber As String)

@@ -271,20 +271,15 @@ Public Class StockSheet
             GlobalState.DatabaseCommand.Transaction = Nothing
             ClearPending(Est_ID)
         Catch Sx As SqlException
-            RollbackSave(tx)
+            DataAccess.RollbackTransaction(tx)
             GlobalState.LogError(Sx.Source, Sx.Message, "")
             Throw
         Catch ex As Exception
-            RollbackSave(tx)
+            DataAccess.RollbackTransaction(tx)
             GlobalState.LogError(ex.Source, ex.Message, "")
             Throw
         End Try
 
-    End Sub
-
-    Private Sub RollbackSave(ByVal tx As SqlTransaction)
-        If tx IsNot Nothing AndAlso tx.Connection IsNot Nothing Then tx.Rollback()
-        GlobalState.DatabaseCommand.Transaction = Nothing
     End Sub
 
     Public Sub ClearPending(ByVal Est_ID As String)
