@@ -60,6 +60,11 @@ Public Class BalanceReportForm
                 zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(297572), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
+            If rptDoc IsNot Nothing Then
+                rptView.ReportSource = Nothing
+                rptDoc.Close()
+                rptDoc.Dispose()
+            End If
             rptDoc = New ReportDocument
             rptDoc.Load(RptPath)
             ' Must run before FillDataSetWithSitesInfo, because it sets _Is_OpeningAcct_Exists,
@@ -161,6 +166,10 @@ Public Class BalanceReportForm
         _StatementData = Nothing
         rptView = Nothing
         CReportUtilityLib = Nothing
+        If rptDoc IsNot Nothing Then
+            rptDoc.Close()
+            rptDoc.Dispose()
+        End If
         rptDoc = Nothing
         rc = Nothing
     End Sub
@@ -269,7 +278,6 @@ Public Class BalanceReportForm
                     End If
                 End If
                 If dr(Resources2.StringTable.GetString2(297788)) <> "" Then
-                    AddNum = dr(Resources2.StringTable.GetString2(297792))
                     If AddNum = "" Then
                         AddNum = dr(Resources2.StringTable.GetString2(297796))
                     Else
@@ -292,6 +300,7 @@ Public Class BalanceReportForm
         Catch ex As Exception
             AppState.HandleError(inf_MethodName + Resources2.StringTable.GetString2(297844), ex.Message, "")
         Finally
+            If dr IsNot Nothing Then dr.Close()
             da = Nothing
             dr = Nothing
         End Try
