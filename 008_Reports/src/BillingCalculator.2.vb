@@ -126,6 +126,7 @@ Partial Public Class BillingCalculator
         Catch ex As Exception
             ' The error is reported and not rethrown, so the caller only sees recordId at -1 and
             ' whatever total was set.
+            recordId = -1
             AppState.HandleError(Caption & Resources2.StringTable.GetString2(31320), ex.Message, "")
         Finally
             ' This runs even after an error, so the shared connection is not left with an open
