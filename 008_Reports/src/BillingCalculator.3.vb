@@ -21,6 +21,7 @@ Partial Public Class BillingCalculator
         Dim nextRow As Integer, startRow As Long, groupId2 As Integer, headRow, fillRow As System.Data.DataRow, lastRow As Integer
         Dim dateList2 As System.Collections.ArrayList, periodStart2, periodEnd2 As Date, gapRow As System.Data.DataRow, scanIndex As Integer
         Dim tailRow, currentRow, followRow As System.Data.DataRow
+        Dim savedTable As System.Data.DataTable = Nothing
 
         sourceTable = New System.Data.DataTable
         ' Starts as False. The early exit after the limit check and the error handler both
@@ -70,9 +71,9 @@ Partial Public Class BillingCalculator
             keyColumns(0) = sourceTable.Columns(GetString2(31360))
             keyColumns(1) = sourceTable.Columns(GetString2(31364))
             sourceTable.PrimaryKey = keyColumns
-            ' From here on ResultTable is rebuilt in place. If an exception follows, the table
-            ' keeps only the rows added so far; the handler reports the error without
-            ' restoring the old rows.
+            ' From here on ResultTable is rebuilt in place. If an exception follows, the
+            ' handler reports the error and puts the old table back.
+            savedTable = ResultTable
             ResultTable = Nothing
             ResultTable = New System.Data.DataTable
 
@@ -400,7 +401,7 @@ ssds:
                     searchKey(0) = nextDate.AddDays(1)
                     searchKey(1) = sourceTable.Rows(rowIndex).Item(GetString2(32280)).ToString
                     matchRow = sourceTable.Rows.Find(searchKey)
-                    If marker <> -1 Then
+                    If matchRow IsNot Nothing Then
                         matchCount = matchCount + 1
                     Else
                         matchCount = 0
@@ -670,10 +671,14 @@ ssds2:
             ' Runs before PopulateGrid so the grid is filled from the recalculated table.
             CalculateRoomRates()
             PopulateGrid(grid, False)
+            RebuildScheduleRows = True
 
         Catch ex As Exception
             ' Any failure inside the Try is shown through HandleError, and the function
             ' returns False.
+            If savedTable IsNot Nothing Then
+                ResultTable = savedTable
+            End If
             AppState.HandleError(Caption & GetString2(33088), ex.Message, "")
         End Try
 
