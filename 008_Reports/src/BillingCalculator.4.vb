@@ -201,6 +201,7 @@ Partial Public Class BillingCalculator
                                     .Connection = AppState.DbConnection
                                     .CommandText = bQuery
                                     .CommandType = CommandType.Text
+                                    .Parameters.Clear()
                                     .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(33144), DateFormatting.FormatDate(CStr(usesDate), False, True, True))
                                     recDateRate = .ExecuteScalar
                                 End With
@@ -416,7 +417,13 @@ Partial Public Class BillingCalculator
                             newRow(ResourceStrings.StringTable.GetString(33256)) = ResultTable.Rows(rowIndex)(ResourceStrings.StringTable.GetString(33260))
                             newRow(ResourceStrings.StringTable.GetString(33264)) = usesDate
                             newRow(ResourceStrings.StringTable.GetString(33268)) = bDateStr
-                            dtUniqueDays.Rows.Add(newRow)
+                            findKey = New Object(1) {}
+                            findKey(0) = ResultTable.Rows(rowIndex)(ResourceStrings.StringTable.GetString(33260))
+                            findKey(1) = usesDate
+                            foundRow = dtUniqueDays.Rows.Find(findKey)
+                            If foundRow Is Nothing Then
+                                dtUniqueDays.Rows.Add(newRow)
+                            End If
                             dayCount = dayCount + 1
                             usesDate = DateAdd(DateInterval.Day, 1, usesDate)
                         Next
