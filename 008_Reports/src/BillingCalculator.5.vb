@@ -62,10 +62,10 @@ Partial Public Class BillingCalculator
             row(Resources2.StringTable.GetString2(33672)) = ResultTable.Rows(i)(Resources2.StringTable.GetString2(33676))
             row(Resources2.StringTable.GetString2(33680)) = IIf(calDisc = 0, ResultTable.Rows(i)(Resources2.StringTable.GetString2(33684)), 0)
             If ResultTable.Rows(i)(Resources2.StringTable.GetString2(33688)) = 0 Then
-                ' IIf evaluates both branches. The Entries lookup therefore runs even when calDisc
-                ' is not 0, and a Collection throws on a missing key. The key must match the date
+                ' If evaluates only the chosen branch, so the Entries lookup runs only when calDisc
+                ' is 0, and a Collection throws on a missing key. The key must match the date
                 ' format produced here exactly.
-                row(Resources2.StringTable.GetString2(33692)) = IIf(calDisc = 0, Entries(DateFormatting.FormatDate(CStr(ResultTable.Rows(i)(Resources2.StringTable.GetString2(33696))), False, True, True)), 0)
+                row(Resources2.StringTable.GetString2(33692)) = If(calDisc = 0, Entries(DateFormatting.FormatDate(CStr(ResultTable.Rows(i)(Resources2.StringTable.GetString2(33696))), False, True, True)), 0)
             End If
             row(Resources2.StringTable.GetString2(33700)) = ResultTable.Rows(i)(Resources2.StringTable.GetString2(33704))
             ' The calType checks below are independent Ifs. With any other calType the row keeps
@@ -321,7 +321,7 @@ Partial Public Class BillingCalculator
                 row(Resources2.StringTable.GetString2(34348)) = dgv.Rows(cIndex).Cells(5).Value
                 row(Resources2.StringTable.GetString2(34352)) = dgv.Rows(cIndex).Cells(6).Value
 
-                row(Resources2.StringTable.GetString2(34356)) = dgv.Rows(cIndex).Cells(7).Value + dgv.Rows(cIndex).Cells(7).Value + dgv.Rows(cIndex).Cells(7).Value
+                row(Resources2.StringTable.GetString2(34356)) = dgv.Rows(cIndex).Cells(7).Value
 
                 row(Resources2.StringTable.GetString2(34360)) = dgv.Rows(cIndex).Cells(8).Value
                 row(Resources2.StringTable.GetString2(34364)) = dgv.Rows(cIndex).Cells(rIndex).Value
