@@ -141,7 +141,7 @@ Partial Public Class BillingCalculator
       End Try
 
     Finally
-      If cmd IsNot Nothing Then cmd = Nothing
+      If cmd IsNot Nothing Then cmd.Dispose()
     End Try
 
   End Sub
