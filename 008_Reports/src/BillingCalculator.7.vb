@@ -51,7 +51,7 @@ Partial Public Class BillingCalculator
                 ' both the previous row and this row carry the continuation flag. This runs before
                 ' row i's own amounts are added, so they go into the next line. The dates, keys
                 ' and rate on the line come from row i, not from the rows that were summed.
-                If (lineGroupId <> Me.ResultTable.Rows(i).Item(Resources2.StringTable.GetString2(34856)) And lineGroupId <> 0) AndAlso (Me.ResultTable.Rows(i).Item(Resources2.StringTable.GetString2(34860)) = True And Me.ResultTable.Rows(i - 1).Item(Resources2.StringTable.GetString2(34864)) = True) Then
+                If i > 0 AndAlso (lineGroupId <> Me.ResultTable.Rows(i).Item(Resources2.StringTable.GetString2(34856)) And lineGroupId <> 0) AndAlso (Me.ResultTable.Rows(i).Item(Resources2.StringTable.GetString2(34860)) = True And Me.ResultTable.Rows(i - 1).Item(Resources2.StringTable.GetString2(34864)) = True) Then
                     sqlText = Resources2.StringTable.GetString2(34868)
                     With AddCmd
                         .Connection = AppState.DbConnection
@@ -211,9 +211,11 @@ Partial Public Class BillingCalculator
 
                 End If
             Next
+            saved = True
         Catch myerror As Exception
             ' The exception is not rethrown, so the caller gets no exception. Lines written before
             ' the failure are not undone here.
+            saved = False
             AppState.HandleError(Me.Caption & Resources2.StringTable.GetString2(35204), myerror.Message, "")
         Finally
             AddCmd.Parameters.Clear()
@@ -276,6 +278,7 @@ Partial Public Class BillingCalculator
             AppState.HandleError(Me.Caption & Resources2.StringTable.GetString2(35252), myerror.Message, sqlText)
         Finally
             If reader IsNot Nothing Then
+                reader.Close()
                 reader = Nothing
             End If
             If cmd IsNot Nothing Then
