@@ -86,6 +86,10 @@ Partial Public Class BillingCalculator
                         dTable.Rows.Add(row)
                     End If
                 Loop While sDataReader.Read()
+                If nextTable = 0 Then
+                    dset.Tables.Add(dTable)
+                    RowCount = RowCount + 1
+                End If
             End If
             sDataReader.Close()
             dTable = Nothing
@@ -105,6 +109,7 @@ Partial Public Class BillingCalculator
                 Next
             Next
 
+            xmlStr = If(xmlStr, "").Replace("'", "''")
             If RevType = 2 Then
                 sqlstr = Resources2.StringTable.GetString2(35404) & xmlStr & Resources2.StringTable.GetString2(35408) & Val(dTable.Rows(0).Item(Resources2.StringTable.GetString2(35412))) & Resources2.StringTable.GetString2(35416)
             ElseIf RevType = 1 Then
@@ -119,6 +124,7 @@ Partial Public Class BillingCalculator
             SaveVerifiedSummary = False
         Finally
             If sDataReader IsNot Nothing Then
+                sDataReader.Close()
                 sDataReader = Nothing
             End If
             If sqlComm IsNot Nothing Then
@@ -242,6 +248,7 @@ Partial Public Class BillingCalculator
         updater = New AvailabilityUpdater
         Try
 
+            FNNum = If(FNNum, "").Replace("'", "''")
             If UpNew = 2 Then
                 sqlstr = Resources2.StringTable.GetString2(35552) & FNNum & Resources2.StringTable.GetString2(35556) & ReviewType & Resources2.StringTable.GetString2(35560)
             ElseIf UpNew = 1 Then
@@ -303,6 +310,7 @@ Partial Public Class BillingCalculator
         sqlComm = New SqlCommand
         Try
             params = New Dictionary(Of String, String)
+            textValue = If(textValue, "").Replace("'", "''")
             If firstId > 0 Then
                 sqlstr = Resources2.StringTable.GetString2(35632) & textValue & Resources2.StringTable.GetString2(35636) & firstId & ""
             ElseIf secondId > 0 Then
@@ -383,6 +391,7 @@ Partial Public Class BillingCalculator
             LoadNameMap = Nothing
         Finally
             If sDataReader IsNot Nothing Then
+                sDataReader.Close()
                 sDataReader = Nothing
             End If
             If sqlComm IsNot Nothing Then
