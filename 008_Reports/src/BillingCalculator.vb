@@ -329,15 +329,17 @@ Partial Public Class BillingCalculator
             Volumes.Clear()
 
             lastKnownDay = currentDay
+            Dim lastPriceDay As Date = currentDay
+            Dim lastVolumeDay As Date = currentDay
 
             ' The day walk is inclusive at both ends. For example, the 1st to the 3rd of a month
             ' gives three entries each in Entries, Prices and Volumes.
             Do While currentDay <= lastDay
 
-                ' The three lookups below share lastKnownDay, so a day found in any one of
-                ' DayCodes, DayLabels or DayNotes becomes the fallback day for the other two as
-                ' well. Each one tries, in order, the current day's entry, then the entry for
-                ' lastKnownDay, then a scalar query keyed by AppState.ReferenceDate.
+                ' The three lookups below each keep their own last known day (lastKnownDay,
+                ' lastPriceDay and lastVolumeDay for DayCodes, DayLabels and DayNotes). Each one
+                ' tries, in order, the current day's entry, then the entry for its own last
+                ' known day, then a scalar query keyed by AppState.ReferenceDate.
                 If Me.DayCodes.ContainsKey(DateFormatting.FormatDate(currentDay, False, True, True)) Then
                     ' Val reads only the leading numeric part: "12.5x" gives 12.5, and text with
                     ' no leading number gives 0.
@@ -357,9 +359,9 @@ Partial Public Class BillingCalculator
 
                 If Me.DayLabels.ContainsKey(DateFormatting.FormatDate(currentDay, False, True, True)) Then
                     priceValue = Val(Me.DayLabels(DateFormatting.FormatDate(currentDay, False, True, True)))
-                    lastKnownDay = currentDay
-                ElseIf Me.DayLabels.ContainsKey(DateFormatting.FormatDate(lastKnownDay, False, True, True)) Then
-                    priceValue = Val(Me.DayLabels(DateFormatting.FormatDate(lastKnownDay, False, True, True)))
+                    lastPriceDay = currentDay
+                ElseIf Me.DayLabels.ContainsKey(DateFormatting.FormatDate(lastPriceDay, False, True, True)) Then
+                    priceValue = Val(Me.DayLabels(DateFormatting.FormatDate(lastPriceDay, False, True, True)))
                 Else
 
                     parameters.Clear()
@@ -371,9 +373,9 @@ Partial Public Class BillingCalculator
 
                 If Me.DayNotes.ContainsKey(DateFormatting.FormatDate(currentDay, False, True, True)) Then
                     volumeValue = Val(Me.DayNotes(DateFormatting.FormatDate(currentDay, False, True, True)))
-                    lastKnownDay = currentDay
-                ElseIf Me.DayNotes.ContainsKey(DateFormatting.FormatDate(lastKnownDay, False, True, True)) Then
-                    volumeValue = Val(Me.DayNotes(DateFormatting.FormatDate(lastKnownDay, False, True, True)))
+                    lastVolumeDay = currentDay
+                ElseIf Me.DayNotes.ContainsKey(DateFormatting.FormatDate(lastVolumeDay, False, True, True)) Then
+                    volumeValue = Val(Me.DayNotes(DateFormatting.FormatDate(lastVolumeDay, False, True, True)))
                 Else
                     parameters.Clear()
                     parameters.Add(Resources2.StringTable.GetString2(30368), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True))
