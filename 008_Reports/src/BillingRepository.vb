@@ -1712,7 +1712,7 @@ Public Class BillingRepository
     ''' <summary>
     ''' Reads only the first row of the result and joins its value with the separator text.
     ''' </summary>
-    Public Sub BuildNameList(ByVal fechacapt As Date, ByVal descripcion As String)
+    Public Sub BuildNameList(ByVal fechacapt As Date, ByRef descripcion As String)
 
         Dim cmd As SqlCommand
         Dim dtr As SqlDataReader = Nothing
