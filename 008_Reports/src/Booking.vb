@@ -283,7 +283,6 @@ Public Class Booking
 
             sSQL = StringTable.GetString2(9196) & sSafeName & StringTable.GetString2(9200)
             DatabaseModule.ExecuteCommand(sSQL)
-            DatabaseModule.ExecuteCommand(sSQL)
 
             sSQL = StringTable.GetString2(9204) & sSafeName & StringTable.GetString2(9208)
             DatabaseModule.ExecuteCommand(sSQL)
@@ -376,6 +375,7 @@ Public Class Booking
             Return GuestFormModule.JoinAddress(RegionCode1, RegionCode2, RegionCode3, RegionCode4, RegionCode5)
 
         Catch ex As Exception
+            AppState.HandleError("Booking.ReadRecordSummary", ex.Message, "")
             Return ""
         Finally
             If Not IsNothing(dr) Then
