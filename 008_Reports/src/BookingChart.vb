@@ -14,7 +14,7 @@ Partial Public Class BookingChart
 
 
 #Region " Declare API Function "
-    Private Declare Auto Function LockWindowUpdate Lib "user32.dll" (ByVal hWndLock As Long) As Long
+    Private Declare Auto Function LockWindowUpdate Lib "user32.dll" (ByVal hWndLock As IntPtr) As Integer
 #End Region
 
 
@@ -390,7 +390,7 @@ Partial Public Class BookingChart
                         .Parameters.AddWithValue(StringTable.GetString2(5260), intTaken)
                         If intCnrTyp <= 0 Then
                             .Parameters.AddWithValue(StringTable.GetString2(5264), intCnrCou)
-                            .Parameters.AddWithValue(StringTable.GetString2(5268), 1)
+                            .Parameters.AddWithValue(StringTable.GetString2(5268), intCheckInId)
                         End If
 
                         .ExecuteNonQuery()
@@ -458,7 +458,7 @@ Partial Public Class BookingChart
 
         Try
             AppState.IsNoneSelected = True
-            LockWindowUpdate(refGrid.Handle.ToInt64())
+            LockWindowUpdate(refGrid.Handle)
 
             refGrid.AutoRedraw = False
             refGrid.Locked = False
@@ -673,7 +673,7 @@ Partial Public Class BookingChart
                 strCompareStr = ""
                 For intRowOpn = intColWidth To refGrid.Rows - 1
                     If refGrid.Cell(intRowOpn, 1).Tag <> strCompareStr Then
-                        If intRowOpn > 3 Then
+                        If intRowOpn > intColWidth Then
                             refGrid.Range(intRowOpn - AppState.aaut, 1, intRowOpn - 1, 1).Merge()
                         End If
                         strCompareStr = refGrid.Cell(intRowOpn, 1).Tag
@@ -720,7 +720,7 @@ Partial Public Class BookingChart
             dtAvailDaily = Nothing
             refGrid.AutoRedraw = True
             refGrid.Refresh()
-            LockWindowUpdate(0)
+            LockWindowUpdate(IntPtr.Zero)
             AppState.IsNoneSelected = False
 
             If Not cmd Is Nothing Then
@@ -838,7 +838,7 @@ Partial Public Class BookingChart
                 intCnr_Cou = CInt(dtCnr.Rows(intCnr_raw)(StringTable.GetString2(5500)))
                 intCnr_Typ = CInt(dtCnr.Rows(intCnr_raw)(StringTable.GetString2(5504)))
 
-                If intCnr_Typ = 0 Then
+                If intCnr_Typ <= 0 Then
                     strsql = StringTable.GetString2(5508)
                 Else
                     strsql = StringTable.GetString2(5512) & CStr(intCnr_Typ)
