@@ -94,7 +94,7 @@ Public Class BookingGrid
             If mGroupId <= 0 Then
                 sql = Resources2.StringTable.GetString2(49244)
             End If
-            sql = sql & Resources2.StringTable.GetString2(49248) & recordKey & Resources2.StringTable.GetString2(49252)
+            sql = sql & Resources2.StringTable.GetString2(49248) & Replace(recordKey, "'", "''") & Resources2.StringTable.GetString2(49252)
             adapter = New System.Data.SqlClient.SqlDataAdapter(sql, AppState.DbConnection)
             adapter.Fill(result)
             adapter.Dispose()
@@ -286,6 +286,7 @@ Public Class BookingGrid
         Dim groupValue As Integer
         Dim unitValue As Integer
         Dim sql As String = ""
+        Dim transaction As SqlClient.SqlTransaction = Nothing
 
         command = Nothing
         groupValue = -1
@@ -298,6 +299,7 @@ Public Class BookingGrid
                 groupValue = CInt(groupNumber)
                 unitValue = CInt(unitNumber)
                 categoryValue = CInt(categoryNumber)
+                transaction = AppState.DbConnection.BeginTransaction()
 
                 sql = Resources2.StringTable.GetString2(49712)
                 command = New System.Data.SqlClient.SqlCommand
@@ -306,6 +308,7 @@ Public Class BookingGrid
                     .Connection = AppState.DbConnection
                     .CommandType = CommandType.Text
                     .Parameters.Clear()
+                    .Transaction = transaction
                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(49716), mKey)
                     .ExecuteNonQuery()
                 End With
@@ -337,8 +340,12 @@ Public Class BookingGrid
                         .ExecuteNonQuery()
                     End With
                 Next
+                transaction.Commit()
 
             Catch ex As Exception
+                If Not IsNothing(transaction) AndAlso Not IsNothing(transaction.Connection) Then
+                    transaction.Rollback()
+                End If
                 AppState.HandleError(mSource & Resources2.StringTable.GetString2(49824), ex.Message, "")
             End Try
         Finally
@@ -417,6 +424,7 @@ Public Class BookingGrid
                     While reader.Read
                         ids = ids & Resources2.StringTable.GetString2(49912) & reader(Resources2.StringTable.GetString2(49916))
                     End While
+                    reader.Close()
                     reader = Nothing
                     command = Nothing
 
@@ -440,6 +448,7 @@ Public Class BookingGrid
                     While reader.Read
                         ids = ids & Resources2.StringTable.GetString2(49984) & reader(Resources2.StringTable.GetString2(49988))
                     End While
+                    reader.Close()
                 Next
 
                 If Left(ids, 1) = Resources2.StringTable.GetString2(49992) Then
@@ -468,8 +477,11 @@ Public Class BookingGrid
             Return list
         Catch ex As Exception
             AppState.HandleError(mSource & Resources2.StringTable.GetString2(50012), ex.Message, "")
-            Return ids
+            Return ""
         Finally
+            If Not IsNothing(reader) AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
             reader = Nothing
             command = Nothing
             adapter = Nothing
@@ -503,7 +515,7 @@ Public Class BookingGrid
         command = Nothing
         reader = Nothing
         Try
-            sql = Resources2.StringTable.GetString2(50048) & reportKey & Resources2.StringTable.GetString2(50052)
+            sql = Resources2.StringTable.GetString2(50048) & Replace(reportKey, "'", "''") & Resources2.StringTable.GetString2(50052)
 
             command = New SqlClient.SqlCommand
             With command
@@ -520,7 +532,7 @@ Public Class BookingGrid
                 End While
             End If
             reader.Close()
-            sql = Resources2.StringTable.GetString2(50064) & DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True) & Resources2.StringTable.GetString2(50068) & reportKey & Resources2.StringTable.GetString2(50072)
+            sql = Resources2.StringTable.GetString2(50064) & DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True) & Resources2.StringTable.GetString2(50068) & Replace(reportKey, "'", "''") & Resources2.StringTable.GetString2(50072)
             thirdValue = Val(DatabaseModule.QueryString(sql))
 
             Exit Sub
