@@ -59,12 +59,13 @@ Public Class BookingSelectForm
             lpCriteria = lpCriteria & " ORDER BY GuestLastName, GuestFirstName"
 
             'Load grid
-            lpCriteria = lpCriteria & "Select * FROM " & lpMainTable & " WHERE (RoomID = " & mRoomID & ") AND (ServiceDate = " & DateFormatting.FormatDate(CStr(mServiceDate), False, True, True) & ") AND (BatchID = " & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & ")"
+            lpCriteria = "Select * FROM " & lpMainTable & " WHERE (RoomID = " & mRoomID & ") AND (ServiceDate = " & DateFormatting.FormatDate(CStr(mServiceDate), False, True, True) & ") AND (BatchID = " & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & ")"
 
             If Val(My.Forms.GetMainForm.tabFloor.SelectedPage.Tag) > 0 Then
                 lpCriteria = lpCriteria & " AND (BuildingID = " & Val(My.Forms.GetMainForm.tsBuilding.Tag) & ") AND (FloorID = " & Val(My.Forms.GetMainForm.tabFloor.SelectedPage.Tag) & ")"
             End If
 
+            lpCriteria = lpCriteria & " ORDER BY GuestLastName, GuestFirstName"
             DatabaseModule.BindGridFromQuery(lpCriteria, dgList, False)
 
             ' Every bound column is hidden first, and only the listed ones are shown again.
