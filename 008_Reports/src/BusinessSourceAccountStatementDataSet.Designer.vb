@@ -313,7 +313,7 @@ Public Class BusinessSourceAccountStatementDataSet
     '''Represents the strongly named DataTable class.
     '''</summary>
     <Global.System.Serializable(),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema"),  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetHeaderTableSchema"),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
     Public Class HeaderTable2
         Inherits Global.System.Data.DataTable
@@ -527,7 +527,7 @@ Public Class BusinessSourceAccountStatementDataSet
     '''Represents the strongly named DataTable class.
     '''</summary>
     <Global.System.Serializable(),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema"),  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetDetailTableSchema"),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
     Public Class DetailTable2
         Inherits Global.System.Data.DataTable
@@ -908,7 +908,7 @@ Public Class BusinessSourceAccountStatementDataSet
     '''Represents the strongly named DataTable class.
     '''</summary>
     <Global.System.Serializable(),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema"),  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetSummaryTableSchema"),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
     Public Class SummaryTable2
         Inherits Global.System.Data.DataTable
