@@ -155,6 +155,8 @@ Partial Public Class BusinessSourceForm
                     ' balance stays editable.
                     If Val(txtOpeningBalanceCredit.Text) <> 0 Then
                         txtOpeningBalanceCredit.Enabled = False
+                    Else
+                        txtOpeningBalanceCredit.Enabled = True
                     End If
 
                 Else
@@ -234,6 +236,7 @@ Partial Public Class BusinessSourceForm
             txtPercentageOnOtherCharge.Text = Format(0, AppState.TempPath)
             txtSalesTaxPer.Text = Format(0, AppState.TempPath)
             txtOpeningBalanceCredit.Text = Format(0, AppState.TempPath)
+            txtOpeningBalanceCredit.Enabled = True
             txtCreditdays.Text = ""
             txtCreditLimit.Text = Format(0, AppState.TempPath)
             txtCreditBalance.Text = Format(0, AppState.TempPath)
@@ -271,6 +274,7 @@ Partial Public Class BusinessSourceForm
                 .MinDate = AppState.LastClosedDate
                 .Value = AppState.ReferenceDate
                 .CalendarTodayDate = AppState.ReferenceDate
+                .Enabled = True
             End With
 
             ' New entries start on the rate-plan panel with the rack-rate panel hidden.
