@@ -342,8 +342,8 @@ Partial Public Class BusinessSourceForm
                     e.Cancel = True
                 End If
             End If
-            ' These notifications and the cleanup below run even when the close was cancelled
-            ' above.
+            ' These notifications and the cleanup below run only when the close goes ahead.
+            If e.Cancel Then Exit Sub
             _agentService.NotifyDetailChange(_agentCode)
             _agentService.NotifyRecordChange(_agentCode)
             _agentService.NotifyServer(_agentCode)
