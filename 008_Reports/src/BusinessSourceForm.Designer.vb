@@ -351,7 +351,7 @@ Partial Class BusinessSourceForm
         'dtpCreationDate
         '
         Me.dtpCreationDate.AlwaysActive = False
-        Me.dtpCreationDate.CalendarTodayDate = New Date(2009, 5, 27, 0, 0, 0, 0)
+        Me.dtpCreationDate.CalendarTodayDate = Date.Today
         Me.dtpCreationDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
         Me.dtpCreationDate.InputControlStyle = ComponentFactory.Krypton.Toolkit.InputControlStyle.Ribbon
         resources.ApplyResources(Me.dtpCreationDate, "dtpCreationDate")
