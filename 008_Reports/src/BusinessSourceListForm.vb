@@ -47,8 +47,8 @@ Public Class BusinessSourceListForm
                          "BusinessSource.BusinessSourceCodeID, BusinessSource.BusinessSourceName, " & _
                          "MAX(ChngHistory.DateCreated) as 'DateCreated', " & _
                          "MAX(ChngHistory.DateUpdated) as 'DateUpdated', " & _
-                         "SUM(ChngHistory.CreatedByID) as 'CreID', " & _
-                         "SUM(ChngHistory.UpdatedByID) as 'LasID', " & _
+                         "MAX(ChngHistory.CreatedByID) as 'CreID', " & _
+                         "MAX(ChngHistory.UpdatedByID) as 'LasID', " & _
                          "MAX(PS.EventDateTime) as 'PS.EventDateTime', BusinessSource.DueAmt  " & _
                          "From ContactPerson WITH (NoLock),PaymentSchedule as PS WITH (NoLock),PaymentReceived as PR WITH (NoLock), " & _
                          "BusinessSource WITH (NoLock), " & _
@@ -290,16 +290,16 @@ Public Class BusinessSourceListForm
                     End If
                 Next
 
-                ' Column 11 being visible takes precedence over column 9 for sizing.
-                If .Columns(11).Visible Then
+                ' Both columns visible is sized first; otherwise column 11 takes precedence over column 9.
+                If .Columns(11).Visible And .Columns(9).Visible Then
+                    .Columns(11).Width = 70
+                    .Columns(9).Width = 70
+                    .Columns(10).Width = 60
+                ElseIf .Columns(11).Visible Then
                     .Columns(11).Width = 68
                     .Columns(10).Width = 60
                 ElseIf .Columns(9).Visible Then
                     .Columns(9).Width = 80
-                ElseIf .Columns(11).Visible And .Columns(9).Visible Then
-                    .Columns(11).Width = 70
-                    .Columns(9).Width = 70
-                    .Columns(10).Width = 60
                 End If
                 .Columns(12).Width = SalesHelpers.CalculateGridRemainingWidth(dgList, 12, 10)
             End With
