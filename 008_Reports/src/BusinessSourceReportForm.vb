@@ -116,6 +116,7 @@ Public Class BusinessSourceReportForm
             SetApplicationInfo()
             ' FillSummary creates summaryDataSet, so it has to run before SetDataSource below.
             FillSummary()
+            If summaryDataSet Is Nothing Then Exit Sub
             SetReportFooterInfo()
             reportDoc.SetDataSource(summaryDataSet)
 
@@ -290,6 +291,10 @@ Public Class BusinessSourceReportForm
 
         Catch ex As Exception
             AppState.HandleError(errorSource & Resources2.StringTable.GetString2(299544), ex.ToString, "")
+            summaryDataSet = Nothing
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            command.Dispose()
         End Try
     End Sub
 
