@@ -76,7 +76,7 @@ Public Class ChangePasswordForm
             For intTemp = 0 To words.Length - 1
                 ' Case-insensitive substring test for each space-separated word, so with user name
                 ' "SALES ADMIN" the password "admin123" is rejected.
-                If UCase(Trim(txtNewPassword.Text)).IndexOf(UCase(words(intTemp)), 0) >= 0 Then
+                If words(intTemp) <> "" AndAlso UCase(Trim(txtNewPassword.Text)).IndexOf(UCase(words(intTemp)), 0) >= 0 Then
                     zaldetiaMsgBox.Show(MessageCatalog.GetMessage(293, My.Resources.Primitives.MSG_CannotContainUsername) & strTemp, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return False
                 End If
@@ -130,7 +130,7 @@ Public Class ChangePasswordForm
             If Not ValidateData() Then Exit Sub
 
             'Make sure they confirm their password 
-            If Trim(txtNewPassword.Text) = Trim(txtVerifyPassword.Text) Then
+            If txtNewPassword.Text = txtVerifyPassword.Text Then
                 ' Holds the trimmed copy; the service call below receives the untrimmed text.
                 m_strPassword = Trim(txtNewPassword.Text)
             Else
