@@ -402,9 +402,11 @@ Public Class ChargeEditForm
             reader.Close()
 
         Catch ex As Exception
+            AppState.IsLoadingLayout = False
             AppState.HandleError(mstrModuleName & ".fillUnitNameContentsOC", ex.Message, "")
         Finally
             If reader IsNot Nothing Then
+                If Not reader.IsClosed Then reader.Close()
                 reader = Nothing
             End If
             If cmd IsNot Nothing Then
@@ -848,7 +850,7 @@ Public Class ChargeEditForm
                     intNewCnt = CInt(DateDiff(DateInterval.Year, dtpChargeDate.Value, mdtReoccurEndDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1))
                     If DateDiff(DateInterval.Year, dtpChargeDate.Value, mdtReoccurEndDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) > 1 Then
                         mDelRecord = True
-                        If mdtReoccurEndDate.Day < dtpChargeDate.Value.Day Then
+                        If mdtReoccurEndDate.Month < dtpChargeDate.Value.Month OrElse (mdtReoccurEndDate.Month = dtpChargeDate.Value.Month AndAlso mdtReoccurEndDate.Day < dtpChargeDate.Value.Day) Then
                             intNewCnt = intNewCnt - 1
                         End If
                     ElseIf DateDiff(DateInterval.Year, dtpChargeDate.Value, mdtReoccurEndDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) = 1 Then
@@ -1101,6 +1103,8 @@ Public Class ChargeEditForm
 
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & ".dgOtherCharges_SelectionChanged", ex.Message, "")
+        Finally
+            mblnControlRateTaxCalc = False
         End Try
 
     End Sub
@@ -1317,7 +1321,7 @@ Public Class ChargeEditForm
 
         Try
 
-            pobjEventArgs.Handled = SalesHelpers.IsNumericKeyAllowed(pobjEventArgs.KeyChar, txtRate, False, False)
+            pobjEventArgs.Handled = SalesHelpers.IsNumericKeyAllowed(pobjEventArgs.KeyChar, QtyTextBox, False, False)
 
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & ".QtyTextBox_KeyPress", ex.Message, "")
@@ -1420,6 +1424,7 @@ Public Class ChargeEditForm
             AppState.HandleError(mstrModuleName & ".cboUnitName_SelectedIndexChanged", ex.Message, "")
         Finally
             If reader IsNot Nothing Then
+                If Not reader.IsClosed Then reader.Close()
                 reader = Nothing
             End If
             If cmd IsNot Nothing Then
