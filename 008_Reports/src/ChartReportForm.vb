@@ -90,9 +90,9 @@ Public Class ChartReportForm
             'Populate the RevPar datatable
             dtInspectData = New DataTable
             FillRevenueData(dtCurrentData, dCurStartingDate, dCurEndingDate)
-            ' Same calendar month one year earlier. An end of 29 February moves to 28 February, so
+            ' Same calendar month one year earlier. The end is that month's own last day, so
             ' the earlier month is still covered in full.
-            FillRevenueData(dtPreviousData, dCurStartingDate.AddYears(-1).Date, dCurEndingDate.AddYears(-1).Date)
+            FillRevenueData(dtPreviousData, dCurStartingDate.AddYears(-1).Date, dCurStartingDate.AddYears(-1).AddMonths(1).AddDays(-1).Date)
             Dim drToAdd As DataRow
             ' The grid is hidden and dtInspectData left without rows, which stops
             ' chkDisplayText_CheckedChanged from redrawing.
@@ -199,13 +199,13 @@ Public Class ChartReportForm
         Try
             ' The RT conditions in WHERE drop rows with no matching room type, so this LEFT JOIN
             ' behaves as an inner join. Both date bounds are inclusive.
-            sSQLWithRoomRevenue = "SELECT ISNULL(DATEPART(DD,D.dtsBusiness),0) AS Date, ISNULL(RT.puiRoomType,0) AS RoomTypeID, " & _
+            sSQLWithRoomRevenue = "SELECT ISNULL(MIN(DATEPART(DD,D.dtsBusiness)),0) AS Date, ISNULL(RT.puiRoomType,0) AS RoomTypeID, " & _
                                     " ISNULL(SUM(ISNULL(RT.pbRoomSold,0)),0) AS RoomsSold, ISNULL(SUM(ISNULL(D.pdblRoomRevenue,0)),0) AS TotalRevenue " & _
                                     " FROM DailyRoom D " & _
                                     " INNER JOIN BlockRoom BR ON D.puiBlockRoom = BR.puiBlockRoom " & _
                                     " LEFT JOIN RoomType RT ON RT.puiRoomType = BR.puiRoomType" & _
                                     " WHERE D.dtsBusiness >= @STARTDATE AND D.dtsBusiness <= @ENDDATE AND RT.pbActive = 1 AND RT.pbPseudo = 0 " & _
-                                    " GROUP BY dtsBusiness,RT.puiRoomType, RT.ptxName ORDER BY RT.ptxName;"
+                                    " GROUP BY RT.puiRoomType, RT.ptxName ORDER BY RT.ptxName;"
 
             adpWithRoomRevenue = New SqlClient.SqlDataAdapter
             adpWithRoomRevenue.SelectCommand = New SqlClient.SqlCommand(sSQLWithRoomRevenue, AppState.DbConnection)
