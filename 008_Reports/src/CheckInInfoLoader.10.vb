@@ -136,7 +136,7 @@ Partial Public Class CheckInInfoLoader
 
             command = New SqlClient.SqlCommand
             With command
-                sql = Resources2.StringTable.GetString2(91172) & code & Resources2.StringTable.GetString2(91176)
+                sql = Resources2.StringTable.GetString2(91172) & Replace(code, "'", "''") & Resources2.StringTable.GetString2(91176)
                 If categoryId > 0 Then
                     sql &= Resources2.StringTable.GetString2(91180) & categoryId & Resources2.StringTable.GetString2(91184)
                 End If
@@ -165,7 +165,7 @@ Partial Public Class CheckInInfoLoader
             command.Parameters.Clear()
             command = Nothing
 
-            sql = Resources2.StringTable.GetString2(91216) & code & Resources2.StringTable.GetString2(91220)
+            sql = Resources2.StringTable.GetString2(91216) & Replace(code, "'", "''") & Resources2.StringTable.GetString2(91220)
             If categoryId > 0 Then
                 sql &= Resources2.StringTable.GetString2(91224) & categoryId & Resources2.StringTable.GetString2(91228)
             End If
@@ -326,7 +326,7 @@ Partial Public Class CheckInInfoLoader
 
             existing = New DataTable
 
-            sql = Resources2.StringTable.GetString2(91336) & typeId & Resources2.StringTable.GetString2(91340) & code & Resources2.StringTable.GetString2(91344)
+            sql = Resources2.StringTable.GetString2(91336) & typeId & Resources2.StringTable.GetString2(91340) & Replace(code, "'", "''") & Resources2.StringTable.GetString2(91344)
             If categoryId > 0 Then
                 sql &= Resources2.StringTable.GetString2(91348) & categoryId & Resources2.StringTable.GetString2(91352)
             End If
@@ -352,7 +352,7 @@ Partial Public Class CheckInInfoLoader
             command.Parameters.Clear()
             command = Nothing
 
-            sql = Resources2.StringTable.GetString2(91384) & typeId & Resources2.StringTable.GetString2(91388) & code & Resources2.StringTable.GetString2(91392)
+            sql = Resources2.StringTable.GetString2(91384) & typeId & Resources2.StringTable.GetString2(91388) & Replace(code, "'", "''") & Resources2.StringTable.GetString2(91392)
 
             If categoryId > 0 Then
                 sql &= Resources2.StringTable.GetString2(91396) & categoryId & Resources2.StringTable.GetString2(91400)
