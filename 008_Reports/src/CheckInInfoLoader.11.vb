@@ -10,6 +10,7 @@ Partial Public Class CheckInInfoLoader
         Dim sql As String = ""
 
         Try
+            reference = Replace(reference, "'", "''")
             If recordType = 1 Or recordType = 0 Or recordType = 4 Then
                 sql = ResourceStrings.StringTable.GetString(91556) & reference & _
                     ResourceStrings.StringTable.GetString(91560) & recordId & _
@@ -175,6 +176,7 @@ Partial Public Class CheckInInfoLoader
         Dim sql As String = ""
 
         Try
+            key = Replace(key, "'", "''")
             If AdultCount <= 0 Then
                 sql = ResourceStrings.StringTable.GetString(91724) & key & ResourceStrings.StringTable.GetString(91728)
             Else
@@ -268,7 +270,7 @@ Partial Public Class CheckInInfoLoader
             AppState.HandleError(_logPrefix & ResourceStrings.StringTable.GetString(91836), ex.ToString, "")
             Return 0
         Finally
-            adapter.Dispose()
+            If adapter IsNot Nothing Then adapter.Dispose()
             table.Dispose()
             adapter = Nothing
             table = Nothing
@@ -536,6 +538,7 @@ Partial Public Class CheckInInfoLoader
         reader = Nothing
 
         Try
+            targetName = Replace(targetName, "'", "''")
             '----- Make sure there is a source value
             If sourceId > 0 Then
                 command = New SqlCommand
