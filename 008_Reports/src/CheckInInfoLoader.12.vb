@@ -5,6 +5,7 @@ Partial Public Class CheckInInfoLoader
     Public Sub WriteLogEntry(ByVal TypeId As Integer, ByVal Duration As Integer, ByVal Narration As String)
         Dim Message As String = ""
         Try
+            Narration = Replace(Narration, "'", "''")
             If TypeId = 1 Or TypeId = 4 Then
                 Message = Resources2.StringTable.GetString2(92176) & Narration & Resources2.StringTable.GetString2(92180) & Duration & Resources2.StringTable.GetString2(92184)
             ElseIf TypeId = 2 Then
@@ -26,6 +27,7 @@ Partial Public Class CheckInInfoLoader
     Public Sub WriteStatusLog(ByVal TypeId As Integer, ByVal Duration As Integer, ByVal Narration As String)
         Dim Message As String = ""
         Try
+            Narration = Replace(Narration, "'", "''")
             If TypeId = 1 Or TypeId = 4 Then
                 Message = Resources2.StringTable.GetString2(92224) & Narration & Resources2.StringTable.GetString2(92228) & Duration & Resources2.StringTable.GetString2(92232)
             ElseIf TypeId = 2 Then
@@ -96,6 +98,7 @@ Partial Public Class CheckInInfoLoader
         Dim adapter As SqlDataAdapter = Nothing
         Try
             Dim Message As String
+            roomNumber = Replace(roomNumber, "'", "''")
             If AdultCount = -1 Then
                 Message = Resources2.StringTable.GetString2(92288) & roomNumber & Resources2.StringTable.GetString2(92292)
             Else
