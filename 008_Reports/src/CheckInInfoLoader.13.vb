@@ -109,7 +109,7 @@ Partial Public Class CheckInInfoLoader
                 dr.Close()
 
                 insertCmd.Parameters.Clear()
-            Loop
+            Loop While vStartNo <= AppState.LastBackupDate
 
             If Not IsNothing(dr) Then
                 If Not dr.IsClosed Then
