@@ -93,6 +93,8 @@ Partial Public Class CheckInInfoLoader
                             End With
                             cmd = Nothing
                         End If
+                    Else
+                        rs.Close()
                     End If
                 End If
 
@@ -308,10 +310,6 @@ Partial Public Class CheckInInfoLoader
                 End With
 
                 rs = .ExecuteReader()
-                If .Parameters.Item(Resources2.StringTable.GetString2(93328)).Value <> 0 Then
-                    AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(93332), .Parameters.Item(Resources2.StringTable.GetString2(93336)).Value, "")
-                    Return False
-                End If
             End With
 
             With rs
@@ -321,6 +319,12 @@ Partial Public Class CheckInInfoLoader
                     Loop
                 End If
             End With
+
+            rs.Close()
+            If cmd.Parameters.Item(Resources2.StringTable.GetString2(93328)).Value <> 0 Then
+                AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(93332), cmd.Parameters.Item(Resources2.StringTable.GetString2(93336)).Value, "")
+                Return False
+            End If
 
             Return True
         Catch ex As Exception
