@@ -111,6 +111,7 @@ Partial Public Class CheckInInfoLoader
                         Exit For
                     End If
 
+                    dRR.Close()
                     dRR = Nothing
                     myCmd = Nothing
 
@@ -158,6 +159,7 @@ Partial Public Class CheckInInfoLoader
                         Exit For
                     End If
 
+                    dRR.Close()
                     dRR = Nothing
                     myCmd = Nothing
 
@@ -179,6 +181,7 @@ Partial Public Class CheckInInfoLoader
                         _carryoverNote = DateFormatting.FormatDate(CStr(dRR.Item(Resources2.StringTable.GetString2(94192))), False, True, True)
                         Exit For
                     End If
+                    dRR.Close()
                 Next
 
                 If _lastName <> "" Or _city <> "" Or _carryoverNote <> "" Then
@@ -335,6 +338,9 @@ Partial Public Class CheckInInfoLoader
             Return False
         Finally
             myCmd = Nothing
+            If dRR IsNot Nothing AndAlso Not dRR.IsClosed Then
+                dRR.Close()
+            End If
             dRR = Nothing
         End Try
 
@@ -406,6 +412,9 @@ Partial Public Class CheckInInfoLoader
             Return False
         Finally
             myCmd = Nothing
+            If dRR IsNot Nothing AndAlso Not dRR.IsClosed Then
+                dRR.Close()
+            End If
             dRR = Nothing
         End Try
 
