@@ -77,7 +77,7 @@ Partial Public Class CheckInInfoLoader
                 ' The first day that is over the limit returns True at once. False is returned
                 ' only after every day passes. If dtpStartDate is later than dtpEndDate, the
                 ' loop does not run and the result is False.
-                Do While dtpLoopDate <= dtpEndDate
+                Do While dtpLoopDate.Date <= dtpEndDate.Date
 
                     ' With a group code, the item is resolved again for each day. A result of
                     ' zero or less keeps the last item that was resolved. On the first day
@@ -119,7 +119,7 @@ Partial Public Class CheckInInfoLoader
                         ' minutes.
                         If dtpLoopDate.Date = dtpEndDate.Date And dtpStartDate.Date <> dtpEndDate.Date Then
                             ldicParameters.Add(StringTable.GetString2(94824), DateFormatting.FormatDateRange(dtpLoopDate.AddDays(-1), dtpEndTime))
-                        ElseIf dtpStartDate.Date = dtpLoopDate Then
+                        ElseIf dtpStartDate.Date = dtpLoopDate.Date Then
                             ldicParameters.Add(StringTable.GetString2(94828), DateFormatting.FormatDateRange(dtpLoopDate, dtpStartTime))
                         Else
                             ldicParameters.Add(StringTable.GetString2(94832), DateFormatting.FormatDateRange(dtpLoopDate, AppState.LastBackupTime.AddMinutes(-4)))
@@ -142,7 +142,7 @@ Partial Public Class CheckInInfoLoader
                         ldicParameters.Add(StringTable.GetString2(94860), DateFormatting.FormatDate(CStr(dtpLoopDate), False, True, True))
                         If dtpLoopDate.Date = dtpEndDate.Date And dtpStartDate.Date <> dtpEndDate.Date Then
                             ldicParameters.Add(StringTable.GetString2(94864), DateFormatting.FormatDateRange(dtpLoopDate.AddDays(-1), dtpEndTime))
-                        ElseIf dtpStartDate.Date = dtpLoopDate Then
+                        ElseIf dtpStartDate.Date = dtpLoopDate.Date Then
                             ldicParameters.Add(StringTable.GetString2(94868), DateFormatting.FormatDateRange(dtpLoopDate, dtpStartTime))
                         Else
                             ldicParameters.Add(StringTable.GetString2(94872), DateFormatting.FormatDateRange(dtpLoopDate, AppState.LastBackupTime.AddMinutes(-4)))
@@ -348,9 +348,9 @@ Partial Public Class CheckInInfoLoader
                         End If
                     End If
 
-                    ' DateAdd keeps the time of day, and the loop compares full date-times. If
-                    ' dtpStartDate has a later time of day than dtpEndDate, the end day is
-                    ' never visited. Example: Mon 08:00 to Wed 07:00 checks Mon and Tue only.
+                    ' DateAdd keeps the time of day, so the loop compares dates only. The end
+                    ' day is visited even when dtpStartDate has a later time of day than
+                    ' dtpEndDate. Example: Mon 08:00 to Wed 07:00 checks Mon, Tue and Wed.
                     dtpLoopDate = DateAdd(DateInterval.Day, 1, dtpLoopDate)
                 Loop
             Else
