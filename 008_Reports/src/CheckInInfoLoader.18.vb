@@ -231,7 +231,7 @@ Partial Public Class CheckInInfoLoader
                 Dim paymentID As ZALDETIAPaymentGateway.ASIPG.Result
                 Dim expenseID As Integer
 
-                If bDateValue = True Then
+                If bDateValue = False Then
                     strExpMonth = Resources2.StringTable.GetString2(95664)
                     strExpYear = Resources2.StringTable.GetString2(95668)
                 Else
@@ -445,6 +445,7 @@ Partial Public Class CheckInInfoLoader
             If updateLinked = True Then
                 _nFinanceCode = 0
                 _iFinanceCodeID = 0
+                strSql = ""
                 _iFinanceCodeID = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(95864) + recordId.ToString + Resources2.StringTable.GetString2(95868) + itemCode + Resources2.StringTable.GetString2(95872)))
                 If CDbl(statusValue) = 1 Or CDbl(statusValue) = 0 Then
                     _nFinanceCode = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(95876) + recordId.ToString + ""))
