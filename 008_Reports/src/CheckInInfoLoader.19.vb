@@ -371,7 +371,7 @@ Partial Public Class CheckInInfoLoader
 
         Dim intervalHours As Double
 
-        Dim profileReader As SqlDataReader
+        Dim profileReader As SqlDataReader = Nothing
         Dim intervalStart As Date
 
         Dim periodCount As Integer
@@ -711,6 +711,12 @@ Partial Public Class CheckInInfoLoader
             If command IsNot Nothing Then
                 command.Parameters.Clear()
                 command = Nothing
+            End If
+
+            If profileReader IsNot Nothing Then
+                If Not profileReader.IsClosed Then
+                    profileReader.Close()
+                End If
             End If
 
             values = Nothing
