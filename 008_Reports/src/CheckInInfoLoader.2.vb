@@ -418,11 +418,12 @@ Partial Public Class CheckInInfoLoader
                     End If
                     IO.File.Move(AppState.ConfigFile & Resources2.StringTable.GetString2(85264) & [as] & Resources2.StringTable.GetString2(85268), AppState.ConfigFile & Resources2.StringTable.GetString2(85272) & CompanyId & Resources2.StringTable.GetString2(85276))
                     Dim fileName As String
+                    Dim tempDir As String = IO.Path.GetDirectoryName(AppState.ConfigFile & Resources2.StringTable.GetString2(85280) & [as] & Resources2.StringTable.GetString2(85284))
                     While (True)
 
                         fileName = Trim(Dir(AppState.ConfigFile & Resources2.StringTable.GetString2(85280) & [as] & Resources2.StringTable.GetString2(85284), FileAttribute.Normal))
                         If fileName = "" Then Exit While
-                        IO.File.Move(AppState.ConfigFile & Resources2.StringTable.GetString2(85288) & [as] & Resources2.StringTable.GetString2(85292), Replace(fileName, [as], CompanyId))
+                        IO.File.Move(IO.Path.Combine(tempDir, fileName), IO.Path.Combine(tempDir, Replace(fileName, [as], CompanyId)))
                     End While
                 End If
             End If
