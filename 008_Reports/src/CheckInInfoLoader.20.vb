@@ -47,6 +47,7 @@ Partial Public Class CheckInInfoLoader
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(96468), reader(Resources2.StringTable.GetString2(96472)))
                             detailReader = .ExecuteReader
                         End With
+                        amount0 = 0 : amount1 = 0 : amount2 = 0 : amount3 = 0 : amount4 = 0 : quantity = 0
                         If detailReader.HasRows Then
                             Do While detailReader.Read
                                 amount0 = detailReader(Resources2.StringTable.GetString2(96476))
