@@ -279,6 +279,8 @@ Partial Public Class CheckInInfoLoader
                                     dblRate = 0
                                     dblTaxValue = 0
                                     dblFeeValue = 0
+                                    dblDbRate = 0
+                                    strExcludeDate = ""
                                     ' A day uses its own rows when a record exists for
                                     ' fromDate. Otherwise the date from
                                     ' GetServerDate(fromDate) is tried. dtCurrentDate is the
@@ -520,6 +522,8 @@ Partial Public Class CheckInInfoLoader
                                 dblRate = 0
                                 dblTaxValue = 0
                                 dblFeeValue = 0
+                                dblDbRate = 0
+                                strExcludeDate = ""
                                 If AppState.HasRecordInDateRange(fromDate, 1, 0, 0, 0) Then
                                     dtCurrentDate = fromDate
                                     booltry = True
@@ -751,6 +755,7 @@ Partial Public Class CheckInInfoLoader
                             PeriodEnd = dtLastDate
                             If dtLastDate = dtFromTime Then
                                 dtFromTime = DateAdd(DateInterval.Day, 1, dtFromTime)
+                                strUntilStamp = DateFormatting.FormatDate(CStr(dtFromTime), False, True, True) & Format(dtToTime.Hour, ResourceStrings.StringTable.GetString2(97972)) & Format(dtToTime.Minute, ResourceStrings.StringTable.GetString2(97976)) & ResourceStrings.StringTable.GetString2(97980)
                             End If
                             boolFirstRow = False
                         End If
@@ -803,6 +808,8 @@ Partial Public Class CheckInInfoLoader
                             dblRate = 0
                             dblTaxValue = 0
                             dblFeeValue = 0
+                            dblDbRate = 0
+                            strExcludeDate = ""
                             If AppState.HasRecordInDateRange(fromDate, 1, 0, 0, 0) Then
                                 dtCurrentDate = fromDate
                                 booltry = True
@@ -945,15 +952,15 @@ Partial Public Class CheckInInfoLoader
                                 dblBaseRate += dblRate
                                 intRateCount += 1
                             End If
-                            ' Entries are keyed by the hour of fromDate. Dictionary.Add throws
+                            ' Entries are keyed by the hour of fromTime. Dictionary.Add throws
                             ' if that key is already present.
-                            _history.Add(fromDate.Hour, strExcludeDate)
+                            _history.Add(fromTime.Hour, strExcludeDate)
                             intHourCounter += 1
                             fromTime = fromTime.AddHours(1)
                             ' fromDate and the day counter advance once the hour step puts
-                            ' fromTime on a later day number. The following hours then read
+                            ' fromTime on a later date. The following hours then read
                             ' that day's rates and limits.
-                            If fromDate.Day < fromTime.Day Then
+                            If fromDate.Date < fromTime.Date Then
                                 intCounter += 1
                                 fromDate = DateAdd(DateInterval.Day, 1, fromDate)
                             End If
