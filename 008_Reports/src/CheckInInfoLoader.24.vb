@@ -349,7 +349,7 @@ Partial Public Class CheckInInfoLoader
 
         Catch errException As Exception
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(98444), errException.ToString, "")
-            AllocateRows = True
+            AllocateRows = False
         Finally
 
             If menuReader IsNot Nothing Then
