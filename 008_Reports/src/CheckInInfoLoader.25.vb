@@ -89,6 +89,7 @@ Partial Public Class CheckInInfoLoader
         hasThirdGroup = False
         adapter = New SqlClient.SqlDataAdapter
         Try
+            code = Replace(code, "'", "''")
             sql = (ResourceStrings.StringTable.GetString2(98888) & AppState.ExportFileName & ResourceStrings.StringTable.GetString2(98892) & 0 & ResourceStrings.StringTable.GetString2(98896) & 0 & ResourceStrings.StringTable.GetString2(98900) & code & ResourceStrings.StringTable.GetString2(98904))
             sql = (sql & ResourceStrings.StringTable.GetString2(98908))
             sql = (sql & ResourceStrings.StringTable.GetString2(98912) & AppState.CodeTitle & ResourceStrings.StringTable.GetString2(98916) & 1 & ResourceStrings.StringTable.GetString2(98920) & 1 & ResourceStrings.StringTable.GetString2(98924) & code & ResourceStrings.StringTable.GetString2(98928))
@@ -229,9 +230,9 @@ Partial Public Class CheckInInfoLoader
                     If DateFormatting.FormatDate(CStr(entryDate), False, True, True) < trmStudCourseAttd Then _
                         trmStudCourseAttd = DateFormatting.FormatDate(CStr(entryDate), False, True, True)
                     frmStudCourseAttd = ResourceStrings.StringTable.GetString2(99116)
-                    frmStudCourseAttd = (frmStudCourseAttd & ResourceStrings.StringTable.GetString2(99120) & key & ResourceStrings.StringTable.GetString2(99124))
-                    frmStudCourseAttd = (frmStudCourseAttd & ResourceStrings.StringTable.GetString2(99128) & key & ResourceStrings.StringTable.GetString2(99132))
-                    frmStudCourseAttd = (frmStudCourseAttd & ResourceStrings.StringTable.GetString2(99136) & key & ResourceStrings.StringTable.GetString2(99140))
+                    frmStudCourseAttd = (frmStudCourseAttd & ResourceStrings.StringTable.GetString2(99120) & Replace(key, "'", "''") & ResourceStrings.StringTable.GetString2(99124))
+                    frmStudCourseAttd = (frmStudCourseAttd & ResourceStrings.StringTable.GetString2(99128) & Replace(key, "'", "''") & ResourceStrings.StringTable.GetString2(99132))
+                    frmStudCourseAttd = (frmStudCourseAttd & ResourceStrings.StringTable.GetString2(99136) & Replace(key, "'", "''") & ResourceStrings.StringTable.GetString2(99140))
                     With yearStudCourseAttd
                         .Clear()
                         .Add(ResourceStrings.StringTable.GetString2(99144), key)
@@ -278,7 +279,7 @@ Partial Public Class CheckInInfoLoader
         Dim sql As String = ""
         Dim command As New SqlClient.SqlCommand
         Try
-            sql = ResourceStrings.StringTable.GetString2(99172) & key & ResourceStrings.StringTable.GetString2(99176)
+            sql = ResourceStrings.StringTable.GetString2(99172) & Replace(key, "'", "''") & ResourceStrings.StringTable.GetString2(99176)
             DatabaseModule.ExecuteCommand(sql)
             If target.Length <= 0 Then Exit Sub
             sql = (ResourceStrings.StringTable.GetString2(99180) & target & "")
@@ -308,7 +309,7 @@ Partial Public Class CheckInInfoLoader
         Dim reader As SqlClient.SqlDataReader = Nothing
         If value = "" Then Return 0
         Try
-            sql = (ResourceStrings.StringTable.GetString2(99204) & id & ResourceStrings.StringTable.GetString2(99208) & value & ResourceStrings.StringTable.GetString2(99212))
+            sql = (ResourceStrings.StringTable.GetString2(99204) & id & ResourceStrings.StringTable.GetString2(99208) & Replace(value, "'", "''") & ResourceStrings.StringTable.GetString2(99212))
             command = New SqlClient.SqlCommand
             With command
                 .Parameters.Clear()
