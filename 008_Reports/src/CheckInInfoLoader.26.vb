@@ -215,7 +215,7 @@ Partial Public Class CheckInInfoLoader
 
         Dim strSQL As String = ""
         Try
-            strSQL = Resources2.StringTable.GetString2(99516) & pintActivityReportID & Resources2.StringTable.GetString2(99520) & pstrSampleFormID & Resources2.StringTable.GetString2(99524)
+            strSQL = Resources2.StringTable.GetString2(99516) & pintActivityReportID & Resources2.StringTable.GetString2(99520) & Replace(pstrSampleFormID, "'", "''") & Resources2.StringTable.GetString2(99524)
             My.Forms.MainForm.WordOpener = True
             DatabaseModule.ExecuteCommand(strSQL)
 
@@ -295,7 +295,7 @@ Partial Public Class CheckInInfoLoader
         Try
             zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(99588), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-            Dim strSQL As String = Resources2.StringTable.GetString2(99592) & pintType & Resources2.StringTable.GetString2(99596) & pstrSampleFormID & Resources2.StringTable.GetString2(99600)
+            Dim strSQL As String = Resources2.StringTable.GetString2(99592) & pintType & Resources2.StringTable.GetString2(99596) & Replace(pstrSampleFormID, "'", "''") & Resources2.StringTable.GetString2(99600)
             DatabaseModule.ExecuteCommand(strSQL)
 
         Catch ex As Exception
@@ -330,6 +330,8 @@ Partial Public Class CheckInInfoLoader
                 intSBPID = drQS.Item(Resources2.StringTable.GetString2(99616))
                 dtmNewStartDate = drQS.Item(Resources2.StringTable.GetString2(99620))
                 dtmNewEndDate = drQS.Item(Resources2.StringTable.GetString2(99624))
+            Else
+                Exit Sub
             End If
             drQS.Close()
 
@@ -346,7 +348,7 @@ Partial Public Class CheckInInfoLoader
                 strSQL = Resources2.StringTable.GetString2(99688) & pintOldRank
                 DatabaseModule.ExecuteCommand(strSQL)
 
-                strSQL = Resources2.StringTable.GetString2(99692) & pintOldRank & Resources2.StringTable.GetString2(99696) & pstrDate & Resources2.StringTable.GetString2(99700)
+                strSQL = Resources2.StringTable.GetString2(99692) & pintOldRank & Resources2.StringTable.GetString2(99696) & Replace(pstrDate, "'", "''") & Resources2.StringTable.GetString2(99700)
                 DatabaseModule.ExecuteCommand(strSQL)
             End If
 
