@@ -177,7 +177,7 @@ Partial Public Class CheckInInfoLoader
                                 If currentDate.Date = startDate.Date Then
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(100720), DateFormatting.FormatDateRange(currentDate.Date, startTime))
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(100724), DateFormatting.FormatDateRange(DateAdd(DateInterval.Day, 1, currentDate.Date), startTime))
-                                ElseIf currentDate.Date = endDate.Date Then
+                                ElseIf currentDate.Date = endDate.AddDays(-1).Date Then
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(100728), DateFormatting.FormatDateRange(currentDate.Date, endTime))
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(100732), DateFormatting.FormatDateRange(DateAdd(DateInterval.Day, 1, currentDate.Date), endTime))
                                 Else
@@ -240,7 +240,7 @@ Partial Public Class CheckInInfoLoader
             Return ""
         Catch ex As Exception
             AppState.HandleError(_logPrefix + Resources2.StringTable.GetString2(100844), ex.Message, "")
-            Return ""
+            Return ex.Message
         Finally
             If reader IsNot Nothing Then
                 reader.Close()
