@@ -14,7 +14,7 @@ Partial Public Class CheckInInfoLoader
     Public Sub ExportDailyRecords(ByVal tableName As String, ByVal dayCount As Integer, ByVal fromDate As Date, ByVal toDate As Date, ByVal checkFromDate As Date, ByVal checkToDate As Date)
         Dim strSQL As String = ""
         Dim cmd As SqlCommand
-        Dim rdr As SqlDataReader
+        Dim rdr As IDataReader
         Dim Passvalues As Dictionary(Of String, String)
         Dim JobListCount As Integer
         Dim Val1 As Integer
@@ -48,6 +48,12 @@ Partial Public Class CheckInInfoLoader
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(100876), tableName)
                         rdr = .ExecuteReader
                     End With
+                    ' The rows are read into memory first, because the writes below use the same
+                    ' connection, which serves one open reader at a time.
+                    Dim rows As New DataTable
+                    rows.Load(rdr)
+                    rdr.Close()
+                    rdr = rows.CreateDataReader
                     While rdr.Read
                         strSQL = Resources2.StringTable.GetString2(100880)
                         Passvalues = New Dictionary(Of String, String)
@@ -77,6 +83,7 @@ Partial Public Class CheckInInfoLoader
                         DatabaseModule.ExecuteNonQueryWithParameters(strSQL, Passvalues)
 
                     End While
+                    rdr.Close()
 
                 Next
 
@@ -96,6 +103,7 @@ Partial Public Class CheckInInfoLoader
         Catch ex As Exception
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(101040), ex.Message, "")
         Finally
+            If rdr IsNot Nothing AndAlso Not rdr.IsClosed Then rdr.Close()
             rdr = Nothing
             cmd = Nothing
             Passvalues = Nothing
@@ -257,6 +265,7 @@ Partial Public Class CheckInInfoLoader
             Next
             Return ""
         Catch ex As Exception
+            AppState.HandleError(_logPrefix & "BuildTableSummary", ex.Message, "")
             Return ""
         Finally
             If da IsNot Nothing Then
