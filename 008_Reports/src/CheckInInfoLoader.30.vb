@@ -78,6 +78,11 @@ Partial Public Class CheckInInfoLoader
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(102144), ex.Message, "")
         Finally
             oParams = Nothing
+            If Not IsNothing(oReader) Then
+                If Not oReader.IsClosed Then
+                    oReader.Close()
+                End If
+            End If
             oReader = Nothing
             oCmd = Nothing
         End Try
@@ -225,6 +230,11 @@ Partial Public Class CheckInInfoLoader
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(102268), ex.Message, sSql)
         Finally
             oCmd = Nothing
+            If Not IsNothing(oReader) Then
+                If Not oReader.IsClosed Then
+                    oReader.Close()
+                End If
+            End If
             oReader = Nothing
         End Try
 
@@ -411,6 +421,9 @@ Partial Public Class CheckInInfoLoader
                 End If
             End If
 
+            If Not IsNothing(oReader) Then
+                oReader.Close()
+            End If
             oCmd = Nothing
             oReader = Nothing
 
@@ -442,6 +455,9 @@ Partial Public Class CheckInInfoLoader
             End If
 
             If pnExternalId > 0 Then
+                If Not IsNothing(oReader) Then
+                    oReader.Close()
+                End If
                 oCmd = Nothing
                 oReader = Nothing
                 ' The field is cleared only when an external id is given, and only after the
@@ -472,6 +488,11 @@ Partial Public Class CheckInInfoLoader
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(102420), ex.Message, "")
         Finally
             oCmd = Nothing
+            If Not IsNothing(oReader) Then
+                If Not oReader.IsClosed Then
+                    oReader.Close()
+                End If
+            End If
             oReader = Nothing
         End Try
 
