@@ -7,7 +7,7 @@ Partial Public Class CheckInInfoLoader
     Public Function GetPaymentIdList(ByVal primaryId As Integer, ByVal secondaryId As Integer, ByVal fromDate As DateTime, ByVal toDate As DateTime) As String
 
         Dim sqlCmd As SqlCommand
-        Dim sqlRdr As SqlDataReader
+        Dim sqlRdr As SqlDataReader = Nothing
         Dim loader As CheckInInfoLoader
         Dim strSQL As String = ""
         Dim strIDs As String = ""
@@ -99,6 +99,10 @@ Partial Public Class CheckInInfoLoader
         Catch exc As Exception
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(102744), exc.Message, "")
             Return ""
+        Finally
+            If sqlRdr IsNot Nothing AndAlso Not sqlRdr.IsClosed Then
+                sqlRdr.Close()
+            End If
         End Try
 
     End Function
@@ -156,6 +160,7 @@ Partial Public Class CheckInInfoLoader
                     strMessage = strMessage & Resources2.StringTable.GetString2(102808) & AppState.MessageTokenOne & Resources2.StringTable.GetString2(102812) & strEntry & Resources2.StringTable.GetString2(102816) & CDate(sqlRdr(Resources2.StringTable.GetString2(102820))).Date & Resources2.StringTable.GetString2(102824) & CDate(sqlRdr(Resources2.StringTable.GetString2(102828))).Date
                 End If
             End While
+            sqlRdr.Close()
 
             strSQL = Resources2.StringTable.GetString2(102832)
             ' HoverIndex adds a filter and its parameter only to this second query. The check
@@ -206,6 +211,10 @@ Partial Public Class CheckInInfoLoader
 
         Catch exc As Exception
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(102928), exc.Message, "")
+        Finally
+            If sqlRdr IsNot Nothing AndAlso Not sqlRdr.IsClosed Then
+                sqlRdr.Close()
+            End If
         End Try
 
         Return boolResult
@@ -286,6 +295,7 @@ Partial Public Class CheckInInfoLoader
             If dtTable.Rows.Count > 0 Then
                 For intRow As Integer = 0 To dtTable.Rows.Count - 1
                     dtRow = dtTable.Rows(intRow)
+                    strSourceFile = ""
                     If firstId > 0 Then
                         strSourceFile = strFolder & Resources2.StringTable.GetString2(102980)
                     ElseIf secondId > 0 Then
@@ -389,14 +399,13 @@ Partial Public Class CheckInInfoLoader
         Try
             ' All three statements receive the same formatted date and key.
             strSQL = Resources2.StringTable.GetString2(103072)
-            ' ExecuteUpdate logs its own errors, and its return value is not checked here. The
-            ' later statements still run after one of them fails.
-            ExecuteUpdate(strSQL, DateFormatting.FormatDate(CStr(paymentDate), False, True, True), paymentKey)
+            ' ExecuteUpdate logs its own errors, and any failed statement makes the result
+            ' False. The later statements still run after one of them fails.
+            boolResult = ExecuteUpdate(strSQL, DateFormatting.FormatDate(CStr(paymentDate), False, True, True), paymentKey)
             strSQL = Resources2.StringTable.GetString2(103076)
-            ExecuteUpdate(strSQL, DateFormatting.FormatDate(CStr(paymentDate), False, True, True), paymentKey)
+            boolResult = ExecuteUpdate(strSQL, DateFormatting.FormatDate(CStr(paymentDate), False, True, True), paymentKey) And boolResult
             strSQL = Resources2.StringTable.GetString2(103080)
-            ExecuteUpdate(strSQL, DateFormatting.FormatDate(CStr(paymentDate), False, True, True), paymentKey)
-            boolResult = True
+            boolResult = ExecuteUpdate(strSQL, DateFormatting.FormatDate(CStr(paymentDate), False, True, True), paymentKey) And boolResult
         Catch sqlExc As SqlException
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(103084), sqlExc.Message, strSQL)
             boolResult = False
