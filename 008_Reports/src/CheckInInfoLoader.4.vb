@@ -98,6 +98,8 @@ Partial Public Class CheckInInfoLoader
                 gteDataReader = .ExecuteReader
             End With
 
+            Try
+
             If gteDataReader.HasRows Then
 
                 gteDataReader.Read()
@@ -108,7 +110,11 @@ Partial Public Class CheckInInfoLoader
 
             End If
 
-            gteDataReader.Close()
+            Finally
+
+                gteDataReader.Close()
+
+            End Try
 
             gteCommand.Parameters.Clear()
             gteCommand = Nothing
@@ -526,7 +532,11 @@ Partial Public Class CheckInInfoLoader
                                 dtRequestStart = dtStartDateConnected
                                 dtRequestEnd = dtEndDateConnected
 
-                                .RequestInventory(dtRequestStart, DateAdd(DateInterval.Day, -1, dtRequestEnd), intReconnectTransactionID, "")
+                                If dtEndDateConnected > Date.MinValue Then
+
+                                    .RequestInventory(dtRequestStart, DateAdd(DateInterval.Day, -1, dtRequestEnd), intReconnectTransactionID, "")
+
+                                End If
 
                                 dtRequestStart = CDate(dicCheckInInfo(96))
                                 dtRequestEnd = CDate(dicCheckInInfo(98))
