@@ -228,6 +228,9 @@ Partial Public Class CheckInInfoLoader
             AppState.HandleError(_logPrefix & Resources2.StringTable.GetString2(87312), ex.ToString, "")
             Return False
         Finally
+            If oReader IsNot Nothing AndAlso Not oReader.IsClosed Then
+                oReader.Close()
+            End If
             If oCMD IsNot Nothing Then
                 oCMD.Parameters.Clear()
                 oCMD = Nothing
@@ -482,6 +485,7 @@ Partial Public Class CheckInInfoLoader
                     End If
                     oCrs = Nothing
                 End If
+                blnResult = True
             End With
 
         Catch ex As SqlException
@@ -536,6 +540,7 @@ Partial Public Class CheckInInfoLoader
                     blnResult = False
                     Return blnResult
                 End If
+                blnResult = True
             End With
 
         Catch ex As SqlException
