@@ -54,6 +54,7 @@ Partial Public Class CheckInInfoLoader
           End Select
           Return False
         End If
+        Return True
 
       End With
     Catch ex As SqlException
@@ -159,7 +160,7 @@ Partial Public Class CheckInInfoLoader
     Dim info As Dictionary(Of String, String)
     ' docNum is declared outside the loop and is only set when the numbering query returns rows.
     ' If a row's query has no rows, that row uses the previous row's number, or 0 on the first
-    ' row.
+    ' row, except in the type 1 rename branch, which then skips the row.
     Dim docNum As Integer
     Dim fileName As String
     Dim existingFile As String
@@ -235,7 +236,8 @@ Partial Public Class CheckInInfoLoader
                 .Add(StringTable.GetString2(87864), dt.Rows(i).Item(StringTable.GetString2(87868)))
                 .Add(StringTable.GetString2(87872), dt.Rows(i).Item(StringTable.GetString2(87876)))
               End With
-              If DatabaseModule.QueryHasRowsWithParameters(sql, info) Then
+              Dim numbered As Boolean = DatabaseModule.QueryHasRowsWithParameters(sql, info)
+              If numbered Then
                 docNum = CInt(Val(DatabaseModule.ExecuteScalarString(sql, info)))
               End If
 
@@ -248,7 +250,7 @@ Partial Public Class CheckInInfoLoader
 
               ' This check matters because the destination is deleted before the move. If both
               ' names were the same, the delete would remove the only copy.
-              If sourceFile <> destFile Then
+              If numbered AndAlso sourceFile <> destFile Then
                 If File.Exists(destFile) Then
                   File.Delete(destFile)
                 End If
@@ -293,9 +295,9 @@ Partial Public Class CheckInInfoLoader
               Directory.CreateDirectory(destFolder)
             End If
 
-            If File.Exists(sourceFile) Then
-              ' Unlike the type 1 branch, the destination is not checked first. File.Move throws
-              ' when the target already exists, and that ends the loop through the catch below.
+            If File.Exists(sourceFile) AndAlso Not File.Exists(destFile) Then
+              ' As in the type 1 branch, a file already at the destination is not overwritten, and
+              ' the source then stays where it is.
               File.Move(sourceFile, destFile)
             End If
           ElseIf dt.Rows(i).Item(StringTable.GetString2(87980)) = StringTable.GetString2(87984) Then
@@ -398,7 +400,7 @@ Partial Public Class CheckInInfoLoader
                 Directory.CreateDirectory(destFolder)
               End If
 
-              If sourceFile <> destFile Then
+              If sourceFile <> destFile AndAlso File.Exists(sourceFile) Then
                 If File.Exists(destFile) Then
                   File.Delete(destFile)
                 End If
