@@ -194,9 +194,9 @@ Partial Public Class CheckInInfoLoader
                             File.Delete(fileSourceMain)
                         End If
 
-                        ' This thumbnail directory is built from HeaderText alone, so unlike
-                        ' basePath it does not change with ShowParameters.
-                        sourceDir = AppState.HeaderText & StringTable.GetString2(88620)
+                        ' This thumbnail directory is built from basePath, so it includes the
+                        ' branch part when ShowParameters is on.
+                        sourceDir = basePath & StringTable.GetString2(88620)
                         fileSourceThumb = subFolder & StringTable.GetString2(88624) & CInt(fileTable.Rows(iCnt)(StringTable.GetString2(88628))) & StringTable.GetString2(88632) & label & StringTable.GetString2(88636)
                         fileSourceThumb = sourceDir & fileSourceThumb
                         If File.Exists(fileSourceThumb) Then
@@ -334,9 +334,9 @@ Partial Public Class CheckInInfoLoader
                             File.Delete(fileSourceMain)
                         End If
 
-                        ' As in mode 1, this directory is built from HeaderText alone and does
-                        ' not follow ShowParameters.
-                        sourceDir = AppState.HeaderText & StringTable.GetString2(88936)
+                        ' As in mode 1, this directory is built from basePath and follows
+                        ' ShowParameters.
+                        sourceDir = basePath & StringTable.GetString2(88936)
                         fileSourceThumb = subFolder & StringTable.GetString2(88940) & CInt(fileTable.Rows(iCnt)(StringTable.GetString2(88944))) & StringTable.GetString2(88948) & label & StringTable.GetString2(88952)
                         fileSourceThumb = sourceDir & fileSourceThumb
                         If File.Exists(fileSourceThumb) Then
