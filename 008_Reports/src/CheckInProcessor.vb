@@ -189,10 +189,10 @@ Public Class CheckInProcessor
                     objCrs = Nothing
                 End If
 
-                ' Key 96 goes in as both start date and start time. Only the date part is used
-                ' unless check-in time is on, and then the two are joined. Mail errors are handled
-                ' inside and do not change this method's result.
-                SendCheckInMail(dicCheckInInfo, bolUseCheckInTime, CDate(dicCheckInInfo(96)), CDate(dicCheckInInfo(96)), dteEndDate, dteEndTime)
+                ' Key 96 is the start date, and key 161 the start time when check-in time is on.
+                ' Only the date part is used unless check-in time is on, and then the two are
+                ' joined. Mail errors are handled inside and do not change this method's result.
+                SendCheckInMail(dicCheckInInfo, bolUseCheckInTime, CDate(dicCheckInInfo(96)), If(bolUseCheckInTime, CDate(dicCheckInInfo(161)), CDate(dicCheckInInfo(96))), dteEndDate, dteEndTime)
             End With
 
             ' Only a positive numeric key 91 creates a pending entry. Val turns empty or
@@ -989,6 +989,9 @@ Public Class CheckInProcessor
         Catch exException As Exception
             AppState.HandleError(strModuleName & StringTable.GetString2(11508), exException.Message, "")
         Finally 'cleaning up variables
+            If Not IsNothing(rdrTotals) AndAlso Not rdrTotals.IsClosed Then
+                rdrTotals.Close()
+            End If
             rdrTotals = Nothing
             cmdTotals = Nothing
         End Try
