@@ -484,7 +484,7 @@ Public Class CheckInRepository
         Catch ex As Exception
             _ex = ex
             AppState.HandleError(_MethodName & "IsProgrammedAndActive", _ex.Message, "")
-            Return True
+            Return False
         End Try
     End Function
     ''' <summary>
