@@ -108,6 +108,7 @@ Partial Public Class CheckOutFolioForm
 
             _rowCounts = rowCounts
             ShowDialog()
+            Return True
         Catch ex As Exception
             AppState.HandleError(_caption & Resources2.StringTable.GetString2(127196), ex.Message, "")
             Return False
@@ -350,7 +351,7 @@ Partial Public Class CheckOutFolioForm
             _chargeTotal = Format(_chargeTotal - _amountPaid, AppState.TempPath)
             _isLoading = SalesHelpers.ValidateAccessDate()
             _lastPrintDate = dtpOutTime.Value 'Get Guest Expiry Time
-            dtpOutDate.Enabled = True
+            dtpOutDate.Enabled = (AppState.ConfigValue25 <> 0)
             dtpOutTime.Enabled = True
             nduNoOfHours.Visible = False
             ' The check-out date may move only between the check-in date and the loaded check-out
