@@ -100,6 +100,11 @@ Partial Public Class CheckOutFolioForm
             End If
 
 
+            lc_FNSQL = New BookingChart
+            ' A True result from CheckBookingRule stops the checkout. CInt throws on a non-numeric
+            ' item 1 or 153.
+            If lc_FNSQL.CheckBookingRule(CInt(_fieldValues.Item(1)), -1, -1, dtpInDate.Value.Date, dtpOutDate.Value.Date, dtpInDate.Value.Date, CDate(_fieldValues.Item(98)), CInt(_fieldValues.Item(153)), CInt(_fieldValues.Item(153)), _folioNumber, 4, 1) = True Then Exit Sub
+
             '********************************************************************************
             'Update Rental No. of days if exceed
             '********************************************************************************
@@ -134,11 +139,6 @@ Partial Public Class CheckOutFolioForm
             End If
 
 
-            lc_FNSQL = New BookingChart
-            ' A True result from CheckBookingRule stops the checkout. CInt throws on a non-numeric
-            ' item 1 or 153.
-            If lc_FNSQL.CheckBookingRule(CInt(_fieldValues.Item(1)), -1, -1, dtpInDate.Value.Date, dtpOutDate.Value.Date, dtpInDate.Value.Date, CDate(_fieldValues.Item(98)), CInt(_fieldValues.Item(153)), CInt(_fieldValues.Item(153)), _folioNumber, 4, 1) = True Then Exit Sub
-
             ' Written into the field values before SaveReservation so the adjustment and discount
             ' are saved with the reservation. The Doubles are stored as culture-formatted strings.
             _fieldValues.Item(112) = _adjustmentAmount
@@ -158,16 +158,16 @@ Partial Public Class CheckOutFolioForm
                     Call ConfirmAndShowRecord()
                 End If
 
-            End If
-            ' Closing the form does not end this method. The cashback step below still runs after
-            ' Close, whatever SaveReservation returned.
-            Me.Close()
+                ' Closing the form does not end this method. The cashback step below still runs after
+                ' Close, once SaveReservation has succeeded.
+                Me.Close()
 
 
-            If AppState.IsCashbackEnabled Then
-                If (_depositAmount > 0) Then
+                If AppState.IsCashbackEnabled Then
+                    If (_depositAmount > 0) Then
 
-                    Call AppState.SubmitUsage(_depositAmount)
+                        Call AppState.SubmitUsage(_depositAmount)
+                    End If
                 End If
             End If
 
@@ -201,6 +201,7 @@ Partial Public Class CheckOutFolioForm
                     obj = New UnitSelectionForm2
                     obj.PendingCount = lc_ResNo
                     obj.ShowDialog()
+                    obj.Dispose()
                     obj = Nothing
                 End If
 
