@@ -125,7 +125,7 @@ Partial Public Class CheckOutFolioForm
                 .AllowUserToResizeRows = False
                 .ColumnHeadersHeight = 24
                 .ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-                .AutoResizeColumns(DataGridViewAutoSizeColumnsMode.None)
+                .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
                 .AllowUserToResizeColumns = True
                 .BackgroundColor = Color.White
                 .MultiSelect = False
