@@ -23,7 +23,7 @@ Partial Public Class CheckOutFolioForm
                 .ScrollBars = ScrollBars.None
                 .ColumnHeadersHeight = 24
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-                .AutoResizeColumns(DataGridViewAutoSizeColumnsMode.None)
+                .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
                 .AllowUserToResizeColumns = False
 
                 .Columns.Add(Resources2.StringTable.GetString2(127956), Resources2.StringTable.GetString2(127960))
@@ -201,9 +201,9 @@ Partial Public Class CheckOutFolioForm
 
             ' CBool treats any nonzero numeric string as True. Field 191 is used whenever it is
             ' nonzero, but hiding applies only when it equals exactly 1. For example, "2" selects
-            ' 191 and does not hide, while "0" falls back to field 216. An empty value throws
-            ' here, after the delete and status update above have already run.
-            If CBool(_fieldValues(191)) Then
+            ' 191 and does not hide, while "0" falls back to field 216. An empty value also
+            ' falls back to field 216.
+            If _fieldValues(191) <> "" AndAlso CBool(_fieldValues(191)) Then
                 frmOtherCharges.SetHideOnFolio(IIf(CDbl(_fieldValues(191)) = 1, True, False))
             Else
                 frmOtherCharges.SetHideOnFolio(IIf(CDbl(_fieldValues(216)) = 1, True, False))
