@@ -9,6 +9,7 @@ Partial Class CheckOutFolioForm
             ' "" gives 0), so a missing folio number exits here. The -1 test ends the second event
             ' raised when the selection is reset below.
             If Val(_fieldValues.Item(1)) <= 0 Or kcmBusinessSourceFolio1.SelectedIndex = -1 Then
+                kcmBusinessSourceFolio1.SelectedIndex = -1
                 Exit Sub
             End If
             ' Entries 0 and 1 differ only in the Boolean flag and print the two variants. Entry 2
@@ -42,6 +43,7 @@ Partial Class CheckOutFolioForm
     Private Sub OnBusinessSourceFolio2Click(sender As Object, e As EventArgs) Handles kcmBusinessSourceFolio2.SelectedIndexChanged
         Try
             If Val(_fieldValues.Item(1)) <= 0 Or kcmBusinessSourceFolio2.SelectedIndex = -1 Then
+                kcmBusinessSourceFolio2.SelectedIndex = -1
                 Exit Sub
             End If
             If kcmBusinessSourceFolio2.SelectedIndex = 0 Then
