@@ -188,6 +188,7 @@ Public Class CheckoutService
             Return False
         Finally
             If Not reader Is Nothing Then
+                If Not reader.IsClosed Then reader.Close()
                 reader = Nothing
             End If
             If Not command Is Nothing Then
