@@ -21,6 +21,10 @@ Public Class ClassificationReportForm
     Private Sub frmEPBankPrerecruitmentRptSum_FormClosed(ByVal sender As System.Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         rptHdr = Nothing
         mdsReport = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
         rptDocument = Nothing
         rCRViewer = Nothing
     End Sub
