@@ -75,12 +75,12 @@ Public Class PhoneNumberForm
 
             clsClientPhoneFax.SetCode(myFormTag)
 
-            If PhoneFaxMode = 1 Then
+            If PhoneFaxMode = 0 Then
                 Me.Text = MessageCatalog.GetAppResourceString(226, "Add Phone")
 
                 ' An id of zero or less means a new entry. A positive id loads that entry for
                 ' editing.
-                If FormID <= 0 Then
+                If FormMode <= 0 Then
                     hdrTitle.Text = MessageCatalog.GetAppResourceString(227, "New Phone")
                 Else
                     hdrTitle.Text = MessageCatalog.GetAppResourceString(228, "Edit an existing Phone")
@@ -92,10 +92,10 @@ Public Class PhoneNumberForm
                 End If
 
 
-            ElseIf PhoneFaxMode = 0 Then
+            ElseIf PhoneFaxMode = 1 Then
                 Me.Text = MessageCatalog.GetAppResourceString(229, "Add Fax")
 
-                If FormMode <= 0 Then
+                If FormID <= 0 Then
                     hdrTitle.Text = MessageCatalog.GetAppResourceString(230, "New Fax")
                 Else
                     hdrTitle.Text = MessageCatalog.GetAppResourceString(231, "Edit an existing Fax")
@@ -205,9 +205,12 @@ Public Class PhoneNumberForm
 
     Private Sub EnableTextBoxGotFocusEvent()
         Try
+            RemoveHandler txtArea.GotFocus, AddressOf SalesHelpers.SelectAllText
             AddHandler txtArea.GotFocus, AddressOf SalesHelpers.SelectAllText
+            RemoveHandler txtNo.GotFocus, AddressOf SalesHelpers.SelectAllText
             AddHandler txtNo.GotFocus, AddressOf SalesHelpers.SelectAllText
 
+            RemoveHandler txtExtention.GotFocus, AddressOf SalesHelpers.SelectAllText
             AddHandler txtExtention.GotFocus, AddressOf SalesHelpers.SelectAllText
         Catch ex As Exception
             AppState.HandleError(myFormSubName & ": EnableTextBoxGotFocusEvent(): ", ex.Message, "")
