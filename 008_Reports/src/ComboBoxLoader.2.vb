@@ -74,7 +74,7 @@ Partial Public Class ComboBoxLoader
     Public Function CopyRecordTree(sessionId As Integer, connection As OleDb.OleDbConnection) As Boolean
 1:      Dim processId As Integer
 2:      Dim command As New OleDb.OleDbCommand
-3:      Dim dat_dataReader As OleDb.OleDbDataReader
+3:      Dim dat_dataReader As OleDb.OleDbDataReader = Nothing
 4:      Dim subProcessId As Integer
 5:      Dim canDeleteProcess As Boolean = True
 6:      Dim detailId As Integer
@@ -248,6 +248,7 @@ Partial Public Class ComboBoxLoader
 159:        AppState.HandleError(_errorCaption & Resources2.StringTable.GetString2(64616) & CStr(Erl()), ex.Message, "")
 160:        Return False
         Finally
+            If dat_dataReader IsNot Nothing Then dat_dataReader.Close()
 162:        command = Nothing
 163:        dat_dataReader = Nothing
 164:    End Try
