@@ -477,6 +477,7 @@ Public Class CommissionForm
                 boolNoRows = True
             Else
                 intRateTier = intLevel
+                boolNoRows = False
             End If
 
             ' The config query is chosen whenever intConfigID is positive. The parameters added in
@@ -747,6 +748,11 @@ Public Class CommissionForm
                     intCommissionDueDays = CInt(sqlDRBusinessSource(StringTable.GetString2(124556)))
                     txtPercentageOccupancyTax.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124560)), AppState.TempPath)
                     txtPercentageSalesTax.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124564)), AppState.TempPath)
+                    ' In fixed-amount mode the stored amount is shown again after the percentage
+                    ' boxes have been filled.
+                    If cboCommissionOn.SelectedIndex = 0 Then
+                        txtCommissionAmt.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124540)), AppState.TempPath)
+                    End If
                 End While
             End If
         Catch ex As Exception
@@ -1318,6 +1324,7 @@ Public Class CommissionForm
                                   New Rectangle(iLeftPos, iTopPos, iCellWidth, Me.Height), _
                                   colorForeground, _
                                   TextFormatFlags.EndEllipsis Or TextFormatFlags.PreserveGraphicsClipping)
+            NewFont.Dispose()
         End If
     End Sub
 
@@ -1328,15 +1335,17 @@ Public Class CommissionForm
             Dim colorStartRow As Color = e.InheritedRowStyle.BackColor
             Dim colorEndRow As Color = Color.FromArgb(247, 247, 247)
 
-            Dim rectDate As New Rectangle(e.RowBounds.X, e.RowBounds.Y, e.RowBounds.Width, e.RowBounds.Y + 15)
+            Dim rectDate As New Rectangle(e.RowBounds.X, e.RowBounds.Y, e.RowBounds.Width, 15)
             Dim rectRoom As New Rectangle(e.RowBounds.X, e.RowBounds.Y + 16, e.RowBounds.Width, e.RowBounds.Height)
             myBrush = New SolidBrush(colorStartRow)
 
             e.Graphics.FillRectangle(myBrush, rectDate)
+            myBrush.Dispose()
 
             myBrush = New SolidBrush(colorEndRow)
 
             e.Graphics.FillRectangle(myBrush, rectRoom)
+            myBrush.Dispose()
 
             ' The dividing line at 15 pixels is drawn only when the row color equals the lower
             ' band's color. Otherwise the color change already marks the split.
@@ -1344,6 +1353,7 @@ Public Class CommissionForm
                 Dim myMidLine As New Pen(Color.FromArgb(220, 220, 220))
                 e.Graphics.DrawLine(myMidLine, _
                     e.RowBounds.X, e.RowBounds.Y + 15, e.RowBounds.Width, e.RowBounds.Y + 15)
+                myMidLine.Dispose()
             End If
 
             ' Background and SelectionBackground are left out so the grid does not paint over the
