@@ -476,7 +476,7 @@ Partial Class ContactForm
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.CancelButton = Me.btnCancel
         resources.ApplyResources(Me, "$this")
-        Me.ContextMenuStrip = Me.cmsEmail
+        Me.ContextMenuStrip = Nothing
         Me.Controls.Add(Me.hgMain)
         Me.Controls.Add(Me.gbButtons)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
