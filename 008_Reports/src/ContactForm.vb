@@ -133,6 +133,7 @@ Public Class ContactForm
                 ' address and email tabs while the items are added. The item order matters: index
                 ' 0 maps to group 1, index 1 to group 2, anything else to group 3.
                 AppState.blnCBLoading = True
+                .Items.Clear()
                 .Items.Add(Localizer.GetMessage(372, Resources2.StringTable.GetString2(139308)))
                 .Items.Add(Localizer.GetMessage(371, Resources2.StringTable.GetString2(139312)))
                 .Items.Add(Localizer.GetMessage(369, Resources2.StringTable.GetString2(139316)))
@@ -476,6 +477,8 @@ Public Class ContactForm
 
             If intPrimaryPhone = intPhoneNoTab Then
                 chkPrimaryPhoneNo.Checked = True
+            Else
+                chkPrimaryPhoneNo.Checked = False
             End If
             If intPrimaryPhone = 0 Then
                 chkPrimaryPhoneNo.Enabled = True
@@ -744,7 +747,7 @@ Public Class ContactForm
 
             'Editing Address
             If AppState.IsDatabaseFileFound = False Then
-                btnGetZipData.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.Container
+                btnGetZipData.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.False
             End If
 
             'Button configuration
@@ -1291,8 +1294,8 @@ Public Class ContactForm
                 ' answer would call back into this handler and save a second time.
                 SetDefaultDictionary()
                 CloseButtonClicked(sender, e)
+                Me.Close()
             End If
-            Me.Close()
         Catch ex As Exception
             AppState.HandleError(strForm_Name & Resources2.StringTable.GetString2(139704), ex.Message, "")
         End Try
