@@ -279,7 +279,7 @@ Public Class Contract
         Dim sqlCommand As SqlClient.SqlCommand = Nothing
 
         Try
-            sqlStatementFor = Resources2.StringTable.GetString2(36832) & ticketToModify & Resources2.StringTable.GetString2(36836)
+            sqlStatementFor = Resources2.StringTable.GetString2(36832) & Replace(ticketToModify, "'", "''") & Resources2.StringTable.GetString2(36836)
 
             sqlCommand = New SqlClient.SqlCommand
             With sqlCommand
@@ -498,7 +498,7 @@ Public Class Contract
         Dim rowCount As Integer
 
         Try
-            sqlStatementFor = Resources2.StringTable.GetString2(37148) & ticketToModify & Resources2.StringTable.GetString2(37152)
+            sqlStatementFor = Resources2.StringTable.GetString2(37148) & Replace(ticketToModify, "'", "''") & Resources2.StringTable.GetString2(37152)
 
             'load data into the datagridview
             DatabaseModule.BindGridFromQuery(sqlStatementFor, LVDataGrid, True)
@@ -649,6 +649,7 @@ Public Class Contract
 
         Finally
             If rss1 IsNot Nothing Then
+                rss1.Close()
                 rss1 = Nothing
             End If
             If sqlhead IsNot Nothing Then
@@ -780,15 +781,15 @@ Public Class Contract
             Else
                 If Not boxTypeSelected Then
                     If doShowTransaction Then
-                        sqlstatement = Resources2.StringTable.GetString2(37344) & customerKey & Resources2.StringTable.GetString2(37348)
+                        sqlstatement = Resources2.StringTable.GetString2(37344) & Replace(customerKey, "'", "''") & Resources2.StringTable.GetString2(37348)
 
                     Else
-                        sqlstatement = Resources2.StringTable.GetString2(37352) & customerKey & Resources2.StringTable.GetString2(37356)
+                        sqlstatement = Resources2.StringTable.GetString2(37352) & Replace(customerKey, "'", "''") & Resources2.StringTable.GetString2(37356)
 
                     End If
 
                 Else
-                    sqlstatement = Resources2.StringTable.GetString2(37360) & customerKey & Resources2.StringTable.GetString2(37364)
+                    sqlstatement = Resources2.StringTable.GetString2(37360) & Replace(customerKey, "'", "''") & Resources2.StringTable.GetString2(37364)
 
                 End If
 
@@ -831,7 +832,7 @@ Public Class Contract
                 com1.Parameters.Clear()
 
                 If entryQty > 0 Then
-                    sqlstatement = Resources2.StringTable.GetString2(37408) & agreementType & Resources2.StringTable.GetString2(37412) & customerKey & Resources2.StringTable.GetString2(37416)
+                    sqlstatement = Resources2.StringTable.GetString2(37408) & agreementType & Resources2.StringTable.GetString2(37412) & Replace(customerKey, "'", "''") & Resources2.StringTable.GetString2(37416)
                     gif.Clear()
                     gif.Add(Resources2.StringTable.GetString2(37420), DateFormatting.FormatDate(CStr(paidFrom), False, True, True))
                     gif.Add(Resources2.StringTable.GetString2(37424), DateFormatting.FormatDate(CStr(paidUntil), False, True, True))
@@ -1118,6 +1119,7 @@ Public Class Contract
 
         Finally
             If rss1 IsNot Nothing Then
+                rss1.Close()
                 rss1 = Nothing
             End If
             If com1 IsNot Nothing Then
