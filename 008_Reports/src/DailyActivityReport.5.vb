@@ -479,9 +479,9 @@ Partial Public Class DailyActivityReport
         Dim summaryFirst As Double
         Dim summarySecond As Double
 
-        Dim detailReader As SqlClient.SqlDataReader
-        Dim unitReader As SqlClient.SqlDataReader
-        Dim summaryReader As SqlClient.SqlDataReader
+        Dim detailReader As SqlClient.SqlDataReader = Nothing
+        Dim unitReader As SqlClient.SqlDataReader = Nothing
+        Dim summaryReader As SqlClient.SqlDataReader = Nothing
 
         Try
             Dim unitDate As DateTime
@@ -633,6 +633,9 @@ Partial Public Class DailyActivityReport
             ' On failure the totals keep whatever was added before the error.
             AppState.HandleError(_errorPrefix + Resources2.StringTable.GetString2(20440), ex.Message, "")
         Finally
+            CloseReader(detailReader)
+            CloseReader(unitReader)
+            CloseReader(summaryReader)
             summaryReader = Nothing
             unitReader = Nothing
             detailReader = Nothing
@@ -654,9 +657,9 @@ Partial Public Class DailyActivityReport
 
         Dim detailCommand As New SqlClient.SqlCommand
 
-        Dim detailReader As SqlClient.SqlDataReader
-        Dim unitReader As SqlClient.SqlDataReader
-        Dim summaryReader As SqlClient.SqlDataReader
+        Dim detailReader As SqlClient.SqlDataReader = Nothing
+        Dim unitReader As SqlClient.SqlDataReader = Nothing
+        Dim summaryReader As SqlClient.SqlDataReader = Nothing
 
         Try
             Dim unitDate As DateTime
@@ -793,6 +796,9 @@ Partial Public Class DailyActivityReport
                 AppState.HandleError(_errorPrefix + Resources2.StringTable.GetString2(20516), ex.Message, "")
             End Try
         Finally
+            CloseReader(detailReader)
+            CloseReader(unitReader)
+            CloseReader(summaryReader)
             summaryReader = Nothing
             unitReader = Nothing
             detailReader = Nothing
@@ -802,6 +808,12 @@ Partial Public Class DailyActivityReport
                 command = Nothing
             End If
         End Try
+    End Sub
+
+    Private Sub CloseReader(ByVal reader As SqlClient.SqlDataReader)
+        If (IsNothing(reader) = False) AndAlso (reader.IsClosed = False) Then
+            reader.Close()
+        End If
     End Sub
 #End Region
 
