@@ -11,9 +11,9 @@ Partial Public Class DailyActivityReport
 
         Dim cmdDB As SqlCommand
         Dim cmdCheck As SqlCommand
-        Dim drDB As SqlDataReader
-        Dim drCheck As SqlDataReader
-        Dim drRealPerDay As SqlDataReader
+        Dim drDB As SqlDataReader = Nothing
+        Dim drCheck As SqlDataReader = Nothing
+        Dim drRealPerDay As SqlDataReader = Nothing
         Dim stbSQLQuery As String = ""
         Dim dblCoefficent As Double
         Dim dblTotalRate As Double
@@ -150,6 +150,9 @@ NextItem:
         Catch ex As Exception
             Call AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(20592), ex.Message, "")
         Finally
+            If Not IsNothing(drRealPerDay) AndAlso Not drRealPerDay.IsClosed Then drRealPerDay.Close()
+            If Not IsNothing(drDB) AndAlso Not drDB.IsClosed Then drDB.Close()
+            If Not IsNothing(drCheck) AndAlso Not drCheck.IsClosed Then drCheck.Close()
             drCheck = Nothing
             drDB = Nothing
             drRealPerDay = Nothing
