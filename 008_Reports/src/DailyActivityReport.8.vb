@@ -97,7 +97,7 @@ Partial Public Class DailyActivityReport
                         If AppSettings.ShowParameters Then
                             bck_at_time = CDate(Now.Date & Resources2.StringTable.GetString2(21336) & Format(Now, AppState.ImportPath))
                             bck_at_time = AppState.ApplyTimeOffset(bck_at_time)
-                            dicParameter.Add(Resources2.StringTable.GetString2(21340), CStr(bck_at_time))
+                            dicParameter.Add(Resources2.StringTable.GetString2(21340), DateFormatting.FormatDateRange(bck_at_time, bck_at_time))
                         Else
                             dicParameter.Add(Resources2.StringTable.GetString2(21344), DateFormatting.FormatDateRange(Date.Now, Date.Now))
                         End If
@@ -457,7 +457,8 @@ Partial Public Class DailyActivityReport
             End If
 
             '=======================================LOG WRITING=================================='
-            strSQL = Resources2.StringTable.GetString2(21608) & sqlExc & Resources2.StringTable.GetString2(21612) & total_min & Resources2.StringTable.GetString2(21616)
+            Dim sql_total_min As String = total_min.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            strSQL = Resources2.StringTable.GetString2(21608) & sqlExc & Resources2.StringTable.GetString2(21612) & sql_total_min & Resources2.StringTable.GetString2(21616)
 
             dicParameter = New Dictionary(Of String, String)
             dicParameter.Add(Resources2.StringTable.GetString2(21620), DateFormatting.FormatDateRange(at_time, at_time))
@@ -478,12 +479,12 @@ Partial Public Class DailyActivityReport
             If is_type = 1 Then
                 strSQL = Resources2.StringTable.GetString2(21652) & sqlExc & Resources2.StringTable.GetString2(21656) & merge_starting_text & _
                     Resources2.StringTable.GetString2(21660) & sqlExc & Resources2.StringTable.GetString2(21664) & vl_total_min & _
-                    Resources2.StringTable.GetString2(21668) & total_min & Resources2.StringTable.GetString2(21672) & merge_starting_text & _
-                    Resources2.StringTable.GetString2(21676) & total_min & Resources2.StringTable.GetString2(21680) & merge_starting_text & _
-                    Resources2.StringTable.GetString2(21684) & total_min & Resources2.StringTable.GetString2(21688) & total_min & _
-                    Resources2.StringTable.GetString2(21692) & merge_starting_text & Resources2.StringTable.GetString2(21696) & total_min & _
-                    Resources2.StringTable.GetString2(21700) & total_min & Resources2.StringTable.GetString2(21704) & merge_starting_text & _
-                    Resources2.StringTable.GetString2(21708) & total_min & Resources2.StringTable.GetString2(21712) & merge_starting_text & _
+                    Resources2.StringTable.GetString2(21668) & sql_total_min & Resources2.StringTable.GetString2(21672) & merge_starting_text & _
+                    Resources2.StringTable.GetString2(21676) & sql_total_min & Resources2.StringTable.GetString2(21680) & merge_starting_text & _
+                    Resources2.StringTable.GetString2(21684) & sql_total_min & Resources2.StringTable.GetString2(21688) & sql_total_min & _
+                    Resources2.StringTable.GetString2(21692) & merge_starting_text & Resources2.StringTable.GetString2(21696) & sql_total_min & _
+                    Resources2.StringTable.GetString2(21700) & sql_total_min & Resources2.StringTable.GetString2(21704) & merge_starting_text & _
+                    Resources2.StringTable.GetString2(21708) & sql_total_min & Resources2.StringTable.GetString2(21712) & merge_starting_text & _
                     Resources2.StringTable.GetString2(21716)
                 strSQL &= Resources2.StringTable.GetString2(21720)
                 dicUpdateParameter = New Dictionary(Of String, String)
