@@ -22,7 +22,7 @@ Partial Public Class DailyActivityReport
     Private _cacheRates As DataTable
     Private _cacheOrders As DataTable
 
-    Private Declare Auto Function LockWindowUpdate Lib "user32.dll" (ByVal hWnd As Long) As Long
+    Private Declare Auto Function LockWindowUpdate Lib "user32.dll" (ByVal hWnd As IntPtr) As Integer
 
     Public Sub New()
         Me._errorPrefix = Resources2.StringTable.GetString2(18232)
@@ -228,7 +228,7 @@ Partial Public Class DailyActivityReport
     Public Sub FillGridValues(ByRef ctrl As FlexCell.Grid, ByVal startDate As Date, ByVal currentOnly As Boolean, ByVal displayMode As Integer)
         ' Screen updates for the grid window are suspended until the Finally block releases them
         ' with 0. This runs before the Try, so the release still happens if the fill throws.
-        LockWindowUpdate(ctrl.Handle.ToInt64)
+        LockWindowUpdate(ctrl.Handle)
         Dim endDate As Date
         Dim currentDate As Date
         Dim result As DataTable = Nothing
@@ -336,7 +336,7 @@ Partial Public Class DailyActivityReport
             ' Redraw is turned back on whether or not the fill succeeded.
             ctrl.AutoRedraw = True
             ctrl.Refresh()
-            LockWindowUpdate(0)
+            LockWindowUpdate(IntPtr.Zero)
         End Try
     End Sub
 
