@@ -228,18 +228,17 @@ Public Class DailyPaymentReportForm
                     Dim fields As String()
                     Dim authId, idIndex As Integer
                     idList = Split(paymentIds, ",")
-                    ' One row is added for each matching entry in the list, so a paymentID listed
-                    ' twice gives two rows for the same authorization.
+                    ' One row is added for each authorization that no listed payment matched.
                     For Each authId In Me.authorizations.Keys
                         For idIndex = 0 To idList.Length - 1
-                            If idList(idIndex) = authId.ToString Then
+                            If idIndex = 0 AndAlso Array.IndexOf(idList, authId.ToString) < 0 Then
                                 row = reportData.DailyPayments.NewRow()
                                 fields = Split(Me.authorizations(authId), ";")
                                 row.Item("Room Number") = fields(1)
                                 row.Item("First Name") = fields(2)
                                 row.Item("Initiated") = authId
-                                If Val(fields(3)) > 0 Then
-                                    row.Item("Card Number") = fields(4)
+                                If Val(fields(5)) > 0 Then
+                                    row.Item("Card Number") = fields(6)
                                 End If
 
                                 lookupSql = "SELECT createdDateTimeOffset, acctoID, paymentAuthorizationStateType, pendingBool, States FROM acctoPayment WHERE acctoID = @AuthID"
@@ -249,7 +248,7 @@ Public Class DailyPaymentReportForm
                                 lookupSql += " AND acctoID = @AuthID"
                                 With command
                                     .Parameters.Clear()
-                                    .Parameters.AddWithValue("@AuthID", fields(3))
+                                    .Parameters.AddWithValue("@AuthID", authId)
                                     .CommandText = lookupSql
                                     .CommandType = CommandType.Text
                                     .Connection = AppState.DbConnection
@@ -260,14 +259,14 @@ Public Class DailyPaymentReportForm
                                 ' the rows already added stay in the dataset.
                                 reader.Read()
                                 row.Item("Initiated") = reader("createdDateTimeOffset")
-                                row.Item("Amount") = fields(5)
+                                row.Item("Amount") = fields(7)
                                 If Val(reader("paymentAuthorizationStateType")) <= 9 Then
                                     AddToStateTotal(CInt(Val(reader("acctoID"))), Val(row.Item("Amount")), reader("pendingBool"))
                                 Else
                                     AddToPaymentStateTotal(reader("States"), Val(row.Item("Amount")))
                                 End If
                                 reader.Close()
-                                Me.totalAmount += Val(fields(5))
+                                Me.totalAmount += Val(fields(7))
                                 reportData.DailyPayments.Rows.Add(row)
                             End If
                         Next
@@ -298,6 +297,10 @@ Public Class DailyPaymentReportForm
     Private Sub DailyPaymentReportForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.controller = Nothing
         Me.reportData = Nothing
+        If Me.report IsNot Nothing Then
+            Me.report.Close()
+            Me.report.Dispose()
+        End If
         Me.report = Nothing
         Me.reportViewer = Nothing
     End Sub
@@ -358,6 +361,7 @@ Public Class DailyPaymentReportForm
 
             ' A fresh document is loaded on each click. The header texts are written into it
             ' before any data is bound.
+            Dim previousReport As ReportDocument = Me.report
             Me.report = New ReportDocument
             Me.report.Load(reportPath)
             Me.controller.FindTextObject("txtHotelName", Me.report).Text = AppState.headerText1
@@ -399,6 +403,10 @@ Public Class DailyPaymentReportForm
 
             Me.Controls.Add(Me.reportViewer)
             Me.reportViewer.ReportSource = Me.report
+            If previousReport IsNot Nothing Then
+                previousReport.Close()
+                previousReport.Dispose()
+            End If
         Catch ex As Exception
             AppState.HandleError(Me.moduleName & ".vb", ex.Message, "")
         End Try
