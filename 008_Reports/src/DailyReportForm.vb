@@ -32,6 +32,10 @@ Public Class DailyReportForm
         objDepositReportSection = Nothing
         objDataSet = Nothing
         mCrystalReportViewer = Nothing
+        If objReportDocument IsNot Nothing Then
+            objReportDocument.Close()
+            objReportDocument.Dispose()
+        End If
         objReportDocument = Nothing
     End Sub
 
@@ -47,8 +51,10 @@ Public Class DailyReportForm
             .MaxDate = AppState.ReferenceDate
             ' Setting Value above MaxDate throws ArgumentOutOfRangeException, so a later date is
             ' clamped to the reference date first.
-            If mDate.Date > AppState.ReferenceDate.Date Then
-                .Value = AppState.ReferenceDate.Date
+            If mDate > .MaxDate Then
+                .Value = .MaxDate
+            ElseIf mDate < .MinDate Then
+                .Value = .MinDate
             Else
                 .Value = mDate
             End If
@@ -89,6 +95,11 @@ Public Class DailyReportForm
 
             ' A new document and dataset on every click keep suppress flags, texts and rows from
             ' the previous build out of this one.
+            If objReportDocument IsNot Nothing Then
+                mCrystalReportViewer.ReportSource = Nothing
+                objReportDocument.Close()
+                objReportDocument.Dispose()
+            End If
             objReportDocument = New ReportDocument
             objReportDocument.Load(spath)
             objDataSet = New ReportDataSet42
@@ -393,17 +404,17 @@ Public Class DailyReportForm
                         If intARTransactionKey = dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304752)) Then
                             If dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304756)) = False Then
                                 ' dtBreakDown columns were added without a type, so they hold
-                                ' text. Val reads only a leading number with a period as the
-                                ' decimal separator and gives 0 for anything else. The flag and
+                                ' text. CDbl parses it back with the current culture, the same
+                                ' one that wrote it. The flag and
                                 ' date tests likewise compare text, and the dates must match the
                                 ' picker's date formatted the same way.
-                                dtNewItem(StringTable.GetString2(304760)) = dtNewItem(StringTable.GetString2(304764)) + Format(Val(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304768))), AppState.TempPath)
+                                dtNewItem(StringTable.GetString2(304760)) = dtNewItem(StringTable.GetString2(304764)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304768))), AppState.TempPath)
                             ElseIf dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304772)) = True And dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304776)) = dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304780)) Then
                                 dtNewItem(StringTable.GetString2(304784)) = dtNewItem(StringTable.GetString2(304788)) + 0
                             ElseIf dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304792)) = True And dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304796)) = DateFormatting.FormatDate(dtpDaily.Value, False, True, True) Then
-                                dtNewItem(StringTable.GetString2(304800)) = dtNewItem(StringTable.GetString2(304804)) + Format(Val(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304808))), AppState.TempPath)
+                                dtNewItem(StringTable.GetString2(304800)) = dtNewItem(StringTable.GetString2(304804)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304808))), AppState.TempPath)
                             ElseIf dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304812)) = True And dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304816)) = DateFormatting.FormatDate(dtpDaily.Value, False, True, True) Then
-                                dtNewItem(StringTable.GetString2(304820)) = dtNewItem(StringTable.GetString2(304824)) + Format(Val(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304828))) * -1, AppState.TempPath)
+                                dtNewItem(StringTable.GetString2(304820)) = dtNewItem(StringTable.GetString2(304824)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304828))) * -1, AppState.TempPath)
                             End If
                         End If
                     Next
@@ -828,7 +839,7 @@ Public Class DailyReportForm
     ''' <summary>
     ''' Copies each source row into dtBreakDown, adding the result of a per-row query to its amount.
     ''' N source rows cost N extra queries. The amount is stored as text in an untyped column, which
-    ''' is why GetReportRecord reads it with Val.
+    ''' is why GetReportRecord reads it with CDbl.
     ''' </summary>
     Private Sub ComputeBreakDown(ByRef dtSource As DataTable, ByRef dtBreakDown As DataTable)
 
