@@ -93,6 +93,10 @@ Public Class DailyReportForm2
             ' document reference is released.
             reportData = Nothing
             reportViewer.ReportSource = Nothing
+            If report IsNot Nothing Then
+                report.Close()
+                report.Dispose()
+            End If
             report = Nothing
             reportController = Nothing
         Catch ex As Exception
@@ -176,6 +180,11 @@ Public Class DailyReportForm2
             ' A fresh document is loaded on every click. This resets the widths, colours and
             ' positions that GetTransactionsCOPCount changed for the previous day's number of
             ' categories.
+            If report IsNot Nothing Then
+                reportViewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
             report.Load(reportName)
 
@@ -433,7 +442,7 @@ Public Class DailyReportForm2
 
         Dim cmd As SqlCommand
 
-        Dim cmdReader As SqlDataReader
+        Dim cmdReader As SqlDataReader = Nothing
         Dim newRow As DataRow
         Dim Response As ZALDETIAPaymentGateway.ASIPG.PaymentIDResponse
 
@@ -593,6 +602,9 @@ Public Class DailyReportForm2
             AppState.HandleError(errorSource + Resources2.StringTable.GetString2(307220), ex.Message, "")
         Finally
             Response = Nothing
+            If cmdReader IsNot Nothing AndAlso cmdReader.IsClosed = False Then
+                cmdReader.Close()
+            End If
             cmdReader = Nothing
             cmd = Nothing
             newRow = Nothing
