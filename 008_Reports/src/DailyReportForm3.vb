@@ -31,9 +31,13 @@ Public Class DailyReportForm3
             'CLEANUP
             If (Not detailTable Is Nothing) Then detailTable = Nothing
 
-            reportDoc = Nothing
             reportDataSet = Nothing
             reportViewer.ReportSource = Nothing
+            If (Not reportDoc Is Nothing) Then
+                reportDoc.Close()
+                reportDoc.Dispose()
+            End If
+            reportDoc = Nothing
             reportController = Nothing
         Catch ex As Exception
             AppState.HandleError(formName & Resources2.StringTable.GetString2(308568), ex.Message, "")
