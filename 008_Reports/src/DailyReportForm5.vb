@@ -81,8 +81,8 @@ Public Class DailyReportForm5
 
             _eSpr.FindTextObject(StringTable.GetString2(310804), rptSpDate).Text = StringTable.GetString2(310808) & CStr(dtpDate.Value)
 
-            ' This tests the guestDateIn field, not chkGuestDateIn; the check box only reaches
-            ' AppState.IsInitialized above.
+            ' This tests the guestDateIn field, which is copied from chkGuestDateIn here.
+            guestDateIn = chkGuestDateIn.Checked
             If guestDateIn = True Then
                 ' Setting Width to 0 collapses an object so it takes no space in the report.
                 _eSpr.FindTextObject("lblDate", rptSpDate).Width = 0
@@ -195,12 +195,16 @@ Public Class DailyReportForm5
     End Sub
 
     ''' <summary>
-    ''' Only references are cleared here. The viewer is detached from the report first so it no
-    ''' longer points at the document.
+    ''' The report document is closed and disposed, and references are cleared. The viewer is
+    ''' detached from the report first so it no longer points at the document.
     ''' </summary>
     Private Sub rGuestCored_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         dsReport = Nothing
         rViewer.ReportSource = Nothing
+        If rptSpDate IsNot Nothing Then
+            rptSpDate.Close()
+            rptSpDate.Dispose()
+        End If
         rptSpDate = Nothing
         _eSpr = Nothing
         _eSpr = Nothing
@@ -689,7 +693,7 @@ Public Class DailyReportForm5
             With dlg
                 .AllowCurrentPage = True
                 .AllowPrintToFile = True
-                .AllowSelection = True
+                .AllowSelection = False
                 .AllowSomePages = True
             End With
             If dlg.ShowDialog() = DialogResult.OK Then
@@ -698,7 +702,13 @@ Public Class DailyReportForm5
                 rptSpDate.PrintOptions.PrinterName = dlg.PrinterSettings.PrinterName
                 ' FromPage and ToPage default to 0. When the user keeps the whole range, 0 to 0
                 ' asks Crystal Reports for every page.
-                rptSpDate.PrintToPrinter(dlg.PrinterSettings.Copies, dlg.PrinterSettings.Collate, dlg.PrinterSettings.FromPage, dlg.PrinterSettings.ToPage)
+                Dim fromPage As Integer = dlg.PrinterSettings.FromPage
+                Dim toPage As Integer = dlg.PrinterSettings.ToPage
+                If dlg.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.CurrentPage Then
+                    fromPage = rViewer.GetCurrentPageNumber()
+                    toPage = fromPage
+                End If
+                rptSpDate.PrintToPrinter(dlg.PrinterSettings.Copies, dlg.PrinterSettings.Collate, fromPage, toPage)
             End If
         Catch ex As Win32Exception
             ' The same error code as in ShowCustomerReport passes without a message here.

@@ -49,6 +49,11 @@ Namespace CrystalDecisions.Windows.Forms
         Public Sub Zoom(ByVal zoomLevel As Integer)
         End Sub
 
+        ''' <summary>The viewer shows the whole report on one page, so this is always page 1.</summary>
+        Public Function GetCurrentPageNumber() As Integer
+            Return 1
+        End Function
+
     End Class
 
     ''' <summary>The viewer's page area; its first control is the TabControl of the tables.</summary>
