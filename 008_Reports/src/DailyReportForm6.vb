@@ -70,6 +70,10 @@ Public Class DailyReportForm6
         Me.reportData = Nothing
         Me.repository = Nothing
         Me.viewer = Nothing
+        If Me.report IsNot Nothing Then
+            Me.report.Close()
+            Me.report.Dispose()
+        End If
         Me.report = Nothing
     End Sub
 
@@ -86,9 +90,11 @@ Public Class DailyReportForm6
                 .MinDate = AppState.LastClosedDate
                 .MaxDate = AppState.ReferenceDate
                 ' The picker is clamped down to ReferenceDate because MaxDate was just set, and a
-                ' later Value would be rejected. Dates before LastClosedDate are not clamped here.
+                ' later Value would be rejected. Dates before LastClosedDate are clamped up to MinDate.
                 If Me.selectedDate.Date > AppState.ReferenceDate.Date Then
                     .Value = AppState.ReferenceDate.Date
+                ElseIf Me.selectedDate.Date < .MinDate Then
+                    .Value = .MinDate
                 Else
                     .Value = Me.selectedDate.Date
                 End If
@@ -121,6 +127,10 @@ Public Class DailyReportForm6
             reportPath = AppState.LicenseKey & Resources2.StringTable.GetString2(362720)
             ' A fresh document is loaded on each click, so header and footer text set below always
             ' go onto a clean report.
+            If report IsNot Nothing Then
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
 
             Call report.Load(reportPath)
