@@ -180,7 +180,7 @@ Public Class DailySheetForm
                         ' heading.
                         mColGroupedRow.Add(mdtFinancial.Rows.Count)
                     End If
-                    gdr.Add(dtSummery.Rows(intColCounter)(STR_RTNCHARGEID).ToString)
+                    gdr.Add(dtSummery.Rows(intColCounter)(STR_RTNCHARGENAME).ToString)
                     ' The net total follows the same rules as the subtotals but runs over every
                     ' row of dtSummery, not only the first row of each charge.
                     Select Case Val(dtSummery.Rows(intColCounter)(STR_ROWTYPE))
@@ -333,12 +333,12 @@ Public Class DailySheetForm
                 mdctChargeWiseAmount = New Dictionary(Of String, Double)
                 For intColCounter = 0 To dtTempHedder.Rows.Count - 1
                     mdtFinancial.Columns.Add(dtTempHedder.Rows(intColCounter)(STR_RTNCHARGENAME).ToString)
-                    mdctChargeWiseAmount.Add(dtTempHedder.Rows(intColCounter)(STR_RTNCHARGEID).ToString, 0.0)
+                    mdctChargeWiseAmount.Add(dtTempHedder.Rows(intColCounter)(STR_RTNCHARGENAME).ToString, 0.0)
                     If dtTempHedder.Rows(intColCounter)(STR_PAYMENTCATEGORY) = gEnumPaymentCategorys.Scholar Then
                         ' Scholarship charges get a second, suffixed column with its own running
                         ' total.
                         mdtFinancial.Columns.Add(dtTempHedder.Rows(intColCounter)(STR_RTNCHARGENAME).ToString & gQA_ScholarShip_Suffix)
-                        mdctChargeWiseAmount.Add(dtTempHedder.Rows(intColCounter)(STR_RTNCHARGEID).ToString & gQA_ScholarShip_Suffix, 0.0)
+                        mdctChargeWiseAmount.Add(dtTempHedder.Rows(intColCounter)(STR_RTNCHARGENAME).ToString & gQA_ScholarShip_Suffix, 0.0)
                     End If
                     If dtTempHedder.Rows(intColCounter)(STR_PAYMENTCATEGORY) = gEnumPaymentCategorys.Scholar Or
                         dtTempHedder.Rows(intColCounter)(STR_PAYMENTCATEGORY) = gEnumPaymentCategorys.Arrear Or
