@@ -254,7 +254,7 @@ Public Class DailySheetForm3
                 drRow(StringTable.GetString2(315748)) = 1
                 dtReport.Rows.Add(drRow)
 
-                While strRowSort = drvSortNew(nRow).Item(23)
+                While strRowSort = IIf(IsDBNull(drvSortNew(nRow).Item(23)), StringTable.GetString2(315740), drvSortNew(nRow).Item(23))
                     drRow = dtReport.NewRow
                     drRow(StringTable.GetString2(315752)) = drvSortNew(nRow).Item(4)
                     drRow(StringTable.GetString2(315756)) = drvSortNew(nRow).Item(29)
@@ -291,7 +291,7 @@ Public Class DailySheetForm3
                             ' CheckMAFRoom comes back as 0, so it also ends up in the last market.
                             For nCol As Integer = 0 To dtMarket.Rows.Count - 1
                                 If nCol <> dtMarket.Rows.Count - 1 Then
-                                    drRow(nCol + 6) = Format(CheckMAFRoom(CInt(dtMarket.Rows(nCol)(StringTable.GetString2(315784))), Val(dtMarket.Rows(nCol)(StringTable.GetString2(315788))), CInt(Val(drvSortNew(nRow).Item(28))), CStr(drvSortNew(nRow).Item(23)), dTaxAmount, Val(drvSortNew(nRow).Item(27))), AppState.TempPath)
+                                    drRow(nCol + 6) = Format(CheckMAFRoom(CInt(dtMarket.Rows(nCol)(StringTable.GetString2(315784))), Val(dtMarket.Rows(nCol)(StringTable.GetString2(315788))), CInt(Val(drvSortNew(nRow).Item(28))), strRowSort, dTaxAmount, Val(drvSortNew(nRow).Item(27))), AppState.TempPath)
                                     ' Adds the formatted cell value back as a number, so the
                                     ' remainder in the last market also absorbs the rounding of
                                     ' the earlier shares.
@@ -834,6 +834,8 @@ Public Class DailySheetForm3
             dTodayAverageRoomRate = 0
             dTodayRoomRevenue = 0
             dDayRoomApplicable = 0
+            dTodayTotalSales = 0
+            dTodayAvailiableRooms = 0
             ' Only these three row kinds read the rate and charges from the database. The next two
             ' branches get them from TaxReportBuilder in mode 2 or 3. Any other kind leaves strSQL
             ' empty and returns with all amounts at 0.
