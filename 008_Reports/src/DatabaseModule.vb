@@ -92,7 +92,10 @@ Module DatabaseModule
         Catch ex As Exception
             AppState.HandleError(ModuleName & "gsfGSCI", ex.Message, "")
         Finally
-            If Not IsNothing(dr) Then dr = Nothing
+            If Not IsNothing(dr) Then
+                If Not dr.IsClosed Then dr.Close()
+                dr = Nothing
+            End If
             If Not IsNothing(sqlCmd) Then sqlCmd = Nothing
         End Try
     End Sub
@@ -1013,11 +1016,11 @@ Module DatabaseModule
         sql = ""
         Try
             If p_intType = 1 Then
-                sql = "asp_Rep_Daily_LIAISONRATE_Select"
+                sql = "exec asp_Rep_Daily_LIAISONRATE_Select @ID"
             ElseIf p_intType = 2 Then
-                sql = "asp_Rep_Daily_AGENTRATE_Select"
+                sql = "exec asp_Rep_Daily_AGENTRATE_Select @ID"
             ElseIf p_intType = 3 Then
-                sql = "asp_Rep_Daily_COLLABOTORRATE_SELECT"
+                sql = "exec asp_Rep_Daily_COLLABOTORRATE_SELECT @ID"
             End If
 
             If Not sql = "" Then
@@ -1324,7 +1327,7 @@ Module DatabaseModule
                 .Add("", CStr(7))
             End With
 
-            CheckDateConflict = QueryHasRowsWithParameters(sqlString, dicSqlParameter)
+            CheckDateConflict = Val(ExecuteScalarString(sqlString, dicSqlParameter)) > 0
 
         Catch exGen As Exception
             AppState.HandleError(ModuleName & "gsfRFN", exGen.Message, sqlString & " ID =" & p_intID)
@@ -1522,7 +1525,10 @@ Module DatabaseModule
         Catch exGen As Exception
             AppState.HandleError(ModuleName & "", exGen.Message, "")
         Finally
-            If Not IsNothing(sqlRes) Then sqlRes = Nothing
+            If Not IsNothing(sqlRes) Then
+                If Not sqlRes.IsClosed Then sqlRes.Close()
+                sqlRes = Nothing
+            End If
             If Not IsNothing(sqlCmd) Then sqlCmd = Nothing
         End Try
     End Sub
@@ -1553,9 +1559,9 @@ Module DatabaseModule
             If p_intType = 3 Then
                 txtQr = "exec dbo.asp_HOT_SRCBK_BSR_select_By_Tran_ID_ForReport @TranID"
             ElseIf p_intType = 2 Then
-                txtQr = "exec dbo.asp_HOT_SRCBK_BSR_select_By_INV_ID_ForReport @InvID"
+                txtQr = "exec dbo.asp_HOT_SRCBK_BSR_select_By_INV_ID_ForReport @TranID"
             ElseIf p_intType = 1 Then
-                txtQr = "exec dbo.asp_HOT_SRCBK_BSR_select_By_Invoice_Tran_ID_ForReport @InvTranID"
+                txtQr = "exec dbo.asp_HOT_SRCBK_BSR_select_By_Invoice_Tran_ID_ForReport @TranID"
             End If
 
             sqlDad = New SqlClient.SqlDataAdapter
@@ -1707,7 +1713,7 @@ Module DatabaseModule
                     sqlRes = .ExecuteReader
                 End With
                 While sqlRes.Read
-                    If intCount > 0 Then Exit While
+                    If intCount > 1 Then Exit While
                     intCount += 1
                 End While
                 sqlRes.Close()
