@@ -191,6 +191,11 @@ Public Class DateRangeReportForm
     Private Sub SalesInvDetail_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         mobjDS = Nothing
         mobjCrSL = Nothing
+        If mreportDoc IsNot Nothing Then
+            mobjCrvShowReport.ReportSource = Nothing
+            mreportDoc.Close()
+            mreportDoc.Dispose()
+        End If
         mreportDoc = Nothing
     End Sub
 
