@@ -35,12 +35,16 @@ Public Class DateRangeReportForm2
 #Region " Form Events "
 
     ''' <summary>
-    ''' Only drops the references. Nothing here calls Dispose on the report document or the viewer.
+    ''' Closes and disposes the report document, then drops the references.
     ''' </summary>
     Private Sub DateRangeReportForm2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         'Clean up
         reportData = Nothing
+        If reportDoc IsNot Nothing Then
+            reportDoc.Close()
+            reportDoc.Dispose()
+        End If
         reportDoc = Nothing
         reportViewer = Nothing
         controller = Nothing
@@ -161,7 +165,7 @@ Public Class DateRangeReportForm2
                     "PE.Name AS PortionExportName, PE.PortionExportNumber " & _
                     "FROM PrintUtilities AS PU INNER JOIN Invoices AS I ON PU.PrintUtilityID = I.PrintUtilityID " & _
                     "LEFT OUTER JOIN PortionExports AS PE ON PU.PortionExportID = PE.PortionExportID " & _
-                    "WHERE I.InvoiceDate >= @FromDate AND I.InvoiceDate <= @ToDate AND Status='D'"
+                    "WHERE I.InvoiceDate >= @FromDate AND I.InvoiceDate <= @ToDate"
 
             ' These indexes follow the item order added to cboActiveCancel in Load. Reordering
             ' those items changes which filter applies. Index 0 adds no filter.
@@ -180,7 +184,7 @@ Public Class DateRangeReportForm2
                 strSQL += " AND I.Status='I'"
             End If
             If chkWithPayments.Checked = True Then
-                strSQL += " AND PB.SourceName='Paid'"
+                strSQL += " AND EXISTS (SELECT 1 FROM PaymentBatches AS PB WHERE PB.BatchType = 'Receipt' AND PB.SourceName='Paid' AND I.BatchID = PB.SourceID)"
             End If
             strSQL += " ORDER BY I.InvoiceDate, I.InvoiceNumber"
 
@@ -213,7 +217,7 @@ Public Class DateRangeReportForm2
                     "PB.UID = Rt.ReceiptNumber INNER JOIN Payments AS P ON Rt.PaymentID = P.PaymentID " & _
                     "LEFT JOIN PrintDueDates AS D " & _
                     "ON I.PrintDueDateID = D.PrintDueDateID " & _
-                    "WHERE I.InvoiceDate >= @FromDate AND I.InvoiceDate <= @ToDate AND I.Status='D'"
+                    "WHERE I.InvoiceDate >= @FromDate AND I.InvoiceDate <= @ToDate"
 
             If cboActiveCancel.SelectedIndex = 1 Then
                 strSQL += " AND I.Active=1"
@@ -254,7 +258,7 @@ Public Class DateRangeReportForm2
             ' UID "R55" prints as "1001", a line break, then "R55". Rows with an empty UID keep
             ' the bare invoice number.
             For cc As Integer = 0 To reportData.Invoices.Rows.Count - 1
-                If reportData.Invoices.Rows(cc)("UID") <> "" Then
+                If Not IsDBNull(reportData.Invoices.Rows(cc)("UID")) AndAlso reportData.Invoices.Rows(cc)("UID") <> "" Then
                     reportData.Invoices.Rows(cc)("InvoiceNumber") = reportData.Invoices.Rows(cc)("InvoiceNumber") + vbCrLf + reportData.Invoices.Rows(cc)("UID")
                 End If
             Next
