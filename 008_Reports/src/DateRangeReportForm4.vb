@@ -25,6 +25,10 @@ Public Class DateRangeReportForm4
             reportData = Nothing
             ' Detaches the report from the viewer before the references are dropped.
             reportViewer.ReportSource = Nothing
+            If report IsNot Nothing Then
+                report.Close()
+                report.Dispose()
+            End If
             report = Nothing
             controller = Nothing
         Catch ex As Exception
@@ -71,6 +75,7 @@ Public Class DateRangeReportForm4
             If Not IsValid() Then Exit Sub
 
             ReportLoad()
+            If report Is Nothing Then Exit Sub
             ' Bound only after ReportLoad has filled reportData. Binding earlier would show an
             ' empty table.
             report.SetDataSource(reportData)
@@ -121,6 +126,11 @@ Public Class DateRangeReportForm4
         Dim strRptPath As String = ""
         Try
             strRptPath = AppState.LicenseKey + Resources2.StringTable.GetString2(357252)
+            If report IsNot Nothing Then
+                reportViewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
             report.Load(strRptPath)
             LoadCommonMembers()
@@ -135,6 +145,10 @@ Public Class DateRangeReportForm4
 
         Catch ex As Exception
             AppState.HandleError(moduleName + Resources2.StringTable.GetString2(357272), ex.Message, "")
+            If report IsNot Nothing Then
+                report.Dispose()
+                report = Nothing
+            End If
         End Try
     End Sub
 
