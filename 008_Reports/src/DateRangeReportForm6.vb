@@ -23,6 +23,12 @@ Public Class DateRangeReportForm6
     ''' </summary>
     Private Sub RptVatSales_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
+            If rptDoc IsNot Nothing Then
+                crvReport.ReportSource = Nothing
+                rptDoc.Close()
+                rptDoc.Dispose()
+                rptDoc = Nothing
+            End If
             dsReport = Nothing
             crvReport = Nothing
             rptHelper = Nothing
@@ -91,6 +97,11 @@ Public Class DateRangeReportForm6
             ' The AppState.LicenseKey value is used as the folder prefix. No separator is
             ' inserted, so it has to end with one.
             sReportPath = AppState.LicenseKey & "Accounting\rptvatsales.rpt"
+            If rptDoc IsNot Nothing Then
+                crvReport.ReportSource = Nothing
+                rptDoc.Close()
+                rptDoc.Dispose()
+            End If
             rptDoc = New ReportDocument
             rptDoc.Load(sReportPath)
             ' A fresh controller is created for each load, so text lookups run against the newly
