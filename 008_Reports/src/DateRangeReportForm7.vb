@@ -25,6 +25,10 @@ Public Class DateRangeReportForm7
             dsReport = Nothing
 
             crvReport.ReportSource = Nothing
+            If rptDocument IsNot Nothing Then
+                rptDocument.Close()
+                rptDocument.Dispose()
+            End If
             rptDocument = Nothing
             clsReport = Nothing
         Catch ex As Exception
@@ -81,6 +85,11 @@ Public Class DateRangeReportForm7
             End If
             ' A fresh document, dataset and controller on each click, so rows from an earlier run
             ' never reach this one.
+            If rptDocument IsNot Nothing Then
+                crvReport.ReportSource = Nothing
+                rptDocument.Close()
+                rptDocument.Dispose()
+            End If
             rptDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             dsReport = New ReportDataSet23
             clsReport = New ReportController
