@@ -95,6 +95,7 @@ Public Class DateRangeReportForm8
         Dim objCUD As DataSetLoader = Nothing
 
         Dim rptFile As String
+        Dim rptPrevious As CrystalDecisions.CrystalReports.Engine.ReportDocument = Me.rptDocument
 
 
         Try
@@ -196,15 +197,15 @@ Public Class DateRangeReportForm8
 
                 For lIndex = 0 To ds.Tables("ReconfigDetail").Rows.Count - 1
                     dRow = ds.Tables("ReconfigDetail").Rows(lIndex)
-                    If CDate(dRow("orderDate")).Date.Day = intCnt Then
-                        If CInt(dRow("curItemRate")) = 1 Then
+                    If CDate(dRow("orderDate")).Date.Day = intCnt And CDate(dRow("orderDate")).Date.Month = intMonth Then
+                        If CInt(dRow("fincatID")) = 1 Then
                             dblTotalQ += dRow("curItemRate")
                         End If
-                        If CInt(dRow("curItemRate")) = 2 Then
+                        If CInt(dRow("fincatID")) = 2 Then
                             dblTotalMTD += dRow("curItemRate")
                         End If
 
-                        If CInt(dRow("curItemRate")) = 6 Or CInt(dRow("curItemRate")) = 7 Or CInt(dRow("curItemRate")) = 8 Or CInt(dRow("curItemRate")) = 9 Then
+                        If CInt(dRow("fincatID")) = 6 Or CInt(dRow("fincatID")) = 7 Or CInt(dRow("fincatID")) = 8 Or CInt(dRow("fincatID")) = 9 Then
                             dblTotalNew += dRow("curItemRate")
                         End If
 
@@ -215,7 +216,7 @@ Public Class DateRangeReportForm8
 
                 For lIndex = 0 To ds.Tables("CopyChargeTardyDetial").Rows.Count - 1
                     dRow = ds.Tables("CopyChargeTardyDetial").Rows(lIndex)
-                    If CDate(dRow("orderDate")).Date.Day = intCnt Then
+                    If CDate(dRow("orderDate")).Date.Day = intCnt And CDate(dRow("orderDate")).Date.Month = intMonth Then
 
                         ' Reversals are split by category type. Type 1 goes to the Q reversal, and
                         ' every other type goes to the MTD reversal.
@@ -280,12 +281,12 @@ Public Class DateRangeReportForm8
             End While
 
             Me.clsRptControl.FindTextObject("txtTotal", Me.rptDocument).Text = Format(Me.dblTotal, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtTotalMTD", Me.rptDocument).Text = Format(Me.dblSumNew, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtNew", Me.rptDocument).Text = Format(Me.dblSumMTD, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtTotalShift", Me.rptDocument).Text = Format(Me.dblSumQR, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtTotalQ", Me.rptDocument).Text = Format(Me.dblSumShift, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtYTDTotal", Me.rptDocument).Text = Format(dblTotal - Me.dblSumNew - Me.dblSumMTD - Me.dblSumShift - Me.dblSumQR, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtYTD", Me.rptDocument).Text = Format(dblTotal - Me.dblSumNew - Me.dblSumMTD - Me.dblSumShift - Me.dblSumQR, AppState.TempPath)
+            Me.clsRptControl.FindTextObject("txtTotalMTD", Me.rptDocument).Text = Format(Me.dblSumMTD, AppState.TempPath)
+            Me.clsRptControl.FindTextObject("txtNew", Me.rptDocument).Text = Format(Me.dblSumNew, AppState.TempPath)
+            Me.clsRptControl.FindTextObject("txtTotalShift", Me.rptDocument).Text = Format(Me.dblSumShift, AppState.TempPath)
+            Me.clsRptControl.FindTextObject("txtTotalQ", Me.rptDocument).Text = Format(Me.dblSumQ, AppState.TempPath)
+            Me.clsRptControl.FindTextObject("txtYTDTotal", Me.rptDocument).Text = Format(dblTotal - Me.dblSumQR - Me.dblSumMTDR, AppState.TempPath)
+            Me.clsRptControl.FindTextObject("txtYTD", Me.rptDocument).Text = Format(dblTotal - Me.dblSumQR - Me.dblSumMTDR, AppState.TempPath)
 
 
             ' Set data source
@@ -293,6 +294,10 @@ Public Class DateRangeReportForm8
 
             ' Set report source
             Me.formRreportViewer.ReportSource = Me.rptDocument
+            If rptPrevious IsNot Nothing Then
+                rptPrevious.Close()
+                rptPrevious.Dispose()
+            End If
 
             ' The toolbar buttons are replaced only when parameters are shown. Otherwise the
             ' viewer keeps its default toolbar.
@@ -309,6 +314,11 @@ Public Class DateRangeReportForm8
         Catch ex As Exception
             ' A failure here ends the run for this click. Any report the viewer already showed
             ' stays on screen.
+            If Me.rptDocument IsNot rptPrevious AndAlso Me.formRreportViewer.ReportSource IsNot Me.rptDocument Then
+                Me.rptDocument.Close()
+                Me.rptDocument.Dispose()
+                Me.rptDocument = rptPrevious
+            End If
             AppState.HandleError(Me.strErrorModule & " - ", ex.Message, "")
 
         End Try
