@@ -66,6 +66,10 @@ Public Class DateRangeReportForm9
     Private Sub DateRangeReportForm9_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         dsBillRegister = Nothing
         crptv_Viewer.ReportSource = Nothing
+        If rptd_Register IsNot Nothing Then
+            rptd_Register.Close()
+            rptd_Register.Dispose()
+        End If
         rptd_Register = Nothing
         objReportInfo = Nothing
     End Sub
@@ -188,6 +192,11 @@ Public Class DateRangeReportForm9
             strRptPath = AppState.LicenseKey & str__REPORT_BILL_REGISTER
 
             'Load report
+            If rptd_Register IsNot Nothing Then
+                crptv_Viewer.ReportSource = Nothing
+                rptd_Register.Close()
+                rptd_Register.Dispose()
+            End If
             rptd_Register = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             rptd_Register.Load(strRptPath)
 
