@@ -49,6 +49,10 @@ Partial Public Class DateReportForm
         objReports = Nothing
         objDayEndReport = Nothing
         gReportViewer = Nothing
+        If gMainReport IsNot Nothing Then
+            gMainReport.Close()
+            gMainReport.Dispose()
+        End If
         gMainReport = Nothing
     End Sub
 
@@ -99,6 +103,10 @@ Partial Public Class DateReportForm
             ' Set main report path
             strMainReportPath = AppState.LicenseKey & Resources2.StringTable.GetString2(295376)
             ' Objct for main report
+            If gMainReport IsNot Nothing Then
+                gMainReport.Close()
+                gMainReport.Dispose()
+            End If
             gMainReport = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             ' Load main report
             gMainReport.Load(strMainReportPath)
