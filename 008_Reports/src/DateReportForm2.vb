@@ -41,6 +41,10 @@ Public Class DateReportForm2
 
         Try
 
+            If rptDocument IsNot Nothing Then
+                rptDocument.Close()
+                rptDocument.Dispose()
+            End If
             rptDocument = New ReportDocument
             rptDocument.Load(reportPath)
             ' Clearing first keeps a second run from adding to the earlier rows. If the fill
@@ -149,6 +153,10 @@ Public Class DateReportForm2
 
     Private Sub Form_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ds = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
         rptDocument = Nothing
         rptViewer = Nothing
         rptController = Nothing
