@@ -40,6 +40,10 @@ Public Class DateReportForm3
 
     Private Sub Form_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         _cDs = Nothing
+        If _cRpt IsNot Nothing Then
+            _cRpt.Close()
+            _cRpt.Dispose()
+        End If
         _cRpt = Nothing
 
         Me._cRptViewer.ReportSource = Nothing
@@ -172,11 +176,11 @@ Public Class DateReportForm3
                         ' After the filter, row 0 is the newest regular payment.
                         _drRow.Item("RegularPayID") = NewLateBinding.LateGet(Nothing, GetType(Strings), Global.Reports.ResourceStrings.StringTable.GetString2(355780), New Object() {_dvView(0)("_strReferenceNo")}, Nothing, Nothing, Nothing) & " " & Space(2) & _dvView(0)("_strNetFee")
                     Else
-                        ' With no regular payment, the filter is dropped so the overnight
+                        ' With no regular payment, the filter is switched so the overnight
                         ' extra-hour record can be used instead.
-                        _dvView.RowFilter = "" 'Get record to display Overnight Extra Hour
-                        If (_dvView.Find("Overnight Extra Hour") >= 0) Then
-                            _iIndex = _dvView.Find("Overnight Extra Hour")
+                        _dvView.RowFilter = "_strType ='Overnight Extra Hour'" 'Get record to display Overnight Extra Hour
+                        If (_dvView.Count > 0) Then
+                            _iIndex = 0
                             _strReferenceNo = ""
                             _strReferenceNo = CStr(_dvView(_iIndex)("_strReferenceNo"))
 
@@ -282,6 +286,11 @@ Public Class DateReportForm3
         Try
             _strReport = AppState.LicenseKey & Global.Reports.ResourceStrings.StringTable.GetString2(356000)
 
+            If _cRpt IsNot Nothing Then
+                _cRptViewer.ReportSource = Nothing
+                _cRpt.Close()
+                _cRpt.Dispose()
+            End If
             _cRpt = New ReportDocument
             _cRpt.Load(_strReport)
 
