@@ -27,6 +27,10 @@ Public Class DeskClerkReportForm
     ''' </summary>
     Private Sub Form_Closed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         reportData = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         reportViewer = Nothing
         controller = Nothing
@@ -81,6 +85,11 @@ Public Class DeskClerkReportForm
             reportData = New ReportDataSet16
 
             reportPath = AppState.LicenseKey & "\Reports\Summary-Key-і§-MOve.rpt"
+            If report IsNot Nothing Then
+                reportViewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
             report.Load(reportPath)
 
