@@ -927,7 +927,7 @@ Public Class DeskUserReportForm
 
     ''' <summary>
     ''' Runs one query for the current range and user and returns its rows. With hasDate True the
-    ''' table gets two predefined columns and a primary key on rl.acyr, so rows can be looked up by
+    ''' table gets three predefined columns and a primary key on rl.acyr, so rows can be looked up by
     ''' date.
     ''' </summary>
     Private Function GetDatatable(ByVal strSQL As String, Optional ByVal hasDate As Boolean = True) As DataTable
@@ -947,6 +947,7 @@ Public Class DeskUserReportForm
                 ' match.
                 dtData.Columns.Add(New System.Data.DataColumn(rl.acyn))
                 dtData.Columns.Add(New System.Data.DataColumn(rl.acyp))
+                dtData.Columns.Add(New System.Data.DataColumn(rl.acyr))
                 Dim pkColumn(0) As DataColumn
                 pkColumn(0) = dtData.Columns(rl.acyr)
                 dtData.PrimaryKey = pkColumn
@@ -1061,6 +1062,10 @@ Public Class DeskUserReportForm
 
             crController = Nothing
             reportData = Nothing
+            If reportDoc IsNot Nothing Then
+                reportDoc.Close()
+                reportDoc.Dispose()
+            End If
             reportDoc = Nothing
             reportViewer = Nothing
         Catch ex As Exception
