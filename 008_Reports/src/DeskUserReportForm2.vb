@@ -22,13 +22,13 @@ Public Class DeskUserReportForm2
     Private Sub bindComboBox()
         Dim vSQL As String = ""
         Try
-            ' Items show as UserCode@UserName with UserID as the value. The DeleteFlag tests sit
-            ' in the LEFT JOIN's ON clause, so they never remove QR_DeviceUsers rows. Only
+            ' Items show as UserCode@UserName with UserID as the value. Deleted QR_DeviceUsers
+            ' rows are excluded in the WHERE clause. Only
             ' DeviceType 2 rows whose range covers both dates are listed.
             vSQL = "select {fn concat(B.UserCode,'@',B.UserName)} as UserNamePy,A.UserID " & _
                                     " from dbo.QR_DeviceUsers a left join tUsers B on A.UserID=B.UserID " & _
-                                    " and A.DeleteFlag='0' and B.DeleteFlag='0'  " & _
-                                    "WHERE A.DeviceType=2 AND '" & DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True) & "' between " & _
+                                    " and B.DeleteFlag='0'  " & _
+                                    "WHERE A.DeleteFlag='0' AND A.DeviceType=2 AND '" & DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True) & "' between " & _
                                     " A.DateFrom AND A.DateTo AND '" & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & "' between " & _
                                     " A.DateFrom AND A.DateTo "
             DatabaseModule.BindLookupControl(vSQL, cboDeskUser, False, True)
@@ -115,15 +115,15 @@ Public Class DeskUserReportForm2
                     ' number computed in SQL.
                     vRow("AdmitDay") = Format(AppState.ActiveReader("AdmitDate"), AppState.dateFormat)
                     ' Each row's FromDeptCode lands only in the column numbered by its AdmitDay (1
-                    ' to 6), and the other five get 0. A code of 0 is shown blank. IIf evaluates
-                    ' both branches, so CDbl and Format run on every row, and a null or
-                    ' non-numeric FromDeptCode throws even when that column gets 0.
-                    vRow("FromDeptCode_1") = IIf(Val(AppState.ActiveReader("AdmitDay")) = 1, IIf(CDbl(AppState.ActiveReader("FromDeptCode")) = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath)), 0)
-                    vRow("FromDeptCode_2") = IIf(Val(AppState.ActiveReader("AdmitDay")) = 2, IIf(CDbl(AppState.ActiveReader("FromDeptCode")) = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath)), 0)
-                    vRow("FromDeptCode_3") = IIf(Val(AppState.ActiveReader("AdmitDay")) = 3, IIf(CDbl(AppState.ActiveReader("FromDeptCode")) = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath)), 0)
-                    vRow("FromDeptCode_4") = IIf(Val(AppState.ActiveReader("AdmitDay")) = 4, IIf(CDbl(AppState.ActiveReader("FromDeptCode")) = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath)), 0)
-                    vRow("FromDeptCode_5") = IIf(Val(AppState.ActiveReader("AdmitDay")) = 5, IIf(CDbl(AppState.ActiveReader("FromDeptCode")) = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath)), 0)
-                    vRow("FromDeptCode_6") = IIf(Val(AppState.ActiveReader("AdmitDay")) = 6, IIf(CDbl(AppState.ActiveReader("FromDeptCode")) = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath)), 0)
+                    ' to 6), and the other five get 0. A code of 0, a null or a non-numeric code is
+                    ' shown blank. If evaluates only the chosen branch, so Format runs only for
+                    ' the column numbered by AdmitDay.
+                    vRow("FromDeptCode_1") = If(Val(AppState.ActiveReader("AdmitDay")) = 1, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
+                    vRow("FromDeptCode_2") = If(Val(AppState.ActiveReader("AdmitDay")) = 2, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
+                    vRow("FromDeptCode_3") = If(Val(AppState.ActiveReader("AdmitDay")) = 3, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
+                    vRow("FromDeptCode_4") = If(Val(AppState.ActiveReader("AdmitDay")) = 4, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
+                    vRow("FromDeptCode_5") = If(Val(AppState.ActiveReader("AdmitDay")) = 5, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
+                    vRow("FromDeptCode_6") = If(Val(AppState.ActiveReader("AdmitDay")) = 6, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
                     vRow("AdmitDate") = AppState.ActiveReader("AdmitDate")
                     vRow("TimeIntervalID") = AppState.ActiveReader("TimeIntervalID")
                     vds.ReportTables("oDeskShowDetail").Rows.Add(vRow)
@@ -144,6 +144,11 @@ Public Class DeskUserReportForm2
             ' A new dataset and report are built on every click, so no rows or header text carry
             ' over from the previous run.
             vds = New ReportDataSet26
+            If vRpt IsNot Nothing Then
+                crvReport.ReportSource = Nothing
+                vRpt.Close()
+                vRpt.Dispose()
+            End If
             vRpt = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             rptFile = AppState.LicenseKey & "\vRpt\rptView_DeskShowDetail.rpt"
             vRpt.Load(rptFile)
@@ -189,6 +194,10 @@ Public Class DeskUserReportForm2
         ' with the form.
         vds = Nothing
         crvReport.ReportSource = Nothing
+        If vRpt IsNot Nothing Then
+            vRpt.Close()
+            vRpt.Dispose()
+        End If
         vRpt = Nothing
         vbl = Nothing
     End Sub
