@@ -13,7 +13,7 @@ Imports CrystalDecisions.Shared
 
 ''' <summary>
 ''' Access-log report screen. Each run builds a fresh dataset and report document and fills the
-''' header text objects, the header row and the log rows, in that order, before binding the viewer.
+''' header text objects, the log rows and the header row, in that order, before binding the viewer.
 ''' </summary>
 Public Class DeskUserReportForm3
     Private moduleName As String = ba("ADYhVAJ9DYUlKQo9XAgJeG1BChg=")
@@ -157,7 +157,7 @@ Public Class DeskUserReportForm3
             If Trim(userList) <> ba("ABgM") Then userList = userList & ba("bg==")
             row = reportData.Tables(ba("IR0tWlk=")).NewRow
             row.Item(ba("IQ==")) = userList
-            reportData.Tables(ba("IR0tWlk=")).Rows.Add(row)
+            reportData.Tables(ba("IR0tWlk=")).Rows.InsertAt(row, 0)
             AppState.ActiveReader.Close()
         Catch ex As Exception
             AppState.HandleError(moduleName & ba("QwQVfQMNBtwbPQgaFg0="), ex.Message, "")
@@ -186,6 +186,11 @@ Public Class DeskUserReportForm3
             End If
             ' New objects on every run, so nothing from a previous report carries over.
             reportData = New ReportDataSet27
+            If report IsNot Nothing Then
+                viewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
             reportPath = AppState.LicenseKey & ba("Vl0FwP4TMcMNZpHwXrUYNVZXYrxYFQyDOz==")
             report.Load(reportPath)
@@ -201,10 +206,10 @@ Public Class DeskUserReportForm3
             controller.FindTextObject(ba("Pww8EzoIAcoIOlg="), report).Text = AppState.AppName & ba("Dgg=")
             controller.SetReportFooter(report, ba("PwgxAGI4CG4wQCkm"))
             controller.SetReportDates(report, ba("PBkILksZJsUwEGk8"), ba("CCQ="))
-            ' The header row must be added before the log rows load, and both must be done before
-            ' SetDataSource.
-            LoadUserHeader()
+            ' The log rows load first and the header row is then placed at the top; both must be
+            ' done before SetDataSource.
             LoadAccessLog()
+            LoadUserHeader()
 
             report.SetDataSource(reportData)
             viewer.ReportSource = report
@@ -227,6 +232,10 @@ Public Class DeskUserReportForm3
     Private Sub Form_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         reportData = Nothing
         viewer.ReportSource = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         controller = New ReportController()
     End Sub
