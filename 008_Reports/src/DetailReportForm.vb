@@ -38,8 +38,12 @@ Public Class DetailReportForm
 
     Private Sub Form_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         _cDs = Nothing
-        _cRpt = Nothing
         _cRptViewer.ReportSource = Nothing
+        If _cRpt IsNot Nothing Then
+            _cRpt.Close()
+            _cRpt.Dispose()
+        End If
+        _cRpt = Nothing
         _cRptLib = Nothing
     End Sub
 
