@@ -14,8 +14,8 @@ Public Class DiscountDialog
     Dim mstrChargeType As String
 
     ''' <summary>
-    ''' Starts True, and only Cancel or a No answer in btnOK_Click clears it. ShowTotals returns it,
-    ''' and FormClosed saves only while it is True.
+    ''' Starts True, and only Cancel clears it. ShowTotals returns it, and FormClosed saves only
+    ''' while it is True.
     ''' </summary>
     Dim mblnOK As Boolean = True
     ''' <summary>
@@ -26,8 +26,8 @@ Public Class DiscountDialog
     Dim mblnOnLoad As Boolean = False
 
     ''' <summary>
-    ''' Set True by mCalTotalAmount whenever it rejects the current input. The checkbox handler that
-    ''' called it then re-checks its own box and clears the flag.
+    ''' Set True by mCalTotalAmount whenever it rejects the current input. Each checkbox handler
+    ''' clears it before calling mCalTotalAmount, then re-checks its own box if it was set.
     ''' </summary>
     Dim oChargeTypeOcc As Object = False
 
@@ -358,13 +358,13 @@ Public Class DiscountDialog
                     Exit Sub
                 Else
                     ' Yes writes the co-payer rows before Close, so they are in place before
-                    ' FormClosed saves. No clears mblnOK, so FormClosed saves nothing and
-                    ' ShowTotals returns False.
+                    ' FormClosed saves. No keeps mblnOK set, so FormClosed saves only the
+                    ' master settings.
                     If MsgBoxResult = vbYes Then
                         My.Forms.frmISPCaseMgr.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
                         Me.pUpdateCopayer()
                     Else
-                        mblnOK = False
+                        mblnOK = True
                     End If
                 End If
             Else
@@ -407,7 +407,7 @@ Public Class DiscountDialog
             ' The three passes differ only in RCA_ISP_Bill_To_key: 1, then 3, then above 3. Each
             ' pass takes only invoice-included, non-deposit, non-void rows still marked -1 for the
             ' reservation whose display number is RecordId.
-            strSQL = " select top 1 RCA_nights_Key, RCA_nights_Period_Key, RCA_List_Order, RCA_Unit_Price, RCA_Discount_Price, RCA_Final_Price from t_Res_Rent_Adj  " & _
+            strSQL = " select RCA_nights_Key, RCA_nights_Period_Key, RCA_List_Order, RCA_Unit_Price, RCA_Discount_Price, RCA_Final_Price from t_Res_Rent_Adj  " & _
                      " where RCA_Incl_in_Inv_IND = 1  and RCA_ISP_Bill_To_key = 1 " & _
                      " and RCA_ISP_Trans_No = -1 and RCA_Show_Deposit_IND = 0 " & _
                      " and RCA_Void_IND = 0 and RCA_Nights_Key in (select Rcp_Nights_Key from t_res_comp where Rcp_res_key in ( select Res_key from t_res where Res_disp_No = @ResNo) )" & _
@@ -425,20 +425,20 @@ Public Class DiscountDialog
                 Do While objDR.Read
 
                     If chkRent.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
                     If chkOccupancyTax.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
                     If chkOtherCharges.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
 
                     If chkSalesTax.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
 
@@ -450,6 +450,7 @@ Public Class DiscountDialog
                     If dbComponentAmt > 0 Then
 
                         If rdbtnPercentage.Checked Then
+                            dbDiscPerc = Val(txtDiscountPercentage.Text)
                             dbDiscPerUnit = dbComponentAmt * dbDiscPerc / 100
                         Else
                             dbDiscPerc = 100 * dbDiscPerUnit / dbComponentAmt
@@ -500,27 +501,28 @@ Public Class DiscountDialog
             If objDR.HasRows Then
                 Do While objDR.Read
                     If chkRent.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
 
                     If chkOccupancyTax.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
                     If chkOtherCharges.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
 
                     If chkSalesTax.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
 
                     If dbComponentAmt > 0 Then
 
                         If rdbtnPercentage.Checked Then
+                            dbDiscPerc = Val(txtDiscountPercentage.Text)
                             dbDiscPerUnit = dbComponentAmt * dbDiscPerc / 100
                         Else
                             dbDiscPerc = 100 * dbDiscPerUnit / dbComponentAmt
@@ -567,26 +569,27 @@ Public Class DiscountDialog
             If objDR.HasRows Then
                 Do While objDR.Read
                     If chkRent.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
                     If chkOccupancyTax.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
                     If chkOtherCharges.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
 
                     If chkSalesTax.Checked Then
-                        dbComponentAmt = dbComponentAmt + objDR.Item("RCA_Final_Price")
+                        dbComponentAmt = objDR.Item("RCA_Final_Price")
                     End If
 
 
                     If dbComponentAmt > 0 Then
 
                         If rdbtnPercentage.Checked Then
+                            dbDiscPerc = Val(txtDiscountPercentage.Text)
                             dbDiscPerUnit = dbComponentAmt * dbDiscPerc / 100
                         Else
                             dbDiscPerc = 100 * dbDiscPerUnit / dbComponentAmt
@@ -678,6 +681,7 @@ Public Class DiscountDialog
 
     Private Sub chkRent_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRent.CheckedChanged
         If Me.mblnOnLoad = False Then Exit Sub
+        oChargeTypeOcc = False
         mCalTotalAmount()
         ' mCalTotalAmount rejected the change. The box is put back to checked with the guard off,
         ' so this handler does not run again for it.
@@ -692,6 +696,7 @@ Public Class DiscountDialog
 
     Private Sub chkOtherCharges_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOtherCharges.CheckedChanged
         If Me.mblnOnLoad = False Then Exit Sub
+        oChargeTypeOcc = False
         mCalTotalAmount()
         If oChargeTypeOcc = True Then
             Me.mblnOnLoad = False
@@ -703,6 +708,7 @@ Public Class DiscountDialog
 
     Private Sub chkOccupancyTax_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOccupancyTax.CheckedChanged
         If Me.mblnOnLoad = False Then Exit Sub
+        oChargeTypeOcc = False
         mCalTotalAmount()
         If oChargeTypeOcc = True Then
             Me.mblnOnLoad = False
@@ -714,6 +720,7 @@ Public Class DiscountDialog
 
     Private Sub chkSalesTax_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkSalesTax.CheckedChanged
         If Me.mblnOnLoad = False Then Exit Sub
+        oChargeTypeOcc = False
         mCalTotalAmount()
         If oChargeTypeOcc = True Then
             Me.mblnOnLoad = False
