@@ -168,8 +168,8 @@ Public Class EmailEditDialog
         .SetPriority(mvar_lBusiness_id)
         ' A CheckState of 1 is Checked.
         If chkIsEmail.CheckState = 1 Then
-          DatabaseModule.ExecuteCommand("You are selecting " & mvar_sTransType & _
-                         " as an Email Contact")
+          zaldetiaMsgBox.Show("You are selecting " & mvar_sTransType & _
+                         " as an Email Contact", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
         Return .SaveExtras()
       End With
@@ -237,8 +237,8 @@ Public Class EmailEditDialog
         InitializeControls()              'Initialize Controls
         txtEmail.Focus()
         mvar_oContact.SetPosition(0)
+        mvar_bOK = True
       End If
-      mvar_bOK = True
 
     Catch ex As Exception
       AppState.HandleError(mvar_sModule & "btnSave_Click", ex.Message, "")
@@ -255,10 +255,10 @@ Public Class EmailEditDialog
       If Save() Then
         ' Resets the snapshot to the saved values before closing.
         saveControls()
+        mvar_bOK = True
         ' Reuses the cancel handler only to close the form.
         btnCancel_Click(sender, e)
       End If
-      mvar_bOK = True
 
     Catch ex As Exception
       AppState.HandleError(mvar_sModule & "btnSaveClose_Click", ex.Message, "")
