@@ -275,6 +275,10 @@ Public Class EngineReportForm
     Private Sub EngineReportForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         dataSet = Nothing
         reportViewer.ReportSource = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         reportController = Nothing
     End Sub
