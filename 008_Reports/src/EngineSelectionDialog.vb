@@ -122,7 +122,7 @@ Public Class EngineSelectionDialog
             dgEngine(0, intData).Value = False
           End If
         Next
-        dgEngine(0, intRow).Value = False
+        dgEngine(0, intRow).Value = True
       End If
 
     Catch ex As Exception
