@@ -196,6 +196,7 @@ Public Class EntryEditor
             LoadEntry = False
         Finally
             If Not oReader Is Nothing Then
+                oReader.Close()
                 oReader = Nothing
             End If
             If Not oCommand Is Nothing Then
