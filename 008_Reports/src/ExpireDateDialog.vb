@@ -109,11 +109,11 @@ Public Class ExpireDateDialog
                 '---now the date value will be modified---
                 If mdtStartDate > mdtEndDate Then
                     ' This clamp matches the one in ShowExpireDate, so keep the two in step.
-                    dtpExpireDate.Value = mdtEndDate
+                    dtpExpireDate.Value = mdtEndDate.Date
                 ElseIf mdtStartDate < mdtToday Then
                     dtpExpireDate.Value = mdtToday
                 ElseIf mdtStartDate <= mdtEndDate And mdtStartDate >= mdtToday Then
-                    dtpExpireDate.Value = mdtStartDate
+                    dtpExpireDate.Value = If(mdtStartDate > dtpExpireDate.MaxDate, dtpExpireDate.MaxDate, mdtStartDate)
                 End If
             End If
 
