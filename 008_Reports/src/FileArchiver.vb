@@ -25,9 +25,9 @@ Friend Module FileArchiver
             desFile += desFileName
 
 
-            ' File.Move throws if the destination exists, so any older archive copy is removed
-            ' first.
-            If File.Exists(desFile) Then
+            ' File.Move throws if the destination exists, so an older archive copy is removed
+            ' first when a source exists to replace it.
+            If File.Exists(desFile) AndAlso File.Exists(NotesText & trxFile & ".tmp") Then
                 File.Delete(desFile)
             End If
             Dim srcFile As String = NotesText & trxFile & ".tmp"
@@ -80,7 +80,7 @@ Friend Module FileArchiver
             End If
 16:         desFileName = cDest & desFileName
 17:         ODBFile = cDest & ODBFile
-18:         If File.Exists(desFileName) Then
+18:         If File.Exists(desFileName) AndAlso (File.Exists(Culture & set_nNum & ".TMP") OrElse File.Exists(Culture & set_nNum & "-1.TMP")) Then
                 ' File.Move will not overwrite, so the old copy is deleted first.
                 File.Delete(desFileName)
             End If
@@ -99,7 +99,7 @@ Friend Module FileArchiver
 29:
             End If
 30:         srcFile = Culture & set_nNum & ".ODB"
-            If File.Exists(ODBFile) Then
+            If File.Exists(ODBFile) AndAlso (File.Exists(srcFile) OrElse File.Exists(Culture & set_nNum & "-1.ODB")) Then
                 File.Delete(ODBFile)
             End If
 31:         If File.Exists(srcFile) Then
