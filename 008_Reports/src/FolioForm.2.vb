@@ -203,7 +203,7 @@ Partial Public Class FolioForm
                 .Checked = False
             End With
             ' Enabled only when the grid has at least one row.
-            chkAllAmount.Enabled = dgRentalCharges.RowCount <> 0
+            chkAllRental.Enabled = dgRentalCharges.RowCount <> 0
 
             lblTotalRentalTax.Width = dgRentalCharges.Columns(10).Width
             lblTotalRent.Width = dgRentalCharges.Columns(9).Width
@@ -225,9 +225,8 @@ Partial Public Class FolioForm
                 ' "12,5" adds 12 and "abc" adds 0.
                 iRentalChargeTotalAmount = iRentalChargeTotalAmount + Val(dgRentalCharges.Rows(iCount).Cells(6).Value)
                 iRentalChargeTotalTax = iRentalChargeTotalTax + Val(dgRentalCharges.Rows(iCount).Cells(7).Value)
-                ' The tax is read into the total on the line above before this cell is overwritten
-                ' with False, so these two lines must stay in this order.
-                dgRentalCharges.Rows(iCount).Cells(7).Value = False
+                ' Clears the selection checkbox of the row.
+                dgRentalCharges.Rows(iCount).Cells(0).Value = False
             Next
 
             ' A zero or negative total, including an empty grid, hides the column.
