@@ -96,7 +96,7 @@ Partial Public Class FolioForm
             For paidIndex = 0 To dgAmountPaid.RowCount - 1
                 If dgAmountPaid.Rows(paidIndex).Cells(0).Value = True Then
                     ' Payments use column 10 against CalculateSurplus for columns 5 and 1.
-                    If dgAmountPaid.Rows(paidIndex).Cells(10).Value > _currentFolio.CalculateSurplus(Val(dgAmountPaid.Rows(paidIndex).Cells(5).Value), Val(dgAmountPaid.Rows(paidIndex).Cells(1).Value), _folioId) Then
+                    If Val(dgAmountPaid.Rows(paidIndex).Cells(10).Value) > _currentFolio.CalculateSurplus(Val(dgAmountPaid.Rows(paidIndex).Cells(5).Value), Val(dgAmountPaid.Rows(paidIndex).Cells(1).Value), _folioId) Then
                         If message = "" Then
                             message = "Line " & Format(Val(dgAmountPaid.Rows(paidIndex).Cells(10).Value), AppState.TempPath).ToString & " - " & _
                                 dgAmountPaid.Rows(paidIndex).Cells(4).Value
@@ -342,6 +342,7 @@ Partial Public Class FolioForm
     Private Sub OnGridEditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs)
 
         ' Attach the KeyPress event handler to the editing control
+        RemoveHandler e.Control.KeyPress, New KeyPressEventHandler(AddressOf OnGridKeyPress)
         AddHandler e.Control.KeyPress, New KeyPressEventHandler(AddressOf OnGridKeyPress)
 
     End Sub
