@@ -47,11 +47,10 @@ Partial Public Class FolioForm
             'Prevents the method from running if the checkbox is triggered by pogramming rather than a user click. _clickRowActive is always false except when the user clicks a checkbox. 
             If _clickRowActive = True Then Exit Sub
             Dim cnt As Integer = 0
-            ' Each row goes through its toggle, so a row that was already checked is cleared to 0
-            ' here. Column 0 is then set from the header's CheckState, and totals are recomputed
-            ' last.
+            ' Only a row whose check differs from the header goes through its toggle. Column 0 is
+            ' then set from the header's CheckState, and totals are recomputed last.
             For cnt = 0 To dgRentalCharges.RowCount - 1
-                Call CalculateRentalRow(cnt)
+                If (dgRentalCharges.Item(0, cnt).Value = False) = chkAllRental.Checked Then Call CalculateRentalRow(cnt)
             Next
             Call SalesHelpers.SetColumnChecked(dgRentalCharges, chkAllRental.CheckState, 0)
             Call CalculateRentalTotals()
@@ -66,7 +65,7 @@ Partial Public Class FolioForm
 
             Dim cnt As Integer = 0
             For cnt = 0 To dgOtherCharges.RowCount - 1
-                Call CalculateOtherRow(cnt)
+                If (dgOtherCharges.Item(0, cnt).Value = False) = chkAllOther.Checked Then Call CalculateOtherRow(cnt)
             Next
             Call SalesHelpers.SetColumnChecked(dgOtherCharges, chkAllOther.CheckState, 0)
             Call CalculateOtherChargesTotals()
@@ -81,7 +80,7 @@ Partial Public Class FolioForm
 
             Dim cnt As Integer = 0
             For cnt = 0 To dgAmountPaid.RowCount - 1
-                Call CalculateAmountPaidRow(cnt)
+                If (dgAmountPaid.Item(0, cnt).Value = False) = chkAllAmount.Checked Then Call CalculateAmountPaidRow(cnt)
             Next
             Call SalesHelpers.SetColumnChecked(dgAmountPaid, chkAllAmount.CheckState, 0)
             Call CalculateAmountPaidTotals()
@@ -161,7 +160,7 @@ Partial Public Class FolioForm
                     Dim rent As Double
                     ' Rent is amount times quantity over days, e.g. amount 150, qty 2, days 3
                     ' gives 100.
-                    rent = (amount * qty) / days
+                    If days <> 0 Then rent = (amount * qty) / days
                     dgRentalCharges.Item(10, e.RowIndex).Value = Format(rent, AppState.TempPath)
                 Else
                     dgRentalCharges.Item(9, e.RowIndex).Value = Format(0, AppState.TempPath)
@@ -203,7 +202,7 @@ Partial Public Class FolioForm
                     Dim qty As Double = Val(dgOtherCharges.Item(6, e.RowIndex).Value)
                     Dim amount As Double = Val(dgOtherCharges.Item(8, e.RowIndex).Value)
                     Dim rent As Double
-                    rent = (amount * qty) / days
+                    If days <> 0 Then rent = (amount * qty) / days
                     dgOtherCharges.Item(9, e.RowIndex).Value = Format(rent, AppState.TempPath)
                 Else
                     dgOtherCharges.Item(8, e.RowIndex).Value = Format(0, AppState.TempPath)
@@ -427,7 +426,7 @@ Partial Public Class FolioForm
 
                 ' The paid share scales the computed amount by days over rate, e.g. amt 300, days
                 ' 3, rate 100 gives 9.
-                amt_pd = (amt * days) / rate
+                If rate <> 0 Then amt_pd = (amt * days) / rate
 
                 ' Columns 9 and 10 are written with calculation off, so the value-changed handler
                 ' does not replace column 10 with its own formula.
@@ -476,7 +475,7 @@ Partial Public Class FolioForm
 
                 amount = _currentFolio.CalculateShortfall(rate, qty, _folioId)
 
-                amount_paid = (amount * days) / rate
+                If rate <> 0 Then amount_paid = (amount * days) / rate
 
                 _calculationEnabled = False
 
