@@ -151,6 +151,8 @@ Partial Public Class SettingsForm
                 zaldetiaMsgBox.Show(StringTable.GetString2(201852), AppState.AppTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
             Catch ex As Exception
                 AppState.HandleError(ConfigValue, ex.Message, "")
+            Finally
+                If Not reg Is Nothing Then reg.Close()
             End Try
 
             Try
