@@ -130,7 +130,7 @@ Public Class FranchiseFolioSearchForm
             Call DatabaseModule.BindGridWithParameters(strSQL, dglist, dict, True)
 
             dglist.Columns(7).Visible = False
-            dglist.Columns(8).Visible = False
+            dglist.Columns(8).Visible = True
             dglist.Columns(1).Visible = False
             dglist.Columns(10).Visible = False
 
@@ -224,7 +224,7 @@ Public Class FranchiseFolioSearchForm
 
     Private Sub dgList_CellClick(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.DataGridViewCellEventArgs) Handles dglist.CellClick
         Try
-            If Not mblnLoadingData Or (eventArgs.RowIndex = -1) Then Exit Sub
+            If mblnLoadingData Or (eventArgs.RowIndex = -1) Then Exit Sub
 
             Select Case eventArgs.ColumnIndex
                 Case 0
