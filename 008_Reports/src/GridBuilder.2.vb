@@ -56,6 +56,7 @@ Partial Public Class GridBuilder
   Dim restRow As DataRow
   Dim sameRow As DataRow
   Dim nextDayRow As DataRow
+  Dim savedTable As DataTable = _historyTable
   Try
    query = ResourceStrings.StringTable.GetString2(45488) & CStr(accountId) & ResourceStrings.StringTable.GetString2(45492)
    durationId = CInt(DatabaseModule.QueryString(query))
@@ -106,14 +107,14 @@ Partial Public Class GridBuilder
     copyRow(ResourceStrings.StringTable.GetString2(45596)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45600))
     copyRow(ResourceStrings.StringTable.GetString2(45604)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45608))
     copyRow(ResourceStrings.StringTable.GetString2(45612)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45616))
-    copyRow(ResourceStrings.StringTable.GetString2(45620)) = Val(Val(oldTable.Rows(scanIndex).Item(ResourceStrings.StringTable.GetString2(45624))) * Val(oldTable.Rows(scanIndex).Item(ResourceStrings.StringTable.GetString2(45628))) / 100)
-    copyRow(ResourceStrings.StringTable.GetString2(45632)) = oldTable.Rows(scanIndex).Item(ResourceStrings.StringTable.GetString2(45636))
-    copyRow(ResourceStrings.StringTable.GetString2(45640)) = oldTable.Rows(scanIndex).Item(ResourceStrings.StringTable.GetString2(45644))
+    copyRow(ResourceStrings.StringTable.GetString2(45620)) = Val(Val(oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45624))) * Val(oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45628))) / 100)
+    copyRow(ResourceStrings.StringTable.GetString2(45632)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45636))
+    copyRow(ResourceStrings.StringTable.GetString2(45640)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45644))
     copyRow(ResourceStrings.StringTable.GetString2(45648)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45652))
     copyRow(ResourceStrings.StringTable.GetString2(45656)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45660))
     copyRow(ResourceStrings.StringTable.GetString2(45664)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45668))
-    copyRow(ResourceStrings.StringTable.GetString2(45672)) = oldTable.Rows(scanIndex).Item(ResourceStrings.StringTable.GetString2(45676))
-    copyRow(ResourceStrings.StringTable.GetString2(45680)) = oldTable.Rows(scanIndex).Item(ResourceStrings.StringTable.GetString2(45684))
+    copyRow(ResourceStrings.StringTable.GetString2(45672)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45676))
+    copyRow(ResourceStrings.StringTable.GetString2(45680)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45684))
     copyRow(ResourceStrings.StringTable.GetString2(45688)) = oldTable.Rows(idx).Item(ResourceStrings.StringTable.GetString2(45692))
     _historyTable.Rows.Add(copyRow)
    Next idx
@@ -289,8 +290,10 @@ dur_500:
     currentDate = CDate(oldTable.Rows(rowIndex).Item(ResourceStrings.StringTable.GetString2(46132)).ToString).AddDays(newDays - 1)
     nextRow = oldTable.Rows.Find(currentDate)
     scanDate = currentDate
+    foundIndex = -1
     For scanIndex = 0 To oldTable.Rows.Count - 1
      nextRow = oldTable.Rows.Find(scanDate.AddDays(1))
+     If nextRow IsNot Nothing Then foundIndex = oldTable.Rows.IndexOf(nextRow)
      scanDate = scanDate.AddDays(1)
      If foundIndex <> -1 Then
       followCount += 1
@@ -441,8 +444,10 @@ dur_2000:
    ' FillRows then redraws the grid from that result.
    Call CalculateOccupancyTax()
    Call FillRows(grid, False)
+   result = True
   Catch ex As Exception
    ' Any failure inside the Try ends here, and result keeps its default of False.
+   _historyTable = savedTable
    Call AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(46620), ex.Message, String.Empty)
    Exit Try
   End Try
