@@ -256,8 +256,10 @@ Partial Public Class GridBuilder
                         For iDay = 1 To iRateRange
                             dPercentTax = 0
                             dTaxRate = 0
+                            dQueryRate = 0
                             dDailyTax = 0
                             dStayTax = 0
+                            sInvalidDate = ""
 
                             'Percentage rate
                             If AppState.HasRecordInDateRange(dTempTime, 1, 0, 0, 0) Then
@@ -508,8 +510,10 @@ Partial Public Class GridBuilder
                     For iDay = 1 To iRateRange
                         dPercentTax = 0
                         dTaxRate = 0
+                        dQueryRate = 0
                         dDailyTax = 0
                         dStayTax = 0
+                        sInvalidDate = ""
 
                         'Percentage rate
                         If AppState.HasRecordInDateRange(dTempTime, 1, 0, 0, 0) Then
