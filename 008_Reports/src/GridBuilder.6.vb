@@ -142,7 +142,7 @@ Partial Public Class GridBuilder
             amount = 0
             Dim checkDate As Date
             If _groupId <= 0 Then
-                sql = StringTable.GetString2(48548) & dateText & StringTable.GetString2(48552) & _operatorName & StringTable.GetString2(48556)
+                sql = StringTable.GetString2(48548) & dateText & StringTable.GetString2(48552) & _operatorName.Replace("'", "''") & StringTable.GetString2(48556)
                 scheduleId = CInt(DatabaseModule.QueryString(sql))
                 If _graceEnabled > 0 Then
                     checkDate = CDate(DateFormatting.FormatDate(dateText, True, True, True))
@@ -154,7 +154,7 @@ Partial Public Class GridBuilder
                             sql = sql & StringTable.GetString2(48572) & _pageFrom
                         End If
                     Else
-                        sql = StringTable.GetString2(48576) & dateText & StringTable.GetString2(48580) & _operatorName & StringTable.GetString2(48584)
+                        sql = StringTable.GetString2(48576) & dateText & StringTable.GetString2(48580) & _operatorName.Replace("'", "''") & StringTable.GetString2(48584)
                     End If
                     graceId = CInt(Val(DatabaseModule.QueryString(sql)))
                 Else
