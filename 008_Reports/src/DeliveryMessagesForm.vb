@@ -50,10 +50,12 @@ Public Class DeliveryMessagesForm
                         "UNION ALL " & _
                          "SELECT tblRFMicrounits.iCDMicrounitsId, tblRFMicrounits.iRFBuildingId, tblRFMicrounits.iRFFloorsId, " & _
                         "tblRFMicrounits.iRFUnitsId, tblRFMicrounits.dMemberDateIn, tblRFMicrounits.vMemberNum FROM tblRFMicrounits) "
-            ' Nothing compares as 0 here, so an empty building combo adds no SELECT. The floor
-            ' clause below starts with AND and relies on this WHERE being present.
+            ' Nothing compares as 0 here, so an empty building combo selects all buildings. The
+            ' floor clause below starts with AND and relies on this WHERE being present.
             If cboBuilding.SelectedValue > 0 Then
                 lStrSqlCmd = lStrSqlCmd & "SELECT * FROM MicroUnitsAndUnitsInDorm WHERE iFldRtdbd= " & cboBuilding.SelectedValue & " "
+            Else
+                lStrSqlCmd = lStrSqlCmd & "SELECT * FROM MicroUnitsAndUnitsInDorm WHERE iFldRtdbd=iFldRtdbd "
             End If
             If cboFloor.SelectedValue > 0 Then
                 ' With building 3 and floor 2 this ends in "WHERE iFldRtdbd= 3 AND iFldRteid= 2
