@@ -279,7 +279,7 @@ Public Class GroupChargesDataSet
     '''</summary>
     <Global.System.Serializable(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0"),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema")>  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetChargeDetailTableSchema")>  _
     Public Class ChargeDetailTable
         Inherits Global.System.Data.DataTable
         Implements Global.System.Collections.IEnumerable
@@ -585,7 +585,7 @@ Public Class GroupChargesDataSet
     '''</summary>
     <Global.System.Serializable(),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0"),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema")>  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetAttachmentTableSchema")>  _
     Public Class AttachmentTable
         Inherits Global.System.Data.DataTable
         Implements Global.System.Collections.IEnumerable
