@@ -4,7 +4,7 @@
 <Global.System.Serializable(),  _
  Global.System.ComponentModel.DesignerCategoryAttribute("code"),  _
  Global.System.ComponentModel.ToolboxItem(true),  _
- Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedDataSetSchema"),  _
+ Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetDataSetSchema"),  _
  Global.System.Xml.Serialization.XmlRootAttribute("dsFolio1"),  _
  Global.System.ComponentModel.Design.HelpKeywordAttribute("vs.data.DataSet"),  _
  Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
@@ -346,7 +346,7 @@ Public Class FolioDataSet
     '''Represents the strongly named DataTable class.
     '''</summary>
     <Global.System.Serializable(),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema"),  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetBinaryTableSchema"),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
     Public Class BinaryDataTable
         Inherits Global.System.Data.DataTable
@@ -596,7 +596,7 @@ Public Class FolioDataSet
     '''Represents the strongly named DataTable class.
     '''</summary>
     <Global.System.Serializable(),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema"),  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetRecordTableSchema"),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
     Public Class RecordDataTable
         Inherits Global.System.Data.DataTable
@@ -918,7 +918,7 @@ Public Class FolioDataSet
     '''Represents the strongly named DataTable class.
     '''</summary>
     <Global.System.Serializable(),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema"),  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetDetailTableSchema"),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
     Public Class DetailDataTable
         Inherits Global.System.Data.DataTable
@@ -1288,7 +1288,7 @@ Public Class FolioDataSet
     '''Represents the strongly named DataTable class.
     '''</summary>
     <Global.System.Serializable(),  _
-     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema"),  _
+     Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetAmountTableSchema"),  _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "2.0.0.0")>  _
     Public Class AmountDataTable
         Inherits Global.System.Data.DataTable
