@@ -99,4 +99,37 @@ Public Class FrontDeskFormsTests
         Assert.False(New ComboBoxLoader().CopyRecord(5, Nothing, missing))
     End Sub
 
+    ' With an unsaved change, Cancel at the business source form's close prompt keeps the form
+    ' open and in use; the clean-up of a close (the editing flag among it) waits for the close
+    ' that goes ahead.
+    <Fact>
+    Public Sub CancelAtTheBusinessSourceFormsClosePromptKeepsItInUse()
+        Dim editing As Boolean = AppState.IsEditing
+        Dim form As New BusinessSourceForm
+        Dim answer As DialogResult = DialogResult.Cancel
+        ' Answers every box but the form: the error boxes of a run without the server, and the prompt.
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form AndAlso f.Visible AndAlso f.Modal).ToList()
+                    open.DialogResult = answer
+                Next
+            End Sub
+        timer.Start()
+        Try
+            form.Show()
+            AppState.IsEditing = True
+            form.txtName.Text = "Harbour Tours"
+            form.Close()
+            Assert.True(form.Visible)
+            Assert.True(AppState.IsEditing)
+            answer = DialogResult.No
+            form.Close()
+            Assert.False(AppState.IsEditing)
+        Finally
+            timer.Stop()
+            AppState.IsEditing = editing
+        End Try
+    End Sub
+
 End Class
