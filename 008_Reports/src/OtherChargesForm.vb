@@ -1217,7 +1217,7 @@ Public Class OtherChargesForm
 
     Private Sub txtQty_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtQty.KeyPress
         Try
-            e.Handled = SalesHelpers.IsNumericKeyAllowed(e.KeyChar, txtRate, False, False)
+            e.Handled = SalesHelpers.IsNumericKeyAllowed(e.KeyChar, txtQty, False, False)
         Catch ex As Exception
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193368), ex.Message, "")
         End Try
