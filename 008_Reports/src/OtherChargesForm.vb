@@ -784,11 +784,11 @@ Public Class OtherChargesForm
                     End If
                 ElseIf aszmReoccurRow = 3 Then
                     ' Years use the same boundary counting as months, cut by one when the end
-                    ' day comes before the charge day.
+                    ' month and day come before the charge month and day.
                     datediff = CInt(Microsoft.VisualBasic.DateDiff(DateInterval.Year, dtpChargeDate.Value, enddate))
                     If Microsoft.VisualBasic.DateDiff(DateInterval.Year, dtpChargeDate.Value, enddate) > 1 Then
                         aszmreoccur = True
-                        If enddate.Day < dtpChargeDate.Value.Day Then
+                        If enddate.Month < dtpChargeDate.Value.Month OrElse (enddate.Month = dtpChargeDate.Value.Month AndAlso enddate.Day < dtpChargeDate.Value.Day) Then
                             datediff = datediff - 1
                         End If
                     ElseIf Microsoft.VisualBasic.DateDiff(DateInterval.Year, dtpChargeDate.Value, enddate) = 1 Then
