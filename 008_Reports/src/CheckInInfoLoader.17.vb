@@ -361,11 +361,11 @@ Partial Public Class CheckInInfoLoader
                 End If
 
                 dtpLoopDate = dtpStartDate
-                Do While dtpLoopDate <= dtpEndDate
+                Do While dtpLoopDate.Date <= dtpEndDate.Date
 
                     ' Only the reference-date day passes the day itself as a second parameter.
                     ' Other days pass only the start-time window.
-                    If AppState.ReferenceDate = dtpLoopDate Then
+                    If AppState.ReferenceDate = dtpLoopDate.Date Then
                         lstrSQL = StringTable.GetString2(95248) & intItemID & StringTable.GetString2(95252) & 2 & StringTable.GetString2(95256) & 3 & StringTable.GetString2(95260) & 7 & StringTable.GetString2(95264)
                         ldicParameters.Clear()
                         ldicParameters.Add(StringTable.GetString2(95268), DateFormatting.FormatDateRange(dtpLoopDate, dtpStartTime))
@@ -380,7 +380,7 @@ Partial Public Class CheckInInfoLoader
                     End If
                     lintCountA = CInt(Val(DatabaseModule.ExecuteScalarString(lstrSQL, ldicParameters)))
 
-                    If AppState.ReferenceDate = dtpLoopDate Then
+                    If AppState.ReferenceDate = dtpLoopDate.Date Then
                         lstrSQL = StringTable.GetString2(95296) & 7 & StringTable.GetString2(95300) & intItemID & StringTable.GetString2(95304)
                         ldicParameters.Clear()
                         ldicParameters.Add(StringTable.GetString2(95308), DateFormatting.FormatDateRange(dtpLoopDate, dtpStartTime))
@@ -399,7 +399,7 @@ Partial Public Class CheckInInfoLoader
                     End If
                     lintCountB = CInt(Val(DatabaseModule.ExecuteScalarString(lstrSQL, ldicParameters)))
 
-                    If AppState.ReferenceDate = dtpLoopDate Then
+                    If AppState.ReferenceDate = dtpLoopDate.Date Then
                         lstrSQL = StringTable.GetString2(95344) & intItemID & StringTable.GetString2(95348)
                         ldicParameters.Clear()
                         ldicParameters.Add(StringTable.GetString2(95352), DateFormatting.FormatDateRange(dtpLoopDate, dtpStartTime))
