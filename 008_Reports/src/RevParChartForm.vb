@@ -82,9 +82,9 @@ Public Class RevParChartForm
             ' chkDisplayText_CheckStateChanged skips redrawing.
             dt = New DataTable
             FillTable(dtCurrent, startDate, endDate)
-            ' The prior-year range shifts both ends back by a year, so 1 to 29 Feb 2024 becomes 1
-            ' to 28 Feb 2023.
-            FillTable(dtLastYear, startDate.AddYears(-1).Date, endDate.AddYears(-1).Date)
+            ' The prior-year range is the same month a year back, to that month's own last day,
+            ' so 1 to 28 Feb 2025 becomes 1 to 29 Feb 2024.
+            FillTable(dtLastYear, startDate.AddYears(-1).Date, startDate.AddYears(-1).AddMonths(1).AddDays(-1).Date)
             If dtCurrent.Rows.Count = 0 Then
                 flxRevPARChartGrid.Visible = False
                 dt.Rows.Clear()
