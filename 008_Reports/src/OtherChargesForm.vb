@@ -1024,6 +1024,7 @@ Public Class OtherChargesForm
             ChargeRow = Nothing
             aszmIsRowLoading = False
         Catch ex As Exception
+            aszmIsRowLoading = False
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193288), ex.Message, "")
         End Try
     End Sub
