@@ -132,4 +132,18 @@ Public Class FrontDeskFormsTests
         End Try
     End Sub
 
+    ' A user name with two spaces in a row still lets a password that holds none of its words
+    ' through the password rules, with no warning.
+    <Fact>
+    Public Sub ChangingThePasswordOfAUserNameWithTwoSpacesInARowIsAllowed()
+        Dim form As New ChangePasswordForm
+        form.txtUserName.Text = "SALES  ADMIN"
+        form.txtNewPassword.Text = "night2024"
+        Dim valid As Boolean = False
+        Dim seen = NewDayTests.FormsOpenedBy(Sub() valid = CBool(GetType(ChangePasswordForm).GetMethod("ValidateData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, Nothing)))
+        form.Dispose()
+        Assert.Empty(seen)
+        Assert.True(valid)
+    End Sub
+
 End Class
