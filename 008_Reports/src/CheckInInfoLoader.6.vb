@@ -160,7 +160,7 @@ Partial Public Class CheckInInfoLoader
     Dim info As Dictionary(Of String, String)
     ' docNum is declared outside the loop and is only set when the numbering query returns rows.
     ' If a row's query has no rows, that row uses the previous row's number, or 0 on the first
-    ' row, except in the type 1 rename branch, which then skips the row.
+    ' row, except in the rename branches, which then skip the row.
     Dim docNum As Integer
     Dim fileName As String
     Dim existingFile As String
@@ -316,7 +316,8 @@ Partial Public Class CheckInInfoLoader
                 .Add(StringTable.GetString2(88024), dt.Rows(i).Item(StringTable.GetString2(88028)))
                 .Add(StringTable.GetString2(88032), dt.Rows(i).Item(StringTable.GetString2(88036)))
               End With
-              If DatabaseModule.QueryHasRowsWithParameters(sql, info) Then
+              Dim numbered As Boolean = DatabaseModule.QueryHasRowsWithParameters(sql, info)
+              If numbered Then
                 docNum = CInt(Val(DatabaseModule.ExecuteScalarString(sql, info)))
               End If
 
@@ -329,7 +330,7 @@ Partial Public Class CheckInInfoLoader
 
               ' The source is checked before the destination is deleted, so the old file is only
               ' removed when a replacement exists.
-              If sourceFile <> destFile AndAlso File.Exists(sourceFile) Then
+              If numbered AndAlso sourceFile <> destFile AndAlso File.Exists(sourceFile) Then
                 If File.Exists(destFile) Then
                   File.Delete(destFile)
                 End If
@@ -370,7 +371,7 @@ Partial Public Class CheckInInfoLoader
               Directory.CreateDirectory(destFolder)
             End If
 
-            If File.Exists(sourceFile) Then
+            If File.Exists(sourceFile) AndAlso Not File.Exists(destFile) Then
               File.Move(sourceFile, destFile)
             End If
           ElseIf dt.Rows(i).Item(StringTable.GetString2(88140)) = StringTable.GetString2(88144) Then
@@ -389,7 +390,8 @@ Partial Public Class CheckInInfoLoader
                 .Add(StringTable.GetString2(88184), dt.Rows(i).Item(StringTable.GetString2(88188)))
                 .Add(StringTable.GetString2(88192), dt.Rows(i).Item(StringTable.GetString2(88196)))
               End With
-              If DatabaseModule.QueryHasRowsWithParameters(sql, info) Then
+              Dim numbered As Boolean = DatabaseModule.QueryHasRowsWithParameters(sql, info)
+              If numbered Then
                 docNum = CInt(Val(DatabaseModule.ExecuteScalarString(sql, info)))
               End If
 
@@ -400,7 +402,7 @@ Partial Public Class CheckInInfoLoader
                 Directory.CreateDirectory(destFolder)
               End If
 
-              If sourceFile <> destFile AndAlso File.Exists(sourceFile) Then
+              If numbered AndAlso sourceFile <> destFile AndAlso File.Exists(sourceFile) Then
                 If File.Exists(destFile) Then
                   File.Delete(destFile)
                 End If
