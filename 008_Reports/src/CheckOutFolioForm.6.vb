@@ -487,6 +487,7 @@ Partial Public Class CheckOutFolioForm
         Try
             ' Or evaluates both conditions. Val keeps an empty field 1 from throwing here.
             If Val(_fieldValues(1)) <= 0 Or kcmBusinessSourceFolio.SelectedIndex = -1 Then
+                kcmBusinessSourceFolio.SelectedIndex = -1
                 Exit Sub
             End If
 
