@@ -921,15 +921,20 @@ Public Class PaymentReportForm3
             With pd
                 .AllowCurrentPage = True
                 .AllowPrintToFile = True
-                .AllowSelection = True
+                .AllowSelection = False
                 .AllowSomePages = True
             End With
             If pd.ShowDialog = DialogResult.OK Then
                 cReport.PrintOptions.PrinterName = pd.PrinterSettings.PrinterName
-                ' Only copies, collation and the page range reach PrintToPrinter. Selection and
-                ' current-page choices in the dialog are not passed on. When no range is chosen,
-                ' both pages stay 0, which means all pages.
-                cReport.PrintToPrinter(CInt(pd.PrinterSettings.Copies), pd.PrinterSettings.Collate, pd.PrinterSettings.FromPage, pd.PrinterSettings.ToPage)
+                ' Copies, collation and the page range reach PrintToPrinter; the current page is
+                ' the viewer's. When no range is chosen, both pages stay 0, which means all pages.
+                Dim fromPage As Integer = pd.PrinterSettings.FromPage
+                Dim toPage As Integer = pd.PrinterSettings.ToPage
+                If pd.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.CurrentPage Then
+                    fromPage = crvV.GetCurrentPageNumber()
+                    toPage = fromPage
+                End If
+                cReport.PrintToPrinter(CInt(pd.PrinterSettings.Copies), pd.PrinterSettings.Collate, fromPage, toPage)
             End If
         Catch ex As System.ComponentModel.Win32Exception
             ' Errors with this code are dropped without a message. Any other Win32 error is
