@@ -67,11 +67,12 @@ Partial Public Class DateReportForm
                 .Format = DateTimePickerFormat.Custom
                 .MinDate = AppState.LastClosedDate
                 .MaxDate = AppState.ReferenceDate
-                ' Setting Value above MaxDate would throw, so a later date is pulled back to
-                ' reportDate. Only the upper bound is adjusted, so callers must pass a date no
-                ' earlier than LastClosedDate.
+                ' Setting Value outside MinDate and MaxDate would throw, so a later date is pulled
+                ' back to reportDate and an earlier one up to LastClosedDate.
                 If gdtShowDate.Date > AppState.ReferenceDate.Date Then
                     .Value = AppState.ReferenceDate.Date
+                ElseIf gdtShowDate.Date < .MinDate Then
+                    .Value = .MinDate
                 Else
                     .Value = gdtShowDate.Date
                 End If
