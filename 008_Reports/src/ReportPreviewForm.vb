@@ -65,9 +65,11 @@ Public Class ReportPreviewForm
                 .MinDate = AppState.LastClosedDate.Date
                 .MaxDate = AppState.ReferenceDate.Date
 
-                ' The default date is capped at the reference date, which is the picker's MaxDate.
+                ' The default date is kept between the picker's MinDate and MaxDate.
                 If m_defaultDate.Date > AppState.ReferenceDate.Date Then
                     .Value = AppState.ReferenceDate.Date
+                ElseIf m_defaultDate.Date < .MinDate Then
+                    .Value = .MinDate
                 Else
                     .Value = m_defaultDate.Date
                 End If
