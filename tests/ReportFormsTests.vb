@@ -118,6 +118,16 @@ Public Class ReportFormsTests
     End Sub
 
     <Fact>
+    Public Sub DailyReportOpensOnTheLastClosedDayForAnEarlierDate()
+        ' The new day and the tape chart open DailyReportForm6 with the last business date; a date
+        ' before the last closed date is raised to it and the report is still built.
+        SetWorkingDays()
+        Dim seen As Object() = CType(RunClosingForms(Sub() Call New DailyReportForm6().ShowReport(False, #11/20/2026#), GetType(DailyReportForm6), AddressOf PickedDayAndTables), Object())
+        Assert.Equal(#12/1/2026#, seen(0))
+        Assert.True(CBool(seen(2)))
+    End Sub
+
+    <Fact>
     Public Sub NewDayWithoutTheServerListsNoReportToEmail()
         ' The new day asks the database which reports to print; with no server it reports the error
         ' and hands back an empty list, not the caller's.
