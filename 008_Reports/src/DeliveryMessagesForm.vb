@@ -89,6 +89,8 @@ Public Class DeliveryMessagesForm
 
             If cboBuilding.SelectedValue > 0 Then
                 lStrSqlCmd = lStrSqlCmd & "SELECT * FROM MicroUnitsAndUnitsInDorm WHERE iFldRtdbd= " & cboBuilding.SelectedValue & " "
+            Else
+                lStrSqlCmd = lStrSqlCmd & "SELECT * FROM MicroUnitsAndUnitsInDorm WHERE iFldRtdbd=iFldRtdbd "
             End If
             If cboFloor.SelectedValue > 0 Then
                 lStrSqlCmd = lStrSqlCmd & "AND iFldRteid= " & cboFloor.SelectedValue & " "
