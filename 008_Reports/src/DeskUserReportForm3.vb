@@ -99,15 +99,15 @@ Public Class DeskUserReportForm3
                     row.Item(ba("Jg==")) = Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.DateFormat)
                     ' There is one column per session type, 1 to 6. A row fills only the column
                     ' matching its type and gets 0 in the other five. For example, a type-3 row
-                    ' fills only the third column. IIf evaluates both branches, so the inner CDbl
-                    ' and Format run for every row whatever its type. A value CDbl cannot convert
-                    ' ends the whole load in the handler below.
-                    row.Item(Resources2.StringTable.GetString2(379932)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 1, IIf(CDbl(AppState.ActiveReader.Item(ba("AQoJeHcee3w="))) = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
-                    row.Item(Resources2.StringTable.GetString2(379948)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 2, IIf(CDbl(AppState.ActiveReader.Item(ba("AQoJeHcee3w="))) = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
-                    row.Item(Resources2.StringTable.GetString2(379964)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 3, IIf(CDbl(AppState.ActiveReader.Item(ba("AQoJeHcee3w="))) = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
-                    row.Item(Resources2.StringTable.GetString2(379980)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 4, IIf(CDbl(AppState.ActiveReader.Item(ba("AQoJeHcee3w="))) = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
-                    row.Item(Resources2.StringTable.GetString2(379996)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 5, IIf(CDbl(AppState.ActiveReader.Item(ba("AQoJeHcee3w="))) = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
-                    row.Item(Resources2.StringTable.GetString2(380012)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 6, IIf(CDbl(AppState.ActiveReader.Item(ba("AQoJeHcee3w="))) = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
+                    ' fills only the third column. IIf evaluates both branches, so the inner Val
+                    ' and Format run for every row whatever its type; a null or non-numeric value
+                    ' counts as 0.
+                    row.Item(Resources2.StringTable.GetString2(379932)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 1, IIf(Val(AppState.ActiveReader.Item(ba("AQoJeHcee3w=")) & "") = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
+                    row.Item(Resources2.StringTable.GetString2(379948)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 2, IIf(Val(AppState.ActiveReader.Item(ba("AQoJeHcee3w=")) & "") = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
+                    row.Item(Resources2.StringTable.GetString2(379964)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 3, IIf(Val(AppState.ActiveReader.Item(ba("AQoJeHcee3w=")) & "") = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
+                    row.Item(Resources2.StringTable.GetString2(379980)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 4, IIf(Val(AppState.ActiveReader.Item(ba("AQoJeHcee3w=")) & "") = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
+                    row.Item(Resources2.StringTable.GetString2(379996)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 5, IIf(Val(AppState.ActiveReader.Item(ba("AQoJeHcee3w=")) & "") = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
+                    row.Item(Resources2.StringTable.GetString2(380012)) = IIf(Val(AppState.ActiveReader.Item(ba("AQoJfXYE"))) = 6, IIf(Val(AppState.ActiveReader.Item(ba("AQoJeHcee3w=")) & "") = 0, ba("QQ=="), Format(AppState.ActiveReader.Item(ba("JgYYexkJ")), AppState.TempPath)), 0)
                     row.Item(ba("CiU=")) = AppState.ActiveReader.Item(ba("CiUJfX0ECw=="))
                     row.Item(ba("CCQ=")) = AppState.ActiveReader.Item(ba("CCQLZA=="))
                     reportData.Tables(ba("IR0tWlk=")).Rows.Add(row)
