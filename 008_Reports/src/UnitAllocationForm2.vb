@@ -1939,6 +1939,7 @@ Public Class UnitAllocationForm2
     End Sub
 
     Private Sub dgAvailableList_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs)
+        RemoveHandler e.Control.KeyPress, AddressOf dgAvailableList_CurrencyTextBox_KeyPress
         AddHandler e.Control.KeyPress, AddressOf dgAvailableList_CurrencyTextBox_KeyPress
     End Sub
 
