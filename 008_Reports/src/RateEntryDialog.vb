@@ -515,6 +515,7 @@ Public Class RateEntryDialog
     ''' Each editing control passes its keystrokes through the text filter.
     ''' </summary>
     Private Sub DatagridView1_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs)
+        RemoveHandler e.Control.KeyPress, New KeyPressEventHandler(AddressOf DatagridView1_KeyPress)
         AddHandler e.Control.KeyPress, New KeyPressEventHandler(AddressOf DatagridView1_KeyPress)
     End Sub
     Private Sub DatagridView1_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs)
