@@ -596,6 +596,7 @@ Public Class RateEditForm
 
     Private Sub dgRate_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs)
         ' Every editing control the grid shows gets the numeric key filter below.
+        RemoveHandler e.Control.KeyPress, AddressOf Me.TextBox_KeyPress
         AddHandler e.Control.KeyPress, AddressOf Me.TextBox_KeyPress
     End Sub
 
