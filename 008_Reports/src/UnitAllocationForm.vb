@@ -799,6 +799,7 @@ Public Class UnitAllocationForm
     ''' Routes keystrokes of the cell editor through Form_KeyPress.
     ''' </summary>
     Private Sub dgWebsite_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgWebsite.EditingControlShowing
+        RemoveHandler e.Control.KeyPress, AddressOf Form_KeyPress
         AddHandler e.Control.KeyPress, AddressOf Form_KeyPress
     End Sub
 
@@ -844,6 +845,7 @@ Public Class UnitAllocationForm
     End Sub
 
     Private Sub dgOTA_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles OtaGrid.EditingControlShowing
+        RemoveHandler e.Control.KeyPress, AddressOf Form_KeyPress
         AddHandler e.Control.KeyPress, AddressOf Form_KeyPress
     End Sub
 
@@ -888,6 +890,7 @@ Public Class UnitAllocationForm
     End Sub
 
     Private Sub dgGDS_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles GdsGrid.EditingControlShowing
+        RemoveHandler e.Control.KeyPress, AddressOf Form_KeyPress
         AddHandler e.Control.KeyPress, AddressOf Form_KeyPress
     End Sub
 
