@@ -269,6 +269,7 @@ Public Class PaymentForm
     End Sub
 
     Private Sub dgList_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs)
+        RemoveHandler e.Control.KeyPress, AddressOf textBoxColumn7_KeyPress
         AddHandler e.Control.KeyPress, AddressOf textBoxColumn7_KeyPress
     End Sub
 
