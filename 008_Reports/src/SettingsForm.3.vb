@@ -52,6 +52,7 @@ Partial Public Class SettingsForm
             iScannerInterface = Val(oRegKey.GetValue(Resources2.StringTable.GetString2(201540)))
             sScanner_Settings = oRegKey.GetValue(Resources2.StringTable.GetString2(201544))
             iCaptureDelayTime = Val(oRegKey.GetValue(Resources2.StringTable.GetString2(201548)))
+            oRegKey.Close()
             ''End Card Scanner
         Catch secEx As System.Security.SecurityException
             zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(201552), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
