@@ -155,4 +155,18 @@ Public Class ReportFormsTests
         Assert.Equal(expected, entered)
     End Sub
 
+    <Fact>
+    Public Sub ExpiryPickerOffersTheLastDayWhenThePresetIsBeyondIt()
+        ' The booking passes its check-in picker's value, time of day included, as the last day.
+        Dim lastDay As Date = Date.Today.AddDays(5).AddHours(14)
+        Dim dialog As New ExpireDateDialog
+        Dim chosen As Date
+        RunClosingForms(Sub() chosen = dialog.ShowExpireDate(lastDay, Date.Today.AddDays(8), Date.Today), GetType(ExpireDateDialog),
+            Function(f)
+                dialog.btnOk.PerformClick()
+                Return True
+            End Function)
+        Assert.Equal(lastDay.Date, chosen)
+    End Sub
+
 End Class
