@@ -276,6 +276,30 @@ Public Class PaymentTests
     End Sub
 
     <Fact>
+    Public Sub ACoPayersDiscountAnsweredNoStillKeepsTheMasterSettings()
+        ' No on the co-payer question is "update only master settings": the dialog still reports
+        ' the discount as taken.
+        Dim cap As Double = AppState.RefreshInterval
+        Dim dialog As DiscountDialog = Reports.My.MyProject.Forms.DiscountDialog
+        Try
+            AppState.RefreshInterval = 100
+            dialog.DiscountType = "C"
+            Dim taken As Boolean = False
+            WithDialog(Of DiscountDialog)(Sub() taken = dialog.ShowTotals(100, 0, 100, 0, 0, 0, 0),
+                Sub(f)
+                    f.chkRent.Checked = True
+                    f.rdbtnAmount.Checked = True
+                    f.txtDiscountAmount.Text = "25"
+                    f.btnOK.PerformClick()
+                End Sub, DialogResult.No)
+            Assert.True(taken)
+        Finally
+            AppState.RefreshInterval = cap
+            Reports.My.MyProject.Forms.DiscountDialog = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub APaymentTypeOfTheCardKindOpensTheCardFieldsAndColoursItsRow()
         ' The start-up's node tables map payment type 5 to kind 3 (card) and 6 to kind 1 (cash).
         Dim saved As Dictionary(Of Integer, Integer) = AppState.NodeParentMap
