@@ -804,7 +804,6 @@ Public Class GuestGrid
             DatabaseModule.ExecuteCommand(SqlStr)
             SqlStr = Resources2.StringTable.GetString2(66320) & code & Resources2.StringTable.GetString2(66324)
             DatabaseModule.ExecuteCommand(SqlStr)
-            DatabaseModule.ExecuteCommand(SqlStr)
         Catch ex As Exception
             AppState.HandleError(_BaseClassName & Resources2.StringTable.GetString2(66328), ex.Message, "")
         End Try
