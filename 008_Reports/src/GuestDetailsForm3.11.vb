@@ -341,9 +341,9 @@ Partial Public Class GuestDetailsForm3
                                 File.Delete(secondFile)
                             End If
                             fileKey = table.Rows(rowIndex)(Resources2.StringTable.GetString2(160688))
-                            ' This path starts from HeaderText alone, without the branch part that
-                            ' basePath adds when ShowParameters is on.
-                            sourceFolder = AppState.HeaderText & Resources2.StringTable.GetString2(160692)
+                            ' This path starts from basePath, so it includes the branch part when
+                            ' ShowParameters is on.
+                            sourceFolder = basePath & Resources2.StringTable.GetString2(160692)
                             firstFile = prefix & Resources2.StringTable.GetString2(160696) & CStr(CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(160700)))) & Resources2.StringTable.GetString2(160704) & fileKey & Resources2.StringTable.GetString2(160708)
                             firstFile = sourceFolder & firstFile
                             If File.Exists(firstFile) Then
