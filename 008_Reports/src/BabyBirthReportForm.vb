@@ -24,6 +24,10 @@ Public Class BabyBirthReportForm
   '================================================================================
   Private Sub Form_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     result = Nothing
+    If wReportDocument IsNot Nothing Then
+      wReportDocument.Close()
+      wReportDocument.Dispose()
+    End If
   End Sub
 
   Private Sub FormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -82,6 +86,11 @@ Public Class BabyBirthReportForm
 
     Try
       Dim rptFilePath As String = AppState.LicenseKey + "Elletix_Situation.rpt"
+      If wReportDocument IsNot Nothing Then
+        wRptViewer.ReportSource = Nothing
+        wReportDocument.Close()
+        wReportDocument.Dispose()
+      End If
       wReportDocument = New ReportDocument
       wReportDocument.Load(rptFilePath)
       Dim strSQL1 As String
@@ -264,8 +273,8 @@ Public Class BabyBirthReportForm
       wRptViewer.ReportSource = wReportDocument
 
     Catch ex As Exception
-      ' On error the viewer's ReportSource is not reassigned, so it keeps whatever it showed
-      ' before.
+      ' On error the viewer's ReportSource is not reassigned, so it stays empty: the earlier
+      ' report was detached and closed before the new one was loaded.
       AppState.HandleError(wReportFn + ", Retrive Data Set ", ex.Message, "")
     Finally
       ' Closes the outer reader even when an exception stops the run early.
