@@ -38,6 +38,10 @@ Public Class DailyReportForm4
     Private Sub DailyReportForm4_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
         reportData = Nothing
         viewer = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         reportController = Nothing
     End Sub
@@ -81,6 +85,11 @@ Public Class DailyReportForm4
     Private Sub btnShow_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnShow.Click
 
         Try
+            If report IsNot Nothing Then
+                viewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             ' IsUtc alone picks the layout. False loads the summary layout and FillSummaryData,
             ' and true loads the detail layout and FillDetailData. Both branches set the same
             ' eight header fields, footer and dates, so a change to one usually belongs in the
@@ -375,7 +384,7 @@ Public Class DailyReportForm4
             Next
 
             ' Binding happens only after the whole loop. If anything throws inside the loop, this
-            ' is skipped, and the viewer keeps whatever source it had before.
+            ' is skipped, and the viewer stays empty, since the earlier report was closed.
             report.SetDataSource(reportData)
             viewer.ReportSource = report
 
@@ -631,8 +640,8 @@ Public Class DailyReportForm4
 
             Next
 
-            ' This runs only when the loop finishes. An exception leaves the viewer's previous
-            ' source in place.
+            ' This runs only when the loop finishes. An exception leaves the viewer empty, since
+            ' the earlier report was closed.
             report.SetDataSource(reportData)
             viewer.ReportSource = report
 
