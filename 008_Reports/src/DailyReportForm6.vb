@@ -128,6 +128,7 @@ Public Class DailyReportForm6
             ' A fresh document is loaded on each click, so header and footer text set below always
             ' go onto a clean report.
             If report IsNot Nothing Then
+                Me.viewer.ReportSource = Nothing
                 report.Close()
                 report.Dispose()
             End If
