@@ -105,6 +105,7 @@ Partial Public Class DateReportForm
             strMainReportPath = AppState.LicenseKey & Resources2.StringTable.GetString2(295376)
             ' Objct for main report
             If gMainReport IsNot Nothing Then
+                gReportViewer.ReportSource = Nothing
                 gMainReport.Close()
                 gMainReport.Dispose()
             End If
