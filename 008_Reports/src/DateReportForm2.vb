@@ -42,6 +42,7 @@ Public Class DateReportForm2
         Try
 
             If rptDocument IsNot Nothing Then
+                rptViewer.ReportSource = Nothing
                 rptDocument.Close()
                 rptDocument.Dispose()
             End If
