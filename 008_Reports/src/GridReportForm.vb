@@ -84,6 +84,10 @@ Public Class GridReportForm
         Try
             mobjcrSLOrd = Nothing
             mobjDs = Nothing
+            If mobjReportDoc IsNot Nothing Then
+                mobjReportDoc.Close()
+                mobjReportDoc.Dispose()
+            End If
             mobjReportDoc = Nothing
             objCRViewer = Nothing
 
