@@ -32,6 +32,10 @@ Public Class GridReportForm2
     Private Sub Form_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         rptController = Nothing
         ds = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
         rptDocument = Nothing
         rptViewer = Nothing
     End Sub
