@@ -132,6 +132,10 @@ Public Class GridReportForm3
         ' reports
         rptUtils = Nothing
         dtsReports = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
         rptDocument = Nothing
         rptCRV = Nothing
     End Sub
