@@ -69,6 +69,10 @@ Public Class GridReportForm4
         Try
             zaldetiaCrystalReport1 = Nothing
             ds = Nothing
+            If rpt IsNot Nothing Then
+                rpt.Close()
+                rpt.Dispose()
+            End If
             rpt = Nothing
             crptViewer = Nothing
         Catch ex As Exception
