@@ -428,6 +428,10 @@ Partial Public Class GuestReportForm
     Private Sub GuestReportForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.reportData = Nothing
         Me.reportViewer.ReportSource = Nothing
+        If Me.reportDocument IsNot Nothing Then
+            Me.reportDocument.Close()
+            Me.reportDocument.Dispose()
+        End If
         Me.reportDocument = Nothing
     End Sub
     Private Sub GuestReportForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
