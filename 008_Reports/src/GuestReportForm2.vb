@@ -294,6 +294,10 @@ Public Class GuestReportForm2
         'nullifying objects
         _daoReportFormatter = Nothing
         _daoFillDs = Nothing
+        If _daoReportDoc IsNot Nothing Then
+            _daoReportDoc.Close()
+            _daoReportDoc.Dispose()
+        End If
         _daoReportDoc = Nothing
         _daoCrvReport = Nothing
     End Sub
@@ -357,6 +361,11 @@ Public Class GuestReportForm2
             _dbLbl = AppState.LicenseKey & "FdRptPaymntRpt.rpt"
             ' A fresh document is loaded on every click, so header text set by an earlier run
             ' doesn't remain.
+            If _daoReportDoc IsNot Nothing Then
+                _daoCrvReport.ReportSource = Nothing
+                _daoReportDoc.Close()
+                _daoReportDoc.Dispose()
+            End If
             _daoReportDoc = New CrystalDecisions.CrystalReports.Engine.ReportDocument
 
             'load report
@@ -364,8 +373,8 @@ Public Class GuestReportForm2
 
             'validation of selection is needed for each report
             If Not _checkReportValidateAll() Then
-                ' Returning here leaves the viewer on whatever report it showed before, because
-                ' ReportSource is not touched.
+                ' Returning here leaves the viewer empty, because the earlier report was detached
+                ' and closed above.
                 Return
             End If
 
