@@ -150,6 +150,10 @@ Public Class MonthlyReportForm
 
             objRpt = Nothing
             crViewer1.ReportSource = Nothing
+            If reportDocument1 IsNot Nothing Then
+                reportDocument1.Close()
+                reportDocument1.Dispose()
+            End If
             reportDocument1 = Nothing
             objCrystalReportFunction = Nothing
 
@@ -194,6 +198,11 @@ Public Class MonthlyReportForm
             sReportPath = AppState.LicenseKey & "rptTrialBalance.rpt"
 
             objRpt = New MonthlyBalanceDueDataSet
+            If reportDocument1 IsNot Nothing Then
+                crViewer1.ReportSource = Nothing
+                reportDocument1.Close()
+                reportDocument1.Dispose()
+            End If
             reportDocument1 = New ReportDocument
             objCrystalReportFunction = New ReportController
 
