@@ -438,6 +438,10 @@ Public Class MonthlyReportForm10
 
     Private Sub MonthlyReportForm10_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         myDataset = Nothing
+        If myReportDoc IsNot Nothing Then
+            myReportDoc.Close()
+            myReportDoc.Dispose()
+        End If
         myReportDoc = Nothing
         myCrystaView = Nothing
         objCrystalCtrls = Nothing
