@@ -22,6 +22,10 @@ Public Class MonthlyReportForm11
     ''' </summary>
     Private Sub Form_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         dsReport = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
         rptDocument = Nothing
         crvViewer = Nothing
         rptController = Nothing
@@ -75,6 +79,11 @@ Public Class MonthlyReportForm11
 
 
             strReportPath = AppState.LicenseKey & "\Zaldetia.Business.LORRATEC.arptPaymentJournal.rpt"
+            If Me.rptDocument IsNot Nothing Then
+                Me.crvViewer.ReportSource = Nothing
+                Me.rptDocument.Close()
+                Me.rptDocument.Dispose()
+            End If
             Me.rptDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument()
             Me.rptDocument.Load(strReportPath)
 
