@@ -112,6 +112,10 @@ Public Class MonthlyReportForm12
     ''' </summary>
     Private Sub MonthlyReportForm12_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         reportData = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         viewer = Nothing
         controller = Nothing
@@ -151,6 +155,11 @@ Public Class MonthlyReportForm12
         Dim reportPath As String = ""
         Try
             reportData = New ReportDataSet19
+            If report IsNot Nothing Then
+                viewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
 
             reportPath = AppState.LicenseKey + Resources2.StringTable.GetString2(373704)
