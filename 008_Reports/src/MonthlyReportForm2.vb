@@ -442,6 +442,11 @@ Public Class MonthlyReportForm2
             ' A fresh ReportDocument is loaded on every click. ReportAmtSpaceAdjust and
             ' LoadReportParaVatTax change the template in place, so suppressed objects, moved
             ' objects and the replaced "#CoRegNo" text must not carry over from an earlier click.
+            If Me.mrptDoc IsNot Nothing Then
+                Me.mRptVwr.ReportSource = Nothing
+                Me.mrptDoc.Close()
+                Me.mrptDoc.Dispose()
+            End If
             Me.mrptDoc = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             Me.mrptDoc.Load(sRptPath)
 
@@ -518,6 +523,10 @@ Public Class MonthlyReportForm2
         Try
             mDSet = Nothing
             mRptVwr = Nothing
+            If mrptDoc IsNot Nothing Then
+                mrptDoc.Close()
+                mrptDoc.Dispose()
+            End If
             mrptDoc = Nothing
             mrclsRepFuncs = Nothing
             mclsBills = Nothing
