@@ -52,6 +52,10 @@ Public Class MonthlyReportForm3
     Private Sub FormCleanup(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
         Me.reportData = Nothing
         reportViewer.ReportSource = Nothing
+        If Me.crystalReport IsNot Nothing Then
+            Me.crystalReport.Close()
+            Me.crystalReport.Dispose()
+        End If
         Me.crystalReport = Nothing
         Me.comboFiller = Nothing
         Me.reportController = Nothing
@@ -117,6 +121,11 @@ Public Class MonthlyReportForm3
             If cboMonth.SelectedIndex = 0 Then Exit Sub
             ' The prefix is joined directly to "Report\", so it must end with a path separator.
             ReportPath = AppState.LicenseKey & "Report\PwscMonthlyStatementOfReceiptAndPaymentAtAGlancebyDateOfExam.rpt"
+            If crystalReport IsNot Nothing Then
+                reportViewer.ReportSource = Nothing
+                crystalReport.Close()
+                crystalReport.Dispose()
+            End If
             crystalReport = New ReportDocument()
             crystalReport.Load(ReportPath)
             ' Each named text object must exist in the .rpt file. If one is missing, the rest of
@@ -332,8 +341,8 @@ Public Class MonthlyReportForm3
             End If
 
         Catch ex As Exception
-            ' Any failure in loading, querying or building rows ends up here. The viewer keeps its
-            ' earlier source, because it is only replaced at the end of the Try.
+            ' Any failure in loading, querying or building rows ends up here. The viewer stays
+            ' empty, because the earlier report was closed and the new one is set only at the end.
             Call AppState.HandleError(ModuleHeader & "Form_1364", ex.Message, "")
         End Try
     End Sub
