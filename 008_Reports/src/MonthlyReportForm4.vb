@@ -50,6 +50,10 @@ Public Class MonthlyReportForm4
     Private Sub NonBookings_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
             dsReport = Nothing
+            If rptDocument IsNot Nothing Then
+                rptDocument.Close()
+                rptDocument.Dispose()
+            End If
             rptDocument = Nothing
             crvViewer = Nothing
             objReport = Nothing
@@ -122,6 +126,11 @@ Public Class MonthlyReportForm4
 
             sBaseReportName = AppState.LicenseKey & "rptAllNonBookings.rpt"
 
+            If rptDocument IsNot Nothing Then
+                crvViewer.ReportSource = Nothing
+                rptDocument.Close()
+                rptDocument.Dispose()
+            End If
             rptDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             rptDocument.Load(sBaseReportName)
 
