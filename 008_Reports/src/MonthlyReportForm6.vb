@@ -24,6 +24,10 @@ Public Class MonthlyReportForm6
 
 	Private Sub frmSpecialistNoteAnalysis_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 		mReportDataSet = Nothing
+		If mreportDocument IsNot Nothing Then
+			mreportDocument.Close()
+			mreportDocument.Dispose()
+		End If
 		mreportDocument = Nothing
 		mCrystalViewer = Nothing
 		mSettings = Nothing
@@ -83,6 +87,11 @@ Public Class MonthlyReportForm6
 		' These lines are outside the Try, so a failure to load the report file is not caught by
 		' this method. When called from Load, Load's Catch reports it.
 		Dim mReportPath As String = AppState.LicenseKey & "Reports\ChargeCodeAnalysis.rpt"
+		If mreportDocument IsNot Nothing Then
+			mCrystalViewer.ReportSource = Nothing
+			mreportDocument.Close()
+			mreportDocument.Dispose()
+		End If
 		mreportDocument = New ReportDocument
 		mreportDocument.Load(mReportPath)
 
