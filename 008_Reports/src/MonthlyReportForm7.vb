@@ -26,6 +26,10 @@ Public Class MonthlyReportForm7
 
         ' The viewer is detached from the report before the report reference is dropped.
         reportViewer.ReportSource = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
 
         controller = Nothing
@@ -80,6 +84,11 @@ Public Class MonthlyReportForm7
         Dim errMsg As String = ""
         Dim realPath As String = AppState.LicenseKey & "\Reports\Summary-Key-" & "і§-MOve" & ".rpt"
         Try
+            If report IsNot Nothing Then
+                reportViewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
             report.Load(realPath)
         Catch ex As Exception
