@@ -47,6 +47,10 @@ Public Class OccupancyReportForm
         '' Remove Crystal Report's viewer from the Form...
         Me.cvReportViewer.ReportSource = Nothing
 
+        If rptReport IsNot Nothing Then
+            rptReport.Close()
+            rptReport.Dispose()
+        End If
         rptReport = Nothing
         crcf = Nothing
 
@@ -264,6 +268,11 @@ Public Class OccupancyReportForm
 
             strLocalReportName = AppState.LicenseKey & "\Reports\English\Summarized Sales Report.rpt"
 
+            If Me.rptReport IsNot Nothing Then
+                Me.cvReportViewer.ReportSource = Nothing
+                Me.rptReport.Close()
+                Me.rptReport.Dispose()
+            End If
             Me.rptReport = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             Me.rptReport.Load(strLocalReportName)
 
