@@ -92,6 +92,10 @@ Partial Public Class PaymentReceiptForm
 
     Private Sub PaymentReceiptForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         mdsReport = Nothing
+        If rpt IsNot Nothing Then
+            rpt.Close()
+            rpt.Dispose()
+        End If
         rpt = Nothing
         mRPT = Nothing
     End Sub
