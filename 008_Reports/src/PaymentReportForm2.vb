@@ -177,6 +177,13 @@ Public Class PaymentReportForm2
             AppState.HandleError(clsName & " : ", ex.Message, "")
         End Try
     End Sub
+
+    Private Sub PaymentReportForm2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If Me.loReport IsNot Nothing Then
+            Me.loReport.Close()
+            Me.loReport.Dispose()
+        End If
+    End Sub
 #End Region
     Private Sub LoadCompanyInfo()
 
