@@ -72,6 +72,10 @@ Public Class PaymentReportForm3
     Private Sub PaymentReportForm3_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         odrg = Nothing
         crvV.ReportSource = Nothing
+        If cReport IsNot Nothing Then
+            cReport.Close()
+            cReport.Dispose()
+        End If
         cReport = Nothing
         fedsb = Nothing
     End Sub
@@ -162,6 +166,11 @@ Public Class PaymentReportForm3
                 Exit Sub
             End If
 
+            If cReport IsNot Nothing Then
+                crvV.ReportSource = Nothing
+                cReport.Close()
+                cReport.Dispose()
+            End If
             cReport = New ReportDocument
 
             cReport.Load(sprpath)
