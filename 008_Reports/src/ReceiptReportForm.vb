@@ -67,6 +67,10 @@ Public Class ReceiptReportForm
 
         reportHelper = Nothing
         rptViewer = Nothing
+        If crReport IsNot Nothing Then
+            crReport.Close()
+            crReport.Dispose()
+        End If
         crReport = Nothing
         receiptData = Nothing
 
