@@ -293,9 +293,13 @@ Public Class ReceiptReportForm2
     ''' Drops the references to the report, data set and viewer source once the form has closed.
     ''' </summary>
     Private Sub invoiceCrystalReport_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        reportDocument1 = Nothing
         invoice = Nothing
         crystalReportViewer1.ReportSource = Nothing
+        If reportDocument1 IsNot Nothing Then
+            reportDocument1.Close()
+            reportDocument1.Dispose()
+        End If
+        reportDocument1 = Nothing
         frI = Nothing
     End Sub
 
