@@ -37,6 +37,10 @@ Partial Public Class ReceiptReportForm3
     Private Sub ReceiptReportForm3_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         controller = Nothing
         viewer = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         reportData = Nothing
     End Sub
