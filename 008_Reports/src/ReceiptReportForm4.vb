@@ -23,6 +23,10 @@ Public Class ReceiptReportForm4
         _rptController = Nothing
         _dsRpt = Nothing
         _cr = Nothing
+        If _objCR IsNot Nothing Then
+            _objCR.Close()
+            _objCR.Dispose()
+        End If
         _objCR = Nothing
     End Sub
 
