@@ -44,6 +44,10 @@ Public Class ReportForm
         _reportDataSet = Nothing
         _reportRepository = Nothing
         _CRPTViewer = Nothing
+        If _cReportDocument IsNot Nothing Then
+            _cReportDocument.Close()
+            _cReportDocument.Dispose()
+        End If
         _cReportDocument = Nothing
     End Sub
 
@@ -93,6 +97,11 @@ Public Class ReportForm
             '* --------------------------------------------------------- CRPT --------------------------------------------------------------
             strReportpath = AppState.LicenseKey & FilenameReportDailyLivestockConsumption
             'Load the report
+            If _cReportDocument IsNot Nothing Then
+                _CRPTViewer.ReportSource = Nothing
+                _cReportDocument.Close()
+                _cReportDocument.Dispose()
+            End If
             _cReportDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument()
             '* ------------ arguments --------------- 
             '1. Path of report
