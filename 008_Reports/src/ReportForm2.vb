@@ -98,6 +98,10 @@ Public Class ReportForm2
     Private Sub ReportForm2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.reportData = Nothing
         Me.reportViewer.ReportSource = Nothing
+        If Me.reportDocument IsNot Nothing Then
+            Me.reportDocument.Close()
+            Me.reportDocument.Dispose()
+        End If
         Me.reportDocument = Nothing
 
     End Sub
