@@ -1387,8 +1387,12 @@ Public Class ReportForm4
     ''' this report remains reachable through the form after it closes.
     ''' </summary>
     Private Sub ReportForm4_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        reportDoc = Nothing
         crViewer.ReportSource = Nothing
+        If reportDoc IsNot Nothing Then
+            reportDoc.Close()
+            reportDoc.Dispose()
+        End If
+        reportDoc = Nothing
         reportHelper = Nothing
     End Sub
 
@@ -1467,6 +1471,11 @@ Public Class ReportForm4
             ' A fresh document is loaded on every run. The fill steps overwrite text objects and
             ' ApplyAppName consumes its placeholders, so reusing the previous document would start
             ' from already-replaced text.
+            If reportDoc IsNot Nothing Then
+                crViewer.ReportSource = Nothing
+                reportDoc.Close()
+                reportDoc.Dispose()
+            End If
             reportDoc = New ReportDocument
             reportDoc.Load(reportPath)
             ' Current figures come first, then the same layout one year back. Each writes its own
