@@ -36,9 +36,13 @@ Public Class ReportForm5
     ''' are not held past its lifetime.
     ''' </summary>
     Private Sub ReportForm_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        ReportDoc = Nothing
         dst = Nothing
         CrystalReportViewer1.ReportSource = Nothing
+        If ReportDoc IsNot Nothing Then
+            ReportDoc.Close()
+            ReportDoc.Dispose()
+        End If
+        ReportDoc = Nothing
     End Sub
 
     Private Sub ReportForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
