@@ -37,6 +37,10 @@ Public Class ReportForm6
         ' dialog is closed.
         reportData = Nothing
         viewer.ReportSource = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
     End Sub
 
