@@ -138,10 +138,13 @@ Partial Public Class ReportForm7
         Try
             _reportData = Nothing
 
-            _report = Nothing
-
             ' Detaches the viewer from the report when the form closes.
             _viewer.ReportSource = Nothing
+            If _report IsNot Nothing Then
+                _report.Close()
+                _report.Dispose()
+            End If
+            _report = Nothing
 
             _controller = Nothing
 
@@ -194,6 +197,11 @@ Partial Public Class ReportForm7
         reportPath = AppState.LicenseKey & ResourceStrings.StringTable.GetString2(382328)
 
         Try
+            If _report IsNot Nothing Then
+                _viewer.ReportSource = Nothing
+                _report.Close()
+                _report.Dispose()
+            End If
             _report = New CrystalDecisions.CrystalReports.Engine.ReportDocument
             _report.Load(reportPath)
 
