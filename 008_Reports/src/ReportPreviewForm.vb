@@ -40,6 +40,10 @@ Public Class ReportPreviewForm
             If Not m_arpt Is Nothing Then
                 m_arpt = Nothing
             End If
+            If ObjRpt IsNot Nothing Then
+                ObjRpt.Close()
+                ObjRpt.Dispose()
+            End If
 
         Catch ex As Exception
             AppState.HandleError(susClassName & FNAME_SEPARATOR & BEX_MSG_SEPARATOR, ex.ToString, "")
