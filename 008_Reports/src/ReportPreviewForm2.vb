@@ -176,9 +176,13 @@ Public Class ReportPreviewForm2
     ''' </summary>
     Private Sub FormClosedMethod(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' reports
-        rptDocument = Nothing
         dtsReports = Nothing
         rptCRV.ReportSource = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
+        rptDocument = Nothing
         rptUtils = Nothing
     End Sub
 
