@@ -104,6 +104,13 @@ Public Class ReportPreviewForm4
         End Try
     End Sub
 
+    Private Sub ReportPreviewForm4_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If rptDoc IsNot Nothing Then
+            rptDoc.Close()
+            rptDoc.Dispose()
+        End If
+    End Sub
+
     Private Sub ShowReportInternal()
         Dim strReportPath As String = AppState.LicenseKey & StringTable.GetString2(339520)
         Dim strAddress As String = ""
@@ -112,6 +119,11 @@ Public Class ReportPreviewForm4
         Try
             ' Each build starts from a freshly loaded report file, so settings from an earlier
             ' business source do not carry over.
+            If rptDoc IsNot Nothing Then
+                crViewer.ReportSource = Nothing
+                rptDoc.Close()
+                rptDoc.Dispose()
+            End If
             rptDoc = New CrystalDecisions.CrystalReports.Engine.ReportDocument
 
             rptDoc.Load(strReportPath)
