@@ -230,8 +230,12 @@ Partial Public Class ReportPreviewForm6
     Private Sub ReportPreviewForm6_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
         controller = Nothing
         reportData = Nothing
-        reportDocument = Nothing
         reportViewer.ReportSource = Nothing
+        If reportDocument IsNot Nothing Then
+            reportDocument.Close()
+            reportDocument.Dispose()
+        End If
+        reportDocument = Nothing
     End Sub
 
     ''' <summary>
