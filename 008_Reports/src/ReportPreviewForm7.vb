@@ -73,6 +73,10 @@ Public Class ReportPreviewForm7
 
     Private Sub ReportPreviewForm7_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ds = Nothing
+        If rpt IsNot Nothing Then
+            rpt.Close()
+            rpt.Dispose()
+        End If
         rpt = Nothing
         crptViewer = Nothing
         zaldetiaCrystalReport1 = Nothing
