@@ -99,6 +99,10 @@ Public Class ReportPreviewForm8
 
         dstGrants = Nothing
         crptvGrants = Nothing
+        If rptdGrants IsNot Nothing Then
+            rptdGrants.Close()
+            rptdGrants.Dispose()
+        End If
         rptdGrants = Nothing
         objReportInfo = Nothing
 
