@@ -311,6 +311,10 @@ Public Class ReportViewerForm
     Private Sub ReportViewerForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         totalsReader = Nothing
         reportData = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         viewer = Nothing
         controller = Nothing
