@@ -191,6 +191,10 @@ Public Class ReportViewerForm10
         'make everything null when closed to ensure that form is collected by GC and has no memory leak ''
         _myFDReports = Nothing
         _oCRV = Nothing
+        If _oReportDocument IsNot Nothing Then
+            _oReportDocument.Close()
+            _oReportDocument.Dispose()
+        End If
         _oReportDocument = Nothing
         _oLayout = Nothing
 
