@@ -97,6 +97,10 @@ Public Class ReportViewerForm12
         'clean-up report design
         reportData = Nothing
         crViewer = Nothing
+        If crReport IsNot Nothing Then
+            crReport.Close()
+            crReport.Dispose()
+        End If
         crReport = Nothing
         reportController = Nothing
     End Sub
