@@ -158,6 +158,10 @@ Public Class ReportViewerForm14
     Private Sub ReportViewerForm14_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Me.chargesData = Nothing
         Me.viewer = Nothing
+        If Me.report IsNot Nothing Then
+            Me.report.Close()
+            Me.report.Dispose()
+        End If
         Me.report = Nothing
         Me.controller = Nothing
     End Sub
