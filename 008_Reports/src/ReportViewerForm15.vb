@@ -35,6 +35,10 @@ Public Class ReportViewerForm15
         controller = Nothing
         reportData = Nothing
         reportViewer = Nothing
+        If crystalReport IsNot Nothing Then
+            crystalReport.Close()
+            crystalReport.Dispose()
+        End If
         crystalReport = Nothing
 
     End Sub
