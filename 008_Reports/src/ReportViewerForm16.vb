@@ -14,8 +14,12 @@ Public Partial Class ReportViewerForm16
     ''' </summary>
     Private Sub Form_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         reportDataSet = Nothing
-        crystalReport = Nothing
         reportViewer.ReportSource = Nothing
+        If crystalReport IsNot Nothing Then
+            crystalReport.Close()
+            crystalReport.Dispose()
+        End If
+        crystalReport = Nothing
         reportController = New ReportController
     End Sub
 
