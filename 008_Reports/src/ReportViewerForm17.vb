@@ -196,6 +196,10 @@ Partial Public Class ReportViewerForm17
     ''' <remarks></remarks>
     Private Sub ReportViewerForm17_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         m_Data = Nothing
+        If m_Rpt IsNot Nothing Then
+            m_Rpt.Close()
+            m_Rpt.Dispose()
+        End If
         m_Rpt = Nothing
         m_Crv = Nothing
         m_Header = Nothing
