@@ -41,6 +41,10 @@ Public Class ReportViewerForm2
     ''' </summary>
     Private Sub frmRepDisplay_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         mobjReportDS = Nothing
+        If mcrpReportDocument IsNot Nothing Then
+            mcrpReportDocument.Close()
+            mcrpReportDocument.Dispose()
+        End If
         mcrpReportDocument = Nothing
         mobjCommon = Nothing
     End Sub
