@@ -68,9 +68,13 @@ Public Class ReportViewerForm3
     ''' the report.
     ''' </summary>
     Private Sub ReportViewerForm3_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        rptReport = Nothing
         reportData = Nothing
         crvViewer.ReportSource = Nothing
+        If rptReport IsNot Nothing Then
+            rptReport.Close()
+            rptReport.Dispose()
+        End If
+        rptReport = Nothing
         controller = Nothing
     End Sub
 #End Region
