@@ -90,9 +90,13 @@ Public Class ReportViewerForm4
     ''' Dropping the references makes the viewer stop pointing at the report.
     ''' </summary>
     Private Sub frmOFRPT_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        rptDocument = Nothing
         dsReport = Nothing
         crvViewer.ReportSource = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
+        rptDocument = Nothing
         objReport = Nothing
     End Sub
 
