@@ -80,8 +80,12 @@ Public Class ReportViewerForm5
     ''' </summary>
     Private Sub ReportViewerForm5_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
-            mReportDocument = Nothing
             mReportViewer.ReportSource = Nothing
+            If mReportDocument IsNot Nothing Then
+                mReportDocument.Close()
+                mReportDocument.Dispose()
+            End If
+            mReportDocument = Nothing
             mdsData = Nothing
             mReportController = Nothing
         Catch ex As Exception
