@@ -314,6 +314,10 @@ Partial Public Class ReportViewerForm6
             ' references are released.
             reportViewer.ReportSource = Nothing
 
+            If reportDocument IsNot Nothing Then
+                reportDocument.Close()
+                reportDocument.Dispose()
+            End If
             reportDocument = Nothing
 
             reportData = Nothing
