@@ -82,6 +82,10 @@ Public Class ReportViewerForm7
             ' Drops the references to the report objects. The viewer, when it was added to
             ' Controls, is disposed along with the form.
             mDataSet = Nothing
+            If mReport IsNot Nothing Then
+                mReport.Close()
+                mReport.Dispose()
+            End If
             mReport = Nothing
             mViewer = Nothing
             mController = Nothing
