@@ -98,6 +98,10 @@ Public Class SalesReportForm
 
     m_ReportData = Nothing
     m_Viewer.ReportSource = Nothing
+    If Me.m_ReportDocument IsNot Nothing Then
+      Me.m_ReportDocument.Close()
+      Me.m_ReportDocument.Dispose()
+    End If
     Me.m_ReportDocument = Nothing
     Me.m_Controller = Nothing
 
@@ -145,6 +149,11 @@ Public Class SalesReportForm
       m_ReportData = New ReportDataSet6
 
       reportPath = AppState.LicenseKey & "rptAMBREC.rpt"
+      If m_ReportDocument IsNot Nothing Then
+        m_Viewer.ReportSource = Nothing
+        m_ReportDocument.Close()
+        m_ReportDocument.Dispose()
+      End If
       m_ReportDocument = New ReportDocument
       m_ReportDocument.Load(reportPath)
 
