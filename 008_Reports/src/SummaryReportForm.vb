@@ -150,8 +150,12 @@ Partial Public Class SummaryReportForm
         ' The report objects and tables are released when the form closes. The viewer's
         ' ReportSource is cleared as well, so it no longer holds the document.
         Me._reportData = Nothing
-        Me._reportDocument = Nothing
         _reportViewer.ReportSource = Nothing
+        If Me._reportDocument IsNot Nothing Then
+            Me._reportDocument.Close()
+            Me._reportDocument.Dispose()
+        End If
+        Me._reportDocument = Nothing
         Me._calculator = Nothing
         _currentSales = Nothing
         _periodTable = Nothing
@@ -265,6 +269,11 @@ Partial Public Class SummaryReportForm
             ' AppState.IsMapDirty and IsMapReadOnly, not the checkboxes. A value is written to the
             ' store only when it differs from the current AppState value.
             SaveOptions()
+            If Me._reportDocument IsNot Nothing Then
+                Me._reportViewer.ReportSource = Nothing
+                Me._reportDocument.Close()
+                Me._reportDocument.Dispose()
+            End If
             Me._reportDocument = New ReportDocument
             Me._reportDocument.Load(filePath)
             Me._branchCode = DateFormatting.FormatDate(CStr(Me.dtpDate.Value.Date), False, True, True)
