@@ -30,6 +30,10 @@ Public Class YearReportForm
         ' nothing may run after close.
         reportController = Nothing
         yearData = Nothing
+        If report IsNot Nothing Then
+            report.Close()
+            report.Dispose()
+        End If
         report = Nothing
         reportViewer = Nothing
     End Sub
@@ -72,6 +76,11 @@ Public Class YearReportForm
             ' year carry over.
             yearData = New ReportDataSet30
             reportPath = AppState.LicenseKey & Resources2.StringTable.GetString2(381976)
+            If report IsNot Nothing Then
+                reportViewer.ReportSource = Nothing
+                report.Close()
+                report.Dispose()
+            End If
             report = New ReportDocument
             report.Load(reportPath)
             ' Must be set before LoadHeaderFields and FillDailyTotals run, since the day keys and
