@@ -31,6 +31,10 @@ Public Class YearReportForm2
         ' The viewer is detached before the document reference is dropped, so it stops pointing at
         ' the report.
         RPTCRV.ReportSource = Nothing
+        If RPT IsNot Nothing Then
+            RPT.Close()
+            RPT.Dispose()
+        End If
         RPT = Nothing
         ReportInfo = Nothing
     End Sub
@@ -77,6 +81,11 @@ Public Class YearReportForm2
         reportPath = AppState.LicenseKey & "rptYearSummary.rpt"
         ' A new document is loaded on every click, so earlier text and font changes do not carry
         ' over.
+        If RPT IsNot Nothing Then
+            RPTCRV.ReportSource = Nothing
+            RPT.Close()
+            RPT.Dispose()
+        End If
         RPT = New ReportDocument
         '
         ' load the report
