@@ -20,6 +20,10 @@ Public Class YearReportForm3
     Private Sub frmReportViewerYearly_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         adapter = Nothing
         crvReport.ReportSource = Nothing
+        If crs IsNot Nothing Then
+            crs.Close()
+            crs.Dispose()
+        End If
         crs = Nothing
         crf = Nothing
         combo = Nothing
@@ -62,6 +66,11 @@ Public Class YearReportForm3
         ' separator.
         mpath = AppState.LicenseKey & "rpt_09_01C_FACIS_Cover.rpt"
         ' A new document is loaded on every click, replacing the previous one in crs.
+        If crs IsNot Nothing Then
+            crvReport.ReportSource = Nothing
+            crs.Close()
+            crs.Dispose()
+        End If
         crs = New ReportDocument
         crs.Load(mpath)
 
