@@ -106,6 +106,13 @@ Public Class BusinessSourceReportForm
         End Try
     End Sub
 
+    Private Sub BusinessSourceReportForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If reportDoc IsNot Nothing Then
+            reportDoc.Close()
+            reportDoc.Dispose()
+        End If
+    End Sub
+
     Private Sub ShowReport()
         Dim reportPath As String = AppState.LicenseKey & Resources2.StringTable.GetString2(299320)
         Try
