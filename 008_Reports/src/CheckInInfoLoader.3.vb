@@ -96,16 +96,16 @@ Partial Public Class CheckInInfoLoader
             ' With no row, the three values keep their defaults (Date 1/1/0001 and 0), and the
             ' type 7 inventory step below still reads them.
             Try
-            If drxMovementInfoRecord.HasRows Then
-                drxMovementInfoRecord.Read()
-                datExistingFrom = CDate(drxMovementInfoRecord.Item(Resources2.StringTable.GetString2(85324)))
-                datExistingTo = CDate(drxMovementInfoRecord.Item(Resources2.StringTable.GetString2(85328)))
-                intExistingRequestId = CInt(drxMovementInfoRecord.Item(Resources2.StringTable.GetString2(85332)))
-            End If
+                If drxMovementInfoRecord.HasRows Then
+                    drxMovementInfoRecord.Read()
+                    datExistingFrom = CDate(drxMovementInfoRecord.Item(Resources2.StringTable.GetString2(85324)))
+                    datExistingTo = CDate(drxMovementInfoRecord.Item(Resources2.StringTable.GetString2(85328)))
+                    intExistingRequestId = CInt(drxMovementInfoRecord.Item(Resources2.StringTable.GetString2(85332)))
+                End If
             Finally
-            ' The reader must be closed before the stored procedure runs on the same connection.
-            ' Without MARS, a SqlConnection refuses a second command while a reader is open.
-            drxMovementInfoRecord.Close()
+                ' The reader must be closed before the stored procedure runs on the same connection.
+                ' Without MARS, a SqlConnection refuses a second command while a reader is open.
+                drxMovementInfoRecord.Close()
             End Try
 
             cmd.Parameters.Clear()

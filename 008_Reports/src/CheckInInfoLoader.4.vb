@@ -100,15 +100,15 @@ Partial Public Class CheckInInfoLoader
 
             Try
 
-            If gteDataReader.HasRows Then
+                If gteDataReader.HasRows Then
 
-                gteDataReader.Read()
+                    gteDataReader.Read()
 
-                dtStartDateConnected = CDate(gteDataReader(Resources2.StringTable.GetString2(86252)))
-                dtEndDateConnected = CDate(gteDataReader(Resources2.StringTable.GetString2(86256)))
-                intReconnectTransactionID = CInt(gteDataReader(Resources2.StringTable.GetString2(86260)))
+                    dtStartDateConnected = CDate(gteDataReader(Resources2.StringTable.GetString2(86252)))
+                    dtEndDateConnected = CDate(gteDataReader(Resources2.StringTable.GetString2(86256)))
+                    intReconnectTransactionID = CInt(gteDataReader(Resources2.StringTable.GetString2(86260)))
 
-            End If
+                End If
 
             Finally
 
