@@ -176,6 +176,7 @@ Partial Public Class GridBuilder
             cda = New SqlDataAdapter(cff, AppState.DbConnection)
             cda.Fill(tempeventtable)
             cda.Dispose()
+            cda = Nothing
 
             ' The period fields are only updated when the query returns rows. With no rows they
             ' keep their values from an earlier call.
@@ -227,6 +228,11 @@ Partial Public Class GridBuilder
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(45212), eer.ToString, cff & Resources2.StringTable.GetString2(45216) & crow & Resources2.StringTable.GetString2(45220) & cColumnIndex)
         Catch crep As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(45224), crep.ToString, cff & Resources2.StringTable.GetString2(45228) & crow & Resources2.StringTable.GetString2(45232) & cColumnIndex)
+        Finally
+            If cda IsNot Nothing Then
+                cda.Dispose()
+                cda = Nothing
+            End If
         End Try
 
         ' A failure in the load above is logged but does not return. The day lookup below runs on
@@ -243,6 +249,8 @@ Partial Public Class GridBuilder
         End If
 
         Dim tgm As Date
+        Dim tgmPower As Date
+        Dim tgmOil As Date
         Dim cCost As Double = 0
         Dim qPower As Double = 0
         Dim cOil As Double = 0
@@ -257,11 +265,11 @@ Partial Public Class GridBuilder
             ' tgm starts at the first day. On a miss with no earlier hit, the lookup checks that
             ' same day and goes straight to the database default.
             tgm = startDate
+            tgmPower = startDate
+            tgmOil = startDate
 
-            ' tgm is shared by the cost, power and adjustment lookups, so a hit in one moves the
-            ' fallback day for the others. Example: day 3 has a cost but no power entry. tgm
-            ' becomes day 3, the power lookup misses on day 3 again, and power takes the database
-            ' default instead of day 2's power value.
+            ' The cost, power and adjustment lookups each keep their own fallback day, so a hit
+            ' in one does not move the fallback day for the others.
             While startDate <= finishDate
 
                 ' _codeLabels, _nameLabels and _adjustmentRates are read here but never created in
@@ -290,11 +298,11 @@ Partial Public Class GridBuilder
 
                 If _nameLabels.ContainsKey(DateFormatting.FormatDate(startDate, False, True, True)) Then
                     qPower = Val(_nameLabels(DateFormatting.FormatDate(startDate, False, True, True)))
-                    tgm = startDate
+                    tgmPower = startDate
                 Else
 
-                    If _nameLabels.ContainsKey(DateFormatting.FormatDate(tgm, False, True, True)) Then
-                        qPower = Val(_nameLabels(DateFormatting.FormatDate(tgm, False, True, True)))
+                    If _nameLabels.ContainsKey(DateFormatting.FormatDate(tgmPower, False, True, True)) Then
+                        qPower = Val(_nameLabels(DateFormatting.FormatDate(tgmPower, False, True, True)))
                     Else
 
                         qPower = Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(45252) & DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & Resources2.StringTable.GetString2(45256)))
@@ -304,12 +312,12 @@ Partial Public Class GridBuilder
                 If _adjustmentRates.ContainsKey(DateFormatting.FormatDate(startDate, False, True, True)) Then
 
                     cOil = Val(_adjustmentRates(DateFormatting.FormatDate(startDate, False, True, True)))
-                    tgm = startDate
+                    tgmOil = startDate
                 Else
 
-                    If _adjustmentRates.ContainsKey(DateFormatting.FormatDate(tgm, False, True, True)) Then
+                    If _adjustmentRates.ContainsKey(DateFormatting.FormatDate(tgmOil, False, True, True)) Then
 
-                        cOil = Val(_adjustmentRates(DateFormatting.FormatDate(tgm, False, True, True)))
+                        cOil = Val(_adjustmentRates(DateFormatting.FormatDate(tgmOil, False, True, True)))
                     Else
                         cOil = Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(45260) & DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & Resources2.StringTable.GetString2(45264)))
                     End If
