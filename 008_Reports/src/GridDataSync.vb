@@ -31,6 +31,7 @@ Public Class GridDataSync
     Public Function SaveGridRows(ByVal form_sub_txt() As KryptonTextBox, ByVal client_sub_txt_list() As KryptonDataGridView, ByVal rows As Integer, ByVal case_id As Integer) As Boolean
         Dim sql As String = ""
         Dim cmd_sql As SqlClient.SqlCommand = Nothing
+        Dim tran As SqlClient.SqlTransaction = Nothing
         Dim value As Integer
         Dim item_id As Integer
         Dim qty As Integer
@@ -39,11 +40,13 @@ Public Class GridDataSync
         Dim k As Integer
 
         Try
+            tran = AppState.DbConnection.BeginTransaction()
             cmd_sql = New SqlClient.SqlCommand
             With cmd_sql
                 sql = Resources2.StringTable.GetString2(39592)
                 .CommandText = sql
                 .Connection = AppState.DbConnection
+                .Transaction = tran
                 .CommandType = CommandType.Text
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(39596), case_id)
@@ -51,12 +54,13 @@ Public Class GridDataSync
             End With
 
             ' Both deletes run before any insert. If a later insert fails, the method returns
-            ' False with the old rows already removed.
+            ' False and the deletes are rolled back.
             cmd_sql = New SqlClient.SqlCommand
             With cmd_sql
                 sql = Resources2.StringTable.GetString2(39600)
                 .CommandText = sql
                 .Connection = AppState.DbConnection
+                .Transaction = tran
                 .CommandType = CommandType.Text
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(39604), case_id)
@@ -76,6 +80,7 @@ Public Class GridDataSync
                     .Connection = AppState.DbConnection
                     .CommandType = CommandType.Text
                     .CommandText = sql
+                    .Transaction = tran
                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(39616), form_sub_txt(i).Text.Trim)
                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(39620), case_id)
 
@@ -96,6 +101,7 @@ Public Class GridDataSync
                         .Connection = AppState.DbConnection
                         .CommandType = CommandType.Text
                         .CommandText = sql
+                        .Transaction = tran
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(39628), value)
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(39632), item_id)
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(39636), qty)
@@ -104,11 +110,19 @@ Public Class GridDataSync
                 Next
 
             Next i
+            tran.Commit()
             SaveGridRows = True
         Catch ex As Exception
+            If Not tran Is Nothing Then
+                Try
+                    tran.Rollback()
+                Catch
+                End Try
+            End If
             AppState.HandleError(constr & Resources2.StringTable.GetString2(39640), ex.Message, "")
             SaveGridRows = False
         Finally
+            If Not tran Is Nothing Then tran.Dispose()
             If Not cmd_sql Is Nothing Then cmd_sql = Nothing
         End Try
 
@@ -139,11 +153,11 @@ Public Class GridDataSync
                 drd = .ExecuteReader
             End With
 
-            ' The maps are cleared only when the query returns rows. With no rows, entries from an
-            ' earlier load stay in place.
+            ' The maps are cleared before every load, so no entries from an earlier load stay in
+            ' place.
+            cat_sql.Clear()
+            cat_forecolor_sql.Clear()
             If drd.HasRows Then
-                cat_sql.Clear()
-                cat_forecolor_sql.Clear()
 
                 While drd.Read()
                     If Not AppState.GracePeriodDays = 1 And Not AppState.Precision = 1 Then
@@ -286,6 +300,8 @@ Public Class GridDataSync
             LoadGridsFromDatabase = i
 
         Catch ex As Exception
+            If Not drd Is Nothing Then drd.Close()
+            If Not clientsql Is Nothing Then clientsql.Close()
             AppState.HandleError(constr & Resources2.StringTable.GetString2(39940), ex.Message, "")
             LoadGridsFromDatabase = 0
         Finally
@@ -313,11 +329,10 @@ Public Class GridDataSync
         Try
             If f1 > 0 Then
 
-                ' "/" divides as a Double and the result is rounded to the nearest Integer, ties
-                ' going to the even number. With 5 rows and f1 = 2, 2.5 rounds to 2, so grids 1
-                ' and 2 get 2 rows each and one row is left over. With 7 rows, 3.5 rounds to 4, so
-                ' grid 1 gets 4 and grid 2 gets the last 3.
-                Dim rows_cnt As Integer = cat_1.Rows.Count / f1
+                ' "\" divides as Integers and drops any remainder. With 5 rows and f1 = 2, grids 1
+                ' and 2 get 2 rows each and one row is left over. With 7 rows, grids 1 and 2 get
+                ' 3 rows each and one row is left over.
+                Dim rows_cnt As Integer = cat_1.Rows.Count \ f1
 
                 Dim cnt As Integer = 0
 
@@ -340,7 +355,7 @@ Public Class GridDataSync
                         cnt += 1
 
                         ' Reaching the last source row empties cat_1. The RowCount check below
-                        ' then ends the outer loop, so the remaining grids get nothing.
+                        ' then ends the outer loop.
                         If cnt = cat_1.RowCount Then
                             cat_1.Rows.Clear()
                             Exit For
@@ -353,9 +368,9 @@ Public Class GridDataSync
                 Next j
 
 
-                ' This pass runs only when rounding went down and cat_1 was not cleared. It hands
-                ' the leftover rows out one each, starting again at grid 1. In the 5-row example,
-                ' the fifth row goes to grid 1.
+                ' This pass runs only when the division left a remainder and cat_1 was not
+                ' cleared. It hands the leftover rows out one each, starting again at grid 1. In
+                ' the 5-row example, the fifth row goes to grid 1.
                 If (cat_1.Rows.Count Mod f1) > 0 Then
 
                     j = 1
@@ -366,6 +381,9 @@ Public Class GridDataSync
                             .Rows.Add()
                             .Rows(.RowCount - 1).Cells(0).Value = cat_1.Rows(cnt).Cells(0).Value
                             .Rows(.RowCount - 1).Cells(2).Value = cat_1.Rows(cnt).Cells(2).Value
+                            .Rows(.RowCount - 1).DefaultCellStyle.ForeColor = Color.FromArgb(cat_forecolor_sql(.Rows(.RowCount - 1).Cells(0).Value))
+                            .Rows(.RowCount - 1).DefaultCellStyle.SelectionForeColor = Color.FromArgb(cat_forecolor_sql(.Rows(.RowCount - 1).Cells(0).Value))
+                            .Rows(.RowCount - 1).Cells(2).Tag = code(cnt)
                         End With
 
                         j = j + 1
@@ -388,7 +406,7 @@ Public Class GridDataSync
 
             If f1 > 0 Then
 
-                Dim rows_cnt As Integer = cat_2.Rows.Count / f1
+                Dim rows_cnt As Integer = cat_2.Rows.Count \ f1
 
                 ' cnt starts again at 0, so cat_2 rows take their tags from the start of code as
                 ' well.
@@ -437,6 +455,9 @@ Public Class GridDataSync
                             .Rows(.RowCount - 1).Cells(1).Value = cat_2.Rows(cnt).Cells(1).Value
                             .Rows(.RowCount - 1).Cells(0).Value = 0
                             .Rows(.RowCount - 1).Cells(2).Value = cat_2.Rows(cnt).Cells(2).Value
+                            .Rows(.RowCount - 1).DefaultCellStyle.ForeColor = Color.FromArgb(cat_sub_forecolor_sql(.Rows(.RowCount - 1).Cells(1).Value))
+                            .Rows(.RowCount - 1).DefaultCellStyle.SelectionForeColor = Color.FromArgb(cat_sub_forecolor_sql(.Rows(.RowCount - 1).Cells(1).Value))
+                            .Rows(.RowCount - 1).Cells(2).Tag = code(cnt)
                         End With
 
                         j = j + 1
