@@ -23,11 +23,7 @@ Public Class GridLoader2
 #Region " Method"
     Sub RefreshGrid(ByRef grid As KryptonDataGridView, ByRef key As String, ByVal code As String, ByVal dicParameter As Dictionary(Of String, String))
         Try
-            Dim sql As String = "Select * from dbo.Eppo_code"
-            If (code <> "") Then
-                sql = sql & " where Country_Code='KH'"
-            End If
-            sql = sql & "Exec dbo.spGetPaging '[dbo].[Eppo_code]','Eppo_Code','Full_Name','" & Replace(key, "'", "''") & "','" & Replace(code, "'", "''") & "'"
+            Dim sql As String = "Exec dbo.spGetPaging '[dbo].[Eppo_code]','Eppo_Code','Full_Name','" & Replace(key, "'", "''") & "','" & Replace(code, "'", "''") & "'"
             DatabaseModule.BindGridWithParameters(sql, grid, dicParameter, True)
             For rowIndex As Integer = 0 To grid.RowCount - 1
                 If grid.Rows(rowIndex).Cells(7).Value = "0" Then
