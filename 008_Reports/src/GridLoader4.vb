@@ -108,6 +108,7 @@ Public Class GridLoader4
             AppState.HandleError(_path + Resources2.StringTable.GetString2(84236), ex.Message, "")
         Finally
             If Not da Is Nothing Then
+                da.Dispose()
                 da = Nothing
             End If
         End Try
@@ -146,6 +147,9 @@ Public Class GridLoader4
             AppState.HandleError(_path + Resources2.StringTable.GetString2(84264), ex.Message, "")
         Finally
 
+            If Not cmd Is Nothing Then
+                cmd.Dispose()
+            End If
             cmd = Nothing
 
         End Try
