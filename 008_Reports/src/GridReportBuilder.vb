@@ -511,7 +511,8 @@ Public Class GridReportBuilder
       nRow.Item(Resources2.StringTable.GetString2(251560)) = AppState.CurrentModule
       dt.Rows.InsertAt(nRow, 3)
       nRow = dt.NewRow
-      ' Index 4 is a blank spacer between the fixed header lines and the subtitle at index 5.
+      ' Index 4 holds the report title, between the fixed header lines and the subtitle at index 5.
+      nRow.Item(Resources2.StringTable.GetString2(251564)) = reportTitle
       dt.Rows.InsertAt(nRow, 4)
 
       nRow = dt.NewRow
