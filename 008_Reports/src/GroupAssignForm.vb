@@ -157,7 +157,7 @@ Public Class GroupAssignForm
 
         ' Val turns non-numeric text into 0 and stops at the first non-digit, so the group value
         ' in this query is always a number; for example, "12abc" gives 12.
-        mstrSQL = "SELECT di.AssignedID, Description FROM tblAssignedID di LEFT OUTER JOIN tblGroupToAssignedIDXref dix ON di.AssignedID=dix.AssignedID WHERE GroupID=" & CStr(Val(mstrEditTableName)) & " AND dix.AssignedID IS NULL"
+        mstrSQL = "SELECT di.AssignedID, Description FROM tblAssignedID di LEFT OUTER JOIN tblGroupToAssignedIDXref dix ON di.AssignedID=dix.AssignedID AND dix.GroupID=" & CStr(Val(mstrEditTableName)) & " WHERE dix.AssignedID IS NULL"
 
         DatabaseModule.BindGridFromQuery(mstrSQL, dgUnAssigned, False)
 
