@@ -121,11 +121,11 @@ Partial Public Class GroupBookingForm
 			If dgUnits.SelectedRows(0).Cells("iStatus").Value = gEnumUnitStatus.Deployed Then
 				_bookingData.ApplyLevel(3, Val(dgUnits.SelectedRows(0).Cells("Unassigned_Door_ID").Value))
 			ElseIf dgUnits.SelectedRows(0).Cells("iStatus").Value = gEnumUnitStatus.ReturnAndStay Then
-				_bookingData.ApplyLevel(2, Val(dgUnits.SelectedRows(0).Cells("Quarantine_Door_ID").Value))
+				_bookingData.ApplyLevel(2, Val(dgUnits.SelectedRows(0).Cells("ReturnedAndStayed_Door_ID").Value))
 			ElseIf dgUnits.SelectedRows(0).Cells("iStatus").Value = gEnumUnitStatus.InTransit Or dgUnits.SelectedRows(0).Cells("iStatus").Value = gEnumUnitStatus.Canceled Then
 				_bookingData.ApplyLevel(1, Val(dgUnits.SelectedRows(0).Cells("InTransit_Door_ID").Value))
 			ElseIf dgUnits.SelectedRows(0).Cells("iStatus").Value = gEnumUnitStatus.Quarantined Then
-				_bookingData.ApplyLevel(4, Val(dgUnits.SelectedRows(0).Cells("ReturnedAndStayed_Door_ID").Value))
+				_bookingData.ApplyLevel(4, Val(dgUnits.SelectedRows(0).Cells("Quarantine_Door_ID").Value))
 			End If
 
 			' If nothing is selected in the group grid, the first group is selected so the
@@ -173,7 +173,7 @@ Partial Public Class GroupBookingForm
 #Region "Group Footer Events"
 
 	''' <summary>
-	''' Deletes the selected group only when all three counts are 0. Otherwise it warns that the
+	''' Deletes the selected group only when no user belongs to it. Otherwise it warns that the
 	''' group still has users.
 	''' </summary>
 	Private Sub RemoveSelectedGroup(sender As Object, e As EventArgs) Handles btnGroupDelete.Click
@@ -193,7 +193,7 @@ Partial Public Class GroupBookingForm
 			' shown in the warning.
 			groupId = dgGroup.SelectedRows(0).Cells(0).Value
 			unitGroupId = dgGroup.SelectedRows(0).Cells(1).Value
-			userFilter = "Group " & groupId & vbNullString
+			userFilter = "Group_ID = " & groupId & vbNullString
 			' The position is saved before the refresh so the same row can be selected again
 			' afterwards.
 			rowIndex = dgGroup.SelectedRows(0).Index
@@ -201,11 +201,12 @@ Partial Public Class GroupBookingForm
 			groupsFilter = "DELETE FROM Groups WHERE Group_ID = " & groupId
 			subnetFilter = "DELETE FROM Group_Subnet_Access WHERE Group_ID = " & groupId
 
-			If DatabaseModule.QueryInt("User", userFilter) = 0 And DatabaseModule.QueryInt("Group_Subnet_Access", groupsFilter) = 0 And DatabaseModule.QueryInt("Groups", subnetFilter) = 0 Then
+			If DatabaseModule.QueryInt("User", userFilter) = 0 Then
 				'Delete group and any group subnet access records
-				DatabaseModule.ExecuteCommand("DELETE FROM Group_Subnet_Access WHERE Group_ID = " & userFilter)
+				DatabaseModule.ExecuteCommand(subnetFilter)
+				DatabaseModule.ExecuteCommand(groupsFilter)
 				'Any group users
-				If DatabaseModule.QueryInt("Group_User_Access", "IUserGroupID = " & unitGroupId & vbNullString) = 0 Then
+				If DatabaseModule.QueryInt("Group_User_Access", "IUserGroupID = " & unitGroupId & vbNullString) > 0 Then
 					DatabaseModule.ExecuteCommand("DELETE FROM Group_User_Access WHERE IUserGroupID = " & unitGroupId & vbNullString)
 				End If
 				' Export files are keyed by the unit group id, not the group id.
