@@ -617,11 +617,13 @@ Partial Public Class GroupBookingForm
 
                     ' The row position is captured before RefreshGroups reloads the group grid, so
                     ' the same position can be selected again afterwards.
-                    iRow = dgGroup.SelectedRows(0).Index
+                    Dim hadGroupRow As Boolean = dgGroup.SelectedRows.Count > 0
+
+                    If hadGroupRow Then iRow = dgGroup.SelectedRows(0).Index
 
                     RefreshGroups(_activeGroupId)
 
-                    SalesHelpers.SelectRowAndCell(dgGroup, iRow)
+                    If hadGroupRow Then SalesHelpers.SelectRowAndCell(dgGroup, iRow)
 
                     If dgGroup.SelectedRows.Count > 0 Then
 
