@@ -37,7 +37,7 @@ Public Class GroupListForm
     ''' Selects the whole text when a search box gets focus, so typing replaces the previous value.
     ''' </summary>
     Private Sub ntRegisterTextboxEnterEvent()
-        AddHandler txtStreet.GotFocus, AddressOf SalesHelpers.SelectAllText
+        AddHandler txtGroupName.GotFocus, AddressOf SalesHelpers.SelectAllText
         AddHandler txtStreet.GotFocus, AddressOf SalesHelpers.SelectAllText
         AddHandler txtFirstName.GotFocus, AddressOf SalesHelpers.SelectAllText
         AddHandler txtCity.GotFocus, AddressOf SalesHelpers.SelectAllText
