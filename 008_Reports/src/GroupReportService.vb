@@ -294,8 +294,12 @@ Public Class GroupReportService
         Catch ex As Exception
             ' Errors are reported here, not thrown. The caller gets a dictionary that is still
             ' fully keyed.
+            If dr IsNot Nothing Then dr.Close()
             AppState.HandleError(msSource & Resources2.StringTable.GetString2(38636), ex.Message, "")
         Finally
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
             dr = Nothing
             cmd = Nothing
         End Try
