@@ -211,7 +211,7 @@ Partial Public Class GuestCheckInForm
     ''' </summary>
     Private Sub FillEmptyAddressFields()
         Try
-            If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DeviceName) Then
+            If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DevicePort) Then
                 txtStreet.Text = AppState.DevicePort
             End If
             If txtCity.Text = "" Or UCase(txtCity.Text) = UCase(AppState.DeviceModel) Then
