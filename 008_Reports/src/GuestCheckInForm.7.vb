@@ -525,7 +525,7 @@ Partial Public Class GuestCheckInForm
                 ' This check only applies when _microUnitId is 0 or less. A scalar that is empty
                 ' or not numeric makes CDbl throw, so the error is reported and the step does not
                 ' advance.
-                If _microUnitId <= 0 And CDbl(DatabaseModule.ExecuteScalarString(Resources2.StringTable.GetString2(224168) & 2 & Resources2.StringTable.GetString2(224172) & 3 & Resources2.StringTable.GetString2(224176), tmpOption)) > 0 Then
+                If _microUnitId <= 0 AndAlso CDbl(DatabaseModule.ExecuteScalarString(Resources2.StringTable.GetString2(224168) & 2 & Resources2.StringTable.GetString2(224172) & 3 & Resources2.StringTable.GetString2(224176), tmpOption)) > 0 Then
                     tmpErrorMessage = Localizer.GetMessage(1132, Resources2.StringTable.GetString2(224180))
                     tmpErrorMessage = Replace(tmpErrorMessage, Resources2.StringTable.GetString2(224184), AppState.PrinterQueue, 1, (-1))
                     tmpErrorMessage = Replace(tmpErrorMessage, Resources2.StringTable.GetString2(224188), AppState.AppName, 1, (-1))
