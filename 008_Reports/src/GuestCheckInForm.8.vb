@@ -429,6 +429,9 @@ Partial Public Class GuestCheckInForm
                     allowed = True
                 End If
             End If
+            If regKey IsNot Nothing Then
+                regKey.Close()
+            End If
 
 
             _street = ""
@@ -579,7 +582,7 @@ Partial Public Class GuestCheckInForm
             GuestFormModule.SplitNameField(CheckInInfo, txtFullName)
 
             ' When the duplicate check fails, the name box is cleared and no address is applied.
-            If Not CheckDuplicateGuest(CheckInInfo(8), CheckInInfo(10), CheckInInfo(9)) Then
+            If Not CheckDuplicateGuest(CheckInInfo(4), CheckInInfo(6), CheckInInfo(5)) Then
                 txtFullName.Text = ""
                 Exit Sub
             End If
