@@ -396,7 +396,7 @@ Public Class GuestDetailsDialog
                 Me.cboGuestCategory.SelectedIndex = 0
             Else
                 intCount = DatabaseModule.QueryLastIndex("")
-                Me.cboGuestCategory.SelectedIndex = intCount + 1
+                Me.cboGuestCategory.SelectedIndex = intCount
             End If
 
         Catch ex As Exception
