@@ -356,7 +356,7 @@ Partial Public Class GuestDetailsForm2
 
         Try
 
-            If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DeviceName) Then
+            If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DevicePort) Then
 
                 txtStreet.Text = AppState.DevicePort
             End If
