@@ -174,9 +174,10 @@ Partial Public Class GuestDetailsForm2
                 _choicesByIndex.Add(i, "")
             Next
 
-            ' Items are appended without clearing, so the list holds exactly three entries only
-            ' when it starts empty.
+            ' The list is cleared before the items are appended, so it always holds exactly three
+            ' entries.
             With Me.cboPrimary
+                .Items.Clear()
                 .Items.Add(Localizer.Translate(372, Resources2.StringTable.GetString2(156632)))
                 .Items.Add(Localizer.Translate(371, Resources2.StringTable.GetString2(156636)))
                 .Items.Add(Localizer.Translate(369, Resources2.StringTable.GetString2(156640)))
