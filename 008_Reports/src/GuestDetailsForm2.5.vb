@@ -501,9 +501,9 @@ Partial Public Class GuestDetailsForm2
 
     Private Sub SaveGroupBooking()
         Try
-            ' The test is on the untrimmed text, so only a truly empty box stops the save. Nothing
+            ' The test is on the trimmed text, so an empty or blank box stops the save. Nothing
             ' is stored before this return.
-            If txtGroupName.Text = "" Then
+            If Trim(txtGroupName.Text) = "" Then
                 zaldetiaMsgBox.Show(Localizer.GetText(492, Resources2.StringTable.GetString2(156912)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning) : txtGroupName.Focus() : Return
             End If
 
