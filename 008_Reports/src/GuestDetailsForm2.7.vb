@@ -233,6 +233,7 @@ Partial Public Class GuestDetailsForm2
                     ioChkCardScanner = True
                 End If
             End If
+            oDialogRegistry.Close()
 
             ' All scan outputs are cleared first so a failed, cancelled or partial scan never
             ' carries the previous guest's values into the duplicate check and save.
@@ -398,6 +399,7 @@ Partial Public Class GuestDetailsForm2
                     ioChkCardScanner = True
                 End If
             End If
+            oDialogRegistry.Close()
 
             ' _emailValue is not cleared here. It is set only when ProcessIDCard succeeds or
             ' in the ShowParameters branch; otherwise it keeps its earlier value, which then
