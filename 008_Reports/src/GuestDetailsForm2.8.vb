@@ -120,7 +120,7 @@ Partial Public Class GuestDetailsForm2
             ' AppState.LastBackupDate passes.
             If dtpOutDate.Value.Date > AppState.LastBackupDate Then
                 zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(157468), AppState.AppTitle, MessageBoxIcon.Warning)
-                dtpInDate.Focus()
+                dtpOutDate.Focus()
                 Return False
             End If
 
