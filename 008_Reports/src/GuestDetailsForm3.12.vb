@@ -60,7 +60,7 @@ Partial Public Class GuestDetailsForm3
                     .Add("PARTYID", -1)
                     ' Anything other than "M", including an empty string, maps to 3.
                     .Add("PREFIXID", IIf(Gender = "M", 2, 3))
-                    .Add("FIRSTNAME", Phone)
+                    .Add("FIRSTNAME", FirstName)
                     .Add("LASTNAME", FullName)
                     .Add("MIDDLENAME", "")
                     If IsDate(DateOfBirth) Then
@@ -91,7 +91,7 @@ Partial Public Class GuestDetailsForm3
                     .Add("IUI", -1)
                     .Add("IUE", RoomId)
                     .Add("PREFIXID", IIf(Gender = "M", 2, 3))
-                    .Add("FIRSTNAME", Phone)
+                    .Add("FIRSTNAME", FirstName)
                     .Add("LASTNAME", FullName)
                     .Add("MIDDLENAME", "")
                     If IsDate(DateOfBirth) Then
@@ -123,7 +123,7 @@ Partial Public Class GuestDetailsForm3
                     .Add("IUE", companyId)
                     .Add("PARTYID", RoomId)
                     .Add("PREFIXID", IIf(Gender = "M", 2, 3))
-                    .Add("FIRSTNAME", Phone)
+                    .Add("FIRSTNAME", FirstName)
                     .Add("LASTNAME", FullName)
                     .Add("MIDDLENAME", "")
                     If IsDate(DateOfBirth) Then
