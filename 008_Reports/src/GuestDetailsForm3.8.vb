@@ -301,9 +301,11 @@ Partial Public Class GuestDetailsForm3
                 Case 0
                     'Checked
                     If dgDocumentType.Item(0, e.RowIndex).EditedFormattedValue = True Then
-                        ' Setting chkAll.Checked raises its CheckedChanged handler, which writes
-                        ' that state into column 0 of every row.
+                        ' The CheckedChanged handler is detached while chkAll is cleared, so the
+                        ' other rows keep their ticks.
+                        RemoveHandler chkAll.CheckedChanged, AddressOf OnSelectAllDocumentsClick
                         chkAll.Checked = False
+                        AddHandler chkAll.CheckedChanged, AddressOf OnSelectAllDocumentsClick
                     Else
                         If SalesHelpers.CountCheckedRows(dgDocumentType) + 1 >= dgDocumentType.Rows.Count Then
                             chkAll.Checked = True
@@ -324,7 +326,9 @@ Partial Public Class GuestDetailsForm3
                 Case 0
                     'Checked
                     If dgVehicleDetail.Item(0, e.RowIndex).EditedFormattedValue = True Then
+                        RemoveHandler chkVehicleAll.CheckedChanged, AddressOf OnSelectAllVehiclesClick
                         chkVehicleAll.Checked = False
+                        AddHandler chkVehicleAll.CheckedChanged, AddressOf OnSelectAllVehiclesClick
                     Else
                         If SalesHelpers.CountCheckedRows(dgVehicleDetail) + 1 >= dgVehicleDetail.Rows.Count Then
                             chkVehicleAll.Checked = True
@@ -534,8 +538,10 @@ Partial Public Class GuestDetailsForm3
             If _pictureDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' A file that is not a valid image throws here and leaves the current picture in
                 ' place. The Bitmap keeps its file open for as long as it is in use.
+                Dim oldBitmap As Bitmap = _guestBitmap
                 _guestBitmap = New Bitmap(_pictureDialog.FileName)
                 picGuestPicture.Image = _guestBitmap
+                If oldBitmap IsNot Nothing Then oldBitmap.Dispose()
                 HasPicture = True
             End If
 
