@@ -79,6 +79,8 @@ Partial Public Class GuestDetailsForm3
                     End With
                     If DatabaseModule.QueryHasRowsWithParameters(strQuery, parameters) Then
                         intVisitorLogId = CInt(Val(DatabaseModule.ExecuteScalarString(strQuery, parameters)))
+                    Else
+                        Exit Sub
                     End If
                     strPictureLocation = strFolder & intVisitorLogId & "-FrontDesk.jpg"
                 End If
@@ -110,6 +112,7 @@ Partial Public Class GuestDetailsForm3
             Else
                 If Val(regKey.GetValue(Resources2.StringTable.GetString2(159604))) = 1 Then wasSuccessful = True
             End If
+            regKey.Close()
             FullName = ""
             BirthDateText = ""
             AgeText = ""
