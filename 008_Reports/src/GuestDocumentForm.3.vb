@@ -305,7 +305,7 @@ Partial Public Class GuestDocumentForm
                     If oPG.CheckCardNumberInPaymentIDs(sCardno, txtDocumentNoCC).ErrorCode = 0 Then
 
                         zaldetiaMsgBox.Show(MessageCatalog.GetMessage(359, ResourceStrings.StringTable.GetString2(134712)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        txtDocumentNo.Focus()
+                        txtDocumentNoCC.Focus()
                         Return False
                     End If
                 End If
