@@ -400,7 +400,7 @@ Partial Public Class GuestDocumentForm
             bDocumentCheck = Trim(Me.txtName.Text) <> Me.txtName.Tag Or _
                                              Me.txtIssuePlace.Tag <> Trim(Me.txtIssuePlace.Text) Or _
                                              Me.txtCountry.Tag <> Trim(Me.txtCountry.Text) Or _
-                                             Me.txtName.Tag <> Trim(Me.txtName.Text) Or _
+                                             Me.txtRemark.Tag <> Trim(Me.txtRemark.Text) Or _
                                              Me.txtIssueBy.Tag <> Trim(Me.txtIssueBy.Text) Or _
                                              Me.cboDocumentType.Tag <> Me.cboDocumentType.SelectedValue Or _
                                              Me.txtDocumentNo.Tag <> Trim(Me.txtDocumentNo.Text) Or _
@@ -466,28 +466,33 @@ Partial Public Class GuestDocumentForm
                         strGSImagePath = Me._cityValue
                     End If
 
-                    Dim myImage As Bitmap
-                    Dim myThumbnail As Bitmap
-                    myImage = New System.Drawing.Bitmap(strGSImagePath)
+                    Dim myImage As Bitmap = Nothing
+                    Dim myThumbnail As Bitmap = Nothing
+                    Dim gr As Graphics = Nothing
+                    Try
+                        myImage = New System.Drawing.Bitmap(strGSImagePath)
 
-                    myThumbnail = New Bitmap(Me.picDocumentImage.Image.Width, Me.picDocumentImage.Image.Height)
-                    Dim gr As Graphics = Graphics.FromImage(myThumbnail)
+                        myThumbnail = New Bitmap(Me.picDocumentImage.Image.Width, Me.picDocumentImage.Image.Height)
+                        gr = Graphics.FromImage(myThumbnail)
 
-                    gr.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
-                    gr.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+                        gr.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+                        gr.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
-                    ' The source bitmap is scaled to the size of the image on screen. A 2000x1250
-                    ' file shown as a 1000x625 image is saved at 1000x625.
-                    gr.DrawImage(myImage, New Rectangle(0, 0, Me.picDocumentImage.Image.Width, Me.picDocumentImage.Image.Height),
-                        New Rectangle(0, 0, myImage.Width, myImage.Height), GraphicsUnit.Pixel)
+                        ' The source bitmap is scaled to the size of the image on screen. A
+                        ' 2000x1250 file shown as a 1000x625 image is saved at 1000x625.
+                        gr.DrawImage(myImage, New Rectangle(0, 0, Me.picDocumentImage.Image.Width, Me.picDocumentImage.Image.Height),
+                            New Rectangle(0, 0, myImage.Width, myImage.Height), GraphicsUnit.Pixel)
 
-                    gr.Dispose()
+                        gr.Dispose()
 
-                    ' Save thumbnail
-                    myThumbnail.Save(strFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
-                    ' Bitmap(path) keeps the source file locked until this Dispose.
-                    myImage.Dispose()
-                    myThumbnail.Dispose()
+                        ' Save thumbnail
+                        myThumbnail.Save(strFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    Finally
+                        If gr IsNot Nothing Then gr.Dispose()
+                        ' Bitmap(path) keeps the source file locked until this Dispose.
+                        If myImage IsNot Nothing Then myImage.Dispose()
+                        If myThumbnail IsNot Nothing Then myThumbnail.Dispose()
+                    End Try
 
                 End If
             ElseIf intResult = Windows.Forms.DialogResult.Cancel Then
