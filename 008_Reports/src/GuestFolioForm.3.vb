@@ -504,8 +504,8 @@ Partial Public Class GuestFolioForm
             Return strPaymentIDs
         Catch ex As Exception
             AppState.HandleError(_captionPrefix & ResourceStrings.StringTable.GetString(108056), ex.Message, "")
-            ' On failure the list is empty and _hasMainSelection is left as it was before the
-            ' call.
+            ' On failure the list is empty and _hasMainSelection is cleared.
+            _hasMainSelection = False
             Return ""
         Finally
             lstPaymentIDResponse = Nothing
