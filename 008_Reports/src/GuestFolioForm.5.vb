@@ -252,8 +252,12 @@ Partial Public Class GuestFolioForm
 
         Try
             ' .Date drops the time of day, so the check below compares whole days.
-            dtpArrivalDate = CDate(dgMainGuest.SelectedRows(0).Cells(5).Value).Date
-            dtpDepartureDate = CDate(dgMainGuest.SelectedRows(0).Cells(6).Value).Date
+            Dim dgSource As DataGridView = If(tabGrid.SelectedPage.Name = pgSharedPage.Name, dgSharedGuest, dgMainGuest)
+            If dgSource.SelectedRows.Count = 0 Then
+                Exit Sub
+            End If
+            dtpArrivalDate = CDate(dgSource.SelectedRows(0).Cells(5).Value).Date
+            dtpDepartureDate = CDate(dgSource.SelectedRows(0).Cells(6).Value).Date
 
             ' When AccessPastDatesRight is 0, a stay that both arrived and departed before the
             ' reference date is refused. Example: with a reference date of the 10th, a stay from the
