@@ -295,12 +295,13 @@ Partial Public Class GuestFolioForm2
 
             ' The scanner counts as attached only when the first registry value exists and the
             ' second reads numerically as 1. Any other value takes the "no scanner" message below.
-            If objKey.GetValue(Resources2.StringTable.GetString2(146916)) Is Nothing Then
+            If objKey Is Nothing OrElse objKey.GetValue(Resources2.StringTable.GetString2(146916)) Is Nothing Then
             Else
                 If Val(objKey.GetValue(Resources2.StringTable.GetString2(146920))) = 1 Then
                     isAttachedToDSPC = True
                 End If
             End If
+            If objKey IsNot Nothing Then objKey.Close()
 
             ' Fields are cleared first so a failed or partial scan never keeps the previous
             ' guest's data.
@@ -465,6 +466,7 @@ Partial Public Class GuestFolioForm2
                     isAttachedToDSPC = True
                 End If
             End If
+            objKey.Close()
 
 
             ''prepare variables to hold data
