@@ -22,7 +22,7 @@ Partial Public Class GuestFolioForm2
         Dim lnPoolRefId As Integer
         Dim lnReturnValue As Integer
         Dim lsParam As Dictionary(Of String, String)
-        Dim loReader As SqlDataReader
+        Dim loReader As SqlDataReader = Nothing
         Dim loGroup As New CheckInInfoLoader
         Try
             _rentalTotal = 0
@@ -204,6 +204,7 @@ Partial Public Class GuestFolioForm2
             End With
 
         Catch ex As Exception
+            If loReader IsNot Nothing AndAlso Not loReader.IsClosed Then loReader.Close()
             Call AppState.HandleError(Me.Name & StringTable.GetString2(147580), ex.Message, "")
         Finally
             loGroup.SendFailureNotice(GuestId)
