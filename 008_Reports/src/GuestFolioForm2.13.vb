@@ -313,7 +313,9 @@ Partial Public Class GuestFolioForm2
             End If
             Return False
         Catch ex As Exception
-            ' errMsg keeps whatever value it held when the exception was thrown.
+            ' The error is reported and errMsg carries its text.
+            AppState.HandleError(_errorPrefix & System.Reflection.MethodBase.GetCurrentMethod.Name.ToString, ex.Message, "")
+            errMsg = ex.Message
             Return False
         Finally
             ' Runs on every exit from this function, including after SaveEntries on success.
