@@ -315,7 +315,10 @@ Partial Public Class GuestFolioForm2
 
         Try
             ' Without a booking, no entry runs, email included.
-            If _bookingId <= 0 Then Exit Sub
+            If _bookingId <= 0 Then
+                kcmFolioConfirmation.SelectedIndex = -1
+                Exit Sub
+            End If
             If kcmFolioConfirmation.SelectedIndex = 0 Then
                 My.Forms.ConfirmationReportViewer.LoadConfirmation(_bookingId, True, False)
             ElseIf kcmFolioConfirmation.SelectedIndex = 1 Then
