@@ -174,6 +174,7 @@ Partial Public Class GuestFolioForm2
                     ' Files are looked for only after this call has run for the same row.
                     My.Forms.FolioPrintForm.PrintFolioDocuments(intFirstID, intSecondID, intThirdID, blnPrint, blnEmail, 1)
                     If blnEmail Then
+                        strFilePath = ""
                         ' Only the first positive id, in the order first, second, third,
                         ' chooses the file path. With ShowParameters set, the path also
                         ' includes AppState.BranchName.
@@ -310,7 +311,7 @@ Partial Public Class GuestFolioForm2
     ''' afterwards.
     ''' </summary>
     Private Function ZipFolioFiles(ByVal dicFolioFile As Dictionary(Of String, String)) As String
-        Dim zip As ZipFile
+        Dim zip As ZipFile = Nothing
         Dim strBatchFilesFolder As String = ""
         Dim strfilename As String
         Try
@@ -340,6 +341,10 @@ Partial Public Class GuestFolioForm2
         Catch ex As Exception
             ZipFolioFiles = ""
             AppState.HandleError(_errorPrefix & ": CreateZipOfFolios()", ex.Message, "")
+        Finally
+            If zip IsNot Nothing Then
+                zip.Dispose()
+            End If
         End Try
     End Function
 
