@@ -157,6 +157,7 @@ Partial Public Class GuestFolioForm2
                 cboPlanType.Enabled = True
             End If
         Catch ex As Exception
+            _isCheckedIn = False
             AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString2(144640), ex.Message, "")
         End Try
     End Sub
@@ -433,9 +434,11 @@ Partial Public Class GuestFolioForm2
             dr.Close()
             dr = Nothing
         Catch ex As SqlException
+            If dr IsNot Nothing Then dr.Close()
             ' Only database errors include the query text and booking id in the report.
             AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString2(144752), ex.Message, sql + ResourceStrings.StringTable.GetString2(144756) & _bookingId)
         Catch ex As Exception
+            If dr IsNot Nothing Then dr.Close()
             AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString2(144760), ex.Message, "")
         End Try
     End Sub
