@@ -354,7 +354,7 @@ Partial Public Class GuestFolioForm2
     Private Sub ResetAddressDefaults()
 
         Try
-            If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DeviceName) Then txtStreet.Text = AppState.DevicePort
+            If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DevicePort) Then txtStreet.Text = AppState.DevicePort
             If txtCity.Text = "" Or UCase(txtCity.Text) = UCase(AppState.DeviceModel) Then txtCity.Text = AppState.DeviceModel
             If txtState.Text = "" Or UCase(txtState.Text) = UCase(AppState.DeviceSerial) Then txtState.Text = AppState.DeviceSerial
             If txtZipCode.Text = "" Or UCase(txtZipCode.Text) = UCase(AppState.DeviceFirmware) Then txtZipCode.Text = AppState.DeviceFirmware
