@@ -143,7 +143,7 @@ Partial Public Class GuestFolioForm2
             End If
 
             'folio
-            If AppState.ViewIndex = 0 And AppState.ViewIndex = 3 Then
+            If AppState.ViewIndex = 0 Or AppState.ViewIndex = 3 Then
                 lblFranchiseFolio.Visible = True
                 txtFranchiseFolio.Visible = True
             Else
@@ -282,7 +282,7 @@ Partial Public Class GuestFolioForm2
 
             _originalNoOfDays = nduNoOfDays.Value
 
-            _originalNoOfDays = DateDiff(DateInterval.Day, _referenceDate, _originalInDate)
+            _selectedGroupIndex = DateDiff(DateInterval.Day, _originalInDate, _referenceDate)
 
             ' GetListings fills ContactData before LoadBookingIntoForm reads it. The temp rows are
             ' deleted only after the form is loaded.
