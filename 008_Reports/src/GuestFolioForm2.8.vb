@@ -326,7 +326,7 @@ Partial Public Class GuestFolioForm2
             If btnCheckIn.Checked = ButtonCheckState.Checked Or btnCheckOut.Checked = ButtonCheckState.Checked Then
                 If Not IsDBNull(dgGroupMembers.SelectedRows(0).Cells("OutDate").Value) Then
 
-                    If dgGroupMembers.SelectedRows(0).Cells("OutDate").Value > 0 Then
+                    If CDate(dgGroupMembers.SelectedRows(0).Cells("OutDate").Value) > DateTime.MinValue Then
                         dcVatSaleTaxResult.Clear()
                         dcVatSaleTaxResult.Add("HotelDate", CStr(dgGroupMembers.SelectedRows(0).Cells("OutDate").Value))
 
@@ -456,7 +456,7 @@ Partial Public Class GuestFolioForm2
                                 nSqNo = CInt(Val(dgGroupMembers.Rows(i).Cells("SqNo").Value))
                             ElseIf nBookingType = 2 Then
 
-                                If IsDBNull(dgGroupMembers.Rows(i).Cells("GuestsBookingID").Value) Then
+                                If IsDBNull(dgGroupMembers.Rows(i).Cells("RegistrationID").Value) Then
                                     nGuestBookingID = -1
                                 Else
                                     nGuestBookingID = CInt(Val(dgGroupMembers.Rows(i).Cells("RegistrationID").Value))
