@@ -189,8 +189,8 @@ Partial Public Class GuestFolioForm2
 
             txtPhoneNumber.Tag = Trim(txtPhoneNumber.Text)
             txtEmail.Tag = Trim(txtEmail.Text)
-            cboPlanType.Tag = cboPlanType.Text
-            cboBusinessSourceCategory.Tag = cboBusinessSourceCategory.Text
+            cboPlanType.Tag = Trim(cboPlanType.Text)
+            cboBusinessSourceCategory.Tag = Trim(cboBusinessSourceCategory.Text)
 
             ' The CheckState is stored rather than Checked, so a change to or from the
             ' indeterminate state also counts as an edit.
