@@ -800,9 +800,9 @@ Public Class GuestGrid
     Public Sub WriteAuditLog(ByVal amount As Double, ByVal id As Integer, ByVal code As String)
         Dim SqlStr As String = ""
         Try
-            SqlStr = Resources2.StringTable.GetString2(66292) & amount & Resources2.StringTable.GetString2(66296) & amount & Resources2.StringTable.GetString2(66300) & amount & Resources2.StringTable.GetString2(66304) & code & Resources2.StringTable.GetString2(66308) & My.Forms.GetSessionForm().GetUserId() & Resources2.StringTable.GetString2(66312) & id & Resources2.StringTable.GetString2(66316)
+            SqlStr = Resources2.StringTable.GetString2(66292) & amount & Resources2.StringTable.GetString2(66296) & amount & Resources2.StringTable.GetString2(66300) & amount & Resources2.StringTable.GetString2(66304) & Replace(code, "'", "''") & Resources2.StringTable.GetString2(66308) & My.Forms.GetSessionForm().GetUserId() & Resources2.StringTable.GetString2(66312) & id & Resources2.StringTable.GetString2(66316)
             DatabaseModule.ExecuteCommand(SqlStr)
-            SqlStr = Resources2.StringTable.GetString2(66320) & code & Resources2.StringTable.GetString2(66324)
+            SqlStr = Resources2.StringTable.GetString2(66320) & Replace(code, "'", "''") & Resources2.StringTable.GetString2(66324)
             DatabaseModule.ExecuteCommand(SqlStr)
         Catch ex As Exception
             AppState.HandleError(_BaseClassName & Resources2.StringTable.GetString2(66328), ex.Message, "")
