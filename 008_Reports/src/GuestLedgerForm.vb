@@ -107,8 +107,6 @@ Public Class GuestLedgerForm
                 SalesHelpers.ApplyGridLayout(dgInHouse, gintInHouseGuest, CInt(cboBuildingName.SelectedValue), Me.Name)
             Case gintToChkOut
                 SalesHelpers.ApplyGridLayout(dgToChkOut, gintToChkOut, CInt(cboBuildingName.SelectedValue), Me.Name)
-            Case gintCheckedOut
-                SalesHelpers.ApplyGridLayout(dgCheckedOut, gintCheckedOut, CInt(cboBuildingName.SelectedValue), Me.Name)
 
                 ' Reapplies the sort last recorded by dgToChkOut_Sorted. Columns 0 and 1 are never
                 ' restored. Before the user has sorted, the column defaults to 0, so nothing is
@@ -116,6 +114,8 @@ Public Class GuestLedgerForm
                 If mintSortColumn > 1 Then
                     dgToChkOut.Sort(dgToChkOut.Columns(mintSortColumn), mintSortDirection)
                 End If
+            Case gintCheckedOut
+                SalesHelpers.ApplyGridLayout(dgCheckedOut, gintCheckedOut, CInt(cboBuildingName.SelectedValue), Me.Name)
             Case gintRes
                 SalesHelpers.ApplyGridLayout(dgRes, gintRes, CInt(cboBuildingName.SelectedValue), Me.Name)
             Case gintBooking
