@@ -115,9 +115,8 @@ Partial Public Class GuestLedgerForm2
 
             Me.SuspendLayout()
             If AppSettings.TimeOffsetEnabled Then
-                ' Only the date part is offset here, while the load handler offsets the full
-                ' timestamp.
-                dtSystemDate = AppState.ApplyTimeOffset(dtSystemDate.Date)
+                ' The full timestamp is offset here, as the load handler does.
+                dtSystemDate = AppState.ApplyTimeOffset(dtSystemDate)
             End If
             ' Each label is the current culture's abbreviated day name followed by the date in the
             ' configured format.
