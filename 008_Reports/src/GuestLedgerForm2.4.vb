@@ -261,7 +261,7 @@ Partial Public Class GuestLedgerForm2
                             nCount = dgChangeUnits.Rows(nRowsCount).Cells(Resources2.StringTable.GetString2(190968)).Value
                             nGlRef = IIf(IsDBNull(dgChangeUnits.Rows(nRowsCount).Cells(Resources2.StringTable.GetString2(190972)).Value), -1, dgChangeUnits.Rows(nRowsCount).Cells(Resources2.StringTable.GetString2(190976)).Value)
                             ' Daily entries are saved only for checked rows.
-                            objCheckOutData.SaveDailyEntries(nCount, nGlRef, dtConSvcEnd, dtConSvcEnd.AddDays(1))
+                            objCheckOutData.SaveDailyEntries(nCount, nGlRef, dtCurrentDate.AddDays(-1), dtCurrentDate)
                         End If
                     Next
 
