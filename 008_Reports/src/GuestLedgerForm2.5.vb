@@ -330,8 +330,8 @@ Partial Public Class GuestLedgerForm2
         Dim lsOptionInstallationPath As String = ""
         Try
             lsOptionInstallationPath = SalesHelpers.GetShortPath(AppState.ScreenshotFolder) & AppState.ApiAuthScheme
-            ' "hh" is the 12-hour hour with no AM/PM marker, so 14:30:00 is written as 02:30:00.
-            lsTimeInINI = ResourceStrings.StringTable.GetString(191480) & Format(dtAutomaticNewDay.Value, "hh:mm:ss")
+            ' "HH" is the 24-hour hour, so 14:30:00 is written as 14:30:00.
+            lsTimeInINI = ResourceStrings.StringTable.GetString(191480) & Format(dtAutomaticNewDay.Value, "HH:mm:ss")
             If chkAutomaticNewDay.Checked Then
                 With _backupService
                     .SetSchemaValue(ResourceStrings.StringTable.GetString(191488), chkAutomaticNewDay.CheckState)
@@ -340,14 +340,14 @@ Partial Public Class GuestLedgerForm2
                 lsGuestFolder = "start """ & AppState.ApiEndpoint & "\GuestFolder\"" """
                 ' Shell does not wait here, so both commands start without any check that the
                 ' first one has finished or succeeded.
-                Shell(lsGuestFolder, AppWinStyle.MinimizedFocus, False)
+                Shell("cmd /s /c """ & lsGuestFolder & """", AppWinStyle.MinimizedFocus, False)
                 lsGuestFolder = ResourceStrings.StringTable.GetString(191508) & lsTimeInINI & """ """ & AppState.ApiEndpoint & """ """ & lsOptionInstallationPath & """ NewDay"
                 Shell(lsGuestFolder, AppWinStyle.MinimizedFocus, False)
             Else
                 ' When the box is unchecked, the two options are not written, so the stored state
                 ' and date stay as they were.
                 lsGuestFolder = "start """ & AppState.ApiEndpoint & "\GuestFolder\"" ""1"" """""
-                Shell(lsGuestFolder, AppWinStyle.MinimizedFocus, False)
+                Shell("cmd /s /c """ & lsGuestFolder & """", AppWinStyle.MinimizedFocus, False)
             End If
 
         Catch ex As Exception
