@@ -64,7 +64,7 @@ Partial Public Class GuestLedgerForm2
                 Case 3
                     lineID = CInt(Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(191688) & CallByName(CallByName(sender, Resources2.StringTable.GetString2(191692), CallType.Get, GuestSearchType.Id, i), Resources2.StringTable.GetString2(191696), CallType.Get) & "")))
                     spID = CInt(CallByName(CallByName(sender, Resources2.StringTable.GetString2(191700), CallType.Get, GuestSearchType.Id, i), Resources2.StringTable.GetString2(191704), CallType.Get))
-                    tmpID = CInt(Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(191708) & newID)))
+                    tmpID = CInt(Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(191708) & spID)))
 
                 Case 6
                     lineID = CInt(CallByName(CallByName(sender, Resources2.StringTable.GetString2(191712), CallType.Get, GuestListColumn.ReservationId, i), Resources2.StringTable.GetString2(191716), CallType.Get))
