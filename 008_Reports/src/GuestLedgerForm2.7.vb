@@ -95,61 +95,67 @@ Partial Public Class GuestLedgerForm2
             ' Only months before the current month are archived. If today is in month 3 and the
             ' start is month 1 of the prior year, 14 passes run and month 3 of this year is
             ' skipped.
-            Do While monthDate.Year < Date.Now.Year OrElse monthDate.Month < Date.Now.Month
-                hasFolders = False : dirInfo = New DirectoryInfo(basePath)
-                folders = dirInfo.GetDirectories(monthDate.ToString(Resources2.StringTable.GetString2(192052)) & Resources2.StringTable.GetString2(192056))
-                ' Each pass gets a new ZipFile, so each archive holds only the folders matched for
-                ' that month.
-                zip = New Ionic.Zip.ZipFile
-                For Each dirs In folders
-                    Dim folderName = dirs.ToString
-                    zip.AddDirectory(basePath & folderName & Resources2.StringTable.GetString2(192060))
-                    hasFolders = True
-                Next
-                ' Originals are deleted only after Save returns. If Save throws, the catch ends
-                ' the whole loop and that month's folders are left in place.
-                If hasFolders Then
-                    zip.Save(basePath & Resources2.StringTable.GetString2(192064) & monthDate.ToString(Resources2.StringTable.GetString2(192068) & Date.Now.ToString(Resources2.StringTable.GetString2(192072))) & Resources2.StringTable.GetString2(192076)) : Application.DoEvents()
+            Try
+                Do While monthDate.Year < Date.Now.Year OrElse monthDate.Month < Date.Now.Month
+                    hasFolders = False : dirInfo = New DirectoryInfo(basePath)
+                    folders = dirInfo.GetDirectories(monthDate.ToString(Resources2.StringTable.GetString2(192052)) & Resources2.StringTable.GetString2(192056))
+                    ' Each pass gets a new ZipFile, so each archive holds only the folders matched for
+                    ' that month.
+                    If zip IsNot Nothing Then zip.Dispose()
+                    zip = New Ionic.Zip.ZipFile
                     For Each dirs In folders
-                        Dim deletedName = dirs.ToString
-                        My.Computer.FileSystem.DeleteDirectory(basePath & deletedName, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                        Dim folderName = dirs.ToString
+                        zip.AddDirectory(basePath & folderName & Resources2.StringTable.GetString2(192060))
+                        hasFolders = True
                     Next
-                End If
-                dirInfo = New DirectoryInfo(subPath1)
-                folders = dirInfo.GetDirectories(monthDate.ToString(Resources2.StringTable.GetString2(192080)) & Resources2.StringTable.GetString2(192084))
-                hasFolders = False : zip = New Ionic.Zip.ZipFile
-                For Each dirs In folders
-                    Dim folderName = dirs.ToString
-                    zip.AddDirectory(subPath1 & folderName & Resources2.StringTable.GetString2(192088))
-                    hasFolders = True
-                Next
-                If hasFolders Then
-                    ' This sub-folder's archive is written under basePath, not under subPath1.
-                    zip.Save(basePath & Resources2.StringTable.GetString2(192092) & monthDate.ToString(Resources2.StringTable.GetString2(192096) & Date.Now.ToString(Resources2.StringTable.GetString2(192100))) & Resources2.StringTable.GetString2(192104)) : Application.DoEvents()
+                    ' Originals are deleted only after Save returns. If Save throws, the catch ends
+                    ' the whole loop and that month's folders are left in place.
+                    If hasFolders Then
+                        zip.Save(basePath & Resources2.StringTable.GetString2(192064) & monthDate.ToString(Resources2.StringTable.GetString2(192068) & Date.Now.ToString(Resources2.StringTable.GetString2(192072))) & Resources2.StringTable.GetString2(192076)) : Application.DoEvents()
+                        For Each dirs In folders
+                            Dim deletedName = dirs.ToString
+                            My.Computer.FileSystem.DeleteDirectory(basePath & deletedName, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                        Next
+                    End If
+                    dirInfo = New DirectoryInfo(subPath1)
+                    folders = dirInfo.GetDirectories(monthDate.ToString(Resources2.StringTable.GetString2(192080)) & Resources2.StringTable.GetString2(192084))
+                    hasFolders = False : zip.Dispose() : zip = New Ionic.Zip.ZipFile
                     For Each dirs In folders
-                        Dim deletedName = dirs.ToString
-                        My.Computer.FileSystem.DeleteDirectory(subPath1 & deletedName, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                        Dim folderName = dirs.ToString
+                        zip.AddDirectory(subPath1 & folderName & Resources2.StringTable.GetString2(192088))
+                        hasFolders = True
                     Next
-                End If
-                hasFolders = False : dirInfo = New DirectoryInfo(subPath3)
-                folders = dirInfo.GetDirectories(monthDate.ToString(Resources2.StringTable.GetString2(192108)) & Resources2.StringTable.GetString2(192112))
-                zip = New Ionic.Zip.ZipFile
-                For Each dirs In folders
-                    Dim folderName = dirs.ToString
-                    zip.AddDirectory(subPath3 & folderName & Resources2.StringTable.GetString2(192116))
-                    hasFolders = True
-                Next
-                If hasFolders Then
-                    ' As with subPath1, the zip goes under basePath while the deleted folders come
-                    ' from subPath3.
-                    zip.Save(basePath & Resources2.StringTable.GetString2(192120) & monthDate.ToString(Resources2.StringTable.GetString2(192124) & Date.Now.ToString(Resources2.StringTable.GetString2(192128))) & Resources2.StringTable.GetString2(192132)) : Application.DoEvents()
+                    If hasFolders Then
+                        ' This sub-folder's archive is written under basePath, not under subPath1.
+                        zip.Save(basePath & Resources2.StringTable.GetString2(192092) & monthDate.ToString(Resources2.StringTable.GetString2(192096) & Date.Now.ToString(Resources2.StringTable.GetString2(192100))) & Resources2.StringTable.GetString2(192104)) : Application.DoEvents()
+                        For Each dirs In folders
+                            Dim deletedName = dirs.ToString
+                            My.Computer.FileSystem.DeleteDirectory(subPath1 & deletedName, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                        Next
+                    End If
+                    hasFolders = False : dirInfo = New DirectoryInfo(subPath3)
+                    folders = dirInfo.GetDirectories(monthDate.ToString(Resources2.StringTable.GetString2(192108)) & Resources2.StringTable.GetString2(192112))
+                    zip.Dispose()
+                    zip = New Ionic.Zip.ZipFile
                     For Each dirs In folders
-                        Dim deletedName = dirs.ToString
-                        My.Computer.FileSystem.DeleteDirectory(subPath3 & deletedName, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                        Dim folderName = dirs.ToString
+                        zip.AddDirectory(subPath3 & folderName & Resources2.StringTable.GetString2(192116))
+                        hasFolders = True
                     Next
-                End If
-                monthDate = monthDate.AddMonths(1)
-            Loop
+                    If hasFolders Then
+                        ' As with subPath1, the zip goes under basePath while the deleted folders come
+                        ' from subPath3.
+                        zip.Save(basePath & Resources2.StringTable.GetString2(192120) & monthDate.ToString(Resources2.StringTable.GetString2(192124) & Date.Now.ToString(Resources2.StringTable.GetString2(192128))) & Resources2.StringTable.GetString2(192132)) : Application.DoEvents()
+                        For Each dirs In folders
+                            Dim deletedName = dirs.ToString
+                            My.Computer.FileSystem.DeleteDirectory(subPath3 & deletedName, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                        Next
+                    End If
+                    monthDate = monthDate.AddMonths(1)
+                Loop
+            Finally
+                If zip IsNot Nothing Then zip.Dispose()
+            End Try
         Catch ex As Exception
             AppState.HandleError(_errorCaption & Resources2.StringTable.GetString2(192136), ex.Message, "")
         End Try
