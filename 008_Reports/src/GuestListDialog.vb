@@ -417,7 +417,7 @@ Public Class GuestListDialog
                 ResetAddressDefaults()
             End If
             ShowVeryLightedText()
-            If vintPhonePrimary = vintContactPhoneType Then chkPrimaryPhoneNo.Checked = True
+            chkPrimaryPhoneNo.Checked = (vintPhonePrimary = vintContactPhoneType)
 
             If vintPhonePrimary = 0 Then
                 chkPrimaryPhoneNo.Enabled = True
@@ -479,7 +479,7 @@ Public Class GuestListDialog
                 ResetAddressDefaults()
             End If
             ShowVeryLightedText()
-            If vintAddressPrimary = vintContactAddressType Then chkPrimaryAddress.Checked = True
+            chkPrimaryAddress.Checked = (vintAddressPrimary = vintContactAddressType)
 
             If vintAddressPrimary = 0 Then
                 chkPrimaryAddress.Enabled = True
@@ -520,7 +520,7 @@ Public Class GuestListDialog
                 End If
 
             End If
-            If vintEmailPrimary = vintContactEmailType Then chkPrimaryEmail.Checked = True
+            chkPrimaryEmail.Checked = (vintEmailPrimary = vintContactEmailType)
 
             If vintEmailPrimary = 0 Then
                 chkPrimaryEmail.Enabled = True
