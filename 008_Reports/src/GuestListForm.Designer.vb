@@ -56,7 +56,7 @@ Partial Class GuestListForm
         '
         'btnOk
         '
-        Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.None
         resources.ApplyResources(Me.btnOk, Resources2.StringTable.GetString2(356508))
         Me.btnOk.Name = Resources2.StringTable.GetString2(356512)
         Me.btnOk.Values.Text = resources.GetString(Resources2.StringTable.GetString2(356516))
