@@ -153,7 +153,6 @@ Public Class GuestStatusForm
 
             End If
 
-            strFolder = AppState.ServerHost & "\GroupName_" & reportId & "\"
             strFileName = "GuestStatus.pdf"
 
             strSub = _
