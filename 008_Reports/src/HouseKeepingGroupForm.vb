@@ -92,7 +92,7 @@ Public Class HouseKeepingGroupForm
             With pHouseKeepingGroup
                 ' IsUnique checks the name held by the record, so the typed name must be assigned
                 ' before the check.
-                .ItemName = txtHouseKeepingGroupName.Text
+                .ItemName = Trim(txtHouseKeepingGroupName.Text)
                 If Not .IsUnique Then
                     zaldetiaMsgBox.Show(MessageCatalog.zaldetiaLangDictionary(676, "Field_InvalidMsg"), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtHouseKeepingGroupName.Focus()
