@@ -353,7 +353,7 @@ Public Class HouseKeepingSummaryForm
                 With .SelectCommand
                     .Parameters.Clear()
                     .Connection = AppState.DbConnection
-                    .CommandType = CommandType.Text
+                    .CommandType = CommandType.StoredProcedure
                     .CommandText = sSql
                     .Parameters.AddWithValue("@RecordDate", DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True))
                 End With
