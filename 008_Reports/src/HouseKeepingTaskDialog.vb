@@ -538,7 +538,7 @@ Public Class HouseKeepingTaskDialog
         .CommandText = sSQL
 
         .Parameters.Clear()
-        .Parameters.AddWithValue("@isDeleted", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
+        .Parameters.AddWithValue("@isDeleted", False)
         .Parameters.AddWithValue("@reportGroup", 0)
         .Parameters.AddWithValue("@lastBusinessDate", DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True))
 
