@@ -429,8 +429,8 @@ Public Class HouseKeepingTaskForm
 
 
     Private Sub CheckSecurity()
-        ' Only the insert path changes the buttons. On edit, btnSave stays hidden and btnSaveClose
-        ' keeps its designer state.
+        ' On edit, btnSave stays hidden and btnSaveClose is disabled for restricted users,
+        ' otherwise it keeps its designer state.
         If _intHouseKeepingTaskIn <= 0 Then
             If (DatabaseModule.QueryInt(_strModule, "CheckSecurity")) >= 8 Then
                 btnSave.Enabled = False
@@ -441,6 +441,8 @@ Public Class HouseKeepingTaskForm
                 btnSaveClose.Enabled = True
 
             End If
+        ElseIf (DatabaseModule.QueryInt(_strModule, "CheckSecurity")) >= 8 Then
+            btnSaveClose.Enabled = False
         End If
     End Sub
 
