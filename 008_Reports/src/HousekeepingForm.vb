@@ -421,6 +421,7 @@ Public Class HousekeepingForm
                                     If Val(dgOccpiedDirty(3, iIndex).Value) = Val(arr(x)) Then
                                         dgOccpiedDirty.Rows.Remove(dgOccpiedDirty.Rows(iIndex))
                                         DeletedCR += 1
+                                        Exit For
                                     End If
                                 Next
                             End If
@@ -718,9 +719,11 @@ Public Class HousekeepingForm
                     End If
                 End If
             Next
-            For iRowIndex As Integer = 0 To dgVacant.SelectedRows.Count - 1
-                If dgVacant(2, dgVacant.SelectedRows(0).Index).Value <> Libraries.Enumerations.gEnumUnitStatus.VacantReady Then
-                    dgVacant.Rows.Remove(dgVacant.SelectedRows(0))
+            For iRowIndex As Integer = dgVacant.RowCount - 1 To 0 Step -1
+                If dgVacant(1, iRowIndex).Selected = True Then
+                    If dgVacant(2, iRowIndex).Value <> Libraries.Enumerations.gEnumUnitStatus.VacantReady Then
+                        dgVacant.Rows.Remove(dgVacant.Rows(iRowIndex))
+                    End If
                 End If
             Next
             SetRowColors(dgClean)
