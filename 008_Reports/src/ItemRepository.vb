@@ -182,7 +182,10 @@ Public Class ItemRepository
         Catch ex As Exception
             AppState.HandleError(sModuleName & Resources2.StringTable.GetString2(41608), ex.Message, "")
         Finally
-            If Not drComputerInfo Is Nothing Then drComputerInfo = Nothing
+            If Not drComputerInfo Is Nothing Then
+                drComputerInfo.Close()
+                drComputerInfo = Nothing
+            End If
             If Not cmdComputerInfo Is Nothing Then cmdComputerInfo = Nothing
         End Try
 
