@@ -121,6 +121,7 @@ Public Class ItemSelectionForm
             _PresName = ""
             For index = 0 To dgList.RowCount - 1
                 If dgList.Item(0, index).Value = True Then
+                    _PresName = dgList.Item(3, index).Value & ""
                     _ColCount = Val(dgList.Item(8, index).Value)
                     Exit For
                 End If
