@@ -164,13 +164,13 @@ Public Class Ledger
             If IsDeltaButton = False Then
                 If _Quantity > 0 Then
                     If DatabaseModule.QueryHasRows(Resources2.StringTable.GetString2(9384) & _RecordId & "") = True Then
-                        SQLB = Resources2.StringTable.GetString2(9388) & _Series & Resources2.StringTable.GetString2(9392) & _RecordId & Resources2.StringTable.GetString2(9396) & _Reference & Resources2.StringTable.GetString2(9400)
+                        SQLB = Resources2.StringTable.GetString2(9388) & _Series & Resources2.StringTable.GetString2(9392) & _RecordId & Resources2.StringTable.GetString2(9396) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9400)
                         SQLR = Resources2.StringTable.GetString2(9404) & SQLB
                         PartnerNum = GetBaseList(SQLR)
                         SQL = Resources2.StringTable.GetString2(9408) & SQLB
                         SQL = SQL & Resources2.StringTable.GetString2(9412)
 
-                        SQLB = Resources2.StringTable.GetString2(9416) & _Series & Resources2.StringTable.GetString2(9420) & _RecordId & Resources2.StringTable.GetString2(9424) & _Reference & Resources2.StringTable.GetString2(9428)
+                        SQLB = Resources2.StringTable.GetString2(9416) & _Series & Resources2.StringTable.GetString2(9420) & _RecordId & Resources2.StringTable.GetString2(9424) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9428)
                         SQLPN = Resources2.StringTable.GetString2(9432) & SQLB
                         PartnerScore = GetBaseList(SQLPN)
                         SQL = SQL & Resources2.StringTable.GetString2(9436) & _EventResponsibility & Resources2.StringTable.GetString2(9440)
@@ -195,13 +195,13 @@ Public Class Ledger
                 Else
                     If DatabaseModule.QueryHasRows(Resources2.StringTable.GetString2(9488) & _RecordId & "") Then
 
-                        SQLB = Resources2.StringTable.GetString2(9492) & _Series & Resources2.StringTable.GetString2(9496) & _RecordId & Resources2.StringTable.GetString2(9500) & _Reference & Resources2.StringTable.GetString2(9504)
+                        SQLB = Resources2.StringTable.GetString2(9492) & _Series & Resources2.StringTable.GetString2(9496) & _RecordId & Resources2.StringTable.GetString2(9500) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9504)
                         SQLR = Resources2.StringTable.GetString2(9508) & SQLB
                         PartnerNum = GetBaseList(SQLR)
                         SQL = Resources2.StringTable.GetString2(9512) & SQLB
                         SQL = SQL & Resources2.StringTable.GetString2(9516)
 
-                        SQLB = Resources2.StringTable.GetString2(9520) & _Series & Resources2.StringTable.GetString2(9524) & _RecordId & Resources2.StringTable.GetString2(9528) & _Reference & Resources2.StringTable.GetString2(9532)
+                        SQLB = Resources2.StringTable.GetString2(9520) & _Series & Resources2.StringTable.GetString2(9524) & _RecordId & Resources2.StringTable.GetString2(9528) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9532)
                         SQLPN = Resources2.StringTable.GetString2(9536) & SQLB
                         PartnerScore = GetBaseList(SQLPN)
                         SQL = SQL & Resources2.StringTable.GetString2(9540) & _EventResponsibility & Resources2.StringTable.GetString2(9544)
@@ -209,7 +209,7 @@ Public Class Ledger
                         SQL = SQL & Resources2.StringTable.GetString2(9548)
 
                         If _RecordId > 0 And _Amount <> 0.0 Then
-                            SQLB = Resources2.StringTable.GetString2(9552) & _Series & Resources2.StringTable.GetString2(9556) & _RecordId & Resources2.StringTable.GetString2(9560) & _Reference & Resources2.StringTable.GetString2(9564)
+                            SQLB = Resources2.StringTable.GetString2(9552) & _Series & Resources2.StringTable.GetString2(9556) & _RecordId & Resources2.StringTable.GetString2(9560) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9564)
                             SQL = SQL & Resources2.StringTable.GetString2(9568)
                             SQL = SQL & SQLB
                             SQL = SQL & Resources2.StringTable.GetString2(9572)
@@ -240,11 +240,11 @@ Public Class Ledger
             Else
                 If DatabaseModule.QueryHasRows(Resources2.StringTable.GetString2(9628) & _RecordId & "") = True Then
 
-                    SQLB = Resources2.StringTable.GetString2(9632) & _Series & Resources2.StringTable.GetString2(9636) & _RecordId & Resources2.StringTable.GetString2(9640) & _Reference & Resources2.StringTable.GetString2(9644)
+                    SQLB = Resources2.StringTable.GetString2(9632) & _Series & Resources2.StringTable.GetString2(9636) & _RecordId & Resources2.StringTable.GetString2(9640) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9644)
                     SQL = Resources2.StringTable.GetString2(9648) & SQLB
                     SQL = SQL & Resources2.StringTable.GetString2(9652)
 
-                    SQLB = Resources2.StringTable.GetString2(9656) & _Series & Resources2.StringTable.GetString2(9660) & _RecordId & Resources2.StringTable.GetString2(9664) & _Reference & Resources2.StringTable.GetString2(9668)
+                    SQLB = Resources2.StringTable.GetString2(9656) & _Series & Resources2.StringTable.GetString2(9660) & _RecordId & Resources2.StringTable.GetString2(9664) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9668)
                     SQL = SQL & Resources2.StringTable.GetString2(9672) & _EventResponsibility & Resources2.StringTable.GetString2(9676)
                     SQL = SQL & SQLB
                 End If
@@ -356,8 +356,8 @@ Public Class Ledger
                             .Parameters.Clear()
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(9720), _RecordId)
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(9724), PartnerNum)
-                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(9728), IIf(PartnerScore = 0, DBNull.Value.ToString(), PartnerScore))
-                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(9732), IIf(EventNum = 0, DBNull.Value.ToString(), EventNum))
+                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(9728), IIf(PartnerScore = 0, DBNull.Value, PartnerScore))
+                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(9732), IIf(EventNum = 0, DBNull.Value, EventNum))
                             If Not IsRateDelta Then
                                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(9736), Score)
                             Else
@@ -386,7 +386,7 @@ Public Class Ledger
                             .ExecuteNonQuery()
                         End With
                     ElseIf SQLCallResult = Resources2.StringTable.GetString2(9788) Then
-                        SQL = Resources2.StringTable.GetString2(9792) & (Unit - Rate) & Resources2.StringTable.GetString2(9796) & _Reference & Resources2.StringTable.GetString2(9800) & EventID & Resources2.StringTable.GetString2(9804)
+                        SQL = Resources2.StringTable.GetString2(9792) & (Unit - Rate) & Resources2.StringTable.GetString2(9796) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9800) & EventID & Resources2.StringTable.GetString2(9804)
                         DatabaseModule.ExecuteCommand(SQL)
                     End If
                 Next
@@ -478,13 +478,13 @@ Public Class Ledger
         Try
             Dim FilterBasesDict As New Dictionary(Of Integer, Integer)
             If DatabaseModule.QueryHasRows(Resources2.StringTable.GetString2(9872) & _RecordId & "") = True Then
-                SQLB = Resources2.StringTable.GetString2(9876) & _Series & Resources2.StringTable.GetString2(9880) & _RecordId & Resources2.StringTable.GetString2(9884) & _Reference & Resources2.StringTable.GetString2(9888)
+                SQLB = Resources2.StringTable.GetString2(9876) & _Series & Resources2.StringTable.GetString2(9880) & _RecordId & Resources2.StringTable.GetString2(9884) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9888)
                 SQLR = Resources2.StringTable.GetString2(9892) & SQLB
                 PartnerNum = GetBaseList(SQLR)
                 SQL = Resources2.StringTable.GetString2(9896) & SQLB
                 SQL = SQL & Resources2.StringTable.GetString2(9900)
 
-                SQLB = Resources2.StringTable.GetString2(9904) & _Series & Resources2.StringTable.GetString2(9908) & _RecordId & Resources2.StringTable.GetString2(9912) & _Reference & Resources2.StringTable.GetString2(9916)
+                SQLB = Resources2.StringTable.GetString2(9904) & _Series & Resources2.StringTable.GetString2(9908) & _RecordId & Resources2.StringTable.GetString2(9912) & Replace(_Reference, "'", "''") & Resources2.StringTable.GetString2(9916)
                 SQLPN = Resources2.StringTable.GetString2(9920) & SQLB
                 PartnerScore = GetBaseList(SQLPN)
                 SQL = SQL & Resources2.StringTable.GetString2(9924) & _EventResponsibility & Resources2.StringTable.GetString2(9928)
