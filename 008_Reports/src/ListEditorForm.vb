@@ -80,8 +80,8 @@ Public Class ListEditorForm
                 End If
 
                 If AppState.DeleteListEntryRight = 1 Then
-                    ' Delete follows Edit, so it also needs at least one row.
-                    btnDelete.Enabled = btnEdit.Enabled
+                    ' Delete also needs at least one row.
+                    btnDelete.Enabled = (DGV.RowCount <> 0)
                 Else
                     btnDelete.Enabled = False
                 End If
@@ -281,8 +281,9 @@ Public Class ListEditorForm
 
     Private Sub Form_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
-            ' An empty list opens the Add entry at once when the form first appears.
-            If dgList.Rows.Count = 0 Then
+            ' An empty list opens the Add entry at once when the form first appears, for a user
+            ' who may add.
+            If dgList.Rows.Count = 0 AndAlso AppState.AddListEntryRight = 1 Then
                 btnAdd_Click(sender, e)
             End If
         Catch ex As Exception
