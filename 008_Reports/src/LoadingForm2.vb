@@ -4,6 +4,7 @@ Public Class LoadingForm2
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        _messageColor = lblMessage.StateCommon.ShortText.Color1
     End Sub
 
     Dim millisecondsCounter As Integer = 0
@@ -12,6 +13,7 @@ Public Class LoadingForm2
     Dim messageTime As String = ""
     Dim cancelled As Boolean = False
     Dim _intRotationCounter As Integer = 0
+    Dim _messageColor As Drawing.Color
 
     ''' <summary>
     ''' Reports the cancelled flag set by the timeout or SetFinished; closing with the button leaves
@@ -39,6 +41,8 @@ Public Class LoadingForm2
         millisecondsCounter = 0
         remainder = 0
         number = 0
+        _intRotationCounter = 0
+        lblMessage.StateCommon.ShortText.Color1 = _messageColor
         lblMessage.Text = "Please wait it can take several minutes to process."
         btnCancel.Text = "Cancel"
         processLoading.Run()
