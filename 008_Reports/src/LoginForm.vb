@@ -93,6 +93,10 @@ Public Class LoginForm
                 Me.txtUserName.ReadOnly = Not True
                 Me.txtUserPassword.Text = ""
 
+            Case "INIT"
+
+                SQL1 = New GatewayAuthenticator
+
             Case "FORM_PASSWORD"
 
                 Me.txtUserName.Text = AppState.DisabledMessage
