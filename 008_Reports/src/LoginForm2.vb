@@ -86,7 +86,7 @@ Public Class LoginForm2
 
                 ' Key case must match the lookups in btnLogin_Click, GetupLanguage and
                 ' ProcessLanguages, which all use Trim(UCase(...)).
-                mdctTable.Add(UCase(dtTable.Rows(i)(ResourceStrings.StringTable.GetString2(168892))), dtTable.Rows(i)(ResourceStrings.StringTable.GetString2(168896)))
+                mdctTable.Add(Trim(UCase(dtTable.Rows(i)(ResourceStrings.StringTable.GetString2(168892)))), dtTable.Rows(i)(ResourceStrings.StringTable.GetString2(168896)))
                 'add deskclerk to dictionary 
 
                 If blnAdminExist = True Then
@@ -280,8 +280,6 @@ Public Class LoginForm2
             End If
 
 
-            ' rGroupGuest is assigned again further down from other buttons, and that later check
-            ' decides its final state.
             If .btnGuestLedger.Visible = False And .btnLateCheckOuts.Visible = False Then
                 .rGroupGuest.Visible = False
             Else
@@ -305,13 +303,11 @@ Public Class LoginForm2
             End If
 
             If .btnGuestDataBase.Visible = False And .btnGuestCategory.Visible = False And .btnAdvanceGuestSearch.Visible = False Then
-                .rGroupGuest.Visible = False
+                .rGroupCRMGuest.Visible = False
             Else
-                .rGroupGuest.Visible = True
+                .rGroupCRMGuest.Visible = True
             End If
 
-            ' rGroupCRMContacts is assigned again just below, so only the lost-and-found and
-            ' guest-message check decides its final state.
             If (.btnContacMaster.Visible = False) And (.btnContactCategory.Visible = False) Then
                 .rGroupCRMContacts.Visible = False
             Else
@@ -320,9 +316,9 @@ Public Class LoginForm2
 
             If (.btnLostAndFound.Visible = False) And _
                (.btnGuestMessage.Visible = False) Then
-                .rGroupCRMContacts.Visible = False
+                .rGroupCRMMisc.Visible = False
             Else
-                .rGroupCRMContacts.Visible = True
+                .rGroupCRMMisc.Visible = True
             End If
 
             If .btnUndoTransaction.Visible = False And .btnRedoTransaction.Visible = False Then
@@ -788,7 +784,7 @@ Public Class LoginForm2
     ''' </summary>
     Private Sub ProcessLanguages()
         Dim sqlReadLanguages As SqlCommand
-        Dim sdrLanguages As SqlDataReader
+        Dim sdrLanguages As SqlDataReader = Nothing
         Dim strSQL As String = ""
 
         Try
@@ -808,6 +804,7 @@ Public Class LoginForm2
                     languageCulture = Nothing
                 Loop
             End If
+            sdrLanguages.Close()
             Dim strLanguageTag As String = ""
             Dim intDeskClerckManager As Integer
             ' Item throws KeyNotFoundException for a name not in mdctTable. That lands in the
@@ -828,6 +825,8 @@ Public Class LoginForm2
             selectedCulture = Nothing
         Catch Excep As Exception
             AppState.HandleError(strName & ResourceStrings.StringTable.GetString2(169148), Excep.Message, "")
+        Finally
+            If sdrLanguages IsNot Nothing Then sdrLanguages.Close()
         End Try
 
     End Sub
