@@ -271,7 +271,7 @@ Public Class LostItemForm
                                 txtCountry.Text = vbNullString
                                 txtPhone.Text = vbNullString
                             Else
-                                txtReturnBy.Focus() : Return False
+                                _popup = False : txtReturnBy.Focus() : Return False
                             End If
                         End If
                     End If
@@ -692,7 +692,7 @@ Public Class LostItemForm
     End Sub
     ''' <remarks> Restricting the user to enter the character to enter </remarks>
     Private Sub PhonePress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPhone.KeyPress
-        e.Handled = SalesHelpers.IsNumericKeyAllowed(e.KeyChar, txtItemValue, True, False)
+        e.Handled = SalesHelpers.IsNumericKeyAllowed(e.KeyChar, txtPhone, True, False)
     End Sub
     ''' <remarks> Item Value formatting </remarks>
     Private Sub ItemValueLostFocus(sender As Object, e As EventArgs) Handles txtItemValue.LostFocus
@@ -749,6 +749,7 @@ Public Class LostItemForm
                         ' attempt.
                         _type = 0
                         Me.Close()
+                        Return False
                     Else
                         zaldetiaMsgBox.Show(MessageCatalog.GetMessage(697, GetString2(170556)), AppState.AppTitle, _
                                        MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -832,6 +833,7 @@ Public Class LostItemForm
             End With
         Catch ex As Exception
             AppState.HandleError(_module & GetString2(170592), ex.Message, "")
+            Throw
         End Try
     End Sub
 #End Region
