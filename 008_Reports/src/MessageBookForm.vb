@@ -47,8 +47,8 @@ Partial Public Class MessageBookForm
       Dim asql As String = ""
       Try
           asql = "select ##name## from ##t31## where ##type##='" & AppState.AppName & "'"
-          asql = asql & " order by ##name##"
           If Not (includeAll) Then asql = asql & " and ##unitid##<>0"
+          asql = asql & " order by ##name##"
           DatabaseModule.BindLookupControl(asql, cboUnit, False, False)
       Catch ex As Exception
           AppState.HandleError(errorPrefix & "LoadUnitList()", ex.Message, "")
@@ -452,7 +452,7 @@ Partial Public Class MessageBookForm
                   .Value = Now
               End If
               .Format = DateTimePickerFormat.Custom
-              .CustomFormat = "hh:nn AMPM"
+              .CustomFormat = "hh:mm tt"
           End With
 
           ' Date and time are fixed when the form is reset and cannot be edited by staff.
