@@ -302,8 +302,8 @@ Public Class MonthlyCardSalesReport
                                 AndAlso _
                                 GetAmountFromTransInfoID(rointtransType, rodblAmount, rointAuthId)) _
                                 AndAlso _
-                                AddData(rointtransType, roDayRow, rodblAmount) Then
-                                rodblDayTotal += rodblAmount
+                                AddData(rointtransType, roDayRow, -rodblAmount) Then
+                                rodblDayTotal -= rodblAmount
                             End If
                         Next
                     End If
