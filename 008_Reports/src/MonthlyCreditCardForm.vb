@@ -38,8 +38,8 @@ Public Class MonthlyCreditCardForm
             End With
             oCurrentYear = New ComboBoxFiller
             oCurrentYear.FillComboBox(Me.cboYear)
-            cboYear.SelectedIndex = 0
             If cboYear.Items.Count > 0 Then
+                cboYear.SelectedIndex = 0
                 cboYear.SelectedItem = AppState.QueueLength
             End If
             SalesHelpers.FillQuantityList(Me.cboZoom)
