@@ -226,7 +226,7 @@ Public Class MonthlyReportForm9
                     End If
 
                     Do While strOldRemarks = dvInc(CurRow)(20) And strOldMemNo = dvInc(CurRow)(0)
-                        dHours = CDbl(dvInc(CurRow)(1))
+                        dHours += Val(dvInc(CurRow)(3))
                         If Not IsDBNull(dvInc(CurRow)(3)) Then
                             ' Each amount goes through the AppState.TempPath format and back
                             ' before it is added. Day and month sums therefore add the figures as
@@ -890,7 +890,8 @@ Public Class MonthlyReportForm9
             ' dPostingDate is a day number within the selected month.
             dPostAMT = DateSerial(CInt(cboYear.SelectedValue), cboMonth.SelectedIndex + 1, dPostingDate)
 
-            strComn = "SELECT IsNewData, NonTransferComnUptoAmt, ISNULL(NonTransferComnAmt,0) NonTransferComnAmt, NonTransferSPPer "
+            strComn = "SELECT IsNewData, NonTransferComnUptoAmt, ISNULL(NonTransferComnAmt,0) NonTransferComnAmt, NonTransferSPPer, "
+            strComn = strComn & "NonTransferSPUptoAmt, ISNULL(NonTransferSPAmt,0) NonTransferSPAmt "
             strComn = strComn & "FROM tbFNYearWiseDivisionCommission "
             strComn = strComn & "WHERE YearID = (SELECT YearID FROM tbFNYearWiseDivisionCommission "
             strComn = strComn & "WHERE PDateFrom <= @PostingDate AND PDateTo >= @PostingDate) "
@@ -968,11 +969,13 @@ Public Class MonthlyReportForm9
 
             ' dPaidposting is ByVal, so reducing it here leaves the caller's value untouched.
             dPaidposting -= dSP + dSurveyorAmt
-            If dPaidposting > 0 And dBMDCAmt > 0 And dCompnAmt > 0 Then
+            If dPaidposting > 0 And dBMDCAmt + dCompnAmt > 0 Then
                 ' Splits what remains after dSP and dSurveyorAmt in the ratio of the two
                 ' percentages. With 900 left, BMDCPer 10 and CompnPer 20, this gives 900 × 10 / 30
                 ' = 300.
                 dBMDCAmt = CDbl(Format(dPaidposting * dBMDCAmt / (dCompnAmt + dBMDCAmt), AppState.TempPath))
+            Else
+                dBMDCAmt = 0
             End If
             ' Taking the remainder instead of its own share keeps the two parts adding up to
             ' dPaidposting after rounding. In the example above dCompnAmt is 900 − 300 = 600.
