@@ -93,7 +93,7 @@ Public Class MonthlySheetForm
                 suppKey(0) = dtSuppInfo.Columns("dID")
                 dtSuppInfo.PrimaryKey = suppKey
 
-                Dim bankInfo(1) As DataColumn
+                Dim bankInfo(2) As DataColumn
                 With dm2TSupp.Columns
                     .Add("dMon")
                     .Add("dYear")
@@ -102,11 +102,12 @@ Public Class MonthlySheetForm
                 End With
                 bankInfo(0) = dm2TSupp.Columns("dMon")
                 bankInfo(1) = dm2TSupp.Columns("dYear")
-                ' The key is dMon and dYear only. A second reader row with the same pair throws a
+                bankInfo(2) = dm2TSupp.Columns("dID")
+                ' The key is dMon, dYear and dID. A second reader row with the same three throws a
                 ' ConstraintException, the Catch below takes it, and no sheet is built.
                 dm2TSupp.PrimaryKey = bankInfo
 
-                Sql_str1 = "select * from f_getSupplInfo"
+                Sql_str1 = "select * from f_getSupplInfo(@dMonth, @dyear)"
                 cmd = New SqlClient.SqlCommand
                 With cmd
                     .Parameters.Clear()
@@ -261,10 +262,9 @@ Public Class MonthlySheetForm
                             ' Supplier cells start at table column 2, right after slNo and dPrn.
                             ' The group key is passed to Get_dum as the day of the chosen month.
                             nrows(j + 2) = Format(Get_dum(dtSuppInfo.Rows(j).Item("dID"), 0, Val(Suppl)), AppState.numberFormat)
-                            ' dBnk is read by row position, so the j-th row returned by
-                            ' f_getSupplInfo must belong to the j-th distinct supplier. Only
-                            ' suppliers with dBnk 0 count toward totalAsidOp.
-                            lk = dm2TSupp.Rows(j).Item("dBnk")
+                            ' dBnk is looked up by the supplier's dID among the rows returned by
+                            ' f_getSupplInfo. Only suppliers with dBnk 0 count toward totalAsidOp.
+                            lk = dm2TSupp.Select("dID = '" & dtSuppInfo.Rows(j).Item("dID").ToString() & "'")(0).Item("dBnk")
                             If lk = 0 Then
                                 totalAsidOp = totalAsidOp + nrows(j + 2)
                             ElseIf lk = 1 Then
