@@ -467,6 +467,7 @@ Partial Public Class NotificationPopup
 
             Me.fNotifier.Show()
             ' The hold timer is not started here. The animation starts it once entry ends.
+            EnteredAnimation = True
             Me.tmAnimation.Start()
         Else
             ' Without sliding, the popup appears fully opaque in the form's bottom-right corner
