@@ -254,6 +254,7 @@ Partial Public Class NotificationPopup2
                 ' through windowBrushTop.
                 windowBrushTopCast = Nothing
                 .FillRectangle(windowBrushTop, commonBoundRect)
+                windowBrushTop.Dispose()
 
                 ' Gloss over the upper half of the frame, 1 pixel in from each side,
                 ' brightening from alpha 35 to 80.
@@ -282,6 +283,7 @@ Partial Public Class NotificationPopup2
                 windowBrushLeminterCast = Nothing
                 .FillRectangle(windowBrushLemiter, New Rectangle(bgRect2.X, bgRect2.Y, 3, bgRect2.Height))
                 .FillRectangle(windowBrushLemiter, New Rectangle(bgRect2.X + bgRect2.Width - 3, bgRect2.Y, 3, bgRect2.Height))
+                windowBrushLemiter.Dispose()
 
                 ' Draw in the border for our form background
                 .DrawLine(New Pen(Color.FromArgb(150, 0, 0, 0), 2), bgRect2.X, bgRect2.Y, bgRect2.X + bgRect2.Width, bgRect2.Y)
@@ -350,6 +352,9 @@ Partial Public Class NotificationPopup2
                 .DrawString(GetSettings().GetLink(), GetSettings().GetBodyFont(), New SolidBrush(GetSettings().GetBorderColor()), obLeftGapForTitleText, GetSettings().GetPadding().Top + GetSettings().GetSpacing() + 15)
             End If
         End With
+        tonedBrush.Dispose()
+        tonedBrush2.Dispose()
+        baseBrush.Dispose()
 
         '# Place containners to the form
         If GetSettings().GetIsPersistent() = True Then
