@@ -119,6 +119,7 @@ Public Class PageRecord
             If reader.HasRows Then
                 Exit Sub
             End If
+            reader.Close()
 
             'insert
             cmd = New SqlCommand
@@ -153,6 +154,7 @@ Public Class PageRecord
         Finally
             cmd = Nothing
             If reader IsNot Nothing Then
+                reader.Close()
                 reader = Nothing
             End If
         End Try
