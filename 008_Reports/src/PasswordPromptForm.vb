@@ -71,6 +71,7 @@ Public Class PasswordPromptForm
             ' This must be set before ShowDialog because the OK handler reads it while the dialog
             ' is modal.
             msCode = sCode
+            mbConfirmPassword = False
             Me.ShowDialog()
             ' This is False when the dialog is cancelled or closed without a successful check.
             Return mbConfirmPassword
