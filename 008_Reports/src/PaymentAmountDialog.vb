@@ -256,7 +256,7 @@ Public Class PaymentAmountDialog
 
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
-            If bIsformLoaded_va Then Exit Sub
+            If Not bIsformLoaded_va Then Exit Sub
             AppHost.MyServices.ApplicationHost.GetAccountForm().AccountFrozen = bIsAccountFrozen_Va
         Catch ex As Exception
             AppState.HandleError(SInfo_c_va + ".FormClosing: ", ex.Message, "")
