@@ -102,11 +102,11 @@ Partial Public Class PaymentDialog
                         ' type 1 with the original amount id.
                         lvResID_Amt = PaymentOperations.RecordRoomCharge(lvResID_Det, lvResID_CC, Val(txtTotalAmtPaid.Text), 0, _
                                        DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), 0, "", _
-                                          0, 0, 0, 0, Format(lvTrxDate, "yyyy-MM-dd"), Format(lvTrxDate, "yyyy-MM-dd hh:mm:ss"), 0, False, 0, False)
+                                          0, 0, 0, 0, Format(lvTrxDate, "yyyy-MM-dd"), Format(lvTrxDate, "yyyy-MM-dd HH:mm:ss"), 0, False, 0, False)
                     Else
                         lvResID_Amt = PaymentOperations.RecordRoomCharge(lvResID_Det, lvResID_CC, Val(txtTotalAmtPaid.Text), 0, _
                                        DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), 0, "", _
-                                          0, 0, 0, 0, Format(Date.Now, "yyyy-MM-dd"), Format(Date.Now, "yyyy-MM-dd hh:mm:ss"), 0, False, 0, False)
+                                          0, 0, 0, 0, Format(Date.Now, "yyyy-MM-dd"), Format(Date.Now, "yyyy-MM-dd HH:mm:ss"), 0, False, 0, False)
                     End If
 
                     If lvResID_Amt <= 0 Then
@@ -559,19 +559,20 @@ Partial Public Class PaymentDialog
                     If lvResID_Amt <= 0 Then Return
 
                     lvResID_Det = PaymentOperations.OpenBatch()
+                    If lvResID_Det <= 0 Then Return
                     If AppSettings.ShowParameters Then
                         lvTrxDate = DateTime.Now
                         lvTrxDate = AppState.ApplyTimeOffset(lvTrxDate)
-                        lvResID_Amt = PaymentOperations.RecordRoomCharge(lvResID_Det, lvResID_CC, Val(txtCurrencyAmtPaid.Text), 1, _
+                        lvResID_Amt = PaymentOperations.RecordRoomCharge(lvResID_Det, lvResID_CC, Val(txtTotalAmtPaid.Text), 1, _
                                 DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), 0, "", _
-                                0, 0, 0, 0, Format(lvTrxDate, "yyyy-MM-dd"), Format(lvTrxDate, "yyyy-MM-dd hh:mm:ss"), 0, False, lvResID_Amt, False)
+                                0, 0, 0, 0, Format(lvTrxDate, "yyyy-MM-dd"), Format(lvTrxDate, "yyyy-MM-dd HH:mm:ss"), 0, False, lvResID_Amt, False)
                     Else
-                        lvResID_Amt = PaymentOperations.RecordRoomCharge(lvResID_Det, lvResID_CC, Val(txtCurrencyAmtPaid.Text), 1, _
+                        lvResID_Amt = PaymentOperations.RecordRoomCharge(lvResID_Det, lvResID_CC, Val(txtTotalAmtPaid.Text), 1, _
                                 DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), DateFormatting.FormatDate(CStr(dtpPaymentDate.Value), False, True, True), 0, "", _
-                                0, 0, 0, 0, Format(Date.Now, "yyyy-MM-dd"), Format(Date.Now, "yyyy-MM-dd hh:mm:ss"), 0, False, lvResID_Amt, False)
+                                0, 0, 0, 0, Format(Date.Now, "yyyy-MM-dd"), Format(Date.Now, "yyyy-MM-dd HH:mm:ss"), 0, False, lvResID_Amt, False)
                     End If
-                    ' The queue result is not checked, and the local line is deleted regardless.
-                    PaymentOperations.QueueBatchProcess(lvResID_Det, lvResID_Amt, False, Nothing)
+                    ' If the reversal cannot be queued, the local line is kept.
+                    If PaymentOperations.QueueBatchProcess(lvResID_Det, lvResID_Amt, False, Nothing) = False Then Return
                 End If
             End If
 
