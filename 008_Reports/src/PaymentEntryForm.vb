@@ -230,8 +230,8 @@ Public Class PaymentEntryForm
 
     ''' <summary>
     ''' Validation runs before the gateway call, so an entry with a zero or blank amount is never
-    ''' charged. The charge happens only for a new record of type 3. In every other case lAuthNo
-    ''' stays 0 and is saved as PaymentMethodId.
+    ''' charged. The charge happens only for a new record of type 3. For any other new record lAuthNo
+    ''' stays 0, and an existing record keeps its stored PaymentMethodId.
     ''' </summary>
     Private Function SavePayment() As Boolean
         Dim lAuthNo As Integer
@@ -247,6 +247,8 @@ Public Class PaymentEntryForm
                     'Calling Auth Capture
                     lAuthNo = PaymentOperations.ChargePayment(txtCardNo, Nothing, masktxtValidTill, txtPGPaymentTo, "", "", "", "", "", False, cboPayType, AppState.IsCloudOffline)
                 End If
+            Else
+                lAuthNo = mPaymentRecord.PaymentMethodId
             End If
 
             With mPaymentRecord
@@ -296,10 +298,10 @@ Public Class PaymentEntryForm
     ''' </summary>
     Private Sub AmountField_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Try
-            If sender.Text.IndexOf(Resources2.StringTable.GetString2(104936)) And e.KeyChar.ToString.Equals(Resources2.StringTable.GetString2(104940)) Then
+            If sender.Text.IndexOf(Resources2.StringTable.GetString2(104936)) >= 0 And e.KeyChar.ToString.Equals(Resources2.StringTable.GetString2(104940)) Then
                 e.Handled = True
             ElseIf e.KeyChar.ToString.Equals(Resources2.StringTable.GetString2(104944)) And CallByName(CallByName(sender, Resources2.StringTable.GetString2(104948), CallType.Get), Resources2.StringTable.GetString2(104952), CallType.Get) > 0 Then
-                e.Handled = SalesHelpers.IsNumericKeyAllowed(sender.KeyChar, sender, True, True)
+                e.Handled = SalesHelpers.IsNumericKeyAllowed(e.KeyChar, sender, True, True)
             ElseIf e.KeyChar.ToString.Equals(Resources2.StringTable.GetString2(104960)) And CallByName(CallByName(sender, Resources2.StringTable.GetString2(104964), CallType.Get), Resources2.StringTable.GetString2(104968), CallType.Get) = 0 Then
                 e.Handled = False
             Else
