@@ -59,9 +59,12 @@ Partial Public Class PaymentEntryForm2
                     mdblCurrOrigRate = AppState.RunDailyTotalsProcedure(dtpDate.Value)
                     txtTipAmount.Text = Format(.GetTax(), AppState.TempPath)
                     txtRemark.Text = .GetNotes()
+                Else
+                    mfblnPopulateForm = False
+                    Exit Function
                 End If
                 ' Taken after loading, so the stored values become the baseline and an untouched
-                ' record is not reported as changed. This also runs when LoadPayment returns
+                ' record is not reported as changed. This is skipped when LoadPayment returns
                 ' False.
                 pSetControlsTag()
                 pControlButtons(True)
@@ -197,7 +200,7 @@ Partial Public Class PaymentEntryForm2
             txtAmtPaid.Tag = Val(txtAmtPaid.Text)
             txtTotalAmt.Tag = Val(txtTotalAmt.Text)
             txtTipAmount.Tag = Val(txtTipAmount.Text)
-            txtRemark.Tag = Val(txtRemark.Text)
+            txtRemark.Tag = txtRemark.Text
         Catch ex As Exception
             AppState.HandleError(mstrCompName + Resources2.StringTable.GetString2(106112), ex.Message, "")
         End Try
@@ -218,7 +221,7 @@ Partial Public Class PaymentEntryForm2
             Or Val(txtTax.Text) <> Val(txtTax.Tag) _
             Or Val(txtAmtPaid.Text) <> Val(txtAmtPaid.Tag) _
             Or Val(txtTotalAmt.Text) <> Val(txtTotalAmt.Tag) _
-            Or Val(txtRemark.Text) <> Val(txtRemark.Tag) _
+            Or txtRemark.Text <> txtRemark.Tag _
             Or Val(txtTipAmount.Text) <> Val(txtTipAmount.Tag) Then
                 mfblnPmtFrmHasChgs = True
                 Exit Function
@@ -256,9 +259,9 @@ Partial Public Class PaymentEntryForm2
                 Exit Function
             End If
             ' Fails without any message when editing (mintMasterId above 0), mintPayType is 3, and
-            ' it differs from cboPayType.Tag, the value loaded from the record.
+            ' it differs from the type of cboPayType.Tag, the pay mode loaded from the record.
             If mintMasterId > 0 _
-            And mintPayType <> cboPayType.Tag _
+            AndAlso mintPayType <> AppState.NodeParentMap(CInt(cboPayType.Tag)) _
             And mintPayType = 3 Then
                 mfblnValidatePayment = False
                 Exit Function
@@ -304,7 +307,7 @@ Partial Public Class PaymentEntryForm2
 
             With mobjPayment
                 .SetReceiptId(mintMasterId)
-                .SetAuthenticationCode("")
+                .SetAuthenticationCode(txtAuthorizeNo.Text)
                 .SetRefundFlag(-1)
                 If AppState.PaymentGatewayMode > 0 Then
                     ' IsCaptured is True only when gateway mode is on and the selected pay mode is
@@ -318,7 +321,9 @@ Partial Public Class PaymentEntryForm2
                 Else
                     .SetIsCaptured(False)
                 End If
-                .SetGatewayPaymentId(intHostId)
+                If mintMasterId <= 0 Then
+                    .SetGatewayPaymentId(intHostId)
+                End If
                 .SetTransactionType(CInt(cboCategory.SelectedValue))
                 .SetBatchNumber(CInt(cboPayType.SelectedValue))
                 .SetTransactionDate(dtpDate.Value)
