@@ -280,6 +280,7 @@ Partial Public Class PaymentEntryForm3
                 ' box shows as 0.
                 .Description = Replace(MessageCatalog.GetMessage(37, ResourceStrings.StringTable.GetString2(109080)) & _currencyLabel, ResourceStrings.StringTable.GetString2(109084), AppState.AppName) & ResourceStrings.StringTable.GetString2(109088) & Format(Val(txtCurrencyAmtPaid.Text), AppState.TempPath) & ResourceStrings.StringTable.GetString2(109092) & AppState.BaseCurrencySign
             End With
+            ConfigureAmountGrid = True
         Catch ex As Exception
             AppState.HandleError(_caption & ResourceStrings.StringTable.GetString2(109096), ex.Message, "")
             ConfigureAmountGrid = False
