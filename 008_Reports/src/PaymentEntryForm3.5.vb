@@ -18,7 +18,8 @@ Partial Public Class PaymentEntryForm3
 		strMessage = ""
 		tblTableReferences = Nothing
 		blnIsAuthorizationCallForFD = False
-		' Each Try block handles its own errors, and the save then moves on to the next block. An
+		' Each Try block handles its own errors. An error in the validation or card block ends the
+		' save; after the other blocks the save moves on to the next block. An
 		' Exit Sub inside any block ends the whole save, so later blocks are skipped.
 		Try
 			' Backdating before the report date needs confirmation only when AddBackDatedPaymentRight is 1.
@@ -93,6 +94,7 @@ Partial Public Class PaymentEntryForm3
 			End If
 		Catch objException As Exception
 			AppState.HandleError(_caption & ResourceStrings.StringTable.GetFDString(109428), objException.ToString, "")
+			Exit Sub
 		End Try
 		Dim strConfirmMessage As String
 		Dim strGuestCost As String
@@ -132,7 +134,7 @@ Partial Public Class PaymentEntryForm3
 				If _calendarColumn <= 0 Then Exit Sub
 				' The batch is opened at most once per form. _hasDefaultSet latches after the
 				' first positive result, so later saves reuse _calendarRow.
-				If _hasDefaultSet = False And _calendarRow = 0 Then
+				If _hasDefaultSet = False And _calendarRow <= 0 Then
 					_calendarRow = PaymentOperations.OpenBatch()
 					If _calendarRow > 0 Then _hasDefaultSet = True
 				End If
@@ -178,6 +180,7 @@ Partial Public Class PaymentEntryForm3
 			End If
 		Catch objException As Exception
 			AppState.HandleError(_caption & ResourceStrings.StringTable.GetFDString(109484), objException.ToString, "")
+			Exit Sub
 		End Try
 		Try
 			With _amountPaidLoader
