@@ -21,7 +21,7 @@ Partial Public Class PaymentEntryForm3
                 Exit Sub
                 'Check if minus key is clicked after the text, it is invalid
             ElseIf Equals(Resources2.StringTable.GetString2(109604), e.KeyChar.ToString) And Me.txtCurrencyAmtPaid.Text.Length > 0 Then
-                e.Handled = SalesHelpers.IsNumericKeyAllowed(CType(Me.txtCurrencyAmtPaid.Text, Char), Me.txtCurrencyAmtPaid, True, True)
+                e.Handled = True
                 Exit Sub
                 'Allow the only Minus minus sign key after the text of empty
             ElseIf Equals(Resources2.StringTable.GetString2(109608), e.KeyChar.ToString) And Me.txtCurrencyAmtPaid.Text.Length = 0 Then
@@ -42,7 +42,7 @@ Partial Public Class PaymentEntryForm3
         Try
             'delete text just type 
             If Me.txtCurrencyAmtPaid.Text.Length > 1 Then
-                If Me.txtCurrencyAmtPaid.Text(Me.txtCurrencyAmtPaid.Text.Length - 1).Equals(Resources2.StringTable.GetString2(109616)) Then
+                If Me.txtCurrencyAmtPaid.Text(Me.txtCurrencyAmtPaid.Text.Length - 1).ToString.Equals(Resources2.StringTable.GetString2(109616)) Then
                     Me.txtCurrencyAmtPaid.Text = Mid(Me.txtCurrencyAmtPaid.Text, 1, Me.txtCurrencyAmtPaid.Text.Length - 1)
                 ElseIf Me.txtCurrencyAmtPaid.Text.IndexOf(Resources2.StringTable.GetString2(109620)) > 0 Then
                     Me.txtCurrencyAmtPaid.Text = Me.txtCurrencyAmtPaid.Text.Replace(Resources2.StringTable.GetString2(109624), "")
