@@ -29,7 +29,7 @@ Partial Public Class PaymentEntryForm3
                 Exit Sub
             End If
             ' _isReadOnly stays True while the controls below are filled and is set back at the
-            ' end. If anything throws in between, it is left True.
+            ' end. If anything throws in between, the Catch sets it back.
             _isReadOnly = True
             UpdateButtonStates()
 
@@ -78,12 +78,13 @@ Partial Public Class PaymentEntryForm3
             ' read from the database.
             With dgAmtPaid.SelectedRows(0)
                 dtpPaymentDate.Value = CDate(.Cells(1).Value).Date
+                _currencyId = 0
                 If Val(.Cells(19).Value) > 0.0 Then
                     tabPaymentType.SelectedIndex = 0
                     cboPayType.Text = Replace(.Cells(2).Value, " ", "")
-                    ' _currencyId is assigned only in this branch. For business-source or
-                    ' reference rows it keeps the value left by an earlier selection, and the
-                    ' checks on 3 below then use that value.
+                    ' _currencyId is cleared above and assigned only in this branch. For
+                    ' business-source or reference rows it stays 0, so the checks on 3 below
+                    ' treat them as non-card rows.
                     _currencyId = DatabaseModule.ParseStoredValue(CInt(Val(cboPayType.SelectedValue)))
                 ElseIf Val(.Cells(20).Value) > 0.0 Then
                     tabPaymentType.SelectedIndex = _businessSourceTabIndex
@@ -274,6 +275,7 @@ Partial Public Class PaymentEntryForm3
                 UpdateAddButtonMenu(0)
             End If
         Catch ex As Exception
+            _isReadOnly = False
             AppState.HandleError(_caption & ".Method = clsCorr_Amt_Paid.vb", ex.Message, "")
         End Try
     End Sub
