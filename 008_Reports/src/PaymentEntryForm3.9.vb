@@ -163,8 +163,11 @@ Partial Public Class PaymentEntryForm3
                 dtpPaymentDate.Value = paymentDate
                 ' The flag is true only while SavePayment runs for this refund.
                 _isApplyingPayment = True
-                Call SavePayment(sender, e)
-                _isApplyingPayment = False
+                Try
+                    Call SavePayment(sender, e)
+                Finally
+                    _isApplyingPayment = False
+                End Try
             End If
         Catch ex As Exception
             AppState.HandleError(_caption + Resources2.StringTable.GetString2(110172), ex.Message, "")
