@@ -15,6 +15,7 @@ Public Class PaymentForm
     Private pdblTotalAmountPaid As Double = 0
     Private pintContractID As Integer
     Private pblnOkClicked As Boolean
+    Private pblnKeepOpen As Boolean
 #End Region
 
     ''' <summary>
@@ -126,6 +127,13 @@ Public Class PaymentForm
 
     Private Sub frmReceivePayments_FormClose(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
+            ' Cancel sets pblnKeepOpen to keep the dialog open, which the Cancel button's
+            ' DialogResult would otherwise close.
+            If pblnKeepOpen Then
+                pblnKeepOpen = False
+                e.Cancel = True
+                Exit Sub
+            End If
             ' No allocation is saved on close; only OK calls SaveGrid.
             clsScheduledCharges = Nothing
         Catch ex As Exception
@@ -209,9 +217,12 @@ Public Class PaymentForm
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.pblnOkClicked = False
         If IsSomethingChanged() Then
-            ' Yes runs the OK path. Whatever the answer, the form closes afterwards.
-            If zaldetiaMsgBox.Show(MessageCatalog.GetMessage(302, "There are unsaved changes on this page. Would you like to save the changes before closing?"), AppState.AppTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
+            ' Yes runs the OK path. Cancel, or a save that OK refuses, keeps the form open.
+            Dim lenmAnswer As Windows.Forms.DialogResult = zaldetiaMsgBox.Show(MessageCatalog.GetMessage(302, "There are unsaved changes on this page. Would you like to save the changes before closing?"), AppState.AppTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning)
+            If lenmAnswer = Windows.Forms.DialogResult.Cancel Then pblnKeepOpen = True : Exit Sub
+            If lenmAnswer = Windows.Forms.DialogResult.Yes Then
                 btnOk_Click(sender, e)
+                If Not Me.pblnOkClicked Then pblnKeepOpen = True : Exit Sub
             End If
 
         End If
@@ -227,6 +238,13 @@ Public Class PaymentForm
 
             End If
 
+            ComputeAllocatedAmounts()
+        End If
+    End Sub
+
+    Private Sub dgList_CellValidated(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgList.CellValidated
+        ' The edited value is committed by now, so the totals use the new amount.
+        If e.ColumnIndex = 7 Then
             ComputeAllocatedAmounts()
         End If
     End Sub
@@ -270,7 +288,9 @@ Public Class PaymentForm
 
     Private Sub dgList_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs)
         RemoveHandler e.Control.KeyPress, AddressOf textBoxColumn7_KeyPress
-        AddHandler e.Control.KeyPress, AddressOf textBoxColumn7_KeyPress
+        If dgList.CurrentCell IsNot Nothing AndAlso dgList.CurrentCell.ColumnIndex = 7 Then
+            AddHandler e.Control.KeyPress, AddressOf textBoxColumn7_KeyPress
+        End If
     End Sub
 
     Private Sub textBoxColumn7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
