@@ -281,7 +281,7 @@ Partial Public Class PaymentForm2
                                 ' lookups are made only when column 34 is above zero.
                                 dgp = dgo.GetPaymentID(_amountRows.Rows(row).Item(34), _amountRows.Rows(row).Item(38))
                                 .Item(30, br).Value = dgp.CardNumber
-                                .Item(8, br).Value = dgp.CardNumber
+                                .Item(8, br).Value = SalesHelpers.GetTrailingCode(dgp.CardNumber)
                                 .Item(9, br).Value = dgp.AuthenticationCode
                                 .Item(18, br).Value = dgp.ExpMonth & Resources2.StringTable.GetString2(140912) & dgp.ExpYear
                             Else
