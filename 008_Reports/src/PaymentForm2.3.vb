@@ -170,6 +170,7 @@ Partial Public Class PaymentForm2
             ' Totals and row colours read columns 14, 19 and 31 after the cell formatting above.
             UpdateAmountTotals()
             ColorRowsByAuthorizeStatus()
+            Return True
         Catch ex As Exception
             AppState.HandleError(_caption & ResourceStrings.StringTable.GetString2(141044), ex.Message, "")
             Return False
