@@ -198,8 +198,8 @@ Partial Class PaymentForm2
                                                                     0, False, intPaymentID, False)
                             End If
 
-                            ' If the queue call returns False, this branch falls through to the
-                            ' save with both reverse flags still False.
+                            ' If the queue call returns False, the method exits before the
+                            ' save, as the non-reversal branch does.
                             If PaymentOperations.QueueBatchProcess(intAuthPaymentID, intPaymentID, True, txtAuthorizeNo) Then
                                 Dim blnIsVoidSuccess As Boolean = False
                                 ' strAllocateKeys and strAllocateNumber start empty and are shown
@@ -229,6 +229,8 @@ Partial Class PaymentForm2
                                         'Continue to delete void.
 
                                 End Select
+                            Else
+                                Exit Sub
                             End If
                     End Select
                 End If
