@@ -12,8 +12,8 @@ Partial Public Class PaymentForm2
 
     ''' <summary>
     ''' Checks the selected grid row and the form inputs, then saves. Every failed check exits
-    ''' before anything is written. A row must be selected: the guards below read SelectedRows(0)
-    ''' before the count check further down.
+    ''' before anything is written. With no row selected it exits quietly before SelectedRows(0)
+    ''' is read.
     ''' </summary>
     Private Sub SavePayment(ByVal e As Object, ByVal [as] As EventArgs) Handles btnUpdate.Click
         Dim transactionId As Integer
@@ -33,6 +33,7 @@ Partial Public Class PaymentForm2
                 txtCurrencyAmtPaid.Focus()
                 Exit Sub
             End If
+            If dgAmtPaid.SelectedRows.Count <= 0 Then Exit Sub
             ' VB's And does not short-circuit, so column 19 of the selected row is read even when
             ' UpdateBackDatedPaymentRight is off. Comparing .Date ignores the time of day, so only an earlier
             ' calendar date prompts.
@@ -331,7 +332,7 @@ Partial Public Class PaymentForm2
     Private Sub ShowGridContextMenu(ByVal e As Object, ByVal [as] As System.Windows.Forms.MouseEventArgs) Handles dgAmtPaid.MouseDown
         Dim cms As Object
         Try
-            If e.Clicks = 0 Or dgAmtPaid.SelectedRows.Count = 0 Then
+            If [as].Clicks = 0 Or dgAmtPaid.SelectedRows.Count = 0 Then
                 dgAmtPaid.ContextMenuStrip = Nothing
                 Exit Sub
             End If
