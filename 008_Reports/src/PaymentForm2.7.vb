@@ -106,7 +106,7 @@ Partial Public Class PaymentForm2
                     drPayment.Close()
                 End If
 
-                If CDbl(Val(.Cells(22).Value)) = "Cash" Then
+                If CDbl(Val(.Cells(22).Value)) <= 0 Then
                     chkDeposit.Checked = False
                 Else
                     chkDeposit.Checked = True
@@ -218,6 +218,7 @@ Partial Public Class PaymentForm2
             End If
 
         Catch ex As Exception
+            _isRefund = False
             AppState.HandleError(_caption & "Select new grid row", ex.Message, "")
         Finally
             ' Runs even after an error so the reader never stays open on the shared
