@@ -536,7 +536,7 @@ Partial Public Class PaymentForm2
                                 Exit Function
                             End If
                         End If
-                        objRefundMessage = ResourceStrings.StringTable.GetString2(142064) & _cardNumber & "."
+                        objRefundMessage = ResourceStrings.StringTable.GetString2(142064) & Replace(_cardNumber, "'", "''") & "."
                         DatabaseModule.ExecuteCommand(objRefundMessage)
                         IsCancel = False
                         ExitSaveProcess = False
