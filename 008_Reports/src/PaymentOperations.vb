@@ -252,7 +252,7 @@ Module PaymentOperations
     Public Function ProcessBatchResults(ByVal BatchId As Int32, ByRef AuthenticationCode As String, ByRef GateId As String, Optional ByVal ProcessEach As Boolean = False, Optional ByRef AuthId As String = "", Optional ByRef ErrMsg As String = "", Optional ByRef CreditCardWasVoided As Boolean = False) As Int32
 
         ' Return codes: 1 is success, 0 is nothing to process or partial success, -1 is failure.
-        ' An exception is logged and returns the default 0. AuthId and ErrMsg are ByRef and are
+        ' An exception is logged and returns -1. AuthId and ErrMsg are ByRef and are
         ' appended to, so callers should pass empty strings.
         Dim args As ZALDETIAPaymentGateway.ASIPG
 
@@ -378,6 +378,7 @@ Module PaymentOperations
 
         Catch e As Exception
             AppState.HandleError(ModuleName + Resources2.StringTable.GetString2(235144), e.Message, "")
+            Return -1
         Finally
             args = Nothing
         End Try
@@ -422,8 +423,7 @@ Module PaymentOperations
 
                         If BatchId > 0 And discMode > 0 Then
                             ' Records are processed one by one, so a 0 here comes from a partial
-                            ' result or from an exception inside ProcessBatchResults, never from
-                            ' the whole-batch no-records code.
+                            ' result, never from the whole-batch no-records code.
                             batchResult = ProcessBatchResults(BatchId, AuthenticationCode, GateId, True, AuthId, ErrMsg, CreditCardWasVoided)
 
                             If batchResult = -1 Then
