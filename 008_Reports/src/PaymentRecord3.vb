@@ -50,6 +50,7 @@ Public Class PaymentRecord3
     Private _detailIdThree As Integer
     Private _sequenceNumber As Integer = 0
     Private _approvalLevel As Integer
+    Private _upsertFailed As Boolean = False
 #End Region
 #Region "Properties"
     Public Function GetApprovalLevel() As Integer
@@ -330,6 +331,9 @@ Public Class PaymentRecord3
         Dim dtValue As DateTime
         Try
             UpsertRecord(False)
+            If _upsertFailed Then
+                Return False
+            End If
             sqlCmd = New SqlCommand()
             With sqlCmd
                 .CommandType = CommandType.StoredProcedure
@@ -526,6 +530,7 @@ Public Class PaymentRecord3
             AppState.HandleError(_className & StringTable.GetString2(25472), ex.Message, "")
         Finally
             If dr IsNot Nothing Then
+                dr.Close()
                 dr = Nothing
             End If
             If sqlCmd IsNot Nothing Then
@@ -541,6 +546,7 @@ Public Class PaymentRecord3
         sqlCmd = Nothing
         Try
             sqlCmd = New SqlCommand()
+            _upsertFailed = False
             If Not pIsUpdate Then
                 sSQL = StringTable.GetString2(25476)
             Else
@@ -603,8 +609,10 @@ Public Class PaymentRecord3
                 .ExecuteNonQuery()
             End With
         Catch sqlex As SqlException
+            _upsertFailed = True
             AppState.HandleError(_className & StringTable.GetString2(25632), sqlex.Message, "")
         Catch ex As Exception
+            _upsertFailed = True
             AppState.HandleError(_className & StringTable.GetString2(25636), ex.Message, "")
         Finally
             sqlCmd = Nothing
