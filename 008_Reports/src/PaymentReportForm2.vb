@@ -137,7 +137,7 @@ Public Class PaymentReportForm2
                 ' The folder is created for every export, but a file is written only for a
                 ' positive group id; the form closes either way.
                 If Me.iRFPGroupID > 0 Then
-                    Me.loReport.ExportToDisk(ExportFormatType.PortableDocFormat, AppState.ServerHost & "\Bid_" & Me.iRFPGroupID & ".html")
+                    Me.loReport.ExportToDisk(ExportFormatType.PortableDocFormat, AppState.ServerHost & "\Bid_" & Me.iRFPGroupID & ".pdf")
                 End If
                 ' Closing from Load ends the dialog before the preview is ever shown.
                 Me.Close()
@@ -243,6 +243,10 @@ Public Class PaymentReportForm2
 
         Catch ex As Exception
             AppState.HandleError(clsName & " : PrintInfo", ex.Message, "")
+        Finally
+            If Trim(sSQL) <> "" AndAlso AppState.ActiveReader IsNot Nothing AndAlso Not AppState.ActiveReader.IsClosed Then
+                AppState.ActiveReader.Close()
+            End If
         End Try
     End Sub
 
@@ -323,7 +327,7 @@ Public Class PaymentReportForm2
                                 End If
                                 Exit While
                             End If
-                            clsPrintAddOn.FindTextObject("txtCheckNumber", Me.loReport).Text = CStr(dataReader("CheckNumber"))
+                            clsPrintAddOn.FindTextObject("txtCheckNumber", Me.loReport).Text = dataReader("CheckNumber").ToString()
                             clsPrintAddOn.FindTextObject("txtPaymentDate", Me.loReport).Text = CStr(dataReader("PaymentDate"))
                         End While
                     End If
@@ -722,9 +726,9 @@ Public Class PaymentReportForm2
                 dcServiceTax = 0
                 If dataReader.HasRows Then
                     While dataReader.Read
-                        If dataReader("Approved") = True Then
-                            dcServiceTotal += dataReader("Amount")
-                            dcServiceTax += dataReader("Tax")
+                        If Not IsDBNull(dataReader("Approved")) AndAlso dataReader("Approved") = True Then
+                            If Not IsDBNull(dataReader("Amount")) Then dcServiceTotal += dataReader("Amount")
+                            If Not IsDBNull(dataReader("Tax")) Then dcServiceTax += dataReader("Tax")
                             bNoData = False
                         End If
                     End While
@@ -759,6 +763,17 @@ Public Class PaymentReportForm2
             AppState.HandleError(clsName & " : GetServices", ex.Message, sSQL)
         Catch ex As Exception
             AppState.HandleError(clsName & " : GetServices", ex.Message, "")
+        Finally
+            If dataReader IsNot Nothing Then
+                If Not dataReader.IsClosed Then
+                    dataReader.Close()
+                End If
+                dataReader = Nothing
+            End If
+            If cmdData IsNot Nothing Then
+                cmdData.Parameters.Clear()
+                cmdData = Nothing
+            End If
         End Try
     End Sub
 
@@ -827,6 +842,17 @@ Public Class PaymentReportForm2
             AppState.HandleError(clsName & " :GetCards", ex.Message, sSQL)
         Catch ex As Exception
             AppState.HandleError(clsName & " :GetCards", ex.Message, "")
+        Finally
+            If dataReader IsNot Nothing Then
+                If Not dataReader.IsClosed Then
+                    dataReader.Close()
+                End If
+                dataReader = Nothing
+            End If
+            If cmdData IsNot Nothing Then
+                cmdData.Parameters.Clear()
+                cmdData = Nothing
+            End If
         End Try
     End Sub
 
