@@ -368,11 +368,11 @@ Public Class PaymentsForm
                 .Item(2, 6).Value = category6Total
             End With
             '
-            tmpLngTotalCash = category1Count + category3Count + category2Count + _
-                category1SummaryCount + category3SummaryCount + category2SummaryCount + _
-                category6Count + rangeCount + rangeSwappedCount + _
-                unfilteredCount + unfilteredSwappedCount + _
-                category1DetailsCount + category3DetailsCount + category2DetailsCount
+            tmpLngTotalCash = category1Total + category3Total + category2Total + _
+                category1SummaryTotal + category3SummaryTotal + category2SummaryTotal + _
+                category6Total + rangeTotal + rangeSwappedTotal + _
+                unfilteredTotal + unfilteredSwappedTotal + _
+                category1DetailsTotal + category3DetailsTotal + category2DetailsTotal
 
             tmpLngTotalProceeds = totalSubSysFees + category1Total + category3Total + category2Total + _
                 unfilteredTotal + rangeTotal + category6Total
