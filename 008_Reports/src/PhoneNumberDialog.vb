@@ -647,7 +647,7 @@ Public Class PhoneNumberDialog
                     ' kept.
                     If Not mdicPhoneLocationCode.ContainsKey(sqlReader.Item(Resources2.StringTable.GetString2(117608))) Then
                         intCountryID = sqlReader.Item(Resources2.StringTable.GetString2(117612))
-                        intPhoneLocationCode = sqlReader.Item(Localizer.GetText(178, Resources2.StringTable.GetString2(117616)))
+                        intPhoneLocationCode = sqlReader.Item(Resources2.StringTable.GetString2(117616))
                         mdicPhoneLocationCode.Add(intCountryID, intPhoneLocationCode)
                     End If
                 End While
