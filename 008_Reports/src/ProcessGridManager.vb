@@ -235,6 +235,7 @@ LnSigArr:       If RIC <> 0 Then
                     End With
                 End If
             Next
+            SaveProcessRecords = True
         Catch exB As SqlClient.SqlException
             AppState.HandleError(mClassName & Resources2.StringTable.GetString2(37936), exB.Message, SQLQuery)
         Catch ex As Exception
@@ -491,6 +492,7 @@ LnSigArr:       If RIC <> 0 Then
                 .DataSource = Nothing 'Clears Info  
                 .RowHeadersVisible = False
                 .AllowUserToAddRows = False
+                .Rows.Clear()
                 .AllowUserToDeleteRows = False
                 .AllowUserToResizeRows = False
                 .ColumnHeadersHeight = 24
@@ -546,7 +548,7 @@ LnSigArr:       If RIC <> 0 Then
                     .DefaultCellStyle.Format = AppState.TempPath
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
-                For RR = 0 To DT.Rows.Count - 1
+                For RR = 0 To If(DT Is Nothing, 0, DT.Rows.Count) - 1
                     DaD = DT.Rows(RR) ' Obtener un rengon 
                     ' In write mode, only rows whose value is positive are listed. In read-only
                     ' mode, every row is listed.
