@@ -261,9 +261,11 @@ Public Class PromotionDaysForm
                         Continue For
                     End If
 
-                    strQuery = "update rategrid set rateValue = ? where llID in (" & strNewPromoID & ") and (PromoID in (" & strPromoID & ")) and PMSCode in ('"
+                    strQuery = "update rategrid set rateValue = ? where llID in (" & strNewPromoID & ") and (PromoID in (" & strPromoID & ")) and PMSCode in (?"
                     If strChkList <> "" Then
-                        strQuery = strQuery & "') and dow in('" & strChkList & "') and rateDate between ? and ? and PromoFlag=0;"
+                        strQuery = strQuery & ") and dow in('" & strChkList & "') and rateDate between ? and ? and PromoFlag=0;"
+                    Else
+                        strQuery = strQuery & ") and rateDate between ? and ? and PromoFlag=0;"
                     End If
 
                     dtAvail = New DataTable
@@ -276,7 +278,11 @@ Public Class PromotionDaysForm
                         .CommandType = CommandType.Text
                         .CommandText = strQuery
 
-                        .Parameters.AddWithValue("?PromoFlag", intModeType)
+                        If intModeType = 1 Or intModeType = 2 Or intModeType = 3 Then
+                            .Parameters.AddWithValue("?RateValue", IIf(chkPromoValue.Checked, 1, 0))
+                        Else
+                            .Parameters.AddWithValue("?RateValue", CInt(Val(Trim(txtPromoValue.Text))))
+                        End If
                         .Parameters.AddWithValue("?PMSCode", intunitType)
                         .Parameters.AddWithValue("?FromDate", DateFormatting.FormatDate(CStr(dtpFromDate.Value), False, True, True))
                         .Parameters.AddWithValue("?ToDate", DateFormatting.FormatDate(CStr(dtpToDate.Value), False, True, True))
@@ -301,7 +307,7 @@ Public Class PromotionDaysForm
                             If intModeType = 1 Or intModeType = 2 Or intModeType = 3 Then
                                 .Parameters.AddWithValue("?RateValue", IIf(chkPromoValue.Checked, 1, 0))
                             Else
-                                .Parameters.AddWithValue("?RateValue", CInt(Trim(txtPromoValue.Text)))
+                                .Parameters.AddWithValue("?RateValue", CInt(Val(Trim(txtPromoValue.Text))))
                             End If
 
                             If Val(dtAvail.Rows(intIndex5)("Num")) <= 0 Then
@@ -382,6 +388,8 @@ Public Class PromotionDaysForm
                             intNum1 = 11
                         Case 12
                             intNum1 = 12
+                        Case Else
+                            Continue For
                     End Select
                     intProductID = BookingControlRule.getProductID(intNum1)
                     If intProductID = 3 Then
