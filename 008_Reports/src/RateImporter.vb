@@ -277,11 +277,14 @@ Public Class RateImporter
                                 Exit While
                             End If
                         End While
+                        lcTotalRow = lcTotalRow - 1
 
                         If Not lcCountList.ContainsKey(lcWInNo) Then
                             lcCountList.Add(lcWInNo, lcRecordNo)
-                            lcRecordNo = 0
+                        Else
+                            lcCountList(lcWInNo) += lcRecordNo
                         End If
+                        lcRecordNo = 0
                     End If
                 Next lcTotalRow
 
@@ -360,7 +363,7 @@ Public Class RateImporter
 
                     lcStatus = -1
                     If lcRoomID > 0 Then
-                        If lcDataTable.Rows.Count > 0 Then
+                        If Not lcDataTable Is Nothing AndAlso lcDataTable.Rows.Count > 0 Then
                             lcRow = lcDataTable.Rows.Find(lcRoomID)
                             If Not lcRow Is Nothing Then
                                 lcStatus = CInt(lcRow(StringTable.GetString2(35896)))
@@ -542,6 +545,10 @@ Public Class RateImporter
                                     lcLoopDate = lcLoopDate.AddDays(1)
                                 End While
 
+                                lcAmount1 = 0
+                                lcAmount2 = 0
+                                lcAmount3 = 0
+                                lcAmount4 = 0
                                 If lcUseRowDates Then
                                     lcCode = StringTable.GetString2(35948) & mvRoomTypeCode & StringTable.GetString2(35952)
                                 Else
@@ -661,16 +668,19 @@ Public Class RateImporter
             AppState.HandleError(mvModuleName & StringTable.GetString2(35988), myException.Message, "")
             SaveGridRates = False
         Finally
+            If Not lcDtReader Is Nothing Then
+                If Not lcDtReader.IsClosed Then
+                    lcDtReader.Close()
+                End If
+                lcDtReader = Nothing
+            End If
+
             If lcCancelFlag = 0 And Not IsNothing(mvRoomTypeCode) Then
                 lcDataTable = Nothing
                 mvCheckInLoader.SendFailureNotice(mvRoomTypeCode)
                 mvCheckInLoader.SendSuccessNotice(mvRoomTypeCode)
                 mvCheckInLoader.DeleteByCode(mvRoomTypeCode)
                 AppState.LogMessage(mvRoomTypeCode)
-            End If
-
-            If Not lcDtReader Is Nothing Then
-                lcDtReader = Nothing
             End If
 
             If Not lcSqlCmd Is Nothing Then
@@ -787,6 +797,8 @@ Public Class RateImporter
                 While lcSlotStart < lcSlotEnd
                     If mvReportMode = 1 Or mvReportMode = 2 Then
                         lcCode = StringTable.GetString2(36096)
+                    Else
+                        lcCode = ""
                     End If
                     If lcCode <> "" Then
                         With lcSqlCmd
@@ -952,6 +964,9 @@ Public Class RateImporter
                 lsummaryCol = Nothing
             End If
             If Not lsqlDr Is Nothing Then
+                If Not lsqlDr.IsClosed Then
+                    lsqlDr.Close()
+                End If
                 lsqlDr = Nothing
             End If
             If Not lsqlCmd Is Nothing Then
