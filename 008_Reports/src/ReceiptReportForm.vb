@@ -16,8 +16,8 @@ Public Class ReceiptReportForm
     Private showPreviewFlag As Boolean = False
     Private reprintFlag As Boolean
     ''' <summary>
-    ''' allIncluded is only ever set to False here, and btnShow_Click resets only totalAmount. Once
-    ''' cleared, it stays False for the life of the form.
+    ''' allIncluded is set to False in SetTransactionDetails, and btnShow_Click resets it to True
+    ''' along with totalAmount before each run.
     ''' </summary>
     Private allIncluded As Boolean = True
     Private rptViewer As CrystalDecisions.Windows.Forms.CrystalReportViewer = New CrystalDecisions.Windows.Forms.CrystalReportViewer
@@ -61,11 +61,12 @@ Public Class ReceiptReportForm
     End Sub
 
     ''' <summary>
-    ''' References are dropped here; nothing is disposed.
+    ''' The viewer and report are disposed here, then references are dropped.
     ''' </summary>
     Private Sub frmChooseReceiptType_Unloading(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 
         reportHelper = Nothing
+        If rptViewer IsNot Nothing Then rptViewer.Dispose()
         rptViewer = Nothing
         If crReport IsNot Nothing Then
             crReport.Close()
@@ -297,7 +298,7 @@ Public Class ReceiptReportForm
                 strSql1 &= ""
 
             End If
-            receiptData.TableCollection("vwArchivedReceiptDetails").Rows.Clear()
+            receiptData.Payments.Rows.Clear()
 
             mysql1 = New SqlCommand(strSql1, AppState.DbConnection)
             ' The parameter is added even when no filter was appended. In that case the query
@@ -496,6 +497,7 @@ Public Class ReceiptReportForm
     Private Sub btnShow_Click(sender As Object, e As EventArgs) Handles btnShow.Click
         Try
             totalAmount = 0
+            allIncluded = True
 
             SetTransactionDetails()
             ConfigureReportLayout()
