@@ -197,9 +197,9 @@ Public Class GridDataSync
                 drd = .ExecuteReader
             End With
 
+            cat_sub_sql.Clear()
+            cat_sub_forecolor_sql.Clear()
             If drd.HasRows Then
-                cat_sub_sql.Clear()
-                cat_sub_forecolor_sql.Clear()
 
                 While drd.Read()
                     If Not AppState.GracePeriodDays = 1 And Not AppState.Precision = 1 Then
