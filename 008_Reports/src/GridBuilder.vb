@@ -458,6 +458,7 @@ Partial Public Class GridBuilder
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(45484), err.Message, "")
         Finally
             If cda IsNot Nothing Then
+                cda.Dispose()
                 cda = Nothing
             End If
         End Try
