@@ -78,7 +78,7 @@ Public Class GridReportForm
     End Sub
 
     ''' <summary>
-    ''' Only drops the references. Nothing here is disposed.
+    ''' Closes and disposes the report document, then drops the references.
     ''' </summary>
     Private Sub InventorySheetForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
