@@ -55,6 +55,29 @@ Public Class GroupFolioTests
         End Using
     End Sub
 
+    ' A seat grid as the allocation form keeps them: unit id, member, unit name.
+    Private Shared Function SeatGrid() As ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+        Dim grid As New ComponentFactory.Krypton.Toolkit.KryptonDataGridView With {.AllowUserToAddRows = False}
+        grid.Columns.Add("id", "") : grid.Columns.Add("member", "") : grid.Columns.Add("unit", "")
+        Return grid
+    End Function
+
+    <Fact>
+    Public Sub AUnitLeftOverWhenSpreadOverTheSeatGroupsKeepsItsTag()
+        ' One unit over two seat groups is the leftover row for group 1; it carries the unit's
+        ' tag like the rows of the equal share.
+        Dim sync As New GridDataSync
+        Dim colours = CType(GetType(GridDataSync).GetField("cat_forecolor_sql", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(sync), Dictionary(Of Integer, Integer))
+        colours(5) = Color.Red.ToArgb()
+        Dim units = SeatGrid()
+        units.Rows.Add(5, "", "Room 5")
+        Dim seats = {SeatGrid(), SeatGrid(), SeatGrid()}
+        sync.SplitRowsAcrossGrids(units, SeatGrid(), seats, 2, 2, "U5")
+        Assert.Equal(1, seats(1).RowCount)
+        Assert.Equal("U5", seats(1).Rows(0).Cells(2).Tag)
+        Assert.Equal(0, seats(2).RowCount)
+    End Sub
+
     <Fact>
     Public Sub AGroupUnitIsOnlyTakenWhenARowIsSelected()
         Using grid As New ComponentFactory.Krypton.Toolkit.KryptonDataGridView
