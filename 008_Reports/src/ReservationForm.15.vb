@@ -65,7 +65,7 @@ Partial Public Class ReservationForm
             Dim selectedTab = tbGuestInfo.SelectedIndex
             Select Case selectedTab
                 Case 0
-                    If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DeviceName) Then
+                    If txtStreet.Text = "" Or UCase(txtStreet.Text) = UCase(AppState.DevicePort) Then
                         Me.txtStreet.Text = AppState.DevicePort
                     End If
 
