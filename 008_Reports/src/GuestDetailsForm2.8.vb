@@ -110,7 +110,7 @@ Partial Public Class GuestDetailsForm2
     Private Function ValidateInput() As Boolean
         Try
 
-            If txtGroupName.Text = "" Then
+            If Trim(txtGroupName.Text) = "" Then
                 zaldetiaMsgBox.Show(Localizer.GetText(492, Resources2.StringTable.GetString2(157464)), AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Warning)
                 txtGroupName.Focus()
                 Return False
