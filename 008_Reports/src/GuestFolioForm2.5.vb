@@ -12,8 +12,8 @@ Partial Public Class GuestFolioForm2
 
         Dim promptText As String, condenseText As String
         Try
-            ' Only an exactly empty name is refused; a name of spaces passes.
-            If txtGroupName.Text = "" Then
+            ' An empty name or a name of spaces is refused.
+            If Trim(txtGroupName.Text) = "" Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetMessage(492, ResourceStrings.StringTable.GetString(145192)), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 txtGroupName.Focus() : Exit Sub
             End If
