@@ -120,18 +120,17 @@ Partial Public Class GuestDetailsForm3
                             firstFile = sourceFolder & firstFile
                             firstTarget = recordId & Resources2.StringTable.GetString2(160120)
                             firstTarget = targetFolder & firstTarget
-                            ' No delete is done first here. If the target already exists,
-                            ' File.Copy raises IOException, the Catch takes over and the remaining
-                            ' rows are not processed.
+                            ' No delete is done first here. An existing target is overwritten by
+                            ' File.Copy.
                             If File.Exists(firstFile) = True Then
-                                File.Copy(firstFile, firstTarget)
+                                File.Copy(firstFile, firstTarget, True)
                             End If
                             secondFile = prefix & Resources2.StringTable.GetString2(160124) & CStr(CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(160128)))) & Resources2.StringTable.GetString2(160132) & fileKey & Resources2.StringTable.GetString2(160136)
                             secondFile = sourceFolder & secondFile
                             secondTarget = recordId & Resources2.StringTable.GetString2(160140)
                             secondTarget = targetFolder & secondTarget
                             If File.Exists(secondFile) = True Then
-                                File.Copy(secondFile, secondTarget)
+                                File.Copy(secondFile, secondTarget, True)
                             End If
                         ElseIf table.Rows(rowIndex)(Resources2.StringTable.GetString2(160144)) = Resources2.StringTable.GetString2(160148) Then
                             sourceFolder = basePath & Resources2.StringTable.GetString2(160152)
@@ -222,17 +221,16 @@ Partial Public Class GuestDetailsForm3
                             firstFile = sourceFolder & firstFile
                             firstTarget = recordId & Resources2.StringTable.GetString2(160376)
                             firstTarget = targetFolder & firstTarget
-                            ' As in the first action, the target must not exist yet, or the copy
-                            ' throws and ends the pass.
+                            ' As in the first action, an existing target is overwritten.
                             If File.Exists(firstFile) = True Then
-                                File.Copy(firstFile, firstTarget)
+                                File.Copy(firstFile, firstTarget, True)
                             End If
                             secondFile = prefix & Resources2.StringTable.GetString2(160380) & CStr(CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(160384)))) & Resources2.StringTable.GetString2(160388) & fileKey & Resources2.StringTable.GetString2(160392)
                             secondFile = sourceFolder & secondFile
                             secondTarget = recordId & Resources2.StringTable.GetString2(160396)
                             secondTarget = targetFolder & secondTarget
                             If File.Exists(secondFile) = True Then
-                                File.Copy(secondFile, secondTarget)
+                                File.Copy(secondFile, secondTarget, True)
                             End If
                         ElseIf table.Rows(rowIndex)(Resources2.StringTable.GetString2(160400)) = Resources2.StringTable.GetString2(160404) Then
                             sourceFolder = basePath & Resources2.StringTable.GetString2(160408)
@@ -317,16 +315,16 @@ Partial Public Class GuestDetailsForm3
                             firstFile = sourceFolder & firstFile
                             firstTarget = recordId & Resources2.StringTable.GetString2(160628)
                             firstTarget = targetFolder & firstTarget
-                            ' The target must be absent, or IOException stops the remaining rows.
+                            ' An existing target is overwritten.
                             If File.Exists(firstFile) = True Then
-                                File.Copy(firstFile, firstTarget)
+                                File.Copy(firstFile, firstTarget, True)
                             End If
                             secondFile = prefix & Resources2.StringTable.GetString2(160632) & CStr(CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(160636)))) & Resources2.StringTable.GetString2(160640) & fileKey & Resources2.StringTable.GetString2(160644)
                             secondFile = sourceFolder & secondFile
                             secondTarget = recordId & Resources2.StringTable.GetString2(160648)
                             secondTarget = targetFolder & secondTarget
                             If File.Exists(secondFile) = True Then
-                                File.Copy(secondFile, secondTarget)
+                                File.Copy(secondFile, secondTarget, True)
                             End If
                         ElseIf table.Rows(rowIndex)(Resources2.StringTable.GetString2(160652)) = Resources2.StringTable.GetString2(160656) Then
                             sourceFolder = basePath & Resources2.StringTable.GetString2(160660)
