@@ -153,9 +153,8 @@ Partial Public Class CheckInInfoLoader
                         fileDestMain = recordId & StringTable.GetString2(88512) & CInt(fileTable.Rows(iCnt)(StringTable.GetString2(88516))) & StringTable.GetString2(88520)
                         fileDestMain = destDir & fileDestMain
                         If File.Exists(fileSourceMain) Then
-                            ' File.Copy does not overwrite here. If the target already exists
-                            ' it throws, and the remaining rows are not processed.
-                            File.Copy(fileSourceMain, fileDestMain)
+                            ' An existing target is overwritten.
+                            File.Copy(fileSourceMain, fileDestMain, True)
                         End If
 
                         fileSourceThumb = subFolder & StringTable.GetString2(88524) & CInt(fileTable.Rows(iCnt)(StringTable.GetString2(88528))) & StringTable.GetString2(88532) & label & StringTable.GetString2(88536)
@@ -163,7 +162,7 @@ Partial Public Class CheckInInfoLoader
                         fileDestThumb = recordId & StringTable.GetString2(88540) & CInt(fileTable.Rows(iCnt)(StringTable.GetString2(88544))) & StringTable.GetString2(88548)
                         fileDestThumb = destDir & fileDestThumb
                         If File.Exists(fileSourceThumb) Then
-                            File.Copy(fileSourceThumb, fileDestThumb)
+                            File.Copy(fileSourceThumb, fileDestThumb, True)
                         End If
 
                     ElseIf fileTable.Rows(iCnt)(StringTable.GetString2(88552)) = StringTable.GetString2(88556) Then
