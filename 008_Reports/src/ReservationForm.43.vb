@@ -95,8 +95,10 @@ Partial Public Class ReservationForm
             _pictureDialog = New OpenFileDialog()
             _pictureDialog.Filter = StringTable.GetString2(217384)
             If _pictureDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Dim oldBitmap As Bitmap = _guestBitmap
                 _guestBitmap = New Bitmap(_pictureDialog.FileName)
                 picGuestPicture.Image = _guestBitmap
+                If oldBitmap IsNot Nothing Then oldBitmap.Dispose()
                 _isPictureChanged = True
             End If
         Catch ex As Exception
