@@ -220,12 +220,12 @@ Partial Public Class GuestDetailsForm2
     Private Sub ScanIdentityCard(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGuestScanID.Click
         Dim ioChkCardScanner As Boolean = False
         Try
-            ' If the key is absent OpenSubKey returns Nothing and the next line throws; the
-            ' outer Catch reports it and no scan runs.
+            ' If the key is absent OpenSubKey returns Nothing, and the scanner counts as not
+            ' attached.
             Dim oDialogRegistry As RegistryKey = Registry.LocalMachine.OpenSubKey(AppState.RegistryKeyPath, False)
 
 
-            If oDialogRegistry.GetValue(ResourceStrings.StringTable.GetString2(157244)) Is Nothing Then
+            If oDialogRegistry Is Nothing OrElse oDialogRegistry.GetValue(ResourceStrings.StringTable.GetString2(157244)) Is Nothing Then
             Else
                 ' Val gives 0 for a missing or non-numeric value, so only a value reading as 1
                 ' turns the scanner on.
@@ -233,7 +233,7 @@ Partial Public Class GuestDetailsForm2
                     ioChkCardScanner = True
                 End If
             End If
-            oDialogRegistry.Close()
+            If oDialogRegistry IsNot Nothing Then oDialogRegistry.Close()
 
             ' All scan outputs are cleared first so a failed, cancelled or partial scan never
             ' carries the previous guest's values into the duplicate check and save.
@@ -393,13 +393,13 @@ Partial Public Class GuestDetailsForm2
             Dim oDialogRegistry As RegistryKey = Registry.LocalMachine.OpenSubKey(AppState.RegistryKeyPath, False)
 
 
-            If oDialogRegistry.GetValue(ResourceStrings.StringTable.GetString2(157332)) Is Nothing Then
+            If oDialogRegistry Is Nothing OrElse oDialogRegistry.GetValue(ResourceStrings.StringTable.GetString2(157332)) Is Nothing Then
             Else
                 If Val(oDialogRegistry.GetValue(ResourceStrings.StringTable.GetString2(157336))) = 1 Then
                     ioChkCardScanner = True
                 End If
             End If
-            oDialogRegistry.Close()
+            If oDialogRegistry IsNot Nothing Then oDialogRegistry.Close()
 
             ' _emailValue is not cleared here. It is set only when ProcessIDCard succeeds or
             ' in the ShowParameters branch; otherwise it keeps its earlier value, which then
