@@ -108,11 +108,11 @@ Partial Public Class GuestDetailsForm3
         Try
             Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(AppState.RegistryKeyPath, False)
             Dim values As New Dictionary(Of String, String)
-            If regKey.GetValue(Resources2.StringTable.GetString2(159600)) Is Nothing Then
+            If regKey Is Nothing OrElse regKey.GetValue(Resources2.StringTable.GetString2(159600)) Is Nothing Then
             Else
                 If Val(regKey.GetValue(Resources2.StringTable.GetString2(159604))) = 1 Then wasSuccessful = True
             End If
-            regKey.Close()
+            If regKey IsNot Nothing Then regKey.Close()
             FullName = ""
             BirthDateText = ""
             AgeText = ""
