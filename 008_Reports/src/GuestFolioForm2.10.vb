@@ -460,13 +460,13 @@ Partial Public Class GuestFolioForm2
             Dim objKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(AppState.RegistryKeyPath, False)
             Dim dicIDScanDetails As New Dictionary(Of String, String)
 
-            If objKey.GetValue(Resources2.StringTable.GetString2(147004)) Is Nothing Then
+            If objKey Is Nothing OrElse objKey.GetValue(Resources2.StringTable.GetString2(147004)) Is Nothing Then
             Else
                 If Val(objKey.GetValue(Resources2.StringTable.GetString2(147008))) = 1 Then
                     isAttachedToDSPC = True
                 End If
             End If
-            objKey.Close()
+            If objKey IsNot Nothing Then objKey.Close()
 
 
             ''prepare variables to hold data
