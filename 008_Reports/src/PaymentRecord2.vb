@@ -1274,7 +1274,7 @@ Public Class PaymentRecord2
         Dim strLinkPhoto As String = ""
         Dim strLinkOriginal As String = ""
         Dim strBaseLocation As String = ""
-        Dim PhotoStream As FileStream
+        Dim PhotoStream As FileStream = Nothing
         Dim PhotoImage As System.Drawing.Image
 
         Try
@@ -1371,6 +1371,8 @@ Public Class PaymentRecord2
         Catch ex As Exception
             AppState.HandleError(strClassName & Resources2.StringTable.GetString2(17544), ex.Message, "")
             Return False
+        Finally
+            If PhotoStream IsNot Nothing Then PhotoStream.Close()
         End Try
     End Function
 
