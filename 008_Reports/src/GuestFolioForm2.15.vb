@@ -268,6 +268,7 @@ Partial Public Class GuestFolioForm2
                 Else
                     If _bookingId <= 0 Then
                         zaldetiaMsgBox.Show(HotelMessageConstants.PleaseSelectWarning, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                        kcmFolio.SelectedIndex = -1
                         Exit Sub
                     End If
                     My.Forms.FolioReportViewer.LoadHotelFolioForm(_bookingId, True, False)
@@ -295,6 +296,7 @@ Partial Public Class GuestFolioForm2
                 Else
                     If _bookingId <= 0 Then
                         zaldetiaMsgBox.Show(HotelMessageConstants.PleaseSelectWarning, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                        kcmFolio.SelectedIndex = -1
                         Exit Sub
                     End If
                     My.Forms.FolioReportViewer.LoadHotelFolioForm(_bookingId, False, False)
