@@ -165,7 +165,7 @@ Partial Public Class GuestFolioForm2
             ' after _isLoaded is True.
             If _bookingId <= 0 Then
                 cboPlanType.SelectedValue = AppState.CopyCount
-                cboPlanType.Tag = cboPlanType.Text
+                cboPlanType.Tag = Trim(cboPlanType.Text)
             End If
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ".frmGroup_Load()", ex.Message, "")
@@ -356,7 +356,7 @@ Partial Public Class GuestFolioForm2
                     DailyCounts = My.Forms.CommissionForm.GetLevelCounts()
                     cboPlanType.SelectedValue = My.Forms.CommissionForm.GetRateTier()
                     _memberCount = CInt(cboPlanType.SelectedValue)
-                    cboPlanType.Tag = cboPlanType.Text
+                    cboPlanType.Tag = Trim(cboPlanType.Text)
                 End If
                 ' Assigning Nothing to a My.Forms entry disposes the default instance. The next
                 ' click then builds a new CommissionForm with none of these values left over.
