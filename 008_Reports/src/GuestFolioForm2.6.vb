@@ -478,7 +478,7 @@ Partial Public Class GuestFolioForm2
             Else
                 cboPlanType.SelectedValue = CInt(ContactData(170))
             End If
-            cboPlanType.Tag = cboPlanType.Text
+            cboPlanType.Tag = Trim(cboPlanType.Text)
 
             If ContactData(209) = False Then
                 IsPrimaryChecked = False
