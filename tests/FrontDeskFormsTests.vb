@@ -146,4 +146,54 @@ Public Class FrontDeskFormsTests
         Assert.True(valid)
     End Sub
 
+    ' Unticking one document row while every row is ticked clears the select-all box only; the
+    ' other rows keep their ticks.
+    <Fact>
+    Public Sub UntickingOneDocumentRowKeepsTheOtherRowsTicked()
+        Dim guest As New GuestDetailsForm3
+        guest.dgDocumentType.Columns.Add(New DataGridViewCheckBoxColumn())
+        guest.dgDocumentType.Rows.Add(False)
+        guest.dgDocumentType.Rows.Add(False)
+        guest.dgDocumentType.Rows.Add(False)
+        guest.chkAll.Checked = True
+        GetType(GuestDetailsForm3).GetMethod("OnDocumentTypeCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(guest, {guest.dgDocumentType, New DataGridViewCellEventArgs(0, 0)})
+        Dim ticks = guest.dgDocumentType.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CBool(r.Cells(0).Value)).ToArray()
+        guest.Dispose()
+        Assert.Equal(New Boolean() {True, True, True}, ticks)
+    End Sub
+
+    ' A changed remark on a document that is no card counts as an unsaved change: closing asks
+    ' first, and No keeps the form.
+    <Fact>
+    Public Sub AnEditedDocumentRemarkIsAskedAboutBeforeClosing()
+        Dim document As New GuestDocumentForm
+        ' The baselines as the form takes them on load: the empty boxes match their empty tags,
+        ' the date pickers get theirs here.
+        For Each picker In {document.dtpIssueDate, document.dtpExpireDate, document.dtpValidFrom, document.dtpValidTill}
+            picker.Tag = Trim(picker.Value)
+        Next
+        document.txtRemark.Text = "Copy kept at the desk"
+        Dim asked As Boolean = False, keep As Boolean = False
+        ' The prompt has Yes and No only, so it closes through its No button.
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot document AndAlso f.Visible).ToList()
+                    For Each no In open.Controls.Find("btn2", True).OfType(Of Button)().Where(Function(b) b.Text = "&No")
+                        asked = True
+                        no.PerformClick()
+                    Next
+                Next
+            End Sub
+        timer.Start()
+        Try
+            keep = CBool(GetType(GuestDocumentForm).GetMethod("ConfirmDiscardChanges", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(document, Nothing))
+        Finally
+            timer.Stop()
+            document.Dispose()
+        End Try
+        Assert.True(asked)
+        Assert.True(keep)
+    End Sub
+
 End Class

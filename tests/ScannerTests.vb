@@ -106,4 +106,35 @@ Public Class ScannerTests
             Assert.Contains(RunClosingWindows(Sub() connect.PerformClick(), dialog), Function(s) s.Contains("SDK message:"))
         End Using
     End Sub
+
+    ' A workstation without the scanner's registry key has no scanner: the group folio's scan
+    ' button shows its no-scanner warning and no error report.
+    <Fact>
+    Public Sub TheGroupFoliosScanOnAWorkstationWithoutTheScannerKeyShowsTheNoScannerWarning()
+        Dim keyPath As String = Reports.AppState.RegistryKeyPath
+        Reports.AppState.RegistryKeyPath = "SOFTWARE\NoScanner" & Guid.NewGuid().ToString("N")
+        Dim folio As New Reports.GuestFolioForm2
+        Dim shown As New List(Of String)
+        Try
+            Using timer As New Timer With {.Interval = 200}
+                AddHandler timer.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                               If f IsNot folio AndAlso f.Visible Then
+                                                   shown.Add(f.Controls.Find("lblMessage", True)(0).Text.TrimEnd())
+                                                   f.Close()
+                                               End If
+                                           Next
+                                       End Sub
+                timer.Start()
+                GetType(Reports.GuestFolioForm2).GetMethod("HandleScanIdCard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(folio, {folio.btnGuestScanID, EventArgs.Empty})
+            End Using
+        Finally
+            Reports.AppState.RegistryKeyPath = keyPath
+            folio.Dispose()
+        End Try
+        ' The one box is the no-scanner warning (a hidden string); an error report would show
+        ' its own text.
+        Assert.Equal(New List(Of String) From {Reports.ResourceStrings.StringTable.GetString2(146996)}, shown)
+    End Sub
+
 End Class
