@@ -441,6 +441,7 @@ Public Class GuestPaymentForm
             ' while copying records reports 36.
             AppState.HandleError(cls_Name & "btnUndo_Click" & CStr(Erl), ex.Message, "")
         Finally
+            If objAccess IsNot Nothing Then objAccess.Close()
             objAccess = Nothing
         End Try
     End Sub
