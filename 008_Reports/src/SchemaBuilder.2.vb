@@ -109,6 +109,7 @@ Partial Public Class SchemaBuilder
 			' there is none.
 			AppState.HandleError(_logPrefix & " Error: " & Erl(), Ex.Message, "")
 		Finally
+			If conn IsNot Nothing Then conn.Close()
 			conn = Nothing
 			cmd = Nothing
 			tbl = Nothing
