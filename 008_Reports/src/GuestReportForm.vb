@@ -188,6 +188,7 @@ Partial Public Class GuestReportForm
             With resultTable
                 For rowIndex = 0 To (.Rows.Count - 1)
                     newRow = Me.reportData.ReportTables("DT02").NewRow
+                    hasVeranda = False : hasRepresentative = False
                     newRow("Field89") = .Rows(rowIndex).Item("bZjjjTableField1")
                     newRow("Field15") = .Rows(rowIndex).Item("bZjjjTableField6")
                     newRow("Field16") = .Rows(rowIndex).Item("bZjjjTableField5")
@@ -225,7 +226,7 @@ Partial Public Class GuestReportForm
                         ElseIf Val(.Rows(rowIndex).Item("bZjjjTableField12")) > 0 Then
                             ' hasVeranda and hasRepresentative are declared once for the whole
                             ' loop. HaveBIKOrEK assigns them only when TKBilik has a row for the
-                            ' room, so with no row they keep the values left by the previous room.
+                            ' room, so each row clears them first and with no row they stay False.
                             Call HaveBIKOrEK(CInt(Val(.Rows(rowIndex).Item("bZjjjTableField1"))), hasVeranda, hasRepresentative)
                             If hasRepresentative = True And hasVeranda = True Then
                                 If CBool(.Rows(rowIndex).Item("bZjjjTableField35")) Then
@@ -422,8 +423,8 @@ Partial Public Class GuestReportForm
     End Sub
 
     ''' <summary>
-    ''' This drops the report references and detaches the viewer, so nothing keeps the loaded layout
-    ''' alive after closing.
+    ''' This drops the report references, detaches the viewer and closes the report document, so
+    ''' nothing keeps the loaded layout alive after closing.
     ''' </summary>
     Private Sub GuestReportForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Me.reportData = Nothing
