@@ -190,7 +190,7 @@ Public Class HouseKeepingTaskForm
 
             'Check for a valid HouseKeepingTask with the entered HouseKeepingTaskName
             With _objWork
-                .DocumentName = txtHouseKeepingTaskName.Text
+                .DocumentName = Trim(txtHouseKeepingTaskName.Text)
 
                 If .IsUnique = False Then
                     zaldetiaMsgBox.Show(MessageCatalog.GetLanguageConstant(680, ""), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
