@@ -479,6 +479,7 @@ Public Class HousekeepingForm
                                     If Val(dgCheckIn(3, iIndex).Value) = Val(arr(x)) Then
                                         dgCheckIn.Rows.Remove(dgCheckIn.Rows(iIndex))
                                         DeletedCR += 1
+                                        Exit For
                                     End If
                                 Next
                             End If
@@ -832,9 +833,11 @@ Public Class HousekeepingForm
                     End If
                 End If
             Next
-            For iRowIndex As Integer = 0 To dgClean.SelectedRows.Count - 1
-                If dgClean(2, dgClean.SelectedRows(0).Index).Value = Libraries.Enumerations.gEnumUnitStatus.OccupiedClean Then
-                    dgClean.Rows.Remove(dgClean.SelectedRows(0))
+            For iRowIndex As Integer = dgClean.RowCount - 1 To 0 Step -1
+                If dgClean(1, iRowIndex).Selected = True Then
+                    If dgClean(2, iRowIndex).Value = Libraries.Enumerations.gEnumUnitStatus.OccupiedClean Then
+                        dgClean.Rows.Remove(dgClean.Rows(iRowIndex))
+                    End If
                 End If
             Next
             SetRowColors(dgCheckIn)
@@ -891,9 +894,11 @@ Public Class HousekeepingForm
                     End If
                 End If
             Next
-            For iRowIndex As Integer = 0 To dgVacant.SelectedRows.Count - 1
-                If dgVacant(2, dgVacant.SelectedRows(0).Index).Value = Libraries.Enumerations.gEnumUnitStatus.OccupiedClean Then
-                    dgVacant.Rows.Remove(dgVacant.SelectedRows(0))
+            For iRowIndex As Integer = dgVacant.RowCount - 1 To 0 Step -1
+                If dgVacant(1, iRowIndex).Selected = True Then
+                    If dgVacant(2, iRowIndex).Value = Libraries.Enumerations.gEnumUnitStatus.OccupiedClean Then
+                        dgVacant.Rows.Remove(dgVacant.Rows(iRowIndex))
+                    End If
                 End If
             Next
             SetRowColors(dgCheckIn)
@@ -923,9 +928,11 @@ Public Class HousekeepingForm
                     End If
                 End If
             Next
-            For iRowIndex As Integer = 0 To dgVacant.SelectedRows.Count - 1
-                If dgVacant(2, dgVacant.SelectedRows(0).Index).Value = Libraries.Enumerations.gEnumUnitStatus.OccupiedClean Or dgVacant(2, dgVacant.SelectedRows(0).Index).Value = Libraries.Enumerations.gEnumUnitStatus.VacantDirty Then
-                    dgVacant.Rows.Remove(dgVacant.SelectedRows(0))
+            For iRowIndex As Integer = dgVacant.RowCount - 1 To 0 Step -1
+                If dgVacant(1, iRowIndex).Selected = True Then
+                    If dgVacant(2, iRowIndex).Value = Libraries.Enumerations.gEnumUnitStatus.OccupiedClean Or dgVacant(2, iRowIndex).Value = Libraries.Enumerations.gEnumUnitStatus.VacantDirty Then
+                        dgVacant.Rows.Remove(dgVacant.Rows(iRowIndex))
+                    End If
                 End If
             Next
             SetRowColors(dgCheckOut)
