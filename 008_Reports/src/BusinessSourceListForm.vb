@@ -183,10 +183,9 @@ Public Class BusinessSourceListForm
                 If AppState.EditMenuRight = 1 Then                                                  ' if records is editable
                     btnEdit.Enabled = Not (cBSListGrid.RowCount = 0)
                 End If
-                ' Delete copies Edit's state at this moment, so it depends on the Edit right as
-                ' well as on the row count.
+                ' Delete, like Edit, needs at least one row.
                 If AppState.DeleteBusinessSourceRight = 1 Then                                      ' if records is deletable
-                    btnDelete.Enabled = btnEdit.Enabled
+                    btnDelete.Enabled = Not (cBSListGrid.RowCount = 0)
                 End If
 
                 btnBusinessSourceAccountStatements.Enabled = IIf(cBSListGrid.RowCount = 0, ButtonEnabled.False, ButtonEnabled.True)
