@@ -663,11 +663,11 @@ Public Class DeliveryMessagesForm
 
 #Region "Screen Manipulation"
     ''' <summary>
-    ''' An empty list on first show opens the add dialog straight away.
+    ''' An empty list on first show opens the add dialog straight away, unless Add is disabled.
     ''' </summary>
     Private Sub DeliveryMessagesForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
-            If dgMsg.Rows.Count = 0 Then
+            If dgMsg.Rows.Count = 0 AndAlso btnAdd.Enabled Then
                 btnAdd_Click(sender, e)
             End If
         Catch ex As Exception
