@@ -55,6 +55,54 @@ Public Class FrontDeskFormsTests
         Assert.Equal(New Object() {12}, occupiedDirty)
     End Sub
 
+    ' Double-clicking the vacant grid moves the selected units not yet ready (status 4) to clean,
+    ' and takes them out of vacant, whichever selected row comes first; a ready one (status 1)
+    ' stays.
+    <Fact>
+    Public Sub DoubleClickingVacantMovesEachSelectedUnitNotReadyOnce()
+        Dim form As New HousekeepingForm
+        Dim vacant As Object() = Nothing, clean As Object() = Nothing
+        RunWithForm(Sub() form.ShowDialog(), GetType(HousekeepingForm),
+            Sub(f)
+                Dim loader As New StatusGridLoader
+                form.dgVacant.Columns.Clear() : form.dgClean.Columns.Clear()
+                loader.SetupColumns(form.dgVacant)
+                loader.SetupColumns(form.dgClean)
+                form.dgVacant.Rows.Add(21, "201", 1, 0, Color.White.ToArgb())
+                form.dgVacant.Rows.Add(22, "202", 4, 0, Color.White.ToArgb())
+                form.dgVacant.Rows.Add(23, "203", 4, 0, Color.White.ToArgb())
+                form.dgVacant.ClearSelection()
+                form.dgVacant.Rows(2).Selected = True
+                form.dgVacant.Rows(1).Selected = True
+                form.dgVacant.Rows(0).Selected = True
+                GetType(HousekeepingForm).GetMethod("dgVacant_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form.dgVacant, EventArgs.Empty})
+                vacant = form.dgVacant.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).Value).ToArray()
+                clean = form.dgClean.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(1).Value).ToArray()
+                f.Close()
+            End Sub)
+        Assert.Equal(New Object() {"201"}, vacant)
+        Assert.Equal(New Object() {"202", "203"}, clean)
+    End Sub
+
+    ' The presentation picker (booking charges) hands back the ticked row once OK is pressed.
+    <Fact>
+    Public Sub ThePresentationPickerHandsBackTheTickedRowOnOk()
+        Dim source As New ComponentFactory.Krypton.Toolkit.KryptonDataGridView
+        For c As Integer = 0 To 8
+            source.Columns.Add("c" & c, "")
+        Next
+        source.Rows.Add(False, False, "Presentation Name", "Lobby", "T1", "10", "", "", "4")
+        Dim picker As New ItemSelectionForm
+        RunWithForm(Sub() picker.ShowItems(source), GetType(ItemSelectionForm),
+            Sub(f)
+                picker.dgList.Item(0, 0).Value = True
+                picker.btnOk.PerformClick()
+                f.Close()
+            End Sub)
+        Assert.Equal("Lobby", picker.GetSelectedCode())
+        Assert.Equal(4, picker.GetSelectedId())
+    End Sub
+
     <Fact>
     Public Sub ClosingTheRoomStatusDialogGivesNoFilterAndNoOk()
         Dim ok As Boolean = True, reservation As Boolean = True
