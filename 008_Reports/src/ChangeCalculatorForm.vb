@@ -194,6 +194,7 @@ Partial Class ChangeCalculatorForm
                     txtReceivedAmount.Text = ""
                     txtChange.Text = ""
                     txtReceivedAmount.Focus()
+                    Me.DialogResult = System.Windows.Forms.DialogResult.None
                     Exit Sub
                 End If
 
