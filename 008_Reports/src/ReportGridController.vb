@@ -346,9 +346,9 @@ Public Class ReportGridController
                             .Parameters.Clear()
                             'Assign parameters
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(14472), m_lngLocIDkey)
-                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14476), IIf(piInvRefID = 0, DBNull.Value.ToString(), piInvRefID))
-                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14480), IIf(pcInvRefNo = 0, DBNull.Value.ToString(), pcInvRefNo))
-                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14484), IIf(piOtherRefID = 0, DBNull.Value.ToString(), piOtherRefID))
+                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14476), IIf(piInvRefID = 0, DBNull.Value, piInvRefID))
+                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14480), IIf(pcInvRefNo = 0, DBNull.Value, pcInvRefNo))
+                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14484), IIf(piOtherRefID = 0, DBNull.Value, piOtherRefID))
                             ' The quantity is formatted with the grid's display format before
                             ' saving.
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(14488), Format(dblQtyInStk, AppState.TempPath))
@@ -412,9 +412,9 @@ Public Class ReportGridController
                                 .Clear()
                                 ' A fixed -1 is sent in place of a location key.
                                 .AddWithValue(Resources2.StringTable.GetString2(14552), -1)
-                                .AddWithValue(Resources2.StringTable.GetString2(14556), IIf(piInvRefID = 0, DBNull.Value.ToString(), piInvRefID))
-                                .AddWithValue(Resources2.StringTable.GetString2(14560), IIf(pcInvRefNo = 0, DBNull.Value.ToString(), pcInvRefNo))
-                                .AddWithValue(Resources2.StringTable.GetString2(14564), IIf(piOtherRefID = 0, DBNull.Value.ToString(), piOtherRefID))
+                                .AddWithValue(Resources2.StringTable.GetString2(14556), IIf(piInvRefID = 0, DBNull.Value, piInvRefID))
+                                .AddWithValue(Resources2.StringTable.GetString2(14560), IIf(pcInvRefNo = 0, DBNull.Value, pcInvRefNo))
+                                .AddWithValue(Resources2.StringTable.GetString2(14564), IIf(piOtherRefID = 0, DBNull.Value, piOtherRefID))
                                 ' The raw quantity is passed here, unlike the formatted value sent
                                 ' on the location path.
                                 .AddWithValue(Resources2.StringTable.GetString2(14568), dblQtyInStk)
