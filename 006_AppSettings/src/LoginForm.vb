@@ -328,7 +328,7 @@ Public Class LoginForm
                 txt = Me.txtDeskUser
                 ' Tag is overwritten on every row, so only the last row's value remains.
                 txt.Tag = dt.Rows(i).Item(ProcessMemoryHelper.ResolveName(42532))
-                m_UsersIndex.Add(UCase(dt.Rows(i).Item(ProcessMemoryHelper.ResolveName(42540))), dt.Rows(i).Item(ProcessMemoryHelper.ResolveName(42544)))
+                m_UsersIndex.Add(Trim(UCase(dt.Rows(i).Item(ProcessMemoryHelper.ResolveName(42540)))), dt.Rows(i).Item(ProcessMemoryHelper.ResolveName(42544)))
                 If bShowTextAsDefault = True Then
                     txt.AutoCompleteCustomSource.Add(dt.Rows(i).Item(ProcessMemoryHelper.ResolveName(42548)))
                     txt.AutoCompleteMode = AutoCompleteMode.Suggest
