@@ -68,6 +68,7 @@ Public Class MonthlyReportForm
 
             sSQL = "spPASelectAccountDetails"
             da = New SqlDataAdapter(sSQL, AppState.DbConnection)
+            da.SelectCommand.CommandType = CommandType.StoredProcedure
             With da.SelectCommand.Parameters
                 .Clear()
                 .AddWithValue("@imonth", iMonth)
