@@ -153,7 +153,7 @@ Public Class MonthlyReportForm11
         Dim cmdDataAdapter As SqlDataAdapter = Nothing
         Dim dtbDataTable As DataTable = Nothing
         Dim cmdCommand As SqlClient.SqlCommand
-        Dim dtrDataReader As SqlDataReader
+        Dim dtrDataReader As SqlDataReader = Nothing
         ' The table is cleared before the query runs, so a failed query leaves it empty rather
         ' than stale.
         Me.dsReport.PaymentJournal.Clear()
@@ -172,6 +172,7 @@ Public Class MonthlyReportForm11
             dtbDataTable = New DataTable
             cmdDataAdapter = New SqlDataAdapter
             cmdDataAdapter.SelectCommand = New SqlClient.SqlCommand(strSQL, AppState.DbConnection)
+            cmdDataAdapter.SelectCommand.CommandType = CommandType.StoredProcedure
             With cmdDataAdapter.SelectCommand.Parameters
                 .Clear()
                 ' The month parameter is the combo index: 0 for "All", 1 to 12 for January to
@@ -211,20 +212,20 @@ Public Class MonthlyReportForm11
 
                 ' Clamp the period start to the first day of the chosen month, e.g. 2021-02-20
                 ' becomes 2021-03-01 when March 2021 is picked. A start already inside the month
-                ' is kept.
-                If datStartDate.Date < DateSerial(Val(cboYear.Text), cboMonth.SelectedIndex, 1).Date Then
+                ' is kept. "All" (index 0) keeps the dates as read.
+                If cboMonth.SelectedIndex > 0 AndAlso datStartDate.Date < DateSerial(Val(cboYear.Text), cboMonth.SelectedIndex, 1).Date Then
                     datStartDate = DateSerial(Val(cboYear.Text), cboMonth.SelectedIndex, 1).Date
                 End If
 
                 ' Clamp the period end to the last day of the chosen month, e.g. 2021-04-10
                 ' becomes 2021-03-31 for March 2021. DaysInMonth takes the combo index as the
-                ' month, so this is only meaningful for indexes 1 to 12.
-                If datEndDate.Date > DateSerial(Val(cboYear.Text), cboMonth.SelectedIndex, DateTime.DaysInMonth(CInt(cboYear.Text), cboMonth.SelectedIndex)).Date Then
+                ' month, so this runs only for indexes 1 to 12.
+                If cboMonth.SelectedIndex > 0 AndAlso datEndDate.Date > DateSerial(Val(cboYear.Text), cboMonth.SelectedIndex, DateTime.DaysInMonth(CInt(cboYear.Text), cboMonth.SelectedIndex)).Date Then
                     datEndDate = DateSerial(Val(cboYear.Text), cboMonth.SelectedIndex, DateTime.DaysInMonth(CInt(cboYear.Text), cboMonth.SelectedIndex)).Date
                 End If
 
 
-                strSQL = "sel_rptLORRATECPaymentJournalDate " & intMonth
+                strSQL = "sel_rptLORRATECPaymentJournalDate " & intMonth & ", @ReportFromDate, @ReportToDate"
                 With cmdCommand
                     .Parameters.Clear()
                     .Connection = AppState.DbConnection
@@ -272,6 +273,10 @@ Public Class MonthlyReportForm11
             AppState.HandleError(strRoutineName & "Error:", exSQL.Message, "")
         Catch ex As Exception
             AppState.HandleError(strRoutineName & "Error:", ex.Message, "")
+        Finally
+            If dtrDataReader IsNot Nothing AndAlso Not dtrDataReader.IsClosed Then
+                dtrDataReader.Close()
+            End If
         End Try
 
     End Sub
