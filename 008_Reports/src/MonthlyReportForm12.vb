@@ -51,7 +51,7 @@ Public Class MonthlyReportForm12
             Next
             ' Items are Integers, so the match is against an Integer year.
             cboYear.SelectedItem = Year(AppState.ReferenceDate)
-            selectedYear = AppState.QueueLength
+            selectedYear = Year(AppState.ReferenceDate)
 
         Catch ex As SqlException
             AppState.HandleError(moduleTitle & Resources2.StringTable.GetString2(373616), ex.Message, "")
@@ -99,7 +99,9 @@ Public Class MonthlyReportForm12
         Catch ex As Exception
             AppState.HandleError(moduleTitle & Resources2.StringTable.GetString2(373696), ex.Message, "")
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then
+                reader.Close()
+            End If
             command.Parameters.Clear()
             command = Nothing
         End Try
