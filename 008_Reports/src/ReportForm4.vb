@@ -720,7 +720,7 @@ Public Class ReportForm4
         Finally
             ' Runs on both paths so a reader opened before a failure does not stay open on the
             ' shared connection.
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
             reader = Nothing
             cmd = Nothing
             params = Nothing
@@ -1346,7 +1346,7 @@ Public Class ReportForm4
         Catch ex As Exception
             AppState.HandleError(formName & StringTable.GetString2(359928), ex.Message, "")
         Finally
-            reader.Close()
+            If reader IsNot Nothing Then reader.Close()
             reader = Nothing
             cmd = Nothing
         End Try
