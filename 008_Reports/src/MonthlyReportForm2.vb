@@ -128,6 +128,9 @@ Public Class MonthlyReportForm2
 
 
         Try
+            ' The rows are cleared first so that clicking Show again does not append a second set
+            ' of rates, and a failed query leaves no rates of an earlier period.
+            mDSet.Tables("VATTax_data").Rows.Clear()
             sSQL = qrySelReportVatTaxData
             cmdTemp = New SqlClient.SqlCommand()
             With cmdTemp
@@ -139,9 +142,6 @@ Public Class MonthlyReportForm2
                 dtrTemp = .ExecuteReader
             End With
 
-            ' The rows are cleared first so that clicking Show again does not append a second set
-            ' of rates.
-            mDSet.Tables("VATTax_data").Rows.Clear()
             While dtrTemp.Read
 
                 r = mDSet.Tables("VATTax_data").NewRow
