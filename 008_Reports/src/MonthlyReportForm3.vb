@@ -358,120 +358,120 @@ Public Class MonthlyReportForm3
             For i As Integer = 0 To (datatable.Rows.Count - 1)
                 Dim Row As DataRow
                 Row = datatable.Rows(i)
-                If (Row.Item("MTSforMonth") = DateOfExam) Or (Row.Item("MTSforMonth") = DateOfExam) Then
+                If (Row.Item("DATEOFEXAM") = DateOfExam) And (Row.Item("MTSforMonth") = month_year) Then
                     'GTI
                     If CInt(Row.Item("StimSTATUS")) = 1 Then
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
                             gtiAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
                             gtiAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
                             gtiAmount += (Row.Item("StimulusAmount"))
                         End If
                     End If
 
                     'MTS
                     If CInt(Row.Item("MTSStatus")) = 2 Then
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
                             mtsAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
                             mtsAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year) Then
                             mtsAmount += (Row.Item("StimulusAmount"))
                         End If
                     End If
 
                     'Authorized  city share of
                     If CInt(Row.Item("FTCStatus")) = 6 Then
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             authorizedShareAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             authorizedShareAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             authorizedShareAmount += (Row.Item("StimulusAmount"))
                         End If
                         'Loan
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             loanAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             loanAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             loanAmount += (Row.Item("StimulusAmount"))
                         End If
                     End If
 
                     'Borrowed
                     If CInt(Row.Item("FTCStatus")) = 7 Then
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             borrowedAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             borrowedAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             borrowedAmount += (Row.Item("StimulusAmount"))
                         End If
                         'AuthorizePayrollservicesStaff
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             payrollStaffAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             payrollStaffAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             payrollStaffAmount += (Row.Item("StimulusAmount"))
                         End If
                     End If
 
                     'G.P.F
                     If CInt(Row.Item("FTCStatus")) = 8 Then
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             gpfAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             gpfAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             gpfAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             refundAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             refundAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             refundAmount += (Row.Item("StimulusAmount"))
                         End If
                     End If
 
                     'On Deposit
                     If CInt(Row.Item("FTCStatus")) = 9 Then
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             depositsAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             depositsAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") <> gEnumAuthorizeStatus.Reject) Then
                             depositsAmount += (Row.Item("StimulusAmount"))
                         End If
                         'Pre funds
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             prefundsAmount += (Row.Item("StimulusAmount") * -1)
                         End If
-                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") <> Row.Item("CheckGTIBreakup") And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = True And Row.Item("CheckCMTSBreakup") = Row.Item("CheckGTIBreakup") And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             prefundsAmount += (Row.Item("StimulusAmount"))
                         End If
-                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("MTSforMonth") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
+                        If (Row.Item("Card_PaymentStatus") = False And Row.Item("DATEOFEXAM") = DateOfExam And Row.Item("MTSforMonth") = month_year And Row.Item("FCTStatus") = gEnumAuthorizeStatus.Reject) Then
                             prefundsAmount += (Row.Item("StimulusAmount"))
                         End If
                     End If
