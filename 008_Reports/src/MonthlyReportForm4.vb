@@ -45,7 +45,7 @@ Public Class MonthlyReportForm4
     End Sub
 
     ''' <summary>
-    ''' Only references are cleared here; nothing is disposed.
+    ''' The report document is closed and disposed here; other references are only cleared.
     ''' </summary>
     Private Sub NonBookings_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
@@ -155,6 +155,7 @@ Public Class MonthlyReportForm4
                 If iBusinessSourceCategoryID > 0 Then
                     sFilters = sFilters & "CompanyType = " & iBusinessSourceCategoryID & "; "
                 End If
+                sFilters = sFilters & "]"
 
             End If
             ' This block is always appended last, whether or not bookings are included.
