@@ -93,6 +93,7 @@ Public Class MonthlyReportForm7
             report.Load(realPath)
         Catch ex As Exception
             AppState.HandleError(Me.moduleName & "rptAuditLoad", ex.Message, "")
+            Exit Sub
         End Try
 
         'Set summary
