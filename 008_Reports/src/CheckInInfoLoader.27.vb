@@ -423,6 +423,7 @@ Partial Public Class CheckInInfoLoader
             Else
                 strCommandTEMPForDisplay = "spCHECKUpdateReservationStatusOverridesRO"
             End If
+            strCommandTEMPForDisplay &= " @ReservationOverrides"
 
             dicUpdateInfo.Clear()
             dicUpdateInfo.Add("@ReservationOverrides", strCommand)
