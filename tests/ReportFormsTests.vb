@@ -169,4 +169,34 @@ Public Class ReportFormsTests
         Assert.Equal(lastDay.Date, chosen)
     End Sub
 
+    <Fact>
+    Public Sub AMonthlyReportWhoseQueryFailsIsStillShown()
+        ' MonthlyReportForm12 reports the failed query (no server here) and binds the report
+        ' with an empty table, as the other report forms do.
+        SetWorkingDays()
+        Dim seen As Object = RunClosingForms(Sub() Call New MonthlyReportForm12().ShowDialog(), GetType(MonthlyReportForm12),
+            Function(f) TypeOf f.Controls.OfType(Of CrystalReportViewer)().First().ReportSource Is ReportDocument)
+        Assert.True(CBool(seen))
+    End Sub
+
+    <Fact>
+    Public Sub TheMonthlyStatementCountsARowOnItsDayOfTheChosenMonth()
+        ' MonthlyReportForm3 adds each row on its day (DATEOFEXAM) of the chosen month
+        ' (MTSforMonth): a card payment with matching breakups and a cash payment add, a row of
+        ' another day does not.
+        Dim table As New DataTable
+        For Each c As String In {"DATEOFEXAM", "MTSforMonth", "StimSTATUS", "MTSStatus", "FTCStatus", "CheckCMTSBreakup", "CheckGTIBreakup", "FCTStatus", "StimulusAmount"}
+            table.Columns.Add(c, GetType(Integer))
+        Next
+        table.Columns.Add("Card_PaymentStatus", GetType(Boolean))
+        table.Rows.Add(5, 3, 1, 0, 0, 1, 1, 0, 100, True)
+        table.Rows.Add(5, 3, 1, 0, 0, 1, 2, 0, 50, False)
+        table.Rows.Add(6, 3, 1, 0, 0, 1, 1, 0, 70, True)
+        Dim form As New MonthlyReportForm3
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(MonthlyReportForm3).GetMethod("FillOpening_Datewise", flags).Invoke(form, {table, 5, 3})
+        Assert.Equal(150.0, CDbl(GetType(MonthlyReportForm3).GetField("gtiAmount", flags).GetValue(form)))
+        form.Dispose()
+    End Sub
+
 End Class
