@@ -107,11 +107,11 @@ Public Class ShiftStartForm
                 ' One clock reading feeds both boxes, so start and current times always match
                 ' here.
                 tmpDateTime = AppState.ApplyTimeOffset(tmpDateTime)
-                txtStartTime.Text = Format$(tmpDateTime, "h:nn tt")
-                txtCurrentTime.Text = Format$(tmpDateTime, "h:nn tt")
+                txtStartTime.Text = Format$(tmpDateTime, "h:mm tt")
+                txtCurrentTime.Text = Format$(tmpDateTime, "h:mm tt")
             Else
-                txtStartTime.Text = Format$(Now(), "h:nn tt")
-                txtCurrentTime.Text = Format$(Now(), "h:nn tt")
+                txtStartTime.Text = Format$(Now(), "h:mm tt")
+                txtCurrentTime.Text = Format$(Now(), "h:mm tt")
             End If
             ' The balance starts at zero, formatted with AppState.TempPath, the same format
             ' applied on LostFocus.
@@ -194,7 +194,7 @@ Public Class ShiftStartForm
             Else
                 ' Val reads only the leading number with "." as the decimal point. An empty box
                 ' gives 0.
-                frmNewShift.InsertAuditRecord(AppState.ReferenceDate, Format$(Now(), "h:nn tt"), Val(txtOpeningBalance.Text), Now().Date, Format$(Now(), "h:nn tt"))
+                frmNewShift.InsertAuditRecord(AppState.ReferenceDate, Format$(Now(), "h:mm tt"), Val(txtOpeningBalance.Text), Now().Date, Format$(Now(), "h:mm tt"))
             End If
             ' Reached only after the insert returns, so a failed insert leaves the form open.
             Me.Close()
