@@ -778,7 +778,7 @@ Public Class PaymentReportForm3
                 drRow(StringTable.GetString2(378340)) = 0
                 drRow(StringTable.GetString2(378344)) = 0
             ElseIf dtr(StringTable.GetString2(378348)) = gEnumPaymentCategorys.Others Then
-                drRow(StringTable.GetString2(378352)) = IIf(CDbl(dtr(StringTable.GetString2(378356))) = 0, 0, Format(dtr(StringTable.GetString2(378360)), AppState.numberFormat))
+                drRow(StringTable.GetString2(378352)) = IIf(CDbl(dtr(StringTable.GetString2(378356))) = 0, 0, Format(dtr(StringTable.GetString2(378360)) * -1, AppState.numberFormat))
                 If dtr(StringTable.GetString2(378364)) = True And dtr(StringTable.GetString2(378368)) <> dtr(StringTable.GetString2(378372)) And (DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(378376))), False, True, True) >= DateFormatting.FormatDate(CStr(Me.dtpFrom.Value), False, True, True) And DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(378380))), False, True, True) <= DateFormatting.FormatDate(CStr(Me.dtpTo.Value), False, True, True)) Then
                     amountOtherCategoryTotal = amountOtherCategoryTotal + dtr(StringTable.GetString2(378384)) * -1
                 End If
