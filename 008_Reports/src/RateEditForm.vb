@@ -246,6 +246,7 @@ Public Class RateEditForm
                 intResult = CInt(.Parameters(StringTable.GetString2(150084)).Value)
                 If intResult <> 0 Then
                     AppState.HandleError(mstrFormCaption & StringTable.GetString2(150088), StringTable.GetString2(150092) & CStr(intResult), "")
+                    mblnHasSaveClick = False
                     Exit Sub
                 End If
 
@@ -253,6 +254,7 @@ Public Class RateEditForm
 
         Catch ex As System.Exception
             AppState.HandleError(mstrFormCaption & StringTable.GetString2(150096), ex.Message, "")
+            mblnHasSaveClick = False
         Finally
             If IsNothing(objCmd) = False Then
                 objCmd.Parameters.Clear()
@@ -361,12 +363,12 @@ Public Class RateEditForm
 
             mclsRate_Member.SaveInvoiceRates(Me.dgRate, msngPeriod, mintItemType, mblnFriendShip)
 
-            ' Only a Yes answer clears the valuation and marks the dialog accepted. On No the
-            ' lines are still saved, but OpenForEdit returns False and no totals are computed. The
-            ' cleanup below runs on either answer.
+            ' Only a Yes answer clears the valuation and marks the dialog accepted, unless clearing
+            ' the valuation fails. On No the lines are still saved, but OpenForEdit returns False
+            ' and no totals are computed. The cleanup below runs on either answer.
             If zaldetiaMsgBox.Show(MessageCatalog.GetMessage(2415, StringTable.GetString2(150116)), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-                DeleteRateValuation()
                 mblnHasSaveClick = True
+                DeleteRateValuation()
             Else
                 mblnHasSaveClick = False
             End If
