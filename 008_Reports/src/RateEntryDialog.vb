@@ -424,7 +424,7 @@ Public Class RateEntryDialog
                         isMin = False
                         Call objplans.BuildDiscountedTable(dgRate, e.RowIndex, e.ColumnIndex, intColumn, intResByDate, intAction, isMin, 0)
                     End If
-                    Call objplans.BuildDiscountedTable(dgRate, e.RowIndex, e.ColumnIndex, intColumn, intResByDate, intAction, isMin, 0)
+                    Call objplans.BuildDiscountedTable(dgRate, e.RowIndex, e.ColumnIndex, intColumn, intResByDate, intAction, isMin, CDbl(IIf(isMin, dblRateTS, 0)))
                 End If
                 If dgRate.CurrentCell.ColumnIndex = 6 Then
                     intColumn = 7
