@@ -411,6 +411,7 @@ Public Class ReceiptListForm
 
     Private Sub obj_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
+            If Conn_UT IsNot Nothing Then Conn_UT.Dispose()
             Conn_UT = Nothing
             ComboLoader = Nothing
 
