@@ -20,6 +20,10 @@ Public Class SingleDateReportForm
     Private Sub Form_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         clsReport = Nothing
         dsReport = Nothing
+        If rptDocument IsNot Nothing Then
+            rptDocument.Close()
+            rptDocument.Dispose()
+        End If
         rptDocument = Nothing
         crvReport = Nothing
     End Sub
