@@ -349,4 +349,24 @@ Public Class PaymentTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RefreshingTheAllocationGridAgainKeepsNoRowsOfTheLastRefresh()
+        ' The allocation dialog's Cancel refreshes its grid through the process grid manager; the
+        ' rows of the last refresh go, so none is listed (and saved) twice. No database here: the
+        ' structure query fails through its message box, which the timer closes, and lists nothing.
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        Using dialog As New AllocationDialog
+            dialog.dgList.ColumnCount = 10
+            dialog.dgList.Rows.Add(1, 0, 0, 0, 0, "Unit", 0, 0, 0, 0)
+            timer.Start()
+            Try
+                Call New ProcessGridManager().RefreshProcessGrid(dialog.dgList, 1, True)
+            Finally
+                timer.Stop()
+            End Try
+            Assert.Equal(0, dialog.dgList.RowCount)
+        End Using
+    End Sub
+
 End Class
