@@ -235,7 +235,7 @@ Public Class OtherChargesForm
         Try
             ' Sets aszmTaxInfo for the charge date: the business date gives OutputAmount01,
             ' later dates OutputAmount02, and earlier dates a value computed for that date.
-            ' This runs only from FillForm and LoadChargeTypeDetails, not when the date alone
+            ' This runs from FillForm, LoadChargeTypeDetails and when the charge date
             ' changes.
             If DateFormatting.FormatDate(CStr(dtpChargeDate.Value), False, True, True) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then 'Current business date
                 aszmTaxInfo = AppState.OutputAmount01
@@ -1160,11 +1160,9 @@ Public Class OtherChargesForm
             ' FillForm sets the date range.
             SetButtonState()
             If Not aszmLoading Then Exit Sub
-            ' A date change alters the tax only when the business-date and future percentages
-            ' differ.
-            If AppState.OutputAmount01 <> AppState.OutputAmount02 Then
-                CalculateAmounts()
-            End If
+            ' A date change reloads the tax percent for the new date and recalculates.
+            LoadTaxRate()
+            CalculateAmounts()
         Catch ex As Exception
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193344), ex.Message, "")
         End Try
