@@ -335,6 +335,26 @@ Public Class PaymentTests
     End Sub
 
     <Fact>
+    Public Sub CancelOnTheUnsavedChangesQuestionKeepsTheAllocationDialogOpen()
+        ' The allocation dialog's Cancel, with an amount changed in column 7, asks whether to save
+        ' first; answering Cancel there keeps the dialog and its edits open.
+        Dim kept As Boolean = False, closed As Boolean = False
+        Using dialog As New PaymentForm
+            AddHandler dialog.FormClosed, Sub() closed = True
+            WithDialog(Of PaymentForm)(Sub() dialog.ShowPaymentDialog("", 0, "", 0, 100, "", Date.Today),
+                Sub(f)
+                    If f.dgList.ColumnCount < 8 Then f.dgList.ColumnCount = 8
+                    f.dgList.Rows.Add()
+                    f.dgList.Rows(0).Cells(7).Value = 50
+                    f.btnCancel.PerformClick()
+                    ' Looked at once the click's own closing has been handled.
+                    f.BeginInvoke(New Action(Sub() kept = f.Visible AndAlso Not closed))
+                End Sub, DialogResult.Cancel)
+        End Using
+        Assert.True(kept)
+    End Sub
+
+    <Fact>
     Public Sub TheProportionateSplitSharesThePaymentOnlyAmongRowsWithABalance()
         ' The allocation dialog's Proportionate button splits the payment evenly over the rows with
         ' a balance (column 8) and writes the shares to column 9; a row with nothing due gets none.
