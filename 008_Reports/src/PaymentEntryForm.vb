@@ -220,9 +220,9 @@ Public Class PaymentEntryForm
             Return False
         End If
 
-        ' For an existing record, a type-3 selection that differs from the stored status code is
-        ' rejected without any message.
-        If mRecordId > 0 And mPaymentType <> cboPayType.Tag And mPaymentType = 3 Then
+        ' For an existing record, a type-3 selection that differs from the type of the stored
+        ' status code is rejected without any message.
+        If mRecordId > 0 AndAlso mPaymentType <> AppState.NodeParentMap(CInt(cboPayType.Tag)) And mPaymentType = 3 Then
             Return False
         End If
         Return True
