@@ -429,8 +429,8 @@ Partial Public Class PaymentEntryForm3
 
     ''' <summary>
     ''' Adding a payment is refused when the application is locked, the pay type is in CodeNames and
-    ''' LineHouseCode is positive. _isApplyingPayment is True only while SavePayment runs, unless
-    ''' SavePayment throws.
+    ''' LineHouseCode is positive. _isApplyingPayment is True only while SavePayment runs, even
+    ''' when SavePayment throws.
     ''' </summary>
     Private Sub OnAddPaymentClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefund.Click
         If AppState.IsLocked = True And AppState.CodeNames.ContainsKey(CInt(cboPayType.SelectedValue)) = True And AppState.LineHouseCode > 0 Then
@@ -438,8 +438,11 @@ Partial Public Class PaymentEntryForm3
             Exit Sub
         End If
         _isApplyingPayment = True
-        SavePayment(sender, e)
-        _isApplyingPayment = False
+        Try
+            SavePayment(sender, e)
+        Finally
+            _isApplyingPayment = False
+        End Try
     End Sub
 
     ''' <summary>
