@@ -290,7 +290,7 @@ Partial Public Class ReservationForm
                 End With
 
                 If dr.HasRows Then
-                  If ConflictFound = False And ConflictCount = 0 Then
+                  If ConflictFound = False And ConflictCount <= 0 Then
                     ConflictCount = PaymentOperations.OpenBatch()
                     If ConflictCount > 0 Then ConflictFound = False
                   End If
