@@ -97,7 +97,7 @@ Partial Public Class ReservationForm
                         dblTranAmount = Val(txtBalanceAmt.Text)
                     End If
 
-                    If ConflictFound = False And ConflictCount = 0 Then
+                    If ConflictFound = False And ConflictCount <= 0 Then
                         ConflictCount = PaymentOperations.OpenBatch()
                         If ConflictCount > 0 Then
                             ConflictFound = True
