@@ -454,6 +454,7 @@ Partial Public Class GuestFolioForm
 
                     includeFlag = CBool(reader.Item(Resources2.StringTable.GetString2(108208)))
                 End If
+                reader.Close()
             End With
 
             'set hourly rental info according to which kcm selected index
