@@ -89,6 +89,7 @@ Public Class ItemRecord
             Return False
         Finally
             If (dt IsNot Nothing) Then
+                dt.Close()
                 dt = Nothing
             End If
             If (cmd IsNot Nothing) Then
@@ -294,6 +295,7 @@ Public Class DocumentRecord
             Return False
         Finally
             If (dt IsNot Nothing) Then
+                dt.Close()
                 dt = Nothing
             End If
             If (cmd IsNot Nothing) Then
