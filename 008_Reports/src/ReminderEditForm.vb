@@ -341,6 +341,7 @@ Public Class ReminderEditForm
             AppState.HandleError(errorSource & Resources2.StringTable.GetString2(196320), ex.Message, "")
         Finally
             If Not reader Is Nothing Then
+                reader.Close()
                 reader = Nothing
             End If
 
