@@ -390,6 +390,7 @@ Partial Public Class ReservationForm
                     Else
                         unitName = cboUnit.Text
                     End If
+                    reader.Close()
                     Dim maintenanceDate As String = _bookingService.ExternalId
                     ' Inclusive on both ends: a stay ending on the maintenance date still
                     ' shows the note.
