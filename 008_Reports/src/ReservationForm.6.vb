@@ -39,6 +39,7 @@ Partial Public Class ReservationForm
                     ' check is skipped.
                     rateItemId = reader.Item(0)
                 End If
+                reader.Close()
             End With
 
             ' Check rate effective date
