@@ -108,6 +108,7 @@ Partial Public Class TapeChartForm
                 iGridToCurRow = 0
                 iGridToCurCol = 0
             Loop
+            dtrData.Close()
             dtrData = Nothing
             sql = Nothing
 
