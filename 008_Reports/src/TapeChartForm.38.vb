@@ -158,6 +158,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & " sub LoadRatePages error", ex.Message, "")
         Finally
             If Not (oReader Is Nothing) Then
+                oReader.Close()
                 oReader = Nothing
             End If
             If Not (myCommand Is Nothing) Then
