@@ -577,25 +577,27 @@ Public Class ReportService
                 .CommandType = CommandType.Text
                 readerExists = .ExecuteReader
             End With
-            If readerExists.HasRows Then
-                Do While readerExists.Read
-                    commandExists = New SqlClient.SqlCommand
-                    With commandExists
-                        .Parameters.Clear()
-                        .CommandText = Resources2.StringTable.GetString2(50632)
-                        .Connection = AppState.DbConnection
-                        .CommandType = CommandType.StoredProcedure
-                        With .Parameters
-                            .AddWithValue(Resources2.StringTable.GetString2(50636), CInt(readerExists(Resources2.StringTable.GetString2(50640))))
-                            .AddWithValue(Resources2.StringTable.GetString2(50644), dtFinalized)
-                            .AddWithValue(Resources2.StringTable.GetString2(50648), dtFrom)
-                            .AddWithValue(Resources2.StringTable.GetString2(50652), dtTo)
-                            .AddWithValue(Resources2.StringTable.GetString2(50656), 0).Direction = ParameterDirection.Output
-                        End With
-                        .ExecuteNonQuery()
+            ' The rows are loaded first, which closes the reader, so that the commands below can
+            ' run on the shared connection.
+            Dim tasks As New DataTable
+            tasks.Load(readerExists)
+            For Each task As DataRow In tasks.Rows
+                commandExists = New SqlClient.SqlCommand
+                With commandExists
+                    .Parameters.Clear()
+                    .CommandText = Resources2.StringTable.GetString2(50632)
+                    .Connection = AppState.DbConnection
+                    .CommandType = CommandType.StoredProcedure
+                    With .Parameters
+                        .AddWithValue(Resources2.StringTable.GetString2(50636), CInt(task(Resources2.StringTable.GetString2(50640))))
+                        .AddWithValue(Resources2.StringTable.GetString2(50644), dtFinalized)
+                        .AddWithValue(Resources2.StringTable.GetString2(50648), dtFrom)
+                        .AddWithValue(Resources2.StringTable.GetString2(50652), dtTo)
+                        .AddWithValue(Resources2.StringTable.GetString2(50656), 0).Direction = ParameterDirection.Output
                     End With
-                Loop
-            End If
+                    .ExecuteNonQuery()
+                End With
+            Next
             Return True
         Catch ex As Exception
             AppState.HandleError(Resources2.StringTable.GetString2(50660),
