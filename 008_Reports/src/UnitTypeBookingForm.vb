@@ -404,6 +404,7 @@ Public Class UnitTypeBookingForm
                     strContactFax = CStr(dbDataReader("Fax"))
                     strContactMobile = CStr(dbDataReader("Mobile"))
                     strContactAddress = CStr(dbDataReader("ContactAddress"))
+                    dbDataReader.Close()
 
                     checkInLoader = New CheckInInfoLoader
                     With My.Forms.ReservationForm
@@ -466,6 +467,7 @@ Public Class UnitTypeBookingForm
         Catch ex As Exception
             AppState.HandleError(strModuleID + ":btnPost_Click", ex.Message, "")
         Finally
+            If dbDataReader IsNot Nothing Then dbDataReader.Close()
         End Try
     End Sub
 
