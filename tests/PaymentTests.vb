@@ -355,6 +355,40 @@ Public Class PaymentTests
     End Sub
 
     <Fact>
+    Public Sub SelectingAGuestPaymentCopiesTheRowIntoTheEditor()
+        ' The guest payments form (PaymentForm2) copies the selected row into its editor, the
+        ' deposit (column 22, 0 for none) before the guest name (column 5).
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    Dim answer As Button = FirstButton(open)
+                    If answer IsNot Nothing Then answer.PerformClick() Else open.Close()
+                Next
+            End Sub
+        timer.Start()
+        Try
+            Using payments As New PaymentForm2
+                payments.dgAmtPaid.ColumnCount = 43
+                payments.dgAmtPaid.Rows.Add()
+                With payments.dgAmtPaid.Rows(0)
+                    .Cells(3).Value = Date.Today : .Cells(5).Value = "Ann Lee" : .Cells(22).Value = 0
+                    .Cells(24).Value = 5 : .Cells(31).Value = False : .Cells(39).Value = 0 : .Cells(42).Value = 0
+                    .Selected = True
+                End With
+                For Each flag As String In {"_isLoaded", "_hasActivated"}
+                    GetType(PaymentForm2).GetField(flag, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(payments, True)
+                Next
+                GetType(PaymentForm2).GetMethod("LoadSelectedPayment", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(payments, {payments.dgAmtPaid, EventArgs.Empty})
+                Assert.Equal("Ann Lee", payments.txtGuestName.Text)
+                Assert.False(payments.chkDeposit.Checked)
+            End Using
+        Finally
+            timer.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheProportionateSplitSharesThePaymentOnlyAmongRowsWithABalance()
         ' The allocation dialog's Proportionate button splits the payment evenly over the rows with
         ' a balance (column 8) and writes the shares to column 9; a row with nothing due gets none.
