@@ -389,6 +389,26 @@ Public Class PaymentTests
     End Sub
 
     <Fact>
+    Public Sub ARemarkTypedIntoANewPaymentIsAskedAboutOnClose()
+        ' Closing the payment entry (PaymentEntryForm2) with a typed remark asks whether to save
+        ' it; Cancel on that question keeps the form open.
+        Dim kept As Boolean = False, closed As Boolean = False
+        Using entry As New PaymentEntryForm2
+            AddHandler entry.FormClosed, Sub() closed = True
+            WithDialog(Of PaymentEntryForm2)(Sub() entry.ShowForTransaction(0),
+                Sub(f)
+                    f.txtRemark.Text = "late checkout"
+                    f.Close()
+                    f.BeginInvoke(New Action(Sub()
+                                                 kept = f.Visible AndAlso Not closed
+                                                 f.txtRemark.Text = ""
+                                             End Sub))
+                End Sub, DialogResult.Cancel)
+        End Using
+        Assert.True(kept)
+    End Sub
+
+    <Fact>
     Public Sub TheProportionateSplitSharesThePaymentOnlyAmongRowsWithABalance()
         ' The allocation dialog's Proportionate button splits the payment evenly over the rows with
         ' a balance (column 8) and writes the shares to column 9; a row with nothing due gets none.
