@@ -6,16 +6,16 @@ Public Class ScannerTests
 
     ''' <summary>
     ''' Runs action while a timer closes every window it opens; returns what was closed, each as its
-    ''' type name and text (Mono's message box keeps its text in msgbox_text).
+    ''' type name and text (Mono's message box keeps its text in msgbox_text), or as read gives it.
     ''' </summary>
-    Private Shared Function RunClosingWindows(ByVal action As Action, Optional ByVal keep As Form = Nothing) As List(Of String)
+    Private Shared Function RunClosingWindows(ByVal action As Action, Optional ByVal keep As Form = Nothing, Optional ByVal read As Func(Of Form, String) = Nothing) As List(Of String)
         Dim closed As New List(Of String)
         Using timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                            If f IsNot keep AndAlso f.Visible Then
                                                Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                               closed.Add(f.GetType().Name & ": " & If(field IsNot Nothing, CStr(field.GetValue(f)), f.Text))
+                                               closed.Add(If(read IsNot Nothing, read(f), f.GetType().Name & ": " & If(field IsNot Nothing, CStr(field.GetValue(f)), f.Text)))
                                                f.Close()
                                            End If
                                        Next
@@ -114,20 +114,10 @@ Public Class ScannerTests
         Dim keyPath As String = Reports.AppState.RegistryKeyPath
         Reports.AppState.RegistryKeyPath = "SOFTWARE\NoScanner" & Guid.NewGuid().ToString("N")
         Dim folio As New Reports.GuestFolioForm2
-        Dim shown As New List(Of String)
+        Dim shown As List(Of String)
         Try
-            Using timer As New Timer With {.Interval = 200}
-                AddHandler timer.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                               If f IsNot folio AndAlso f.Visible Then
-                                                   shown.Add(f.Controls.Find("lblMessage", True)(0).Text.TrimEnd())
-                                                   f.Close()
-                                               End If
-                                           Next
-                                       End Sub
-                timer.Start()
-                GetType(Reports.GuestFolioForm2).GetMethod("HandleScanIdCard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(folio, {folio.btnGuestScanID, EventArgs.Empty})
-            End Using
+            shown = RunClosingWindows(Sub() GetType(Reports.GuestFolioForm2).GetMethod("HandleScanIdCard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(folio, {folio.btnGuestScanID, EventArgs.Empty}),
+                                      folio, Function(f) f.Controls.Find("lblMessage", True)(0).Text.TrimEnd())
         Finally
             Reports.AppState.RegistryKeyPath = keyPath
             folio.Dispose()
