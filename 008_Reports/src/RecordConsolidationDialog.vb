@@ -19,6 +19,7 @@ Public Class RecordConsolidationDialog
     Dim msForm As String
     Dim msParam As String
     Dim miParam As Integer
+    Dim mbConsolidated As Boolean
 
     Dim moDuplicates As EntryListing
 
@@ -48,8 +49,11 @@ Public Class RecordConsolidationDialog
     Public Function ShowFor(ByVal psLN As String) As Boolean
         Try
             msParam = psLN
+            mbConsolidated = False
 
             Me.ShowDialog()
+
+            Return mbConsolidated
         Catch ex As System.Exception
             AppState.HandleError(msForm & IO.Resources.ErrorInCaption, ex.Message, "")
         End Try
@@ -60,7 +64,7 @@ Public Class RecordConsolidationDialog
             ' Binary comparison makes the token match case-sensitive.
             Me.Text = Replace(Me.Text, IO.Resources.repUser, AppState.MessageTokenOne, , , CompareMethod.Binary)
 
-            Me.gbMain.ValuesSecondary.Description = Replace(Me.gbMain.ValuesSecondary.Description, IO.Resources.repLoanNumber, AppState.MessageTokenOne, , , CompareMethod.Binary)
+            Me.gbMain.ValuesSecondary.Description = Replace(Me.gbMain.ValuesSecondary.Description, IO.Resources.repLoanNumber, msParam, , , CompareMethod.Binary)
         Catch ex As System.Exception
             AppState.HandleError(msForm & IO.Resources.ErrorInSubstitutingVariablesCaption, ex.Message, "")
         End Try
@@ -161,6 +165,7 @@ Public Class RecordConsolidationDialog
                 ' The dialog closes only after UpdateEntry returns. If it throws, the dialog stays
                 ' open with the same master still chosen.
                 moDuplicates.UpdateEntry(msParam, miParam)
+                mbConsolidated = True
 
                 Me.Close()
             End If
