@@ -359,7 +359,7 @@ Public Class RecordManager
 
         Try
             _ds001 = New DataTable
-            sSQL_Str = Resources2.StringTable.GetString2(7076) & _code & Resources2.StringTable.GetString2(7080) & CStr(_parentId) & Resources2.StringTable.GetString2(7084)
+            sSQL_Str = Resources2.StringTable.GetString2(7076) & Replace(_code, "'", "''") & Resources2.StringTable.GetString2(7080) & CStr(_parentId) & Resources2.StringTable.GetString2(7084)
             sda_dataAdapter = New SqlDataAdapter()
             sda_dataAdapter.SelectCommand = New SqlCommand(sSQL_Str, AppState.DbConnection)
             With sda_dataAdapter.SelectCommand
@@ -370,7 +370,7 @@ Public Class RecordManager
             sda_dataAdapter.Fill(_ds001)
 
             _ds002 = New DataTable
-            sSQL_Str = Resources2.StringTable.GetString2(7096) & _code & Resources2.StringTable.GetString2(7100) & CStr(_parentId) & Resources2.StringTable.GetString2(7104)
+            sSQL_Str = Resources2.StringTable.GetString2(7096) & Replace(_code, "'", "''") & Resources2.StringTable.GetString2(7100) & CStr(_parentId) & Resources2.StringTable.GetString2(7104)
             sda_dataAdapter = New SqlDataAdapter()
             sda_dataAdapter.SelectCommand = New SqlCommand(sSQL_Str, AppState.DbConnection)
             With sda_dataAdapter.SelectCommand
@@ -381,7 +381,7 @@ Public Class RecordManager
             sda_dataAdapter.Fill(_ds002)
 
             _ds003 = New DataTable
-            sSQL_Str = Resources2.StringTable.GetString2(7116) & _code & Resources2.StringTable.GetString2(7120) & CStr(_parentId) & Resources2.StringTable.GetString2(7124)
+            sSQL_Str = Resources2.StringTable.GetString2(7116) & Replace(_code, "'", "''") & Resources2.StringTable.GetString2(7120) & CStr(_parentId) & Resources2.StringTable.GetString2(7124)
             sda_dataAdapter = New SqlDataAdapter()
             sda_dataAdapter.SelectCommand = New SqlCommand(sSQL_Str, AppState.DbConnection)
             With sda_dataAdapter.SelectCommand
@@ -756,6 +756,7 @@ Public Class RecordManager
         iChildId = 0
         iNewId = 0
         Try
+            sValue = Replace(sValue, "'", "''")
             If _listId > 0 Then
                 sqlCmd = New SqlCommand()
                 With sqlCmd
@@ -919,13 +920,13 @@ Public Class RecordManager
                 End With
                 .ExecuteNonQuery()
             End With
-            sSQL_Str = Resources2.StringTable.GetString2(7676) & _code & Resources2.StringTable.GetString2(7680)
+            sSQL_Str = Resources2.StringTable.GetString2(7676) & Replace(_code, "'", "''") & Resources2.StringTable.GetString2(7680)
             iNewId = CInt(DatabaseModule.QueryString(sSQL_Str))
-            sSQL_Str = Resources2.StringTable.GetString2(7684) & CStr(iNewId) & Resources2.StringTable.GetString2(7688) & _code & Resources2.StringTable.GetString2(7692)
+            sSQL_Str = Resources2.StringTable.GetString2(7684) & CStr(iNewId) & Resources2.StringTable.GetString2(7688) & Replace(_code, "'", "''") & Resources2.StringTable.GetString2(7692)
             DatabaseModule.ExecuteCommand(sSQL_Str)
-            sSQL_Str = Resources2.StringTable.GetString2(7696) & CStr(iNewId) & Resources2.StringTable.GetString2(7700) & _code & Resources2.StringTable.GetString2(7704)
+            sSQL_Str = Resources2.StringTable.GetString2(7696) & CStr(iNewId) & Resources2.StringTable.GetString2(7700) & Replace(_code, "'", "''") & Resources2.StringTable.GetString2(7704)
             DatabaseModule.ExecuteCommand(sSQL_Str)
-            sSQL_Str = Resources2.StringTable.GetString2(7708) & CStr(iNewId) & Resources2.StringTable.GetString2(7712) & _code & Resources2.StringTable.GetString2(7716)
+            sSQL_Str = Resources2.StringTable.GetString2(7708) & CStr(iNewId) & Resources2.StringTable.GetString2(7712) & Replace(_code, "'", "''") & Resources2.StringTable.GetString2(7716)
             DatabaseModule.ExecuteCommand(sSQL_Str)
             Return True
         Catch Excs As SqlException
