@@ -88,7 +88,7 @@ Friend Module RecordParser
             msDateString = Mid(msValue, InStr(1, msValue, StringTable.GetString2(235288), CompareMethod.Binary) + 1)
 
 
-            IDNumseq = (InStr(msValue, StringTable.GetString2(235292), CompareMethod.Binary))
+            IDNumseq = (InStr(msDateString, StringTable.GetString2(235292), CompareMethod.Binary))
 
             If IDNumseq > 0 Then
                 ' Key 7 is the text before that position with its first 6 characters dropped.
@@ -606,6 +606,7 @@ Friend Module RecordParser
 57:             iPos = InStr(msValue, StringTable.GetString2(235700))
 58:             msNamePart2 = Trim(Left(msValue, iPos - 1))
 59:             msValue = Mid(msValue, iPos + 1)
+                iPos = InStr(msValue, StringTable.GetString2(235700))
 60:             msNamePart3 = Trim(Left(msValue, iPos - 1))
 61:             dicval(0) = msNamePart1 & StringTable.GetString2(235704) & msNamePart2 & StringTable.GetString2(235708) & msNamePart3
 62:             msValue = Mid(msValue, iPos + 1)
@@ -675,11 +676,12 @@ Friend Module RecordParser
 121:                mdDate = CDate(msMonth & StringTable.GetString2(235812) & msDay & StringTable.GetString2(235816) & Right(msYear, 2))
 122:                dicval(8) = CStr(mdDate)
 123:                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
 124:                dicval(11) = CStr(iAge)
 125:                If iAge < AppState.CodeLevel Then
 126:                    Beep()
-127:                    msValue = StringTable.GetString2(235820) & CStr(iAge)
-128:                    msAnswer = CStr(zaldetiaMsgBox.Show(msValue, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
+127:                    msAnswer = StringTable.GetString2(235820) & CStr(iAge)
+128:                    msAnswer = CStr(zaldetiaMsgBox.Show(msAnswer, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
 129:
                     End If
 130:
@@ -843,6 +845,7 @@ Friend Module RecordParser
 255:                    mdDate = DateSerial(CInt(Right(msYear, 2)), CInt(msMonth), CInt(msDay))
 256:                    dicval(8) = CStr(mdDate)
 257:                    iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                        If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
 258:                    dicval(11) = CStr(iAge)
 259:                    If iAge < AppState.CodeLevel Then
 260:                        Beep()
@@ -990,6 +993,7 @@ Friend Module RecordParser
 366:                If IsDate(msMonth & StringTable.GetString2(236280) & msDay & StringTable.GetString2(236284) & Right(msYear, 2)) Then
 367:                    mdDate = CDate(msMonth & StringTable.GetString2(236288) & msDay & StringTable.GetString2(236292) & Right(msYear, 2))
 368:                    iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                        If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
 369:                    dicval(11) = CStr(iAge)
 370:                    If iAge < AppState.CodeLevel Then
 371:                        Beep()
@@ -1091,11 +1095,12 @@ Friend Module RecordParser
                 mdDate = CDate(msMonth & StringTable.GetString2(236412) & msDay & StringTable.GetString2(236416) & msYear)
                 dicval(8) = CStr(mdDate)
                 iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
-                    msValue = StringTable.GetString2(236420) & CStr(iAge)
-                    msAnswer = CStr(zaldetiaMsgBox.Show(msValue, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
+                    msAnswer = StringTable.GetString2(236420) & CStr(iAge)
+                    msAnswer = CStr(zaldetiaMsgBox.Show(msAnswer, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
                 End If
             Else
                 dicval(8) = ""
@@ -1175,8 +1180,8 @@ Friend Module RecordParser
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
-                    msValue = StringTable.GetString2(236524) & CStr(iAge)
-                    msAnswer = CStr(zaldetiaMsgBox.Show(msValue, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
+                    msAnswer = StringTable.GetString2(236524) & CStr(iAge)
+                    msAnswer = CStr(zaldetiaMsgBox.Show(msAnswer, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
                 End If
             Else
                 dicval(8) = ""
@@ -1258,11 +1263,12 @@ Friend Module RecordParser
                 mdDate = CDate(msMonth & StringTable.GetString2(236640) & msDay & StringTable.GetString2(236644) & msYear)
                 dicval(8) = CStr(mdDate)
                 iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
-                    msValue = StringTable.GetString2(236648) & CStr(iAge)
-                    msAnswer = CStr(zaldetiaMsgBox.Show(msValue, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
+                    msAnswer = StringTable.GetString2(236648) & CStr(iAge)
+                    msAnswer = CStr(zaldetiaMsgBox.Show(msAnswer, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
                 End If
             Else
                 dicval(11) = ""
@@ -1344,11 +1350,12 @@ Friend Module RecordParser
                 mdDate = CDate(msMonth & StringTable.GetString2(236752) & msDay & StringTable.GetString2(236756) & msYear)
                 dicval(8) = CStr(mdDate)
                 iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
-                    msValue = StringTable.GetString2(236760) & CStr(iAge)
-                    msAnswer = CStr(zaldetiaMsgBox.Show(msValue, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
+                    msAnswer = StringTable.GetString2(236760) & CStr(iAge)
+                    msAnswer = CStr(zaldetiaMsgBox.Show(msAnswer, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
                 End If
             Else
                 dicval(8) = ""
@@ -1439,11 +1446,12 @@ Friend Module RecordParser
                 mdDate = CDate(msMonth & StringTable.GetString2(236856) & msDay & StringTable.GetString2(236860) & msYear)
                 dicval(8) = CStr(mdDate)
                 iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
-                    msValue = StringTable.GetString2(236864) & CStr(iAge)
-                    msAnswer = CStr(zaldetiaMsgBox.Show(msValue, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
+                    msAnswer = StringTable.GetString2(236864) & CStr(iAge)
+                    msAnswer = CStr(zaldetiaMsgBox.Show(msAnswer, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
                 End If
             Else
                 dicval(8) = ""
@@ -1520,11 +1528,12 @@ Friend Module RecordParser
                 mdDate = CDate(msMonth & StringTable.GetString2(236960) & msDay & StringTable.GetString2(236964) & msYear)
                 dicval(8) = CStr(mdDate)
                 iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
-                    msValue = StringTable.GetString2(236968) & CStr(iAge)
-                    msAnswer = CStr(zaldetiaMsgBox.Show(msValue, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
+                    msAnswer = StringTable.GetString2(236968) & CStr(iAge)
+                    msAnswer = CStr(zaldetiaMsgBox.Show(msAnswer, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Stop))
                 End If
             Else
                 dicval(11) = ""
@@ -1620,6 +1629,7 @@ Friend Module RecordParser
             If IsDate(msMonth & StringTable.GetString2(237100) & msDay & StringTable.GetString2(237104) & Right(msYear, 2)) Then
                 mdDate = CDate(msMonth & StringTable.GetString2(237108) & msDay & StringTable.GetString2(237112) & Right(msYear, 2))
                 iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
+                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
