@@ -142,8 +142,8 @@ Public Class RefundChargeForm
                 End If
             End If
             dtCurrentTime = AppState.ReferenceDate
-            ' An exception in the batch steps is only reported here, so execution goes on and the
-            ' log entry is still inserted. A zero or negative id from a batch call instead exits
+            ' An exception in the batch steps is reported here and the function returns False, so
+            ' no log entry is inserted. A zero or negative id from a batch call also exits
             ' with False before any log entry exists.
             Try
                 If iTranStatusID = 3 Then 'Refund
@@ -180,6 +180,8 @@ Public Class RefundChargeForm
                 End If
             Catch ex As Exception
                 AppState.HandleError(msModuleName & ".Refund.5 Error: ", ex.ToString, "")
+                Refund = False
+                Exit Function
             End Try
 
             Try
@@ -455,6 +457,7 @@ Public Class RefundChargeForm
                 .Save()
             End With
         Catch ex As Exception
+            If drReader IsNot Nothing AndAlso Not drReader.IsClosed Then drReader.Close()
             AppState.HandleError(msModuleName & ".Charge.0 Error: ", ex.Message, "")
             Charge = False
             Exit Function
