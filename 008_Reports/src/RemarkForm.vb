@@ -103,15 +103,16 @@ Public Class RemarkForm
 
                     swFileName = Path.GetFileName(swFileOrg)
                     swFileTo = swPath & swFileName
+                    Dim blnSameFile As Boolean = String.Equals(Path.GetFullPath(swFileOrg), Path.GetFullPath(swFileTo), StringComparison.OrdinalIgnoreCase)
 
                     ' A file of the same name already in the folder is replaced. Two picked files
                     ' with one name leave only the last copy but two rows.
-                    If File.Exists(swFileTo) Then
+                    If File.Exists(swFileTo) AndAlso Not blnSameFile Then
                         File.Delete(swFileTo)
                     End If
 
                     ' A picked file that no longer exists still gets a row.
-                    If File.Exists(swFileOrg) Then
+                    If File.Exists(swFileOrg) AndAlso Not blnSameFile Then
                         File.Copy(swFileOrg, swFileTo)
                     End If
 
