@@ -113,7 +113,7 @@ Public Class ReminderListForm
                 .Columns(3).Width = 120
                 .Columns(8).Width = 100
                 .Columns(9).Width = 75
-                .Columns(10).Width = 75
+                If .Columns.Count > 10 Then .Columns(10).Width = 75
                 .Columns(5).Width = 100
 
                 ' Hide some columns
@@ -344,6 +344,7 @@ Public Class ReminderListForm
                 Select Case Val(dgList.Rows(i).Cells(7).Value)
                     Case 1
                         dgList.Rows(i).DefaultCellStyle.ForeColor = Color.Red
+                        dgList.Rows(i).DefaultCellStyle.SelectionForeColor = Color.Red
                 End Select
             Next
 
