@@ -158,10 +158,10 @@ Partial Public Class ReportBuilder
             'clear datatables
             InitDataTables()
 
-            GetDefaultRates()
-
             'get invoice information and store date parameters
             GetInvoiceInformation()
+
+            GetDefaultRates()
 
             GetUnbilledWipTransactions()
 
@@ -801,6 +801,7 @@ Partial Public Class ReportBuilder
             ' The tip pass starts again from the first day with a new running total, but
             ' dtTaxes still holds the welfare lines.
             runningTotal = 0
+            Dim tipFirstRow As Integer = dtTaxes.Rows.Count
 
             If tipAmount > 0 And includeTip Then
                 vwDaily.RowFilter = StringTable.GetString2(12316) & CStr(1)
@@ -846,7 +847,7 @@ Partial Public Class ReportBuilder
                     End While
 
                     'adjust the last line so the total matches the charged amount
-                    If Not (runningTotal = tipAmount) And dtTaxes.Rows.Count > 0 Then
+                    If Not (runningTotal = tipAmount) And dtTaxes.Rows.Count > tipFirstRow Then
                         drSource = dtTaxes.Rows(dtTaxes.Rows.Count - 1)
                         drSource(StringTable.GetString2(12400)) = Format(Val(drSource(StringTable.GetString2(12404))) - (runningTotal - tipAmount), AppState.TempPath)
                         dtTaxes.AcceptChanges()
@@ -918,6 +919,9 @@ Partial Public Class ReportBuilder
     Private Sub LoadExemptions(ByVal SqlQuery As String, ByVal recordId As Integer)
         Dim sqlCmd As SqlClient.SqlCommand = Nothing
         Dim dr As SqlClient.SqlDataReader = Nothing
+        includeWelfare = True
+        includeTip = True
+        includeTax = True
         Try
             sqlCmd = New SqlClient.SqlCommand
             With sqlCmd
@@ -933,8 +937,7 @@ Partial Public Class ReportBuilder
                 While dr.Read()
                     ' Codes -1, -2 and -3 switch welfare, tip and tax off when their flag is
                     ' True, and rows with other codes are ignored. These flags are changed
-                    ' only here and in New, so nothing resets them between BuildReport calls
-                    ' on the same instance.
+                    ' only here and in New, and each call starts them True again.
                     If dr(StringTable.GetString2(12476)) = -1 Then
                         includeWelfare = Not CBool(dr(StringTable.GetString2(12480)))
                     ElseIf dr(StringTable.GetString2(12484)) = -2 Then
@@ -1401,12 +1404,16 @@ Partial Public Class ReportBuilder
                 drPayment(StringTable.GetString2(13076)) = drSource(StringTable.GetString2(13080))
                 drPayment(StringTable.GetString2(13084)) = drSource(StringTable.GetString2(13088))
                 drPayment(StringTable.GetString2(13092)) = 0
-                ' For a positive value, text from the lookup row is appended. Find returns
-                ' Nothing when the key is missing, and reading from Nothing throws. The
-                ' general handler then ends the loop, keeping the rows already added.
+                ' For a positive value, text from the lookup row is appended. When Find
+                ' returns Nothing because the key is missing, the description is kept
+                ' without that text.
                 If drSource(StringTable.GetString2(13096)) > 0 Then
                     drLookup = dtLookup.Rows.Find(dtPayments.Rows(r)(StringTable.GetString2(13100)).ToString)
-                    drPayment(StringTable.GetString2(13104)) = drSource(StringTable.GetString2(13108)) & StringTable.GetString2(13112) & drLookup(StringTable.GetString2(13116))
+                    If drLookup Is Nothing Then
+                        drPayment(StringTable.GetString2(13104)) = drSource(StringTable.GetString2(13108))
+                    Else
+                        drPayment(StringTable.GetString2(13104)) = drSource(StringTable.GetString2(13108)) & StringTable.GetString2(13112) & drLookup(StringTable.GetString2(13116))
+                    End If
                     drLookup = Nothing
                 Else
                     drPayment(StringTable.GetString2(13120)) = drSource(StringTable.GetString2(13124))
