@@ -184,8 +184,8 @@ Partial Public Class ReportBuilder2
                         newRow(Resources2.StringTable.GetString2(260420)) = 0
                         newRow(Resources2.StringTable.GetString2(260424)) = 0
                         newRow(Resources2.StringTable.GetString2(260428)) = 0
+                        ResultTable.Rows.Add(newRow)
                     End If
-                    ResultTable.Rows.Add(newRow)
                 Next
             End With
 
@@ -235,8 +235,8 @@ Partial Public Class ReportBuilder2
                             newRow(Resources2.StringTable.GetString2(260600)) = .Rows(idx)(Resources2.StringTable.GetString2(260604))
                             newRow(Resources2.StringTable.GetString2(260608)) = 0
                             newRow(Resources2.StringTable.GetString2(260612)) = 0
+                            ResultTable.Rows.Add(newRow)
                         End If
-                        ResultTable.Rows.Add(newRow)
                     End If
                 Next
             End With
