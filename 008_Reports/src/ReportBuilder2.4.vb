@@ -38,6 +38,7 @@ Partial Public Class ReportBuilder2
                 ' These are reset on every pass so one group's quantities and match flag never
                 ' carry into the next group.
                 sumQtyProduct = 0
+                productType = ""
                 updatePrice = False
                 With dt_QueriesCSP
                     nr(Resources2.StringTable.GetString2(261272)) = .Rows(i)(Resources2.StringTable.GetString2(261276))
