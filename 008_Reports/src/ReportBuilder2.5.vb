@@ -51,8 +51,8 @@ Partial Public Class ReportBuilder2
 
             sql = sql & " SELECT DISTINCT t.* From (" & _
                      " SELECT DISTINCT 1 AS SegmentOrder,AVRE.COASegment1 AS Line1,AVRE.COASegment2 AS Line2, " & _
-                     "  MAX(DatePart('yyyy',AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentYear, " & _
-                     "  MAX(DatePart('m',AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentMonth, " & _
+                     "  MAX(DatePart(yyyy,AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentYear, " & _
+                     "  MAX(DatePart(m,AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentMonth, " & _
                      "  MAX(Format(AVRE.DocumentDate,'MMMM')) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS MonthName, " & _
                      "  MAX(CONVERT(nvarchar,CONVERT(dateTime,('01-' + Format(AVRE.DocumentDate,'MMM-yyyy')),6),6)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentDate,AVRE.AccountID, " & _
                      "  AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2,ACOA.Name as AccountName, " & _
@@ -67,10 +67,10 @@ Partial Public Class ReportBuilder2
                      "  MAX(AVRE.ReferenceType) OVER(PARTITION BY AVRE.TransactionID,AVRE.TransactionDetailID) AS ReferenceType,AVRE.BalanceAsEntered " & _
                      "   FROM amt.vFinPackSummary AVRE  " & _
                      "  Inner Join gla.ChartOfAccounts ACOA on ACOA.id=AVRE.AccountID " & _
-                     "  WHERE AVRE.DocumentDate BETWEEN #" & fromDate & "# AND #" & toDate & "# " & _
+                     "  WHERE AVRE.DocumentDate BETWEEN '" & fromDate & "' AND '" & toDate & "' " & _
                      "  And AVRE.AccountID In (SELECT Distinct AVRE.AccountID " & _
-                     "   FROM amt.vFinPackSummary AVRE  WHERE AVRE.DocumentDate BETWEEN #" & fromDate & "# AND #" & toDate & "# " & _
-                     ") ) T GROUP BY T.AccountID ORDER BY T.DocumentDate"
+                     "   FROM amt.vFinPackSummary AVRE  WHERE AVRE.DocumentDate BETWEEN '" & fromDate & "' AND '" & toDate & "' " & _
+                     ") ) T ORDER BY T.DocumentDate"
 
 
             sql = sql & " SELECT t.BegBalance,ACOA.Id AS ACOAId FROM (SELECT DISTINCT a.AccountID,a.AccountName,a.AccountSegValue,a.SegmentOrder as SegOrder,a.AccountTypeID, " & _
@@ -122,9 +122,9 @@ Partial Public Class ReportBuilder2
                         row = acak.NewRow
                         If acar <> "D" Then
                             If acar = "M" Then
-                                row.Item("Year") = Convert.ToInt32(Format(data.Rows(index).Item("DocumentMonth"), "yyyy"))
+                                row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
                             ElseIf acar = "W" Then
-                                row.Item("Year") = Convert.ToInt32(Format(data.Rows(index).Item("DocumentYear"), "yyyy"))
+                                row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
                             End If
                         Else
                             row.Item("Year") = data.Rows(index).Item("DocumentDate")
@@ -205,8 +205,8 @@ Partial Public Class ReportBuilder2
 
             sql = sql & " SELECT DISTINCT t.* From (" & _
                      " SELECT DISTINCT 1 AS SegmentOrder,AVRE.COASegment1 AS Line1,AVRE.COASegment2 AS Line2, " & _
-                     "  MAX(DatePart('yyyy',AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentYear, " & _
-                     "  MAX(DatePart('m',AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentMonth, " & _
+                     "  MAX(DatePart(yyyy,AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentYear, " & _
+                     "  MAX(DatePart(m,AVRE.DocumentDate)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentMonth, " & _
                      "  MAX(Format(AVRE.DocumentDate,'MMMM')) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS MonthName, " & _
                      "  MAX(CONVERT(nvarchar,CONVERT(dateTime,('01-' + Format(AVRE.DocumentDate,'MMM-yyyy')),6),6)) OVER(PARTITION BY AVRE.AccountID,AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2) AS DocumentDate,AVRE.AccountID, " & _
                      "  AVRE.COASegment1,AVRE.ACOASegment1,AVRE.COASegment2,AVRE.ACOASegment2,ACOA.Name as AccountName, " & _
@@ -221,10 +221,10 @@ Partial Public Class ReportBuilder2
                      "  MAX(AVRE.ReferenceType) OVER(PARTITION BY AVRE.TransactionID,AVRE.TransactionDetailID) AS ReferenceType,AVRE.BalanceAsEntered " & _
                      "   FROM Amt.vFinPackFlashReport AVRE  " & _
                      "  Inner Join gla.ChartOfAccounts ACOA on ACOA.id=AVRE.AccountID " & _
-                     "  WHERE AVRE.DocumentDate BETWEEN #" & fromDate & "# AND #" & toDate & "# " & _
+                     "  WHERE AVRE.DocumentDate BETWEEN '" & fromDate & "' AND '" & toDate & "' " & _
                      "  And AVRE.AccountID In (SELECT Distinct AVRE.AccountID " & _
-                     "   FROM Amt.vFinPackFlashReport AVRE  WHERE AVRE.DocumentDate BETWEEN #" & fromDate & "# AND #" & toDate & "# " & _
-                     ") ) T GROUP BY T.AccountID ORDER BY T.DocumentDate"
+                     "   FROM Amt.vFinPackFlashReport AVRE  WHERE AVRE.DocumentDate BETWEEN '" & fromDate & "' AND '" & toDate & "' " & _
+                     ") ) T ORDER BY T.DocumentDate"
 
 
             sql = sql & " SELECT t.BegBalance,ACOA.Id AS ACOAId FROM (SELECT DISTINCT a.AccountID,a.AccountName,a.AccountSegValue,a.SegmentOrder as SegOrder,a.AccountTypeID, " & _
@@ -276,9 +276,9 @@ Partial Public Class ReportBuilder2
                         row = acaj.NewRow
                         If acar <> "D" Then
                             If acar = "M" Then
-                                row.Item("Year") = Convert.ToInt32(Format(data.Rows(index).Item("DocumentMonth"), "yyyy"))
+                                row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
                             ElseIf acar = "W" Then
-                                row.Item("Year") = Convert.ToInt32(Format(data.Rows(index).Item("DocumentYear"), "yyyy"))
+                                row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
                             End If
                         Else
                             row.Item("Year") = data.Rows(index).Item("DocumentDate")
