@@ -96,6 +96,8 @@ Partial Public Class ReportBuilder2
             acap.Columns.Add("ccno")
             acap.Columns.Add("ac_dt", Type.GetType(SystemTypeName("Date")))
             acap.Columns.Add("acc_nm")
+            acap.Columns.Add("adj_amt")
+            acap.Columns.Add("outs_amt")
             For rowIndex = 0 To sourceTable.Rows.Count - 1
                 amount3 = 0.0
                 amount2 = 0.0
@@ -106,7 +108,7 @@ Partial Public Class ReportBuilder2
                 If sourceTable.Rows(rowIndex)("adjsw") = False Then
                     newRow = acap.NewRow
                     If Not acar = "MTD" Then
-                        newRow.Item("fxno") = sourceTable.Rows(rowIndex)("ccno")
+                        newRow.Item("ccno") = sourceTable.Rows(rowIndex)("ccno")
                     Else
                         ' In MTD the two numbers are crossed: the source fxno fills ccno and the
                         ' source ccno fills fxno.
@@ -119,7 +121,7 @@ Partial Public Class ReportBuilder2
                 Else
                     ' The period bounds are inclusive at both ends. A sub_cd date equal to
                     ' fromDate or toDate qualifies.
-                    If DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) <= toDate And DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) >= fromDate And Not (DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) = DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True)) Then
+                    If DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) <= toDate And DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) >= fromDate Then
                         newRow = acap.NewRow
                         If Not acar = "MTD" Then
                             If acar = StringTable.GetString2(264112) Then
@@ -139,7 +141,7 @@ Partial Public Class ReportBuilder2
                     End If
                     ' The same adjustment can add a second row. That row is dated by adjdate and
                     ' carries transamt as its outstanding amount.
-                    If DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) <= toDate And DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) >= fromDate And Not (DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) = DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True)) Then
+                    If DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) <= toDate And DateFormatting.FormatDate(CStr(sourceTable.Rows(rowIndex)("sub_cd")), False, True, True) >= fromDate Then
                         newRow = acap.NewRow
                         If Not acar = "MTD" Then
                         Else
