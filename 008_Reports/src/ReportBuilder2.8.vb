@@ -49,6 +49,7 @@ Partial Public Class ReportBuilder2
             ElseIf reportMode = "MA" Then
                 sql = sql & "and d.MAdebe<>0 and d.MAhaber<>0 "
             End If
+            sql = sql & "group by c.fcodcec "
             FillTable(result, sql)
 
             ' executionTable is rebuilt on every call, so earlier results are dropped. Its
@@ -195,9 +196,9 @@ Partial Public Class ReportBuilder2
                         ' exception is caught below and ends the loop, and rows already added stay
                         ' in reportTable.
                         If taxTable.Rows.Contains(newRow("CenCos")) Then
-                            newRow("Orden_Cambio") = taxTable.Compute("SUM(Aumentos)", "fperiodo='" & newRow("Ampliaciones") & "'")
-                            newRow("Pedido") = taxTable.Compute("SUM(RebajasPeriodo)", "fperiodo='" & newRow("Pedido") & "'")
-                            newRow("Getion") = taxTable.Compute("SUM(Pagos)", "fperiodo='" & newRow("Getion") & "'")
+                            newRow("Orden_Cambio") = taxTable.Compute("SUM(Aumentos)", "fperiodo='" & newRow("CenCos") & "'")
+                            newRow("Pedido") = taxTable.Compute("SUM(RebajasPeriodo)", "fperiodo='" & newRow("CenCos") & "'")
+                            newRow("Getion") = taxTable.Compute("SUM(Pagos)", "fperiodo='" & newRow("CenCos") & "'")
                         End If
                     End If
                     ' Gastos is filled only when includeExpenses is set, but Disminucion_Aprobados
