@@ -110,9 +110,8 @@ Partial Public Class ReportBuilder2
                     LastStudentID = CStr(AppState.GetObjectLabel(CType(objDataView.Item(iCntr).Item(Resources2.StringTable.GetString2(265452)), Integer)))
 
                     ' An account's balance starts at 0 the first time it is seen. The suffixed
-                    ' key is created only if that first row has the pgSchoolIn category. If
-                    ' the suffixed branch below runs without it, a KeyNotFoundException ends
-                    ' the report.
+                    ' key is created if that first row has the pgSchoolIn category, or else
+                    ' at 0 by the first suffixed branch below that needs it.
                     If Not studentBalances.ContainsKey(LastStudentID) Then
                         studentBalances.Add(LastStudentID, 0)
                         ' Add check-in data.
@@ -153,6 +152,7 @@ Partial Public Class ReportBuilder2
                         ' Flag 1 sends the amount to the suffixed school-in balance. Any other
                         ' value sends it to the account's main balance.
                         If odrNewRow.Item(Resources2.StringTable.GetString2(265592)) = 1 Then
+                            If Not studentBalances.ContainsKey(LastStudentID & Resources2.StringTable.GetString2(265600)) Then studentBalances.Add(LastStudentID & Resources2.StringTable.GetString2(265600), 0)
                             studentBalances(LastStudentID & Resources2.StringTable.GetString2(265596)) = Format(studentBalances(LastStudentID & Resources2.StringTable.GetString2(265600)) _
                                                                   + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265604))), AppState.TempPath)
                         Else
@@ -195,6 +195,7 @@ Partial Public Class ReportBuilder2
                             odrNewRow.Item(Resources2.StringTable.GetString2(265732)) = objDataView.Item(iCntr).Item(Resources2.StringTable.GetString2(265736))
                             odrNewRow.Item(Resources2.StringTable.GetString2(265740)) = objDataView.Item(iCntr).Item(Resources2.StringTable.GetString2(265744)) & Resources2.StringTable.GetString2(265748)
                             If odrNewRow.Item(Resources2.StringTable.GetString2(265752)) = 1 Then
+                                If Not studentBalances.ContainsKey(LastStudentID & Resources2.StringTable.GetString2(265760)) Then studentBalances.Add(LastStudentID & Resources2.StringTable.GetString2(265760), 0)
                                 studentBalances(LastStudentID & Resources2.StringTable.GetString2(265756)) = Format(studentBalances(LastStudentID & Resources2.StringTable.GetString2(265760)) _
                                                                       + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265764))), AppState.TempPath)
                             Else
