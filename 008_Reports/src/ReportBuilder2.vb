@@ -385,7 +385,7 @@ Partial Public Class ReportBuilder2
 
             ' If the table already has an SQM column, Add raises an error. That error is logged as
             ' LMRPT0008 and no row gets a value.
-            targetTable.Columns.Add("SQM", System.Type.GetType(SystemTypeName("System.Int32")))
+            targetTable.Columns.Add("SQM", GetType(System.Int32))
 
             For index = 0 To targetTable.Rows.Count - 1
 
