@@ -289,11 +289,11 @@ Public Class ReportController
             If Len(Trim(AppState.ArchiveFolder)) <> 0 Then lTmp = IIf(Len(lTmp) > 0, lTmp & GetString2(266132) & AppState.ArchiveFolder, AppState.ArchiveFolder)
             FindTextObject(laddress, rptDoc).Text = lTmp
             lTmp = ""
-            If Len(Trim(AppState.Country)) <> 0 Then lTmp = IIf(Len(lTmp) = 0, lTmp & GetString2(266136) & AppState.Country, AppState.Country)
+            If Len(Trim(AppState.Country)) <> 0 Then lTmp = IIf(Len(lTmp) > 0, lTmp & GetString2(266136) & AppState.Country, AppState.Country)
             If Len(Trim(AppState.ContactLine)) <> 0 Then lTmp = IIf(Len(lTmp) > 0, lTmp & GetString2(266140) & AppState.ContactLine, AppState.ContactLine)
             FindTextObject(lphone, rptDoc).Text = lTmp
             lTmp = ""
-            If Len(Trim(AppState.Email)) <> 0 Then lTmp = IIf(Len(lTmp) = 0, lTmp & GetString2(266144) & AppState.Email, AppState.Email)
+            If Len(Trim(AppState.Email)) <> 0 Then lTmp = IIf(Len(lTmp) > 0, lTmp & GetString2(266144) & AppState.Email, AppState.Email)
             If Len(Trim(AppState.CultureName)) <> 0 Then lTmp = IIf(Len(lTmp) > 0, lTmp & GetString2(266148) & AppState.CultureName, AppState.CultureName)
             FindTextObject(lfax, rptDoc).Text = lTmp
             ' The gray color is applied last, so it is set only when all four texts were
