@@ -66,8 +66,7 @@ Public Class ReportDataLoader
     Private mblnHasSpecial As Boolean
 
     ''' <summary>
-    ''' These flags start False and are reset only by mfunSetTaxReportList. The statistics report
-    ''' uses whatever values are already set.
+    ''' These flags start False and are reset before each tax or statistics report run.
     ''' </summary>
     Private mblnType0Exists As Boolean = False
 
@@ -206,8 +205,9 @@ Public Class ReportDataLoader
     End Property
 
     ''' <summary>
-    ''' Indexes 0 to 2 match those in Load. For any other index, or when building fails, the caller
-    ''' gets whatever table was built last, or Nothing.
+    ''' Indexes 0 to 2 match those in Load. A failed maintenance build (index 0) gives Nothing. For
+    ''' any other index, or when the tax or statistics build fails, the caller gets whatever table
+    ''' was built last, or Nothing.
     ''' </summary>
     Public Sub GetTable(ByRef pdtgListTable As DataTable, ByVal pintTitleIndex As Integer)
 
@@ -290,6 +290,7 @@ Public Class ReportDataLoader
 
         Try
 
+            mdtblList = Nothing
             clsReport = New DailyReport3
             ' This report passes the Date values as they are; the other two reports format them as
             ' strings first.
@@ -348,6 +349,12 @@ Public Class ReportDataLoader
             strEndDate = DateFormatting.FormatDate(CStr(mdateEnd), False, True, True)
             clsReport = New TaxSummaryReport
             dtblSource = clsReport.GetReport(CStr(mdateStart), CStr(mdateEnd), 2)
+            mblnType0Valid = False
+            mblnType0Exists = False
+            mblnHasSpecial = False
+            mblnType1Exists = False
+            mblnType2Exists = False
+            mblnType1Valid = False
             ' Same ordering rule as the tax list: captions and category flags must exist before
             ' mfunTransferListData runs.
             mfunLoadColumnNames()
