@@ -246,12 +246,12 @@ Partial Public Class ReportForm7
 
             datrow.Item(ResourceStrings.StringTable.GetString2(382976)) = ResourceStrings.StringTable.GetString2(382980)
 
-            datrow.Item(ResourceStrings.StringTable.GetString2(382984)) = Format(periodCurrent3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382988)) = Format(periodPrior3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382992)) = Format(periodDiff3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382996)) = Format(totalCurrent3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(383000)) = Format(totalPrior3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(383004)) = Format(totalDiff3, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382984)) = Format(periodCurrent3 + periodCurrent4, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382988)) = Format(periodPrior3 + periodPrior4, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382992)) = Format(periodDiff3 + periodDiff4, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382996)) = Format(totalCurrent3 + totalCurrent4, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(383000)) = Format(totalPrior3 + totalPrior4, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(383004)) = Format(totalDiff3 + totalDiff4, AppState.TempPath)
             datrow.Item(ResourceStrings.StringTable.GetString2(383008)) = RowKind.OperatingReceipts
 
             _reportData.ReportTable.Rows.Add(datrow)
@@ -291,12 +291,12 @@ Partial Public Class ReportForm7
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383080)) = ResourceStrings.StringTable.GetString2(383084)
 
-                datrow.Item(ResourceStrings.StringTable.GetString2(383088)) = Format(periodCurrent5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383092)) = Format(periodPrior5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383096)) = Format(periodDiff5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383100)) = Format(totalCurrent5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383104)) = Format(totalPrior5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383108)) = Format(totalDiff5, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383088)) = Format(periodCurrent5 + periodCurrent6, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383092)) = Format(periodPrior5 + periodPrior6, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383096)) = Format(periodDiff5 + periodDiff6, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383100)) = Format(totalCurrent5 + totalCurrent6, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383104)) = Format(totalPrior5 + totalPrior6, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383108)) = Format(totalDiff5 + totalDiff6, AppState.TempPath)
                 datrow.Item(ResourceStrings.StringTable.GetString2(383112)) = RowKind.OperatingExpenses
 
                 _reportData.ReportTable.Rows.Add(datrow)
@@ -337,12 +337,12 @@ Partial Public Class ReportForm7
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383184)) = ResourceStrings.StringTable.GetString2(383188)
 
-                datrow.Item(ResourceStrings.StringTable.GetString2(383192)) = Format(periodCurrent7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383196)) = Format(periodPrior7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383200)) = Format(periodDiff7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383204)) = Format(totalCurrent7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383208)) = Format(totalPrior7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383212)) = Format(totalDiff7, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383192)) = Format(periodCurrent7 + periodCurrent8, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383196)) = Format(periodPrior7 + periodPrior8, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383200)) = Format(periodDiff7 + periodDiff8, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383204)) = Format(totalCurrent7 + totalCurrent8, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383208)) = Format(totalPrior7 + totalPrior8, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383212)) = Format(totalDiff7 + totalDiff8, AppState.TempPath)
                 datrow.Item(ResourceStrings.StringTable.GetString2(383216)) = RowKind.CostOfGoodsSold
 
                 _reportData.ReportTable.Rows.Add(datrow)
