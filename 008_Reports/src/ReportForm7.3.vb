@@ -167,9 +167,9 @@ Partial Public Class ReportForm7
                 totalCurrent += current2
                 totalPrior += prior2
                 totalDiff += diff2
-                totalYear += current2
-                totalPriorYear += prior2
-                totalYearDiff += diff2
+                totalYear += year2
+                totalPriorYear += priorYear2
+                totalYearDiff += yearDiff2
                 ' Only the first measure decides whether a group gets a row. A group whose second
                 ' measure is non-zero but whose first is all zero is left out of the rows yet kept
                 ' in the totals.
