@@ -93,7 +93,7 @@ Partial Public Class ReportForm7
                     If categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(384824)) = ytdTable.Rows(ytdIndex).Item(Resources2.StringTable.GetString2(384828)) Then ytdAmount += Val(ytdTable.Rows(ytdIndex).Item(Resources2.StringTable.GetString2(384832)))
                 Next
                 For compareYtdIndex As Integer = 0 To compareYtdTable.Rows.Count - 1
-                    If categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(384836)) = compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(384840)) Then compareYtdAmount = ytdAmount + Val(compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(384844)))
+                    If categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(384836)) = compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(384840)) Then compareYtdAmount += Val(compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(384844)))
                 Next
 
                 ' The totals must be added before the reset at the end of this pass. If the reset
@@ -217,7 +217,7 @@ Partial Public Class ReportForm7
                     If categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(385060)) = ytdTable.Rows(ytdIndex).Item(Resources2.StringTable.GetString2(385064)) Then ytdAmount += Val(ytdTable.Rows(ytdIndex).Item(Resources2.StringTable.GetString2(385068)))
                 Next
                 For compareYtdIndex As Integer = 0 To compareYtdTable.Rows.Count - 1
-                    If categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(385072)) = compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(385076)) Then compareYtdAmount = ytdAmount + Val(compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(385080)))
+                    If categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(385072)) = compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(385076)) Then compareYtdAmount += Val(compareYtdTable.Rows(compareYtdIndex).Item(Resources2.StringTable.GetString2(385080)))
                 Next
 
                 ' These must stay above the reset at the end of the pass, or the grand total would
