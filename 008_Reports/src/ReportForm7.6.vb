@@ -96,7 +96,7 @@ Partial Public Class ReportForm7
                 Next
                 For transIndex = 0 To encumbMonthTable.Rows.Count - 1
                     If setupTable.Rows(setupIndex)(StringTable.GetString2(385308)) = encumbMonthTable.Rows(transIndex)(StringTable.GetString2(385312)) Then
-                        encumbMonthAmount = encumbAmount + Val(encumbMonthTable.Rows(transIndex)(StringTable.GetString2(385316)))
+                        encumbMonthAmount += Val(encumbMonthTable.Rows(transIndex)(StringTable.GetString2(385316)))
                     End If
                 Next
 
@@ -234,10 +234,12 @@ Partial Public Class ReportForm7
                 totalEncumb += encumbAmount
                 totalPrevious += previousAmount
                 totalEncumbMonth += encumbMonthAmount
+                difference = currentAmount - previousAmount
+                encumbDifference = encumbAmount - encumbMonthAmount
                 totalDifference += difference
                 totalEncumbDifference += encumbDifference
 
-                If currentAmount > 0 Or difference > 0 Or previousAmount Or totalEncumb > 0 Or totalEncumbDifference > 0 Or totalEncumbMonth > 0 Then
+                If currentAmount > 0 Or difference > 0 Or previousAmount > 0 Or encumbAmount > 0 Or encumbDifference > 0 Or encumbMonthAmount > 0 Then
                     reportRow = ReportData.ReportTable.NewRow
                     reportRow(StringTable.GetString2(385508)) = setupTable.Rows(setupIndex)(StringTable.GetString2(385512)).ToString
                     reportRow(StringTable.GetString2(385516)) = Format(currentAmount, AppState.TempPath)
@@ -347,10 +349,12 @@ Partial Public Class ReportForm7
                 totalYear += yearAmount
                 totalPrevious += previousAmount
                 totalBudget += budgetAmount
+                difference = currentAmount - previousAmount
+                encumbAmount = yearAmount - budgetAmount
                 totalDifference += difference
                 totalEncumb += encumbAmount
 
-                If totalCurrent > 0 Or totalPrevious > 0 Or totalDifference > 0 Or totalYear > 0 Or totalBudget > 0 Or totalEncumb > 0 Then
+                If currentAmount > 0 Or previousAmount > 0 Or difference > 0 Or yearAmount > 0 Or budgetAmount > 0 Or encumbAmount > 0 Then
                     reportRow = ReportData.ReportTable.NewRow
                     reportRow(StringTable.GetString2(385684)) = setupTable.Rows(setupIndex)(StringTable.GetString2(385688)).ToString
                     reportRow(StringTable.GetString2(385692)) = Format(currentAmount, AppState.TempPath)
@@ -378,9 +382,9 @@ Partial Public Class ReportForm7
             reportRow(StringTable.GetString2(385720)) = StringTable.GetString2(385724)
             reportRow(StringTable.GetString2(385728)) = Format(totalCurrent, AppState.TempPath)
             reportRow(StringTable.GetString2(385732)) = Format(totalPrevious, AppState.TempPath)
-            reportRow(StringTable.GetString2(385736)) = Format(difference, AppState.TempPath)
+            reportRow(StringTable.GetString2(385736)) = Format(totalDifference, AppState.TempPath)
             reportRow(StringTable.GetString2(385740)) = Format(totalYear, AppState.TempPath)
-            reportRow(StringTable.GetString2(385744)) = Format(totalDifference, AppState.TempPath)
+            reportRow(StringTable.GetString2(385744)) = Format(totalBudget, AppState.TempPath)
             reportRow(StringTable.GetString2(385748)) = Format(totalEncumb, AppState.TempPath)
             reportRow(StringTable.GetString2(385752)) = ReportForm7.RowKind.Level12
             ReportData.ReportTable.Rows.Add(reportRow)
