@@ -375,7 +375,7 @@ Partial Public Class ReportGenerator
                 drWorkOrderInsert.Item(Resources2.StringTable.GetString2(253724)) = ""
                 drWorkOrderInsert.Item(Resources2.StringTable.GetString2(253728)) = ""
                 mReportTable.Rows.Add(drWorkOrderInsert)
-                mItemCount = mItemCount + mItemCount
+                mItemCount = 0
             End If
 
         Catch ex As Exception
@@ -480,9 +480,9 @@ Partial Public Class ReportGenerator
                     dlgPrint = New PrintDialog
                     If dlgPrint.ShowDialog = DialogResult.OK Then
                         .PageSetup.PrinterName = dlgPrint.PrinterSettings.PrinterName
+                        .Print()
                     End If
                     dlgPrint = Nothing
-                    .Print()
                 Else
                     .ExportToPDF(.PageSetup.DocumentName).ToString()
                 End If
