@@ -356,7 +356,7 @@ Public Class ReportPreviewForm
             ' without reporting an error. The handler must stay ahead of the general Exception
             ' catch, because Win32Exception derives from Exception and would otherwise never be
             ' reached.
-            If theException.ErrorCode = -2147467259 Then
+            If theException.NativeErrorCode = 1223 Then
                 ' cancelled report with the print dialog is not an error
                 Me.Close()
             Else
