@@ -250,7 +250,7 @@ Public Class ReportRecord
                 If Not (IO.Directory.Exists(AppState.HeaderText & "detailsdesign")) Then
                     IO.Directory.CreateDirectory(AppState.HeaderText & "detailsdesign")
                 End If
-                detailPath = AppState.HeaderText & "detailsdesign"
+                detailPath = AppState.HeaderText & "detailsdesign\"
             End If
 
             If data.HasRows Then
@@ -266,7 +266,11 @@ Public Class ReportRecord
 
                     tempUpdateDetailFullFileName = detailPath & formdesignID & Resources2.StringTable.GetString2(6456) & tempProcessStepID & Resources2.StringTable.GetString2(6460) & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6464)
 
-                    sqlCmd2 = AppState.HeaderText & "detailsdesign\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6480)
+                    If AppSettings.ShowParameters Then
+                        sqlCmd2 = AppState.HeaderText & "detailsdesign\" & AppState.BranchName & "\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6480)
+                    Else
+                        sqlCmd2 = AppState.HeaderText & "detailsdesign\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6480)
+                    End If
 
                     tempDeleteDetailFullFileName = detailPath & formdesignID & Resources2.StringTable.GetString2(6484) & tempProcessStepID & Resources2.StringTable.GetString2(6488) & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6492)
 
@@ -416,7 +420,7 @@ Public Class ReportRecord
                 _isExported = data("isWebRequest")
                 _isPrinted = data("isServiceCenter")
                 _isChecked = data("isGathering")
-                _batchNumber = data("customerID")
+                _batchNumber = IIf(IsDBNull(data("customerID")), 0, data("customerID"))
             End If
 
             LoadRecord = True
@@ -951,7 +955,7 @@ Public Class ReportRecord
             End If
         End Try
 
-        Return True
+        Return ""
     End Function
 
     ''' <summary>
