@@ -367,7 +367,7 @@ Public Class ReportRecord2
                 .DataMember = Resources2.StringTable.GetString2(83256)
                 Dim column As DataGridViewColumn
                 For Each column In grid.Columns
-                    column.Width = 0
+                    column.Width = column.MinimumWidth
                     Select Case column.Index
                         Case 1
                             column.ReadOnly = True
