@@ -131,7 +131,7 @@ Public Class ReportRecordLoader
             localConnection = New SqlConnection(connectionString)
             localConnection.Open()
 
-            SQLString = "SELECT id, " _
+            SQLString = "SELECT id " _
                 & "FROM bank_accounts " _
                 & "WHERE org_id = " & orgId
 
@@ -171,6 +171,9 @@ Public Class ReportRecordLoader
             ' dataReader is still Nothing if an error occurs before ExecuteReader.
             If dataReader IsNot Nothing Then
                 dataReader.Close()
+            End If
+            If localConnection IsNot Nothing Then
+                localConnection.Close()
             End If
         End Try
 
