@@ -650,6 +650,7 @@ Public Class ReportService
                         .Connection = AppState.DbConnection
                         readerDetail = .ExecuteReader
                     End With
+                    intLimit0 = 0 : intLimit1 = 0 : intLimit2 = 0 : intLimit3 = 0 : intLimit4 = 0
                     If readerDetail.HasRows Then
                         readerDetail.Read()
                         intLimit0 = readerDetail(Resources2.StringTable.GetString2(50692))
@@ -1009,7 +1010,7 @@ Public Class ReportService
     Public Sub SyncItemsFromList(ByVal strSate_Report_Old As String,
                                  ByVal dtSate_Setting As Date)
         Dim stringBuiler As System.Text.StringBuilder
-        Dim ArrayDay() As String
+        Dim ArrayDay() As String = {}
         Dim value As String = ""
         stringBuiler = New System.Text.StringBuilder(strSate_Report_Old)
         If stringBuiler.Length > 0 Then
@@ -1067,6 +1068,7 @@ Public Class ReportService
             For intRow = 0 To dtPeriod_Day.Rows.Count - 1
                 strCommand = Resources2.StringTable.GetString2(51544) & dtPeriod_Day.Rows(intRow)(Resources2.StringTable.GetString2(51548)) & Resources2.StringTable.GetString2(51552) & Resources2.StringTable.GetString2(51556) & dtPeriod_Day.Rows(intRow)(Resources2.StringTable.GetString2(51560)) & Resources2.StringTable.GetString2(51564)
                 dataAdapter = New SqlClient.SqlDataAdapter(strCommand, AppState.DbConnection)
+                dtPeriod_Subday.Clear()
                 dataAdapter.Fill(dtPeriod_Subday)
                 If Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(51568) & DateFormatting.FormatDate(AppState.ReferenceDate.AddDays(1)) & Resources2.StringTable.GetString2(51572) & Resources2.StringTable.GetString2(51576) & dtPeriod_Day.Rows(intRow)(Resources2.StringTable.GetString2(51580)) & "")) <= 0 Then
                     strCommand = Resources2.StringTable.GetString2(51584)
@@ -1750,6 +1752,7 @@ Public Class ReportService
                         requestStream.Close()
                         requestStream.Dispose()
                     End If
+                    Throw
                 Finally
                     requestStream = Nothing
                     ftpRequest = Nothing
@@ -1758,10 +1761,12 @@ Public Class ReportService
                     System.IO.File.Delete(strFilePath)
                 End If
             End If
+            blnResult = True
         Catch ex As Exception
             AppState.HandleError(strClassName & Resources2.StringTable.GetString2(52712), ex.Message, "")
             blnResult = False
         Finally
+            If writer IsNot Nothing Then writer.Close()
             writer = Nothing
             dtExport = Nothing
             dataAdapter = Nothing
