@@ -158,6 +158,7 @@ Public Class ReportTableBuilder
             AppendRows(reportTable, table2)
             AppendRows(reportTable, table3)
             AppendRows(reportTable, table4)
+            Return True
 
         Catch ex As Exception
             ' Only the message is passed on, and the exception is not rethrown.
