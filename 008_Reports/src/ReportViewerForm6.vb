@@ -144,6 +144,11 @@ Partial Public Class ReportViewerForm6
             AppState.HandleError(errorSource & StringTable.GetString2(342928), ex.Message, sSQL & StringTable.GetString2(342932) & CStr(TradesmanID))
         Catch ex As Exception
             AppState.HandleError(errorSource & StringTable.GetString2(342936), ex.Message, "")
+        Finally
+            If cn IsNot Nothing Then
+                If cn.SelectCommand IsNot Nothing Then cn.SelectCommand.Dispose()
+                cn.Dispose()
+            End If
         End Try
 
     End Sub
