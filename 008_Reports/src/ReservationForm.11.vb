@@ -22,7 +22,7 @@ Partial Class ReservationForm
     End Sub
     Public Function HasChanges2() As Boolean 'Check if Guest array is different from source array
         Try
-            If _editedValues(0) <> FieldValues(96) Or _editedValues(1) <> FieldValues(100) Or _editedValues(3) <> FieldValues(101) Or _editedValues(2) <> FieldValues(153) Then
+            If _editedValues(0) <> FieldValues(96) Or _editedValues(1) <> FieldValues(100) Or _editedValues(3) <> CStr(IIf(FieldValues(101) <> "", FieldValues(101), -1)) Or _editedValues(2) <> FieldValues(153) Then
                 Return True
             End If
             Return False
@@ -176,6 +176,9 @@ Partial Class ReservationForm
                 If _mobileNo = "" And _otherPhoneNo = "" And _otherFaxNo = "" Then
                     Me.btnPhone.Text = Me.tsmOtherPhoneNo.Text & Resources2.StringTable.GetString2(210292)
                     PhoneFieldKey = 8
+                    Me.txtPhoneNumber.Text = _otherPhoneNo
+                    _folioStatus = PhoneFieldKey
+                    FieldValues(70) = _folioStatus
                 End If
 
             End If
