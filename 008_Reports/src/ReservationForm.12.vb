@@ -72,35 +72,37 @@ Partial Public Class ReservationForm
                     scnrSQLRdr = .ExecuteReader
                 End With
 
-                If scnrSQLRdr.HasRows = True Then
-                    scnrSQLRdr.Read()
-                    If scnrSQLRdr(StringTable.GetString2(210492)) <= 0 Then
-                        Dim carrAmountPer As New Dictionary(Of Integer, Double)
-                        Dim carrChargeOnRate As New Dictionary(Of Integer, Integer)
+                Try
+                    If scnrSQLRdr.HasRows = True Then
+                        scnrSQLRdr.Read()
+                        If scnrSQLRdr(StringTable.GetString2(210492)) <= 0 Then
+                            Dim carrAmountPer As New Dictionary(Of Integer, Double)
+                            Dim carrChargeOnRate As New Dictionary(Of Integer, Integer)
 
-                        carrAmountPer.Add(0, scnrSQLRdr(StringTable.GetString2(210496)))
-                        carrAmountPer.Add(1, scnrSQLRdr(StringTable.GetString2(210500)))
-                        carrAmountPer.Add(2, scnrSQLRdr(StringTable.GetString2(210504)))
-                        carrAmountPer.Add(3, scnrSQLRdr(StringTable.GetString2(210508)))
-                        carrAmountPer.Add(4, scnrSQLRdr(StringTable.GetString2(210512)))
-                        carrAmountPer.Add(5, scnrSQLRdr(StringTable.GetString2(210516)))
+                            carrAmountPer.Add(0, scnrSQLRdr(StringTable.GetString2(210496)))
+                            carrAmountPer.Add(1, scnrSQLRdr(StringTable.GetString2(210500)))
+                            carrAmountPer.Add(2, scnrSQLRdr(StringTable.GetString2(210504)))
+                            carrAmountPer.Add(3, scnrSQLRdr(StringTable.GetString2(210508)))
+                            carrAmountPer.Add(4, scnrSQLRdr(StringTable.GetString2(210512)))
+                            carrAmountPer.Add(5, scnrSQLRdr(StringTable.GetString2(210516)))
 
-                        carrChargeOnRate.Add(0, scnrSQLRdr(StringTable.GetString2(210520)))
-                        carrChargeOnRate.Add(1, scnrSQLRdr(StringTable.GetString2(210524)))
-                        carrChargeOnRate.Add(2, scnrSQLRdr(StringTable.GetString2(210528)))
-                        carrChargeOnRate.Add(3, scnrSQLRdr(StringTable.GetString2(210532)))
-                        carrChargeOnRate.Add(4, scnrSQLRdr(StringTable.GetString2(210536)))
-                        carrChargeOnRate.Add(5, scnrSQLRdr(StringTable.GetString2(210540)))
+                            carrChargeOnRate.Add(0, scnrSQLRdr(StringTable.GetString2(210520)))
+                            carrChargeOnRate.Add(1, scnrSQLRdr(StringTable.GetString2(210524)))
+                            carrChargeOnRate.Add(2, scnrSQLRdr(StringTable.GetString2(210528)))
+                            carrChargeOnRate.Add(3, scnrSQLRdr(StringTable.GetString2(210532)))
+                            carrChargeOnRate.Add(4, scnrSQLRdr(StringTable.GetString2(210536)))
+                            carrChargeOnRate.Add(5, scnrSQLRdr(StringTable.GetString2(210540)))
 
-                        _bookingService.IsBlocked = True
-                        _bookingService.Amounts = carrAmountPer
-                        _bookingService.Quantities = carrChargeOnRate
-                    Else
-                        _bookingService.IsBlocked = False
+                            _bookingService.IsBlocked = True
+                            _bookingService.Amounts = carrAmountPer
+                            _bookingService.Quantities = carrChargeOnRate
+                        Else
+                            _bookingService.IsBlocked = False
+                        End If
                     End If
-                End If
-
-                scnrSQLRdr.Close()
+                Finally
+                    scnrSQLRdr.Close()
+                End Try
                 scnrSQLRdr = Nothing
 
                 scmdSQLCmd.Parameters.Clear()
@@ -395,10 +397,6 @@ Partial Public Class ReservationForm
 
             ElseIf _bookingType = 2 Then
 
-                If dtpInDate.Value.Date < AppState.ReferenceDate Then
-                    lnkUnit.Visible = False
-                End If
-
                 _bookingService.SaveRoomRecord(_reservationId, _reservationNo, CStr(_bookingType), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInDate.Value, dtpOutDate.Value, False, dtpInTime.Value, dtpOutTime.Value, True)
 
             End If
@@ -579,6 +577,10 @@ Partial Public Class ReservationForm
                 Else
                     lnkUnit.Visible = AppState.IsLogEnabled
                 End If
+            End If
+
+            If _bookingType = 2 And dtpInDate.Value.Date < AppState.ReferenceDate Then
+                lnkUnit.Visible = False
             End If
 
         Catch ex As Exception
