@@ -134,7 +134,7 @@ Partial Public Class ReservationForm
                 cboUnitType.StateCommon.ComboBox.Content.Color1 = Color.Black
             Else
                 If _isLoaded Then cboUnitType.StateCommon.ComboBox.Content.Color1 = Color.Red
-                cboUnitType.SelectedIndex = 0
+                If cboUnitType.Items.Count > 0 Then cboUnitType.SelectedIndex = 0
             End If
         Catch ex As Exception : AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(210840), ex.Message, "")
         End Try
