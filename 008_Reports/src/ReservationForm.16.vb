@@ -13,7 +13,7 @@ Partial Public Class ReservationForm
     ''Return          : Integer
     ''-----------------------------------------------------------------------------
     Private Function ConfirmPendingChanges() As Integer
-        ' Return codes: 0 means no prompt was shown (skipped, nothing changed, or an error), 1
+        ' Return codes: 0 means no prompt was shown (skipped, nothing changed, or the prompt failed), 1
         ' means Yes was clicked, 2 means No was clicked.
         Dim dr As MsgBoxResult
         Dim strTagValue, strTagValue1 As Boolean
@@ -68,7 +68,7 @@ Partial Public Class ReservationForm
 
                 ' And and Or do not short-circuit, so every CDbl in this expression runs. An
                 ' amount box holding empty or non-numeric text throws, the catch logs it, and the
-                ' function returns 0, so the screen moves on without asking. Amounts are compared
+                ' user is asked anyway, since changes cannot be ruled out. Amounts are compared
                 ' as numbers, so "10" and "10.00" count as unchanged. _isMailSent or IsMember
                 ' alone is enough to raise the prompt.
                 blnIsPaymentInfoChanged = Trim(cboPlanType.Text) <> cboPlanType.Tag Or nduNoOfDays.Value <> nduNoOfDays.Tag Or _
@@ -78,7 +78,7 @@ Partial Public Class ReservationForm
 
                 ' Remark Tags are trimmed before comparing, so unlike the fields above they may be
                 ' stored with surrounding spaces. FieldValues must contain key 192. A missing key
-                ' throws and, through the catch, suppresses the prompt.
+                ' throws and, through the catch, still raises the prompt.
                 blnIsNoteChanged = Trim(txtRemarkCheckIn.Text) <> Trim(CStr(txtRemarkCheckIn.Tag)) Or Trim(txtRemarkCheckOut.Text) <> Trim(CStr(txtRemarkCheckOut.Tag)) Or _
                    Trim(txtRemarkGuest.Text) <> Trim(CStr(txtRemarkGuest.Tag)) Or Trim(txtRemarkPayment.Text) <> Trim(CStr(txtRemarkPayment.Tag)) Or _
                    Trim(txtRemarkInHouse.Text) <> Trim(CStr(txtRemarkInHouse.Tag)) Or Trim(txtRemarkSpecialRequest.Text) <> Trim(CStr(txtRemarkSpecialRequest.Tag)) Or _
@@ -97,9 +97,19 @@ Partial Public Class ReservationForm
             End If
 
         Catch ex As Exception
-            ' Execution then reaches End Function and returns the default 0, the same result as
-            ' "nothing changed".
+            ' The comparison could not finish, so the user is asked rather than assuming
+            ' "nothing changed". Only if the prompt itself fails is the default 0 returned.
             AppState.HandleError(Me._errorPrefix & " -> CheckForValue", ex.Message, "")
+            Try
+                dr = zaldetiaMsgBox.Show(MessageCatalog.GetMessageWordingText(427, MessageBoxCategoryName.CheckInCheckOut), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+                If dr = MsgBoxResult.Yes Then
+                    Return 1
+                Else
+                    Return 2
+                End If
+            Catch ex2 As Exception
+                AppState.HandleError(Me._errorPrefix & " -> CheckForValue", ex2.Message, "")
+            End Try
         End Try
     End Function
 
