@@ -246,7 +246,7 @@ Partial Public Class ReservationForm
                                 End If
                             Else
                                 .Parameters.AddWithValue(StringTable.GetString2(212376), DBNull.Value)
-                                strsql = StringTable.GetString2(212380) & dgBaby.Cell(6, 2).Text & StringTable.GetString2(212384) &
+                                strsql = StringTable.GetString2(212380) & Replace(dgBaby.Cell(6, 2).Text, "'", "''") & StringTable.GetString2(212384) &
                                             StringTable.GetString2(212388) &
                                             cboBabyNames.SelectedValue &
                                             StringTable.GetString2(212392) &
