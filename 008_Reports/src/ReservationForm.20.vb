@@ -339,8 +339,8 @@ Partial Public Class ReservationForm
                         End If
 
                         insupd = "update Mst_Neo_BnI_Details_TEMP " & _
-                        "set MN_BD_DEATH_DATE = " & cboBabyNames.SelectedValue & _
-                        Resources2.StringTable.GetString2(212620) & Resources2.StringTable.GetString2(212624) & _reservationNo & Resources2.StringTable.GetString2(212628)
+                        "set MN_BD_DEATH_DATE = @MN_BD_DEATH_DATE" & Resources2.StringTable.GetString2(212620) & cboBabyNames.SelectedValue & _
+                        Resources2.StringTable.GetString2(212624) & _reservationNo & Resources2.StringTable.GetString2(212628)
 
 
                         cmd = New SqlCommand
