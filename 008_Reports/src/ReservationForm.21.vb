@@ -423,7 +423,7 @@ Partial Public Class ReservationForm
       kcmFolioConfirmation.SelectedIndex = -1
 
     Catch ex As Exception
-      AppState.HandleError(_errorPrefix + ": Get From Email", Err.ToString, "")
+      AppState.HandleError(_errorPrefix + ": Get From Email", ex.ToString, "")
     End Try
   End Sub
 
