@@ -372,8 +372,7 @@ Partial Public Class ReservationForm
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(213432), ex.Message, "")
         Finally
             If UseDateFormat Then
-                SavedDateFormat = AppState.CurrentDateStringFormat
-                AppState.CurrentDateStringFormat = DateFormatting.FormatDate(CStr(dtpOutDate.Value), False, True, True)
+                AppState.CurrentDateStringFormat = SavedDateFormat
             End If
         End Try
     End Sub
