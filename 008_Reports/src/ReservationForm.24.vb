@@ -297,18 +297,18 @@ Partial Public Class ReservationForm
                         End If
 
                         Me.Cursor = Cursors.WaitCursor
-                        ' Room charges are posted only with code mapping on, no deposit and an
-                        ' out-date after the reference date.
-                        If AppState.IsCodeMapped And _hasDeposit = False And DateFormatting.FormatDate(dtpOutDate.Value.Date, False, True, True) > DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
-                            PostRoomCharges(True)
-                        End If
-
                         If _primaryRateId < 0 Then
                             If ConfirmBooking() = False Then
                                 ' The cursor is reset before this exit so it does not stay busy.
                                 Me.Cursor = Cursors.Default
                                 Exit Sub
                             End If
+                        End If
+
+                        ' Room charges are posted only with code mapping on, no deposit and an
+                        ' out-date after the reference date.
+                        If AppState.IsCodeMapped And _hasDeposit = False And DateFormatting.FormatDate(dtpOutDate.Value.Date, False, True, True) > DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
+                            PostRoomCharges(True)
                         End If
                         TryAuthorizePayment()
                         Me.Cursor = Cursors.Default
