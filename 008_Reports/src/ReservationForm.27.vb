@@ -106,7 +106,7 @@ Partial Public Class ReservationForm
 
             ' Fails with a prompt even when an address was resolved.
             If AppState.Email = "" Then
-                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1088, ResourceStrings.StringTable.GetString2(214164)), AppState.AppTitle, MsgBoxStyle.YesNo)
+                zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1088, ResourceStrings.StringTable.GetString2(214164)), AppState.AppTitle, MsgBoxStyle.OkOnly)
                 Return False
             End If
 
