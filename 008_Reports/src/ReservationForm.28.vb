@@ -17,8 +17,8 @@ Partial Public Class ReservationForm
     ''' <param name="e">The <see cref="System.EventArgs" /> instance containing the event data.</param>
     Private Sub SaveReservation_Click(sender As Object, e As System.EventArgs) Handles btnUpdate.Click
         Dim strMessage As String = ""
-        ' Starts True so request modes that never attempt a save are treated as saved and do
-        ' not close the form at the end.
+        ' Starts True so request modes that never attempt a save are treated as saved and still
+        ' run the status updates at the end.
         Dim vSaved As Boolean = True
         Dim vErr As String = ""
         Dim vClose As Boolean = False
@@ -587,9 +587,9 @@ Partial Public Class ReservationForm
             _guestDetailsChanged = False
             IsCheckedOut = False
 
-            ' Close does not end this handler, so the status updates, list refreshes and
-            ' daily-entry steps below still run after it.
-            If Not vSaved Then Me.Close()
+            ' A failed save ends this handler here with the form left open, so the status
+            ' updates, list refreshes and daily-entry steps below do not run.
+            If Not vSaved Then Exit Sub
 
             If _primaryRateId > 0 Or _reservationId > 0 Then
                 _mailDate = dtpInDate.Value
