@@ -64,7 +64,6 @@ Partial Public Class ReservationForm
                             End With
                             If dr.HasRows Then
                                 dr.Read()
-                                Temp = 1
                                 intLogId = dr("GuestID")
                             End If
                             dr.Close()
@@ -290,7 +289,7 @@ Partial Public Class ReservationForm
                 cmdTemp.CommandType = CommandType.Text
                 cmdTemp.Parameters.AddWithValue("@RoomNumberID", _reservationNo)
                 Using drTemp As SqlDataReader = cmdTemp.ExecuteReader()
-                    If drTemp.HasRows Then
+                    If drTemp.Read() AndAlso Convert.ToInt32(drTemp(0)) > 0 Then
                         Return True
                     End If
                 End Using
@@ -327,6 +326,7 @@ Partial Public Class ReservationForm
                 _primaryRateId = CheckedOutRoomID
             End If
             If _primaryRateId > 0 Then
+                SavedDateFormat = AppState.CurrentDate
                 UseDateFormat = True
                 _isLoaded = False
                 _bookingType = 1
