@@ -184,6 +184,7 @@ Partial Public Class ReservationForm
                                             .Connection = AppState.DbConnection
                                         End With
                                         dReader = vOptionCode.ExecuteReader()
+                                        Try
                                         ' Every returned row calls LoadUnitAvailability. After the
                                         ' loop, vMUUnitName and vMUDateOut hold the last row only,
                                         ' and that is what the message further down shows.
@@ -199,7 +200,9 @@ Partial Public Class ReservationForm
                                             vMUUnitName = AppState.GetLookupName(vMUUnitId)
                                             _bookingService.LoadUnitAvailability(vMUUnitId, vMUResvRateId, dtpInDate.Value, dtpOutDate.Value, vMUPlanId3, vMUPlanId2, vMUPlanId1, ChargeCodeB, False, dtpInTime.Value, dtpOutTime.Value, False, False, GetText12())
                                         End While
+                                        Finally
                                         dReader.Close()
+                                        End Try
                                     Else
                                         vMUPlandays = 0
                                         If _bookingService.ApplyRoster(GetText12(), CInt(nduNoOfDays.Value), _nightCount, dtpInDate.Value, dtpInTime.Value, dtpOutDate.Value, dtpOutTime.Value, _bookingType, False, vCheckingPlanId, ChargeCodeA, False, 0, 0) <> "" Then
