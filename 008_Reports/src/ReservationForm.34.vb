@@ -40,7 +40,7 @@ Partial Public Class ReservationForm
             ' unchanged departure and stay length. It is the departure date and time minus the
             ' hours when the button is Unchecked, otherwise the departure date minus the days.
             If btnHourlyRental.Checked = ButtonCheckState.Unchecked Then
-                dtpInDateTime = CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpInTime.Value)).AddHours(-nduNoOfHours.Value)
+                dtpInDateTime = CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)).AddHours(-nduNoOfHours.Value)
             Else
                 dtpInDateTime = dtpOutDate.Value.Date.AddDays(-nduNoOfDays.Value)
             End If
