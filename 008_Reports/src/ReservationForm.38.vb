@@ -151,7 +151,7 @@ Partial Public Class ReservationForm
                 End If
             End If
 
-            My.Forms.VehicleForm = Nothing
+            My.Forms.VehicleEntryForm = Nothing
 
         Catch ex
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(216088), ex.Message, "")
