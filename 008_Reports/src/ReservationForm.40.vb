@@ -24,7 +24,7 @@ Partial Public Class ReservationForm
                     _dataAccess.FullCheckin(_primaryRateId, _reservationId, _tertiaryRateId, True, False, AppState.SessionTimeout)
                 Case 2
                     'check time/date variance and show prompt
-                    If btnHourlyRental.Checked = ButtonCheckState.NotCheckButton Then
+                    If btnHourlyRental.Checked = ButtonCheckState.Checked Then
                         _dataAccess.CheckTimeDateVariance(_primaryRateId, _reservationId, _tertiaryRateId, dtpInDate.Value.Date, dtpOutDate.Value.Date, Val(txtRatePeriod.Text), Val(FieldValues(112)), Val(FieldValues(111)), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), False, FieldValues(157), True, False, AppState.SessionTimeout)
                     Else
                         _dataAccess.CheckTimeDateVariance(_primaryRateId, _reservationId, _tertiaryRateId, CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), Val(txtRatePeriod.Text), Val(FieldValues(112)), Val(FieldValues(111)), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), False, FieldValues(157), True, False, AppState.SessionTimeout)
@@ -139,6 +139,7 @@ Partial Public Class ReservationForm
         Dim _ratePlanByPerDayPerDayRate As Double
         Dim _planType, _planTypeId As Integer
         Dim _showList As String = ""
+        Dim dateTextSaved As Boolean = False
 
         Try
 
@@ -182,6 +183,7 @@ Partial Public Class ReservationForm
                 ' after an error.
                 If UseDateFormat Then
                     SavedDateFormat = AppState.CurrentDateText
+                    dateTextSaved = True
                     AppState.CurrentDateText = DateFormatting.FormatDate(CStr(dtpOutDate.Value), False, True, True)
                 End If
                 'call rate paramater validation
@@ -321,7 +323,7 @@ Partial Public Class ReservationForm
             ' The Finally block still runs after this Exit Sub.
             Exit Sub
         Finally
-            If UseDateFormat Then
+            If UseDateFormat AndAlso dateTextSaved Then
                 AppState.CurrentDateText = SavedDateFormat
             End If
         End Try
@@ -384,13 +386,17 @@ Partial Public Class ReservationForm
                     End With
                     ' The unit name comes from the first row; with no rows the unit combo text
                     ' is used.
-                    If reader.HasRows Then
-                        reader.Read()
-                        unitName = CStr(reader(Resources2.StringTable.GetString2(216676)))
-                    Else
-                        unitName = cboUnit.Text
-                    End If
-                    reader.Close()
+                    Try
+                        If reader.HasRows Then
+                            reader.Read()
+                            unitName = CStr(reader(Resources2.StringTable.GetString2(216676)))
+                        Else
+                            unitName = cboUnit.Text
+                        End If
+                    Finally
+                        reader.Close()
+                        cmd.Dispose()
+                    End Try
                     Dim maintenanceDate As String = _bookingService.ExternalId
                     ' Inclusive on both ends: a stay ending on the maintenance date still
                     ' shows the note.
