@@ -3,6 +3,8 @@ Imports ELTETIX.Libraries
 Partial Public Class ReservationForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
+    Private _folioTip As ToolTip
+
     ''' <summary>
     ''' Loads the report class by reflection from an executable whose path is
     ''' AppState.ActivationCode followed by this assembly's name and ".exe". If that file does not
@@ -386,7 +388,9 @@ Partial Public Class ReservationForm
                 ' The summary is appended, not assigned, so calling this again adds it to the
                 ' title a second time.
                 Me.Text &= summary
+                If _folioTip IsNot Nothing Then _folioTip.Dispose()
                 tip = New ToolTip
+                _folioTip = tip
                 With tip
                     .InitialDelay = 0
                     .ReshowDelay = 0
@@ -419,6 +423,7 @@ Partial Public Class ReservationForm
             End If
 
         Catch ex As Exception
+            If reader IsNot Nothing Then reader.Close()
             AppState.HandleError(_errorPrefix & gEnumFiveMessages.ExceptionNA, ex.Message, "")
         End Try
         cmd = Nothing
