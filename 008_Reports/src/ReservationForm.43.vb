@@ -65,6 +65,7 @@ Partial Public Class ReservationForm
             _currentPage = DatabaseModule.QueryInt(StringTable.GetString2(217368), StringTable.GetString2(217372) & CStr(_primaryRateId) & StringTable.GetString2(217376))
             If _currentPage <> 0 Then
                 lnklblGuestMessage.Visible = True
+                _colorIndex = 0
                 timerGuestMessageBlink.Enabled = True
             Else
                 lnklblGuestMessage.Visible = False
@@ -96,8 +97,12 @@ Partial Public Class ReservationForm
             _pictureDialog.Filter = StringTable.GetString2(217384)
             If _pictureDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim oldBitmap As Bitmap = _guestBitmap
-                _guestBitmap = New Bitmap(_pictureDialog.FileName)
-                picGuestPicture.Image = _guestBitmap
+                Dim newBitmap As Bitmap
+                Using fileImage As Image = Image.FromFile(_pictureDialog.FileName)
+                    newBitmap = New Bitmap(fileImage)
+                End Using
+                picGuestPicture.Image = newBitmap
+                _guestBitmap = newBitmap
                 If oldBitmap IsNot Nothing Then oldBitmap.Dispose()
                 _isPictureChanged = True
             End If
