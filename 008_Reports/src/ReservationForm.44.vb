@@ -78,7 +78,6 @@ Partial Public Class ReservationForm
         End Try
     End Sub
     Public Sub SetEditMode(ByVal enabled As Boolean)
-        If enabled = False Then
 
             Me.btnFullName.Enabled = enabled
             Me.txtFullName.ReadOnly = Not enabled
@@ -123,7 +122,7 @@ Partial Public Class ReservationForm
             Me.txtTotalRentAmt.ReadOnly = Not enabled
             Me.lnkOtherCharges.Enabled = enabled
             Me.lnkDiscount.Enabled = enabled
-            Me.txtDiscountAmount.ReadOnly = enabled
+            Me.txtDiscountAmount.ReadOnly = Not enabled
             Me.txtTotalAmt.ReadOnly = Not enabled
 
             Me.txtRemarkSpecialRequest.ReadOnly = Not enabled
@@ -147,6 +146,7 @@ Partial Public Class ReservationForm
             If AppState.ActiveRequestCount = 4 Or AppState.ActiveRequestCount = 8 Or AppState.ActiveRequestCount = 1 Or AppState.ActiveRequestCount = 5 Or AppState.ActiveRequestCount = 2 Or AppState.ActiveRequestCount = 6 Then
                 Me.btnUpdate.Enabled = enabled
             End If
+        If enabled = False Then
             Me.btnPrint.Enabled = False
 
         End If
@@ -355,7 +355,7 @@ Partial Public Class ReservationForm
     Private Function HasBookingChanges() As Boolean
         If DateFormatting.FormatDate(Me.dtpInDate.Text, False, True, True) <> Me.dtpInDate.Tag _
             Or DateFormatting.FormatDate(Me.dtpOutDate.Text, False, True, True) <> Me.dtpOutDate.Tag _
-            Or Not Me.dtpOutTime.Text = Me.dtpOutTime.Text _
+            Or Not Me.dtpOutTime.Text = Me.dtpOutTime.Tag _
             Or Me.cboBuilding.Text <> Me.cboBuilding.Tag _
             Or Me.cboFloor.Text <> Me.cboFloor.Tag _
              Or Me.cboUnit.Text <> Me.cboUnit.Tag _
