@@ -89,7 +89,7 @@ Partial Public Class ReservationForm
                     txtRemarkCheckIn.StateActive.Content.Color1 = Color.FromArgb(CInt(FieldValues(205)))
                 End If
 
-                tbpCheckIn.StateNormal.Tab.Back.ColorStyle = CType(35, PaletteColorStyle)
+                tbpCheckIn.StateNormal.Tab.Back.ColorStyle = CType(34, PaletteColorStyle)
             Else
                 tbpCheckIn.StateNormal.Tab.Back.Color1 = Color.Empty
             End If
@@ -203,33 +203,33 @@ Partial Public Class ReservationForm
     Private Sub OnResetColorClick(sender As Object, e As EventArgs) Handles cmsRemarkColorNoColor.Click
         Try
             If tbRemark.SelectedPage.Equals(tbpCheckIn) Then
-                tbpCheckIn.StateNormal.Tab.Back.Color1 = Color.Empty
-                tbpCheckIn.StateSelected.Tab.Back.Color1 = Color.Empty
+                tbpCheckIn.StateNormal.Tab.Content.ShortText.Color1 = Color.Empty
+                tbpCheckIn.StateSelected.Tab.Content.ShortText.Color1 = Color.Empty
                 txtRemarkCheckIn.StateActive.Content.Color1 = Color.Empty
                 FieldValues(205) = CStr(Color.Empty.ToArgb)
             ElseIf tbRemark.SelectedPage.Equals(tbpCheckOut) Then
-                tbpCheckOut.StateNormal.Tab.Back.Color1 = Color.Empty
-                tbpCheckOut.StateSelected.Tab.Back.Color1 = Color.Empty
+                tbpCheckOut.StateNormal.Tab.Content.ShortText.Color1 = Color.Empty
+                tbpCheckOut.StateSelected.Tab.Content.ShortText.Color1 = Color.Empty
                 txtRemarkCheckOut.StateActive.Content.Color1 = Color.Empty
                 FieldValues(206) = CStr(Color.Empty.ToArgb)
             ElseIf tbRemark.SelectedPage.Equals(tbpGuest) Then
-                tbpGuest.StateNormal.Tab.Back.Color1 = Color.Empty
-                tbpGuest.StateSelected.Tab.Back.Color1 = Color.Empty
+                tbpGuest.StateNormal.Tab.Content.ShortText.Color1 = Color.Empty
+                tbpGuest.StateSelected.Tab.Content.ShortText.Color1 = Color.Empty
                 txtRemarkGuest.StateActive.Content.Color1 = Color.Empty
                 FieldValues(203) = CStr(Color.Empty.ToArgb)
             ElseIf tbRemark.SelectedPage.Equals(tbpInHouse) Then
-                tbpInHouse.StateNormal.Tab.Back.Color1 = Color.Empty
-                tbpInHouse.StateSelected.Tab.Back.Color1 = Color.Empty
+                tbpInHouse.StateNormal.Tab.Content.ShortText.Color1 = Color.Empty
+                tbpInHouse.StateSelected.Tab.Content.ShortText.Color1 = Color.Empty
                 txtRemarkInHouse.StateActive.Content.Color1 = Color.Empty
                 FieldValues(204) = CStr(Color.Empty.ToArgb)
             ElseIf tbRemark.SelectedPage.Equals(tbpPayment) Then
-                tbpPayment.StateNormal.Tab.Back.Color1 = Color.Empty
-                tbpPayment.StateSelected.Tab.Back.Color1 = Color.Empty
+                tbpPayment.StateNormal.Tab.Content.ShortText.Color1 = Color.Empty
+                tbpPayment.StateSelected.Tab.Content.ShortText.Color1 = Color.Empty
                 txtRemarkPayment.StateActive.Content.Color1 = Color.Empty
                 FieldValues(207) = CStr(Color.Empty.ToArgb)
             ElseIf tbRemark.SelectedPage.Equals(tbpSpecialRequest) Then
-                tbpSpecialRequest.StateNormal.Tab.Back.Color1 = Color.Empty
-                tbpSpecialRequest.StateSelected.Tab.Back.Color1 = Color.Empty
+                tbpSpecialRequest.StateNormal.Tab.Content.ShortText.Color1 = Color.Empty
+                tbpSpecialRequest.StateSelected.Tab.Content.ShortText.Color1 = Color.Empty
                 txtRemarkSpecialRequest.StateActive.Content.Color1 = Color.Empty
                 FieldValues(208) = CStr(Color.Empty.ToArgb)
             End If
@@ -270,7 +270,7 @@ Partial Public Class ReservationForm
 
     ''' <summary>
     ''' Occupancy codes from CalculateRoomCharge: 2 or 3 blocks the booking, 4 asks the user, and
-    ''' any other value allows it. If a step throws, the error is reported and the function returns
+    ''' any other value of zero or more allows it. If a step throws, the error is reported and the function returns
     ''' False, its default value.
     ''' </summary>
     Private Function ConfirmBooking() As Boolean
@@ -303,7 +303,7 @@ Partial Public Class ReservationForm
                     End If
                 End If
                 ConfirmBooking = True
-            Else
+            ElseIf resolution >= 0 Then
                 ConfirmBooking = True
             End If
         Catch ex As Exception
@@ -340,8 +340,8 @@ Partial Public Class ReservationForm
             Return nval
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & "Error in checking room occupancy.", ex.Message, "")
-            ' A failure returns 0. ConfirmBooking treats this the same as an available room.
-            Return 0
+            ' A failure returns -1. ConfirmBooking does not allow the booking for this value.
+            Return -1
         Finally
             pArrPara = Nothing
         End Try
