@@ -299,6 +299,7 @@ Partial Public Class ReservationForm
                         End If
                         If documentMatched = True Then
                             needsLookup = False
+                            Exit For
                         Else
                             needsLookup = True
                         End If
@@ -331,17 +332,17 @@ Partial Public Class ReservationForm
                             gatewayResult = CallByName(paymentGateway, ResourceStrings.StringTable.GetString2(218444), CallType.Get, dgDocumentType.Rows(gridRow).Cells(8).Value, documents.Rows(docIndex).Item(ResourceStrings.StringTable.GetString2(218448)))
                             If gatewayResult.ErrorCode = 0 Then
                                 If matchedDocuments = "" Then
-                                    matchedDocuments = dgDocumentType.Rows(gridRow).Cells(8).Value
+                                    matchedDocuments = CStr(dgDocumentType.Rows(gridRow).Cells(8).Value).Replace("'", "''")
                                     Exit For
                                 Else
-                                    matchedDocuments = matchedDocuments & ResourceStrings.StringTable.GetString2(218452) & dgDocumentType.Rows(gridRow).Cells(8).Value
+                                    matchedDocuments = matchedDocuments & ResourceStrings.StringTable.GetString2(218452) & CStr(dgDocumentType.Rows(gridRow).Cells(8).Value).Replace("'", "''")
                                     Exit For
                                 End If
                             End If
                         Next
                     Next
                     If matchedDocuments <> "" Then
-                        sql = ResourceStrings.StringTable.GetString2(218456) & matchedDocuments & ResourceStrings.StringTable.GetString2(218460) & _reservationNo & ResourceStrings.StringTable.GetString2(218464)
+                        sql = ResourceStrings.StringTable.GetString2(218456) & matchedDocuments & ResourceStrings.StringTable.GetString2(218460) & CStr(_reservationNo).Replace("'", "''") & ResourceStrings.StringTable.GetString2(218464)
                         DatabaseModule.ExecuteCommand(sql)
                     End If
                 End If
