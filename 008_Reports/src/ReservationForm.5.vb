@@ -305,7 +305,7 @@ Partial Public Class ReservationForm
                         End If
 
                     Case Enumerations.gEnumGuestSettings.Addres
-                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Company_Phone)
+                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Addres)
                         If Not drGuestHeader Is Nothing Then
                             If IIf(SalesHelpers.LookupTable.Rows(i)(ResourceStrings.StringTable.GetString2(209272)) = True, 1, 0) = 1 Then
                                 ' An address counts as missing only when all four of keys 9 to 12
@@ -318,7 +318,7 @@ Partial Public Class ReservationForm
                         End If
 
                     Case Enumerations.gEnumGuestSettings.Address2
-                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Cell_phone_2)
+                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Address2)
                         If Not drGuestHeader Is Nothing Then
                             If IIf(SalesHelpers.LookupTable.Rows(i)(ResourceStrings.StringTable.GetString2(209280)) = True, 1, 0) = 1 Then
                                 ' Address2 reads keys 29 to 32 under the same all-empty rule.
@@ -330,7 +330,7 @@ Partial Public Class ReservationForm
                         End If
 
                     Case Enumerations.gEnumGuestSettings.Address3
-                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.work_phone3)
+                        drGuestHeader = SalesHelpers.LookupTable.Rows.Find(Enumerations.gEnumGuestSettings.Address3)
                         If Not drGuestHeader Is Nothing Then
                             If IIf(SalesHelpers.LookupTable.Rows(i)(ResourceStrings.StringTable.GetString2(209288)) = True, 1, 0) = 1 Then
                                 ' Address3 reads keys 54 to 57 under the same all-empty rule.
