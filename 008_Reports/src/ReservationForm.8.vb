@@ -10,7 +10,7 @@ Partial Public Class ReservationForm
             ' The dates are compared as formatted text, so before and after follow the string
             ' order of what FormatDate returns, not calendar order.
             If AppState.SystemDateText < DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                If _reservationId > 0 And AppState.ActiveRequestCount = 3 And dtpInDate.Value = AppState.ReferenceDate Then
+                If _reservationId > 0 And AppState.ActiveRequestCount = 3 And dtpInDate.Value.Date = AppState.ReferenceDate Then
                     If Not CBool(FieldValues(138)) Then
                         btnChkIn.Enabled = True
                     End If
