@@ -492,6 +492,7 @@ Public Class ReservationSearchForm
 
 
             With cboBusinessSource
+                .DataSource = Nothing
                 .Items.Clear()
                 .DataSource = dtBussSource
                 .ValueMember = "BuSID"
@@ -870,7 +871,7 @@ Public Class ReservationSearchForm
                         Exit Sub
                     End If
 
-                    objCheckIn.LoadUnitAvailability(glBookID, intRegis, CDate(dgReservation.SelectedRows(0).Cells(ColChkOutDate).Value), CDate(dgReservation.SelectedRows(0).Cells(ColNoOfDays).Value), -1, intResID, -1, intUnitID, False, DateTime.MinValue, DateTime.MinValue, False, True, "")
+                    objCheckIn.LoadUnitAvailability(glBookID, intRegis, CDate(dgReservation.SelectedRows(0).Cells(ColChkInDate).Value), CDate(dgReservation.SelectedRows(0).Cells(ColChkOutDate).Value), -1, intResID, -1, intUnitID, False, DateTime.MinValue, DateTime.MinValue, False, True, "")
 
                     If objCheckIn.Reference <> "" Then
                         zaldetiaMsgBox.Show(AppState.AppName & ResourceStrings.StringTable.GetString2(136816) & AppState.AppName & ResourceStrings.StringTable.GetString2(136820) & DateFormatting.FormatDate(objCheckIn.Reference, True, True, True) & ResourceStrings.StringTable.GetString2(136824), AppState.AppTitle, MessageBoxIcon.Exclamation)
@@ -1015,6 +1016,7 @@ Public Class ReservationSearchForm
             tsDeleteRes.Enabled = btnDelete.Enabled
 
             tsCancelRes.Enabled = btnCancel.Enabled
+            tsActiveRes.Enabled = btnCancel.Enabled
 
             ' Print follows ConfigValue87 alone and overrides the row-count rule set above.
             If AppState.ConfigValue87 = 1 Then
@@ -1202,7 +1204,7 @@ Public Class ReservationSearchForm
 
             If locMyDataRow.RowIndex <> -1 Then
 
-                If locDataGridView.SelectedRows(0).Index <> locMyDataRow.RowIndex Then
+                If locDataGridView.SelectedRows.Count = 0 OrElse locDataGridView.SelectedRows(0).Index <> locMyDataRow.RowIndex Then
                     locDataGridView.Rows(locMyDataRow.RowIndex).Selected = True
                 End If
 
