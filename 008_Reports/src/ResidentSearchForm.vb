@@ -155,6 +155,8 @@ Public Class ResidentSearchForm
 
             If cboUnit.Text = "" Then
                 mstrUnitNoSearch = ""
+            ElseIf cboUnit.Text.IndexOf(ELTETIX.Resources.RES_ELTETIX.RES_3) < 0 Then
+                mstrUnitNoSearch = Trim(cboUnit.Text)
             Else
                 mstrUnitNoSearch = Trim(cboUnit.Text.Substring(0, cboUnit.Text.IndexOf(ELTETIX.Resources.RES_ELTETIX.RES_3)))
             End If
@@ -418,6 +420,7 @@ Public Class ResidentSearchForm
             txtFirstName.Text = ""
             txtLastName.Text = ""
             cboBuilding.SelectedIndex = 0
+            Call initCboFloor()
             cboUnit.SelectedIndex = -1
             cboUnit.Text = ""
             cboMicroUnit.SelectedIndex = -1
