@@ -111,13 +111,16 @@ Public Class RevParChartForm
             End With
             ' Only the last row read is kept. With no rows both limits stay 0, which the check
             ' below treats as no data.
-            If reader.HasRows Then
-                While reader.Read()
-                    minRate = CInt(reader(""))
-                    maxRate = CInt(reader(""))
-                End While
-            End If
-            reader.Close()
+            Try
+                If reader.HasRows Then
+                    While reader.Read()
+                        minRate = CInt(reader(""))
+                        maxRate = CInt(reader(""))
+                    End While
+                End If
+            Finally
+                reader.Close()
+            End Try
             If minRate = 0 And maxRate = 0 Then
                 flxRevPARChartGrid.Visible = False
                 dt.Rows.Clear()
@@ -384,6 +387,7 @@ Public Class RevParChartForm
     Private Sub flxRevPARChart_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles flxRevPARChartGrid.MouseMove
         Dim c As Cell
         Dim strCellText As String = ""
+        Dim isNewCell As Boolean = False
         Try
             If Not Loading Then
                 Exit Sub
@@ -398,6 +402,7 @@ Public Class RevParChartForm
             End If
             If oCell Is Nothing Then
                 oCell = c
+                isNewCell = True
             End If
             ' Tooltips are shown only for rate cells in row 9 and, when prior-year data exists,
             ' row 10. Everywhere else the tooltip is switched off and oCell is cleared.
@@ -427,7 +432,7 @@ Public Class RevParChartForm
             lblChartToolTip.Location = New Point(e.X + 15, e.Y + 10)
 
             ' populate cell text
-            If c.Col > 1 And (c.Row = 9 Or c.Row = 10) And (oCell.Row <> c.Row Or oCell.Col <> c.Col) Then
+            If c.Col > 1 And (c.Row = 9 Or c.Row = 10) And (isNewCell Or oCell.Row <> c.Row Or oCell.Col <> c.Col) Then
                 oCell = c
                 strCellText = ""
                 strCellText = flxRevPARChartGrid.Cell(c.Row, c.Col).Text
