@@ -2,8 +2,9 @@ Imports Reports
 
 ''' <summary>
 ''' 008's front-desk forms brought into the build: housekeeping unit moves, the room-status filter,
-''' and the restore of archived receipts; and jobs that reach their forms under the callers' other
-''' names. No database is reachable, so the error paths' message boxes are closed from a timer.
+''' the room rate form's date range and the restore of archived receipts; and jobs that reach their
+''' forms under the callers' other names. No database is reachable, so the error paths' message
+''' boxes are closed from a timer.
 ''' </summary>
 Public Class FrontDeskFormsTests
 
@@ -242,6 +243,27 @@ Public Class FrontDeskFormsTests
         End Try
         Assert.True(asked)
         Assert.True(keep)
+    End Sub
+
+    ' On a month's last day the room rate form's This Month runs the range to the end of the next
+    ' month, whether or not another date button was pressed first.
+    <Fact>
+    Public Sub ThisMonthOnAMonthsLastDayRunsToTheEndOfTheNextMonth()
+        Dim saved As Object() = {AppState.ReferenceDate, AppState.LastBackupDate}
+        AppState.ReferenceDate = #4/30/2026# : AppState.LastBackupDate = #12/31/2027#
+        Dim toDate As Date
+        Try
+            Dim form As New RoomRateForm
+            RunWithForm(Sub() form.ShowDialog(), GetType(RoomRateForm),
+                Sub(f)
+                    form.btnThisMonth.PerformClick()
+                    toDate = form.dtpToDate.Value.Date
+                    f.Close()
+                End Sub)
+        Finally
+            AppState.ReferenceDate = CDate(saved(0)) : AppState.LastBackupDate = CDate(saved(1))
+        End Try
+        Assert.Equal(#5/31/2026#, toDate)
     End Sub
 
 End Class

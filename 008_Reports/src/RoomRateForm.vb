@@ -511,7 +511,7 @@ Partial Public Class RoomRateForm
     End Sub
 
     Private Sub CBOSelect(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBaseRate_Perce.SelectedIndexChanged, cboTeenRate.SelectedIndexChanged, _
-        cboTeenRate.SelectedIndexChanged, cboAdultRate.SelectedIndexChanged, cboChildRate.SelectedIndexChanged, cboPetRate.SelectedIndexChanged
+        cboInfantRate.SelectedIndexChanged, cboAdultRate.SelectedIndexChanged, cboChildRate.SelectedIndexChanged, cboPetRate.SelectedIndexChanged
         Dim cbo As Object = Nothing
         Try
             ' Skips the selections made in ShowLastRecord, where every combo is rebuilt and set to
@@ -718,9 +718,9 @@ Partial Public Class RoomRateForm
 
     Private Sub cmdThisMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnThisMonth.Click
         Try
-            ' Taken from CurrentFromDate before it is reset below, so it depends on the From date
-            ' left by the previous date button.
-            Dim dtmNextMonth As DateTime = DateAdd(DateInterval.Month, 1, CurrentFromDate)
+            ' Taken from the reference date, so it does not depend on the From date left by the
+            ' previous date button.
+            Dim dtmNextMonth As DateTime = DateAdd(DateInterval.Month, 1, AppState.ReferenceDate)
             Dim iDaysthisMonth As Integer = Date.DaysInMonth(Year(dtmNextMonth), Month(dtmNextMonth))
             CurrentFromDate = AppState.ReferenceDate
             ' On the month's last day the range runs on for iDaysthisMonth days. Otherwise it ends
