@@ -166,12 +166,14 @@ Public Class RoomSelectionForm
                 If iCurrentStatus = 6 Then
                     sErrorMessage = MessageCatalog.GetTerm(1026, "The <unit_name> is currently blocked from booking and cannot be assigned at this time.")
                     sErrorMessage = Replace(sErrorMessage, "<UnitName>", LCase(AppState.PrinterQueue))
+                    sErrorMessage = Replace(sErrorMessage, "<unit_name>", LCase(AppState.PrinterQueue))
                     sErrorMessage = Replace(sErrorMessage, "<CustomerServiceContact>", AppState.ContactState)
                     zaldetiaMsgBox.Show(sErrorMessage, AppState.AppTitle, MessageBoxIcon.Stop)
                     Exit Sub
                 ElseIf iCurrentStatus = 9 Then
                     sErrorMessage = MessageCatalog.GetTerm(1022, "The <unit_name> is currently reserved and cannot be assigned until the reservation has been removed.")
                     sErrorMessage = Replace(sErrorMessage, "<UnitName>", LCase(AppState.PrinterQueue))
+                    sErrorMessage = Replace(sErrorMessage, "<unit_name>", LCase(AppState.PrinterQueue))
                     zaldetiaMsgBox.Show(sErrorMessage, AppState.AppTitle, MessageBoxIcon.Stop)
                     Exit Sub
                 End If
