@@ -169,7 +169,7 @@ Public Class RoomStatusDialog
             Else
                 mobjSQLFilter.SetSchemaValue("N50_Status", mstrFinalFilter)
             End If
-            mblnOK = CBool(chkBuildingFloor.CheckState)
+            mblnOK = True
             Me.Close()
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & "SetFinalFilter :", ex.Message, "")
