@@ -8,6 +8,7 @@ Partial Public Class RoomStatusForm
     Private strModule As String
     Private blFormLoaded As Boolean
     Private sh_Manager As CheckInRecorder
+    Private blArrivalLoaded As Boolean
 
     ''' <summary>
     ''' This is one reservation's fields, keyed by number. It is shared by Get_Arrival_Info,
@@ -154,6 +155,7 @@ Partial Public Class RoomStatusForm
 
                     'Get the current reservation info from the db
                     Get_Arrival_Info(CInt(dgList.Rows(intIndex).Cells(1).Value))
+                    If Not blArrivalLoaded Then Continue For
                     ' A row with an open balance opens the folio instead of saving a check-in.
                     ' blUpdate is still set, so the list is rebuilt afterwards.
                     If Val(dgList.Rows(intIndex).Cells(11).Value) = 1 Then
@@ -312,6 +314,7 @@ Partial Public Class RoomStatusForm
         Dim dtrArrival As SqlDataReader = Nothing
         Dim strSQL As String
         Try
+            blArrivalLoaded = False
             ' Key 175 gets a new GUID on every call, even when no row is found.
             dicArrivalInfo(175) = Guid.NewGuid.ToString
             strSQL = ResourceStrings.StringTable.GetString2(168328)
@@ -385,7 +388,9 @@ Partial Public Class RoomStatusForm
             ' Val returns 0 for a non-numeric or empty result, so key 172 is 0 rather than an
             ' error.
             dicArrivalInfo(172) = CDbl(Val(DatabaseModule.QueryString(strSQL)))
+            blArrivalLoaded = True
         Catch ex As Exception
+            If Not dtrArrival Is Nothing Then dtrArrival.Close()
             AppState.HandleError(strModule & ResourceStrings.StringTable.GetString2(168512), ex.Message, "")
         Finally
             If Not dtrArrival Is Nothing Then dtrArrival = Nothing
@@ -405,6 +410,7 @@ Partial Public Class RoomStatusForm
             For intRow = 0 To dgList.Rows.Count - 1
                 If dgList.Rows(intRow).Cells(0).Value = True Then
                     Get_Arrival_Info(dgList.Rows(intRow).Cells(1).Value)
+                    If Not blArrivalLoaded Then Continue For
                     ' Rows flagged with an open balance are refused, and the message names the
                     ' room from column 3.
                     If Val(dgList.Rows(intRow).Cells(11).Value) = 1 Then
@@ -443,6 +449,7 @@ Partial Public Class RoomStatusForm
             For intRow = 0 To dgList.Rows.Count - 1
                 If dgList.Rows(intRow).Cells(0).Value = True Then
                     Get_Arrival_Info(dgList.Rows(intRow).Cells(1).Value)
+                    If Not blArrivalLoaded Then Continue For
                     If Val(dgList.Rows(intRow).Cells(11).Value) = 1 Then
                         strArrivalList = ResourceStrings.StringTable.GetString2(168540) & dgList.Rows(intRow).Cells(3).Value & ResourceStrings.StringTable.GetString2(168544)
                         strArrivalList = Replace(strArrivalList, ResourceStrings.StringTable.GetString2(168548), AppState.AppName)
