@@ -12,8 +12,9 @@ Public Class RowSelectionDialog
     ''' </summary>
     Public Function SelectRows(ByRef p_dataDt As DataTable) As Boolean
         Me.dtData = p_dataDt
-        Me.ShowDialog()
+        Dim result As DialogResult = Me.ShowDialog()
         p_dataDt = Me.dtData
+        Return result = DialogResult.OK
     End Function
     Private Sub LoadGrid()
         Dim SbctList() As DataColumn
@@ -89,7 +90,7 @@ Public Class RowSelectionDialog
                 .Visible = True
                 .HeaderText = "Ngày"
                 .Width = 80
-                .DefaultCellStyle.Format = AppState.TempPath
+                .DefaultCellStyle.Format = AppState.dateFormat
                 .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             End With
             '' chỉnh vị trí
@@ -166,6 +167,7 @@ Public Class RowSelectionDialog
             ' The message appears only for the Save button, not when btnClose_Click calls this
             ' handler.
             If sender Is btnSave Then zaldetiaMsgBox.Show("Không thực xuất với các dòng được check.", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Me.DialogResult = DialogResult.OK
             Me.Close()
         Catch ex As Exception
             AppState.HandleError(sName & ":" & "mt30", ex.Message, "")
