@@ -271,7 +271,7 @@ Module SalesHelpers
                         dicReSult(180) = CStr(.Parameters(StringTable.GetString2(230484)).Value)
                     End If
 
-                    If intMode = 0 Then
+                    If intMode = 0 Or intError <> 0 Then
                         bolResult = False
                     Else
                         bolResult = True
@@ -370,6 +370,7 @@ Module SalesHelpers
                             bolFlag = CBool(IIf(.Parameters(StringTable.GetString2(230580)).Value = 1, False, True))
                         End If
                     End If
+                    If intError <> 0 Then bolResult = False
                 End With
             Else
                 bolResult = True
@@ -1170,7 +1171,7 @@ Module SalesHelpers
 
                     If bolIsPercent Then
                         dblAmount = dblTotal * dblPercent / 100
-                    Else
+                    ElseIf dblTotal <> 0 Then
                         dblPercent = 100 * Val(dblAmount) / dblTotal
                     End If
                 End If
@@ -2241,6 +2242,7 @@ Module SalesHelpers
             End If
 
         Catch ex As Exception
+            If Not drReader Is Nothing AndAlso Not drReader.IsClosed Then drReader.Close()
             AppState.HandleError(Module_Name & StringTable.GetString2(232212), ex.Message, strSQL)
         End Try
     End Sub
