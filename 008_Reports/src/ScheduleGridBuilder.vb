@@ -2348,7 +2348,7 @@ Public Class ScheduleGridBuilder
             _dataShowData.PrimaryKey = _dataColumn
 
             If _dataShowData.Rows.Count > 0 Then
-                CheckUnitAssignmentWithUnitTypeIfDateRangeIsOverlap(rdtTbl, unitID, unitTypeID, unitBuyLendAttributeID, unitBuyAttributeID, unitLendAttributeID, unitAssignmentID, statusID, statusID, _dataShowData, True)
+                CheckUnitAssignmentWithUnitTypeIfDateRangeIsOverlap(rdtTbl, unitID, unitTypeID, unitBuyLendAttributeID, unitBuyAttributeID, unitLendAttributeID, unitAssignmentID, statusID, commentary, _dataShowData, True)
                 Return True
             Else
                 Return False
