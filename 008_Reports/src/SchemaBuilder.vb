@@ -80,7 +80,7 @@ Partial Public Class SchemaBuilder
 2:      Dim ConnectStr As String = ""
 3:      Dim CurrentName As String = ""
 
-4:      Dim cat As ADOX.Catalog
+4:      Dim cat As ADOX.Catalog = Nothing
 #End Region
 5:
         ' Each Create call adds its tables to cat, the new file protected with
@@ -143,6 +143,9 @@ Partial Public Class SchemaBuilder
                                     ex.Message, "")
 50:
         Finally
+            If cat IsNot Nothing AndAlso cat.ActiveConnection IsNot Nothing Then
+                cat.ActiveConnection.Close()
+            End If
 51:         cat = Nothing
 52:
         End Try

@@ -15,12 +15,20 @@ Namespace ADOX
         Public Property ActiveConnection As Object
         Public ReadOnly Property Tables As New Tables
 
-        ''' <summary>Starts a new, empty catalog for the given connection string.</summary>
+        ''' <summary>Starts a new, empty catalog for the given connection string. As with the catalog
+        ''' itself, ActiveConnection then holds the open connection, which the caller closes.</summary>
         Public Function Create(ByVal connectString As String) As Object
-            ActiveConnection = connectString
+            ActiveConnection = New Connection With {.ConnectionString = connectString}
             Tables.Clear()
-            Return connectString
+            Return ActiveConnection
         End Function
+    End Class
+
+    ''' <summary>The connection a created catalog holds open (an ADODB connection in the library).</summary>
+    Public Class Connection
+        Public Property ConnectionString As String
+        Public Sub Close()
+        End Sub
     End Class
 
     Public Class Tables
