@@ -4,7 +4,7 @@ Imports System
 Public Class SelectionForm
     Dim errorSource As String = "F: Select Summary Fields"
 
-    Dim syncEnabled As Boolean
+    Dim syncEnabled As Boolean = True
     Dim summaryFields As New Dictionary(Of String, Integer)
     Dim fieldCount As Integer = 4
 
@@ -94,8 +94,8 @@ Public Class SelectionForm
     End Sub
     Private Sub btnAll_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAll.Click
         ' This stops each box's CheckedChanged from recomputing btnAll during the bulk change.
-        ' syncEnabled is set only here, so box changes made before the first btnAll click leave
-        ' btnAll as it is.
+        ' syncEnabled starts True, so box changes made before the first btnAll click also
+        ' update btnAll.
         syncEnabled = False
         If Me.btnAll.Checked = ButtonCheckState.Unchecked Then
             For i As Integer = 0 To fieldCount - 1
