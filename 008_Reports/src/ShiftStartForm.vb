@@ -56,10 +56,10 @@ Public Class ShiftStartForm
             ' Cleared before each query so a key is never added twice, because Dictionary.Add
             ' throws on a duplicate key.
             parameters.Clear()
-            parameters.Add("SUMMARYFROMDATE", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
             ' DayOfWeek is 0 for Sunday, so this is the Sunday starting the week. For a Wednesday
             ' (3), it steps back 3 days.
-            parameters.Add("SUMMARYTODATE", DateFormatting.FormatDate(CStr(AppState.ReferenceDate.AddDays(-(AppState.ReferenceDate.DayOfWeek))), False, True, True))
+            parameters.Add("SUMMARYFROMDATE", DateFormatting.FormatDate(CStr(AppState.ReferenceDate.AddDays(-(AppState.ReferenceDate.DayOfWeek))), False, True, True))
+            parameters.Add("SUMMARYTODATE", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
 
 
             shiftTimeSum = DatabaseModule.ExecuteScalarString(strSQL, parameters)
