@@ -57,7 +57,7 @@ Public Class SignatureForm
             sigPlus.Visible = False
         ElseIf File.Exists(AppState.ConfigFile & GEAE.ADEGVf & lngId & "e.jpg") And strError = ADVe.GAAADNMe Then
             picSign.Visible = True
-            picSign.ImageLocation = AppState.ConfigFile & GEAE.ADEGVf & lngId & ".jpg"
+            picSign.ImageLocation = AppState.ConfigFile & GEAE.ADEGVf & lngId & "e.jpg"
             sigPlus.Visible = False
         ElseIf File.Exists(AppState.ConfigFile & GEAE.AADEGVf & lngId & ".jpg") Then
             picSign.Visible = True
@@ -96,7 +96,9 @@ Public Class SignatureForm
             If sigPlus.Visible Then
                 ' Zero points means nothing was drawn; the warning keeps the dialog open.
                 If sigPlus.NumberOfTabletPoints > 0 Then
-                    sigPlus.GetSigImage.Save(AppState.ConfigFile & strLastName & ".jpg")
+                    Using sigImage As Image = sigPlus.GetSigImage
+                        sigImage.Save(AppState.ConfigFile & strLastName & ".jpg")
+                    End Using
                 Else
                     zaldetiaMsgBox.Show(MessageCatalog.GetMessage(864, "Signature required"), AppState.AppTitle, MessageBoxIcon.Warning)
                     Exit Sub
@@ -124,8 +126,9 @@ Public Class SignatureForm
                 Sig.ClearTablet()
                 Sig.SetTabletState(1)
 
-                Dim tFont As New Font("Arial", 8, FontStyle.Bold)
-                Sig.LCDWriteString(0, 2, 0, 0, tFont, strReceivedMessage)
+                Using tFont As New Font("Arial", 8, FontStyle.Bold)
+                    Sig.LCDWriteString(0, 2, 0, 0, tFont, strReceivedMessage)
+                End Using
                 ' The capture window starts below the prompt line written at the top of the
                 ' display.
                 Sig.SetSigWindow(1, 0, 12, 240, 50)
@@ -135,7 +138,7 @@ Public Class SignatureForm
 
             Sig = Nothing
         Catch ex As Exception
-
+            AppState.HandleError(strSource & ".PrepareTablet", ex.Message, "")
         End Try
     End Sub
 End Class
