@@ -96,9 +96,9 @@ Public Class SqlStatementRunner
             End If
 
             If isVendor Then 'used for vendor
-                sql &= " Order By Ec.Full_Name=N'', Ec.Full_Name"
+                sql &= " Order By Case When Ec.Full_Name=N'' Then 1 Else 0 End, Ec.Full_Name"
             Else
-                sql &= " Order By Eppo_Code=N'', Eppo_Code"
+                sql &= " Order By Case When Eppo_Code=N'' Then 1 Else 0 End, Eppo_Code"
             End If
 
 
