@@ -167,6 +167,9 @@ Public Class StatementReport
     Private Sub LoadOperatorHistory(ByVal dicParameter As Dictionary(Of String, String))
         Dim procName As String = ""
         Try
+            REM // instantiates data table....
+            _operatorHistory = New DataTable
+
             procName = StringTable.GetString2(248840)
             REM // load data in specified table object by calling stored procedure with associated parameters....
             DatabaseModule.FillDataTable(_operatorHistory, procName, dicParameter, "")
@@ -186,6 +189,7 @@ Public Class StatementReport
         Try
             REM // instantiate data table....
             _reportTable = New DataTable
+            _totalAmount = 0
 
             REM // add column structure for data table....
             With _reportTable
