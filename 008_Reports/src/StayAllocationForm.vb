@@ -1100,7 +1100,7 @@ Public Class StayAllocationForm
         Dim lu_Grid_Builder As GridBuilder
 
         Try
-            If zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(189176), AppState.AppTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.No Then
+            If zaldetiaMsgBox.Show(Resources2.StringTable.GetString2(189176), AppState.AppTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation) <> System.Windows.Forms.DialogResult.Yes Then
                 DialogAccepted = False
                 mb_LastRow_Found = False
                 Exit Sub
@@ -1188,6 +1188,11 @@ Public Class StayAllocationForm
 
                         Me.calc_Default_Rate(li_Rate_ID, ldouble_Rate, li_Room_Unit_Type_ID, li_Rate_Type_ID, CDate(lo_Data_Table_2.Rows(li_Rate_Row)(Resources2.StringTable.GetString2(189260))).Date, mi_Booking_Mode, CInt(lo_Data_Table.Rows(li_Row)(Resources2.StringTable.GetString2(189264))))
 
+                        ' A night whose rate could not be computed keeps its existing rate.
+                        If Double.IsNaN(ldouble_Rate) Then
+                            Exit For
+                        End If
+
                         ' Tax is a percentage of the nightly rate. For example, rate 100 with tax
                         ' rate 10 gives 10; with service charge 5 and other charge 2, total
                         ' charges are 17 and the total including rate is 117. Service and other
@@ -1225,8 +1230,8 @@ Public Class StayAllocationForm
 
     ''' <summary>
     ''' Computes the default nightly rate for one unit type, rate type and date. The result is
-    ''' returned through p_Rate_ID and p_Rate. Errors are reported through HandleError, and the
-    ''' ByRef values keep whatever they held at that point.
+    ''' returned through p_Rate_ID and p_Rate. Errors are reported through HandleError; p_Rate then
+    ''' comes back as NaN and p_Rate_ID keeps whatever it held at that point.
     ''' </summary>
     Private Sub calc_Default_Rate(ByRef p_Rate_ID As Integer, ByRef p_Rate As Double, ByVal p_Unit_Type_ID As Integer, ByVal p_Rate_Type_ID As Integer, ByVal p_Date As Date, ByVal p_Booking_Mode As Integer, ByVal p_Pax_ID As Integer)
         Dim lo_Command As SqlCommand = Nothing
@@ -1337,6 +1342,7 @@ Public Class StayAllocationForm
 
         Catch ex As Exception
             AppState.HandleError(ms_Form_Name + Resources2.StringTable.GetString2(189356), ex.Message, "")
+            p_Rate = Double.NaN
         Finally
             If lo_Reader IsNot Nothing Then
                 lo_Reader.Close()
