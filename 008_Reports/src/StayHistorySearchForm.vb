@@ -32,7 +32,7 @@ Public Class StayHistorySearchForm
             callerName = caller
             selectedId = currentId
             unitName = currentUnitName
-            guestName = currentUnitName
+            guestName = currentGuestName
             searchText = currentSearchText
             currencyCode = currentCurrencyCode
 
