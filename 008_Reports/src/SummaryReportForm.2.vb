@@ -245,9 +245,9 @@ Partial Public Class SummaryReportForm
                 End If
             End If
 
-            ' The grand-total row is written only when MileageCost is nonzero, even if the parts
-            ' or labor totals are not zero.
-            If MileageCost <> 0 Then
+            ' The grand-total row is written when any of the parts, labor or freight totals is
+            ' nonzero.
+            If PartsCost <> 0 Or LaborCost <> 0 Or MileageCost <> 0 Then
                 myRow = _reportData.SummaryTable.NewRow
                 myRow(Resources2.StringTable.GetString2(317164)) = Resources2.StringTable.GetString2(317168)
                 myRow(Resources2.StringTable.GetString2(317172)) = Format((PartsCost + PartQuantity), AppState.TempPath)
