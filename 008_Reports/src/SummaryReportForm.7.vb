@@ -329,8 +329,8 @@ Partial Public Class SummaryReportForm
         End Try
     End Sub
     ''' <summary>
-    ''' Builds the expense section with row kind 9. It sums all matching amounts up to _branchCode
-    ''' with no category or status filter.
+    ''' Builds the expense section with row kind 9. It sums all matching amounts up to _branchCode;
+    ''' the carry RC and FPEC queries are filtered by categories 5, 4 and 6.
     ''' </summary>
     Private Sub FillBasicReport()
         Dim newRow As DataRow
@@ -376,6 +376,9 @@ Partial Public Class SummaryReportForm
             AppState.SqlAdapter.SelectCommand.Parameters.Clear()
             AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_ExecommissionedID"), _branchCode2)
             AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_ToDate"), _branchCode)
+            AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_PaymentCategoryID1"), CType(5, gEnumPaymentCategorys))
+            AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_PaymentCategoryID2"), CType(4, gEnumPaymentCategorys))
+            AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_PaymentCategoryID3"), CType(6, gEnumPaymentCategorys))
             AppState.SqlAdapter.Fill(rcTable)
             AppState.SqlAdapter.Dispose()
 
@@ -386,6 +389,9 @@ Partial Public Class SummaryReportForm
             AppState.SqlAdapter.SelectCommand.Parameters.Clear()
             AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_PromoteID"), _middleBound)
             AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_ToDate"), _branchCode)
+            AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_PaymentCategoryID1"), CType(5, gEnumPaymentCategorys))
+            AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_PaymentCategoryID2"), CType(4, gEnumPaymentCategorys))
+            AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue(InstallationMode.Client.GetString("Const_PaymentCategoryID3"), CType(6, gEnumPaymentCategorys))
             AppState.SqlAdapter.Fill(fpecTable)
             AppState.SqlAdapter.Dispose()
 
