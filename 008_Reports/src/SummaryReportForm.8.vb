@@ -265,6 +265,7 @@ Partial Public Class SummaryReportForm
         Catch ex1 As Exception
             ' No query text is passed, so the message does not say which of the six queries
             ' failed.
+            If Rdr IsNot Nothing AndAlso Not Rdr.IsClosed Then Rdr.Close()
             AppState.HandleError(Me._errorCaption & Resources2.StringTable.GetString2(320424), ex1.Message, "")
         Finally
 
@@ -290,12 +291,12 @@ Partial Public Class SummaryReportForm
         Dim ez As Integer
         Dim i As Integer
         Dim j As Integer
-        Dim ExOpeningDr As Integer
-        Dim ExOpeningCr As Integer
-        Dim ExHeadCr As Integer
-        Dim ReportTotal As Integer
-        Dim ReportTotalDr As Integer
-        Dim ReportTotalCr As Integer
+        Dim ExOpeningDr As Double
+        Dim ExOpeningCr As Double
+        Dim ExHeadCr As Double
+        Dim ReportTotal As Double
+        Dim ReportTotalDr As Double
+        Dim ReportTotalCr As Double
 
         Try
 
@@ -367,9 +368,9 @@ Partial Public Class SummaryReportForm
                     ExOpeningDr = 0
                     ExOpeningCr = 0
                     ExHeadCr = 0
-                    ' These amounts are Integer, so a cell value is rounded to the nearest even
-                    ' number on assignment: 12.5 becomes 12 and 13.5 becomes 14. A NULL, or a
-                    ' value outside the Integer range, throws and lands in the general Catch.
+                    ' These amounts are Double, so a cell value keeps its fractional part on
+                    ' assignment. A NULL, or a value that doesn't convert to Double, throws and
+                    ' lands in the general Catch.
                     ExHeadCr = dt3.Rows(ez).Item(Resources2.StringTable.GetString2(320492))
 
                     ' The first matching row wins, and with no match the amount stays 0. The
