@@ -468,6 +468,12 @@ Partial Public Class SummaryReportForm
             Return oValue
         Catch ex As Exception
 
+            If Not IsNothing(oDataReader) Then
+                If oDataReader.IsClosed = False Then
+                    oDataReader.Close()
+                End If
+                oDataReader = Nothing
+            End If
             AppState.HandleError(_errorCaption & Resources2.StringTable.GetString2(321392), ex.Message, sbSQLQuery)
             Return 0
         End Try
