@@ -116,10 +116,10 @@ Partial Public Class SupportForm
         If AppSettings.ShowParameters Then Exit Sub
 
 
-        url = "{cc:" + AppState.headerText1 _
-                    + "}{bcc:" + AppState.AddressLine2 _
-                    + "}{subject:" + AppState.ArchiveFolder _
-                    + "}{reply:" + AppState.Country + "}"
+        url = "cc=" + Uri.EscapeDataString(AppState.headerText1 & "") _
+                    + "&bcc=" + Uri.EscapeDataString(AppState.AddressLine2 & "") _
+                    + "&subject=" + Uri.EscapeDataString(AppState.ArchiveFolder & "") _
+                    + "&reply-to=" + Uri.EscapeDataString(AppState.Country & "")
 
         Description = ""
         Description = AppState.AppTitle + vbCrLf + AppState.FrontEndVersion + vbCrLf + Format(AppState.LastCheckTime, "Version: 0.000") + vbCrLf
@@ -149,7 +149,7 @@ Partial Public Class SupportForm
         Description = Description + "CULTURE: " + AppState.CultureName + vbCrLf
         Description += vbCrLf
         Try
-            System.Diagnostics.Process.Start("mailto://" + AppState.SupportEmail + "?" + url + "&body=" + Description)
+            System.Diagnostics.Process.Start("mailto:" + AppState.SupportEmail + "?" + url + "&body=" + Uri.EscapeDataString(Description))
         Catch ex
             AppState.HandleError(mod_name & "lblEmail_Click", ex.Message, "")
         End Try
