@@ -43,12 +43,12 @@ Partial Public Class TapeChartForm
                 End If
                 exscalarEx = .ExecuteReader
             End With
-            ' The three collections are cleared only when rows come back, so an empty result
-            ' leaves the previous contents in place.
+            ' The three collections are cleared before any rows are read, so an empty result
+            ' leaves them empty.
+            _selectedUnits.Clear()
+            _roomCollection.Clear()
+            _guestCollection.Clear()
             If exscalarEx.HasRows Then
-                _selectedUnits.Clear()
-                _roomCollection.Clear()
-                _guestCollection.Clear()
                 Do While exscalarEx.Read
                     _selectedUnits.Add(exscalarEx.Item(Resources2.StringTable.GetString2(177116)), exscalarEx.Item(Resources2.StringTable.GetString2(177120)))
                     _roomCollection.Add(exscalarEx.Item(Resources2.StringTable.GetString2(177124)), exscalarEx.Item(Resources2.StringTable.GetString2(177128)))
@@ -233,7 +233,7 @@ Partial Public Class TapeChartForm
                     .Columns(36).Visible = False
                     .Columns(34).Visible = False
 
-                    ' A floor tag of -1 shows column 3, and it also adds column 2 to the fixed
+                    ' A floor tag of -1 shows column 3, and it also adds column 3 to the fixed
                     ' width below.
                     If CInt(DirectCast(tabFloor.SelectedPage, KryptonPage).Tag) = -1 Then
                         .Columns(3).Visible = True
@@ -263,9 +263,10 @@ Partial Public Class TapeChartForm
 
                     'this portion dynamicaly add the columns field into view
                     If CInt(DirectCast(tabFloor.SelectedPage, KryptonPage).Tag) = -1 Then
-                        For colHear = 0 To 2
+                        For colHear = 0 To 1
                             width1 += .Columns.Item(colHear).Width
                         Next
+                        width1 += .Columns.Item(3).Width
                     Else
                         For colHear = 0 To 1
                             width1 += .Columns.Item(colHear).Width
