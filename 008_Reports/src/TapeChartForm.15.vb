@@ -633,6 +633,9 @@ Partial Public Class TapeChartForm
             lblShiftBalanceAmt.Text = AppState.CurrencySymbol & Space(1) & Format(dTotal, AppState.TempPath)
 
         Catch ex As Exception
+            If dtrGetInfo IsNot Nothing AndAlso Not dtrGetInfo.IsClosed Then
+                dtrGetInfo.Close()
+            End If
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178312), ex.Message, "")
         Finally
             dtrGetInfo = Nothing
