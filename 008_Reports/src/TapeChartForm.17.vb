@@ -53,7 +53,7 @@ Partial Public Class TapeChartForm
                         ' view, so any other reader of _flashData.DefaultView sees this
                         ' filter. The header text of this column is the value matched against
                         ' column "0".
-                        mydataview.RowFilter = "[0] = " & sender.Cell(0, e.Col).Text & "or [0] = "
+                        mydataview.RowFilter = "[0] = " & sender.Cell(0, e.Col).Text
 
                         If mydataview.Count > 0 Then
                             Dim lockOpt As Boolean = False
