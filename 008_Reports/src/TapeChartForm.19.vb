@@ -268,7 +268,7 @@ Partial Public Class TapeChartForm
                         tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179492), LCase(AppState.AppName))
                         tMsg = Replace(tMsg, Resources2.StringTable.GetString2(179496), AppState.ContactState)
                     End If
-                    zaldetiaMsgBox.Show(tMsg, AppState.AppTitle, MessageBoxIcon.Exclamation, "", IIf(tTag <> "", AppState.ContactState & Resources2.StringTable.GetString2(179504) & tParts(5), ""))
+                    zaldetiaMsgBox.Show(tMsg, AppState.AppTitle, MessageBoxIcon.Exclamation, "", If(Trim(tTag) <> "", AppState.ContactState & Resources2.StringTable.GetString2(179504) & tParts(5), ""))
                     Exit Sub
                 End If
                 _flexGrid.Tag = tUnitID
