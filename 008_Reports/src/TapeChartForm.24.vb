@@ -125,6 +125,9 @@ Partial Public Class TapeChartForm
                     End If
                 End If
 
+                ' Any other status has no booking to load.
+                If Not (_bookingStatus = 2 Or _bookingStatus = 3 Or _bookingStatus = 4 Or _bookingStatus = 5 Or _bookingStatus = 7) Then Return False
+
                 ' lCmd1 refers to the same SqlCommand object as lCmd, so clearing its parameters
                 ' also clears lCmd's.
                 lCmd1 = lCmd
