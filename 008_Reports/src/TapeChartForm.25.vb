@@ -7,10 +7,20 @@ Partial Public Class TapeChartForm
 
     Private _highlightToggle As Boolean
     Private _borderToggle As Boolean
+    Private _flashFonts As New Dictionary(Of Control, Font)
 
     Friend WithEvents lblZALDETIAFrontDeskDateValue As System.Windows.Forms.ToolStripStatusLabel
 
 #Region " Functions/Procedures "
+    Private Sub SetFlashFont(ByVal target As Control, ByVal style As FontStyle)
+        Dim oldFont As Font = target.Font
+        Dim ownedFont As Font = Nothing
+        target.Font = New Font(oldFont, style)
+        If _flashFonts.TryGetValue(target, ownedFont) AndAlso ownedFont Is oldFont Then
+            oldFont.Dispose()
+        End If
+        _flashFonts(target) = target.Font
+    End Sub
     Private Sub LoadUnitState()
         Dim strSQL As String = ""
         Dim objCmd As SqlCommand = Nothing
@@ -184,6 +194,8 @@ Partial Public Class TapeChartForm
             ' On any error the label text becomes empty.
             strFinalHour = ""
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(180840), ex.Message, "")
+        Finally
+            objSoundPlayer.Dispose()
         End Try
 
         Return strFinalHour
@@ -237,6 +249,7 @@ Partial Public Class TapeChartForm
             Me.ResumeLayout()
 
         Catch ex As Exception
+            Me.ResumeLayout()
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(180844), ex.Message, "")
         End Try
     End Sub
@@ -289,6 +302,7 @@ Partial Public Class TapeChartForm
             Me.ResumeLayout()
 
         Catch ex As Exception
+            Me.ResumeLayout()
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(180848), ex.Message, "")
         End Try
     End Sub
@@ -365,9 +379,7 @@ Partial Public Class TapeChartForm
                                 ' A missing button is skipped rather than raised, so one absent
                                 ' unit does not stop the others.
                                 If tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name) IsNot Nothing Then
-                                    With tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name)
-                                        .Font = New Font(.Font, FontStyle.Bold)
-                                    End With
+                                    SetFlashFont(tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name), FontStyle.Bold)
                                 End If
                             Catch ex As Exception
                                 AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(180876), ex.ToString, "")
@@ -375,9 +387,7 @@ Partial Public Class TapeChartForm
                         Else
                             Try
                                 If tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name) IsNot Nothing Then
-                                    With tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name)
-                                        .Font = New Font(.Font, FontStyle.Regular)
-                                    End With
+                                    SetFlashFont(tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name), FontStyle.Regular)
                                 End If
                             Catch ex As Exception
                                 AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(180880), ex.ToString, "")
@@ -387,9 +397,7 @@ Partial Public Class TapeChartForm
                         If dictReadyUnitStatuses.Item(myKey) > 0 Then
                             Try
                                 If tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name) IsNot Nothing Then
-                                    With tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name)
-                                        .Font = New Font(.Font, FontStyle.Regular)
-                                    End With
+                                    SetFlashFont(tabFloor.Pages.Item(tabFloor.SelectedIndex).Controls(unitButton.Name), FontStyle.Regular)
                                 End If
                             Catch ex As Exception
                                 AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(180884), ex.ToString, "")
@@ -399,9 +407,7 @@ Partial Public Class TapeChartForm
                                 ' In the off phase, non-positive units are looked up on the fixed
                                 ' named page, not on the selected page.
                                 If tabFloor.Pages.Item(Resources2.StringTable.GetString2(180888)).Controls(unitButton.Name) IsNot Nothing Then
-                                    With tabFloor.Pages.Item(Resources2.StringTable.GetString2(180892)).Controls(unitButton.Name)
-                                        .Font = New Font(.Font, FontStyle.Regular)
-                                    End With
+                                    SetFlashFont(tabFloor.Pages.Item(Resources2.StringTable.GetString2(180892)).Controls(unitButton.Name), FontStyle.Regular)
                                 End If
                             Catch ex As Exception
                                 AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(180896), ex.ToString, "")
