@@ -323,6 +323,7 @@ Partial Public Class TapeChartForm
             btnRefreshUnits.Enabled = True
 
         Catch ex As Exception
+            btnRefreshUnits.Enabled = True
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182720), ex.Message, "")
         End Try
 
