@@ -384,7 +384,7 @@ Partial Public Class TapeChartForm
             btnLateCheckOuts.ToolTipTitle = btnLateCheckOuts.TextLine1 & Resources2.StringTable.GetString2(182996) & btnLateCheckOuts.TextLine2
             btnBlockUnits.ToolTipTitle = btnBlockUnits.TextLine1 & Resources2.StringTable.GetString2(183000) & btnBlockUnits.TextLine2
             btnChangeUnitStatus.ToolTipTitle = btnChangeUnitStatus.TextLine1 & Resources2.StringTable.GetString2(183004) & btnChangeUnitStatus.TextLine2
-            btnUnitComments.ToolTipTitle = rGroupUnit.TextLine1 & Resources2.StringTable.GetString2(183008) & btnChangeUnitStatus.TextLine1
+            btnUnitComments.ToolTipTitle = rGroupUnit.TextLine1 & Resources2.StringTable.GetString2(183008) & btnUnitComments.TextLine1
             btnFindUnit.ToolTipTitle = btnFindUnit.TextLine1 & Resources2.StringTable.GetString2(183012) & rGroupUnit.TextLine1
             ' This is the only title with a string appended after the group name.
             btnRefreshUnits.ToolTipTitle = btnRefreshUnits.TextLine1 & Resources2.StringTable.GetString2(183016) & rGroupUnit.TextLine1 & Resources2.StringTable.GetString2(183020)
