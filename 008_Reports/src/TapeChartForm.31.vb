@@ -50,7 +50,7 @@ Partial Public Class TapeChartForm
         If AppState.ConfigValue60 = 0 Then
             mnuDailyBalanceReport1.Visible = False
         ElseIf AppState.ConfigValue60 = 1 Then
-            mnuDailyBalanceReport1.Enabled = True
+            mnuDailyBalanceReport1.Visible = True
         End If
 
         ' This separator follows only the summary and balance flags, 59 and 60; either one at 1
