@@ -214,7 +214,7 @@ Partial Public Class TapeChartForm
 								End If
 							Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.OutOfOrder 'Closed / Out of Order
 								If CurDGridView.Columns(iColCount).Visible Then
-									sTableHTML += Resources2.StringTable.Translate(183468) + ColFrom.ToString + Resources2.StringTable.Translate(183472) + sColorVacant + Resources2.StringTable.Translate(183476) + CurDGridView.Item(iColCount, iRowindex).Value.ToString + Resources2.StringTable.Translate(183480)
+									sTableHTML += Resources2.StringTable.Translate(183468) + ColFrom.ToString + Resources2.StringTable.Translate(183472) + sColorBlocked + Resources2.StringTable.Translate(183476) + CurDGridView.Item(iColCount, iRowindex).Value.ToString + Resources2.StringTable.Translate(183480)
 								End If
 							Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Departed
 								If CurDGridView.Columns(iColCount).Visible Then
