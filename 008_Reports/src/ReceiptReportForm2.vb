@@ -283,8 +283,10 @@ Public Class ReceiptReportForm2
             End If
             AppState.ActiveReader.Close()
         Catch ex As SqlException
+            If Not IsNothing(AppState.ActiveReader) Then AppState.ActiveReader.Close()
             AppState.HandleError(errorPrefix & GetString2(334472), ex.Message, "")
         Catch ex As Exception
+            If Not IsNothing(AppState.ActiveReader) Then AppState.ActiveReader.Close()
             AppState.HandleError(errorPrefix & GetString2(334476), ex.Message, "")
         End Try
     End Sub
@@ -466,7 +468,7 @@ Public Class ReceiptReportForm2
 
             If generalAdjustmentItemDescription <> AppState.ConnectionTag Then
                 frI.FindTextObject(GetString2(334700), reportDocument1).Text = Format(Val(generalAdjustmentItemDescription), AppState.TempPath)
-                frI.FindTextObject(GetString2(334704), reportDocument1).Text = Format(Val(generalAdjustmentItemDescription), AppState.TempPath)
+                frI.FindTextObject(GetString2(334704), reportDocument1).Text = Format(cashOutPayments, AppState.TempPath)
             Else
                 frI.FindTextObject(GetString2(334708), reportDocument1).Text = generalAdjustmentItemDescription
                 frI.FindTextObject(GetString2(334712), reportDocument1).Text = generalAdjustmentItemDescription
@@ -1408,8 +1410,12 @@ Public Class ReceiptReportForm2
 
             rentalReader.Close()
         Catch ex As SqlException
+            If Not IsNothing(itemReader) Then itemReader.Close()
+            If Not IsNothing(rentalReader) Then rentalReader.Close()
             AppState.HandleError(errorPrefix & GetString2(336428), ex.Message, query)
         Catch ex As Exception
+            If Not IsNothing(itemReader) Then itemReader.Close()
+            If Not IsNothing(rentalReader) Then rentalReader.Close()
             AppState.HandleError(errorPrefix & GetString2(336432), ex.Message, "")
         Finally
             ' itemReader is only set once an item query has run. In that case the last command
@@ -1434,6 +1440,7 @@ Public Class ReceiptReportForm2
                 isFirst = True
                 For j = 0 To dtRentals.Rows.Count - 1
                     If dtRentals.Rows(j)(GetString2(336436)) = i Then
+                        hasRentals = True
                         If dtRentals.Rows(j)(GetString2(336440)) = AppState.ConnectionTag Then
                             row = dtSource.NewRow()
                             row(GetString2(336444)) = dtRentals.Rows(j)(GetString2(336448))
