@@ -167,6 +167,10 @@ Partial Public Class ReceiptReportForm3
             ' The template path is AppState.LicenseKey followed by a fixed file name. A failed
             ' Load lands in the catch below.
             reportPath = AppState.LicenseKey & Resources2.StringTable.GetString2(348056)
+            If report IsNot Nothing Then
+                report.Close()
+                report.Dispose()
+            End If
             report = New CrystalDecisions.CrystalReports.Engine.ReportDocument()
             report.Load(reportPath)
             ' In this mode the picker controls stay hidden, LoadPayments fills the rows, and
@@ -344,6 +348,7 @@ Partial Public Class ReceiptReportForm3
                 CStr(vypTransType.TransactionPayment) & Resources2.StringTable.GetString2(348360)
             sql &= Resources2.StringTable.GetString2(348364)
             sql &= Resources2.StringTable.GetString2(348368) & CStr(groupId) & Resources2.StringTable.GetString2(348372)
+            reader.Close()
             cmd = New SqlClient.SqlCommand(sql, AppState.DbConnection)
             reader = cmd.ExecuteReader
             Do While reader.Read = True
@@ -376,6 +381,7 @@ Partial Public Class ReceiptReportForm3
                 CStr(vypTransType.TransactionPayment) & Resources2.StringTable.GetString2(348508)
             sql &= Resources2.StringTable.GetString2(348512)
             sql &= Resources2.StringTable.GetString2(348516) & CStr(groupId) & Resources2.StringTable.GetString2(348520)
+            reader.Close()
             cmd = New SqlClient.SqlCommand(sql, AppState.DbConnection)
             reader = cmd.ExecuteReader
             Do While reader.Read = True
@@ -502,6 +508,7 @@ Partial Public Class ReceiptReportForm3
                 sql &= Resources2.StringTable.GetString2(348796) & receiptNo.Replace("'", "''") & Resources2.StringTable.GetString2(348800)
             End If
             sql &= Resources2.StringTable.GetString2(348804)
+            reader.Close()
             cmd = New SqlClient.SqlCommand(sql, AppState.DbConnection)
 
             reader = cmd.ExecuteReader
@@ -539,6 +546,7 @@ Partial Public Class ReceiptReportForm3
                     sql &= Resources2.StringTable.GetString2(348912) & receiptNo.Replace("'", "''") & Resources2.StringTable.GetString2(348916)
                 End If
                 sql &= Resources2.StringTable.GetString2(348920)
+                reader.Close()
                 cmd = New SqlClient.SqlCommand(sql, AppState.DbConnection)
 
                 reader = cmd.ExecuteReader
@@ -567,7 +575,7 @@ Partial Public Class ReceiptReportForm3
                 Loop
             End If
 
-            If OneMoreMonthArrow = False And (NextMonthArrow = False) And (OneMoreMonthArrow = False) Then 'Utilize visibility of one-time arrow as their is no 'display' parameter.
+            If MonthArrow = False And (NextMonthArrow = False) And (OneMoreMonthArrow = False) Then 'Utilize visibility of one-time arrow as their is no 'display' parameter.
                 BillTotalArrow = False                                                                      'just remove it from the report as no transactions are waiting to be posted. 
             End If
             ' True here means no flagged row was summed and the check above left the flag set.
