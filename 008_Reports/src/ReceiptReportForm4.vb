@@ -266,6 +266,14 @@ Public Class ReceiptReportForm4
 
         Try
             strSQL = "SELECT * FROM vw_PatientCashier"
+            If _receiptType = 7 Then
+                strSQL = strSQL & " WHERE PayeeCode = " & _receiptId & ""
+            Else
+                strSQL = strSQL & " WHERE PatientID = " & _receiptId & ""
+            End If
+            If Not (_receiptNo = "All") And _receiptNo.Length > 0 Then
+                strSQL = strSQL & " AND ReceiptNo = @ReceiptNo"
+            End If
 
             ' Fill appends, so the old rows are cleared first.
             _dsRpt.TableCollection("dtbPRReceipt1").Rows.Clear()
@@ -273,6 +281,7 @@ Public Class ReceiptReportForm4
             ' AppState.SqlAdapter is shared state; it is replaced here and disposed after the
             ' fill.
             AppState.SqlAdapter = New SqlDataAdapter(strSQL, AppState.DbConnection)
+            AppState.SqlAdapter.SelectCommand.Parameters.AddWithValue("@ReceiptNo", _receiptNo)
             AppState.SqlAdapter.Fill(_dsRpt, "dtbPRReceipt1")
             AppState.SqlAdapter.Dispose()
 
