@@ -242,10 +242,12 @@ Public Class DocumentRecord
                     .AddWithValue(Labels.GetLabel("ident"), DBNull.Value)
 
                     .AddWithValue(Labels.GetLabel("returnValue"), 0).Direction = ParameterDirection.Output
+                    .AddWithValue(Labels.GetLabel("msg"), 0).Direction = ParameterDirection.Output
                 End With
                 .ExecuteNonQuery()
                 If .Parameters(Labels.GetLabel("returnValue")).Value <> 0 Then
                     AppState.HandleError(_className & Labels.GetLabel("myReturnValue"), Labels.GetLabel("returnValuePrefix") & .Parameters(Labels.GetLabel("msg")).Value, Labels.GetLabel("errorParameter"))
+                    Return False
                 End If
             End With
 
@@ -280,10 +282,9 @@ Public Class DocumentRecord
                 If dt.HasRows Then
                     dt.Read()
                     _code = dt(Labels.GetLabel("code")) & ""
-                    ' Unlike the code, this value is not concatenated with an empty string, so
-                    ' a null column fails the String conversion, lands in the general catch
-                    ' and makes Load return False.
-                    _description = dt(Labels.GetLabel("ONFIDOCheckID"))
+                    ' Like the code, this value is concatenated with an empty string, so a
+                    ' null column becomes an empty string.
+                    _description = dt(Labels.GetLabel("ONFIDOCheckID")) & ""
                 End If
             End With
             Return True
