@@ -144,6 +144,7 @@ Public Class ReminderEditForm
 
     Private Sub StoreOriginalValues()
         Try
+            txtTitle.Tag = txtTitle.Text
             txtMessage.Tag = txtMessage.Text
             cboType.Tag = cboType.SelectedIndex
             cboPriority.Tag = cboPriority.SelectedIndex
@@ -162,7 +163,8 @@ Public Class ReminderEditForm
         Try
             ' Compares against the snapshot taken in StoreOriginalValues, so both must cover the
             ' same controls. Or is used, so every comparison runs.
-            If txtMessage.Text <> txtMessage.Tag _
+            If txtTitle.Text <> txtTitle.Tag _
+                Or txtMessage.Text <> txtMessage.Tag _
                 Or cboType.SelectedIndex <> cboType.Tag _
                 Or cboPriority.SelectedIndex <> cboPriority.Tag _
                 Or cboInterval.SelectedIndex <> cboInterval.Tag _
@@ -346,6 +348,7 @@ Public Class ReminderEditForm
             End If
 
             If Not command Is Nothing Then
+                command.Dispose()
                 command = Nothing
             End If
         End Try
