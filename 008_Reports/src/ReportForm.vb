@@ -63,10 +63,12 @@ Public Class ReportForm
                 .Format = DateTimePickerFormat.Custom
                 .MinDate = AppState.LastClosedDate
                 .MaxDate = AppState.ReferenceDate
-                ' Setting Value above MaxDate throws, so a later requested date is pulled back to
-                ' the reference date.
+                ' Setting Value outside MinDate and MaxDate throws, so a later requested date is
+                ' pulled back to the reference date and an earlier one up to the last closed date.
                 If _time.Date > AppState.ReferenceDate.Date Then
                     .Value = AppState.ReferenceDate.Date
+                ElseIf _time.Date < AppState.LastClosedDate Then
+                    .Value = AppState.LastClosedDate
                 Else
                     .Value = _time.Date
                 End If
