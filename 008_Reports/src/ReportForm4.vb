@@ -569,10 +569,10 @@ Public Class ReportForm4
                     .FindTextObject(StringTable.GetString2(358312), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
 
-                ' Average amount per row. Example: 1500 over 60 rows gives 25. The day uses the
-                ' unfiltered pair, while month and year use the filtered pair.
-                If rowsDay <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358316), reportDoc).Text = Format(amountDay / rowsDay, AppState.TempPath)
+                ' Average amount per row. Example: 1500 over 60 rows gives 25. Day, month and
+                ' year all use the filtered pair.
+                If rowsDayF <> 0 Then
+                    .FindTextObject(StringTable.GetString2(358316), reportDoc).Text = Format(amountDayF / rowsDayF, AppState.TempPath)
                 Else
                     .FindTextObject(StringTable.GetString2(358320), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
@@ -659,7 +659,7 @@ Public Class ReportForm4
                 .FindTextObject(StringTable.GetString2(358528), reportDoc).Text = CStr(qtyAYear + qtyBYear)
 
                 ' Quantity A is divided by a divisor read back from a text object written earlier.
-                ' The year block uses qtyADay as its numerator.
+                ' Each block uses the quantity of its own period as the numerator.
                 If Val(.FindTextObject(StringTable.GetString2(358532), reportDoc).Text) <> 0 Then
                     .FindTextObject(StringTable.GetString2(358536), reportDoc).Text = Format(qtyADay / Val(.FindTextObject(StringTable.GetString2(358540), reportDoc).Text), AppState.TempPath)
                 Else
@@ -671,7 +671,7 @@ Public Class ReportForm4
                     .FindTextObject(StringTable.GetString2(358560), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(358564), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358568), reportDoc).Text = Format(qtyADay / Val(.FindTextObject(StringTable.GetString2(358572), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358568), reportDoc).Text = Format(qtyAYear / Val(.FindTextObject(StringTable.GetString2(358572), reportDoc).Text), AppState.TempPath)
                 Else
                     .FindTextObject(StringTable.GetString2(358576), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
@@ -1228,12 +1228,12 @@ Public Class ReportForm4
                 End If
 
                 If countDayF + rowsDayF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359568), reportDoc).Text = Format(valueDay / (countDayF + rowsDayF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359568), reportDoc).Text = Format(valueDayF / (countDayF + rowsDayF), AppState.TempPath)
                 Else
                     .FindTextObject(StringTable.GetString2(359572), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
                 If countMonthF + rowsMonthF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359576), reportDoc).Text = Format(valueMonth / (countMonthF + rowsMonthF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359576), reportDoc).Text = Format(valueMonthF / (countMonthF + rowsMonthF), AppState.TempPath)
                 Else
                     .FindTextObject(StringTable.GetString2(359580), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
@@ -1301,7 +1301,7 @@ Public Class ReportForm4
                     .FindTextObject(StringTable.GetString2(359788), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(359792), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359796), reportDoc).Text = Format(qtyADay / Val(.FindTextObject(StringTable.GetString2(359800), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359796), reportDoc).Text = Format(qtyAYear / Val(.FindTextObject(StringTable.GetString2(359800), reportDoc).Text), AppState.TempPath)
                 Else
                     .FindTextObject(StringTable.GetString2(359804), reportDoc).Text = Format(0, AppState.TempPath)
                 End If
@@ -1512,8 +1512,8 @@ Public Class ReportForm4
                     Me.Close()
                 End If
             End If
-            ' The viewer gets the new document on every run. The previous document is simply no
-            ' longer referenced by the form.
+            ' The viewer gets the new document on every run. The previous document was closed and
+            ' disposed before the new one was loaded.
             crViewer.ReportSource = reportDoc
             If AppSettings.ShowParameters Then
                 With reportHelper
