@@ -60,7 +60,6 @@ Public Class ReportForm5
         getReportDetails()
         getAcctHeadings()
 
-        rptController.SetReportDates(ReportDoc, Resources2.StringTable.GetString2(367760), Resources2.StringTable.GetString2(367764))
         GetSellerDetails()
 
         'Customize & Display Crystal report
@@ -75,6 +74,8 @@ Public Class ReportForm5
         ReportDoc = New CrystalDecisions.CrystalReports.Engine.ReportDocument
         ReportDoc.Load(sFilePath)
         ReportDoc.SetDataSource(dst)
+        rptController = New ReportController()
+        rptController.SetReportDates(ReportDoc, Resources2.StringTable.GetString2(367760), Resources2.StringTable.GetString2(367764))
 
         CrystalReportViewer1.ReportSource = ReportDoc
 
