@@ -52,9 +52,10 @@ Public Class ReportForm6
                 .Format = DateTimePickerFormat.Custom
                 .CustomFormat = AppState.dateFormat
                 .MinDate = AppState.LastClosedDate
-                ' The from date starts on the first day of the reference month, and no date before
-                ' the last closed date can be chosen.
-                .Value = DateSerial(AppState.ReferenceDate.Year, AppState.ReferenceDate.Month, 1)
+                ' The from date starts on the first day of the reference month, or on the last
+                ' closed date if that is later, and no date before the last closed date can be chosen.
+                Dim firstDay As Date = DateSerial(AppState.ReferenceDate.Year, AppState.ReferenceDate.Month, 1)
+                .Value = If(firstDay < .MinDate, .MinDate, firstDay)
             End With
             With dtpTodate
                 .Format = DateTimePickerFormat.Custom
