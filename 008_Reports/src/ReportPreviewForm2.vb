@@ -120,6 +120,10 @@ Public Class ReportPreviewForm2
             AppState.ActiveReader.Close()
 
         Catch ex As Exception
+            ' The shared reader is closed before HandleError, which writes to the same connection.
+            If AppState.ActiveReader IsNot Nothing AndAlso Not AppState.ActiveReader.IsClosed Then
+                AppState.ActiveReader.Close()
+            End If
             AppState.HandleError(frmReports_Title & StringTable.GetString2(298824), ex.Message, "")
         End Try
     End Sub
