@@ -25,11 +25,11 @@ Public Class ReportPreviewForm7
 
         sqlcommand_get1 = New SqlClient.SqlCommand
         Try
-            sSQL = "SELECT zaldetia05m2.material_desc, sum(zaldetia05m2.material_quantity_estimated),sum(zaldetia05m2.material_quantity_actual),"
-            sSQL += "sum(zaldetia05m2.material_quantity_damage), sum(zaldetia05m2.material_quantity_shortage),"
-            sSQL += "sum(zaldetia05m2.material_quantity_dispitem), zaldetia05m2.material_earlier_quantity"
-            sSQL += "FROM [zaldetia05m2]"
-            sSQL += "GROUP BY zaldetia05m2.material_desc"
+            sSQL = "SELECT zaldetia05m2.material_ID, zaldetia05m2.material_desc, sum(zaldetia05m2.material_quantity_estimated) AS material_quantity_estimated,sum(zaldetia05m2.material_quantity_actual) AS material_quantity_actual,"
+            sSQL += "sum(zaldetia05m2.material_quantity_damage) AS material_quantity_damage, sum(zaldetia05m2.material_quantity_shortage) AS material_quantity_shortage,"
+            sSQL += "sum(zaldetia05m2.material_quantity_dispitem) AS material_quantity_dispitem, zaldetia05m2.material_earlier_quantity"
+            sSQL += " FROM [zaldetia05m2]"
+            sSQL += " GROUP BY zaldetia05m2.material_ID, zaldetia05m2.material_desc, zaldetia05m2.material_earlier_quantity"
             sSQL = "SELECT * FROM (" & sSQL & ") AS t"
             With sqlcommand_get1
                 .Connection = AppState.DbConnection
@@ -60,11 +60,16 @@ Public Class ReportPreviewForm7
                 End While
             End If
         Catch ex As Exception
+            ' HandleError writes to the shared connection, so an open reader is closed first.
+            If AppState.ActiveReader IsNot Nothing Then AppState.ActiveReader.Close()
             AppState.HandleError(cModuleName & ".FillData.Error: ", ex.Message, "")
         Finally
             ' The reader lives on AppState and uses the shared connection, so it is closed here on
-            ' every path; an open reader blocks further commands on that connection.
-            AppState.ActiveReader.Close()
+            ' every path; an open reader blocks further commands on that connection. It is still
+            ' Nothing when the query failed before any reader was made.
+            If AppState.ActiveReader IsNot Nothing Then
+                AppState.ActiveReader.Close()
+            End If
             sqlcommand_get1.Parameters.Clear()
             sqlcommand_get1 = Nothing
         End Try
