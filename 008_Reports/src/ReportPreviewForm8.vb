@@ -120,8 +120,8 @@ Public Class ReportPreviewForm8
             strRpt = AppState.LicenseKey & str__REPORT_ESTIMATED_GRANTS_RECEIVED_DATA
 
             'Fill dataset
-            FillSelectedDataSet()
             FillDataSet()
+            FillSelectedDataSet()
 
             'load form
             rptdGrants.Load(strRpt)
