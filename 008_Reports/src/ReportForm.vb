@@ -162,7 +162,7 @@ Public Class ReportForm
         Catch w32Exception As System.ComponentModel.Win32Exception
             ' This particular Win32 error code closes the form without reporting anything. Every
             ' other Win32Exception goes to HandleError like any other failure.
-            If w32Exception.ErrorCode = -2147467259 Then
+            If w32Exception.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(pFormName & VTC, w32Exception.Message, "")
