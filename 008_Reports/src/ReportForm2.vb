@@ -85,7 +85,7 @@ Public Class ReportForm2
 
         Catch ex As System.ComponentModel.Win32Exception
             ' This error code closes the form quietly instead of reporting an error.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(Me.errorSource & "312564", ex.Message, "")
