@@ -1448,7 +1448,7 @@ Public Class ReportForm4
         Catch ex As System.ComponentModel.Win32Exception
             ' This particular Win32 error code closes the form quietly. Any other Win32Exception
             ' goes through HandleError like other failures.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(formName & StringTable.GetString2(360104), ex.Message, "")
