@@ -281,7 +281,7 @@ Partial Public Class ReportForm7
         Catch ex As System.ComponentModel.Win32Exception
             ' This one error code closes the form without reporting anything. Every other
             ' Win32Exception goes to HandleError.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(_moduleName & ResourceStrings.StringTable.GetString2(382404), ex.Message, "")
