@@ -268,7 +268,7 @@ Public Class ReportPreviewForm2
         Catch ex As Win32Exception
             ' A Win32Exception with this error code closes the form without reporting
             ' anything; any other code is reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(frmReports_Title & StringTable.GetString2(298924), ex.Message, "")
