@@ -245,7 +245,7 @@ Public Class ReportPreviewForm4
         Catch w32Exp As System.ComponentModel.Win32Exception
             ' Only this one error code closes the form silently. Any other Win32 error is
             ' reported.
-            If w32Exp.ErrorCode = -2147467259 Then
+            If w32Exp.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(MODULE_NAME & StringTable.GetString2(339660), w32Exp.Message, "")
