@@ -74,6 +74,32 @@ Public Class ReportFormsTests
     End Sub
 
     <Fact>
+    Public Sub TheMultiCurrencyReportOpensWhenTheLastClosedDayIsInTheWorkingMonth()
+        ' ReportForm6's from date starts on the first of the working month, or on the last closed
+        ' day when that is later (the usual case), and the report is shown.
+        SetWorkingDays()
+        AppState.LastClosedDate = #12/9/2026#
+        Dim seen As Object() = CType(RunClosingForms(Sub() Call New ReportForm6().ShowReport(False), GetType(ReportForm6),
+            Function(f) New Object() {CType(f, ReportForm6).dtpFromDate.Value.Date, TypeOf f.Controls.OfType(Of CrystalReportViewer)().First().ReportSource Is ReportDocument}), Object())
+        Assert.Equal(#12/9/2026#, seen(0))
+        Assert.True(CBool(seen(1)))
+    End Sub
+
+    <Fact>
+    Public Sub TheMonthlyChargesReportIsShown()
+        ' ReportForm5 (the tape chart's monthly charges menus) builds its report in Load and shows it.
+        SetWorkingDays()
+        Dim report As New ReportForm5
+        Try
+            Dim seen As Object = RunClosingForms(Sub() report.ShowReport(0), GetType(ReportForm5),
+                Function(f) TypeOf f.Controls.OfType(Of CrystalReportViewer)().First().ReportSource Is ReportDocument)
+            Assert.True(CBool(seen))
+        Finally
+            report.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AReportsSecondHeaderLineIsTheHotelsAddress()
         ' ReportForm2's Show (run by its Load) heads the report with the address line that the
         ' start-up (AppState.2.vb) puts in CurrentUser, as the other reports do.
