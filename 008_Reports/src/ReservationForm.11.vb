@@ -481,9 +481,9 @@ Partial Class ReservationForm
 
 
         Catch ex As Exception
+            If reader IsNot Nothing Then reader.Close()
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(210472), ex.Message, "")
         Finally
-            If reader IsNot Nothing Then reader.Close()
             reader = Nothing
             command = Nothing
         End Try
