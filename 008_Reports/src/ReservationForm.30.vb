@@ -167,6 +167,7 @@ Partial Public Class ReservationForm
             End If
             Return True
         Catch ex As Exception
+            If dr IsNot Nothing Then dr.Close()
             AppState.HandleError(_errorPrefix & ".Check_In", ex.Message, "")
             Return False
         Finally
