@@ -393,7 +393,7 @@ Partial Public Class ReservationForm
                 kcmFolioCancellation.SelectedIndex = -1
             End If
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(218152), Err.ToString, "")
+            AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(218152), ex.ToString, "")
         End Try
     End Sub
 
