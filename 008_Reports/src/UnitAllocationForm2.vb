@@ -462,7 +462,7 @@ Public Class UnitAllocationForm2
             strSQL = strSQL & Resources2.StringTable.GetString2(150700)
 
             DatabaseModule.BindLookupControl(strSQL, cboUnitType, False, False)
-            cboUnitType.SelectedIndex = 0
+            If cboUnitType.Items.Count > 0 Then cboUnitType.SelectedIndex = 0
         Catch ex As Exception
             AppState.HandleError(pstrProgName & Resources2.StringTable.GetString2(150704), ex.Message, "")
         End Try
