@@ -96,6 +96,41 @@ Public Class BookingTests
     End Sub
 
     <Fact>
+    Public Sub AnEmptyAmountBoxStillAsksAboutUnsavedChanges()
+        ' ConfirmPendingChanges (ReservationForm.16) compares the amount boxes with CDbl; an
+        ' empty one throws. The check-in screen must then still ask (1 Yes, 2 No) rather than
+        ' answer 0, "nothing changed", and let the edits go unsaved. The question has no close
+        ' box, so its No button is pressed.
+        Dim answer As Integer = -1
+        Dim form As New ReservationForm
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim status As Reflection.FieldInfo = GetType(ReservationForm).GetField("_bookingStatus", flags)
+        Dim pressNo As New Timer With {.Interval = 200}
+        AddHandler pressNo.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    Dim no As Control = If(TypeOf open Is ReservationForm, Nothing, open.Controls.Find("btn2", True).FirstOrDefault())
+                    If no IsNot Nothing AndAlso no.Visible AndAlso no.Text = "&No" Then DirectCast(no, Button).PerformClick()
+                Next
+            End Sub
+        pressNo.Start()
+        Try
+            RunWithForm(Sub() form.OpenWithVisitDate(#12/1/2026#, 7), GetType(ReservationForm),
+                Sub(f)
+                    Dim saved As Object = status.GetValue(form)
+                    status.SetValue(form, 2)
+                    form.txtDiscountAmount.Text = ""
+                    answer = CInt(GetType(ReservationForm).GetMethod("ConfirmPendingChanges", flags).Invoke(form, Nothing))
+                    status.SetValue(form, saved)
+                    f.Close()
+                End Sub)
+        Finally
+            pressNo.Stop()
+        End Try
+        Assert.Equal(2, answer)
+    End Sub
+
+    <Fact>
     Public Sub TheBusinessSourceDialogsOkAnswersTrueWithTheChosenSource()
         ' The booking, guest details and folio open CommissionForm's default instance and read
         ' the source back from it once OpenForEdit answers True.
