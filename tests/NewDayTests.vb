@@ -20,7 +20,8 @@ Public Class NewDayTests
                     If Not open.Visible Then Continue For
                     seen.Add(open.GetType().Name)
                     Dim other As Form = open
-                    other.BeginInvoke(Sub() If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
+                    Dim no As Button = NoButton(other)
+                    other.BeginInvoke(Sub() If no IsNot Nothing Then no.PerformClick() Else If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
                 Next
             End Sub
         timer.Start()
@@ -30,6 +31,17 @@ Public Class NewDayTests
             timer.Stop()
         End Try
         Return seen
+    End Function
+
+    ' The visible No button of a box that has one: a Yes/No question has no close box and
+    ' refuses to close until one of its buttons is pressed.
+    Private Shared Function NoButton(ByVal parent As Control) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Visible AndAlso DirectCast(c, Button).DialogResult = DialogResult.No Then Return DirectCast(c, Button)
+            Dim found As Button = NoButton(c)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
     End Function
 
     ' Raises a control's event as the user's mouse would.
