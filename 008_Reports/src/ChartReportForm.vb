@@ -127,15 +127,18 @@ Public Class ChartReportForm
                     .Parameters.AddWithValue("@YEAR", Year(dCurStartingDate.Date))
                     dr = .ExecuteReader
                 End With
-                If dr.HasRows Then
-                    While dr.Read
-                        minRate = CInt(dr("MINROOMRATE"))
-                        maxRate = CInt(dr("MAXROOMRATE"))
-                    End While
-                End If
                 ' The reader must be closed before the connection runs another command, since a
                 ' SqlConnection serves one open reader at a time by default.
-                dr.Close()
+                Try
+                    If dr.HasRows Then
+                        While dr.Read
+                            minRate = CInt(dr("MINROOMRATE"))
+                            maxRate = CInt(dr("MAXROOMRATE"))
+                        End While
+                    End If
+                Finally
+                    dr.Close()
+                End Try
                 If minRate = 0 And maxRate = 0 Then
                     Me.flxADRChartGrid.Visible = False
                     dtInspectData.Rows.Clear()
