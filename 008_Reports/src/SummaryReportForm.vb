@@ -278,11 +278,11 @@ Partial Public Class SummaryReportForm
             Me._reportDocument.Load(filePath)
             Me._branchCode = DateFormatting.FormatDate(CStr(Me.dtpDate.Value.Date), False, True, True)
             ' The month bound is the first six characters of the formatted date followed by "00",
-            ' and the year bound is the first four followed by "1230". For example, a formatted
-            ' date of "20240315" gives "20240300" and "20241230". All three totals pass
+            ' and the year bound is the first four followed by "0101". For example, a formatted
+            ' date of "20240315" gives "20240300" and "20240101". All three totals pass
             ' _branchCode as the second argument, so they differ only in this first bound.
             Me._branchCode2 = Mid(Me._branchCode, 1, 6) & "00"
-            Me._middleBound = Mid(Me._branchCode, 1, 4) & "1230"
+            Me._middleBound = Mid(Me._branchCode, 1, 4) & "0101"
 
             _dayTotal = 0
             _monthTotal = 0
@@ -377,10 +377,9 @@ Partial Public Class SummaryReportForm
 
         Catch wex As Win32Exception
 
-            ' A Win32Exception carrying the HRESULT E_FAIL (0x80004005) closes the form without
-            ' any message. Every other Win32 error goes to HandleError like the general catch
-            ' below.
-            If wex.ErrorCode = &H80004005 Then
+            ' A print dialog the user cancelled (Win32 error 1223) closes the form without any
+            ' message. Every other Win32 error goes to HandleError like the general catch below.
+            If wex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(_errorCaption & Resources2.StringTable.GetString2(316788), wex.Message, "")
