@@ -190,9 +190,9 @@ Public Class DailyReportForm
 
         Catch ex As Win32Exception
 
-            ' This value is 0x80004005 in hexadecimal. On it, the form closes quietly instead of
-            ' reporting an error.
-            If ex.ErrorCode = -2147467259 Then
+            ' Win32 error 1223 is a print dialog the user cancelled. On it, the form closes quietly
+            ' instead of reporting an error.
+            If ex.NativeErrorCode = 1223 Then
                 'Cancelled 
                 Me.Close()
             Else
