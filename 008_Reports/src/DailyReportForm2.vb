@@ -267,7 +267,7 @@ Public Class DailyReportForm2
         Catch w32Ex As System.ComponentModel.Win32Exception
             ' This one error code closes the form without reporting anything. Every other Win32
             ' error goes to HandleError.
-            If w32Ex.ErrorCode = -2147467259 Then
+            If w32Ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(errorSource + Resources2.StringTable.GetString2(306568), w32Ex.Message, "")
