@@ -182,7 +182,7 @@ Public Class DailyReportForm5
         Catch ex As Win32Exception
             ' This error code closes the form without a message. Any other Win32 error is reported
             ' and the form stays open.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(FormErrStr + "ShowCustomerReport Raporun Yüklenmesi sırasında hata", ex.Message, "")
@@ -712,7 +712,7 @@ Public Class DailyReportForm5
             End If
         Catch ex As Win32Exception
             ' The same error code as in ShowCustomerReport passes without a message here.
-            If ex.ErrorCode <> -2147467259 Then
+            If ex.NativeErrorCode <> 1223 Then
                 AppState.HandleError(FormErrStr + StringTable.GetString2(312332), ex.Message, "")
             End If
         Catch ex As Exception
