@@ -199,7 +199,7 @@ Public Class DailyReportForm6
         Catch exp As ComponentModel.Win32Exception
             ' Only this one error code closes the form quietly. Every other Win32Exception is
             ' reported through HandleError.
-            If exp.ErrorCode = -2147467259 Then
+            If exp.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(Me.moduleName & Resources2.StringTable.GetString2(362732), exp.Message, "")
