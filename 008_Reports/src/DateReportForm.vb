@@ -171,7 +171,7 @@ Partial Public Class DateReportForm
 
         Catch ex As ComponentModel.Win32Exception
             ' A Win32Exception with this code closes the form quietly. Any other code is reported.
-            If ex.ErrorCode = &H80004005 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(strFormName & Resources2.StringTable.GetString2(295388), ex.Message, "")
