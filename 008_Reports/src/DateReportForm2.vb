@@ -107,7 +107,7 @@ Public Class DateReportForm2
         Catch exWin32 As System.ComponentModel.Win32Exception
             ' This one error code closes the form without a message. Any other Win32 error is
             ' reported.
-            If exWin32.ErrorCode = &H80004005 Then
+            If exWin32.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(fName & Resources2.StringTable.GetString2(297120), exWin32.Message, "")
