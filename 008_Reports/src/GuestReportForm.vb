@@ -521,7 +521,7 @@ Partial Public Class GuestReportForm
         Catch exp As System.ComponentModel.Win32Exception
             ' This one error code closes the form without a message, and any other Win32Exception
             ' goes to HandleError.
-            If exp.ErrorCode = -2147467259 Then
+            If exp.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(formName & ".btnShow_Click", exp.Message, "")
