@@ -78,7 +78,7 @@ Partial Public Class PaymentReceiptForm
         Catch win32ex As System.ComponentModel.Win32Exception
             ' This one error code closes the form quietly. Any other Win32 error is reported and
             ' the form stays open.
-            If win32ex.ErrorCode = -2147467259 Then
+            If win32ex.NativeErrorCode = 1223 Then
                 ' Simply close the form
                 Me.Close()
             Else
