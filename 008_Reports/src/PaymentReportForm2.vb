@@ -167,7 +167,7 @@ Public Class PaymentReportForm2
         Catch lwe As System.ComponentModel.Win32Exception
             ' Only this error code closes the form without a message; any other Win32Exception is
             ' passed to HandleError.
-            If lwe.ErrorCode = -2147467259 Then
+            If lwe.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(clsName & " : Load", lwe.Message, "")
