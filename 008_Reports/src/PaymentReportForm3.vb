@@ -948,7 +948,7 @@ Public Class PaymentReportForm3
         Catch ex As System.ComponentModel.Win32Exception
             ' Errors with this code are dropped without a message. Any other Win32 error is
             ' reported.
-            If ex.ErrorCode <> -2147467259 Then AppState.HandleError(strModule & StringTable.GetString2(378804), ex.Message, "")
+            If ex.NativeErrorCode <> 1223 Then AppState.HandleError(strModule & StringTable.GetString2(378804), ex.Message, "")
         Catch ex As Exception
             AppState.HandleError(strModule & StringTable.GetString2(378808), ex.Message, "")
         End Try
