@@ -49,7 +49,7 @@ Public Class ReceiptReportForm
 
         Catch ex As Win32Exception
             ' This one error code closes the form quietly. Any other Win32Exception is reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(errorSource & ".frmChooseReceiptType_Load 01", ex.Message, "")
