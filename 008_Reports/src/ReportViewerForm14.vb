@@ -142,7 +142,7 @@ Public Class ReportViewerForm14
         Catch win32Ex As System.ComponentModel.Win32Exception
             ' This one error code closes the form without a message; any other Win32 error is
             ' reported.
-            If win32Ex.ErrorCode = &H80004005 Then
+            If win32Ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(Me.moduleName & GetString2(374848), win32Ex.Message, "")
