@@ -224,7 +224,7 @@ Public Class ReportViewerForm7
 
             ' This error code closes the form without a message; any other Win32 error is
             ' reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(mModule & GetString2(343316), ex.Message, "")
