@@ -113,6 +113,7 @@ Partial Public Class TapeChartForm
             sql = Nothing
 
         Catch ex As Exception
+            If Not dtrData Is Nothing AndAlso Not dtrData.IsClosed Then dtrData.Close()
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(179204), ex.Message, "")
         End Try
     End Sub
@@ -275,20 +276,22 @@ Partial Public Class TapeChartForm
                             kcmMakeOccupiedClean.Visible = False
                         End If
 
-                        ' The same query runs a third time, and its result overrides the
-                        ' check-out, discount, paid and charges items set above. CBool needs a
-                        ' Boolean or numeric string; an empty result raises an exception, the
-                        ' Catch below reports it, and the rest of this block is skipped.
-                        If CBool(DatabaseModule.ExecuteScalarString(FixedContent, VariableContents)) Then
-                            kcmCheckOut.Visible = False
-                            kcmDiscount.Visible = False
-                            kcmAmountPaid.Visible = False
-                            kcmOtherCharges.Visible = False
-                        Else
-                            kcmCheckOut.Visible = True
-                            kcmDiscount.Visible = True
-                            kcmAmountPaid.Visible = True
-                            kcmOtherCharges.Visible = True
+                        ' The same query runs a third time, and a Boolean or numeric result
+                        ' overrides the check-out, discount, paid and charges items set above.
+                        ' An empty result leaves them as they are.
+                        Dim strCheckResult As String = DatabaseModule.ExecuteScalarString(FixedContent, VariableContents)
+                        If strCheckResult <> "" Then
+                            If CBool(strCheckResult) Then
+                                kcmCheckOut.Visible = False
+                                kcmDiscount.Visible = False
+                                kcmAmountPaid.Visible = False
+                                kcmOtherCharges.Visible = False
+                            Else
+                                kcmCheckOut.Visible = True
+                                kcmDiscount.Visible = True
+                                kcmAmountPaid.Visible = True
+                                kcmOtherCharges.Visible = True
+                            End If
                         End If
 
                         kcmSeparator1.Visible = True
