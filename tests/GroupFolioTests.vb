@@ -100,4 +100,31 @@ Public Class GroupFolioTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CancelOnTheDefaultRatePromptLeavesTheStayUnsaved()
+        ' The prompt offers Yes, No and Cancel; Cancel, like No, ends the click before the save
+        ' (whose attempt here, with no database, opens a box of its own).
+        Dim boxes As Integer = 0
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not open.Modal OrElse Not open.Visible OrElse "seen".Equals(open.Tag) Then Continue For
+                    open.Tag = "seen"
+                    boxes += 1
+                    open.DialogResult = DialogResult.Cancel
+                Next
+            End Sub
+        timer.Start()
+        Try
+            Using allocation As New StayAllocationForm
+                GetType(StayAllocationForm).GetMethod("btnOkDefaultRate_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(allocation, {allocation, EventArgs.Empty})
+                Assert.False(allocation.DialogAccepted)
+            End Using
+        Finally
+            timer.Stop()
+        End Try
+        Assert.Equal(1, boxes)
+    End Sub
+
 End Class
