@@ -340,7 +340,6 @@ Partial Public Class TapeChartForm
                 Exit Sub
             Else
                 ' Layout is suspended so the label and grid updates redraw once at ResumeLayout.
-                ' An exception before ResumeLayout leaves layout suspended.
                 Me.SuspendLayout()
                 AppState.LastBusinessDate = CDate(DateFormatting.FormatDate(AppState.SelectedDateText, True, True, True))
 
@@ -380,6 +379,7 @@ Partial Public Class TapeChartForm
             End If
             _buildingSelectionPending = False
         Catch ex As Exception
+            Me.ResumeLayout()
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(179888), ex.Message, "")
         End Try
     End Sub
