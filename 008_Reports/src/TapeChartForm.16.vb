@@ -525,10 +525,10 @@ Partial Public Class TapeChartForm
             End If
 
             If AppState.ConfigValue102 = 3 Or AppState.ConfigValue102 = 4 Or AppState.ConfigValue102 = 5 Or AppState.ConfigValue102 = 6 Then
-                Me.SuspendLayout()
-                ' An unparsable BusinessDateText throws here. That ends the load with
-                ' _isInitialized still False.
+                ' An unparsable BusinessDateText throws here, before layout is suspended. That
+                ' ends the load with _isInitialized still False.
                 AppState.LastBusinessDate = CDate(DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True))
+                Me.SuspendLayout()
                 lblRaltaVioDateValue.Text = DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(AppState.LastBusinessDate.DayOfWeek) _
                             & Format(AppState.LastBusinessDate, ResourceStrings.StringTable.GetString2(178636))
                 lblSystemDateValue.Text = DateTimeFormatInfo.CurrentInfo.GetAbbreviatedDayName(CurrentCreationDate.DayOfWeek) _
