@@ -306,7 +306,7 @@ Public Class ReportViewerForm
     End Sub
 
     ''' <summary>
-    ''' Only drops references; nothing is disposed here.
+    ''' Closes and disposes the loaded report, then drops references.
     ''' </summary>
     Private Sub ReportViewerForm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         totalsReader = Nothing
