@@ -79,7 +79,6 @@ Partial Public Class ReportViewerForm17
             sSQL = sSQL & "LEFT OUTER JOIN tblEnumFirearmMake tblEnumFirearmMake" & vbCrLf
             sSQL = sSQL & "INNER JOIN tblEnumFirearmModel tblEnumFirearmModel" & vbCrLf
             sSQL = sSQL & "ON tblEnumFirearmMake.Id = tblEnumFirearmModel.FirearmMakeId" & vbCrLf
-            sSQL = sSQL & "INNER JOIN tblFirearm" & vbCrLf
             sSQL = sSQL & "ON tblEnumFirearmModel.Id = tblFirearm.FirearmModelId" & vbCrLf
             sSQL = sSQL & "LEFT OUTER JOIN tblEnumDispenseDeniedReason" & vbCrLf
             sSQL = sSQL & "ON DispensePkg.DeniedId = tblEnumDispenseDeniedReason.Id" & vbCrLf
@@ -134,7 +133,7 @@ Partial Public Class ReportViewerForm17
                 .Parameters.Clear()
                 .Parameters.AddWithValue("@UnitStatusWorkingInProgress", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.WorkingInProgress)
                 .Parameters.AddWithValue("@UnitStatusForwardedOut", ELTETIX.Libraries.Enumerations.gEnumUnitStatus.ForwardedOut)
-                .Parameters.AddWithValue("@IsDeletedFalse", 1)
+                .Parameters.AddWithValue("@IsDeletedFalse", 0)
                 ' The reference date is sent as a formatted string, so SQL Server converts it when
                 ' comparing it with StatusDtTm.
                 .Parameters.AddWithValue("@SystemInfoExamineDefaultDate", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
