@@ -506,6 +506,8 @@ Public Class ReportViewerForm3
         Dim count1, count2, count3, count4, count5, count6 As Integer
         Dim message1, message2, message3 As String
         Dim creditAmount As Double
+        Dim readerOpened As Boolean = False
+        Dim namesDiffer As Boolean = False
         Try
             If firstIdx > 0 Then
                 If AppState.CodeFlags = 0 Then
@@ -552,6 +554,7 @@ Public Class ReportViewerForm3
                 .CommandType = CommandType.Text
                 .CommandText = sql
                 AppState.ActiveReader = .ExecuteReader()
+                readerOpened = True
                 Dim rowType As Object
                 If AppState.ActiveReader.HasRows Then
                     Do While AppState.ActiveReader.Read()
@@ -571,12 +574,13 @@ Public Class ReportViewerForm3
                             chargeSum = chargeSum + AppState.ActiveReader(StringTable.GetString2(326052))
                             reportData.Tables(StringTable.GetString2(326056)).Rows(0)(StringTable.GetString2(326060)) = Format(chargeSum, AppState.TempPath)
                             ' singleName holds a name only while the rows agree with it. A row
-                            ' with a different name clears it, and a cleared value makes the
-                            ' message below fall back to the generic text.
-                            If singleName = "" Then
+                            ' with a different name clears it for good, and a cleared value makes
+                            ' the message below fall back to the generic text.
+                            If Not namesDiffer AndAlso singleName = "" Then
                                 singleName = CStr(AppState.ActiveReader(StringTable.GetString2(326064)))
                             ElseIf singleName <> AppState.ActiveReader(StringTable.GetString2(326068)) Then
                                 singleName = ""
+                                namesDiffer = True
                             End If
                         ElseIf rowType = StringTable.GetString2(326072) Then
                             ' Credit rows arrive with the opposite sign and are flipped before
@@ -902,8 +906,10 @@ Public Class ReportViewerForm3
             controller.FindTextObject(StringTable.GetString2(326852), rptReport).ObjectFormat.EnableSuppress = True
             controller.FindTextObject(StringTable.GetString2(326856), rptReport).ObjectFormat.EnableSuppress = True
         Catch ex As SqlException
+            If readerOpened AndAlso Not AppState.ActiveReader.IsClosed Then AppState.ActiveReader.Close()
             AppState.HandleError(Title & StringTable.GetString2(326860), ex.Message, "")
         Catch ex As Exception
+            If readerOpened AndAlso Not AppState.ActiveReader.IsClosed Then AppState.ActiveReader.Close()
             AppState.HandleError(Title & StringTable.GetString2(326864), ex.Message, "")
         End Try
     End Sub
@@ -1126,6 +1132,7 @@ Public Class ReportViewerForm3
         Dim sql As String = ""
         firstText = ""
         secondText = ""
+        reader = Nothing
         Try
             If firstIdx > 0 Then
                 sql = StringTable.GetString2(327236) & firstIdx & StringTable.GetString2(327240)
@@ -1151,6 +1158,7 @@ Public Class ReportViewerForm3
                 controller.FindTextObject(StringTable.GetString2(327268), rptReport).Text = firstText & StringTable.GetString2(327272) & secondText
             End If
         Catch ex As Exception
+            If Not IsNothing(reader) AndAlso Not reader.IsClosed Then reader.Close()
             AppState.HandleError(Title & StringTable.GetString2(327276), ex.Message, "")
         End Try
     End Sub
