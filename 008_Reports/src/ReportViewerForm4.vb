@@ -356,7 +356,7 @@ Public Class ReportViewerForm4
     ''' </summary>
     Private Sub SetTripExpenses()
         Dim dblPercentage As Double
-        Dim dbrItems As SqlClient.SqlDataReader
+        Dim dbrItems As SqlClient.SqlDataReader = Nothing
         Dim dtStartDate As Date
         Dim dtExpenses As DataTable
         Dim dtEndDate As Date
@@ -595,8 +595,10 @@ Public Class ReportViewerForm4
             End If
 
         Catch ex As SqlClient.SqlException
+            If dbrItems IsNot Nothing AndAlso Not dbrItems.IsClosed Then dbrItems.Close()
             AppState.HandleError(mstrClassName & GetString(328332), ex.Message, "")
         Catch ex As Exception
+            If dbrItems IsNot Nothing AndAlso Not dbrItems.IsClosed Then dbrItems.Close()
             AppState.HandleError(mstrClassName & GetString(328336), ex.Message, "")
         End Try
 
@@ -1026,11 +1028,11 @@ Public Class ReportViewerForm4
                     ' This keeps one spare row past intRowIndex, since the branches below may
                     ' write at intRowIndex + 1. With 5 rows and an index of 4, a row is added,
                     ' so index 5 exists for the extra line.
-                    If intRowIndex >= dsReport.RecordTable.Rows.Count - 1 Then
+                    Do While intRowIndex >= dsReport.RecordTable.Rows.Count - 1
                         drNewRow = dsReport.RecordTable.NewRow()
                         dsReport.RecordTable.Rows.Add(drNewRow)
                         drNewRow = Nothing
-                    End If
+                    Loop
 
                     If dtTripExpenses.Rows(intItem).Item(GetString(329176)) = intIndex Then
                         If dtTripExpenses.Rows(intItem).Item(GetString(329180)) = AppState.ConnectionTag Then
