@@ -94,6 +94,14 @@ Public Class ReportViewerForm5
     End Sub
 
     ''' <summary>
+    ''' In export-only and print-only runs the viewer is never added to Controls, so the form's own
+    ''' dispose does not reach it.
+    ''' </summary>
+    Private Sub ReportViewerForm5_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If Not mReportViewer.IsDisposed Then mReportViewer.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' Steps run in a fixed order. The template is loaded, the Load* helpers fill text objects and
     ''' the dataset, and only then is the dataset bound and the viewer given the document. After
     ''' that the form exports and closes, prints and closes, or docks the viewer for display.
