@@ -17,9 +17,9 @@ Public Class GridReportLoader
 				.Columns(1).Visible = False
 				.Columns(2).Visible = False
 
-				.Columns(0).Width = 0
-				.Columns(1).Width = 0
-				.Columns(2).Width = 0
+				.Columns(0).Width = .Columns(0).MinimumWidth
+				.Columns(1).Width = .Columns(1).MinimumWidth
+				.Columns(2).Width = .Columns(2).MinimumWidth
 				.Columns(3).Width = 80
 				.Columns(4).Width = 80
 				If AppState.Precision = 1 Then .Columns(3).Visible = False
