@@ -186,15 +186,14 @@ Partial Public Class FloorPlanForm
 
                 .Columns(7).Visible = False
 
-                ' Column 2 is shown only on the tab tagged -1. On every other tab it is hidden
-                ' with zero width.
+                ' Column 2 is shown only on the tab tagged -1. On every other tab it is hidden.
                 If Val(tabFloor.SelectedTab.Tag) = -1 Then
                     .Columns(2).Visible = True
                     .Columns(2).Width = 150
                     .Columns(2).HeaderText = ResourceHelper.GetLocalizedString(796, "Bldg.")
                 Else
                     .Columns(2).Visible = False
-                    .Columns(2).Width = 0
+                    .Columns(2).Width = .Columns(2).MinimumWidth
                 End If
 
                 .Columns(6).Width = UiHelpers.GetRemainingWidth(pGrid, 6, 27, False)
