@@ -46,7 +46,7 @@ Public Class ItemListForm
                 .DefaultCellStyle.Format = "0.00"
                 .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
             End With
-            dg.Columns(6).Width = 0
+            dg.Columns(6).Width = dg.Columns(6).MinimumWidth
             dg.Columns(6).Visible = False
             dg.Columns(5).SortMode = DataGridViewColumnSortMode.NotSortable
             dg.Columns(2).SortMode = DataGridViewColumnSortMode.NotSortable
