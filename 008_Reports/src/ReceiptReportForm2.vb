@@ -360,7 +360,7 @@ Public Class ReceiptReportForm2
         Catch ex As ComponentModel.Win32Exception
             ' This single error code closes the form without a message. Any other Win32 error
             ' is reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(errorPrefix & GetString2(334492), ex.Message, "")
