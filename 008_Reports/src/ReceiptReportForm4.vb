@@ -227,7 +227,7 @@ Public Class ReceiptReportForm4
         Catch exWin32 As System.ComponentModel.Win32Exception
             ' Only this error code closes the form quietly. Any other Win32 failure is reported
             ' and the form stays open.
-            If exWin32.ErrorCode = -2147467259 Then
+            If exWin32.NativeErrorCode = 1223 Then
                 ' Cancel button was clicked
                 Me.Close()
             Else
