@@ -311,7 +311,7 @@ Public Class ReportViewerForm10
 
         Catch ex As ComponentModel.Win32Exception
             ' This one error code closes the form silently. Any other Win32Exception is reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 'for some reason the form is unloaded
                 Me.Close()
             Else
