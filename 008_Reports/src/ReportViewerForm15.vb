@@ -168,9 +168,8 @@ Public Class ReportViewerForm15
             End If
 
         Catch ex As Win32Exception
-            ' -2147467259 is the HRESULT 0x80004005, which the existing comment treats as a
-            ' cancelled print.
-            If (ex.ErrorCode = -2147467259) Then 'on cancel print
+            ' 1223 is the Win32 code of a cancelled print.
+            If (ex.NativeErrorCode = 1223) Then 'on cancel print
                 Me.Close()
             Else
                 AppState.HandleError(moduleName & Resources2.StringTable.GetString2(375752), ex.Message, "")
