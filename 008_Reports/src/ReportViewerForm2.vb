@@ -126,7 +126,7 @@ Public Class ReportViewerForm2
             End If
         Catch ex As Win32Exception
             ' A Win32Exception with this code closes the form quietly. Other codes are reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(strProcedureName, ex.Message, "")
