@@ -145,7 +145,7 @@ Public Class ReportViewerForm3
         Catch ex As System.ComponentModel.Win32Exception
             ' Only this exact error code closes the form without a message. Any other
             ' Win32Exception is reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(Title & StringTable.GetString2(324840), ex.Message, "")
