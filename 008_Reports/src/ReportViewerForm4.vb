@@ -162,7 +162,7 @@ Public Class ReportViewerForm4
 
         Catch ex As System.ComponentModel.Win32Exception
             ' This one error code closes the form quietly; any other Win32 error is reported.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(mstrClassName & GetString(327632), ex.Message, "")
