@@ -223,7 +223,7 @@ Public Class ReportViewerForm5
         Catch ex As System.ComponentModel.Win32Exception
             ' This one error code closes the form without reporting. Any other Win32Exception is
             ' reported through HandleError, and the form stays open.
-            If ex.ErrorCode = -2147467259 Then
+            If ex.NativeErrorCode = 1223 Then
                 Me.Close()
             Else
                 AppState.HandleError(mErrLocation & StringTable.GetString2(340620), ex.Message, "")
