@@ -716,13 +716,11 @@ Public Class ReportController
                     .ExportToPDF(.PageSetup.DocumentName).ToString()
                 Else
                     dlg = New PrintDialog()
-                    ' Cancelling the dialog only skips choosing a printer. Print still runs
-                    ' with the grid's current printer.
                     If dlg.ShowDialog() = DialogResult.OK Then
                         .PageSetup.PrinterName = dlg.PrinterSettings.PrinterName
+                        .Print()
                     End If
                     dlg = Nothing
-                    .Print()
                 End If
             End With
             Return True
