@@ -122,10 +122,12 @@ Public Class DailyReportForm2
                 .MinDate = AppState.LastClosedDate
 
                 .MaxDate = AppState.ReferenceDate
-                ' A date later than AppState.ReferenceDate is clamped to it. MaxDate is set before
-                ' Value so the value assigned is already inside the allowed range.
+                ' A date later than AppState.ReferenceDate is clamped to it, and one before the last
+                ' closed date to that, so the value assigned is inside the allowed range.
                 If selectedDate.Date > AppState.ReferenceDate.Date Then
                     .Value = AppState.ReferenceDate.Date
+                ElseIf selectedDate.Date < AppState.LastClosedDate Then
+                    .Value = AppState.LastClosedDate
                 Else
                     .Value = selectedDate.Date
                 End If
