@@ -412,7 +412,7 @@ Partial Public Class GuestCheckInForm
             If My.Forms.VehicleEntryForm.ShowVehicleDialog(_bookingId, Resources2.StringTable.GetString2(224108), 0, -1, tmpLastNo, 0) Then
                 Call LoadVehicleGrid(False)
             End If
-            My.Forms.VehicleForm = Nothing
+            My.Forms.VehicleEntryForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorContext + "btnVehicleAdd_Click", ex.Message, "")
         End Try
