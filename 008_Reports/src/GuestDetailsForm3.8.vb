@@ -218,7 +218,7 @@ Partial Public Class GuestDetailsForm3
         ' Passing 0 and -1 opens the dialog for a new vehicle. The grid is reloaded only when the
         ' dialog returns True.
         If My.Forms.VehicleEntryForm.ShowVehicleDialog(GuestId, Action, 0, -1, 0, 0) Then LoadVehicleDetails(False)
-        My.Forms.VehicleListDialog = Nothing
+        My.Forms.VehicleEntryForm = Nothing
     End Sub
 
     Private Sub OnDeleteVehicleClick(sender As Object, e As EventArgs) Handles btnVehicleEdit.Click
@@ -226,7 +226,7 @@ Partial Public Class GuestDetailsForm3
             ' Column 1 and column 5 of the selected row are passed to the dialog. With no selected
             ' row the lookup throws, and the error is reported below.
             If My.Forms.VehicleEntryForm.ShowVehicleDialog(GuestId, Action, Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString), Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString), 0, 0) Then LoadVehicleDetails(False)
-            My.Forms.VehicleEditDialog = Nothing
+            My.Forms.VehicleEntryForm = Nothing
         Catch ex As Exception
             AppState.HandleError(CaptionPrefix & ResourceStrings.StringTable.GetString2(159360), ex.Message, "")
         End Try
