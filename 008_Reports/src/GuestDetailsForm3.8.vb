@@ -537,9 +537,11 @@ Partial Public Class GuestDetailsForm3
             _pictureDialog.Filter = ResourceStrings.StringTable.GetString2(159448)
             If _pictureDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' A file that is not a valid image throws here and leaves the current picture in
-                ' place. The Bitmap keeps its file open for as long as it is in use.
+                ' place. The Bitmap is a copy, so the file is not kept open.
                 Dim oldBitmap As Bitmap = _guestBitmap
-                _guestBitmap = New Bitmap(_pictureDialog.FileName)
+                Using fileImage As Image = Image.FromFile(_pictureDialog.FileName)
+                    _guestBitmap = New Bitmap(fileImage)
+                End Using
                 picGuestPicture.Image = _guestBitmap
                 If oldBitmap IsNot Nothing Then oldBitmap.Dispose()
                 HasPicture = True
