@@ -76,6 +76,8 @@ Partial Public Class ReservationForm
             End If
             Return (True)
         Catch ex
+            ' The reader is closed first; the error log insert uses the same connection.
+            If reader IsNot Nothing Then reader.Close()
             ' Copy Error Messages
             AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString(209456), ex.Message, "")
 
@@ -128,7 +130,6 @@ Partial Public Class ReservationForm
             ' Check Detail Record Type
             If SelectedRoomIds(0) = 0 Then
                 ' No Detail Record
-                Return
             ElseIf SelectedRoomIds(0) = 1 Then
                 ' Detailed Record
                 ' Check whether Room Number = 0
@@ -373,6 +374,8 @@ Partial Public Class ReservationForm
             ' Check wheter Percent field is to be calculated
             If _isTaxExempt Then
                 txtDiscountAmount.Text = Format((totalAmount * _balanceValue) / 100, AppState.TempPath)
+            ElseIf totalAmount = 0 Then
+                _balanceValue = Format(0, AppState.TempPath)
             Else
                 _balanceValue = Format((100 * Val(txtDiscountAmount.Text)) / totalAmount, AppState.TempPath)
             End If
@@ -468,7 +471,7 @@ Partial Public Class ReservationForm
         Catch ex
             ' Copy Error Messages
             AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString(209768), ex.Message, "")
-            Return (True)
+            Return (False)
         End Try
     End Function
 
