@@ -56,7 +56,7 @@ Partial Public Class ReservationForm
             ' On the reference date, a status 1 booking becomes type 0 when unit check-in is
             ' ticked and type 3 otherwise. The charge recalculation further down only runs for
             ' types 0, 2 and 3.
-            If _bookingStatus = 1 And dtpInDate.Value = AppState.ReferenceDate Then
+            If _bookingStatus = 1 And dtpInDate.Value.Date = AppState.ReferenceDate Then
                 If chkUnitCheckIn.Checked = True Then
                     _bookingType = 0
                 Else
@@ -438,7 +438,7 @@ Partial Public Class ReservationForm
             If FieldValues(138) = "" Or IsDBNull(FieldValues(138)) Then FieldValues(138) = "0"
             ' Check-in is possible only on the reference date and only when FieldValues(138) is
             ' false. It then follows the unit check-in box.
-            If dtpInDate.Value = AppState.ReferenceDate And CBool(FieldValues(138)) = False Then
+            If dtpInDate.Value.Date = AppState.ReferenceDate And CBool(FieldValues(138)) = False Then
                 btnChkIn.Enabled = chkUnitCheckIn.Checked
                 Me.Text = GetTitleText()
             Else
