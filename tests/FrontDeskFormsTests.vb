@@ -266,4 +266,27 @@ Public Class FrontDeskFormsTests
         Assert.Equal(#5/31/2026#, toDate)
     End Sub
 
+    <Fact>
+    Public Sub RightClickingARowWhileNoRowIsSelectedSelectsItAndGivesTheMenu()
+        ' The reservation search grid's MouseDown (ReservationSearchForm) moves the selection to
+        ' the right-clicked row and hands the grid the row menu, also when no row was selected.
+        Dim search As New ReservationSearchForm
+        Dim host As New Form With {.ShowInTaskbar = False, .Size = New Size(400, 300)}
+        Dim grid As New DataGridView With {.Dock = DockStyle.Fill, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AllowUserToAddRows = False}
+        grid.Columns.Add("c", "c")
+        grid.Rows.Add(3)
+        host.Controls.Add(grid)
+        Try
+            host.Show()
+            grid.ClearSelection()
+            Dim cell As Rectangle = grid.GetCellDisplayRectangle(0, 1, False)
+            search.GetType().GetMethod("dgReservation_MouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(search, {grid, New MouseEventArgs(MouseButtons.Right, 1, cell.X + 2, cell.Y + 2, 0)})
+            Assert.True(grid.Rows(1).Selected)
+            Assert.Same(search.cmsCheckIn, grid.ContextMenuStrip)
+        Finally
+            host.Dispose()
+            search.Dispose()
+        End Try
+    End Sub
+
 End Class
