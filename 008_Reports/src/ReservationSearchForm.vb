@@ -587,7 +587,7 @@ Public Class ReservationSearchForm
             sSQLstring = sSQLstring + ResourceStrings.StringTable.GetString2(136688)
 
             DatabaseModule.BindLookupControl(sSQLstring, cboUnitType, False, False)
-            cboUnitType.SelectedIndex = 0
+            If cboUnitType.Items.Count > 0 Then cboUnitType.SelectedIndex = 0
         Catch ex As Exception
             AppState.HandleError(intModuleName & ResourceStrings.StringTable.GetString2(136692), ex.Message, "")
         End Try
