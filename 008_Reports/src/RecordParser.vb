@@ -675,8 +675,7 @@ Friend Module RecordParser
 120:            If IsDate(msMonth & StringTable.GetString2(235804) & msDay & StringTable.GetString2(235808) & Right(msYear, 2)) Then
 121:                mdDate = CDate(msMonth & StringTable.GetString2(235812) & msDay & StringTable.GetString2(235816) & Right(msYear, 2))
 122:                dicval(8) = CStr(mdDate)
-123:                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+123:                iAge = CompletedYears(mdDate)
 124:                dicval(11) = CStr(iAge)
 125:                If iAge < AppState.CodeLevel Then
 126:                    Beep()
@@ -844,8 +843,7 @@ Friend Module RecordParser
 254:                If IsDate(msMonth & StringTable.GetString2(236056) & msDay & StringTable.GetString2(236060) & Right(msYear, 2)) Then
 255:                    mdDate = DateSerial(CInt(Right(msYear, 2)), CInt(msMonth), CInt(msDay))
 256:                    dicval(8) = CStr(mdDate)
-257:                    iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                        If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+257:                    iAge = CompletedYears(mdDate)
 258:                    dicval(11) = CStr(iAge)
 259:                    If iAge < AppState.CodeLevel Then
 260:                        Beep()
@@ -992,8 +990,7 @@ Friend Module RecordParser
 365:                msYear = Mid(msValue, 5, 4)
 366:                If IsDate(msMonth & StringTable.GetString2(236280) & msDay & StringTable.GetString2(236284) & Right(msYear, 2)) Then
 367:                    mdDate = CDate(msMonth & StringTable.GetString2(236288) & msDay & StringTable.GetString2(236292) & Right(msYear, 2))
-368:                    iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                        If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+368:                    iAge = CompletedYears(mdDate)
 369:                    dicval(11) = CStr(iAge)
 370:                    If iAge < AppState.CodeLevel Then
 371:                        Beep()
@@ -1094,8 +1091,7 @@ Friend Module RecordParser
             If IsDate(msMonth & StringTable.GetString2(236404) & msDay & StringTable.GetString2(236408) & msYear) Then
                 mdDate = CDate(msMonth & StringTable.GetString2(236412) & msDay & StringTable.GetString2(236416) & msYear)
                 dicval(8) = CStr(mdDate)
-                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+                iAge = CompletedYears(mdDate)
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
@@ -1262,8 +1258,7 @@ Friend Module RecordParser
             If IsDate(msMonth & StringTable.GetString2(236632) & msDay & StringTable.GetString2(236636) & msYear) Then
                 mdDate = CDate(msMonth & StringTable.GetString2(236640) & msDay & StringTable.GetString2(236644) & msYear)
                 dicval(8) = CStr(mdDate)
-                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+                iAge = CompletedYears(mdDate)
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
@@ -1349,8 +1344,7 @@ Friend Module RecordParser
             If IsDate(msMonth & StringTable.GetString2(236744) & msDay & StringTable.GetString2(236748) & msYear) Then
                 mdDate = CDate(msMonth & StringTable.GetString2(236752) & msDay & StringTable.GetString2(236756) & msYear)
                 dicval(8) = CStr(mdDate)
-                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+                iAge = CompletedYears(mdDate)
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
@@ -1445,8 +1439,7 @@ Friend Module RecordParser
             If IsDate(msMonth & StringTable.GetString2(236848) & msDay & StringTable.GetString2(236852) & msYear) Then
                 mdDate = CDate(msMonth & StringTable.GetString2(236856) & msDay & StringTable.GetString2(236860) & msYear)
                 dicval(8) = CStr(mdDate)
-                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+                iAge = CompletedYears(mdDate)
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
@@ -1527,8 +1520,7 @@ Friend Module RecordParser
             If IsDate(msMonth & StringTable.GetString2(236952) & msDay & StringTable.GetString2(236956) & msYear) Then
                 mdDate = CDate(msMonth & StringTable.GetString2(236960) & msDay & StringTable.GetString2(236964) & msYear)
                 dicval(8) = CStr(mdDate)
-                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+                iAge = CompletedYears(mdDate)
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
@@ -1628,8 +1620,7 @@ Friend Module RecordParser
             msYear = Mid(msValue, 5, 4)
             If IsDate(msMonth & StringTable.GetString2(237100) & msDay & StringTable.GetString2(237104) & Right(msYear, 2)) Then
                 mdDate = CDate(msMonth & StringTable.GetString2(237108) & msDay & StringTable.GetString2(237112) & Right(msYear, 2))
-                iAge = CInt(DateDiff(DateInterval.Year, mdDate, Now.Date))
-                If mdDate.AddYears(iAge) > Now.Date Then iAge -= 1
+                iAge = CompletedYears(mdDate)
                 dicval(11) = CStr(iAge)
                 If iAge < AppState.CodeLevel Then
                     Beep()
@@ -1786,5 +1777,13 @@ Friend Module RecordParser
 
 
 #End Region
+
+    ''' <summary>The whole years from birthDate to today: one less than the calendar years
+    ''' DateDiff counts while this year's birthday is still to come.</summary>
+    Private Function CompletedYears(ByVal birthDate As Date) As Integer
+        Dim years As Integer = CInt(DateDiff(DateInterval.Year, birthDate, Now.Date))
+        If birthDate.AddYears(years) > Now.Date Then years -= 1
+        Return years
+    End Function
 
 End Module
