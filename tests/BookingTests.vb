@@ -109,8 +109,8 @@ Public Class BookingTests
         AddHandler pressNo.Tick,
             Sub()
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    Dim no As Control = If(TypeOf open Is ReservationForm, Nothing, open.Controls.Find("btn2", True).FirstOrDefault())
-                    If no IsNot Nothing AndAlso no.Visible AndAlso no.Text = "&No" Then DirectCast(no, Button).PerformClick()
+                    Dim no As Button = If(TypeOf open Is ReservationForm, Nothing, NewDayTests.NoButton(open))
+                    If no IsNot Nothing Then no.PerformClick()
                 Next
             End Sub
         pressNo.Start()

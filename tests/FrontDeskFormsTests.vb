@@ -228,10 +228,8 @@ Public Class FrontDeskFormsTests
         AddHandler timer.Tick,
             Sub()
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot document AndAlso f.Visible).ToList()
-                    For Each no In open.Controls.Find("btn2", True).OfType(Of Button)().Where(Function(b) b.Text = "&No")
-                        asked = True
-                        no.PerformClick()
-                    Next
+                    Dim no As Button = NewDayTests.NoButton(open)
+                    If no IsNot Nothing Then asked = True : no.PerformClick()
                 Next
             End Sub
         timer.Start()

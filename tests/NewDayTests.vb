@@ -35,7 +35,7 @@ Public Class NewDayTests
 
     ' The visible No button of a box that has one: a Yes/No question has no close box and
     ' refuses to close until one of its buttons is pressed.
-    Private Shared Function NoButton(ByVal parent As Control) As Button
+    Friend Shared Function NoButton(ByVal parent As Control) As Button
         For Each c As Control In parent.Controls
             If TypeOf c Is Button AndAlso c.Visible AndAlso DirectCast(c, Button).DialogResult = DialogResult.No Then Return DirectCast(c, Button)
             Dim found As Button = NoButton(c)
