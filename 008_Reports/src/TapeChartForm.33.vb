@@ -179,6 +179,7 @@ Partial Public Class TapeChartForm
 
                     If _flexGrid.Cell(i1, i2).Text <> "" And _flexGrid.Cell(i1, i2).Text <> StringTable.GetString2(184048) And _flexGrid.Cell(i1, i2).Tag <> "" Then
                         nbookings = 0
+                        Dim cellText As String = _flexGrid.Cell(i1, i2).Text
                         ee = Split(_flexGrid.Cell(i1, i2).Tag, StringTable.GetString2(184052))
 
                         v = CDate(Format(Convert.ToDateTime(ee(6)), AppState.dateFormat))
@@ -195,10 +196,10 @@ Partial Public Class TapeChartForm
                             w = AppState.ReferenceDate.AddDays(1)
                         End If
                         If i2 < _flexGrid.Cols - 1 AndAlso (_flexGrid.Cell(i1, i2 + 1).BackColor <> _flexGrid.Cell(i1, i2).BackColor And _flexGrid.Cell(i1, i2 + 1).BackColor = lblDirty.LinkColor) Then
-                            If _flexGrid.Cell(i1, i2).Text.Length > 5 Then
-                                _flexGrid.Cell(i1, i2).Text = _flexGrid.Cell(i1, i2).Text.Substring(0, 5)
+                            If cellText.Length > 5 Then
+                                cellText = cellText.Substring(0, 5)
                             End If
-                            l = l & StringTable.GetString2(184068) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184072) & _flexGrid.Cell(i1, i2).Text & StringTable.GetString2(184076)
+                            l = l & StringTable.GetString2(184068) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184072) & cellText & StringTable.GetString2(184076)
                         Else
                             If w > d Then
                                 w = d
@@ -233,14 +234,14 @@ Partial Public Class TapeChartForm
                                 nbookings = Val(DatabaseModule.QueryStringWithParameters(r, x))
                             End If
                             If v <= dtpStay.Value AndAlso dtpStay.Value = w Then
-                                If _flexGrid.Cell(i1, i2).Text.Length > 5 Then
-                                    _flexGrid.Cell(i1, i2).Text = _flexGrid.Cell(i1, i2).Text.Substring(0, 5)
+                                If cellText.Length > 5 Then
+                                    cellText = cellText.Substring(0, 5)
                                 End If
-                                l = l & StringTable.GetString2(184128) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).ForeColor) & StringTable.GetString2(184132) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184136) & _flexGrid.Cell(i1, i2).Text & StringTable.GetString2(184140)
+                                l = l & StringTable.GetString2(184128) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).ForeColor) & StringTable.GetString2(184132) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184136) & cellText & StringTable.GetString2(184140)
                             End If
-                            r = _flexGrid.Cell(i1, i2).Text
+                            r = cellText
                             If r.Length > nbookings * 5 And nbookings > 0 Then
-                                _flexGrid.Cell(i1, i2).Text = _flexGrid.Cell(i1, i2).Text.Substring(0, nbookings * 5)
+                                cellText = cellText.Substring(0, nbookings * 5)
                             End If
                             If ee(4).ToString = 3 Or ee(4).ToString = 2 Then
                                 If DatabaseModule.QueryHasRows(StringTable.GetString2(184144) & ee(2).ToString & "") = True Then
@@ -252,14 +253,14 @@ Partial Public Class TapeChartForm
                                 upperImportDate = Nothing
                             End If
                             If upperImportDate.Date >= dtpStay.Value Then
-                                l = l & StringTable.GetString2(184156) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).ForeColor) & StringTable.GetString2(184160) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184164) & _flexGrid.Cell(i1, i2).Text & StringTable.GetString2(184168)
+                                l = l & StringTable.GetString2(184156) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).ForeColor) & StringTable.GetString2(184160) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184164) & cellText & StringTable.GetString2(184168)
                             Else
                                 If nbookings > 0 Then
                                     If (nbookings + (i2 - 4)) > AppState.VisibleColumns Then
                                         nbookings = nbookings - ((nbookings + (i2 - 4)) - AppState.VisibleColumns)
                                     End If
                                     If nbookings > 0 Then
-                                        l = l & StringTable.GetString2(184172) & nbookings & StringTable.GetString2(184176) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).ForeColor) & StringTable.GetString2(184180) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184184) & _flexGrid.Cell(i1, i2).Text & StringTable.GetString2(184188)
+                                        l = l & StringTable.GetString2(184172) & nbookings & StringTable.GetString2(184176) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).ForeColor) & StringTable.GetString2(184180) & ColorTranslator.ToHtml(_flexGrid.Cell(i1, i2).BackColor) & StringTable.GetString2(184184) & cellText & StringTable.GetString2(184188)
                                         i2 = (i2 + nbookings) - 1
                                     End If
                                 End If
