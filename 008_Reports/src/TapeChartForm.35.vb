@@ -151,6 +151,8 @@ Partial Public Class TapeChartForm
             vbDataReader.Close()
 
         Catch ex As Exception
+            If vbReader IsNot Nothing Then vbReader.Close()
+            If vbDataReader IsNot Nothing Then vbDataReader.Close()
             AppState.HandleError(Me._errorPrefix & ": " & ex.Source, ex.Message, "")
         Finally
             If vbDataReader IsNot Nothing Then
@@ -240,9 +242,7 @@ Partial Public Class TapeChartForm
                     ' A checked catch-all entry is cleared once a specific unit is toggled.
                     If MenuItem.Tag = 0 Then
                         MenuItem.Checked = False
-                    End If
-
-                    If SelectedItemstr = "" Then
+                    ElseIf SelectedItemstr = "" Then
                         SelectedItemstr = MenuItem.Tag
                     Else
                         ' Tags are prepended, so checked tags 3, 7 and 12 in menu order give
