@@ -219,7 +219,7 @@ Partial Public Class TapeChartForm
 
 #Region "Flash Unit"
     Private Sub ShowFlashUnitMenu(ByVal sender As Object, ByVal e As EventArgs) Handles btnflashUnit.Click
-        cmsFlashUnit.Show(btnTapChartViewUnit, ComponentFactory.Krypton.Toolkit.KryptonContextMenuPositionH.Left, ComponentFactory.Krypton.Toolkit.KryptonContextMenuPositionV.Bottom)
+        cmsFlashUnit.Show(btnflashUnit, ComponentFactory.Krypton.Toolkit.KryptonContextMenuPositionH.Left, ComponentFactory.Krypton.Toolkit.KryptonContextMenuPositionV.Bottom)
     End Sub
 #End Region
 
