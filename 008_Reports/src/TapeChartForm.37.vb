@@ -215,9 +215,9 @@ Partial Public Class TapeChartForm
             Next
             For iwhile = 0 To _folioMenuItems.Items.Count - 1
                 item = CType(_folioMenuItems.Items(iwhile), KryptonContextMenuItem)
-                If item.Checked And item.Tag <> Val(sender.Text) Then
+                If item.Checked And item.Tag <> Val(sender.Tag) Then
                     item.Checked = False
-                ElseIf item.Tag = Val(sender.Text) Then
+                ElseIf item.Tag = Val(sender.Tag) Then
                     item.Checked = True
                     btnTapChartViewUnit.Tag = Val(sender.Tag)
                     btnTapChartViewUnit.Text = item.Text
@@ -326,6 +326,7 @@ Partial Public Class TapeChartForm
                 If item.Checked Then
                     If item.Tag = 0 Then
                         item.Checked = False
+                        Continue For
                     End If
                     ' Checked tags are prepended, so the string lists them in reverse menu order.
                     ' For example, checked tags 3 then 7 give "7", the separator, then "3".
