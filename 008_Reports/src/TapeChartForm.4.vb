@@ -140,6 +140,7 @@ Partial Public Class TapeChartForm
 			RefreshNetworkTimer()
 		Catch ex As Exception
 			AppState.HandleError(_errorPrefix & ":RefreshFloorView: Prob Changing Page", ex.Message, "")
+			timerNetwork.Enabled = True
 		End Try
 	End Sub
 
@@ -205,6 +206,7 @@ Partial Public Class TapeChartForm
 				dR.Close()
 			End If
 		Catch ex As Exception
+			If Not dR Is Nothing Then dR.Close()
 			AppState.HandleError(_errorPrefix & ":Add Image To Tape Chart:", ex.ToString, "")
 		End Try
 
