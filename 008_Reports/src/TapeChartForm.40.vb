@@ -391,7 +391,7 @@ Partial Public Class TapeChartForm
             My.Forms.frmCRSBookingReport.ShowDialog()
             My.Forms.frmCRSBookingReport = Nothing
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & StringTable.GetString2(186240), Err.ToString(), "")
+            AppState.HandleError(_errorPrefix & StringTable.GetString2(186240), ex.ToString(), "")
         End Try
     End Sub
 
@@ -481,10 +481,11 @@ Partial Public Class TapeChartForm
 
             Dim objForm As New UnitSelectionForm2
             objForm.ShowDialog()
+            objForm.Dispose()
             objForm = Nothing
 
         Catch ex As Exception
-            AppState.HandleError(_errorPrefix & StringTable.GetString2(186340), Err.ToString(), "")
+            AppState.HandleError(_errorPrefix & StringTable.GetString2(186340), ex.ToString(), "")
         End Try
     End Sub
     Private Sub mnuMonthlyBalanceDueReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyBalanceDueReport.Click
@@ -617,7 +618,7 @@ Partial Public Class TapeChartForm
             ' after the posting dialog closes so the button caption and the redrawn view show the
             ' new state.
             _minZoomStep = _chartRenderer.CalculateTotal(AppState.ReferenceDate)
-            Me.btnUnPostingBooking.Text = "Post/UnPost Bookings(" & CStr(_minZoomStep)
+            Me.btnUnPostingBooking.Text = "Post/UnPost Bookings(" & CStr(_minZoomStep) & ")"
             RefreshByViewMode(sender, e)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186400), ex.Message, "")
