@@ -392,7 +392,7 @@ Partial Public Class TapeChartForm
 			' The ledger lookup runs before, and regardless of, ConfigValue102. Val turns an empty
 			' or non-numeric result into 0, which skips the reader.
 			If AppState.IsCrsLicensed = True Then
-				sql = "SELECT UnitDate as D, DepartureDate as DD, UnitClassID as C FROM UnitLedger WHERE UnitClassID <> " & 5 & " and " & 4 & " AND (@d1 BETWEEN UnitDate AND DepartureDate) AND LookupID = @i1"
+				sql = "SELECT LookupID FROM UnitLedger WHERE UnitClassID <> " & 5 & " and UnitClassID <> " & 4 & " AND (@d1 BETWEEN UnitDate AND DepartureDate) AND LookupID = @i1"
 				params.Add(Resources2.StringTable.GetString2(186536), AppState.BusinessDateText)
 				params.Add(Resources2.StringTable.GetString2(186540), Me.ActiveDay)
 				lookupId = CInt(Val(DatabaseModule.ExecuteScalarString(sql, params)))
@@ -462,6 +462,7 @@ Partial Public Class TapeChartForm
 			' an exception leaves _groupId as it was.
 			Me._groupId = 0
 		Catch ex As Exception
+			If reader IsNot Nothing Then reader.Close()
 			AppState.HandleError(Me._errorPrefix & "tknVacantOrphan_Click: ", ex.Message, "")
 		Finally
 			params = Nothing : checkInLoader = Nothing
