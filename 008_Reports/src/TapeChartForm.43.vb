@@ -32,7 +32,7 @@ Partial Public Class TapeChartForm
                     moDBParam.Add(Resources2.StringTable.GetString2(186760), AppState.UserName)
                     moDBParam.Add(Resources2.StringTable.GetString2(186764), ActiveDay)
 
-                    liReservationID = DatabaseModule.ExecuteScalarString(lsSQL, moDBParam)
+                    liReservationID = Val(DatabaseModule.ExecuteScalarString(lsSQL, moDBParam))
                 Case 7
                     'Si c'est un calendrier, il faut prendre le réservation sous le curseur
                     If LoadGuestBilling() Then
@@ -58,7 +58,7 @@ Partial Public Class TapeChartForm
                         moDBParam.Add(Resources2.StringTable.GetString2(186772), AppState.UserName)
                         moDBParam.Add(Resources2.StringTable.GetString2(186776), _groupId)
 
-                        liReservationID = DatabaseModule.ExecuteScalarString(lsSQL, moDBParam)
+                        liReservationID = Val(DatabaseModule.ExecuteScalarString(lsSQL, moDBParam))
                     Case 7
                         'Si on est en mode Calendrier, il faut prendre le réservation sous le curseur
                         If LoadGuestBilling() Then
