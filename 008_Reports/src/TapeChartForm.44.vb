@@ -15,6 +15,7 @@ Partial Public Class TapeChartForm
         Dim myDateStr As String = "", lrString As String = "", leFrom As String = ""
         Dim tFrom As String = ""
         Dim i As Integer = 0, tpFrom As Integer
+        Dim isNewCell As Boolean = False
 
         Try
 
@@ -38,8 +39,9 @@ Partial Public Class TapeChartForm
                 myCell = e.CellFromPoint([as].X, [as].Y)
 
                 If Not IsNothing(myCell) Then
-                    ' The first cell reached after leaving the grid only seeds the hovered cell.
+                    ' The first cell reached after leaving the grid seeds the hovered cell and counts as a change.
                     If _hoverCell Is Nothing Then
+                        isNewCell = True
                         _hoverCell = myCell
                     End If
 
@@ -82,7 +84,7 @@ Partial Public Class TapeChartForm
                 If myCell.Col > 2 And myCell.Row > startRow Then
                     ' The tooltip is rebuilt only when the pointer enters a different cell, not on
                     ' every move within one.
-                    If (_hoverCell.Row <> myCell.Row Or _hoverCell.Col <> myCell.Col) Then
+                    If isNewCell Or (_hoverCell.Row <> myCell.Row Or _hoverCell.Col <> myCell.Col) Then
                         _hoverCell = myCell
 
                         tpFrom = Val(e.Cell(myCell.Row, Enumerations.gEnumTapChartViewColumn.Register).Value)
