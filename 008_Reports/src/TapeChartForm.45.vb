@@ -149,6 +149,7 @@ Partial Public Class TapeChartForm
             End If
         Catch ex As Exception
             ' Errors are reported and not rethrown.
+            sender.AutoRedraw = True
             AppState.HandleError(_errorPrefix & "CC", ex.Message, "")
         End Try
 
