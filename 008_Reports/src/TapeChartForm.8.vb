@@ -80,6 +80,7 @@ Partial Public Class TapeChartForm
 
 
             ElseIf AppState.ConfigValue102 = 3 Then
+                visitDate = AppState.ReferenceDate
 
                 If _currentIndex = 1 And Me.ActiveDay > 0 Then
                     checkInId = IIf(IsDBNull(DatabaseModule.ExecuteStoredProcedure(ActiveDay, -1)), -1, DatabaseModule.ExecuteStoredProcedure(Me.ActiveDay, -1))
@@ -308,9 +309,9 @@ Partial Public Class TapeChartForm
     Private Sub MoveToolTip(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         Try
             sender.Cursor = Cursors.Hand
-            ' e.Location is relative to the control under the mouse, so the label lines up only
-            ' when it shares that control's coordinate space.
-            lblToolTip.Location = e.Location
+            ' e.Location is relative to the control under the mouse, so it is mapped through
+            ' screen coordinates into the label's container.
+            lblToolTip.Location = lblToolTip.Parent.PointToClient(DirectCast(sender, Control).PointToScreen(e.Location))
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(175904), ex.Message, "")
         End Try
