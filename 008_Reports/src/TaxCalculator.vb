@@ -950,6 +950,9 @@ Public Class TaxCalculator
             colKey(0) = dtSplit.Columns(StringTable.GetString2(258604))
             dtSplit.PrimaryKey = colKey
         Catch ex As Exception
+            If rdrColumns IsNot Nothing AndAlso Not rdrColumns.IsClosed Then
+                rdrColumns.Close()
+            End If
             AppState.HandleError(StringTable.GetString2(258608), ex.ToString(), "")
         End Try
     End Sub
