@@ -197,7 +197,7 @@ Public Class TaxExemptForm
                 ' With no checked rows strItemName stays "", and InsertRoomSetting is still called
                 ' with it.
                 If strItemName <> "" Then
-                    strItemName = "(" & Mid(strItemName, 1, Len(strItemName) - 1) & ")"
+                    strItemName = "(" & Mid(strItemName, 1, Len(strItemName) - 2) & ")"
                 End If
                 obj = New RateImporter
                 obj.SetOperatorId(intItemID)
@@ -213,7 +213,7 @@ Public Class TaxExemptForm
                     strTaxExempteditems = strTaxExempteditems & arlitem_IDList(J).ToString & ", "
                 Next
                 If strTaxExempteditems <> "" Then
-                    strTaxExempteditems = Mid(strTaxExempteditems, 1, Len(strTaxExempteditems) - 1)
+                    strTaxExempteditems = Mid(strTaxExempteditems, 1, Len(strTaxExempteditems) - 2)
                 End If
 
                 ' This appends to whatever strItemNameList already holds, including a value set
@@ -222,7 +222,7 @@ Public Class TaxExemptForm
                     strItemNameList = strItemNameList & arlItemNameList(intJ).ToString & ", "
                 Next
                 If strItemNameList <> "" Then
-                    strItemNameList = Mid(strItemNameList, 1, Len(strItemNameList) - 1)
+                    strItemNameList = Mid(strItemNameList, 1, Len(strItemNameList) - 2)
                 End If
             Else
                 boolOk = False
