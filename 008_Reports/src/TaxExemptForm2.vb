@@ -11,7 +11,7 @@ Public Class TaxExemptForm2
 #Region " Variables and Properties "
 
     Dim m_strModuleName As String = "[Mastering] Form:"
-    Dim m_bCancel As Boolean = True
+    Dim m_bCancel As Boolean = False
     Dim m_strFormAction As String = ""
     Dim m_strReportDate As String = ""
     Dim m_strSalesTaxAuditType As String = ""
@@ -61,10 +61,11 @@ Public Class TaxExemptForm2
             m_strReportDate = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
             ' Must be set before ShowDialog, because FormLoad fills the grid from it.
             m_strSalesTaxAuditType = sProvinceTax
+            m_bCancel = False
             Me.ShowDialog()
 
             ' Returns True after OK and False after Cancel or Escape. Closing from the title bar
-            ' skips both handlers and returns the field's initial True.
+            ' skips both handlers and returns False.
             PromptForExemption = m_bCancel
 
         Catch exp As Exception
@@ -118,9 +119,9 @@ Public Class TaxExemptForm2
             End If
 
             If remark <> "" Then
-                ' Drops only the last character, so "A, B, " becomes "A, B," before the prefix and
-                ' suffix are added.
-                remark = Resources2.StringTable.GetString2(204092) & Mid(remark, 1, Len(remark) - 1) & Resources2.StringTable.GetString2(204096)
+                ' Drops a trailing ", " separator (otherwise the last character), so "A, B, " becomes
+                ' "A, B" before the prefix and suffix are added.
+                remark = Resources2.StringTable.GetString2(204092) & Mid(remark, 1, Len(remark) - If(remark.EndsWith(", "), 2, 1)) & Resources2.StringTable.GetString2(204096)
             End If
 
             m_objCheckInInfo.SaveRecord(remark, m_strSalesTaxAuditType)
