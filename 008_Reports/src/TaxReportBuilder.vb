@@ -172,6 +172,7 @@ Public Class TaxReportBuilder
             Me.AddRows(reportTable, table2)
             Me.AddRows(reportTable, table3)
             Me.AddRows(reportTable, table4)
+            Return True
 
         Catch ex As Exception
             AppState.HandleError("getMonitoring", ex.Message, "")
@@ -304,9 +305,10 @@ Public Class TaxReportBuilder
                                 AppState.SqlAdapter = New SqlClient.SqlDataAdapter(cond, AppState.DbConnection)
                                 AppState.SqlAdapter.Fill(dtotal)
 
-                                ' Only amountnotrequired is zeroed before the loop. amountrequired
-                                ' is not, so the loop adds to whatever value the caller passed in.
+                                ' Both amounts are zeroed before the loop, so the loop does not
+                                ' add to whatever value the caller passed in.
                                 amountnotrequired = 0
+                                amountrequired = 0
                                 For i = 0 To dtotal.Rows.Count - 1
                                     ' In this branch datetoday is on or after dd, so the day
                                     ' difference is zero or negative; datetoday five days after dd
@@ -372,6 +374,7 @@ Public Class TaxReportBuilder
                                 AppState.SqlAdapter.Fill(dtotal)
 
                                 amountnotrequired = 0
+                                amountrequired = 0
                                 For i = 0 To dtotal.Rows.Count - 1
                                     ' Here dd is after datetoday, so the day difference is
                                     ' positive. For example, dd ten days after datetoday gives 10,
@@ -439,6 +442,7 @@ Public Class TaxReportBuilder
                                 AppState.SqlAdapter.Fill(dtotal)
 
                                 amountnotrequired = 0
+                                amountrequired = 0
                                 For i = 0 To dtotal.Rows.Count - 1
                                     If DateDiff(DateInterval.Day, datetoday.Date, dd.Date) <= dtotal.Rows(i)(StringTable.GetString2(250796)) Then
                                         amountnotrequired += dtotal.Rows(i)(StringTable.GetString2(250800))
@@ -514,6 +518,7 @@ Public Class TaxReportBuilder
                                 AppState.SqlAdapter.Fill(dtotal)
 
                                 amountnotrequired = 0
+                                amountrequired = 0
                                 For i = 0 To dtotal.Rows.Count - 1
                                     If DateDiff(DateInterval.Day, datetoday.Date, dd.Date) >= dtotal.Rows(i)(StringTable.GetString2(250948)) Then
                                         If dtotal.Rows(i)(StringTable.GetString2(250952)) = gEnumTaxFrequency.Monthly Then
