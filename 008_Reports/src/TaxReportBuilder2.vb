@@ -396,10 +396,10 @@ Public Class TaxReportBuilder2
                 AddRawSales(gAnnualMonth, gAnnualRow)
 
                 gAnnualRow.Item(Resources2.StringTable.GetString2(251828)) = gFromDate.Day
-                ' Indexes gDaysOfMonth by day number, so BuildMonths must have made an entry for
-                ' every day in the period. A missing day throws KeyNotFoundException, and the
-                ' catch ends the loop with only the rows added so far.
-                gAnnualRow.Item(Resources2.StringTable.GetString2(251832)) = gDaysOfMonth(gFromDate.Day)
+                ' Indexes gDaysOfMonth by whole days since Date.MinValue, so BuildMonths must have
+                ' made an entry for every day in the period. A missing day throws
+                ' KeyNotFoundException, and the catch ends the loop with only the rows added so far.
+                gAnnualRow.Item(Resources2.StringTable.GetString2(251832)) = gDaysOfMonth(gFromDate.Date.Subtract(Date.MinValue).Days)
 
                 ' Days that already have an entry in gDailySales skip AddTotalExemptions. When
                 ' gDebitsOK is False, the flag alone skips it.
@@ -683,10 +683,9 @@ Public Class TaxReportBuilder2
                 ' from the second gives 5.
                 gCountDays = gCountDays + gDaysInMonth
 
-                ' Keys are day-of-month numbers, so a period may not contain the same day number
-                ' twice. For 5 January to 5 February, Add throws on the second 5, and the catch
-                ' leaves every later day without an entry.
-                gDaysOfMonth.Add(gFromDate.Day, gCountDays)
+                ' Keys are whole days since Date.MinValue, so each date of the period has its own
+                ' entry even when the period spans several months.
+                gDaysOfMonth.Add(gFromDate.Date.Subtract(Date.MinValue).Days, gCountDays)
 
                 '====================================
                 'Next Day
