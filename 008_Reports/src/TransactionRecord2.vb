@@ -526,6 +526,14 @@ Public Class TransactionRecord2
 
 #Region "SQL Statements on Forms"
 
+	Private Function ParseAmount(ByVal objValue As Object) As Double
+		Dim dblValue As Double
+		If Double.TryParse(Convert.ToString(objValue), Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, dblValue) Then
+			Return dblValue
+		End If
+		Return Val(objValue)
+	End Function
+
 	Public Function SaveAllGridRows(ByRef dgFirst As ComponentFactory.Krypton.Toolkit.KryptonDataGridView, ByRef dgSecond As ComponentFactory.Krypton.Toolkit.KryptonDataGridView, ByRef dgThird As ComponentFactory.Krypton.Toolkit.KryptonDataGridView) As Boolean
 		Dim blnIsEdit As Boolean = False
 		Dim dcmUpdateDetail As SqlClient.SqlCommand
@@ -533,6 +541,7 @@ Public Class TransactionRecord2
 		Dim intLoop As Integer
 		Dim intLoop2 As Integer
 		Dim intLoop3 As Integer
+		Dim trnSave As SqlClient.SqlTransaction = Nothing
 		dcmUpdateDetail = Nothing
 
 		Try
@@ -549,6 +558,8 @@ Public Class TransactionRecord2
 			With dcmUpdateDetail
 				.Parameters.Clear()
 				.Connection = AppState.DbConnection
+				trnSave = AppState.DbConnection.BeginTransaction()
+				.Transaction = trnSave
 				.CommandType = CommandType.Text
 				.CommandText = strSQL
 				With .Parameters
@@ -607,7 +618,8 @@ Public Class TransactionRecord2
 			' pairing repeats for the second and third grids.
 			If blnIsEdit Then
 				strSQL = Resources2.StringTable.GetString2(252868) & intId & Resources2.StringTable.GetString2(252872)
-				Call DatabaseModule.ExecuteCommand(strSQL)
+				dcmUpdateDetail.CommandText = strSQL
+				dcmUpdateDetail.ExecuteNonQuery()
 			End If
 			' Only rows whose check box in cell 0 is ticked are written. Column positions here
 			' must match the grid layout and the cells LoadRecordAndGrids fills: 9 and 10 for
@@ -629,8 +641,8 @@ Public Class TransactionRecord2
 							' False.
 							.AddWithValue(Resources2.StringTable.GetString2(252888), CDate(dgFirst.Rows(intLoop).Cells(2).Value))
 							.AddWithValue(Resources2.StringTable.GetString2(252892), CDate(dgFirst.Rows(intLoop).Cells(3).Value))
-							.AddWithValue(Resources2.StringTable.GetString2(252896), Val(dgFirst.Rows(intLoop).Cells(9).Value))
-							.AddWithValue(Resources2.StringTable.GetString2(252900), Val(dgFirst.Rows(intLoop).Cells(10).Value))
+							.AddWithValue(Resources2.StringTable.GetString2(252896), ParseAmount(dgFirst.Rows(intLoop).Cells(9).Value))
+							.AddWithValue(Resources2.StringTable.GetString2(252900), ParseAmount(dgFirst.Rows(intLoop).Cells(10).Value))
 							.AddWithValue(Resources2.StringTable.GetString2(252904), IIf(CBool(dgFirst.Rows(intLoop).Cells(8).Value), 1, 0))
 							.AddWithValue(Resources2.StringTable.GetString2(252908), AppState.ClientModuleId)
 							.AddWithValue(Resources2.StringTable.GetString2(252912), Val(dgFirst.Rows(intLoop).Cells(6).Value))
@@ -644,7 +656,8 @@ Public Class TransactionRecord2
 
 			If blnIsEdit Then
 				strSQL = Resources2.StringTable.GetString2(252920) & intId & Resources2.StringTable.GetString2(252924)
-				Call DatabaseModule.ExecuteCommand(strSQL)
+				dcmUpdateDetail.CommandText = strSQL
+				dcmUpdateDetail.ExecuteNonQuery()
 			End If
 			For intLoop2 = 0 To dgSecond.RowCount - 1
 				If CBool(dgSecond.Rows(intLoop2).Cells(0).Value) Then
@@ -662,8 +675,8 @@ Public Class TransactionRecord2
 							' converted, so the parameter type follows whatever the cell
 							' holds.
 							.AddWithValue(Resources2.StringTable.GetString2(252944), dgSecond.Rows(intLoop2).Cells(2).Value)
-							.AddWithValue(Resources2.StringTable.GetString2(252948), Val(dgSecond.Rows(intLoop2).Cells(8).Value))
-							.AddWithValue(Resources2.StringTable.GetString2(252952), Val(dgSecond.Rows(intLoop2).Cells(9).Value))
+							.AddWithValue(Resources2.StringTable.GetString2(252948), ParseAmount(dgSecond.Rows(intLoop2).Cells(8).Value))
+							.AddWithValue(Resources2.StringTable.GetString2(252952), ParseAmount(dgSecond.Rows(intLoop2).Cells(9).Value))
 							.AddWithValue(Resources2.StringTable.GetString2(252956), IIf(CBool(dgSecond.Rows(intLoop2).Cells(7).Value), 1, 0))
 							.AddWithValue(Resources2.StringTable.GetString2(252960), AppState.ClientModuleId)
 						End With
@@ -675,7 +688,8 @@ Public Class TransactionRecord2
 
 			If blnIsEdit Then
 				strSQL = Resources2.StringTable.GetString2(252964) & intId & Resources2.StringTable.GetString2(252968)
-				Call DatabaseModule.ExecuteCommand(strSQL)
+				dcmUpdateDetail.CommandText = strSQL
+				dcmUpdateDetail.ExecuteNonQuery()
 			End If
 			For intLoop3 = 0 To dgThird.RowCount - 1
 				If CBool(dgThird.Rows(intLoop3).Cells(0).Value) Then
@@ -690,7 +704,7 @@ Public Class TransactionRecord2
 							.AddWithValue(Resources2.StringTable.GetString2(252980), Val(dgThird.Rows(intLoop3).Cells(1).Value))
 							.AddWithValue(Resources2.StringTable.GetString2(252984), dgThird.Rows(intLoop3).Cells(2).Value)
 							.AddWithValue(Resources2.StringTable.GetString2(252988), CDate(dgThird.Rows(intLoop3).Cells(4).Value))
-							.AddWithValue(Resources2.StringTable.GetString2(252992), Val(dgThird.Rows(intLoop3).Cells(10).Value))
+							.AddWithValue(Resources2.StringTable.GetString2(252992), ParseAmount(dgThird.Rows(intLoop3).Cells(10).Value))
 							' Values of zero or less in cells 7, 8 and 9 are stored as DBNull
 							' rather than 0.
 							.AddWithValue(Resources2.StringTable.GetString2(252996), IIf(dgThird.Rows(intLoop3).Cells(7).Value > 0, dgThird.Rows(intLoop3).Cells(7).Value, DBNull.Value))
@@ -705,8 +719,15 @@ Public Class TransactionRecord2
 				End If
 			Next
 
+			trnSave.Commit()
 			Return True
 		Catch ex As Exception
+			If trnSave IsNot Nothing AndAlso trnSave.Connection IsNot Nothing Then
+				trnSave.Rollback()
+			End If
+			If Not blnIsEdit Then
+				intId = 0
+			End If
 			Call AppState.HandleError(ToString() & Resources2.StringTable.GetString2(253016) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
 			Return False
 		Finally
@@ -820,8 +841,8 @@ Public Class TransactionRecord2
 							If CDate(dgFirst.Rows(intLoop).Cells(2).Value) = CDate(drRecord.Item(Resources2.StringTable.GetString2(253164))) Then
 								dgFirst.Rows(intLoop).Cells(0).Value = True
 								' These cells hold text formatted with AppState.TempPath, and
-								' SaveAllGridRows reads them back with Val, which stops at the
-								' first character it cannot parse: "1,250.00" reads back as 1.
+								' SaveAllGridRows reads them back with the current culture's
+								' number rules, so "1,250.00" reads back as 1250.
 								dgFirst.Rows(intLoop).Cells(9).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253168))), AppState.TempPath)
 								dgFirst.Rows(intLoop).Cells(10).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253172))), AppState.TempPath)
 							End If
