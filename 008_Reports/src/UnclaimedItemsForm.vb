@@ -38,7 +38,7 @@ Public Class UnclaimedItemsForm
                 sSQL = sSQL & " Where (BuildingID = " & piBuildingId & ")"
             End If
             If piFloorId > 0 Then
-                sSQL = sSQL & " And FloorID = " & piFloorId & ""
+                sSQL = sSQL & If(piBuildingId > 0, " And", " Where") & " FloorID = " & piFloorId & ""
             End If
             DatabaseModule.BindLookupControl(sSQL, cboSearchUnit, False, True)
         Catch ex As Exception
@@ -140,12 +140,12 @@ Public Class UnclaimedItemsForm
                 Dim dtDate As Date
                 dtDate = DateAdd("d", -CInt(pColSearchContent.Item("LastDayInOffice")), AppState.ReferenceDate)
                 If msAdditionalCriteria <> "" Then
-                    msAdditionalCriteria = msAdditionalCriteria & " And ((tblMail.datReceived) < '" & dtDate & "')"
+                    msAdditionalCriteria = msAdditionalCriteria & " And ((tblMail.datReceived) < '" & Format(dtDate, "yyyyMMdd") & "')"
                 Else
-                    msAdditionalCriteria = " ((tblMail.datReceived) < '" & dtDate & "')"
+                    msAdditionalCriteria = " ((tblMail.datReceived) < '" & Format(dtDate, "yyyyMMdd") & "')"
                 End If
             End If
-            If pColSearchContent("Description") <> "" Then
+            If pColSearchContent.Contains("Description") AndAlso pColSearchContent("Description") <> "" Then
                 If msAdditionalCriteria <> "" Then
                     msAdditionalCriteria = msAdditionalCriteria & " And (Replace(isnull(tblMail.Description,''), '''', ' ') like '%" & Replace(pColSearchContent.Item("Description"), "'", " ") & "%')"
                 Else
@@ -169,7 +169,7 @@ Public Class UnclaimedItemsForm
 
             BuildFilterClause = msAdditionalCriteria
             If chkUnClaimed.Checked Then
-                msAdditionalCriteria &= " AND Delivered = 0"
+                msAdditionalCriteria = If(msAdditionalCriteria <> "", msAdditionalCriteria & " AND ", "") & "Delivered = 0"
             End If
             LoadGrid()
             If dgList.RowCount = 0 Then
@@ -222,12 +222,13 @@ Public Class UnclaimedItemsForm
             End If
             cboFloor.SelectedValue = 0
             cboSearchUnit.SelectedValue = 0
+            msAdditionalCriteria = ""
+            chkUnClaimed.Checked = False
             If chkUnClaimed.Checked Then
                 msAdditionalCriteria = "Delivered = 0"
             End If
             LoadGrid()
             msOldSearchCriteria = ""
-            chkUnClaimed.Checked = False
             ButtonVisible()
         Catch ex As Exception
             AppState.HandleError(cFormName & ":btnReset_Click - ", ex.Message, "")
