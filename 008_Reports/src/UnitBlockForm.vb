@@ -410,6 +410,7 @@ Public Class UnitBlockForm
 
         Try
             If blnIsFormLoaded = False Then Exit Sub
+            gbTopLoadComboBoxUnitType()
             gbTopLoadComboBoxUnit()
         Catch ex As Exception
             AppState.HandleError(strClassName & ".cboFloorName_SelectedIndexChanged", ex.Message, "")
