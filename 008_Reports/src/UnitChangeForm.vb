@@ -253,8 +253,9 @@ Public Class UnitChangeForm
             f_iSavedUnitType = Hosting.MyServices.Forms.GetReservationForm().GetInt6()
 
             ' Every selected row overwrites the same variables, so the last row in SelectedRows
-            ' decides. With no selected rows the locals stay 0, and m_iNewUnitID keeps its earlier
-            ' value. Column positions must match the grid that BuildReportGrid builds.
+            ' decides. With no selected rows the process stops here. Column positions must match
+            ' the grid that BuildReportGrid builds.
+            If Me.dgSelectUnits.SelectedRows.Count = 0 Then Exit Sub
             For f_iIndex As Integer = 0 To Me.dgSelectUnits.SelectedRows.Count - 1
                 m_iNewUnitID = Me.dgSelectUnits.SelectedRows(f_iIndex).Cells(0).Value '選定單元
                 m_iNewCustomerID = Me.dgSelectUnits.SelectedRows(f_iIndex).Cells(9).Value '所屬客戶
@@ -300,6 +301,9 @@ Public Class UnitChangeForm
                         f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205664), AppState.ContactAddress)
                         f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205668), AppState.ContactPhone)
                         If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.No Then
+                            Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                            Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                            Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                             Exit Sub
                         End If
                     End If
@@ -313,6 +317,11 @@ Public Class UnitChangeForm
                 f_sMsg = Localizer.GetMessage(872, Resources2.StringTable.GetString2(205672))
                 f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205676), AppState.AppName)
                 zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxIcon.Error)
+                If Me.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked Then
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                End If
                 Exit Sub
             End If
 
@@ -322,6 +331,10 @@ Public Class UnitChangeForm
                     f_sMsg = Localizer.GetMessage(873, Resources2.StringTable.GetString2(205680))
                     f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205684), AppState.AppName)
                     zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxIcon.Error)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    Exit Sub
                 End If
             Else
                 ' 若為互換
@@ -330,6 +343,7 @@ Public Class UnitChangeForm
                     f_sMsg = Localizer.GetMessage(873, Resources2.StringTable.GetString2(205688))
                     f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205692), AppState.AppName)
                     zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxIcon.Error)
+                    Exit Sub
                 End If
             End If
             ' Stale records stop the process here, after the user-facing checks and before any
@@ -389,6 +403,10 @@ Public Class UnitChangeForm
                     f_sMsg = f_sMsg.Replace(Resources2.StringTable.GetString2(205732), AppState.MessageTokenOne)
 
                     If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                        f_objLease.SaveRoomRecord(m_iLeaseID, m_sLeaseNo, 1, False, m_dtStart, m_dtEnd, False, m_dtStart, m_dtEnd, True)
+                        Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                        Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                        Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                         Exit Sub
                     End If
                     ' Both branches write the schedule. f_bRecalculate is True only when open
@@ -459,7 +477,7 @@ Public Class UnitChangeForm
                     f_bRecalculate = True
                     f_sMsg = Resources2.StringTable.GetString2(205736)
                     f_sMsg = f_sMsg.Replace(Resources2.StringTable.GetString2(205740), AppState.AppName)
-                    If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Error) Then
+                    If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Error) = DialogResult.Cancel Then
                         f_objLease.SendStatusRequest(m_sLeaseNo, False)
                         Exit Sub
                     End If
@@ -474,7 +492,7 @@ Public Class UnitChangeForm
                     f_bRecalculate = True
                     f_sMsg = Resources2.StringTable.GetString2(205744)
                     f_sMsg = f_sMsg.Replace(Resources2.StringTable.GetString2(205748), AppState.AppName)
-                    If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Error) Then
+                    If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Error) = DialogResult.Cancel Then
                         ' The current lease's status and room record were already updated above,
                         ' so they are repeated here along with the notice before leaving.
                         f_objLease.SendStatusRequest(m_sLeaseNo, False)
@@ -628,6 +646,8 @@ Public Class UnitChangeForm
             '顯示異動資料筆數
             If dgvGrid.RowCount > 0 Then
                 hvSecondary.Heading = dgvGrid.RowCount & Localizer.GetMessage(105, Resources2.StringTable.GetString2(205848))
+            Else
+                hvSecondary.Heading = 0 & Localizer.GetMessage(105, Resources2.StringTable.GetString2(205848))
             End If
         Catch ex As Exception
             AppState.HandleError(m_sClassName & Resources2.StringTable.GetString2(205852), ex.Message, "")
