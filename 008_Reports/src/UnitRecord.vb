@@ -407,11 +407,11 @@ Public Class UnitRecord
 
         Catch oException As SqlException
             AppState.HandleError(Resources2.StringTable.GetString2(4672), oException.Message, S_SQL)
-            ' On any error this returns False, the same answer as "no duplicate found".
-            Return False
+            ' On any error this returns True, so the caller treats the record as a duplicate.
+            Return True
         Catch ex As Exception
             AppState.HandleError(Resources2.StringTable.GetString2(4676), ex.Message, "")
-            Return False
+            Return True
         Finally
             If dictionary IsNot Nothing Then
                 dictionary.Clear()
