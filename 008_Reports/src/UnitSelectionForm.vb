@@ -240,9 +240,10 @@ Public Class UnitSelectionForm
                 cboUnitName.Visible = True
                 LoadUnitCombo()
                 ' Showing the row's current unit name must not write back into the row.
+                Dim bLoaded As Boolean = mbReady
                 mbReady = False
                 cboUnitName.Text = dgList.CurrentRow.Cells(3).Value
-                mbReady = True
+                mbReady = bLoaded
             End If
         Catch ex As Exception
             AppState.HandleError(mstrSource & Resources2.StringTable.GetString2(142308), ex.Message, "")
