@@ -85,7 +85,7 @@ Partial Public Class UnitSelectionForm2
                 .Columns(10).Visible = False
                 .Columns(3).DefaultCellStyle.Format = AppState.dateFormat
                 .Columns(4).DefaultCellStyle.Format = AppState.dateFormat
-                .Columns(5).DefaultCellStyle.Format = AppState.dateFormat
+                .Columns(5).DefaultCellStyle.Format = String.Empty
                 .Columns(0).Width = 20
                 .Columns(3).Width = 90
                 .Columns(4).Width = 90
@@ -232,7 +232,7 @@ Partial Public Class UnitSelectionForm2
         rdr = Nothing
         Try
             strSQL = "SELECT In_Date FROM Reservation WHERE ResourceID = (SELECT ResourceID FROM Reservation WHERE ResID = @ResID) " & _
-                        "AND Out_Date > @Date AND ResStatus = 1 AND NOT ResID = @ResID ORDER BY In_Date asc"
+                        "AND Out_Date > @Date AND ResStatus = 1 AND NOT ResID = @ResID ORDER BY In_Date desc"
             cmd = New SqlCommand
             With cmd
                 .CommandText = strSQL
@@ -318,7 +318,7 @@ Partial Public Class UnitSelectionForm2
 Private Sub DeleteCheckOutRsvtn(ByVal ResID As Integer, ByVal GuestID As Integer, ByVal FolioNum As Integer)
     Dim iLedgerNum As Integer = 0
     Dim iBucket As Integer = 0
-    Dim iBalance As Integer = 0
+    Dim iBalance As Decimal = 0
     Dim strSQL As String = ""
 
     Try
@@ -329,14 +329,14 @@ Private Sub DeleteCheckOutRsvtn(ByVal ResID As Integer, ByVal GuestID As Integer
         ' Without a bucket for the working date the folio balance is left unchanged.
         If iBucket > 0 Then
             strSQL = "SELECT LedgerNum FROM ResFolio " & _
-            "WHERE Folio = " & FolioNum & " AND Source = 1"
+            "WHERE Folio = " & FolioNum & " AND Source = 1 AND ResID = " & ResID
             iLedgerNum = Convert.ToInt32(Val(DatabaseModule.QueryString(strSQL)))
 
             ' Compute the Gross Balance of a Folio specified with its Ledger and Bucket
             strSQL = "SELECT SUM(LedgerBal) FROM LedgerEntries " & _
             "WHERE LedgerNum = " & iLedgerNum & " AND BktID = " & iBucket & " AND Status = 'LDB'"
-            ' Convert.ToInt32 rounds to even, so a balance of 12.5 is stored as 12 and 13.5 as 14.
-            iBalance = Convert.ToInt32(Val(DatabaseModule.QueryString(strSQL)))
+            ' The balance keeps its fractional part.
+            iBalance = Convert.ToDecimal(Val(DatabaseModule.QueryString(strSQL)))
 
             strSQL = "UPDATE ResFolio " & _
             "SET Bal = " & iBalance & " " & _
