@@ -25,9 +25,11 @@ Public Class UserLookupService
                 .CommandText = CmdText
                 .Connection = AppState.DbConnection
                 .Parameters.AddWithValue(Language._ZZ178, userName)
-                ' With no matching row, ExecuteScalar yields Nothing, which converts to 0. The
-                ' function then still returns True.
-                userId = .ExecuteScalar
+                ' With no matching row, ExecuteScalar yields Nothing; the function then returns
+                ' False and leaves userId untouched.
+                Dim ScalarResult As Object = .ExecuteScalar
+                If ScalarResult Is Nothing Then Return False
+                userId = ScalarResult
             End With
             Return True
 
