@@ -197,10 +197,10 @@ Public Class VehicleDetailsForm
                 ElseIf CaseFileType = Resources2.StringTable.GetString2(221256) Then
                     Hosting.MyServices.MainFormProvider.GetCaseFileIncidentSummaryPortlet().PopulateFilesInfo(False)
                 End If
-            End If
 
-            ' Return Added
-            VehicleAdded = True
+                ' Return Added
+                VehicleAdded = True
+            End If
         Catch ex As Exception
             AppState.HandleError(sPrefix & Resources2.StringTable.GetString2(221260), ex.Message, "")
         End Try
@@ -264,11 +264,11 @@ Public Class VehicleDetailsForm
 
             If mSaveData() Then
                 mStoreFormOriginal()
+
+                ' Return Added
+                VehicleAdded = True
                 btnCancel_Click(sender, e)
             End If
-
-            ' Return Added
-            VehicleAdded = True
 
         Catch ex As Exception
             AppState.HandleError(sPrefix & Resources2.StringTable.GetString2(221296), ex.Message, "")
