@@ -153,13 +153,14 @@ Public Class WakeupCallEditForm
     Dim lobjComm As SqlClient.SqlCommand = Nothing
     Dim lobjReader As SqlDataReader = Nothing
     Try
-      ' Reset first, so the number stays 0 when there are no units or no matching folio.
-      mintWakeupCallNo = 0
+      ' For a new entry, reset first, so the number stays 0 when there are no units or no
+      ' matching folio. In edit mode the number read at form load is kept.
+      If mintUnitNo = 0 Then mintWakeupCallNo = 0
       If cboUnit.Items.Count = 0 Then Exit Sub
 
       ' The dateadd/datediff pairs drop the time part, so only calendar days are compared. The
       ' chosen date must fall after the CheckToDate day.
-      strSelectString = "Select TOP 1 x.GuestName , c.GuestName,c.CheckInDateTime , c.CheckOutDateTime, c.LastBilled " & _
+      strSelectString = "Select TOP 1 IsNull(x.GuestName, c.GuestName) As GuestName, c.CheckInDateTime , c.CheckOutDateTime, c.LastBilled " & _
                         "from condofolio c join PropertyUnit p on c.UnitNo = p.UnitNo " & _
                         "left join loginuser x on c.GuestId = x.LoginId  Where c.UnitNo = @UnitNo " & _
                         "and dateadd(dd, datediff( dd, 0, @CheckOutDateTime), 0) > dateadd(dd, datediff( dd, 0, c.CheckToDate), 0) "
@@ -180,10 +181,13 @@ Public Class WakeupCallEditForm
         txtGuest.Text = lobjReader.Item("GuestName").ToString.Trim
         ' Limits the date to the stay: check-in day up to the day before checkout. For example,
         ' check-in on the 10th and checkout on the 14th at 11:00 gives the 10th to the 13th.
-        dtpDate.MinDate = CDate(lobjReader.Item("CheckInDateTime")).Date
-        dtpDate.MaxDate = DateAdd(DateInterval.Day, -1, CDate(lobjReader.Item("CheckOutDateTime"))).Date
+        Dim ldtmMinDate As Date = CDate(lobjReader.Item("CheckInDateTime")).Date
+        Dim ldtmMaxDate As Date = DateAdd(DateInterval.Day, -1, CDate(lobjReader.Item("CheckOutDateTime"))).Date
 
-        mintWakeupCallNo = CInt(Val(lobjReader.Item("LastBilled")))
+        If mintUnitNo = 0 Then mintWakeupCallNo = CInt(Val(lobjReader.Item("LastBilled")))
+        lobjReader.Close()
+        dtpDate.MinDate = ldtmMinDate
+        dtpDate.MaxDate = ldtmMaxDate
 
       Else
         txtGuest.Text = ""
