@@ -52,10 +52,10 @@ Public Class WardDetail
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
-            ' blnSaved turns True only after SaveChanges returns, and before Close, so FormClosing
-            ' sees it and does not ask again.
+            ' blnSaved turns True only after SaveChanges succeeds, and before Close, so FormClosing
+            ' sees it and does not ask again. A failed save keeps the form open with the edits.
             blnSaved = False
-            SaveChanges()
+            If Not SaveChanges() Then Exit Sub
             blnSaved = True
             Me.Close()
         Catch ex As Exception
@@ -155,7 +155,7 @@ Public Class WardDetail
         End Try
     End Sub
 
-    Private Sub SaveChanges()
+    Private Function SaveChanges() As Boolean
         Try
             Dim sectionID As Long
             Dim description As String
@@ -173,11 +173,13 @@ Public Class WardDetail
                     End If
                 Next
             End With
+            Return True
         Catch ex As Exception
             AppState.HandleError(strFuncName & ResourceStrings.StringTable.GetString(206224), ex.Message, "")
+            Return False
 
         End Try
-    End Sub
+    End Function
 
 
     Private Function HasChanges() As Boolean
