@@ -31,6 +31,7 @@ Public Class YearSelectionForm
 
         ' The list is DropDownList, so Text is always one of the filled years, or empty when
         ' nothing is selected.
+        If String.IsNullOrEmpty(cboYear.Text) Then Exit Sub
         AppState.QueueLength = CInt(cboYear.Text)
         Dim store As KeyValueStore = New KeyValueStore
         store.SetValue(c20, AppState.QueueLength)
