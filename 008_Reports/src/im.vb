@@ -107,7 +107,7 @@ Public Class im
             flxControl.Cell(0, 2).Text = "Item Name"
             flxControl.Cell(0, 3).Text = "Column #"
             flxControl.Cell(0, 4).Text = "Column Name"
-            flxControl.Cell(0, 5).Text = "Action"
+            If flxControl.Cols > 5 Then flxControl.Cell(0, 5).Text = "Action"
             For iColumnLoop As Integer = 0 To flxControl.Cols - 1
                 With flxControl.Cell(0, iColumnLoop)
                     .Font = New Font("Tahoma", flxControl.Font.Size, FontStyle.Bold)
@@ -120,8 +120,8 @@ Public Class im
             flxControl.Column(2).Width = 120
             flxControl.Column(3).Width = 120
             flxControl.Column(4).Width = 120
-            ' The last column takes whatever width the first four leave.
-            flxControl.Column(5).Width = CShort(SalesHelpers.CalculateRemainingWidth(flxControl, 5, 11))
+            ' When present, column 5 takes whatever width the first four leave.
+            If flxControl.Cols > 5 Then flxControl.Column(5).Width = CShort(SalesHelpers.CalculateRemainingWidth(flxControl, 5, 11))
 
         Catch ex As Exception
             AppState.HandleError(Me.msModuleName & "/dspImportGrid" & " error ", ex.ToString, sMySQL)
@@ -185,7 +185,7 @@ Public Class im
             Next iCntr
 
         Catch ex As Exception
-
+            AppState.HandleError(Me.msModuleName & "/getKeyColumnName" & " error ", ex.Message, "")
         End Try
     End Sub
 #End Region
