@@ -29,6 +29,9 @@ Public Class StatusUpdater
             If statusCode = Resources2.StringTable.GetString2(52720) Or statusCode = Resources2.StringTable.GetString2(52724) Or statusCode = Resources2.StringTable.GetString2(52728) Then
                 sqltxt = Resources2.StringTable.GetString2(52732)
             End If
+            If sqltxt = "" Then
+                Return
+            End If
 
             cmd = New SqlCommand
             With cmd
@@ -217,16 +220,18 @@ Public Class TreeNode2
             Dim child As TreeNode2
             Dim value As String
             Dim code As String
+            Dim src As TreeNode2 = source.GetChildren().GetFirstChild()
             For i As Integer = 1 To source.GetChildren().GetCount()
-                child = source.GetChildren().GetChild(i)
+                child = src
                 code = child.GetCode()
                 value = child.GetValue()
                 child = Nothing
                 Dim copy As TreeNode2 = target.GetChildren().AddNode(code, value)
-                If (source.GetChildren().GetChild(i).IsVisibleNode() = False) Then
+                If (src.IsVisibleNode() = False) Then
                     copy.Hide()
                 End If
-                Me.CopySubtree(source.GetChildren().GetChild(i), copy)
+                Me.CopySubtree(src, copy)
+                src = src.GetNextSibling()
             Next i
         End If
     End Sub
@@ -406,7 +411,7 @@ Public Class TreeNode2
     ''' holds the copy under a new name.
     ''' </summary>
     Public Sub Indent()
-        If mParent.GetLevel() = 1 Then
+        If mParent.GetLevel() <= 1 Then
             Return
         End If
         ' InsertBefore places the new node after the named sibling.
