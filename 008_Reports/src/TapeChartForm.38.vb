@@ -155,6 +155,7 @@ Partial Public Class TapeChartForm
             End With
             Exit Sub
         Catch ex As Exception
+            If Not (oReader Is Nothing) Then oReader.Close()
             AppState.HandleError(_errorPrefix & " sub LoadRatePages error", ex.Message, "")
         Finally
             If Not (oReader Is Nothing) Then
