@@ -55,6 +55,7 @@ Partial Public Class TapeChartForm
                     If mnuItem.Checked Then
                         If mnuItem.Tag = 0 Then
                             mnuItem.Checked = False
+                            Continue For
                         End If
                         ' Tags are added in front, so checked tags 3, 5 and 7 give "7,5,3". Order
                         ' does not matter, as the list only feeds an IN clause.
@@ -224,6 +225,7 @@ Partial Public Class TapeChartForm
                     If mnuItem.Checked Then
                         If mnuItem.Tag = 0 Then
                             mnuItem.Checked = False
+                            Continue For
                         End If
                         If ti = "" Then
 
