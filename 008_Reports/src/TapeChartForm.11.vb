@@ -576,8 +576,10 @@ Partial Public Class TapeChartForm
 560:            Next
 561:            ldts_FrameInfo = Nothing
 562:        Catch ex As SqlException
+            If lcReader IsNot Nothing Then lcReader.Close()
 563:            Call AppState.HandleError(_errorPrefix & StringTable.GetString2(177048) & CStr(Erl()), ex.Message, ls_SqlStatement & StringTable.GetString2(177052) & AppState.BranchName & StringTable.GetString2(177056) & CStr(li_BldgId) & StringTable.GetString2(177060) & CStr(li_FloorId))
 564:        Catch ex As Exception
+            If lcReader IsNot Nothing Then lcReader.Close()
 565:            Call AppState.HandleError(_errorPrefix & StringTable.GetString2(177064) & CStr(Erl()), ex.Message, ls_SqlStatement & StringTable.GetString2(177068) & AppState.BranchName & StringTable.GetString2(177072) & CStr(li_BldgId) & StringTable.GetString2(177076) & CStr(li_FloorId))
 566:        Finally
 567:            lcButton2Draw = Nothing
