@@ -426,6 +426,7 @@ Partial Public Class TapeChartForm
             End If
 
         Catch ex As Exception
+            If (IsNothing(sql) = False) Then sql.Close()
             AppState.HandleError(_errorPrefix + "getBuildings", ex.Message, "")
         Finally
             ' This only drops the local references. The connection belongs to AppState and is not
