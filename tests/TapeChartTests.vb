@@ -138,6 +138,28 @@ Public Class TapeChartTests
     End Sub
 
     <Fact>
+    Public Sub PickingATimeFrameInTheUnitMenuChecksThatEntryAndPutsItOnTheButton()
+        ' The unit menu's time frames carry their number in Tag (LoadMenus); a click on the third one
+        ' checks it and puts its caption on the unit button, whatever its caption reads. With no
+        ' database here the loading after that fails with its message.
+        Dim chart As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
+        Try
+            CType(Member(GetType(TapeChartForm), "_isInitialized"), Reflection.FieldInfo).SetValue(chart, True)
+            Dim frames = CType(CType(Member(GetType(TapeChartForm), "_folioMenuItems"), Reflection.FieldInfo).GetValue(chart), ComponentFactory.Krypton.Toolkit.KryptonContextMenuItems)
+            For Each caption As String In {"All", "Arrivals", "Departures", "In House"}
+                frames.Items.Add(New ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem(caption) With {.Tag = frames.Items.Count})
+            Next
+            Dim third = CType(frames.Items(2), ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem)
+            NewDayTests.FormsOpenedBy(Sub() chart.HandleUnitItemClick(third, EventArgs.Empty))
+            Assert.True(third.Checked)
+            Assert.False(CType(frames.Items(0), ComponentFactory.Krypton.Toolkit.KryptonContextMenuItem).Checked)
+            Assert.Equal("Departures", chart.btnTapChartViewUnit.Text)
+        Finally
+            Reports.My.MyProject.Forms.TapeChartForm = Nothing
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ChangingTheUnitPutsTheNewUnitOnTheBookingForm()
         ' The booking form's room move (UnitChangeForm): picking a unit and pressing Change Unit
         ' gives the booking form the new unit, its customer and its unit type before the lease is
