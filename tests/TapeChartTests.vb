@@ -186,4 +186,27 @@ Public Class TapeChartTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AnErrorInTheRuleGridsAllRowLeavesTheGridRedrawing()
+        ' A click on the "all" row of the booking control rule grid turns redraw off for the bulk
+        ' update; a day header that is no stored date ends it in the handler's Catch, which must
+        ' turn redraw back on, or the grid never paints again.
+        Dim chart As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
+        Dim host As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New Point(0, 0), .Size = New Size(500, 300)}
+        Dim grid As New FlexCell.Grid With {.Dock = DockStyle.Fill, .Rows = 5, .Cols = 5, .Tag = 1}
+        Try
+            host.Controls.Add(grid)
+            host.Show()
+            Application.DoEvents()
+            Dim x As Integer = grid.Column(0).Width + grid.Column(1).Width + grid.Column(2).Width + 5
+            Dim y As Integer = grid.Row(0).Height + grid.Row(1).Height + grid.Row(2).Height + 3
+            Cursor.Position = grid.PointToScreen(New Point(x, y))
+            NewDayTests.FormsOpenedBy(Sub() chart.HandleGridClick(grid, EventArgs.Empty))
+            Assert.True(grid.AutoRedraw)
+        Finally
+            host.Close()
+            Reports.My.MyProject.Forms.TapeChartForm = Nothing
+        End Try
+    End Sub
+
 End Class
