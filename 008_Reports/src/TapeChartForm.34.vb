@@ -188,8 +188,6 @@ Partial Public Class TapeChartForm
 
                 End If
 
-                If _currentCell Is Nothing Then _currentCell = newCell
-
                 ' Column 1 and row 1 get no tooltip. Clearing _currentCell makes the next
                 ' qualifying cell show its tooltip again even if it was the last one shown.
                 If newCell.Col = 1 Or newCell.Row = 1 Then
@@ -201,7 +199,7 @@ Partial Public Class TapeChartForm
                     Exit Sub
                 End If
 
-                If newCell.Col > 1 And newCell.Row > 1 And (_currentCell.Row <> newCell.Row Or _currentCell.Col <> newCell.Col) Then
+                If newCell.Col > 1 And newCell.Row > 1 And (_currentCell Is Nothing OrElse _currentCell.Row <> newCell.Row Or _currentCell.Col <> newCell.Col) Then
                     _currentCell = newCell
                     ' Column 0's tag holds the room id. Val gives 0 for a non-numeric tag.
                     colIdx = Val(flxFlashView.Cell(newCell.Row, 0).Tag) ' room_id 
