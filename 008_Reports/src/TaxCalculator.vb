@@ -89,6 +89,7 @@ Public Class TaxCalculator
             AppendTaxRows(dtDD, dtAllTaxes)
             AppendTaxRows(dtSD, dtAllTaxes)
             AppendTaxRows(dtFDOR, dtAllTaxes)
+            Return True
         Catch ex As Exception
             AppState.HandleError(StringTable.GetString2(256624) & ex.Source, ex.Message, "")
         End Try
@@ -513,6 +514,7 @@ Public Class TaxCalculator
                 intProgress += 1
                 pbStatus.Value = intProgress
             Loop
+            Return True
         Catch ex As Exception
             AppState.HandleError(StringTable.GetString2(257900), ex.Message, "")
         Finally
