@@ -127,4 +127,59 @@ Public Class GroupFolioTests
         Assert.Equal(1, boxes)
     End Sub
 
+    <Fact>
+    Public Sub ConfirmedTaxExemptionListsEndWithoutASeparator()
+        ' The folio's tax remark link (GuestFolioForm2.13) opens TaxExemptForm with the stay's tax
+        ' ids and passes the lists it hands back on to the folio's saved queries. Ticking the row
+        ' of tax 102 and saving leaves 101 unticked: each list keeps its items, joined by ", ",
+        ' with no separator left at the end.
+        Dim exempt As New TaxExemptForm
+        Dim ids As New ArrayList From {101, 102}
+        Dim saved As Boolean = False, pressed As Boolean = False
+        Dim timer As New Timer With {.Interval = 300}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not open.Visible Then Continue For
+                    If open Is exempt Then
+                        If pressed Then Continue For
+                        pressed = True
+                        exempt.BeginInvoke(
+                            Sub()
+                                exempt.dgTax.Columns.Clear()
+                                For column As Integer = 0 To 3
+                                    exempt.dgTax.Columns.Add(New DataGridViewTextBoxColumn())
+                                Next
+                                exempt.dgTax.Rows.Add("", 102, "", True)
+                                exempt.btnOK.PerformClick()
+                            End Sub)
+                    Else
+                        ' Yes to "save to the database?"; the error boxes (no database) close.
+                        Dim yes As Button = YesButton(open)
+                        If yes IsNot Nothing Then open.BeginInvoke(Sub() yes.PerformClick()) Else open.Close()
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            saved = exempt.ShowTaxExemptDialog(New DataTable, "", "STATE", 7, ids, New ArrayList)
+        Finally
+            timer.Stop()
+            exempt.Dispose()
+        End Try
+        Assert.True(saved)
+        Assert.Equal("101", exempt.GetExemptIdList())
+        Assert.Equal("102", exempt.GetNewExemptIdList())
+    End Sub
+
+    ' The visible Yes button of a question box, as NewDayTests.NoButton finds No.
+    Private Shared Function YesButton(ByVal parent As Control) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Visible AndAlso DirectCast(c, Button).DialogResult = DialogResult.Yes Then Return DirectCast(c, Button)
+            Dim found As Button = YesButton(c)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
 End Class
