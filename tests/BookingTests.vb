@@ -151,6 +151,21 @@ Public Class BookingTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTheTaxExemptionDialogFromItsTitleBarIsNoApproval()
+        ' The booking's tax remark link (ReservationForm.37) recalculates the stay only when the
+        ' authorization dialog answers True; closed without OK, nothing was saved, so it answers
+        ' False.
+        Dim dialog As New TaxExemptForm2
+        Dim approved As Boolean = True
+        Try
+            RunWithForm(Sub() approved = dialog.PromptForExemption("", "STATE"), GetType(TaxExemptForm2), Sub(f) f.Close())
+        Finally
+            dialog.Dispose()
+        End Try
+        Assert.False(approved)
+    End Sub
+
+    <Fact>
     Public Sub OnlyAPlanWithItsPerDayRatesFixesThePlan()
         Dim loader As New CheckInInfoLoader
         loader.IsBlocked = True
