@@ -128,7 +128,7 @@ Public Class BadDebtsForm
             End If
 
             If cboFloorName.SelectedValue > 0 Then
-                strSqlStatement = strSqlStatement & " And FloorUnkNo = @FloorUnkNo "
+                strSqlStatement = strSqlStatement & If(cboBuildingName.SelectedValue > 0, " And", " WHERE") & " FloorUnkNo = @FloorUnkNo "
                 dicParameter.Add("@FloorUnkNo", Val(cboFloorName.SelectedValue))
             End If
 
