@@ -209,4 +209,26 @@ Public Class TapeChartTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ChangingTheUnitWithNoUnitPickedLeavesTheBookingFormsUnit()
+        ' Pressing Change Unit in the room move (UnitChangeForm) while no unit row is selected
+        ' changes nothing: the booking form keeps its unit, customer and unit type.
+        Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
+        Try
+            booking.SetInt1(21) : booking.SetInt2(7) : booking.SetInt6(3)
+            Dim change As New UnitChangeForm
+            change.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked
+            change.dgSelectUnits.Columns.Clear()
+            For column As Integer = 0 To 10
+                change.dgSelectUnits.Columns.Add("c" & column, "c" & column)
+            Next
+            NewDayTests.FormsOpenedBy(Sub() CType(Member(GetType(UnitChangeForm), "btnChangeUnit_Click"), Reflection.MethodInfo).Invoke(change, {change.btnChangeUnit, EventArgs.Empty}))
+            Assert.Equal(21, booking.GetInt1())
+            Assert.Equal(7, booking.GetInt2())
+            Assert.Equal(3, booking.GetInt6())
+        Finally
+            Reports.My.MyProject.Forms.ReservationForm = Nothing
+        End Try
+    End Sub
+
 End Class
