@@ -178,6 +178,7 @@ Public Class UnitTypeBookingForm
                 strSQL += ",@sUserID"
                 oParam.Add("@sUserID", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
             End If
+            strSQL += ")"
 
             DatabaseModule.BindGridWithParameters(strSQL, dgList, oParam, False)
 
@@ -257,6 +258,7 @@ Public Class UnitTypeBookingForm
                 strSQL += ",@sUserID"
                 oParam.Add("@sUserID", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
             End If
+            strSQL += ")"
 
             DatabaseModule.BindGridWithParameters(strSQL, dgListWithout, oParam, False)
             dgListWithout.Columns(0).Visible = False
@@ -465,6 +467,7 @@ Public Class UnitTypeBookingForm
                 zaldetiaMsgBox.Show("No row is selected.", AppState.AppTitle)
             End If
         Catch ex As Exception
+            If dbDataReader IsNot Nothing Then dbDataReader.Close()
             AppState.HandleError(strModuleID + ":btnPost_Click", ex.Message, "")
         Finally
             If dbDataReader IsNot Nothing Then dbDataReader.Close()
@@ -828,6 +831,7 @@ Public Class UnitTypeBookingForm
                         End With
                     Loop
                 End If
+                dbDataReader.Close()
             End With
         Catch ex As Exception
             If dbDataReader IsNot Nothing Then
@@ -877,6 +881,7 @@ Public Class UnitTypeBookingForm
                         End With
                     Loop
                 End If
+                dbDataReader.Close()
             End With
         Catch ex As Exception
             If dbDataReader IsNot Nothing Then
