@@ -753,6 +753,7 @@ Public Class UnitTypeBookingForm
                 End If
             End With
         Catch ex As Exception
+            If dbDataReader IsNot Nothing Then dbDataReader.Close()
             AppState.HandleError(strModuleID + ":LoadProfileIds", ex.Message, "")
         Finally
             If dbDataReader IsNot Nothing Then
