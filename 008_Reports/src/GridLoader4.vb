@@ -115,10 +115,10 @@ Public Class GridLoader4
     End Sub
 
     ''' <summary>
-    ''' Writes value for the record id. Failures are reported through HandleError, so the caller is
-    ''' never told whether the save succeeded.
+    ''' Writes value for the record id. Failures are reported through HandleError and return False,
+    ''' so the caller can tell whether the save succeeded.
     ''' </summary>
-    Public Sub SaveValue(ByVal id As Integer, ByVal value As String)
+    Public Function SaveValue(ByVal id As Integer, ByVal value As String) As Boolean
         Dim cmd As SqlClient.SqlCommand
 
         Try
@@ -142,9 +142,11 @@ Public Class GridLoader4
 
                 .ExecuteNonQuery()
             End With
+            Return True
 
         Catch ex As Exception
             AppState.HandleError(_path + Resources2.StringTable.GetString2(84264), ex.Message, "")
+            Return False
         Finally
 
             If Not cmd Is Nothing Then
@@ -153,6 +155,6 @@ Public Class GridLoader4
             cmd = Nothing
 
         End Try
-    End Sub
+    End Function
 
 End Class

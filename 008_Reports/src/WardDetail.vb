@@ -169,7 +169,7 @@ Public Class WardDetail
                         ' Column 1 holds the section ID passed to SaveValue.
                         sectionID = .Cell(loopCnt, 1).Text
                         description = .Cell(loopCnt, 3).Text
-                        mvarGridOperation.SaveValue(sectionID, description)
+                        If Not mvarGridOperation.SaveValue(sectionID, description) Then Return False
                     End If
                 Next
             End With
