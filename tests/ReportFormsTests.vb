@@ -196,6 +196,21 @@ Public Class ReportFormsTests
     End Sub
 
     <Fact>
+    Public Sub OkWithNoYearInTheListKeepsTheWorkingYearAndTheDialog()
+        ' The working-year dialog's list stays empty (its query fails, no server here): OK changes
+        ' nothing and leaves the dialog open for Close.
+        Dim year As Integer = AppState.QueueLength
+        Dim dialog As New YearSelectionForm
+        Dim stillOpen As Object = RunClosingForms(Sub() dialog.ShowDialog(), GetType(YearSelectionForm),
+            Function(f)
+                dialog.btnOK.PerformClick()
+                Return dialog.Visible
+            End Function)
+        Assert.True(CBool(stillOpen))
+        Assert.Equal(year, AppState.QueueLength)
+    End Sub
+
+    <Fact>
     Public Sub AMonthlyReportWhoseQueryFailsIsStillShown()
         ' MonthlyReportForm12 reports the failed query (no server here) and binds the report
         ' with an empty table, as the other report forms do.
