@@ -32,6 +32,21 @@ Public Class BookingTests
     End Sub
 
     <Fact>
+    Public Sub AVehicleWhoseSaveFailsIsNotReportedAsAdded()
+        ' The booking's vehicle dialog: Save & Close whose save fails (no server here) leaves the
+        ' dialog open, and closing it then tells the booking that no vehicle was added, so the
+        ' booking neither reloads its vehicles nor counts a change.
+        Dim dialog As New VehicleDetailsForm
+        Dim added As Boolean = True
+        RunWithForm(Sub() added = dialog.ShowVehicleDialog("", "", 0, -1, 1, 0), GetType(VehicleDetailsForm),
+            Sub(f)
+                dialog.btnSaveClose.PerformClick()
+                dialog.Close()
+            End Sub)
+        Assert.False(added)
+    End Sub
+
+    <Fact>
     Public Sub TheTapeChartOpensTheBookingFormOnTheClickedUnit()
         Dim form As New ReservationForm
         Dim shown As Boolean = False
