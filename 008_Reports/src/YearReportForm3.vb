@@ -14,8 +14,8 @@ Public Class YearReportForm3
     Private crf As ReportController
 
     ''' <summary>
-    ''' Clears the viewer's source so it no longer holds the document, then drops the form's other
-    ''' references.
+    ''' Clears the viewer's source so it no longer holds the document, closes the document, then
+    ''' drops the form's other references.
     ''' </summary>
     Private Sub frmReportViewerYearly_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         adapter = Nothing
@@ -65,7 +65,8 @@ Public Class YearReportForm3
         ' The file name is appended directly, so LicenseKey must already end with a path
         ' separator.
         mpath = AppState.LicenseKey & "rpt_09_01C_FACIS_Cover.rpt"
-        ' A new document is loaded on every click, replacing the previous one in crs.
+        ' A new document is loaded on every click, replacing the previous one in crs, which is
+        ' closed first.
         If crs IsNot Nothing Then
             crvReport.ReportSource = Nothing
             crs.Close()
