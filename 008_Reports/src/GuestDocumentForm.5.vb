@@ -483,8 +483,6 @@ Partial Public Class GuestDocumentForm
                         gr.DrawImage(myImage, New Rectangle(0, 0, Me.picDocumentImage.Image.Width, Me.picDocumentImage.Image.Height),
                             New Rectangle(0, 0, myImage.Width, myImage.Height), GraphicsUnit.Pixel)
 
-                        gr.Dispose()
-
                         ' Save thumbnail
                         myThumbnail.Save(strFileName, System.Drawing.Imaging.ImageFormat.Jpeg)
                     Finally

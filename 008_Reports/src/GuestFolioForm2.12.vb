@@ -533,21 +533,14 @@ Partial Public Class GuestFolioForm2
                 ' current picture is left unchanged.
                 _picturePath = AppState.ScreenshotFolder + Resources2.StringTable.GetString2(147960)
                 If System.IO.File.Exists(_picturePath + CStr(_bookingId) + Resources2.StringTable.GetString2(147964)) Then
-                    Dim fsPicture As New FileStream(_picturePath + CStr(_bookingId) + Resources2.StringTable.GetString2(147968), FileMode.Open)
-                    Try
-                        Dim imgPicture As Image = Image.FromStream(fsPicture)
-                        ' An image built from a stream depends on that stream staying open. Copying
-                        ' it into a new Bitmap lets the file stream be closed and the file released
-                        ' right after.
-                        picGuestPicture.Image = New Bitmap(imgPicture)
-                        imgPicture.Dispose()
-                        fsPicture.Close()
-                        fsPicture.Dispose()
-                        fsPicture = Nothing
-                        imgPicture = Nothing
-                    Finally
-                        If fsPicture IsNot Nothing Then fsPicture.Dispose()
-                    End Try
+                    Using fsPicture As New FileStream(_picturePath + CStr(_bookingId) + Resources2.StringTable.GetString2(147968), FileMode.Open)
+                        Using imgPicture As Image = Image.FromStream(fsPicture)
+                            ' An image built from a stream depends on that stream staying open.
+                            ' Copying it into a new Bitmap lets the file stream be closed and the
+                            ' file released right after.
+                            picGuestPicture.Image = New Bitmap(imgPicture)
+                        End Using
+                    End Using
                 End If
             End If
         Catch ex As Exception

@@ -50,7 +50,6 @@ Public Class PaymentRecord3
     Private _detailIdThree As Integer
     Private _sequenceNumber As Integer = 0
     Private _approvalLevel As Integer
-    Private _upsertFailed As Boolean = False
 #End Region
 #Region "Properties"
     Public Function GetApprovalLevel() As Integer
@@ -330,8 +329,7 @@ Public Class PaymentRecord3
         Dim sqlCmd As SqlCommand = Nothing
         Dim dtValue As DateTime
         Try
-            UpsertRecord(False)
-            If _upsertFailed Then
+            If Not UpsertRecord(False) Then
                 Return False
             End If
             sqlCmd = New SqlCommand()
@@ -539,14 +537,13 @@ Public Class PaymentRecord3
         End Try
     End Sub
 
-    Public Sub UpsertRecord(ByVal pIsUpdate As Boolean)
+    Public Function UpsertRecord(ByVal pIsUpdate As Boolean) As Boolean
         Dim sqlCmd As SqlCommand
         Dim sSQL As String = ""
         Dim dtValue As DateTime
         sqlCmd = Nothing
         Try
             sqlCmd = New SqlCommand()
-            _upsertFailed = False
             If Not pIsUpdate Then
                 sSQL = StringTable.GetString2(25476)
             Else
@@ -608,16 +605,17 @@ Public Class PaymentRecord3
                 End With
                 .ExecuteNonQuery()
             End With
+            Return True
         Catch sqlex As SqlException
-            _upsertFailed = True
             AppState.HandleError(_className & StringTable.GetString2(25632), sqlex.Message, "")
+            Return False
         Catch ex As Exception
-            _upsertFailed = True
             AppState.HandleError(_className & StringTable.GetString2(25636), ex.Message, "")
+            Return False
         Finally
             sqlCmd = Nothing
         End Try
-    End Sub
+    End Function
 
     Public Function ExecuteSave() As Boolean
         Dim sqlCmd As SqlCommand = Nothing

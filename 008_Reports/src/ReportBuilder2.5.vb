@@ -121,9 +121,7 @@ Partial Public Class ReportBuilder2
                     If (DateFormatting.FormatDate(data.Rows(index).Item("DocumentDate"), False, True, True) <= toDate And DateFormatting.FormatDate(data.Rows(index).Item("DocumentDate"), False, True, True) >= fromDate And DateFormatting.FormatDate(data.Rows(index).Item("ReferenceID"), False, True, True) <> DateFormatting.FormatDate(data.Rows(index).Item("AccountID"), False, True, True)) Then
                         row = acak.NewRow
                         If acar <> "D" Then
-                            If acar = "M" Then
-                                row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
-                            ElseIf acar = "W" Then
+                            If acar = "M" Or acar = "W" Then
                                 row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
                             End If
                         Else
@@ -275,9 +273,7 @@ Partial Public Class ReportBuilder2
                     If (DateFormatting.FormatDate(data.Rows(index).Item("DocumentDate"), False, True, True) <= toDate And DateFormatting.FormatDate(data.Rows(index).Item("DocumentDate"), False, True, True) >= fromDate And DateFormatting.FormatDate(data.Rows(index).Item("ReferenceID"), False, True, True) <> DateFormatting.FormatDate(data.Rows(index).Item("AccountID"), False, True, True)) Then
                         row = acaj.NewRow
                         If acar <> "D" Then
-                            If acar = "M" Then
-                                row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
-                            ElseIf acar = "W" Then
+                            If acar = "M" Or acar = "W" Then
                                 row.Item("Year") = Convert.ToInt32(data.Rows(index).Item("DocumentYear"))
                             End If
                         Else

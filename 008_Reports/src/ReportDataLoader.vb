@@ -349,12 +349,6 @@ Public Class ReportDataLoader
             strEndDate = DateFormatting.FormatDate(CStr(mdateEnd), False, True, True)
             clsReport = New TaxSummaryReport
             dtblSource = clsReport.GetReport(CStr(mdateStart), CStr(mdateEnd), 2)
-            mblnType0Valid = False
-            mblnType0Exists = False
-            mblnHasSpecial = False
-            mblnType1Exists = False
-            mblnType2Exists = False
-            mblnType1Valid = False
             ' Same ordering rule as the tax list: captions and category flags must exist before
             ' mfunTransferListData runs.
             mfunLoadColumnNames()
@@ -481,15 +475,6 @@ Public Class ReportDataLoader
         Try
 
             clsBuilder = New TaxReportBuilder2
-            ' These flags are cleared before each run because mfunCheckSpecialTypes only ever sets
-            ' them to True. Without the reset, a category found in an earlier date range would
-            ' still count as present.
-            mblnType0Valid = False
-            mblnType0Exists = False
-            mblnHasSpecial = False
-            mblnType1Exists = False
-            mblnType2Exists = False
-            mblnType1Valid = False
             strStartDate = DateFormatting.FormatDate(CStr(mdateStart), False, True, True)
             strEndDate = DateFormatting.FormatDate(CStr(mdateEnd), False, True, True)
             ' Captions and category flags must be loaded before the transfer step, because
@@ -575,9 +560,18 @@ Public Class ReportDataLoader
         Dim strSql As String = ""
 
         Try
+            ' These flags are cleared before each run because the checks below only ever set
+            ' them to True. Without the reset, a category found in an earlier date range would
+            ' still count as present.
+            mblnType0Valid = False
+            mblnType0Exists = False
+            mblnHasSpecial = False
+            mblnType1Exists = False
+            mblnType2Exists = False
+            mblnType1Valid = False
             strSql = "" & CStr(0) & "" & pstrStartDate & "" & pstrEndDate & ""
             ' Validity is only queried when the category has at least one record in the range.
-            ' Otherwise the Valid flag keeps its current value.
+            ' Otherwise the Valid flag stays False.
             If DatabaseModule.QueryInt("", strSql) > 0 Then
                 mblnHasSpecial = True
                 mblnType0Exists = True

@@ -19,6 +19,7 @@ Partial Public Class ReservationForm
         Dim strTagValue, strTagValue1 As Boolean
         Dim blnIsPaymentInfoChanged As Boolean
         Dim blnIsNoteChanged As Boolean
+        Dim blnAsk As Boolean = False
         Try
             'Status Code -
             '1 = yes clicked
@@ -85,31 +86,28 @@ Partial Public Class ReservationForm
                    dtpTurnDownTime.Value <> dtpTurnDownTime.Tag Or Trim(txtTurnDownRemark.Text) <> Trim(CStr(txtTurnDownRemark.Tag)) Or _
                    FieldValues(192) <> lnkNoOfDays.Tag
 
-                If strTagValue Or strTagValue1 Or blnIsPaymentInfoChanged Or blnIsNoteChanged Then
-                    ' Yes is the default button, so pressing Enter returns 1.
-                    dr = zaldetiaMsgBox.Show(MessageCatalog.GetMessageWordingText(427, MessageBoxCategoryName.CheckInCheckOut), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-                    If dr = MsgBoxResult.Yes Then
-                        Return 1
-                    Else
-                        Return 2
-                    End If
-                End If
+                blnAsk = strTagValue Or strTagValue1 Or blnIsPaymentInfoChanged Or blnIsNoteChanged
             End If
 
         Catch ex As Exception
             ' The comparison could not finish, so the user is asked rather than assuming
-            ' "nothing changed". Only if the prompt itself fails is the default 0 returned.
+            ' "nothing changed".
             AppState.HandleError(Me._errorPrefix & " -> CheckForValue", ex.Message, "")
-            Try
-                dr = zaldetiaMsgBox.Show(MessageCatalog.GetMessageWordingText(427, MessageBoxCategoryName.CheckInCheckOut), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-                If dr = MsgBoxResult.Yes Then
-                    Return 1
-                Else
-                    Return 2
-                End If
-            Catch ex2 As Exception
-                AppState.HandleError(Me._errorPrefix & " -> CheckForValue", ex2.Message, "")
-            End Try
+            blnAsk = True
+        End Try
+        If Not blnAsk Then Return 0
+
+        Try
+            ' Yes is the default button, so pressing Enter returns 1.
+            dr = zaldetiaMsgBox.Show(MessageCatalog.GetMessageWordingText(427, MessageBoxCategoryName.CheckInCheckOut), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            If dr = MsgBoxResult.Yes Then
+                Return 1
+            Else
+                Return 2
+            End If
+        Catch ex As Exception
+            ' Only if the prompt itself fails is the default 0 returned.
+            AppState.HandleError(Me._errorPrefix & " -> CheckForValue", ex.Message, "")
         End Try
     End Function
 

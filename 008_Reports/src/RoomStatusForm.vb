@@ -8,7 +8,6 @@ Partial Public Class RoomStatusForm
     Private strModule As String
     Private blFormLoaded As Boolean
     Private sh_Manager As CheckInRecorder
-    Private blArrivalLoaded As Boolean
 
     ''' <summary>
     ''' This is one reservation's fields, keyed by number. It is shared by Get_Arrival_Info,
@@ -154,8 +153,7 @@ Partial Public Class RoomStatusForm
                     End If
 
                     'Get the current reservation info from the db
-                    Get_Arrival_Info(CInt(dgList.Rows(intIndex).Cells(1).Value))
-                    If Not blArrivalLoaded Then Continue For
+                    If Not Get_Arrival_Info(CInt(dgList.Rows(intIndex).Cells(1).Value)) Then Continue For
                     ' A row with an open balance opens the folio instead of saving a check-in.
                     ' blUpdate is still set, so the list is rebuilt afterwards.
                     If Val(dgList.Rows(intIndex).Cells(11).Value) = 1 Then
@@ -307,14 +305,13 @@ Partial Public Class RoomStatusForm
     ''' <summary>
     ''' This fills the shared dictionary by key number for one reservation. Keys are overwritten,
     ''' not cleared. If the query returns no row, earlier values stay in place. If it returns
-    ''' several rows, the last one wins.
+    ''' several rows, the last one wins. It returns False when loading fails.
     ''' </summary>
-    Private Sub Get_Arrival_Info(ByVal intResNum As Integer)
+    Private Function Get_Arrival_Info(ByVal intResNum As Integer) As Boolean
         Dim cmdGetArrival As SqlCommand = Nothing
         Dim dtrArrival As SqlDataReader = Nothing
         Dim strSQL As String
         Try
-            blArrivalLoaded = False
             ' Key 175 gets a new GUID on every call, even when no row is found.
             dicArrivalInfo(175) = Guid.NewGuid.ToString
             strSQL = ResourceStrings.StringTable.GetString2(168328)
@@ -388,15 +385,16 @@ Partial Public Class RoomStatusForm
             ' Val returns 0 for a non-numeric or empty result, so key 172 is 0 rather than an
             ' error.
             dicArrivalInfo(172) = CDbl(Val(DatabaseModule.QueryString(strSQL)))
-            blArrivalLoaded = True
+            Return True
         Catch ex As Exception
             If Not dtrArrival Is Nothing Then dtrArrival.Close()
             AppState.HandleError(strModule & ResourceStrings.StringTable.GetString2(168512), ex.Message, "")
+            Return False
         Finally
             If Not dtrArrival Is Nothing Then dtrArrival = Nothing
             If Not cmdGetArrival Is Nothing Then cmdGetArrival = Nothing
         End Try
-    End Sub
+    End Function
     Private Sub btnClean_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClean.Click
         Dim blUpdate As Boolean = False
         Dim intRow As Integer
@@ -409,8 +407,7 @@ Partial Public Class RoomStatusForm
 
             For intRow = 0 To dgList.Rows.Count - 1
                 If dgList.Rows(intRow).Cells(0).Value = True Then
-                    Get_Arrival_Info(dgList.Rows(intRow).Cells(1).Value)
-                    If Not blArrivalLoaded Then Continue For
+                    If Not Get_Arrival_Info(dgList.Rows(intRow).Cells(1).Value) Then Continue For
                     ' Rows flagged with an open balance are refused, and the message names the
                     ' room from column 3.
                     If Val(dgList.Rows(intRow).Cells(11).Value) = 1 Then
@@ -448,8 +445,7 @@ Partial Public Class RoomStatusForm
 
             For intRow = 0 To dgList.Rows.Count - 1
                 If dgList.Rows(intRow).Cells(0).Value = True Then
-                    Get_Arrival_Info(dgList.Rows(intRow).Cells(1).Value)
-                    If Not blArrivalLoaded Then Continue For
+                    If Not Get_Arrival_Info(dgList.Rows(intRow).Cells(1).Value) Then Continue For
                     If Val(dgList.Rows(intRow).Cells(11).Value) = 1 Then
                         strArrivalList = ResourceStrings.StringTable.GetString2(168540) & dgList.Rows(intRow).Cells(3).Value & ResourceStrings.StringTable.GetString2(168544)
                         strArrivalList = Replace(strArrivalList, ResourceStrings.StringTable.GetString2(168548), AppState.AppName)

@@ -262,15 +262,11 @@ Partial Public Class TapeChartForm
                     width1 = 0
 
                     'this portion dynamicaly add the columns field into view
+                    For colHear = 0 To 1
+                        width1 += .Columns.Item(colHear).Width
+                    Next
                     If CInt(DirectCast(tabFloor.SelectedPage, KryptonPage).Tag) = -1 Then
-                        For colHear = 0 To 1
-                            width1 += .Columns.Item(colHear).Width
-                        Next
                         width1 += .Columns.Item(3).Width
-                    Else
-                        For colHear = 0 To 1
-                            width1 += .Columns.Item(colHear).Width
-                        Next
                     End If
 
                     ' Splits the width left after the fixed columns evenly over 19 shares;

@@ -11,7 +11,7 @@ Public Class TaxExemptForm2
 #Region " Variables and Properties "
 
     Dim m_strModuleName As String = "[Mastering] Form:"
-    Dim m_bCancel As Boolean = False
+    Dim m_bCancel As Boolean = True
     Dim m_strFormAction As String = ""
     Dim m_strReportDate As String = ""
     Dim m_strSalesTaxAuditType As String = ""
