@@ -120,28 +120,15 @@ Public Class BookingTests
         Dim form As New ReservationForm
         Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim status As Reflection.FieldInfo = GetType(ReservationForm).GetField("_bookingStatus", flags)
-        Dim pressNo As New Timer With {.Interval = 200}
-        AddHandler pressNo.Tick,
-            Sub()
-                For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    Dim no As Button = If(TypeOf open Is ReservationForm, Nothing, NewDayTests.NoButton(open))
-                    If no IsNot Nothing Then no.PerformClick()
-                Next
-            End Sub
-        pressNo.Start()
-        Try
-            RunWithForm(Sub() form.OpenWithVisitDate(#12/1/2026#, 7), GetType(ReservationForm),
-                Sub(f)
-                    Dim saved As Object = status.GetValue(form)
-                    status.SetValue(form, 2)
-                    form.txtDiscountAmount.Text = ""
-                    answer = CInt(GetType(ReservationForm).GetMethod("ConfirmPendingChanges", flags).Invoke(form, Nothing))
-                    status.SetValue(form, saved)
-                    f.Close()
-                End Sub)
-        Finally
-            pressNo.Stop()
-        End Try
+        RunWithForm(Sub() form.OpenWithVisitDate(#12/1/2026#, 7), GetType(ReservationForm),
+            Sub(f)
+                Dim saved As Object = status.GetValue(form)
+                status.SetValue(form, 2)
+                form.txtDiscountAmount.Text = ""
+                NewDayTests.FormsOpenedBy(Sub() answer = CInt(GetType(ReservationForm).GetMethod("ConfirmPendingChanges", flags).Invoke(form, Nothing)))
+                status.SetValue(form, saved)
+                f.Close()
+            End Sub)
         Assert.Equal(2, answer)
     End Sub
 

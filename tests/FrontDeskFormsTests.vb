@@ -228,7 +228,7 @@ Public Class FrontDeskFormsTests
         AddHandler timer.Tick,
             Sub()
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot document AndAlso f.Visible).ToList()
-                    Dim no As Button = NewDayTests.NoButton(open)
+                    Dim no As Button = NewDayTests.AnswerButton(open, DialogResult.No)
                     If no IsNot Nothing Then asked = True : no.PerformClick()
                 Next
             End Sub

@@ -155,7 +155,7 @@ Public Class GroupFolioTests
                             End Sub)
                     Else
                         ' Yes to "save to the database?"; the error boxes (no database) close.
-                        Dim yes As Button = YesButton(open)
+                        Dim yes As Button = NewDayTests.AnswerButton(open, DialogResult.Yes)
                         If yes IsNot Nothing Then open.BeginInvoke(Sub() yes.PerformClick()) Else open.Close()
                     End If
                 Next
@@ -171,15 +171,5 @@ Public Class GroupFolioTests
         Assert.Equal("101", exempt.GetExemptIdList())
         Assert.Equal("102", exempt.GetNewExemptIdList())
     End Sub
-
-    ' The visible Yes button of a question box, as NewDayTests.NoButton finds No.
-    Private Shared Function YesButton(ByVal parent As Control) As Button
-        For Each c As Control In parent.Controls
-            If TypeOf c Is Button AndAlso c.Visible AndAlso DirectCast(c, Button).DialogResult = DialogResult.Yes Then Return DirectCast(c, Button)
-            Dim found As Button = YesButton(c)
-            If found IsNot Nothing Then Return found
-        Next
-        Return Nothing
-    End Function
 
 End Class

@@ -20,7 +20,7 @@ Public Class NewDayTests
                     If Not open.Visible Then Continue For
                     seen.Add(open.GetType().Name)
                     Dim other As Form = open
-                    Dim no As Button = NoButton(other)
+                    Dim no As Button = AnswerButton(other, DialogResult.No)
                     other.BeginInvoke(Sub() If no IsNot Nothing Then no.PerformClick() Else If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
                 Next
             End Sub
@@ -33,12 +33,12 @@ Public Class NewDayTests
         Return seen
     End Function
 
-    ' The visible No button of a box that has one: a Yes/No question has no close box and
-    ' refuses to close until one of its buttons is pressed.
-    Friend Shared Function NoButton(ByVal parent As Control) As Button
+    ' The visible button giving answer, of a box that has one: a Yes/No question has no close
+    ' box and refuses to close until one of its buttons is pressed.
+    Friend Shared Function AnswerButton(ByVal parent As Control, ByVal answer As DialogResult) As Button
         For Each c As Control In parent.Controls
-            If TypeOf c Is Button AndAlso c.Visible AndAlso DirectCast(c, Button).DialogResult = DialogResult.No Then Return DirectCast(c, Button)
-            Dim found As Button = NoButton(c)
+            If TypeOf c Is Button AndAlso c.Visible AndAlso DirectCast(c, Button).DialogResult = answer Then Return DirectCast(c, Button)
+            Dim found As Button = AnswerButton(c, answer)
             If found IsNot Nothing Then Return found
         Next
         Return Nothing
