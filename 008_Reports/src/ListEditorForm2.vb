@@ -103,7 +103,7 @@ Public Class ListEditorForm2
         Try
             bFormLoaded = False
             With Me
-                .Icon = AppHost.MyServices.ApplicationHost.GetMainForm().Icon
+                .Icon = My.Forms.GetMainForm().Icon
                 .AllowFormChrome = AppState.allowFormChrome
             End With
 
@@ -125,8 +125,8 @@ Public Class ListEditorForm2
 
         Try
             'Default popup to Add
-            AppHost.MyServices.ApplicationHost.GetFieldEditor().ShowEditor(0)
-            AppHost.MyServices.ApplicationHost.SetFieldEditor(Nothing)
+            My.Forms.GetFieldEditor().ShowEditor(0)
+            My.Forms.SetFieldEditor(Nothing)
             RefreshGrid(dgList)
             SetButtons()
         Catch ex As Exception
@@ -145,8 +145,8 @@ Public Class ListEditorForm2
             iSelectedRow = dgList.SelectedRows(0).Index
             ' nRow holds the ID column index here. The field ID of the selected row opens the
             ' editor in edit mode.
-            AppHost.MyServices.ApplicationHost.GetFieldEditor().ShowEditor(CInt(dgList(nRow, iSelectedRow).Value.ToString))
-            AppHost.MyServices.ApplicationHost.SetFieldEditor(Nothing)
+            My.Forms.GetFieldEditor().ShowEditor(CInt(dgList(nRow, iSelectedRow).Value.ToString))
+            My.Forms.SetFieldEditor(Nothing)
             RefreshGrid(dgList)
             ' The same index is reselected after the refresh, whichever row now sits there.
             SalesHelpers.SelectRowAndCell(dgList, iSelectedRow)

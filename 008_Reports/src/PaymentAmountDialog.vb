@@ -257,7 +257,7 @@ Public Class PaymentAmountDialog
     Private Sub FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
             If Not bIsformLoaded_va Then Exit Sub
-            AppHost.MyServices.ApplicationHost.GetAccountForm().AccountFrozen = bIsAccountFrozen_Va
+            My.Forms.GetAccountForm().AccountFrozen = bIsAccountFrozen_Va
         Catch ex As Exception
             AppState.HandleError(SInfo_c_va + ".FormClosing: ", ex.Message, "")
         End Try
@@ -269,7 +269,7 @@ Public Class PaymentAmountDialog
             ' configured.
             bIsformLoaded_va = False
             bIsCCChargeProceed_Va = False
-            Icon = AppHost.MyServices.ApplicationHost.GetMainForm().Icon
+            Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
             InitializeFormVariables()
             CCActivity_SelectionChanged(sender, e)

@@ -175,7 +175,7 @@ Public Class ReminderListForm
             bIsFormLoaded = False
 
             'show the parent icon
-            Me.Icon = AppHost.Services.ApplicationHost.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'initialize the datatable

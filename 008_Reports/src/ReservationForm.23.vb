@@ -222,7 +222,7 @@ Partial Public Class ReservationForm
 
             BuildReservationValues()
 
-            Dim oRateEntry As RateEntryDialog = AppHost.Services.ApplicationHost.GetRateEntryDialog()
+            Dim oRateEntry As RateEntryDialog = My.Forms.GetRateEntryDialog()
 
             oRateEntry.SetIncludeExtras(_bookingService.IsBlocked)
             oRateEntry.SetChargeByRow(_bookingService.Amounts)
@@ -260,11 +260,11 @@ Partial Public Class ReservationForm
 
             ' The dialog is fetched from the host again rather than through oRateEntry. This check
             ' runs even when EditRates returned False.
-            If AppHost.Services.ApplicationHost.GetRateEntryDialog().GetIsAccepted() Then
+            If My.Forms.GetRateEntryDialog().GetIsAccepted() Then
                 RecalculateDiscount(True)
             End If
 
-            AppHost.Services.ApplicationHost.SetRateEntryDialog(Nothing)
+            My.Forms.SetRateEntryDialog(Nothing)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(213420), ex.Message, BuildBookingStateKey() & ResourceStrings.StringTable.GetString(213424) & CStr(Erl()))
         End Try
@@ -364,7 +364,7 @@ Partial Public Class ReservationForm
 
             ResultId = oPayment.GetCurrencyId()
 
-            AppHost.Services.ApplicationHost.SetPaymentEntryForm(Nothing)
+            My.Forms.SetPaymentEntryForm(Nothing)
             oPayment = Nothing
 
             Exit Sub
@@ -385,7 +385,7 @@ Partial Public Class ReservationForm
                 SaveReservationType(False)
             End If
 
-            Dim oOtherCharges As OtherChargesForm = AppHost.Services.ApplicationHost.GetOtherChargesForm()
+            Dim oOtherCharges As OtherChargesForm = My.Forms.GetOtherChargesForm()
 
             oOtherCharges.ClosingAction = ResourceStrings.StringTable.GetString(213436)
 
@@ -421,7 +421,7 @@ Partial Public Class ReservationForm
                 End If
             End If
 
-            AppHost.Services.ApplicationHost.SetOtherChargesForm(Nothing)
+            My.Forms.SetOtherChargesForm(Nothing)
             oOtherCharges = Nothing
 
             If UseDateFormat Then

@@ -77,8 +77,8 @@ Partial Public Class ReservationForm
             ' sets it.
             If cnt > 1 Then
                 errMessage = ""
-                AppHost.MyServices.ApplicationHost.EmailSelectionForm.SelectEmails(errMessage, FieldValues)
-                AppHost.MyServices.ApplicationHost.EmailSelectionForm = Nothing
+                My.Forms.EmailSelectionForm.SelectEmails(errMessage, FieldValues)
+                My.Forms.EmailSelectionForm = Nothing
             End If
 
             ' Skipped for a negative rqstTypeID. The order is primary rate, then reservation, then

@@ -202,8 +202,8 @@ Partial Public Class ReservationForm
                         Dim vDocTypeID As Integer = 0
                         vDocTypeID = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(214256))))
 
-                        AppHost.MyServices.Forms.GetGuestDocumentForm().SetDocumentTypeId(vDocTypeID)
-                        AppHost.MyServices.Forms.GetGuestDocumentForm().ShowPaymentDialog(_reservationNo, ResourceStrings.StringTable.GetString2(214260), 0, -1, _primaryRateId, _bookingType, 0, Nothing, Nothing, Nothing, 0)
+                        My.Forms.GetGuestDocumentForm().SetDocumentTypeId(vDocTypeID)
+                        My.Forms.GetGuestDocumentForm().ShowPaymentDialog(_reservationNo, ResourceStrings.StringTable.GetString2(214260), 0, -1, _primaryRateId, _bookingType, 0, Nothing, Nothing, Nothing, 0)
                         RefreshDocumentList(False)
                         ' The last row is selected only when the grid has rows; on an empty
                         ' grid the index would be -1.
@@ -214,7 +214,7 @@ Partial Public Class ReservationForm
                         IsComplimentary = True
                         ' The document form reference is cleared once the payment dialog has
                         ' been used.
-                        AppHost.MyServices.Forms.SetGuestDocumentForm(Nothing)
+                        My.Forms.SetGuestDocumentForm(Nothing)
                         Exit Sub
                     End If
                 End If
@@ -257,7 +257,7 @@ Partial Public Class ReservationForm
                     If _bookingType = 1 Then
                         vStatus = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(214264) + CStr(vUnitID) + ResourceStrings.StringTable.GetString2(214268) + DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) + ResourceStrings.StringTable.GetString2(214272))))
                     ElseIf _bookingType = 2 Then
-                        vStatus = AppHost.MyServices.Forms.GetMainForm().QueryReportValue(vUnitID, 2)
+                        vStatus = My.Forms.GetMainForm().QueryReportValue(vUnitID, 2)
                     End If
 
                     ' Statuses 4 and 5 need confirmation; answering No cancels the save.
@@ -640,7 +640,7 @@ Partial Public Class ReservationForm
 
             SnapshotControlTags()
 
-            AppHost.MyServices.Forms.GetMainForm().RefreshByViewMode(sender, e)
+            My.Forms.GetMainForm().RefreshByViewMode(sender, e)
 
             ' vClose is set only when a confirmation dialog was shown after a successful save.
             If vClose Then

@@ -313,9 +313,9 @@ Partial Public Class ReservationForm
 
             If needsLookup Then
                 Dim cancelled As Boolean = False
-                AppHost.MyServices.ApplicationHost.GetGuestLookupForm().ShowGuestDialog(FieldValues(4), FieldValues(5), FieldValues(6), guestId, cancelled)
+                My.Forms.GetGuestLookupForm().ShowGuestDialog(FieldValues(4), FieldValues(5), FieldValues(6), guestId, cancelled)
 
-                AppHost.MyServices.ApplicationHost.SetGuestLookupForm(Nothing)
+                My.Forms.SetGuestLookupForm(Nothing)
                 If cancelled = True Then
                     Return False
                 End If

@@ -1,6 +1,5 @@
 ' The code's own My.Forms accessors under the names its callers use (also reached as
-' Hosting.MyServices.*, AppHost.MyServices.* and AppHost.Services.ApplicationHost): Get/Set pairs
-' over the default form instances. The main form is TapeChartForm.
+' Hosting.MyServices.*): Get/Set pairs over the default form instances. The main form is TapeChartForm.
 Namespace My
 
     Partial Friend Module MyProject
@@ -1352,42 +1351,6 @@ Namespace Global.Hosting
         End Property
 
         Friend ReadOnly Property MainFormProvider As Global.Reports.My.MyProject.MyForms
-            Get
-                Return Global.Reports.My.Forms
-            End Get
-        End Property
-
-    End Module
-
-End Namespace
-
-Namespace Global.AppHost
-
-    Friend Module MyServices
-
-        Friend ReadOnly Property Forms As Global.Reports.My.MyProject.MyForms
-            Get
-                Return Global.Reports.My.Forms
-            End Get
-        End Property
-
-        Friend ReadOnly Property MainFormProvider As Global.Reports.My.MyProject.MyForms
-            Get
-                Return Global.Reports.My.Forms
-            End Get
-        End Property
-
-        Friend ReadOnly Property ApplicationHost As Global.Reports.My.MyProject.MyForms
-            Get
-                Return Global.Reports.My.Forms
-            End Get
-        End Property
-
-    End Module
-
-    Friend Module Services
-
-        Friend ReadOnly Property ApplicationHost As Global.Reports.My.MyProject.MyForms
             Get
                 Return Global.Reports.My.Forms
             End Get
