@@ -449,7 +449,7 @@ Public Class AccountReportForm
 
     Private Sub frmAccountStatement_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.UseFormChrome
 
             ds = New ReportDataSet

@@ -34,7 +34,7 @@ Partial Module AppState
 
     Public Sub ShowTreeView()
         Dim repository As New BillingRepository
-        repository.LoadCategoryTree(Hosting.MyServices.Forms.GetMainForm().trDisplayDays, Hosting.MyServices.Forms.GetMainForm().IconTreeView)
+        repository.LoadCategoryTree(My.Forms.GetMainForm().trDisplayDays, My.Forms.GetMainForm().IconTreeView)
         repository = Nothing
     End Sub
     Public Function EnforceLicense(Optional ByVal mode As Integer = 0) As Boolean

@@ -480,10 +480,10 @@ Partial Public Class AvailabilityUpdater
                                 .Item(153) = CStr(sourceTable.Rows(rowIndex)(Resources2.StringTable.GetString2(28900)))
                             End With
 
-                            Hosting.MyServices.Forms.RegistrationPrint.SetReportType(CInt(IIf(IsDBNull(sourceTable.Rows(rowIndex)(Resources2.StringTable.GetString2(28904))), 0, sourceTable.Rows(rowIndex)(Resources2.StringTable.GetString2(28908)))))
-                            Hosting.MyServices.Forms.RegistrationPrint.SetRecordId(recordKey)
-                            Hosting.MyServices.Forms.RegistrationPrint.Fields = fields
-                            Hosting.MyServices.Forms.RegistrationPrint.PrintReport()
+                            My.Forms.RegistrationPrint.SetReportType(CInt(IIf(IsDBNull(sourceTable.Rows(rowIndex)(Resources2.StringTable.GetString2(28904))), 0, sourceTable.Rows(rowIndex)(Resources2.StringTable.GetString2(28908)))))
+                            My.Forms.RegistrationPrint.SetRecordId(recordKey)
+                            My.Forms.RegistrationPrint.Fields = fields
+                            My.Forms.RegistrationPrint.PrintReport()
                             ' result is set only for source rows that have rate rows, and each one
                             ' overwrites the last. The caller therefore sees the outcome of the
                             ' last such row, or its own value if none had rates.
@@ -504,7 +504,7 @@ Partial Public Class AvailabilityUpdater
                 reader.Close()
             End If
             sourceTable = Nothing
-            Hosting.MyServices.Forms.SetReportForm(Nothing)
+            My.Forms.SetReportForm(Nothing)
 
             loader.SendFailureNotice(userCode)
             loader.RunStatement(userCode)

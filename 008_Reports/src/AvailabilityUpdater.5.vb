@@ -235,10 +235,10 @@ Partial Public Class AvailabilityUpdater
                             .Item(153) = CStr(masterTable.Rows(rowIndex)(Resources2.StringTable.GetString2(29004)))
                         End With
 
-                        Hosting.MyServices.Forms.GetRatesForm().SetCompany(CInt(IIf(IsDBNull(masterTable.Rows(rowIndex)(Resources2.StringTable.GetString2(29008))), 0, masterTable.Rows(rowIndex)(Resources2.StringTable.GetString2(29012)))))
-                        Hosting.MyServices.Forms.GetRatesForm().SetRoomType(typeId)
-                        Hosting.MyServices.Forms.GetRatesForm().ReportLabels = labels
-                        Hosting.MyServices.Forms.GetRatesForm().ShowReport()
+                        My.Forms.GetRatesForm().SetCompany(CInt(IIf(IsDBNull(masterTable.Rows(rowIndex)(Resources2.StringTable.GetString2(29008))), 0, masterTable.Rows(rowIndex)(Resources2.StringTable.GetString2(29012)))))
+                        My.Forms.GetRatesForm().SetRoomType(typeId)
+                        My.Forms.GetRatesForm().ReportLabels = labels
+                        My.Forms.GetRatesForm().ShowReport()
                         ' pSuccess is overwritten for each master row that has detail rows, so
                         ' after the loop it reflects the last one processed.
                         pSuccess = loader.SaveRecord(labels, pUserName, 10)
@@ -253,7 +253,7 @@ Partial Public Class AvailabilityUpdater
             If dr IsNot Nothing Then dr.Close()
             masterTable = Nothing
             dataAdapter = Nothing
-            Hosting.MyServices.Forms.SetPreviewForm(Nothing)
+            My.Forms.SetPreviewForm(Nothing)
             loader.SendFailureNotice(pUserName)
             loader.RunStatement(pUserName)
             loader.SendRequest(pUserName)

@@ -194,10 +194,10 @@ Partial Public Class AvailabilityUpdater
 
                     dcDirectiveElements(153) = CStr(dtSheets.Rows(i).Item(Resources2.StringTable.GetString2(29312)))
 
-                    CType(Hosting.MyServices.Forms.MainForm, Object).SetMode(0)
-                    CType(Hosting.MyServices.Forms.MainForm, Object).LoadRecord(nWorkID)
-                    Hosting.MyServices.Forms.MainForm.SetLabelMap(dcDirectiveElements)
-                    Hosting.MyServices.Forms.MainForm.RefreshFloorView()
+                    CType(My.Forms.MainForm, Object).SetMode(0)
+                    CType(My.Forms.MainForm, Object).LoadRecord(nWorkID)
+                    My.Forms.MainForm.SetLabelMap(dcDirectiveElements)
+                    My.Forms.MainForm.RefreshFloorView()
                     bSuccess = loader.SaveCheckIn(dcDirectiveElements, RecNum, 3) AndAlso bAllSaved
                     bAllSaved = bSuccess
 
@@ -220,7 +220,7 @@ Partial Public Class AvailabilityUpdater
             dtSheets = Nothing
             sqlAdapter = Nothing
             loader = Nothing
-            Hosting.MyServices.Forms.MainForm = Nothing
+            My.Forms.MainForm = Nothing
             recPage = Nothing
 
             If Not sqlReader Is Nothing Then

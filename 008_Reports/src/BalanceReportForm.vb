@@ -178,7 +178,7 @@ Public Class BalanceReportForm
         Try
             ' Everything below must be created before btnShow_Click runs at the end of Load, since
             ' the click uses rc, _StatementData and CReportUtilityLib.
-            Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
             rc = New ReportRepository()
             _StatementData = New BusinessSourceAccountStatementDataSet()

@@ -111,11 +111,11 @@ Partial Public Class BillingCalculator
                     ' When this is not a network site and the entry form's out date is on or
                     ' before the last business date, the outputs always take the last grid row,
                     ' whatever i is. The later branches run only when that check fails.
-                    If Not AppState.IsNetworkSite And Hosting.MyServices.Forms.GuestFolioForm2.dtpOutDate.Value <= AppState.LastBusinessDate Then
+                    If Not AppState.IsNetworkSite And My.Forms.GuestFolioForm2.dtpOutDate.Value <= AppState.LastBusinessDate Then
                         rateName = CType(grid.Item(2, Me.ResultTable.Rows.Count - 1).Value, String)
                         rateValue = CType(grid.Item(3, Me.ResultTable.Rows.Count - 1).Value, Double)
                         rateId = CType(Me.ResultTable.Rows(Me.ResultTable.Rows.Count - 1).Item(Resources2.StringTable.GetString2(35012)), Integer)
-                    ElseIf Hosting.MyServices.Forms.GuestFolioForm2.dtpOutDate.Value < AppState.LastBusinessDate Then
+                    ElseIf My.Forms.GuestFolioForm2.dtpOutDate.Value < AppState.LastBusinessDate Then
                         rateName = CType(grid.Item(2, i).Value, String)
                         rateValue = CType(grid.Item(3, i).Value, Double)
                         rateId = CType(Me.ResultTable.Rows(i).Item(Resources2.StringTable.GetString2(35016)), Integer)

@@ -125,7 +125,7 @@ Partial Class ChangeCalculatorForm
 
         Try
             m_blnOpen = False
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
 
             ' Set the form chrome property
             Me.AllowFormChrome = AppState.allowFormChrome

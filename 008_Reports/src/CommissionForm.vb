@@ -926,7 +926,7 @@ Public Class CommissionForm
 
     Private Sub OnLoadForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
             ' Cleared before LoadControls so that programmatic changes to the buttons, picker and
             ' text boxes during load do not run the guarded handlers. OnActivatedForm sets it
@@ -1059,10 +1059,10 @@ Public Class CommissionForm
             ' In this action mode the choice is pushed straight into the booking form. Tax exempt
             ' is sent after the confirmation above may have reset it.
             If strActionMode = StringTable.GetString2(124624) And intSelectedBusinessSourceID > 0 Then
-                Hosting.MyServices.Forms.GetBookingForm().SetBusinessSourceId(intSelectedBusinessSourceID)
-                Hosting.MyServices.Forms.GetBookingForm().SetOwnerId(intOwnerID)
-                Hosting.MyServices.Forms.GetBookingForm().SetApplyRate(boolApplyRate)
-                Hosting.MyServices.Forms.GetBookingForm().SetIsTaxExempt(_isTaxExempt)
+                My.Forms.GetBookingForm().SetBusinessSourceId(intSelectedBusinessSourceID)
+                My.Forms.GetBookingForm().SetOwnerId(intOwnerID)
+                My.Forms.GetBookingForm().SetApplyRate(boolApplyRate)
+                My.Forms.GetBookingForm().SetIsTaxExempt(_isTaxExempt)
             End If
             ' Invoice commissions are recalculated only for a saved invoice in edit mode 1, and
             ' only when the user answers Yes. No still closes with bOK True.

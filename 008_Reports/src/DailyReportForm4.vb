@@ -50,7 +50,7 @@ Public Class DailyReportForm4
 
         Try
 
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = Resources2.StringTable.GetString2(309016)
 

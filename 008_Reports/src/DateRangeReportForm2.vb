@@ -62,7 +62,7 @@ Public Class DateRangeReportForm2
 
         Try
 
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             controller = New ReportController

@@ -67,7 +67,7 @@ Public Class DateSelectionForm
     Private Sub FormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
             _Loaded = False
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
 
             _DS = New SyncTracker
@@ -83,9 +83,9 @@ Public Class DateSelectionForm
 
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdd.Click
         Try
-            Hosting.MyServices.Forms.GetEntryForm().SetAction(SELECTIONS)
-            Hosting.MyServices.Forms.GetEntryForm().SetSelectedDate(Date.MinValue)
-            Hosting.MyServices.Forms.ShowEntryForm(Nothing)
+            My.Forms.GetEntryForm().SetAction(SELECTIONS)
+            My.Forms.GetEntryForm().SetSelectedDate(Date.MinValue)
+            My.Forms.ShowEntryForm(Nothing)
             LoadList(dgList)
         Catch ex As Exception
             AppState.HandleError(_myClassName & ".btnAdd_Click :", ex.Message, "")
@@ -99,9 +99,9 @@ Public Class DateSelectionForm
 
             ' Throws when no row is selected; btnEdit is disabled when the grid is empty.
             Dim curRow As Integer = dgList.SelectedRows(0).Index
-            Hosting.MyServices.Forms.GetEntryForm().SetAction(PRODUCTS)
-            Hosting.MyServices.Forms.GetEntryForm().SetSelectedDate(CDate(DateFormatting.FormatDate(DateFormatting.FormatDate(dgList(_DateCol, curRow).Value.ToString(), False, True, True), True, True, True)))
-            Hosting.MyServices.Forms.ShowEntryForm(Nothing)
+            My.Forms.GetEntryForm().SetAction(PRODUCTS)
+            My.Forms.GetEntryForm().SetSelectedDate(CDate(DateFormatting.FormatDate(DateFormatting.FormatDate(dgList(_DateCol, curRow).Value.ToString(), False, True, True), True, True, True)))
+            My.Forms.ShowEntryForm(Nothing)
             LoadList(dgList)
             ' Reselects by index, so after a reload the same position may hold a different date.
             SalesHelpers.SelectRowAndCell(dgList, curRow)

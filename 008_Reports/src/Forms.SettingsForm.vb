@@ -437,7 +437,7 @@ Partial Public Class SettingsForm
                     ' selection changed.
                     If (Not cboPalette.Tag = cboPalette.Text) Then
                         AppState.SetPaletteMode(AppState.ContactPriority)
-                        Hosting.MyServices.Forms.GetMainForm().ApplyGridColors()
+                        My.Forms.GetMainForm().ApplyGridColors()
                     End If
                 End If
                 ' HasChanges is set even when InsertRecord fails.
@@ -695,8 +695,8 @@ Partial Public Class SettingsForm
     ''' </summary>
     Private Sub OpenPreviewDialog(sender As Object, e As EventArgs) Handles btnPreview.Click
         'version 5.0
-        Hosting.MyServices.Forms.GetSettingWindow().ShowDialog()
-        Hosting.MyServices.Forms.SetSettingWindow(Nothing)
+        My.Forms.GetSettingWindow().ShowDialog()
+        My.Forms.SetSettingWindow(Nothing)
         ' Sets the button back to NotCheckButton so it does not stay toggled after the dialog
         ' closes.
         btnPreview.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.NotCheckButton
@@ -712,7 +712,7 @@ Partial Public Class SettingsForm
             ' before storing.
             AppState.SetPaletteMode(cboPalette.SelectedIndex)
 
-            Hosting.MyServices.Forms.GetMainForm().ApplyGridColors()
+            My.Forms.GetMainForm().ApplyGridColors()
         Catch ex As Exception
             AppState.HandleError(ConfigValue & StringTable.GetString2(202124), ex.Message, "")
         End Try

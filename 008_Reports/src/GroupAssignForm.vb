@@ -64,7 +64,7 @@ Public Class GroupAssignForm
         Try
 
             'Ensure the form has the application icon at top left
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 
@@ -238,9 +238,9 @@ Public Class GroupAssignForm
             vFields = New Dictionary(Of String, String)
 
             ' prompts for the description of the new item
-            mstr = Hosting.MyServices.Forms.TextInputForm.ShowInputDialog(MessageCatalog.GetMessage(335, Resources2.StringTable.GetString2(133608)), "", AppState.AppTitle, MessageCatalog.GetMessage(344, Resources2.StringTable.GetString2(133612)), 0)
+            mstr = My.Forms.TextInputForm.ShowInputDialog(MessageCatalog.GetMessage(335, Resources2.StringTable.GetString2(133608)), "", AppState.AppTitle, MessageCatalog.GetMessage(344, Resources2.StringTable.GetString2(133612)), 0)
 
-            Hosting.MyServices.Forms.TextInputForm = Nothing
+            My.Forms.TextInputForm = Nothing
 
             ' Entries longer than 100 characters are rejected before the character check runs.
             If Len(mstr) > 100 Then

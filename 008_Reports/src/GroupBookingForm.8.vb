@@ -124,10 +124,10 @@ Partial Public Class GroupBookingForm
                         .Item(128) = CStr(mOriginalBalance + mPaidAmount + CDbl(.Item(109)) + CDbl(.Item(110)))
                         .Item(128) = CStr(CDbl(.Item(128)) - CDbl(.Item(112)) - CDbl(.Item(113)))
                     End With
-                    Hosting.MyServices.Forms.RegistrationPrint.SetReportType(-1)
-                    Hosting.MyServices.Forms.RegistrationPrint.SetRecordId(mPartyMainID)
-                    Hosting.MyServices.Forms.RegistrationPrint.Fields = mFieldsExempt
-                    Hosting.MyServices.Forms.RegistrationPrint.PrintReport()
+                    My.Forms.RegistrationPrint.SetReportType(-1)
+                    My.Forms.RegistrationPrint.SetRecordId(mPartyMainID)
+                    My.Forms.RegistrationPrint.Fields = mFieldsExempt
+                    My.Forms.RegistrationPrint.PrintReport()
                     mTransferSuccess = mFunctionParameters.SaveCheckInRecord(mFieldsExempt, Me._reportTemplate, 7)
                 End If
 
@@ -200,10 +200,10 @@ Partial Public Class GroupBookingForm
                         .Item(128) = CStr(CDbl(.Item(128)) - CDbl(.Item(112)) - CDbl(.Item(113)))
                     End With
 
-                    Hosting.MyServices.Forms.RegistrationPrint.SetReportType(-1)
-                    Hosting.MyServices.Forms.RegistrationPrint.SetRecordId(mPartyMainID)
-                    Hosting.MyServices.Forms.RegistrationPrint.Fields = mFieldsExempt
-                    Hosting.MyServices.Forms.RegistrationPrint.PrintReport()
+                    My.Forms.RegistrationPrint.SetReportType(-1)
+                    My.Forms.RegistrationPrint.SetRecordId(mPartyMainID)
+                    My.Forms.RegistrationPrint.Fields = mFieldsExempt
+                    My.Forms.RegistrationPrint.PrintReport()
                     mTransferSuccess = mFunctionParameters.SaveRecord(mFieldsExempt, Me._reportTemplate, 10)
                 End If
 

@@ -62,9 +62,9 @@ Public Class GroupListForm
         Try
             ' Action 0 with id -1 means a new group; btnEdit_Click uses action 1 with the selected
             ' group id.
-            Hosting.MyServices.Forms.GetGroupInfo().SetGroupAction(0)
-            Hosting.MyServices.Forms.GetGroupInfo().SetSelectedGroupId(-1)
-            Hosting.MyServices.Forms.SetGroupInfo(Nothing)
+            My.Forms.GetGroupInfo().SetGroupAction(0)
+            My.Forms.GetGroupInfo().SetSelectedGroupId(-1)
+            My.Forms.SetGroupInfo(Nothing)
 
             Call grInitGrid()
 
@@ -90,7 +90,7 @@ Public Class GroupListForm
         Try
 
             isLoadingGrid = False
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             objGroup = New GroupReportService
 
@@ -133,9 +133,9 @@ Public Class GroupListForm
             intSelectedRowIndex = dgList.SelectedRows(0).Index
             intPatientNonPivotSelect = dgList.SelectedRows(0).Cells(Resources2.StringTable.GetString2(142712)).Value
 
-            Hosting.MyServices.Forms.GetGroupInfo().SetGroupAction(1)
-            Hosting.MyServices.Forms.GetGroupInfo().SetSelectedGroupId(intPatientNonPivotSelect)
-            Hosting.MyServices.Forms.SetGroupInfo(Nothing)
+            My.Forms.GetGroupInfo().SetGroupAction(1)
+            My.Forms.GetGroupInfo().SetSelectedGroupId(intPatientNonPivotSelect)
+            My.Forms.SetGroupInfo(Nothing)
             Call grInitGrid()
 
             ' This reselects by position, not by id, so after a reload a different group may sit
@@ -413,8 +413,8 @@ Public Class GroupListForm
 
             ' A True second argument prints and False previews, as the two menu handlers show. The
             ' print form reference is cleared after each report.
-            Call Hosting.MyServices.Forms.GetDailyPrint().gtInitialiseReportPatientGroup(dtSearchRelated, True, gstrSelectCriteria)
-            Hosting.MyServices.Forms.SetDailyPrint(Nothing)
+            Call My.Forms.GetDailyPrint().gtInitialiseReportPatientGroup(dtSearchRelated, True, gstrSelectCriteria)
+            My.Forms.SetDailyPrint(Nothing)
         Catch ex As Exception
             AppState.HandleError(strModuleName & ".btnPrint_Click", ex.Message, "")
         End Try
@@ -433,8 +433,8 @@ Public Class GroupListForm
     End Sub
     Private Sub MenuItem1_Click(sender As Object, e As EventArgs) Handles mnuPrintGroupInfo.Click
         Try
-            Call Hosting.MyServices.Forms.GetDailyPrint().gtInitialiseReportPatientGroup(dtSearchRelated, True, gstrSelectCriteria)
-            Hosting.MyServices.Forms.SetDailyPrint(Nothing)
+            Call My.Forms.GetDailyPrint().gtInitialiseReportPatientGroup(dtSearchRelated, True, gstrSelectCriteria)
+            My.Forms.SetDailyPrint(Nothing)
         Catch ex As Exception
             AppState.HandleError(strModuleName & ".gtInitialiseReportPatientGroup", ex.Message, "")
         End Try
@@ -442,8 +442,8 @@ Public Class GroupListForm
 
     Private Sub mnuPreviewGroupInfo_Click(sender As Object, e As EventArgs) Handles mnuPreviewGroupInfo.Click
         Try
-            Call Hosting.MyServices.Forms.GetDailyPrint().gtInitialiseReportPatientGroup(dtSearchRelated, False, gstrSelectCriteria)
-            Hosting.MyServices.Forms.SetDailyPrint(Nothing)
+            Call My.Forms.GetDailyPrint().gtInitialiseReportPatientGroup(dtSearchRelated, False, gstrSelectCriteria)
+            My.Forms.SetDailyPrint(Nothing)
         Catch ex As Exception
             AppState.HandleError(strModuleName & ".gtInitialiseReportPatientGroup", ex.Message, "")
         End Try

@@ -151,7 +151,7 @@ Partial Public Class GuestDocumentForm
 
     Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
             bLoadOK = False
 
@@ -223,7 +223,7 @@ Partial Public Class GuestDocumentForm
             ' Printing is allowed only for an existing document parameter above zero.
             btnPrintImage.Enabled = IIf(_retryCount <= 0, ButtonEnabled.False, ButtonEnabled.True)
             If DocumentCountry = Resources2.StringTable.GetString2(134424) Then
-                Hosting.MyServices.Forms.GetTargetForm().PendingValue = Hosting.MyServices.Forms.GetSourceForm().CurrentValue
+                My.Forms.GetTargetForm().PendingValue = My.Forms.GetSourceForm().CurrentValue
             End If
 
             bLoadOK = True

@@ -534,10 +534,10 @@ Partial Class GuestFolioForm2
 
                         ' The report form receives the updated data and prints it before the record
                         ' is saved.
-                        Hosting.MyServices.Forms.RegistrationPrint.SetReportType(-1)
-                        Hosting.MyServices.Forms.RegistrationPrint.SetRecordId(_selectedReservationId)
-                        Hosting.MyServices.Forms.RegistrationPrint.Fields = lcData
-                        Hosting.MyServices.Forms.RegistrationPrint.PrintReport()
+                        My.Forms.RegistrationPrint.SetReportType(-1)
+                        My.Forms.RegistrationPrint.SetRecordId(_selectedReservationId)
+                        My.Forms.RegistrationPrint.Fields = lcData
+                        My.Forms.RegistrationPrint.PrintReport()
                         ' The check-in path saves with code 10; the reservation path uses
                         ' SaveCheckInRecord with code 7.
                         lbStatus = lcOperations.SaveRecord(lcData, GuestId, 10)
@@ -613,10 +613,10 @@ Partial Class GuestFolioForm2
                             .Item(128) = CStr(CDbl(.Item(128)) - CDbl(.Item(112)) - CDbl(.Item(113)))
                         End With
 
-                        Hosting.MyServices.Forms.RegistrationPrint.SetReportType(-1)
-                        Hosting.MyServices.Forms.RegistrationPrint.SetRecordId(_selectedReservationId)
-                        Hosting.MyServices.Forms.RegistrationPrint.Fields = lcData
-                        Hosting.MyServices.Forms.RegistrationPrint.PrintReport()
+                        My.Forms.RegistrationPrint.SetReportType(-1)
+                        My.Forms.RegistrationPrint.SetRecordId(_selectedReservationId)
+                        My.Forms.RegistrationPrint.Fields = lcData
+                        My.Forms.RegistrationPrint.PrintReport()
                         lbStatus = lcOperations.SaveCheckInRecord(lcData, GuestId, 7)
                         Call RefreshGroupMembers()
                     End If

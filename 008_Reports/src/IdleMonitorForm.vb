@@ -34,13 +34,13 @@ Public Class IdleMonitorForm
             timerTick.Enabled = False
 
 			'Inactivity timer has expired
-			If Hosting.MyServices.MainFormProvider.GetMainForm().WindowState = FormWindowState.Minimized Then
+			If My.Forms.GetMainForm().WindowState = FormWindowState.Minimized Then
 				'User has minimized the application. Set Window State Back To Normal
-				Hosting.MyServices.MainFormProvider.GetMainForm().WindowState = FormWindowState.Maximized
+				My.Forms.GetMainForm().WindowState = FormWindowState.Maximized
 			End If
-			If Not Hosting.MyServices.MainFormProvider.GetStartupForm().IsHandleCreated Then
-				Hosting.MyServices.MainFormProvider.GetStartupForm().ShowDialog()
-				Hosting.MyServices.MainFormProvider.SetStartupForm(Nothing)
+			If Not My.Forms.GetStartupForm().IsHandleCreated Then
+				My.Forms.GetStartupForm().ShowDialog()
+				My.Forms.SetStartupForm(Nothing)
 			End If
 
             iTickCount = 0

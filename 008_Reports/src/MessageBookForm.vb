@@ -288,7 +288,7 @@ Partial Public Class MessageBookForm
   End Sub
   Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
       Try
-          Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+          Icon = My.Forms.GetMainForm().Icon
           Me.AllowFormChrome = AppState.allowFormChrome
 
           messageRecord = New RecordEntity

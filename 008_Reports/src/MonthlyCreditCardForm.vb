@@ -268,7 +268,7 @@ Public Class MonthlyCreditCardForm
     Private Sub MonthlyCreditCardForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
 
-            Me.Icon = CType(Hosting.MyServices.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             oReport = New MonthlyCardSalesReport
             LoadCriteria()
@@ -299,12 +299,12 @@ Public Class MonthlyCreditCardForm
 
     Private Sub btnCardType_Click(sender As Object, e As EventArgs) Handles btnCardType.Click
         Try
-            CType(Hosting.MyServices.Forms.GetCardTypeForm(), System.Windows.Forms.Form).ShowDialog()
+            CType(My.Forms.GetCardTypeForm(), System.Windows.Forms.Form).ShowDialog()
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & Resources2.StringTable.GetString2(367348), ex.Message, "")
         Finally
             ' Runs whether the dialog closed normally or threw.
-            Hosting.MyServices.Forms.SetCardTypeForm(Nothing)
+            My.Forms.SetCardTypeForm(Nothing)
         End Try
     End Sub
 

@@ -139,7 +139,7 @@ Public Class NewCardDialog
 
             AllowFormChrome = True
 
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             LoadCardData()
 
         Catch ex As Exception

@@ -44,7 +44,7 @@ Public Class OtherChargeForm
     Private Sub OtherChargeCode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles MyBase.Load
         Try
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.txtAlias.MaxLength = 5
             Me.txtName.MaxLength = 50
@@ -131,8 +131,8 @@ Public Class OtherChargeForm
             If SaveOtherCharge() Then
                 ' After a successful save, report criteria are cleared and the main screen's
                 ' charge list is reloaded so the entry shows there.
-                Hosting.MyServices.MainFormProvider.GlobalReports().ClearCriteria()
-                Hosting.MyServices.MainFormProvider.GlobalFilters().LoadOtherCharge(Hosting.MyServices.MainFormProvider.GlobalFilters().dgList, False)
+                My.Forms.GlobalReports().ClearCriteria()
+                My.Forms.GlobalFilters().LoadOtherCharge(My.Forms.GlobalFilters().dgList, False)
                 Me.Close()
             End If
         Catch ex As Exception
@@ -219,8 +219,8 @@ Public Class OtherChargeForm
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles btnSave.Click
         If SaveOtherCharge() Then
-            Hosting.MyServices.MainFormProvider.GlobalReports().ClearCriteria()
-            Hosting.MyServices.MainFormProvider.GlobalFilters().LoadOtherCharge(Hosting.MyServices.MainFormProvider.GlobalFilters().dgList, False)
+            My.Forms.GlobalReports().ClearCriteria()
+            My.Forms.GlobalFilters().LoadOtherCharge(My.Forms.GlobalFilters().dgList, False)
             ' Save keeps the dialog open and clears it for the next entry. Save & Close closes it
             ' instead.
             ClearForm()

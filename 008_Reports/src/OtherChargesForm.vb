@@ -1,7 +1,6 @@
 Imports ComponentFactory.Krypton.Toolkit
 Imports zaldetiaMessageBox
 Imports Resources2
-Imports Hosting
 
 ''' <summary>
 ''' Dialog for adding, editing and deleting extra charges on a folio, reservation or group
@@ -255,7 +254,7 @@ Public Class OtherChargesForm
         Try
             ' Snapshot of the folio's changed flag; a close with the first ClosingAction value
             ' puts it back.
-            If Not MyServices.MainFormProvider.GetFolioForm().ChargesPosted Then
+            If Not My.Forms.GetFolioForm().ChargesPosted Then
                 aszmIsChargesChanged = False
             Else
                 aszmIsChargesChanged = True
@@ -478,9 +477,9 @@ Public Class OtherChargesForm
             ' Types 0 to 3 update the folio form's total box and type 4 the group folio form;
             ' other types update neither.
             If aszmInterLockType = 1 Or aszmInterLockType = 2 Or aszmInterLockType = 0 Or aszmInterLockType = 3 Then
-                MyServices.MainFormProvider.GetFolioForm().txtTotalOtherChargesAmt.Text = Format(aszmTotalCharges, AppState.TempPath) ' To Update total charges textbox caption.
+                My.Forms.GetFolioForm().txtTotalOtherChargesAmt.Text = Format(aszmTotalCharges, AppState.TempPath) ' To Update total charges textbox caption.
             ElseIf aszmInterLockType = 4 Then
-                MyServices.MainFormProvider.GetGroupFolioForm().SetOtherChargesAmount(CDbl(Format(aszmTotalCharges, AppState.TempPath)))
+                My.Forms.GetGroupFolioForm().SetOtherChargesAmount(CDbl(Format(aszmTotalCharges, AppState.TempPath)))
             End If
         Catch ex As Exception
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193076), ex.Message, "")
@@ -508,7 +507,7 @@ Public Class OtherChargesForm
             ' flag; the other two post the charges, when changed, by create for types 1, 4 and
             ' 5 or by amend for type 2.
             If ClosingAction = StringTable.GetString2(193080) Then
-                MyServices.MainFormProvider.GetFolioForm().ChargesPosted = aszmIsChargesChanged
+                My.Forms.GetFolioForm().ChargesPosted = aszmIsChargesChanged
             ElseIf ClosingAction = StringTable.GetString2(193084) Or ClosingAction = StringTable.GetString2(193088) Then
                 If aszmIsChargesChanged Then
                     If aszmInterLockType = 1 Or aszmInterLockType = 4 Or aszmInterLockType = 5 Then
@@ -541,7 +540,7 @@ Public Class OtherChargesForm
             ' Keeps every change handler quiet until the form is filled.
             aszmLoading = False
 
-            Me.Icon = MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
 
             AllowFormChrome = AppState.allowFormChrome
             ' Above 96 DPI the header content gets negative padding.
@@ -1356,7 +1355,7 @@ Public Class OtherChargesForm
 
     Private Sub lblUnpostedcall_LinkClicked(sender As Object, e As EventArgs) Handles lblUnpostedcall.LinkClicked
         Try
-            If MyServices.MainFormProvider.GetUnpostedCallsForm().ShowForPosting(aszmFolioId, aszmSplitId, aszmRoomId, aszmMessage) Then
+            If My.Forms.GetUnpostedCallsForm().ShowForPosting(aszmFolioId, aszmSplitId, aszmRoomId, aszmMessage) Then
                 LoadChargesGrid()
                 aszmIsChargesChanged = True
             End If
@@ -1364,7 +1363,7 @@ Public Class OtherChargesForm
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193444), ex.ToString, "")
         Finally
             ' The calls form is cleared whether posting succeeds, fails or throws.
-            MyServices.MainFormProvider.SetUnpostedCallsForm(Nothing)
+            My.Forms.SetUnpostedCallsForm(Nothing)
         End Try
     End Sub
 End Class

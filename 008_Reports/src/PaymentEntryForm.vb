@@ -361,7 +361,7 @@ Public Class PaymentEntryForm
     ''' fills them.
     ''' </summary>
     Private Sub PaymentEntryForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.GetMainForm().Icon
         AllowFormChrome = AppState.allowFormChrome
         mIsLoaded = False
 
@@ -402,7 +402,7 @@ Public Class PaymentEntryForm
             ' again a new payment.
             ResetControls()
             mPaymentRecord.BatchNumber = 0
-            Hosting.MyServices.Forms.PaymentList.RefreshList()
+            My.Forms.PaymentList.RefreshList()
             cboPayTo.Focus()
         End If
 
@@ -507,8 +507,8 @@ Public Class PaymentEntryForm
             ' A receipt exists only for a saved record that holds a gateway auth number in
             ' PaymentMethodId.
             If mRecordId > 0 And mPaymentRecord.PaymentMethodId > 0 Then
-                Hosting.MyServices.Forms.ReceiptViewer.ShowReceipt(mPaymentRecord.PaymentMethodId, mPaymentRecord.CardTypeId)
-                Hosting.MyServices.Forms.ReceiptDialog = Nothing
+                My.Forms.ReceiptViewer.ShowReceipt(mPaymentRecord.PaymentMethodId, mPaymentRecord.CardTypeId)
+                My.Forms.ReceiptDialog = Nothing
             End If
         End If
     End Sub

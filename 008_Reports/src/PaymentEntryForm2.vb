@@ -468,7 +468,7 @@ Partial Public Class PaymentEntryForm2
     ''' <remarks></remarks>
     Private Sub pPaymentFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
             mblnDateLoading = False
             ' Must be created before pForm_Reset, which fills the category and paid-by combos
@@ -525,7 +525,7 @@ Partial Public Class PaymentEntryForm2
                 ' gateway id are zeroed.
                 pForm_Reset()
                 mobjPayment.SetTransactionType(0)
-                Hosting.MyServices.MainFormProvider.GetPaymentListForm().RefreshPayments()
+                My.Forms.GetPaymentListForm().RefreshPayments()
                 cboPaidBy.Focus()
                 mobjPayment.SetGatewayPaymentId(0)
             End If
@@ -665,8 +665,8 @@ Partial Public Class PaymentEntryForm2
         ' AppState.ConfigValue07 is 1.
         If AppState.ConfigValue07 = 1 AndAlso (mintMasterId > 0 And mobjPayment.GetGatewayPaymentId() > 0) Then
             'Only display if there is PG HostID 
-            Hosting.MyServices.MainFormProvider.GetHostDetailForm().ShowHostDetail(mobjPayment.GetGatewayPaymentId(), mobjPayment.GetSettlementId())
-            Hosting.MyServices.MainFormProvider.SetHostDetailForm(Nothing)
+            My.Forms.GetHostDetailForm().ShowHostDetail(mobjPayment.GetGatewayPaymentId(), mobjPayment.GetSettlementId())
+            My.Forms.SetHostDetailForm(Nothing)
         End If
     End Sub
 

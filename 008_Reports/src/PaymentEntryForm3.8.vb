@@ -285,10 +285,10 @@ Partial Public Class PaymentEntryForm3
     ''' is cleared either way.
     ''' </summary>
     Private Sub SavePayment2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
-        If Hosting.MyServices.Forms.SearchForm.ShowSearch(Resources2.StringTable.GetString2(109940), dtpPaymentDate.Value, _creditsBalance, _sourceId, _refUnitName, _cardNumber, _refGuestCode, _accountName) Then
+        If My.Forms.SearchForm.ShowSearch(Resources2.StringTable.GetString2(109940), dtpPaymentDate.Value, _creditsBalance, _sourceId, _refUnitName, _cardNumber, _refGuestCode, _accountName) Then
             RefreshReferenceDisplay()
         End If
-        Hosting.MyServices.Forms.SearchForm = Nothing
+        My.Forms.SearchForm = Nothing
     End Sub
 
     ''' <summary>
@@ -466,8 +466,8 @@ Partial Public Class PaymentEntryForm3
         If AppState.ConfigValue07 = 1 Then
             _clickCount += 1
             If _clickCount = 2 AndAlso (_calendarColumn > 0 Or Val(cboCreditCard.Tag) > 0) Then
-                Hosting.MyServices.Forms.OtherCodeForm.ShowForIds(CInt(IIf(_calendarColumn > 0, _calendarColumn, Val(cboCreditCard.Tag))), _authorizeRefId)
-                Hosting.MyServices.Forms.OtherCodeForm = Nothing
+                My.Forms.OtherCodeForm.ShowForIds(CInt(IIf(_calendarColumn > 0, _calendarColumn, Val(cboCreditCard.Tag))), _authorizeRefId)
+                My.Forms.OtherCodeForm = Nothing
                 _clickCount = 0
             End If
         End If

@@ -35,7 +35,7 @@ Public Class ReceiptReportForm4
         Dim strFilename As String
 
         Try
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             _rptController = New ReportController
 

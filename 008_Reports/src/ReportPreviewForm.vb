@@ -61,7 +61,7 @@ Public Class ReportPreviewForm
         '   Returns   :     none 
         ' ---------------------------------------------------------------------------------
         Try
-            Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Icon = My.Forms.GetMainForm().Icon
 
             AllowFormChrome = AppState.allowFormChrome
 

@@ -43,7 +43,7 @@ Public Class ReportPromptForm
     Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' In this mode the title set from resources is kept.
             If msFormAction = Resources2.StringTable.GetString2(130004) Then Exit Sub
@@ -71,19 +71,19 @@ Public Class ReportPromptForm
                 End If
                 ' The backup runs only when both ShowParameters and ShowDetails are False.
                 If AppSettings.ShowParameters = False And AppSettings.ShowDetails = False Then
-                    Dim oReport As BackupForm = Hosting.MyServices.Forms.GetBackupForm()
+                    Dim oReport As BackupForm = My.Forms.GetBackupForm()
                     oReport.SetIsLocked(True)
                     oReport.txtPath.Text = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(130024)
                     oReport.OnBackupClick(sender, e)
                     oReport.SetIsLocked(False)
                     oReport = Nothing
                 End If
-                Hosting.MyServices.Forms.GetMainForm().TryPostInventoryDate(mdStartDate)
+                My.Forms.GetMainForm().TryPostInventoryDate(mdStartDate)
                 ' For a start date D this processes D-1 through D, with D-1 as the third argument.
                 dpd.ProcessDateRange(mdStartDate.AddDays(-1), mdStartDate, mdStartDate.AddDays(-1))
                 dpd.LogUserAction(mdStartDate)
             Else
-                Hosting.MyServices.Forms.GetMainForm().TryRefreshInventoryDate(mdStartDate)
+                My.Forms.GetMainForm().TryRefreshInventoryDate(mdStartDate)
                 ' When the closing is skipped, only day D itself is processed.
                 dpd.ProcessDateRange(mdStartDate, mdStartDate, mdStartDate)
             End If

@@ -24,7 +24,7 @@ Public Class ReportViewerForm12
     Private Sub ReportViewerForm12_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'icon
-            Me.Icon = CType(Hosting.MyServices.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
             '
             'form chrome
             '

@@ -112,7 +112,7 @@ Public Class ReportViewerForm5
 
         Try
             'Coloring
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -341,7 +341,7 @@ Partial Public Class ReportViewerForm6
         RptName = ""
 
         Try
-            Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Icon = My.Forms.GetMainForm().Icon
             AllowFormChrome = AppState.allowFormChrome
             Text = StringTable.GetString2(343188)
 

@@ -50,7 +50,7 @@ Partial Class ReservationForm
 								End If
 								' Focus moves on only after the date-based call, not after the
 								' Case 0 or Case 1 calls.
-								Hosting.MyServices.Forms.SelectNextControlOnActiveChild(Nothing)
+								My.Forms.SelectNextControlOnActiveChild(Nothing)
 						End Select
 					Case 2
 					Case 4
@@ -90,7 +90,7 @@ Partial Class ReservationForm
 																			False,
 																			CBool(FieldValues(157)), True, False, AppState.WarningDays)
 								End If
-								Hosting.MyServices.Forms.SelectNextControlOnActiveChild(Nothing)
+								My.Forms.SelectNextControlOnActiveChild(Nothing)
 						End Select
 				End Select
 				Exit Sub
@@ -123,7 +123,7 @@ Partial Class ReservationForm
 																CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), False, CBool(FieldValues(157)),
 																True, False, AppState.PurgeDays)
 						End If
-						Hosting.MyServices.Forms.SelectNextControlOnActiveChild(Nothing)
+						My.Forms.SelectNextControlOnActiveChild(Nothing)
 				End Select
 			End If
 

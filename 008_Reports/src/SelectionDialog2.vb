@@ -202,7 +202,7 @@ Public Class SelectionDialog2
             ' Set back to True only after the grid is filled, so the load does not react to cell
             ' clicks.
             blnEditMode = False
-            Me.Icon = Global.Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             PopulateGrid(dgList)
             isFromOptionButtonClicked = False
@@ -217,7 +217,7 @@ Public Class SelectionDialog2
             Try
                 If SaveSelection() Then ' Save each from dgList but doesn't need to update every record if the content doesn't change
                     If rptSelectedColumnName = Global.Reports.ResourceStrings.StringTable.GetString2(192360) Then
-                        Call Global.Hosting.MyServices.Forms.GetOwnerForm().ChangeButtonText(False)
+                        Call My.Forms.GetOwnerForm().ChangeButtonText(False)
                     End If
                 End If
                 ' Set even when SaveSelection returned False, so OpenDialog reports True after any

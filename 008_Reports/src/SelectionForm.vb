@@ -143,8 +143,8 @@ Public Class SelectionForm
                 If chk.Checked Then sf.Add(key, summaryFields(key))
                 i += 1
             Next
-            Hosting.MyServices.MainFormProvider.GetModuleForm().ActualizarCamposSumarizados(sf)
-            Hosting.MyServices.MainFormProvider.GetModuleForm().Refrescar_Click(sender, e)
+            My.Forms.GetModuleForm().ActualizarCamposSumarizados(sf)
+            My.Forms.GetModuleForm().Refrescar_Click(sender, e)
             Me.Close()
 
         Catch ex As Exception
@@ -166,7 +166,7 @@ Public Class SelectionForm
                 End If
             Next
             If total = fieldCount Then Me.btnAll.Checked = ButtonCheckState.Unchecked
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
         Catch ex As Exception
             AppState.HandleError(Me.errorSource & Resources2.StringTable.GetString2(303652), ex.Message, "")
         End Try

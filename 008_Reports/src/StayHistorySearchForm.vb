@@ -81,7 +81,7 @@ Public Class StayHistorySearchForm
 
     Private Sub StayHistorySearchForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Cleared on every Load so the current stay is pre-selected again.
             rowSelectionDone = False
@@ -122,7 +122,7 @@ Public Class StayHistorySearchForm
             ' Only these two caller names receive the chosen values. Any other caller learns only
             ' the True return from ShowSearch.
             If callerName = Resources2.StringTable.GetString2(199300) Then
-                With Hosting.MyServices.Forms.PaymentEntryForm3
+                With My.Forms.PaymentEntryForm3
                     .SetSourceId(selectedId)
                     .SetRefUnitName(unitName)
                     .SetRefGuestName(guestName)
@@ -130,7 +130,7 @@ Public Class StayHistorySearchForm
                     .SetCurrencyCode(currencyCode)
                 End With
             ElseIf callerName = Resources2.StringTable.GetString2(199304) Then
-                With Hosting.MyServices.Forms.PaymentForm2
+                With My.Forms.PaymentForm2
                     ' These are the same five values as above, mapped onto this form's differently
                     ' named setters.
                     .SetItemCount(selectedId)

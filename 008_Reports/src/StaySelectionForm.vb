@@ -140,7 +140,7 @@ Public Class StaySelectionForm
     End Sub
     Private Sub frmLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.GetMainForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' moResv must exist before doLookup and doSelectButton use it.
             moResv = New GuestGrid()
@@ -258,7 +258,7 @@ Public Class StaySelectionForm
                         sGuestInfo = Resources2.StringTable.GetString2(199012)
                         bAskToSave = zaldetiaMsgBox.Show(sGuestInfo, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
                         If bAskToSave <> vbNo Then
-                            oLstStay.ProcessRecords(Hosting.MyServices.Forms.ReservationForm.GetText3(), iRateID, iPartySize)
+                            oLstStay.ProcessRecords(My.Forms.ReservationForm.GetText3(), iRateID, iPartySize)
                         End If
                     End If
                     miQPartySize = iPartySize
@@ -303,10 +303,10 @@ Public Class StaySelectionForm
                 ' The plan type is set first so that cboPlanType.SelectedValue below reflects the
                 ' copied plan.
                 If sPlanTypeSelected <> "" Then
-                    Hosting.MyServices.Forms.ReservationForm.cboPlanType.Text = sPlanTypeSelected
+                    My.Forms.ReservationForm.cboPlanType.Text = sPlanTypeSelected
                 End If
-                Hosting.MyServices.Forms.ReservationForm.EnableRateEvents(True)
-                dNumNights = oLstStay.ComputeRoundedAmount(Hosting.MyServices.Forms.ReservationForm.cboPlanType.SelectedValue)
+                My.Forms.ReservationForm.EnableRateEvents(True)
+                dNumNights = oLstStay.ComputeRoundedAmount(My.Forms.ReservationForm.cboPlanType.SelectedValue)
 
                 ' The period starts at AppState.LastBusinessDate, not at the copied stay's dates,
                 ' which only appear in the prompt. For example, a rate of 80 with 3 days gives
@@ -316,14 +316,14 @@ Public Class StaySelectionForm
                 ' The raw total is written while EnableRateEvents(True) is in effect. The
                 ' formatted rewrite happens with EnableRateEvents(False), so only the unformatted
                 ' value passes through that switch.
-                Hosting.MyServices.Forms.ReservationForm.txtRatePeriod.Text = nRate
-                Hosting.MyServices.Forms.ReservationForm.EnableRateEvents(False)
+                My.Forms.ReservationForm.txtRatePeriod.Text = nRate
+                My.Forms.ReservationForm.EnableRateEvents(False)
 
-                Hosting.MyServices.Forms.ReservationForm.txtRatePeriod.Text = Format(nRate, AppState.TempPath)
-                Hosting.MyServices.Forms.ReservationForm.EnableRateEvents(True)
+                My.Forms.ReservationForm.txtRatePeriod.Text = Format(nRate, AppState.TempPath)
+                My.Forms.ReservationForm.EnableRateEvents(True)
                 mbGuestSelected = True
                 ' The audit receives the period total, not the per-night rate.
-                moResv.WriteAuditLog(nRate, iPartyLevelID, Hosting.MyServices.Forms.ReservationForm.GetText3())
+                moResv.WriteAuditLog(nRate, iPartyLevelID, My.Forms.ReservationForm.GetText3())
             End If
             ' This block runs whether or not the rate copy was accepted.
             If AppState.IsCloudEnabled Then
@@ -332,26 +332,26 @@ Public Class StaySelectionForm
                     sGuestInfo = Resources2.StringTable.GetString2(199052)
                     bAskToSave = zaldetiaMsgBox.Show(sGuestInfo, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
                     If bAskToSave <> vbNo Then
-                        oLstStay.RemoveRecord(Hosting.MyServices.Forms.ReservationForm.GetText3())
-                        oLstStay.SendNotice(Hosting.MyServices.Forms.ReservationForm.GetText3())
-                        oLstStay.SaveRecord(Hosting.MyServices.Forms.ReservationForm.GetText3())
+                        oLstStay.RemoveRecord(My.Forms.ReservationForm.GetText3())
+                        oLstStay.SendNotice(My.Forms.ReservationForm.GetText3())
+                        oLstStay.SaveRecord(My.Forms.ReservationForm.GetText3())
 
                         ' Log type 1 uses the guest's column 24 stay when no history id was
                         ' chosen, or else the booking's stay id. Type 2 uses the reservation's
                         ' rate id.
                         If iStayID <= 0 And iRateID <= 0 Then
-                            oLstStay.WriteLogEntry(1, dgList.Item(24, idx).Value, Hosting.MyServices.Forms.ReservationForm.GetText3())
-                            oLstStay.SyncItems(dgList.Item(24, idx).Value, Hosting.MyServices.Forms.ReservationForm.GetText3(), 1)
-                            oLstStay.WriteStatusLog(1, Val(dgList.Item(24, idx).Value), Hosting.MyServices.Forms.ReservationForm.GetText3())
+                            oLstStay.WriteLogEntry(1, dgList.Item(24, idx).Value, My.Forms.ReservationForm.GetText3())
+                            oLstStay.SyncItems(dgList.Item(24, idx).Value, My.Forms.ReservationForm.GetText3(), 1)
+                            oLstStay.WriteStatusLog(1, Val(dgList.Item(24, idx).Value), My.Forms.ReservationForm.GetText3())
                         Else
                             If Not bNoStay Then
-                                oLstStay.WriteLogEntry(1, iStayID, Hosting.MyServices.Forms.ReservationForm.GetText3())
-                                oLstStay.SyncItems(iStayID, Hosting.MyServices.Forms.ReservationForm.GetText3(), 1)
-                                oLstStay.WriteStatusLog(1, iStayID, Hosting.MyServices.Forms.ReservationForm.GetText3())
+                                oLstStay.WriteLogEntry(1, iStayID, My.Forms.ReservationForm.GetText3())
+                                oLstStay.SyncItems(iStayID, My.Forms.ReservationForm.GetText3(), 1)
+                                oLstStay.WriteStatusLog(1, iStayID, My.Forms.ReservationForm.GetText3())
                             Else
-                                oLstStay.WriteLogEntry(2, iRateID, Hosting.MyServices.Forms.ReservationForm.GetText3())
-                                oLstStay.SyncItems(iRateID, Hosting.MyServices.Forms.ReservationForm.GetText3(), 2)
-                                oLstStay.WriteStatusLog(2, iRateID, Hosting.MyServices.Forms.ReservationForm.GetText3())
+                                oLstStay.WriteLogEntry(2, iRateID, My.Forms.ReservationForm.GetText3())
+                                oLstStay.SyncItems(iRateID, My.Forms.ReservationForm.GetText3(), 2)
+                                oLstStay.WriteStatusLog(2, iRateID, My.Forms.ReservationForm.GetText3())
                             End If
                         End If
 
@@ -359,7 +359,7 @@ Public Class StaySelectionForm
                         dicSearch.Clear()
                         ' miID is the iSelectIdx passed to OpenStayPicker, which defaults to -1.
                         dicSearch.Add(Resources2.StringTable.GetString2(199060), miID)
-                        dicSearch.Add(Resources2.StringTable.GetString2(199064), Hosting.MyServices.Forms.ReservationForm.GetText3())
+                        dicSearch.Add(Resources2.StringTable.GetString2(199064), My.Forms.ReservationForm.GetText3())
 
                         DatabaseModule.ExecuteNonQueryWithParameters(sPriceInfo, dicSearch)
                     End If

@@ -209,8 +209,8 @@ Partial Public Class TapeChartForm
 
                 ' The tab and unit type are selected before the floor selection and pending
                 ' updates are applied, because those steps run against the selected view.
-                Hosting.MyServices.Forms.GetMainForm().SelectTab(3)
-                Hosting.MyServices.Forms.GetMainForm().SetMaxRetries(_lastVisibleRow)
+                My.Forms.GetMainForm().SelectTab(3)
+                My.Forms.GetMainForm().SetMaxRetries(_lastVisibleRow)
 
                 ApplyFloorSelection(sender, e)
                 ApplyPendingUpdates()
@@ -222,7 +222,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix + Resources2.StringTable.GetString2(179984), ex.Message, "")
         Finally
             ' The status is cleared on every path, including the early exits.
-            Hosting.MyServices.Forms.SetStatus(Nothing)
+            My.Forms.SetStatus(Nothing)
         End Try
     End Sub
 

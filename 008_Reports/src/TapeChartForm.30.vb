@@ -11,11 +11,11 @@ Partial Public Class TapeChartForm
             Handles btnUnitChangeReport.Click
         Try
             HandleReportClick(sender, e)
-            Hosting.MyServices.Forms.GetUnitChangeReportForm().ShowDialog()
+            My.Forms.GetUnitChangeReportForm().ShowDialog()
             ' The stored form reference is cleared only after the modal dialog returns. If
             ' ShowDialog throws, this line is skipped and the previous reference stays stored. The
             ' same Get, ShowDialog, Set(Nothing) order is used by the other report handlers.
-            Hosting.MyServices.Forms.SetUnitChangeReportForm(Nothing)
+            My.Forms.SetUnitChangeReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182860), ex.Message, "")
         End Try
@@ -62,8 +62,8 @@ Partial Public Class TapeChartForm
                 ' wrapper's text, not the add-in's own message.
                 Call entryMethod.Invoke(pluginInstance, pluginArgs)
             Else
-                Hosting.MyServices.Forms.GetGuestArrivalReportForm().ShowDialog()
-                Hosting.MyServices.Forms.SetGuestArrivalReportForm(Nothing)
+                My.Forms.GetGuestArrivalReportForm().ShowDialog()
+                My.Forms.SetGuestArrivalReportForm(Nothing)
                 Exit Sub
             End If
         Catch ex As System.Exception
@@ -99,8 +99,8 @@ Partial Public Class TapeChartForm
                 entryMethod = pluginType.GetMethod(Resources2.StringTable.GetString2(182896))
                 Call entryMethod.Invoke(pluginInstance, pluginArgs)
             Else
-                Hosting.MyServices.Forms.GetGuestDepartureReportForm().ShowDialog()
-                Hosting.MyServices.Forms.SetGuestDepartureReportForm(Nothing)
+                My.Forms.GetGuestDepartureReportForm().ShowDialog()
+                My.Forms.SetGuestDepartureReportForm(Nothing)
                 Exit Sub
             End If
 
@@ -115,8 +115,8 @@ Partial Public Class TapeChartForm
             HandleReportClick(sender, e)
             ' This report is started through LoadReport with the last business date instead of
             ' ShowDialog. The stored reference is still cleared afterwards.
-            Hosting.MyServices.Forms.GetDailyRentalReportForm().LoadReport(False, AppState.LastBusinessDate, False)
-            Hosting.MyServices.Forms.SetDailyRentalReportForm(Nothing)
+            My.Forms.GetDailyRentalReportForm().LoadReport(False, AppState.LastBusinessDate, False)
+            My.Forms.SetDailyRentalReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182904), ex.Message, "")
         End Try
@@ -126,8 +126,8 @@ Partial Public Class TapeChartForm
             Handles btnMonthlyReport.Click
         Try
             HandleReportClick(sender, e)
-            Hosting.MyServices.Forms.GetMonthlyReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetMonthlyReportForm(Nothing)
+            My.Forms.GetMonthlyReportForm().ShowDialog()
+            My.Forms.SetMonthlyReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182908), ex.Message, "")
         End Try
@@ -136,8 +136,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenStartupDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnMonthlyRentalReport.Click
         Try
-            Hosting.MyServices.Forms.GetMonthlyRentalReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetMonthlyRentalReportForm(Nothing)
+            My.Forms.GetMonthlyRentalReportForm().ShowDialog()
+            My.Forms.SetMonthlyRentalReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182912), ex.Message, "")
         End Try
@@ -147,8 +147,8 @@ Partial Public Class TapeChartForm
             Handles btnYearlyReport.Click
         Try
             HandleReportClick(sender, e)
-            Hosting.MyServices.Forms.GetYearlyReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetYearlyReportForm(Nothing)
+            My.Forms.GetYearlyReportForm().ShowDialog()
+            My.Forms.SetYearlyReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182916), ex.Message, "")
         End Try
@@ -157,8 +157,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenPanelAndReset(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnYearlyRentalReport.Click
         Try
-            Hosting.MyServices.Forms.GetYearlyRentalReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetYearlyRentalReportForm(Nothing)
+            My.Forms.GetYearlyRentalReportForm().ShowDialog()
+            My.Forms.SetYearlyRentalReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182920), ex.Message, "")
         End Try
@@ -168,8 +168,8 @@ Partial Public Class TapeChartForm
             Handles btnGuestDataBase.Click
         Try
             HandleReportClick(sender, e)
-            Hosting.MyServices.Forms.GetGuestDataBaseForm().ShowDialog()
-            Hosting.MyServices.Forms.SetGuestDataBaseForm(Nothing)
+            My.Forms.GetGuestDataBaseForm().ShowDialog()
+            My.Forms.SetGuestDataBaseForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182924), ex.Message, "")
         End Try
@@ -178,8 +178,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenDetailDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuNetLock.Click
         Try
-            Hosting.MyServices.Forms.GetNetLockForm().ShowDialog()
-            Hosting.MyServices.Forms.SetNetLockForm(Nothing)
+            My.Forms.GetNetLockForm().ShowDialog()
+            My.Forms.SetNetLockForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182928), ex.Message, "")
         End Try
@@ -200,8 +200,8 @@ Partial Public Class TapeChartForm
             Handles btnReminder.Click
         Try
             HandleReportClick(sender, e)
-            Hosting.MyServices.Forms.GetReminderForm().ShowDialog()
-            Hosting.MyServices.Forms.SetReminderForm(Nothing)
+            My.Forms.GetReminderForm().ShowDialog()
+            My.Forms.SetReminderForm(Nothing)
 
             ' The reminder timer runs only while ReportTable has rows. When ReportTable is
             ' Nothing, the timer keeps whatever state it already had.
@@ -230,8 +230,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenLedgerDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuRemainingGuestCheckOutReport.Click
         Try
-            Hosting.MyServices.Forms.GetRemainingGuestCheckOutReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetRemainingGuestCheckOutReportForm(Nothing)
+            My.Forms.GetRemainingGuestCheckOutReportForm().ShowDialog()
+            My.Forms.SetRemainingGuestCheckOutReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182944), ex.Message, "")
         End Try
@@ -241,8 +241,8 @@ Partial Public Class TapeChartForm
             Handles btnHouseKeepingUnitAssignment.Click
         Try
             HandleReportClick(sender, e)
-            Hosting.MyServices.Forms.GetHouseKeepingUnitAssignmentForm().ShowDialog()
-            Hosting.MyServices.Forms.SetHouseKeepingUnitAssignmentForm(Nothing)
+            My.Forms.GetHouseKeepingUnitAssignmentForm().ShowDialog()
+            My.Forms.SetHouseKeepingUnitAssignmentForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182948), ex.Message, "")
         End Try
@@ -252,8 +252,8 @@ Partial Public Class TapeChartForm
             Handles btnAccountsPayable.Click
         Try
             HandleReportClick(sender, e)
-            Hosting.MyServices.Forms.GetAccountsPayableForm().ShowDialog()
-            Hosting.MyServices.Forms.SetAccountsPayableForm(Nothing)
+            My.Forms.GetAccountsPayableForm().ShowDialog()
+            My.Forms.SetAccountsPayableForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182952), ex.Message, "")
         End Try
@@ -262,8 +262,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenAccountDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuBlockUnitReport.Click
         Try
-            Hosting.MyServices.Forms.GetBlockUnitReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetBlockUnitReportForm(Nothing)
+            My.Forms.GetBlockUnitReportForm().ShowDialog()
+            My.Forms.SetBlockUnitReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182956), ex.Message, "")
         End Try
@@ -278,8 +278,8 @@ Partial Public Class TapeChartForm
             AppState.IsContactVerified = True
 
             If AppState.ShiftReportEnabled = True Then
-                Hosting.MyServices.Forms.GetShiftCashiersReportForm().ShowDialog()
-                Hosting.MyServices.Forms.SetShiftCashiersReportForm(Nothing)
+                My.Forms.GetShiftCashiersReportForm().ShowDialog()
+                My.Forms.SetShiftCashiersReportForm(Nothing)
             End If
 
             ' IsContactVerified was set to True a few lines up, so HandleReportClick runs here
@@ -290,9 +290,9 @@ Partial Public Class TapeChartForm
 
             ' Here the stored form is cleared before it is fetched. Everywhere else in this class
             ' the reference is cleared only after the dialog closes.
-            Hosting.MyServices.Forms.SetChangeDeskUserForm(Nothing)
+            My.Forms.SetChangeDeskUserForm(Nothing)
 
-            Hosting.MyServices.Forms.GetChangeDeskUserForm().ShowDialog()
+            My.Forms.GetChangeDeskUserForm().ShowDialog()
 
             ' A non-positive ClientModuleId after the user change closes the whole form. Exit Sub
             ' still runs the Finally block, which then skips RefreshNetworkTimer because of the
@@ -445,8 +445,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenReportDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnAbout.Click
         Try
-            Hosting.MyServices.Forms.GetAboutForm().ShowDialog()
-            Hosting.MyServices.Forms.SetAboutForm(Nothing)
+            My.Forms.GetAboutForm().ShowDialog()
+            My.Forms.SetAboutForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183080), ex.Message, "")
         End Try
@@ -461,8 +461,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenSettingsDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuCreditCardActivityReport.Click
         Try
-            Hosting.MyServices.Forms.GetCreditCardActivityReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetCreditCardActivityReportForm(Nothing)
+            My.Forms.GetCreditCardActivityReportForm().ShowDialog()
+            My.Forms.SetCreditCardActivityReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183084), ex.Message, "")
         End Try
@@ -471,8 +471,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenAuditDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnMohelRabbi.Click
         Try
-            Hosting.MyServices.Forms.GetMohelRabbiForm().ShowDialog()
-            Hosting.MyServices.Forms.SetMohelRabbiForm(Nothing)
+            My.Forms.GetMohelRabbiForm().ShowDialog()
+            My.Forms.SetMohelRabbiForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183088), ex.Message, "")
         End Try
@@ -481,8 +481,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenCashDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnMohelRabbiReport.Click
 
-        Hosting.MyServices.Forms.GetMohelRabbiReportForm().ShowDialog()
-        Hosting.MyServices.Forms.SetMohelRabbiReportForm(Nothing)
+        My.Forms.GetMohelRabbiReportForm().ShowDialog()
+        My.Forms.SetMohelRabbiReportForm(Nothing)
 
     End Sub
 
@@ -491,8 +491,8 @@ Partial Public Class TapeChartForm
         Try
             ' The cashiers report is started with ShowCashiersReport(True) rather than ShowDialog.
             ' The reference is cleared the same way as for the other reports.
-            Hosting.MyServices.Forms.GetShiftCashiersReportForm().ShowCashiersReport(True)
-            Hosting.MyServices.Forms.SetShiftCashiersReportForm(Nothing)
+            My.Forms.GetShiftCashiersReportForm().ShowCashiersReport(True)
+            My.Forms.SetShiftCashiersReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183092), ex.Message, "")
         End Try
@@ -523,8 +523,8 @@ Partial Public Class TapeChartForm
                 entryMethod = pluginType.GetMethod(Resources2.StringTable.GetString2(183108))
                 Call entryMethod.Invoke(pluginInstance, pluginArgs)
             Else
-                Hosting.MyServices.Forms.GetGuestClassificationReportForm().ShowDialog()
-                Hosting.MyServices.Forms.SetGuestClassificationReportForm(Nothing)
+                My.Forms.GetGuestClassificationReportForm().ShowDialog()
+                My.Forms.SetGuestClassificationReportForm(Nothing)
             End If
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183112), ex.Message, "")
@@ -557,8 +557,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenPreferencesDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuUnitsSoldReport.Click
         Try
-            Hosting.MyServices.Forms.GetUnitsSoldReportForm().ShowDialog()
-            Hosting.MyServices.Forms.SetUnitsSoldReportForm(Nothing)
+            My.Forms.GetUnitsSoldReportForm().ShowDialog()
+            My.Forms.SetUnitsSoldReportForm(Nothing)
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183120), ex.Message, "")
         End Try

@@ -53,24 +53,24 @@ Partial Public Class TapeChartForm
                 ' The default stay is one night, so a visit on the 10th departs on the 11th.
                 departureDate = DateAdd(DateInterval.Day, 1, visitDate)
 
-                loader.BuildReportQuery(visitDate, departureDate, foundUnitId, tsBuilding.Tag, tabFloor.SelectedPage.Tag, Hosting.MyServices.Forms.ReservationForm.cboUnit, -1, Date.MinValue, Date.MinValue, -1, "", False, "", 0)
+                loader.BuildReportQuery(visitDate, departureDate, foundUnitId, tsBuilding.Tag, tabFloor.SelectedPage.Tag, My.Forms.ReservationForm.cboUnit, -1, Date.MinValue, Date.MinValue, -1, "", False, "", 0)
                 If AppState.IsGridLinesVisible = True Then
-                    sender.Tag = Hosting.MyServices.Forms.ReservationForm.cboUnit.SelectedValue
-                    Hosting.MyServices.Forms.ReservationForm.SetInt7(0)
+                    sender.Tag = My.Forms.ReservationForm.cboUnit.SelectedValue
+                    My.Forms.ReservationForm.SetInt7(0)
                 Else
                     sender.Tag = -1
-                    Hosting.MyServices.Forms.ReservationForm.SetInt7(3)
+                    My.Forms.ReservationForm.SetInt7(3)
                 End If
                 ' An empty unit list stops here unless unassigned bookings are allowed, in which
                 ' case the tag becomes -1 and the form is put in mode 3.
-                If Hosting.MyServices.Forms.ReservationForm.cboUnit.Items.Count = 0 Then
+                If My.Forms.ReservationForm.cboUnit.Items.Count = 0 Then
 
                     If AppState.AllowUnassigned = False Then
                         zaldetiaMsgBox.Show(Localizer.GetMessage(976, Resources2.StringTable.GetString2(175836)), AppState.AppTitle, MessageBoxIcon.Stop)
                         Exit Sub
                     Else
                         sender.Tag = -1
-                        Hosting.MyServices.Forms.ReservationForm.SetInt7(3)
+                        My.Forms.ReservationForm.SetInt7(3)
                     End If
 
                 End If
@@ -117,11 +117,11 @@ Partial Public Class TapeChartForm
                     If IsLoaded = False Then
                         If AppState.ConfigValue102 = 3 Then
                             If _groupId > 0 Then
-                                Hosting.MyServices.Forms.ReservationForm.SetInt4(QueryReportTotal(_groupId, 2))
-                                Hosting.MyServices.Forms.ReservationForm.SetInt2(_groupId)
-                                Hosting.MyServices.Forms.ReservationForm.SetFlag1(True)
+                                My.Forms.ReservationForm.SetInt4(QueryReportTotal(_groupId, 2))
+                                My.Forms.ReservationForm.SetInt2(_groupId)
+                                My.Forms.ReservationForm.SetFlag1(True)
                             Else
-                                Hosting.MyServices.Forms.ReservationForm.SetInt4(QueryReportValue(Me.ActiveDay, 2))
+                                My.Forms.ReservationForm.SetInt4(QueryReportValue(Me.ActiveDay, 2))
                             End If
 
                         Else
@@ -137,8 +137,8 @@ Partial Public Class TapeChartForm
                     Else
                         ' Once the chart is loaded the status is forced to 1 and read back, so the
                         ' vacancy check further down never blocks.
-                        Hosting.MyServices.Forms.ReservationForm.SetInt4(1)
-                        _bookingStatus = Hosting.MyServices.Forms.ReservationForm.GetInt4()
+                        My.Forms.ReservationForm.SetInt4(1)
+                        _bookingStatus = My.Forms.ReservationForm.GetInt4()
                     End If
 
 
@@ -167,14 +167,14 @@ Partial Public Class TapeChartForm
 
                 ' Request counts 1 to 4 and 9 pass the unit, reservation and booking status on to
                 ' the form. The group is passed only when IsPrinterReady is set.
-                Hosting.MyServices.Forms.ReservationForm.SetInt1(Me.ActiveDay)
+                My.Forms.ReservationForm.SetInt1(Me.ActiveDay)
 
                 If AppState.IsPrinterReady Then
-                    Hosting.MyServices.Forms.ReservationForm.SetInt2(Me._groupId)
+                    My.Forms.ReservationForm.SetInt2(Me._groupId)
                 End If
 
-                Hosting.MyServices.Forms.ReservationForm.SetInt3(Me._reservationId)
-                Hosting.MyServices.Forms.ReservationForm.SetInt4(Me._bookingStatus)
+                My.Forms.ReservationForm.SetInt3(Me._reservationId)
+                My.Forms.ReservationForm.SetInt4(Me._bookingStatus)
 
             ElseIf AppState.ActiveRequestCount = 6 Or
                    AppState.ActiveRequestCount = 5 Or
@@ -185,9 +185,9 @@ Partial Public Class TapeChartForm
 
                 ' Request counts 5 to 8 and 10 pass the row and extra days and force the form into
                 ' mode 3.
-                Hosting.MyServices.Forms.ReservationForm.SetInt6(Me._lastVisibleRow)
-                Hosting.MyServices.Forms.ReservationForm.SetInt5(Me._extraDays)
-                Hosting.MyServices.Forms.ReservationForm.SetInt7(3)
+                My.Forms.ReservationForm.SetInt6(Me._lastVisibleRow)
+                My.Forms.ReservationForm.SetInt5(Me._extraDays)
+                My.Forms.ReservationForm.SetInt7(3)
             End If
             Dim openReservation As Boolean = True
             Dim blockedByStatus As Boolean = False
@@ -215,9 +215,9 @@ Partial Public Class TapeChartForm
                 ' A blocked unit opens the unit selection form instead, and the reservation form
                 ' is not opened.
                 If blockedByStatus Then
-                    Hosting.MyServices.Forms.RoomSelectionForm.ShowDialogFor(unitTypeId, Me.ActiveDay, visitDate)
-                    Hosting.MyServices.Forms.GuestLookupForm = Nothing
-                    Hosting.MyServices.Forms.ReservationListForm = Nothing
+                    My.Forms.RoomSelectionForm.ShowDialogFor(unitTypeId, Me.ActiveDay, visitDate)
+                    My.Forms.GuestLookupForm = Nothing
+                    My.Forms.ReservationListForm = Nothing
                     openReservation = False
                 End If
 
@@ -232,7 +232,7 @@ Partial Public Class TapeChartForm
             If openReservation Then
                 Me.Cursor = Cursors.WaitCursor
                 Me.IsRefreshNeeded = False
-                With Hosting.MyServices.Forms.ReservationForm
+                With My.Forms.ReservationForm
                     If .TrySaveRecord(unitTypeId, Me.ActiveDay, checkInId, _reservationId, Me._extraDays, "") Then
 
 
@@ -247,7 +247,7 @@ Partial Public Class TapeChartForm
                         If Me.IsRefreshNeeded = True Then
 
 
-                            Hosting.MyServices.Forms.MainForm.BroadcastChange(Resources2.StringTable.GetString2(175876), Me._fieldValues, AppState.CurrentUserName)
+                            My.Forms.MainForm.BroadcastChange(Resources2.StringTable.GetString2(175876), Me._fieldValues, AppState.CurrentUserName)
 
 
                             If AppState.ConfigValue102 = 3 Then
@@ -259,14 +259,14 @@ Partial Public Class TapeChartForm
                             Application.DoEvents()
 
                             Me.IsRefreshNeeded = False
-                            Hosting.MyServices.Forms.RoomStatusForm = Nothing
+                            My.Forms.RoomStatusForm = Nothing
 
                             Me.RefreshFloorView()
                             Application.DoEvents()
                         End If
                     End If
 
-                    Hosting.MyServices.Forms.ReservationListForm = Nothing
+                    My.Forms.ReservationListForm = Nothing
                 End With
                 Me.Cursor = Cursors.Default
             End If

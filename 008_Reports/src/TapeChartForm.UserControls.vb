@@ -25,8 +25,8 @@ Partial Public Class TapeChartForm
                 ' The same query runs again below to read the value; a non-numeric result makes
                 ' CInt throw, which the handler below catches.
                 If Not DatabaseModule.QueryHasRows(sql) Then 'there is not rule in DB
-                    Hosting.MyServices.Forms.GetRuleSetupForm().ShowDialog()
-                    Hosting.MyServices.Forms.SetRuleSetupForm(Nothing)
+                    My.Forms.GetRuleSetupForm().ShowDialog()
+                    My.Forms.SetRuleSetupForm(Nothing)
                 Else
                     'pass the database value to a global var that can be used in any program
                     AppState.ApiTimeout = CInt(DatabaseModule.QueryString(sql))

@@ -1,4 +1,3 @@
-Imports Hosting
 Public Class UnclaimedItemsForm
     Private cFormName As String = "mMails"
     Public _currentViewName As String
@@ -237,8 +236,8 @@ Public Class UnclaimedItemsForm
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
             miControlMail = 0
-            MyServices.MainFormProvider.MailEntryForm.ShowEntry(miControlMail)
-            MyServices.MainFormProvider.MailEntryForm = Nothing
+            My.Forms.MailEntryForm.ShowEntry(miControlMail)
+            My.Forms.MailEntryForm = Nothing
             chkUnClaimed.Checked = False
             LoadCriteria()
             If msOldSearchCriteria <> "" Then
@@ -332,9 +331,9 @@ Public Class UnclaimedItemsForm
                 zaldetiaMsgBox.Show(MessageCatalog.LookupString(695, "This package record is used by another user!"), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End If
-            MyServices.MainFormProvider.MailEntryForm.dtCriteria = CDate(dgList.Item(8, dgList.SelectedRows(0).Index).Value)
-            MyServices.MainFormProvider.MailEntryForm.ShowEntry(miControlMail)
-            MyServices.MainFormProvider.MailEntryForm = Nothing
+            My.Forms.MailEntryForm.dtCriteria = CDate(dgList.Item(8, dgList.SelectedRows(0).Index).Value)
+            My.Forms.MailEntryForm.ShowEntry(miControlMail)
+            My.Forms.MailEntryForm = Nothing
             chkUnClaimed.Checked = False
             LoadCriteria()
             If msOldSearchCriteria <> "" Then
@@ -356,7 +355,7 @@ Public Class UnclaimedItemsForm
     Private Sub mMails_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             mbDataBinded = False
-            Me.Icon = MyServices.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             mobjMails = New ItemRepository()
             UnitNameChange()
@@ -446,14 +445,14 @@ Public Class UnclaimedItemsForm
         Try
             Dim ds As DataSet = dgList.DataSource
             If CurrentViewName = "Package" Then
-                MyServices.MainFormProvider.ReportViewerForm.ViewReport(ds.Tables("Mail"), True)
+                My.Forms.ReportViewerForm.ViewReport(ds.Tables("Mail"), True)
             Else
-                MyServices.MainFormProvider.ReportViewerForm.ViewReport(ds.Tables("Event"), False)
+                My.Forms.ReportViewerForm.ViewReport(ds.Tables("Event"), False)
             End If
         Catch ex As Exception
             AppState.HandleError(cFormName & ":btnPrintClick - ", ex.Message, "")
         Finally
-            MyServices.MainFormProvider.ReportViewerForm = Nothing
+            My.Forms.ReportViewerForm = Nothing
         End Try
     End Sub
 End Class

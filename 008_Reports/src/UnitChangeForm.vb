@@ -181,7 +181,7 @@ Public Class UnitChangeForm
             ' ignore events raised by the initial binding.
             m_bFormLoaded = False
 
-            Me.Icon = Hosting.MyServices.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.GetMainForm().Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Above 96 DPI the header padding is tightened with negative values, so the header
@@ -248,9 +248,9 @@ Public Class UnitChangeForm
 
             ' The lease form's unit, customer and unit type are captured before SetInt1 and the
             ' related calls change them. The failure paths below restore these captured values.
-            f_iSavedUnitID = Hosting.MyServices.Forms.GetReservationForm().GetInt1()
-            f_iSavedCustomerID = Hosting.MyServices.Forms.GetReservationForm().GetInt2()
-            f_iSavedUnitType = Hosting.MyServices.Forms.GetReservationForm().GetInt6()
+            f_iSavedUnitID = My.Forms.GetReservationForm().GetInt1()
+            f_iSavedCustomerID = My.Forms.GetReservationForm().GetInt2()
+            f_iSavedUnitType = My.Forms.GetReservationForm().GetInt6()
 
             ' Every selected row overwrites the same variables, so the last row in SelectedRows
             ' decides. With no selected rows the process stops here. Column positions must match
@@ -285,15 +285,15 @@ Public Class UnitChangeForm
             End If
 
             If Me.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked Then
-                Hosting.MyServices.Forms.GetReservationForm().SetInt1(m_iNewUnitID)
-                Hosting.MyServices.Forms.GetReservationForm().SetInt2(m_iNewCustomerID)
-                Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iUnitType)
+                My.Forms.GetReservationForm().SetInt1(m_iNewUnitID)
+                My.Forms.GetReservationForm().SetInt2(m_iNewCustomerID)
+                My.Forms.GetReservationForm().SetInt6(f_iUnitType)
 
                 ' The lease-status warning is shown only when AppState.IsCodeChanged is set.
                 ' Status 4 or 5 asks the user, and No leaves before any record is written.
                 If AppState.IsCodeChanged Then
                     '檢查要異動的單元的租約狀態
-                    Dim f_iStatus As Integer = Hosting.MyServices.Forms.GetMainForm().QueryReportValue(m_iNewUnitID, 2)
+                    Dim f_iStatus As Integer = My.Forms.GetMainForm().QueryReportValue(m_iNewUnitID, 2)
                     If f_iStatus = 4 Or f_iStatus = 5 Then
                         '發出警告訊息
                         f_sMsg = Localizer.GetMessage(871, Resources2.StringTable.GetString2(205656))
@@ -301,9 +301,9 @@ Public Class UnitChangeForm
                         f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205664), AppState.ContactAddress)
                         f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205668), AppState.ContactPhone)
                         If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.No Then
-                            Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                            Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                            Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                            My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                            My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                            My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                             Exit Sub
                         End If
                     End If
@@ -318,9 +318,9 @@ Public Class UnitChangeForm
                 f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205676), AppState.AppName)
                 zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxIcon.Error)
                 If Me.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked Then
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                 End If
                 Exit Sub
             End If
@@ -331,9 +331,9 @@ Public Class UnitChangeForm
                     f_sMsg = Localizer.GetMessage(873, Resources2.StringTable.GetString2(205680))
                     f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205684), AppState.AppName)
                     zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxIcon.Error)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                     Exit Sub
                 End If
             Else
@@ -404,9 +404,9 @@ Public Class UnitChangeForm
 
                     If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                         f_objLease.SaveRoomRecord(m_iLeaseID, m_sLeaseNo, 1, False, m_dtStart, m_dtEnd, False, m_dtStart, m_dtEnd, True)
-                        Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                        Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                        Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                        My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                        My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                        My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                         Exit Sub
                     End If
                     ' Both branches write the schedule. f_bRecalculate is True only when open
@@ -419,14 +419,14 @@ Public Class UnitChangeForm
                 ' If EditLease fails, the room record and status calls are repeated and a failure
                 ' notice is sent. The lease form then gets back its captured unit, customer and
                 ' type, and nothing is inserted into the report.
-                If Hosting.MyServices.Forms.GetLeaseForm().EditLease(True, Date.MinValue) = False Then
+                If My.Forms.GetLeaseForm().EditLease(True, Date.MinValue) = False Then
                     f_objLease.SaveRoomRecord(m_iLeaseID, m_sLeaseNo, 1, False, m_dtStart, m_dtEnd, False, m_dtStart, m_dtEnd, True)
                     f_objLease.SendFailureNotice(m_sLeaseNo)
                     f_objLease.UpdateStatus(m_iLeaseID, m_sLeaseNo, 1, False)
 
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
 
                     Exit Sub
                 End If
@@ -462,9 +462,9 @@ Public Class UnitChangeForm
                 Else
                     f_objLease = New CheckInInfoLoader
                     f_objLease.SaveRoomRecord(m_iLeaseID, m_sLeaseNo, 1, False, m_dtStart, m_dtEnd, False, m_dtStart, m_dtEnd, True)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    Hosting.MyServices.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
+                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
+                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
                 End If
             Else
                 Dim f_objLease As New CheckInInfoLoader
@@ -518,7 +518,7 @@ Public Class UnitChangeForm
                 If m_objReport.SubmitRequest(m_iLeaseID, f_iTargetLeaseID, f_dtStart, f_dtEnd, f_iSwapUnitID, f_iSwapCustomerID, f_iChangeType, Me.txtRemark.Text.Trim(), m_sLeaseNo) = True Then
                     m_bResult = True
 
-                    Hosting.MyServices.Forms.GetLeaseForm().RefreshLease(f_iTargetLeaseID, 1)
+                    My.Forms.GetLeaseForm().RefreshLease(f_iTargetLeaseID, 1)
 
                     AppState.LogMessage(m_sLeaseNo)
                 End If
@@ -527,9 +527,9 @@ Public Class UnitChangeForm
             ' ConfigValue102 chooses the main view to refresh. 1 or 2 refreshes units, 3 refreshes
             ' leases, and any other value refreshes neither.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                Hosting.MyServices.Forms.GetMainForm().RefreshFloorView()
+                My.Forms.GetMainForm().RefreshFloorView()
             ElseIf AppState.ConfigValue102 = 3 Then
-                Hosting.MyServices.Forms.GetMainForm().ApplyPendingUpdates()
+                My.Forms.GetMainForm().ApplyPendingUpdates()
             End If
 
             ' This puts back the business date captured on entry, so the change process leaves

@@ -1,7 +1,6 @@
 Imports ComponentFactory.Krypton.Toolkit
 Imports ELTETIX.Libraries
 Imports Resources2
-Imports Hosting.MyServices
 ''' <summary>
 ''' Loads the property's units into a grid, colours each row by the status in column 6, then
 ''' fills columns 4 and 5 from occupant or reservation lookups keyed on column 0.
@@ -64,17 +63,17 @@ Public Class UnitGridLoader
             ' colour.
             Select Case e.Item(6, i).Value
                 Case Enumerations.gEnumUnitStatus.VACANT
-                    e.Rows(i).DefaultCellStyle.ForeColor = MainFormProvider.GetMainForm().lblVacant.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblVacant.LinkColor
                 Case Enumerations.gEnumUnitStatus.CHECKED_IN
-                    e.Rows(i).DefaultCellStyle.ForeColor = MainFormProvider.GetMainForm().lblCheckIn.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.LinkColor
                 Case Enumerations.gEnumUnitStatus.DIRTY
-                    e.Rows(i).DefaultCellStyle.ForeColor = MainFormProvider.GetMainForm().lblDirty.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblDirty.LinkColor
                 Case Enumerations.gEnumUnitStatus.Blocked
-                    e.Rows(i).DefaultCellStyle.ForeColor = MainFormProvider.GetMainForm().lblBlocked.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblBlocked.LinkColor
                 Case Enumerations.gEnumUnitStatus.Cleaned
-                    e.Rows(i).DefaultCellStyle.ForeColor = MainFormProvider.GetMainForm().lblCleaned.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCleaned.LinkColor
                 Case Enumerations.gEnumUnitStatus.RESERVED
-                    e.Rows(i).DefaultCellStyle.ForeColor = MainFormProvider.GetMainForm().lblReserved.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblReserved.LinkColor
             End Select
         Next
         strSQL = StringTable.GetString2(44940)

@@ -61,7 +61,7 @@ Public Class VehicleDetailsForm
     ' Form load
     Private Sub VehicleDetailsForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = Hosting.MyServices.MainFormProvider.GetMainForm().Icon ' MDI Icon to all children
+            Me.Icon = My.Forms.GetMainForm().Icon ' MDI Icon to all children
             Me.AllowFormChrome = AppState.allowFormChrome
 
             isLoadingLite = False
@@ -193,9 +193,9 @@ Public Class VehicleDetailsForm
                 End With
 
                 If CaseFileType = Resources2.StringTable.GetString2(221252) Then
-                    Hosting.MyServices.MainFormProvider.GetCaseFileSummaryPortlet().PopulateFilesInfo(False)
+                    My.Forms.GetCaseFileSummaryPortlet().PopulateFilesInfo(False)
                 ElseIf CaseFileType = Resources2.StringTable.GetString2(221256) Then
-                    Hosting.MyServices.MainFormProvider.GetCaseFileIncidentSummaryPortlet().PopulateFilesInfo(False)
+                    My.Forms.GetCaseFileIncidentSummaryPortlet().PopulateFilesInfo(False)
                 End If
 
                 ' Return Added

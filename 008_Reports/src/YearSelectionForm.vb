@@ -1,4 +1,3 @@
-Imports Hosting
 
 Public Class YearSelectionForm
 
@@ -13,7 +12,7 @@ Public Class YearSelectionForm
     End Sub
     Private Sub Dialog_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        Me.Icon = MyServices.MainFormProvider.GetMainForm().Icon
+        Me.Icon = My.Forms.GetMainForm().Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         cboYearList = New ComboBoxFiller
         gWeather = New BillingRepository
@@ -41,8 +40,8 @@ Public Class YearSelectionForm
         ' This runs after Close is called and refreshes the main window's tree and date picker
         ' from the year just stored.
         repository = New BillingRepository
-        repository.LoadCategoryTree(MyServices.MainFormProvider.GetMainForm().trDisplayDays, MyServices.MainFormProvider.GetMainForm().IconTreeView)
-        MyServices.MainFormProvider.GetMainForm().dtpStay.Value = CDate(DateFormatting.FormatDate(cboYear.Text & hm1, True, True, True))
+        repository.LoadCategoryTree(My.Forms.GetMainForm().trDisplayDays, My.Forms.GetMainForm().IconTreeView)
+        My.Forms.GetMainForm().dtpStay.Value = CDate(DateFormatting.FormatDate(cboYear.Text & hm1, True, True, True))
     End Sub
 
 

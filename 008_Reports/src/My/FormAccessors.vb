@@ -1,5 +1,6 @@
-' The code's own My.Forms accessors under the names its callers use (also reached as
-' Hosting.MyServices.*): Get/Set pairs over the default form instances. The main form is TapeChartForm.
+' The code's own My.Forms accessors under the names its callers use: Get/Set pairs over the default
+' form instances. The main form is TapeChartForm. Hosting.MyServices.Forms, the same My.Forms, stays
+' for the licence check AppState.EnforceLicense, which uses it.
 Namespace My
 
     Partial Friend Module MyProject
@@ -1345,12 +1346,6 @@ Namespace Global.Hosting
     Friend Module MyServices
 
         Friend ReadOnly Property Forms As Global.Reports.My.MyProject.MyForms
-            Get
-                Return Global.Reports.My.Forms
-            End Get
-        End Property
-
-        Friend ReadOnly Property MainFormProvider As Global.Reports.My.MyProject.MyForms
             Get
                 Return Global.Reports.My.Forms
             End Get
