@@ -1,7 +1,7 @@
 Imports Reports
 
 ''' <summary>
-''' 008's forms reach the main window through My.Forms.GetMainForm. Edit/Delete Reservation opens
+''' 008's forms reach the main window through My.Forms.TapeChartForm. Edit/Delete Reservation opens
 ''' over TapeChartForm through its accessor, as its ribbon button does after the seat check (which
 ''' with no database ends the program), and on closing hands the main form back its neutral
 ''' selection and refreshes it. The load's error messages are answered No from a timer.

@@ -449,7 +449,7 @@ Public Class AccountReportForm
 
     Private Sub frmAccountStatement_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.UseFormChrome
 
             ds = New ReportDataSet

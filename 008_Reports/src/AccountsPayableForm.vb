@@ -175,7 +175,7 @@ Public Class AccountsPayableForm
 
     Private Sub AccountsPayableForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         btnEditEnable = False
-        Me.Icon = My.Forms.MainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         ' Above 96 DPI the header paddings are tightened.

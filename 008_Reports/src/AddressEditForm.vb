@@ -180,7 +180,7 @@ Public Class AddressEditForm
         Dim i As Integer
         Try
             ' Set dialog icon to main application icon
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             'resolve DPI issue

@@ -208,7 +208,7 @@ Public Class AddressEditForm2
 
     Private Sub AddressEditForm2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             mcAddress = New RecordManager
             mcAddress.SetParentId(intType)

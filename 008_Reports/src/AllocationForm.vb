@@ -497,7 +497,7 @@ Public Class AllocationForm
     Private Sub Generate_Seat_Plan_new_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Above 96 DPI the header padding of the three small header groups is tightened.
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
                 hgBuilding.StateCommon.HeaderPrimary.Content.Padding = New Padding(-1, -2, -1, -2)

@@ -202,8 +202,8 @@ Partial Module AppState
 
                 Else
 
-                    If My.Forms.GetMainForm().Visible And My.Forms.GetMainForm().Enabled Then
-                        MessageBox.Show(My.Forms.GetMainForm(), "Connection to Server has been Lost. " & vbNewLine & " Application Will Shut Down!", title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    If My.Forms.TapeChartForm.Visible And My.Forms.TapeChartForm.Enabled Then
+                        MessageBox.Show(My.Forms.TapeChartForm, "Connection to Server has been Lost. " & vbNewLine & " Application Will Shut Down!", title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
                         MessageBox.Show("Connection to Server has been Lost. " & vbNewLine & " Application Will Shut Down!", title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
@@ -293,7 +293,7 @@ Partial Module AppState
 
             capture = New ScreenCapture
 
-            capture.CaptureWindowToFile(My.Forms.GetMainForm().Handle, filePath, System.Drawing.Imaging.ImageFormat.Png)
+            capture.CaptureWindowToFile(My.Forms.TapeChartForm.Handle, filePath, System.Drawing.Imaging.ImageFormat.Png)
 
 
         Catch ex As Exception

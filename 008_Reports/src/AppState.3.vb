@@ -38,13 +38,13 @@ Partial Friend Module AppState
             ' matches leave the header text unchanged.
             Dim objMatchCollection As MatchCollection = Regex.Matches(headerText1, StringTable.GetString2(225592))
             If objMatchCollection.Count = 1 Then
-                My.Forms.MainForm.TextExtra = Replace(headerText1, StringTable.GetString2(225596), StringTable.GetString2(225600))
+                My.Forms.TapeChartForm.TextExtra = Replace(headerText1, StringTable.GetString2(225596), StringTable.GetString2(225600))
             Else
-                My.Forms.MainForm.TextExtra = headerText1
+                My.Forms.TapeChartForm.TextExtra = headerText1
             End If
             ' The label text is padded with two spaces on each side before the replacement, so the
             ' replacement also sees the padding.
-            My.Forms.MainForm.lblCompanyName.Text = Replace(Space(2) + headerText1 + Space(2), StringTable.GetString2(225604), StringTable.GetString2(225608))
+            My.Forms.TapeChartForm.lblCompanyName.Text = Replace(Space(2) + headerText1 + Space(2), StringTable.GetString2(225604), StringTable.GetString2(225608))
 
             DateFormatting.InitRegionalFormats()
 

@@ -19,17 +19,17 @@ Partial Module AppState
     Public Sub SetPaletteMode(ByVal nPaletteMode As Integer)
 
         Select Case nPaletteMode
-            Case 1 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.ProfessionalSystem
-            Case 2 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.ProfessionalOffice2003
-            Case 3 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2007Blue
-            Case 4 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2007Silver
-            Case 5 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2007Black
-            Case 6 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2010Blue
-            Case 7 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2010Silver
-            Case 8 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2010Black
-            Case 9 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.SparkleBlue
-            Case 10 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.SparkleOrange
-            Case 11 : My.Forms.GetMainForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.SparklePurple
+            Case 1 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.ProfessionalSystem
+            Case 2 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.ProfessionalOffice2003
+            Case 3 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2007Blue
+            Case 4 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2007Silver
+            Case 5 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2007Black
+            Case 6 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2010Blue
+            Case 7 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2010Silver
+            Case 8 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.Office2010Black
+            Case 9 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.SparkleBlue
+            Case 10 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.SparkleOrange
+            Case 11 : My.Forms.TapeChartForm.KryptonManager.GlobalPaletteMode = ComponentFactory.Krypton.Toolkit.PaletteModeManager.SparklePurple
 
         End Select
 

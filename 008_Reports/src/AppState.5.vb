@@ -37,7 +37,7 @@ Partial Module AppState
 			' holds no open reader while they run.
 			reader.Close()
 			If CheckStaleRecords = True Then
-				MessageBox.Show(My.Forms.GetMainForm(), MessageCatalog.GetMessage(1150, Resources2.StringTable.GetString2(228060)), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+				MessageBox.Show(My.Forms.TapeChartForm, MessageCatalog.GetMessage(1150, Resources2.StringTable.GetString2(228060)), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
 				Call LoadDateSettings()
 			End If
 		Catch sqlError As SqlException

@@ -34,7 +34,7 @@ Partial Module AppState
 
     Public Sub ShowTreeView()
         Dim repository As New BillingRepository
-        repository.LoadCategoryTree(My.Forms.GetMainForm().trDisplayDays, My.Forms.GetMainForm().IconTreeView)
+        repository.LoadCategoryTree(My.Forms.TapeChartForm.trDisplayDays, My.Forms.TapeChartForm.IconTreeView)
         repository = Nothing
     End Sub
     Public Function EnforceLicense(Optional ByVal mode As Integer = 0) As Boolean

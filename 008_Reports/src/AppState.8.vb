@@ -472,8 +472,8 @@ Partial Module AppState
             liReturn = GetPrivateProfileString(sSection, sKey, sTemp, clkStr, clkStr.Capacity, sFile)
             ' The value passes through txtTemp on the main form, so that form must exist, and the
             ' box's text changes as a side effect the user can see.
-            My.Forms.GetMainForm().txtTemp.Text = Left(clkStr.ToString, liReturn)
-            RenderTemplateText = Trim(My.Forms.GetMainForm().txtTemp.Text)
+            My.Forms.TapeChartForm.txtTemp.Text = Left(clkStr.ToString, liReturn)
+            RenderTemplateText = Trim(My.Forms.TapeChartForm.txtTemp.Text)
             Exit Function
 
         Catch eGen As Exception

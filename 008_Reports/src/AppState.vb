@@ -864,15 +864,15 @@ Partial Module AppState
                         ' A missing file is not fatal. A message is shown, OleConnection stays
                         ' Nothing, and startup goes on with SQL only.
                         If CurrentMode = "AMERICAN DENTAL ASSOCIATION" Then
-                            ' Passing My.Forms.MainForm as the owner creates its default instance
+                            ' Passing My.Forms.TapeChartForm as the owner creates its default instance
                             ' if one does not exist yet.
-                            MessageBox.Show(My.Forms.MainForm, MessageCatalog.GetText(1139, "Could not find Access Database. Will try to open via SQL"), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(My.Forms.TapeChartForm, MessageCatalog.GetText(1139, "Could not find Access Database. Will try to open via SQL"), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         ElseIf CurrentMode = "IDHAILTQ" Then
-                            MessageBox.Show(My.Forms.MainForm, "Image database was not migrated to SQL", AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(My.Forms.TapeChartForm, "Image database was not migrated to SQL", AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         ElseIf CurrentMode = "ASID" Then
-                            MessageBox.Show(My.Forms.MainForm, "Image database was not migrated to SQL", AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(My.Forms.TapeChartForm, "Image database was not migrated to SQL", AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
-                            MessageBox.Show(My.Forms.MainForm, MessageCatalog.GetText(1139, "Could not find Access Database. Will try to open via SQL"), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            MessageBox.Show(My.Forms.TapeChartForm, MessageCatalog.GetText(1139, "Could not find Access Database. Will try to open via SQL"), AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                         End If
                     End If
                 End If

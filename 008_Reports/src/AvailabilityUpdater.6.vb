@@ -194,10 +194,10 @@ Partial Public Class AvailabilityUpdater
 
                     dcDirectiveElements(153) = CStr(dtSheets.Rows(i).Item(Resources2.StringTable.GetString2(29312)))
 
-                    CType(My.Forms.MainForm, Object).SetMode(0)
-                    CType(My.Forms.MainForm, Object).LoadRecord(nWorkID)
-                    My.Forms.MainForm.SetLabelMap(dcDirectiveElements)
-                    My.Forms.MainForm.RefreshFloorView()
+                    CType(My.Forms.TapeChartForm, Object).SetMode(0)
+                    CType(My.Forms.TapeChartForm, Object).LoadRecord(nWorkID)
+                    My.Forms.TapeChartForm.SetLabelMap(dcDirectiveElements)
+                    My.Forms.TapeChartForm.RefreshFloorView()
                     bSuccess = loader.SaveCheckIn(dcDirectiveElements, RecNum, 3) AndAlso bAllSaved
                     bAllSaved = bSuccess
 
@@ -220,7 +220,7 @@ Partial Public Class AvailabilityUpdater
             dtSheets = Nothing
             sqlAdapter = Nothing
             loader = Nothing
-            My.Forms.MainForm = Nothing
+            My.Forms.TapeChartForm = Nothing
             recPage = Nothing
 
             If Not sqlReader Is Nothing Then

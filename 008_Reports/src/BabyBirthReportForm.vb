@@ -31,7 +31,7 @@ Public Class BabyBirthReportForm
   End Sub
 
   Private Sub FormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-    Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+    Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
     AllowFormChrome = AppState.AllowFormChrome
     result = New ReportController
 

@@ -85,7 +85,7 @@ Public Class BackupForm
     Private Sub DataBackAndRecovery_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim sLocation As String
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             If Common.GetDPI(Me) > 96.0F Then 'higher resolution than 96 dpi(smaller than 100% scale)

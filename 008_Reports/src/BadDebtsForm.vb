@@ -29,7 +29,7 @@ Public Class BadDebtsForm
 
     Private Sub BadDebtsForm_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             'RE-calculate Header Group Component

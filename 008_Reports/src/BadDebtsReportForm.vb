@@ -30,7 +30,7 @@ Public Class BadDebtsReportForm
     Private Sub CM_Bad_Debt_Report_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Me.AllowFormChrome = AppState.allowFormChrome
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             '***************************************************
             _clsReports = New MonthlyReport

@@ -178,7 +178,7 @@ Public Class BalanceReportForm
         Try
             ' Everything below must be created before btnShow_Click runs at the end of Load, since
             ' the click uses rc, _StatementData and CReportUtilityLib.
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             rc = New ReportRepository()
             _StatementData = New BusinessSourceAccountStatementDataSet()

@@ -53,16 +53,16 @@ Public Class BookingSelectForm
 
             ' A floor tab with a positive Tag limits the list to that building and floor. A Tag of
             ' 0 or an empty Tag applies no building or floor filter.
-            If Val(My.Forms.GetMainForm.tabFloor.SelectedPage.Tag) > 0 Then
-                lpCriteria = lpCriteria + " AND (BuildingID = " & Val(My.Forms.GetMainForm.tsBuilding.Tag) & ") AND (FloorID = " & Val(My.Forms.GetMainForm.tabFloor.SelectedPage.Tag) & ")"
+            If Val(My.Forms.TapeChartForm.tabFloor.SelectedPage.Tag) > 0 Then
+                lpCriteria = lpCriteria + " AND (BuildingID = " & Val(My.Forms.TapeChartForm.tsBuilding.Tag) & ") AND (FloorID = " & Val(My.Forms.TapeChartForm.tabFloor.SelectedPage.Tag) & ")"
             End If
             lpCriteria = lpCriteria & " ORDER BY GuestLastName, GuestFirstName"
 
             'Load grid
             lpCriteria = "Select * FROM " & lpMainTable & " WHERE (RoomID = " & mRoomID & ") AND (ServiceDate = " & DateFormatting.FormatDate(CStr(mServiceDate), False, True, True) & ") AND (BatchID = " & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & ")"
 
-            If Val(My.Forms.GetMainForm.tabFloor.SelectedPage.Tag) > 0 Then
-                lpCriteria = lpCriteria & " AND (BuildingID = " & Val(My.Forms.GetMainForm.tsBuilding.Tag) & ") AND (FloorID = " & Val(My.Forms.GetMainForm.tabFloor.SelectedPage.Tag) & ")"
+            If Val(My.Forms.TapeChartForm.tabFloor.SelectedPage.Tag) > 0 Then
+                lpCriteria = lpCriteria & " AND (BuildingID = " & Val(My.Forms.TapeChartForm.tsBuilding.Tag) & ") AND (FloorID = " & Val(My.Forms.TapeChartForm.tabFloor.SelectedPage.Tag) & ")"
             End If
 
             lpCriteria = lpCriteria & " ORDER BY GuestLastName, GuestFirstName"
@@ -165,7 +165,7 @@ Public Class BookingSelectForm
             ' anything below throws, it stays False and picks are ignored until the next
             ' successful load.
             mComboLoaded = False
-            lpLoader.BuildReportQuery(lpServiceDate.Date, lpServiceDateEnd.Date, lpRoomTypeID, Val(My.Forms.GetMainForm.tsBuilding_TapeChart.Tag), 0, cboUnitName, 2, lpServiceDate, lpServiceDateEnd, 0, "udfEstimatedArrivalTime", False, lpCriteria, 0)
+            lpLoader.BuildReportQuery(lpServiceDate.Date, lpServiceDateEnd.Date, lpRoomTypeID, Val(My.Forms.TapeChartForm.tsBuilding_TapeChart.Tag), 0, cboUnitName, 2, lpServiceDate, lpServiceDateEnd, 0, "udfEstimatedArrivalTime", False, lpCriteria, 0)
 
             Dim lpRoomList As String = ""
             For k As Integer = 0 To dgList.Rows.Count - 1
@@ -339,7 +339,7 @@ Public Class BookingSelectForm
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim lpMessage As String = ""
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
 
         AllowFormChrome = AppState.allowFormChrome
         ' A new session id is made each time the form opens. Every check-in call, the temp file
@@ -875,7 +875,7 @@ Public Class BookingSelectForm
             ' Rebinding clears every unit picked in the unbound column, so a second OK needs fresh
             ' choices.
             LoadList()
-            My.Forms.GetMainForm.RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
         Catch Ex As Exception
             AppState.HandleError(mFormName & StringTable.GetString2(117188), Ex.Message, "")
         Finally
@@ -918,10 +918,10 @@ Public Class BookingSelectForm
             ' gives 1042. Text that is still not numeric raises and ends in the Catch.
             lpReservationID = Mid(dgList.SelectedRows(0).Cells(StringTable.GetString2(117192)).Value.ToString, 3)
             lpGuestID = dgList.SelectedRows(0).Cells(StringTable.GetString2(117196)).Value
-            My.Forms.GetMainForm.SetColumnCount(lpReservationID)
-            My.Forms.GetMainForm.SetPageSize(-1)
-            My.Forms.GetMainForm.SetTimeoutSeconds(-1)
-            My.Forms.GetMainForm.SetMaxRetries(mRoomID)
+            My.Forms.TapeChartForm.SetColumnCount(lpReservationID)
+            My.Forms.TapeChartForm.SetPageSize(-1)
+            My.Forms.TapeChartForm.SetTimeoutSeconds(-1)
+            My.Forms.TapeChartForm.SetMaxRetries(mRoomID)
             CallByName(sender, StringTable.GetString2(117200), CallType.Set, -1)
 
 
@@ -935,13 +935,13 @@ Public Class BookingSelectForm
                 End If
 
                 If lpLine > 0 Then
-                    My.Forms.GetMainForm.SetIsDirty(True)
+                    My.Forms.TapeChartForm.SetIsDirty(True)
                 Else
-                    My.Forms.GetMainForm.SetIsDirty(False)
+                    My.Forms.TapeChartForm.SetIsDirty(False)
                 End If
             End If
 
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             ' Reloaded after the main form calls, then the old row index is selected again. After
             ' the reload, that index is the same booking only if the name ordering still puts it

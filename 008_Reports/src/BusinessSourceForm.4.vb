@@ -359,7 +359,7 @@ Partial Public Class BusinessSourceForm
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             '' Added to set icon
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             ' The flag stays False while the controls are being filled and is set to True at the
             ' end of loading.

@@ -349,7 +349,7 @@ Public Class BusinessSourceListForm
         Try
             m_blnInit = False
 
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             AllowFormChrome = AppState.allowFormChrome
 

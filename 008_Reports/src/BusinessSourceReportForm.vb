@@ -63,7 +63,7 @@ Public Class BusinessSourceReportForm
                          ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             Dim repository As New ReportRepository

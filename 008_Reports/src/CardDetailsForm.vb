@@ -30,7 +30,7 @@ Public Class CardDetailsForm
 
     Private Sub CreditCardLookup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

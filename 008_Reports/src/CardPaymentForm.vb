@@ -614,7 +614,7 @@ Public Class CardPaymentForm
         Try
             blnFormLoaded = False
 
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Above 96 DPI the header padding is tightened, the same way btnAdd's padding is set

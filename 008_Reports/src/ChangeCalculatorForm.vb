@@ -125,7 +125,7 @@ Partial Class ChangeCalculatorForm
 
         Try
             m_blnOpen = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             ' Set the form chrome property
             Me.AllowFormChrome = AppState.allowFormChrome

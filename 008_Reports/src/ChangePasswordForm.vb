@@ -171,7 +171,7 @@ Public Class ChangePasswordForm
 
     Private Sub ChangePassword_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' An empty mode keeps the title from the form resources.
             If AppState.CurrentMode = "" Then

@@ -573,7 +573,7 @@ Public Class ChargeEditForm
             ' bound.
             mblnLoaded = False
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             AllowFormChrome = AppState.allowFormChrome
 

@@ -29,7 +29,7 @@ Public Class ChartReportForm
     Private Sub ChartReportForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             bInitializing = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormChrome
             ' =======================================================================================================================
             ' Populate year combo box

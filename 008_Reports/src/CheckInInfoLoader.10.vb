@@ -269,7 +269,7 @@ Partial Public Class CheckInInfoLoader
                                 Call parameters.Add(Resources2.StringTable.GetString2(91324), filterId)
                                 Call parameters.Add(Resources2.StringTable.GetString2(91328), DateFormatting.FormatDate(startDate.AddDays(1), False, True, True))
                                 Call DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
-                                My.Forms.GetMainForm().IsRefreshNeeded = True
+                                My.Forms.TapeChartForm.IsRefreshNeeded = True
                             End If
 
                         End If
@@ -457,7 +457,7 @@ Partial Public Class CheckInInfoLoader
                                     Call parameters.Add(Resources2.StringTable.GetString2(91512), DateFormatting.FormatDate(startDate.AddDays(1), False, True, True))
                                     Call parameters.Add(Resources2.StringTable.GetString2(91516), CStr(Val(Format(scheduleAmount * Balance / 100, Resources2.StringTable.GetString2(91520)))))
                                     Call DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
-                                    My.Forms.GetMainForm().IsRefreshNeeded = True
+                                    My.Forms.TapeChartForm.IsRefreshNeeded = True
                                 End If
 
                             End If

@@ -42,10 +42,10 @@ Partial Public Class CheckInInfoLoader
             dataAdapter.Dispose()
         End If
         ds = LoadTable([as])
-        If My.Forms.MainForm.DeleteConfirmed Then
+        If My.Forms.TapeChartForm.DeleteConfirmed Then
             ConfirmAndDelete(e(96), [as])
         Else
-            My.Forms.MainForm.DeleteConfirmed = ConfirmAndDelete(e(96), [as])
+            My.Forms.TapeChartForm.DeleteConfirmed = ConfirmAndDelete(e(96), [as])
         End If
         If AppState.IsWrapped And _sequence > 0 Then
             _details = New KeyValueStore
@@ -97,12 +97,12 @@ Partial Public Class CheckInInfoLoader
                     With insSqlCmd.Parameters
                         .Clear()
                         .AddWithValue(Resources2.StringTable.GetString2(84376), e(1)) 'tracking number
-                        .AddWithValue(Resources2.StringTable.GetString2(84380), IIf(My.Forms.MainForm.DeleteConfirmed, 1, 0))
-                        .AddWithValue(Resources2.StringTable.GetString2(84384), IIf(My.Forms.MainForm.ChargeOption, 1, 0)) 'charge 
-                        .AddWithValue(Resources2.StringTable.GetString2(84388), IIf(My.Forms.MainForm.CaseActivityOption, 1, 0)) 'case activity
-                        .AddWithValue(Resources2.StringTable.GetString2(84392), IIf(My.Forms.MainForm.DocumentOption, 1, 0)) 'document
-                        .AddWithValue(Resources2.StringTable.GetString2(84396), IIf(My.Forms.MainForm.GoalMasterOption, 1, 0)) 'goal master
-                        .AddWithValue(Resources2.StringTable.GetString2(84400), IIf(My.Forms.MainForm.GoalTrackingOption, 1, 0)) 'goal tracking
+                        .AddWithValue(Resources2.StringTable.GetString2(84380), IIf(My.Forms.TapeChartForm.DeleteConfirmed, 1, 0))
+                        .AddWithValue(Resources2.StringTable.GetString2(84384), IIf(My.Forms.TapeChartForm.ChargeOption, 1, 0)) 'charge 
+                        .AddWithValue(Resources2.StringTable.GetString2(84388), IIf(My.Forms.TapeChartForm.CaseActivityOption, 1, 0)) 'case activity
+                        .AddWithValue(Resources2.StringTable.GetString2(84392), IIf(My.Forms.TapeChartForm.DocumentOption, 1, 0)) 'document
+                        .AddWithValue(Resources2.StringTable.GetString2(84396), IIf(My.Forms.TapeChartForm.GoalMasterOption, 1, 0)) 'goal master
+                        .AddWithValue(Resources2.StringTable.GetString2(84400), IIf(My.Forms.TapeChartForm.GoalTrackingOption, 1, 0)) 'goal tracking
                         .AddWithValue(Resources2.StringTable.GetString2(84404), _isSelected)
                     End With
             End Select
@@ -388,7 +388,7 @@ Partial Public Class CheckInInfoLoader
                     End If
                     hs = Nothing
                 ElseIf by = 10 Then
-                    If My.Forms.MainForm.UsesInventory Then
+                    If My.Forms.TapeChartForm.UsesInventory Then
                         Dim inventoryService As New CrsRequestService
                         Dim lastDate As Date
                         If DateFormatting.FormatDate(junkDate, False, True, True) > DateFormatting.FormatDate(CDate(e(98)), False, True, True) Then

@@ -216,7 +216,7 @@ Partial Public Class CheckInInfoLoader
         Dim strSQL As String = ""
         Try
             strSQL = Resources2.StringTable.GetString2(99516) & pintActivityReportID & Resources2.StringTable.GetString2(99520) & Replace(pstrSampleFormID, "'", "''") & Resources2.StringTable.GetString2(99524)
-            My.Forms.MainForm.WordOpener = True
+            My.Forms.TapeChartForm.WordOpener = True
             DatabaseModule.ExecuteCommand(strSQL)
 
         Catch ex As Exception

@@ -60,10 +60,10 @@ Partial Public Class CheckInInfoLoader
 
         ' Once DeleteConfirmed is True it stays True. ConfirmAndDelete still runs, but its result
         ' is stored only while the flag is False. The flag is later sent to the type 7 procedure.
-        If My.Forms.MainForm.DeleteConfirmed Then
+        If My.Forms.TapeChartForm.DeleteConfirmed Then
             ConfirmAndDelete(CDate(dicCheckInInfo.Item(96)), strControlNumber)
         Else
-            My.Forms.MainForm.DeleteConfirmed = ConfirmAndDelete(CDate(dicCheckInInfo.Item(96)), strControlNumber)
+            My.Forms.TapeChartForm.DeleteConfirmed = ConfirmAndDelete(CDate(dicCheckInInfo.Item(96)), strControlNumber)
         End If
 
         ' A fresh KeyValueStore is created on each call and dropped afterwards, so the current
@@ -156,12 +156,12 @@ Partial Public Class CheckInInfoLoader
                         With .Parameters
                             .Clear()
                             .AddWithValue(Resources2.StringTable.GetString2(85384), Val(dicCheckInInfo.Item(89)))
-                            .AddWithValue(Resources2.StringTable.GetString2(85388), IIf(My.Forms.MainForm.DeleteConfirmed, 1, 0))
-                            .AddWithValue(Resources2.StringTable.GetString2(85392), IIf(My.Forms.MainForm.ReturnOption1, 1, 0))
-                            .AddWithValue(Resources2.StringTable.GetString2(85396), IIf(My.Forms.MainForm.ReturnOption2, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(85388), IIf(My.Forms.TapeChartForm.DeleteConfirmed, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(85392), IIf(My.Forms.TapeChartForm.ReturnOption1, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(85396), IIf(My.Forms.TapeChartForm.ReturnOption2, 1, 0))
                             .AddWithValue(Resources2.StringTable.GetString2(85400), dicCheckInInfo.Item(160))
-                            .AddWithValue(Resources2.StringTable.GetString2(85404), IIf(My.Forms.MainForm.ReturnOption3, 1, 0))
-                            .AddWithValue(Resources2.StringTable.GetString2(85408), IIf(My.Forms.MainForm.ReturnOption4, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(85404), IIf(My.Forms.TapeChartForm.ReturnOption3, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(85408), IIf(My.Forms.TapeChartForm.ReturnOption4, 1, 0))
                             ' The date and time pair is sent only when item 89 is positive and
                             ' item 193 is filled; otherwise NULL goes in. Item 194 at the end of
                             ' this block follows the same rule.
@@ -473,7 +473,7 @@ Partial Public Class CheckInInfoLoader
                         ' on 3 March and item 98 on 7 March request 3 to 6 March.
                         objRequestService.RequestInventory(CDate(dicCheckInInfo.Item(96)), DateAdd(DateInterval.Day, -1, CDate(dicCheckInInfo.Item(98))), CInt(dicCheckInInfo.Item(153)), "")
                         objRequestService = Nothing
-                    ElseIf intCheckInType = 7 AndAlso (My.Forms.MainForm.IsRequestModeActive Or AppState.ActiveRequestCount = 2) Then
+                    ElseIf intCheckInType = 7 AndAlso (My.Forms.TapeChartForm.IsRequestModeActive Or AppState.ActiveRequestCount = 2) Then
                         With New CrsRequestService
                             ' When the check-in belongs to the same request as the existing
                             ' record, one merged range is requested, from the earlier start to the

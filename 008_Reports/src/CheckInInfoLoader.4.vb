@@ -55,13 +55,13 @@ Partial Public Class CheckInInfoLoader
 
         dtbReadersConnected = LoadTable(strPatientID)
 
-        If My.Forms.MainForm.IsConfirmed Then
+        If My.Forms.TapeChartForm.IsConfirmed Then
 
             ConfirmAndDelete(CDate(dicCheckInInfo(96)), strPatientID)
 
         Else
 
-            My.Forms.MainForm.IsConfirmed = ConfirmAndDelete(CDate(dicCheckInInfo(96)), strPatientID)
+            My.Forms.TapeChartForm.IsConfirmed = ConfirmAndDelete(CDate(dicCheckInInfo(96)), strPatientID)
 
         End If
 
@@ -157,11 +157,11 @@ Partial Public Class CheckInInfoLoader
                         With .Parameters
                             .Clear()
                             .AddWithValue(Resources2.StringTable.GetString2(86304), dicCheckInInfo(90))
-                            .AddWithValue(Resources2.StringTable.GetString2(86308), IIf(My.Forms.MainForm.IsConfirmed, 1, 0))
-                            .AddWithValue(Resources2.StringTable.GetString2(86312), IIf(My.Forms.MainForm.IsPrinted, 1, 0))
-                            .AddWithValue(Resources2.StringTable.GetString2(86316), IIf(My.Forms.MainForm.IsSigned, 1, 0))
-                            .AddWithValue(Resources2.StringTable.GetString2(86320), IIf(My.Forms.MainForm.IsReviewed, 1, 0))
-                            .AddWithValue(Resources2.StringTable.GetString2(86324), IIf(My.Forms.MainForm.IsClosed, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(86308), IIf(My.Forms.TapeChartForm.IsConfirmed, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(86312), IIf(My.Forms.TapeChartForm.IsPrinted, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(86316), IIf(My.Forms.TapeChartForm.IsSigned, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(86320), IIf(My.Forms.TapeChartForm.IsReviewed, 1, 0))
+                            .AddWithValue(Resources2.StringTable.GetString2(86324), IIf(My.Forms.TapeChartForm.IsClosed, 1, 0))
                             .AddWithValue(Resources2.StringTable.GetString2(86328), IIf(Val(dicCheckInInfo(90)) > 0, IIf(dicCheckInInfo(193) <> "", DateFormatting.FormatDate(dicCheckInInfo(193), False, True, True), DBNull.Value), DBNull.Value))
                             .AddWithValue(Resources2.StringTable.GetString2(86332), IIf(Val(dicCheckInInfo(90)) > 0, IIf(dicCheckInInfo(194) <> "", dicCheckInInfo(194), DBNull.Value), DBNull.Value))
                             .AddWithValue(Resources2.StringTable.GetString2(86336), _isReadOnly)
@@ -499,7 +499,7 @@ Partial Public Class CheckInInfoLoader
                         objRequest.RequestInventory(CDate(dicCheckInInfo(96)), DateAdd(DateInterval.Day, -1, CDate(dicCheckInInfo(98))), CInt(dicCheckInInfo(153)), "")
                         objRequest = Nothing
 
-                    ElseIf intInvoiceType = 3 AndAlso (My.Forms.MainForm.HasPendingChanges Or AppState.ActiveRequestCount = 6) Then
+                    ElseIf intInvoiceType = 3 AndAlso (My.Forms.TapeChartForm.HasPendingChanges Or AppState.ActiveRequestCount = 6) Then
 
                         With New CrsRequestService
 

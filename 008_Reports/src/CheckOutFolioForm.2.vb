@@ -211,7 +211,7 @@ Partial Public Class CheckOutFolioForm
             ' _isLoaded stays False until all four grids are built. If any step throws, it remains
             ' False.
             _isLoaded = False
-            Icon = My.Forms.GetMainForm.Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             ' Above 96 DPI (100% scaling) the header padding is made tighter.

@@ -424,7 +424,7 @@ Partial Public Class CheckOutFolioForm
         Dim checkInLoader As CheckInInfoLoader = Nothing
 
         Try
-            My.Forms.MainForm.SetStatusText(_paymentStatus)
+            My.Forms.TapeChartForm.SetStatusText(_paymentStatus)
             If kcmFolio2.SelectedIndex = 0 Then
 
                 ' Outside date mode, only the date parts are sent. In date mode, date and time are

@@ -32,7 +32,7 @@ Public Class ClassificationReportForm
 
     Private Sub frmEPBankPrerecruitmentRptSum_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'load initialized value

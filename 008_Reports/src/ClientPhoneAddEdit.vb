@@ -48,7 +48,7 @@ Public Class PhoneNumberForm
         Try
             ' All of the form setup runs here, so ShowPhoneDialog must store its arguments before
             ' ShowDialog raises this event.
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             clsClientPhoneFax = New RecordManager

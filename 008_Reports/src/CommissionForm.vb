@@ -926,7 +926,7 @@ Public Class CommissionForm
 
     Private Sub OnLoadForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' Cleared before LoadControls so that programmatic changes to the buttons, picker and
             ' text boxes during load do not run the guarded handlers. OnActivatedForm sets it

@@ -38,7 +38,7 @@ Public Class ComplimentarySheetForm
 
         Try
             'To show Icon in the caption of the screens to provide visual support to the user
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             Me.Text = Replace(Me.Text, "Presentation", AppState.MessageTokenOne)

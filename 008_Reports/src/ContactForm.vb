@@ -734,7 +734,7 @@ Public Class ContactForm
     Private Sub MDIMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'Main Icon
-            Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Icon = CType(My.Forms.TapeChartForm, Form).Icon
 
             ''initial the variable
             AllowFormChrome = AppState.allowFormChrome

@@ -49,7 +49,7 @@ Public Class ContactSearchForm
 
     Private Sub Me_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = (CType(My.Forms.MainForm, System.Windows.Forms.Form)).Icon
+            Me.Icon = (CType(My.Forms.TapeChartForm, System.Windows.Forms.Form)).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Enlarge status/tool strip contents for mobile computers' high resolution

@@ -345,10 +345,10 @@ Partial Public Class DailyActivityReport
                 ' form's button.
                 If AppState.EditRateGridRight = 0 Then
                     .Locked = True
-                    My.Forms.GetMainForm.btnMicroUnitRangeRate.Enabled = ButtonEnabled.False
+                    My.Forms.TapeChartForm.btnMicroUnitRangeRate.Enabled = ButtonEnabled.False
                 Else
                     .Locked = False
-                    My.Forms.GetMainForm.btnMicroUnitRangeRate.Enabled = ButtonEnabled.True
+                    My.Forms.TapeChartForm.btnMicroUnitRangeRate.Enabled = ButtonEnabled.True
                 End If
 
             End With

@@ -306,7 +306,7 @@ Public Class DailyPaymentReportForm
     End Sub
     Private Sub DailyPaymentReportForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.controller = New ReportController
             Me.reportData = New ReportDataSet46

@@ -40,7 +40,7 @@ Public Class DailyReportForm
     End Sub
 
     Private Sub arpt10_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         With dtpDaily
             .Format = DateTimePickerFormat.Custom

@@ -109,7 +109,7 @@ Public Class DailyReportForm2
         Try
 
             ' The form uses the same icon as the main form.
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             AllowFormChrome = AppState.allowFormChrome
 
             reportController = New ReportController

@@ -46,7 +46,7 @@ Public Class DailyReportForm3
 
     Private Sub DailyReportForm3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.AllowFormChrome
             ' The controller, dataset, viewer and document must exist before LoadReport, which
             ' uses all four.

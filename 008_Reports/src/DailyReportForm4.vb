@@ -50,7 +50,7 @@ Public Class DailyReportForm4
 
         Try
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = Resources2.StringTable.GetString2(309016)
 

@@ -212,7 +212,7 @@ Public Class DailyReportForm5
 
     Private Sub rGuestCored_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Dates later than the reference date are pulled back to it. With ReferenceDate on the

@@ -80,7 +80,7 @@ Public Class DailyReportForm6
     Private Sub DailyReportForm6_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' set member data
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             With Me.dtpDate
                 .CustomFormat = AppState.dateFormat

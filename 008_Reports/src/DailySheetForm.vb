@@ -853,7 +853,7 @@ Public Class DailySheetForm
         Dim intMonthCounter As Integer
         Try
             'Icon for child Window
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
             mQACls = New ReportBuilder2

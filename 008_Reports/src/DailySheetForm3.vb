@@ -1066,7 +1066,7 @@ Public Class DailySheetForm3
     ''' </summary>
     Private Sub frmBSHTR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
 
         AllowFormChrome = AppState.allowFormChrome
         clsBSDMTRS = New TaxReportBuilder

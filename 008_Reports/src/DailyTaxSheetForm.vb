@@ -43,7 +43,7 @@ Public Class DailyTaxSheetForm
         Try
             ' Taking the main form's icon and chrome setting keeps this window consistent with the
             ' rest of the application.
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             aoTaxAuthority = New ReportController

@@ -25,7 +25,7 @@ Public Class DatePickerForm
 #Region "Event Form"
     Private Sub DatePickerForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             With dtpSelectDate
                 .Format = DateTimePickerFormat.Custom

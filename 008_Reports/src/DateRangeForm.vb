@@ -546,7 +546,7 @@ Public Class DateRangeForm
     End Sub
 
     Private Sub DateRangeForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Filling = False
         AllowFormChrome = AppState.allowFormChrome
 

@@ -205,7 +205,7 @@ Public Class DateRangeReportForm
     ''' </summary>
     Private Sub SalesInvDetail_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strReportTitle As String = ""
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         dtpFromDate.Value = AppState.ReferenceDate
         dtpToDate.Value = AppState.ReferenceDate

@@ -62,7 +62,7 @@ Public Class DateRangeReportForm2
 
         Try
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             controller = New ReportController

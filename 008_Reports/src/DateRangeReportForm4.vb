@@ -38,7 +38,7 @@ Public Class DateRangeReportForm4
 
     Private Sub PriceSearchDateWise_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormChrome
             ' Created before the first btnShow_Click call, which depends on both.
             controller = New ReportController

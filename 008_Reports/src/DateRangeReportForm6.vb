@@ -41,7 +41,7 @@ Public Class DateRangeReportForm6
 
     Private Sub RptVatSales_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.AllowFormChrome
             dsReport = New MonthlyBusinessDataSet
             initControls()

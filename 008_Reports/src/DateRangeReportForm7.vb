@@ -38,7 +38,7 @@ Public Class DateRangeReportForm7
 
     Private Sub Form_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = Me.Text.Replace(My.Resources.FormName, AppState.ContactEmail)
             With dtpFromDate

@@ -39,7 +39,7 @@ Public Class DateRangeReportForm8
 
     Private Sub rptCharges_Range_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' set form icon
-        Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         ' initialize business class

@@ -78,7 +78,7 @@ Public Class DateRangeReportForm9
 
         Try
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'Initialize objects

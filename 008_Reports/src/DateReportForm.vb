@@ -59,7 +59,7 @@ Partial Public Class DateReportForm
     Private Sub DateReportForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' Set form icon
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
             With dtpDate

@@ -166,7 +166,7 @@ Public Class DateReportForm2
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -24,7 +24,7 @@ Public Class DateReportForm3
 
 #Region "Form"
     Private Sub Form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.MainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         ' The dataset must exist before the first build, because _load_data clears and fills its
         ' DailySales table.

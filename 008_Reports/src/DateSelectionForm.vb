@@ -67,7 +67,7 @@ Public Class DateSelectionForm
     Private Sub FormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
             _Loaded = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             _DS = New SyncTracker

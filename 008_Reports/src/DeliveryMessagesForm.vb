@@ -381,7 +381,7 @@ Public Class DeliveryMessagesForm
             ' set True, those handlers stay inert for this instance.
             lFlagCbosReadyToUse = False
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ddUiSetupTitle()

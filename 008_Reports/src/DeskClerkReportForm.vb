@@ -38,7 +38,7 @@ Public Class DeskClerkReportForm
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' "All" takes index 0, so index 1 to 12 matches the month number: March is index 3,

@@ -203,7 +203,7 @@ Public Class DeskUserReportForm2
     End Sub
     Private Sub frmbyBedSumDCharge_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             AllowFormChrome = AppState.allowFormChrome
             With crvReport
                 'Align the report viewer with the form's client area.

@@ -245,7 +245,7 @@ Public Class DeskUserReportForm3
     ''' </summary>
     Private Sub Form_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.FormChromeEnabled
             With viewer
                 .Dock = DockStyle.Fill

@@ -55,7 +55,7 @@ Public Class DetailReportForm
         Dim _strReport As String
 
         Try
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             _cDs = New GuestMessageDataSet

@@ -295,7 +295,7 @@ Public Class DiscountDialog
         Try
             Me.mblnOnLoad = False
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' Above 96 DPI the header content padding is tightened.
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then

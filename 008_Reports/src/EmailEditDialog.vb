@@ -194,7 +194,7 @@ Public Class EmailEditDialog
     Try
 
       'Set the icon
-      Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+      Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
       Me.AllowFormChrome = AppState.allowFormChrome
       mvar_oContact = New RecordManager
       mvar_oContact.SetParentId(mvar_lBusiness_id)

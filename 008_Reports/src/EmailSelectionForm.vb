@@ -100,7 +100,7 @@ Public Class EmailSelectionForm
     Private Sub frmListEmail_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             bFormLoad = True
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             LoadDataGrid()
             bFormLoad = False

@@ -288,7 +288,7 @@ Public Class EngineReportForm
 #Region "Form Load"
     Private Sub EngineReportForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -21,7 +21,7 @@ Public Class EngineSelectionDialog
 
   Private Sub EngineSelectionDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Try
-      Me.Icon = My.Forms.GetMainForm().Icon
+      Me.Icon = My.Forms.TapeChartForm.Icon
       Me.AllowFormChrome = AppState.allowFormChrome
       ' blnLoaded stays False while the grid is being filled.
       blnLoaded = False

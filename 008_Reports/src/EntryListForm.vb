@@ -95,7 +95,7 @@ Public Class EntryListForm
             APPLY_BLUR = False
 
             '   set icon
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             '   set form chrome
             AllowFormChrome = AppState.allowFormChrome

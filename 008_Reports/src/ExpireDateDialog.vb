@@ -87,7 +87,7 @@ Public Class ExpireDateDialog
     Private Sub ExpireDateDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             With dtpExpireDate

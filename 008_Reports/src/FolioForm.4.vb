@@ -403,7 +403,7 @@ Partial Public Class FolioForm
 
         Try
 
-            Icon = CType(CType(My.Forms.GetMainForm(), Form).Icon, Icon)
+            Icon = CType(CType(My.Forms.TapeChartForm, Form).Icon, Icon)
             AllowFormChrome = AppState.allowFormChrome
 
             ' Stays False until loading ends, so OnGuestChanged ignores selection changes raised

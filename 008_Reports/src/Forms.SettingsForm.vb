@@ -437,7 +437,7 @@ Partial Public Class SettingsForm
                     ' selection changed.
                     If (Not cboPalette.Tag = cboPalette.Text) Then
                         AppState.SetPaletteMode(AppState.ContactPriority)
-                        My.Forms.GetMainForm().ApplyGridColors()
+                        My.Forms.TapeChartForm.ApplyGridColors()
                     End If
                 End If
                 ' HasChanges is set even when InsertRecord fails.
@@ -712,7 +712,7 @@ Partial Public Class SettingsForm
             ' before storing.
             AppState.SetPaletteMode(cboPalette.SelectedIndex)
 
-            My.Forms.GetMainForm().ApplyGridColors()
+            My.Forms.TapeChartForm.ApplyGridColors()
         Catch ex As Exception
             AppState.HandleError(ConfigValue & StringTable.GetString2(202124), ex.Message, "")
         End Try

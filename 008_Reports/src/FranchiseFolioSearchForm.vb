@@ -41,7 +41,7 @@ Public Class FranchiseFolioSearchForm
 
     Private Sub Fms_BulkUpdate_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
             lblFranchiseFolioNo.Text = Replace(lblFranchiseFolioNo.Text, "@", AppState.AppName)

@@ -104,7 +104,7 @@ Public Class GridReportForm
         Dim strPath As String = ""
 
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' The report file path is AppState.LicenseKey followed by a fixed file name.
             strPath = AppState.LicenseKey & Resources2.StringTable.GetString2(296580)

@@ -147,7 +147,7 @@ Public Class GridReportForm3
     Private Sub FormLoadMethod(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim reportFile As String = ""
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             AllowFormChrome = AppState.allowFormChrome
 
             rptUtils = New ReportController

@@ -88,7 +88,7 @@ Public Class GridReportForm4
         Dim cRptFile As String = ""
 
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             zaldetiaCrystalReport1 = New ReportController

@@ -64,7 +64,7 @@ Public Class GroupAssignForm
         Try
 
             'Ensure the form has the application icon at top left
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -55,8 +55,8 @@ Partial Public Class GroupBookingForm
 
             ' The confirmed colour follows the main form's lblReserved link colour, so both
             ' screens match. Each swatch BackColor is paired with its caption ForeColor.
-            lblConfirmColor.BackColor = My.Forms.GetMainForm().lblReserved.LinkColor
-            lblConfirm.ForeColor = My.Forms.GetMainForm().lblReserved.LinkColor
+            lblConfirmColor.BackColor = My.Forms.TapeChartForm.lblReserved.LinkColor
+            lblConfirm.ForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
             lblUnconfirmColor.BackColor = Color.Red
             lblUnConfirm.ForeColor = Color.Red
             lblNoShowColor.BackColor = Color.Black

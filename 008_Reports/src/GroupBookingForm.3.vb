@@ -168,11 +168,11 @@ Partial Public Class GroupBookingForm
                     Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.CheckedIn
                         ' Colours come from the main form's legend labels, so the grid matches
                         ' that legend.
-                        dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.LinkColor
-                        dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblCheckIn.LinkColor
+                        dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.LinkColor
+                        dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblCheckIn.LinkColor
                     Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Dirty
-                        dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblDirty.LinkColor
-                        dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblDirty.LinkColor
+                        dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblDirty.LinkColor
+                        dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblDirty.LinkColor
                     ' Checked-out and empty units are coloured by a second cell: 0 is red, 1 is
                     ' the reserved colour, 2 is black. Any other value keeps the default colour.
                     Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.CheckedOut, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Empty
@@ -180,8 +180,8 @@ Partial Public Class GroupBookingForm
                             dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = Color.Red
                             dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = Color.Red
                         ElseIf dgUnits.Rows(intCtr).Cells(StringTable.GetString2(153864)).Value = 1 Then
-                            dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblReserved.LinkColor
-                            dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblReserved.LinkColor
+                            dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
+                            dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
                         ElseIf dgUnits.Rows(intCtr).Cells(StringTable.GetString2(153868)).Value = 2 Then
                             dgUnits.Rows(intCtr).DefaultCellStyle.ForeColor = Color.Black
                             dgUnits.Rows(intCtr).DefaultCellStyle.SelectionForeColor = Color.Black
@@ -298,7 +298,7 @@ Partial Public Class GroupBookingForm
         Try
 
             If AppState.ConfigValue102 = 3 Then
-                My.Forms.GetMainForm().ApplyPendingUpdates()
+                My.Forms.TapeChartForm.ApplyPendingUpdates()
             End If
 
             ' Drops the form's reference to the RateImporter created at load.
@@ -313,7 +313,7 @@ Partial Public Class GroupBookingForm
     Private Sub OnFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim ex As Exception
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             MyBase.AllowFormChrome = AppState.AllowChrome
 
             'This should only hit if it is only High Res on LowRes computer

@@ -144,7 +144,7 @@ Partial Public Class GroupBookingForm
             ' LastBusinessDate.
             AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
             'give the main form the id and selected row.
-            My.Forms.GetMainForm().ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             'call the default fill of the open and closed group.
             If dgGroup.SelectedRows.Count > 0 Then
@@ -190,19 +190,19 @@ Partial Public Class GroupBookingForm
                 selectedId = CInt(Val(dgUnits.SelectedRows.Item(0).Cells("boxid").Value))
             End If
             ' A status matching no branch leaves all ids at 0 and selectedId unchanged.
-            My.Forms.GetMainForm().SetColumnCount(iGroupID)
-            My.Forms.GetMainForm().SetPageSize(iDocumentID)
+            My.Forms.TapeChartForm.SetColumnCount(iGroupID)
+            My.Forms.TapeChartForm.SetPageSize(iDocumentID)
             ' Only the third status branch reads a queue id, so a positive one there stops here
             ' and neither the queue, status nor box id is pushed to the main form.
             If iQueueID > 0 Then Exit Sub
             ' A positive document id comes from the DigV branch, where selectedId holds the queue
             ' id, or from the third branch with no positive queue id.
             If iDocumentID > 0 Then
-                My.Forms.GetMainForm().ActiveDay = selectedId
-                My.Forms.GetMainForm().SetRowCount(gEnumUnitStatus.DigV)
+                My.Forms.TapeChartForm.ActiveDay = selectedId
+                My.Forms.TapeChartForm.SetRowCount(gEnumUnitStatus.DigV)
             Else
                 ' iInventoryBoxID is read only for OPNU rows; any other status sends 0 here.
-                My.Forms.GetMainForm().SetMaxRetries(iInventoryBoxID)
+                My.Forms.TapeChartForm.SetMaxRetries(iInventoryBoxID)
             End If
 
 

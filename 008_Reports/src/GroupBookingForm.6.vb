@@ -637,7 +637,7 @@ Partial Public Class GroupBookingForm
                 ' still runs the Finally block.
                 ims.SubmitRequest(_reportTemplate)
 
-                My.Forms.MainForm.RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
 
                 Exit Sub
 

@@ -83,7 +83,7 @@ Partial Public Class GroupBookingForm
     End Sub
 
     Private Sub RefreshGroupView(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGroupAdd.Click
-        My.Forms.GetMainForm().ApplyCatalogChanges(sender, e)
+        My.Forms.TapeChartForm.ApplyCatalogChanges(sender, e)
 
         ' The reload passes the stored group id, so the view returns to the same group after the
         ' add.
@@ -99,11 +99,11 @@ Partial Public Class GroupBookingForm
         For rowIndex = 0 To dgUnits.RowCount - 1
             Select Case dgUnits.Rows(rowIndex).Cells(ResourceStrings.StringTable.GetString2(155424)).Value
                 Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Expired
-                    dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.LinkColor
+                    dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.LinkColor
                 Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.CheckedOut
-                    dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.LinkColor
+                    dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.LinkColor
                 Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Dirty
-                    dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblDirty.LinkColor
+                    dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblDirty.LinkColor
                 Case ELTETIX.Libraries.Enumerations.gEnumUnitStatus.OutOfService, ELTETIX.Libraries.Enumerations.gEnumUnitStatus.Transferred
                     ' In this branch only the values 0, 1 and 2 are handled; any other value
                     ' leaves the row's colours unchanged.
@@ -112,8 +112,8 @@ Partial Public Class GroupBookingForm
                         dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = Color.Red
                         dgUnits.Rows(rowIndex).DefaultCellStyle.SelectionForeColor = Color.Red
                     ElseIf dgUnits.Rows(rowIndex).Cells(ResourceStrings.StringTable.GetString2(155432)).Value = 1 Then '1 means reserved
-                        dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblReserved.LinkColor
-                        dgUnits.Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblReserved.LinkColor
+                        dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
+                        dgUnits.Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
                     ElseIf dgUnits.Rows(rowIndex).Cells(ResourceStrings.StringTable.GetString2(155436)).Value = 2 Then
                         dgUnits.Rows(rowIndex).DefaultCellStyle.ForeColor = Color.Black
                         dgUnits.Rows(rowIndex).DefaultCellStyle.SelectionForeColor = Color.Black

@@ -90,7 +90,7 @@ Public Class GroupListForm
         Try
 
             isLoadingGrid = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             objGroup = New GroupReportService
 

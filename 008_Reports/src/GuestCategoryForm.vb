@@ -204,7 +204,7 @@ Public Class GuestCategoryForm
         Try
             '************************
             '**  Set the form icon **
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             '************************
             '** Set the form chrome **

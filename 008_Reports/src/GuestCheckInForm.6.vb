@@ -301,7 +301,7 @@ Partial Public Class GuestCheckInForm
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
 
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Above 96 DPI the group headers get tighter padding.

@@ -478,7 +478,7 @@ Partial Public Class GuestCheckInForm
                 tmpRoomReservation.SetText3(_bookingId)
                 tmpRoomReservation.SetInt2(_microUnitId)
 
-                quotationRefer = My.Forms.MainForm.QueryReportValue(_bookingId2, 1)
+                quotationRefer = My.Forms.TapeChartForm.QueryReportValue(_bookingId2, 1)
 
                 ' The reservation fields are set before TrySaveRecord. The form only closes, and
                 ' the reservation only opens on the visit date, when the save succeeds.
@@ -494,7 +494,7 @@ Partial Public Class GuestCheckInForm
 
                 tmpRoomReservation = Nothing
 
-                My.Forms.MainForm.RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
                 Exit Sub
             End If
 

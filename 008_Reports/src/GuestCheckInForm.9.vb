@@ -369,7 +369,7 @@ Partial Public Class GuestCheckInForm
                 ' flag, takes today's date with the time part of AppState.LastBackupTime. Any
                 ' other date takes AppState.LastBusinessDate with the current clock time. With
                 ' ShowParameters on, AppState.ApplyTimeOffset is applied to the clock first.
-                If dtpInDate.Value > AppState.ReferenceDate Or My.Forms.GetMainForm.UseCurrentTime Then
+                If dtpInDate.Value > AppState.ReferenceDate Or My.Forms.TapeChartForm.UseCurrentTime Then
                     If AppSettings.ShowParameters Then
                         currentTime = System.DateTime.Now
                         currentTime = AppState.ApplyTimeOffset(currentTime)

@@ -110,7 +110,7 @@ Public Class GuestDetailsForm
     ''' </remarks>
     Private Sub Add_GuestDetails_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ClearBinding(cboCompany)
             SetupTextChangedEvents()

@@ -53,7 +53,7 @@ Partial Public Class GuestDetailsForm2
 
         Try
 
-            Icon = My.Forms.GetMainForm.Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.AllowFormChrome
 
             ' _isDirty stays False while the setup calls below run. It becomes True only if all of

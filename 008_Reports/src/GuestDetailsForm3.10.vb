@@ -152,23 +152,23 @@ Partial Public Class GuestDetailsForm3
         Try
             Select Case addressType
                 Case 1
-                    txtStreet.Text = My.Forms.MainForm.ProfileValues(9)
-                    txtCity.Text = My.Forms.MainForm.ProfileValues(10)
-                    txtState.Text = My.Forms.MainForm.ProfileValues(11)
-                    txtZipCode.Text = My.Forms.MainForm.ProfileValues(12)
-                    txtCountry.Text = My.Forms.MainForm.ProfileValues(13)
+                    txtStreet.Text = My.Forms.TapeChartForm.ProfileValues(9)
+                    txtCity.Text = My.Forms.TapeChartForm.ProfileValues(10)
+                    txtState.Text = My.Forms.TapeChartForm.ProfileValues(11)
+                    txtZipCode.Text = My.Forms.TapeChartForm.ProfileValues(12)
+                    txtCountry.Text = My.Forms.TapeChartForm.ProfileValues(13)
                 Case 2
-                    txtStreet.Text = My.Forms.MainForm.ProfileValues(29)
-                    txtCity.Text = My.Forms.MainForm.ProfileValues(30)
-                    txtState.Text = My.Forms.MainForm.ProfileValues(31)
-                    txtZipCode.Text = My.Forms.MainForm.ProfileValues(32)
-                    txtCountry.Text = My.Forms.MainForm.ProfileValues(33)
+                    txtStreet.Text = My.Forms.TapeChartForm.ProfileValues(29)
+                    txtCity.Text = My.Forms.TapeChartForm.ProfileValues(30)
+                    txtState.Text = My.Forms.TapeChartForm.ProfileValues(31)
+                    txtZipCode.Text = My.Forms.TapeChartForm.ProfileValues(32)
+                    txtCountry.Text = My.Forms.TapeChartForm.ProfileValues(33)
                 Case 3
-                    txtStreet.Text = My.Forms.MainForm.ProfileValues(54)
-                    txtCity.Text = My.Forms.MainForm.ProfileValues(55)
-                    txtState.Text = My.Forms.MainForm.ProfileValues(56)
-                    txtZipCode.Text = My.Forms.MainForm.ProfileValues(57)
-                    txtCountry.Text = My.Forms.MainForm.ProfileValues(58)
+                    txtStreet.Text = My.Forms.TapeChartForm.ProfileValues(54)
+                    txtCity.Text = My.Forms.TapeChartForm.ProfileValues(55)
+                    txtState.Text = My.Forms.TapeChartForm.ProfileValues(56)
+                    txtZipCode.Text = My.Forms.TapeChartForm.ProfileValues(57)
+                    txtCountry.Text = My.Forms.TapeChartForm.ProfileValues(58)
             End Select
         Catch tryerror As Exception
             AppState.HandleError(CaptionPrefix & " --> ", tryerror.Message, "")

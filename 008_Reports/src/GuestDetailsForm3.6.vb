@@ -356,7 +356,7 @@ Partial Public Class GuestDetailsForm3
     End Sub
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             btnDocumentDelete.Visible = False

@@ -366,7 +366,7 @@ Partial Public Class GuestDetailsForm3
                 cboContactCategory.Focus()
                 If Action = Resources2.StringTable.GetString2(159096) Then
                     ' RefreshRequired is set only for this Action.
-                    My.Forms.MainForm.IsRefreshNeeded = True
+                    My.Forms.TapeChartForm.IsRefreshNeeded = True
                 End If
             End If
         Catch ex As Exception
@@ -402,7 +402,7 @@ Partial Public Class GuestDetailsForm3
                 Else
                     objCheckIn.InsertGuestDetails(GuestId, _documentIndex, FieldValues)
                 End If
-                My.Forms.MainForm.RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
                 objCheckIn = Nothing
                 Return True
             End If
@@ -443,7 +443,7 @@ Partial Public Class GuestDetailsForm3
                 Call CopyRowFiles(dtblData, GuestId)
                 Call SaveGuestPicture()
                 If Action = Resources2.StringTable.GetString2(159140) Then
-                    My.Forms.MainForm.IsRefreshNeeded = True
+                    My.Forms.TapeChartForm.IsRefreshNeeded = True
                 End If
                 ' The Tags are refreshed to the values just saved before OnCloseRequested runs its
                 ' discard check.

@@ -151,7 +151,7 @@ Partial Public Class GuestDocumentForm
 
     Private Sub HandleFormLoad(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             bLoadOK = False
 

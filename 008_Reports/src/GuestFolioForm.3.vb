@@ -539,7 +539,7 @@ Partial Public Class GuestFolioForm
             ' _isDirty stays False while the form is being filled and becomes True only after
             ' setup succeeds. An exception leaves it False.
             _isDirty = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormsChrome
             ' The grid helper must exist before any refresh, because RefreshGuestGrids calls it
             ' directly.

@@ -147,7 +147,7 @@ Partial Public Class GuestFolioForm
                 ' The group path takes its range from the detail id and skips the resolved-id
                 ' check done for reservations.
                 SalesHelpers.LoadRangeBounds(_groupId, startValue, endValue, extraValue)
-                My.Forms.GetMainForm.SetRowCount(7)
+                My.Forms.TapeChartForm.SetRowCount(7)
                 ' This count is only raised on the group path and is always reset to 0 in the
                 ' Finally block.
                 AppState.ActiveRequestCount = 3
@@ -160,15 +160,15 @@ Partial Public Class GuestFolioForm
                 AppState.LastBusinessDate = CDate(dgMainGuest.SelectedRows(0).Cells(5).Value).Date
                 AppState.BusinessDateText = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
 
-                My.Forms.GetMainForm.ActiveDay = startValue
-                My.Forms.GetMainForm.SetPageSize(_groupId)
-                My.Forms.GetMainForm.SetColumnCount(extraValue)
-                My.Forms.GetMainForm.SetTimeoutSeconds(endValue)
+                My.Forms.TapeChartForm.ActiveDay = startValue
+                My.Forms.TapeChartForm.SetPageSize(_groupId)
+                My.Forms.TapeChartForm.SetColumnCount(extraValue)
+                My.Forms.TapeChartForm.SetTimeoutSeconds(endValue)
                 ' The sender must expose the property named by this string, because CallByName
                 ' sets it before the sender is forwarded to the dialog. A missing property throws
                 ' into the Catch below.
                 CallByName(e, Resources2.StringTable.GetString2(108132), CallType.Let, startValue)
-                My.Forms.GetMainForm.ApplyFloorSelection(e, as_)
+                My.Forms.TapeChartForm.ApplyFloorSelection(e, as_)
             End If
 
         Catch ex As Exception
@@ -212,11 +212,11 @@ Partial Public Class GuestFolioForm
                         .Rows(rowIndex).DefaultCellStyle.ForeColor = Color.Red
                         .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = Color.Red
                     ElseIf Val(.Item(10, rowIndex).Value) > 0 Then
-                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblCheckIn.ForeColor
-                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblCheckIn.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
                     ElseIf Val(.Item(11, rowIndex).Value) > 0 Then
-                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblReserved.ForeColor
-                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblReserved.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
                     End If
                 Next
             End With
@@ -251,11 +251,11 @@ Partial Public Class GuestFolioForm
                         .Rows(rowIndex).DefaultCellStyle.ForeColor = Color.Red
                         .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = Color.Red
                     ElseIf Val(.Item(10, rowIndex).Value) > 0 Then
-                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblCheckIn.ForeColor
-                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblCheckIn.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
                     ElseIf Val(.Item(11, rowIndex).Value) > 0 Then
-                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblReserved.ForeColor
-                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblReserved.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
+                        .Rows(rowIndex).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
                     End If
                 Next
             End With
@@ -414,7 +414,7 @@ Partial Public Class GuestFolioForm
         rateValue = 0 : extraRate = 0 : taxValue = 0
 
         Try
-            My.Forms.MainForm.SetStatusText(Resources2.StringTable.GetString2(108168))
+            My.Forms.TapeChartForm.SetStatusText(Resources2.StringTable.GetString2(108168))
 
             ' With neither id above zero the command text stays empty, and the query fails into
             ' the Catch below.

@@ -90,9 +90,9 @@ Partial Public Class GuestFolioForm2
             End If
             'build 4163
             If AppState.ConfigValue102 = 3 Then
-                My.Forms.GetMainForm.ApplyPendingUpdates()
+                My.Forms.TapeChartForm.ApplyPendingUpdates()
             Else
-                My.Forms.GetMainForm.RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
             End If
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ".frmGroup_FormClosed()", ex.ToString, "")
@@ -123,7 +123,7 @@ Partial Public Class GuestFolioForm2
 
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
             Call PrepareFormState()

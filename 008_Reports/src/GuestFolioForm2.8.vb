@@ -72,8 +72,8 @@ Partial Public Class GuestFolioForm2
 
             ' Both ids reach the main form before the early exit, so the main form always gets
             ' them, even for a member row.
-            My.Forms.MainForm.SetColumnCount(nGuestsBookingID)
-            My.Forms.MainForm.SetPageSize(nRegistrationID)
+            My.Forms.TapeChartForm.SetColumnCount(nGuestsBookingID)
+            My.Forms.TapeChartForm.SetPageSize(nRegistrationID)
             ' A positive member id, which only the check-in/out branch reads, ends the method
             ' here. The room booking id and the active window are left as they are.
             If nMemberID > 0 Then
@@ -84,10 +84,10 @@ Partial Public Class GuestFolioForm2
             ' window 7. If not, it gets the confirmation id. That id stays 0 outside booking mode,
             ' because Nothing for an Integer is 0.
             If nRegistrationID > 0 Then
-                My.Forms.MainForm.ActiveDay = prRoomBookingID
-                My.Forms.MainForm.SetRowCount(7)
+                My.Forms.TapeChartForm.ActiveDay = prRoomBookingID
+                My.Forms.TapeChartForm.SetRowCount(7)
             Else
-                My.Forms.MainForm.SetMaxRetries(nConfirmationID)
+                My.Forms.TapeChartForm.SetMaxRetries(nConfirmationID)
             End If
 
         Catch ex2 As Exception
@@ -344,7 +344,7 @@ Partial Public Class GuestFolioForm2
             End If
             ' CurrentInDate is set before the main form loads the member.
             AppState.CurrentInDate = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True)
-            My.Forms.MainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             RefreshGroupMembers()
 

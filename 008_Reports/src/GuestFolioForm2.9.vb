@@ -511,7 +511,7 @@ Partial Public Class GuestFolioForm2
 			' Reached only on normal completion. Every Exit Sub inside the loop skips this
 			' refresh and the title update.
 			RefreshGroupMembers()
-			My.Forms.GetMainForm.RefreshFloorView()
+			My.Forms.TapeChartForm.RefreshFloorView()
 
 			' A positive value in ContactData(201) disables saving on this form.
 			If CDbl(ContactData(201)) > 0 Then

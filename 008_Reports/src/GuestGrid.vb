@@ -639,11 +639,11 @@ Public Class GuestGrid
 
             For x = 0 To dgv.RowCount - 1
                 If dgv(6, x).Value = 1 Then
-                    dgv.Rows(x).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.ForeColor
-                    dgv.Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblCheckIn.ForeColor
+                    dgv.Rows(x).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
+                    dgv.Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
                 Else
-                    dgv.Rows(x).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblFlashReserveUnit.ForeColor
-                    dgv.Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblFlashReserveUnit.ForeColor
+                    dgv.Rows(x).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblFlashReserveUnit.ForeColor
+                    dgv.Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblFlashReserveUnit.ForeColor
                 End If
             Next
             Exit Sub
@@ -1492,11 +1492,11 @@ Public Class GuestGrid
                         .Rows(x).DefaultCellStyle.ForeColor = Color.Red
                         .Rows(x).DefaultCellStyle.SelectionForeColor = Color.Red
                     ElseIf Val(.Item(10, x).Value) > 0 Then
-                        .Rows(x).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.ForeColor
-                        .Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblCheckIn.ForeColor
+                        .Rows(x).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
+                        .Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
                     ElseIf Val(.Item(11, x).Value) > 0 Then
-                        .Rows(x).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblReserved.ForeColor
-                        .Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm().lblReserved.ForeColor
+                        .Rows(x).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
+                        .Rows(x).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
                     End If
                 Next x
             End With

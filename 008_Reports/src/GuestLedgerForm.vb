@@ -56,7 +56,7 @@ Public Class GuestLedgerForm
 
     Private Sub InhouseGuest_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon 'Change the form icon to the mdi form
+            Me.Icon = My.Forms.TapeChartForm.Icon 'Change the form icon to the mdi form
 
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = MessageTokenOne & Helper.GetMessage(157504) & Format(ReferenceDate, dateFormat)
@@ -282,15 +282,15 @@ Public Class GuestLedgerForm
                     ActiveRequestCount = 7
             End Select
 
-            intRoomNo = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRoomId, 1)))
-            My.Forms.GetMainForm.SetPageSize(intReservationId)
-            My.Forms.GetMainForm.SetColumnCount(intBookingId)
-            My.Forms.GetMainForm.SetTimeoutSeconds(intBuildingId)
-            My.Forms.GetMainForm.SetMaxRetries(intDaysDiff)
-            My.Forms.GetMainForm.SetRowCount(intRsvType)
+            intRoomNo = CInt(Val(My.Forms.TapeChartForm.QueryReportValue(intRoomId, 1)))
+            My.Forms.TapeChartForm.SetPageSize(intReservationId)
+            My.Forms.TapeChartForm.SetColumnCount(intBookingId)
+            My.Forms.TapeChartForm.SetTimeoutSeconds(intBuildingId)
+            My.Forms.TapeChartForm.SetMaxRetries(intDaysDiff)
+            My.Forms.TapeChartForm.SetRowCount(intRsvType)
             ' The room id reaches ShowGuestDetails on the sender's Tag.
             sender.Tag = intRoomId
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             ' Reloads every grid and then reselects by the old row index, not by id. If the reload
             ' changed the row order, a different row ends up selected.
@@ -338,12 +338,12 @@ Public Class GuestLedgerForm
             intReservationId = dgBooking.Item(0, intRow).Value
             intDaysDiff = CInt(Val(DatabaseModule.QueryString("00:" & dgBooking.Item(0, intRow).Value & "")))
 
-            My.Forms.GetMainForm.SetColumnCount(intReservationId)
-            My.Forms.GetMainForm.SetPageSize(-1)
-            My.Forms.GetMainForm.SetTimeoutSeconds(-1)
-            My.Forms.GetMainForm.SetMaxRetries(intDaysDiff)
+            My.Forms.TapeChartForm.SetColumnCount(intReservationId)
+            My.Forms.TapeChartForm.SetPageSize(-1)
+            My.Forms.TapeChartForm.SetTimeoutSeconds(-1)
+            My.Forms.TapeChartForm.SetMaxRetries(intDaysDiff)
             sender.Tag = -1
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             SalesHelpers.ApplyGridLayout(dgBooking, gintBooking, CInt(cboBuildingName.SelectedValue), Me.Name)
             SalesHelpers.ApplyGridLayout(dgRes, gintRes, CInt(cboBuildingName.SelectedValue), Me.Name)
@@ -379,14 +379,14 @@ Public Class GuestLedgerForm
             If intGuestId > 0 Then
                 SalesHelpers.LoadRangeValues(intGuestId, intRoomId, intBuildingId, intReservationId, intBookingId)
 
-                intRoomNo = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRoomId, 1)))
+                intRoomNo = CInt(Val(My.Forms.TapeChartForm.QueryReportValue(intRoomId, 1)))
 
-                My.Forms.GetMainForm.ActiveDay = intRoomId
-                My.Forms.GetMainForm.SetPageSize(intReservationId)
-                My.Forms.GetMainForm.SetColumnCount(intBookingId)
-                My.Forms.GetMainForm.SetTimeoutSeconds(intBuildingId)
+                My.Forms.TapeChartForm.ActiveDay = intRoomId
+                My.Forms.TapeChartForm.SetPageSize(intReservationId)
+                My.Forms.TapeChartForm.SetColumnCount(intBookingId)
+                My.Forms.TapeChartForm.SetTimeoutSeconds(intBuildingId)
                 sender.Tag = intRoomId
-                My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+                My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
                 SalesHelpers.ApplyGridLayout(dgInHouse, gintInHouseGuest, CInt(cboBuildingName.SelectedValue), Me.Name)
                 SalesHelpers.ApplyGridLayout(dgToChkOut, gintToChkOut, CInt(cboBuildingName.SelectedValue), Me.Name)
@@ -429,12 +429,12 @@ Public Class GuestLedgerForm
             If intGuestId > 0 Then
                 SalesHelpers.LoadRangeValues(intGuestId, intRoomId, intBuildingId, intReservationId, intBookingId)
 
-                intRoomNo = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRoomId, 1)))
+                intRoomNo = CInt(Val(My.Forms.TapeChartForm.QueryReportValue(intRoomId, 1)))
 
-                My.Forms.GetMainForm.ActiveDay = intRoomId
-                My.Forms.GetMainForm.SetPageSize(intReservationId)
-                My.Forms.GetMainForm.SetColumnCount(intBookingId)
-                My.Forms.GetMainForm.SetTimeoutSeconds(intBuildingId)
+                My.Forms.TapeChartForm.ActiveDay = intRoomId
+                My.Forms.TapeChartForm.SetPageSize(intReservationId)
+                My.Forms.TapeChartForm.SetColumnCount(intBookingId)
+                My.Forms.TapeChartForm.SetTimeoutSeconds(intBuildingId)
 
                 ' Compares the room's guest, looked up by room and building, with the guest in the
                 ' clicked row.
@@ -456,7 +456,7 @@ Public Class GuestLedgerForm
                 End If
 
                 sender.Tag = intRoomId
-                My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+                My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
                 SalesHelpers.ApplyGridLayout(dgCheckedOut, gintCheckedOut, CInt(cboBuildingName.SelectedValue), Me.Name)
 

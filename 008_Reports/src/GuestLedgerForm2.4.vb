@@ -457,7 +457,7 @@ Partial Public Class GuestLedgerForm2
                 ' When no day succeeded, only the main window's statistics are refreshed. Nothing
                 ' is printed or e-mailed.
                 System.Windows.Forms.Application.DoEvents()
-                My.Forms.GetMainForm().LoadFloorStatusCounts()
+                My.Forms.TapeChartForm.LoadFloorStatusCounts()
                 System.Windows.Forms.Application.DoEvents()
             End If
 
@@ -491,45 +491,45 @@ Partial Public Class GuestLedgerForm2
 
             AppState.RunDailyTotalsProcedure(AppState.ReferenceDate)
 
-            With My.Forms.GetMainForm().dtpBCRFromDate
+            With My.Forms.TapeChartForm.dtpBCRFromDate
                 .Value = AppState.ReferenceDate
                 .CalendarTodayDate = AppState.ReferenceDate
             End With
             ' The end date is the start plus DefaultViewMode days minus one, so the range includes
             ' both ends. A value of 14 from the 1st gives the 1st to the 14th.
-            My.Forms.GetMainForm().dtpBCRToDate.Value = AppState.ReferenceDate.AddDays(AppState.DefaultViewMode).AddDays(-1)
+            My.Forms.TapeChartForm.dtpBCRToDate.Value = AppState.ReferenceDate.AddDays(AppState.DefaultViewMode).AddDays(-1)
 
-            My.Forms.GetMainForm().dtpFlashASFromDate.Value = AppState.ReferenceDate
+            My.Forms.TapeChartForm.dtpFlashASFromDate.Value = AppState.ReferenceDate
             ' This span runs seven days past the business date, eight days counting both ends.
-            My.Forms.GetMainForm().dtpFlashASToDate.Value = AppState.ReferenceDate.AddDays(7)
-            With My.Forms.GetMainForm().dtpFlashUnitTypeInvDate
+            My.Forms.TapeChartForm.dtpFlashASToDate.Value = AppState.ReferenceDate.AddDays(7)
+            With My.Forms.TapeChartForm.dtpFlashUnitTypeInvDate
                 .Value = AppState.ReferenceDate
                 .CalendarTodayDate = AppState.ReferenceDate
             End With
             ' Value is assigned before MaxDate here. Assigning a Value later than an existing
             ' MaxDate throws ArgumentOutOfRangeException.
-            With My.Forms.GetMainForm().dtpFlashRateFromDate
+            With My.Forms.TapeChartForm.dtpFlashRateFromDate
                 .Value = AppState.ReferenceDate
                 ' The latest selectable start is 20 days before LastBackupDate.
                 .MaxDate = AppState.LastBackupDate.AddDays(-20)
                 .CalendarTodayDate = AppState.ReferenceDate
             End With
-            My.Forms.GetMainForm().dtpFlashRateToDate.MaxDate = AppState.LastBackupDate
+            My.Forms.TapeChartForm.dtpFlashRateToDate.MaxDate = AppState.LastBackupDate
             ' The handler is called directly so the end date is validated against the new limits.
-            My.Forms.GetMainForm().FlashRateFromDateChanged(sender, e)
+            My.Forms.TapeChartForm.FlashRateFromDateChanged(sender, e)
 
-            If My.Forms.GetMainForm().tbpMicroUnitRate.Visible Then
-                My.Forms.GetMainForm().dtpMicroFromDate.Value = AppState.ReferenceDate
+            If My.Forms.TapeChartForm.tbpMicroUnitRate.Visible Then
+                My.Forms.TapeChartForm.dtpMicroFromDate.Value = AppState.ReferenceDate
                 ' The latest start is LastBackupDate minus VisibleColumns days. With 30 columns,
                 ' that is 30 days earlier.
-                My.Forms.GetMainForm().dtpMicroFromDate.MaxDate = AppState.LastBackupDate.AddDays(AppState.VisibleColumns * -1)
-                My.Forms.GetMainForm().dtpMicroToDate.MaxDate = AppState.LastBackupDate
-                My.Forms.GetMainForm().MicroFromDateChanged(sender, e)
+                My.Forms.TapeChartForm.dtpMicroFromDate.MaxDate = AppState.LastBackupDate.AddDays(AppState.VisibleColumns * -1)
+                My.Forms.TapeChartForm.dtpMicroToDate.MaxDate = AppState.LastBackupDate
+                My.Forms.TapeChartForm.MicroFromDateChanged(sender, e)
             End If
-            My.Forms.GetMainForm().dtpStay.MaxDate = AppState.LastBackupDate
-            My.Forms.GetMainForm().dtpStay.Value = AppState.ReferenceDate
+            My.Forms.TapeChartForm.dtpStay.MaxDate = AppState.LastBackupDate
+            My.Forms.TapeChartForm.dtpStay.Value = AppState.ReferenceDate
 
-            My.Forms.GetMainForm().RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
 
             Application.DoEvents()
             ' Closing the form does not stop this method. The CRS requests and file cleanup below
@@ -576,7 +576,7 @@ Partial Public Class GuestLedgerForm2
                 Next
             End If
 
-            My.Forms.GetMainForm().RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
             ' Leaving here still passes through the Finally block.
             Exit Sub
 

@@ -76,7 +76,7 @@ Partial Public Class GuestLedgerForm2
             ' Writes lineID back onto the sender before the main form is updated.
             CallByName(sender, Resources2.StringTable.GetString2(191736), CallType.Let, lineID)
 
-            With My.Forms.GetMainForm()
+            With My.Forms.TapeChartForm
                 .SetPageSize(spID)
                 .SetColumnCount(tmpID)
                 .SetTimeoutSeconds(-1)
@@ -84,7 +84,7 @@ Partial Public Class GuestLedgerForm2
                 .ApplyFloorSelection(sender, e)
             End With
             ' The main form reference is cleared once its selection is applied.
-            My.Forms.SetMainForm(Nothing)
+            My.Forms.TapeChartForm = Nothing
 
             ' Grid indices 0 to 4 follow the order in-house, to check out, checked out,
             ' reservations, bookings. CInt throws if no building is selected, which the Catch
@@ -133,13 +133,13 @@ Partial Public Class GuestLedgerForm2
 
             ' Unlike the cell-click path, the booking id goes to SetColumnCount and the page
             ' size is forced to -1.
-            My.Forms.GetMainForm().SetColumnCount(newID)
-            My.Forms.GetMainForm().SetPageSize(-1)
-            My.Forms.GetMainForm().SetTimeoutSeconds(-1)
-            My.Forms.GetMainForm().SetMaxRetries(i)
+            My.Forms.TapeChartForm.SetColumnCount(newID)
+            My.Forms.TapeChartForm.SetPageSize(-1)
+            My.Forms.TapeChartForm.SetTimeoutSeconds(-1)
+            My.Forms.TapeChartForm.SetMaxRetries(i)
             CallByName(sender, Resources2.StringTable.GetString2(191748), CallType.Let, -1)
 
-            Call My.Forms.GetMainForm().ApplyFloorSelection(sender, e)
+            Call My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             ' Only the booking and reservation grids are refreshed here, not the in-house or
             ' checkout grids.

@@ -819,7 +819,7 @@ Public Class GuestListDialog
     Private Sub GuestListDialog_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
             vblnLoading = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             vdictGuestInfo = New Dictionary(Of Integer, String)

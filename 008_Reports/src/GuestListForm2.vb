@@ -248,7 +248,7 @@ Public Class GuestListForm2
             ' and row clicks never update the header box.
             mbIsFormLoaded = False
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

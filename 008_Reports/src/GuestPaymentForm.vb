@@ -213,13 +213,13 @@ Public Class GuestPaymentForm
     Private Sub frm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Lets the main form refresh its list of open forms before this one goes. cls_reports is
         ' released with the form.
-        My.Forms.MainForm.RefreshFloorView()
+        My.Forms.TapeChartForm.RefreshFloorView()
         cls_reports = Nothing
     End Sub
 
     Private Sub frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Above 96 DPI the header text is taller, so negative padding keeps the three headers

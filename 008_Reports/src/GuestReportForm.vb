@@ -437,7 +437,7 @@ Partial Public Class GuestReportForm
     End Sub
     Private Sub GuestReportForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormChrome
             ' A requested date later than AppState.ReferenceDate is replaced by that date, so the
             ' picker never starts beyond it.

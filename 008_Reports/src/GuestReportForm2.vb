@@ -306,7 +306,7 @@ Public Class GuestReportForm2
 
         'Initialization of Form events
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = AppState.MessageTokenOne & " Report"
             _formLauchComplete = False

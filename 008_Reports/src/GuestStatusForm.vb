@@ -193,7 +193,7 @@ Public Class GuestStatusForm
     ''' </summary>
     Private Sub GuestStatusForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             'check chrome form 
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = "Group Guest Status" & " " & AppState.MessageTokenOne & " "

@@ -33,7 +33,7 @@ Public Class GuestStayHistoryForm
 
     Private Sub frmGuestStayHistory_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = Me.Text.Replace(StringTable.GetString2(165092), AppState.MessageTokenOne)
             With Me.nduNoOfStay

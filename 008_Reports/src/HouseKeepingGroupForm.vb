@@ -171,7 +171,7 @@ Public Class HouseKeepingGroupForm
 
     Private Sub HouseKeepingGroupEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             'Check if user wants chrome on forms
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Add Event Handlers

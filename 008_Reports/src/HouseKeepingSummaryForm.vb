@@ -385,7 +385,7 @@ Public Class HouseKeepingSummaryForm
 
         Try
 
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             AllowFormChrome = AppState.allowFormChrome
 
             ' The dates must be set before the first report is built, because LoadReport reads the

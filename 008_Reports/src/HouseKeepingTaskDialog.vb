@@ -98,7 +98,7 @@ Public Class HouseKeepingTaskDialog
 
   Private Sub mfrmHK_TaskSetting_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Try
-      Me.Icon = My.Forms.GetMainForm.Icon
+      Me.Icon = My.Forms.TapeChartForm.Icon
 
       AllowFormChrome = AppState.allowFormChrome
       mbIsLoadCompleted = False

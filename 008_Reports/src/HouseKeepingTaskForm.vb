@@ -318,7 +318,7 @@ Public Class HouseKeepingTaskForm
     Private Sub OnLoad(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
             ' Get our form icon
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             ' Wire up the focus handling 

@@ -35,7 +35,7 @@ Public Class HousekeepingForm
 
             SalesHelpers.ShowReport(cboBuildingName, False, False, False)
             ' The building preselected here is the one held in the main form's building tag.
-            cboBuildingName.SelectedValue = My.Forms.GetMainForm().tsBuilding.Tag
+            cboBuildingName.SelectedValue = My.Forms.TapeChartForm.tsBuilding.Tag
             ' When Precision is 1 the building stays fixed at that preselected value.
             If AppState.Precision = 1 Then
                 cboBuildingName.Enabled = False
@@ -244,9 +244,9 @@ Public Class HousekeepingForm
             ' Values 1 and 2 refresh the unit status view, 3 refreshes housekeeping, and any other
             ' value refreshes nothing. This runs on every close, including cancel.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.GetMainForm().RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
             ElseIf AppState.ConfigValue102 = 3 Then
-                My.Forms.GetMainForm().ApplyPendingUpdates()
+                My.Forms.TapeChartForm.ApplyPendingUpdates()
             End If
             ' The loader created in Load is released when the form closes.
             If Not statusLoader Is Nothing Then
@@ -263,7 +263,7 @@ Public Class HousekeepingForm
             ' InitializeForm therefore does not fire a second LoadGrids through
             ' cboBuildingName_SelectedIndexChanged.
             bFormLoaded = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' 96 is the standard DPI at 100% scaling. Above it the header padding is tightened,
             ' since AutoScaleMode is None and the form does not rescale itself.
@@ -609,7 +609,7 @@ Public Class HousekeepingForm
         ' On False the form stays open with the grids as edited.
         If SaveChanges() = True Then
             ' FormClosed then runs its own refresh as well, chosen by ConfigValue102.
-            My.Forms.GetMainForm().RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
             Me.Close()
         End If
     End Sub

@@ -34,9 +34,9 @@ Public Class IdleMonitorForm
             timerTick.Enabled = False
 
 			'Inactivity timer has expired
-			If My.Forms.GetMainForm().WindowState = FormWindowState.Minimized Then
+			If My.Forms.TapeChartForm.WindowState = FormWindowState.Minimized Then
 				'User has minimized the application. Set Window State Back To Normal
-				My.Forms.GetMainForm().WindowState = FormWindowState.Maximized
+				My.Forms.TapeChartForm.WindowState = FormWindowState.Maximized
 			End If
 			If Not My.Forms.GetStartupForm().IsHandleCreated Then
 				My.Forms.GetStartupForm().ShowDialog()

@@ -109,7 +109,7 @@ Public Class ItemSelectionForm
         Me.BringToFront()
     End Sub
     Private Sub FormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
     End Sub
 #End Region

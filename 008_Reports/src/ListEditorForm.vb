@@ -109,7 +109,7 @@ Public Class ListEditorForm
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             firstload = False
-            Icon = My.Forms.GetMainForm.Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             If AppState.ShowTimeFields Then

@@ -103,7 +103,7 @@ Public Class ListEditorForm2
         Try
             bFormLoaded = False
             With Me
-                .Icon = My.Forms.GetMainForm().Icon
+                .Icon = My.Forms.TapeChartForm.Icon
                 .AllowFormChrome = AppState.allowFormChrome
             End With
 

@@ -34,7 +34,7 @@ Public Class LoadingForm2
     End Sub
 
     Private Sub FrmPleaseWait_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         ' Reset here because a form closed after ShowDialog is not disposed and can be shown
         ' again.
         cancelled = False

@@ -79,7 +79,7 @@ Public Class LoginForm
 
     Private Sub Load_Form(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
 
         Me.AllowFormChrome = AppState.allowFormChrome
 

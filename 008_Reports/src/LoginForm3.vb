@@ -29,7 +29,7 @@ Public Class LoginForm3
         If Not _validLogin Then
 
             If (zaldetiaMsgBox.Show("Are you sure you want to close %APPNAME% ?".Replace("%APPNAME%", AppState.AppTitle), AppState.AppTitle, zaldetiaMsgBoxButtons.YesNo, zaldetiaMsgBoxIcons.Question) = DialogResult.Yes) Then
-                My.Forms.GetMainForm().OnMainFormClosing(sender, e)
+                My.Forms.TapeChartForm.OnMainFormClosing(sender, e)
             Else
                 e.Cancel = True
             End If

@@ -507,7 +507,7 @@ Public Class LostItemForm
     ''' <remarks> Load new Form and prepare variables </remarks>
     Private Sub Form_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.AllowFormChrome
 

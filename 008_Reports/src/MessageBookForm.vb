@@ -288,7 +288,7 @@ Partial Public Class MessageBookForm
   End Sub
   Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
       Try
-          Icon = My.Forms.GetMainForm().Icon
+          Icon = My.Forms.TapeChartForm.Icon
           Me.AllowFormChrome = AppState.allowFormChrome
 
           messageRecord = New RecordEntity

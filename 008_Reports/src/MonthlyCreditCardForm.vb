@@ -268,7 +268,7 @@ Public Class MonthlyCreditCardForm
     Private Sub MonthlyCreditCardForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
 
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             oReport = New MonthlyCardSalesReport
             LoadCriteria()

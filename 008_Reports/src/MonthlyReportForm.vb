@@ -166,7 +166,7 @@ Public Class MonthlyReportForm
 
     Private Sub frmTrialBalance_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = "Trial Balance"
 

@@ -448,7 +448,7 @@ Public Class MonthlyReportForm10
     End Sub
 
     Private Sub MonthlyReportForm10_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         AllowFormChrome = AppState.allowFormChrome
         myCboUtilities = New ComboBoxFiller()
         objCrystalCtrls = New ReportController()

@@ -129,7 +129,7 @@ Public Class MonthlyReportForm12
     ''' </summary>
     Private Sub MonthlyReportForm12_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             controller = New ReportController
             isLoaded = False

@@ -539,7 +539,7 @@ Public Class MonthlyReportForm2
 
     Private Sub VATRptFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             mrclsRepFuncs = New ReportController

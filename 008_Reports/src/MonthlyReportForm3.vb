@@ -62,7 +62,7 @@ Public Class MonthlyReportForm3
     End Sub
 
     Private Sub MonthlyReportForm3_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         comboFiller = New ComboBoxFiller

@@ -8,7 +8,7 @@ Public Class MonthlyReportForm4
 
     Private Sub NonBookings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             objReport = New ReportController
             objFiller = New ComboBoxFiller

@@ -35,7 +35,7 @@ Public Class MonthlyReportForm6
 	End Sub
 
 	Private Sub frmChargeCodeAnalysis_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		Me.Icon = My.Forms.MainForm.Icon
+		Me.Icon = My.Forms.TapeChartForm.Icon
 		Me.AllowFormChrome = AppState.allowFormChrome
 		' Stays False until loading ends, so the selection changes made during Load do not reload
 		' the charge list early.

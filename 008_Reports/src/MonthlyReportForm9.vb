@@ -731,7 +731,7 @@ Public Class MonthlyReportForm9
 
 #Region "frmMonthlySheet_Load"
     Private Sub frmMonthlySheet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Icon = CType(My.Forms.GetMainForm(), Form).Icon
+        Icon = CType(My.Forms.TapeChartForm, Form).Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         ' objSU must exist before the first btnShow_Click below.
         objSU = New TaxCalculator

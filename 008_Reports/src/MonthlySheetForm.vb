@@ -725,7 +725,7 @@ Public Class MonthlySheetForm
         FullTable = Nothing
     End Sub
     Private Sub MonthlySheetForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
         AllowFormChrome = AppState.allowFormChrome
         Rptclass = New TaxCalculator
         Dim loopvar As Integer

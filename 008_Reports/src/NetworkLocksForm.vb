@@ -44,7 +44,7 @@ Public Class NetworkLocksForm
     Private Sub frmNetworkLOGs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         vefFormIsLoaded = False
 
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         vefGridFunctions = New GridDataService
@@ -133,7 +133,7 @@ Public Class NetworkLocksForm
             Next
 
             ' The main window's client list is refreshed before this form closes.
-            My.Forms.GetMainForm().RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
 
             Me.Close()
 

@@ -139,7 +139,7 @@ Public Class NewCardDialog
 
             AllowFormChrome = True
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             LoadCardData()
 
         Catch ex As Exception

@@ -430,35 +430,35 @@ Partial Public Class NotificationPopup
                 ' When the form's X is 0 or less, the popup starts at the form's bottom edge and
                 ' rises into view. Otherwise its bottom matches the form's bottom: with the form
                 ' at Y 50, height 600 and popup height 100, Y is 550.
-                If My.Forms.GetMainForm().Location.X <= 0 Then
-                    intXCord = My.Forms.GetMainForm().Location.X + My.Forms.GetMainForm().Width - Me.GetPopupSize().Width
-                    intYCord = My.Forms.GetMainForm().Location.Y + My.Forms.GetMainForm().Height
+                If My.Forms.TapeChartForm.Location.X <= 0 Then
+                    intXCord = My.Forms.TapeChartForm.Location.X + My.Forms.TapeChartForm.Width - Me.GetPopupSize().Width
+                    intYCord = My.Forms.TapeChartForm.Location.Y + My.Forms.TapeChartForm.Height
                 Else 'located on screen
-                    intXCord = My.Forms.GetMainForm().Location.X + My.Forms.GetMainForm().Width - Me.GetPopupSize().Width
-                    intYCord = My.Forms.GetMainForm().Location.Y + My.Forms.GetMainForm().Height - Me.GetPopupSize().Height
+                    intXCord = My.Forms.TapeChartForm.Location.X + My.Forms.TapeChartForm.Width - Me.GetPopupSize().Width
+                    intYCord = My.Forms.TapeChartForm.Location.Y + My.Forms.TapeChartForm.Height - Me.GetPopupSize().Height
                 End If
                 ' This slide starts invisible. getDefOpacity raises the opacity as the popup
                 ' rises.
                 Me.fNotifier.Opacity = 0
                 Me.fNotifier.Location = New Point(intXCord, intYCord)
             ElseIf Me.GetAnchor() = AnchorSide.BottomToTop Then
-                If My.Forms.GetMainForm().Location.X <= 0 Then
-                    intXCord = My.Forms.GetMainForm().Location.X + My.Forms.GetMainForm().Width - Me.GetPopupSize().Width
-                    intYCord = My.Forms.GetMainForm().Location.Y + My.Forms.GetMainForm().Height
+                If My.Forms.TapeChartForm.Location.X <= 0 Then
+                    intXCord = My.Forms.TapeChartForm.Location.X + My.Forms.TapeChartForm.Width - Me.GetPopupSize().Width
+                    intYCord = My.Forms.TapeChartForm.Location.Y + My.Forms.TapeChartForm.Height
                 Else 'located on screen
-                    intXCord = My.Forms.GetMainForm().Location.X + My.Forms.GetMainForm().Width - Me.GetPopupSize().Width
-                    intYCord = My.Forms.GetMainForm().Location.Y + My.Forms.GetMainForm().Height - Me.GetPopupSize().Height
+                    intXCord = My.Forms.TapeChartForm.Location.X + My.Forms.TapeChartForm.Width - Me.GetPopupSize().Width
+                    intYCord = My.Forms.TapeChartForm.Location.Y + My.Forms.TapeChartForm.Height - Me.GetPopupSize().Height
                 End If
                 ' This slide moves at full opacity.
                 Me.fNotifier.Opacity = 1
                 Me.fNotifier.Location = New Point(intXCord, intYCord)
             ElseIf Me.GetAnchor() = AnchorSide.TopToBottom Then
-                If My.Forms.GetMainForm().Location.X <= 0 Then
-                    intXCord = My.Forms.GetMainForm().Location.X + My.Forms.GetMainForm().Width - Me.GetPopupSize().Width
-                    intYCord = My.Forms.GetMainForm().Location.Y + My.Forms.GetMainForm().Height
+                If My.Forms.TapeChartForm.Location.X <= 0 Then
+                    intXCord = My.Forms.TapeChartForm.Location.X + My.Forms.TapeChartForm.Width - Me.GetPopupSize().Width
+                    intYCord = My.Forms.TapeChartForm.Location.Y + My.Forms.TapeChartForm.Height
                 Else 'located on screen
-                    intXCord = My.Forms.GetMainForm().Location.X + My.Forms.GetMainForm().Width - Me.GetPopupSize().Width
-                    intYCord = My.Forms.GetMainForm().Location.Y + My.Forms.GetMainForm().Height - Me.GetPopupSize().Height
+                    intXCord = My.Forms.TapeChartForm.Location.X + My.Forms.TapeChartForm.Width - Me.GetPopupSize().Width
+                    intYCord = My.Forms.TapeChartForm.Location.Y + My.Forms.TapeChartForm.Height - Me.GetPopupSize().Height
                 End If
                 ' This variant only fades. The position stays fixed and opacity climbs from 0.
                 Me.fNotifier.Opacity = 0
@@ -473,7 +473,7 @@ Partial Public Class NotificationPopup
             ' Without sliding, the popup appears fully opaque in the form's bottom-right corner
             ' and the countdown starts at once.
             Me.fNotifier.Opacity = 1
-            Me.fNotifier.Location = New Point(My.Forms.GetMainForm().Location.X + My.Forms.GetMainForm().Width - Me.GetPopupSize().Width, My.Forms.GetMainForm().Location.Y + My.Forms.GetMainForm().Height - Me.GetPopupSize().Height)
+            Me.fNotifier.Location = New Point(My.Forms.TapeChartForm.Location.X + My.Forms.TapeChartForm.Width - Me.GetPopupSize().Width, My.Forms.TapeChartForm.Location.Y + My.Forms.TapeChartForm.Height - Me.GetPopupSize().Height)
             Me.fNotifier.Show()
             Me.tmWait.Start()
         End If
@@ -568,7 +568,7 @@ Partial Public Class NotificationPopup
                 fNotifier.Top = fNotifier.Top - 2
                 ' Opacity follows the rise through getDefOpacity.
                 fNotifier.Opacity = getDefOpacity()
-                If fNotifier.Top + fNotifier.Height + 5 < My.Forms.GetMainForm().Bottom Then
+                If fNotifier.Top + fNotifier.Height + 5 < My.Forms.TapeChartForm.Bottom Then
                     tmAnimation.Stop()
                     EnteredAnimation = False
                     intEnteredTopPossition = fNotifier.Top
@@ -584,7 +584,7 @@ Partial Public Class NotificationPopup
             If EnteredAnimation Then
                 ' Same rise and end test as the fading slide, without changing opacity.
                 fNotifier.Top = fNotifier.Top - 2
-                If (fNotifier.Top + fNotifier.Height) + 5 < My.Forms.GetMainForm().Bottom Then
+                If (fNotifier.Top + fNotifier.Height) + 5 < My.Forms.TapeChartForm.Bottom Then
                     tmAnimation.Stop()
                     EnteredAnimation = False
                     intEnteredTopPossition = fNotifier.Top

@@ -58,7 +58,7 @@ Public Class OccupancyReportForm
 
     Private Sub AUDSummarizedSalesReports_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = AppState.MessageTokenOne & " - Summarized Sales Report"
 

@@ -44,7 +44,7 @@ Public Class OtherChargeForm
     Private Sub OtherChargeCode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.txtAlias.MaxLength = 5
             Me.txtName.MaxLength = 50

@@ -540,7 +540,7 @@ Public Class OtherChargesForm
             ' Keeps every change handler quiet until the form is filled.
             aszmLoading = False
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             AllowFormChrome = AppState.allowFormChrome
             ' Above 96 DPI the header content gets negative padding.

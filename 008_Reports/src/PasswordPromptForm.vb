@@ -102,7 +102,7 @@ Public Class PasswordPromptForm
     ''' <param name="e"></param>
     Private Sub frmPrompt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             FocusOnControl()

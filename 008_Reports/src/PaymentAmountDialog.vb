@@ -269,7 +269,7 @@ Public Class PaymentAmountDialog
             ' configured.
             bIsformLoaded_va = False
             bIsCCChargeProceed_Va = False
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             InitializeFormVariables()
             CCActivity_SelectionChanged(sender, e)

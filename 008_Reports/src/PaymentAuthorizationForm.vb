@@ -9,7 +9,7 @@ Public Class PaymentAuthorizationForm
 
     Private Sub PaymentAuthorizationForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Cursor = Cursors.WaitCursor
             Dim fntScale As Single = ELTETIX.Libraries.Common.GetDPI(Me)

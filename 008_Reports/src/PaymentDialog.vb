@@ -366,7 +366,7 @@ Partial Public Class PaymentDialog
 
             ' While False, the currency, pay type and selection handlers return without acting.
             pmvIsLoaded = False
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             pmvDetLoadID = System.Guid.NewGuid.ToString

@@ -361,7 +361,7 @@ Public Class PaymentEntryForm
     ''' fills them.
     ''' </summary>
     Private Sub PaymentEntryForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         AllowFormChrome = AppState.allowFormChrome
         mIsLoaded = False
 

@@ -468,7 +468,7 @@ Partial Public Class PaymentEntryForm2
     ''' <remarks></remarks>
     Private Sub pPaymentFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             mblnDateLoading = False
             ' Must be created before pForm_Reset, which fills the category and paid-by combos

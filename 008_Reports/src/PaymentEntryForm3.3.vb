@@ -180,7 +180,7 @@ Partial Public Class PaymentEntryForm3
                 ElseIf _guestName = ResourceStrings.StringTable.GetString2(109012) Then
                     My.Forms.GroupReservationForm.ApplyPaymentAmount(_amountToApply)
                 ElseIf _guestName = ResourceStrings.StringTable.GetString2(109016) Then
-                    My.Forms.GetMainForm.SetScaleFactor(_amountToApply)
+                    My.Forms.TapeChartForm.SetScaleFactor(_amountToApply)
                 End If
             End If
         Catch ex As Exception

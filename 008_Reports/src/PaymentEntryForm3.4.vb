@@ -581,7 +581,7 @@ Partial Public Class PaymentEntryForm3
         Try
 
             _authorizeEnabled = False
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             'for form square screen
             AllowFormChrome = AppState.allowFormChrome

@@ -143,7 +143,7 @@ Public Class PaymentForm
 
     Private Sub frmReceivePayments_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.gblnFormSkinning
 
             clsScheduledCharges = New ReportGridController
@@ -258,11 +258,11 @@ Public Class PaymentForm
                     ' check-in and reserved labels.
                     If .Item(8, lintRowCount).Value = Enumerations.gEnumUnitStatus.AllocatedUnit Or .Item(8, lintRowCount).Value = Enumerations.gEnumUnitStatus.AllocatedUnit Then
 
-                        .Rows(lintRowCount).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.ForeColor
+                        .Rows(lintRowCount).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
 
                     ElseIf .Item(8, lintRowCount).Value = Enumerations.gEnumUnitStatus.ReservedUnit Then
 
-                        .Rows(lintRowCount).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblReserved.ForeColor
+                        .Rows(lintRowCount).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.ForeColor
 
                     End If
                 Next

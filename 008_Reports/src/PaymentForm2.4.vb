@@ -367,7 +367,7 @@ Partial Public Class PaymentForm2
         Try
             _hasActivated = False
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ReplaceUnitPlaceholders()

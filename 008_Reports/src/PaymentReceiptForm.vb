@@ -34,7 +34,7 @@ Partial Public Class PaymentReceiptForm
         Dim strReportPath As String = AppState.LicenseKey & "PaymentReceipt.rpt"
 
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             AllowFormChrome = AppState.AllowBackgroundChange
 
             ' Set the Viewer

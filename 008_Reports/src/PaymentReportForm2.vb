@@ -74,7 +74,7 @@ Public Class PaymentReportForm2
         ''
         ''Icon
         ''
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
 
         Me.loCRV = New CrystalReportViewer
         Try

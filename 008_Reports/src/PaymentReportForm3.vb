@@ -82,7 +82,7 @@ Public Class PaymentReportForm3
 
     Private Sub PaymentReportForm3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             With crvV
                 .Dock = System.Windows.Forms.DockStyle.Fill

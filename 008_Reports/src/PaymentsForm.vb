@@ -264,7 +264,7 @@ Public Class PaymentsForm
         Try
             ' If the main form provider returns Nothing, the exception lands in the catch below
             ' and every later step of the load is skipped.
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
             ' formLoading stays False for the whole load. It becomes True only when every step

@@ -68,7 +68,7 @@ Public Class PhoneNumberDialog
         Try
             mbFormLoaded = False
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Above the standard 96 DPI, the header needs different padding.

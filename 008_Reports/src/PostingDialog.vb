@@ -51,7 +51,7 @@ Public Class PostingDialog
     Private Sub frmLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
-            Me.Icon = CType(My.Forms.GetMainForm(), System.Windows.Forms.Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, System.Windows.Forms.Form).Icon
             AllowFormChrome = AppState.allowFormChrome
 
             postingStore = New ReportStore()

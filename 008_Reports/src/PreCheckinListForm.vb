@@ -34,7 +34,7 @@ Public Class PreCheckinListForm
     Private Sub de001_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'Load icon
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             ' The flag stays False while the combo is filled, so SelectedIndexChanged events
             ' raised during filling skip the grid load. Setting index 0 afterwards loads it once.

@@ -447,7 +447,7 @@ Public Class PromotionDaysForm
                 hgDays.StateCommon.HeaderPrimary.ButtonPadding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
             End If
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'Set max value of From and To date box.

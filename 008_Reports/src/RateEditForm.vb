@@ -275,7 +275,7 @@ Public Class RateEditForm
 
     Private Sub frmPlanRate_Member_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' The flag stays False during setup so that binding the plan-type list does not
             ' trigger RebuildScheduleRows.

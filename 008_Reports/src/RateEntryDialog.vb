@@ -170,7 +170,7 @@ Public Class RateEntryDialog
     ''' </summary>
     Private Sub frmRatesDetail_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Keeps picker selection changes from rebuilding rows while the form loads.
             ' RefreshRates sets it back to True.

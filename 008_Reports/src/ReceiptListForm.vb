@@ -418,11 +418,11 @@ Public Class ReceiptListForm
             ' Values 1 and 2 refresh the main view and 3 refreshes the secondary view. Other
             ' values refresh nothing.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.GetMainForm().RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
                 System.Windows.Forms.Application.DoEvents()
 
             ElseIf AppState.ConfigValue102 = 3 Then
-                My.Forms.GetMainForm().ApplyPendingUpdates()
+                My.Forms.TapeChartForm.ApplyPendingUpdates()
                 System.Windows.Forms.Application.DoEvents()
 
             End If
@@ -434,7 +434,7 @@ Public Class ReceiptListForm
 
     Private Sub obj_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -29,7 +29,7 @@ Public Class ReceiptReportForm
     ''' </summary>
     Private Sub frmChooseReceiptType_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormChrome
 
             receiptData = New AmountPaidDataSet

@@ -308,7 +308,7 @@ Public Class ReceiptReportForm2
     Private Sub invoiceCrystalReport_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim strReportPath As String
         Try
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormChrome
             frI = New ReportController()
             strReportPath = AppState.LicenseKey & GetString2(334480)

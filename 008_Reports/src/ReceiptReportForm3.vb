@@ -47,7 +47,7 @@ Partial Public Class ReceiptReportForm3
 
     Private Sub ReceiptReportForm3_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             'RecordsTable datasource for the reports 
             reportData = New GroupAmountPaidDataSet

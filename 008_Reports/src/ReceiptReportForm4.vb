@@ -35,7 +35,7 @@ Public Class ReceiptReportForm4
         Dim strFilename As String
 
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             _rptController = New ReportController
 

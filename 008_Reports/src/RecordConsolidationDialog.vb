@@ -90,7 +90,7 @@ Public Class RecordConsolidationDialog
 
     Private Sub RecordConsolidationDialog_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             moDuplicates = New EntryListing

@@ -543,7 +543,7 @@ Public Class RefundChargeForm
     ''' UpdateRequestID runs before LoadList, so the list is bound after the status update.
     ''' </summary>
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.Icon = My.Forms.MainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         Call UpdateRequestID()
         LoadList()

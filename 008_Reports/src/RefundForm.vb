@@ -60,7 +60,7 @@ Public Class RefundForm
     Private Sub RefundRefForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             SetTextBox()
         Catch ex As Exception

@@ -29,7 +29,7 @@ Public Class RemarkForm
     End Function
 
     Private Sub txtForumFm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Icon = My.Forms.GetMainForm.Icon
+        Icon = My.Forms.TapeChartForm.Icon
         AllowFormChrome = AppState.allowFormChrome
         With dtAttach.Columns
             .Add(Language("110872"))

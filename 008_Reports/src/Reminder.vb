@@ -130,7 +130,7 @@ Public Class ReminderActions
                 ' out-of-range index throws after the labels and text box are already filled.
                 nIconPos = .Item(Resources2.StringTable.GetString2(69572))
                 ' The list image is redrawn at the PictureBox's current size, so it fills the box.
-                oStatusIcon.Image = New Bitmap(My.Forms.GetMainForm().IconStatus.Images(nIconPos), oStatusIcon.Width, oStatusIcon.Height)
+                oStatusIcon.Image = New Bitmap(My.Forms.TapeChartForm.IconStatus.Images(nIconPos), oStatusIcon.Width, oStatusIcon.Height)
             End With
 
         Catch me_SQLEx As SqlClient.SqlException

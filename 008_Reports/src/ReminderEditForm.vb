@@ -395,7 +395,7 @@ Public Class ReminderEditForm
         ByVal sender As Object, _
         ByVal e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             isInitialized = False
 

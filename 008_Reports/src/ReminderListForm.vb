@@ -175,7 +175,7 @@ Public Class ReminderListForm
             bIsFormLoaded = False
 
             'show the parent icon
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'initialize the datatable

@@ -53,7 +53,7 @@ Public Class ReportForm
 
     Private Sub frmDailyLivestockConsumption_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             '* ********************* DateTimePicker ********************
             With dtpDate

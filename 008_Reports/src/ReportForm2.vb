@@ -111,7 +111,7 @@ Public Class ReportForm2
     ''' below, because that handler uses them.
     ''' </summary>
     Private Sub ReportForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.Icon = CType(My.Forms.GetMainForm, System.Windows.Forms.Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, System.Windows.Forms.Form).Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         Me.dtpDate.Value = AppState.ReferenceDate
         Me.reportDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument

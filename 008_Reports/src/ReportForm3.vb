@@ -39,7 +39,7 @@ Public Class ReportForm3
 
             Me.Text = NamaFormPrint
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             With Me.dtpDate
                 .MaxDate = AppState.LastBackupDate
                 .MinDate = AppState.LastClosedDate

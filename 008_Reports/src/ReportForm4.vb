@@ -1402,7 +1402,7 @@ Public Class ReportForm4
     ''' </summary>
     Private Sub ReportForm4_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' The helper must exist before btnShow_Click runs below. Every fill step writes text
             ' objects through it.

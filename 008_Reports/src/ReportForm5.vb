@@ -48,7 +48,7 @@ Public Class ReportForm5
     Private Sub ReportForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim sFilePath As String
 
-        Me.Icon = CType(My.Forms.GetMainForm(), System.Windows.Forms.Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, System.Windows.Forms.Form).Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         sFilePath = AppState.LicenseKey & Resources2.StringTable.GetString2(367756)
 

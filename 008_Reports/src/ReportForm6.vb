@@ -46,7 +46,7 @@ Public Class ReportForm6
 
     Private Sub ReportForm6_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             With dtpFromDate
                 .Format = DateTimePickerFormat.Custom

@@ -157,7 +157,7 @@ Partial Public Class ReportForm7
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.AllowFormChrome
 
             _reportData = New ReportDataSet7

@@ -61,7 +61,7 @@ Public Class ReportPreviewForm
         '   Returns   :     none 
         ' ---------------------------------------------------------------------------------
         Try
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
 
             AllowFormChrome = AppState.allowFormChrome
 

@@ -85,7 +85,7 @@ Public Class ReportPreviewForm4
     Private Sub frmViewDeliveryChallan_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.AllowFormChrome = AppState.allowFormChrome
-            Me.Icon = My.Forms.GetMainForm.Icon               'Setting Default Icon Common for all Form
+            Me.Icon = My.Forms.TapeChartForm.Icon               'Setting Default Icon Common for all Form
 
             ' The flag stays False while the combo is bound, because setting its DataSource and
             ' SelectedIndex raises SelectedIndexChanged. Without it the report would be built a

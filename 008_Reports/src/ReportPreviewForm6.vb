@@ -248,7 +248,7 @@ Partial Public Class ReportPreviewForm6
         Dim ex As Exception
 
         Try
-            Icon = My.Forms.GetMainForm.Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' The file name is appended with no separator, so AppState.LicenseKey must already end
             ' with one.

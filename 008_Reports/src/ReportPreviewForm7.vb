@@ -96,7 +96,7 @@ Public Class ReportPreviewForm7
         Dim dDate As DateTime
 
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             zaldetiaCrystalReport1 = New ReportController

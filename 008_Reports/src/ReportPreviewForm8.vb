@@ -111,7 +111,7 @@ Public Class ReportPreviewForm8
     Private Sub frm_Consolidated_Receipt_Against_Grants_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim strRpt As String
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             dstGrants = New UnitCommentsDataSet

@@ -43,7 +43,7 @@ Public Class ReportPromptForm
     Private Sub Me_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' In this mode the title set from resources is kept.
             If msFormAction = Resources2.StringTable.GetString2(130004) Then Exit Sub
@@ -78,12 +78,12 @@ Public Class ReportPromptForm
                     oReport.SetIsLocked(False)
                     oReport = Nothing
                 End If
-                My.Forms.GetMainForm().TryPostInventoryDate(mdStartDate)
+                My.Forms.TapeChartForm.TryPostInventoryDate(mdStartDate)
                 ' For a start date D this processes D-1 through D, with D-1 as the third argument.
                 dpd.ProcessDateRange(mdStartDate.AddDays(-1), mdStartDate, mdStartDate.AddDays(-1))
                 dpd.LogUserAction(mdStartDate)
             Else
-                My.Forms.GetMainForm().TryRefreshInventoryDate(mdStartDate)
+                My.Forms.TapeChartForm.TryRefreshInventoryDate(mdStartDate)
                 ' When the closing is skipped, only day D itself is processed.
                 dpd.ProcessDateRange(mdStartDate, mdStartDate, mdStartDate)
             End If

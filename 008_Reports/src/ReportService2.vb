@@ -226,7 +226,7 @@ Public Class ReportService2
             ' on an empty result.
             If dgv.Rows.Count > 0 Then
                 Dim foundRow As DataRow
-                CType(My.Forms.MainForm, Object).btnChangeUnit.Enabled = True
+                CType(My.Forms.TapeChartForm, Object).btnChangeUnit.Enabled = True
                 For rowIndex = 0 To dgv.Rows.Count - 1
                     ' Rows.Find needs a primary key, and LoadLookupTables sets one only when rows
                     ' were loaded. So this count check also keeps Find away from a keyless table.
@@ -243,7 +243,7 @@ Public Class ReportService2
                     End If
                 Next
             Else
-                CType(My.Forms.MainForm, Object).btnChangeUnit.Enabled = False
+                CType(My.Forms.TapeChartForm, Object).btnChangeUnit.Enabled = False
             End If
         Catch sqlEx As SqlException
             AppState.HandleError(moduleName & Resources2.StringTable.GetString2(83848), sqlEx.Message, "")

@@ -322,7 +322,7 @@ Public Class ReportViewerForm
 
     Private Sub ReportViewerForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' The reader must exist before FillTotals runs, because FillTotals releases it.
             totalsReader = New PaymentTotalsReader

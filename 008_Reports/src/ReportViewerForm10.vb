@@ -203,7 +203,7 @@ Public Class ReportViewerForm10
     Private Sub frmFDReports_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim ReportPath As String = ""
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             'store the status of AllowFormChrome before
             Me.AllowFormChrome = AppState.allowFormChrome
 

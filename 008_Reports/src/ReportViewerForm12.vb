@@ -24,7 +24,7 @@ Public Class ReportViewerForm12
     Private Sub ReportViewerForm12_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'icon
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             '
             'form chrome
             '

@@ -21,7 +21,7 @@ Public Class ReportViewerForm14
 
     Private Sub ReportViewerForm14_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.chargesData = New OtherChargesDataSet
             Me.controller = New ReportController

@@ -57,7 +57,7 @@ Public Class ReportViewerForm15
         Dim reportPath As String = ""
 
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), System.Windows.Forms.Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, System.Windows.Forms.Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             controller = New ReportController
             'Create instance of ReportDocument

@@ -26,7 +26,7 @@ Public Partial Class ReportViewerForm16
     Private Sub Form_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Try
             ' set the icon for this form
-            Icon = CType(My.Forms.GetMainForm(), Global.System.Windows.Forms.Form).Icon
+            Icon = CType(My.Forms.TapeChartForm, Global.System.Windows.Forms.Form).Icon
 
             ' set the form chrome
             AllowFormChrome = AppState.AllowFormChrome

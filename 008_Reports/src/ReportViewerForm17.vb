@@ -214,7 +214,7 @@ Partial Public Class ReportViewerForm17
         Dim siDate As Date
 
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -58,7 +58,7 @@ Public Class ReportViewerForm2
         Try
             strSQLSelect = ""
             'To show Icon in the caption of the screens to provide visual support to the user
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
 
             mobjReportDS = New ReportDataSet40

@@ -87,7 +87,7 @@ Public Class ReportViewerForm3
     Private Sub ReportViewerForm3_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Dim reportPath As String
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             AllowFormChrome = AppState.allowFormChrome
             reportData = New ReportDataSet2()
             rptReport = New ReportDocument()

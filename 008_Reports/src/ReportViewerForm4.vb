@@ -104,7 +104,7 @@ Public Class ReportViewerForm4
         Dim rptFullName As String
 
         Try
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             objReport = New ReportController
             rptFullName = AppState.LicenseKey & GetString(327620)

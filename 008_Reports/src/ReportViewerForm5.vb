@@ -112,7 +112,7 @@ Public Class ReportViewerForm5
 
         Try
             'Coloring
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

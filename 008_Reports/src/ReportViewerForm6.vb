@@ -341,7 +341,7 @@ Partial Public Class ReportViewerForm6
         RptName = ""
 
         Try
-            Icon = My.Forms.GetMainForm().Icon
+            Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             Text = StringTable.GetString2(343188)
 

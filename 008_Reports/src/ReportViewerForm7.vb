@@ -109,7 +109,7 @@ Public Class ReportViewerForm7
 
         Try
             ' The icon is copied from the main form.
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             mController = New ReportController
             mDataSet = New FolioResConfirmationDataSet

@@ -406,7 +406,7 @@ Partial Public Class ReservationForm
                 If ChargeCodeB < 0 Then
                     _reservationId = -1
                     _tertiaryRateId = -1
-                    If My.Forms.GetMainForm.IsEnabledMicroUnitRentalOnly = False Then
+                    If My.Forms.TapeChartForm.IsEnabledMicroUnitRentalOnly = False Then
                         _reservationId = DatabaseModule.ExecuteStoredProcedureWithStatus(ChargeCodeA, 0)
                     Else
                         _reservationId = -1
@@ -586,7 +586,7 @@ Partial Public Class ReservationForm
                                 _isPictureLoaded = False
                             End If
                         End If
-                    ElseIf My.Forms.GetMainForm.IsEnabledMicroUnitRentalOnly Then
+                    ElseIf My.Forms.TapeChartForm.IsEnabledMicroUnitRentalOnly Then
                         Dim lcp As Integer
                         lcp = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString(210116))))
                         _isPictureLoaded = True
@@ -859,7 +859,7 @@ Partial Public Class ReservationForm
             Else
 
                 chkUnitCheckIn.Checked = True
-                If My.Forms.GetMainForm.IsEnabledMicroUnitRentalOnly Then
+                If My.Forms.TapeChartForm.IsEnabledMicroUnitRentalOnly Then
                     If AppState.ConfigValue102 = 1 Then
                         chkUnitCheckIn.Checked = AppState.IsGridLinesVisible
                     ElseIf AppState.ConfigValue102 = 3 Then
@@ -954,7 +954,7 @@ Partial Public Class ReservationForm
 
             UpdateButtonStates()
 
-            If My.Forms.GetMainForm.IsEnabledMicroUnitRentalOnly = True Then
+            If My.Forms.TapeChartForm.IsEnabledMicroUnitRentalOnly = True Then
                 UpdateActionButtons()
             End If
 

@@ -332,7 +332,7 @@ Partial Public Class ReservationForm
         ' The in-date being after the reference date, or the main form asking for current time,
         ' gives today's date with the stored time of day. Otherwise the last business date is
         ' combined with the current time.
-        If Me.dtpInDate.Value > AppState.ReferenceDate Or My.Forms.GetMainForm().UseCurrentTime Then
+        If Me.dtpInDate.Value > AppState.ReferenceDate Or My.Forms.TapeChartForm.UseCurrentTime Then
           If AppSettings.ShowParameters Then
             dtAutoTime = Date.Now
             dtAutoTime = AppState.ApplyTimeOffset(dtAutoTime)

@@ -368,9 +368,9 @@ Partial Public Class ReservationForm
             _emailSender = Nothing
             _dataAccess = Nothing
 
-            CType(My.Forms.MainForm, Object).IsReservationOpen = False
+            CType(My.Forms.TapeChartForm, Object).IsReservationOpen = False
             If Not _isChecked Then
-                My.Forms.MainForm.IsCheckInOpen = False
+                My.Forms.TapeChartForm.IsCheckInOpen = False
             End If
 
             AppState.ActiveRequestCount = 0
@@ -426,10 +426,10 @@ Partial Public Class ReservationForm
             ' ConfigValue102 chooses which main-form list is refreshed. Other values refresh
             ' neither.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.MainForm.RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
                 System.Windows.Forms.Application.DoEvents()
             ElseIf AppState.ConfigValue102 = 3 Then
-                My.Forms.MainForm.ApplyPendingUpdates()
+                My.Forms.TapeChartForm.ApplyPendingUpdates()
                 System.Windows.Forms.Application.DoEvents()
             End If
 
@@ -470,7 +470,7 @@ Partial Public Class ReservationForm
     Private Sub HandleFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Dim sQuery As String = ""
         Try
-            Me.Icon = My.Forms.MainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.AllowFormChrome
             ' At 96 DPI (100% scaling) the default padding is kept. Above 96, the header padding
             ' is tightened.
@@ -560,7 +560,7 @@ Partial Public Class ReservationForm
             _isLateCheckOut = False
 
             If _isNoRoomCharge Then
-                My.Forms.MainForm.SetIsDirty(False)
+                My.Forms.TapeChartForm.SetIsDirty(False)
             End If
 
             ApplyRemarkColours()

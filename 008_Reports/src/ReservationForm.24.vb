@@ -245,7 +245,7 @@ Partial Public Class ReservationForm
 
                     If AppState.IsCodeChanged = True Then
                         Dim intMonthlyStdStatus As Integer
-                        intMonthlyStdStatus = My.Forms.MainForm.QueryReportValue(ChargeCodeA, 2)
+                        intMonthlyStdStatus = My.Forms.TapeChartForm.QueryReportValue(ChargeCodeA, 2)
                         ' A unit status of 4 or 5 needs a Yes to go on.
                         If intMonthlyStdStatus = 4 Or intMonthlyStdStatus = 5 Then
                             Dim sSuspendedorTerminated As String = MessageCatalog.GetMessage(1082, ResourceStrings.StringTable.GetString2(213508))
@@ -395,14 +395,14 @@ Partial Public Class ReservationForm
                     End Select
                     _isChecked = True
                     ' Group stays use the group form only for admin users. Everyone else goes
-                    ' through MainForm.
+                    ' through TapeChartForm.
                     If _isGroupStay And _isAdminUser Then
                         My.Forms.GroupCheckInForm.LoadGroupReservation(FieldValues)
                         My.Forms.GroupCheckInForm.SetGroupMode(True)
                     Else
-                        My.Forms.MainForm.SetLabelMap(FieldValues)
+                        My.Forms.TapeChartForm.SetLabelMap(FieldValues)
                     End If
-                    My.Forms.MainForm.IsRefreshNeeded = True
+                    My.Forms.TapeChartForm.IsRefreshNeeded = True
 
                 Case 4
 

@@ -257,7 +257,7 @@ Partial Public Class ReservationForm
                     If _bookingType = 1 Then
                         vStatus = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(214264) + CStr(vUnitID) + ResourceStrings.StringTable.GetString2(214268) + DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) + ResourceStrings.StringTable.GetString2(214272))))
                     ElseIf _bookingType = 2 Then
-                        vStatus = My.Forms.GetMainForm().QueryReportValue(vUnitID, 2)
+                        vStatus = My.Forms.TapeChartForm.QueryReportValue(vUnitID, 2)
                     End If
 
                     ' Statuses 4 and 5 need confirmation; answering No cancels the save.
@@ -640,7 +640,7 @@ Partial Public Class ReservationForm
 
             SnapshotControlTags()
 
-            My.Forms.GetMainForm().RefreshByViewMode(sender, e)
+            My.Forms.TapeChartForm.RefreshByViewMode(sender, e)
 
             ' vClose is set only when a confirmation dialog was shown after a successful save.
             If vClose Then

@@ -373,7 +373,7 @@ Partial Public Class ReservationForm
         AppState.SystemDateText = DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)
         iPreviousPeriod = Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString(214696) & _primaryRateId & ResourceStrings.StringTable.GetString(214700)))
         If iPreviousPeriod = 0 Then iPreviousPeriod = ChargeCodeA
-        iCurrentPeriod = My.Forms.MainForm.QueryReportValue(iPreviousPeriod, 2)
+        iCurrentPeriod = My.Forms.TapeChartForm.QueryReportValue(iPreviousPeriod, 2)
         AppState.SystemDateText = DateFormatting.FormatDate(AppState.LastBusinessDate.Date, False, True, True)
       Else
         iCurrentPeriod = _bookingStatus
@@ -458,7 +458,7 @@ Partial Public Class ReservationForm
         End If
 
       End If
-      My.Forms.MainForm.RefreshByViewMode(sender, e)
+      My.Forms.TapeChartForm.RefreshByViewMode(sender, e)
       Me.Close()
     Catch ex As Exception
       AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString(214784), ex.Message, "")
@@ -500,7 +500,7 @@ Partial Public Class ReservationForm
             My.Forms.ChangeUnitDialog = Nothing
           End If
       End Select
-      My.Forms.MainForm.RefreshFloorView()
+      My.Forms.TapeChartForm.RefreshFloorView()
     Catch ex As Exception
       AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString(214796), ex.Message, "")
     End Try

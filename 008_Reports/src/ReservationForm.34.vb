@@ -470,7 +470,7 @@ Partial Public Class ReservationForm
                 End If
                 If chkUnitCheckIn.Checked = True Then
                     btnReservation.Text = MessageCatalog.GetMessage(168, ResourceStrings.StringTable.GetString2(215408))
-                    If My.Forms.MainForm.IsHistoryMode Then
+                    If My.Forms.TapeChartForm.IsHistoryMode Then
                         btnChkIn.Enabled = False
                         Me.Text = MessageCatalog.GetMessage(486, ResourceStrings.StringTable.GetString2(215412))
                     End If
@@ -501,7 +501,7 @@ Partial Public Class ReservationForm
                 btnReservation.Enabled = True
                 If chkUnitCheckIn.Checked = True Then
                     btnReservation.Text = MessageCatalog.GetMessage(168, ResourceStrings.StringTable.GetString2(215428))
-                    If My.Forms.MainForm.IsHistoryMode Then
+                    If My.Forms.TapeChartForm.IsHistoryMode Then
                         btnChkIn.Enabled = False
                         Me.Text = MessageCatalog.GetMessage(486, ResourceStrings.StringTable.GetString2(215432))
                     End If

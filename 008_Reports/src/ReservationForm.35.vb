@@ -272,7 +272,7 @@ Partial Public Class ReservationForm
             ' date. Result 4 or 5 asks the user, and No aborts.
             If AppState.IsCodeChanged And DateFormatting.FormatDate(CStr(dtpInDate.Value), False, True, True) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
 
-                isValid = My.Forms.GetMainForm().QueryReportValue(ChargeCodeA, 2)
+                isValid = My.Forms.TapeChartForm.QueryReportValue(ChargeCodeA, 2)
 
                 If isValid = 4 Or isValid = 5 Then
                     Message = MessageCatalog.Translate(1978, " The secure credit card on file is due for deletion as old card has been used for purchases. Kindly collect new credit card details from the claim")
@@ -439,7 +439,7 @@ Partial Public Class ReservationForm
 
             ' Close does not end this handler, so the usage submission below still runs after the
             ' form has closed.
-            My.Forms.GetMainForm().RefreshByViewMode(sender, e)
+            My.Forms.TapeChartForm.RefreshByViewMode(sender, e)
             Me.Close()
 
             If AppState.IsUsageTracking And RatesApplied And ExchangeRate > 0 Then
@@ -486,7 +486,7 @@ Partial Public Class ReservationForm
                 ' give type 2.
                 If _tertiaryRateId > 0 Or _reservationId > 0 And _primaryRateId <= 0 Then
                     _bookingType = 2
-                ElseIf My.Forms.GetMainForm().IsReservationMode Or AppState.ActiveRequestCount = 7 Or AppState.ActiveRequestCount = 10 Or _bookingStatus = 1 And dtpInDate.Value > AppState.LastBusinessDate Then
+                ElseIf My.Forms.TapeChartForm.IsReservationMode Or AppState.ActiveRequestCount = 7 Or AppState.ActiveRequestCount = 10 Or _bookingStatus = 1 And dtpInDate.Value > AppState.LastBusinessDate Then
                     _bookingType = 2
                 ElseIf _primaryRateId > 0 Or _reservationId > 0 Or _tertiaryRateId > 0 Then
                 Else

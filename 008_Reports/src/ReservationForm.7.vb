@@ -124,7 +124,7 @@ Partial Public Class ReservationForm
                 Case 0
                     Return MessageCatalog.GetText(583, ResourceStrings.StringTable.GetString2(209844))
                 Case 1
-                    If My.Forms.GetMainForm.IsHistoryMode Then
+                    If My.Forms.TapeChartForm.IsHistoryMode Then
                         Return MessageCatalog.GetText(486, ResourceStrings.StringTable.GetString2(209848))
                     End If
                     If AppState.LastBusinessDate.Date > AppState.ReferenceDate.Date Then
@@ -167,28 +167,28 @@ Partial Public Class ReservationForm
             If _tertiaryRateId <= 0 Then
                 If ConfirmationNo = ResourceStrings.StringTable.GetString2(209880) Then
                     _bookingStatus = 1
-                ElseIf Not My.Forms.GetMainForm.IsHistoryMode Then
+                ElseIf Not My.Forms.TapeChartForm.IsHistoryMode Then
                     If AppState.BusinessDateText <= DateFormatting.FormatDate(CStr(_birthDate), False, True, True) Then
                         If AppState.ActiveRequestCount = 0 Then
                             If ChargeCodeB > 0 Then
                                 If AppState.BusinessDateText <= DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                                    _bookingStatus = CInt(Val(My.Forms.GetMainForm.QueryReportTotal(ChargeCodeB, 2)))
+                                    _bookingStatus = CInt(Val(My.Forms.TapeChartForm.QueryReportTotal(ChargeCodeB, 2)))
                                 End If
                             ElseIf AppState.BusinessDateText <= DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                                _bookingStatus = My.Forms.GetMainForm.QueryReportValue(ChargeCodeA, 2)
+                                _bookingStatus = My.Forms.TapeChartForm.QueryReportValue(ChargeCodeA, 2)
                             End If
                         End If
                     ElseIf _bookingStatus = 0 Then
                         If ChargeCodeB > 0 Then
-                            _bookingStatus = CInt(Val(My.Forms.GetMainForm.QueryReportTotal(ChargeCodeB, 2)))
+                            _bookingStatus = CInt(Val(My.Forms.TapeChartForm.QueryReportTotal(ChargeCodeB, 2)))
                         Else
-                            _bookingStatus = My.Forms.GetMainForm.QueryReportValue(ChargeCodeA, 2)
+                            _bookingStatus = My.Forms.TapeChartForm.QueryReportValue(ChargeCodeA, 2)
                         End If
                     ElseIf AppState.BusinessDateText <= DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) And _primaryRateId <= -1 And _reservationId <= -1 And _tertiaryRateId <= -1 Then
                         If ChargeCodeB > 0 Then
-                            _bookingStatus = CInt(Val(My.Forms.GetMainForm.QueryReportTotal(ChargeCodeB, 2)))
+                            _bookingStatus = CInt(Val(My.Forms.TapeChartForm.QueryReportTotal(ChargeCodeB, 2)))
                         Else
-                            _bookingStatus = My.Forms.GetMainForm.QueryReportValue(ChargeCodeA, 2)
+                            _bookingStatus = My.Forms.TapeChartForm.QueryReportValue(ChargeCodeA, 2)
                         End If
                     End If
                 End If

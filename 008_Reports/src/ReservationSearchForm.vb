@@ -58,24 +58,24 @@ Public Class ReservationSearchForm
         ' ConfigValue102 values 3 and 4 reset the main form's reservation view; every other value
         ' resets the room view.
         If AppState.ConfigValue102 = 3 Or AppState.ConfigValue102 = 4 Then
-            My.Forms.GetMainForm.ApplyPendingUpdates()
+            My.Forms.TapeChartForm.ApplyPendingUpdates()
         Else
-            My.Forms.GetMainForm.RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
         End If
         ' Closing the form hands the main form back a neutral state: request code 0, unit filter
         ' 1, and -1 for the booking, reservation, unit and folio ids.
         AppState.ActiveRequestCount = 0
-        My.Forms.GetMainForm.SetRowCount(1)
-        My.Forms.GetMainForm.SetColumnCount(-1)
-        My.Forms.GetMainForm.SetPageSize(-1)
-        My.Forms.GetMainForm.SetTimeoutSeconds(-1)
-        My.Forms.GetMainForm.SetMaxRetries(-1)
+        My.Forms.TapeChartForm.SetRowCount(1)
+        My.Forms.TapeChartForm.SetColumnCount(-1)
+        My.Forms.TapeChartForm.SetPageSize(-1)
+        My.Forms.TapeChartForm.SetTimeoutSeconds(-1)
+        My.Forms.TapeChartForm.SetMaxRetries(-1)
 
     End Sub
     Private Sub ReservationManager_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             AllowFormChrome = AppState.allowFormChrome
 
@@ -141,8 +141,8 @@ Public Class ReservationSearchForm
         Try
             setContextMenuGrid()
 
-            lblConfirmColor.BackColor = My.Forms.GetMainForm.lblReserved.LinkColor
-            lblConfirm.ForeColor = My.Forms.GetMainForm.lblReserved.LinkColor
+            lblConfirmColor.BackColor = My.Forms.TapeChartForm.lblReserved.LinkColor
+            lblConfirm.ForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
             lblUnconfirmColor.BackColor = Color.Red
             lblUnConfirm.ForeColor = Color.Red
             lblNoShowColor.BackColor = Color.Black
@@ -230,7 +230,7 @@ Public Class ReservationSearchForm
                     If .Item(ColResStatus, i).Value = 0 Then
                         .Rows(i).DefaultCellStyle.ForeColor = Color.Red
                     ElseIf .Item(ColResStatus, i).Value = 1 Then
-                        .Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblReserved.LinkColor
+                        .Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
                     ElseIf .Item(ColResStatus, i).Value = 2 Then
                         .Rows(i).DefaultCellStyle.ForeColor = Color.Black
                     End If
@@ -691,13 +691,13 @@ Public Class ReservationSearchForm
             If AppState.ActiveRequestCount = 4 Then
 
                 If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetString2(136768) & intResID & ResourceStrings.StringTable.GetString2(136772)) Then
-                    My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+                    My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
                 Else
                     zaldetiaMsgBox.Show("There is no reservation exist for the selected registration." & vbCrLf & "Please Select the reservation which you want to delete.", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             Else
                 If DatabaseModule.QueryHasRows(ResourceStrings.StringTable.GetString2(136780) & intBookID & ResourceStrings.StringTable.GetString2(136784)) Then
-                    My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+                    My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
                 Else
                     zaldetiaMsgBox.Show(MessageCatalog.GetText(396, "There is no booking exist for the selected registration."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
@@ -756,7 +756,7 @@ Public Class ReservationSearchForm
             End If
 
             ' The request code, status ids and sender property are all set before this call.
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             FillReservationGrid()
             ' The row is reselected by position, not by id, after the refill.
@@ -793,9 +793,9 @@ Public Class ReservationSearchForm
                 End If
 
                 If dgReservation.SelectedRows(0).Cells(ColBookUnitTypeID).Value > 0 Then
-                    My.Forms.GetMainForm.SetIsDirty(True)
+                    My.Forms.TapeChartForm.SetIsDirty(True)
                 Else
-                    My.Forms.GetMainForm.SetIsDirty(False)
+                    My.Forms.TapeChartForm.SetIsDirty(False)
                 End If
 
                 intRegis = dgReservation.SelectedRows(0).Cells(ColResFolioID).Value
@@ -809,9 +809,9 @@ Public Class ReservationSearchForm
                 End If
 
                 If dgReservation.SelectedRows(0).Cells(ColBookUnitTypeID).Value > 0 Then
-                    My.Forms.GetMainForm.SetIsDirty(True)
+                    My.Forms.TapeChartForm.SetIsDirty(True)
                 Else
-                    My.Forms.GetMainForm.SetIsDirty(False)
+                    My.Forms.TapeChartForm.SetIsDirty(False)
                 End If
 
 
@@ -819,19 +819,19 @@ Public Class ReservationSearchForm
                 intUnitID = dgReservation.SelectedRows(0).Cells(ColUnitID).Value
             End If
 
-            My.Forms.GetMainForm.SetColumnCount(intBookID)
-            My.Forms.GetMainForm.SetPageSize(intResID)
-            My.Forms.GetMainForm.SetTimeoutSeconds(intUnitID)
+            My.Forms.TapeChartForm.SetColumnCount(intBookID)
+            My.Forms.TapeChartForm.SetPageSize(intResID)
+            My.Forms.TapeChartForm.SetTimeoutSeconds(intUnitID)
 
             ' intSelstatus is decided here from intResID: 2 when it is positive, otherwise 3. The
             ' status folio comes from glBookID in the first case and from intRegis in the second.
             If intResID > 0 Then
                 intSelstatus = 2
-                My.Forms.GetMainForm.SetMaxRetries(glBookID)
-                My.Forms.GetMainForm.SetRowCount(7)
+                My.Forms.TapeChartForm.SetMaxRetries(glBookID)
+                My.Forms.TapeChartForm.SetRowCount(7)
             Else
                 intSelstatus = 3
-                My.Forms.GetMainForm.SetMaxRetries(intRegis)
+                My.Forms.TapeChartForm.SetMaxRetries(intRegis)
             End If
 
         Catch ex As Exception
@@ -906,7 +906,7 @@ Public Class ReservationSearchForm
                 FillSelectedReservationAndBookingInformation()
             End If
 
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
             FillReservationGrid()
 
         Catch ex As Exception
@@ -1089,7 +1089,7 @@ Public Class ReservationSearchForm
                 CallByName(sender, ResourceStrings.StringTable.GetString2(136908), CallType.Let, -1)
             End If
 
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             FillReservationGrid()
             SalesHelpers.SelectRowAndCell(dgReservation, rowid)
@@ -1173,7 +1173,7 @@ Public Class ReservationSearchForm
             If dgReservation.Item(ColResStatus, dgReservation.SelectedRows(0).Index).Value = 0 Then
                 dgReservation.StateSelected.DataCell.Content.Color1 = Color.Red
             ElseIf dgReservation.Item(ColResStatus, dgReservation.SelectedRows(0).Index).Value = 1 Then
-                dgReservation.StateSelected.DataCell.Content.Color1 = My.Forms.GetMainForm.lblReserved.LinkColor
+                dgReservation.StateSelected.DataCell.Content.Color1 = My.Forms.TapeChartForm.lblReserved.LinkColor
             ElseIf dgReservation.Item(ColResStatus, dgReservation.SelectedRows(0).Index).Value = 2 Then
                 dgReservation.StateSelected.DataCell.Content.Color1 = Color.Black
             End If

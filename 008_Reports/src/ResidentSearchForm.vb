@@ -88,7 +88,7 @@ Public Class ResidentSearchForm
     End Sub
 
     Private Sub AddUnit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.AllowFormChrome
 
         If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then
@@ -349,9 +349,9 @@ Public Class ResidentSearchForm
             For i As Integer = 0 To dgList.RowCount - 1
                 Select Case dgList.Rows(i).Cells(4).Value
                     Case 2
-                        dgList.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblCheckIn.ForeColor
+                        dgList.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.ForeColor
                     Case 3
-                        dgList.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblDirty.ForeColor
+                        dgList.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblDirty.ForeColor
                 End Select
 
                 'COUNTING TOTAL OCCUPIED UNITS
@@ -404,7 +404,7 @@ Public Class ResidentSearchForm
             intIndexOfSelectedRow = dgList.SelectedRows.Item(0).Index
             mintUnitLoad = dgList.Rows(intIndexOfSelectedRow).Cells(0).Value
             sender.Tag = mintUnitLoad
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
             AppState.MicroUnitNoSearch = ""
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & ": btnOpen_Click", ex.ToString, "")

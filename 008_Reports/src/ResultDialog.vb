@@ -52,7 +52,7 @@ Public Class ResultDialog
         Me.Close()
     End Sub
     Private Sub ResultDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         Me.Text = Replace(Localizer.GetText(1968, "StrPurcOrder"), "$c", AppState.AppName)

@@ -25,7 +25,7 @@ Public Class RevParChartForm
     Private Sub aw_agent_rpt_ADR_Revenue_Percent_FormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             Loading = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'init parent Agent class

@@ -341,7 +341,7 @@ Partial Public Class RoomRateForm
 #Region "Event - User"
     Private Sub RoomRateForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             AllowFormChrome = AppState.allowFormChrome
             ' Above 96 DPI the headers are tightened with negative padding. AutoScaleMode is None,

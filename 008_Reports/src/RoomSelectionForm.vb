@@ -70,7 +70,7 @@ Public Class RoomSelectionForm
     Private Sub RoomSelectionForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             mbInitiated = False
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             Me.Text = Replace(Me.Text, "<UnitName>", AppState.PrinterQueue)
@@ -149,7 +149,7 @@ Public Class RoomSelectionForm
             With dgList
                 iRow = .CurrentRow.Index
                 iUnitID = CInt(.Item(0, iRow).Value)
-                My.Forms.GetMainForm.ActiveDay = iUnitID
+                My.Forms.TapeChartForm.ActiveDay = iUnitID
 
                 dicParams.Add("", AppState.SelectedMenuID)
                 dicParams.Add("", CStr(iUnitID))
@@ -161,7 +161,7 @@ Public Class RoomSelectionForm
                     Exit Sub
                 End If
 
-                iCurrentStatus = My.Forms.GetMainForm.QueryReportValue(iUnitID, 2)
+                iCurrentStatus = My.Forms.TapeChartForm.QueryReportValue(iUnitID, 2)
 
                 If iCurrentStatus = 6 Then
                     sErrorMessage = MessageCatalog.GetTerm(1026, "The <unit_name> is currently blocked from booking and cannot be assigned at this time.")
@@ -212,7 +212,7 @@ Public Class RoomSelectionForm
                         My.Forms.GuestProfileForm.LoadObject("ShortCode/Post", mdicExtraValues, AppState.ProfileSavedStatus)
                         mbPendingNotification = False ' the guest has been added so set it back to false in case someone re-assigns a current reservation
                         My.Forms.NewGuestForm = Nothing
-                        My.Forms.GetMainForm.RefreshFloorView()
+                        My.Forms.TapeChartForm.RefreshFloorView()
                     End If
                 End If
             End With
@@ -224,13 +224,13 @@ Public Class RoomSelectionForm
             Call SetGridStatusColors()
             Call SalesHelpers.SelectRowAndCell(dgList, iRow) ' re-select the currently selected row
 
-            miUnitID = CInt(Val(My.Forms.GetMainForm.QueryReportValue(miRoomTypeID, 1)))
+            miUnitID = CInt(Val(My.Forms.TapeChartForm.QueryReportValue(miRoomTypeID, 1)))
 
         Catch oExcept As Exception
             AppState.HandleError(moModuleName & "SelectUnit", oExcept.Message, "")
         Finally
             Me.Cursor = Cursors.Default
-            My.Forms.GetMainForm.ActiveDay = 0
+            My.Forms.TapeChartForm.ActiveDay = 0
             My.Forms.TransactionForm = Nothing
             dicParams = Nothing
         End Try
@@ -252,26 +252,26 @@ Public Class RoomSelectionForm
                 For iRow = 0 To .RowCount - 1
                     Dim sStatus As Object = .Rows(iRow).Cells(6).Value
                     If sStatus = Enumerations.gEnumUnitStatus.Vacant Then
-                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblVacant.LinkColor
-                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblVacant.LinkColor
+                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblVacant.LinkColor
+                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblVacant.LinkColor
                     ElseIf sStatus = Enumerations.gEnumUnitStatus.CheckedIn Then
-                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblCheckIn.LinkColor
-                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblCheckIn.LinkColor
+                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.LinkColor
+                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblCheckIn.LinkColor
                     ElseIf sStatus = Enumerations.gEnumUnitStatus.OccupiedDirty Then
-                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblOccupiedDirty.LinkColor
-                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblOccupiedDirty.LinkColor
+                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblOccupiedDirty.LinkColor
+                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblOccupiedDirty.LinkColor
                     ElseIf sStatus = Enumerations.gEnumUnitStatus.Dirty Then
-                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblDirty.LinkColor
-                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblDirty.LinkColor
+                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblDirty.LinkColor
+                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblDirty.LinkColor
                     ElseIf sStatus = Enumerations.gEnumUnitStatus.OutOfOrder Then
-                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblBlocked.LinkColor
-                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblBlocked.LinkColor
+                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblBlocked.LinkColor
+                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblBlocked.LinkColor
                     ElseIf sStatus = Enumerations.gEnumUnitStatus.Cleaned Then
-                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblCleaned.LinkColor
-                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblCleaned.LinkColor
+                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCleaned.LinkColor
+                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblCleaned.LinkColor
                     ElseIf sStatus = Enumerations.gEnumUnitStatus.Reserved Then
-                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.GetMainForm.lblReserved.LinkColor
-                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.GetMainForm.lblReserved.LinkColor
+                        .Rows(iRow).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
+                        .Rows(iRow).DefaultCellStyle.SelectionForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
                     End If
                 Next
             End With

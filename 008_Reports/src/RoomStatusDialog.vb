@@ -57,7 +57,7 @@ Public Class RoomStatusDialog
     Private Sub frmSearchInvoice_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
 
-            MyBase.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            MyBase.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             MyBase.AllowFormChrome = AppState.allowFormChrome
             mobjSQLFilter = New BillingRepository
             mblnIsLoaded = False

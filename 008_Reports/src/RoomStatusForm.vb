@@ -67,7 +67,7 @@ Partial Public Class RoomStatusForm
     End Sub
     Private Sub Arrival_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Icon = My.Forms.GetMainForm.Icon
+            Icon = My.Forms.TapeChartForm.Icon
 
             AllowFormChrome = AppState.allowFormChrome
 
@@ -101,8 +101,8 @@ Partial Public Class RoomStatusForm
                 dicArrivalInfo.Add(intIndex, "")
             Next
             BuildList()
-            btnClean.ForeColor = My.Forms.GetMainForm.lblCleaned.ForeColor
-            btnVacant.ForeColor = My.Forms.GetMainForm.lblVacant.ForeColor
+            btnClean.ForeColor = My.Forms.TapeChartForm.lblCleaned.ForeColor
+            btnVacant.ForeColor = My.Forms.TapeChartForm.lblVacant.ForeColor
             ' The action buttons are enabled only when the first build returned rows.
             btnCheckOut.Enabled = Not (dgList.RowCount = 0)
             btnVacant.Enabled = btnCheckOut.Enabled
@@ -486,19 +486,19 @@ Partial Public Class RoomStatusForm
 
             intRowIdx = CInt(CallByName(CallByName(sender, ResourceStrings.StringTable.GetString2(168560), CallType.Get, 0), ResourceStrings.StringTable.GetString2(168564), CallType.Get))
             intRecID = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(168568) & CallByName(CallByName(sender, ResourceStrings.StringTable.GetString2(168572), CallType.Get, 1, intRowIdx), ResourceStrings.StringTable.GetString2(168576), CallType.Get) & "")))
-            intGUI = CInt(Val(My.Forms.GetMainForm.QueryReportValue(intRecID, 1)))
+            intGUI = CInt(Val(My.Forms.TapeChartForm.QueryReportValue(intRecID, 1)))
             intRowNum = CInt(dgList.Item(1, intRowIdx).Value)
             intSelRes = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(168580) & CType(intRowNum, String))))
             ' When intSelRes is not positive, intMasterRes stays 0.
             If intSelRes > 0 Then
                 intMasterRes = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(168584) & CType(intRowNum, String))))
             End If
-            My.Forms.GetMainForm.SetTimeoutSeconds(intSelRes)
-            My.Forms.GetMainForm.SetPageSize(intMasterRes)
-            My.Forms.GetMainForm.SetMaxRetries(-1)
+            My.Forms.TapeChartForm.SetTimeoutSeconds(intSelRes)
+            My.Forms.TapeChartForm.SetPageSize(intMasterRes)
+            My.Forms.TapeChartForm.SetMaxRetries(-1)
             CallByName(sender, ResourceStrings.StringTable.GetString2(168588), CallType.Let, intRecID)
 
-            My.Forms.GetMainForm.ApplyFloorSelection(sender, e)
+            My.Forms.TapeChartForm.ApplyFloorSelection(sender, e)
 
             ' After the reservation closes, the list is refilled and the same row index is
             ' selected again.

@@ -133,7 +133,7 @@ Public Class RowSelectionDialog
         End Try
     End Sub
     Private Sub dlgReverse_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
         Me.AllowFormChrome = AppState.AllowFormChrome '' có hiển thị nút phóng to hay ko
         '' danh sách sbct
         LoadGrid()

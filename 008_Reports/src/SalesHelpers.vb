@@ -866,7 +866,7 @@ Module SalesHelpers
 
                 End If
 
-                If OriginName = My.Forms.MainForm.Name Then
+                If OriginName = My.Forms.TapeChartForm.Name Then
 
                     .Columns.Item(2).Visible = False
                     .Columns.Item(3).Visible = False

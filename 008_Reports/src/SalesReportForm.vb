@@ -110,7 +110,7 @@ Public Class SalesReportForm
   Private Sub SalesReportFormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     Try
-      Me.Icon = My.Forms.GetMainForm().Icon
+      Me.Icon = My.Forms.TapeChartForm.Icon
       Me.AllowFormChrome = AppState.eAllowFormChrome
       Me.Text = AppState.MessageTokenOne & " - Assay Method Blank Recovery Report"
 

@@ -1045,8 +1045,8 @@ Public Class ScheduleGridBuilder
             _rdtLendAssignment.PrimaryKey = _aryDataColumnLend
 
             'Get current Building floor
-            _intBuildingID = CInt(My.Forms.GetMainForm.tsBuilding.Tag)
-            _intFloorAssignMentID = CInt(CType(My.Forms.GetMainForm.tabFloor.SelectedPage, Control).Tag)
+            _intBuildingID = CInt(My.Forms.TapeChartForm.tsBuilding.Tag)
+            _intFloorAssignMentID = CInt(CType(My.Forms.TapeChartForm.tabFloor.SelectedPage, Control).Tag)
 
             _strSQLString = ResourceStrings.StringTable.GetString(23656)
             ' A floor or building ID of 0 or less adds no restriction for it.
@@ -1843,7 +1843,7 @@ Public Class ScheduleGridBuilder
             End If
 
             'Show unit count per floor
-            If AppState.ShowUnitBreak And My.Forms.GetMainForm.cboSortByUnitAndUnitType.SelectedIndex = 0 Then
+            If AppState.ShowUnitBreak And My.Forms.TapeChartForm.cboSortByUnitAndUnitType.SelectedIndex = 0 Then
                 Dim _objFloorKey(1) As Object
                 Dim _rdtFloorCount As DataTable = GetBuildingFloorUnitCount(_strDateFrom, _strDateTo)
                 ' GetBuildingFloorUnitCount returns Nothing after a reported error, which leaves
@@ -1987,14 +1987,14 @@ Public Class ScheduleGridBuilder
         Try
             ' Building and floor come from the main form's Tags through Val, so a non-numeric Tag
             ' becomes 0.
-            _strSQLString = ResourceStrings.StringTable.GetString(24928) & Val(My.Forms.GetMainForm.tsBuilding.Tag) & ResourceStrings.StringTable.GetString(24932)
-            If Val(CType(My.Forms.GetMainForm.tabFloor.SelectedPage, Control).Tag) > 0 Then
-                _strSQLString = _strSQLString & ResourceStrings.StringTable.GetString(24936) & Val(CType(My.Forms.GetMainForm.tabFloor.SelectedPage, Control).Tag) & ResourceStrings.StringTable.GetString(24940)
+            _strSQLString = ResourceStrings.StringTable.GetString(24928) & Val(My.Forms.TapeChartForm.tsBuilding.Tag) & ResourceStrings.StringTable.GetString(24932)
+            If Val(CType(My.Forms.TapeChartForm.tabFloor.SelectedPage, Control).Tag) > 0 Then
+                _strSQLString = _strSQLString & ResourceStrings.StringTable.GetString(24936) & Val(CType(My.Forms.TapeChartForm.tabFloor.SelectedPage, Control).Tag) & ResourceStrings.StringTable.GetString(24940)
             End If
             _strSQLString &= ResourceStrings.StringTable.GetString(24944)
-            _strSQLString = _strSQLString & ResourceStrings.StringTable.GetString(24948) & Val(My.Forms.GetMainForm.tsBuilding.Tag) & ResourceStrings.StringTable.GetString(24952)
-            If Val(CType(My.Forms.GetMainForm.tabFloor.SelectedPage, Control).Tag) > 0 Then
-                _strSQLString = _strSQLString & ResourceStrings.StringTable.GetString(24956) & Val(CType(My.Forms.GetMainForm.tabFloor.SelectedPage, Control).Tag) & ResourceStrings.StringTable.GetString(24960)
+            _strSQLString = _strSQLString & ResourceStrings.StringTable.GetString(24948) & Val(My.Forms.TapeChartForm.tsBuilding.Tag) & ResourceStrings.StringTable.GetString(24952)
+            If Val(CType(My.Forms.TapeChartForm.tabFloor.SelectedPage, Control).Tag) > 0 Then
+                _strSQLString = _strSQLString & ResourceStrings.StringTable.GetString(24956) & Val(CType(My.Forms.TapeChartForm.tabFloor.SelectedPage, Control).Tag) & ResourceStrings.StringTable.GetString(24960)
             End If
             _strSQLString &= ResourceStrings.StringTable.GetString(24964)
 

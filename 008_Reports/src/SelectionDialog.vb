@@ -200,7 +200,7 @@ Public Class SelectionDialog
     Try
       ' Cell clicks are ignored until Load finishes. Finally sets the flag even when Load fails.
       Me.formLoaded = False
-      Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+      Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
 
       Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -202,7 +202,7 @@ Public Class SelectionDialog2
             ' Set back to True only after the grid is filled, so the load does not react to cell
             ' clicks.
             blnEditMode = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             PopulateGrid(dgList)
             isFromOptionButtonClicked = False

@@ -166,7 +166,7 @@ Public Class SelectionForm
                 End If
             Next
             If total = fieldCount Then Me.btnAll.Checked = ButtonCheckState.Unchecked
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
         Catch ex As Exception
             AppState.HandleError(Me.errorSource & Resources2.StringTable.GetString2(303652), ex.Message, "")
         End Try

@@ -158,7 +158,7 @@ Partial Public Class SettingsForm
         ' set first, then the main form repaints with it.
         If Not cboPalette.Tag = cboPalette.Text Then
             AppState.SetPaletteMode(AppState.ContactPriority)
-            My.Forms.GetMainForm().ApplyGridColors()
+            My.Forms.TapeChartForm.ApplyGridColors()
         End If
     End Sub
 
@@ -166,7 +166,7 @@ Partial Public Class SettingsForm
         Try
 
             ' Copies the main form's icon so the dialog matches it.
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
 

@@ -156,7 +156,7 @@ Public Class ShiftStartForm
 
     Private Sub Me_FormLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Must exist before Start is clicked, because btnStart_Click calls it without a null

@@ -38,7 +38,7 @@ Public Class SignatureForm
     End Sub
 
     Private Sub Customer_Information_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
-        Icon = CType(My.Forms.GetMainForm(), Form).Icon
+        Icon = CType(My.Forms.TapeChartForm, Form).Icon
         AllowFormChrome = AppState.allowFormChrome
 
         ' The trailing backslash lets file names be appended directly, e.g. folder "C:\Sigs" plus

@@ -30,7 +30,7 @@ Public Class SingleDateReportForm
 
     Private Sub Form_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Value is set before the limits here, the opposite order of the date range form.
             With dtpToDate

@@ -234,7 +234,7 @@ Public Class StayAllocationForm
 
     Private Sub frmAddRoom_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             mb_New_Booking_Changes_Allowed_Now = False
             mb_Loading = True

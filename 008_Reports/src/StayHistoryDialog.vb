@@ -58,7 +58,7 @@ Public Class StayHistoryDialog
 
     Private Sub KryptonSearchedStayForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Created here and cleared in FormClosing, so it exists only while the dialog is open.
             ' It must exist before LoadBlock and GetBlockStay run.

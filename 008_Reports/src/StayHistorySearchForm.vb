@@ -81,7 +81,7 @@ Public Class StayHistorySearchForm
 
     Private Sub StayHistorySearchForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Cleared on every Load so the current stay is pre-selected again.
             rowSelectionDone = False

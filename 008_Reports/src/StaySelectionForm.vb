@@ -140,7 +140,7 @@ Public Class StaySelectionForm
     End Sub
     Private Sub frmLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             ' moResv must exist before doLookup and doSelectButton use it.
             moResv = New GuestGrid()

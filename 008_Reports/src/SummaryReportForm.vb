@@ -167,7 +167,7 @@ Partial Public Class SummaryReportForm
 
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), System.Windows.Forms.Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, System.Windows.Forms.Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.Text = Resources2.StringTable.GetString2(316692)
             Me._reportData = New ReportDataSet12

@@ -66,7 +66,7 @@ Partial Public Class SupportForm
     Private Sub supportForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Me.hdrTitle.Text = AppState.AppTitle
             Me.lblPhone.Text = AppState.SupportPhone

@@ -209,8 +209,8 @@ Partial Public Class TapeChartForm
 
                 ' The tab and unit type are selected before the floor selection and pending
                 ' updates are applied, because those steps run against the selected view.
-                My.Forms.GetMainForm().SelectTab(3)
-                My.Forms.GetMainForm().SetMaxRetries(_lastVisibleRow)
+                My.Forms.TapeChartForm.SelectTab(3)
+                My.Forms.TapeChartForm.SetMaxRetries(_lastVisibleRow)
 
                 ApplyFloorSelection(sender, e)
                 ApplyPendingUpdates()

@@ -247,7 +247,7 @@ Partial Public Class TapeChartForm
                         If Me.IsRefreshNeeded = True Then
 
 
-                            My.Forms.MainForm.BroadcastChange(Resources2.StringTable.GetString2(175876), Me._fieldValues, AppState.CurrentUserName)
+                            My.Forms.TapeChartForm.BroadcastChange(Resources2.StringTable.GetString2(175876), Me._fieldValues, AppState.CurrentUserName)
 
 
                             If AppState.ConfigValue102 = 3 Then

@@ -127,7 +127,7 @@ Public Class TaxExemptForm
         Dim int As Integer
 
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormChrome
             blnIsDirtyFlag = False
 

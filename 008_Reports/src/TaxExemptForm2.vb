@@ -169,7 +169,7 @@ Public Class TaxExemptForm2
         Try
 
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             m_bActivated = False
 

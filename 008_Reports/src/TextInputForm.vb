@@ -64,7 +64,7 @@ Public Class TextInputForm
     End Sub
 
     Private Sub FrmInputDlg_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = My.Forms.GetMainForm.Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         Dim strSql As String = ""
@@ -103,7 +103,7 @@ Public Class TextInputForm
                 cboUnitStatusAfterUndo.Visible = False
                 lblUnitStatusAfterUndo.Visible = False
             End If
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AcceptButton = btnOk
             Me.CancelButton = btnCancel
             ' Any close other than OK then reports the cancel result.

@@ -88,7 +88,7 @@ Partial Public Class TransferConfirmForm
     Private Sub COMRates_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Errors are reported through AppState.HandleError and the dialog still opens.
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Call HandleSpecialCase()
             lblFromUnit.Text = sFromUnit

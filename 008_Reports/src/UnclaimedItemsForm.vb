@@ -355,7 +355,7 @@ Public Class UnclaimedItemsForm
     Private Sub mMails_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             mbDataBinded = False
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             mobjMails = New ItemRepository()
             UnitNameChange()

@@ -628,7 +628,7 @@ Public Class UnitAllocationForm
         ' Kept False until the end of Load so the SelectedIndexChanged raised while binding the
         ' combo neither prompts nor reloads.
         _bFormIsLoading = False
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         If _iUnitTypeView = 1 Then

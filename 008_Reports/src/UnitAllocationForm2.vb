@@ -1218,7 +1218,7 @@ Public Class UnitAllocationForm2
 
     Private Sub ThisForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             AllowFormChrome = AppState.allowFormChrome
             blnLoading = False
             ' Created before LoadReferenceData because loading the grid in mode 3 already
@@ -1618,7 +1618,7 @@ Public Class UnitAllocationForm2
             End If
 
             ' Runs after either tab's work, but not when a check above exits early.
-            My.Forms.GetMainForm.RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
         Catch ex As Exception
             AppState.HandleError(pstrProgName & Resources2.StringTable.GetString2(151196), ex.Message, "")
         End Try

@@ -53,7 +53,7 @@ Public Class UnitBlockForm
         Try
             blnIsFormLoaded = False
 
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
 
             Me.AllowFormChrome = AppState.allowFormChrome
             ' Above 96 DPI, the negative padding keeps the header and its buttons from growing.
@@ -340,7 +340,7 @@ Public Class UnitBlockForm
 
         Try
             SalesHelpers.ShowReport(cboBuildingName, False, True, False)
-            cboBuildingName.SelectedValue = My.Forms.GetMainForm().tsBuilding.Tag
+            cboBuildingName.SelectedValue = My.Forms.TapeChartForm.tsBuilding.Tag
 
         Catch ex As Exception
             AppState.HandleError(strClassName & ".gbTopLoadComboBoxUnitBlock", ex.Message, "")

@@ -181,7 +181,7 @@ Public Class UnitChangeForm
             ' ignore events raised by the initial binding.
             m_bFormLoaded = False
 
-            Me.Icon = My.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' Above 96 DPI the header padding is tightened with negative values, so the header
@@ -293,7 +293,7 @@ Public Class UnitChangeForm
                 ' Status 4 or 5 asks the user, and No leaves before any record is written.
                 If AppState.IsCodeChanged Then
                     '檢查要異動的單元的租約狀態
-                    Dim f_iStatus As Integer = My.Forms.GetMainForm().QueryReportValue(m_iNewUnitID, 2)
+                    Dim f_iStatus As Integer = My.Forms.TapeChartForm.QueryReportValue(m_iNewUnitID, 2)
                     If f_iStatus = 4 Or f_iStatus = 5 Then
                         '發出警告訊息
                         f_sMsg = Localizer.GetMessage(871, Resources2.StringTable.GetString2(205656))
@@ -527,9 +527,9 @@ Public Class UnitChangeForm
             ' ConfigValue102 chooses the main view to refresh. 1 or 2 refreshes units, 3 refreshes
             ' leases, and any other value refreshes neither.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.GetMainForm().RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
             ElseIf AppState.ConfigValue102 = 3 Then
-                My.Forms.GetMainForm().ApplyPendingUpdates()
+                My.Forms.TapeChartForm.ApplyPendingUpdates()
             End If
 
             ' This puts back the business date captured on entry, so the change process leaves

@@ -144,7 +144,7 @@ Public Class UnitDetailsForm
 
     Private Sub zzFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Icon = My.Forms.GetMainForm.Icon
+            Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             ' OwnerId must be set and zzSetTitle must create the session id before any data is

@@ -63,17 +63,17 @@ Public Class UnitGridLoader
             ' colour.
             Select Case e.Item(6, i).Value
                 Case Enumerations.gEnumUnitStatus.VACANT
-                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblVacant.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblVacant.LinkColor
                 Case Enumerations.gEnumUnitStatus.CHECKED_IN
-                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCheckIn.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCheckIn.LinkColor
                 Case Enumerations.gEnumUnitStatus.DIRTY
-                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblDirty.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblDirty.LinkColor
                 Case Enumerations.gEnumUnitStatus.Blocked
-                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblBlocked.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblBlocked.LinkColor
                 Case Enumerations.gEnumUnitStatus.Cleaned
-                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblCleaned.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblCleaned.LinkColor
                 Case Enumerations.gEnumUnitStatus.RESERVED
-                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.GetMainForm().lblReserved.LinkColor
+                    e.Rows(i).DefaultCellStyle.ForeColor = My.Forms.TapeChartForm.lblReserved.LinkColor
             End Select
         Next
         strSQL = StringTable.GetString2(44940)

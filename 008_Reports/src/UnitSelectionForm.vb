@@ -201,7 +201,7 @@ Public Class UnitSelectionForm
     End Sub
     '#################################################
     Private Sub UnitSelectionForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.Icon = CType(My.Forms.GetMainForm(), System.Windows.Forms.Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, System.Windows.Forms.Form).Icon
         AllowFormChrome = AppState.allowFormChrome
         SetCaptions()
         mbReady = False

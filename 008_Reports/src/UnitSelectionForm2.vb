@@ -33,7 +33,7 @@ Partial Public Class UnitSelectionForm2
             Me.AllowFormChrome = AppState.allowFormChrome
 
             'This is for displaying the form's icon next to the caption based on the Mainform's icon.
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
 
             ' Places chkAll over the header of the tick column, vertically centred in the header
             ' row.
@@ -145,7 +145,7 @@ Partial Public Class UnitSelectionForm2
                 Next
             End If
             ' The main window is refreshed once, after all ticked rows are processed.
-            My.Forms.GetMainForm.RefreshFloorView()
+            My.Forms.TapeChartForm.RefreshFloorView()
 
             Me.Close()
 

@@ -80,7 +80,7 @@ Public Class UnitTypeBookingForm
         Dim strmethodname As String = ""
         Try
 
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.allowFormChrome
 
             LoadLabel()

@@ -61,7 +61,7 @@ Public Class VehicleDetailsForm
     ' Form load
     Private Sub VehicleDetailsForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Try
-            Me.Icon = My.Forms.GetMainForm().Icon ' MDI Icon to all children
+            Me.Icon = My.Forms.TapeChartForm.Icon ' MDI Icon to all children
             Me.AllowFormChrome = AppState.allowFormChrome
 
             isLoadingLite = False

@@ -402,7 +402,7 @@ Public Class WakeupCallEditForm
 
   Private Sub frmWakeupCall_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Try
-      Me.Icon = My.Forms.GetMainForm().Icon
+      Me.Icon = My.Forms.TapeChartForm.Icon
       Me.AllowFormChrome = AppState.allowFormChrome
       mobjWakeupCall = New RecordStore
       mobjWakeupCall.ParentId = mintUnitNo

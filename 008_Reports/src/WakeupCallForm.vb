@@ -188,7 +188,7 @@ Public Class WakeupCallForm
             ' below cannot start the floor and room cascade. The flag only becomes True at the end
             ' of Load; if Load throws first, later combo changes never cascade.
             mbIsFormLoading = False
-            Me.Icon = My.Forms.GetMainForm.Icon
+            Me.Icon = My.Forms.TapeChartForm.Icon
             Me.AllowFormChrome = AppState.AllowFormChrome
             moWake = New RecordStore
             lblActiveCall.ForeColor = Color.Black
@@ -275,11 +275,11 @@ Public Class WakeupCallForm
             ' Values 1 and 2 show the doorway and 3 shows the unit view. Any other value only
             ' closes the form.
             If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
-                My.Forms.GetMainForm.RefreshFloorView()
+                My.Forms.TapeChartForm.RefreshFloorView()
             Else
                 If AppState.ConfigValue102 = 3 Then
-                    CallByName(sender, zaldetiaResXRM.GetString("FDFunUnit_Click"), CallType.Let, My.Forms.GetMainForm.btnTapChartViewUnit.Tag)
-                    My.Forms.GetMainForm.HandleUnitItemClick(sender, e)
+                    CallByName(sender, zaldetiaResXRM.GetString("FDFunUnit_Click"), CallType.Let, My.Forms.TapeChartForm.btnTapChartViewUnit.Tag)
+                    My.Forms.TapeChartForm.HandleUnitItemClick(sender, e)
                 End If
             End If
 

@@ -46,7 +46,7 @@ Public Class YearReportForm
     ''' <remarks></remarks>
     Private Sub YearReportForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Icon = CType(My.Forms.GetMainForm(), System.Windows.Forms.Form).Icon
+            Icon = CType(My.Forms.TapeChartForm, System.Windows.Forms.Form).Icon
             AllowFormChrome = AppState.AllowFormChrome
             Text = AppState.AppName & Resources2.StringTable.GetString2(381968)
             'Actual component initialization

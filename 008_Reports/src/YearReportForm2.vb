@@ -46,7 +46,7 @@ Public Class YearReportForm2
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim yearFiller As ComboBoxFiller
 
-        Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
         Me.AllowFormChrome = AppState.allowFormChrome
 
         ReportInfo = New ReportController

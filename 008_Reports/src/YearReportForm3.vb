@@ -32,7 +32,7 @@ Public Class YearReportForm3
 
     Private Sub frmReportViewerYearly_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Uses the main form's icon, so the main form must exist when this window loads.
-        Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+        Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         combo = New ComboBoxFiller
         crf = New ReportController

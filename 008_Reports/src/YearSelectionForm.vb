@@ -12,7 +12,7 @@ Public Class YearSelectionForm
     End Sub
     Private Sub Dialog_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        Me.Icon = My.Forms.GetMainForm().Icon
+        Me.Icon = My.Forms.TapeChartForm.Icon
         Me.AllowFormChrome = AppState.allowFormChrome
         cboYearList = New ComboBoxFiller
         gWeather = New BillingRepository
@@ -40,8 +40,8 @@ Public Class YearSelectionForm
         ' This runs after Close is called and refreshes the main window's tree and date picker
         ' from the year just stored.
         repository = New BillingRepository
-        repository.LoadCategoryTree(My.Forms.GetMainForm().trDisplayDays, My.Forms.GetMainForm().IconTreeView)
-        My.Forms.GetMainForm().dtpStay.Value = CDate(DateFormatting.FormatDate(cboYear.Text & hm1, True, True, True))
+        repository.LoadCategoryTree(My.Forms.TapeChartForm.trDisplayDays, My.Forms.TapeChartForm.IconTreeView)
+        My.Forms.TapeChartForm.dtpStay.Value = CDate(DateFormatting.FormatDate(cboYear.Text & hm1, True, True, True))
     End Sub
 
 

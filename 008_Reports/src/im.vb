@@ -194,7 +194,7 @@ Public Class im
 
     Private Sub frmSetUpCorrectiveAction_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = CType(My.Forms.GetMainForm(), Form).Icon
+            Me.Icon = CType(My.Forms.TapeChartForm, Form).Icon
             Me.AllowFormChrome = AppState.allowFormChrome
             Call dspImportGrid()
         Catch ex As Exception

@@ -7,7 +7,8 @@ Namespace My
 
         Partial Friend NotInheritable Class MyForms
 
-            ' The main form is TapeChartForm.
+            ' The main form, TapeChartForm, under the names that the licence check
+            ' AppState.EnforceLicense and the upgrade branch of CheckoutService's sign-in use.
             Public Function GetMainForm() As TapeChartForm
                 Return Me.TapeChartForm
             End Function
@@ -1316,9 +1317,6 @@ Namespace My
             End Sub
             Public Sub SetGuestDocumentForm(ByVal value As GuestDocumentForm)
                 Me.GuestDocumentForm = value
-            End Sub
-            Public Sub SetMainForm(ByVal value As Object)
-                Me.TapeChartForm = CType(value, TapeChartForm)
             End Sub
             Public Sub SetOtherChargesForm(ByVal value As OtherChargesForm)
                 Me.OtherChargesForm = value
