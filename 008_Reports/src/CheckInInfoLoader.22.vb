@@ -45,7 +45,7 @@ Partial Public Class CheckInInfoLoader
 
                 ' "Or" does not short-circuit, so the check-in form is queried even when rateType
                 ' alone decides. Other rate types skip the lookup and price from PeriodEnd.
-                If My.Forms.GetCheckInForm().dtpInDate.Value = AppState.LastBusinessDate Or rateType = 0 Or rateType = 1 Or rateType = 4 Or rateType = 5 Then
+                If My.Forms.ReservationForm.dtpInDate.Value = AppState.LastBusinessDate Or rateType = 0 Or rateType = 1 Or rateType = 4 Or rateType = 5 Then
                     sql = ResourceStrings.StringTable.GetString2(97220)
                     parameters.Clear()
                     parameters.Add(ResourceStrings.StringTable.GetString2(97224), stayDate)
@@ -149,7 +149,7 @@ Partial Public Class CheckInInfoLoader
                 startKey = DateFormatting.FormatDate(AppState.LastBusinessDate, False, True, True) & Format(startTime.Hour, ResourceStrings.StringTable.GetString2(97404)) & Format(startTime.Minute, ResourceStrings.StringTable.GetString2(97408)) & ResourceStrings.StringTable.GetString2(97412)
                 endKey = DateFormatting.FormatDate(checkOutDate, False, True, True) & Format(checkOutTime.Hour, ResourceStrings.StringTable.GetString2(97416)) & Format(checkOutTime.Minute, ResourceStrings.StringTable.GetString2(97420)) & ResourceStrings.StringTable.GetString2(97424)
 
-                If My.Forms.GetCheckInForm().dtpInDate.Value = AppState.LastBusinessDate Or rateType = 0 Or rateType = 1 Or rateType = 4 Or rateType = 5 Then
+                If My.Forms.ReservationForm.dtpInDate.Value = AppState.LastBusinessDate Or rateType = 0 Or rateType = 1 Or rateType = 4 Or rateType = 5 Then
                     sql = ResourceStrings.StringTable.GetString2(97428)
                     parameters.Clear()
                     parameters.Add(ResourceStrings.StringTable.GetString2(97432), DateFormatting.FormatDateRange(startDateTime, startDateTime))

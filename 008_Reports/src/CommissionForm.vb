@@ -1059,10 +1059,10 @@ Public Class CommissionForm
             ' In this action mode the choice is pushed straight into the booking form. Tax exempt
             ' is sent after the confirmation above may have reset it.
             If strActionMode = StringTable.GetString2(124624) And intSelectedBusinessSourceID > 0 Then
-                My.Forms.GetBookingForm().SetBusinessSourceId(intSelectedBusinessSourceID)
-                My.Forms.GetBookingForm().SetOwnerId(intOwnerID)
-                My.Forms.GetBookingForm().SetApplyRate(boolApplyRate)
-                My.Forms.GetBookingForm().SetIsTaxExempt(_isTaxExempt)
+                My.Forms.CommissionForm.SetBusinessSourceId(intSelectedBusinessSourceID)
+                My.Forms.CommissionForm.SetOwnerId(intOwnerID)
+                My.Forms.CommissionForm.SetApplyRate(boolApplyRate)
+                My.Forms.CommissionForm.SetIsTaxExempt(_isTaxExempt)
             End If
             ' Invoice commissions are recalculated only for a saved invoice in edit mode 1, and
             ' only when the user answers Yes. No still closes with bOK True.

@@ -29,7 +29,7 @@ Partial Public Class GroupBookingForm
             Return
         End If
 
-        Dim allocationForm As UnitAllocationForm2 = My.Forms.GetUnitAllocationForm()
+        Dim allocationForm As UnitAllocationForm2 = My.Forms.UnitAllocationForm2
         allocationForm.SetBookingId(dgGroup.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155372)).Value)
 
         ' The earliest date is clamped so it is never before the reference date.
@@ -75,7 +75,7 @@ Partial Public Class GroupBookingForm
         allocationForm = Nothing
 
         ' The host's reference is cleared only after the modal dialog has closed.
-        My.Forms.SetUnitAllocationForm(Nothing)
+        My.Forms.UnitAllocationForm2 = Nothing
 
         ' The unit grid is reloaded for the still-selected group so that it shows what the dialog
         ' changed.

@@ -269,7 +269,7 @@ Public Class GuestCategoryForm
                 cls.EntryId = 0
                 txtAlias.Focus()
                 ' Only this button refreshes the guest list grid. Save & Close does not.
-                cls.ConfigureResultsGrid(My.Forms.GetGuestListForm().dgList, My.Forms.GetGuestListForm().chkAll, 0) ' refresh List
+                cls.ConfigureResultsGrid(My.Forms.GuestListForm.dgList, My.Forms.GuestListForm.chkAll, 0) ' refresh List
             End If
         Catch ex As Exception
             Dim ShowMessage As String = strFormName & Resources2.StringTable.GetString2(161524)  'btnSave_Click

@@ -72,7 +72,7 @@ Partial Public Class GuestLedgerForm2
                     End If
                     Exit Sub
                 End If
-                Dim af As BackupForm = My.Forms.GetBackupForm()
+                Dim af As BackupForm = My.Forms.BackupForm
                 af.SetIsScheduled(True)
                 af.txtPath.Text = Trim(txtPath.Text)
                 af.OnBackupClick(sender, New System.EventArgs)
@@ -110,7 +110,7 @@ Partial Public Class GuestLedgerForm2
                 ' and that folder exists.
                 If chkUploadBackup.CheckState = CheckState.Checked And (IO.Directory.Exists(Trim(AppState.ScannerName))) Then
                     If Val(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)) < Val(AppSettings.MaxSystemDate) Then
-                        Dim af As BackupForm = My.Forms.GetBackupForm()
+                        Dim af As BackupForm = My.Forms.BackupForm
                         af.SetIsScheduled(True)
                         af.txtPath.Text = AppState.ScannerName
                         af.OnBackupClick(sender, New System.EventArgs)

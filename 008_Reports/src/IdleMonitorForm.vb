@@ -38,9 +38,9 @@ Public Class IdleMonitorForm
 				'User has minimized the application. Set Window State Back To Normal
 				My.Forms.TapeChartForm.WindowState = FormWindowState.Maximized
 			End If
-			If Not My.Forms.GetStartupForm().IsHandleCreated Then
-				My.Forms.GetStartupForm().ShowDialog()
-				My.Forms.SetStartupForm(Nothing)
+			If Not My.Forms.LoginForm3.IsHandleCreated Then
+				My.Forms.LoginForm3.ShowDialog()
+				My.Forms.LoginForm3 = Nothing
 			End If
 
             iTickCount = 0

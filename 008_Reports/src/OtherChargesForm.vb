@@ -254,7 +254,7 @@ Public Class OtherChargesForm
         Try
             ' Snapshot of the folio's changed flag; a close with the first ClosingAction value
             ' puts it back.
-            If Not My.Forms.GetFolioForm().ChargesPosted Then
+            If Not My.Forms.ReservationForm.ChargesPosted Then
                 aszmIsChargesChanged = False
             Else
                 aszmIsChargesChanged = True
@@ -477,9 +477,9 @@ Public Class OtherChargesForm
             ' Types 0 to 3 update the folio form's total box and type 4 the group folio form;
             ' other types update neither.
             If aszmInterLockType = 1 Or aszmInterLockType = 2 Or aszmInterLockType = 0 Or aszmInterLockType = 3 Then
-                My.Forms.GetFolioForm().txtTotalOtherChargesAmt.Text = Format(aszmTotalCharges, AppState.TempPath) ' To Update total charges textbox caption.
+                My.Forms.ReservationForm.txtTotalOtherChargesAmt.Text = Format(aszmTotalCharges, AppState.TempPath) ' To Update total charges textbox caption.
             ElseIf aszmInterLockType = 4 Then
-                My.Forms.GetGroupFolioForm().SetOtherChargesAmount(CDbl(Format(aszmTotalCharges, AppState.TempPath)))
+                My.Forms.CheckOutFolioForm.SetOtherChargesAmount(CDbl(Format(aszmTotalCharges, AppState.TempPath)))
             End If
         Catch ex As Exception
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193076), ex.Message, "")
@@ -507,7 +507,7 @@ Public Class OtherChargesForm
             ' flag; the other two post the charges, when changed, by create for types 1, 4 and
             ' 5 or by amend for type 2.
             If ClosingAction = StringTable.GetString2(193080) Then
-                My.Forms.GetFolioForm().ChargesPosted = aszmIsChargesChanged
+                My.Forms.ReservationForm.ChargesPosted = aszmIsChargesChanged
             ElseIf ClosingAction = StringTable.GetString2(193084) Or ClosingAction = StringTable.GetString2(193088) Then
                 If aszmIsChargesChanged Then
                     If aszmInterLockType = 1 Or aszmInterLockType = 4 Or aszmInterLockType = 5 Then
@@ -1355,7 +1355,7 @@ Public Class OtherChargesForm
 
     Private Sub lblUnpostedcall_LinkClicked(sender As Object, e As EventArgs) Handles lblUnpostedcall.LinkClicked
         Try
-            If My.Forms.GetUnpostedCallsForm().ShowForPosting(aszmFolioId, aszmSplitId, aszmRoomId, aszmMessage) Then
+            If My.Forms.PostingDialog.ShowForPosting(aszmFolioId, aszmSplitId, aszmRoomId, aszmMessage) Then
                 LoadChargesGrid()
                 aszmIsChargesChanged = True
             End If
@@ -1363,7 +1363,7 @@ Public Class OtherChargesForm
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193444), ex.ToString, "")
         Finally
             ' The calls form is cleared whether posting succeeds, fails or throws.
-            My.Forms.SetUnpostedCallsForm(Nothing)
+            My.Forms.PostingDialog = Nothing
         End Try
     End Sub
 End Class

@@ -71,7 +71,7 @@ Public Class ReportPromptForm
                 End If
                 ' The backup runs only when both ShowParameters and ShowDetails are False.
                 If AppSettings.ShowParameters = False And AppSettings.ShowDetails = False Then
-                    Dim oReport As BackupForm = My.Forms.GetBackupForm()
+                    Dim oReport As BackupForm = My.Forms.BackupForm
                     oReport.SetIsLocked(True)
                     oReport.txtPath.Text = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(130024)
                     oReport.OnBackupClick(sender, e)

@@ -222,7 +222,7 @@ Partial Public Class ReservationForm
 
             BuildReservationValues()
 
-            Dim oRateEntry As RateEntryDialog = My.Forms.GetRateEntryDialog()
+            Dim oRateEntry As RateEntryDialog = My.Forms.RateEntryDialog
 
             oRateEntry.SetIncludeExtras(_bookingService.IsBlocked)
             oRateEntry.SetChargeByRow(_bookingService.Amounts)
@@ -260,11 +260,11 @@ Partial Public Class ReservationForm
 
             ' The dialog is fetched from the host again rather than through oRateEntry. This check
             ' runs even when EditRates returned False.
-            If My.Forms.GetRateEntryDialog().GetIsAccepted() Then
+            If My.Forms.RateEntryDialog.GetIsAccepted() Then
                 RecalculateDiscount(True)
             End If
 
-            My.Forms.SetRateEntryDialog(Nothing)
+            My.Forms.RateEntryDialog = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(213420), ex.Message, BuildBookingStateKey() & ResourceStrings.StringTable.GetString(213424) & CStr(Erl()))
         End Try
@@ -364,7 +364,7 @@ Partial Public Class ReservationForm
 
             ResultId = oPayment.GetCurrencyId()
 
-            My.Forms.SetPaymentEntryForm(Nothing)
+            My.Forms.PaymentEntryForm3 = Nothing
             oPayment = Nothing
 
             Exit Sub
@@ -385,7 +385,7 @@ Partial Public Class ReservationForm
                 SaveReservationType(False)
             End If
 
-            Dim oOtherCharges As OtherChargesForm = My.Forms.GetOtherChargesForm()
+            Dim oOtherCharges As OtherChargesForm = My.Forms.OtherChargesForm
 
             oOtherCharges.ClosingAction = ResourceStrings.StringTable.GetString(213436)
 
@@ -421,7 +421,7 @@ Partial Public Class ReservationForm
                 End If
             End If
 
-            My.Forms.SetOtherChargesForm(Nothing)
+            My.Forms.OtherChargesForm = Nothing
             oOtherCharges = Nothing
 
             If UseDateFormat Then

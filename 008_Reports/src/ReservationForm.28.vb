@@ -202,8 +202,8 @@ Partial Public Class ReservationForm
                         Dim vDocTypeID As Integer = 0
                         vDocTypeID = CInt(Val(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(214256))))
 
-                        My.Forms.GetGuestDocumentForm().SetDocumentTypeId(vDocTypeID)
-                        My.Forms.GetGuestDocumentForm().ShowPaymentDialog(_reservationNo, ResourceStrings.StringTable.GetString2(214260), 0, -1, _primaryRateId, _bookingType, 0, Nothing, Nothing, Nothing, 0)
+                        My.Forms.GuestDocumentForm.SetDocumentTypeId(vDocTypeID)
+                        My.Forms.GuestDocumentForm.ShowPaymentDialog(_reservationNo, ResourceStrings.StringTable.GetString2(214260), 0, -1, _primaryRateId, _bookingType, 0, Nothing, Nothing, Nothing, 0)
                         RefreshDocumentList(False)
                         ' The last row is selected only when the grid has rows; on an empty
                         ' grid the index would be -1.
@@ -214,7 +214,7 @@ Partial Public Class ReservationForm
                         IsComplimentary = True
                         ' The document form reference is cleared once the payment dialog has
                         ' been used.
-                        My.Forms.SetGuestDocumentForm(Nothing)
+                        My.Forms.GuestDocumentForm = Nothing
                         Exit Sub
                     End If
                 End If

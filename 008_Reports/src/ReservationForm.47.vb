@@ -313,9 +313,9 @@ Partial Public Class ReservationForm
 
             If needsLookup Then
                 Dim cancelled As Boolean = False
-                My.Forms.GetGuestLookupForm().ShowGuestDialog(FieldValues(4), FieldValues(5), FieldValues(6), guestId, cancelled)
+                My.Forms.GuestListDialog.ShowGuestDialog(FieldValues(4), FieldValues(5), FieldValues(6), guestId, cancelled)
 
-                My.Forms.SetGuestLookupForm(Nothing)
+                My.Forms.GuestListDialog = Nothing
                 If cancelled = True Then
                     Return False
                 End If

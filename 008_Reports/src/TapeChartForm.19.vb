@@ -84,7 +84,7 @@ Partial Public Class TapeChartForm
             ' Column 1's Tag is the unit ID. Zero or less means the row has no unit, so a new
             ' booking starts from column 0's Tag and text with the column's date.
             If CDbl(_flexGrid.Cell(_activeRow, 1).Tag) <= 0 Then
-                My.Forms.GetReservationForm().StartBooking(CInt(Val(_flexGrid.Cell(_activeRow, 0).Tag)), CDate(DateFormatting.FormatDate(_flexGrid.Cell(0, _activeCol).Tag.ToString(), True, True, True)), _flexGrid.Cell(_activeRow, 0).Text)
+                My.Forms.ReservationForm.StartBooking(CInt(Val(_flexGrid.Cell(_activeRow, 0).Tag)), CDate(DateFormatting.FormatDate(_flexGrid.Cell(0, _activeCol).Tag.ToString(), True, True, True)), _flexGrid.Cell(_activeRow, 0).Text)
                 My.Forms.ShowBookingForm(Nothing)
                 ' FilteredView is switched on only around RefreshRates and off again right after;
                 ' every path that refreshes uses this same pairing.
@@ -102,9 +102,9 @@ Partial Public Class TapeChartForm
             If AppState.IsPrinterReady Then
                 If _flexGrid.Cell(_activeRow, 2).Tag <> "" Then
                     _groupId = CInt(_flexGrid.Cell(_activeRow, 2).Tag)
-                    My.Forms.GetGroupPanel().SetInt2(_groupId)
-                    My.Forms.GetGroupPanel().SetFlag1(True)
-                    My.Forms.GetGroupPanel().SetInt1(ActiveDay)
+                    My.Forms.ReservationForm.SetInt2(_groupId)
+                    My.Forms.ReservationForm.SetFlag1(True)
+                    My.Forms.ReservationForm.SetInt1(ActiveDay)
                 Else
                     _groupId = -1
                     tUnitStatus = GetUnitStatus(tUnitID)
@@ -251,7 +251,7 @@ Partial Public Class TapeChartForm
             ElseIf tStatus = 7 And Not Val(tDateStr) = Val(AppState.BusinessDateText) Or tStatus = 7 And Val(tDateStr) = Val(AppState.BusinessDateText) Then
                 AppState.ActiveRequestCount = 3
                 Me.SetPageSize(CInt(tParts(2)))
-                My.Forms.GetGroupPanel().SetInt1(tUnitID)
+                My.Forms.ReservationForm.SetInt1(tUnitID)
                 _bookingStatus = tStatus
                 _flexGrid.Tag = tUnitID
                 ApplyFloorSelection(_flexGrid, e)

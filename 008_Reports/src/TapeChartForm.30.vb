@@ -62,8 +62,8 @@ Partial Public Class TapeChartForm
                 ' wrapper's text, not the add-in's own message.
                 Call entryMethod.Invoke(pluginInstance, pluginArgs)
             Else
-                My.Forms.GetGuestArrivalReportForm().ShowDialog()
-                My.Forms.SetGuestArrivalReportForm(Nothing)
+                My.Forms.GuestReportForm.ShowDialog()
+                My.Forms.GuestReportForm = Nothing
                 Exit Sub
             End If
         Catch ex As System.Exception
@@ -99,8 +99,8 @@ Partial Public Class TapeChartForm
                 entryMethod = pluginType.GetMethod(Resources2.StringTable.GetString2(182896))
                 Call entryMethod.Invoke(pluginInstance, pluginArgs)
             Else
-                My.Forms.GetGuestDepartureReportForm().ShowDialog()
-                My.Forms.SetGuestDepartureReportForm(Nothing)
+                My.Forms.GuestReportForm2.ShowDialog()
+                My.Forms.GuestReportForm2 = Nothing
                 Exit Sub
             End If
 
@@ -126,8 +126,8 @@ Partial Public Class TapeChartForm
             Handles btnMonthlyReport.Click
         Try
             HandleReportClick(sender, e)
-            My.Forms.GetMonthlyReportForm().ShowDialog()
-            My.Forms.SetMonthlyReportForm(Nothing)
+            My.Forms.MonthlyReportForm.ShowDialog()
+            My.Forms.MonthlyReportForm = Nothing
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182908), ex.Message, "")
         End Try
@@ -147,8 +147,8 @@ Partial Public Class TapeChartForm
             Handles btnYearlyReport.Click
         Try
             HandleReportClick(sender, e)
-            My.Forms.GetYearlyReportForm().ShowDialog()
-            My.Forms.SetYearlyReportForm(Nothing)
+            My.Forms.YearReportForm.ShowDialog()
+            My.Forms.YearReportForm = Nothing
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182916), ex.Message, "")
         End Try
@@ -168,8 +168,8 @@ Partial Public Class TapeChartForm
             Handles btnGuestDataBase.Click
         Try
             HandleReportClick(sender, e)
-            My.Forms.GetGuestDataBaseForm().ShowDialog()
-            My.Forms.SetGuestDataBaseForm(Nothing)
+            My.Forms.GuestListForm2.ShowDialog()
+            My.Forms.GuestListForm2 = Nothing
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182924), ex.Message, "")
         End Try
@@ -178,8 +178,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenDetailDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuNetLock.Click
         Try
-            My.Forms.GetNetLockForm().ShowDialog()
-            My.Forms.SetNetLockForm(Nothing)
+            My.Forms.NetworkLocksForm.ShowDialog()
+            My.Forms.NetworkLocksForm = Nothing
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182928), ex.Message, "")
         End Try
@@ -200,8 +200,8 @@ Partial Public Class TapeChartForm
             Handles btnReminder.Click
         Try
             HandleReportClick(sender, e)
-            My.Forms.GetReminderForm().ShowDialog()
-            My.Forms.SetReminderForm(Nothing)
+            My.Forms.ReminderListForm.ShowDialog()
+            My.Forms.ReminderListForm = Nothing
 
             ' The reminder timer runs only while ReportTable has rows. When ReportTable is
             ' Nothing, the timer keeps whatever state it already had.
@@ -252,8 +252,8 @@ Partial Public Class TapeChartForm
             Handles btnAccountsPayable.Click
         Try
             HandleReportClick(sender, e)
-            My.Forms.GetAccountsPayableForm().ShowDialog()
-            My.Forms.SetAccountsPayableForm(Nothing)
+            My.Forms.AccountsPayableForm.ShowDialog()
+            My.Forms.AccountsPayableForm = Nothing
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182952), ex.Message, "")
         End Try
@@ -445,8 +445,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenReportDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnAbout.Click
         Try
-            My.Forms.GetAboutForm().ShowDialog()
-            My.Forms.SetAboutForm(Nothing)
+            My.Forms.AboutForm.ShowDialog()
+            My.Forms.AboutForm = Nothing
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183080), ex.Message, "")
         End Try
@@ -523,8 +523,8 @@ Partial Public Class TapeChartForm
                 entryMethod = pluginType.GetMethod(Resources2.StringTable.GetString2(183108))
                 Call entryMethod.Invoke(pluginInstance, pluginArgs)
             Else
-                My.Forms.GetGuestClassificationReportForm().ShowDialog()
-                My.Forms.SetGuestClassificationReportForm(Nothing)
+                My.Forms.ClassificationReportForm.ShowDialog()
+                My.Forms.ClassificationReportForm = Nothing
             End If
         Catch ex As System.Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(183112), ex.Message, "")

@@ -248,9 +248,9 @@ Public Class UnitChangeForm
 
             ' The lease form's unit, customer and unit type are captured before SetInt1 and the
             ' related calls change them. The failure paths below restore these captured values.
-            f_iSavedUnitID = My.Forms.GetReservationForm().GetInt1()
-            f_iSavedCustomerID = My.Forms.GetReservationForm().GetInt2()
-            f_iSavedUnitType = My.Forms.GetReservationForm().GetInt6()
+            f_iSavedUnitID = My.Forms.ReservationForm.GetInt1()
+            f_iSavedCustomerID = My.Forms.ReservationForm.GetInt2()
+            f_iSavedUnitType = My.Forms.ReservationForm.GetInt6()
 
             ' Every selected row overwrites the same variables, so the last row in SelectedRows
             ' decides. With no selected rows the process stops here. Column positions must match
@@ -285,9 +285,9 @@ Public Class UnitChangeForm
             End If
 
             If Me.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked Then
-                My.Forms.GetReservationForm().SetInt1(m_iNewUnitID)
-                My.Forms.GetReservationForm().SetInt2(m_iNewCustomerID)
-                My.Forms.GetReservationForm().SetInt6(f_iUnitType)
+                My.Forms.ReservationForm.SetInt1(m_iNewUnitID)
+                My.Forms.ReservationForm.SetInt2(m_iNewCustomerID)
+                My.Forms.ReservationForm.SetInt6(f_iUnitType)
 
                 ' The lease-status warning is shown only when AppState.IsCodeChanged is set.
                 ' Status 4 or 5 asks the user, and No leaves before any record is written.
@@ -301,9 +301,9 @@ Public Class UnitChangeForm
                         f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205664), AppState.ContactAddress)
                         f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205668), AppState.ContactPhone)
                         If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = DialogResult.No Then
-                            My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                            My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                            My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                            My.Forms.ReservationForm.SetInt1(f_iSavedUnitID)
+                            My.Forms.ReservationForm.SetInt2(f_iSavedCustomerID)
+                            My.Forms.ReservationForm.SetInt6(f_iSavedUnitType)
                             Exit Sub
                         End If
                     End If
@@ -318,9 +318,9 @@ Public Class UnitChangeForm
                 f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205676), AppState.AppName)
                 zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxIcon.Error)
                 If Me.optChangeUnit.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Checked Then
-                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.ReservationForm.SetInt1(f_iSavedUnitID)
+                    My.Forms.ReservationForm.SetInt2(f_iSavedCustomerID)
+                    My.Forms.ReservationForm.SetInt6(f_iSavedUnitType)
                 End If
                 Exit Sub
             End If
@@ -331,9 +331,9 @@ Public Class UnitChangeForm
                     f_sMsg = Localizer.GetMessage(873, Resources2.StringTable.GetString2(205680))
                     f_sMsg = Replace(f_sMsg, Resources2.StringTable.GetString2(205684), AppState.AppName)
                     zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxIcon.Error)
-                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.ReservationForm.SetInt1(f_iSavedUnitID)
+                    My.Forms.ReservationForm.SetInt2(f_iSavedCustomerID)
+                    My.Forms.ReservationForm.SetInt6(f_iSavedUnitType)
                     Exit Sub
                 End If
             Else
@@ -404,9 +404,9 @@ Public Class UnitChangeForm
 
                     If zaldetiaMsgBox.Show(f_sMsg, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                         f_objLease.SaveRoomRecord(m_iLeaseID, m_sLeaseNo, 1, False, m_dtStart, m_dtEnd, False, m_dtStart, m_dtEnd, True)
-                        My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                        My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                        My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                        My.Forms.ReservationForm.SetInt1(f_iSavedUnitID)
+                        My.Forms.ReservationForm.SetInt2(f_iSavedCustomerID)
+                        My.Forms.ReservationForm.SetInt6(f_iSavedUnitType)
                         Exit Sub
                     End If
                     ' Both branches write the schedule. f_bRecalculate is True only when open
@@ -424,9 +424,9 @@ Public Class UnitChangeForm
                     f_objLease.SendFailureNotice(m_sLeaseNo)
                     f_objLease.UpdateStatus(m_iLeaseID, m_sLeaseNo, 1, False)
 
-                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.ReservationForm.SetInt1(f_iSavedUnitID)
+                    My.Forms.ReservationForm.SetInt2(f_iSavedCustomerID)
+                    My.Forms.ReservationForm.SetInt6(f_iSavedUnitType)
 
                     Exit Sub
                 End If
@@ -462,9 +462,9 @@ Public Class UnitChangeForm
                 Else
                     f_objLease = New CheckInInfoLoader
                     f_objLease.SaveRoomRecord(m_iLeaseID, m_sLeaseNo, 1, False, m_dtStart, m_dtEnd, False, m_dtStart, m_dtEnd, True)
-                    My.Forms.GetReservationForm().SetInt1(f_iSavedUnitID)
-                    My.Forms.GetReservationForm().SetInt2(f_iSavedCustomerID)
-                    My.Forms.GetReservationForm().SetInt6(f_iSavedUnitType)
+                    My.Forms.ReservationForm.SetInt1(f_iSavedUnitID)
+                    My.Forms.ReservationForm.SetInt2(f_iSavedCustomerID)
+                    My.Forms.ReservationForm.SetInt6(f_iSavedUnitType)
                 End If
             Else
                 Dim f_objLease As New CheckInInfoLoader

@@ -194,50 +194,6 @@ Namespace My
                 End Set
             End Property
 
-            Public Function GetAccountsPayableForm() As AccountsPayableForm
-                Return Me.AccountsPayableForm
-            End Function
-
-            Public Function GetBackupForm() As BackupForm
-                Return Me.BackupForm
-            End Function
-
-            Public Function GetGuestArrivalReportForm() As GuestReportForm
-                Return Me.GuestReportForm
-            End Function
-
-            Public Function GetGuestClassificationReportForm() As ClassificationReportForm
-                Return Me.ClassificationReportForm
-            End Function
-
-            Public Function GetGuestDepartureReportForm() As GuestReportForm2
-                Return Me.GuestReportForm2
-            End Function
-
-            Public Function GetGuestListForm() As GuestListForm
-                Return Me.GuestListForm
-            End Function
-
-            Public Function GetMonthlyReportForm() As MonthlyReportForm
-                Return Me.MonthlyReportForm
-            End Function
-
-            Public Function GetNetLockForm() As NetworkLocksForm
-                Return Me.NetworkLocksForm
-            End Function
-
-            Public Function GetPaymentEntryForm() As PaymentEntryForm
-                Return Me.PaymentEntryForm
-            End Function
-
-            Public Function GetPaymentForm() As PaymentForm
-                Return Me.PaymentForm
-            End Function
-
-            Public Function GetYearlyReportForm() As YearReportForm
-                Return Me.YearReportForm
-            End Function
-
             Public Property ReceiptViewer As PaymentReceiptForm
                 Get
                     Return Me.PaymentReceiptForm
@@ -247,34 +203,6 @@ Namespace My
                 End Set
             End Property
 
-            Public Sub SetAccountsPayableForm(ByVal value As AccountsPayableForm)
-                Me.AccountsPayableForm = value
-            End Sub
-
-            Public Sub SetGuestArrivalReportForm(ByVal value As GuestReportForm)
-                Me.GuestReportForm = value
-            End Sub
-
-            Public Sub SetGuestClassificationReportForm(ByVal value As ClassificationReportForm)
-                Me.ClassificationReportForm = value
-            End Sub
-
-            Public Sub SetGuestDepartureReportForm(ByVal value As GuestReportForm2)
-                Me.GuestReportForm2 = value
-            End Sub
-
-            Public Sub SetMonthlyReportForm(ByVal value As MonthlyReportForm)
-                Me.MonthlyReportForm = value
-            End Sub
-
-            Public Sub SetNetLockForm(ByVal value As NetworkLocksForm)
-                Me.NetworkLocksForm = value
-            End Sub
-
-            Public Sub SetPaymentEntryForm(ByVal value As PaymentEntryForm3)
-                Me.PaymentEntryForm3 = value
-            End Sub
-
             Public Property SetupForm As RestoreOptionsForm
                 Get
                     Return Me.RestoreOptionsForm
@@ -283,10 +211,6 @@ Namespace My
                     Me.RestoreOptionsForm = value
                 End Set
             End Property
-
-            Public Sub SetYearlyReportForm(ByVal value As YearReportForm)
-                Me.YearReportForm = value
-            End Sub
 
             Public Property UnitPropertiesForm As UnitDetailsForm
                 Get
@@ -350,14 +274,6 @@ Namespace My
                     Me.GuestCategoryForm = value
                 End Set
             End Property
-
-            Public Function GetGuestDataBaseForm() As GuestListForm2
-                Return Me.GuestListForm2
-            End Function
-
-            Public Sub SetGuestDataBaseForm(ByVal value As GuestListForm2)
-                Me.GuestListForm2 = value
-            End Sub
 
             Public Property frmChangeUnitsStatus As HousekeepingForm
                 Get
@@ -538,14 +454,6 @@ Namespace My
                     Me.GuestCategoryForm = value
                 End Set
             End Property
-
-            Public Function GetStartupForm() As LoginForm3
-                Return Me.LoginForm3
-            End Function
-
-            Public Sub SetStartupForm(ByVal value As LoginForm3)
-                Me.LoginForm3 = value
-            End Sub
 
             Public Property ArrivalsReport As GuestReportForm
                 Get
@@ -871,34 +779,6 @@ Namespace My
                 End Set
             End Property
 
-            Public Function GetGuestLookupForm() As GuestListDialog
-                Return Me.GuestListDialog
-            End Function
-
-            Public Sub SetGuestLookupForm(ByVal value As GuestListDialog)
-                Me.GuestListDialog = value
-            End Sub
-
-            Public Function GetUnpostedCallsForm() As PostingDialog
-                Return Me.PostingDialog
-            End Function
-
-            Public Sub SetUnpostedCallsForm(ByVal value As PostingDialog)
-                Me.PostingDialog = value
-            End Sub
-
-            Public ReadOnly Property GetFolioForm As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-            End Property
-
-            Public ReadOnly Property GetGroupFolioForm As CheckOutFolioForm
-                Get
-                    Return Me.CheckOutFolioForm
-                End Get
-            End Property
-
             Public Property frmSaveCreditCard As CheckOutFolioForm
                 Get
                     Return Me.CheckOutFolioForm
@@ -1051,9 +931,6 @@ Namespace My
             Public Property GatewayForm As Object
             Public ReadOnly Property GetAccountForm As Object
             Public ReadOnly Property GetBlockUnitReportForm As Object
-            Public Function GetBookingForm() As CommissionForm
-                Return Me.CommissionForm
-            End Function
             Public ReadOnly Property GetCardTypeForm As Object
             Public ReadOnly Property GetCaseFileIncidentSummaryPortlet As Object
             Public ReadOnly Property GetCaseFileSummaryPortlet As Object
@@ -1064,11 +941,6 @@ Namespace My
             Public ReadOnly Property GetEntryForm As Object
             Public ReadOnly Property GetFieldEditor As Object
             Public ReadOnly Property GetGroupInfo As Object
-            Public ReadOnly Property GetGroupPanel As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-            End Property
             Public ReadOnly Property GetHostDetailForm As Object
             Public ReadOnly Property GetHouseKeepingUnitAssignmentForm As Object
             Public ReadOnly Property GetLeaseForm As Object
@@ -1283,54 +1155,10 @@ Namespace My
                     Me.ReservationForm = value
                 End Set
             End Property
-            Public Function GetAboutForm() As AboutForm
-                Return Me.AboutForm
-            End Function
-            Public ReadOnly Property GetCheckInForm As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-            End Property
-            Public Function GetGuestDocumentForm() As GuestDocumentForm
-                Return Me.GuestDocumentForm
-            End Function
-            Public Function GetOtherChargesForm() As OtherChargesForm
-                Return Me.OtherChargesForm
-            End Function
-            Public Function GetRateEntryDialog() As RateEntryDialog
-                Return Me.RateEntryDialog
-            End Function
-            Public Function GetReminderForm() As ReminderListForm
-                Return Me.ReminderListForm
-            End Function
             Public ReadOnly Property GetReportForm As Object
-            Public Function GetReservationForm() As ReservationForm
-                Return Me.ReservationForm
-            End Function
-            Public Function GetUnitAllocationForm() As UnitAllocationForm2
-                Return Me.UnitAllocationForm2
-            End Function
             Public Property GuestPrintForm As Object
             Public Property OptionsForm As Object
-            Public Sub SetAboutForm(ByVal value As AboutForm)
-                Me.AboutForm = value
-            End Sub
-            Public Sub SetGuestDocumentForm(ByVal value As GuestDocumentForm)
-                Me.GuestDocumentForm = value
-            End Sub
-            Public Sub SetOtherChargesForm(ByVal value As OtherChargesForm)
-                Me.OtherChargesForm = value
-            End Sub
-            Public Sub SetRateEntryDialog(ByVal value As RateEntryDialog)
-                Me.RateEntryDialog = value
-            End Sub
-            Public Sub SetReminderForm(ByVal value As ReminderListForm)
-                Me.ReminderListForm = value
-            End Sub
             Public Sub SetReportForm(ByVal value As Object)
-            End Sub
-            Public Sub SetUnitAllocationForm(ByVal value As UnitAllocationForm2)
-                Me.UnitAllocationForm2 = value
             End Sub
             Public Property DailySheetForm As Object
         End Class
