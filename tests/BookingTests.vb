@@ -136,7 +136,7 @@ Public Class BookingTests
     Public Sub TheBusinessSourceDialogsOkAnswersTrueWithTheChosenSource()
         ' The booking, guest details and folio open CommissionForm's default instance and read
         ' the source back from it once OpenForEdit answers True.
-        Dim dialog As CommissionForm = Reports.My.MyProject.Forms.frmBusinessSource
+        Dim dialog As CommissionForm = Reports.My.MyProject.Forms.CommissionForm
         Dim ok As Boolean
         Try
             dialog.SetBusinessSourceId(5)

@@ -26,8 +26,8 @@ Public Class MainFormTests
                             opened = True
                             main.BeginInvoke(Sub()
                                                  Try
-                                                     Reports.My.MyProject.Forms.fmEditDeleteReservation.ShowDialog()
-                                                     Reports.My.MyProject.Forms.fmEditDeleteReservation = Nothing
+                                                     Reports.My.MyProject.Forms.ReservationSearchForm.ShowDialog()
+                                                     Reports.My.MyProject.Forms.ReservationSearchForm = Nothing
                                                      closed = True
                                                  Catch ex As Exception
                                                      errors.Add(ex)

@@ -55,8 +55,8 @@ Public Class NewDayTests
         ' the program, as it should; this is the step under it: the dialog the handler opens. Closed
         ' without a new day it answers False, so the handler refreshes the view.
         Dim moved As Boolean = True
-        Dim seen = FormsOpenedBy(Sub() moved = Reports.My.MyProject.Forms.fmAppManager.ShowLedgerDialog())
-        Reports.My.MyProject.Forms.fmAppManager = Nothing
+        Dim seen = FormsOpenedBy(Sub() moved = Reports.My.MyProject.Forms.GuestLedgerForm2.ShowLedgerDialog())
+        Reports.My.MyProject.Forms.GuestLedgerForm2 = Nothing
         Assert.Contains("GuestLedgerForm2", seen)
         Assert.False(moved)
     End Sub

@@ -127,11 +127,11 @@ Partial Public Class CheckInInfoLoader
                         rateId = CInt(rateTable.Rows(count)(Resources2.StringTable.GetString2(92328)))
                     End If
 
-                    If Not AppState.IsNetworkSite And My.Forms.frmCheckIn.dtpOutDate.Value <= AppState.LastBusinessDate Then
+                    If Not AppState.IsNetworkSite And My.Forms.ReservationForm.dtpOutDate.Value <= AppState.LastBusinessDate Then
                         rateCode = CStr(rateTable.Rows(rateTable.Rows.Count - 1)(Resources2.StringTable.GetString2(92332)))
                         rateAmount = CDbl(rateTable.Rows(rateTable.Rows.Count - 1)(Resources2.StringTable.GetString2(92336)))
                         rateId = CInt(rateTable.Rows(rateTable.Rows.Count - 1)(Resources2.StringTable.GetString2(92340)))
-                    ElseIf My.Forms.frmCheckIn.dtpOutDate.Value < AppState.LastBusinessDate Then
+                    ElseIf My.Forms.ReservationForm.dtpOutDate.Value < AppState.LastBusinessDate Then
                         rateCode = CStr(rateTable.Rows(count)(Resources2.StringTable.GetString2(92344)))
                         rateAmount = CDbl(rateTable.Rows(count)(Resources2.StringTable.GetString2(92348)))
                         rateId = CInt(rateTable.Rows(count)(Resources2.StringTable.GetString2(92352)))

@@ -44,7 +44,7 @@ Public Class DiscountDialog
     ''' <summary>
     ''' Fills the read-only totals and loads the discount state, then shows the dialog modally. Type
     ''' "C" takes the application defaults with a blank remark; any other type restores the last
-    ''' values kept on frmExcludeServices. Returns mblnOK, or False if setup throws.
+    ''' values kept on ReservationForm. Returns mblnOK, or False if setup throws.
     ''' </summary>
     Public Function ShowTotals(ByVal dbTotalOccupancyChargeAmt As Double, _
                             ByVal dbTotalOccupancyTaxAmt As Double, _
@@ -68,22 +68,22 @@ Public Class DiscountDialog
                 txtDiscountPercentage.Text = ""
                 txtDiscountAmount.Text = Format(0, AppState.TempPath)
             Else
-                txtDiscountPercentage.Text = My.Forms.frmExcludeServices.GetAmount1()
+                txtDiscountPercentage.Text = My.Forms.ReservationForm.GetAmount1()
                 txtDiscountAmount.Text = Format(dbDiscAmount, AppState.TempPath)
             End If
 
             If DiscountType = "C" Then
                 mstrChargeType = AppState.PreviewText
             Else
-                mstrChargeType = My.Forms.frmExcludeServices.GetText1()
+                mstrChargeType = My.Forms.ReservationForm.GetText1()
             End If
 
             If DiscountType = "C" Then
                 txtDiscountPercentage.Enabled = AppState.DefaultDiscountIsPercent
                 txtRemarkDiscount.Text = ""
             Else
-                txtDiscountPercentage.Enabled = My.Forms.frmExcludeServices.GetFlag2()
-                txtRemarkDiscount.Text = My.Forms.frmExcludeServices.GetText2()
+                txtDiscountPercentage.Enabled = My.Forms.ReservationForm.GetFlag2()
+                txtRemarkDiscount.Text = My.Forms.ReservationForm.GetText2()
             End If
             pSel_ISP_Tran_Type_Charge()
 
@@ -151,7 +151,7 @@ Public Class DiscountDialog
             If DiscountType = "C" Then
                 rdbtnPercentage.Checked = IIf(AppState.DefaultDiscountIsPercent, True, False)
             Else
-                rdbtnPercentage.Checked = IIf(My.Forms.frmExcludeServices.GetFlag2(), True, False)
+                rdbtnPercentage.Checked = IIf(My.Forms.ReservationForm.GetFlag2(), True, False)
             End If
             ' Forces exactly one mode to be selected, and mcalForeColor then enables only that
             ' mode's text box.
@@ -283,7 +283,7 @@ Public Class DiscountDialog
             End If
 
             ' Cleared on every close, so the caller must set DiscountType before each ShowTotals.
-            ' Left unset, it compares unequal to "C" and takes the frmExcludeServices path.
+            ' Left unset, it compares unequal to "C" and takes the ReservationForm path.
             DiscountType = Nothing
         Catch ex As Exception
             AppState.HandleError(mstrFormCaption & ", Error: ", ex.Message, "")
@@ -361,7 +361,7 @@ Public Class DiscountDialog
                     ' FormClosed saves. No keeps mblnOK set, so FormClosed saves only the
                     ' master settings.
                     If MsgBoxResult = vbYes Then
-                        My.Forms.frmISPCaseMgr.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
+                        My.Forms.GuestFolioForm2.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
                         Me.pUpdateCopayer()
                     Else
                         mblnOK = True
@@ -370,11 +370,11 @@ Public Class DiscountDialog
             Else
                 ' ShowTotals reads these values back the next time the dialog opens with a type
                 ' other than "C".
-                My.Forms.frmExcludeServices.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
-                My.Forms.frmExcludeServices.SetAmount1(Val(txtDiscountPercentage.Text))
-                My.Forms.frmExcludeServices.SetText1(mstrChargeType)
-                My.Forms.frmExcludeServices.SetFlag2(rdbtnPercentage.Checked)
-                My.Forms.frmExcludeServices.SetText2(txtRemarkDiscount.Text)
+                My.Forms.ReservationForm.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
+                My.Forms.ReservationForm.SetAmount1(Val(txtDiscountPercentage.Text))
+                My.Forms.ReservationForm.SetText1(mstrChargeType)
+                My.Forms.ReservationForm.SetFlag2(rdbtnPercentage.Checked)
+                My.Forms.ReservationForm.SetText2(txtRemarkDiscount.Text)
             End If
             Me.Close()
 

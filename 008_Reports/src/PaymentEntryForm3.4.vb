@@ -350,7 +350,7 @@ Partial Public Class PaymentEntryForm3
                 My.Forms.ReservationForm.txtTotalAmtPaid.Text = Format(dblSelectedAmtTotal, AppState.TempPath)
                 My.Forms.ReservationForm.txtAuthorizePayment.Text = Format(strSelectedAuthorizePayment, AppState.TempPath)
             ElseIf _batchNo = 4 Then
-                My.Forms.frmSaveCreditCard.SetTotalAmountPaid(Format(dblSelectedAmtTotal, AppState.TempPath))
+                My.Forms.CheckOutFolioForm.SetTotalAmountPaid(Format(dblSelectedAmtTotal, AppState.TempPath))
             End If
             'to avoid transfer amount to be payment amount.
             txtCurrencyAmtPaid.Focus()

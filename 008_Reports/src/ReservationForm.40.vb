@@ -74,7 +74,7 @@ Partial Public Class ReservationForm
 
             'clear all check in data
             If FieldValues Is Nothing Then Exit Sub
-            ' These are the slots SaveStay fills from frmBusinessSource; with 117 back at 0
+            ' These are the slots SaveStay fills from CommissionForm; with 117 back at 0
             ' the next SaveStay skips passing the stored plan values, and an empty 119 makes
             ' it fall back to the in-date.
             FieldValues(117) = 0
@@ -154,28 +154,28 @@ Partial Public Class ReservationForm
                 End If
 
                 'store business source rule id
-                My.Forms.frmBusinessSource.SetOwnerId(CInt(cboBusinessSourceCategory.SelectedValue))
-                My.Forms.frmBusinessSource.SetBusinessSourceId(CInt(Val(FieldValues(117))))
-                My.Forms.frmBusinessSource.SetPrepaidRent(CBool(FieldValues(180)))
-                My.Forms.frmBusinessSource.SetActionMode(Resources2.StringTable.GetString2(216548))
-                My.Forms.frmBusinessSource.SetIsTaxExempt(TaxExempt)
-                My.Forms.frmBusinessSource.SetUserName(_reservationNo)
+                My.Forms.CommissionForm.SetOwnerId(CInt(cboBusinessSourceCategory.SelectedValue))
+                My.Forms.CommissionForm.SetBusinessSourceId(CInt(Val(FieldValues(117))))
+                My.Forms.CommissionForm.SetPrepaidRent(CBool(FieldValues(180)))
+                My.Forms.CommissionForm.SetActionMode(Resources2.StringTable.GetString2(216548))
+                My.Forms.CommissionForm.SetIsTaxExempt(TaxExempt)
+                My.Forms.CommissionForm.SetUserName(_reservationNo)
                 ' Other charges are loaded into the service only when the total shown is above
                 ' zero.
                 If Val(txtTotalOtherChargesAmt.Text) > 0 Then
                     _bookingService.SetOtherCharges(_reservationNo)
                 End If
                 If Val(FieldValues(117)) > 0 Then
-                    My.Forms.frmBusinessSource.SetCommissionOnIndex(CShort(Val(FieldValues(182))))
-                    My.Forms.frmBusinessSource.SetCommissionAmount(Val(FieldValues(118)))
-                    My.Forms.frmBusinessSource.SetRentPercent(Val(FieldValues(184)))
-                    My.Forms.frmBusinessSource.SetOccupancyTaxPercent(Val(FieldValues(185)))
-                    My.Forms.frmBusinessSource.SetDueDays(CInt(Val(FieldValues(183))))
-                    My.Forms.frmBusinessSource.SetCommissionEnabled(CBool(IIf(CInt(Val(FieldValues(181))) = 1, True, False)))
+                    My.Forms.CommissionForm.SetCommissionOnIndex(CShort(Val(FieldValues(182))))
+                    My.Forms.CommissionForm.SetCommissionAmount(Val(FieldValues(118)))
+                    My.Forms.CommissionForm.SetRentPercent(Val(FieldValues(184)))
+                    My.Forms.CommissionForm.SetOccupancyTaxPercent(Val(FieldValues(185)))
+                    My.Forms.CommissionForm.SetDueDays(CInt(Val(FieldValues(183))))
+                    My.Forms.CommissionForm.SetCommissionEnabled(CBool(IIf(CInt(Val(FieldValues(181))) = 1, True, False)))
                     ' An empty stored check-out date falls back to the formatted in-date.
-                    My.Forms.frmBusinessSource.SetDueDateText(CStr(IIf(FieldValues(119) = "", DateFormatting.FormatDate(CStr(dtpInDate.Value), False, True, True), FieldValues(119))))
-                    My.Forms.frmBusinessSource.SetOtherChargePercent(Val(FieldValues(186)))
-                    My.Forms.frmBusinessSource.SetSalesTaxPercent(Val(FieldValues(187)))
+                    My.Forms.CommissionForm.SetDueDateText(CStr(IIf(FieldValues(119) = "", DateFormatting.FormatDate(CStr(dtpInDate.Value), False, True, True), FieldValues(119))))
+                    My.Forms.CommissionForm.SetOtherChargePercent(Val(FieldValues(186)))
+                    My.Forms.CommissionForm.SetSalesTaxPercent(Val(FieldValues(187)))
 
                 End If
                 ' CurrentDateText is switched to the out date while the rate dialog runs; the
@@ -187,9 +187,9 @@ Partial Public Class ReservationForm
                     AppState.CurrentDateText = DateFormatting.FormatDate(CStr(dtpOutDate.Value), False, True, True)
                 End If
                 'call rate paramater validation
-                If My.Forms.frmBusinessSource.OpenForEdit(ChargeCodeA, ChargeCodeB, ChargeCodeC, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
-                    _oneRateWasApplied = My.Forms.frmBusinessSource.GetPrepaidRent()
-                    TaxExempt = My.Forms.frmBusinessSource.GetIsTaxExempt()
+                If My.Forms.CommissionForm.OpenForEdit(ChargeCodeA, ChargeCodeB, ChargeCodeC, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
+                    _oneRateWasApplied = My.Forms.CommissionForm.GetPrepaidRent()
+                    TaxExempt = My.Forms.CommissionForm.GetIsTaxExempt()
 
                     'select prepaid box if needed
                     If _isBreakfastIncluded And HourlyRental And TaxExempt Then
@@ -202,9 +202,9 @@ Partial Public Class ReservationForm
                     End If
 
                     'get rate period and plan type
-                    _planTypeId = My.Forms.frmBusinessSource.GetRateTier()
-                    _ratePlanByPerDayPerDayRate = My.Forms.frmBusinessSource.GetRentAmount()
-                    _planType = My.Forms.frmBusinessSource.GetBusinessSourceId()
+                    _planTypeId = My.Forms.CommissionForm.GetRateTier()
+                    _ratePlanByPerDayPerDayRate = My.Forms.CommissionForm.GetRentAmount()
+                    _planType = My.Forms.CommissionForm.GetBusinessSourceId()
                     ' This compares against the plan type still stored in FieldValues(117);
                     ' the assignment further down overwrites it, so moving that write above
                     ' this check would stop records from ever being copied.
@@ -215,21 +215,21 @@ Partial Public Class ReservationForm
                         End If
                     End If
 
-                    FieldValues(182) = My.Forms.frmBusinessSource.GetCommissionOnIndex()
-                    FieldValues(118) = Format(My.Forms.frmBusinessSource.GetCommissionAmount(), AppState.TempPath)
-                    FieldValues(184) = My.Forms.frmBusinessSource.GetRentPercent()
-                    FieldValues(185) = My.Forms.frmBusinessSource.GetOccupancyTaxPercent()
-                    FieldValues(183) = My.Forms.frmBusinessSource.GetDueDays()
-                    FieldValues(181) = IIf(My.Forms.frmBusinessSource.GetCommissionEnabled(), 1, 0)
+                    FieldValues(182) = My.Forms.CommissionForm.GetCommissionOnIndex()
+                    FieldValues(118) = Format(My.Forms.CommissionForm.GetCommissionAmount(), AppState.TempPath)
+                    FieldValues(184) = My.Forms.CommissionForm.GetRentPercent()
+                    FieldValues(185) = My.Forms.CommissionForm.GetOccupancyTaxPercent()
+                    FieldValues(183) = My.Forms.CommissionForm.GetDueDays()
+                    FieldValues(181) = IIf(My.Forms.CommissionForm.GetCommissionEnabled(), 1, 0)
 
-                    FieldValues(119) = My.Forms.frmBusinessSource.GetDueDateText()
-                    FieldValues(186) = My.Forms.frmBusinessSource.GetOtherChargePercent()
-                    FieldValues(187) = My.Forms.frmBusinessSource.GetSalesTaxPercent()
+                    FieldValues(119) = My.Forms.CommissionForm.GetDueDateText()
+                    FieldValues(186) = My.Forms.CommissionForm.GetOtherChargePercent()
+                    FieldValues(187) = My.Forms.CommissionForm.GetSalesTaxPercent()
                     'save plan type before reservation is saved
                     FieldValues(117) = _planType
-                    _bookingService.IsBlocked = My.Forms.frmBusinessSource.GetApplyRate()
-                    _bookingService.Amounts = My.Forms.frmBusinessSource.GetLevelAmounts()
-                    _bookingService.Quantities = My.Forms.frmBusinessSource.GetLevelCounts()
+                    _bookingService.IsBlocked = My.Forms.CommissionForm.GetApplyRate()
+                    _bookingService.Amounts = My.Forms.CommissionForm.GetLevelAmounts()
+                    _bookingService.Quantities = My.Forms.CommissionForm.GetLevelCounts()
                     If _oneRateWasApplied Then
                         FieldValues(180) = 1
                     Else

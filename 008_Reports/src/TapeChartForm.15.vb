@@ -644,8 +644,8 @@ Partial Public Class TapeChartForm
 
     Private Sub OpenSetupDialogClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChangeUnitStatus.Click
         Try
-            Call My.Forms.frmChangeUnitsStatus.ShowDialog()
-            My.Forms.frmChangeUnitsStatus = Nothing
+            Call My.Forms.HousekeepingForm.ShowDialog()
+            My.Forms.HousekeepingForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178316), ex.Message, "")
         End Try
@@ -653,8 +653,8 @@ Partial Public Class TapeChartForm
 
     Private Sub OpenSecondaryDialogClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuChangeYear.Click
         Try
-            Call My.Forms.frmChangeGlobalYear.ShowDialog()
-            My.Forms.frmChangeGlobalYear = Nothing
+            Call My.Forms.YearSelectionForm.ShowDialog()
+            My.Forms.YearSelectionForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178320), ex.Message, "")
         End Try
@@ -664,13 +664,13 @@ Partial Public Class TapeChartForm
         Try
             ' ShowDialog cannot be called on a form that is already visible, so a visible settings
             ' window is only brought to the front.
-            If My.Forms.frmSettings_New.Visible Then
-                My.Forms.frmSettings_New.BringToFront()
+            If My.Forms.SettingsForm.Visible Then
+                My.Forms.SettingsForm.BringToFront()
             Else
-                Call My.Forms.frmSettings_New.ShowDialog()
+                Call My.Forms.SettingsForm.ShowDialog()
                 ' Setting the My.Forms instance to Nothing disposes it, so the next open builds a
                 ' fresh form. The same pattern is used in the other dialog handlers.
-                My.Forms.frmSettings_New = Nothing
+                My.Forms.SettingsForm = Nothing
             End If
 
             ' View mode 6 skips the view refresh after the settings dialog closes.

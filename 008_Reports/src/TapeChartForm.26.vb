@@ -50,7 +50,7 @@ Partial Public Class TapeChartForm
 
                     If bShowNewDay Then
                         'Proceed to a new day
-                        If My.Forms.frmMainMenu.ShowLedgerDialog() Then _chartRenderer.LoadCategoryTree(Me.trDisplayDays, Me.IconTreeView)
+                        If My.Forms.GuestLedgerForm2.ShowLedgerDialog() Then _chartRenderer.LoadCategoryTree(Me.trDisplayDays, Me.IconTreeView)
                     Else
                         zaldetiaMsgBox.Show("" & AppState.EndTime.ToString().Substring(AppState.EndTime.ToString().IndexOf("|") + 1) & "", AppState.AppTitle, MessageBoxIcon.Information)
                     End If
@@ -75,7 +75,7 @@ Partial Public Class TapeChartForm
 
                     If bShowNewDay Then
                         'Proceed to a new day
-                        If My.Forms.frmMainMenu.ShowLedgerDialog() Then _chartRenderer.LoadCategoryTree(Me.trDisplayDays, Me.IconTreeView)
+                        If My.Forms.GuestLedgerForm2.ShowLedgerDialog() Then _chartRenderer.LoadCategoryTree(Me.trDisplayDays, Me.IconTreeView)
                     Else
                         MessageBox.Show(Me, "" & AppState.EndTime.ToString().Substring(AppState.EndTime.ToString().IndexOf("|") + 1) & "", AppState.AppTitle, MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
                     End If

@@ -178,8 +178,8 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
     Private Sub OpenFirstReportForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTaxDetailReport.Click
-        My.Forms.frmTaxDetailReport.ShowDialog()
-        My.Forms.frmTaxDetailReport = Nothing
+        My.Forms.MonthlyReportForm2.ShowDialog()
+        My.Forms.MonthlyReportForm2 = Nothing
     End Sub
     Private Sub OnPeriodLink4Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblDirty.LinkClicked
         Try
@@ -309,8 +309,8 @@ Partial Public Class TapeChartForm
     End Sub
     Private Sub OpenFifthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyCreditCardCollectionReport1.Click
         Try
-            My.Forms.frmDailyCollectionReport.ShowDialog()
-            My.Forms.frmDailyCollectionReport = Nothing
+            My.Forms.DailyPaymentReportForm.ShowDialog()
+            My.Forms.DailyPaymentReportForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportDailyCreditCardCollectionClickError), ex.Message, "")
         End Try
@@ -324,8 +324,8 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
     Private Sub OpenSeventhReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyCreditCardReport1.Click
-        My.Forms.frmMonthlyCreditCardReport.ShowDialog()
-        My.Forms.frmMonthlyCreditCardReport = Nothing
+        My.Forms.MonthlyCreditCardForm.ShowDialog()
+        My.Forms.MonthlyCreditCardForm = Nothing
     End Sub
     Private Sub OpenEighthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdultChildDetailReport.Click
         Try
@@ -337,8 +337,8 @@ Partial Public Class TapeChartForm
     End Sub
     Private Sub OpenNinthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthltBadDebtsReport.Click
         Try
-            My.Forms.frmBadDebtsReportBrowser.ShowDialog()
-            My.Forms.frmBadDebtsReportBrowser = Nothing
+            My.Forms.BadDebtsReportForm.ShowDialog()
+            My.Forms.BadDebtsReportForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportBadDebtsReportClickError), ex.Message, "")
         End Try

@@ -130,8 +130,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmEditDeleteReservation.ShowDialog()
-            My.Forms.fmEditDeleteReservation = Nothing
+            My.Forms.ReservationSearchForm.ShowDialog()
+            My.Forms.ReservationSearchForm = Nothing
 
             If AppState.IsCrsLicensed Then
 
@@ -154,8 +154,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmGroupOperation.ShowDialog()
-            My.Forms.fmGroupOperation = Nothing
+            My.Forms.GroupBookingForm.ShowDialog()
+            My.Forms.GroupBookingForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182688), ex.Message, "")
@@ -170,10 +170,10 @@ Partial Public Class TapeChartForm
 
             ' ShowDialog throws on a form that is already visible, so a visible instance is only
             ' brought to front. This instance is not released afterwards.
-            If My.Forms.fmGroupBooking.Visible Then
-                My.Forms.fmGroupBooking.BringToFront()
+            If My.Forms.GroupListForm.Visible Then
+                My.Forms.GroupListForm.BringToFront()
             Else
-                My.Forms.fmGroupBooking.ShowDialog()
+                My.Forms.GroupListForm.ShowDialog()
             End If
 
         Catch ex As Exception
@@ -187,8 +187,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmEditGroupTransaction.ShowDialog()
-            My.Forms.fmEditGroupTransaction = Nothing
+            My.Forms.GroupAssignForm.ShowDialog()
+            My.Forms.GroupAssignForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182696), ex.Message, "")
@@ -201,8 +201,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmGuestLedger.ShowDialog()
-            My.Forms.fmGuestLedger = Nothing
+            My.Forms.GuestLedgerForm.ShowDialog()
+            My.Forms.GuestLedgerForm = Nothing
             ' Ledger changes can alter the chart, so the current view is refreshed after the
             ' dialog closes.
             RefreshByViewMode(sender, e)
@@ -235,8 +235,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmBlockUnit.ShowDialog()
-            My.Forms.fmBlockUnit = Nothing
+            My.Forms.UnitBlockForm.ShowDialog()
+            My.Forms.UnitBlockForm = Nothing
 
             ' After blocking units, mode 3 reloads rates and status counts, and modes 1 and 2
             ' reload the floor view. Other modes are left as they are.
@@ -260,8 +260,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmUnitComment.ShowDialog()
-            My.Forms.fmUnitComment = Nothing
+            My.Forms.UnitDetailsForm.ShowDialog()
+            My.Forms.UnitDetailsForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182712), ex.Message, "")
@@ -274,8 +274,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmFindUnit.ShowDialog()
-            My.Forms.fmFindUnit = Nothing
+            My.Forms.ResidentSearchForm.ShowDialog()
+            My.Forms.ResidentSearchForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182716), ex.Message, "")
@@ -374,7 +374,7 @@ Partial Public Class TapeChartForm
                 ' When the new-day dialog moved the date, only the day tree and the two plan combo
                 ' boxes are rebound, for the new ReferenceDate. Otherwise the whole view is
                 ' refreshed by mode.
-                If My.Forms.fmAppManager.ShowLedgerDialog() Then
+                If My.Forms.GuestLedgerForm2.ShowLedgerDialog() Then
                     _chartRenderer.LoadCategoryTree(trDisplayDays, IconTreeView)
 
                     _availabilityLoader.BindComboBox(cboRatePlanType, DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
@@ -389,9 +389,9 @@ Partial Public Class TapeChartForm
 
             End If
 
-            ' This releases the default fmAppManager instance that was created by the
+            ' This releases the default GuestLedgerForm2 instance that was created by the
             ' new-day dialog above.
-            My.Forms.fmAppManager = Nothing
+            My.Forms.GuestLedgerForm2 = Nothing
             ' The tooltip is rewritten whether or not the new day was allowed.
             btnGoMaxDate.ToolTipText = Resources2.StringTable.GetString2(182752) & Format(AppState.ReferenceDate, Resources2.StringTable.GetString2(182756))
 
@@ -406,8 +406,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmBackup.ShowDialog()
-            My.Forms.fmBackup = Nothing
+            My.Forms.BackupForm.ShowDialog()
+            My.Forms.BackupForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182764), ex.Message, "")
@@ -420,8 +420,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmCategory.ShowDialog()
-            My.Forms.fmCategory = Nothing
+            My.Forms.GuestCategoryForm.ShowDialog()
+            My.Forms.GuestCategoryForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182768), ex.Message, "")
@@ -453,8 +453,8 @@ Partial Public Class TapeChartForm
             If Not DatabaseModule.QueryHasRows(Resources2.StringTable.GetString2(182776)) Then
                 zaldetiaMsgBox.Show(Localizer.GetMessage(1068, Resources2.StringTable.GetString2(182780)), AppState.AppTitle, MessageBoxIcon.Warning)
             Else
-                My.Forms.fmContactMaster.ShowDialog()
-                My.Forms.fmContactMaster = Nothing
+                My.Forms.ContactSearchForm.ShowDialog()
+                My.Forms.ContactSearchForm = Nothing
             End If
 
 
@@ -504,8 +504,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmGuestMessage.ShowDialog()
-            My.Forms.fmGuestMessage = Nothing
+            My.Forms.MessageBookForm.ShowDialog()
+            My.Forms.MessageBookForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182796), ex.Message, "")
@@ -519,8 +519,8 @@ Partial Public Class TapeChartForm
         ' caller. The view is refreshed after the undo dialog closes.
         HandleReportClick(sender, e)
 
-        My.Forms.fmUndo.ShowDialog()
-        My.Forms.fmUndo = Nothing
+        My.Forms.GuestPaymentForm.ShowDialog()
+        My.Forms.GuestPaymentForm = Nothing
 
         RefreshByViewMode(sender, e)
 
@@ -532,8 +532,8 @@ Partial Public Class TapeChartForm
         ' caller. The view is refreshed after the redo dialog closes.
         HandleReportClick(sender, e)
 
-        My.Forms.fmRedo.ShowDialog()
-        My.Forms.fmRedo = Nothing
+        My.Forms.ReceiptListForm.ShowDialog()
+        My.Forms.ReceiptListForm = Nothing
 
         RefreshByViewMode(sender, e)
 
@@ -638,8 +638,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmReportHouseKeeping.ShowDialog()
-            My.Forms.fmReportHouseKeeping = Nothing
+            My.Forms.HouseKeepingSummaryForm.ShowDialog()
+            My.Forms.HouseKeepingSummaryForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182832), ex.Message, "")
@@ -653,8 +653,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmGroupTask.ShowDialog()
-            My.Forms.fmGroupTask = Nothing
+            My.Forms.HouseKeepingTaskForm.ShowDialog()
+            My.Forms.HouseKeepingTaskForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182836), ex.Message, "")
@@ -668,8 +668,8 @@ Partial Public Class TapeChartForm
         Try
             HandleReportClick(sender, e)
 
-            My.Forms.fmGroup.ShowDialog()
-            My.Forms.fmGroup = Nothing
+            My.Forms.HouseKeepingGroupForm.ShowDialog()
+            My.Forms.HouseKeepingGroupForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182840), ex.Message, "")
@@ -711,8 +711,8 @@ Partial Public Class TapeChartForm
             HandleReportClick(sender, e)
 
             ' The daily report is run for LastBusinessDate, not ReferenceDate.
-            My.Forms.fmDailyReport.ShowReport(False, AppState.LastBusinessDate, False)
-            My.Forms.fmDailyReport = Nothing
+            My.Forms.DailyReportForm.ShowReport(False, AppState.LastBusinessDate, False)
+            My.Forms.DailyReportForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(182852), ex.Message, "")

@@ -20,8 +20,8 @@ Partial Public Class TapeChartForm
     Private Sub OpenBookingDialog2(sender As Object, e As System.EventArgs) Handles mnuYearlySheet.Click
         ' Setting the My.Forms entry to Nothing disposes the instance, so the next click opens a
         ' fresh form. The same pattern is used by the other dialog handlers.
-        My.Forms.frmYearlySheet.ShowDialog()
-        My.Forms.frmYearlySheet = Nothing
+        My.Forms.YearReportForm.ShowDialog()
+        My.Forms.YearReportForm = Nothing
     End Sub
 
     ''' <summary>
@@ -306,8 +306,8 @@ Partial Public Class TapeChartForm
                 i_Method.Invoke(targetObject, theArguments)
             Else
                 ' Without the plug-in file, the built-in form is shown instead.
-                My.Forms.frmDailySheetRevenue.ShowDialog()
-                My.Forms.frmDailySheetRevenue = Nothing
+                My.Forms.DailySheetForm3.ShowDialog()
+                My.Forms.DailySheetForm3 = Nothing
             End If
         Catch exep As Exception
             AppState.HandleError(_errorPrefix & ".mnuDailySheet_Revenue", exep.Message, "")
@@ -315,8 +315,8 @@ Partial Public Class TapeChartForm
     End Sub
 
     Private Sub OpenReportDialog3(sender As Object, e As System.EventArgs) Handles btnBadDebtAssignment.Click
-        My.Forms.frmBadDebtAssignment.ShowDialog()
-        My.Forms.frmBadDebtAssignment = Nothing
+        My.Forms.BadDebtsForm.ShowDialog()
+        My.Forms.BadDebtsForm = Nothing
     End Sub
 
     Private Sub OpenOptionsDialog2(sender As Object, e As System.EventArgs) Handles mnuMonthlyCommissionReport.Click

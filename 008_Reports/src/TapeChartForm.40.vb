@@ -81,8 +81,8 @@ Partial Public Class TapeChartForm
     ''' fresh form instead of reusing the closed one's state.
     ''' </summary>
     Private Sub ShowMonthlySheetRevenueReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlySheet_Revenue.Click
-        My.Forms.frmMonthlySheetRevenueReport.ShowDialog()
-        My.Forms.frmMonthlySheetRevenueReport = Nothing
+        My.Forms.MonthlyReportForm9.ShowDialog()
+        My.Forms.MonthlyReportForm9 = Nothing
     End Sub
 
 
@@ -118,8 +118,8 @@ Partial Public Class TapeChartForm
 
     Private Sub mnuMonthlyBusinessSourceReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyBusinessSourceReport.Click
         Try
-            My.Forms.frmMonthlyBusinessSourceReport.ShowDialog()
-            My.Forms.frmMonthlyBusinessSourceReport = Nothing
+            My.Forms.MonthlyReportForm4.ShowDialog()
+            My.Forms.MonthlyReportForm4 = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186132), ex.Message, "")
         End Try
@@ -262,8 +262,8 @@ Partial Public Class TapeChartForm
 
     Private Sub btnADRChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnADRChart.Click
         Try
-            My.Forms.frmADRChart.ShowDialog()
-            My.Forms.frmADRChart = Nothing
+            My.Forms.ChartReportForm.ShowDialog()
+            My.Forms.ChartReportForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186204), ex.ToString(), "")
         End Try
@@ -271,8 +271,8 @@ Partial Public Class TapeChartForm
 
     Private Sub btnRevPARChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRevPARChart.Click
         Try
-            My.Forms.frmRevPARChart.ShowDialog()
-            My.Forms.frmRevPARChart = Nothing
+            My.Forms.RevParChartForm.ShowDialog()
+            My.Forms.RevParChartForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186208), ex.ToString(), "")
         End Try
@@ -330,8 +330,8 @@ Partial Public Class TapeChartForm
 
     Private Sub btnWakeupCall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWakeupCall.Click
         Try
-            My.Forms.frmWakeUpCallReport.ShowDialog()
-            My.Forms.frmWakeUpCallReport = Nothing
+            My.Forms.WakeupCallForm.ShowDialog()
+            My.Forms.WakeupCallForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186224), ex.ToString(), "")
         End Try
@@ -340,8 +340,8 @@ Partial Public Class TapeChartForm
         Try
             ' This runs before the dialog opens.
             HandleReportClick(sender, e)
-            My.Forms.frmHouseKeepingSummaryReport.ShowDialog()
-            My.Forms.frmHouseKeepingSummaryReport = Nothing
+            My.Forms.HouseKeepingSummaryForm.ShowDialog()
+            My.Forms.HouseKeepingSummaryForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186228), ex.ToString(), "")
         End Try
@@ -388,8 +388,8 @@ Partial Public Class TapeChartForm
     End Sub
     Private Sub btnCRSBookingReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCRSBookingReport.Click
         Try
-            My.Forms.frmCRSBookingReport.ShowDialog()
-            My.Forms.frmCRSBookingReport = Nothing
+            My.Forms.EngineReportForm.ShowDialog()
+            My.Forms.EngineReportForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186240), ex.ToString(), "")
         End Try
@@ -526,8 +526,8 @@ Partial Public Class TapeChartForm
 
     Private Sub mnuDeskUserActivityReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeskUserActivityReport.Click
         Try
-            My.Forms.frmDeskUserActivityReport.ShowDialog()
-            My.Forms.frmDeskUserActivityReport = Nothing
+            My.Forms.DeskUserReportForm3.ShowDialog()
+            My.Forms.DeskUserReportForm3 = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & StringTable.GetString2(186356), ex.Message, "")
         End Try

@@ -23,176 +23,6 @@ Namespace My
             End Property
 
             ' Other names of existing forms.
-            Public Property fmGroupOperation As GroupBookingForm
-                Get
-                    Return Me.GroupBookingForm
-                End Get
-                Set(ByVal value As GroupBookingForm)
-                    Me.GroupBookingForm = value
-                End Set
-            End Property
-
-            Public Property fmUndo As GuestPaymentForm
-                Get
-                    Return Me.GuestPaymentForm
-                End Get
-                Set(ByVal value As GuestPaymentForm)
-                    Me.GuestPaymentForm = value
-                End Set
-            End Property
-
-            Public Property frmHouseKeepingSummaryReport As HouseKeepingSummaryForm
-                Get
-                    Return Me.HouseKeepingSummaryForm
-                End Get
-                Set(ByVal value As HouseKeepingSummaryForm)
-                    Me.HouseKeepingSummaryForm = value
-                End Set
-            End Property
-
-            Public Property fmReportHouseKeeping As HouseKeepingSummaryForm
-                Get
-                    Return Me.HouseKeepingSummaryForm
-                End Get
-                Set(ByVal value As HouseKeepingSummaryForm)
-                    Me.HouseKeepingSummaryForm = value
-                End Set
-            End Property
-
-            Public Property fmEditDeleteReservation As ReservationSearchForm
-                Get
-                    Return Me.ReservationSearchForm
-                End Get
-                Set(ByVal value As ReservationSearchForm)
-                    Me.ReservationSearchForm = value
-                End Set
-            End Property
-
-            Public Property fmBackup As BackupForm
-                Get
-                    Return Me.BackupForm
-                End Get
-                Set(ByVal value As BackupForm)
-                    Me.BackupForm = value
-                End Set
-            End Property
-
-            Public Property fmBlockUnit As UnitBlockForm
-                Get
-                    Return Me.UnitBlockForm
-                End Get
-                Set(ByVal value As UnitBlockForm)
-                    Me.UnitBlockForm = value
-                End Set
-            End Property
-
-            Public Property fmContactMaster As ContactSearchForm
-                Get
-                    Return Me.ContactSearchForm
-                End Get
-                Set(ByVal value As ContactSearchForm)
-                    Me.ContactSearchForm = value
-                End Set
-            End Property
-
-            Public Property fmEditGroupTransaction As GroupAssignForm
-                Get
-                    Return Me.GroupAssignForm
-                End Get
-                Set(ByVal value As GroupAssignForm)
-                    Me.GroupAssignForm = value
-                End Set
-            End Property
-
-            Public Property fmFindUnit As ResidentSearchForm
-                Get
-                    Return Me.ResidentSearchForm
-                End Get
-                Set(ByVal value As ResidentSearchForm)
-                    Me.ResidentSearchForm = value
-                End Set
-            End Property
-
-            Public Property fmGroup As HouseKeepingGroupForm
-                Get
-                    Return Me.HouseKeepingGroupForm
-                End Get
-                Set(ByVal value As HouseKeepingGroupForm)
-                    Me.HouseKeepingGroupForm = value
-                End Set
-            End Property
-
-            Public Property fmGroupTask As HouseKeepingTaskForm
-                Get
-                    Return Me.HouseKeepingTaskForm
-                End Get
-                Set(ByVal value As HouseKeepingTaskForm)
-                    Me.HouseKeepingTaskForm = value
-                End Set
-            End Property
-
-            Public Property fmGuestMessage As MessageBookForm
-                Get
-                    Return Me.MessageBookForm
-                End Get
-                Set(ByVal value As MessageBookForm)
-                    Me.MessageBookForm = value
-                End Set
-            End Property
-
-            Public Property fmUnitComment As UnitDetailsForm
-                Get
-                    Return Me.UnitDetailsForm
-                End Get
-                Set(ByVal value As UnitDetailsForm)
-                    Me.UnitDetailsForm = value
-                End Set
-            End Property
-
-            Public Property frmADRChart As ChartReportForm
-                Get
-                    Return Me.ChartReportForm
-                End Get
-                Set(ByVal value As ChartReportForm)
-                    Me.ChartReportForm = value
-                End Set
-            End Property
-
-            Public Property frmBadDebtAssignment As BadDebtsForm
-                Get
-                    Return Me.BadDebtsForm
-                End Get
-                Set(ByVal value As BadDebtsForm)
-                    Me.BadDebtsForm = value
-                End Set
-            End Property
-
-            Public Property frmRevPARChart As RevParChartForm
-                Get
-                    Return Me.RevParChartForm
-                End Get
-                Set(ByVal value As RevParChartForm)
-                    Me.RevParChartForm = value
-                End Set
-            End Property
-
-            Public Property frmSettings_New As SettingsForm
-                Get
-                    Return Me.SettingsForm
-                End Get
-                Set(ByVal value As SettingsForm)
-                    Me.SettingsForm = value
-                End Set
-            End Property
-
-            Public Property frmYearlySheet As YearReportForm
-                Get
-                    Return Me.YearReportForm
-                End Get
-                Set(ByVal value As YearReportForm)
-                    Me.YearReportForm = value
-                End Set
-            End Property
 
             Public Property ReceiptViewer As PaymentReceiptForm
                 Get
@@ -230,15 +60,6 @@ Namespace My
                 End Set
             End Property
 
-            Public Property frmBusinessSource As CommissionForm
-                Get
-                    Return Me.CommissionForm
-                End Get
-                Set(ByVal value As CommissionForm)
-                    Me.CommissionForm = value
-                End Set
-            End Property
-
             Public Property BusinessSourceDialog As CommissionForm
                 Get
                     Return Me.CommissionForm
@@ -257,33 +78,6 @@ Namespace My
                 End Set
             End Property
 
-            Public Property fmGroupBooking As GroupListForm
-                Get
-                    Return Me.GroupListForm
-                End Get
-                Set(ByVal value As GroupListForm)
-                    Me.GroupListForm = value
-                End Set
-            End Property
-
-            Public Property fmCategory As GuestCategoryForm
-                Get
-                    Return Me.GuestCategoryForm
-                End Get
-                Set(ByVal value As GuestCategoryForm)
-                    Me.GuestCategoryForm = value
-                End Set
-            End Property
-
-            Public Property frmChangeUnitsStatus As HousekeepingForm
-                Get
-                    Return Me.HousekeepingForm
-                End Get
-                Set(ByVal value As HousekeepingForm)
-                    Me.HousekeepingForm = value
-                End Set
-            End Property
-
             Public Property deControl As ReminderListForm
                 Get
                     Return Me.ReminderListForm
@@ -293,57 +87,12 @@ Namespace My
                 End Set
             End Property
 
-            Public Property fmRedo As ReceiptListForm
-                Get
-                    Return Me.ReceiptListForm
-                End Get
-                Set(ByVal value As ReceiptListForm)
-                    Me.ReceiptListForm = value
-                End Set
-            End Property
-
             Public Property GuestComplementaryReportForm As ComplimentarySheetForm
                 Get
                     Return Me.ComplimentarySheetForm
                 End Get
                 Set(ByVal value As ComplimentarySheetForm)
                     Me.ComplimentarySheetForm = value
-                End Set
-            End Property
-
-            Public Property frmBadDebtsReportBrowser As BadDebtsReportForm
-                Get
-                    Return Me.BadDebtsReportForm
-                End Get
-                Set(ByVal value As BadDebtsReportForm)
-                    Me.BadDebtsReportForm = value
-                End Set
-            End Property
-
-            Public Property frmMonthlyCreditCardReport As MonthlyCreditCardForm
-                Get
-                    Return Me.MonthlyCreditCardForm
-                End Get
-                Set(ByVal value As MonthlyCreditCardForm)
-                    Me.MonthlyCreditCardForm = value
-                End Set
-            End Property
-
-            Public Property frmWakeUpCallReport As WakeupCallForm
-                Get
-                    Return Me.WakeupCallForm
-                End Get
-                Set(ByVal value As WakeupCallForm)
-                    Me.WakeupCallForm = value
-                End Set
-            End Property
-
-            Public Property fmDailyReport As DailyReportForm
-                Get
-                    Return Me.DailyReportForm
-                End Get
-                Set(ByVal value As DailyReportForm)
-                    Me.DailyReportForm = value
                 End Set
             End Property
 
@@ -374,57 +123,12 @@ Namespace My
                 End Set
             End Property
 
-            Public Property frmCRSBookingReport As EngineReportForm
-                Get
-                    Return Me.EngineReportForm
-                End Get
-                Set(ByVal value As EngineReportForm)
-                    Me.EngineReportForm = value
-                End Set
-            End Property
-
-            Public Property frmDeskUserActivityReport As DeskUserReportForm3
-                Get
-                    Return Me.DeskUserReportForm3
-                End Get
-                Set(ByVal value As DeskUserReportForm3)
-                    Me.DeskUserReportForm3 = value
-                End Set
-            End Property
-
             Public Property MbrReportForm As BabyBirthReportForm
                 Get
                     Return Me.BabyBirthReportForm
                 End Get
                 Set(ByVal value As BabyBirthReportForm)
                     Me.BabyBirthReportForm = value
-                End Set
-            End Property
-
-            Public Property frmChangeGlobalYear As YearSelectionForm
-                Get
-                    Return Me.YearSelectionForm
-                End Get
-                Set(ByVal value As YearSelectionForm)
-                    Me.YearSelectionForm = value
-                End Set
-            End Property
-
-            Public Property frmDailyCollectionReport As DailyPaymentReportForm
-                Get
-                    Return Me.DailyPaymentReportForm
-                End Get
-                Set(ByVal value As DailyPaymentReportForm)
-                    Me.DailyPaymentReportForm = value
-                End Set
-            End Property
-
-            Public Property frmDailySheetRevenue As DailySheetForm3
-                Get
-                    Return Me.DailySheetForm3
-                End Get
-                Set(ByVal value As DailySheetForm3)
-                    Me.DailySheetForm3 = value
                 End Set
             End Property
 
@@ -464,57 +168,12 @@ Namespace My
                 End Set
             End Property
 
-            Public Property frmTaxDetailReport As MonthlyReportForm2
-                Get
-                    Return Me.MonthlyReportForm2
-                End Get
-                Set(ByVal value As MonthlyReportForm2)
-                    Me.MonthlyReportForm2 = value
-                End Set
-            End Property
-
-            Public Property frmMonthlyBusinessSourceReport As MonthlyReportForm4
-                Get
-                    Return Me.MonthlyReportForm4
-                End Get
-                Set(ByVal value As MonthlyReportForm4)
-                    Me.MonthlyReportForm4 = value
-                End Set
-            End Property
-
-            Public Property frmMonthlySheetRevenueReport As MonthlyReportForm9
-                Get
-                    Return Me.MonthlyReportForm9
-                End Get
-                Set(ByVal value As MonthlyReportForm9)
-                    Me.MonthlyReportForm9 = value
-                End Set
-            End Property
-
             Public Property CurrentShiftSummaryForm As PaymentReportForm3
                 Get
                     Return Me.PaymentReportForm3
                 End Get
                 Set(ByVal value As PaymentReportForm3)
                     Me.PaymentReportForm3 = value
-                End Set
-            End Property
-
-            Public Property frmMainMenu As GuestLedgerForm2
-                Get
-                    Return Me.GuestLedgerForm2
-                End Get
-                Set(ByVal value As GuestLedgerForm2)
-                    Me.GuestLedgerForm2 = value
-                End Set
-            End Property
-
-            Public Property fmAppManager As GuestLedgerForm2
-                Get
-                    Return Me.GuestLedgerForm2
-                End Get
-                Set(ByVal value As GuestLedgerForm2)
-                    Me.GuestLedgerForm2 = value
                 End Set
             End Property
 
@@ -779,39 +438,12 @@ Namespace My
                 End Set
             End Property
 
-            Public Property frmSaveCreditCard As CheckOutFolioForm
-                Get
-                    Return Me.CheckOutFolioForm
-                End Get
-                Set(ByVal value As CheckOutFolioForm)
-                    Me.CheckOutFolioForm = value
-                End Set
-            End Property
-
             Public Property ChargesForm As CheckOutFolioForm
                 Get
                     Return Me.CheckOutFolioForm
                 End Get
                 Set(ByVal value As CheckOutFolioForm)
                     Me.CheckOutFolioForm = value
-                End Set
-            End Property
-
-            Public Property frmExcludeServices As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-                Set(ByVal value As ReservationForm)
-                    Me.ReservationForm = value
-                End Set
-            End Property
-
-            Public Property frmISPCaseMgr As GuestFolioForm2
-                Get
-                    Return Me.GuestFolioForm2
-                End Get
-                Set(ByVal value As GuestFolioForm2)
-                    Me.GuestFolioForm2 = value
                 End Set
             End Property
 
@@ -1138,23 +770,7 @@ Namespace My
                     Me.ReservationForm = value
                 End Set
             End Property
-            Public Property fmGuestLedger As GuestLedgerForm
-                Get
-                    Return Me.GuestLedgerForm
-                End Get
-                Set(ByVal value As GuestLedgerForm)
-                    Me.GuestLedgerForm = value
-                End Set
-            End Property
             Public Property fmLateCheckouts As Object
-            Public Property frmCheckIn As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-                Set(ByVal value As ReservationForm)
-                    Me.ReservationForm = value
-                End Set
-            End Property
             Public ReadOnly Property GetReportForm As Object
             Public Property GuestPrintForm As Object
             Public Property OptionsForm As Object
