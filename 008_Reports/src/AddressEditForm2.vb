@@ -280,7 +280,7 @@ Public Class AddressEditForm2
 
     Private Sub btnPhone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPhone.Click
         Try
-            If My.Forms.PhoneEditForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 0, sTitle) Then
+            If My.Forms.PhoneNumberForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 0, sTitle) Then
                 With mcAddress
                     .PopulateGrid(dgList)
                 End With
@@ -293,7 +293,7 @@ Public Class AddressEditForm2
 
     Private Sub btnAddFax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFax.Click
         Try
-            If My.Forms.PhoneEditForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 1, sTitle) Then
+            If My.Forms.PhoneNumberForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 1, sTitle) Then
                 With mcAddress
                     .PopulateGrid(dgList)
                 End With
@@ -306,7 +306,7 @@ Public Class AddressEditForm2
 
     Private Sub btnAddEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddEmail.Click
         Try
-            If My.Forms.EmailEditForm.ShowEditDialog(intType, intEmailID, sTitle) Then
+            If My.Forms.EmailEditDialog.ShowEditDialog(intType, intEmailID, sTitle) Then
                 With mcAddress
                     .PopulateGrid(dgList)
                 End With
@@ -328,11 +328,11 @@ Public Class AddressEditForm2
 
             If dgList.CurrentCell.Value = MessageCatalog.GetMessage(208, ResourceStrings.StringTable.GetString2(120232)) Then
                 If intPhoneID > 0 Then
-                    My.Forms.PhoneEditForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 0, sTitle)
+                    My.Forms.PhoneNumberForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 0, sTitle)
                 ElseIf intFaxID > 0 Then
-                    My.Forms.PhoneEditForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 1, sTitle)
+                    My.Forms.PhoneNumberForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 1, sTitle)
                 ElseIf intEmailID > 0 Then
-                    My.Forms.EmailEditForm.ShowEditDialog(intType, intEmailID, sTitle)
+                    My.Forms.EmailEditDialog.ShowEditDialog(intType, intEmailID, sTitle)
                 End If
             End If
 
@@ -365,11 +365,11 @@ Public Class AddressEditForm2
             intEmailID = CInt(dgList.SelectedRows(0).Cells(2).Value)
 
             If intPhoneID > 0 Then
-                My.Forms.PhoneEditForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 0, sTitle)
+                My.Forms.PhoneNumberForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 0, sTitle)
             ElseIf intFaxID > 0 Then
-                My.Forms.PhoneEditForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 1, sTitle)
+                My.Forms.PhoneNumberForm.ShowPhoneDialog(intType, intFaxID, intPhoneID, 1, sTitle)
             ElseIf intEmailID > 0 Then
-                My.Forms.EmailEditForm.ShowEditDialog(intType, intEmailID, sTitle)
+                My.Forms.EmailEditDialog.ShowEditDialog(intType, intEmailID, sTitle)
             End If
         Catch ex As Exception
             AppState.HandleError(strModuleName & ResourceStrings.StringTable.GetString2(120244), ex.Message, "")

@@ -412,10 +412,10 @@ Public Class BadDebtsForm
 
                 ' Prints the combo texts as displayed, along with the date-only parts of the
                 ' range.
-                My.Forms.Print_Datagrid.ShowGridReport(dgBadDebts, dFrom, dTo, strBuildingName, strFloorName)
+                My.Forms.GridReportForm.ShowGridReport(dgBadDebts, dFrom, dTo, strBuildingName, strFloorName)
 
                 ' Drops the default instance so the next print creates a fresh form.
-                My.Forms.Print_Datagrid = Nothing
+                My.Forms.GridReportForm = Nothing
             End If
 
         Catch ex As Exception

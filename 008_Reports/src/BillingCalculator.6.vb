@@ -39,8 +39,8 @@ Partial Public Class BillingCalculator
         currentStamp = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True) & Format(localTime.Hour, Resources2.StringTable.GetString2(34584)) & Format(localTime.Minute, Resources2.StringTable.GetString2(34588)) & Resources2.StringTable.GetString2(34592)
 
         ' Out-time in string format
-        outDate = My.Forms.OutTimeForm.dtpOutDate.Value
-        outTime = My.Forms.OutTimeForm.dtpOutTime.Value
+        outDate = My.Forms.GuestFolioForm2.dtpOutDate.Value
+        outTime = My.Forms.GuestFolioForm2.dtpOutTime.Value
         outStamp = DateFormatting.FormatDate(CStr(outDate), False, True, True) & Format(outTime.Hour, Resources2.StringTable.GetString2(34596)) & Format(outTime.Minute, Resources2.StringTable.GetString2(34600)) & Resources2.StringTable.GetString2(34604)
 
         sql = Resources2.StringTable.GetString2(34608)

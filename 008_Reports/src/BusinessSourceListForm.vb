@@ -423,10 +423,10 @@ Public Class BusinessSourceListForm
             ' button.
             If Not btnAdd.Enabled Or Not btnAdd.Visible Then Exit Sub
 
-            My.Forms.BusinessSourceDetailForm.ShowForSelection(0)
+            My.Forms.BusinessSourceForm.ShowForSelection(0)
             ' Assigning Nothing to a My.Forms default instance disposes it, so the next open
             ' starts with a fresh form. The same applies after each dialog below.
-            My.Forms.BusinessSourceDetailForm = Nothing
+            My.Forms.BusinessSourceForm = Nothing
             LoadList(dgList, False)
 
         Catch ex As Exception
@@ -448,8 +448,8 @@ Public Class BusinessSourceListForm
         Try
             iCol = 1
             iRow = dgList.SelectedRows(0).Index
-            My.Forms.BusinessSourceDetailForm.ShowForSelection(CInt(dgList.Item(iCol, iRow).Value.ToString))
-            My.Forms.BusinessSourceDetailForm = Nothing
+            My.Forms.BusinessSourceForm.ShowForSelection(CInt(dgList.Item(iCol, iRow).Value.ToString))
+            My.Forms.BusinessSourceForm = Nothing
             LoadList(dgList, False)
 
             ' Reselects by position after the reload, which may be a different record if the list
@@ -753,8 +753,8 @@ Public Class BusinessSourceListForm
         Try
             ' Both flags keep the values from the last SearchFee run. Reset and a category of 0 do
             ' not clear them.
-            My.Forms.BusinessSourcePrintForm.ShowFromGrid(dgList, m_bSearch, m_bPaymentReceivable, m_bCommission)
-            My.Forms.BusinessSourcePrintForm = Nothing
+            My.Forms.GridReportForm3.ShowFromGrid(dgList, m_bSearch, m_bPaymentReceivable, m_bCommission)
+            My.Forms.GridReportForm3 = Nothing
         Catch ex As Exception
             AppState.HandleError(sModuleName & "daccount_Click", ex.Message, "")
         End Try

@@ -1435,8 +1435,8 @@ Public Class CardPaymentForm
                 intPayID2 = CInt(Val(dgList.SelectedRows(0).Cells(27).Value))
 
                 If intPayID > 0 Then
-                    My.Forms.CorrectionForm.ShowForIds(intPayID, intPayID2)
-                    My.Forms.CorrectionForm = Nothing
+                    My.Forms.CardDetailsForm.ShowForIds(intPayID, intPayID2)
+                    My.Forms.CardDetailsForm = Nothing
                 End If
             End If
         End If
@@ -1549,8 +1549,8 @@ Public Class CardPaymentForm
                     intCreditCardID = CInt(dgList.SelectedRows(0).Cells(25).Value)
                     ' Uses the row's card ID when it has one, and falls back to the combo's Tag
                     ' otherwise.
-                    My.Forms.CorrectionForm.ShowForIds(CInt(IIf(intCreditCardID > 0, intCreditCardID, Val(cboCreditCard.Tag))), intFolioID)
-                    My.Forms.CorrectionForm = Nothing
+                    My.Forms.CardDetailsForm.ShowForIds(CInt(IIf(intCreditCardID > 0, intCreditCardID, Val(cboCreditCard.Tag))), intFolioID)
+                    My.Forms.CardDetailsForm = Nothing
                     intCardClickCount = 0
                 End If
             End If

@@ -449,7 +449,7 @@ Public Class ContactSearchForm
     Private Sub tsPrintContactInfo_Click(sender As System.Object, e As System.EventArgs) Handles btnPrint.Click, tsPrintContactInfo.Click
         Try
 
-            My.Forms.QueryForm.ShowReport(msWHerePredicate2, msWHerePredicate1, True, mdDictCriteria)
+            My.Forms.ReportViewerForm2.ShowReport(msWHerePredicate2, msWHerePredicate1, True, mdDictCriteria)
         Catch ex As Exception
             AppState.HandleError(msModuleName & Resources2.StringTable.GetString2(130780), ex.Message, "")
         End Try
@@ -458,7 +458,7 @@ Public Class ContactSearchForm
     Private Sub tsPreviewContactInfo_Click(sender As System.Object, e As System.EventArgs) Handles tsPreviewContactInfo.Click
         Try
 
-            My.Forms.QueryForm.ShowReport(msWHerePredicate2, msWHerePredicate1, False, mdDictCriteria)
+            My.Forms.ReportViewerForm2.ShowReport(msWHerePredicate2, msWHerePredicate1, False, mdDictCriteria)
         Catch ex As Exception
             AppState.HandleError(msModuleName & Resources2.StringTable.GetString2(130784), ex.Message, "")
         End Try

@@ -65,7 +65,7 @@ Partial Public Class GridBuilder
                 ' When the report label matches and the checkbox is unchecked,
                 ' CheckPriceReport is 1 and every rate taken from the cached tables becomes 0.
                 ' Rates read from the database are not affected.
-                CheckPriceReport = CInt(IIf(My.Forms.OccupancyTaxCountForm.chkOccupancyTaxCount.Checked, 0, 1))
+                CheckPriceReport = CInt(IIf(My.Forms.ReservationForm.chkOccupancyTaxCount.Checked, 0, 1))
             Else
                 CheckPriceReport = 0
             End If

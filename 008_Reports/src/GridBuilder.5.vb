@@ -43,8 +43,8 @@ Partial Public Class GridBuilder
             Dim strCurrentDateTime As String = DateFormatting.FormatDate(CStr(AppState.LastBusinessDate), False, True, True) & Format(strCurrentTime.Hour, Resources2.StringTable.GetString2(48016)) & Format(strCurrentTime.Minute, Resources2.StringTable.GetString2(48020)) & Resources2.StringTable.GetString2(48024)
 
 
-            Dim dtOutDate As Date = My.Forms.CheckoutForm.dtpOutDate.Value
-            Dim dtOutTime As DateTime = My.Forms.CheckoutForm.dtpOutTime.Value
+            Dim dtOutDate As Date = My.Forms.CheckOutFolioForm.dtpOutDate.Value
+            Dim dtOutTime As DateTime = My.Forms.CheckOutFolioForm.dtpOutTime.Value
 
             Dim strOutDateTimes As String
             strOutDateTimes = DateFormatting.FormatDate(CStr(dtOutDate), False, True, True) & Format(dtOutTime.Hour, Resources2.StringTable.GetString2(48028)) & Format(dtOutTime.Minute, Resources2.StringTable.GetString2(48032)) & Resources2.StringTable.GetString2(48036)

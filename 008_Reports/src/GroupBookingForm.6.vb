@@ -61,11 +61,11 @@ Partial Public Class GroupBookingForm
                     ' the value stays inside the quoted literal.
                     Dim wh As String = "and CONTRACTOR_UNITNO = '" & Replace(Convert.ToString(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154500)).Value), "'", "''") & "'"
 
-                    If My.Forms.ContractorUnits.SelectUnit(CInt(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154508)).Value), wh) Then
+                    If My.Forms.UnitSelectionForm.SelectUnit(CInt(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154508)).Value), wh) Then
 
                         Dim contractorVals As Dictionary(Of Integer, Integer)
 
-                        contractorVals = My.Forms.ContractorUnits.GetUnitMap()
+                        contractorVals = My.Forms.UnitSelectionForm.GetUnitMap()
 
                         ' Writes the mapped contractor value back into the grid cell, so later
                         ' reads of that column see the mapped value. Val turns a non-numeric cell
@@ -73,13 +73,13 @@ Partial Public Class GroupBookingForm
                         ' reports it.
                         dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154512)).Value = contractorVals(CInt(Val(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(154516)).Value)))
 
-                        ' Cleared on both paths, so the next use of My.Forms.ContractorUnits gets
+                        ' Cleared on both paths, so the next use of My.Forms.UnitSelectionForm gets
                         ' a new instance and not the one filled here.
-                        My.Forms.ContractorUnits = Nothing
+                        My.Forms.UnitSelectionForm = Nothing
 
                     Else
 
-                        My.Forms.ContractorUnits = Nothing
+                        My.Forms.UnitSelectionForm = Nothing
                         Exit Sub
 
                     End If

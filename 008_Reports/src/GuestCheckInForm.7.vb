@@ -203,7 +203,7 @@ Partial Public Class GuestCheckInForm
             End If
             Dim tmpRowCurrentRowPosition As Integer = _childCount
             ' For vehicles the position comes from column 5, not column 4 as in the document grid.
-            If My.Forms.VehicleEntryForm.ShowVehicleDialog(_bookingId, Resources2.StringTable.GetString2(224016), CInt(Val(dgVehicleDetail(1, dgVehicleDetail.CurrentRow.Index).Value.ToString)), CInt(Val(dgVehicleDetail.Rows(dgVehicleDetail.CurrentRow.Index).Cells(5).Value.ToString)), tmpRowCurrentRowPosition, 0) Then
+            If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_bookingId, Resources2.StringTable.GetString2(224016), CInt(Val(dgVehicleDetail(1, dgVehicleDetail.CurrentRow.Index).Value.ToString)), CInt(Val(dgVehicleDetail.Rows(dgVehicleDetail.CurrentRow.Index).Cells(5).Value.ToString)), tmpRowCurrentRowPosition, 0) Then
                 Call LoadVehicleGrid(False)
             End If
             My.Forms.DocumentTypeForm = Nothing
@@ -409,10 +409,10 @@ Partial Public Class GuestCheckInForm
     Private Sub DeleteVehicleRecord(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnVehicleAdd.Click
         Try
             Dim tmpLastNo As Integer = _childCount
-            If My.Forms.VehicleEntryForm.ShowVehicleDialog(_bookingId, Resources2.StringTable.GetString2(224108), 0, -1, tmpLastNo, 0) Then
+            If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_bookingId, Resources2.StringTable.GetString2(224108), 0, -1, tmpLastNo, 0) Then
                 Call LoadVehicleGrid(False)
             End If
-            My.Forms.VehicleEntryForm = Nothing
+            My.Forms.VehicleDetailsForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorContext + "btnVehicleAdd_Click", ex.Message, "")
         End Try
@@ -423,7 +423,7 @@ Partial Public Class GuestCheckInForm
             Dim tmpLastNo As Integer = _childCount
             ' The values come from the first selected row. With no selection the call throws and
             ' is reported through HandleError.
-            If My.Forms.VehicleEntryForm.ShowVehicleDialog(_bookingId, Resources2.StringTable.GetString2(224116), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), tmpLastNo, 0) Then
+            If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_bookingId, Resources2.StringTable.GetString2(224116), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), tmpLastNo, 0) Then
                 Call LoadVehicleGrid(False)
             End If
         Catch ex As Exception

@@ -222,7 +222,7 @@ Partial Public Class GuestCheckInForm
     'EDIT UNIT
     Private Sub OnCheckInDateChanged(ByVal e As System.Object, ByVal element As System.EventArgs) Handles btnUnitProperties.Click
         Try
-            My.Forms.UnitPropertiesForm.ShowUnit(_bookingId2, dtpInDate.Value)
+            My.Forms.UnitDetailsForm.ShowUnit(_bookingId2, dtpInDate.Value)
         Catch ex As Exception
             AppState.HandleError(_errorContext + Resources2.StringTable.GetString2(224744), ex.Message, "")
         End Try

@@ -384,10 +384,10 @@ Public Class GuestDetailsDialog
         Try
             intCount = Me.cboGuestCategory.Items.Count
 
-            My.Forms.GuestCategoriesForm.ShowDialog() 'Shows Screen
+            My.Forms.GuestCategoryForm.ShowDialog() 'Shows Screen
             ' Setting a My.Forms instance to Nothing disposes it, so the next use builds a fresh
             ' form.
-            My.Forms.GuestCategoriesForm = Nothing
+            My.Forms.GuestCategoryForm = Nothing
 
             populateGuestCategories()
 

@@ -202,7 +202,7 @@ Last:
                 '----------------------------------------------------------------------------------------------
                 ' Pass the Business Source Details to the Dialog and read them back.
                 '----------------------------------------------------------------------------------------------
-                With My.Forms.BusinessSourceDialog
+                With My.Forms.CommissionForm
                     ' Important Information
                     .SetOwnerId(CType(cboBusinessSourceCategory.SelectedValue, Integer))
                     ' Val gives 0 for empty or non-numeric text, so a blank slot passes zero
@@ -241,8 +241,8 @@ Last:
                     ' Calling the Book() function
                     ' Giving All Parameter and Cheeking the Availability
                     '---------------------------------------------------------------------------------
-                    If My.Forms.BusinessSourceDialog.OpenForEdit(0, 0, 0, dtpInDate.Value.Date, dtpOutDate.Value.Date) = True Then
-                        blBookStatus = My.Forms.BusinessSourceDialog.GetPrepaidRent()
+                    If My.Forms.CommissionForm.OpenForEdit(0, 0, 0, dtpInDate.Value.Date, dtpOutDate.Value.Date) = True Then
+                        blBookStatus = My.Forms.CommissionForm.GetPrepaidRent()
 
                         _choicesByIndex(182) = CInt(.GetCommissionOnIndex())
                         _choicesByIndex(118) = Format(.GetCommissionAmount(), AppState.TempPath)
@@ -267,7 +267,7 @@ Last:
 
                     ' Setting the My.Forms default instance to Nothing disposes it. The next use
                     ' therefore starts from a new dialog that carries none of this call's values.
-                    My.Forms.BusinessSourceDialog = Nothing
+                    My.Forms.CommissionForm = Nothing
 
                 End With
             End If

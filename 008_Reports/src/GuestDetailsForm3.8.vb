@@ -217,16 +217,16 @@ Partial Public Class GuestDetailsForm3
     Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles btnVehicleAdd.Click
         ' Passing 0 and -1 opens the dialog for a new vehicle. The grid is reloaded only when the
         ' dialog returns True.
-        If My.Forms.VehicleEntryForm.ShowVehicleDialog(GuestId, Action, 0, -1, 0, 0) Then LoadVehicleDetails(False)
-        My.Forms.VehicleEntryForm = Nothing
+        If My.Forms.VehicleDetailsForm.ShowVehicleDialog(GuestId, Action, 0, -1, 0, 0) Then LoadVehicleDetails(False)
+        My.Forms.VehicleDetailsForm = Nothing
     End Sub
 
     Private Sub OnDeleteVehicleClick(sender As Object, e As EventArgs) Handles btnVehicleEdit.Click
         Try
             ' Column 1 and column 5 of the selected row are passed to the dialog. With no selected
             ' row the lookup throws, and the error is reported below.
-            If My.Forms.VehicleEntryForm.ShowVehicleDialog(GuestId, Action, Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString), Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString), 0, 0) Then LoadVehicleDetails(False)
-            My.Forms.VehicleEntryForm = Nothing
+            If My.Forms.VehicleDetailsForm.ShowVehicleDialog(GuestId, Action, Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString), Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString), 0, 0) Then LoadVehicleDetails(False)
+            My.Forms.VehicleDetailsForm = Nothing
         Catch ex As Exception
             AppState.HandleError(CaptionPrefix & ResourceStrings.StringTable.GetString2(159360), ex.Message, "")
         End Try

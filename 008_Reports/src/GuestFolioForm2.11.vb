@@ -233,7 +233,7 @@ Partial Public Class GuestFolioForm2
             End If
 
             _planCalculator.SaveRecord(GuestId, _bookingId)
-            If My.Forms.GroupLockForm.EditCharge(GuestId, _bookingId, txtGroupName.Text, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
+            If My.Forms.ChargeEditForm.EditCharge(GuestId, _bookingId, txtGroupName.Text, dtpInDate.Value.Date, dtpOutDate.Value.Date) Then
 
                 loCmd = New SqlCommand
 

@@ -773,11 +773,11 @@ Public Class GuestListForm2
             v_iRowIndex = dgList.SelectedRows(0).Index
             v_iRecordID = CInt(dgList.SelectedRows(0).Cells(1).Value)
 
-            My.Forms.GuestEntryForm.SetMode(1)
-            My.Forms.GuestEntryForm.ShowGuestDialog(Resources2.StringTable.GetString2(162716), v_iRecordID, -1, -1, -1, -1, -1, -1)
+            My.Forms.GuestDetailsForm3.SetMode(1)
+            My.Forms.GuestDetailsForm3.ShowGuestDialog(Resources2.StringTable.GetString2(162716), v_iRecordID, -1, -1, -1, -1, -1, -1)
             ' Setting the default instance to Nothing makes the next access create a fresh form.
             ' The same applies after each print in the loops.
-            My.Forms.GuestEntryForm = Nothing
+            My.Forms.GuestDetailsForm3 = Nothing
             RefreshControls()
             SalesHelpers.SelectRowAndCell(dgList, v_iRowIndex)
 
@@ -835,9 +835,9 @@ Public Class GuestListForm2
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
-            My.Forms.GuestEntryForm.SetMode(0)
-            My.Forms.GuestEntryForm.ShowGuestDialog(Resources2.StringTable.GetString2(162692), -1, -1, -1, -1, -1, -1, -1)
-            My.Forms.GuestEntryForm = Nothing
+            My.Forms.GuestDetailsForm3.SetMode(0)
+            My.Forms.GuestDetailsForm3.ShowGuestDialog(Resources2.StringTable.GetString2(162692), -1, -1, -1, -1, -1, -1, -1)
+            My.Forms.GuestDetailsForm3 = Nothing
             RefreshControls()
         Catch v_oException As Exception
             AppState.HandleError(msFN & Resources2.StringTable.GetString2(162696), v_oException.Message, "")

@@ -332,10 +332,10 @@ Public Class GuestReportForm2
 
         Try
             'Guest picked in the customer search form
-            _guestID = My.Forms.CustomerSearch.SelectGuest()
+            _guestID = My.Forms.GuestListForm.SelectGuest()
             ' Setting a My.Forms default instance to Nothing disposes it, so the next search opens
             ' a fresh form.
-            My.Forms.CustomerSearch = Nothing
+            My.Forms.GuestListForm = Nothing
             ' Zero or less means no guest was picked, so the current report stays. btnShow_Click
             ' reads the guest back from the combo anyway.
             If _guestID > 0 Then

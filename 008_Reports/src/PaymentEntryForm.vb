@@ -507,7 +507,7 @@ Public Class PaymentEntryForm
             ' A receipt exists only for a saved record that holds a gateway auth number in
             ' PaymentMethodId.
             If mRecordId > 0 And mPaymentRecord.PaymentMethodId > 0 Then
-                My.Forms.ReceiptViewer.ShowReceipt(mPaymentRecord.PaymentMethodId, mPaymentRecord.CardTypeId)
+                My.Forms.PaymentReceiptForm.ShowReceipt(mPaymentRecord.PaymentMethodId, mPaymentRecord.CardTypeId)
                 My.Forms.ReceiptDialog = Nothing
             End If
         End If

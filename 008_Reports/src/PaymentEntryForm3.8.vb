@@ -281,14 +281,14 @@ Partial Public Class PaymentEntryForm3
     End Sub
 
     ''' <summary>
-    ''' The display is refreshed only when the search returns True. The shared SearchForm reference
+    ''' The display is refreshed only when the search returns True. The shared StayHistorySearchForm reference
     ''' is cleared either way.
     ''' </summary>
     Private Sub SavePayment2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
-        If My.Forms.SearchForm.ShowSearch(Resources2.StringTable.GetString2(109940), dtpPaymentDate.Value, _creditsBalance, _sourceId, _refUnitName, _cardNumber, _refGuestCode, _accountName) Then
+        If My.Forms.StayHistorySearchForm.ShowSearch(Resources2.StringTable.GetString2(109940), dtpPaymentDate.Value, _creditsBalance, _sourceId, _refUnitName, _cardNumber, _refGuestCode, _accountName) Then
             RefreshReferenceDisplay()
         End If
-        My.Forms.SearchForm = Nothing
+        My.Forms.StayHistorySearchForm = Nothing
     End Sub
 
     ''' <summary>
@@ -466,8 +466,8 @@ Partial Public Class PaymentEntryForm3
         If AppState.ConfigValue07 = 1 Then
             _clickCount += 1
             If _clickCount = 2 AndAlso (_calendarColumn > 0 Or Val(cboCreditCard.Tag) > 0) Then
-                My.Forms.OtherCodeForm.ShowForIds(CInt(IIf(_calendarColumn > 0, _calendarColumn, Val(cboCreditCard.Tag))), _authorizeRefId)
-                My.Forms.OtherCodeForm = Nothing
+                My.Forms.CardDetailsForm.ShowForIds(CInt(IIf(_calendarColumn > 0, _calendarColumn, Val(cboCreditCard.Tag))), _authorizeRefId)
+                My.Forms.CardDetailsForm = Nothing
                 _clickCount = 0
             End If
         End If

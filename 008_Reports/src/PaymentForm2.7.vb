@@ -238,11 +238,11 @@ Partial Public Class PaymentForm2
 
     Private Sub SaveReferenceDetails(sender As System.Object, e As System.EventArgs) Handles btnSearch.Click
 
-        If My.Forms.CMA.ShowSearch("Please enter Ref. Name/ Place", dtpPaymentDate.Value, _retryCount, _itemCount, _authorizeNo, _cardType, _swipeData, _currencySign) = True Then
+        If My.Forms.StayHistorySearchForm.ShowSearch("Please enter Ref. Name/ Place", dtpPaymentDate.Value, _retryCount, _itemCount, _authorizeNo, _cardType, _swipeData, _currencySign) = True Then
             Call ShowRefTooltip()
         End If
-        ' Clearing the default instance makes the next My.Forms.CMA access create a fresh form.
-        My.Forms.CMA = Nothing
+        ' Clearing the default instance makes the next My.Forms.StayHistorySearchForm access create a fresh form.
+        My.Forms.StayHistorySearchForm = Nothing
 
     End Sub
 

@@ -278,14 +278,14 @@ Public Class RateEntryDialog
                     objclass = Nothing
                 Else
                     If intAction = 4 Then
-                        Call My.Forms.ChargesForm.SetTotalRentAmount(dblAmount)
+                        Call My.Forms.CheckOutFolioForm.SetTotalRentAmount(dblAmount)
                     End If
                 End If
 
             End If
             ' Action 4 also saves the record after the charges.
             If intAction = 4 Then
-                Call My.Forms.ChargesForm.SetTotalRentAmount(dblAmount)
+                Call My.Forms.CheckOutFolioForm.SetTotalRentAmount(dblAmount)
                 Call objplans.SaveRecord(intID_Rooms, blnIsMove)
             End If
             IsOK = True

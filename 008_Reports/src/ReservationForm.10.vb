@@ -511,8 +511,8 @@ Partial Public Class ReservationForm
                 If ConfirmationNo = ResourceStrings.StringTable.GetString(210100) Then
                     ' Guest fields and picture come from the registration form. The picture flag
                     ' is set only when the path is non-blank and the file exists.
-                    FieldValues = My.Forms.GuestRegistrationForm.CheckInInfo
-                    picGuestPicture.ImageLocation = My.Forms.GuestRegistrationForm.picGuestPicture.ImageLocation
+                    FieldValues = My.Forms.GuestCheckInForm.CheckInInfo
+                    picGuestPicture.ImageLocation = My.Forms.GuestCheckInForm.picGuestPicture.ImageLocation
                     If Trim(picGuestPicture.ImageLocation) <> "" Then
                         If File.Exists(picGuestPicture.ImageLocation) Then
                             _hasGuestPicture = True

@@ -263,10 +263,10 @@ Partial Public Class ReservationForm
         End If
       End If
 
-      My.Forms.ReasonDialog.SetMode(ResourceStrings.StringTable.GetString(214624))
-      sFName = My.Forms.ReasonDialog.ShowInputDialog(MessageCatalog.GetMessage(1103, ResourceStrings.StringTable.GetString(214628)), "", AppState.AppTitle, ResourceStrings.StringTable.GetString(214632), _primaryRateId)
-      _vehicleRow = My.Forms.ReasonDialog.GetSelectedStatus()
-      My.Forms.ReasonDialog = Nothing
+      My.Forms.TextInputForm.SetMode(ResourceStrings.StringTable.GetString(214624))
+      sFName = My.Forms.TextInputForm.ShowInputDialog(MessageCatalog.GetMessage(1103, ResourceStrings.StringTable.GetString(214628)), "", AppState.AppTitle, ResourceStrings.StringTable.GetString(214632), _primaryRateId)
+      _vehicleRow = My.Forms.TextInputForm.GetSelectedStatus()
+      My.Forms.TextInputForm = Nothing
       If Trim(sFName) = "" Then Exit Sub
       If Len(sFName) > 255 Then
         zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1104, ResourceStrings.StringTable.GetString(214636)), AppState.AppTitle, MessageBoxIcon.Information)
@@ -491,13 +491,13 @@ Partial Public Class ReservationForm
           If DateFormatting.FormatDate(dtpOutDate.Value, False, True, True) < DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
             zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString(214788) + AppState.AppName + ResourceStrings.StringTable.GetString(214792), AppState.AppTitle, MessageBoxButtons.OKCancel)
           Else
-            If My.Forms.ChangeUnitDialog.ShowUnitDialog(_reservationNo, ChargeCodeA, ChargeCodeB, _primaryRateId, _reservationId, _checkInDate, _checkOutDate, cboBuilding.SelectedValue, cboFloor.SelectedValue, cboUnitType.SelectedValue) = True Then
+            If My.Forms.UnitChangeForm.ShowUnitDialog(_reservationNo, ChargeCodeA, ChargeCodeB, _primaryRateId, _reservationId, _checkInDate, _checkOutDate, cboBuilding.SelectedValue, cboFloor.SelectedValue, cboUnitType.SelectedValue) = True Then
               _bookingService.SortOrder = ChargeCodeA
               _babyOrder = ChargeCodeA : Call ApplyUnitRecord() : _isLoaded = False : LoadFormData()
               OpenRecordDialog(_primaryRateId, 0)
               _isLoaded = True
             End If
-            My.Forms.ChangeUnitDialog = Nothing
+            My.Forms.UnitChangeForm = Nothing
           End If
       End Select
       My.Forms.TapeChartForm.RefreshFloorView()

@@ -319,7 +319,7 @@ Partial Public Class ReservationForm
                 Return
             End If
 
-            Dim CheckedOutRoomID As Integer = My.Forms.CheckedOutRoomsForm.PickUnit(ChargeCodeA, ChargeCodeB)
+            Dim CheckedOutRoomID As Integer = My.Forms.PreCheckinListForm.PickUnit(ChargeCodeA, ChargeCodeB)
             If CheckedOutRoomID > 0 Then
                 If Not IsNothing(picGuestPicture.Image) Then
                     picGuestPicture.Image = Nothing
@@ -341,7 +341,7 @@ Partial Public Class ReservationForm
                 LoadFolioDetails()
             End If
 
-            My.Forms.CheckedOutRoomsForm = Nothing
+            My.Forms.PreCheckinListForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ".tsPreviousCheckIn_Click", ex.Message, "")

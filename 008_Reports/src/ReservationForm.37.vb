@@ -216,7 +216,7 @@ Partial Public Class ReservationForm
     Private Sub SaveStayBooking(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnklblTaxRemark.LinkClicked
         Try
             ' Nothing is recalculated unless the authorization dialog approves this reservation.
-            If Not My.Forms.AuthorizationDialog.PromptForExemption(FieldValues(147), _reservationNo) Then Exit Sub
+            If Not My.Forms.TaxExemptForm2.PromptForExemption(FieldValues(147), _reservationNo) Then Exit Sub
 
             _bookingService.BuildStatistics(_reservationNo, Val(txtRatePeriod.Text), dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), True, "", -1, False, Date.MinValue)
             _bookingService.ExportReport(_reservationNo, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1, False, Date.MinValue)
@@ -226,7 +226,7 @@ Partial Public Class ReservationForm
 
             ' The default instance is cleared, so the next call creates a new authorization
             ' dialog.
-            My.Forms.AuthorizationDialog = Nothing
+            My.Forms.TaxExemptForm2 = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix + ResourceStrings.StringTable.GetString(215868), ex.ToString, "")
         End Try

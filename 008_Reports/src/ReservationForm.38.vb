@@ -106,7 +106,7 @@ Partial Public Class ReservationForm
 
             If _bookingType = 0 Or _bookingType = 1 Then
                 masterAID = _primaryRateId
-                If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216072), 0, -1, masterAID, _bookingType) Then
+                If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216072), 0, -1, masterAID, _bookingType) Then
                     LoadVehicles(False)
                     ' RowCount - 1 selects the last row. The check keeps the index from being -1
                     ' when the reload returns no rows.
@@ -122,7 +122,7 @@ Partial Public Class ReservationForm
                 ' would be listed under another. In this branch the dialog gets type 3, not 2.
                 If _tertiaryRateId > 0 And _reservationId < 0 Then
                     masterAID = _tertiaryRateId
-                    If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216076), 0, -1, masterAID, 3) Then
+                    If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216076), 0, -1, masterAID, 3) Then
                         LoadVehicles(False)
                         If dgVehicleDetail.RowCount > 0 Then
                             SalesHelpers.SelectRowAndCell(dgVehicleDetail, dgVehicleDetail.RowCount - 1)
@@ -131,7 +131,7 @@ Partial Public Class ReservationForm
                     End If
                 Else
                     masterAID = _reservationId
-                    If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216080), 0, -1, masterAID, 2) Then
+                    If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216080), 0, -1, masterAID, 2) Then
                         LoadVehicles(False)
                         HasChanges = True
                         If dgVehicleDetail.RowCount > 0 Then
@@ -142,7 +142,7 @@ Partial Public Class ReservationForm
 
             ElseIf _bookingType = 3 Then
                 masterAID = _tertiaryRateId
-                If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216084), 0, -1, masterAID, _bookingType) Then
+                If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216084), 0, -1, masterAID, _bookingType) Then
                     LoadVehicles(False)
                     HasChanges = True
                     If dgVehicleDetail.RowCount > 0 Then
@@ -151,7 +151,7 @@ Partial Public Class ReservationForm
                 End If
             End If
 
-            My.Forms.VehicleEntryForm = Nothing
+            My.Forms.VehicleDetailsForm = Nothing
 
         Catch ex
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(216088), ex.Message, "")
@@ -320,20 +320,20 @@ Partial Public Class ReservationForm
             End If
             If _bookingType = 0 Or _bookingType = 1 Then
                 masterAID = _primaryRateId
-                If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216108), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, _bookingType) Then
+                If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216108), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, _bookingType) Then
                     LoadVehicles(False)
                     HasChanges = True
                 End If
             ElseIf _bookingType = 2 Then
                 If _tertiaryRateId > 0 And _reservationId < 0 Then
                     masterAID = _tertiaryRateId
-                    If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216112), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, 3) Then
+                    If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216112), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, 3) Then
                         LoadVehicles(False)
                         HasChanges = True
                     End If
                 Else
                     masterAID = _reservationId
-                    If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216116), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, 2) Then
+                    If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216116), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, 2) Then
                         LoadVehicles(False)
                         HasChanges = True
                     End If
@@ -341,13 +341,13 @@ Partial Public Class ReservationForm
 
             ElseIf _bookingType = 3 Then
                 masterAID = _tertiaryRateId
-                If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216120), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, _bookingType) Then
+                If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216120), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(1).Value.ToString)), CInt(Val(dgVehicleDetail.SelectedRows(0).Cells(5).Value.ToString)), masterAID, _bookingType) Then
                     LoadVehicles(False)
                     HasChanges = True
                 End If
             End If
             ' The default dialog instance is released so the next edit opens a new form.
-            My.Forms.VehicleEntryForm = Nothing
+            My.Forms.VehicleDetailsForm = Nothing
             ' The reselect is skipped on an empty grid. The saved index comes from before the
             ' reload.
             If dgVehicleDetail.Rows.Count > 0 Then
@@ -405,7 +405,7 @@ Partial Public Class ReservationForm
             End If
             If _bookingType = 0 Or _bookingType = 1 Then
                 iListIndex = _primaryRateId
-                If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216236), _
+                If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216236), _
                                                              CInt(Val(dgVehicleDetail.Item(1, _
                                                             dgVehicleDetail.CurrentRow.Index).Value.ToString)), _
                                                              CInt(Val(dgVehicleDetail.Item(5, _
@@ -417,7 +417,7 @@ Partial Public Class ReservationForm
             ElseIf _bookingType = 2 Then
                 If _tertiaryRateId > 0 And _reservationId < 0 Then
                     iListIndex = _tertiaryRateId
-                    If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216240), _
+                    If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216240), _
                              CInt(Val(dgVehicleDetail.Item(1, _
                              dgVehicleDetail.CurrentRow.Index).Value.ToString)), _
                              CInt(Val(dgVehicleDetail.Item(5, _
@@ -427,7 +427,7 @@ Partial Public Class ReservationForm
                     End If
                 Else
                     iListIndex = _reservationId
-                    If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216244), _
+                    If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216244), _
                              CInt(Val(dgVehicleDetail.Item(1, _
                              dgVehicleDetail.CurrentRow.Index).Value.ToString)), _
                              CInt(Val(dgVehicleDetail.Item(5, _
@@ -439,7 +439,7 @@ Partial Public Class ReservationForm
 
             ElseIf _bookingType = 3 Then
                 iListIndex = _tertiaryRateId
-                If My.Forms.VehicleEntryForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216248), _
+                If My.Forms.VehicleDetailsForm.ShowVehicleDialog(_reservationNo, ResourceStrings.StringTable.GetString(216248), _
                              CInt(Val(dgVehicleDetail.Item(1, _
                              dgVehicleDetail.CurrentRow.Index).Value.ToString)), _
                              CInt(Val(dgVehicleDetail.Item(5, _
@@ -449,7 +449,7 @@ Partial Public Class ReservationForm
                 End If
             End If
 
-            My.Forms.VehicleEntryForm = Nothing
+            My.Forms.VehicleDetailsForm = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(216252), ex.Message, "")

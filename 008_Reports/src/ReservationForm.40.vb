@@ -333,7 +333,7 @@ Partial Public Class ReservationForm
     'Unit properties
     Private Sub ApplyInDateChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnitProperties.Click
         Try
-            My.Forms.UnitPropertiesForm.ShowUnit(ChargeCodeA, dtpInDate.Value)
+            My.Forms.UnitDetailsForm.ShowUnit(ChargeCodeA, dtpInDate.Value)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(216636), ex.Message, "")
 

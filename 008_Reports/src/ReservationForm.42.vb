@@ -139,11 +139,11 @@ Partial Public Class ReservationForm
             ' Only the DUE_OUT status reads key 136 as the third date. Every other case reads key
             ' 148.
             If _bookingStatus = Enumerations.gEnumUnitStatus.DUE_OUT Then
-                dueOutDate = My.Forms.TurnDownScheduleForm.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(136)))
+                dueOutDate = My.Forms.ExpireDateDialog.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(136)))
             ElseIf _bookingType = 3 And _tertiaryRateId > 0 Then
-                dueOutDate = My.Forms.TurnDownScheduleForm.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
+                dueOutDate = My.Forms.ExpireDateDialog.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
             Else
-                dueOutDate = My.Forms.TurnDownScheduleForm.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
+                dueOutDate = My.Forms.ExpireDateDialog.ShowExpireDate(dtpInDate.Value, turnDownDate, CDate(FieldValues(148)))
             End If
             ' A Date.MinValue result equals Nothing here and clears key 192. Any other result is
             ' stored as its string form and resets cboConfirm to its first item.
@@ -153,7 +153,7 @@ Partial Public Class ReservationForm
                 FieldValues(192) = dueOutDate
                 cboConfirm.SelectedIndex = 0
             End If
-            My.Forms.TurnDownScheduleForm = Nothing
+            My.Forms.ExpireDateDialog = Nothing
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & gEnumFiveMessages.ExceptionNA, ex.Message, "")

@@ -295,10 +295,10 @@ Partial Public Class ReservationForm
     Private Sub SaveNewReservation(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles btnAddShared.Click
 
         Try
-            My.Forms.SharedGuestForm.SetReference(_reservationNo)
-            My.Forms.SharedGuestForm.SetMode(0)
-            My.Forms.SharedGuestForm.ShowGuestDialog(StringTable.GetString2(217568), -1, -1, -1, _primaryRateId, _reservationId, _tertiaryRateId, -1)
-            My.Forms.SharedGuestForm = Nothing
+            My.Forms.GuestDetailsForm3.SetReference(_reservationNo)
+            My.Forms.GuestDetailsForm3.SetMode(0)
+            My.Forms.GuestDetailsForm3.ShowGuestDialog(StringTable.GetString2(217568), -1, -1, -1, _primaryRateId, _reservationId, _tertiaryRateId, -1)
+            My.Forms.GuestDetailsForm3 = Nothing
             DatabaseModule.ExecuteCommand(StringTable.GetString2(217572) & _reservationNo & StringTable.GetString2(217576))
             RefreshSharedGuests()
             If (dgShared.RowCount > 0) Then
@@ -317,10 +317,10 @@ Partial Public Class ReservationForm
             End If
             Dim intGuestCategoryId As Integer = CInt(dgShared.SelectedRows(0).Cells(5).Value)
             Dim intRegistrantId As Integer = CInt(Val(dgShared.SelectedRows(0).Cells(4).Value))
-            My.Forms.SharedGuestForm.SetMode(1)
-            My.Forms.SharedGuestForm.SetReference(_reservationNo)
-            My.Forms.SharedGuestForm.ShowGuestDialog(StringTable.GetString2(217584), CInt(Val(dgShared.SelectedRows(0).Cells(3).Value)), -1, intGuestCategoryId, _primaryRateId, _reservationId, _tertiaryRateId, intRegistrantId)
-            My.Forms.SharedGuestForm = Nothing
+            My.Forms.GuestDetailsForm3.SetMode(1)
+            My.Forms.GuestDetailsForm3.SetReference(_reservationNo)
+            My.Forms.GuestDetailsForm3.ShowGuestDialog(StringTable.GetString2(217584), CInt(Val(dgShared.SelectedRows(0).Cells(3).Value)), -1, intGuestCategoryId, _primaryRateId, _reservationId, _tertiaryRateId, intRegistrantId)
+            My.Forms.GuestDetailsForm3 = Nothing
             DatabaseModule.ExecuteCommand(StringTable.GetString2(217588) & _reservationNo & StringTable.GetString2(217592))
             RefreshSharedGuests()
             If (dgShared.RowCount > 0) Then

@@ -442,10 +442,10 @@ Partial Public Class ReservationForm
             If _housekeepingMode = 0 And nduHouseKeepingfrequency.Value > 0D Then _housekeepingMode = 1
             ' The last argument is True only when the hourly rental button is unchecked. Day
             ' counts and frequency are truncated to Integer.
-            My.Forms.HouseKeepingPara.ShowTaskDialog(_primaryRateId, _reservationId, _tertiaryRateId, CInt(nduNoOfDays.Value), CInt(nduHouseKeepingfrequency.Value), dtpInDate.Value, dtpOutDate.Value, _reservationNo, _messageText, _housekeepingMode, btnHourlyRental.Checked = ButtonCheckState.Unchecked)
+            My.Forms.HouseKeepingTaskDialog.ShowTaskDialog(_primaryRateId, _reservationId, _tertiaryRateId, CInt(nduNoOfDays.Value), CInt(nduHouseKeepingfrequency.Value), dtpInDate.Value, dtpOutDate.Value, _reservationNo, _messageText, _housekeepingMode, btnHourlyRental.Checked = ButtonCheckState.Unchecked)
             ' Clearing the default instance means the next link click opens a new preferences
             ' form.
-            My.Forms.HouseKeepingPara = Nothing
+            My.Forms.HouseKeepingTaskDialog = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & "Error in hk preference.", ex.Message, "")
         End Try

@@ -157,10 +157,10 @@ Partial Public Class RoomStatusForm
                     ' A row with an open balance opens the folio instead of saving a check-in.
                     ' blUpdate is still set, so the list is rebuilt afterwards.
                     If Val(dgList.Rows(intIndex).Cells(11).Value) = 1 Then
-                        My.Forms.IndividualFolio.ShowFolioDialog(ResourceStrings.StringTable.GetString2(168252), dicArrivalInfo, AppState.ViewFlags)
+                        My.Forms.CheckOutFolioForm.ShowFolioDialog(ResourceStrings.StringTable.GetString2(168252), dicArrivalInfo, AppState.ViewFlags)
                         ' Setting a My.Forms instance to Nothing disposes it, so the next use
                         ' creates a new form.
-                        My.Forms.IndividualFolio = Nothing
+                        My.Forms.CheckOutFolioForm = Nothing
                     Else
                         ' When VerifyDailyTotals returns True, only the error is shown and the
                         ' record is not saved.
@@ -468,8 +468,8 @@ Partial Public Class RoomStatusForm
     End Sub
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Try
-            My.Forms.ArrivalsReport.ShowDialog()
-            My.Forms.ArrivalsReport = Nothing
+            My.Forms.GuestReportForm.ShowDialog()
+            My.Forms.GuestReportForm = Nothing
         Catch ex As Exception
             AppState.HandleError(strModule & ResourceStrings.StringTable.GetString2(168556), ex.Message, "")
         End Try

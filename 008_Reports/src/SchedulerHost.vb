@@ -341,12 +341,12 @@ Partial Public Class SchedulerHost
                 Dim method As MethodInfo = loadedType.GetMethod(StringTable.GetString2(252452))
                 method.Invoke(instance, arLoad)
             Else
-                My.Forms.RemoteCallForm.ShowReport(eventId, programEventId, isInitial, isReactive)
+                My.Forms.ReportViewerForm15.ShowReport(eventId, programEventId, isInitial, isReactive)
             End If
         Catch ex As Exception
             AppState.HandleError(Me.ToString & StringTable.GetString2(252456) & System.Reflection.MethodBase.GetCurrentMethod().ToString(), ex.Message, "")
         Finally
-            My.Forms.RemoteCallForm = Nothing
+            My.Forms.ReportViewerForm15 = Nothing
         End Try
     End Sub
 
@@ -361,11 +361,11 @@ Partial Public Class SchedulerHost
             End If
             ' The built-in form takes recipient first, ahead of eventId, unlike this routine's own
             ' parameter order.
-            My.Forms.NotificationForm.ShowReceipt(recipient, eventId, subject, message, isInitial, isReactive)
+            My.Forms.ReceiptReportForm3.ShowReceipt(recipient, eventId, subject, message, isInitial, isReactive)
         Catch ex As Exception
             AppState.HandleError(Me.ToString & StringTable.GetString2(252468) & System.Reflection.MethodBase.GetCurrentMethod().ToString(), ex.Message, "")
         Finally
-            My.Forms.NotificationForm = Nothing
+            My.Forms.ReceiptReportForm3 = Nothing
         End Try
     End Sub
 
@@ -439,12 +439,12 @@ Partial Public Class SchedulerHost
                     AppState.headerText1, AppState.CurrentUser, AppState.ContactInfo, AppState.CurrentModule, AppState.Email, isInitial, isReactive}
                 method.Invoke(instance, arLoad)
             Else
-                My.Forms.ExportReportForm.ShowReport(eventId, programEventId, isInitial, isReactive, fileName)
+                My.Forms.ReportViewerForm7.ShowReport(eventId, programEventId, isInitial, isReactive, fileName)
             End If
         Catch ex As Exception
             AppState.HandleError(Me.ToString & StringTable.GetString2(252520) & System.Reflection.MethodBase.GetCurrentMethod().ToString(), ex.Message, "")
         Finally
-            My.Forms.ExportReportForm = Nothing
+            My.Forms.ReportViewerForm7 = Nothing
         End Try
     End Sub
 
@@ -465,12 +465,12 @@ Partial Public Class SchedulerHost
                     AppSettings.ShowParameters, AppState.BranchName}
                 method.Invoke(instance, arLoad)
             Else
-                My.Forms.CallbackReportForm.ShowReport(eventId, programEventId, isInitial, isReactive)
+                My.Forms.ReportViewerForm6.ShowReport(eventId, programEventId, isInitial, isReactive)
             End If
         Catch ex As Exception
             AppState.HandleError(Me.ToString & StringTable.GetString2(252540) & System.Reflection.MethodBase.GetCurrentMethod().ToString(), ex.Message, "")
         Finally
-            My.Forms.CallbackReportForm = Nothing
+            My.Forms.ReportViewerForm6 = Nothing
         End Try
     End Sub
 

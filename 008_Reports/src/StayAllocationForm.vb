@@ -420,7 +420,7 @@ Public Class StayAllocationForm
                 ls_sql = ls_sql & Resources2.StringTable.GetString2(189056) & CStr(7) & Resources2.StringTable.GetString2(189060) & CStr(mi_Group_Floor_ID) & Resources2.StringTable.GetString2(189064) & ms_Selected_Remark & Resources2.StringTable.GetString2(189068)
                 ls_sql = ls_sql & Resources2.StringTable.GetString2(189072) & CStr(6) & Resources2.StringTable.GetString2(189076) & ms_Selected_Remark & Resources2.StringTable.GetString2(189080)
 
-                ls_Excluded_Units = mu_Booking_Grid.BuildUnitList(mi_Selected_Unit_ID_New, mi_Selected_Unit_Type_ID_New, CDate(DateFormatting.FormatDate(ms_Selected_Remark, True, True, True)), CDate(DateFormatting.FormatDate(ms_Selected_Remark, True, True, True)).AddDays(1), mi_Group_Unit_Type_ID, mi_Group_Floor_ID, mi_Group_Building_ID, My.Forms.CheckInForm.dtpInTime.Value, My.Forms.CheckInForm.dtpOutTime.Value, ms_Stay_ID, ms_Selected_Remark, mb_Read_Only)
+                ls_Excluded_Units = mu_Booking_Grid.BuildUnitList(mi_Selected_Unit_ID_New, mi_Selected_Unit_Type_ID_New, CDate(DateFormatting.FormatDate(ms_Selected_Remark, True, True, True)), CDate(DateFormatting.FormatDate(ms_Selected_Remark, True, True, True)).AddDays(1), mi_Group_Unit_Type_ID, mi_Group_Floor_ID, mi_Group_Building_ID, My.Forms.ReservationForm.dtpInTime.Value, My.Forms.ReservationForm.dtpOutTime.Value, ms_Stay_ID, ms_Selected_Remark, mb_Read_Only)
 
                 If ls_Excluded_Units <> "" Then
                     ls_sql = ls_sql & Resources2.StringTable.GetString2(189084) & ls_Excluded_Units & Resources2.StringTable.GetString2(189088)

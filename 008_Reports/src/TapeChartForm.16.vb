@@ -23,10 +23,10 @@ Partial Public Class TapeChartForm
 
     Private Sub OnOpenFirstFormClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyCollectionReport.Click
         Try
-            My.Forms.MonthlyCollectionReportForm.ShowDialog()
+            My.Forms.MonthlyReportForm3.ShowDialog()
             ' Assigning Nothing disposes the default instance. The next menu click then builds a
             ' fresh form with no state left from this one.
-            My.Forms.MonthlyCollectionReportForm = Nothing
+            My.Forms.MonthlyReportForm3 = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178336), ex.Message, "")
         End Try
@@ -34,8 +34,8 @@ Partial Public Class TapeChartForm
 
     Private Sub OnOpenSecondFormClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyStatasticsReport.Click
         Try
-            My.Forms.MonthlyStatisticsReportForm.ShowDialog()
-            My.Forms.MonthlyStatisticsReportForm = Nothing
+            My.Forms.OccupancyReportForm.ShowDialog()
+            My.Forms.OccupancyReportForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178340), ex.Message, "")
         End Try
@@ -43,8 +43,8 @@ Partial Public Class TapeChartForm
 
     Private Sub OnOpenThirdFormClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyOtherChargesReport.Click
         Try
-            My.Forms.MonthlyOtherChargesReportForm.ShowDialog()
-            My.Forms.MonthlyOtherChargesReportForm = Nothing
+            My.Forms.MonthlyReportForm6.ShowDialog()
+            My.Forms.MonthlyReportForm6 = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString2(178344), ex.Message, "")
         End Try
@@ -236,10 +236,10 @@ Partial Public Class TapeChartForm
         Try
             ' This report is modeless and is kept alive between clicks. A visible instance is
             ' brought forward instead of being opened again.
-            If My.Forms.MbrReportForm.Visible Then
-                My.Forms.MbrReportForm.BringToFront()
+            If My.Forms.BabyBirthReportForm.Visible Then
+                My.Forms.BabyBirthReportForm.BringToFront()
             Else
-                My.Forms.MbrReportForm.Show()
+                My.Forms.BabyBirthReportForm.Show()
             End If
 
         Catch ex As Exception

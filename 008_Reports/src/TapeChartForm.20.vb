@@ -383,7 +383,7 @@ Partial Public Class TapeChartForm
     End Sub
 
     ''' <summary>
-    ''' Copies the stored discount to GuestFinancialsForm and then recomputes either the discount
+    ''' Copies the stored discount to ReservationForm and then recomputes either the discount
     ''' amount in key 112 or the percentage in key 111.
     ''' </summary>
     Private Sub RecalculateTotals()
@@ -392,13 +392,13 @@ Partial Public Class TapeChartForm
         Try
             ' A failure in this block is logged with the four discount fields, and the
             ' recalculation below still runs.
-            My.Forms.GuestFinancialsForm.SetText1(_fieldValues(156))
-            My.Forms.GuestFinancialsForm.SetAmount1(Val(_fieldValues(111)))
+            My.Forms.ReservationForm.SetText1(_fieldValues(156))
+            My.Forms.ReservationForm.SetAmount1(Val(_fieldValues(111)))
             If _fieldValues(157) <> "" Then
-                My.Forms.GuestFinancialsForm.SetFlag2(CBool(_fieldValues(157)))
-            Else : My.Forms.GuestFinancialsForm.SetFlag2(False)
+                My.Forms.ReservationForm.SetFlag2(CBool(_fieldValues(157)))
+            Else : My.Forms.ReservationForm.SetFlag2(False)
             End If
-            My.Forms.GuestFinancialsForm.SetText2(_fieldValues(158))
+            My.Forms.ReservationForm.SetText2(_fieldValues(158))
         Catch ex As Exception
             Dim errorLocation As String = _errorPrefix + "ms_Preserve_Last_Discount_Entered"
             Dim errorDescription As String = ex.Message

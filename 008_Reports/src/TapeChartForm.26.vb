@@ -157,7 +157,7 @@ Partial Public Class TapeChartForm
                 .SetIsAnimated(False)
                 .SetGradientStart(Color.Wheat)
                 ' iPic indexes the IconReminder image list. The image is rescaled to 32x32.
-                .SetIcon(New Bitmap(My.Forms.deControl.IconReminder.Images.Item(iPic), 32, 32))
+                .SetIcon(New Bitmap(My.Forms.ReminderListForm.IconReminder.Images.Item(iPic), 32, 32))
                 .Show()
             End With
             dr = Nothing

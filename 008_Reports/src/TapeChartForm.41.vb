@@ -13,8 +13,8 @@ Partial Public Class TapeChartForm
 	Private Sub OpenRuleDialog(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles mnuMonthlyBusinessSourceSummaryReport.Click
 		Try
 
-			My.Forms.MonthlyBusinessSourceSummaryForm.ShowDialog()
-			My.Forms.MonthlyBusinessSourceSummaryForm = Nothing
+			My.Forms.BusinessSourceReportForm.ShowDialog()
+			My.Forms.BusinessSourceReportForm = Nothing
 		Catch ex As Exception
 			AppState.HandleError(Me._errorPrefix & "mnuMonthlyBusinessSourceSummary_Click: ", ex.Message, "")
 		End Try
@@ -160,8 +160,8 @@ Partial Public Class TapeChartForm
 	Private Sub OpenFlashDialog(ByVal e As Object, ByVal as1 As System.EventArgs) Handles lblShiftBalanceAmt.Click
 		Try
 
-			My.Forms.CurrentShiftSummaryForm.ShowDialog()
-			My.Forms.CurrentShiftSummaryForm = Nothing
+			My.Forms.PaymentReportForm3.ShowDialog()
+			My.Forms.PaymentReportForm3 = Nothing
 		Catch ex As Exception
 			AppState.HandleError(Me._errorPrefix & "mnuCurrentShiftSummary_Click: ", ex.Message, "")
 		End Try
@@ -183,9 +183,9 @@ Partial Public Class TapeChartForm
 								Me._bookingStatus = Me.QueryReportValue(Me.ActiveDay, 2)
 								If Me._bookingStatus <> 1 Then Exit Sub
 						End Select
-						My.Forms.GroupAssignmentForm.SetInt2(Me._groupId)
-						My.Forms.GroupAssignmentForm.SetFlag1(True)
-						My.Forms.GroupAssignmentForm.SetInt1(Me.ActiveDay)
+						My.Forms.ReservationForm.SetInt2(Me._groupId)
+						My.Forms.ReservationForm.SetFlag1(True)
+						My.Forms.ReservationForm.SetInt1(Me.ActiveDay)
 					End If
 				End If
 				Me.ApplyFloorSelection(e, as1)

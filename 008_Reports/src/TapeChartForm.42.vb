@@ -30,10 +30,10 @@ Partial Public Class TapeChartForm
             message = Localizer.GetText(1013, Resources2.StringTable.GetString2(186596))
             message = Replace(message, Resources2.StringTable.GetString2(186600), LCase(AppState.ContactState))
             message = Replace(message, Resources2.StringTable.GetString2(186604), LCase(AppState.AppName))
-            reason = My.Forms.ReasonPromptForm.ShowInputDialog(message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0)
+            reason = My.Forms.TextInputForm.ShowInputDialog(message, "", AppState.AppTitle, Resources2.StringTable.GetString2(186608), 0)
             ' Clearing the My.Forms default instance makes the next access build a fresh prompt
             ' form.
-            My.Forms.ReasonPromptForm = Nothing
+            My.Forms.TextInputForm = Nothing
 
             ' An empty reason saves nothing, but the chart is still refreshed and _groupId is
             ' still reset below.
@@ -237,8 +237,8 @@ Partial Public Class TapeChartForm
             ' Late-bound property set on the menu item. It throws if sender has no such property.
             CallByName(sender, Resources2.StringTable.GetString2(186688), CallType.Let, ActiveDay)
             ' The id and open mode 7 are set on the edit form before ApplyFloorSelection runs.
-            My.Forms.ReservationEditForm.SetInt3(_reservationId)
-            My.Forms.ReservationEditForm.SetInt4(7)
+            My.Forms.ReservationForm.SetInt3(_reservationId)
+            My.Forms.ReservationForm.SetInt4(7)
 
             ApplyFloorSelection(sender, e)
 
@@ -287,9 +287,9 @@ Partial Public Class TapeChartForm
                     ' The name list is built before the dialog. If it is empty, the filter below
                     ' falls back to the single unit.
                     nameList = _bookingService.BuildNameList(CInt(Val(_fieldValues(89))), CInt(Val(_fieldValues(1))), "")
-                    My.Forms.CheckOutForm.ShowFolioDialog(Resources2.StringTable.GetString2(186696), _fieldValues, AppState.ViewFlags)
+                    My.Forms.CheckOutFolioForm.ShowFolioDialog(Resources2.StringTable.GetString2(186696), _fieldValues, AppState.ViewFlags)
                     IsRefreshNeeded = False
-                    My.Forms.CheckOutForm = Nothing
+                    My.Forms.CheckOutFolioForm = Nothing
 
                     If (AppState.ConfigValue102 = 3) Then
                         If Not AppState.IsAutoNumber Then
@@ -544,9 +544,9 @@ Partial Public Class TapeChartForm
 
     Private Sub SubmitFolioRecord(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmUnitProperties.Click
         Try
-            My.Forms.UnitPropertiesForm.ShowUnit(ActiveDay, AppState.LastBusinessDate)
+            My.Forms.UnitDetailsForm.ShowUnit(ActiveDay, AppState.LastBusinessDate)
             ' Disposes the default instance so the next open loads the unit fresh.
-            My.Forms.UnitPropertiesForm = Nothing
+            My.Forms.UnitDetailsForm = Nothing
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(186748), ex.Message, "")
         End Try

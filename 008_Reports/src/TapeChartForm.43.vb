@@ -371,8 +371,8 @@ Partial Public Class TapeChartForm
     Private Sub RunPeriodClose(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGuestComplementaryReport.Click
         Try
 
-            My.Forms.GuestComplementaryReportForm.ShowReport()
-            My.Forms.GuestComplementaryReportForm = Nothing
+            My.Forms.ComplimentarySheetForm.ShowReport()
+            My.Forms.ComplimentarySheetForm = Nothing
 
         Catch ex As Exception
             Call AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(186848), ex.Message, "")
@@ -397,15 +397,15 @@ Partial Public Class TapeChartForm
     Private Sub CommitChanges(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultiCurrencyReport.Click
 
         Try
-            My.Forms.MultiCurrencyReportForm.ShowReport(False, False)
-            My.Forms.MultiCurrencyReportForm = Nothing
+            My.Forms.ReportForm6.ShowReport(False, False)
+            My.Forms.ReportForm6 = Nothing
 
 
         Catch ex As Exception
             Call AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(186856), ex.Message, "")
         Finally
             ' Released again in Finally so an error in ShowReport still frees the instance.
-            My.Forms.MultiCurrencyReportForm = Nothing
+            My.Forms.ReportForm6 = Nothing
         End Try
 
     End Sub
@@ -518,8 +518,8 @@ Partial Public Class TapeChartForm
 
         ' No Try here: an error while showing the dialog reaches the caller, and the form is not
         ' released.
-        My.Forms.TechnicalSupportForm.ShowDialog()
-        My.Forms.TechnicalSupportForm = Nothing
+        My.Forms.SupportForm.ShowDialog()
+        My.Forms.SupportForm = Nothing
 
     End Sub
 

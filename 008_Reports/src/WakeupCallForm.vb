@@ -237,7 +237,7 @@ Public Class WakeupCallForm
         Try
             ' An id of 0 marks a new call, where btnEdit_Click passes an existing id.
             My.Forms.WakeupCallEditForm.ShowDialogFor(0)
-            My.Forms.WakeupCallDetailForm = Nothing
+            My.Forms.WakeupCallEditForm = Nothing
 
             ' Once loading is done, setting the building index here also fires the change
             ' handlers, so floors and rooms are bound more than once.
@@ -259,7 +259,7 @@ Public Class WakeupCallForm
             ' With no row selected, SelectedRows(0) throws and the error goes to HandleError.
             iRow = dgWakeupCall.SelectedRows(0).Index
             My.Forms.WakeupCallEditForm.ShowDialogFor(CInt(dgWakeupCall(iCol, iRow).Value.ToString))
-            My.Forms.WakeupCallDetailForm = Nothing
+            My.Forms.WakeupCallEditForm = Nothing
             zfFlexGrid_Set(dgWakeupCall)
             ' The same row index is selected again after the reload. If the reload reorders rows,
             ' a different call is selected.

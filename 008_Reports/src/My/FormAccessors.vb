@@ -1,6 +1,7 @@
-' The code's own My.Forms accessors under the names its callers use: Get/Set pairs over the default
-' form instances. The main form is TapeChartForm. Hosting.MyServices.Forms, the same My.Forms, stays
-' for the licence check AppState.EnforceLicense, which uses it.
+' The code's own My.Forms members beyond the default form instances: the other names of forms that
+' licence and upgrade code uses (GetMainForm, MainForm, SetupForm, RegistrationForm), ShowBookingForm,
+' and stand-ins for forms that no class of this program has. The main form is TapeChartForm.
+' Hosting.MyServices.Forms, the same My.Forms, stays for the licence check AppState.EnforceLicense.
 Namespace My
 
     Partial Friend Module MyProject
@@ -22,446 +23,14 @@ Namespace My
                 End Set
             End Property
 
-            ' Other names of existing forms.
-
-            Public Property ReceiptViewer As PaymentReceiptForm
-                Get
-                    Return Me.PaymentReceiptForm
-                End Get
-                Set(ByVal value As PaymentReceiptForm)
-                    Me.PaymentReceiptForm = value
-                End Set
-            End Property
-
+            ' Another name of RestoreOptionsForm, which LoginForm2 shows when the licence check of
+            ' its start-up fails.
             Public Property SetupForm As RestoreOptionsForm
                 Get
                     Return Me.RestoreOptionsForm
                 End Get
                 Set(ByVal value As RestoreOptionsForm)
                     Me.RestoreOptionsForm = value
-                End Set
-            End Property
-
-            Public Property UnitPropertiesForm As UnitDetailsForm
-                Get
-                    Return Me.UnitDetailsForm
-                End Get
-                Set(ByVal value As UnitDetailsForm)
-                    Me.UnitDetailsForm = value
-                End Set
-            End Property
-
-            Public Property VehicleEntryForm As VehicleDetailsForm
-                Get
-                    Return Me.VehicleDetailsForm
-                End Get
-                Set(ByVal value As VehicleDetailsForm)
-                    Me.VehicleDetailsForm = value
-                End Set
-            End Property
-
-            Public Property BusinessSourceDialog As CommissionForm
-                Get
-                    Return Me.CommissionForm
-                End Get
-                Set(ByVal value As CommissionForm)
-                    Me.CommissionForm = value
-                End Set
-            End Property
-
-            Public Property GuestRegistrationForm As GuestCheckInForm
-                Get
-                    Return Me.GuestCheckInForm
-                End Get
-                Set(ByVal value As GuestCheckInForm)
-                    Me.GuestCheckInForm = value
-                End Set
-            End Property
-
-            Public Property deControl As ReminderListForm
-                Get
-                    Return Me.ReminderListForm
-                End Get
-                Set(ByVal value As ReminderListForm)
-                    Me.ReminderListForm = value
-                End Set
-            End Property
-
-            Public Property GuestComplementaryReportForm As ComplimentarySheetForm
-                Get
-                    Return Me.ComplimentarySheetForm
-                End Get
-                Set(ByVal value As ComplimentarySheetForm)
-                    Me.ComplimentarySheetForm = value
-                End Set
-            End Property
-
-            Public Property MonthlyCollectionReportForm As MonthlyReportForm3
-                Get
-                    Return Me.MonthlyReportForm3
-                End Get
-                Set(ByVal value As MonthlyReportForm3)
-                    Me.MonthlyReportForm3 = value
-                End Set
-            End Property
-
-            Public Property MonthlyOtherChargesReportForm As MonthlyReportForm6
-                Get
-                    Return Me.MonthlyReportForm6
-                End Get
-                Set(ByVal value As MonthlyReportForm6)
-                    Me.MonthlyReportForm6 = value
-                End Set
-            End Property
-
-            Public Property MonthlyBusinessSourceSummaryForm As BusinessSourceReportForm
-                Get
-                    Return Me.BusinessSourceReportForm
-                End Get
-                Set(ByVal value As BusinessSourceReportForm)
-                    Me.BusinessSourceReportForm = value
-                End Set
-            End Property
-
-            Public Property MbrReportForm As BabyBirthReportForm
-                Get
-                    Return Me.BabyBirthReportForm
-                End Get
-                Set(ByVal value As BabyBirthReportForm)
-                    Me.BabyBirthReportForm = value
-                End Set
-            End Property
-
-            Public Property MonthlyStatisticsReportForm As OccupancyReportForm
-                Get
-                    Return Me.OccupancyReportForm
-                End Get
-                Set(ByVal value As OccupancyReportForm)
-                    Me.OccupancyReportForm = value
-                End Set
-            End Property
-
-            Public Property WakeupCallDetailForm As WakeupCallEditForm
-                Get
-                    Return Me.WakeupCallEditForm
-                End Get
-                Set(ByVal value As WakeupCallEditForm)
-                    Me.WakeupCallEditForm = value
-                End Set
-            End Property
-
-            Public Property GuestCategoriesForm As GuestCategoryForm
-                Get
-                    Return Me.GuestCategoryForm
-                End Get
-                Set(ByVal value As GuestCategoryForm)
-                    Me.GuestCategoryForm = value
-                End Set
-            End Property
-
-            Public Property ArrivalsReport As GuestReportForm
-                Get
-                    Return Me.GuestReportForm
-                End Get
-                Set(ByVal value As GuestReportForm)
-                    Me.GuestReportForm = value
-                End Set
-            End Property
-
-            Public Property CurrentShiftSummaryForm As PaymentReportForm3
-                Get
-                    Return Me.PaymentReportForm3
-                End Get
-                Set(ByVal value As PaymentReportForm3)
-                    Me.PaymentReportForm3 = value
-                End Set
-            End Property
-
-            Public Property RemoteCallForm As ReportViewerForm15
-                Get
-                    Return Me.ReportViewerForm15
-                End Get
-                Set(ByVal value As ReportViewerForm15)
-                    Me.ReportViewerForm15 = value
-                End Set
-            End Property
-
-            Public Property CallbackReportForm As ReportViewerForm6
-                Get
-                    Return Me.ReportViewerForm6
-                End Get
-                Set(ByVal value As ReportViewerForm6)
-                    Me.ReportViewerForm6 = value
-                End Set
-            End Property
-
-            Public Property CheckedOutRoomsForm As PreCheckinListForm
-                Get
-                    Return Me.PreCheckinListForm
-                End Get
-                Set(ByVal value As PreCheckinListForm)
-                    Me.PreCheckinListForm = value
-                End Set
-            End Property
-
-            Public Property CorrectionForm As CardDetailsForm
-                Get
-                    Return Me.CardDetailsForm
-                End Get
-                Set(ByVal value As CardDetailsForm)
-                    Me.CardDetailsForm = value
-                End Set
-            End Property
-
-            Public Property OtherCodeForm As CardDetailsForm
-                Get
-                    Return Me.CardDetailsForm
-                End Get
-                Set(ByVal value As CardDetailsForm)
-                    Me.CardDetailsForm = value
-                End Set
-            End Property
-
-            Public Property MultiCurrencyReportForm As ReportForm6
-                Get
-                    Return Me.ReportForm6
-                End Get
-                Set(ByVal value As ReportForm6)
-                    Me.ReportForm6 = value
-                End Set
-            End Property
-
-            Public Property AuthorizationDialog As TaxExemptForm2
-                Get
-                    Return Me.TaxExemptForm2
-                End Get
-                Set(ByVal value As TaxExemptForm2)
-                    Me.TaxExemptForm2 = value
-                End Set
-            End Property
-
-            Public Property BusinessSourceDetailForm As BusinessSourceForm
-                Get
-                    Return Me.BusinessSourceForm
-                End Get
-                Set(ByVal value As BusinessSourceForm)
-                    Me.BusinessSourceForm = value
-                End Set
-            End Property
-
-            Public Property BusinessSourcePrintForm As GridReportForm3
-                Get
-                    Return Me.GridReportForm3
-                End Get
-                Set(ByVal value As GridReportForm3)
-                    Me.GridReportForm3 = value
-                End Set
-            End Property
-
-            Public Property ChangeUnitDialog As UnitChangeForm
-                Get
-                    Return Me.UnitChangeForm
-                End Get
-                Set(ByVal value As UnitChangeForm)
-                    Me.UnitChangeForm = value
-                End Set
-            End Property
-
-            Public Property CheckOutForm As CheckOutFolioForm
-                Get
-                    Return Me.CheckOutFolioForm
-                End Get
-                Set(ByVal value As CheckOutFolioForm)
-                    Me.CheckOutFolioForm = value
-                End Set
-            End Property
-
-            Public Property CMA As StayHistorySearchForm
-                Get
-                    Return Me.StayHistorySearchForm
-                End Get
-                Set(ByVal value As StayHistorySearchForm)
-                    Me.StayHistorySearchForm = value
-                End Set
-            End Property
-
-            Public Property ContractorUnits As UnitSelectionForm
-                Get
-                    Return Me.UnitSelectionForm
-                End Get
-                Set(ByVal value As UnitSelectionForm)
-                    Me.UnitSelectionForm = value
-                End Set
-            End Property
-
-            Public Property CustomerSearch As GuestListForm
-                Get
-                    Return Me.GuestListForm
-                End Get
-                Set(ByVal value As GuestListForm)
-                    Me.GuestListForm = value
-                End Set
-            End Property
-
-            Public Property EmailEditForm As EmailEditDialog
-                Get
-                    Return Me.EmailEditDialog
-                End Get
-                Set(ByVal value As EmailEditDialog)
-                    Me.EmailEditDialog = value
-                End Set
-            End Property
-
-            Public Property ExportReportForm As ReportViewerForm7
-                Get
-                    Return Me.ReportViewerForm7
-                End Get
-                Set(ByVal value As ReportViewerForm7)
-                    Me.ReportViewerForm7 = value
-                End Set
-            End Property
-
-            Public Property GroupLockForm As ChargeEditForm
-                Get
-                    Return Me.ChargeEditForm
-                End Get
-                Set(ByVal value As ChargeEditForm)
-                    Me.ChargeEditForm = value
-                End Set
-            End Property
-
-            Public Property GuestEntryForm As GuestDetailsForm3
-                Get
-                    Return Me.GuestDetailsForm3
-                End Get
-                Set(ByVal value As GuestDetailsForm3)
-                    Me.GuestDetailsForm3 = value
-                End Set
-            End Property
-
-            Public Property HouseKeepingPara As HouseKeepingTaskDialog
-                Get
-                    Return Me.HouseKeepingTaskDialog
-                End Get
-                Set(ByVal value As HouseKeepingTaskDialog)
-                    Me.HouseKeepingTaskDialog = value
-                End Set
-            End Property
-
-            Public Property IndividualFolio As CheckOutFolioForm
-                Get
-                    Return Me.CheckOutFolioForm
-                End Get
-                Set(ByVal value As CheckOutFolioForm)
-                    Me.CheckOutFolioForm = value
-                End Set
-            End Property
-
-            Public Property NotificationForm As ReceiptReportForm3
-                Get
-                    Return Me.ReceiptReportForm3
-                End Get
-                Set(ByVal value As ReceiptReportForm3)
-                    Me.ReceiptReportForm3 = value
-                End Set
-            End Property
-
-            Public Property PhoneEditForm As PhoneNumberForm
-                Get
-                    Return Me.PhoneNumberForm
-                End Get
-                Set(ByVal value As PhoneNumberForm)
-                    Me.PhoneNumberForm = value
-                End Set
-            End Property
-
-            Public Property Print_Datagrid As GridReportForm
-                Get
-                    Return Me.GridReportForm
-                End Get
-                Set(ByVal value As GridReportForm)
-                    Me.GridReportForm = value
-                End Set
-            End Property
-
-            Public Property QueryForm As ReportViewerForm2
-                Get
-                    Return Me.ReportViewerForm2
-                End Get
-                Set(ByVal value As ReportViewerForm2)
-                    Me.ReportViewerForm2 = value
-                End Set
-            End Property
-
-            Public Property ReasonDialog As TextInputForm
-                Get
-                    Return Me.TextInputForm
-                End Get
-                Set(ByVal value As TextInputForm)
-                    Me.TextInputForm = value
-                End Set
-            End Property
-
-            Public Property ReasonPromptForm As TextInputForm
-                Get
-                    Return Me.TextInputForm
-                End Get
-                Set(ByVal value As TextInputForm)
-                    Me.TextInputForm = value
-                End Set
-            End Property
-
-            Public Property SearchForm As StayHistorySearchForm
-                Get
-                    Return Me.StayHistorySearchForm
-                End Get
-                Set(ByVal value As StayHistorySearchForm)
-                    Me.StayHistorySearchForm = value
-                End Set
-            End Property
-
-            Public Property SharedGuestForm As GuestDetailsForm3
-                Get
-                    Return Me.GuestDetailsForm3
-                End Get
-                Set(ByVal value As GuestDetailsForm3)
-                    Me.GuestDetailsForm3 = value
-                End Set
-            End Property
-
-            Public Property TurnDownScheduleForm As ExpireDateDialog
-                Get
-                    Return Me.ExpireDateDialog
-                End Get
-                Set(ByVal value As ExpireDateDialog)
-                    Me.ExpireDateDialog = value
-                End Set
-            End Property
-
-            Public Property ChargesForm As CheckOutFolioForm
-                Get
-                    Return Me.CheckOutFolioForm
-                End Get
-                Set(ByVal value As CheckOutFolioForm)
-                    Me.CheckOutFolioForm = value
-                End Set
-            End Property
-
-            Public Property OutTimeForm As GuestFolioForm2
-                Get
-                    Return Me.GuestFolioForm2
-                End Get
-                Set(ByVal value As GuestFolioForm2)
-                    Me.GuestFolioForm2 = value
-                End Set
-            End Property
-
-            Public Property OccupancyTaxCountForm As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-                Set(ByVal value As ReservationForm)
-                    Me.ReservationForm = value
                 End Set
             End Property
 
@@ -599,14 +168,6 @@ Namespace My
             Public ReadOnly Property GetYearlyRentalReportForm As Object
             Public ReadOnly Property GlobalFilters As Object
             Public ReadOnly Property GlobalReports As Object
-            Public Property GroupAssignmentForm As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-                Set(ByVal value As ReservationForm)
-                    Me.ReservationForm = value
-                End Set
-            End Property
             Public Property GroupCheckInForm As Object
             Public Property GroupEditForm As Object
             Public Property GroupReservationForm As Object
@@ -614,14 +175,6 @@ Namespace My
             Public Property GuestDetail As Object
             Public Property GuestDetailKeyWise As Object
             Public Property GuestDetailState As Object
-            Public Property GuestFinancialsForm As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-                Set(ByVal value As ReservationForm)
-                    Me.ReservationForm = value
-                End Set
-            End Property
             Public Property GuestLookupForm As Object
             Public Property GuestMergeForm As Object
             Public Property GuestMessagesForm As Object
@@ -665,14 +218,6 @@ Namespace My
             Public Property ReportViewer As Object
             Public Property ReportViewerForm11 As Object
             Public Property ReservationAuthorizationForm As Object
-            Public Property ReservationEditForm As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-                Set(ByVal value As ReservationForm)
-                    Me.ReservationForm = value
-                End Set
-            End Property
             Public Property ReservationListForm As Object
             Public Property RevenueReportForm As Object
             Public Property RoomRateChangeReportForm As Object
@@ -742,14 +287,6 @@ Namespace My
             Public Property StatusSnapshotForm As Object
             Public Sub SubShowPrintPreview(ByVal value As Object)
             End Sub
-            Public Property TechnicalSupportForm As SupportForm
-                Get
-                    Return Me.SupportForm
-                End Get
-                Set(ByVal value As SupportForm)
-                    Me.SupportForm = value
-                End Set
-            End Property
             Public Property TertiaryReportForm As Object
             Public Property TextFilterReportForm As Object
             Public Property TransactionForm As Object
@@ -760,16 +297,8 @@ Namespace My
             Public Property VehicleForm As Object
             Public Property VehicleListDialog As Object
 
-            ' More names of forms: those typed here are existing forms; those still As Object have no
-            ' class (the README lists them), and DailySheetForm stays on the Compile Remove list.
-            Public Property CheckInForm As ReservationForm
-                Get
-                    Return Me.ReservationForm
-                End Get
-                Set(ByVal value As ReservationForm)
-                    Me.ReservationForm = value
-                End Set
-            End Property
+            ' More forms that no class of this program has (the README lists them); DailySheetForm
+            ' stays on the Compile Remove list.
             Public Property fmLateCheckouts As Object
             Public ReadOnly Property GetReportForm As Object
             Public Property GuestPrintForm As Object
