@@ -1,4 +1,4 @@
-' The name constants and the lookup that InventoryRequests.6.vb imports from ELTETIX.GlobalsDet
+' The name constants and the lookup that InventoryRequests.RuleValues.vb imports from ELTETIX.GlobalsDet
 ' and ELTETIX.GlobalsFunc.
 Imports System.Data.SqlClient
 
