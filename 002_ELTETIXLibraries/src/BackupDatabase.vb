@@ -267,9 +267,9 @@ Public Class BackupDatabase
     Private Function makeBackupZip(ByVal strBackupFile1 As String, ByVal strBackupFile2 As String) As Integer
         Dim strTargetFile = "", strNewZipFilePath = ""
         Dim strAS400BackupFile As String = ""
-        Dim primaryAssembly As System.Reflection.Assembly = Nothing
-        Dim primayType As System.Type = Nothing
-        Dim primayObjct As Object = Nothing
+        Dim moduleAssembly As System.Reflection.Assembly = Nothing
+        Dim moduleType As System.Type = Nothing
+        Dim moduleObject As Object = Nothing
         Dim strNewModuleFile As String = ""
         Dim strServer6Path As String = ""
         Try
@@ -301,10 +301,10 @@ Public Class BackupDatabase
                 strTargetFile = strServer6Path & Path.GetFileNameWithoutExtension(strBackupFile1)
 
                 'Load backup module (dll file)
-                primaryAssembly = System.Reflection.Assembly.LoadFrom(strNewModuleFile)
-                primayType = primaryAssembly.GetType(enumBackFile.IMPORT_ELTETIX_DLL)
+                moduleAssembly = System.Reflection.Assembly.LoadFrom(strNewModuleFile)
+                moduleType = moduleAssembly.GetType(enumBackFile.IMPORT_ELTETIX_DLL)
                 'create backupfile instance
-                primayObjct = Activator.CreateInstance(primayType)
+                moduleObject = Activator.CreateInstance(moduleType)
 
                 If Directory.Exists(strTargetFile) = False Then
                     Directory.CreateDirectory(strTargetFile)
@@ -327,8 +327,8 @@ Public Class BackupDatabase
                 End If
 
                 'Execute Backup database process
-                primayType.InvokeMember(enumBackFile.BACKUP_FUNCTION_NAME, BindingFlags.InvokeMethod, Nothing, primayObjct, New Object() {strTargetFile})
-                primayType.InvokeMember(enumBackFile.BACKUP_CHANGEFILENAME, BindingFlags.InvokeMethod, Nothing, primayObjct, New Object() {strNewZipFilePath})
+                moduleType.InvokeMember(enumBackFile.BACKUP_FUNCTION_NAME, BindingFlags.InvokeMethod, Nothing, moduleObject, New Object() {strTargetFile})
+                moduleType.InvokeMember(enumBackFile.BACKUP_CHANGEFILENAME, BindingFlags.InvokeMethod, Nothing, moduleObject, New Object() {strNewZipFilePath})
 
                 If Directory.Exists(strTargetFile) Then
                     Directory.Delete(strTargetFile, True)
