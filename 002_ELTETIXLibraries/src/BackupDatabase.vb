@@ -271,7 +271,7 @@ Public Class BackupDatabase
         Dim moduleType As System.Type = Nothing
         Dim moduleObject As Object = Nothing
         Dim strNewModuleFile As String = ""
-        Dim strServer6Path As String = ""
+        Dim strBackupFolder As String = ""
         Try
             ' The module path is rebuilt under the application folder. A "\Module\ASPX" segment is
             ' replaced with "\released\bin", so a run from that folder loads the module from the
@@ -291,14 +291,14 @@ Public Class BackupDatabase
                 End If
 
                 If Path.GetDirectoryName(strBackupFile1).Trim.EndsWith("\") = False Then
-                    strServer6Path = Path.GetDirectoryName(strBackupFile1) & "\"
+                    strBackupFolder = Path.GetDirectoryName(strBackupFile1) & "\"
                 End If
 
                 'Genargate new zip file name
-                strNewZipFilePath = strServer6Path & Path.GetFileNameWithoutExtension(strBackupFile1) & enumBackFile.SHOWZIP_FILE
+                strNewZipFilePath = strBackupFolder & Path.GetFileNameWithoutExtension(strBackupFile1) & enumBackFile.SHOWZIP_FILE
                 ' The staging folder is named after the first backup file, without its extension,
                 ' and sits next to it. The module compresses this whole folder.
-                strTargetFile = strServer6Path & Path.GetFileNameWithoutExtension(strBackupFile1)
+                strTargetFile = strBackupFolder & Path.GetFileNameWithoutExtension(strBackupFile1)
 
                 'Load backup module (dll file)
                 moduleAssembly = System.Reflection.Assembly.LoadFrom(strNewModuleFile)
