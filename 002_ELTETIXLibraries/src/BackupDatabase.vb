@@ -266,7 +266,7 @@ Public Class BackupDatabase
 #Region "Make Backup Zip"
     Private Function makeBackupZip(ByVal strBackupFile1 As String, ByVal strBackupFile2 As String) As Integer
         Dim strTargetFile = "", strNewZipFilePath = ""
-        Dim strAS400BackupFile As String = ""
+        Dim strZipBackupFile As String = ""
         Dim moduleAssembly As System.Reflection.Assembly = Nothing
         Dim moduleType As System.Type = Nothing
         Dim moduleObject As Object = Nothing
@@ -341,8 +341,8 @@ Public Class BackupDatabase
                 ' If the move fails, BackupFile still points at the zip in the working folder, so
                 ' the caller can find it with ErrorCode 2.
                 Try
-                    strAS400BackupFile = mstrBackupPath & Path.GetFileNameWithoutExtension(strBackupFile1) + ".zip"
-                    File.Move(strNewZipFilePath, strAS400BackupFile)
+                    strZipBackupFile = mstrBackupPath & Path.GetFileNameWithoutExtension(strBackupFile1) + ".zip"
+                    File.Move(strNewZipFilePath, strZipBackupFile)
                 Catch ex As Exception
                     mstrBackupFile = strNewZipFilePath
                     mintErrorCode = 2
@@ -350,7 +350,7 @@ Public Class BackupDatabase
                     Return mintErrorCode
                 End Try
 
-                mstrBackupFile = strAS400BackupFile
+                mstrBackupFile = strZipBackupFile
             Else
                 ' A missing module sets ErrorCode and returns it, skipping the support copy.
                 mintErrorCode = 3
