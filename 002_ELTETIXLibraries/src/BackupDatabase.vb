@@ -265,7 +265,7 @@ Public Class BackupDatabase
 
 #Region "Make Backup Zip"
     Private Function makeBackupZip(ByVal strBackupFile1 As String, ByVal strBackupFile2 As String) As Integer
-        Dim strTargetFile = "", strNewZipFilePath = ""
+        Dim strStagingFolder = "", strNewZipFilePath = ""
         Dim strZipBackupFile As String = ""
         Dim moduleAssembly As System.Reflection.Assembly = Nothing
         Dim moduleType As System.Type = Nothing
@@ -298,7 +298,7 @@ Public Class BackupDatabase
                 strNewZipFilePath = strBackupFolder & Path.GetFileNameWithoutExtension(strBackupFile1) & enumBackFile.SHOWZIP_FILE
                 ' The staging folder is named after the first backup file, without its extension,
                 ' and sits next to it. The module compresses this whole folder.
-                strTargetFile = strBackupFolder & Path.GetFileNameWithoutExtension(strBackupFile1)
+                strStagingFolder = strBackupFolder & Path.GetFileNameWithoutExtension(strBackupFile1)
 
                 'Load backup module (dll file)
                 moduleAssembly = System.Reflection.Assembly.LoadFrom(strNewModuleFile)
@@ -306,32 +306,32 @@ Public Class BackupDatabase
                 'create backupfile instance
                 moduleObject = Activator.CreateInstance(moduleType)
 
-                If Directory.Exists(strTargetFile) = False Then
-                    Directory.CreateDirectory(strTargetFile)
+                If Directory.Exists(strStagingFolder) = False Then
+                    Directory.CreateDirectory(strStagingFolder)
                 End If
 
                 If File.Exists(strBackupFile1) Then
-                    File.Move(strBackupFile1, strTargetFile & "\" & Path.GetFileNameWithoutExtension(strBackupFile1) & enumBackFile.BAK_FILE)
+                    File.Move(strBackupFile1, strStagingFolder & "\" & Path.GetFileNameWithoutExtension(strBackupFile1) & enumBackFile.BAK_FILE)
                 End If
 
                 If File.Exists(strBackupFile2) Then
-                    File.Move(strBackupFile2, strTargetFile & "\" & Path.GetFileNameWithoutExtension(strBackupFile2) & enumBackFile.BAK_FILE)
+                    File.Move(strBackupFile2, strStagingFolder & "\" & Path.GetFileNameWithoutExtension(strBackupFile2) & enumBackFile.BAK_FILE)
                 End If
 
                 If mstrAttachFileName <> "" Then
                     ' Only top-level files of the attachment folder are taken. They are moved, not
                     ' copied, so the folder is left empty.
                     For Each strFile As String In Directory.GetFiles(mstrAttachFileName)
-                        File.Move(strFile, strTargetFile & "\" & Path.GetFileName(strFile))
+                        File.Move(strFile, strStagingFolder & "\" & Path.GetFileName(strFile))
                     Next
                 End If
 
                 'Execute Backup database process
-                moduleType.InvokeMember(enumBackFile.BACKUP_FUNCTION_NAME, BindingFlags.InvokeMethod, Nothing, moduleObject, New Object() {strTargetFile})
+                moduleType.InvokeMember(enumBackFile.BACKUP_FUNCTION_NAME, BindingFlags.InvokeMethod, Nothing, moduleObject, New Object() {strStagingFolder})
                 moduleType.InvokeMember(enumBackFile.BACKUP_CHANGEFILENAME, BindingFlags.InvokeMethod, Nothing, moduleObject, New Object() {strNewZipFilePath})
 
-                If Directory.Exists(strTargetFile) Then
-                    Directory.Delete(strTargetFile, True)
+                If Directory.Exists(strStagingFolder) Then
+                    Directory.Delete(strStagingFolder, True)
                 End If
 
                 If Directory.Exists(mstrBackupPath & enumBackFile.WORKSHEET_PATH) Then
