@@ -67,7 +67,7 @@ Public Class BackupRestore
         Dim blnRetVal As Boolean
         Dim dbConn As SqlConnection
         Dim dtmDate As DateTime
-        Dim zipPatientData As ZipFile
+        Dim zipBackup As ZipFile
         Dim strFileName As String
         Dim strFullFileName As String
         Dim strOutputFileName As String
@@ -107,7 +107,7 @@ Public Class BackupRestore
         ' The time is taken once so that both backup file names and the archive share the same
         ' timestamp.
         dtmDate = Now
-        zipPatientData = New ZipFile()
+        zipBackup = New ZipFile()
 
         strFileName = "Database_Backup_"
         strFileName = strFileName & ""
@@ -126,7 +126,7 @@ Public Class BackupRestore
             ' system database and -230 for the second one.
             m_intError = -220
             dbConn.Close()
-            zipPatientData.Dispose()
+            zipBackup.Dispose()
             blnRetVal = False
             Return blnRetVal
         End If
@@ -146,7 +146,7 @@ Public Class BackupRestore
         If Not doBackup(dbConn, "", strFullFileName) Then
             m_intError = -230
             dbConn.Close()
-            zipPatientData.Dispose()
+            zipBackup.Dispose()
             blnRetVal = False
             Return blnRetVal
         End If
@@ -154,14 +154,14 @@ Public Class BackupRestore
         Application.DoEvents()
         Application.DoEvents()
 
-        zipPatientData.AddFile(strOutputFileName)
+        zipBackup.AddFile(strOutputFileName)
         Application.DoEvents()
 
-        zipPatientData.AddFile(strFullFileName)
+        zipBackup.AddFile(strFullFileName)
         Application.DoEvents()
 
         'Zip it up
-        zipPatientData.Save(m_strBackupLocation & strFileName & ".zip")
+        zipBackup.Save(m_strBackupLocation & strFileName & ".zip")
         Application.DoEvents()
 
         ' The loose files are deleted only after the archive is saved. If Save throws, the files
