@@ -174,7 +174,7 @@ Public Class BookingControlRule
         Dim intExactNights As Integer = 0
         Dim intMinNightStay As Integer = 0
         Dim intMaxNightStay As Integer = 0
-        Dim dtb As SqlClient.SqlDataAdapter = Nothing
+        Dim sdaResult As SqlClient.SqlDataAdapter = Nothing
         Dim hasRecord As Boolean = False
         Dim strMessage As String = ""
         Dim dtResult As DataTable = Nothing
@@ -219,8 +219,8 @@ Public Class BookingControlRule
                 ' The GUID is placed straight into the SQL text, so single quotes are doubled to
                 ' keep the statement well-formed.
                 strSQL = StringDecryptor.DecryptString2(528) & mstrGUID.Replace("'", "''") & StringDecryptor.DecryptString2(532)
-                dtb = New SqlClient.SqlDataAdapter(strSQL, gdbConn)
-                dtb.Fill(dtResult)
+                sdaResult = New SqlClient.SqlDataAdapter(strSQL, gdbConn)
+                sdaResult.Fill(dtResult)
             End If
 
             If dicBookingControlRuleChecking.Item(1) = True Then 'minimum one night stay
