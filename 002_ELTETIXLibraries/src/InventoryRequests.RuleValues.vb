@@ -55,16 +55,16 @@ Partial Public Class InventoryRequests
     ''' table, both tagged with the request GUID.
     ''' </summary>
     Private Sub saveBookingControlRuleRequest(ByVal strDate As String, ByVal strUnitTypeName As String, ByVal intRuleTypeID As Integer, ByVal strEngineName As String, ByVal intPromoID As Integer, ByVal strGUID As String)
-        Dim mcmdOdbcCommand As SqlCommand
+        Dim cmd As SqlCommand
         Dim mrdrDataReader As SqlDataReader = Nothing
         Dim pintReturnValue As Integer = 0
         Dim mcommandstring As String = ""
 
-        mcmdOdbcCommand = Nothing
+        cmd = Nothing
         Try
             mcommandstring = "insert into CRS_PromoOnBCR(" & mstrPromoID & ",SelectDate,UnitTypeName,RuleTypeID,EngineName,RequestGuid) Values(" & intPromoID & ",@SelectDate,@UnitTypeName,@OnBCR,@EngineName,@Guid)"
-            mcmdOdbcCommand = New SqlCommand()
-            With mcmdOdbcCommand
+            cmd = New SqlCommand()
+            With cmd
                 .Parameters.Clear()
                 .Connection = gdbConn
                 .CommandType = CommandType.Text
@@ -79,7 +79,7 @@ Partial Public Class InventoryRequests
             ' The command is reused, so its parameters are cleared first. This insert runs only if
             ' the first one succeeded, because an exception jumps straight to Catch.
             mcommandstring = "insert into " & mstrPromoRuleStatus & "(" & mstrPromoID & ",UnitTypeName,PromoAddPolicyState,BCRID,EngineName,RequestGuid) Values(" & intPromoID & ",@UnitTypeName,@PromoAddPolicyState,@BCRID,@EngineName,@Guid)"
-            With mcmdOdbcCommand
+            With cmd
                 .Parameters.Clear()
                 .Connection = gdbConn
                 .CommandType = CommandType.Text
@@ -97,9 +97,9 @@ Partial Public Class InventoryRequests
             If mrdrDataReader IsNot Nothing Then
                 mrdrDataReader.Close()
             End If
-            If Not IsNothing(mcmdOdbcCommand) Then
-                mcmdOdbcCommand.Parameters.Clear()
-                mcmdOdbcCommand = Nothing
+            If Not IsNothing(cmd) Then
+                cmd.Parameters.Clear()
+                cmd = Nothing
             End If
         End Try
     End Sub
