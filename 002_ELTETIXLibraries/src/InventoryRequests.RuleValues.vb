@@ -58,17 +58,17 @@ Partial Public Class InventoryRequests
         Dim cmd As SqlCommand
         Dim mrdrDataReader As SqlDataReader = Nothing
         Dim pintReturnValue As Integer = 0
-        Dim mcommandstring As String = ""
+        Dim strSQL As String = ""
 
         cmd = Nothing
         Try
-            mcommandstring = "insert into CRS_PromoOnBCR(" & mstrPromoID & ",SelectDate,UnitTypeName,RuleTypeID,EngineName,RequestGuid) Values(" & intPromoID & ",@SelectDate,@UnitTypeName,@OnBCR,@EngineName,@Guid)"
+            strSQL = "insert into CRS_PromoOnBCR(" & mstrPromoID & ",SelectDate,UnitTypeName,RuleTypeID,EngineName,RequestGuid) Values(" & intPromoID & ",@SelectDate,@UnitTypeName,@OnBCR,@EngineName,@Guid)"
             cmd = New SqlCommand()
             With cmd
                 .Parameters.Clear()
                 .Connection = gdbConn
                 .CommandType = CommandType.Text
-                .CommandText = mcommandstring
+                .CommandText = strSQL
                 .Parameters.AddWithValue("@SelectDate", strDate)
                 .Parameters.AddWithValue("@UnitTypeName", strUnitTypeName)
                 .Parameters.AddWithValue("@OnBCR", intRuleTypeID)
@@ -78,12 +78,12 @@ Partial Public Class InventoryRequests
             End With
             ' The command is reused, so its parameters are cleared first. This insert runs only if
             ' the first one succeeded, because an exception jumps straight to Catch.
-            mcommandstring = "insert into " & mstrPromoRuleStatus & "(" & mstrPromoID & ",UnitTypeName,PromoAddPolicyState,BCRID,EngineName,RequestGuid) Values(" & intPromoID & ",@UnitTypeName,@PromoAddPolicyState,@BCRID,@EngineName,@Guid)"
+            strSQL = "insert into " & mstrPromoRuleStatus & "(" & mstrPromoID & ",UnitTypeName,PromoAddPolicyState,BCRID,EngineName,RequestGuid) Values(" & intPromoID & ",@UnitTypeName,@PromoAddPolicyState,@BCRID,@EngineName,@Guid)"
             With cmd
                 .Parameters.Clear()
                 .Connection = gdbConn
                 .CommandType = CommandType.Text
-                .CommandText = mcommandstring
+                .CommandText = strSQL
                 .Parameters.AddWithValue("@UnitTypeName", strUnitTypeName)
                 .Parameters.AddWithValue("@PromoAddPolicyState", intRuleTypeID)
                 .Parameters.AddWithValue("@BCRID", intPromoID)
