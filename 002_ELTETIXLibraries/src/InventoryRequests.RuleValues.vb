@@ -56,7 +56,7 @@ Partial Public Class InventoryRequests
     ''' </summary>
     Private Sub saveBookingControlRuleRequest(ByVal strDate As String, ByVal strUnitTypeName As String, ByVal intRuleTypeID As Integer, ByVal strEngineName As String, ByVal intPromoID As Integer, ByVal strGUID As String)
         Dim cmd As SqlCommand
-        Dim mrdrDataReader As SqlDataReader = Nothing
+        Dim rdr As SqlDataReader = Nothing
         Dim pintReturnValue As Integer = 0
         Dim strSQL As String = ""
 
@@ -94,8 +94,8 @@ Partial Public Class InventoryRequests
         Catch ex As Exception
             Call displayError(SUBNAME & "::" & "clsCRS.vb-SaveBookingRequest()", ex.ToString(), gdbConn)
         Finally
-            If mrdrDataReader IsNot Nothing Then
-                mrdrDataReader.Close()
+            If rdr IsNot Nothing Then
+                rdr.Close()
             End If
             If Not IsNothing(cmd) Then
                 cmd.Parameters.Clear()
