@@ -132,7 +132,6 @@ Public Class Availability
         Dim strSQL      As String
         Dim tblData     As Data.DataTable
         Dim tblColumns  As Data.DataColumnCollection
-        Dim intRowCount As Integer = 0
 
         ' Whitespace-only dates count as missing, so callers get Nothing instead of an empty table
         ' and must check for it before reading rows.

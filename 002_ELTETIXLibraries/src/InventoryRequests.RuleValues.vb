@@ -57,7 +57,6 @@ Partial Public Class InventoryRequests
     Private Sub saveBookingControlRuleRequest(ByVal strDate As String, ByVal strUnitTypeName As String, ByVal intRuleTypeID As Integer, ByVal strEngineName As String, ByVal intPromoID As Integer, ByVal strGUID As String)
         Dim cmd As SqlCommand
         Dim rdr As SqlDataReader = Nothing
-        Dim pintReturnValue As Integer = 0
         Dim strSQL As String = ""
 
         cmd = Nothing

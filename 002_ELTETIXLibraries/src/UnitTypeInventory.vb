@@ -697,7 +697,6 @@ Public Class UnitTypeInventory
     ''' each TypeId's rows are together.
     ''' </summary>
     Private Function getUnitTypeWholeStayTable(ByVal dtTemp As DataTable) As DataTable
-        Dim intBookingUnit As Integer = 0
         Dim dtWholeStay As DataTable = New DataTable
         Dim intUnitId As Integer = 0
         Dim intTypeId As Integer = 0
@@ -706,7 +705,6 @@ Public Class UnitTypeInventory
         Dim strEffectiveToDate As String = ""
         Dim blnCheckOutStatus As Boolean = False
         Dim intLastRow As Integer = 0
-        Dim intCapacityId As Integer = 0
         Dim intCount As Integer
         Dim drWholeStay As DataRow
         Dim dvWholeStay As DataView

@@ -440,7 +440,6 @@ Public Class Calender
                     .Cell(2, intCo).Border(FlexCell.EdgeEnum.Bottom) = FlexCell.LineStyleEnum.Single
                 Next intCo
                 'Print days from 1 to 7 if is not current month
-                Dim blnFixMonthforSelctedDay As Boolean = False
                 Dim intRow As Integer
                 Dim intCol As Integer
                 ' Six rows of seven cells always hold a whole month, since at most six leading
@@ -640,7 +639,6 @@ Public Class Calender
     ''' Shows twelve consecutive years starting at the shown year, four per row in rows 2 to 4.
     ''' </summary>
     Public Sub setYearsInGrid()
-        Dim iNo As Integer = 0
         Dim iRow As Integer = 0
         Dim iCol As Integer = 0
         With flxCalender
@@ -850,8 +848,6 @@ Public Class Calender
     ''' </summary>
     Public Sub setLocalizationFormats()
         Dim dtFormats As System.Globalization.DateTimeFormatInfo = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat
-        Dim astrSeparators(3) As String
-        Dim intIndex As Integer = 0
         Dim intCount As Integer = 0
         mstrDateFormat = dtFormats.ShortDatePattern
         mstrTimeFormat = dtFormats.ShortTimePattern

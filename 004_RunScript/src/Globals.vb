@@ -13,9 +13,6 @@ Module Globals
     Public Sub getValueFromRegistry()
         Dim RegistryUser As RegistryKey
         Dim strRegPath As String = "SOFTWARE\ZALDETIA\ELTETIX600"
-        Dim strKeyValue As String
-
-        strKeyValue = ""
 
         If gstrModule = "FD" Then
             strRegPath = "SOFTWARE\ZALDETIA\ELTETIX600"
