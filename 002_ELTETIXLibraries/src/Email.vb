@@ -110,7 +110,7 @@ Public Class Email
         Dim blnIsEnableSsl As Boolean = False
 
         Dim strEmbededImageClause As String = ""
-        Dim filestrem As System.IO.FileStream = Nothing
+        Dim attachmentStream As System.IO.FileStream = Nothing
         Dim AttachedFileInfo As Net.Mail.Attachment = Nothing
         Dim attchDictionary As Dictionary(Of String, System.Net.Mail.Attachment) = Nothing
         Dim fileStreams As Dictionary(Of String, System.IO.FileStream) = Nothing
@@ -168,9 +168,9 @@ Public Class Email
 
             If strAttechedFilePath <> "" Then
                 strEmbededImageClause = My.Application.Info.DirectoryPath + (SLASH_SYMBOL + CHART_IMAGE_NAME)
-                filestrem = New IO.FileStream(strAttechedFilePath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+                attachmentStream = New IO.FileStream(strAttechedFilePath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
 
-                AttachedFileInfo = New Net.Mail.Attachment(filestrem, System.IO.Path.GetFileName(strAttechedFilePath))
+                AttachedFileInfo = New Net.Mail.Attachment(attachmentStream, System.IO.Path.GetFileName(strAttechedFilePath))
             End If
             Message = New System.Net.Mail.MailMessage
             With Message
@@ -224,17 +224,17 @@ Public Class Email
             SmtpMail = Nothing
             AttachedFileInfo = Nothing
             If strAttechedFilePath <> "" Then
-                filestrem.Close()
-                filestrem.Dispose()
-                filestrem = Nothing
+                attachmentStream.Close()
+                attachmentStream.Dispose()
+                attachmentStream = Nothing
             End If
 
             If Not IsNothing(fileStreams) Then
                 For Each keyNameStr As String In fileStreams.Keys
-                    filestrem = fileStreams(keyNameStr)
-                    filestrem.Close()
-                    filestrem.Dispose()
-                    filestrem = Nothing
+                    attachmentStream = fileStreams(keyNameStr)
+                    attachmentStream.Close()
+                    attachmentStream.Dispose()
+                    attachmentStream = Nothing
                 Next
             End If
             Return True
@@ -261,12 +261,12 @@ Public Class Email
 
             Message = Nothing
 
-            ' After a successful send filestrem is already Nothing, so this only closes the single
+            ' After a successful send attachmentStream is already Nothing, so this only closes the single
             ' attachment stream when an exception skipped the close above.
-            If strAttechedFilePath <> "" And Not IsNothing(filestrem) Then
-                filestrem.Close()
-                filestrem.Dispose()
-                filestrem = Nothing
+            If strAttechedFilePath <> "" And Not IsNothing(attachmentStream) Then
+                attachmentStream.Close()
+                attachmentStream.Dispose()
+                attachmentStream = Nothing
             End If
         End Try
 
