@@ -109,7 +109,6 @@ Public Class Email
         Dim strSMPTDomain As String = ""
         Dim blnIsEnableSsl As Boolean = False
 
-        Dim strEmbededImageClause As String = ""
         Dim attachmentStream As System.IO.FileStream = Nothing
         Dim AttachedFileInfo As Net.Mail.Attachment = Nothing
         Dim attchDictionary As Dictionary(Of String, System.Net.Mail.Attachment) = Nothing
@@ -167,7 +166,6 @@ Public Class Email
             End If
 
             If strAttechedFilePath <> "" Then
-                strEmbededImageClause = My.Application.Info.DirectoryPath + (SLASH_SYMBOL + CHART_IMAGE_NAME)
                 attachmentStream = New IO.FileStream(strAttechedFilePath, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
 
                 AttachedFileInfo = New Net.Mail.Attachment(attachmentStream, System.IO.Path.GetFileName(strAttechedFilePath))

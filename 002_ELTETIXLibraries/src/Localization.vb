@@ -54,8 +54,6 @@ Public Class Localization
         Dim objCurrentDateTimeFormat As System.Globalization.DateTimeFormatInfo
         Dim objCurrentNumberFormat As System.Globalization.NumberFormatInfo
 
-        Dim strNumberDecimalSeparator As String
-
         Dim intNumberDecimalDigits As Integer
         Dim intCounter As Integer
 
@@ -99,7 +97,6 @@ Public Class Localization
                 objCurrentNumberFormat = objCurrentCulture.NumberFormat()
 
 
-                strNumberDecimalSeparator = objCurrentNumberFormat.NumberDecimalSeparator()
                 intNumberDecimalDigits = objCurrentNumberFormat.NumberDecimalDigits()
 
                 objCurrentNumberFormat = Nothing
