@@ -73,8 +73,8 @@ Public Class VersionInformation
         ' the number of days (= Build number)
         ' plus the number of double-seconds elapsed since midnight (= Revision number)
         dtmTemp = New Date( _
-            objVersion.Build * 864000000000 + _
-            objVersion.Revision * 10000000L * 2)
+            objVersion.Build * TimeSpan.TicksPerDay + _
+            objVersion.Revision * TimeSpan.TicksPerSecond * 2)
 
         'The above applies when building an assembly using '*' in the version
         ' like this: <Major>.<Minor>.*
