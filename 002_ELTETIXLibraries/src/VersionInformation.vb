@@ -63,7 +63,7 @@ Public Class VersionInformation
 
         Dim objVersion As Version
         Dim dtmTimeBuilt As Date
-        Dim dtmTemp, dtmBuiltTime As Date
+        Dim dtmBuiltTime As Date
 
         'Get the version, according to the format specified in Properties:
         objVersion = If(System.Reflection.Assembly.GetEntryAssembly(), System.Reflection.Assembly.GetExecutingAssembly()).GetName.Version
@@ -72,7 +72,7 @@ Public Class VersionInformation
         ' calculate the date and time of when the build occurred:
         ' the number of days (= Build number)
         ' plus the number of double-seconds elapsed since midnight (= Revision number)
-        dtmTemp = New Date( _
+        dtmTimeBuilt = New Date( _
             objVersion.Build * TimeSpan.TicksPerDay + _
             objVersion.Revision * TimeSpan.TicksPerSecond * 2)
 
@@ -80,7 +80,6 @@ Public Class VersionInformation
         ' like this: <Major>.<Minor>.*
         'If you apply a different increment pattern for assembly versioning,
         ' you may need to adjust how build datetime is calculated accordingly
-        dtmTimeBuilt = dtmTemp
 
         ' Move the date from year 1 to the year 2000 scheme
         dtmBuiltTime = dtmTimeBuilt.AddYears(1999)
