@@ -84,7 +84,7 @@ Public Class UnitTypeInventory
         Dim blnIsIncludeVacantCleanMaintenanceInOccupancyStatistics As Boolean = True
         Dim blnIsCheckOutAsAvailability As Boolean = True
         Dim drCheckIn, drTemp As DataRow
-        Dim dtBlockUnit, dtBooking, dtReservation, dtCheckIn, dtUnitType, dtUnitType1, dtTemp As DataTable
+        Dim dtBlockUnit, dtBooking, dtReservation, dtCheckIn, dtUnitType, dtFreeUnits, dtTemp As DataTable
         Dim intNoOfRooms, intVacantNotReadyCount, intOccupancy, intUnitTypeId As Integer
         Dim intNoOfCheckIn, intNoOfReservation, intNoOfBooking As Integer
         Dim objAdapter As SqlDataAdapter
@@ -590,8 +590,8 @@ Public Class UnitTypeInventory
             prtKeyType(0) = dtUnitType.Columns("TypeId")
             dtUnitType.PrimaryKey = prtKeyType
 
-            dtUnitType1 = New DataTable
-            With dtUnitType1
+            dtFreeUnits = New DataTable
+            With dtFreeUnits
                 .Columns.Add("TranDate")
                 .Columns.Add("TypeId")
                 .Columns.Add("TotalRoom")
@@ -656,11 +656,11 @@ Public Class UnitTypeInventory
                     ' Example: 20 active, 4 checked in, 3 reserved, 2 booked, 1 blocked gives 10,
                     ' stored under TotalRoom.
                     intOccupancy = intNoOfRooms - intVacantNotReadyCount
-                    drCheckIn = dtUnitType1.NewRow
+                    drCheckIn = dtFreeUnits.NewRow
                     drCheckIn("TranDate") = strWorkingDate
                     drCheckIn("TypeId") = intUnitTypeId
                     drCheckIn("TotalRoom") = intOccupancy
-                    dtUnitType1.Rows.Add(drCheckIn)
+                    dtFreeUnits.Rows.Add(drCheckIn)
 
                     intVacantNotReadyCount = 0
                     intNoOfRooms = 0
@@ -677,7 +677,7 @@ Public Class UnitTypeInventory
             pdtVacantDirtyUnitAsOccupied = dtVacantDirtyUnitAsOccupied
             pdtVacantCleanUnitAsOccupied = dtVacantCleanUnitAsOccupied
 
-            Return dtUnitType1
+            Return dtFreeUnits
         Catch ex As Exception
             ' Errors are shown, not thrown, and Nothing is returned. The ByRef tables are assigned
             ' only after every step succeeds, so after a failure they still hold what the caller
