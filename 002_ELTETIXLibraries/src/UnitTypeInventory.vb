@@ -85,7 +85,7 @@ Public Class UnitTypeInventory
         Dim blnIsCheckOutAsAvailability As Boolean = True
         Dim drCheckIn, drTemp As DataRow
         Dim dtBlockUnit, dtBooking, dtReservation, dtCheckIn, dtUnitType, dtFreeUnits, dtTemp As DataTable
-        Dim intNoOfRooms, intVacantNotReadyCount, intOccupancy, intUnitTypeId As Integer
+        Dim intNoOfRooms, intVacantNotReadyCount, intFreeUnits, intUnitTypeId As Integer
         Dim intNoOfCheckIn, intNoOfReservation, intNoOfBooking As Integer
         Dim objAdapter As SqlDataAdapter
 
@@ -655,16 +655,16 @@ Public Class UnitTypeInventory
                     ' Nothing clamps the result, so overlapping counts can make it negative.
                     ' Example: 20 active, 4 checked in, 3 reserved, 2 booked, 1 blocked gives 10,
                     ' stored under TotalRoom.
-                    intOccupancy = intNoOfRooms - intVacantNotReadyCount
+                    intFreeUnits = intNoOfRooms - intVacantNotReadyCount
                     drCheckIn = dtFreeUnits.NewRow
                     drCheckIn("TranDate") = strWorkingDate
                     drCheckIn("TypeId") = intUnitTypeId
-                    drCheckIn("TotalRoom") = intOccupancy
+                    drCheckIn("TotalRoom") = intFreeUnits
                     dtFreeUnits.Rows.Add(drCheckIn)
 
                     intVacantNotReadyCount = 0
                     intNoOfRooms = 0
-                    intOccupancy = 0
+                    intFreeUnits = 0
                 Next
                 dtOriginalDate = dtOriginalDate.AddDays(1)
             End While
