@@ -83,7 +83,7 @@ Public Class UnitTypeInventory
         ' anything uses them.
         Dim blnIsIncludeVacantCleanMaintenanceInOccupancyStatistics As Boolean = True
         Dim blnIsCheckOutAsAvailability As Boolean = True
-        Dim drCheckIn, drTemp As DataRow
+        Dim drCheckIn As DataRow
         Dim dtBlockUnit, dtBooking, dtReservation, dtCheckIn, dtUnitType, dtFreeUnits, dtTemp As DataTable
         Dim intNoOfRooms, intVacantNotReadyCount, intFreeUnits, intUnitTypeId As Integer
         Dim intNoOfCheckIn, intNoOfReservation, intNoOfBooking As Integer
@@ -687,7 +687,7 @@ Public Class UnitTypeInventory
         Finally
             ' Clearing these locals does not affect the returned table or the ByRef outputs, which
             ' hold their own references.
-            drCheckIn = Nothing : drTemp = Nothing : dtTemp = Nothing : dtUnitType = Nothing : dtBooking = Nothing
+            drCheckIn = Nothing : dtTemp = Nothing : dtUnitType = Nothing : dtBooking = Nothing
             dtReservation = Nothing : dtCheckIn = Nothing : dtBlockUnit = Nothing : objAdapter = Nothing
         End Try
     End Function
