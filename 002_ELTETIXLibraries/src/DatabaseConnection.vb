@@ -308,10 +308,10 @@ Public Class DatabaseConnection
             ' When getDatabaseVersion fails it returns "", which splits into one element. The
             ' index 1 lookup on the next line then throws, and the call ends with code 110,
             ' replacing 111.
-            Dim arrDBVersion As String() = Split(Application.ProductVersion, ".")
-            Dim arrApplicationVersion As String() = Split(Globals.gstrDataBaseVersion, ".")
+            Dim arrApplicationVersion As String() = Split(Application.ProductVersion, ".")
+            Dim arrDBVersion As String() = Split(Globals.gstrDataBaseVersion, ".")
 
-            If (arrDBVersion(0) <> arrApplicationVersion(0)) Or (arrDBVersion(1) <> arrApplicationVersion(1)) Or (arrDBVersion(2) <> arrApplicationVersion(2)) Or (arrDBVersion(3) <> arrApplicationVersion(3)) Then
+            If (arrApplicationVersion(0) <> arrDBVersion(0)) Or (arrApplicationVersion(1) <> arrDBVersion(1)) Or (arrApplicationVersion(2) <> arrDBVersion(2)) Or (arrApplicationVersion(3) <> arrDBVersion(3)) Then
                 mblnIsVersionCompatibilityProblem = True
             Else
                 mblnIsVersionCompatibilityProblem = False
