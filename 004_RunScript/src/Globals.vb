@@ -11,7 +11,7 @@ Module Globals
     ''' previous value.
     ''' </summary>
     Public Sub getValueFromRegistry()
-        Dim RegistryUser As RegistryKey
+        Dim objRegKey As RegistryKey
         Dim strRegPath As String = "SOFTWARE\ZALDETIA\ELTETIX600"
 
         If gstrModule = "FD" Then
@@ -23,10 +23,10 @@ Module Globals
         End If
 
         Try
-            RegistryUser = Registry.LocalMachine.OpenSubKey(strRegPath, False)
+            objRegKey = Registry.LocalMachine.OpenSubKey(strRegPath, False)
 
-            If Not RegistryUser.GetValue("InstanceName") Is Nothing Then
-                gstrInstance = RegistryUser.GetValue("InstanceName").ToString
+            If Not objRegKey.GetValue("InstanceName") Is Nothing Then
+                gstrInstance = objRegKey.GetValue("InstanceName").ToString
             Else
                 gstrInstance = "MELVATRA"
             End If
@@ -34,8 +34,8 @@ Module Globals
         Catch ex As Exception
             MsgBox("QUATAZA -> RunScript -> Globals -> getValueFromRegistry -> Error while reading registry..." & vbCrLf & ex.Message, MsgBoxStyle.Critical, Nothing)
         Finally
-            If RegistryUser IsNot Nothing Then RegistryUser.Close()
-            RegistryUser = Nothing
+            If objRegKey IsNot Nothing Then objRegKey.Close()
+            objRegKey = Nothing
         End Try
     End Sub
 End Module
