@@ -31,18 +31,18 @@ Public Class TopMostMessageBox
         NewForm.BringToFront()
         NewForm.TopMost = True
 
-        Dim MsgBoxResult As DialogResult = DialogResult.None
+        Dim result As DialogResult = DialogResult.None
 
         If (IsNothing(defaultButton) = True) Then
-            MsgBoxResult = MessageBox.Show(NewForm, message, title, buttons, icons)
+            result = MessageBox.Show(NewForm, message, title, buttons, icons)
         Else
-            MsgBoxResult = MessageBox.Show(NewForm, message, title, buttons, icons, defaultButton)
+            result = MessageBox.Show(NewForm, message, title, buttons, icons, defaultButton)
         End If
 
         ' The owner form is disposed only after the modal box has returned its result.
         NewForm.Dispose()
 
-        Return MsgBoxResult
+        Return result
 
     End Function
 
