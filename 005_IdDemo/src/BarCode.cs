@@ -146,11 +146,11 @@ namespace IdDemo
         private void btnScan_Click(object sender, EventArgs e)
         {
             _ClearLastScanData();                     
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 gbFileSelection.Enabled = false;
                 //Force calibration for all models (not for flat card scanners)                                                                                
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     // Calibration runs first, and the user is then asked to load the card, so the
                     // scan waits on that message box.
@@ -209,7 +209,7 @@ namespace IdDemo
             //Paper in tray will be set as true when there is any paper loaded in the feeder
             //Doc present will be set as true when there is any document established in the scanner
             //For CS 480 documentPresent logic does not work
-            if (_sLib.PaperInTray == 1)
+            if (_sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
             {
                 // This timer ticks every 500 ms on the UI thread. If the tray and button checks
                 // both read 1 in one tick, two scans run back to back.

@@ -495,11 +495,11 @@ namespace IdDemo
             // Results of the previous scan are cleared first, so a failed scan cannot leave old
             // images and fields on screen.
             _ClearLastScanData();
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 // Calibration runs before the scan whenever the scanner reports that it needs it.
                 // The message then asks for the card to be loaded again.
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     _sLibEx.CalibrateScannerEx();
                     MessageBox.Show("Please load card into the tray to scan");
@@ -554,7 +554,7 @@ namespace IdDemo
         {
             // The timer, set to 500 ms in the designer, polls the tray and starts the same scan
             // handler the button uses whenever paper is present.
-            if (_sLib.PaperInTray == 1)
+            if (_sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
             {
                 btnScan_Click(sender, EventArgs.Empty);
             }

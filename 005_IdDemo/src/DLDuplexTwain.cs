@@ -118,11 +118,11 @@ namespace IdDemo
             // Earlier results are cleared and the form repainted before scanning, so stale images
             // are not shown during the scan.
             _ClearLastScanData();
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 // Calibration runs only when the scanner reports it is needed, and before the scan
                 // settings are applied.
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     _sLibEx.CalibrateScannerEx();
                 }

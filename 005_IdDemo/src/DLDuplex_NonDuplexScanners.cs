@@ -1046,7 +1046,7 @@ namespace IdDemo
         /// </summary>
         private void Scan(String filepath, string cardSide)
         {
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 // -1 is passed for both scan height and width.
                 _sLib.ScanHeight = -1;
@@ -1056,7 +1056,7 @@ namespace IdDemo
 
                 // When calibration is needed, it runs first and the user is asked to load the card
                 // before the scan goes ahead.
-                if (_sLib.IsNeedCalibration == 1) //check if scanner needs calibration?
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION) //check if scanner needs calibration?
                 {
                     _sLibEx.CalibrateScannerEx(); //calibrate scanner
                     MessageBox.Show("Please load the Card to start scanning");

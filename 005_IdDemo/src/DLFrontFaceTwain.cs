@@ -609,9 +609,9 @@ namespace IdDemo
 
             // Calibration runs only when the scanner reports it needs it. The user is then asked
             // to load the card before the scan below.
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     _sLibEx.CalibrateScannerEx();
                     MessageBox.Show("Please load the Card to start scanning");

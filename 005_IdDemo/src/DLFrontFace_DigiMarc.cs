@@ -1053,11 +1053,11 @@ namespace IdDemo
             _ClearLastScanData();
             // Scanning is attempted only when the SDK reports a valid scanner. Otherwise the user
             // gets a connection message.
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 // Calibration runs before the scan whenever the scanner requests it. The user is
                 // then asked to load the card, because calibration uses the tray.
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     _sLibEx.CalibrateScannerEx();
                     MessageBox.Show("Please load card into the tray to scan");
@@ -1118,7 +1118,7 @@ namespace IdDemo
         {
             // A card in the tray and a pressed scanner button each trigger a scan. If both hold in
             // one tick, two scans run.
-            if (_sLib.PaperInTray == 1)
+            if (_sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
             {
                 btnScan_Click(sender, EventArgs.Empty);
             }

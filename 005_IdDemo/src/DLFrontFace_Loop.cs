@@ -1030,10 +1030,10 @@ namespace IdDemo
             _ClearLastScanData();
 			// Need to scan the driver's licened
 			// First check the scanner is valid
-			if(_sLib.IsScannerValid == 1)
+			if(_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
 				// Check if calibration is needed
-				if(_sLib.IsNeedCalibration == 1)
+				if(_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
 				{
 					// Calibration runs before the scan when the SDK reports that it is needed. The
 					// message box then blocks until the user puts the card back.
@@ -1108,7 +1108,7 @@ namespace IdDemo
 		private void tmrCheckLicenseInsert_Tick(object sender, System.EventArgs e)
 		{
 			// Check if paper inserted in the tray
-			if(_sLib.PaperInTray == 1)
+			if(_sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
 			{
 				btnScan_Click(sender, EventArgs.Empty);
 			}

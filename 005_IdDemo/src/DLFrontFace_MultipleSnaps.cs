@@ -452,9 +452,9 @@ namespace IdDemo
             this._ClearLastScanData();
             // Scanning happens only with a valid scanner. The calibration prompt comes before the
             // scan settings are applied.
-            if (this._sLib.IsScannerValid == 1)
+            if (this._sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
-                if (this._sLib.IsNeedCalibration == 1)
+                if (this._sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     this._sLibEx.CalibrateScannerEx();
                     MessageBox.Show("Please load card into the tray to scan");
@@ -522,7 +522,7 @@ namespace IdDemo
         {
             // A card in the tray and a pressed button are checked separately. Each one starts its
             // own scan on the same tick.
-            if (this._sLib.PaperInTray == 1)
+            if (this._sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
             {
                 btnScan_Click(sender, EventArgs.Empty);
             }

@@ -603,13 +603,13 @@ namespace IdDemo
             int retval;
 
             //Check scanner first
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 scanStartTime = System.DateTime.Now;
 
                 // MessageBox blocks, so after a calibration the scan only starts once the user
                 // dismisses the prompt.
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     _sLibEx.CalibrateScannerEx();
                     MessageBox.Show("Please load card into the tray to scan");
@@ -698,7 +698,7 @@ namespace IdDemo
         private void tmrCheckLicenseInsert_Tick(object sender, EventArgs e)
         {
             //Check if paper in tray
-            if (_sLib.PaperInTray == 1)
+            if (_sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
             {
                 //Scan and process
                 btnScan_Click(sender, EventArgs.Empty);

@@ -933,10 +933,10 @@ namespace IdDemo
         {
 
             _ClearLastScanData();
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
 
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     _sLibEx.CalibrateScannerEx();
                     MessageBox.Show("Please load the Card to start scanning");
@@ -980,7 +980,7 @@ namespace IdDemo
 
         private void tmrCheckLicenseInsert_Tick(object sender, EventArgs e)
         {
-            if (_sLib.PaperInTray == 1)
+            if (_sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
             {
                 //if paper is loaded in the scanner, initiate a scan
                 btnScan_Click(sender, EventArgs.Empty);

@@ -108,14 +108,14 @@ namespace IdDemo
             // Clears the previous preview and text and repaints before the scan blocks the UI
             // thread.
             _clear();
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 // Resolution is set before any calibration and scan so both use 300 dpi.
                 _sLib.Resolution = 300;
 
                 // Calibration runs only when the device reports it is needed, and always before
                 // the scan.
-                if (_sLib.IsNeedCalibration == 1)
+                if (_sLib.IsNeedCalibration == (int)NetScanW._eScannerStatus.eSlib_SCANNER_TRAY_CALIBRATION)
                 {
                     _sLibEx.CalibrateScannerEx();
                 }

@@ -932,7 +932,7 @@ namespace IdDemo
 
             // Without a valid scanner nothing is scanned, but data extraction still runs below on
             // the previous engine state.
-            if (_sLib.IsScannerValid == 1)
+            if (_sLib.IsScannerValid == (int)NetScanW._eScannerStatus.eSlib_SCANNER_VALID)
             {
                 gbFileSelection.Enabled = false;
                 //Scan the ID    
@@ -1042,7 +1042,7 @@ namespace IdDemo
         {
             // PaperInTray and a button press are checked separately. If both hold on one tick,
             // btnScan_Click runs twice.
-            if (_sLib.PaperInTray == 1)
+            if (_sLib.PaperInTray == (int)NetScanW._ePaperInTray.eSLIB_PAPER_IN_TRAY)
             {
                 //Scan if ID is inserted into tray
                 btnScan_Click(sender, EventArgs.Empty);
