@@ -398,7 +398,7 @@ namespace IdDemo
                 // lookup does not return 1 are skipped.
                 while (retVal != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
-                    if (_idDataEx.RegionGetNameById(retVal, ref value) == 1)
+                    if (_idDataEx.RegionGetNameById(retVal, ref value) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboRegion.Items.Add(value);
                     }
@@ -434,7 +434,7 @@ namespace IdDemo
                 // The country list uses the same -9 end marker as the region list.
                 while (retVal != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
-                    if (_idData.Id2Country(retVal, ref value) == 1)
+                    if (_idData.Id2Country(retVal, ref value) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboCountry.Items.Add(value);
                     }
@@ -471,7 +471,7 @@ namespace IdDemo
                     // Iteration over states by country stops at -11.
                     while (state != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
-                        if (_idData.Id2State(state, ref value) == 1)
+                        if (_idData.Id2State(state, ref value) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         {
                             cboState.Items.Add(value);
                         }

@@ -375,7 +375,7 @@ namespace IdDemo
                 while (lId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string szRegionName = "";
-                    if (_idDataEx.RegionGetNameById(lId, ref szRegionName) == 1)
+                    if (_idDataEx.RegionGetNameById(lId, ref szRegionName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboRegion.Items.Add(szRegionName);
                     }
@@ -411,7 +411,7 @@ namespace IdDemo
                 while (lId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string szCountryName = "";
-                    if (_idData.Id2Country(lId, ref szCountryName) == 1)
+                    if (_idData.Id2Country(lId, ref szCountryName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboCountry.Items.Add(szCountryName);
                     }
@@ -444,7 +444,7 @@ namespace IdDemo
                     while (lId != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string szStateName = string.Empty;
-                        if (_idData.Id2State(lId, ref szStateName) == 1)
+                        if (_idData.Id2State(lId, ref szStateName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         {
                             cboState.Items.Add(szStateName);
                         }

@@ -950,7 +950,7 @@ namespace IdDemo
                 while (regionID != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string regionString = null;
-                    if (this._idDataEx.RegionGetNameById(regionID, ref regionString) == 1)
+                    if (this._idDataEx.RegionGetNameById(regionID, ref regionString) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         this.cboRegion.Items.Add(regionString);
                     }
@@ -984,7 +984,7 @@ namespace IdDemo
                 while (countryID != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string countryString = null;
-                    if (this._idData.Id2Country(countryID, ref countryString) == 1)
+                    if (this._idData.Id2Country(countryID, ref countryString) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         this.cboCountry.Items.Add(countryString);
                     }
@@ -1018,7 +1018,7 @@ namespace IdDemo
                     while (stateID != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string stateString = null;
-                        if (this._idData.Id2State(stateID, ref stateString) == 1)
+                        if (this._idData.Id2State(stateID, ref stateString) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         {
                             this.cboState.Items.Add(stateString);
                         }

@@ -953,7 +953,7 @@ namespace IdDemo
                 iRegionId = _idDataEx.RegionGetFirst();
                 while (iRegionId != StateConstatntsEX.STATE_UNSUPPORTED)
                 {
-                    if (_idDataEx.RegionGetNameById(iRegionId, ref sBuffer) == 1)
+                    if (_idDataEx.RegionGetNameById(iRegionId, ref sBuffer) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboRegion.Items.Add(sBuffer);
                     }
@@ -991,7 +991,7 @@ namespace IdDemo
                 {
                     // Country names come from the non-ex library through Id2Country, while the ids
                     // are enumerated by the ex library.
-                    if (_idData.Id2Country(iCountryId, ref sBuffer) == 1)
+                    if (_idData.Id2Country(iCountryId, ref sBuffer) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboCountry.Items.Add(sBuffer);
                     }
@@ -1027,7 +1027,7 @@ namespace IdDemo
                     iStateId = _idData.GetFirstStateByCountry(iCountryId);
                     while (iStateId != StateConstatnts.STATE_BAD_STATE)
                     {
-                        if (_idData.Id2State(iStateId, ref sBuffer) == 1)
+                        if (_idData.Id2State(iStateId, ref sBuffer) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         {
                             cboState.Items.Add(sBuffer);
                         }

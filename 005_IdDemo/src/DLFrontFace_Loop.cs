@@ -916,7 +916,7 @@ namespace IdDemo
 				while (retCode != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
 				{
 					string regName = null;
-					if (_idDataEx.RegionGetNameById(retCode, ref regName) == 1)
+					if (_idDataEx.RegionGetNameById(retCode, ref regName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
 					{
 						cboRegion.Items.Add(regName);
 					}
@@ -957,7 +957,7 @@ namespace IdDemo
 				while (retCode != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
 				{
 					string cName = null;
-					if (_idData.Id2Country(retCode, ref cName) == 1)
+					if (_idData.Id2Country(retCode, ref cName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
 					{
 						cboCountry.Items.Add(cName);
 					}
@@ -1001,7 +1001,7 @@ namespace IdDemo
 					while (retCode != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
 					{
 						string stName = null;
-						if (_idData.Id2State(retCode, ref stName) == 1)
+						if (_idData.Id2State(retCode, ref stName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
 						{
 							cboState.Items.Add(stName);
 						}

@@ -349,7 +349,7 @@ namespace IdDemo
                 while (nId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     String regionName = String.Empty;
-                    if (this._idDataEx.RegionGetNameById(nId, ref regionName) == 1)
+                    if (this._idDataEx.RegionGetNameById(nId, ref regionName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         this.cboRegion.Items.Add(regionName);
                     }
@@ -386,7 +386,7 @@ namespace IdDemo
                 while (countryId != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     String countryName = String.Empty;
-                    if (this._idData.Id2Country(countryId, ref countryName) == 1)
+                    if (this._idData.Id2Country(countryId, ref countryName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         this.cboCountry.Items.Add(countryName);
                     }
@@ -427,7 +427,7 @@ namespace IdDemo
                     while (stateId != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         String stateName = String.Empty;
-                        if (this._idData.Id2State(stateId, ref stateName) == 1)
+                        if (this._idData.Id2State(stateId, ref stateName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         {
                             this.cboState.Items.Add(stateName);
                         }

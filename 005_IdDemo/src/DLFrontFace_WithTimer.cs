@@ -471,7 +471,7 @@ namespace IdDemo
                     // Regions whose name lookup does not return 1 are skipped. The combo index
                     // therefore does not always match the order in which the SDK enumerates
                     // regions.
-                    if (_idDataEx.RegionGetNameById(ret, ref sVal) == 1)
+                    if (_idDataEx.RegionGetNameById(ret, ref sVal) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboRegion.Items.Add(sVal);
                     }
@@ -516,7 +516,7 @@ namespace IdDemo
                 ret = _idDataEx.RegionGetFirstCountry(iREgionID);
                 while (ret != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
-                    if (_idData.Id2Country(ret, ref sVal) == 1)
+                    if (_idData.Id2Country(ret, ref sVal) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                     {
                         cboCountry.Items.Add(sVal);
                     }
@@ -564,7 +564,7 @@ namespace IdDemo
                     ret = _idData.GetFirstStateByCountry(country);
                     while (ret != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
-                        if (_idData.Id2State(ret, ref sVal) == 1)
+                        if (_idData.Id2State(ret, ref sVal) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         {
                             cboState.Items.Add(sVal);
                         }

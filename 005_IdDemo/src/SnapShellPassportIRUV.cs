@@ -841,7 +841,7 @@ namespace IdDemo
                 while (Id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string regionName = "";
-                    if (_idDataEx.RegionGetNameById(Id, ref regionName) == 1)
+                    if (_idDataEx.RegionGetNameById(Id, ref regionName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         cboRegion.Items.Add(regionName);
 
                     Id = _idDataEx.RegionGetNext();
@@ -876,7 +876,7 @@ namespace IdDemo
                 while (Id != (int)NetScanWex._eIdEx.eIE_NO_MORE_INFO)
                 {
                     string countryName = "";
-                    if (_idData.Id2Country(Id, ref countryName) == 1)
+                    if (_idData.Id2Country(Id, ref countryName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                         cboCountry.Items.Add(countryName);
 
                     Id = _idDataEx.RegionGetNextCountry(regionId);
@@ -910,7 +910,7 @@ namespace IdDemo
                     while (Id != (int)NetScanW._eIdData.eID_NO_MORE_INFO)
                     {
                         string stateName = "";
-                        if (_idData.Id2State(Id, ref stateName) == 1)
+                        if (_idData.Id2State(Id, ref stateName) == (int)NetScanW._eIdData.eID_COMMAND_OK)
                             cboState.Items.Add(stateName);
 
                         Id = _idData.GetNextStateByCountry(countryId);
