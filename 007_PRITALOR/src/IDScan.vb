@@ -275,26 +275,26 @@ Public Class IDScan
                 m_strBarcodeRawData = m_strBarcodeRawData & "ZCE" & vbCrLf
                 m_strBarcodeRawData = m_strBarcodeRawData & "ZCF" & vbCrLf
 
-                Dim S As Stream
+                Dim resStream As Stream
                 Dim F As FileStream
                 Dim intA As Integer
                 Try
                     ' The name must match the embedded resource name. If no resource matches,
-                    ' S is Nothing, S.Length throws, and the Catch below shows the message
+                    ' resStream is Nothing, resStream.Length throws, and the Catch below shows the message
                     ' instead.
-                    S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
+                    resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
                     F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
                     ' Copies one byte at a time, with the count taken from the resource
                     ' length.
-                    For intA = 1 To S.Length
-                        F.WriteByte(CByte(S.ReadByte))
+                    For intA = 1 To resStream.Length
+                        F.WriteByte(CByte(resStream.ReadByte))
                     Next
                     F.Close()
                     F = Nothing
-                    S.Close()
-                    S = Nothing
+                    resStream.Close()
+                    resStream = Nothing
                 Catch ex As Exception
                     ' Close writes out what is left and fails again on the same error; the
                     ' file is released either way.
@@ -302,38 +302,38 @@ Public Class IDScan
                         If F IsNot Nothing Then F.Close()
                     Catch
                     End Try
-                    If S IsNot Nothing Then S.Close()
+                    If resStream IsNot Nothing Then resStream.Close()
                     ' An image failure is only shown to the user. The simulator still returns
                     ' True below.
                     MsgBox("ID Image: " & ex.Message)
                 End Try
 
                 Try
-                    S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id_back.jpg")
+                    resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id_back.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
                     F = New FileStream(m_strCardScannerFolder & Path.GetFileNameWithoutExtension(m_strIDFileName) & "_back.jpg", FileMode.Create)
-                    For intA = 1 To S.Length
-                        F.WriteByte(CByte(S.ReadByte))
+                    For intA = 1 To resStream.Length
+                        F.WriteByte(CByte(resStream.ReadByte))
                     Next
                     F.Close()
                     F = Nothing
-                    S = Nothing
+                    resStream = Nothing
                 Catch ex As Exception
                     MsgBox("ID Back Image: " & ex.Message)
                 End Try
 
                 Try
-                    S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.face.jpg")
+                    resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.face.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
                     F = New FileStream(m_strFaceScannerFolder & m_strFaceFileName, FileMode.Create)
-                    For intA = 1 To S.Length
-                        F.WriteByte(CByte(S.ReadByte))
+                    For intA = 1 To resStream.Length
+                        F.WriteByte(CByte(resStream.ReadByte))
                     Next
                     F.Close()
                     F = Nothing
-                    S = Nothing
+                    resStream = Nothing
                 Catch ex As Exception
                     MsgBox("Face Image: " & ex.Message)
                 End Try
@@ -345,20 +345,20 @@ Public Class IDScan
                 ' This branch writes only the front image, sets no holder fields and returns
                 ' False, so callers can test their failure path.
                 MsgBox("ERROR: State recognision faild - using the current state from the list.", MsgBoxStyle.Information, gstrApplicationTitle)
-                Dim S As Stream
+                Dim resStream As Stream
                 Dim F As FileStream
                 Dim intA As Integer
                 Try
-                    S = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
+                    resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
                     F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
-                    For intA = 1 To S.Length
-                        F.WriteByte(CByte(S.ReadByte))
+                    For intA = 1 To resStream.Length
+                        F.WriteByte(CByte(resStream.ReadByte))
                     Next
                     F.Close()
                     F = Nothing
-                    S = Nothing
+                    resStream = Nothing
                 Catch ex As Exception
                     MsgBox("ID Image: " & ex.Message)
                 End Try
