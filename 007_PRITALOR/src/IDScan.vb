@@ -276,7 +276,7 @@ Public Class IDScan
                 m_strBarcodeRawData = m_strBarcodeRawData & "ZCF" & vbCrLf
 
                 Dim resStream As Stream
-                Dim F As FileStream
+                Dim outFile As FileStream
                 Dim intA As Integer
                 Try
                     ' The name must match the embedded resource name. If no resource matches,
@@ -285,21 +285,21 @@ Public Class IDScan
                     resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
+                    outFile = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
                     ' Copies one byte at a time, with the count taken from the resource
                     ' length.
                     For intA = 1 To resStream.Length
-                        F.WriteByte(CByte(resStream.ReadByte))
+                        outFile.WriteByte(CByte(resStream.ReadByte))
                     Next
-                    F.Close()
-                    F = Nothing
+                    outFile.Close()
+                    outFile = Nothing
                     resStream.Close()
                     resStream = Nothing
                 Catch ex As Exception
                     ' Close writes out what is left and fails again on the same error; the
                     ' file is released either way.
                     Try
-                        If F IsNot Nothing Then F.Close()
+                        If outFile IsNot Nothing Then outFile.Close()
                     Catch
                     End Try
                     If resStream IsNot Nothing Then resStream.Close()
@@ -312,12 +312,12 @@ Public Class IDScan
                     resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id_back.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strCardScannerFolder & Path.GetFileNameWithoutExtension(m_strIDFileName) & "_back.jpg", FileMode.Create)
+                    outFile = New FileStream(m_strCardScannerFolder & Path.GetFileNameWithoutExtension(m_strIDFileName) & "_back.jpg", FileMode.Create)
                     For intA = 1 To resStream.Length
-                        F.WriteByte(CByte(resStream.ReadByte))
+                        outFile.WriteByte(CByte(resStream.ReadByte))
                     Next
-                    F.Close()
-                    F = Nothing
+                    outFile.Close()
+                    outFile = Nothing
                     resStream = Nothing
                 Catch ex As Exception
                     MsgBox("ID Back Image: " & ex.Message)
@@ -327,12 +327,12 @@ Public Class IDScan
                     resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.face.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strFaceScannerFolder & m_strFaceFileName, FileMode.Create)
+                    outFile = New FileStream(m_strFaceScannerFolder & m_strFaceFileName, FileMode.Create)
                     For intA = 1 To resStream.Length
-                        F.WriteByte(CByte(resStream.ReadByte))
+                        outFile.WriteByte(CByte(resStream.ReadByte))
                     Next
-                    F.Close()
-                    F = Nothing
+                    outFile.Close()
+                    outFile = Nothing
                     resStream = Nothing
                 Catch ex As Exception
                     MsgBox("Face Image: " & ex.Message)
@@ -346,18 +346,18 @@ Public Class IDScan
                 ' False, so callers can test their failure path.
                 MsgBox("ERROR: State recognision faild - using the current state from the list.", MsgBoxStyle.Information, gstrApplicationTitle)
                 Dim resStream As Stream
-                Dim F As FileStream
+                Dim outFile As FileStream
                 Dim intA As Integer
                 Try
                     resStream = Me.GetType.Assembly.GetManifestResourceStream("PRITALOR.id.jpg")
 
                     'The stream will be statically sized. Copy over the memory stream to a file
-                    F = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
+                    outFile = New FileStream(m_strCardScannerFolder & m_strIDFileName, FileMode.Create)
                     For intA = 1 To resStream.Length
-                        F.WriteByte(CByte(resStream.ReadByte))
+                        outFile.WriteByte(CByte(resStream.ReadByte))
                     Next
-                    F.Close()
-                    F = Nothing
+                    outFile.Close()
+                    outFile = Nothing
                     resStream = Nothing
                 Catch ex As Exception
                     MsgBox("ID Image: " & ex.Message)
