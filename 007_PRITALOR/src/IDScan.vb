@@ -380,7 +380,7 @@ Public Class IDScan
             objScanShell = New clsScanShell
             With objScanShell
                 .CardScanner = m_intCardScanner
-                Dim blnRetValue As Boolean = .ScannerMaintenance(MaintenanceType)
+                .ScannerMaintenance(MaintenanceType)
             End With
             objScanShell = Nothing
         End If
