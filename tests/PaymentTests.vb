@@ -141,8 +141,8 @@ Public Class PaymentTests
             ' width the grid's last column would get a negative width.
             Reports.My.MyProject.Forms.PaymentEntryForm3.dgAmtPaid.Width = 1000
             WithDialog(Of PaymentEntryForm3)(Sub() Press(booking, "OnApplyBookingClick", booking.lnkAmountPaid), Sub(f) f.Close())
-            Assert.Equal(Format(0, AppState.TempPath), booking.txtTotalAmtPaid.Text)
-            Assert.Equal(Format(0, AppState.TempPath), booking.txtAuthorizePayment.Text)
+            Assert.Equal(Format(0, AppState.AmountFormat), booking.txtTotalAmtPaid.Text)
+            Assert.Equal(Format(0, AppState.AmountFormat), booking.txtAuthorizePayment.Text)
         Finally
             Reports.My.MyProject.Forms.ReservationForm = Nothing
         End Try
@@ -171,7 +171,7 @@ Public Class PaymentTests
             booking.FieldValues = New Dictionary(Of Integer, String) From {{216, "0"}}
             booking.txtTotalOtherChargesAmt.Text = "55"
             WithDialog(Of OtherChargesForm)(Sub() Press(booking, "OnSubmitClick", booking.lnkOtherCharges), Sub(f) f.Close())
-            Assert.Equal(Format(0, AppState.TempPath), booking.txtTotalOtherChargesAmt.Text)
+            Assert.Equal(Format(0, AppState.AmountFormat), booking.txtTotalOtherChargesAmt.Text)
         Finally
             Reports.My.MyProject.Forms.ReservationForm = Nothing
         End Try
@@ -267,7 +267,7 @@ Public Class PaymentTests
                     f.txtDiscountAmount.Text = "25"
                     f.btnOK.PerformClick()
                 End Sub, DialogResult.Yes)
-            Assert.Equal(Format(25, AppState.TempPath), folio.txtDiscountAmount.Text)
+            Assert.Equal(Format(25, AppState.AmountFormat), folio.txtDiscountAmount.Text)
         Finally
             AppState.RefreshInterval = cap
             Reports.My.MyProject.Forms.DiscountDialog = Nothing

@@ -156,9 +156,9 @@ Public Class AccountReportForm
                             paymentIDResponse = paymentGateway.GetPaymentID(CInt(Val(reader.Item("CardIdentificationCode"))), Nothing)
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                         End If
-                        ' AppState.TempPath is passed as the format pattern for both dates.
-                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
-                        newRow("TRSTDATE") = Format(reader.Item("TransactionDate"), AppState.TempPath)
+                        ' AppState.AmountFormat is passed as the format pattern for both dates.
+                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
+                        newRow("TRSTDATE") = Format(reader.Item("TransactionDate"), AppState.AmountFormat)
                         ds.Tables("dgdReport").Rows.Add(newRow)
                     End While
                 End If
@@ -225,8 +225,8 @@ Public Class AccountReportForm
                             paymentIDResponse = paymentGateway.GetPaymentID(CInt(Val(reader.Item("CardIdentificationCode"))), Nothing)
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                         End If
-                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
-                        newRow("TRSTDATE") = Format(reader.Item("TransactionDate"), AppState.TempPath)
+                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
+                        newRow("TRSTDATE") = Format(reader.Item("TransactionDate"), AppState.AmountFormat)
                         ds.Tables("dgdReport").Rows.Add(newRow)
                     End While
                 End If
@@ -288,10 +288,10 @@ Public Class AccountReportForm
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                             newRow("SECODE") = paymentIDResponse.AuthenticationCode
                         End If
-                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
+                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
                         ' This query selects no TransactionDate, so TRSTDATE repeats the payment
                         ' date to keep the shared report layout filled.
-                        newRow("TRSTDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
+                        newRow("TRSTDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
                         ds.Tables("dgdReport").Rows.Add(newRow)
                     End While
                 End If
@@ -352,8 +352,8 @@ Public Class AccountReportForm
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                             newRow("SECODE") = paymentIDResponse.AuthenticationCode
                         End If
-                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
-                        newRow("TRSTDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
+                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
+                        newRow("TRSTDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
                         ds.Tables("dgdReport").Rows.Add(newRow)
                     End While
                 End If
@@ -411,8 +411,8 @@ Public Class AccountReportForm
                             newRow("ICARDNumber") = paymentIDResponse.CardNumber
                             newRow("SECODE") = paymentIDResponse.AuthenticationCode
                         End If
-                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
-                        newRow("TRSTDATE") = Format(reader.Item("AddedDate"), AppState.TempPath)
+                        newRow("PDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
+                        newRow("TRSTDATE") = Format(reader.Item("AddedDate"), AppState.AmountFormat)
                         ds.Tables("dgdReport").Rows.Add(newRow)
                     End While
                 End If

@@ -92,7 +92,7 @@ Public Class AllocationDialog
             Me.hgGroupDetails.ValuesPrimary.Heading = MessageCatalog.GetMessage(477, StringFields.Pay_Group_ID) + strAccount
             txtPayType.Text = strPayType
             txtDate.Text = dtePayDate
-            txtAmount.Text = Format(dblAmount, AppState.TempPath)
+            txtAmount.Text = Format(dblAmount, AppState.AmountFormat)
             txtPayType.ReadOnly = True
             txtDate.ReadOnly = True
             txtAmount.ReadOnly = True
@@ -146,8 +146,8 @@ Public Class AllocationDialog
             For i = 0 To dgList.Rows.Count - 1
                 dblTotalAllocate = dblTotalAllocate + Val(dgList.Rows(i).Cells(9).Value)
             Next
-            txtAllocatedAmount.Text = Format(dblTotalAllocate, AppState.TempPath)
-            txtUnallocatedAmount.Text = Format(Val(txtAmount.Text) - Val(txtAllocatedAmount.Text), AppState.TempPath)
+            txtAllocatedAmount.Text = Format(dblTotalAllocate, AppState.AmountFormat)
+            txtUnallocatedAmount.Text = Format(Val(txtAmount.Text) - Val(txtAllocatedAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(strModuleName + StringFields.Err_Calculate_Totals, ex.Message, "")
         End Try
@@ -174,7 +174,7 @@ Public Class AllocationDialog
                 For j = 0 To .Rows.Count - 1
                     ' Both values pass through Format before comparing, so an allocation that
                     ' exceeds column 8 only below the format's precision is not shown bold.
-                    If Val(Format(Val(.Rows(j).Cells(8).Value), AppState.TempPath)) < Val(Format(Val(.Rows(j).Cells(9).Value), AppState.TempPath)) Then
+                    If Val(Format(Val(.Rows(j).Cells(8).Value), AppState.AmountFormat)) < Val(Format(Val(.Rows(j).Cells(9).Value), AppState.AmountFormat)) Then
                         .Rows(j).Cells(8).Style.Font = New Drawing.Font(StringFields.Font_Name, 9, FontStyle.Bold)
                         .Rows(j).Cells(9).Style.Font = New Drawing.Font(StringFields.Font_Name, 9, FontStyle.Bold)
                     Else
@@ -219,14 +219,14 @@ Public Class AllocationDialog
                             Do While i <= .RowCount - 1 And dblAmount1 > 0
                                 If Val(.Rows(i).Cells(8).Value) > 0 Then
                                     If dblAmount1 - Val(.Rows(i).Cells(8).Value) > 0 Then
-                                        .Rows(i).Cells(9).Value = Format(Val(.Rows(i).Cells(8).Value), AppState.TempPath)
+                                        .Rows(i).Cells(9).Value = Format(Val(.Rows(i).Cells(8).Value), AppState.AmountFormat)
                                     Else
-                                        .Rows(i).Cells(9).Value = Format(dblAmount1, AppState.TempPath)
+                                        .Rows(i).Cells(9).Value = Format(dblAmount1, AppState.AmountFormat)
                                     End If
                                     ' The formatted string is converted back to Double, so the
                                     ' remainder is rounded at every step and matches the displayed
                                     ' amounts.
-                                    dblAmount1 = Format(dblAmount1 - Val(Format(Val(.Rows(i).Cells(8).Value), AppState.TempPath)), AppState.TempPath)
+                                    dblAmount1 = Format(dblAmount1 - Val(Format(Val(.Rows(i).Cells(8).Value), AppState.AmountFormat)), AppState.AmountFormat)
                                 End If
 
                                 i = i + 1
@@ -235,13 +235,13 @@ Public Class AllocationDialog
                             ' remaining 50 is added to the last row visited if its column 8 is
                             ' positive, making 70.
                             If dblAmount1 > 0 Then
-                                If Val(.Rows(i - 1).Cells(8).Value) > 0 Then .Rows(i - 1).Cells(9).Value = Format(Val(.Rows(i - 1).Cells(9).Value) + dblAmount1, AppState.TempPath)
+                                If Val(.Rows(i - 1).Cells(8).Value) > 0 Then .Rows(i - 1).Cells(9).Value = Format(Val(.Rows(i - 1).Cells(9).Value) + dblAmount1, AppState.AmountFormat)
                             Else
                                 ' Rows the payment never reached are cleared, so allocations from
                                 ' an earlier fill do not linger.
                                 If i <= .RowCount - 1 Then
                                     Do While i <= .RowCount - 1
-                                        .Rows(i).Cells(9).Value = Format(0, AppState.TempPath)
+                                        .Rows(i).Cells(9).Value = Format(0, AppState.AmountFormat)
                                         i = i + 1
                                     Loop
                                 End If
@@ -264,7 +264,7 @@ Public Class AllocationDialog
                                 ' payment, which btnOK then rejects as unallocated.
                                 subAllocate = dblAmount1 / intCountRestock
                                 For k = 0 To .RowCount - 1
-                                    If Val(.Rows(k).Cells(8).Value) > 0 Then .Rows(k).Cells(9).Value = Format(subAllocate, AppState.TempPath)
+                                    If Val(.Rows(k).Cells(8).Value) > 0 Then .Rows(k).Cells(9).Value = Format(subAllocate, AppState.AmountFormat)
                                 Next
                             End If
                         End With
@@ -281,20 +281,20 @@ Public Class AllocationDialog
                             Do While i <= .RowCount - 1 And dblAmount1 < 0
                                 If Val(.Rows(i).Cells(8).Value) < 0 Then
                                     If dblAmount1 - Val(.Rows(i).Cells(8).Value) < 0 Then
-                                        .Rows(i).Cells(9).Value = Format(Val(.Rows(i).Cells(8).Value), AppState.TempPath)
+                                        .Rows(i).Cells(9).Value = Format(Val(.Rows(i).Cells(8).Value), AppState.AmountFormat)
                                     Else
-                                        .Rows(i).Cells(9).Value = Format(dblAmount1, AppState.TempPath)
+                                        .Rows(i).Cells(9).Value = Format(dblAmount1, AppState.AmountFormat)
                                     End If
-                                    dblAmount1 = Format(dblAmount1 - Val(Format(.Rows(i).Cells(8).Value, AppState.TempPath)), AppState.TempPath)
+                                    dblAmount1 = Format(dblAmount1 - Val(Format(.Rows(i).Cells(8).Value, AppState.AmountFormat)), AppState.AmountFormat)
                                 End If
                                 i = i + 1
                             Loop
                             If dblAmount1 < 0 Then
-                                If Val(.Rows(i - 1).Cells(9).Value) < 0 Then .Rows(i - 1).Cells(9).Value = Format((.Rows(i - 1).Cells(9).Value + dblAmount1), AppState.TempPath)
+                                If Val(.Rows(i - 1).Cells(9).Value) < 0 Then .Rows(i - 1).Cells(9).Value = Format((.Rows(i - 1).Cells(9).Value + dblAmount1), AppState.AmountFormat)
                             Else
                                 If i <= .RowCount - 1 Then
                                     Do While i <= .RowCount - 1
-                                        .Rows(i).Cells(9).Value = Format(0, AppState.TempPath)
+                                        .Rows(i).Cells(9).Value = Format(0, AppState.AmountFormat)
                                         i = i + 1
                                     Loop
                                 End If
@@ -311,7 +311,7 @@ Public Class AllocationDialog
                             If intCountRestock > 0 Then
                                 subAllocate = dblAmount1 / intCountRestock
                                 For k = 0 To .Rows.Count - 1
-                                    If Val(.Rows(k).Cells(8).Value) < 0 Then .Rows(k).Cells(9).Value = Format(subAllocate, AppState.TempPath)
+                                    If Val(.Rows(k).Cells(8).Value) < 0 Then .Rows(k).Cells(9).Value = Format(subAllocate, AppState.AmountFormat)
                                 Next
                             End If
                         End With
@@ -441,7 +441,7 @@ Public Class AllocationDialog
 
             ' The total is rounded with the same format as the text box, so a difference below its
             ' precision does not count as exceeding.
-            If Val(Format(dblAllocateAmount, AppState.TempPath)) > Val(txtAmount.Text) Then
+            If Val(Format(dblAllocateAmount, AppState.AmountFormat)) > Val(txtAmount.Text) Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetMessage(301, StringFields.Exceeds_Payment_Amount_Error), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If

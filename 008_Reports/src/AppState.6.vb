@@ -716,7 +716,7 @@ Partial Module AppState
                                       Format(regAddCharges, amountFormat) & Resources2.StringTable.GetString2(228696) & _
                                       CStr(Val(totalAddCharge)) & Resources2.StringTable.GetString2(228700) & _
                                       CStr(Val(additionalCharges)) & Resources2.StringTable.GetString2(228704) & _
-                                      CStr(CDbl(Format(regAddCharges, TempPath)) + totalAddCharge + additionalCharges) & Resources2.StringTable.GetString2(228708) & _
+                                      CStr(CDbl(Format(regAddCharges, AppState.AmountFormat)) + totalAddCharge + additionalCharges) & Resources2.StringTable.GetString2(228708) & _
                                       CStr(others) & Resources2.StringTable.GetString2(228712) & _
                                       registeredBT & Resources2.StringTable.GetString2(228716) & _
                                       CStr(acadGroupId) & Resources2.StringTable.GetString2(228720)

@@ -78,7 +78,7 @@ Partial Module AppState
     Public ShortDateFormat As String = ""
     Public ImportPath As String = ""
     Public ExportPath As String = ""
-    Public TempPath As String = ""
+    Public AmountFormat As String = ""
     Public ReportHeader1 As String
     Public AddressLine1 As String
     Public AddressLine2 As String

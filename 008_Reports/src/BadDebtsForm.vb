@@ -156,7 +156,7 @@ Public Class BadDebtsForm
 
                 .Columns(4).DefaultCellStyle.Format = AppState.dateFormat
                 .Columns(5).DefaultCellStyle.Format = AppState.dateFormat
-                .Columns(6).DefaultCellStyle.Format = AppState.TempPath
+                .Columns(6).DefaultCellStyle.Format = AppState.AmountFormat
                 .Columns(6).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             End With
 
@@ -210,7 +210,7 @@ Public Class BadDebtsForm
 
             ' With rows of 100 and 250 and only the 250 row ticked, this reads "refund 250 ... out
             ' of your existing 350", with both numbers in the configured format.
-            hgBottom.ValuesSecondary.Description = "You are about to refund " & Format(dTotalRefund, AppState.TempPath) & " credits out of your existing " & Format(dTotalDebts, AppState.TempPath)
+            hgBottom.ValuesSecondary.Description = "You are about to refund " & Format(dTotalRefund, AppState.AmountFormat) & " credits out of your existing " & Format(dTotalDebts, AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(sFormName & ".DisplayTotals", ex.Message, "")

@@ -107,7 +107,7 @@ Public Class BalanceReportForm
             CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297596), rptDoc).Text = AppState.CurrentModule
             CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297600), rptDoc).Text = Format(dtpFromDate.Value.Date, AppState.ReportFilter)
             CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297604), rptDoc).Text = Format(dtpToDate.Value.Date, AppState.ReportFilter)
-            CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297608), rptDoc).Text = Format(_Balance, AppState.TempPath)
+            CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297608), rptDoc).Text = Format(_Balance, AppState.AmountFormat)
             ' Each click loads a fresh document, so both branches set these objects explicitly
             ' instead of relying on an earlier run's state.
             If chkShowBalance.Checked = False Then

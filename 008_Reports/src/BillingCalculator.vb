@@ -283,9 +283,9 @@ Partial Public Class BillingCalculator
 
                         ' When amounts are hidden, the three amount columns get fixed text from
                         ' the string table in place of the source values.
-                        row(Resources2.StringTable.GetString2(30276)) = Format(Resources2.StringTable.GetString2(30280), AppState.TempPath)
-                        row(Resources2.StringTable.GetString2(30284)) = Format(Resources2.StringTable.GetString2(30288), AppState.TempPath)
-                        row(Resources2.StringTable.GetString2(30292)) = Format(Resources2.StringTable.GetString2(30296), AppState.TempPath)
+                        row(Resources2.StringTable.GetString2(30276)) = Format(Resources2.StringTable.GetString2(30280), AppState.AmountFormat)
+                        row(Resources2.StringTable.GetString2(30284)) = Format(Resources2.StringTable.GetString2(30288), AppState.AmountFormat)
+                        row(Resources2.StringTable.GetString2(30292)) = Format(Resources2.StringTable.GetString2(30296), AppState.AmountFormat)
 
                     End If
 
@@ -516,9 +516,9 @@ Partial Public Class BillingCalculator
                         row(Resources2.StringTable.GetString2(30560)) = source.Rows(rowIndex)(Resources2.StringTable.GetString2(30564))
 
                     Else
-                        row(Resources2.StringTable.GetString2(30568)) = Format(Resources2.StringTable.GetString2(30572), AppState.TempPath)
-                        row(Resources2.StringTable.GetString2(30576)) = Format(Resources2.StringTable.GetString2(30580), AppState.TempPath)
-                        row(Resources2.StringTable.GetString2(30584)) = Format(Resources2.StringTable.GetString2(30588), AppState.TempPath)
+                        row(Resources2.StringTable.GetString2(30568)) = Format(Resources2.StringTable.GetString2(30572), AppState.AmountFormat)
+                        row(Resources2.StringTable.GetString2(30576)) = Format(Resources2.StringTable.GetString2(30580), AppState.AmountFormat)
+                        row(Resources2.StringTable.GetString2(30584)) = Format(Resources2.StringTable.GetString2(30588), AppState.AmountFormat)
                     End If
 
                     row(Resources2.StringTable.GetString2(30592)) = source.Rows(rowIndex)(Resources2.StringTable.GetString2(30596))

@@ -893,10 +893,10 @@ Public Class BillingRepository
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42372)).Value = CDate(rowUnidad(Resources2.StringTable.GetString2(42376)))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42380)).Value = CDate(rowUnidad(Resources2.StringTable.GetString2(42384)))
                                 ' Val turns text that does not start with a number into 0 before
-                                ' it is formatted with AppState.TempPath.
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42388)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42392))), AppState.TempPath)
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42396)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42400))), AppState.TempPath)
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42404)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42408))), AppState.TempPath)
+                                ' it is formatted with AppState.AmountFormat.
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42388)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42392))), AppState.AmountFormat)
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42396)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42400))), AppState.AmountFormat)
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42404)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42408))), AppState.AmountFormat)
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42412)).Value = rowUnidad(Resources2.StringTable.GetString2(42416))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42420)).Value = rowUnidad(Resources2.StringTable.GetString2(42424))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42428)).Value = rowUnidad(Resources2.StringTable.GetString2(42432))
@@ -906,7 +906,7 @@ Public Class BillingRepository
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42460)).Value = rowUnidad(Resources2.StringTable.GetString2(42464))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42468)).Value = rowUnidad(Resources2.StringTable.GetString2(42472))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42476)).Value = rowUnidad(Resources2.StringTable.GetString2(42480))
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42484)).Value = Format(rowUnidad(Resources2.StringTable.GetString2(42488)), AppState.TempPath)
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42484)).Value = Format(rowUnidad(Resources2.StringTable.GetString2(42488)), AppState.AmountFormat)
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42492)).Value = rowUnidad(Resources2.StringTable.GetString2(42496))
 
                                 Dim intPrecapturaEvento As Integer = Of_Grid.Rows(mvarRowIndex).Cells(COJ).Value
@@ -1010,9 +1010,9 @@ Public Class BillingRepository
                                 ' CDate on DBNull ends the whole row loop here too.
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42676)).Value = CDate(rowUnidad(Resources2.StringTable.GetString2(42680)))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42684)).Value = CDate(rowUnidad(Resources2.StringTable.GetString2(42688)))
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42692)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42696))), AppState.TempPath)
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42700)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42704))), AppState.TempPath)
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42708)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42712))), AppState.TempPath)
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42692)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42696))), AppState.AmountFormat)
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42700)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42704))), AppState.AmountFormat)
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42708)).Value = Format(Val(rowUnidad(Resources2.StringTable.GetString2(42712))), AppState.AmountFormat)
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42716)).Value = rowUnidad(Resources2.StringTable.GetString2(42720))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42724)).Value = rowUnidad(Resources2.StringTable.GetString2(42728))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42732)).Value = rowUnidad(Resources2.StringTable.GetString2(42736))
@@ -1022,7 +1022,7 @@ Public Class BillingRepository
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42764)).Value = rowUnidad(Resources2.StringTable.GetString2(42768))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42772)).Value = rowUnidad(Resources2.StringTable.GetString2(42776))
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42780)).Value = rowUnidad(Resources2.StringTable.GetString2(42784))
-                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42788)).Value = Format(rowUnidad(Resources2.StringTable.GetString2(42792)), AppState.TempPath)
+                                .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42788)).Value = Format(rowUnidad(Resources2.StringTable.GetString2(42792)), AppState.AmountFormat)
                                 .Rows(mvarRowIndex).Cells(Resources2.StringTable.GetString2(42796)).Value = rowUnidad(Resources2.StringTable.GetString2(42800))
 
                                 Dim intPrecapturaEvento As Integer = Of_Grid.Rows(mvarRowIndex).Cells(COK).Value

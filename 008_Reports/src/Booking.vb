@@ -324,12 +324,12 @@ Public Class Booking
 
                 With .Columns(4)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
 
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
             End With
 

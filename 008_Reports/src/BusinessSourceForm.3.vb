@@ -28,20 +28,20 @@ Partial Public Class BusinessSourceForm
                     ' it.
                     dtpCreationDate.Enabled = False
                     chkIsCommissionApply.Checked = .GetPublished()
-                    txtOpeningBalCommission.Text = Format(.GetTax(), AppState.TempPath)
+                    txtOpeningBalCommission.Text = Format(.GetTax(), AppState.AmountFormat)
                     txtcommissionDueDays.Text = .GetSequence()
                     cboCommissionOn.SelectedIndex = .GetArchived()
-                    txtCommissionAmt.Text = Format(.GetMargin(), AppState.TempPath)
-                    txtPercentageOnRent.Text = Format(.GetWidth(), AppState.TempPath)
-                    txtOccupancyPer.Text = Format(.GetHeight(), AppState.TempPath)
-                    txtPercentageOnOtherCharge.Text = Format(.GetDepth(), AppState.TempPath)
-                    txtSalesTaxPer.Text = Format(.GetWeight(), AppState.TempPath)
+                    txtCommissionAmt.Text = Format(.GetMargin(), AppState.AmountFormat)
+                    txtPercentageOnRent.Text = Format(.GetWidth(), AppState.AmountFormat)
+                    txtOccupancyPer.Text = Format(.GetHeight(), AppState.AmountFormat)
+                    txtPercentageOnOtherCharge.Text = Format(.GetDepth(), AppState.AmountFormat)
+                    txtSalesTaxPer.Text = Format(.GetWeight(), AppState.AmountFormat)
                     chkIsCreditApply.Checked = .GetLocked()
-                    txtOpeningBalanceCredit.Text = Format(.GetAmount(), AppState.TempPath)
+                    txtOpeningBalanceCredit.Text = Format(.GetAmount(), AppState.AmountFormat)
 
                     txtCreditdays.Text = .GetQuantity()
-                    txtCreditLimit.Text = Format(.GetDiscount(), AppState.TempPath)
-                    txtCreditBalance.Text = Format(.GetTotal(), AppState.TempPath)
+                    txtCreditLimit.Text = Format(.GetDiscount(), AppState.AmountFormat)
+                    txtCreditBalance.Text = Format(.GetTotal(), AppState.AmountFormat)
 
                     ' These baselines are read back from the formatted text, so they carry the
                     ' display rounding. Val stops at the first character it cannot parse, so the
@@ -228,18 +228,18 @@ Partial Public Class BusinessSourceForm
             txtMiddleName.Text = ""
             txtLastName.Text = ""
             txtDescription.Text = ""
-            txtOpeningBalCommission.Text = Format(0, AppState.TempPath)
+            txtOpeningBalCommission.Text = Format(0, AppState.AmountFormat)
             txtcommissionDueDays.Text = ""
-            txtCommissionAmt.Text = Format(0, AppState.TempPath)
-            txtPercentageOnRent.Text = Format(0, AppState.TempPath)
-            txtOccupancyPer.Text = Format(0, AppState.TempPath)
-            txtPercentageOnOtherCharge.Text = Format(0, AppState.TempPath)
-            txtSalesTaxPer.Text = Format(0, AppState.TempPath)
-            txtOpeningBalanceCredit.Text = Format(0, AppState.TempPath)
+            txtCommissionAmt.Text = Format(0, AppState.AmountFormat)
+            txtPercentageOnRent.Text = Format(0, AppState.AmountFormat)
+            txtOccupancyPer.Text = Format(0, AppState.AmountFormat)
+            txtPercentageOnOtherCharge.Text = Format(0, AppState.AmountFormat)
+            txtSalesTaxPer.Text = Format(0, AppState.AmountFormat)
+            txtOpeningBalanceCredit.Text = Format(0, AppState.AmountFormat)
             txtOpeningBalanceCredit.Enabled = True
             txtCreditdays.Text = ""
-            txtCreditLimit.Text = Format(0, AppState.TempPath)
-            txtCreditBalance.Text = Format(0, AppState.TempPath)
+            txtCreditLimit.Text = Format(0, AppState.AmountFormat)
+            txtCreditBalance.Text = Format(0, AppState.AmountFormat)
             chkActive.Checked = True
 
             tbBusinessSource.SelectedIndex = 0

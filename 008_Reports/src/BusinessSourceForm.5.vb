@@ -326,13 +326,13 @@ Partial Public Class BusinessSourceForm
             ' only one rule set ever carries a value.
             If cboCommissionOn.SelectedIndex = 0 Then 'Commission on Total
                 blnEnableCommissionOnTotal = True
-                txtPercentageOnRent.Text = Format(0, AppState.TempPath)
-                txtOccupancyPer.Text = Format(0, AppState.TempPath)
-                txtPercentageOnOtherCharge.Text = Format(0, AppState.TempPath)
-                txtSalesTaxPer.Text = Format(0, AppState.TempPath)
+                txtPercentageOnRent.Text = Format(0, AppState.AmountFormat)
+                txtOccupancyPer.Text = Format(0, AppState.AmountFormat)
+                txtPercentageOnOtherCharge.Text = Format(0, AppState.AmountFormat)
+                txtSalesTaxPer.Text = Format(0, AppState.AmountFormat)
             Else
                 blnEnableCommissionOnTotal = False
-                txtCommissionAmt.Text = Format(0, AppState.TempPath)
+                txtCommissionAmt.Text = Format(0, AppState.AmountFormat)
             End If
 
             txtCommissionAmt.Enabled = blnEnableCommissionOnTotal
@@ -468,7 +468,7 @@ Partial Public Class BusinessSourceForm
         Try
             ' This raises TextChanged the same way as the credit limit does. The stored opening
             ' balance keeps the balance from being adjusted twice.
-            txtOpeningBalanceCredit.Text = Format(Val(txtOpeningBalanceCredit.Text), AppState.TempPath)
+            txtOpeningBalanceCredit.Text = Format(Val(txtOpeningBalanceCredit.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(119664), ex.Message, "")
         End Try
@@ -499,20 +499,20 @@ Partial Public Class BusinessSourceForm
                 If _basePrice <> Val(txtCreditLimit.Text) Then
                     ' Raising the limit from 1000 to 1500 gives restVal = -500, and subtracting it
                     ' adds 500 to the balance.
-                    restVal = Format(Val(_basePrice) - Val(txtCreditLimit.Text), AppState.TempPath)
-                    txtCreditBalance.Text = Format(Val(txtCreditBalance.Text) - restVal, AppState.TempPath)
+                    restVal = Format(Val(_basePrice) - Val(txtCreditLimit.Text), AppState.AmountFormat)
+                    txtCreditBalance.Text = Format(Val(txtCreditBalance.Text) - restVal, AppState.AmountFormat)
                     _basePrice = Val(txtCreditLimit.Text)
                 End If
                 If _commissionRate <> Val(txtOpeningBalanceCredit.Text) Then
                     ' Raising the opening balance from 200 to 300 gives restVal = -100, and adding
                     ' it takes 100 off the balance.
-                    restVal = Format(Val(_commissionRate) - Val(txtOpeningBalanceCredit.Text), AppState.TempPath)
-                    txtCreditBalance.Text = Format(Val(txtCreditBalance.Text) + restVal, AppState.TempPath)
+                    restVal = Format(Val(_commissionRate) - Val(txtOpeningBalanceCredit.Text), AppState.AmountFormat)
+                    txtCreditBalance.Text = Format(Val(txtCreditBalance.Text) + restVal, AppState.AmountFormat)
                     _commissionRate = Val(txtOpeningBalanceCredit.Text)
                 End If
             Else
                 ' With a limit of 1000 and an opening balance of 200 the balance is 800.
-                txtCreditBalance.Text = Format(Val(txtCreditLimit.Text) - Val(txtOpeningBalanceCredit.Text), AppState.TempPath)
+                txtCreditBalance.Text = Format(Val(txtCreditLimit.Text) - Val(txtOpeningBalanceCredit.Text), AppState.AmountFormat)
             End If
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(119672), ex.Message, "")
@@ -524,7 +524,7 @@ Partial Public Class BusinessSourceForm
         Try
             ' Reformatting changes Text and so raises TextChanged. RecalculateCreditBalance then
             ' finds no difference from the stored limit unless the formatting changed the number.
-            txtCreditLimit.Text = Format(Val(txtCreditLimit.Text), AppState.TempPath)
+            txtCreditLimit.Text = Format(Val(txtCreditLimit.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(119676), ex.Message, "")
 
@@ -547,7 +547,7 @@ Partial Public Class BusinessSourceForm
         Try
             ' Val reads only up to the first character that is not numeric, so "12abc" becomes 12
             ' and text with no number becomes 0.
-            txtPercentageOnRent.Text = Format(Val(txtPercentageOnRent.Text), AppState.TempPath)
+            txtPercentageOnRent.Text = Format(Val(txtPercentageOnRent.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(119684), ex.Message, "")
 
@@ -561,7 +561,7 @@ Partial Public Class BusinessSourceForm
 
     Private Sub FormatOpeningBalCommission(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtOpeningBalCommission.LostFocus
         Try
-            txtOpeningBalCommission.Text = Format(Val(txtOpeningBalCommission.Text), AppState.TempPath)
+            txtOpeningBalCommission.Text = Format(Val(txtOpeningBalCommission.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(119688), ex.Message, "")
 
@@ -571,7 +571,7 @@ Partial Public Class BusinessSourceForm
 
     Private Sub FormatCommissionAmt(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCommissionAmt.LostFocus
         Try
-            txtCommissionAmt.Text = Format(Val(txtCommissionAmt.Text), AppState.TempPath)
+            txtCommissionAmt.Text = Format(Val(txtCommissionAmt.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(119692), ex.Message, "")
 

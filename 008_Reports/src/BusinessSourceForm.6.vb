@@ -24,7 +24,7 @@ Partial Public Class BusinessSourceForm
 
     Private Sub FormatOccupancyOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtOccupancyPer.LostFocus
         Try
-            txtOccupancyPer.Text = Format(Val(txtOccupancyPer.Text), AppState.TempPath)
+            txtOccupancyPer.Text = Format(Val(txtOccupancyPer.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(119700), ex.Message, "")
         End Try
@@ -32,7 +32,7 @@ Partial Public Class BusinessSourceForm
 
     Private Sub FormatOtherChargePercentOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPercentageOnOtherCharge.LostFocus
         Try
-            txtPercentageOnOtherCharge.Text = Format(Val(txtPercentageOnOtherCharge.Text), AppState.TempPath)
+            txtPercentageOnOtherCharge.Text = Format(Val(txtPercentageOnOtherCharge.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(119704), ex.Message, "")
         End Try
@@ -48,7 +48,7 @@ Partial Public Class BusinessSourceForm
 
     Private Sub FormatSalesTaxOnLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSalesTaxPer.LostFocus
         Try
-            txtSalesTaxPer.Text = Format(Val(txtSalesTaxPer.Text), AppState.TempPath)
+            txtSalesTaxPer.Text = Format(Val(txtSalesTaxPer.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(119712), ex.Message, "")
         End Try
@@ -57,7 +57,7 @@ Partial Public Class BusinessSourceForm
     Private Sub ValidateRentPercent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPercentageOnRent.Validating
         If Val(txtPercentageOnRent.Text) > 100 Then
             zaldetiaMessageBox.zaldetiaMsgBox.Show(MessageCatalog.GetMessage(203, ResourceStrings.StringTable.GetString(119716)), AppState.AppTitle, zaldetiaMessageBox.MessageBoxButtons.OK, zaldetiaMessageBox.MessageBoxIcon.Warning)
-            Me.txtPercentageOnRent.Text = Format(0, AppState.TempPath)
+            Me.txtPercentageOnRent.Text = Format(0, AppState.AmountFormat)
             e.Cancel = True
         End If
     End Sub
@@ -65,7 +65,7 @@ Partial Public Class BusinessSourceForm
     Private Sub ValidateOccupancyPercent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtOccupancyPer.Validating
         If Val(txtOccupancyPer.Text) > 100 Then
             zaldetiaMessageBox.zaldetiaMsgBox.Show(MessageCatalog.GetMessage(203, ResourceStrings.StringTable.GetString(119720)), AppState.AppTitle, zaldetiaMessageBox.MessageBoxButtons.OK, zaldetiaMessageBox.MessageBoxIcon.Warning)
-            Me.txtOccupancyPer.Text = Format(0, AppState.TempPath)
+            Me.txtOccupancyPer.Text = Format(0, AppState.AmountFormat)
             e.Cancel = True
         End If
     End Sub
@@ -73,7 +73,7 @@ Partial Public Class BusinessSourceForm
     Private Sub ValidateOtherChargePercent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPercentageOnOtherCharge.Validating
         If Val(txtPercentageOnOtherCharge.Text) > 100 Then
             zaldetiaMessageBox.zaldetiaMsgBox.Show(MessageCatalog.GetMessage(203, ResourceStrings.StringTable.GetString(119724)), AppState.AppTitle, zaldetiaMessageBox.MessageBoxButtons.OK, zaldetiaMessageBox.MessageBoxIcon.Warning)
-            Me.txtPercentageOnOtherCharge.Text = Format(0, AppState.TempPath)
+            Me.txtPercentageOnOtherCharge.Text = Format(0, AppState.AmountFormat)
             e.Cancel = True
         End If
     End Sub
@@ -81,7 +81,7 @@ Partial Public Class BusinessSourceForm
     Private Sub ValidateSalesTaxPercent(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSalesTaxPer.Validating
         If Val(txtSalesTaxPer.Text) > 100 Then
             zaldetiaMessageBox.zaldetiaMsgBox.Show(MessageCatalog.GetMessage(204, ResourceStrings.StringTable.GetString(119728)), AppState.AppTitle, zaldetiaMessageBox.MessageBoxButtons.OK, zaldetiaMessageBox.MessageBoxIcon.Warning)
-            Me.txtSalesTaxPer.Text = Format(0, AppState.TempPath)
+            Me.txtSalesTaxPer.Text = Format(0, AppState.AmountFormat)
             e.Cancel = True
         End If
     End Sub
@@ -106,7 +106,7 @@ Partial Public Class BusinessSourceForm
 
     Private Sub FormatSelectedRowValues(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPet.LostFocus, txtInfant.LostFocus, txtChild.LostFocus, txtTeen.LostFocus, txtAdult.LostFocus, txtBaseRate.LostFocus
         If sender.Text = "" Then
-            sender.Text = Format(Val(sender.Text), AppState.TempPath)
+            sender.Text = Format(Val(sender.Text), AppState.AmountFormat)
         Else
             sender.Text = Format(Val(sender.Text), ResourceStrings.StringTable.GetString(119752))
         End If

@@ -140,12 +140,12 @@ Public Class BusinessSourceListForm
                     .Columns(8).HeaderText = MessageCatalog.GetText(180, "Manager")
 
                     .Columns(9).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .Columns(9).DefaultCellStyle.Format = AppState.TempPath
+                    .Columns(9).DefaultCellStyle.Format = AppState.AmountFormat
                     .Columns(11).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .Columns(11).DefaultCellStyle.Format = AppState.TempPath
+                    .Columns(11).DefaultCellStyle.Format = AppState.AmountFormat
 
                     .Columns(10).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .Columns(10).DefaultCellStyle.Format = AppState.TempPath
+                    .Columns(10).DefaultCellStyle.Format = AppState.AmountFormat
 
                     .Columns(9).HeaderText = "Due"
 
@@ -164,7 +164,7 @@ Public Class BusinessSourceListForm
 
                         dDueAmt = dtCurrentDueDates(cBSListGrid.Rows.Item(inI).Cells(1).Value)
 
-                        cBSListGrid.Rows.Item(inI).Cells(9).Value = Format(dDueAmt, AppState.TempPath)
+                        cBSListGrid.Rows.Item(inI).Cells(9).Value = Format(dDueAmt, AppState.AmountFormat)
 
                     Else
 

@@ -240,7 +240,7 @@ Public Class BusinessSourceReportForm
                 newRow.Item(Resources2.StringTable.GetString2(299460)) = 0
                 newRow.Item(Resources2.StringTable.GetString2(299464)) = Val(reader.Item(Resources2.StringTable.GetString2(299468))) + Val(reader.Item(Resources2.StringTable.GetString2(299472))) + Val(reader.Item(Resources2.StringTable.GetString2(299476)))
                 newRow.Item(Resources2.StringTable.GetString2(299480)) = 0
-                newRow.Item(Resources2.StringTable.GetString2(299484)) = Format(reader.Item(Resources2.StringTable.GetString2(299488)), AppState.TempPath)
+                newRow.Item(Resources2.StringTable.GetString2(299484)) = Format(reader.Item(Resources2.StringTable.GetString2(299488)), AppState.AmountFormat)
 
                 summaryTable.Rows.Add(newRow)
 
@@ -289,7 +289,7 @@ Public Class BusinessSourceReportForm
             averageValue = IIf(countTotal = 0, 0, totalForAverage / countTotal)
             ' The average goes into a report text object, not the dataset. It must be written
             ' after reportDoc.Load in ShowReport, or the reload would discard it.
-            controller.FindTextObject(Resources2.StringTable.GetString2(299540), reportDoc).Text = Format(averageValue, AppState.TempPath)
+            controller.FindTextObject(Resources2.StringTable.GetString2(299540), reportDoc).Text = Format(averageValue, AppState.AmountFormat)
 
             ' A new dataset on every run keeps rows from an earlier report out of the merged
             ' result.

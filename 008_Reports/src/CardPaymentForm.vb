@@ -220,14 +220,14 @@ Public Class CardPaymentForm
         Try
             With clsGuestPayment
                 ' Every field except the two amounts is taken from the selected grid row, so only
-                ' the amount typed into the form changes. The amounts pass through the TempPath
+                ' the amount typed into the form changes. The amounts pass through the AmountFormat
                 ' format and back, which rounds them to the displayed precision.
                 .SetTransactionDate(CDate(dgList.SelectedRows(0).Cells(0).Value))
                 .SetCustomerName(CStr(dgList.SelectedRows(0).Cells(4).Value))
-                .SetAmount(CDbl(Format(Val(txtCurrencyAmtPaid.Text), AppState.TempPath)))
+                .SetAmount(CDbl(Format(Val(txtCurrencyAmtPaid.Text), AppState.AmountFormat)))
                 .SetQuantity(CInt(dgList.SelectedRows(0).Cells(15).Value))
                 .SetDiscount(CDbl(dgList.SelectedRows(0).Cells(7).Value))
-                .SetTax(CDbl(Format(Val(txtTotalAmtPaid.Text), AppState.TempPath)))
+                .SetTax(CDbl(Format(Val(txtTotalAmtPaid.Text), AppState.AmountFormat)))
                 .SetItemCount(CInt(dgList.SelectedRows(0).Cells(16).Value))
                 .SetNotes("")
                 .SetContactInfo("")
@@ -431,7 +431,7 @@ Public Class CardPaymentForm
                 ' blnManualFill stops txtCurrencyAmtPaid_TextChanged from recalculating while this
                 ' method writes the amount.
                 blnManualFill = True
-                txtCurrencyAmtPaid.Text = Format(Val(txtTotalAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(Val(txtTotalAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.AmountFormat)
                 blnManualFill = False
                 bkCashToForeign()
             Else
@@ -450,7 +450,7 @@ Public Class CardPaymentForm
 
         Try
             blnManualFill = True
-            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) / Val(txtExchangeRate.Text), AppState.TempPath)
+            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) / Val(txtExchangeRate.Text), AppState.AmountFormat)
             blnManualFill = False
         Catch ex As Exception
             AppState.HandleError(ModuleID & ".", ex.Message, "")
@@ -485,7 +485,7 @@ Public Class CardPaymentForm
                     dblAmount = dblAmount + Val(dgList.Rows(intRow).Cells(8).Value)
                 End If
             Next
-            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, "Total Payment: ") & Format(dblAmount, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, "Total Payment: ") & Format(dblAmount, AppState.AmountFormat)
             gbMiddle.ValuesSecondary.Heading = CStr(dgList.RowCount) & MessageCatalog.GetMessage(105, " Payment(s)")
         Catch ex As Exception
             AppState.HandleError(ModuleID & ".", ex.Message, "")
@@ -521,10 +521,10 @@ Public Class CardPaymentForm
             ' defaults to the folio's balance difference.
             If cboInvoiceNo.SelectedValue > 0 Then
                 intInvoiceNo = cboInvoiceNo.SelectedValue
-                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.ReadAmount(intInvoiceNo), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.ReadAmount(intInvoiceNo), AppState.AmountFormat)
             Else
                 intInvoiceNo = 0
-                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.CalculateBalanceDifference(), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.CalculateBalanceDifference(), AppState.AmountFormat)
             End If
             PaymentTotal()
             ButtonOnOff()
@@ -853,7 +853,7 @@ Public Class CardPaymentForm
                 ' captured when the invoice was picked.
                 If My.Forms.BookingForm.CreateInvoicePayment(strGUID, m_intMasterFolioID, m_strReservationNo, ReceiptStartingNo, Val(txtTotalAmtPaid.Text), ErrMsg, dtpPaymentDate.Value.Date,
                                             intInvoiceNo, cboInvoiceNo.Text,
-                         CBool(IIf(dblPayment = Format(CDbl(txtTotalAmtPaid.Text), AppState.TempPath), True, False)),
+                         CBool(IIf(dblPayment = Format(CDbl(txtTotalAmtPaid.Text), AppState.AmountFormat), True, False)),
                          blnCreditCardDelay) Then
                     ' The payment is written only after the booking form accepts it. If the
                     ' booking form declines, nothing is saved.
@@ -1240,10 +1240,10 @@ Public Class CardPaymentForm
                 cboCreditCard.Tag = .Cells(25).Value
                 txtCardValidTill.Text = CStr(.Cells(12).Value)
                 txtAuthorizeNo.Text = CStr(.Cells(3).Value)
-                txtCurrencyAmtPaid.Text = Format(Val(.Cells(5).Value), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(Val(.Cells(5).Value), AppState.AmountFormat)
                 cboCurrencySign.Text = CStr(.Cells(6).Value)
                 txtExchangeRate.Text = Format(Val(.Cells(7).Value), "#,##0.0000")
-                txtTotalAmtPaid.Text = Format(Val(.Cells(8).Value), AppState.TempPath)
+                txtTotalAmtPaid.Text = Format(Val(.Cells(8).Value), AppState.AmountFormat)
                 txtReceiptNo.Text = CStr(.Cells(4).Value)
                 txtRemark.Text = CStr(.Cells(11).Value)
                 cboInvoiceNo.SelectedValue = .Cells(19).Value
@@ -1372,12 +1372,12 @@ Public Class CardPaymentForm
             ' compares against it.
             If cboInvoiceNo.SelectedValue > 0 Then
                 intInvoiceNo = cboInvoiceNo.SelectedValue
-                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.ReadAmount(intInvoiceNo), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.ReadAmount(intInvoiceNo), AppState.AmountFormat)
             Else
                 intInvoiceNo = 0
-                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.CalculateBalanceDifference(), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(clsGuestPayment.CalculateBalanceDifference(), AppState.AmountFormat)
             End If
-            dblPayment = Format(CDbl(txtTotalAmtPaid.Text), AppState.TempPath)
+            dblPayment = Format(CDbl(txtTotalAmtPaid.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(ModuleID & ".", ex.Message, "")
         End Try

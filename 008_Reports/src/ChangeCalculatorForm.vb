@@ -95,11 +95,11 @@ Partial Class ChangeCalculatorForm
                             .Rows(intRow).Cells(intCol).ReadOnly = True
                         Else
                             .Item(intCol, intRow) = New KryptonDataGridViewButtonCell
-                            .Rows(intRow).Cells(intCol).Value = "$" & Format(tbDenomination.Rows(intRecord)("DENOMINATION"), AppState.TempPath)
+                            .Rows(intRow).Cells(intCol).Value = "$" & Format(tbDenomination.Rows(intRecord)("DENOMINATION"), AppState.AmountFormat)
                             ' The Tag holds the amount that a click adds, and the click handler
                             ' parses it with CDbl. Value holds only the caption shown on the
                             ' button.
-                            .Rows(intRow).Cells(intCol).Tag = Format(tbDenomination.Rows(intRecord)("VALUE"), AppState.TempPath)
+                            .Rows(intRow).Cells(intCol).Tag = Format(tbDenomination.Rows(intRecord)("VALUE"), AppState.AmountFormat)
                             .Rows(intRow).Cells(intCol).ReadOnly = True
                             intRecord += 1
                         End If
@@ -130,7 +130,7 @@ Partial Class ChangeCalculatorForm
             ' Set the form chrome property
             Me.AllowFormChrome = AppState.allowFormChrome
 
-            txtBillAmount.Text = Format(Dblbillamount, AppState.TempPath)
+            txtBillAmount.Text = Format(Dblbillamount, AppState.AmountFormat)
             txtChange.StateCommon.Content.Color1 = Drawing.Color.Red
 
 
@@ -162,7 +162,7 @@ Partial Class ChangeCalculatorForm
 
     Private Sub txtReceivedAmount_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtReceivedAmount.LostFocus
         If txtReceivedAmount.Text <> "" Then
-            txtReceivedAmount.Text = Format(Val(txtReceivedAmount.Text), AppState.TempPath)
+            txtReceivedAmount.Text = Format(Val(txtReceivedAmount.Text), AppState.AmountFormat)
         End If
     End Sub
 
@@ -173,7 +173,7 @@ Partial Class ChangeCalculatorForm
             ' is negative while underpaid; a bill of 47.50 with 50 received shows 2.50.
             Dim dblchange As Double = Val(txtReceivedAmount.Text) - Val(txtBillAmount.Text)
 
-            txtChange.Text = Format(dblchange, AppState.TempPath)
+            txtChange.Text = Format(dblchange, AppState.AmountFormat)
 
 
         Catch ex As Exception
@@ -221,9 +221,9 @@ Partial Class ChangeCalculatorForm
 
             If txtReceivedAmount.Text <> "" Then
                 ' Taps add up, so 20 followed by 5 gives 25.
-                txtReceivedAmount.Text = Format(CDbl(txtReceivedAmount.Text) + CDbl(dgDenomination(e.ColumnIndex, e.RowIndex).Tag), AppState.TempPath)
+                txtReceivedAmount.Text = Format(CDbl(txtReceivedAmount.Text) + CDbl(dgDenomination(e.ColumnIndex, e.RowIndex).Tag), AppState.AmountFormat)
             Else
-                txtReceivedAmount.Text = Format(CDbl(dgDenomination(e.ColumnIndex, e.RowIndex).Tag), AppState.TempPath)
+                txtReceivedAmount.Text = Format(CDbl(dgDenomination(e.ColumnIndex, e.RowIndex).Tag), AppState.AmountFormat)
             End If
         Catch ex As Exception
             AppState.HandleError(ErrorSource & ".dgDenomination_CellClick", ex.Message, "")

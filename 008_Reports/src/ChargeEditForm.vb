@@ -175,11 +175,11 @@ Public Class ChargeEditForm
             txtRate.TabStop = Not (txtRate.ReadOnly)
 
             mintOtherChargeID = CInt(cboChargeType.SelectedValue)
-            txtRate.Text = Format(0, AppState.TempPath)
+            txtRate.Text = Format(0, AppState.AmountFormat)
             QtyTextBox.Text = "1"
-            txtAmount.Text = Format(0, AppState.TempPath)
-            txtTaxAmount.Text = Format(0, AppState.TempPath)
-            txtTotalAmount.Text = Format(0, AppState.TempPath)
+            txtAmount.Text = Format(0, AppState.AmountFormat)
+            txtTaxAmount.Text = Format(0, AppState.AmountFormat)
+            txtTotalAmount.Text = Format(0, AppState.AmountFormat)
             txtVoucherNo.Text = ""
             txtRemark.Text = ""
             chkReoccur.Checked = False
@@ -193,7 +193,7 @@ Public Class ChargeEditForm
             dr = mdtbOtherChargesInfo.Rows.Find(mintOtherChargeID)
             If Not dr Is Nothing Then
 
-                txtRate.Text = Format(dr("Rate"), AppState.TempPath)
+                txtRate.Text = Format(dr("Rate"), AppState.AmountFormat)
                 ' Tag keeps the default rate. The quantity and tax-box handlers compare it with
                 ' the text to detect a hand-typed rate, which is then multiplied by the quantity
                 ' instead of rebuilding the schedule.
@@ -280,7 +280,7 @@ Public Class ChargeEditForm
             txtVoucherNo.Text = ""
             txtRemark.Text = ""
 
-            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetText(106, "Total Amount : ") & Format(0, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetText(106, "Total Amount : ") & Format(0, AppState.AmountFormat)
 
             chkReoccur.Checked = False
             gbTop.ValuesPrimary.Description = MessageCatalog.GetText(477, "Name : ") & mstrTitle
@@ -491,9 +491,9 @@ Public Class ChargeEditForm
             End If
 
             ' Amount plus tax is rounded to three decimals before being shown with
-            ' AppState.TempPath, so the total matches the two boxes above it.
+            ' AppState.AmountFormat, so the total matches the two boxes above it.
             dblNetTotal = CDbl(Format(Val(txtAmount.Text) + Val(txtTaxAmount.Text), "##,##0.000"))
-            Me.txtTotalAmount.Text = Format(dblNetTotal, AppState.TempPath)
+            Me.txtTotalAmount.Text = Format(dblNetTotal, AppState.AmountFormat)
             mblnCalculating = False
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & ".computeTaxAmount", ex.Message, "")
@@ -508,13 +508,13 @@ Public Class ChargeEditForm
 
             dblTotal = 0
             For intLoop = 0 To dgOtherCharges.Rows.Count - 1
-                ' Each partial sum is reformatted with AppState.TempPath, so the total follows
+                ' Each partial sum is reformatted with AppState.AmountFormat, so the total follows
                 ' that format's rounding at every step.
-                dblTotal = CDbl(Format(dblTotal + Val(dgOtherCharges.Rows(intLoop).Cells(11).Value), AppState.TempPath))
+                dblTotal = CDbl(Format(dblTotal + Val(dgOtherCharges.Rows(intLoop).Cells(11).Value), AppState.AmountFormat))
             Next intLoop
 
             gbMiddle.ValuesSecondary.Heading = dgOtherCharges.RowCount & MessageCatalog.GetText(105, " Record(s)")
-            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetText(106, "Total Amount : ") & Format(dblTotal, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetText(106, "Total Amount : ") & Format(dblTotal, AppState.AmountFormat)
 
             ' Subtypes 0 to 3 send the total to the registration form's other-charges box and 4
             ' sends it to the minibar. Any other value updates only this form.
@@ -522,9 +522,9 @@ Public Class ChargeEditForm
                 Or mintOtherChargeSubType = 2 _
                 Or mintOtherChargeSubType = 0 _
                 Or mintOtherChargeSubType = 3 Then
-                My.Forms.ReservationForm.txtTotalOtherChargesAmt.Text = Format(dblTotal, AppState.TempPath)
+                My.Forms.ReservationForm.txtTotalOtherChargesAmt.Text = Format(dblTotal, AppState.AmountFormat)
             ElseIf mintOtherChargeSubType = 4 Then
-                My.Forms.MiniBarForm.SetMiniBarAmount(CDbl(Format(dblTotal, AppState.TempPath)))
+                My.Forms.MiniBarForm.SetMiniBarAmount(CDbl(Format(dblTotal, AppState.AmountFormat)))
             End If
 
         Catch ex As Exception
@@ -660,7 +660,7 @@ Public Class ChargeEditForm
                 If (mdtbGSTOtherDesc.Rows.Count > 1 Or dblPreviousRate <> Val(Me.txtRate.Text)) AndAlso zaldetiaMsgBox.Show(MessageCatalog.GetText(622, "The rate was recalculated. Keep the new rate?"), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                     mblnEditTaxAmount = True
                     txtRate.ReadOnly = False
-                    txtRate.Text = Format(dblPreviousRate, AppState.TempPath)
+                    txtRate.Text = Format(dblPreviousRate, AppState.AmountFormat)
                     Exit Sub
                 End If
             End If
@@ -683,11 +683,11 @@ Public Class ChargeEditForm
                         ' Discount gets the same date-dependent percent that computeTaxAmount uses
                         ' for tax.
                         If dtpChargeDate.Value.Date = AppState.ReferenceDate Then
-                            .Discount = CDbl(Format(AppState.OutputAmount01, AppState.TempPath))
+                            .Discount = CDbl(Format(AppState.OutputAmount01, AppState.AmountFormat))
                         ElseIf dtpChargeDate.Value.Date > AppState.ReferenceDate Then
-                            .Discount = CDbl(Format(AppState.OutputAmount02, AppState.TempPath))
+                            .Discount = CDbl(Format(AppState.OutputAmount02, AppState.AmountFormat))
                         ElseIf dtpChargeDate.Value.Date < AppState.ReferenceDate Then
-                            .Discount = CDbl(Format(mdblTaxRate, AppState.TempPath))
+                            .Discount = CDbl(Format(mdblTaxRate, AppState.AmountFormat))
                         End If
 
                         .Surcharge = CDbl(Format(Val(mdtbGSTOtherDesc.Rows(intLoop)("TaxAmount")), "##,##0.000"))
@@ -743,17 +743,17 @@ Public Class ChargeEditForm
                     .TaxRate = CDbl(Format(Val(txtAmount.Text), "##,##0.000"))
 
                     If dtpChargeDate.Value.Date = AppState.ReferenceDate Then
-                        .Discount = CDbl(Format(AppState.OutputAmount01, AppState.TempPath))
+                        .Discount = CDbl(Format(AppState.OutputAmount01, AppState.AmountFormat))
                     ElseIf dtpChargeDate.Value.Date > AppState.ReferenceDate Then
-                        .Discount = CDbl(Format(AppState.OutputAmount02, AppState.TempPath))
+                        .Discount = CDbl(Format(AppState.OutputAmount02, AppState.AmountFormat))
                     ElseIf dtpChargeDate.Value.Date < AppState.ReferenceDate Then
-                        .Discount = CDbl(Format(mdblTaxRate, AppState.TempPath))
+                        .Discount = CDbl(Format(mdblTaxRate, AppState.AmountFormat))
                     End If
 
                     .Surcharge = CDbl(Format(Val(txtTaxAmount.Text), "##,##0.000"))
                     .IsTaxed = IIf(chkReoccur.CheckState = CheckState.Checked, True, False)
                     .IsRounded = IIf(chkTaxCount.CheckState = CheckState.Checked, False, True)
-                    .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath))
+                    .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.AmountFormat))
 
                     ' Same remark rule as in the loop above. Rows(0) requires mdtbGSTOtherDesc to
                     ' hold at least one row, as filled by the schedule call in computeTaxAmount.
@@ -1094,7 +1094,7 @@ Public Class ChargeEditForm
                 Me.txtRate.ForeColor = Color.Red
             End If
 
-            Me.txtTotalAmount.Text = Format(objSingleRow.Cells(11).Value, AppState.TempPath)
+            Me.txtTotalAmount.Text = Format(objSingleRow.Cells(11).Value, AppState.AmountFormat)
             Me.txtRemark.Text = CStr(objSingleRow.Cells(13).Value)
 
             objSingleRow = Nothing
@@ -1141,7 +1141,7 @@ Public Class ChargeEditForm
                 .Quantity = CInt(Val(QtyTextBox.Text))
                 .BasePrice = CDbl(Format(Val(txtRate.Text), "##,##0.000"))
                 .TaxRate = CDbl(Format(Val(txtAmount.Text), "##,##0.000"))
-                .Discount = CDbl(Format(mdblTaxRate, AppState.TempPath))
+                .Discount = CDbl(Format(mdblTaxRate, AppState.AmountFormat))
                 .Surcharge = CDbl(Format(Val(txtTaxAmount.Text), "##,##0.000"))
                 .Date = dtpChargeDate.Value.Date
 
@@ -1149,7 +1149,7 @@ Public Class ChargeEditForm
                 .IsTaxed = IIf(chkReoccur.CheckState = CheckState.Checked, True, False)
                 .Flagged = False
                 .IsRounded = IIf(chkTaxCount.CheckState = CheckState.Checked, False, True)
-                .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath))
+                .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.AmountFormat))
 
                 .Reference = txtRemark.Text
                 .Comment = mstrQuery
@@ -1479,7 +1479,7 @@ Public Class ChargeEditForm
             ' txtTotalAmount_TextChanged. It is restored in Finally.
             mblnLoaded = False
 
-            txtTotalAmount.Text = Format(Val(txtTotalAmount.Text), AppState.TempPath)
+            txtTotalAmount.Text = Format(Val(txtTotalAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(mstrModuleName & ".txtTotalAmount_Validated", ex.Message, "")
         Finally

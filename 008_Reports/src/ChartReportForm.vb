@@ -291,9 +291,9 @@ Public Class ChartReportForm
 
                 For iCol = 0 To dtInspectData.Columns.Count - 1
                     .Cell(8, iCol + 2).Text = dtInspectData.Columns(iCol).ColumnName
-                    .Cell(9, iCol + 2).Text = Format(Val(dtInspectData.Rows(0)(iCol)), AppState.TempPath)
+                    .Cell(9, iCol + 2).Text = Format(Val(dtInspectData.Rows(0)(iCol)), AppState.AmountFormat)
                     If dtInspectData.Rows.Count = 2 Then
-                        .Cell(10, iCol + 2).Text = Format(Val(dtInspectData.Rows(1)(iCol)), AppState.TempPath)
+                        .Cell(10, iCol + 2).Text = Format(Val(dtInspectData.Rows(1)(iCol)), AppState.AmountFormat)
                         .Cell(10, iCol + 2).Alignment = 14
                     End If
                     .Cell(9, iCol + 2).Alignment = 14

@@ -210,7 +210,7 @@ Partial Public Class CheckInInfoLoader
             adapter.Fill(table)
 
             For rowIndex = 0 To table.Rows.Count - 1
-                total = total + Val(Format(Convert.ToDouble(table.Rows(rowIndex)(ResourceStrings.StringTable.GetString(91760))), AppState.TempPath))
+                total = total + Val(Format(Convert.ToDouble(table.Rows(rowIndex)(ResourceStrings.StringTable.GetString(91760))), AppState.AmountFormat))
             Next rowIndex
 
             Return Val(total)
@@ -261,7 +261,7 @@ Partial Public Class CheckInInfoLoader
             adapter.Fill(table)
 
             For rowIndex = 0 To table.Rows.Count - 1
-                total = total + Val(Format(Convert.ToDouble(table.Rows(rowIndex)(ResourceStrings.StringTable.GetString(91832))), AppState.TempPath))
+                total = total + Val(Format(Convert.ToDouble(table.Rows(rowIndex)(ResourceStrings.StringTable.GetString(91832))), AppState.AmountFormat))
             Next rowIndex
 
             Return total

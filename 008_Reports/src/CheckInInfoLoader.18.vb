@@ -41,7 +41,7 @@ Partial Public Class CheckInInfoLoader
                 End With
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(6)

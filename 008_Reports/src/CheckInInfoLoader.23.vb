@@ -135,10 +135,10 @@ Partial Public Class CheckInInfoLoader
                         Else
                             dtBusinessDate = AppState.LastBusinessDate
                         End If
-                        ' Amounts are compared after formatting with AppState.TempPath.
+                        ' Amounts are compared after formatting with AppState.AmountFormat.
                         ' Differences smaller than that format shows do not trigger the
                         ' substitution.
-                        If chkMergeMuliplePeriods And fromDate = dtCutoff And Not (Format(dblAmount, AppState.TempPath) = Format(amtPerItem, AppState.TempPath)) Then
+                        If chkMergeMuliplePeriods And fromDate = dtCutoff And Not (Format(dblAmount, AppState.AmountFormat) = Format(amtPerItem, AppState.AmountFormat)) Then
                             dblAmount = amtPerItem
                         End If
                         If intNights > 1 And chkMergeMuliplePeriods Then
@@ -146,7 +146,7 @@ Partial Public Class CheckInInfoLoader
                             ' before dtCutoff and its start plus its nights falls after it.
                             ' Example: 3 nights from the 9th with the cutoff on the 10th reach
                             ' the 12th, so the period qualifies.
-                            If DateFormatting.FormatDate(CStr(fromDate), False, True, True) <= DateFormatting.FormatDate(CStr(dtCutoff), False, True, True) And DateFormatting.FormatDate(CStr(fromDate.Date.AddDays(intNights)), False, True, True) > DateFormatting.FormatDate(CStr(dtCutoff), False, True, True) And Not (Format(dblAmount, AppState.TempPath) = Format(amtPerItem, AppState.TempPath)) Then
+                            If DateFormatting.FormatDate(CStr(fromDate), False, True, True) <= DateFormatting.FormatDate(CStr(dtCutoff), False, True, True) And DateFormatting.FormatDate(CStr(fromDate.Date.AddDays(intNights)), False, True, True) > DateFormatting.FormatDate(CStr(dtCutoff), False, True, True) And Not (Format(dblAmount, AppState.AmountFormat) = Format(amtPerItem, AppState.AmountFormat)) Then
                                 dblAmount = amtPerItem
                             End If
                         End If
@@ -245,18 +245,18 @@ Partial Public Class CheckInInfoLoader
                                 Else
                                     dblFeeValue = 0
                                 End If
-                                ' Values round-trip through Format with AppState.TempPath, so
+                                ' Values round-trip through Format with AppState.AmountFormat, so
                                 ' each stored figure has that format's precision before the
                                 ' next step uses it. Example: an amount of 300 at rate 10
                                 ' gives 30.
-                                dblRateAmount = CDbl(Format(dblAmount * dblRate / 100, AppState.TempPath))
+                                dblRateAmount = CDbl(Format(dblAmount * dblRate / 100, AppState.AmountFormat))
                                 dblTotal += dblAmount + dblRateAmount
-                                dblNetAmount = CDbl(Format(dblNetAmount + dblAmount * dblRate / 100, AppState.TempPath))
+                                dblNetAmount = CDbl(Format(dblNetAmount + dblAmount * dblRate / 100, AppState.AmountFormat))
                                 ' One tax value covers every night here: 5 per night over 3
                                 ' nights gives 15. The fee is taken once per period, not per
                                 ' night.
-                                dblTax = CDbl(Format(dblTaxValue * intNights, AppState.TempPath))
-                                dblFee = CDbl(Format(dblFeeValue, AppState.TempPath))
+                                dblTax = CDbl(Format(dblTaxValue * intNights, AppState.AmountFormat))
+                                dblFee = CDbl(Format(dblFeeValue, AppState.AmountFormat))
                                 If dblRate > 0 Then
                                     dblBaseRate += dblRate
                                     intRateCount += 1
@@ -481,19 +481,19 @@ Partial Public Class CheckInInfoLoader
                                     ' Each night carries an equal share of the period amount.
                                     ' Example: 300 over 3 nights at rate 10 gives a share of
                                     ' 100 and a rate amount of 10.
-                                    dblRateAmount = CDbl(Format(dblAmount / intNights * dblRate / 100, AppState.TempPath))
+                                    dblRateAmount = CDbl(Format(dblAmount / intNights * dblRate / 100, AppState.AmountFormat))
                                     dblTotal += dblAmount / intNights + dblRateAmount
                                     dblNetAmount += dblAmount / intNights * dblRate / 100
                                     ' Tax is summed night by night, so a constant 5 over 3
                                     ' nights also gives 15.
-                                    dblTax = CDbl(Format(dblTax + dblTaxValue, AppState.TempPath))
+                                    dblTax = CDbl(Format(dblTax + dblTaxValue, AppState.AmountFormat))
                                     ' The fee is added only on the first counted day of the
                                     ' whole call. In consecutive mode intCounter starts after
                                     ' the skipped days (4 in the example above), so no fee is
                                     ' added here at all. Later single-night periods get 0.
                                     ' Longer periods keep whatever their first night added.
                                     If intCounter = 1 And dblFeeValue > 0 Then
-                                        dblFee = CDbl(Format(dblFee + dblFeeValue, AppState.TempPath))
+                                        dblFee = CDbl(Format(dblFee + dblFeeValue, AppState.AmountFormat))
                                     ElseIf intNights = 1 Then
                                         dblFee = 0
                                     End If
@@ -689,14 +689,14 @@ Partial Public Class CheckInInfoLoader
                                         dblFeeValue = 0
                                     End If
                                 End If
-                                dblRateAmount = CDbl(Format(dblAmount / intNights * dblRate / 100, AppState.TempPath))
+                                dblRateAmount = CDbl(Format(dblAmount / intNights * dblRate / 100, AppState.AmountFormat))
                                 dblTotal += dblAmount / intNights + dblRateAmount
                                 ' The net amount is rounded here with a resource format, not
-                                ' with AppState.TempPath.
+                                ' with AppState.AmountFormat.
                                 dblNetAmount = CDbl(Format(dblNetAmount + dblAmount / intNights * dblRate / 100, ResourceStrings.StringTable.GetString2(97964)))
-                                dblTax = CDbl(Format(dblTax + dblTaxValue, AppState.TempPath))
+                                dblTax = CDbl(Format(dblTax + dblTaxValue, AppState.AmountFormat))
                                 If intCounter = 1 And dblFeeValue > 0 Then
-                                    dblFee = CDbl(Format(dblFee + dblFeeValue, AppState.TempPath))
+                                    dblFee = CDbl(Format(dblFee + dblFeeValue, AppState.AmountFormat))
                                 ElseIf intNights = 1 Then
                                     dblFee = 0
                                 End If
@@ -799,8 +799,8 @@ Partial Public Class CheckInInfoLoader
                         End If
                         ' In merge mode, a period whose start and end stamps enclose the
                         ' business stamp takes amtPerItem when its own amount differs at
-                        ' TempPath precision. Both ends of the range count as inside.
-                        If chkMergeMuliplePeriods And strBusinessStamp >= strFromStamp And strBusinessStamp <= strToStamp And Not (Format(dblAmount, AppState.TempPath) = Format(amtPerItem, AppState.TempPath)) Then
+                        ' AmountFormat precision. Both ends of the range count as inside.
+                        If chkMergeMuliplePeriods And strBusinessStamp >= strFromStamp And strBusinessStamp <= strToStamp And Not (Format(dblAmount, AppState.AmountFormat) = Format(amtPerItem, AppState.AmountFormat)) Then
                             dblAmount = amtPerItem
                         End If
                         For i = 1 To intHours
@@ -929,7 +929,7 @@ Partial Public Class CheckInInfoLoader
                                     dblFeeValue = CDbl(IIf(Not chkCumulative, 0, _labelById(CInt(DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)))))
                                 End If
                             End If
-                            dblRateAmount = CDbl(Format(dblAmount / intHours * dblRate / 100, AppState.TempPath))
+                            dblRateAmount = CDbl(Format(dblAmount / intHours * dblRate / 100, AppState.AmountFormat))
                             dblTotal += dblAmount / intHours + dblRateAmount
                             dblNetAmount = CDbl(Format(dblNetAmount + dblAmount / intHours * dblRate / 100, ResourceStrings.StringTable.GetString2(98180)))
                             ' Tax accumulates only in the first period, and only while
@@ -937,14 +937,14 @@ Partial Public Class CheckInInfoLoader
                             ' Example: 2 per hour over 3 hours on that day gives 6. Later
                             ' single-hour periods get 0.
                             If strFirstStamp = strFromStamp And intCounter = 1 And dblTaxValue > 0 Then
-                                dblTax = CDbl(Format(dblTax + dblTaxValue, AppState.TempPath))
+                                dblTax = CDbl(Format(dblTax + dblTaxValue, AppState.AmountFormat))
                             ElseIf intHours = 1 Then
                                 dblTax = 0
                             End If
                             ' The fee accumulates for every hour of the first period, with no
                             ' day condition. Later single-hour periods get 0.
                             If strFirstStamp = strFromStamp And dblFeeValue > 0 Then
-                                dblFee = CDbl(Format(dblFee + dblFeeValue, AppState.TempPath))
+                                dblFee = CDbl(Format(dblFee + dblFeeValue, AppState.AmountFormat))
                             ElseIf intHours = 1 Then
                                 dblFee = 0
                             End If
@@ -966,7 +966,7 @@ Partial Public Class CheckInInfoLoader
                             End If
                         Next
                         If intRateCount > 0 Then
-                            dblBaseRate = CDbl(Format(dblBaseRate / intRateCount, AppState.TempPath))
+                            dblBaseRate = CDbl(Format(dblBaseRate / intRateCount, AppState.AmountFormat))
                         End If
                         ' Hourly keys join the start date digits and the formatted hour, so
                         ' CInt must be able to parse and hold the combined number. Two periods

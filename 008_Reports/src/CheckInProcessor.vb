@@ -315,11 +315,11 @@ Public Class CheckInProcessor
                     ' three comparisons.
                     If dteCurrentDate >= dtbRates.Rows(intRow)(StringTable.GetString2(10708)) And dteCurrentDate <= dtbRates.Rows(intRow)(StringTable.GetString2(10712)) And bolApplyRoomRate Then
                         ' Formatting and parsing back rounds the rate to the precision
-                        ' AppState.TempPath gives, so the stored value matches what the grid
+                        ' AppState.AmountFormat gives, so the stored value matches what the grid
                         ' shows.
-                        dblRate = CDbl(Format(dblRoomRate, AppState.TempPath))
+                        dblRate = CDbl(Format(dblRoomRate, AppState.AmountFormat))
                     Else
-                        dblRate = CDbl(Format(dtbRates.Rows(intRow)(StringTable.GetString2(10716)), AppState.TempPath))
+                        dblRate = CDbl(Format(dtbRates.Rows(intRow)(StringTable.GetString2(10716)), AppState.AmountFormat))
                     End If
 
                     If Not bolIsGroupBill Then
@@ -346,9 +346,9 @@ Public Class CheckInProcessor
                     End If
 
                     If dteCurrentDate >= dtbRates.Rows(intRow)(StringTable.GetString2(10820)) And dteCurrentDate <= dtbRates.Rows(intRow)(StringTable.GetString2(10824)) And bolApplyRoomRate Then
-                        dblRate = CDbl(Format(dblRoomRate, AppState.TempPath))
+                        dblRate = CDbl(Format(dblRoomRate, AppState.AmountFormat))
                     Else
-                        dblRate = CDbl(Format(dtbRates.Rows(intRow)(StringTable.GetString2(10828)), AppState.TempPath))
+                        dblRate = CDbl(Format(dtbRates.Rows(intRow)(StringTable.GetString2(10828)), AppState.AmountFormat))
                     End If
 
                     If Not bolIsGroupBill Then
@@ -461,10 +461,10 @@ Public Class CheckInProcessor
                 .Columns(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                 .Columns(2).SortMode = DataGridViewColumnSortMode.NotSortable
                 .Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns(2).DefaultCellStyle.Format = AppState.TempPath
+                .Columns(2).DefaultCellStyle.Format = AppState.AmountFormat
                 .Columns(3).SortMode = DataGridViewColumnSortMode.NotSortable
                 .Columns(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns(3).DefaultCellStyle.Format = AppState.TempPath
+                .Columns(3).DefaultCellStyle.Format = AppState.AmountFormat
 
                 ' Every column is read-only. Columns 0 and 4 are hidden, and Case Else hides any
                 ' column added later.
@@ -501,13 +501,13 @@ Public Class CheckInProcessor
                     .Rows(intGridRow).Cells(StringTable.GetString2(11072)).Value = dtbBillDetails.Rows(intRow)(StringTable.GetString2(11076))
                     .Rows(intGridRow).Cells(StringTable.GetString2(11080)).Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .Rows(intGridRow).Cells(StringTable.GetString2(11084)).Value = dtbBillDetails.Rows(intRow)(StringTable.GetString2(11088))
-                    .Rows(intGridRow).Cells(StringTable.GetString2(11092)).Value = Format(CDbl(dtbBillDetails.Rows(intRow)(StringTable.GetString2(11096))), AppState.TempPath)
-                    ' The amount subtotal sums each row already rounded through AppState.TempPath.
+                    .Rows(intGridRow).Cells(StringTable.GetString2(11092)).Value = Format(CDbl(dtbBillDetails.Rows(intRow)(StringTable.GetString2(11096))), AppState.AmountFormat)
+                    ' The amount subtotal sums each row already rounded through AppState.AmountFormat.
                     ' The next two lines add to the discount bases: the first raw, the second
                     ' rounded.
-                    dblAmountTotal += Val(Format(Convert.ToDouble(dtbBillDetails.Rows(intRow)(StringTable.GetString2(11100))), AppState.TempPath))
+                    dblAmountTotal += Val(Format(Convert.ToDouble(dtbBillDetails.Rows(intRow)(StringTable.GetString2(11100))), AppState.AmountFormat))
                     dblChargeTotal += dtbBillDetails.Rows(intRow)(StringTable.GetString2(11104))
-                    dblRoundedChargeTotal += Val(Format(Convert.ToDouble(dtbBillDetails.Rows(intRow)(StringTable.GetString2(11108))), AppState.TempPath))
+                    dblRoundedChargeTotal += Val(Format(Convert.ToDouble(dtbBillDetails.Rows(intRow)(StringTable.GetString2(11108))), AppState.AmountFormat))
                 Next
 
                 intGridRow += 1
@@ -531,7 +531,7 @@ Public Class CheckInProcessor
                         .Rows.Add()
                         .Rows(intGridRow).Cells(StringTable.GetString2(11152)).Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                         .Rows(intGridRow).Cells(StringTable.GetString2(11156)).Value = dtbExtraCharges.Rows(intRow)(StringTable.GetString2(11160))
-                        .Rows(intGridRow).Cells(StringTable.GetString2(11164)).Value = Format(Val(dtbExtraCharges.Rows(intRow)(StringTable.GetString2(11168))), AppState.TempPath)
+                        .Rows(intGridRow).Cells(StringTable.GetString2(11164)).Value = Format(Val(dtbExtraCharges.Rows(intRow)(StringTable.GetString2(11168))), AppState.AmountFormat)
                     End If
                 Next
 
@@ -543,7 +543,7 @@ Public Class CheckInProcessor
                 .Rows.Add()
                 .Rows(intGridRow).Cells(StringTable.GetString2(11172)).Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                 .Rows(intGridRow).Cells(StringTable.GetString2(11176)).Value = StringTable.GetString2(11180)
-                .Rows(intGridRow).Cells(StringTable.GetString2(11184)).Value = Format(dblDiscountAmount, AppState.TempPath)
+                .Rows(intGridRow).Cells(StringTable.GetString2(11184)).Value = Format(dblDiscountAmount, AppState.AmountFormat)
                 ' Read back from the cell so the discount used below is the rounded value shown,
                 ' not the raw amount.
                 dblDiscount = CDbl(.Rows(intGridRow).Cells(StringTable.GetString2(11188)).Value)
@@ -569,16 +569,16 @@ Public Class CheckInProcessor
 
                 ' Bill total is the rounded sum minus the discount. The cell is read back so the
                 ' balance uses the same value.
-                .Rows(intGridRow).Cells(StringTable.GetString2(11228)).Value = CDbl(Format(dblBillTotal, AppState.TempPath)) - dblDiscount
+                .Rows(intGridRow).Cells(StringTable.GetString2(11228)).Value = CDbl(Format(dblBillTotal, AppState.AmountFormat)) - dblDiscount
                 dblBillTotal = CDbl(.Rows(intGridRow).Cells(StringTable.GetString2(11232)).Value)
-                .Rows(intGridRow).Cells(StringTable.GetString2(11236)).Value = Format(dblPaidTotal, AppState.TempPath)
+                .Rows(intGridRow).Cells(StringTable.GetString2(11236)).Value = Format(dblPaidTotal, AppState.AmountFormat)
 
                 intGridRow += 1
                 .Rows.Add()
                 .Rows(intGridRow).DefaultCellStyle.Font = New Font(.Font, FontStyle.Bold)
                 .Rows(intGridRow).Cells(StringTable.GetString2(11240)).Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                 .Rows(intGridRow).Cells(StringTable.GetString2(11244)).Value = StringTable.GetString2(11248)
-                .Rows(intGridRow).Cells(StringTable.GetString2(11252)).Value = Format(dblBillTotal - dblPaidTotal, AppState.TempPath)
+                .Rows(intGridRow).Cells(StringTable.GetString2(11252)).Value = Format(dblBillTotal - dblPaidTotal, AppState.AmountFormat)
                 ' Any nonzero balance turns red, whether underpaid or overpaid. With a bill total
                 ' of 315 and 200 paid, the balance shown is 115.
                 If dblBillTotal - dblPaidTotal <> 0 Then
@@ -684,7 +684,7 @@ Public Class CheckInProcessor
             ' Percentage mode. For example, a base of 400 at 12.5 gives a discount of 50. Exit Sub
             ' still runs the Finally block.
             If bolUsePercentage Then
-                dblDiscountAmount = CDbl(Format(dblBaseAmount * dblDiscountPercentage / 100, AppState.TempPath))
+                dblDiscountAmount = CDbl(Format(dblBaseAmount * dblDiscountPercentage / 100, AppState.AmountFormat))
                 Exit Sub
             End If
 
@@ -692,7 +692,7 @@ Public Class CheckInProcessor
             ' base of zero or less leaves the percentage as it was passed in.
             If dblBaseAmount <= 0 Then
             Else
-                dblDiscountPercentage = CDbl(Format(100 * dblDiscountAmount / dblBaseAmount, AppState.TempPath))
+                dblDiscountPercentage = CDbl(Format(100 * dblDiscountAmount / dblBaseAmount, AppState.AmountFormat))
             End If
 
         Catch exException As Exception

@@ -297,10 +297,10 @@ Partial Public Class CheckOutFolioForm
                 dtpInTime.Value = reservation.dtpInTime.Value
                 dtpOutDate.Value = reservation.dtpOutDate.Value
                 dtpOutTime.Value = reservation.dtpOutTime.Value
-                _discountRate = Format(Val(reservation.txtRatePeriod.Text), AppState.TempPath)
-                _serviceCharge = Format(Val(reservation.txtTotalOtherChargesAmt.Text), AppState.TempPath)
-                _chargeTotal = Format(Val(reservation.txtTotalAmtPaid.Text), AppState.TempPath)
-                _otherAmount = Format(Val(reservation.txtTotalRentAmt.Text), AppState.TempPath)
+                _discountRate = Format(Val(reservation.txtRatePeriod.Text), AppState.AmountFormat)
+                _serviceCharge = Format(Val(reservation.txtTotalOtherChargesAmt.Text), AppState.AmountFormat)
+                _chargeTotal = Format(Val(reservation.txtTotalAmtPaid.Text), AppState.AmountFormat)
+                _otherAmount = Format(Val(reservation.txtTotalRentAmt.Text), AppState.AmountFormat)
                 _checkInStamp = dtpOutDate.Value 'Get Guest Expiry Date
                 If _isDateMode Then nduNoOfHours.Value = reservation.nduNoOfHours.Value
                 reservation = Nothing
@@ -327,19 +327,19 @@ Partial Public Class CheckOutFolioForm
                     nduNoOfHours.Value = _fieldValues(164)
                 End If
 
-                ' Format rounds each amount to the pattern in AppState.TempPath. The resulting
+                ' Format rounds each amount to the pattern in AppState.AmountFormat. The resulting
                 ' text is converted back to Double when it is stored.
-                _discountRate = Format(Val(_fieldValues(172)), AppState.TempPath)
-                _serviceCharge = Format(Val(_fieldValues(109)), AppState.TempPath)
+                _discountRate = Format(Val(_fieldValues(172)), AppState.AmountFormat)
+                _serviceCharge = Format(Val(_fieldValues(109)), AppState.AmountFormat)
 
                 ' Key 110 is added to key 109. For example, 150 plus 50 gives other charges of
                 ' 200.
-                _serviceCharge += Format(Val(_fieldValues(110)), AppState.TempPath)
+                _serviceCharge += Format(Val(_fieldValues(110)), AppState.AmountFormat)
 
-                _chargeTotal = Format(Val(_fieldValues(113)), AppState.TempPath)
+                _chargeTotal = Format(Val(_fieldValues(113)), AppState.AmountFormat)
                 ' Total rent is the sum of keys 107 and 108.
                 _otherAmount = Format(Val(_fieldValues(107)) +
-                             Val(_fieldValues(108)), AppState.TempPath)
+                             Val(_fieldValues(108)), AppState.AmountFormat)
                 _checkInStamp = dtpOutDate.Value 'Get Guest Expiry Date
             End If
 
@@ -347,8 +347,8 @@ Partial Public Class CheckOutFolioForm
 
             ' _chargeTotal now becomes the balance still owed. For example, a loaded total of 1000
             ' with 400 already paid leaves 600.
-            _amountPaid = Format(_folioData.ReadAmount(_fieldValues(1)), AppState.TempPath)
-            _chargeTotal = Format(_chargeTotal - _amountPaid, AppState.TempPath)
+            _amountPaid = Format(_folioData.ReadAmount(_fieldValues(1)), AppState.AmountFormat)
+            _chargeTotal = Format(_chargeTotal - _amountPaid, AppState.AmountFormat)
             _isLoading = SalesHelpers.ValidateAccessDate()
             _lastPrintDate = dtpOutTime.Value 'Get Guest Expiry Time
             dtpOutDate.Enabled = (AppState.ConfigValue25 <> 0)

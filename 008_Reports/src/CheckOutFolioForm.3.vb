@@ -49,7 +49,7 @@ Partial Public Class CheckOutFolioForm
                     Call OnTabSelected(sender, e)
                     ' Format returns a string that is converted back to Double, so the paid amount
                     ' is rounded to the display format.
-                    _amountPaid = Format(_folioData.ReadAmount(_fieldValues.Item(1)), AppState.TempPath)
+                    _amountPaid = Format(_folioData.ReadAmount(_fieldValues.Item(1)), AppState.AmountFormat)
                     Call _folioData.ReadTotals(_fieldValues.Item(1), _serviceCharge, _chargeTotal)
                     Call InitializeSummaryGrid()
 
@@ -274,15 +274,15 @@ Partial Public Class CheckOutFolioForm
                         .Columns(6).Width = 75
                         .Columns(1).Width = 75
                         .Columns(3).Width = 90
-                        .Columns(3).DefaultCellStyle.Format = AppState.TempPath
+                        .Columns(3).DefaultCellStyle.Format = AppState.AmountFormat
                         .Columns(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         .Columns(4).Width = 75
-                        .Columns(4).DefaultCellStyle.Format = AppState.TempPath
+                        .Columns(4).DefaultCellStyle.Format = AppState.AmountFormat
                         .Columns(4).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         .Columns(7).Visible = False
                         .Columns(5).Width = 75
                         .Columns(2).Width = SalesHelpers.CalculateGridRemainingWidth(dg, 2, 7)
-                        .Columns(5).DefaultCellStyle.Format = AppState.TempPath
+                        .Columns(5).DefaultCellStyle.Format = AppState.AmountFormat
                         .Columns(5).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     End With
 
@@ -302,9 +302,9 @@ Partial Public Class CheckOutFolioForm
                             For z = 0 To dg.RowCount - 2
                                 ' The running sum is rounded to the display format after every
                                 ' addition, not once at the end.
-                                lM_ActualValue = Format(lM_ActualValue + Val(dg.Rows(z).Cells(y).Value), AppState.TempPath)
+                                lM_ActualValue = Format(lM_ActualValue + Val(dg.Rows(z).Cells(y).Value), AppState.AmountFormat)
                             Next
-                            dg.Rows(lc_Row).Cells(y).Value = Format(lM_ActualValue, AppState.TempPath)
+                            dg.Rows(lc_Row).Cells(y).Value = Format(lM_ActualValue, AppState.AmountFormat)
                         Next
                     End If
 
@@ -362,7 +362,7 @@ Partial Public Class CheckOutFolioForm
                         .Columns(3).Width = 100
                         .Columns(4).Width = 120
                         .Columns(8).Width = 100
-                        .Columns(3).DefaultCellStyle.Format = AppState.TempPath
+                        .Columns(3).DefaultCellStyle.Format = AppState.AmountFormat
                         .Columns(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     End With
 
@@ -376,9 +376,9 @@ Partial Public Class CheckOutFolioForm
 
                         lM_ActualValue = 0
                         For v = 0 To dg.RowCount - 2
-                            lM_ActualValue = Format(lM_ActualValue + Val(dg.Rows(v).Cells(3).Value), AppState.TempPath)
+                            lM_ActualValue = Format(lM_ActualValue + Val(dg.Rows(v).Cells(3).Value), AppState.AmountFormat)
                         Next
-                        dg.Rows(lc_Row).Cells(3).Value = Format(lM_ActualValue, AppState.TempPath)
+                        dg.Rows(lc_Row).Cells(3).Value = Format(lM_ActualValue, AppState.AmountFormat)
                     End If
 
                     ' Set last because it fills the width left after the fixed-width columns.

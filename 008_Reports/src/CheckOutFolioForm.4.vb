@@ -266,14 +266,14 @@ Partial Public Class CheckOutFolioForm
                             'sub total
                             .Cells(2).Value = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127696))), Resources2.StringTable.GetString2(127700))    'adjust
                             .Cells(Resources2.StringTable.GetString2(127704)).Value = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127708))), Resources2.StringTable.GetString2(127712))    'sd of item
-                            .Cells(Resources2.StringTable.GetString2(127716)).Value = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127720))), AppState.TempPath)    'total
-                            .Cells(Resources2.StringTable.GetString2(127724)).Value = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127728))), AppState.TempPath)    'balance
-                            ' Each Format call rounds the sum to the AppState.TempPath pattern
+                            .Cells(Resources2.StringTable.GetString2(127716)).Value = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127720))), AppState.AmountFormat)    'total
+                            .Cells(Resources2.StringTable.GetString2(127724)).Value = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127728))), AppState.AmountFormat)    'balance
+                            ' Each Format call rounds the sum to the AppState.AmountFormat pattern
                             ' before it is turned back into a number, so receipts build up from
                             ' rounded values. For example, 100 + 20 here and 5 + 0 below give 125.
-                            total = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127732))) + Val(rateRow.Item(Resources2.StringTable.GetString2(127736))), AppState.TempPath)    'Total Receipts (amount + sd recd) (the sd used)
+                            total = Format(Val(rateRow.Item(Resources2.StringTable.GetString2(127732))) + Val(rateRow.Item(Resources2.StringTable.GetString2(127736))), AppState.AmountFormat)    'Total Receipts (amount + sd recd) (the sd used)
                             total = total + Val(rateRow.Item(Resources2.StringTable.GetString2(127740))) + Val(rateRow.Item(Resources2.StringTable.GetString2(127744)))  'Total Receipts (the sd claimed)
-                            .Cells(Resources2.StringTable.GetString2(127748)).Value = Format(total, AppState.TempPath)    'Total Receipts
+                            .Cells(Resources2.StringTable.GetString2(127748)).Value = Format(total, AppState.AmountFormat)    'Total Receipts
                             If Not _isDateMode Then
                                 ' Val reads only the leading numeric part of each string, so the
                                 ' cutoff and the row field must be formatted the same way for this
@@ -305,12 +305,12 @@ Partial Public Class CheckOutFolioForm
                     ' rows are skipped, so the subtotal covers only rows before the cutoff.
                     For sumRowIndex = 0 To grid.RowCount - 2
                         If grid.Rows(sumRowIndex).Visible = False Then Continue For
-                        total = Format(total + Val(grid.Rows(sumRowIndex).Cells(colIndex).Value), AppState.TempPath)
+                        total = Format(total + Val(grid.Rows(sumRowIndex).Cells(colIndex).Value), AppState.AmountFormat)
                     Next sumRowIndex
                     If colIndex = 2 Or grid.Columns(colIndex).Name = Resources2.StringTable.GetString2(127764) Then
                         grid.Rows(subtotalRow).Cells(colIndex).Value = Format(total, Resources2.StringTable.GetString2(127768))
                     Else
-                        grid.Rows(subtotalRow).Cells(colIndex).Value = Format(total, AppState.TempPath)
+                        grid.Rows(subtotalRow).Cells(colIndex).Value = Format(total, AppState.AmountFormat)
                     End If
                     ' Zero or negative totals hide columns 3 through the second-to-last. Column 2
                     ' and the last column stay visible even at 0. A column with a -5 total ends up

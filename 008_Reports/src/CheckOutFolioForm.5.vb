@@ -120,26 +120,26 @@ Partial Public Class CheckOutFolioForm
                                     If dicDateWithCreditLedger.ContainsKey(.Cells(4).Value) = False Then
                                         dicDateWithCreditLedger.Add(.Cells(4).Value, 0)
                                     End If
-                                    dicDateWithCreditLedger(.Cells(4).Value) = Format(dicDateWithCreditLedger(.Cells(4).Value) + Val(.Cells(5).Value), AppState.TempPath)
+                                    dicDateWithCreditLedger(.Cells(4).Value) = Format(dicDateWithCreditLedger(.Cells(4).Value) + Val(.Cells(5).Value), AppState.AmountFormat)
 
-                                    dblCharges = Format(dblCharges + Val(.Cells(5).Value), AppState.TempPath)
+                                    dblCharges = Format(dblCharges + Val(.Cells(5).Value), AppState.AmountFormat)
                                 ElseIf .Cells(7).Value = RowKind.Service Then
                                     If dicDateWithDebitLedger.ContainsKey(.Cells(4).Value) = False Then
                                         dicDateWithDebitLedger.Add(.Cells(4).Value, 0)
                                     End If
-                                    dicDateWithDebitLedger(.Cells(4).Value) = Format(dicDateWithDebitLedger(.Cells(4).Value) + Val(.Cells(5).Value), AppState.TempPath)
+                                    dicDateWithDebitLedger(.Cells(4).Value) = Format(dicDateWithDebitLedger(.Cells(4).Value) + Val(.Cells(5).Value), AppState.AmountFormat)
 
-                                    dblServices = Format(dblServices + Val(.Cells(5).Value), AppState.TempPath)
+                                    dblServices = Format(dblServices + Val(.Cells(5).Value), AppState.AmountFormat)
                                 ElseIf .Cells(7).Value = RowKind.Opening Then
-                                    dblOpening = Format(dblOpening + Val(.Cells(5).Value), AppState.TempPath)
+                                    dblOpening = Format(dblOpening + Val(.Cells(5).Value), AppState.AmountFormat)
                                 ElseIf .Cells(7).Value = RowKind.Tax Then
-                                    dblTaxes = Format(dblTaxes + Val(.Cells(5).Value), AppState.TempPath)
+                                    dblTaxes = Format(dblTaxes + Val(.Cells(5).Value), AppState.AmountFormat)
                                 ElseIf .Cells(7).Value = RowKind.Payment Then
                                     ' Payments are summed from the credit column (6); every other
                                     ' kind above sums the debit column (5). Each running sum goes
                                     ' through Format and back to Double, so rounding applies after
                                     ' every addition.
-                                    dblPayments = Format(dblPayments + Val(.Cells(6).Value), AppState.TempPath)
+                                    dblPayments = Format(dblPayments + Val(.Cells(6).Value), AppState.AmountFormat)
                                 ' The label was hidden at the start of this refresh, so it
                                 ' reflects only the rows loaded now.
                                 ElseIf .Cells(7).Value = RowKind.Closing And lblNotification.Visible = False Then
@@ -213,8 +213,8 @@ Partial Public Class CheckOutFolioForm
                                 ' they hold the whole group's sums once the group ends.
                                 ' ToggleGroupRows shows them when the group is collapsed.
                                 With dgMain.Rows(intCount)
-                                    .Cells(10).Value = Format(dblGroupDebit, AppState.TempPath)
-                                    .Cells(11).Value = Format(dblGroupCredit, AppState.TempPath)
+                                    .Cells(10).Value = Format(dblGroupDebit, AppState.AmountFormat)
+                                    .Cells(11).Value = Format(dblGroupCredit, AppState.AmountFormat)
                                 End With
                             End If
 
@@ -240,8 +240,8 @@ Partial Public Class CheckOutFolioForm
                         .Cells(2).Tag = -1
                         .Cells(3).Value = Resources2.StringTable.GetString2(127916)
                         .Cells(4).Value = ""
-                        .Cells(5).Value = Format(dblTotalDebit, AppState.TempPath)
-                        .Cells(6).Value = Format(dblTotalCredit, AppState.TempPath)
+                        .Cells(5).Value = Format(dblTotalDebit, AppState.AmountFormat)
+                        .Cells(6).Value = Format(dblTotalCredit, AppState.AmountFormat)
                     End With
 
                     ' Taxes are passed with _adjustment subtracted, but the balance below uses the
@@ -262,7 +262,7 @@ Partial Public Class CheckOutFolioForm
                             .Cells(3).Value = Resources2.StringTable.GetString2(127920) + CStr(dblDiscount) + Resources2.StringTable.GetString2(127924)
                             .Cells(4).Value = ""
                             .Cells(5).Value = ""
-                            .Cells(6).Value = Format(dblAdjustAmount, AppState.TempPath)
+                            .Cells(6).Value = Format(dblAdjustAmount, AppState.AmountFormat)
                         End With
                     End If
                     ' Example: opening 100, charges 200, taxes 30, services 20, adjustment 25 and
@@ -270,7 +270,7 @@ Partial Public Class CheckOutFolioForm
                     ' 325.
                     dblBalance = dblOpening + dblCharges + dblTaxes + dblServices - (dblAdjustAmount + dblPayments)
                     _balanceDue = dblOpening + dblCharges + dblTaxes + dblServices - dblAdjustAmount
-                    _grandTotal = Format(dblBalance, AppState.TempPath)
+                    _grandTotal = Format(dblBalance, AppState.AmountFormat)
 
                     'EndingBalance
                     intCount = intCount + 1
@@ -281,11 +281,11 @@ Partial Public Class CheckOutFolioForm
                         .Cells(3).Value = Resources2.StringTable.GetString2(127928)
                         .Cells(4).Value = ""
                         .Cells(5).Value = ""
-                        .Cells(6).Value = Format(dblBalance, AppState.TempPath)
+                        .Cells(6).Value = Format(dblBalance, AppState.AmountFormat)
                         ' The test is on the formatted value, so a tiny remainder that rounds to
                         ' zero stays black. Any other nonzero amount turns red, whether positive
                         ' or negative.
-                        If Val(Format(dblBalance, AppState.TempPath)) <> 0 Then
+                        If Val(Format(dblBalance, AppState.AmountFormat)) <> 0 Then
                             .Cells(6).Style.ForeColor = Color.Red
                         End If
                     End With

@@ -55,9 +55,9 @@ Partial Public Class CheckOutFolioForm
                     ' 4 keep plain text cells and are ReadOnly, so clicks on them do nothing.
                     .Cells(1) = New DataGridViewLinkCell
                     .Cells(1).Value = Resources2.StringTable.GetString2(127980)
-                    ' Amounts use the format string held in AppState.TempPath, the same one the
+                    ' Amounts use the format string held in AppState.AmountFormat, the same one the
                     ' rate dialog result is formatted with.
-                    .Cells(2).Value = Format(_otherAmount, AppState.TempPath)
+                    .Cells(2).Value = Format(_otherAmount, AppState.AmountFormat)
 
                     ' The rate link is locked when EditPastRateRight is 0 and the day before
                     ' check-out falls before ReferenceDate. It is also locked whenever EditRateRight
@@ -74,7 +74,7 @@ Partial Public Class CheckOutFolioForm
                 With .Rows(1)
                     .Cells(1) = New DataGridViewLinkCell
                     .Cells(1).Value = Resources2.StringTable.GetString2(127984)
-                    .Cells(2).Value = Format(_serviceCharge, AppState.TempPath)
+                    .Cells(2).Value = Format(_serviceCharge, AppState.AmountFormat)
                     ' The service charge link opens only while _isLoading is True. The click
                     ' handler checks the flag again before opening the dialog.
                     .Cells(1).ReadOnly = Not _isLoading
@@ -83,7 +83,7 @@ Partial Public Class CheckOutFolioForm
                 With .Rows(2)
                     .Cells(1).ReadOnly = True
                     .Cells(1).Value = Resources2.StringTable.GetString2(127988)
-                    .Cells(2).Value = Format(_amountPaid, AppState.TempPath)
+                    .Cells(2).Value = Format(_amountPaid, AppState.AmountFormat)
                     ' Hidden for zero and for negative amounts paid.
                     .Visible = IIf(_amountPaid > 0, True, False)
                 End With
@@ -91,14 +91,14 @@ Partial Public Class CheckOutFolioForm
                 With .Rows(3)
                     .Cells(1) = New DataGridViewLinkCell
                     .Cells(1).Value = Resources2.StringTable.GetString2(127992)
-                    .Cells(2).Value = Format(_chargeTotal, AppState.TempPath)
+                    .Cells(2).Value = Format(_chargeTotal, AppState.AmountFormat)
                 End With
 
                 With .Rows(4)
                     .Cells(1).ReadOnly = True
                     .DefaultCellStyle.Font = New Font(dgSummaryGrid.Font, FontStyle.Bold)
                     .Cells(1).Value = Resources2.StringTable.GetString2(127996)
-                    .Cells(2).Value = Format(_grandTotal, AppState.TempPath)
+                    .Cells(2).Value = Format(_grandTotal, AppState.AmountFormat)
 
                     ' Red for any nonzero balance, positive or negative.
                     If Not _grandTotal = 0 Then
@@ -171,7 +171,7 @@ Partial Public Class CheckOutFolioForm
                 ' The amount is updated only when EditRates returns True. A cancelled dialog
                 ' leaves _otherAmount unchanged.
                 If .EditRates(_folioNumber, 4, _fieldValues, _isDirty, IIf(_selectedRow = 1, True, False), _isDateMode, _isPrintPending, _rowCounts, _paymentStatus) Then
-                    _otherAmount = Format(.GetTotalCharge() + .GetTotalTax(), AppState.TempPath)
+                    _otherAmount = Format(.GetTotalCharge() + .GetTotalTax(), AppState.AmountFormat)
                 End If
             End With
             ' Assigning Nothing to a My.Forms default instance disposes it, so the next access

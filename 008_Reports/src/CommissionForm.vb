@@ -589,44 +589,44 @@ Public Class CommissionForm
                 Dim dgColumn As DataGridViewColumn = .Columns(3)
                 With dgColumn
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    ' AppState.TempPath serves as the number format string here and wherever
+                    ' AppState.AmountFormat serves as the number format string here and wherever
                     ' amounts are formatted in this form.
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 dgColumn = Nothing
                 Dim dgColumn2 As DataGridViewColumn = .Columns(4)
                 With dgColumn2
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 dgColumn2 = Nothing
                 Dim dgColumn3 As DataGridViewColumn = .Columns(5)
                 With dgColumn3
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 dgColumn3 = Nothing
                 Dim dgColumn4 As DataGridViewColumn = .Columns(6)
                 With dgColumn4
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 dgColumn4 = Nothing
                 Dim dgColumn5 As DataGridViewColumn = .Columns(7)
                 With dgColumn5
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 dgColumn5 = Nothing
                 Dim dgColumn6 As DataGridViewColumn = .Columns(8)
                 With dgColumn6
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 dgColumn6 = Nothing
@@ -670,7 +670,7 @@ Public Class CommissionForm
                 lblContact.Text = Localizer.GetText(259, StringTable.GetString2(124456)) & sqlDR(StringTable.GetString2(124460)) & StringTable.GetString2(124464) & sqlDR(StringTable.GetString2(124468))
                 lblDesc.Text = Localizer.GetText(260, StringTable.GetString2(124472)) & sqlDR(StringTable.GetString2(124476))
                 lblDesign.Text = Localizer.GetText(261, StringTable.GetString2(124480)) & sqlDR(StringTable.GetString2(124484))
-                lblcreditInfo.Text = Localizer.GetText(262, StringTable.GetString2(124488)) & Localizer.GetText(263, StringTable.GetString2(124492)) & Format(sqlDR(StringTable.GetString2(124496)), AppState.TempPath) & StringTable.GetString2(124500) & Localizer.GetText(264, StringTable.GetString2(124504)) & sqlDR(StringTable.GetString2(124508))
+                lblcreditInfo.Text = Localizer.GetText(262, StringTable.GetString2(124488)) & Localizer.GetText(263, StringTable.GetString2(124492)) & Format(sqlDR(StringTable.GetString2(124496)), AppState.AmountFormat) & StringTable.GetString2(124500) & Localizer.GetText(264, StringTable.GetString2(124504)) & sqlDR(StringTable.GetString2(124508))
                 ' Set only when a row is found; otherwise the lock keeps its previous value, such
                 ' as one given through SetCommissionLocked.
                 boolCommissionLocked = CBool(sqlDR(StringTable.GetString2(124512)))
@@ -734,9 +734,9 @@ Public Class CommissionForm
                     ' amount).
                     cboCommissionOn.SelectedIndex = CInt(IIf(sqlDRBusinessSource(StringTable.GetString2(124536)) = True, 1, 0))
                     boolIsChangeBusinessSource = True
-                    txtCommissionAmt.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124540)), AppState.TempPath)
-                    txtPercentageOnRent.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124544)), AppState.TempPath)
-                    txtPercentageOnOtherCharge.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124548)), AppState.TempPath)
+                    txtCommissionAmt.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124540)), AppState.AmountFormat)
+                    txtPercentageOnRent.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124544)), AppState.AmountFormat)
+                    txtPercentageOnOtherCharge.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124548)), AppState.AmountFormat)
                     ' The due date is the stay start plus the stored days, e.g. start 10 March
                     ' plus 14 days gives 24 March. A negative count gives a date before the
                     ' picker's MinDate, which throws. The catch below then reports it, and the two
@@ -746,12 +746,12 @@ Public Class CommissionForm
                     ' dtpDueDate.Value runs dtpDueDate_ValueChanged, which recounts the days from
                     ' AppState.LastBusinessDate. This line puts back the stored count.
                     intCommissionDueDays = CInt(sqlDRBusinessSource(StringTable.GetString2(124556)))
-                    txtPercentageOccupancyTax.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124560)), AppState.TempPath)
-                    txtPercentageSalesTax.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124564)), AppState.TempPath)
+                    txtPercentageOccupancyTax.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124560)), AppState.AmountFormat)
+                    txtPercentageSalesTax.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124564)), AppState.AmountFormat)
                     ' In fixed-amount mode the stored amount is shown again after the percentage
                     ' boxes have been filled.
                     If cboCommissionOn.SelectedIndex = 0 Then
-                        txtCommissionAmt.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124540)), AppState.TempPath)
+                        txtCommissionAmt.Text = Format(sqlDRBusinessSource(StringTable.GetString2(124540)), AppState.AmountFormat)
                     End If
                 End While
             End If
@@ -815,11 +815,11 @@ Public Class CommissionForm
                 ' Loading the current settings for the business source
                 If intSelectedBusinessSourceID > 0 Then
                     cboCommissionOn.SelectedIndex = shtCommissionOn
-                    txtCommissionAmt.Text = Format(dblCommissionAmount, AppState.TempPath)
-                    txtPercentageOnRent.Text = Format(dblPercentageOnRent, AppState.TempPath)
-                    txtPercentageOnOtherCharge.Text = Format(dblPercentageOnOtherCharges, AppState.TempPath)
-                    txtPercentageOccupancyTax.Text = Format(dblPercentageOnOccupancy, AppState.TempPath)
-                    txtPercentageSalesTax.Text = Format(dblPercentageOnSalesTax, AppState.TempPath)
+                    txtCommissionAmt.Text = Format(dblCommissionAmount, AppState.AmountFormat)
+                    txtPercentageOnRent.Text = Format(dblPercentageOnRent, AppState.AmountFormat)
+                    txtPercentageOnOtherCharge.Text = Format(dblPercentageOnOtherCharges, AppState.AmountFormat)
+                    txtPercentageOccupancyTax.Text = Format(dblPercentageOnOccupancy, AppState.AmountFormat)
+                    txtPercentageSalesTax.Text = Format(dblPercentageOnSalesTax, AppState.AmountFormat)
 
                     ' Loading due date information
                     If strDueDate = "" Then
@@ -1667,7 +1667,7 @@ Public Class CommissionForm
 
         Try
             If cboCommissionOn.SelectedIndex = 0 Then
-                txtCommissionAmt.Text = Format(0, AppState.TempPath)
+                txtCommissionAmt.Text = Format(0, AppState.AmountFormat)
             End If
             ' Val reads blank or non-numeric text as 0, so such a box adds nothing.
             If Val(txtPercentageOnRent.Text) > 0.0 Then
@@ -1682,7 +1682,7 @@ Public Class CommissionForm
             If Val(txtPercentageSalesTax.Text) > 0.0 Then
                 dblCommPriceAmount = dblCommPriceAmount + dblSalesTaxRate * Val(txtPercentageSalesTax.Text) / 100.0
             End If
-            txtCommissionAmt.Text = Format(dblCommPriceAmount, AppState.TempPath)
+            txtCommissionAmt.Text = Format(dblCommPriceAmount, AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(FileName & StringTable.GetString2(124956), ex.Message, "")
         End Try

@@ -550,7 +550,7 @@ Public Class Contract
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(11)
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(9)
@@ -1080,11 +1080,11 @@ Public Class Contract
                 If Not applyTax Then
                     simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37656)) = 0
                 ElseIf targetDate = AppState.ReferenceDate Then
-                    simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37660)) = Format(Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37664))) * AppState.OutputAmount01 / 100, AppState.TempPath)
+                    simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37660)) = Format(Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37664))) * AppState.OutputAmount01 / 100, AppState.AmountFormat)
                 ElseIf targetDate > AppState.ReferenceDate Then
-                    simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37668)) = Format(Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37672))) * AppState.OutputAmount02 / 100, AppState.TempPath)
+                    simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37668)) = Format(Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37672))) * AppState.OutputAmount02 / 100, AppState.AmountFormat)
                 ElseIf targetDate < AppState.ReferenceDate Then
-                    simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37676)) = Format(Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37680))) * pastTaxRate / 100, AppState.TempPath)
+                    simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37676)) = Format(Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37680))) * pastTaxRate / 100, AppState.AmountFormat)
                 End If
 
                 simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37684)) = Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37688))) + Val(simulatedLines.Rows(noteCounter)(Resources2.StringTable.GetString2(37692)))

@@ -213,7 +213,7 @@ Partial Public Class DailyActivityReport
             result = ""
             If DR1.HasRows Then
                 Do While DR1.Read
-                    result = result & Space(1) & SalesHelpers.PadRightText(DR1(ResourceStrings.StringTable.GetString(19044)), PBL_simweght / 2) & SalesHelpers.PadLeftText(Format(Val(DR1(ResourceStrings.StringTable.GetString(19048))), AppState.TempPath), PBL_simweght / 2) & ResourceStrings.StringTable.GetString(19052)
+                    result = result & Space(1) & SalesHelpers.PadRightText(DR1(ResourceStrings.StringTable.GetString(19044)), PBL_simweght / 2) & SalesHelpers.PadLeftText(Format(Val(DR1(ResourceStrings.StringTable.GetString(19048))), AppState.AmountFormat), PBL_simweght / 2) & ResourceStrings.StringTable.GetString(19052)
                 Loop
             End If
             Return result

@@ -319,21 +319,21 @@ Partial Public Class DailyActivityReport
                         rw(Resources2.StringTable.GetString2(19516)) = clm4 + clm5
 
                         ' Every amount cell is text formatted with the pattern in
-                        ' AppState.TempPath. The totals loop reads these cells back with Val.
-                        rw(Resources2.StringTable.GetString2(19520)) = Format(clm7, AppState.TempPath)
-                        rw(Resources2.StringTable.GetString2(19524)) = Format(clm8, AppState.TempPath)
-                        rw(Resources2.StringTable.GetString2(19528)) = Format(clm9, AppState.TempPath)
-                        rw(Resources2.StringTable.GetString2(19532)) = Format(clm7 + clm8 + clm9, AppState.TempPath)
+                        ' AppState.AmountFormat. The totals loop reads these cells back with Val.
+                        rw(Resources2.StringTable.GetString2(19520)) = Format(clm7, AppState.AmountFormat)
+                        rw(Resources2.StringTable.GetString2(19524)) = Format(clm8, AppState.AmountFormat)
+                        rw(Resources2.StringTable.GetString2(19528)) = Format(clm9, AppState.AmountFormat)
+                        rw(Resources2.StringTable.GetString2(19532)) = Format(clm7 + clm8 + clm9, AppState.AmountFormat)
 
-                        rw(Resources2.StringTable.GetString2(19536)) = Format(clm14a, AppState.TempPath)
+                        rw(Resources2.StringTable.GetString2(19536)) = Format(clm14a, AppState.AmountFormat)
                         rw(Resources2.StringTable.GetString2(19540)) = cloanped
-                        rw(Resources2.StringTable.GetString2(19544)) = Format(clm2, AppState.TempPath)
+                        rw(Resources2.StringTable.GetString2(19544)) = Format(clm2, AppState.AmountFormat)
 
-                        rw(Resources2.StringTable.GetString2(19548)) = Format(clm10a + clm11a + clm12a, AppState.TempPath)
+                        rw(Resources2.StringTable.GetString2(19548)) = Format(clm10a + clm11a + clm12a, AppState.AmountFormat)
 
-                        rw(Resources2.StringTable.GetString2(19552)) = Format(clm15a, AppState.TempPath)
+                        rw(Resources2.StringTable.GetString2(19552)) = Format(clm15a, AppState.AmountFormat)
                         rw(Resources2.StringTable.GetString2(19556)) = cltotjp
-                        rw(Resources2.StringTable.GetString2(19560)) = Format(clm1a, AppState.TempPath)
+                        rw(Resources2.StringTable.GetString2(19560)) = Format(clm1a, AppState.AmountFormat)
 
                     Else
 
@@ -513,7 +513,7 @@ Partial Public Class DailyActivityReport
                             Else
                                 ' columnTotal must be zeroed after each written column, or the next
                                 ' column's sum would start from this one.
-                                rw(colIndex - 1) = Format(columnTotal, AppState.TempPath)
+                                rw(colIndex - 1) = Format(columnTotal, AppState.AmountFormat)
                                 columnTotal = 0
                             End If
                         Else

@@ -457,12 +457,12 @@ Partial Public Class DailyActivityReport
                 CalculateTotals(reportDate, otherBase, otherAdjusted, otherHistorical, filterId)
             End If
 
-            ' The sum is passed through Format with the pattern in AppState.TempPath and
+            ' The sum is passed through Format with the pattern in AppState.AmountFormat and
             ' converted back to Double. Each total keeps only the precision that pattern
             ' produces.
-            baseTotal = Format(calculatedBase + adjustmentBase + otherBase, AppState.TempPath)
-            adjustedTotal = Format(calculatedAdjusted + adjustmentAdjusted + otherAdjusted, AppState.TempPath)
-            historicalTotal = Format(calculatedHistorical + adjustmentHistorical + otherHistorical, AppState.TempPath)
+            baseTotal = Format(calculatedBase + adjustmentBase + otherBase, AppState.AmountFormat)
+            adjustedTotal = Format(calculatedAdjusted + adjustmentAdjusted + otherAdjusted, AppState.AmountFormat)
+            historicalTotal = Format(calculatedHistorical + adjustmentHistorical + otherHistorical, AppState.AmountFormat)
         Catch ex As Exception
             ' On failure the ByRef totals keep any value already assigned before the error.
             AppState.HandleError(_errorPrefix + Resources2.StringTable.GetString2(20356), ex.Message, "")
@@ -594,7 +594,7 @@ Partial Public Class DailyActivityReport
                     If (detailReader.HasRows = True) Then
                         detailReader.Read()
                         ' Only the first detail row of each unit is counted.
-                        historicalTotal += Format(detailReader(Resources2.StringTable.GetString2(20428)), AppState.TempPath)
+                        historicalTotal += Format(detailReader(Resources2.StringTable.GetString2(20428)), AppState.AmountFormat)
                     End If
 
                     ' Closed on every pass, so the next unit's detail query can open a new
@@ -758,7 +758,7 @@ Partial Public Class DailyActivityReport
                         If (detailReader.HasRows = True) Then
                             detailReader.Read()
                             ' Only the first detail row of each unit is counted.
-                            historicalTotal += Format(detailReader(Resources2.StringTable.GetString2(20504)), AppState.TempPath)
+                            historicalTotal += Format(detailReader(Resources2.StringTable.GetString2(20504)), AppState.AmountFormat)
                         End If
 
                         detailReader.Close()

@@ -104,10 +104,10 @@ Partial Public Class DailyActivityReport
                     If drRealPerDay.HasRows Then
                         drRealPerDay.Read()
 
-                        ' The value goes through Format with AppState.TempPath as the pattern
+                        ' The value goes through Format with AppState.AmountFormat as the pattern
                         ' before CDbl, so the sum uses the formatted value rather than the raw
                         ' one.
-                        RealNoCo = RealNoCo + CDbl(Format(drRealPerDay.Item(ResourceStrings.StringTable.GetString2(20580)), AppState.TempPath))
+                        RealNoCo = RealNoCo + CDbl(Format(drRealPerDay.Item(ResourceStrings.StringTable.GetString2(20580)), AppState.AmountFormat))
                     End If
                     drRealPerDay.Close()
                     ' RealtoDay sums every returned row, whatever its date. RealNoCo only counts

@@ -382,7 +382,7 @@ Public Class DailyPaymentReportForm
             Me.LoadPayments()
             Me.FillTotals()
 
-            Me.controller.FindTextObject("txtTotal", Me.report).Text = Format(totalAmount, AppState.TempPath)
+            Me.controller.FindTextObject("txtTotal", Me.report).Text = Format(totalAmount, AppState.AmountFormat)
 
             Me.controller.SetReportFooter(Me.report, "txtNote44")
             Me.report.SetDataSource(Me.reportData)
@@ -430,27 +430,27 @@ Public Class DailyPaymentReportForm
         Try
             ' The object names do not follow the type order. Type 8 writes the 65xx pair and type
             ' 9 writes the 64xx pair.
-            Me.controller.FindTextObject("txt6221", Me.report).Text = Format(Me.type6Total, AppState.TempPath)
-            Me.controller.FindTextObject("txt6222", Me.report).Text = Format(Me.type6PendingTotal, AppState.TempPath)
+            Me.controller.FindTextObject("txt6221", Me.report).Text = Format(Me.type6Total, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt6222", Me.report).Text = Format(Me.type6PendingTotal, AppState.AmountFormat)
 
-            Me.controller.FindTextObject("txt6321", Me.report).Text = Format(Me.type7Total, AppState.TempPath)
-            Me.controller.FindTextObject("txt6322", Me.report).Text = Format(Me.type7PendingTotal, AppState.TempPath)
+            Me.controller.FindTextObject("txt6321", Me.report).Text = Format(Me.type7Total, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt6322", Me.report).Text = Format(Me.type7PendingTotal, AppState.AmountFormat)
 
-            Me.controller.FindTextObject("txt6521", Me.report).Text = Format(Me.type8Total, AppState.TempPath)
-            Me.controller.FindTextObject("txt6522", Me.report).Text = Format(Me.type8PendingTotal, AppState.TempPath)
+            Me.controller.FindTextObject("txt6521", Me.report).Text = Format(Me.type8Total, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt6522", Me.report).Text = Format(Me.type8PendingTotal, AppState.AmountFormat)
 
-            Me.controller.FindTextObject("txt6421", Me.report).Text = Format(Me.type9Total, AppState.TempPath)
-            Me.controller.FindTextObject("txt6422", Me.report).Text = Format(Me.type9PendingTotal, AppState.TempPath)
+            Me.controller.FindTextObject("txt6421", Me.report).Text = Format(Me.type9Total, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt6422", Me.report).Text = Format(Me.type9PendingTotal, AppState.AmountFormat)
 
-            Me.controller.FindTextObject("txt620S1", Me.report).Text = Format(Me.stateTotal1, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S2", Me.report).Text = Format(Me.stateTotal2, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S3", Me.report).Text = Format(Me.stateTotal3, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S4", Me.report).Text = Format(Me.stateTotal4, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S5", Me.report).Text = Format(Me.stateTotal5, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S6", Me.report).Text = Format(Me.stateTotal6, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S7", Me.report).Text = Format(Me.stateTotal7, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S8", Me.report).Text = Format(Me.stateTotal8, AppState.TempPath)
-            Me.controller.FindTextObject("txt620S9", Me.report).Text = Format(Me.stateTotal9, AppState.TempPath)
+            Me.controller.FindTextObject("txt620S1", Me.report).Text = Format(Me.stateTotal1, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S2", Me.report).Text = Format(Me.stateTotal2, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S3", Me.report).Text = Format(Me.stateTotal3, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S4", Me.report).Text = Format(Me.stateTotal4, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S5", Me.report).Text = Format(Me.stateTotal5, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S6", Me.report).Text = Format(Me.stateTotal6, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S7", Me.report).Text = Format(Me.stateTotal7, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S8", Me.report).Text = Format(Me.stateTotal8, AppState.AmountFormat)
+            Me.controller.FindTextObject("txt620S9", Me.report).Text = Format(Me.stateTotal9, AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(Me.moduleName & ".vb", ex.Message, "")

@@ -163,10 +163,10 @@ Public Class DailyReport
                             .CheckNumber = ""
                             .tsAuthorizeNumber("")
                             ' Amount and amount paid are both the balance.
-                            .PreviousBalance = CDbl(Format(Me._dblBalance, AppState.TempPath))
+                            .PreviousBalance = CDbl(Format(Me._dblBalance, AppState.AmountFormat))
                             .SetQuantity(1)
                             .PayBalance = CDbl(Format(1, Resources2.StringTable.GetString2(64952)))
-                            .PayAmount = CDbl(Format(Me._dblBalance, AppState.TempPath))
+                            .PayAmount = CDbl(Format(Me._dblBalance, AppState.AmountFormat))
                             .SetNotes("")
                             .CompanyName = ""
                             .PayApplicationType = 1

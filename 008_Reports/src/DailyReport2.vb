@@ -117,23 +117,23 @@ Public Class DailyReport2
                 For FindA As Integer = 0 To DV_Bulan.Count - 1
                     DRV_Bulan = DV_Bulan(FindA)
                     '--------总数金额
-                    DR_Temp(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258836)).ToString) = Format(Val(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258840))), AppState.TempPath)
+                    DR_Temp(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258836)).ToString) = Format(Val(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258840))), AppState.AmountFormat)
                     itemCount += 1
                     ' The total is passed through Format and CDbl on every step, so it is rounded
                     ' after each record rather than once at the end.
-                    vpriceNcountAll_AllBulan = CDbl(Format(Val(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258844))) + vpriceNcountAll_AllBulan, AppState.TempPath))
+                    vpriceNcountAll_AllBulan = CDbl(Format(Val(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258844))) + vpriceNcountAll_AllBulan, AppState.AmountFormat))
                     '2019.02
                     If dict_KategoriJumlah.ContainsKey(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258848)))) = False Then
                         ' Keys go into both dictionaries at the same time, each starting at zero.
                         dict_KategoriJumlah.Add(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258852))), 0)
                         dict_Kategoricount.Add(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258856))), 0)
                     End If
-                    dict_KategoriJumlah(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258860)))) = CDbl(Format(Val(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258864))) + dict_KategoriJumlah(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258868)))), AppState.TempPath))
+                    dict_KategoriJumlah(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258860)))) = CDbl(Format(Val(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258864))) + dict_KategoriJumlah(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258868)))), AppState.AmountFormat))
                     dict_Kategoricount(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258872)))) = dict_Kategoricount(CInt(DRV_Bulan.Item(ResourceStrings.StringTable.GetString2(258876)))) + 1
                 Next
                 DV_Bulan.RowFilter = ""
                 '----------每个月总计 金额
-                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258880)) = Format(vpriceNcountAll_AllBulan, AppState.TempPath)
+                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258880)) = Format(vpriceNcountAll_AllBulan, AppState.AmountFormat)
                 '----------每个月总计 数量
                 DR_Temp.Item(ResourceStrings.StringTable.GetString2(258884)) = itemCount
                 reportTable.Rows.Add(DR_Temp)
@@ -151,19 +151,19 @@ Public Class DailyReport2
                 For Each KEYDict As Integer In dict_KategoriJumlah.Keys
                     ' Each key becomes a column name, so it must match one of the day columns
                     ' built from the range.
-                    DR_Temp.Item(KEYDict.ToString) = Format(dict_KategoriJumlah(KEYDict), AppState.TempPath)
-                    vpriceNcountAll_AllBulan = CDbl(Format(dict_KategoriJumlah(KEYDict) + vpriceNcountAll_AllBulan, AppState.TempPath))
+                    DR_Temp.Item(KEYDict.ToString) = Format(dict_KategoriJumlah(KEYDict), AppState.AmountFormat)
+                    vpriceNcountAll_AllBulan = CDbl(Format(dict_KategoriJumlah(KEYDict) + vpriceNcountAll_AllBulan, AppState.AmountFormat))
                     '----------------数量
                     itemCount += dict_Kategoricount(KEYDict)
                 Next
                 '-----------------横向金额总计
-                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258900)) = Format(vpriceNcountAll_AllBulan, AppState.TempPath)
+                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258900)) = Format(vpriceNcountAll_AllBulan, AppState.AmountFormat)
                 DR_Temp.Item(ResourceStrings.StringTable.GetString2(258904)) = itemCount
-                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258908)) = Format(100, AppState.TempPath)
+                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258908)) = Format(100, AppState.AmountFormat)
                 reportTable.Rows.Add(DR_Temp)
                 '----竖向比例----
                 For rowIndex As Integer = 0 To reportTable.Rows.Count - 2
-                    reportTable.Rows(rowIndex).Item(ResourceStrings.StringTable.GetString2(258912)) = Format((Val(reportTable.Rows(rowIndex).Item(ResourceStrings.StringTable.GetString2(258916))) / vpriceNcountAll_AllBulan) * 100, AppState.TempPath)
+                    reportTable.Rows(rowIndex).Item(ResourceStrings.StringTable.GetString2(258912)) = Format((Val(reportTable.Rows(rowIndex).Item(ResourceStrings.StringTable.GetString2(258916))) / vpriceNcountAll_AllBulan) * 100, AppState.AmountFormat)
                 Next
                 '----------------------差异 3
                 itemCount = 0
@@ -177,7 +177,7 @@ Public Class DailyReport2
                 DR_Temp.Item(ResourceStrings.StringTable.GetString2(258932)) = itemCount
                 ' This is the average per record: the overall total divided by all counts. Each
                 ' key has a count of at least 1, so itemCount is above zero here.
-                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258936)) = Format(vpriceNcountAll_AllBulan / itemCount, AppState.TempPath)
+                DR_Temp.Item(ResourceStrings.StringTable.GetString2(258936)) = Format(vpriceNcountAll_AllBulan / itemCount, AppState.AmountFormat)
                 ' This leaves the count row without a share.
                 DR_Temp.Item(ResourceStrings.StringTable.GetString2(258940)) = ""
                 reportTable.Rows.Add(DR_Temp)

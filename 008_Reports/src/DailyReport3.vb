@@ -182,7 +182,7 @@ Public Class DailyReport3
                         ' adds each amount to the running total instead of overwriting it.
                         intKey = CInt(oDSRow(Resources2.StringTable.GetString2(259528)))
 
-                        oRow(DATASET_FIELD_PREFIX & CStr(intKey) & DATASET_FIELD_SUFFIX) = Format(Val(oRow(DATASET_FIELD_PREFIX & CStr(intKey) & DATASET_FIELD_SUFFIX)) + Val(oDSRow(Resources2.StringTable.GetString2(259532))), AppState.TempPath)
+                        oRow(DATASET_FIELD_PREFIX & CStr(intKey) & DATASET_FIELD_SUFFIX) = Format(Val(oRow(DATASET_FIELD_PREFIX & CStr(intKey) & DATASET_FIELD_SUFFIX)) + Val(oDSRow(Resources2.StringTable.GetString2(259532))), AppState.AmountFormat)
 
                     Next
                 End If

@@ -374,25 +374,25 @@ Public Class DailyReportForm
                     If dtARBeginning.Rows.Count > 0 Then
                         Dim drBeginFind As DataRow = dtARBeginning.Rows.Find(intARTransactionKey)
                         If drBeginFind IsNot Nothing Then
-                            ' Format returns text in the AppState.TempPath pattern, and assigning
+                            ' Format returns text in the AppState.AmountFormat pattern, and assigning
                             ' it to a Double parses it back. So the value is rounded to what the
                             ' pattern shows: with a two-decimal pattern, 10.126 becomes "10.13"
                             ' and then 10.13. The pattern must produce text that parses as a
                             ' number.
-                            dblARAccountingBegin = Format(drBeginFind(StringTable.GetString2(304676)) - drBeginFind(StringTable.GetString2(304680)), AppState.TempPath)
+                            dblARAccountingBegin = Format(drBeginFind(StringTable.GetString2(304676)) - drBeginFind(StringTable.GetString2(304680)), AppState.AmountFormat)
                         Else
-                            dblARAccountingBegin = Format(StringTable.GetString2(304684), AppState.TempPath)
+                            dblARAccountingBegin = Format(StringTable.GetString2(304684), AppState.AmountFormat)
                         End If
                     Else
-                        dblARAccountingBegin = Format(StringTable.GetString2(304688), AppState.TempPath)
+                        dblARAccountingBegin = Format(StringTable.GetString2(304688), AppState.AmountFormat)
                     End If
 
                     dtNewItem(StringTable.GetString2(304692)) = dblARAccountingBegin
-                    dtNewItem(StringTable.GetString2(304696)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304700)), AppState.TempPath)
-                    dtNewItem(StringTable.GetString2(304704)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304708)), AppState.TempPath)
-                    dtNewItem(StringTable.GetString2(304712)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304716)) + dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304720)), AppState.TempPath)
+                    dtNewItem(StringTable.GetString2(304696)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304700)), AppState.AmountFormat)
+                    dtNewItem(StringTable.GetString2(304704)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304708)), AppState.AmountFormat)
+                    dtNewItem(StringTable.GetString2(304712)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304716)) + dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304720)), AppState.AmountFormat)
                     dtNewItem(StringTable.GetString2(304724)) = dtNewItem(StringTable.GetString2(304728)) + dtNewItem(StringTable.GetString2(304732)) + dtNewItem(StringTable.GetString2(304736))
-                    dtNewItem(StringTable.GetString2(304740)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304744)), AppState.TempPath)
+                    dtNewItem(StringTable.GetString2(304740)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304744)), AppState.AmountFormat)
                     ' This column must start at 0 because the loop below only adds to it.
                     dtNewItem(StringTable.GetString2(304748)) = 0
 
@@ -408,40 +408,40 @@ Public Class DailyReportForm
                                 ' one that wrote it. The flag and
                                 ' date tests likewise compare text, and the dates must match the
                                 ' picker's date formatted the same way.
-                                dtNewItem(StringTable.GetString2(304760)) = dtNewItem(StringTable.GetString2(304764)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304768))), AppState.TempPath)
+                                dtNewItem(StringTable.GetString2(304760)) = dtNewItem(StringTable.GetString2(304764)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304768))), AppState.AmountFormat)
                             ElseIf dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304772)) = True And dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304776)) = dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304780)) Then
                                 dtNewItem(StringTable.GetString2(304784)) = dtNewItem(StringTable.GetString2(304788)) + 0
                             ElseIf dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304792)) = True And dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304796)) = DateFormatting.FormatDate(dtpDaily.Value, False, True, True) Then
-                                dtNewItem(StringTable.GetString2(304800)) = dtNewItem(StringTable.GetString2(304804)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304808))), AppState.TempPath)
+                                dtNewItem(StringTable.GetString2(304800)) = dtNewItem(StringTable.GetString2(304804)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304808))), AppState.AmountFormat)
                             ElseIf dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304812)) = True And dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304816)) = DateFormatting.FormatDate(dtpDaily.Value, False, True, True) Then
-                                dtNewItem(StringTable.GetString2(304820)) = dtNewItem(StringTable.GetString2(304824)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304828))) * -1, AppState.TempPath)
+                                dtNewItem(StringTable.GetString2(304820)) = dtNewItem(StringTable.GetString2(304824)) + Format(CDbl(dtBreakDown.Rows(intBreakCtr)(StringTable.GetString2(304828))) * -1, AppState.AmountFormat)
                             End If
                         End If
                     Next
 
-                    dtNewItem(StringTable.GetString2(304832)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304836)), AppState.TempPath)
+                    dtNewItem(StringTable.GetString2(304832)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304836)), AppState.AmountFormat)
 
                     If dtPayments.Rows.Count > 0 Then
                         Dim drPmntFind As DataRow = dtPayments.Rows.Find(intARTransactionKey)
                         If drPmntFind IsNot Nothing Then
-                            dblARPaid = Format(drPmntFind(StringTable.GetString2(304840)), AppState.TempPath)
+                            dblARPaid = Format(drPmntFind(StringTable.GetString2(304840)), AppState.AmountFormat)
                         Else
-                            dblARPaid = Format(StringTable.GetString2(304844), AppState.TempPath)
+                            dblARPaid = Format(StringTable.GetString2(304844), AppState.AmountFormat)
                         End If
                     Else
-                        dblARPaid = Format(StringTable.GetString2(304848), AppState.TempPath)
+                        dblARPaid = Format(StringTable.GetString2(304848), AppState.AmountFormat)
                     End If
 
-                    dtNewItem(StringTable.GetString2(304852)) = Format(dblARPaid, AppState.TempPath)
-                    dtNewItem(StringTable.GetString2(304856)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304860)), AppState.TempPath)
+                    dtNewItem(StringTable.GetString2(304852)) = Format(dblARPaid, AppState.AmountFormat)
+                    dtNewItem(StringTable.GetString2(304856)) = Format(dtDailyCollection.Rows(intCtr)(StringTable.GetString2(304860)), AppState.AmountFormat)
 
                     ' When the tested column is zero, the shorter formula is used. Otherwise a
                     ' third term joins the additions. Example for the shorter one: beginning 100,
                     ' additions 50 and 20, deductions 30, 10, 5 and 0 gives 100 + 70 - 45 = 125.
                     If dtNewItem(StringTable.GetString2(304864)) = 0 Then
-                        dtNewItem(StringTable.GetString2(304868)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(304872)) + dtNewItem(StringTable.GetString2(304876)))) - (dtNewItem(StringTable.GetString2(304880)) + dtNewItem(StringTable.GetString2(304884)) + dtNewItem(StringTable.GetString2(304888)) + dtNewItem(StringTable.GetString2(304892))), AppState.TempPath)
+                        dtNewItem(StringTable.GetString2(304868)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(304872)) + dtNewItem(StringTable.GetString2(304876)))) - (dtNewItem(StringTable.GetString2(304880)) + dtNewItem(StringTable.GetString2(304884)) + dtNewItem(StringTable.GetString2(304888)) + dtNewItem(StringTable.GetString2(304892))), AppState.AmountFormat)
                     Else
-                        dtNewItem(StringTable.GetString2(304896)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(304900)) + dtNewItem(StringTable.GetString2(304904)) + dtNewItem(StringTable.GetString2(304908)))) - (dtNewItem(StringTable.GetString2(304912)) + dtNewItem(StringTable.GetString2(304916)) + dtNewItem(StringTable.GetString2(304920)) + dtNewItem(StringTable.GetString2(304924))), AppState.TempPath)
+                        dtNewItem(StringTable.GetString2(304896)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(304900)) + dtNewItem(StringTable.GetString2(304904)) + dtNewItem(StringTable.GetString2(304908)))) - (dtNewItem(StringTable.GetString2(304912)) + dtNewItem(StringTable.GetString2(304916)) + dtNewItem(StringTable.GetString2(304920)) + dtNewItem(StringTable.GetString2(304924))), AppState.AmountFormat)
                     End If
 
                     'THIS IS ADDED BECAUSE OF THE SUPPRESS (POSTIVE AND NEGATIVE UNLESS YOU EXPLICITLY SET TO ZERO
@@ -526,28 +526,28 @@ Public Class DailyReportForm
                     If drPrevFind IsNot Nothing Then
                         ' Previous payments enter as a negative beginning amount. A found value of
                         ' 250 gives -250, which lowers this row's result by 250.
-                        dblARAccountingBegin = Format(drPrevFind(StringTable.GetString2(305260)) * -1, AppState.TempPath)
+                        dblARAccountingBegin = Format(drPrevFind(StringTable.GetString2(305260)) * -1, AppState.AmountFormat)
                     Else
-                        dblARAccountingBegin = Format(StringTable.GetString2(305264), AppState.TempPath)
+                        dblARAccountingBegin = Format(StringTable.GetString2(305264), AppState.AmountFormat)
                     End If
                 Else
-                    dblARAccountingBegin = Format(StringTable.GetString2(305268), AppState.TempPath)
+                    dblARAccountingBegin = Format(StringTable.GetString2(305268), AppState.AmountFormat)
                 End If
 
                 dtNewItem(StringTable.GetString2(305272)) = dblARAccountingBegin
-                dtNewItem(StringTable.GetString2(305276)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305280)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305284)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305288)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305292)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305296)) + dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305300)), AppState.TempPath)
+                dtNewItem(StringTable.GetString2(305276)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305280)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305284)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305288)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305292)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305296)) + dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305300)), AppState.AmountFormat)
                 dtNewItem(StringTable.GetString2(305304)) = dtNewItem(StringTable.GetString2(305308)) + dtNewItem(StringTable.GetString2(305312)) + dtNewItem(StringTable.GetString2(305316))
-                dtNewItem(StringTable.GetString2(305320)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305324)), AppState.TempPath)
+                dtNewItem(StringTable.GetString2(305320)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305324)), AppState.AmountFormat)
                 dtNewItem(StringTable.GetString2(305328)) = 0
-                dtNewItem(StringTable.GetString2(305332)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305336)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305340)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305344)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305348)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305352)), AppState.TempPath)
+                dtNewItem(StringTable.GetString2(305332)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305336)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305340)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305344)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305348)) = Format(dtPrevCollection.Rows(intCtr)(StringTable.GetString2(305352)), AppState.AmountFormat)
                 ' Only the shorter formula applies here. Unlike the day's own rows, these rows are
                 ' neither merged by key nor skipped when all zero, so every returned row is
                 ' reported.
-                dtNewItem(StringTable.GetString2(305356)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(305360)) + dtNewItem(StringTable.GetString2(305364)))) - (dtNewItem(StringTable.GetString2(305368)) + dtNewItem(StringTable.GetString2(305372)) + dtNewItem(StringTable.GetString2(305376)) + dtNewItem(StringTable.GetString2(305380))), AppState.TempPath)
+                dtNewItem(StringTable.GetString2(305356)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(305360)) + dtNewItem(StringTable.GetString2(305364)))) - (dtNewItem(StringTable.GetString2(305368)) + dtNewItem(StringTable.GetString2(305372)) + dtNewItem(StringTable.GetString2(305376)) + dtNewItem(StringTable.GetString2(305380))), AppState.AmountFormat)
 
                 drComputedTotal(StringTable.GetString2(305384)) = dtNewItem(StringTable.GetString2(305388)) + IIf(drComputedTotal(StringTable.GetString2(305392)).ToString = System.DBNull.Value.ToString, 0, drComputedTotal(StringTable.GetString2(305396)))
                 drComputedTotal(StringTable.GetString2(305400)) = dtNewItem(StringTable.GetString2(305404)) + IIf(drComputedTotal(StringTable.GetString2(305408)).ToString = System.DBNull.Value.ToString, 0, drComputedTotal(StringTable.GetString2(305412)))
@@ -613,25 +613,25 @@ Public Class DailyReportForm
                     If drAllocFind IsNot Nothing Then
                         ' Allocations are negated the same way: a found value of 80 gives a
                         ' beginning amount of -80.
-                        dblARAccountingBegin = Format(drAllocFind(StringTable.GetString2(305672)) * -1, AppState.TempPath)
+                        dblARAccountingBegin = Format(drAllocFind(StringTable.GetString2(305672)) * -1, AppState.AmountFormat)
                     Else
-                        dblARAccountingBegin = Format(StringTable.GetString2(305676), AppState.TempPath)
+                        dblARAccountingBegin = Format(StringTable.GetString2(305676), AppState.AmountFormat)
                     End If
                 Else
-                    dblARAccountingBegin = Format(StringTable.GetString2(305680), AppState.TempPath)
+                    dblARAccountingBegin = Format(StringTable.GetString2(305680), AppState.AmountFormat)
                 End If
 
                 dtNewItem(StringTable.GetString2(305684)) = dblARAccountingBegin
-                dtNewItem(StringTable.GetString2(305688)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305692)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305696)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305700)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305704)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305708)) + dtAllocation.Rows(intCtr)(StringTable.GetString2(305712)), AppState.TempPath)
+                dtNewItem(StringTable.GetString2(305688)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305692)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305696)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305700)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305704)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305708)) + dtAllocation.Rows(intCtr)(StringTable.GetString2(305712)), AppState.AmountFormat)
                 dtNewItem(StringTable.GetString2(305716)) = dtNewItem(StringTable.GetString2(305720)) + dtNewItem(StringTable.GetString2(305724)) + dtNewItem(StringTable.GetString2(305728))
-                dtNewItem(StringTable.GetString2(305732)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305736)), AppState.TempPath)
+                dtNewItem(StringTable.GetString2(305732)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305736)), AppState.AmountFormat)
                 dtNewItem(StringTable.GetString2(305740)) = 0
-                dtNewItem(StringTable.GetString2(305744)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305748)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305752)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305756)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305760)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305764)), AppState.TempPath)
-                dtNewItem(StringTable.GetString2(305768)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(305772)) + dtNewItem(StringTable.GetString2(305776)))) - (dtNewItem(StringTable.GetString2(305780)) + dtNewItem(StringTable.GetString2(305784)) + dtNewItem(StringTable.GetString2(305788)) + dtNewItem(StringTable.GetString2(305792))), AppState.TempPath)
+                dtNewItem(StringTable.GetString2(305744)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305748)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305752)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305756)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305760)) = Format(dtAllocation.Rows(intCtr)(StringTable.GetString2(305764)), AppState.AmountFormat)
+                dtNewItem(StringTable.GetString2(305768)) = Format((dblARAccountingBegin + (dtNewItem(StringTable.GetString2(305772)) + dtNewItem(StringTable.GetString2(305776)))) - (dtNewItem(StringTable.GetString2(305780)) + dtNewItem(StringTable.GetString2(305784)) + dtNewItem(StringTable.GetString2(305788)) + dtNewItem(StringTable.GetString2(305792))), AppState.AmountFormat)
 
                 drComputedTotal(StringTable.GetString2(305796)) = dtNewItem(StringTable.GetString2(305800)) + IIf(drComputedTotal(StringTable.GetString2(305804)).ToString = System.DBNull.Value.ToString, 0, drComputedTotal(StringTable.GetString2(305808)))
                 drComputedTotal(StringTable.GetString2(305812)) = dtNewItem(StringTable.GetString2(305816)) + IIf(drComputedTotal(StringTable.GetString2(305820)).ToString = System.DBNull.Value.ToString, 0, drComputedTotal(StringTable.GetString2(305824)))

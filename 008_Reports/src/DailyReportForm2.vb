@@ -220,7 +220,7 @@ Public Class DailyReportForm2
             GetTotalsInAmountColumn()
 
             ' The grand total is written only after GetTotalTransactions has summed every row.
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306556), report).Text = Format(grandTotal, AppState.TempPath)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306556), report).Text = Format(grandTotal, AppState.AmountFormat)
 
 
             ' The data source is set after reportData is filled, so the viewer and the export see
@@ -284,31 +284,31 @@ Public Class DailyReportForm2
 
         Try
 
-            ' Each total is formatted using AppState.TempPath as the format pattern.
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306576), report).Text = Format(paymentTotal1, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306580), report).Text = Format(paymentTotal2, AppState.TempPath)
+            ' Each total is formatted using AppState.AmountFormat as the format pattern.
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306576), report).Text = Format(paymentTotal1, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306580), report).Text = Format(paymentTotal2, AppState.AmountFormat)
 
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306584), report).Text = Format(paymentTotal6, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306588), report).Text = Format(reversedTotal6, AppState.TempPath)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306584), report).Text = Format(paymentTotal6, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306588), report).Text = Format(reversedTotal6, AppState.AmountFormat)
 
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306592), report).Text = Format(paymentTotal7, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306596), report).Text = Format(reversedTotal7, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306600), report).Text = Format(paymentTotal8, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306604), report).Text = Format(reversedTotal8, AppState.TempPath)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306592), report).Text = Format(paymentTotal7, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306596), report).Text = Format(reversedTotal7, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306600), report).Text = Format(paymentTotal8, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306604), report).Text = Format(reversedTotal8, AppState.AmountFormat)
 
 
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306608), report).Text = Format(paymentTotal9, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306612), report).Text = Format(reversedTotal9, AppState.TempPath)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306608), report).Text = Format(paymentTotal9, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306612), report).Text = Format(reversedTotal9, AppState.AmountFormat)
 
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306616), report).Text = Format(copTotal1, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306620), report).Text = Format(copTotal2, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306624), report).Text = Format(copTotal3, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306628), report).Text = Format(copTotal4, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306632), report).Text = Format(copTotal5, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306636), report).Text = Format(copTotal6, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306640), report).Text = Format(copTotal7, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306644), report).Text = Format(copTotal8, AppState.TempPath)
-            reportController.FindTextObject(Resources2.StringTable.GetString2(306648), report).Text = Format(copTotal9, AppState.TempPath)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306616), report).Text = Format(copTotal1, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306620), report).Text = Format(copTotal2, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306624), report).Text = Format(copTotal3, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306628), report).Text = Format(copTotal4, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306632), report).Text = Format(copTotal5, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306636), report).Text = Format(copTotal6, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306640), report).Text = Format(copTotal7, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306644), report).Text = Format(copTotal8, AppState.AmountFormat)
+            reportController.FindTextObject(Resources2.StringTable.GetString2(306648), report).Text = Format(copTotal9, AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(errorSource + Resources2.StringTable.GetString2(306652), ex.Message, "")

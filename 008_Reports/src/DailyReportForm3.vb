@@ -302,7 +302,7 @@ Public Class DailyReportForm3
                             newRow(Resources2.StringTable.GetString2(308844)) = detailRow.Item(Resources2.StringTable.GetString2(308848))
                         End If
 
-                        newRow(Resources2.StringTable.GetString2(308852)) = Format(detailRow.Item(Resources2.StringTable.GetString2(308856)), AppState.TempPath)
+                        newRow(Resources2.StringTable.GetString2(308852)) = Format(detailRow.Item(Resources2.StringTable.GetString2(308856)), AppState.AmountFormat)
                         Me.reportDataSet.Tables(Resources2.StringTable.GetString2(308860)).Rows.Add(newRow)
                     Next
 
@@ -321,8 +321,8 @@ Public Class DailyReportForm3
                     secondTotal = 0.0
                 End If
                 ' The account total is the sum of both filtered totals, formatted with the pattern
-                ' in AppState.TempPath. For example, 120.5 and 30 give 150.5 before formatting.
-                masterRow(Resources2.StringTable.GetString2(308884)) = Format(firstTotal + secondTotal, AppState.TempPath)
+                ' in AppState.AmountFormat. For example, 120.5 and 30 give 150.5 before formatting.
+                masterRow(Resources2.StringTable.GetString2(308884)) = Format(firstTotal + secondTotal, AppState.AmountFormat)
                 Me.reportDataSet.Tables(Resources2.StringTable.GetString2(308888)).AcceptChanges()
             Next
 

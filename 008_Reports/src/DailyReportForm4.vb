@@ -461,7 +461,7 @@ Public Class DailyReportForm4
                         oRow(Resources2.StringTable.GetString2(309716)) = dr(Resources2.StringTable.GetString2(309720))
                         oRow(Resources2.StringTable.GetString2(309724)) = dr(Resources2.StringTable.GetString2(309728))
                         oRow(Resources2.StringTable.GetString2(309732)) = dr(Resources2.StringTable.GetString2(309736))
-                        oRow(Resources2.StringTable.GetString2(309740)) = Format(Val(dr(Resources2.StringTable.GetString2(309744))), AppState.TempPath)
+                        oRow(Resources2.StringTable.GetString2(309740)) = Format(Val(dr(Resources2.StringTable.GetString2(309744))), AppState.AmountFormat)
 
                         reportData.TableCollection(Resources2.StringTable.GetString2(309748)).Rows.Add(oRow)
 
@@ -487,8 +487,8 @@ Public Class DailyReportForm4
                         unitid = dr(Resources2.StringTable.GetString2(309796))
 
                         ' Val returns 0 for text that does not start with a number. The result is
-                        ' then formatted with the pattern in AppState.TempPath.
-                        amount = Format(Val(dr(Resources2.StringTable.GetString2(309800))), AppState.TempPath)
+                        ' then formatted with the pattern in AppState.AmountFormat.
+                        amount = Format(Val(dr(Resources2.StringTable.GetString2(309800))), AppState.AmountFormat)
 
                         flag = False
                     End If
@@ -533,7 +533,7 @@ Public Class DailyReportForm4
                             oRow(Resources2.StringTable.GetString2(309936)) = dr(Resources2.StringTable.GetString2(309940))
                             oRow(Resources2.StringTable.GetString2(309944)) = dr(Resources2.StringTable.GetString2(309948))
                             oRow(Resources2.StringTable.GetString2(309952)) = dr(Resources2.StringTable.GetString2(309956))
-                            oRow(Resources2.StringTable.GetString2(309960)) = Format(Val(dr(Resources2.StringTable.GetString2(309964))), AppState.TempPath)
+                            oRow(Resources2.StringTable.GetString2(309960)) = Format(Val(dr(Resources2.StringTable.GetString2(309964))), AppState.AmountFormat)
                         Else
                             ' Same unit and not the last row: the total grows, the held values are
                             ' written out, and then the current row becomes the held row.
@@ -559,7 +559,7 @@ Public Class DailyReportForm4
                             description = dr(Resources2.StringTable.GetString2(310048))
                             unitstatu = dr(Resources2.StringTable.GetString2(310052))
                             unitid = dr(Resources2.StringTable.GetString2(310056))
-                            amount = Format(Val(dr(Resources2.StringTable.GetString2(310060))), AppState.TempPath)
+                            amount = Format(Val(dr(Resources2.StringTable.GetString2(310060))), AppState.AmountFormat)
                         End If
 
                         reportData.TableCollection(Resources2.StringTable.GetString2(310064)).Rows.Add(oRow)
@@ -600,7 +600,7 @@ Public Class DailyReportForm4
                             oRow(Resources2.StringTable.GetString2(310196)) = dr(Resources2.StringTable.GetString2(310200))
                             oRow(Resources2.StringTable.GetString2(310204)) = dr(Resources2.StringTable.GetString2(310208))
                             oRow(Resources2.StringTable.GetString2(310212)) = dr(Resources2.StringTable.GetString2(310216))
-                            oRow(Resources2.StringTable.GetString2(310220)) = Format(Val(dr(Resources2.StringTable.GetString2(310224))), AppState.TempPath)
+                            oRow(Resources2.StringTable.GetString2(310220)) = Format(Val(dr(Resources2.StringTable.GetString2(310224))), AppState.AmountFormat)
 
                         Else
                             oRow(Resources2.StringTable.GetString2(310228)) = unitcode
@@ -630,7 +630,7 @@ Public Class DailyReportForm4
                             description = dr(Resources2.StringTable.GetString2(310312))
                             unitstatu = dr(Resources2.StringTable.GetString2(310316))
                             unitid = dr(Resources2.StringTable.GetString2(310320))
-                            amount = Format(Val(dr(Resources2.StringTable.GetString2(310324))), AppState.TempPath)
+                            amount = Format(Val(dr(Resources2.StringTable.GetString2(310324))), AppState.AmountFormat)
                         End If
 
                         reportData.TableCollection(Resources2.StringTable.GetString2(310328)).Rows.Add(oRow)

@@ -540,24 +540,24 @@ Public Class DailyReportForm5
             Dim total10 As Double = checkOutSum10 + currentSum10 + cancelSum10
             Dim total11 As Double = checkOutSum11 + currentSum11 + cancelSum11
 
-            ' AppState.TempPath is passed as the format string for every amount written to the
+            ' AppState.AmountFormat is passed as the format string for every amount written to the
             ' report.
-            _eSpr.FindTextObject(StringTable.GetString2(312124), rptSpDate).Text = Format(total7, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312128), rptSpDate).Text = Format(total8, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312132), rptSpDate).Text = Format(total9, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312136), rptSpDate).Text = Format(total10, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312140), rptSpDate).Text = Format(total11, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312124), rptSpDate).Text = Format(total7, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312128), rptSpDate).Text = Format(total8, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312132), rptSpDate).Text = Format(total9, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312136), rptSpDate).Text = Format(total10, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312140), rptSpDate).Text = Format(total11, AppState.AmountFormat)
 
             ' total3 is left out of this sum. With totals of 10, 20, 5, 30 and 40 for columns 1 to
             ' 5, grandTotal is 100.
             Dim grandTotal As Double = total1 + total2 + total4 + total5
 
-            _eSpr.FindTextObject(StringTable.GetString2(312144), rptSpDate).Text = Format(total1, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312148), rptSpDate).Text = Format(total2, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312152), rptSpDate).Text = Format(total4, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312156), rptSpDate).Text = Format(total5, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312160), rptSpDate).Text = Format(grandTotal, AppState.TempPath)
-            _eSpr.FindTextObject(StringTable.GetString2(312164), rptSpDate).Text = Format(total11, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312144), rptSpDate).Text = Format(total1, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312148), rptSpDate).Text = Format(total2, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312152), rptSpDate).Text = Format(total4, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312156), rptSpDate).Text = Format(total5, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312160), rptSpDate).Text = Format(grandTotal, AppState.AmountFormat)
+            _eSpr.FindTextObject(StringTable.GetString2(312164), rptSpDate).Text = Format(total11, AppState.AmountFormat)
 
             ' Only the fixed digits 1 to 5 are joined into the query text; the date travels as a
             ' parameter.
@@ -569,25 +569,25 @@ Public Class DailyReportForm5
             ' CDbl throws on an empty or non-numeric result. That ends in the catch below, and
             ' every text object after this point keeps its template value.
             Dim scalar1 As Double = CDbl(DatabaseModule.ExecuteScalarString(sqlText, parameterList))
-            _eSpr.FindTextObject(StringTable.GetString2(312196), rptSpDate).Text = Format(scalar1, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312196), rptSpDate).Text = Format(scalar1, AppState.AmountFormat)
 
             sqlText = StringTable.GetString2(312200) & 3 & StringTable.GetString2(312204)
             parameterList.Clear()
             parameterList.Add(StringTable.GetString2(312208), DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True))
 
             Dim scalar2 As Double = CDbl(DatabaseModule.ExecuteScalarString(sqlText, parameterList))
-            _eSpr.FindTextObject(StringTable.GetString2(312212), rptSpDate).Text = Format(scalar2, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312212), rptSpDate).Text = Format(scalar2, AppState.AmountFormat)
 
             sqlText = StringTable.GetString2(312216) & 3 & StringTable.GetString2(312220)
             parameterList.Clear()
             parameterList.Add(StringTable.GetString2(312224), DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True))
 
             Dim scalar3 As Double = CDbl(DatabaseModule.ExecuteScalarString(sqlText, parameterList))
-            _eSpr.FindTextObject(StringTable.GetString2(312228), rptSpDate).Text = Format(scalar3, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312228), rptSpDate).Text = Format(scalar3, AppState.AmountFormat)
 
             ' With total11 500, scalar2 100, scalar3 50 and scalar1 600, the difference is 50.
             Dim difference As Double = total11 + scalar2 + scalar3 - scalar1
-            _eSpr.FindTextObject(StringTable.GetString2(312232), rptSpDate).Text = Format(difference, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312232), rptSpDate).Text = Format(difference, AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(FormErrStr + "FilteringTableAndSummaryAmounts", ex.Message, "")
@@ -613,19 +613,19 @@ Public Class DailyReportForm5
             parameterList.Clear()
             parameterList.Add(StringTable.GetString2(312264), DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True))
             scalar1 = CDbl(DatabaseModule.ExecuteScalarString(sqlText, parameterList))
-            _eSpr.FindTextObject(StringTable.GetString2(312268), rptSpDate).Text = Format(scalar1, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312268), rptSpDate).Text = Format(scalar1, AppState.AmountFormat)
 
             sqlText = StringTable.GetString2(312272) & 3 & StringTable.GetString2(312276)
             parameterList.Clear()
             parameterList.Add(StringTable.GetString2(312280), DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True))
             scalar2 = CDbl(DatabaseModule.ExecuteScalarString(sqlText, parameterList))
-            _eSpr.FindTextObject(StringTable.GetString2(312284), rptSpDate).Text = Format(scalar2, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312284), rptSpDate).Text = Format(scalar2, AppState.AmountFormat)
 
             sqlText = StringTable.GetString2(312288) & 3 & StringTable.GetString2(312292)
             parameterList.Clear()
             parameterList.Add(StringTable.GetString2(312296), DateFormatting.FormatDate(CStr(dtpDate.Value), False, True, True))
             scalar3 = CDbl(DatabaseModule.ExecuteScalarString(sqlText, parameterList))
-            _eSpr.FindTextObject(StringTable.GetString2(312300), rptSpDate).Text = Format(scalar3, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312300), rptSpDate).Text = Format(scalar3, AppState.AmountFormat)
 
             ' This reads rows already in dsReport, so it has to run after GuestTableYaz has filled
             ' the table for the current date.
@@ -636,12 +636,12 @@ Public Class DailyReportForm5
                     rowSum += Val(.Item(StringTable.GetString2(312312)))
                 End With
             Next
-            _eSpr.FindTextObject(StringTable.GetString2(312316), rptSpDate).Text = Format(rowSum, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312316), rptSpDate).Text = Format(rowSum, AppState.AmountFormat)
 
             ' Same rule as the first summary, with rowSum in place of total11. rowSum 500, scalar2
             ' 100, scalar3 50 and scalar1 600 give 50.
             difference = rowSum + scalar2 + scalar3 - scalar1
-            _eSpr.FindTextObject(StringTable.GetString2(312320), rptSpDate).Text = Format(difference, AppState.TempPath)
+            _eSpr.FindTextObject(StringTable.GetString2(312320), rptSpDate).Text = Format(difference, AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(FormErrStr + StringTable.GetString2(312324), ex.Message, "")

@@ -227,9 +227,9 @@ Public Class DailyReportForm6
 
                 For i As Integer = 0 To detailTable.Rows.Count - 1
                     grossAmount = Val(grossAmount + Val(detailTable.Rows.Item(i).Item(Resources2.StringTable.GetString2(362740))) + Val(detailTable.Rows.Item(i).Item(Resources2.StringTable.GetString2(362744))) + Val(detailTable.Rows.Item(i).Item(Resources2.StringTable.GetString2(362748))) + Val(detailTable.Rows.Item(i).Item(Resources2.StringTable.GetString2(362752))) + Val(detailTable.Rows.Item(i).Item(Resources2.StringTable.GetString2(362756))) + Val(detailTable.Rows.Item(i).Item(Resources2.StringTable.GetString2(362760))))
-                    ' The running total is formatted with AppState.TempPath and parsed back after
+                    ' The running total is formatted with AppState.AmountFormat and parsed back after
                     ' every row. Rounding therefore happens per row, not once at the end.
-                    grossAmount = CDbl(Format(grossAmount, AppState.TempPath))
+                    grossAmount = CDbl(Format(grossAmount, AppState.AmountFormat))
                 Next
             End If
 
@@ -237,7 +237,7 @@ Public Class DailyReportForm6
             If IsNothing(totalsTable) = False Then
                 For i As Integer = 0 To totalsTable.Rows.Count - 1
                     deductAmount = Val(deductAmount + Val(totalsTable.Rows.Item(i).Item(Resources2.StringTable.GetString2(362764))))
-                    deductAmount = CDbl(Format(deductAmount, AppState.TempPath))
+                    deductAmount = CDbl(Format(deductAmount, AppState.AmountFormat))
                 Next
 
             End If
@@ -251,7 +251,7 @@ Public Class DailyReportForm6
             ' Cash sales are the detail sums minus the totals deductions. For example, 500.00
             ' gross and 20.00 deducted gives 480.00. If either table is Nothing, its side counts
             ' as 0.
-            newRow(Resources2.StringTable.GetString2(362788)) = Format(grossAmount - deductAmount, AppState.TempPath)
+            newRow(Resources2.StringTable.GetString2(362788)) = Format(grossAmount - deductAmount, AppState.AmountFormat)
             Me.reportData.ExceptionTable.Rows.Add(newRow)
 
 
@@ -308,7 +308,7 @@ Public Class DailyReportForm6
                             Exit For
                         Else
                             checkAmount = checkAmount + Val(checkTable.Rows.Item(j).Item(Resources2.StringTable.GetString2(362808))) + Val(checkTable.Rows.Item(j).Item(Resources2.StringTable.GetString2(362812))) + Val(checkTable.Rows.Item(j).Item(Resources2.StringTable.GetString2(362816))) + Val(checkTable.Rows.Item(j).Item(Resources2.StringTable.GetString2(362820))) + Val(checkTable.Rows.Item(j).Item(Resources2.StringTable.GetString2(362824))) + Val(checkTable.Rows.Item(j).Item(Resources2.StringTable.GetString2(362828)))
-                            checkAmount = CDbl(Format(checkAmount, AppState.TempPath))
+                            checkAmount = CDbl(Format(checkAmount, AppState.AmountFormat))
                             index = j
                         End If
                     Next
@@ -334,7 +334,7 @@ Public Class DailyReportForm6
                             Exit For
                         Else
                             paidAmount = Val(paidAmount + Val(paidTable.Rows.Item(j).Item(Resources2.StringTable.GetString2(362840))))
-                            paidAmount = CDbl(Format(paidAmount, AppState.TempPath))
+                            paidAmount = CDbl(Format(paidAmount, AppState.AmountFormat))
                             index = j
                         End If
                     Next
@@ -350,9 +350,9 @@ Public Class DailyReportForm6
                     ' Both sides are rounded before subtracting. A difference smaller than 0.05
                     ' either way is treated as no exception. For example, 20.00 checked against
                     ' 19.97 paid adds nothing, while 20.00 against 19.90 adds 0.10 to the total.
-                    difference = Val(CDbl(Format(checkAmount, AppState.TempPath)) - CDbl(Format(paidAmount, AppState.TempPath)))
+                    difference = Val(CDbl(Format(checkAmount, AppState.AmountFormat)) - CDbl(Format(paidAmount, AppState.AmountFormat)))
                     If difference >= 0.05 Or difference <= -0.05 Then
-                        totalDifference = Val(Format(totalDifference + difference, AppState.TempPath))
+                        totalDifference = Val(Format(totalDifference + difference, AppState.AmountFormat))
                     End If
 
                     checkAmount = 0
@@ -368,7 +368,7 @@ Public Class DailyReportForm6
             newRow(Resources2.StringTable.GetString2(362844)) = RowKind.Sales
             newRow(Resources2.StringTable.GetString2(362848)) = Resources2.StringTable.GetString2(362852)
             newRow(Resources2.StringTable.GetString2(362856)) = Resources2.StringTable.GetString2(362860)
-            newRow(Resources2.StringTable.GetString2(362864)) = Format(totalDifference, AppState.TempPath)
+            newRow(Resources2.StringTable.GetString2(362864)) = Format(totalDifference, AppState.AmountFormat)
             Me.reportData.ExceptionTable.Rows.Add(newRow)
 
         Catch exp As Exception
@@ -417,13 +417,13 @@ Public Class DailyReportForm6
 
                 ' Here rounding happens once after all orders, not after every row as in the cash
                 ' and check sums.
-                memoAmount = CDbl(Format(memoAmount, AppState.TempPath))
-                deductAmount = CDbl(Format(deductAmount, AppState.TempPath))
+                memoAmount = CDbl(Format(memoAmount, AppState.AmountFormat))
+                deductAmount = CDbl(Format(deductAmount, AppState.AmountFormat))
                 newRow = Me.reportData.ExceptionTable.NewRow()
                 newRow(Resources2.StringTable.GetString2(362888)) = RowKind.Memo
                 newRow(Resources2.StringTable.GetString2(362892)) = Resources2.StringTable.GetString2(362896)
                 newRow(Resources2.StringTable.GetString2(362900)) = Resources2.StringTable.GetString2(362904)
-                newRow(Resources2.StringTable.GetString2(362908)) = Format(memoAmount - deductAmount, AppState.TempPath)
+                newRow(Resources2.StringTable.GetString2(362908)) = Format(memoAmount - deductAmount, AppState.AmountFormat)
                 Me.reportData.ExceptionTable.Rows.Add(newRow)
             End If
 
@@ -477,7 +477,7 @@ Public Class DailyReportForm6
             newRow(Resources2.StringTable.GetString2(362928)) = RowKind.Memo
             newRow(Resources2.StringTable.GetString2(362932)) = Resources2.StringTable.GetString2(362936)
             newRow(Resources2.StringTable.GetString2(362940)) = Resources2.StringTable.GetString2(362944)
-            newRow(Resources2.StringTable.GetString2(362948)) = Format(handedAmount - deductAmount, AppState.TempPath)
+            newRow(Resources2.StringTable.GetString2(362948)) = Format(handedAmount - deductAmount, AppState.AmountFormat)
             Me.reportData.ExceptionTable.Rows.Add(newRow)
 
         Catch exp As Exception
@@ -519,7 +519,7 @@ Public Class DailyReportForm6
             newRow(Resources2.StringTable.GetString2(362968)) = Resources2.StringTable.GetString2(362972)
             newRow(Resources2.StringTable.GetString2(362976)) = Resources2.StringTable.GetString2(362980)
             ' Paybacks are shown negated. For example, 35.00 paid back appears as -35.00.
-            newRow(Resources2.StringTable.GetString2(362984)) = Format(-1 * paybackAmount, AppState.TempPath)
+            newRow(Resources2.StringTable.GetString2(362984)) = Format(-1 * paybackAmount, AppState.AmountFormat)
             Me.reportData.ExceptionTable.Rows.Add(newRow)
 
 

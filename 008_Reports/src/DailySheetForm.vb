@@ -139,9 +139,9 @@ Public Class DailySheetForm
                             ' so an amount of -250 appears as 250 inside brackets. The subtotal
                             ' still adds the signed amount.
                             If Val(gDataView.ToTable.Rows(intRowCounter)(STR_PAYMENTCATEGORY)) < 0 Or gDataView.ToTable.Rows(intRowCounter)(STR_PAYMENTCATEGORY) = gEnumPaymentCategorys.SubAdj Then
-                                dRow(8) = "(" & Format(Val(gDataView.ToTable.Rows(intRowCounter)(STR_AMOUNT) * (-1)), AppState.TempPath) & ")"
+                                dRow(8) = "(" & Format(Val(gDataView.ToTable.Rows(intRowCounter)(STR_AMOUNT) * (-1)), AppState.AmountFormat) & ")"
                             Else
-                                dRow(8) = Format(Val(gDataView.ToTable.Rows(intRowCounter)(STR_AMOUNT)), AppState.TempPath)
+                                dRow(8) = Format(Val(gDataView.ToTable.Rows(intRowCounter)(STR_AMOUNT)), AppState.AmountFormat)
                             End If
                             ' Subtotal rules: a receipt counts only when its BillNo is 0. A
                             ' receipt reversal is listed but not counted and loses its column 7
@@ -171,9 +171,9 @@ Public Class DailySheetForm
                         dRow(6) = ""
                         dRow(7) = gGridTotalString
                         If dblTotalAmount < 0 Then
-                            dRow(8) = "(" & Format((dblTotalAmount * -1), AppState.TempPath) & ")"
+                            dRow(8) = "(" & Format((dblTotalAmount * -1), AppState.AmountFormat) & ")"
                         Else
-                            dRow(8) = Format(dblTotalAmount, AppState.TempPath)
+                            dRow(8) = Format(dblTotalAmount, AppState.AmountFormat)
                         End If
                         mdtFinancial.Rows.Add(dRow)
                         ' Grid row of this charge's subtotal row, bolded by FormatGrid like the
@@ -209,11 +209,11 @@ Public Class DailySheetForm
                                 ' The target column is chosen by the charge name value, so that
                                 ' name must match a column added in DataConstractor. Several
                                 ' entries on the same day and charge add up in one cell.
-                                dRow(.Item(STR_RTNCHARGENAME)) = Format(Val(IIf(IsDBNull(dRow(.Item(STR_RTNCHARGENAME))), 0, dRow(.Item(STR_RTNCHARGENAME)))) + .Item(STR_AMOUNT), AppState.TempPath)
+                                dRow(.Item(STR_RTNCHARGENAME)) = Format(Val(IIf(IsDBNull(dRow(.Item(STR_RTNCHARGENAME))), 0, dRow(.Item(STR_RTNCHARGENAME)))) + .Item(STR_AMOUNT), AppState.AmountFormat)
                                 ' Finance Charges still appear in the day cell and the day total
                                 ' but are kept out of the month-wide per-charge amounts.
                                 If dtSummery.Rows(intColCounter)(STR_CHARGENAME) <> "Finance Charges" Then
-                                    mdctChargeWiseAmount(.Item(STR_RTNCHARGENAME)) = Format(mdctChargeWiseAmount(.Item(STR_RTNCHARGENAME)) + Val(.Item(STR_AMOUNT)), AppState.TempPath)
+                                    mdctChargeWiseAmount(.Item(STR_RTNCHARGENAME)) = Format(mdctChargeWiseAmount(.Item(STR_RTNCHARGENAME)) + Val(.Item(STR_AMOUNT)), AppState.AmountFormat)
                                 End If
                             End With
                         End If
@@ -224,10 +224,10 @@ Public Class DailySheetForm
                     For intColCounter = 2 To mdtFinancial.Columns.Count - 2
 
                         If IsDBNull(dRow(intColCounter)) = False And Not mdctHidedColumns.ContainsKey(intColCounter) Then
-                            dblChargeTotal += Format(Val(dRow(intColCounter)), AppState.TempPath)
+                            dblChargeTotal += Format(Val(dRow(intColCounter)), AppState.AmountFormat)
                         End If
                     Next
-                    dRow(STR_GRANDTOTAL) = Format(dblChargeTotal, AppState.TempPath)
+                    dRow(STR_GRANDTOTAL) = Format(dblChargeTotal, AppState.AmountFormat)
                     mdtFinancial.Rows.Add(dRow)
                     intCurrentDate = intCurrentDate.AddDays(1)
                 Loop
@@ -411,7 +411,7 @@ Public Class DailySheetForm
                 dRow(STR_INVOICENO) = ""
                 dRow(STR_ServiceFrDt) = ""
                 dRow(STR_ServiceToDt) = ""
-                dRow(STR_AMOUNT) = Format(mdblGrandTotal, AppState.TempPath)
+                dRow(STR_AMOUNT) = Format(mdblGrandTotal, AppState.AmountFormat)
                 mdtFinancial.Rows.Add(dRow)
 
             ElseIf intTyp = 2 Then
@@ -419,12 +419,12 @@ Public Class DailySheetForm
                 ' Same column range as the day totals. Hidden columns get their month amount but
                 ' are not added to the net total.
                 For intColCounter = 2 To mdtFinancial.Columns.Count - 2
-                    dRow(intColCounter) = Format(mdctChargeWiseAmount(mdtFinancial.Columns(intColCounter).ToString), AppState.TempPath)
+                    dRow(intColCounter) = Format(mdctChargeWiseAmount(mdtFinancial.Columns(intColCounter).ToString), AppState.AmountFormat)
                     If Not mdctHidedColumns.ContainsKey(intColCounter) Then
                         tempTotal += dRow(intColCounter)
                     End If
                 Next
-                dRow(STR_GRANDTOTAL) = Format(tempTotal, AppState.TempPath)
+                dRow(STR_GRANDTOTAL) = Format(tempTotal, AppState.AmountFormat)
                 mdtFinancial.Rows.Add(dRow)
 
             End If
@@ -515,9 +515,9 @@ Public Class DailySheetForm
                         For j As Integer = 1 To mdtFinancial.Columns.Count
                             .Cell(i, j).Font = New Font("Arial", .Font.Size, FontStyle.Regular)
                             If i > intHeaderLastRow Then
-                                ' Empty body cells show AppState.TempPath as text, while empty
+                                ' Empty body cells show AppState.AmountFormat as text, while empty
                                 ' header cells show an empty string.
-                                .Cell(i, j).Text = IIf(IsDBNull(mdtFinancial.Rows(i - 1)(j - 1)) = True, AppState.TempPath, mdtFinancial.Rows(i - 1)(j - 1))
+                                .Cell(i, j).Text = IIf(IsDBNull(mdtFinancial.Rows(i - 1)(j - 1)) = True, AppState.AmountFormat, mdtFinancial.Rows(i - 1)(j - 1))
                             ElseIf i = (intHeaderLastRow - 1) Then
                                 ' Grid row 7 shows table row 6, which is the page-number row
                                 ' (daily) or the date-string row (monthly). Its text is always
@@ -659,7 +659,7 @@ Public Class DailySheetForm
                         For j As Integer = 1 To mdtFinancial.Columns.Count
                             .Cell(i, j).Font = New Font("Arial", .Font.Size, FontStyle.Regular)
                             If i > intHeaderLastRow Then
-                                .Cell(i, j).Text = IIf(IsDBNull(mdtFinancial.Rows(i - 1)(j - 1)) = True, AppState.TempPath, mdtFinancial.Rows(i - 1)(j - 1))
+                                .Cell(i, j).Text = IIf(IsDBNull(mdtFinancial.Rows(i - 1)(j - 1)) = True, AppState.AmountFormat, mdtFinancial.Rows(i - 1)(j - 1))
                             ElseIf i = (intHeaderLastRow - 1) Then
                                 .Cell(i, j).Text = ""
                             Else
@@ -1017,7 +1017,7 @@ Public Class DailySheetForm
                     dRow = mdtFinancial.NewRow
                     dRow(1) = strKeyName
                     dRow(2) = strKeyName
-                    dRow(mdtFinancial.Columns.Count - 1) = Format(mdctSummery(strKeyName), AppState.TempPath)
+                    dRow(mdtFinancial.Columns.Count - 1) = Format(mdctSummery(strKeyName), AppState.AmountFormat)
                     mdtFinancial.Rows.Add(dRow)
                 Next
             End If

@@ -280,7 +280,7 @@ Public Class DailySheetForm3
                         ' dDeduction1 takes dDayRoomApplicable, dCharge1 takes dTodayTotalSales
                         ' and dCharge2 takes dTodayAvailiableRooms.
                         CheckCase(strRowSort, CInt(Val(drvSortNew(nRow).Item(28))), Val(drvSortNew(nRow).Item(17)), dNetRevenue, dTaxAmount, dDeduction2, dDeduction1, dCharge1, dCharge2)
-                        drRow(StringTable.GetString2(315780)) = Format(dNetRevenue, AppState.TempPath)
+                        drRow(StringTable.GetString2(315780)) = Format(dNetRevenue, AppState.AmountFormat)
 
                         If AppState.IsCodeExpanded Then
                             dCalculationSum = 0
@@ -291,13 +291,13 @@ Public Class DailySheetForm3
                             ' CheckMAFRoom comes back as 0, so it also ends up in the last market.
                             For nCol As Integer = 0 To dtMarket.Rows.Count - 1
                                 If nCol <> dtMarket.Rows.Count - 1 Then
-                                    drRow(nCol + 6) = Format(CheckMAFRoom(CInt(dtMarket.Rows(nCol)(StringTable.GetString2(315784))), Val(dtMarket.Rows(nCol)(StringTable.GetString2(315788))), CInt(Val(drvSortNew(nRow).Item(28))), strRowSort, dTaxAmount, Val(drvSortNew(nRow).Item(27))), AppState.TempPath)
+                                    drRow(nCol + 6) = Format(CheckMAFRoom(CInt(dtMarket.Rows(nCol)(StringTable.GetString2(315784))), Val(dtMarket.Rows(nCol)(StringTable.GetString2(315788))), CInt(Val(drvSortNew(nRow).Item(28))), strRowSort, dTaxAmount, Val(drvSortNew(nRow).Item(27))), AppState.AmountFormat)
                                     ' Adds the formatted cell value back as a number, so the
                                     ' remainder in the last market also absorbs the rounding of
                                     ' the earlier shares.
                                     dCalculationSum += drRow(nCol + 6)
                                 Else
-                                    drRow(nCol + 6) = Format(dTaxAmount - dCalculationSum, AppState.TempPath)
+                                    drRow(nCol + 6) = Format(dTaxAmount - dCalculationSum, AppState.AmountFormat)
                                 End If
                                 ' Per-group market totals, moved into arrTotalMarket and cleared
                                 ' at each subtotal row.
@@ -305,20 +305,20 @@ Public Class DailySheetForm3
                             Next
                         End If
 
-                        drRow(StringTable.GetString2(315792)) = Format(dTaxAmount, AppState.TempPath)
-                        drRow(StringTable.GetString2(315796)) = Format(dCharge1, AppState.TempPath)
-                        drRow(StringTable.GetString2(315800)) = Format(dCharge2, AppState.TempPath)
-                        drRow(StringTable.GetString2(315804)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315808)) = Format(dDeduction2, AppState.TempPath)
-                        drRow(StringTable.GetString2(315812)) = Format(dDeduction1, AppState.TempPath)
-                        drRow(StringTable.GetString2(315816)) = Format(Val(drvSortNew(nRow).Item(12)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315820)) = Format(Val(drvSortNew(nRow).Item(13)) + Val(drvSortNew(nRow).Item(14)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315824)) = Format(Val(drvSortNew(nRow).Item(15)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315828)) = Format(Val(drvSortNew(nRow).Item(18)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315832)) = Format(Val(drvSortNew(nRow).Item(19)) + Val(drvSortNew(nRow).Item(21)) + Val(drvSortNew(nRow).Item(22)), AppState.TempPath)
+                        drRow(StringTable.GetString2(315792)) = Format(dTaxAmount, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315796)) = Format(dCharge1, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315800)) = Format(dCharge2, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315804)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315808)) = Format(dDeduction2, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315812)) = Format(dDeduction1, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315816)) = Format(Val(drvSortNew(nRow).Item(12)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315820)) = Format(Val(drvSortNew(nRow).Item(13)) + Val(drvSortNew(nRow).Item(14)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315824)) = Format(Val(drvSortNew(nRow).Item(15)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315828)) = Format(Val(drvSortNew(nRow).Item(18)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315832)) = Format(Val(drvSortNew(nRow).Item(19)) + Val(drvSortNew(nRow).Item(21)) + Val(drvSortNew(nRow).Item(22)), AppState.AmountFormat)
                         ' Reads four columns already written on this row, so it must stay after
                         ' the lines that set them.
-                        drRow(StringTable.GetString2(315836)) = Format(Val(drRow(StringTable.GetString2(315840))) + Val(drRow(StringTable.GetString2(315844))) + Val(drRow(StringTable.GetString2(315848))) + Val(drRow(StringTable.GetString2(315852))), AppState.TempPath)
+                        drRow(StringTable.GetString2(315836)) = Format(Val(drRow(StringTable.GetString2(315840))) + Val(drRow(StringTable.GetString2(315844))) + Val(drRow(StringTable.GetString2(315848))) + Val(drRow(StringTable.GetString2(315852))), AppState.AmountFormat)
                         dtReport.Rows.Add(drRow)
 
                         dSubNetRevenue += dNetRevenue
@@ -334,31 +334,31 @@ Public Class DailySheetForm3
                         dSubSales4 += Val(drvSortNew(nRow).Item(18))
                         dSubSales5 = dSubSales5 + Val(drvSortNew(nRow).Item(19)) + Val(drvSortNew(nRow).Item(21)) + Val(drvSortNew(nRow).Item(22))
                     Else
-                        drRow(StringTable.GetString2(315856)) = Format(0, AppState.TempPath)
+                        drRow(StringTable.GetString2(315856)) = Format(0, AppState.AmountFormat)
                         If AppState.IsCodeExpanded Then
                             dCalculationZero = 0
                             For nCol As Integer = 0 To dtMarket.Rows.Count - 1
                                 If nCol <> dtMarket.Rows.Count - 1 Then
-                                    drRow(nCol + 6) = Format(0, AppState.TempPath)
+                                    drRow(nCol + 6) = Format(0, AppState.AmountFormat)
                                     dCalculationZero += drRow(nCol + 6)
                                 Else
-                                    drRow(nCol + 6) = Format(0, AppState.TempPath)
+                                    drRow(nCol + 6) = Format(0, AppState.AmountFormat)
                                 End If
                                 arrSubMarket(nCol) += drRow(nCol + 6)
                             Next
                         End If
-                        drRow(StringTable.GetString2(315860)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315864)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315868)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315872)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315876)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315880)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315884)) = Format(0, AppState.TempPath)
-                        drRow(StringTable.GetString2(315888)) = Format(Val(drvSortNew(nRow).Item(13)) + Val(drvSortNew(nRow).Item(14)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315892)) = Format(Val(drvSortNew(nRow).Item(15)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315896)) = Format(Val(drvSortNew(nRow).Item(18)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315900)) = Format(Val(drvSortNew(nRow).Item(19)) + Val(drvSortNew(nRow).Item(21)) + Val(drvSortNew(nRow).Item(22)), AppState.TempPath)
-                        drRow(StringTable.GetString2(315904)) = Format(Val(drRow(StringTable.GetString2(315908))) + Val(drRow(StringTable.GetString2(315912))) + Val(drRow(StringTable.GetString2(315916))) + Val(drRow(StringTable.GetString2(315920))), AppState.TempPath)
+                        drRow(StringTable.GetString2(315860)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315864)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315868)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315872)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315876)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315880)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315884)) = Format(0, AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315888)) = Format(Val(drvSortNew(nRow).Item(13)) + Val(drvSortNew(nRow).Item(14)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315892)) = Format(Val(drvSortNew(nRow).Item(15)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315896)) = Format(Val(drvSortNew(nRow).Item(18)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315900)) = Format(Val(drvSortNew(nRow).Item(19)) + Val(drvSortNew(nRow).Item(21)) + Val(drvSortNew(nRow).Item(22)), AppState.AmountFormat)
+                        drRow(StringTable.GetString2(315904)) = Format(Val(drRow(StringTable.GetString2(315908))) + Val(drRow(StringTable.GetString2(315912))) + Val(drRow(StringTable.GetString2(315916))) + Val(drRow(StringTable.GetString2(315920))), AppState.AmountFormat)
 
                         dtReport.Rows.Add(drRow)
 
@@ -384,28 +384,28 @@ Public Class DailySheetForm3
                 drRow(StringTable.GetString2(315932)) = ""
                 drRow(StringTable.GetString2(315936)) = ""
                 drRow(StringTable.GetString2(315940)) = ""
-                drRow(StringTable.GetString2(315944)) = Format(dSubNetRevenue, AppState.TempPath)
+                drRow(StringTable.GetString2(315944)) = Format(dSubNetRevenue, AppState.AmountFormat)
                 If AppState.IsCodeExpanded Then
                     For na As Integer = 0 To arrSubMarket.Length - 1
-                        drRow(na + 6) = Format(arrSubMarket(na), AppState.TempPath)
+                        drRow(na + 6) = Format(arrSubMarket(na), AppState.AmountFormat)
                         ' Carries each market subtotal into the grand total and clears it for the
                         ' next group.
                         arrTotalMarket(na) = arrTotalMarket(na) + arrSubMarket(na)
                         arrSubMarket(na) = 0
                     Next
                 End If
-                drRow(StringTable.GetString2(315948)) = Format(dSubTax, AppState.TempPath)
-                drRow(StringTable.GetString2(315952)) = Format(dSubOther, AppState.TempPath)
-                drRow(StringTable.GetString2(315956)) = Format(dSubDeduction2, AppState.TempPath)
-                drRow(StringTable.GetString2(315960)) = Format(dSubDeduction1, AppState.TempPath)
-                drRow(StringTable.GetString2(315964)) = Format(dSubSales1, AppState.TempPath)
-                drRow(StringTable.GetString2(315968)) = Format(dSubSales2, AppState.TempPath)
-                drRow(StringTable.GetString2(315972)) = Format(dSubSales3, AppState.TempPath)
-                drRow(StringTable.GetString2(315976)) = Format(dSubSales4, AppState.TempPath)
-                drRow(StringTable.GetString2(315980)) = Format(dSubSales5, AppState.TempPath)
-                drRow(StringTable.GetString2(315984)) = Format(dSubCharge1, AppState.TempPath)
-                drRow(StringTable.GetString2(315988)) = Format(dSubCharge2, AppState.TempPath)
-                drRow(StringTable.GetString2(315992)) = Format(dSubSales2 + dSubSales3 + dSubSales4 + dSubSales5, AppState.TempPath)
+                drRow(StringTable.GetString2(315948)) = Format(dSubTax, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315952)) = Format(dSubOther, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315956)) = Format(dSubDeduction2, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315960)) = Format(dSubDeduction1, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315964)) = Format(dSubSales1, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315968)) = Format(dSubSales2, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315972)) = Format(dSubSales3, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315976)) = Format(dSubSales4, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315980)) = Format(dSubSales5, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315984)) = Format(dSubCharge1, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315988)) = Format(dSubCharge2, AppState.AmountFormat)
+                drRow(StringTable.GetString2(315992)) = Format(dSubSales2 + dSubSales3 + dSubSales4 + dSubSales5, AppState.AmountFormat)
                 drRow(StringTable.GetString2(315996)) = 1
                 dtReport.Rows.Add(drRow)
 
@@ -452,23 +452,23 @@ Public Class DailySheetForm3
             drRow(StringTable.GetString2(316012)) = ""
             drRow(StringTable.GetString2(316016)) = ""
             drRow(StringTable.GetString2(316020)) = ""
-            drRow(StringTable.GetString2(316024)) = Format(dTotalNetRevenue, AppState.TempPath)
+            drRow(StringTable.GetString2(316024)) = Format(dTotalNetRevenue, AppState.AmountFormat)
             If AppState.IsCodeExpanded Then
                 For nr As Integer = 0 To arrSubMarket.Length - 1
-                    drRow(nr + 6) = Format(arrTotalMarket(nr), AppState.TempPath)
+                    drRow(nr + 6) = Format(arrTotalMarket(nr), AppState.AmountFormat)
                 Next
             End If
-            drRow(StringTable.GetString2(316028)) = Format(dTotalTax, AppState.TempPath)
-            drRow(StringTable.GetString2(316032)) = Format(dTotalOther, AppState.TempPath)
-            drRow(StringTable.GetString2(316036)) = Format(dTotalDeduction2, AppState.TempPath)
-            drRow(StringTable.GetString2(316040)) = Format(dTotalDeduction1, AppState.TempPath)
-            drRow(StringTable.GetString2(316044)) = Format(dTotalSales1, AppState.TempPath)
-            drRow(StringTable.GetString2(316048)) = Format(dTotalSales2, AppState.TempPath)
-            drRow(StringTable.GetString2(316052)) = Format(dTotalSales3, AppState.TempPath)
-            drRow(StringTable.GetString2(316056)) = Format(dTotalSales4, AppState.TempPath)
-            drRow(StringTable.GetString2(316060)) = Format(dTotalSales5, AppState.TempPath)
-            drRow(StringTable.GetString2(316064)) = Format(dTotalCharge1, AppState.TempPath)
-            drRow(StringTable.GetString2(316068)) = Format(dTotalCharge2, AppState.TempPath)
+            drRow(StringTable.GetString2(316028)) = Format(dTotalTax, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316032)) = Format(dTotalOther, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316036)) = Format(dTotalDeduction2, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316040)) = Format(dTotalDeduction1, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316044)) = Format(dTotalSales1, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316048)) = Format(dTotalSales2, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316052)) = Format(dTotalSales3, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316056)) = Format(dTotalSales4, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316060)) = Format(dTotalSales5, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316064)) = Format(dTotalCharge1, AppState.AmountFormat)
+            drRow(StringTable.GetString2(316068)) = Format(dTotalCharge2, AppState.AmountFormat)
             ' The columns for the two charges are hidden later unless their grand totals are
             ' positive.
             If dTotalCharge1 > 0 Then
@@ -477,7 +477,7 @@ Public Class DailySheetForm3
             If dTotalCharge2 > 0 Then
                 blnFoodSale = True
             End If
-            drRow(StringTable.GetString2(316072)) = Format(dTotalSales2 + dTotalSales3 + dTotalSales4 + dTotalSales5, AppState.TempPath)
+            drRow(StringTable.GetString2(316072)) = Format(dTotalSales2 + dTotalSales3 + dTotalSales4 + dTotalSales5, AppState.AmountFormat)
             drRow(StringTable.GetString2(316076)) = 1
             dtReport.Rows.Add(drRow)
 
@@ -492,11 +492,11 @@ Public Class DailySheetForm3
             dtReport.Rows.Add(drRow)
 
             drRow = dtReport.NewRow
-            drRow(StringTable.GetString2(316088)) = StringTable.GetString2(316092) & Format(dOccupancyPercent, AppState.TempPath) & StringTable.GetString2(316096) & AppState.AppName & StringTable.GetString2(316100) & intTotalOccupiedRooms & StringTable.GetString2(316104)
+            drRow(StringTable.GetString2(316088)) = StringTable.GetString2(316092) & Format(dOccupancyPercent, AppState.AmountFormat) & StringTable.GetString2(316096) & AppState.AppName & StringTable.GetString2(316100) & intTotalOccupiedRooms & StringTable.GetString2(316104)
             dtReport.Rows.Add(drRow)
 
             drRow = dtReport.NewRow
-            drRow(StringTable.GetString2(316108)) = StringTable.GetString2(316112) & Format(dAverageRoomRate, AppState.TempPath)
+            drRow(StringTable.GetString2(316108)) = StringTable.GetString2(316112) & Format(dAverageRoomRate, AppState.AmountFormat)
             dtReport.Rows.Add(drRow)
 
             drRow = dtReport.NewRow

@@ -242,7 +242,7 @@ Public Class DailyTaxSheetForm
                     'Assign data source to data table
                     loRow(gsKeyName) = loReader(gsKeyName)
                     loRow(gsRegCode) = loReader(gsRegCode)
-                    loRow(gsAmountField) = Format$(Val(loReader(gsAmountField)), AppState.TempPath)
+                    loRow(gsAmountField) = Format$(Val(loReader(gsAmountField)), AppState.AmountFormat)
                     loRow(gsNotice) = loReader(gsNotice)
 
                     aoRptDataSet.Tables(gsRpt21Temporary).Rows.Add(loRow)
@@ -311,11 +311,11 @@ Public Class DailyTaxSheetForm
                     'Check Null Value
                     If IsDBNull(aoRptDataSet.Tables(gsRpt21Temporary).Rows(lnRowIndex).Item(lnColIn)) = False Then
                         ' Values are kept as strings made with Format$ and the format in
-                        ' AppState.TempPath, then read back with Val. Val stops at the first
+                        ' AppState.AmountFormat, then read back with Val. Val stops at the first
                         ' character it cannot read, so each total depends on that format staying
                         ' readable by Val.
                         aoRptDataSet.Tables(gsRpt21Temporary).Rows(lnRowIndex).Item(12) = Format$(Val(aoRptDataSet.Tables(gsRpt21Temporary).Rows(lnRowIndex).Item(12)) + _
-                                                                                                    Val(Format$(Val(aoRptDataSet.Tables(gsRpt21Temporary).Rows(lnRowIndex).Item(lnColIn)), AppState.TempPath)), AppState.TempPath)
+                                                                                                    Val(Format$(Val(aoRptDataSet.Tables(gsRpt21Temporary).Rows(lnRowIndex).Item(lnColIn)), AppState.AmountFormat)), AppState.AmountFormat)
                     End If
 
                     ' After the first pass of the inner loop, columns 3 to 11 hold no DBNull. The
@@ -685,7 +685,7 @@ Public Class DailyTaxSheetForm
                     ' Row 8 of the grid is the caption row for the data columns. lnFromColumn also
                     ' marks the first column treated as a number.
                     If lnFromColumn < lnCollList And lnRowList > lnFromRow Then
-                        loGridList.Cell(lnRowList, lnCollList).Text = Format$(Val(IIf(IsDBNull(lnTemporary.Rows(lnRowList - 1)(lnCollList)) = True, "", (lnTemporary.Rows(lnRowList - 1)(lnCollList)))), AppState.TempPath)
+                        loGridList.Cell(lnRowList, lnCollList).Text = Format$(Val(IIf(IsDBNull(lnTemporary.Rows(lnRowList - 1)(lnCollList)) = True, "", (lnTemporary.Rows(lnRowList - 1)(lnCollList)))), AppState.AmountFormat)
                     Else
                         loGridList.Cell(lnRowList, lnCollList).Text = IIf(IsDBNull(lnTemporary.Rows(lnRowList - 1)(lnCollList)) = True, "", (lnTemporary.Rows(lnRowList - 1)(lnCollList)))
                     End If
@@ -784,10 +784,10 @@ Public Class DailyTaxSheetForm
                     ' the loop starts, and Val of an empty cell is 0.
                     For RowSub As Integer = lnFromRow + 2 To loGridList.Rows - 2
                         'Total of number
-                        lnCalculatorTotalRow = Format$(lnCalculatorTotalRow + Val(loGridList.Cell(RowSub, ColTotal).Text), AppState.TempPath)
+                        lnCalculatorTotalRow = Format$(lnCalculatorTotalRow + Val(loGridList.Cell(RowSub, ColTotal).Text), AppState.AmountFormat)
                     Next
                 End If
-                loGridList.Cell(loGridList.Rows - 2, ColTotal).Text = Format$(lnCalculatorTotalRow, AppState.TempPath)
+                loGridList.Cell(loGridList.Rows - 2, ColTotal).Text = Format$(lnCalculatorTotalRow, AppState.AmountFormat)
                 'Totals column, which value equal zero(0), hide it 
                 If lnCalculatorTotalRow = 0 And 2 < ColTotal And 12 > ColTotal Then
                     loGridList.Column(ColTotal).Visible = False

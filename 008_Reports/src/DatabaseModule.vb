@@ -1166,7 +1166,7 @@ Module DatabaseModule
                         strIC = Replace(strIC, "|*@*|", AppState.AppName, 1, -1, CompareMethod.Binary)
                     End If
                     If AppState.IsCodeLocked Then
-                        strIC = strIC & "" & AppState.ContactEmail & "" & strItemCode & "" & MessageCatalog.GetMessage(763, "") & Format(Val(dblPrc), AppState.TempPath) & "" & MessageCatalog.GetMessage(764, "")
+                        strIC = strIC & "" & AppState.ContactEmail & "" & strItemCode & "" & MessageCatalog.GetMessage(763, "") & Format(Val(dblPrc), AppState.AmountFormat) & "" & MessageCatalog.GetMessage(764, "")
                     End If
                     If AppState.IsCodeActive And AppState.IsCodeLocked Then
                         dlgMRE = zaldetiaMsgBox.Show(strIC, AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -1398,21 +1398,21 @@ Module DatabaseModule
                 dblBase += p_dblValue1
             End If
             If Mid(p_strFlags, 2, 1) = "" Then
-                dblBase = CDbl(Format(dblBase + p_dblValue3, AppState.TempPath))
+                dblBase = CDbl(Format(dblBase + p_dblValue3, AppState.AmountFormat))
             End If
             If Mid(p_strFlags, 3, 1) = "" Then
-                dblBase = CDbl(Format(dblBase + p_dblValue2, AppState.TempPath))
+                dblBase = CDbl(Format(dblBase + p_dblValue2, AppState.AmountFormat))
             End If
             If Mid(p_strFlags, 4, 1) = "" Then
-                dblBase = CDbl(Format(dblBase + p_dblValue4, AppState.TempPath))
+                dblBase = CDbl(Format(dblBase + p_dblValue4, AppState.AmountFormat))
             End If
             If p_blnCalcAmount Then
-                p_dblAmount = CDbl(Format(dblBase * p_dblPercent / 100, AppState.TempPath))
+                p_dblAmount = CDbl(Format(dblBase * p_dblPercent / 100, AppState.AmountFormat))
                 Exit Sub
             End If
             If dblBase <= 0 Then
             Else
-                p_dblPercent = CDbl(Format(100 * p_dblAmount / dblBase, AppState.TempPath))
+                p_dblPercent = CDbl(Format(100 * p_dblAmount / dblBase, AppState.AmountFormat))
             End If
         Catch exGen As Exception
             AppState.HandleError(ModuleName & "", exGen.Message, "")
@@ -1507,7 +1507,7 @@ Module DatabaseModule
                 If dblAmount > 0 Then
                     ApplyRateAdjustments(dblPercent, dblAmount, dblValue1, dblValue2, dblValue3, dblValue4, strFlags, blnCalcAmount)
                     clsBilling = New BillingRepository
-                    clsBilling.SetAmountPaid(CDbl(Format(Val(dblAmount), AppState.TempPath)))
+                    clsBilling.SetAmountPaid(CDbl(Format(Val(dblAmount), AppState.AmountFormat)))
                     clsBilling.SetAmountDue(dblPercent)
                     clsBilling.SetCustomerName(strFlags)
                     clsBilling.SetIsEnabled(blnCalcAmount)
@@ -1601,7 +1601,7 @@ Module DatabaseModule
 
                     If dblIncome > 0 Then
                         ApplyRateAdjustments(aprCR, dblIncome, aprCA, aprHBKF, aprHBF, aprER, txtITN, blnHBK)
-                        clsBilling.SetAmountPaid(CDbl(Format(Val(dblIncome), AppState.TempPath)))
+                        clsBilling.SetAmountPaid(CDbl(Format(Val(dblIncome), AppState.AmountFormat)))
                         clsBilling.SetAmountDue(aprCR)
                         clsBilling.SetCustomerName(txtITN)
                         clsBilling.SetIsEnabled(blnHBK)

@@ -24,13 +24,13 @@ Module DateFormatting
             Call AppState.CloseConnectionAndExit()
             End
         End If
-        AppState.TempPath = Resources2.StringTable.GetString2(235020) & strDecimalSeparator & Resources2.StringTable.GetString2(235024)
+        AppState.AmountFormat = Resources2.StringTable.GetString2(235020) & strDecimalSeparator & Resources2.StringTable.GetString2(235024)
         ' With N decimal digits the number pattern is rebuilt with one appended piece per digit,
         ' for example two pieces for 2 digits. With zero digits the first form stays.
         If intNumberDigits > 0 Then
-            AppState.TempPath = Resources2.StringTable.GetString2(235028) & strDecimalSeparator
+            AppState.AmountFormat = Resources2.StringTable.GetString2(235028) & strDecimalSeparator
             For digit As Integer = 1 To intNumberDigits
-                AppState.TempPath &= Resources2.StringTable.GetString2(235032)
+                AppState.AmountFormat &= Resources2.StringTable.GetString2(235032)
             Next
         End If
         AppState.ReportFilter = ""

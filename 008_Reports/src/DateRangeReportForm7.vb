@@ -218,14 +218,14 @@ Public Class DateRangeReportForm7
                     ' / yields a Double, for example 3 of 8 units gives 37.5. If the quantities
                     ' sum to zero, this gives NaN or Infinity rather than an error.
                     row1.Item(My.Resources.Column_TotalPercentage) = CInt(dr.Rows(i)(My.Resources.Column_cnt)) * 100 / int_TotalTotalSalesQty
-                    row1.Item(My.Resources.Column_SupplierPrice) = Format(Val(dr.Rows(i)(My.Resources.Column_SupplierPrice)), AppState.TempPath)
-                    ' Each subtotal is rounded by the TempPath format before it is summed, so the
+                    row1.Item(My.Resources.Column_SupplierPrice) = Format(Val(dr.Rows(i)(My.Resources.Column_SupplierPrice)), AppState.AmountFormat)
+                    ' Each subtotal is rounded by the AmountFormat format before it is summed, so the
                     ' total matches the printed row values.
-                    dbl_TotalSubTotal += Format(Val(dr.Rows(i)(My.Resources.Column_SubTotal)), AppState.TempPath)
+                    dbl_TotalSubTotal += Format(Val(dr.Rows(i)(My.Resources.Column_SubTotal)), AppState.AmountFormat)
                     dsReport.Tables(My.Resources.Table3).Rows.Add(row1)
                 Next
             End If
-            clsReport.FindTextObject(My.Resources.txtTotalSales, rptDocument).Text = Format(dbl_TotalSubTotal, AppState.TempPath)
+            clsReport.FindTextObject(My.Resources.txtTotalSales, rptDocument).Text = Format(dbl_TotalSubTotal, AppState.AmountFormat)
             clsReport.FindTextObject(My.Resources.txtTotalSalesQty, rptDocument).Text = int_TotalTotalSalesQty.ToString
 
         Catch sqlex As SqlException

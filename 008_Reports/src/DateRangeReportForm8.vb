@@ -280,13 +280,13 @@ Public Class DateRangeReportForm8
 
             End While
 
-            Me.clsRptControl.FindTextObject("txtTotal", Me.rptDocument).Text = Format(Me.dblTotal, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtTotalMTD", Me.rptDocument).Text = Format(Me.dblSumMTD, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtNew", Me.rptDocument).Text = Format(Me.dblSumNew, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtTotalShift", Me.rptDocument).Text = Format(Me.dblSumShift, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtTotalQ", Me.rptDocument).Text = Format(Me.dblSumQ, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtYTDTotal", Me.rptDocument).Text = Format(dblTotal - Me.dblSumQR - Me.dblSumMTDR, AppState.TempPath)
-            Me.clsRptControl.FindTextObject("txtYTD", Me.rptDocument).Text = Format(dblTotal - Me.dblSumQR - Me.dblSumMTDR, AppState.TempPath)
+            Me.clsRptControl.FindTextObject("txtTotal", Me.rptDocument).Text = Format(Me.dblTotal, AppState.AmountFormat)
+            Me.clsRptControl.FindTextObject("txtTotalMTD", Me.rptDocument).Text = Format(Me.dblSumMTD, AppState.AmountFormat)
+            Me.clsRptControl.FindTextObject("txtNew", Me.rptDocument).Text = Format(Me.dblSumNew, AppState.AmountFormat)
+            Me.clsRptControl.FindTextObject("txtTotalShift", Me.rptDocument).Text = Format(Me.dblSumShift, AppState.AmountFormat)
+            Me.clsRptControl.FindTextObject("txtTotalQ", Me.rptDocument).Text = Format(Me.dblSumQ, AppState.AmountFormat)
+            Me.clsRptControl.FindTextObject("txtYTDTotal", Me.rptDocument).Text = Format(dblTotal - Me.dblSumQR - Me.dblSumMTDR, AppState.AmountFormat)
+            Me.clsRptControl.FindTextObject("txtYTD", Me.rptDocument).Text = Format(dblTotal - Me.dblSumQR - Me.dblSumMTDR, AppState.AmountFormat)
 
 
             ' Set data source

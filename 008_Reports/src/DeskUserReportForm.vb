@@ -713,10 +713,10 @@ Public Class DeskUserReportForm
                     dvIvrt = Nothing
                 End If
 
-                nRow("PT_DOLLAR") = Format(dDollarPT, AppState.TempPath)
-                nRow("PT_DOLLAR2") = Format(dDollarPT2, AppState.TempPath)
-                nRow("PC_DOLLAR") = Format(dDollarPC, AppState.TempPath)
-                nRow("PC_DOLLAR2") = Format(dDollarPC2, AppState.TempPath)
+                nRow("PT_DOLLAR") = Format(dDollarPT, AppState.AmountFormat)
+                nRow("PT_DOLLAR2") = Format(dDollarPT2, AppState.AmountFormat)
+                nRow("PC_DOLLAR") = Format(dDollarPC, AppState.AmountFormat)
+                nRow("PC_DOLLAR2") = Format(dDollarPC2, AppState.AmountFormat)
 
                 ' Totals are net. The flagged amounts gathered in sDollarD, sDollarDC, sDollarWF
                 ' and sDollarWC are subtracted here, while the day row keeps the gross figure and
@@ -807,7 +807,7 @@ Public Class DeskUserReportForm
                 ' adjustment row and are taken off the total. A restock of 500 with 50 flagged
                 ' shows 500 on the day row and -50 on the adjustment row, and adds 450 to
                 ' totalRestock.
-                nRow("I_DAY_RESTOCK") = Format(dDollarO, AppState.TempPath)
+                nRow("I_DAY_RESTOCK") = Format(dDollarO, AppState.AmountFormat)
 
                 totalRestock = totalRestock + dDollarO - dDollarO2
 
@@ -822,7 +822,7 @@ Public Class DeskUserReportForm
                     dtNsa = Nothing
                 End If
 
-                nRow("DAILY_NSA") = Format(dAvgNSA, AppState.TempPath)
+                nRow("DAILY_NSA") = Format(dAvgNSA, AppState.AmountFormat)
                 ' totalNSA is the sum of the daily averages, not an average over the range. Days
                 ' of 10 and 20 give 30.
                 totalNSA += dAvgNSA
@@ -855,7 +855,7 @@ Public Class DeskUserReportForm
                 Else
                     dblAverage = 0
                 End If
-                nRow("AVG_PER_TABLE") = Format(dblAverage, AppState.TempPath)
+                nRow("AVG_PER_TABLE") = Format(dblAverage, AppState.AmountFormat)
 
                 ' A day gets a row only if at least one source had something for it, so empty days
                 ' are left out rather than shown as zeros. Pax and table counts set hasData only
@@ -870,11 +870,11 @@ Public Class DeskUserReportForm
                 If sDollarD <> 0 Or sDollarDC <> 0 Or sDollarWF <> 0 Or sDollarWC <> 0 Or dDollarO2 <> 0 Then
                     drNR = reportData.bdqg.NewRow
                     drNR("MASTER_DATE") = reportDate.Date
-                    drNR("PT_DOLLAR") = Format(sDollarD * -1, AppState.TempPath)
-                    drNR("PT_DOLLAR2") = Format(sDollarDC * -1, AppState.TempPath)
-                    drNR("PC_DOLLAR") = Format(sDollarWF * -1, AppState.TempPath)
-                    drNR("PC_DOLLAR2") = Format(sDollarWC * -1, AppState.TempPath)
-                    drNR("I_DAY_RESTOCK") = Format(dDollarO2 * -1, AppState.TempPath)
+                    drNR("PT_DOLLAR") = Format(sDollarD * -1, AppState.AmountFormat)
+                    drNR("PT_DOLLAR2") = Format(sDollarDC * -1, AppState.AmountFormat)
+                    drNR("PC_DOLLAR") = Format(sDollarWF * -1, AppState.AmountFormat)
+                    drNR("PC_DOLLAR2") = Format(sDollarWC * -1, AppState.AmountFormat)
+                    drNR("I_DAY_RESTOCK") = Format(dDollarO2 * -1, AppState.AmountFormat)
                     reportData.bdqg.Rows.Add(drNR)
                 End If
 
@@ -912,12 +912,12 @@ Public Class DeskUserReportForm
             With crController
                 .FindTextObject(h.ee, reportDoc).Text = totalCustMC
                 .FindTextObject(h.ef, reportDoc).Text = totalCustMT
-                .FindTextObject(h.eg, reportDoc).Text = Format(totalPT, AppState.TempPath)
-                .FindTextObject(h.eh, reportDoc).Text = Format(totalPT2, AppState.TempPath)
-                .FindTextObject(h.ei, reportDoc).Text = Format(totalRestock, AppState.TempPath)
-                .FindTextObject(h.ej, reportDoc).Text = Format(totalPC, AppState.TempPath)
-                .FindTextObject(h.ek, reportDoc).Text = Format(totalPC2, AppState.TempPath)
-                .FindTextObject(h.el, reportDoc).Text = Format(totalNSA, AppState.TempPath)
+                .FindTextObject(h.eg, reportDoc).Text = Format(totalPT, AppState.AmountFormat)
+                .FindTextObject(h.eh, reportDoc).Text = Format(totalPT2, AppState.AmountFormat)
+                .FindTextObject(h.ei, reportDoc).Text = Format(totalRestock, AppState.AmountFormat)
+                .FindTextObject(h.ej, reportDoc).Text = Format(totalPC, AppState.AmountFormat)
+                .FindTextObject(h.ek, reportDoc).Text = Format(totalPC2, AppState.AmountFormat)
+                .FindTextObject(h.el, reportDoc).Text = Format(totalNSA, AppState.AmountFormat)
             End With
 
         Catch ex As Exception

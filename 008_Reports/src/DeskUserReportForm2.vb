@@ -118,12 +118,12 @@ Public Class DeskUserReportForm2
                     ' to 6), and the other five get 0. A code of 0, a null or a non-numeric code is
                     ' shown blank. If evaluates only the chosen branch, so Format runs only for
                     ' the column numbered by AdmitDay.
-                    vRow("FromDeptCode_1") = If(Val(AppState.ActiveReader("AdmitDay")) = 1, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
-                    vRow("FromDeptCode_2") = If(Val(AppState.ActiveReader("AdmitDay")) = 2, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
-                    vRow("FromDeptCode_3") = If(Val(AppState.ActiveReader("AdmitDay")) = 3, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
-                    vRow("FromDeptCode_4") = If(Val(AppState.ActiveReader("AdmitDay")) = 4, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
-                    vRow("FromDeptCode_5") = If(Val(AppState.ActiveReader("AdmitDay")) = 5, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
-                    vRow("FromDeptCode_6") = If(Val(AppState.ActiveReader("AdmitDay")) = 6, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.TempPath))), 0)
+                    vRow("FromDeptCode_1") = If(Val(AppState.ActiveReader("AdmitDay")) = 1, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.AmountFormat))), 0)
+                    vRow("FromDeptCode_2") = If(Val(AppState.ActiveReader("AdmitDay")) = 2, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.AmountFormat))), 0)
+                    vRow("FromDeptCode_3") = If(Val(AppState.ActiveReader("AdmitDay")) = 3, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.AmountFormat))), 0)
+                    vRow("FromDeptCode_4") = If(Val(AppState.ActiveReader("AdmitDay")) = 4, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.AmountFormat))), 0)
+                    vRow("FromDeptCode_5") = If(Val(AppState.ActiveReader("AdmitDay")) = 5, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.AmountFormat))), 0)
+                    vRow("FromDeptCode_6") = If(Val(AppState.ActiveReader("AdmitDay")) = 6, CObj(If(Val(AppState.ActiveReader("FromDeptCode") & "") = 0, "", Format(AppState.ActiveReader("FromDeptCode"), AppState.AmountFormat))), 0)
                     vRow("AdmitDate") = AppState.ActiveReader("AdmitDate")
                     vRow("TimeIntervalID") = AppState.ActiveReader("TimeIntervalID")
                     vds.ReportTables("oDeskShowDetail").Rows.Add(vRow)

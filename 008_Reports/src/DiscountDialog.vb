@@ -57,19 +57,19 @@ Public Class DiscountDialog
             ' Keeps the handlers quiet while the texts below are set; Load turns the guard back
             ' on.
             Me.mblnOnLoad = False
-            txtTotalOccupancyChargeAmt.Text = Format(dbTotalOccupancyChargeAmt, AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(dbTotalOccupancyTaxAmt, AppState.TempPath)
-            txtTotalRentAmt.Text = Format(dbTotalRentAmt, AppState.TempPath)
-            txtOtherCharges.Text = Format(dbOtherCharges, AppState.TempPath)
-            txtSalesTax.Text = Format(dbSalesTax, AppState.TempPath)
-            txtTotalOtherChargesAmt.Text = Format(dbTotalOtherChargesAmt, AppState.TempPath)
+            txtTotalOccupancyChargeAmt.Text = Format(dbTotalOccupancyChargeAmt, AppState.AmountFormat)
+            txtTotalOccupancyTaxAmt.Text = Format(dbTotalOccupancyTaxAmt, AppState.AmountFormat)
+            txtTotalRentAmt.Text = Format(dbTotalRentAmt, AppState.AmountFormat)
+            txtOtherCharges.Text = Format(dbOtherCharges, AppState.AmountFormat)
+            txtSalesTax.Text = Format(dbSalesTax, AppState.AmountFormat)
+            txtTotalOtherChargesAmt.Text = Format(dbTotalOtherChargesAmt, AppState.AmountFormat)
 
             If DiscountType = "C" Then
                 txtDiscountPercentage.Text = ""
-                txtDiscountAmount.Text = Format(0, AppState.TempPath)
+                txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
             Else
                 txtDiscountPercentage.Text = My.Forms.ReservationForm.GetAmount1()
-                txtDiscountAmount.Text = Format(dbDiscAmount, AppState.TempPath)
+                txtDiscountAmount.Text = Format(dbDiscAmount, AppState.AmountFormat)
             End If
 
             If DiscountType = "C" Then
@@ -102,7 +102,7 @@ Public Class DiscountDialog
         Try
             ' Net total is rent plus other charges minus discount, for example 300 + 50 - 35 =
             ' 315. Val reads only the leading numeric part of each box's text.
-            txtTotalAmt.Text = Format(Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text) - Val(txtDiscountAmount.Text), AppState.TempPath)
+            txtTotalAmt.Text = Format(Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text) - Val(txtDiscountAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(mstrFormCaption & ", Error: ", ex.Message, "")
         End Try
@@ -194,7 +194,7 @@ Public Class DiscountDialog
             If dbTotalAmount <= 0 Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetText(331, "Invalid entry. There must be no price that to be calculate."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 oChargeTypeOcc = True
-                txtDiscountAmount.Text = Format(0, AppState.TempPath)
+                txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
                 Exit Sub
             End If
 
@@ -202,7 +202,7 @@ Public Class DiscountDialog
             If Val(txtDiscountPercentage.Text) > 100 Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetText(332, "Invalid entry. Discount Percentage must be between 1 - 100."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 oChargeTypeOcc = True
-                txtDiscountPercentage.Text = Format(0, AppState.TempPath)
+                txtDiscountPercentage.Text = Format(0, AppState.AmountFormat)
                 Exit Sub
             Else
                 If rdbtnPercentage.Checked = True Then
@@ -210,7 +210,7 @@ Public Class DiscountDialog
                     If Val(txtDiscountAmount.Text) > dbTotalAmount Then
                         zaldetiaMsgBox.Show(MessageCatalog.GetText(332, "Invalid entry. Discount Amount must be between 0 - total amount."), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         oChargeTypeOcc = True
-                        txtDiscountAmount.Text = Format(0, AppState.TempPath)
+                        txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
                         Exit Sub
                     End If
                 End If
@@ -220,9 +220,9 @@ Public Class DiscountDialog
             ' amount of 50 gives 20 percent. Writing the derived box fires its TextChanged, but
             ' that handler only recalculates in its own mode, so there is no loop.
             If rdbtnPercentage.Checked = True Then
-                txtDiscountAmount.Text = Format(dbTotalAmount * Val(txtDiscountPercentage.Text) / 100, AppState.TempPath)
+                txtDiscountAmount.Text = Format(dbTotalAmount * Val(txtDiscountPercentage.Text) / 100, AppState.AmountFormat)
             Else
-                txtDiscountPercentage.Text = Format(100 * Val(txtDiscountAmount.Text) / dbTotalAmount, AppState.TempPath)
+                txtDiscountPercentage.Text = Format(100 * Val(txtDiscountAmount.Text) / dbTotalAmount, AppState.AmountFormat)
             End If
             pSel_ISP_Tran_Type_Charge()
         Catch ex As Exception
@@ -272,7 +272,7 @@ Public Class DiscountDialog
                 End If
                 ' Passes the amount, percentage, mask, mode and remark to the repository before
                 ' SavePaymentRecord.
-                objRnt.SetAmountPaid(CDbl(Format(Val(txtDiscountAmount.Text), AppState.TempPath)))
+                objRnt.SetAmountPaid(CDbl(Format(Val(txtDiscountAmount.Text), AppState.AmountFormat)))
                 objRnt.SetAmountDue(Val(txtDiscountPercentage.Text))
                 objRnt.SetCustomerName(mstrChargeType)
                 objRnt.SetIsEnabled(rdbtnPercentage.Checked)
@@ -325,15 +325,15 @@ Public Class DiscountDialog
             ' leaves the amount uncapped. A breach zeroes both fields and keeps the dialog open.
             If Val(txtDiscountPercentage.Text) > AppState.RefreshInterval Then
                 zaldetiaMsgBox.Show("Invalid entry. Discount Percentage must not be more than " & AppState.RefreshInterval & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                txtDiscountPercentage.Text = Format(0, AppState.TempPath)
-                txtDiscountAmount.Text = Format(0, AppState.TempPath)
+                txtDiscountPercentage.Text = Format(0, AppState.AmountFormat)
+                txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
                 Exit Sub
             End If
 
             If Val(txtDiscountAmount.Text) > AppState.TimeoutSeconds And AppState.TimeoutSeconds > 0 Then
-                zaldetiaMsgBox.Show("Invalid entry. Discount Amount must not be more than " & Format(AppState.TimeoutSeconds, AppState.TempPath) & " " & AppState.LocalCurrency & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                txtDiscountAmount.Text = Format(0, AppState.TempPath)
-                txtDiscountPercentage.Text = Format(0, AppState.TempPath)
+                zaldetiaMsgBox.Show("Invalid entry. Discount Amount must not be more than " & Format(AppState.TimeoutSeconds, AppState.AmountFormat) & " " & AppState.LocalCurrency & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
+                txtDiscountPercentage.Text = Format(0, AppState.AmountFormat)
                 Exit Sub
             End If
 
@@ -361,7 +361,7 @@ Public Class DiscountDialog
                     ' FormClosed saves. No keeps mblnOK set, so FormClosed saves only the
                     ' master settings.
                     If MsgBoxResult = vbYes Then
-                        My.Forms.GuestFolioForm2.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
+                        My.Forms.GuestFolioForm2.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.AmountFormat)
                         Me.pUpdateCopayer()
                     Else
                         mblnOK = True
@@ -370,7 +370,7 @@ Public Class DiscountDialog
             Else
                 ' ShowTotals reads these values back the next time the dialog opens with a type
                 ' other than "C".
-                My.Forms.ReservationForm.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
+                My.Forms.ReservationForm.txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.AmountFormat)
                 My.Forms.ReservationForm.SetAmount1(Val(txtDiscountPercentage.Text))
                 My.Forms.ReservationForm.SetText1(mstrChargeType)
                 My.Forms.ReservationForm.SetFlag2(rdbtnPercentage.Checked)
@@ -466,8 +466,8 @@ Public Class DiscountDialog
                              "Where RCA_nights_Key = @RCA_nights_Key "
                     strList.Clear()
                     strList.Add("RCA_nights_Key", (objDR.Item("RCA_nights_Key")))
-                    strList.Add("RCA_ISP_Unit_Disc_Price", Format(dbDiscPerUnit, AppState.TempPath))
-                    strList.Add("RCA_ISP_Disc_Pcent", Format(dbDiscPerc, AppState.TempPath))
+                    strList.Add("RCA_ISP_Unit_Disc_Price", Format(dbDiscPerUnit, AppState.AmountFormat))
+                    strList.Add("RCA_ISP_Disc_Pcent", Format(dbDiscPerc, AppState.AmountFormat))
                     ' Writing Reference into RCA_ISP_Trans_No moves the row out of the -1 filter,
                     ' so a later run does not pick it up again.
                     strList.Add("RCA_ISP_Trans_No", mstrRemark)
@@ -538,8 +538,8 @@ Public Class DiscountDialog
                              "Where RCA_nights_Key = @RCA_nights_Key "
                     strList.Clear()
                     strList.Add("RCA_nights_Key", (objDR.Item("RCA_nights_Key")))
-                    strList.Add("RCA_ISP_Unit_Disc_Price", Format(dbDiscPerUnit, AppState.TempPath))
-                    strList.Add("RCA_ISP_Disc_Pcent", Format(dbDiscPerc, AppState.TempPath))
+                    strList.Add("RCA_ISP_Unit_Disc_Price", Format(dbDiscPerUnit, AppState.AmountFormat))
+                    strList.Add("RCA_ISP_Disc_Pcent", Format(dbDiscPerc, AppState.AmountFormat))
                     strList.Add("RCA_ISP_Trans_No", mstrRemark)
 
 
@@ -605,8 +605,8 @@ Public Class DiscountDialog
                                  "Where RCA_nights_Key = @RCA_nights_Key "
                     strList.Clear()
                     strList.Add("RCA_nights_Key", (objDR.Item("RCA_nights_Key")))
-                    strList.Add("RCA_ISP_Unit_Disc_Price", Format(dbDiscPerUnit, AppState.TempPath))
-                    strList.Add("RCA_ISP_Disc_Pcent", Format(dbDiscPerc, AppState.TempPath))
+                    strList.Add("RCA_ISP_Unit_Disc_Price", Format(dbDiscPerUnit, AppState.AmountFormat))
+                    strList.Add("RCA_ISP_Disc_Pcent", Format(dbDiscPerc, AppState.AmountFormat))
                     strList.Add("RCA_ISP_Trans_No", mstrRemark)
 
                     DatabaseModule.ExecuteNonQueryWithParameters(strSQL, strList)

@@ -195,12 +195,12 @@ Public Class EngineReportForm
                     ' When this flag is set, the amount is negated and the other amount column is
                     ' set to 0. For example, a stored 25 becomes -25 before formatting.
                     If (.Rows(i).Item(Resources2.StringTable.GetString2(304028))) Then
-                        ' AppState.TempPath is used as the numeric format pattern here and below.
-                        newrow(Resources2.StringTable.GetString2(304032)) = Format(-1 * Val(.Rows(i).Item(Resources2.StringTable.GetString2(304036))), AppState.TempPath)
+                        ' AppState.AmountFormat is used as the numeric format pattern here and below.
+                        newrow(Resources2.StringTable.GetString2(304032)) = Format(-1 * Val(.Rows(i).Item(Resources2.StringTable.GetString2(304036))), AppState.AmountFormat)
                         newrow(Resources2.StringTable.GetString2(304040)) = 0
                     Else
-                        newrow(Resources2.StringTable.GetString2(304044)) = Format(.Rows(i).Item(Resources2.StringTable.GetString2(304048)), AppState.TempPath)
-                        newrow(Resources2.StringTable.GetString2(304052)) = Format(.Rows(i).Item(Resources2.StringTable.GetString2(304056)), AppState.TempPath)
+                        newrow(Resources2.StringTable.GetString2(304044)) = Format(.Rows(i).Item(Resources2.StringTable.GetString2(304048)), AppState.AmountFormat)
+                        newrow(Resources2.StringTable.GetString2(304052)) = Format(.Rows(i).Item(Resources2.StringTable.GetString2(304056)), AppState.AmountFormat)
                     End If
 
                     newrow(Resources2.StringTable.GetString2(304060)) = .Rows(i).Item(Resources2.StringTable.GetString2(304064))

@@ -69,12 +69,12 @@ Partial Public Class FolioForm
         txtDateOut.Text = _checkOutDate.Date + Resources2.StringTable.GetString2(345648) + Format(_checkOutDateTime, AppState.ImportPath)
 
         'resets all the values.
-        lblTotalRent.Text = Format(0, AppState.TempPath)
-        lblTotalRentalTax.Text = Format(0, AppState.TempPath)
-        lblTotalChargeAmount.Text = Format(0, AppState.TempPath)
-        lblTotalAmountPaid.Text = Format(0, AppState.TempPath)
-        txtDiscount.Text = Format(0, AppState.TempPath)
-        txtBalanceAmount.Text = Format(0, AppState.TempPath)
+        lblTotalRent.Text = Format(0, AppState.AmountFormat)
+        lblTotalRentalTax.Text = Format(0, AppState.AmountFormat)
+        lblTotalChargeAmount.Text = Format(0, AppState.AmountFormat)
+        lblTotalAmountPaid.Text = Format(0, AppState.AmountFormat)
+        txtDiscount.Text = Format(0, AppState.AmountFormat)
+        txtBalanceAmount.Text = Format(0, AppState.AmountFormat)
 
         'Populate the label on the window.
         lblUnitName.Text = Replace(lblUnitName.Text, Resources2.StringTable.GetString2(345652), AppState.AppName, 1, -1, CompareMethod.Binary)
@@ -155,37 +155,37 @@ Partial Public Class FolioForm
 
                 With .Columns(4)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(5)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(6)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(7)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(9)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(10)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 

@@ -34,13 +34,13 @@ Partial Public Class FolioForm
 
                 With .Columns(5)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(6)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
@@ -49,13 +49,13 @@ Partial Public Class FolioForm
 
                 With .Columns(8)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(9)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
@@ -129,13 +129,13 @@ Partial Public Class FolioForm
 
                 With .Columns(5)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
                 With .Columns(10)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
@@ -194,10 +194,10 @@ Partial Public Class FolioForm
                 End If
             Next
 
-            lblTotalRent.Text = Format(totalAmount, AppState.TempPath)
-            lblTotalRentalTax.Text = Format(totalTax, AppState.TempPath)
+            lblTotalRent.Text = Format(totalAmount, AppState.AmountFormat)
+            lblTotalRentalTax.Text = Format(totalTax, AppState.AmountFormat)
             ' The tab caption shows rent plus tax. Rent 200 with tax 24 shows 224.
-            tbpRental.Text = Resources2.StringTable.GetString2(345736) & Format(totalAmount + totalTax, AppState.TempPath) & Resources2.StringTable.GetString2(345740)
+            tbpRental.Text = Resources2.StringTable.GetString2(345736) & Format(totalAmount + totalTax, AppState.AmountFormat) & Resources2.StringTable.GetString2(345740)
 
             ' Every total routine ends here, so the balance always reflects the current values of
             ' all three sets of labels. A label not yet filled reads as 0.
@@ -224,9 +224,9 @@ Partial Public Class FolioForm
                 End If
             Next
 
-            lblTotalChargeAmount.Text = Format(totalAmount, AppState.TempPath)
-            lblOtherChargeTax.Text = Format(totalTax, AppState.TempPath)
-            tbpOtherCharges.Text = Resources2.StringTable.GetString2(345748) & Format(totalAmount + totalTax, AppState.TempPath) & Resources2.StringTable.GetString2(345752)
+            lblTotalChargeAmount.Text = Format(totalAmount, AppState.AmountFormat)
+            lblOtherChargeTax.Text = Format(totalTax, AppState.AmountFormat)
+            tbpOtherCharges.Text = Resources2.StringTable.GetString2(345748) & Format(totalAmount + totalTax, AppState.AmountFormat) & Resources2.StringTable.GetString2(345752)
 
             UpdateBalance()
         Catch ex As Exception
@@ -247,8 +247,8 @@ Partial Public Class FolioForm
                 End If
             Next
 
-            lblTotalAmountPaid.Text = Format(totalPayment, AppState.TempPath)
-            tbpAmountPaid.Text = Resources2.StringTable.GetString2(345760) & Format(totalPayment, AppState.TempPath) & Resources2.StringTable.GetString2(345764)
+            lblTotalAmountPaid.Text = Format(totalPayment, AppState.AmountFormat)
+            tbpAmountPaid.Text = Resources2.StringTable.GetString2(345760) & Format(totalPayment, AppState.AmountFormat) & Resources2.StringTable.GetString2(345764)
 
             UpdateBalance()
         Catch ex As Exception
@@ -267,7 +267,7 @@ Partial Public Class FolioForm
             ' The discount is subtracted as a flat amount. Rent 200 + tax 24 + charges 50 + tax 6
             ' = 280. Paid 100 and discount 30 leave 150. Overpayment gives a negative balance.
             totalBalance = totalBalance - (Val(lblTotalAmountPaid.Text) + Val(txtDiscount.Text))
-            txtBalanceAmount.Text = Format(totalBalance, AppState.TempPath)
+            txtBalanceAmount.Text = Format(totalBalance, AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(_errorCaption & Resources2.StringTable.GetString2(345772), ex.Message, "")

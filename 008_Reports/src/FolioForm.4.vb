@@ -54,10 +54,10 @@ Partial Public Class FolioForm
                     ' result for columns 4 and 1 under this folio. Val turns a blank cell into 0.
                     If Val(dgRentalCharges.Rows(rentalIndex).Cells(9).Value) > _currentFolio.CalculateVariance(Val(dgRentalCharges.Rows(rentalIndex).Cells(4).Value), Val(dgRentalCharges.Rows(rentalIndex).Cells(1).Value), _folioId) Then
                         If message = "" Then
-                            message = "Line " & Format(Val(dgRentalCharges.Rows(rentalIndex).Cells(9).Value), AppState.TempPath).ToString & " - " & _
+                            message = "Line " & Format(Val(dgRentalCharges.Rows(rentalIndex).Cells(9).Value), AppState.AmountFormat).ToString & " - " & _
                                 dgRentalCharges.Rows(rentalIndex).Cells(2).Value
                         Else
-                            message = message & " | " & "Line " & Format(Val(dgRentalCharges.Rows(rentalIndex).Cells(9).Value), AppState.TempPath).ToString & " - " & _
+                            message = message & " | " & "Line " & Format(Val(dgRentalCharges.Rows(rentalIndex).Cells(9).Value), AppState.AmountFormat).ToString & " - " & _
                                 dgRentalCharges.Rows(rentalIndex).Cells(2).Value
                         End If
                     End If
@@ -76,10 +76,10 @@ Partial Public Class FolioForm
                     ' Other charges use column 8 against CalculateShortfall for columns 5 and 1.
                     If Val(dgOtherCharges.Rows(otherIndex).Cells(8).Value) > _currentFolio.CalculateShortfall(Val(dgOtherCharges.Rows(otherIndex).Cells(5).Value), Val(dgOtherCharges.Rows(otherIndex).Cells(1).Value), _folioId) Then
                         If message = "" Then
-                            message = "Line " & Format(Val(dgOtherCharges.Rows(otherIndex).Cells(8).Value), AppState.TempPath).ToString & " - " & _
+                            message = "Line " & Format(Val(dgOtherCharges.Rows(otherIndex).Cells(8).Value), AppState.AmountFormat).ToString & " - " & _
                                 dgOtherCharges.Rows(otherIndex).Cells(4).Value
                         Else
-                            message = message & " | " & "Line " & Format(Val(dgOtherCharges.Rows(otherIndex).Cells(8).Value), AppState.TempPath).ToString & " - " & _
+                            message = message & " | " & "Line " & Format(Val(dgOtherCharges.Rows(otherIndex).Cells(8).Value), AppState.AmountFormat).ToString & " - " & _
                                 dgOtherCharges.Rows(otherIndex).Cells(4).Value
                         End If
                     End If
@@ -98,10 +98,10 @@ Partial Public Class FolioForm
                     ' Payments use column 10 against CalculateSurplus for columns 5 and 1.
                     If Val(dgAmountPaid.Rows(paidIndex).Cells(10).Value) > _currentFolio.CalculateSurplus(Val(dgAmountPaid.Rows(paidIndex).Cells(5).Value), Val(dgAmountPaid.Rows(paidIndex).Cells(1).Value), _folioId) Then
                         If message = "" Then
-                            message = "Line " & Format(Val(dgAmountPaid.Rows(paidIndex).Cells(10).Value), AppState.TempPath).ToString & " - " & _
+                            message = "Line " & Format(Val(dgAmountPaid.Rows(paidIndex).Cells(10).Value), AppState.AmountFormat).ToString & " - " & _
                                 dgAmountPaid.Rows(paidIndex).Cells(4).Value
                         Else
-                            message = message & " | " & "Line " & Format(Val(dgAmountPaid.Rows(paidIndex).Cells(10).Value), AppState.TempPath).ToString & " - " & _
+                            message = message & " | " & "Line " & Format(Val(dgAmountPaid.Rows(paidIndex).Cells(10).Value), AppState.AmountFormat).ToString & " - " & _
                                 dgAmountPaid.Rows(paidIndex).Cells(4).Value
                         End If
                     End If
@@ -153,8 +153,8 @@ Partial Public Class FolioForm
                 txtNoOfGuest.Text = record.GetComment()
                 txtDateIn.Text = record.GetStartDate()
                 txtDateOut.Text = record.GetEndDate()
-                txtDiscount.Text = Format(record.GetTotal(), AppState.TempPath)
-                txtBalanceAmount.Text = Format(record.GetBalance(), AppState.TempPath)
+                txtDiscount.Text = Format(record.GetTotal(), AppState.AmountFormat)
+                txtBalanceAmount.Text = Format(record.GetBalance(), AppState.AmountFormat)
                 _idCount = record.GetPaymentId()
 
                 ' Totals are recalculated only after the grids have been reloaded.

@@ -116,8 +116,8 @@ Partial Public Class FolioForm
 
     Private Sub OnDiscountLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDiscount.LostFocus
         ' Val turns unparsable text into 0, so leaving the box always leaves a number formatted
-        ' with AppState.TempPath as the format string.
-        txtDiscount.Text = Format(Val(txtDiscount.Text), AppState.TempPath)
+        ' with AppState.AmountFormat as the format string.
+        txtDiscount.Text = Format(Val(txtDiscount.Text), AppState.AmountFormat)
     End Sub
 
     Private Sub OnTotalsRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDiscount.TextChanged
@@ -143,7 +143,7 @@ Partial Public Class FolioForm
                 ' Reformatting writes the cell again. Calculation is turned off so this write does
                 ' not rerun the row formula and totals.
                 _calculationEnabled = False
-                dgRentalCharges.Item(9, e.RowIndex).Value = Format(Val(dgRentalCharges.Item(9, e.RowIndex).Value), AppState.TempPath)
+                dgRentalCharges.Item(9, e.RowIndex).Value = Format(Val(dgRentalCharges.Item(9, e.RowIndex).Value), AppState.AmountFormat)
                 _calculationEnabled = True
             End If
         End If
@@ -161,10 +161,10 @@ Partial Public Class FolioForm
                     ' Rent is amount times quantity over days, e.g. amount 150, qty 2, days 3
                     ' gives 100.
                     If days <> 0 Then rent = (amount * qty) / days
-                    dgRentalCharges.Item(10, e.RowIndex).Value = Format(rent, AppState.TempPath)
+                    dgRentalCharges.Item(10, e.RowIndex).Value = Format(rent, AppState.AmountFormat)
                 Else
-                    dgRentalCharges.Item(9, e.RowIndex).Value = Format(0, AppState.TempPath)
-                    dgRentalCharges.Item(10, e.RowIndex).Value = Format(0, AppState.TempPath)
+                    dgRentalCharges.Item(9, e.RowIndex).Value = Format(0, AppState.AmountFormat)
+                    dgRentalCharges.Item(10, e.RowIndex).Value = Format(0, AppState.AmountFormat)
                 End If
                 CalculateRentalTotals()
             End If
@@ -187,7 +187,7 @@ Partial Public Class FolioForm
         If e.ColumnIndex = 8 Then
             If dgOtherCharges.Item(8, e.RowIndex).Value <> "" Then
                 _calculationEnabled = False
-                dgOtherCharges.Item(8, e.RowIndex).Value = Format(Val(dgOtherCharges.Item(8, e.RowIndex).Value), AppState.TempPath)
+                dgOtherCharges.Item(8, e.RowIndex).Value = Format(Val(dgOtherCharges.Item(8, e.RowIndex).Value), AppState.AmountFormat)
                 _calculationEnabled = True
             End If
         End If
@@ -203,10 +203,10 @@ Partial Public Class FolioForm
                     Dim amount As Double = Val(dgOtherCharges.Item(8, e.RowIndex).Value)
                     Dim rent As Double
                     If days <> 0 Then rent = (amount * qty) / days
-                    dgOtherCharges.Item(9, e.RowIndex).Value = Format(rent, AppState.TempPath)
+                    dgOtherCharges.Item(9, e.RowIndex).Value = Format(rent, AppState.AmountFormat)
                 Else
-                    dgOtherCharges.Item(8, e.RowIndex).Value = Format(0, AppState.TempPath)
-                    dgOtherCharges.Item(9, e.RowIndex).Value = Format(0, AppState.TempPath)
+                    dgOtherCharges.Item(8, e.RowIndex).Value = Format(0, AppState.AmountFormat)
+                    dgOtherCharges.Item(9, e.RowIndex).Value = Format(0, AppState.AmountFormat)
                 End If
                 CalculateOtherChargesTotals()
             End If
@@ -230,7 +230,7 @@ Partial Public Class FolioForm
         If e.ColumnIndex = 10 Then
             If dgAmountPaid.Item(10, e.RowIndex).Value <> "" Then
                 _calculationEnabled = False
-                dgAmountPaid.Item(10, e.RowIndex).Value = Format(Val(dgAmountPaid.Item(10, e.RowIndex).Value), AppState.TempPath)
+                dgAmountPaid.Item(10, e.RowIndex).Value = Format(Val(dgAmountPaid.Item(10, e.RowIndex).Value), AppState.AmountFormat)
                 _calculationEnabled = True
             End If
         End If
@@ -242,7 +242,7 @@ Partial Public Class FolioForm
 
             If dgAmountPaid.Item(10, e.RowIndex).Value Is DBNull.Value Then
                 ' An emptied amount cell is reset to a formatted 0 before totals are recomputed.
-                dgAmountPaid.Item(10, e.RowIndex).Value = Format(0, AppState.TempPath)
+                dgAmountPaid.Item(10, e.RowIndex).Value = Format(0, AppState.AmountFormat)
             End If
             CalculateAmountPaidTotals()
         End If
@@ -432,16 +432,16 @@ Partial Public Class FolioForm
                 ' does not replace column 10 with its own formula.
                 _calculationEnabled = False
 
-                dgRentalCharges.Item(9, rIdx).Value = Format(amt, AppState.TempPath)
-                dgRentalCharges.Item(10, rIdx).Value = Format(amt_pd, AppState.TempPath)
+                dgRentalCharges.Item(9, rIdx).Value = Format(amt, AppState.AmountFormat)
+                dgRentalCharges.Item(10, rIdx).Value = Format(amt_pd, AppState.AmountFormat)
 
                 _calculationEnabled = True
             Else
                 dgRentalCharges.Item(0, rIdx).Value = False
                 _calculationEnabled = False
 
-                dgRentalCharges.Item(9, rIdx).Value = Format(amt, AppState.TempPath)
-                dgRentalCharges.Item(10, rIdx).Value = Format(amt_pd, AppState.TempPath)
+                dgRentalCharges.Item(9, rIdx).Value = Format(amt, AppState.AmountFormat)
+                dgRentalCharges.Item(10, rIdx).Value = Format(amt_pd, AppState.AmountFormat)
 
                 _calculationEnabled = True
             End If
@@ -479,8 +479,8 @@ Partial Public Class FolioForm
 
                 _calculationEnabled = False
 
-                dgOtherCharges.Item(8, rIdx).Value = Format(amount, AppState.TempPath)
-                dgOtherCharges.Item(9, rIdx).Value = Format(amount_paid, AppState.TempPath)
+                dgOtherCharges.Item(8, rIdx).Value = Format(amount, AppState.AmountFormat)
+                dgOtherCharges.Item(9, rIdx).Value = Format(amount_paid, AppState.AmountFormat)
 
                 _calculationEnabled = True
             Else
@@ -488,8 +488,8 @@ Partial Public Class FolioForm
 
                 _calculationEnabled = False
 
-                dgOtherCharges.Item(8, rIdx).Value = Format(amount, AppState.TempPath)
-                dgOtherCharges.Item(9, rIdx).Value = Format(amount_paid, AppState.TempPath)
+                dgOtherCharges.Item(8, rIdx).Value = Format(amount, AppState.AmountFormat)
+                dgOtherCharges.Item(9, rIdx).Value = Format(amount_paid, AppState.AmountFormat)
 
                 _calculationEnabled = True
             End If
@@ -517,14 +517,14 @@ Partial Public Class FolioForm
 
                 _calculationEnabled = False
 
-                dgAmountPaid.Item(10, rIdx).Value = Format(amount_paid, AppState.TempPath)
+                dgAmountPaid.Item(10, rIdx).Value = Format(amount_paid, AppState.AmountFormat)
 
                 _calculationEnabled = True
             Else
                 dgAmountPaid.Item(0, rIdx).Value = False
                 _calculationEnabled = False
 
-                dgAmountPaid.Item(10, rIdx).Value = Format(amount_paid, AppState.TempPath)
+                dgAmountPaid.Item(10, rIdx).Value = Format(amount_paid, AppState.AmountFormat)
 
                 _calculationEnabled = True
             End If

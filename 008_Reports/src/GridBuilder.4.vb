@@ -280,7 +280,7 @@ Partial Public Class GridBuilder
                     ' Format returns text, so this column holds a formatted string rather than
                     ' a number.
                     NewRowAdj.Item(StringTable.GetString2(47784)) = Format(CDbl(NewRowAdj.Item(StringTable.GetString2(47788))) * 100 / (100 + CDbl(NewRowAdj.Item(StringTable.GetString2(47792)))), Decimal1)
-                    NewRowAdj.Item(StringTable.GetString2(47796)) = Format(Val(NewRowAdj.Item(StringTable.GetString2(47800)) - NewRowAdj.Item(StringTable.GetString2(47804))), AppState.TempPath)
+                    NewRowAdj.Item(StringTable.GetString2(47796)) = Format(Val(NewRowAdj.Item(StringTable.GetString2(47800)) - NewRowAdj.Item(StringTable.GetString2(47804))), AppState.AmountFormat)
                     NewRowAdj.Item(StringTable.GetString2(47808)) = NewRowAdj.Item(StringTable.GetString2(47812)) + Val(_historyTable.Rows(i).Item(StringTable.GetString2(47816))) + Val(_historyTable.Rows(i).Item(StringTable.GetString2(47820)))
 
                 Else

@@ -101,8 +101,8 @@ Partial Public Class GridBuilder
                 .CommandText = sql
                 .Connection = AppState.DbConnection
                 .Parameters.Clear()
-                .Parameters.AddWithValue(StringTable.GetString2(48528), Format(firstValue, AppState.TempPath))
-                .Parameters.AddWithValue(StringTable.GetString2(48532), Format(secondValue, AppState.TempPath))
+                .Parameters.AddWithValue(StringTable.GetString2(48528), Format(firstValue, AppState.AmountFormat))
+                .Parameters.AddWithValue(StringTable.GetString2(48532), Format(secondValue, AppState.AmountFormat))
                 .Parameters.AddWithValue(StringTable.GetString2(48536), recordId)
                 .ExecuteNonQuery()
             End With

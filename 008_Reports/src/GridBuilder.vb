@@ -195,7 +195,7 @@ Partial Public Class GridBuilder
                     eDataRow(Resources2.StringTable.GetString2(45100)) = tempeventtable.Rows(i)(Resources2.StringTable.GetString2(45104))
                     eDataRow(Resources2.StringTable.GetString2(45108)) = tempeventtable.Rows(i)(Resources2.StringTable.GetString2(45112))
                     ' When the flag is off, these three columns are not taken from the query. They
-                    ' are produced with Format from fixed resource text and AppState.TempPath.
+                    ' are produced with Format from fixed resource text and AppState.AmountFormat.
                     If fajr Then
                         eDataRow(Resources2.StringTable.GetString2(45116)) = tempeventtable.Rows(i)(Resources2.StringTable.GetString2(45120))
                         eDataRow(Resources2.StringTable.GetString2(45124)) = (tempeventtable.Rows(i)(Resources2.StringTable.GetString2(45128)))
@@ -203,10 +203,10 @@ Partial Public Class GridBuilder
 
                     Else
 
-                        eDataRow(Resources2.StringTable.GetString2(45140)) = Format(Resources2.StringTable.GetString2(45144), AppState.TempPath)
+                        eDataRow(Resources2.StringTable.GetString2(45140)) = Format(Resources2.StringTable.GetString2(45144), AppState.AmountFormat)
 
-                        eDataRow(Resources2.StringTable.GetString2(45148)) = Format(Resources2.StringTable.GetString2(45152), AppState.TempPath)
-                        eDataRow(Resources2.StringTable.GetString2(45156)) = Format(Resources2.StringTable.GetString2(45160), AppState.TempPath)
+                        eDataRow(Resources2.StringTable.GetString2(45148)) = Format(Resources2.StringTable.GetString2(45152), AppState.AmountFormat)
+                        eDataRow(Resources2.StringTable.GetString2(45156)) = Format(Resources2.StringTable.GetString2(45160), AppState.AmountFormat)
                     End If
 
                     eDataRow(Resources2.StringTable.GetString2(45164)) = (tempeventtable.Rows(i)(Resources2.StringTable.GetString2(45168)))
@@ -404,9 +404,9 @@ Partial Public Class GridBuilder
                         cDataRow(Resources2.StringTable.GetString2(45392)) = fdt.Rows(i)(Resources2.StringTable.GetString2(45396))
                         cDataRow(Resources2.StringTable.GetString2(45400)) = fdt.Rows(i)(Resources2.StringTable.GetString2(45404))
                     Else
-                        cDataRow(Resources2.StringTable.GetString2(45408)) = Format(Resources2.StringTable.GetString2(45412), AppState.TempPath)
-                        cDataRow(Resources2.StringTable.GetString2(45416)) = Format(Resources2.StringTable.GetString2(45420), AppState.TempPath)
-                        cDataRow(Resources2.StringTable.GetString2(45424)) = Format(Resources2.StringTable.GetString2(45428), AppState.TempPath)
+                        cDataRow(Resources2.StringTable.GetString2(45408)) = Format(Resources2.StringTable.GetString2(45412), AppState.AmountFormat)
+                        cDataRow(Resources2.StringTable.GetString2(45416)) = Format(Resources2.StringTable.GetString2(45420), AppState.AmountFormat)
+                        cDataRow(Resources2.StringTable.GetString2(45424)) = Format(Resources2.StringTable.GetString2(45428), AppState.AmountFormat)
 
                     End If
                     cDataRow(Resources2.StringTable.GetString2(45432)) = fdt.Rows(i)(Resources2.StringTable.GetString2(45436))

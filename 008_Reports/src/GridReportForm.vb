@@ -58,12 +58,12 @@ Public Class GridReportForm
                     ' CDate throws on an empty or DBNull cell, which stops the whole copy.
                     pdrRow(Resources2.StringTable.GetString2(296548)) = Format(CDate(.Item(4, plngLoop).Value), AppState.dateFormat)
                     pdrRow(Resources2.StringTable.GetString2(296552)) = Format(CDate(.Item(5, plngLoop).Value), AppState.dateFormat)
-                    pdrRow(Resources2.StringTable.GetString2(296556)) = Format(.Item(6, plngLoop).Value, AppState.TempPath)
+                    pdrRow(Resources2.StringTable.GetString2(296556)) = Format(.Item(6, plngLoop).Value, AppState.AmountFormat)
                     ' The total adds the formatted text parsed back, not the raw cell value, so it
                     ' matches the figures printed per row.
-                    mtotalQty += CDbl(Format(.Item(6, plngLoop).Value, AppState.TempPath))
+                    mtotalQty += CDbl(Format(.Item(6, plngLoop).Value, AppState.AmountFormat))
                     pdrRow(Resources2.StringTable.GetString2(296560)) = .Item(7, plngLoop).Value
-                    pdrRow(Resources2.StringTable.GetString2(296564)) = Format(.Item(8, plngLoop).Value, AppState.TempPath)
+                    pdrRow(Resources2.StringTable.GetString2(296564)) = Format(.Item(8, plngLoop).Value, AppState.AmountFormat)
 
                     mobjDs.Tables(Resources2.StringTable.GetString2(296568)).Rows.Add(pdrRow)
                 Next
@@ -171,7 +171,7 @@ Public Class GridReportForm
                 .FindTextObject(Resources2.StringTable.GetString2(296624), mobjReportDoc).Text = .FindTextObject(Resources2.StringTable.GetString2(296628), mobjReportDoc).Text.Replace(Resources2.StringTable.GetString2(296632), AppState.AppName)
                 .FindTextObject(Resources2.StringTable.GetString2(296636), mobjReportDoc).Text = AppState.DisabledMessage
                 .FindTextObject(Resources2.StringTable.GetString2(296640), mobjReportDoc).Text = Resources2.StringTable.GetString2(296644) & CStr(mstartDate) & Resources2.StringTable.GetString2(296648) & CStr(mendDate)
-                .FindTextObject(Resources2.StringTable.GetString2(296652), mobjReportDoc).Text = Format(mtotalQty, AppState.TempPath)
+                .FindTextObject(Resources2.StringTable.GetString2(296652), mobjReportDoc).Text = Format(mtotalQty, AppState.AmountFormat)
 
                 .SetReportFooter(mobjReportDoc, Resources2.StringTable.GetString2(296656))
                 .SetReportDates(mobjReportDoc, Resources2.StringTable.GetString2(296660), Resources2.StringTable.GetString2(296664))

@@ -204,7 +204,7 @@ Partial Public Class GroupBookingForm
 
                 With .Columns("UnitsInDate")
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .ReadOnly = True
                 End With

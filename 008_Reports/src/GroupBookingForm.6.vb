@@ -449,8 +449,8 @@ Partial Public Class GroupBookingForm
                 ims.WriteLogEntry(CInt(vals.Item(1)), CInt(vals.Item(89)), CInt(vals.Item(90)), CDate(vals.Item(96)), _reportTemplate, False)
 
                 vals.Item(181) = IIf(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155172)).Value = True, 1, 0)
-                ' Formats the numeric value with the pattern held in AppState.TempPath.
-                vals.Item(118) = Format(Val(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155176)).Value), AppState.TempPath)
+                ' Formats the numeric value with the pattern held in AppState.AmountFormat.
+                vals.Item(118) = Format(Val(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155176)).Value), AppState.AmountFormat)
                 vals.Item(182) = dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155180)).Value
                 vals.Item(119) = IIf(dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155184)).Value Is System.DBNull.Value, "", dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155188)).Value)
                 vals.Item(184) = dgUnits.SelectedRows(0).Cells(ResourceStrings.StringTable.GetString2(155192)).Value

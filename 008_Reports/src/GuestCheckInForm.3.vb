@@ -110,13 +110,13 @@ Partial Public Class GuestCheckInForm
 
             CheckInInfo(107) = Format(_booking.GetTotal(_bookingId,
                                                         IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)),
-                                                        AppState.TempPath)
+                                                        AppState.AmountFormat)
 
             CheckInInfo(108) = Format(_booking.GetTotalForPeriod(_bookingId,
                                                                  IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False),
                                                                  "",
                                                                  -1),
-                                                                 AppState.TempPath)
+                                                                 AppState.AmountFormat)
 
             ' Balance is total plus period total minus key 112. For example, "200.00", "16.00" and
             ' "50" give "166". Val stops at the first character that cannot be part of a number,
@@ -145,7 +145,7 @@ Partial Public Class GuestCheckInForm
             ' ======================================================================================================
 
             ' ======================================================================================================
-            _rate = CDbl(Format(_booking.Discount, AppState.TempPath))
+            _rate = CDbl(Format(_booking.Discount, AppState.AmountFormat))
             ' _rate is Discount sent through Format and back through CDbl. If the format yields
             ' text CDbl cannot read, this throws and BuildStatistics and ExportReport are skipped.
             _booking.BuildStatistics(_bookingId,

@@ -245,7 +245,7 @@ Last:
                         blBookStatus = My.Forms.CommissionForm.GetPrepaidRent()
 
                         _choicesByIndex(182) = CInt(.GetCommissionOnIndex())
-                        _choicesByIndex(118) = Format(.GetCommissionAmount(), AppState.TempPath)
+                        _choicesByIndex(118) = Format(.GetCommissionAmount(), AppState.AmountFormat)
                         _choicesByIndex(184) = .GetRentPercent()
                         _choicesByIndex(186) = .GetOtherChargePercent()
                         _choicesByIndex(185) = .GetOccupancyTaxPercent()

@@ -445,11 +445,11 @@ Partial Public Class GuestFolioForm
                     isHourly = CBool(reader.Item(Resources2.StringTable.GetString2(108184)))
                     inDate = CDate(reader.Item(Resources2.StringTable.GetString2(108188)))
                     outDate = CDate(reader.Item(Resources2.StringTable.GetString2(108192)))
-                    ' Both rates pass through Format with AppState.TempPath as the pattern, so
+                    ' Both rates pass through Format with AppState.AmountFormat as the pattern, so
                     ' they keep only the precision that pattern shows. A two-decimal pattern would
                     ' turn 12.349 into 12.35. The tax value is not formatted.
-                    rateValue = CDbl(Format(reader.Item(Resources2.StringTable.GetString2(108196)), AppState.TempPath))
-                    extraRate = CDbl(Format(reader.Item(Resources2.StringTable.GetString2(108200)), AppState.TempPath))
+                    rateValue = CDbl(Format(reader.Item(Resources2.StringTable.GetString2(108196)), AppState.AmountFormat))
+                    extraRate = CDbl(Format(reader.Item(Resources2.StringTable.GetString2(108200)), AppState.AmountFormat))
                     taxValue = CDbl(reader.Item(Resources2.StringTable.GetString2(108204)))
 
                     includeFlag = CBool(reader.Item(Resources2.StringTable.GetString2(108208)))

@@ -69,7 +69,7 @@ Partial Public Class GuestFolioForm2
                 With .Columns(ResourceStrings.StringTable.GetString2(144612))
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     ' Uses the same format string as the totals text boxes.
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 .Columns(ResourceStrings.StringTable.GetString2(144616)).Width = SalesHelpers.CalculateGridRemainingWidth(dgGroupMembers, .Columns(ResourceStrings.StringTable.GetString2(144620)).Index, 8)
@@ -373,17 +373,17 @@ Partial Public Class GuestFolioForm2
             ' _isLocked stops OnAmountChanged from recalculating once per text box written here.
             ' RecalculateTotals then runs once after all boxes are set.
             _isLocked = True
-            txtTotalOccupancyChargeAmt.Text = Format(_occupancyChargeTotal, AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(_rentalTotal, AppState.TempPath)
-            txtTotalOtherChargesAmt.Text = Format(FixedSurcharge + FixedFee, AppState.TempPath)
-            txtTotalAmtPaid.Text = Format(_balance, AppState.TempPath)
-            txtDiscountAmount.Text = Format(_discount, AppState.TempPath)
+            txtTotalOccupancyChargeAmt.Text = Format(_occupancyChargeTotal, AppState.AmountFormat)
+            txtTotalOccupancyTaxAmt.Text = Format(_rentalTotal, AppState.AmountFormat)
+            txtTotalOtherChargesAmt.Text = Format(FixedSurcharge + FixedFee, AppState.AmountFormat)
+            txtTotalAmtPaid.Text = Format(_balance, AppState.AmountFormat)
+            txtDiscountAmount.Text = Format(_discount, AppState.AmountFormat)
             ' The clamp applies only to the authorized amount shown. The other totals keep their
             ' sign.
             If _taxTotal < 0 Then
                 _taxTotal = 0
             End If
-            txtTotalAmtPaid_Authorized.Text = Format(_taxTotal, AppState.TempPath)
+            txtTotalAmtPaid_Authorized.Text = Format(_taxTotal, AppState.AmountFormat)
             _isLocked = False
 
             RecalculateTotals()

@@ -16,9 +16,9 @@ Partial Public Class GuestFolioForm2
             ' for an empty box. For example, occupancy 100 plus tax 12 gives rent 112. Adding
             ' other charges of 20 and taking off a discount of 10 gives 122, and 50 paid leaves a
             ' balance of 72.
-            txtTotalRentAmt.Text = Format(Val(txtTotalOccupancyChargeAmt.Text) + Val(txtTotalOccupancyTaxAmt.Text), AppState.TempPath)
-            txtTotalAmt.Text = Format((Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text)) - Val(txtDiscountAmount.Text), AppState.TempPath)
-            txtBalanceAmt.Text = Format(Val(txtTotalAmt.Text) - Val(txtTotalAmtPaid.Text), AppState.TempPath)
+            txtTotalRentAmt.Text = Format(Val(txtTotalOccupancyChargeAmt.Text) + Val(txtTotalOccupancyTaxAmt.Text), AppState.AmountFormat)
+            txtTotalAmt.Text = Format((Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text)) - Val(txtDiscountAmount.Text), AppState.AmountFormat)
+            txtBalanceAmt.Text = Format(Val(txtTotalAmt.Text) - Val(txtTotalAmtPaid.Text), AppState.AmountFormat)
             ' The balance goes into ContactData as plain number text, without the display format.
             ContactData(128) = CStr(Val(txtBalanceAmt.Text))
             _isLocked = False

@@ -233,17 +233,17 @@ Partial Public Class GuestFolioForm2
             txtRemark.Text = ""
 
             txtGroupName.Text = ""
-            txtRatePeriod.Text = Format(ResourceStrings.StringTable.GetString2(145400), AppState.TempPath)
-            txtTotalOccupancyChargeAmt.Text = Format(ResourceStrings.StringTable.GetString2(145404), AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(ResourceStrings.StringTable.GetString2(145408), AppState.TempPath)
-            txtTotalRentAmt.Text = Format(ResourceStrings.StringTable.GetString2(145412), AppState.TempPath)
-            txtTotalOtherChargesAmt.Text = Format(ResourceStrings.StringTable.GetString2(145416), AppState.TempPath)
-            txtDiscountAmount.Text = Format(ResourceStrings.StringTable.GetString2(145420), AppState.TempPath)
+            txtRatePeriod.Text = Format(ResourceStrings.StringTable.GetString2(145400), AppState.AmountFormat)
+            txtTotalOccupancyChargeAmt.Text = Format(ResourceStrings.StringTable.GetString2(145404), AppState.AmountFormat)
+            txtTotalOccupancyTaxAmt.Text = Format(ResourceStrings.StringTable.GetString2(145408), AppState.AmountFormat)
+            txtTotalRentAmt.Text = Format(ResourceStrings.StringTable.GetString2(145412), AppState.AmountFormat)
+            txtTotalOtherChargesAmt.Text = Format(ResourceStrings.StringTable.GetString2(145416), AppState.AmountFormat)
+            txtDiscountAmount.Text = Format(ResourceStrings.StringTable.GetString2(145420), AppState.AmountFormat)
             txtDiscountAmount.ReadOnly = AppState.gbln0DiscountAmtEdit
-            txtTotalAmt.Text = Format(ResourceStrings.StringTable.GetString2(145424), AppState.TempPath)
-            txtTotalAmtPaid.Text = Format(ResourceStrings.StringTable.GetString2(145428), AppState.TempPath)
-            txtBalanceAmt.Text = Format(ResourceStrings.StringTable.GetString2(145432), AppState.TempPath)
-            txtTotalAmtPaid_Authorized.Text = Format(ResourceStrings.StringTable.GetString2(145436), AppState.TempPath)
+            txtTotalAmt.Text = Format(ResourceStrings.StringTable.GetString2(145424), AppState.AmountFormat)
+            txtTotalAmtPaid.Text = Format(ResourceStrings.StringTable.GetString2(145428), AppState.AmountFormat)
+            txtBalanceAmt.Text = Format(ResourceStrings.StringTable.GetString2(145432), AppState.AmountFormat)
+            txtTotalAmtPaid_Authorized.Text = Format(ResourceStrings.StringTable.GetString2(145436), AppState.AmountFormat)
 
 
             nduNoOfHours.Minimum = 1 'Change min nduNoOfHours to 1 when registration is loaded

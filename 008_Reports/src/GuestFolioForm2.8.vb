@@ -265,7 +265,7 @@ Partial Public Class GuestFolioForm2
         Try
 
             ' Val turns text that is not a number into 0 before it is formatted.
-            txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
+            txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & "::Error in txtDiscountAmount_LostFocus", ex.Message, "")
@@ -373,7 +373,7 @@ Partial Public Class GuestFolioForm2
 
     Private Sub FormatRatePeriod(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRatePeriod.LostFocus
         Try
-            txtRatePeriod.Text = Format(Val(txtRatePeriod.Text), AppState.TempPath)
+            txtRatePeriod.Text = Format(Val(txtRatePeriod.Text), AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & "::Error in txtRatePeriod_LostFocus", ex.Message, "")

@@ -93,8 +93,8 @@ Partial Public Class GuestFolioForm2
 				' Computed for every row, checked or not. Val turns blank or non-numeric cells
 				' into 0, so four columns are added and two subtracted, e.g. 100 + 20 + 0 + 5
 				' - 10 - 0 = 115. The result is rounded through the format pattern in
-				' AppState.TempPath and converted back to Double.
-				dblActualRate = CDbl(Format(Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146000)).Value) + Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146004)).Value) + Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146008)).Value) + Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146012)).Value) - Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146016)).Value) - Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146020)).Value), AppState.TempPath))
+				' AppState.AmountFormat and converted back to Double.
+				dblActualRate = CDbl(Format(Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146000)).Value) + Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146004)).Value) + Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146008)).Value) + Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146012)).Value) - Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146016)).Value) - Val(Me.dgGroupMembers.Rows(i).Cells(StringTable.GetString2(146020)).Value), AppState.AmountFormat))
 
 				' And binds tighter than Or, so the rate range is enforced only when
 				' UseRateRange is on and btnCheckIn is Unchecked; in the other modes any rate

@@ -590,7 +590,7 @@ Public Class GuestGrid
                 row = rs2.NewRow()
                 For j = 0 To rs2.Columns.Count - 1
                     If j = 4 Then
-                        row(j) = Format(Val(rs1.Rows(x)(j)), AppState.TempPath)
+                        row(j) = Format(Val(rs1.Rows(x)(j)), AppState.AmountFormat)
                     Else
                         row(j) = rs1.Rows(x)(j)
                     End If
@@ -627,7 +627,7 @@ Public Class GuestGrid
                 .Columns(5).HeaderText = Localizer.GetText(62, Resources2.StringTable.GetString2(66156))
                 With .Columns(4)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 .Columns(1).Width = 100

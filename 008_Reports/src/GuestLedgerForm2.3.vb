@@ -18,7 +18,7 @@ Partial Public Class GuestLedgerForm2
                 With .Columns.Item(9)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
 
                 .Columns.Item(3).DefaultCellStyle.Format = AppState.CurrencyFormat

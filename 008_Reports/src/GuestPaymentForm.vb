@@ -181,12 +181,12 @@ Public Class GuestPaymentForm
 
                 With .Columns(8)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(9)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
             End With
@@ -199,8 +199,8 @@ Public Class GuestPaymentForm
             For i As Integer = 0 To Me.dgList.Rows.Count - 1
                 totAmount += Me.dgList.Item(9, i).Value
             Next
-            totRecords = "Total Amount: " & Format(totAmount, AppState.TempPath)
-            Me.hgMiddle.ValuesSecondary.Description = "Selected:" & Format(0, AppState.TempPath) & "  " & totRecords
+            totRecords = "Total Amount: " & Format(totAmount, AppState.AmountFormat)
+            Me.hgMiddle.ValuesSecondary.Description = "Selected:" & Format(0, AppState.AmountFormat) & "  " & totRecords
         Catch ex As Exception
             AppState.HandleError(cls_Name & "LoadblacklistData", ex.Message, "")
         End Try

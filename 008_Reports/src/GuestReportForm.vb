@@ -194,12 +194,12 @@ Partial Public Class GuestReportForm
                     newRow("Field16") = .Rows(rowIndex).Item("bZjjjTableField5")
                     newRow("Field17") = .Rows(rowIndex).Item("bZjjjTableField3")
                     ' Val yields 0 for text that does not start with a number. The display pattern
-                    ' comes from AppState.TempPath.
-                    newRow("Field3") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField14")), AppState.TempPath)
-                    newRow("Field4") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField9")), AppState.TempPath)
-                    newRow("Field5") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField10")), AppState.TempPath)
-                    newRow("Field6") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField11")), AppState.TempPath)
-                    newRow("Field7") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField12")), AppState.TempPath)
+                    ' comes from AppState.AmountFormat.
+                    newRow("Field3") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField14")), AppState.AmountFormat)
+                    newRow("Field4") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField9")), AppState.AmountFormat)
+                    newRow("Field5") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField10")), AppState.AmountFormat)
+                    newRow("Field6") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField11")), AppState.AmountFormat)
+                    newRow("Field7") = Format(Val(.Rows(rowIndex).Item("bZjjjTableField12")), AppState.AmountFormat)
                     newRow("Field19") = .Rows(rowIndex).Item("bZjjjTableField13")
                     newRow("Field20") = .Rows(rowIndex).Item("bZjjjTableField8")
                     newRow("Field21") = .Rows(rowIndex).Item("bZjjjTableField20")
@@ -331,21 +331,21 @@ Partial Public Class GuestReportForm
                     ' Only status codes above 4, and never 12, feed totals 01 to 03. For example,
                     ' codes 5 and 13 count, while 4 and 12 do not.
                     If statusCode > 4 And Not statusCode = 12 Then
-                        ' Format returns text, so each value is rounded to the AppState.TempPath
+                        ' Format returns text, so each value is rounded to the AppState.AmountFormat
                         ' pattern and converted back before it is added. These totals sum the
                         ' shown figures, not the raw ones.
-                        total01 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField20")), AppState.TempPath)
-                        total02 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField21")), AppState.TempPath)
-                        total03 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField16")), AppState.TempPath)
+                        total01 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField20")), AppState.AmountFormat)
+                        total02 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField21")), AppState.AmountFormat)
+                        total03 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField16")), AppState.AmountFormat)
                     End If
-                    total04 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField17")), AppState.TempPath)
-                    total05 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField18")), AppState.TempPath)
+                    total04 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField17")), AppState.AmountFormat)
+                    total05 += Format(Val(.Rows(rowIndex).Item("bZjjjTableField18")), AppState.AmountFormat)
                     ' Codes "3" and "4" in bZjjjTableField14 subtract from total06 and all others
                     ' add. For example, 100 under code 1 and 40 under code 3 give 60.
                     If .Rows(rowIndex).Item("bZjjjTableField14") = "3" Or .Rows(rowIndex).Item("bZjjjTableField14") = "4" Then
-                        total06 -= Val(Format(Val(.Rows(rowIndex).Item("bZjjjTableField19")), AppState.TempPath))
+                        total06 -= Val(Format(Val(.Rows(rowIndex).Item("bZjjjTableField19")), AppState.AmountFormat))
                     Else
-                        total06 += Val(Format(Val(.Rows(rowIndex).Item("bZjjjTableField19")), AppState.TempPath))
+                        total06 += Val(Format(Val(.Rows(rowIndex).Item("bZjjjTableField19")), AppState.AmountFormat))
                     End If
                     ' Totals 07 to 11 add the raw Val values without the Format rounding used
                     ' above.
@@ -357,17 +357,17 @@ Partial Public Class GuestReportForm
                 Next
             End With
             With Me.controller
-                .FindTextObject("TB01", Me.reportDocument).Text = Format(total01, AppState.TempPath)
-                .FindTextObject("TB02", Me.reportDocument).Text = Format(total02, AppState.TempPath)
-                .FindTextObject("TB03", Me.reportDocument).Text = Format(total03, AppState.TempPath)
-                .FindTextObject("TB04", Me.reportDocument).Text = Format(total04, AppState.TempPath)
-                .FindTextObject("TB05", Me.reportDocument).Text = Format(total05, AppState.TempPath)
-                .FindTextObject("TB06", Me.reportDocument).Text = Format(total06, AppState.TempPath)
-                .FindTextObject("TB07", Me.reportDocument).Text = Format(total07, AppState.TempPath)
-                .FindTextObject("TB08", Me.reportDocument).Text = Format(total08, AppState.TempPath)
-                .FindTextObject("TB09", Me.reportDocument).Text = Format(total09, AppState.TempPath)
-                .FindTextObject("TB10", Me.reportDocument).Text = Format(total10, AppState.TempPath)
-                .FindTextObject("TB11", Me.reportDocument).Text = Format(total11, AppState.TempPath)
+                .FindTextObject("TB01", Me.reportDocument).Text = Format(total01, AppState.AmountFormat)
+                .FindTextObject("TB02", Me.reportDocument).Text = Format(total02, AppState.AmountFormat)
+                .FindTextObject("TB03", Me.reportDocument).Text = Format(total03, AppState.AmountFormat)
+                .FindTextObject("TB04", Me.reportDocument).Text = Format(total04, AppState.AmountFormat)
+                .FindTextObject("TB05", Me.reportDocument).Text = Format(total05, AppState.AmountFormat)
+                .FindTextObject("TB06", Me.reportDocument).Text = Format(total06, AppState.AmountFormat)
+                .FindTextObject("TB07", Me.reportDocument).Text = Format(total07, AppState.AmountFormat)
+                .FindTextObject("TB08", Me.reportDocument).Text = Format(total08, AppState.AmountFormat)
+                .FindTextObject("TB09", Me.reportDocument).Text = Format(total09, AppState.AmountFormat)
+                .FindTextObject("TB10", Me.reportDocument).Text = Format(total10, AppState.AmountFormat)
+                .FindTextObject("TB11", Me.reportDocument).Text = Format(total11, AppState.AmountFormat)
             End With
         Catch exp As SqlClient.SqlException
             AppState.HandleError(formName & ".FillDataToReport", exp.Message, sql & " " & Me.dtpDate.Value)

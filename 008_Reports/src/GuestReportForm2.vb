@@ -237,12 +237,12 @@ Public Class GuestReportForm2
                         _drIncomeLst("PayMode") = _drIncome("PayMode")
                         _drIncomeLst("BankName") = _drIncome("BankName")
                         _drIncomeLst("CrnNo") = _drIncome("CrnNo")
-                        ' Amounts are stored as text formatted with AppState.TempPath. The later
+                        ' Amounts are stored as text formatted with AppState.AmountFormat. The later
                         ' sums read them back through Val.
-                        _drIncomeLst("Cash") = Format(Val(_drIncome("Cash")), AppState.TempPath)
-                        _drIncomeLst("Cheque") = Format(Val(_drIncome("Cheque")), AppState.TempPath)
-                        _drIncomeLst("CreditCard") = Format(Val(_drIncome("CreditCard")), AppState.TempPath)
-                        _drIncomeLst("RTGS") = Format(Val(_drIncome("RTGS")), AppState.TempPath)
+                        _drIncomeLst("Cash") = Format(Val(_drIncome("Cash")), AppState.AmountFormat)
+                        _drIncomeLst("Cheque") = Format(Val(_drIncome("Cheque")), AppState.AmountFormat)
+                        _drIncomeLst("CreditCard") = Format(Val(_drIncome("CreditCard")), AppState.AmountFormat)
+                        _drIncomeLst("RTGS") = Format(Val(_drIncome("RTGS")), AppState.AmountFormat)
                         _drIncomeLst("TranType") = _drIncome("TranType")
                         _drIncomeLst("Debit") = 0
                         _drIncomeLst("Creditbr") = 0
@@ -258,11 +258,11 @@ Public Class GuestReportForm2
                                 ' ClBalance 0.
                                 Select Case _daveLbl(x)("TranType")
                                     Case gEnumPaymentCategorys.Cash, gEnumPaymentCategorys.Cheque
-                                        _drIncomeLst("Debit") = Format(Val(_drIncomeLst("Debit")) + Val(_daveLbl(x)("PayTacit")), AppState.TempPath)
+                                        _drIncomeLst("Debit") = Format(Val(_drIncomeLst("Debit")) + Val(_daveLbl(x)("PayTacit")), AppState.AmountFormat)
                                     Case gEnumPaymentCategorys.CreditCard
-                                        _drIncomeLst("Creditbr") = Format(Val(_drIncomeLst("Creditbr")) + Val(_daveLbl(x)("PayTacit")), AppState.TempPath)
+                                        _drIncomeLst("Creditbr") = Format(Val(_drIncomeLst("Creditbr")) + Val(_daveLbl(x)("PayTacit")), AppState.AmountFormat)
                                     Case gEnumPaymentCategorys.RTGS
-                                        _drIncomeLst("ClBalance") = Format(Val(_drIncomeLst("ClBalance")) + Val(_daveLbl(x)("PayTacit")), AppState.TempPath)
+                                        _drIncomeLst("ClBalance") = Format(Val(_drIncomeLst("ClBalance")) + Val(_daveLbl(x)("PayTacit")), AppState.AmountFormat)
                                 End Select
                             Next
                         End If

@@ -698,7 +698,7 @@ Public Class LostItemForm
     Private Sub ItemValueLostFocus(sender As Object, e As EventArgs) Handles txtItemValue.LostFocus
         Try
             ' Val reads the leading number of the text and gives 0 when there is none.
-            txtItemValue.Text = Format(Val(txtItemValue.Text), AppState.TempPath)
+            txtItemValue.Text = Format(Val(txtItemValue.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_module & GetString2(170788), ex.Message, "")
         End Try

@@ -239,7 +239,7 @@ Public Class MonthlyCardSalesReport
                     For i As Integer = 1 To rointColumnCount
                         ' Every cell starts at a formatted zero so that AddData can add onto a
                         ' number.
-                        roDayRow(i) = Format(0, AppState.TempPath)
+                        roDayRow(i) = Format(0, AppState.AmountFormat)
                     Next
 
                     roDayRow.Item(0) = rointDaysIndexer
@@ -308,7 +308,7 @@ Public Class MonthlyCardSalesReport
                         Next
                     End If
 
-                    roDayRow(rointColumnCount) = Format(rodblDayTotal, AppState.TempPath)
+                    roDayRow(rointColumnCount) = Format(rodblDayTotal, AppState.AmountFormat)
                     rotblCalendarBucket.Rows.Add(roDayRow)
                 Next 'end of loop for days in a month
 
@@ -319,11 +319,11 @@ Public Class MonthlyCardSalesReport
                     roDayRow = rotblCalendarBucket.NewRow
                     roDayRow(0) = Resources2.StringTable.GetString2(255860)
                     For rointValuesIndexer As Integer = 1 To rointColumnCount
-                        roDayRow(rointValuesIndexer) = Format(0, AppState.TempPath)
+                        roDayRow(rointValuesIndexer) = Format(0, AppState.AmountFormat)
                     Next
                     For rointIndexer As Integer = 0 To rotblCalendarBucket.Rows.Count - 1
                         For rointValuesIndexer As Integer = 1 To rointColumnCount
-                            roDayRow(rointValuesIndexer) = Format(Val(roDayRow(rointValuesIndexer)) + Val(rotblCalendarBucket.Rows(rointIndexer).Item(rointValuesIndexer)), AppState.TempPath)
+                            roDayRow(rointValuesIndexer) = Format(Val(roDayRow(rointValuesIndexer)) + Val(rotblCalendarBucket.Rows(rointIndexer).Item(rointValuesIndexer)), AppState.AmountFormat)
                         Next
                     Next
 
@@ -418,7 +418,7 @@ Public Class MonthlyCardSalesReport
                 If transtype = TypeWising.Item(key) Then
                     ' The cell holds formatted text that is added to as a number. A cell worth
                     ' 12.5 plus an amount of -7.5 becomes 5 before it is formatted again.
-                    row.Item(intindex) = Format(row.Item(intindex) + amount, AppState.TempPath)
+                    row.Item(intindex) = Format(row.Item(intindex) + amount, AppState.AmountFormat)
                     Return True
                 End If
                 intindex += 1

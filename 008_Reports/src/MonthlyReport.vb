@@ -343,29 +343,29 @@ Public Class MonthlyReport
                     lobowRow = dtbReport.NewRow
                     lobowRow("YRTP02AA") = rtbSource.Rows(lnI)("YRTP02AA") 'desciption1
                     lobowRow("YRTP02AB") = rtbSource.Rows(lnI)("YRTP02AB") 'desciption2
-                    lobowRow("YRTP02AC") = Format(Val(rtbSource.Rows(lnI)("YRTP02AC")), AppState.TempPath) 'dr
-                    lobowRow("YRTP02AD") = Format(Val(rtbSource.Rows(lnI)("YRTP02AD")), AppState.TempPath) 'cr
+                    lobowRow("YRTP02AC") = Format(Val(rtbSource.Rows(lnI)("YRTP02AC")), AppState.AmountFormat) 'dr
+                    lobowRow("YRTP02AD") = Format(Val(rtbSource.Rows(lnI)("YRTP02AD")), AppState.AmountFormat) 'cr
                     ' The balance is debit plus credit, e.g. 100 and 25 give 125.
-                    lobowRow("YRTP02AE") = Format(Val(rtbSource.Rows(lnI)("YRTP02AC")) + Val(rtbSource.Rows(lnI)("YRTP02AD")), AppState.TempPath) 'Bal
-                    lobowRow("YRTP02AF") = Format(Val(rtbSource.Rows(lnI)("YRTP02AF")), AppState.TempPath) 'current
-                    lobowRow("YRTP02AG") = Format(Val(rtbSource.Rows(lnI)("YRTP02AG")), AppState.TempPath) 'day30
+                    lobowRow("YRTP02AE") = Format(Val(rtbSource.Rows(lnI)("YRTP02AC")) + Val(rtbSource.Rows(lnI)("YRTP02AD")), AppState.AmountFormat) 'Bal
+                    lobowRow("YRTP02AF") = Format(Val(rtbSource.Rows(lnI)("YRTP02AF")), AppState.AmountFormat) 'current
+                    lobowRow("YRTP02AG") = Format(Val(rtbSource.Rows(lnI)("YRTP02AG")), AppState.AmountFormat) 'day30
                     ' For example, current 40 and day30 10 give 50.
-                    lobowRow("YRTP02AH") = Format(Val(rtbSource.Rows(lnI)("YRTP02AF")) + Val(rtbSource.Rows(lnI)("YRTP02AG")), AppState.TempPath) 'cal2
-                    lobowRow("YRTP02AI") = Format(Val(rtbSource.Rows(lnI)("YRTP02AF")) + Val(rtbSource.Rows(lnI)("YRTP02AG")) + Val(rtbSource.Rows(lnI)("YRTP02AH")) + Val(rtbSource.Rows(lnI)("YRTP02AI")), AppState.TempPath) 'cal5
-                    lobowRow("YRTP02AJ") = Format(Val(rtbSource.Rows(lnI)("YRTP02AJ")), AppState.TempPath) 'over120
-                    lobowRow("YRTP02AK") = Format(Val(rtbSource.Rows(lnI)("YRTP02AK")), AppState.TempPath) 'cal6
+                    lobowRow("YRTP02AH") = Format(Val(rtbSource.Rows(lnI)("YRTP02AF")) + Val(rtbSource.Rows(lnI)("YRTP02AG")), AppState.AmountFormat) 'cal2
+                    lobowRow("YRTP02AI") = Format(Val(rtbSource.Rows(lnI)("YRTP02AF")) + Val(rtbSource.Rows(lnI)("YRTP02AG")) + Val(rtbSource.Rows(lnI)("YRTP02AH")) + Val(rtbSource.Rows(lnI)("YRTP02AI")), AppState.AmountFormat) 'cal5
+                    lobowRow("YRTP02AJ") = Format(Val(rtbSource.Rows(lnI)("YRTP02AJ")), AppState.AmountFormat) 'over120
+                    lobowRow("YRTP02AK") = Format(Val(rtbSource.Rows(lnI)("YRTP02AK")), AppState.AmountFormat) 'cal6
                     dtbReport.Rows.Add(lobowRow)
 
                     ' Format returns a string that is converted back to Double when added, so
-                    ' AppState.TempPath must yield text that parses as a number. If a row throws,
+                    ' AppState.AmountFormat must yield text that parses as a number. If a row throws,
                     ' the loop stops before the subtotal line and the partial sums stay in the
                     ' fields until the next section's subtotal.
-                    lnSubTotal1 += Format(rtbSource.Rows(lnI)("YRTP02AC"), AppState.TempPath)
-                    lnSubTotal2 += Format(rtbSource.Rows(lnI)("YRTP02AD"), AppState.TempPath)
-                    lnSubTotal3 += Format(rtbSource.Rows(lnI)("YRTP02AF"), AppState.TempPath)
-                    lnSubTotal4 += Format(rtbSource.Rows(lnI)("YRTP02AG"), AppState.TempPath)
-                    lnSubTotal5 += Format(rtbSource.Rows(lnI)("YRTP02AJ"), AppState.TempPath)
-                    lnSubTotal6 += Format(rtbSource.Rows(lnI)("YRTP02AK"), AppState.TempPath)
+                    lnSubTotal1 += Format(rtbSource.Rows(lnI)("YRTP02AC"), AppState.AmountFormat)
+                    lnSubTotal2 += Format(rtbSource.Rows(lnI)("YRTP02AD"), AppState.AmountFormat)
+                    lnSubTotal3 += Format(rtbSource.Rows(lnI)("YRTP02AF"), AppState.AmountFormat)
+                    lnSubTotal4 += Format(rtbSource.Rows(lnI)("YRTP02AG"), AppState.AmountFormat)
+                    lnSubTotal5 += Format(rtbSource.Rows(lnI)("YRTP02AJ"), AppState.AmountFormat)
+                    lnSubTotal6 += Format(rtbSource.Rows(lnI)("YRTP02AK"), AppState.AmountFormat)
 
                 Next lnI
 
@@ -396,15 +396,15 @@ Public Class MonthlyReport
             lobowRow = dtbReport.NewRow
             lobowRow("YRTP02AA") = "Sub-total"
             lobowRow("YRTP02AB") = "Assets"
-            lobowRow("YRTP02AC") = Format(lnSubTotal1, AppState.TempPath)
-            lobowRow("YRTP02AD") = Format(lnSubTotal2, AppState.TempPath)
-            lobowRow("YRTP02AE") = Format(lnSubTotal1 + lnSubTotal2, AppState.TempPath)
-            lobowRow("YRTP02AF") = Format(lnSubTotal3, AppState.TempPath)
-            lobowRow("YRTP02AG") = Format(lnSubTotal4, AppState.TempPath)
-            lobowRow("YRTP02AH") = Format(lnSubTotal3 + lnSubTotal4, AppState.TempPath)
-            lobowRow("YRTP02AI") = Format(lnSubTotal1 + lnSubTotal2 + lnSubTotal3 + lnSubTotal4, AppState.TempPath)
-            lobowRow("YRTP02AJ") = Format(lnSubTotal5, AppState.TempPath)
-            lobowRow("YRTP02AK") = Format(lnSubTotal6, AppState.TempPath)
+            lobowRow("YRTP02AC") = Format(lnSubTotal1, AppState.AmountFormat)
+            lobowRow("YRTP02AD") = Format(lnSubTotal2, AppState.AmountFormat)
+            lobowRow("YRTP02AE") = Format(lnSubTotal1 + lnSubTotal2, AppState.AmountFormat)
+            lobowRow("YRTP02AF") = Format(lnSubTotal3, AppState.AmountFormat)
+            lobowRow("YRTP02AG") = Format(lnSubTotal4, AppState.AmountFormat)
+            lobowRow("YRTP02AH") = Format(lnSubTotal3 + lnSubTotal4, AppState.AmountFormat)
+            lobowRow("YRTP02AI") = Format(lnSubTotal1 + lnSubTotal2 + lnSubTotal3 + lnSubTotal4, AppState.AmountFormat)
+            lobowRow("YRTP02AJ") = Format(lnSubTotal5, AppState.AmountFormat)
+            lobowRow("YRTP02AK") = Format(lnSubTotal6, AppState.AmountFormat)
             dtbReport.Rows.Add(lobowRow)
 
             'Add to grand totals
@@ -447,15 +447,15 @@ Public Class MonthlyReport
             lobowRow = dtbReport.NewRow
             lobowRow("YRTP02AA") = "Total"
             lobowRow("YRTP02AB") = "Assets"
-            lobowRow("YRTP02AC") = Format(lnGrandTotal1, AppState.TempPath)
-            lobowRow("YRTP02AD") = Format(lnGrandTotal2, AppState.TempPath)
-            lobowRow("YRTP02AE") = Format(lnGrandTotal1 + lnGrandTotal2, AppState.TempPath)
-            lobowRow("YRTP02AF") = Format(lnGrandTotal3, AppState.TempPath)
-            lobowRow("YRTP02AG") = Format(lnGrandTotal4, AppState.TempPath)
-            lobowRow("YRTP02AH") = Format(lnGrandTotal3 + lnGrandTotal4, AppState.TempPath)
-            lobowRow("YRTP02AI") = Format(lnGrandTotal1 + lnGrandTotal2 + lnGrandTotal3 + lnGrandTotal4, AppState.TempPath)
-            lobowRow("YRTP02AJ") = Format(lnGrandTotal5, AppState.TempPath)
-            lobowRow("YRTP02AK") = Format(lnGrandTotal6, AppState.TempPath)
+            lobowRow("YRTP02AC") = Format(lnGrandTotal1, AppState.AmountFormat)
+            lobowRow("YRTP02AD") = Format(lnGrandTotal2, AppState.AmountFormat)
+            lobowRow("YRTP02AE") = Format(lnGrandTotal1 + lnGrandTotal2, AppState.AmountFormat)
+            lobowRow("YRTP02AF") = Format(lnGrandTotal3, AppState.AmountFormat)
+            lobowRow("YRTP02AG") = Format(lnGrandTotal4, AppState.AmountFormat)
+            lobowRow("YRTP02AH") = Format(lnGrandTotal3 + lnGrandTotal4, AppState.AmountFormat)
+            lobowRow("YRTP02AI") = Format(lnGrandTotal1 + lnGrandTotal2 + lnGrandTotal3 + lnGrandTotal4, AppState.AmountFormat)
+            lobowRow("YRTP02AJ") = Format(lnGrandTotal5, AppState.AmountFormat)
+            lobowRow("YRTP02AK") = Format(lnGrandTotal6, AppState.AmountFormat)
             dtbReport.Rows.Add(lobowRow)
 
             'Reset

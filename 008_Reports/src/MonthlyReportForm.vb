@@ -97,14 +97,14 @@ Public Class MonthlyReportForm
 
                 ' Income deductions and opening/closing amounts are subtracted. The other four
                 ' terms are added.
-                dblAmount = Format(Val(drow("BegDrCr")), AppState.TempPath)
-                dblAmount = Format(dblAmount + Val(drow("MonthDrCr")), AppState.TempPath)
-                dblAmount = Format(dblAmount + Val(drow("PreAdjustDrCr")), AppState.TempPath)
-                dblAmount = Format(dblAmount + Val(drow("AdjustDrCr")), AppState.TempPath)
-                dblAmount = Format(dblAmount - Val(drow("IncomeDeductDrCr")), AppState.TempPath)
-                dblAmount = Format(dblAmount - Val(drow("OpenningCloseingDrCr")), AppState.TempPath)
+                dblAmount = Format(Val(drow("BegDrCr")), AppState.AmountFormat)
+                dblAmount = Format(dblAmount + Val(drow("MonthDrCr")), AppState.AmountFormat)
+                dblAmount = Format(dblAmount + Val(drow("PreAdjustDrCr")), AppState.AmountFormat)
+                dblAmount = Format(dblAmount + Val(drow("AdjustDrCr")), AppState.AmountFormat)
+                dblAmount = Format(dblAmount - Val(drow("IncomeDeductDrCr")), AppState.AmountFormat)
+                dblAmount = Format(dblAmount - Val(drow("OpenningCloseingDrCr")), AppState.AmountFormat)
 
-                ' The net is built through Format with AppState.TempPath after each term, so this
+                ' The net is built through Format with AppState.AmountFormat after each term, so this
                 ' test sees the formatted value, not the raw sum. For example, Beg 100, Month 50,
                 ' PreAdjust 10, Adjust -5, IncomeDeduct 30 and OpeningClosing 125 give 0, so the
                 ' account is skipped.

@@ -191,7 +191,7 @@ Public Class MonthlyReportForm4
                     drNewRow("RoomRentOption") = Val(tblLoadSP.Rows(intRow)("RoomRentOption"))
                     drNewRow("PackageName") = tblLoadSP.Rows(intRow)("PackageName")
                     ' The two day counts are added before formatting, so 5 and 2 give 7.
-                    drNewRow("Created") = Format(Val(tblLoadSP.Rows(intRow)("DaysTooBooked")) + Val(tblLoadSP.Rows(intRow)("DaysTooArrival")), AppState.TempPath)
+                    drNewRow("Created") = Format(Val(tblLoadSP.Rows(intRow)("DaysTooBooked")) + Val(tblLoadSP.Rows(intRow)("DaysTooArrival")), AppState.AmountFormat)
                     dsReport.tblNonBookings.Rows.Add(drNewRow)
                 Next
             End If

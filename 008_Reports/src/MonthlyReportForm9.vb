@@ -228,31 +228,31 @@ Public Class MonthlyReportForm9
                     Do While strOldRemarks = dvInc(CurRow)(20) And strOldMemNo = dvInc(CurRow)(0)
                         dHours += Val(dvInc(CurRow)(3))
                         If Not IsDBNull(dvInc(CurRow)(3)) Then
-                            ' Each amount goes through the AppState.TempPath format and back
+                            ' Each amount goes through the AppState.AmountFormat format and back
                             ' before it is added. Day and month sums therefore add the figures as
                             ' displayed, not the raw values.
-                            dRpAmt += CDbl(Format(Val(dvInc(CurRow)(3)), AppState.TempPath))
+                            dRpAmt += CDbl(Format(Val(dvInc(CurRow)(3)), AppState.AmountFormat))
                         End If
                         If Not IsDBNull(dvInc(CurRow)(4)) Then
-                            dIncomeAmt += CDbl(Format(Val(dvInc(CurRow)(4)), AppState.TempPath))
+                            dIncomeAmt += CDbl(Format(Val(dvInc(CurRow)(4)), AppState.AmountFormat))
                         End If
-                        dVatAmt += CDbl(Format(Val(dvInc(CurRow)(6)), AppState.TempPath))
-                        dDayTotIncAmt += CDbl(Format(Val(dvInc(CurRow)(7)), AppState.TempPath))
-                        dDayTotGraceAmt += CDbl(Format(Val(dvInc(CurRow)(8)), AppState.TempPath))
-                        dDayTotDscAmt += CDbl(Format(Val(dvInc(CurRow)(13)), AppState.TempPath))
+                        dVatAmt += CDbl(Format(Val(dvInc(CurRow)(6)), AppState.AmountFormat))
+                        dDayTotIncAmt += CDbl(Format(Val(dvInc(CurRow)(7)), AppState.AmountFormat))
+                        dDayTotGraceAmt += CDbl(Format(Val(dvInc(CurRow)(8)), AppState.AmountFormat))
+                        dDayTotDscAmt += CDbl(Format(Val(dvInc(CurRow)(13)), AppState.AmountFormat))
                         ' Positions 9 and 10 are added before formatting, so the pair is rounded
                         ' once.
-                        dDayTotOverAmt += CDbl(Format(Val(dvInc(CurRow)(9)) + Val(dvInc(CurRow)(10)), AppState.TempPath))
-                        dDayTotRefund += CDbl(Format(Val(dvInc(CurRow)(11)), AppState.TempPath))
-                        dDayTotTrans += CDbl(Format(Val(dvInc(CurRow)(15)), AppState.TempPath))
-                        dDayPaidTrans += CDbl(Format(Val(dvInc(CurRow)(16)) + Val(dvInc(CurRow)(19)) + Val(dvInc(CurRow)(18)), AppState.TempPath))
+                        dDayTotOverAmt += CDbl(Format(Val(dvInc(CurRow)(9)) + Val(dvInc(CurRow)(10)), AppState.AmountFormat))
+                        dDayTotRefund += CDbl(Format(Val(dvInc(CurRow)(11)), AppState.AmountFormat))
+                        dDayTotTrans += CDbl(Format(Val(dvInc(CurRow)(15)), AppState.AmountFormat))
+                        dDayPaidTrans += CDbl(Format(Val(dvInc(CurRow)(16)) + Val(dvInc(CurRow)(19)) + Val(dvInc(CurRow)(18)), AppState.AmountFormat))
                         CurRow = CurRow + 1
                         ' Stops at the end of the view; otherwise the loop condition would index
                         ' dvInc past its last row.
                         If CurRow >= dvInc.Count Then Exit Do
                     Loop
 
-                    drNew("Hours") = Format(dHours, AppState.TempPath)
+                    drNew("Hours") = Format(dHours, AppState.AmountFormat)
                     dPaidForAP = 0
                     If AppState.IsCodeExpanded Then
                         Dim objKey(0) As Object
@@ -303,22 +303,22 @@ Public Class MonthlyReportForm9
                     ' TotalAmount is therefore AP + RP + Income for this group, e.g. 500 + 200 +
                     ' 100 = 800.
                     dAddAmt = dAddAmt + dAPAmt + dRpAmt + dIncomeAmt
-                    drNew("APAmount") = Format(dAPAmt, AppState.TempPath)
-                    drNew("RPAmount") = Format(dRpAmt, AppState.TempPath)
-                    drNew("IncomeAmount") = Format(dIncomeAmt, AppState.TempPath)
-                    drNew("TotalAmount") = Format(dAddAmt, AppState.TempPath)
-                    drNew("VatAmount") = Format(dVatAmt, AppState.TempPath)
-                    drNew("IncAmount") = Format(dDayTotIncAmt, AppState.TempPath)
-                    drNew("GraceAmount") = Format(dDayTotGraceAmt, AppState.TempPath)
-                    drNew("DiscountAmount") = Format(dDayTotDscAmt, AppState.TempPath)
-                    drNew("OverAmount") = Format(dDayTotOverAmt, AppState.TempPath)
-                    drNew("RefundAmount") = Format(dDayTotRefund, AppState.TempPath)
-                    drNew("PaidTransfer") = Format(dDayPaidTrans, AppState.TempPath)
-                    drNew("Transfer") = Format(dDayTotTrans, AppState.TempPath)
+                    drNew("APAmount") = Format(dAPAmt, AppState.AmountFormat)
+                    drNew("RPAmount") = Format(dRpAmt, AppState.AmountFormat)
+                    drNew("IncomeAmount") = Format(dIncomeAmt, AppState.AmountFormat)
+                    drNew("TotalAmount") = Format(dAddAmt, AppState.AmountFormat)
+                    drNew("VatAmount") = Format(dVatAmt, AppState.AmountFormat)
+                    drNew("IncAmount") = Format(dDayTotIncAmt, AppState.AmountFormat)
+                    drNew("GraceAmount") = Format(dDayTotGraceAmt, AppState.AmountFormat)
+                    drNew("DiscountAmount") = Format(dDayTotDscAmt, AppState.AmountFormat)
+                    drNew("OverAmount") = Format(dDayTotOverAmt, AppState.AmountFormat)
+                    drNew("RefundAmount") = Format(dDayTotRefund, AppState.AmountFormat)
+                    drNew("PaidTransfer") = Format(dDayPaidTrans, AppState.AmountFormat)
+                    drNew("Transfer") = Format(dDayTotTrans, AppState.AmountFormat)
                     ' GrandTotal adds only Over, Refund, PaidTransfer and Transfer, not
                     ' TotalAmount or VAT. The first three are read back from the formatted cells,
                     ' so it sums rounded figures. For example, 100 + 20 + 30 + 50 = 200.
-                    drNew("GrandTotal") = Format(Val(drNew("OverAmount")) + Val(drNew("RefundAmount")) + Val(drNew("PaidTransfer") + dDayTotTrans), AppState.TempPath)
+                    drNew("GrandTotal") = Format(Val(drNew("OverAmount")) + Val(drNew("RefundAmount")) + Val(drNew("PaidTransfer") + dDayTotTrans), AppState.AmountFormat)
                     dtRep.Rows.Add(drNew)
 
                     dTotalHours += dHours
@@ -374,27 +374,27 @@ Public Class MonthlyReportForm9
             dtRep.Rows.Add(drNew)
             drNew = dtRep.NewRow()
             drNew("Particulars") = "Total"
-            drNew("Hours") = Format(dTotalHours, AppState.TempPath)
+            drNew("Hours") = Format(dTotalHours, AppState.AmountFormat)
             If AppState.IsCodeExpanded Then
                 For intYear As Int32 = 0 To dYearTot.Length - 1
-                    drNew(intYear + 2) = Format(dYearTot(intYear), AppState.TempPath)
+                    drNew(intYear + 2) = Format(dYearTot(intYear), AppState.AmountFormat)
                 Next
             End If
-            drNew("APAmount") = Format(dTotalAP, AppState.TempPath)
-            drNew("RPAmount") = Format(dTotalRP, AppState.TempPath)
-            drNew("IncomeAmount") = Format(dTotalIncome, AppState.TempPath)
-            drNew("TotalAmount") = Format(dGrandTot, AppState.TempPath)
-            drNew("VatAmount") = Format(dTotalVat, AppState.TempPath)
-            drNew("IncAmount") = Format(dTotalIncAmt, AppState.TempPath)
-            drNew("GraceAmount") = Format(dTotalGraceAmt, AppState.TempPath)
-            drNew("DiscountAmount") = Format(dTotalDisc, AppState.TempPath)
-            drNew("OverAmount") = Format(dTotalOverAmt, AppState.TempPath)
-            drNew("RefundAmount") = Format(dTotalRefund, AppState.TempPath)
-            drNew("Transfer") = Format(dTotalTrans, AppState.TempPath)
-            drNew("PaidTransfer") = Format(dPaidTrans, AppState.TempPath)
+            drNew("APAmount") = Format(dTotalAP, AppState.AmountFormat)
+            drNew("RPAmount") = Format(dTotalRP, AppState.AmountFormat)
+            drNew("IncomeAmount") = Format(dTotalIncome, AppState.AmountFormat)
+            drNew("TotalAmount") = Format(dGrandTot, AppState.AmountFormat)
+            drNew("VatAmount") = Format(dTotalVat, AppState.AmountFormat)
+            drNew("IncAmount") = Format(dTotalIncAmt, AppState.AmountFormat)
+            drNew("GraceAmount") = Format(dTotalGraceAmt, AppState.AmountFormat)
+            drNew("DiscountAmount") = Format(dTotalDisc, AppState.AmountFormat)
+            drNew("OverAmount") = Format(dTotalOverAmt, AppState.AmountFormat)
+            drNew("RefundAmount") = Format(dTotalRefund, AppState.AmountFormat)
+            drNew("Transfer") = Format(dTotalTrans, AppState.AmountFormat)
+            drNew("PaidTransfer") = Format(dPaidTrans, AppState.AmountFormat)
             ' Uses the same four parts as each day's GrandTotal, summed from the unrounded running
             ' totals.
-            drNew("GrandTotal") = Format(dTotalOverAmt + dTotalRefund + dTotalTrans + dPaidTrans, AppState.TempPath)
+            drNew("GrandTotal") = Format(dTotalOverAmt + dTotalRefund + dTotalTrans + dPaidTrans, AppState.AmountFormat)
             drNew("IsBold") = 1
             dtRep.Rows.Add(drNew)
             drNew = dtRep.NewRow()
@@ -973,13 +973,13 @@ Public Class MonthlyReportForm9
                 ' Splits what remains after dSP and dSurveyorAmt in the ratio of the two
                 ' percentages. With 900 left, BMDCPer 10 and CompnPer 20, this gives 900 × 10 / 30
                 ' = 300.
-                dBMDCAmt = CDbl(Format(dPaidposting * dBMDCAmt / (dCompnAmt + dBMDCAmt), AppState.TempPath))
+                dBMDCAmt = CDbl(Format(dPaidposting * dBMDCAmt / (dCompnAmt + dBMDCAmt), AppState.AmountFormat))
             Else
                 dBMDCAmt = 0
             End If
             ' Taking the remainder instead of its own share keeps the two parts adding up to
             ' dPaidposting after rounding. In the example above dCompnAmt is 900 − 300 = 600.
-            dCompnAmt = CDbl(Format(dPaidposting - dBMDCAmt, AppState.TempPath))
+            dCompnAmt = CDbl(Format(dPaidposting - dBMDCAmt, AppState.AmountFormat))
 
         Catch ex As Exception
             AppState.HandleError(FormID & fnCurrentMethod, ex.Message, "")

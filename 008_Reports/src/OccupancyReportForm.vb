@@ -199,7 +199,7 @@ Public Class OccupancyReportForm
 
                         drReport("NationalityId") = rdReports("NationalityId")
                         drReport("") = rdReports("")
-                        drReport("") = Format(Val(rdReports("")), AppState.TempPath)
+                        drReport("") = Format(Val(rdReports("")), AppState.AmountFormat)
                         drReport("") = rdReports("")
                         drReport("") = rdReports("")
                         dtRowValue = rdReports("DateIn")

@@ -209,7 +209,7 @@ Public Class OtherChargeForm
             End If
             If Me.cboOtherCharge.SelectedIndex >= 0 Then
                 value = Val(DatabaseModule.QueryString("Select Charge from Charge where ID = " & CLng(Me.cboOtherCharge.SelectedValue)))
-                Me.txtOtherChargeRate.Text = Format(value, AppState.TempPath)
+                Me.txtOtherChargeRate.Text = Format(value, AppState.AmountFormat)
             End If
         Catch ex As Exception
             AppState.HandleError(thisClassName & ".cboOtherCharge_SelectedIndexChanged", ex.Message, "")

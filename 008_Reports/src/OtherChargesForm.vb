@@ -188,7 +188,7 @@ Public Class OtherChargesForm
             txtQty.Text = StringTable.GetString2(192940)
             txtAmount.Text = Format(0, StringTable.GetString2(192944))
             txtTaxAmount.Text = Format(0, StringTable.GetString2(192948))
-            txtTotalAmount.Text = Format(0, AppState.TempPath)
+            txtTotalAmount.Text = Format(0, AppState.AmountFormat)
             txtVoucherNo.Text = ""
             txtRemark.Text = ""
             chkReoccur.Checked = False
@@ -200,7 +200,7 @@ Public Class OtherChargesForm
             Dim datalist As DataRow = chargesDt.Rows.Find(aszmChargeID)
 
             If Not datalist Is Nothing Then
-                txtRate.Text = Format(datalist(StringTable.GetString2(192952)), AppState.TempPath)
+                txtRate.Text = Format(datalist(StringTable.GetString2(192952)), AppState.AmountFormat)
                 ' The default rate is kept so that later quantity or tax-box edits can tell
                 ' whether staff changed the rate.
                 aszmOldRate = CDbl(txtRate.Text)
@@ -279,7 +279,7 @@ Public Class OtherChargesForm
             txtTotalAmount.Text = ""
             txtVoucherNo.Text = ""
             txtRemark.Text = ""
-            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, StringTable.GetString2(192980)) & Format(0, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, StringTable.GetString2(192980)) & Format(0, AppState.AmountFormat)
             szRoomName = ""
             ' The room type id takes precedence over the room id for the caption lookup.
             If aszmRoomId > 0 Then
@@ -453,7 +453,7 @@ Public Class OtherChargesForm
             ' shown.
             aszmTotal = CDbl(Format(Val(txtAmount.Text) + Val(txtTaxAmount.Text), StringTable.GetString2(193056)))
 
-            txtTotalAmount.Text = Format(aszmTotal, AppState.TempPath)
+            txtTotalAmount.Text = Format(aszmTotal, AppState.AmountFormat)
             txtTaxAmount.Text = Format(Val(txtTaxAmount.Text), StringTable.GetString2(193060))
             aszmIsOverrideRate = False
 
@@ -470,16 +470,16 @@ Public Class OtherChargesForm
             For nmi = 0 To dgOtherCharges.Rows.Count - 1
                 ' Column 11 holds each row's total. The running sum is rounded through the
                 ' format after every addition.
-                aszmTotalCharges = CDbl(Format(aszmTotalCharges + Val(dgOtherCharges.Rows(nmi).Cells(11).Value), AppState.TempPath))
+                aszmTotalCharges = CDbl(Format(aszmTotalCharges + Val(dgOtherCharges.Rows(nmi).Cells(11).Value), AppState.AmountFormat))
             Next
             gbMiddle.ValuesSecondary.Heading = dgOtherCharges.RowCount & MessageCatalog.GetMessage(105, StringTable.GetString2(193068))
-            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, StringTable.GetString2(193072)) & Format(aszmTotalCharges, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, StringTable.GetString2(193072)) & Format(aszmTotalCharges, AppState.AmountFormat)
             ' Types 0 to 3 update the folio form's total box and type 4 the group folio form;
             ' other types update neither.
             If aszmInterLockType = 1 Or aszmInterLockType = 2 Or aszmInterLockType = 0 Or aszmInterLockType = 3 Then
-                My.Forms.ReservationForm.txtTotalOtherChargesAmt.Text = Format(aszmTotalCharges, AppState.TempPath) ' To Update total charges textbox caption.
+                My.Forms.ReservationForm.txtTotalOtherChargesAmt.Text = Format(aszmTotalCharges, AppState.AmountFormat) ' To Update total charges textbox caption.
             ElseIf aszmInterLockType = 4 Then
-                My.Forms.CheckOutFolioForm.SetOtherChargesAmount(CDbl(Format(aszmTotalCharges, AppState.TempPath)))
+                My.Forms.CheckOutFolioForm.SetOtherChargesAmount(CDbl(Format(aszmTotalCharges, AppState.AmountFormat)))
             End If
         Catch ex As Exception
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193076), ex.Message, "")
@@ -638,17 +638,17 @@ Public Class OtherChargesForm
                         .Price = CDbl(Format(Val(aszmReoccurDt.Rows(drindex)(StringTable.GetString2(193132))), StringTable.GetString2(193136)))
                         .Discount = CDbl(Format(Val(aszmReoccurDt.Rows(drindex)(StringTable.GetString2(193140))), StringTable.GetString2(193144)))
                         If dtpChargeDate.Value.Date = AppState.ReferenceDate Then
-                            .Tax = CDbl(Format(AppState.OutputAmount01, AppState.TempPath))
+                            .Tax = CDbl(Format(AppState.OutputAmount01, AppState.AmountFormat))
                         ElseIf dtpChargeDate.Value.Date > AppState.ReferenceDate Then
-                            .Tax = CDbl(Format(AppState.OutputAmount02, AppState.TempPath))
+                            .Tax = CDbl(Format(AppState.OutputAmount02, AppState.AmountFormat))
                         ElseIf dtpChargeDate.Value.Date < AppState.ReferenceDate Then
-                            .Tax = CDbl(Format(aszmTaxInfo, AppState.TempPath))
+                            .Tax = CDbl(Format(aszmTaxInfo, AppState.AmountFormat))
                         End If
                         .Total = CDbl(Format(Val(aszmReoccurDt.Rows(drindex)(StringTable.GetString2(193148))), StringTable.GetString2(193152)))
 
                         .IsPaid = CBool(IIf(chkReoccur.CheckState = CheckState.Checked, True, False))
                         .IsCredit = CBool(IIf(chkTaxCount.CheckState = CheckState.Checked, False, True))
-                        .Balance = CDbl(Format(Val(aszmReoccurDt.Rows(drindex)(StringTable.GetString2(193156))), AppState.TempPath))
+                        .Balance = CDbl(Format(Val(aszmReoccurDt.Rows(drindex)(StringTable.GetString2(193156))), AppState.AmountFormat))
                         ' The schedule's remark is kept unless the remark was edited after the
                         ' last quantity change (aszmRemark is captured in txtQty_TextChanged).
                         If aszmRemark = txtRemark.Text Then
@@ -685,17 +685,17 @@ Public Class OtherChargesForm
                     .Price = CDbl(Format(Val(txtRate.Text), StringTable.GetString2(193168)))
                     .Discount = CDbl(Format(Val(txtAmount.Text), StringTable.GetString2(193172)))
                     If dtpChargeDate.Value.Date = AppState.ReferenceDate Then
-                        .Tax = CDbl(Format(AppState.OutputAmount01, AppState.TempPath))
+                        .Tax = CDbl(Format(AppState.OutputAmount01, AppState.AmountFormat))
                     ElseIf dtpChargeDate.Value.Date > AppState.ReferenceDate Then
-                        .Tax = CDbl(Format(AppState.OutputAmount02, AppState.TempPath))
+                        .Tax = CDbl(Format(AppState.OutputAmount02, AppState.AmountFormat))
                     ElseIf dtpChargeDate.Value.Date < AppState.ReferenceDate Then
-                        .Tax = CDbl(Format(aszmTaxInfo, AppState.TempPath))
+                        .Tax = CDbl(Format(aszmTaxInfo, AppState.AmountFormat))
                     End If
                     .Total = CDbl(Format(Val(txtTaxAmount.Text), StringTable.GetString2(193176)))
 
                     .IsPaid = CBool(IIf(chkReoccur.CheckState = CheckState.Checked, True, False))
                     .IsCredit = CBool(IIf(chkTaxCount.CheckState = CheckState.Checked, False, True))
-                    .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath))
+                    .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.AmountFormat))
                     If aszmRemark = txtRemark.Text Then
                         ' This branch also reads row 0 of aszmReoccurDt, so the schedule table
                         ' must hold at least one row even when the rate is not valid.
@@ -1012,7 +1012,7 @@ Public Class OtherChargesForm
                 txtRate.StateCommon.Content.Color1 = defaultColor
             End If
 
-            txtTotalAmount.Text = Format(ChargeRow.Cells(11).Value, AppState.TempPath)
+            txtTotalAmount.Text = Format(ChargeRow.Cells(11).Value, AppState.AmountFormat)
             txtRemark.Text = CStr(ChargeRow.Cells(13).Value)
             chkIsDisplayOnFolio.Checked = CBool(ChargeRow.Cells(25).Value)
             If ChargeRow.Cells(14).Value = StringTable.GetString2(193284) Then
@@ -1047,7 +1047,7 @@ Public Class OtherChargesForm
                 .Discount = CDbl(Format(Val(txtAmount.Text), StringTable.GetString2(193296)))
                 ' Update always sends aszmTaxInfo as the tax percent, whatever the charge
                 ' date.
-                .Tax = CDbl(Format(aszmTaxInfo, AppState.TempPath))
+                .Tax = CDbl(Format(aszmTaxInfo, AppState.AmountFormat))
                 .Total = CDbl(Format(Val(txtTaxAmount.Text), StringTable.GetString2(193300)))
                 .Date = dtpChargeDate.Value.Date
                 .Remarks = txtVoucherNo.Text ' Invoice Number
@@ -1055,7 +1055,7 @@ Public Class OtherChargesForm
                 .IsCancelled = False
                 .IsVoid = CBool(IIf(dgOtherCharges.SelectedRows(0).Cells(14).Value = StringTable.GetString2(193304), 1, 0))
                 .IsCredit = CBool(IIf(chkTaxCount.CheckState = CheckState.Checked, False, True))
-                .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.TempPath))
+                .Balance = CDbl(Format(Val(txtTotalAmount.Text), AppState.AmountFormat))
                 .Reason = txtRemark.Text
                 .IsLocked = CBool(IIf(chkIsDisplayOnFolio.CheckState = CheckState.Checked, True, False))
                 .Comment = aszmMessage
@@ -1291,7 +1291,7 @@ Public Class OtherChargesForm
             ' Reformatting the total fires TextChanged; with aszmLoading cleared that handler
             ' exits, so tidying the display never reverse-calculates the rate.
             aszmLoading = False
-            txtTotalAmount.Text = Format(Val(txtTotalAmount.Text), AppState.TempPath)
+            txtTotalAmount.Text = Format(Val(txtTotalAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(aszmChildFormName + StringTable.GetString2(193412), ex.Message, "")
         Finally

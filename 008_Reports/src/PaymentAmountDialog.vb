@@ -134,9 +134,9 @@ Public Class PaymentAmountDialog
             bIsAccountFrozen_Va = False
 
             strGUID_Va = System.Guid.NewGuid.ToString
-            ' Every amount on this form is formatted with the pattern in AppState.TempPath.
-            txtAmount.Text = Format(0, AppState.TempPath)
-            lblBalanceAmount.Text = Captions.BalanceAmountCaption + Format(dblBalanceAmountSt_Va, AppState.TempPath)
+            ' Every amount on this form is formatted with the pattern in AppState.AmountFormat.
+            txtAmount.Text = Format(0, AppState.AmountFormat)
+            lblBalanceAmount.Text = Captions.BalanceAmountCaption + Format(dblBalanceAmountSt_Va, AppState.AmountFormat)
 
             If Not bIsPOSTransaction_Va Then
                 With dgCCDetail
@@ -352,7 +352,7 @@ Public Class PaymentAmountDialog
     Private Sub FillDefaultAmount(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAmount.LostFocus
         Try
             ' Text that does not parse is reformatted as 0. "12abc" becomes 12.
-            txtAmount.Text = Format(Val(txtAmount.Text), AppState.TempPath)
+            txtAmount.Text = Format(Val(txtAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(SInfo_c_va + ".FillDefaultAmount: ", ex.Message, "")
         End Try
@@ -367,9 +367,9 @@ Public Class PaymentAmountDialog
         If dgCCDetail.Rows.Count = 0 Then Exit Sub
         If dgCCDetail.SelectedRows.Count = 0 OrElse dgCCDetail.SelectedRows(0) Is Nothing Then Exit Sub
         If Not bIsPOSTransaction_Va Then
-            txtAmount.Text = Format(Val(dgCCDetail.SelectedRows(0).Cells(10).Value), AppState.TempPath)
+            txtAmount.Text = Format(Val(dgCCDetail.SelectedRows(0).Cells(10).Value), AppState.AmountFormat)
         Else
-            txtAmount.Text = Format(Val(dgCCDetail.SelectedRows(0).Cells(14).Value), AppState.TempPath)
+            txtAmount.Text = Format(Val(dgCCDetail.SelectedRows(0).Cells(14).Value), AppState.AmountFormat)
         End If
     End Sub
 

@@ -187,8 +187,8 @@ Partial Public Class PaymentDialog
                 .Value = AppState.ReferenceDate
             End With
 
-            ' Amounts are formatted with AppState.TempPath and exchange rates with gc_2DPFormat.
-            txtCurrencyAmtPaid.Text = Format(0, AppState.TempPath)
+            ' Amounts are formatted with AppState.AmountFormat and exchange rates with gc_2DPFormat.
+            txtCurrencyAmtPaid.Text = Format(0, AppState.AmountFormat)
             txtReceiptNo.Text = ""
             txtExchangeRate.Text = Format(0, gc_2DPFormat)
             txtCardValidTill.Text = ""
@@ -261,7 +261,7 @@ Partial Public Class PaymentDialog
             pmvIsCmbPayType = True
             ' Example: an amount of 100 at rate 7.80 gives 780. Blank or non-numeric text counts
             ' as 0 through Val.
-            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.TempPath)
+            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.AmountFormat)
             pmvIsCmbPayType = False
 
         Catch Ex As Exception
@@ -297,7 +297,7 @@ Partial Public Class PaymentDialog
                 lvTot = lvTot + Val(dgList.Rows(i).Cells(8).Value)
             Next
             '
-            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetText(106, "") & Format(lvTot, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetText(106, "") & Format(lvTot, AppState.AmountFormat)
             gbMiddle.ValuesSecondary.Heading = CStr(dgList.RowCount) & MessageCatalog.GetText(105, "")
             '
         Catch Ex As Exception
@@ -314,7 +314,7 @@ Partial Public Class PaymentDialog
             ' Refills the grid from the record, then resets the amount field to the reservation's
             ' amount from GetAmount.
             pmvCard.FillPaymentGrid(dgList)
-            txtCurrencyAmtPaid.Text = Format(pmvCard.GetAmount(mpvRegNo), AppState.TempPath)
+            txtCurrencyAmtPaid.Text = Format(pmvCard.GetAmount(mpvRegNo), AppState.AmountFormat)
 
             pvTotNSumAmt()
             pvSetEditorShowHide()
@@ -636,12 +636,12 @@ Partial Public Class PaymentDialog
                 txtCardNo.Text = CStr(.Cells(2).Value)
                 txtCardValidTill.Text = CStr(.Cells(11).Value)
                 txtAuthorizeNo.Text = CStr(.Cells(3).Value)
-                txtCurrencyAmtPaid.Text = Format(Val(.Cells(5).Value), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(Val(.Cells(5).Value), AppState.AmountFormat)
                 ' Changing currency and amount fires pvExRate and pvCalTotalAmt. The stored rate
                 ' and total are written after them so the grid values win.
                 cboCurrencySign.Text = CStr(.Cells(6).Value)
                 txtExchangeRate.Text = Format(Val(.Cells(7).Value), gc_2DPFormat)
-                txtTotalAmtPaid.Text = Format(Val(.Cells(8).Value), AppState.TempPath)
+                txtTotalAmtPaid.Text = Format(Val(.Cells(8).Value), AppState.AmountFormat)
                 txtReceiptNo.Text = CStr(.Cells(4).Value)
                 txtRemark.Text = CStr(.Cells(10).Value)
 

@@ -41,12 +41,12 @@ Public Class PaymentEntryForm
                     cboPayType.Tag = .StatusCode
                     dtpDate.Text = .TransactionDate
                     masktxtValidTill.Text = .ExpiryDate
-                    txtAmtPaid.Text = Format(.Amount, AppState.TempPath)
-                    txtTax.Text = Format(.Surcharge, AppState.TempPath)
+                    txtAmtPaid.Text = Format(.Amount, AppState.AmountFormat)
+                    txtTax.Text = Format(.Surcharge, AppState.AmountFormat)
                     txtAuthoNo.Text = .AuthCode
                     mDailyTotal = AppState.RunDailyTotalsProcedure(dtpDate.Value)
 
-                    txtTipAmount.Text = Format(.Discount, AppState.TempPath)
+                    txtTipAmount.Text = Format(.Discount, AppState.AmountFormat)
                     txtRemark.Text = .Notes
                     Call StoreOriginalValues()
                     ' Passing True means an existing payment of type 3 opens with its card, amount
@@ -126,11 +126,11 @@ Public Class PaymentEntryForm
             txtAuthoNo.Text = ""
             txtCardNo.Text = ""
             txtReceipt.Text = ""
-            txtAmtPaid.Text = Format("0.00", AppState.TempPath)
+            txtAmtPaid.Text = Format("0.00", AppState.AmountFormat)
 
-            txtTotalAmt.Text = Format("0.00", AppState.TempPath)
-            txtTax.Text = Format("0.00", AppState.TempPath)
-            txtTipAmount.Text = Format("0.00", AppState.TempPath)
+            txtTotalAmt.Text = Format("0.00", AppState.AmountFormat)
+            txtTax.Text = Format("0.00", AppState.AmountFormat)
+            txtTipAmount.Text = Format("0.00", AppState.AmountFormat)
             txtRemark.Text = ""
             Call BindPaymentTypes()
 
@@ -320,7 +320,7 @@ Public Class PaymentEntryForm
     ''' </summary>
     Private Sub ComputeTotal()
         Try
-            txtTotalAmt.Text = Format(Val(txtAmtPaid.Text) + Val(txtTax.Text) + Val(txtTipAmount.Text), AppState.TempPath)
+            txtTotalAmt.Text = Format(Val(txtAmtPaid.Text) + Val(txtTax.Text) + Val(txtTipAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(mModuleName & Resources2.StringTable.GetString2(104976), ex.Message, "")
         End Try
@@ -433,7 +433,7 @@ Public Class PaymentEntryForm
         Try
             ' Rewrites the text in the app's number format. This raises TextChanged, which
             ' recomputes the total.
-            txtAmtPaid.Text = Format(Val(txtAmtPaid.Text), AppState.TempPath)
+            txtAmtPaid.Text = Format(Val(txtAmtPaid.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(mModuleName & Resources2.StringTable.GetString2(105004), ex.Message, "")
         End Try
@@ -493,7 +493,7 @@ Public Class PaymentEntryForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub txtTax_LostFocus(sender As Object, e As EventArgs) Handles txtTax.LostFocus
-        txtTax.Text = Format(Val(txtTax.Text), AppState.TempPath)
+        txtTax.Text = Format(Val(txtTax.Text), AppState.AmountFormat)
     End Sub
     ''' <summary>
     ''' Double click on the Swipe Textbox
@@ -529,7 +529,7 @@ Public Class PaymentEntryForm
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub txtTipAmount_LostFocus(sender As Object, e As EventArgs) Handles txtTipAmount.LostFocus
-        txtTipAmount.Text = Format(Val(txtTipAmount.Text), AppState.TempPath)
+        txtTipAmount.Text = Format(Val(txtTipAmount.Text), AppState.AmountFormat)
     End Sub
     ''' <summary>
     ''' This is Important event to compute the Total Amount based on the input Tip Amount

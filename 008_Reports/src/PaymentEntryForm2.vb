@@ -50,14 +50,14 @@ Partial Public Class PaymentEntryForm2
                     cboPayType.Tag = .GetBatchNumber()
                     dtpDate.Value = .GetTransactionDate()
                     masktxtValidTill.Text = .GetExpiryDate()
-                    txtAmtPaid.Text = Format(.GetAmount(), AppState.TempPath)
+                    txtAmtPaid.Text = Format(.GetAmount(), AppState.AmountFormat)
                     ' The tax box is stored as the record's surcharge and the tip box as its tax.
                     ' mfblnSavePayment writes them back the same way, so any change must be made
                     ' in both places.
-                    txtTax.Text = Format(.GetSurcharge(), AppState.TempPath)
+                    txtTax.Text = Format(.GetSurcharge(), AppState.AmountFormat)
                     txtAuthorizeNo.Text = .GetAuthenticationCode()
                     mdblCurrOrigRate = AppState.RunDailyTotalsProcedure(dtpDate.Value)
-                    txtTipAmount.Text = Format(.GetTax(), AppState.TempPath)
+                    txtTipAmount.Text = Format(.GetTax(), AppState.AmountFormat)
                     txtRemark.Text = .GetNotes()
                 Else
                     mfblnPopulateForm = False
@@ -156,11 +156,11 @@ Partial Public Class PaymentEntryForm2
             txtCardNo.Text = ""
             txtReceipt.Text = ""
             ' Starting amounts come from the string table and are formatted like every amount
-            ' here, with AppState.TempPath as the format string.
-            txtAmtPaid.Text = Format(Resources2.StringTable.GetString2(106092), AppState.TempPath)
-            txtTotalAmt.Text = Format(Resources2.StringTable.GetString2(106096), AppState.TempPath)
-            txtTax.Text = Format(Resources2.StringTable.GetString2(106100), AppState.TempPath)
-            txtTipAmount.Text = Format(Resources2.StringTable.GetString2(106104), AppState.TempPath)
+            ' here, with AppState.AmountFormat as the format string.
+            txtAmtPaid.Text = Format(Resources2.StringTable.GetString2(106092), AppState.AmountFormat)
+            txtTotalAmt.Text = Format(Resources2.StringTable.GetString2(106096), AppState.AmountFormat)
+            txtTax.Text = Format(Resources2.StringTable.GetString2(106100), AppState.AmountFormat)
+            txtTipAmount.Text = Format(Resources2.StringTable.GetString2(106104), AppState.AmountFormat)
             txtRemark.Text = ""
             mfblnLoadPayMode()
             If cboPayType.Items.Count > 0 Then
@@ -410,7 +410,7 @@ Partial Public Class PaymentEntryForm2
             ' only the leading number, with a period as the decimal separator, so "1,200.00"
             ' counts as 1. This runs from all three TextChanged handlers. Reformatting on
             ' LostFocus raises TextChanged again and recomputes the total.
-            txtTotalAmt.Text = Format(Val(txtAmtPaid.Text) + Val(txtTax.Text) + Val(txtTipAmount.Text), AppState.TempPath)
+            txtTotalAmt.Text = Format(Val(txtAmtPaid.Text) + Val(txtTax.Text) + Val(txtTipAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(mstrCompName + Resources2.StringTable.GetString2(106196), ex.Message, "")
         End Try
@@ -578,7 +578,7 @@ Partial Public Class PaymentEntryForm2
     ''' <remarks></remarks>
     Private Sub txtAmtPaid_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAmtPaid.LostFocus
         Try
-            txtAmtPaid.Text = Format(Val(txtAmtPaid.Text), AppState.TempPath)
+            txtAmtPaid.Text = Format(Val(txtAmtPaid.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(mstrCompName + Resources2.StringTable.GetString2(106232), ex.Message, "")
         End Try
@@ -678,7 +678,7 @@ Partial Public Class PaymentEntryForm2
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub txtTax_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTax.LostFocus
-        txtTax.Text = Format(Val(txtTax.Text), AppState.TempPath)
+        txtTax.Text = Format(Val(txtTax.Text), AppState.AmountFormat)
     End Sub
 
     ''' <summary>
@@ -688,7 +688,7 @@ Partial Public Class PaymentEntryForm2
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub txtTipAmount_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTipAmount.LostFocus
-        txtTipAmount.Text = Format(Val(txtTipAmount.Text), AppState.TempPath)
+        txtTipAmount.Text = Format(Val(txtTipAmount.Text), AppState.AmountFormat)
     End Sub
 
     ''' <summary>

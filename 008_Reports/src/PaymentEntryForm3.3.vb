@@ -278,7 +278,7 @@ Partial Public Class PaymentEntryForm3
             With gbTop.ValuesPrimary
                 ' Built from txtCurrencyAmtPaid as it stands after UpdateAmountTotals; an empty
                 ' box shows as 0.
-                .Description = Replace(MessageCatalog.GetMessage(37, ResourceStrings.StringTable.GetString2(109080)) & _currencyLabel, ResourceStrings.StringTable.GetString2(109084), AppState.AppName) & ResourceStrings.StringTable.GetString2(109088) & Format(Val(txtCurrencyAmtPaid.Text), AppState.TempPath) & ResourceStrings.StringTable.GetString2(109092) & AppState.BaseCurrencySign
+                .Description = Replace(MessageCatalog.GetMessage(37, ResourceStrings.StringTable.GetString2(109080)) & _currencyLabel, ResourceStrings.StringTable.GetString2(109084), AppState.AppName) & ResourceStrings.StringTable.GetString2(109088) & Format(Val(txtCurrencyAmtPaid.Text), AppState.AmountFormat) & ResourceStrings.StringTable.GetString2(109092) & AppState.BaseCurrencySign
             End With
             ConfigureAmountGrid = True
         Catch ex As Exception
@@ -336,7 +336,7 @@ Partial Public Class PaymentEntryForm3
                 ' _isLoading is True only while the converted amount is written, and it is reset
                 ' before ComputeTotalAmountPaid runs. A total of 100 at rate 1.25 gives 125.
                 _isLoading = True
-                txtCurrencyAmtPaid.Text = Format(Val(txtTotalAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(Val(txtTotalAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.AmountFormat)
                 _isLoading = False
                 ComputeTotalAmountPaid()
                 Return

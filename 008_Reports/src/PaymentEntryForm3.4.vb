@@ -23,7 +23,7 @@ Partial Public Class PaymentEntryForm3
 
             'Load guest data
             txtGuestName.Text = _authorizationCode
-            txtCurrencyAmtPaid.Text = Format(_amountPaid, AppState.TempPath)
+            txtCurrencyAmtPaid.Text = Format(_amountPaid, AppState.AmountFormat)
 
             If AppState.IsWrapped Then
                 'auto generated
@@ -282,7 +282,7 @@ Partial Public Class PaymentEntryForm3
             ' The amount is divided by the exchange rate, so 150 at a rate of 1.5 shows 100.
             ' Val returns Double, so a zero rate gives Infinity or NaN rather than an
             ' exception.
-            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) / Val(txtExchangeRate.Text), AppState.TempPath)
+            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) / Val(txtExchangeRate.Text), AppState.AmountFormat)
 
             _isLoading = False
 
@@ -335,22 +335,22 @@ Partial Public Class PaymentEntryForm3
             End If
 
             gbMiddle.ValuesSecondary.Heading = dgAmtPaid.RowCount & Localizer.GetText(105, Resources2.StringTable.GetString2(109252))
-            gbMiddle.ValuesSecondary.Description = Localizer.GetText(106, Resources2.StringTable.GetString2(109256)) & Format(dblSelectedAmtTotal, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = Localizer.GetText(106, Resources2.StringTable.GetString2(109256)) & Format(dblSelectedAmtTotal, AppState.AmountFormat)
 
             ' The amount left to pay is the expected amount minus the non-authorization rows.
             ' For example, 500 expected and 320 already recorded leaves 180, which is placed
             ' in the amount box for the next entry.
-            _amountDue = Format(_amountPaid - dblSelectedAmtTotal, AppState.TempPath)
-            txtCurrencyAmtPaid.Text = Format(_amountDue, AppState.TempPath)
+            _amountDue = Format(_amountPaid - dblSelectedAmtTotal, AppState.AmountFormat)
+            txtCurrencyAmtPaid.Text = Format(_amountDue, AppState.AmountFormat)
 
             ' Batch numbers 0 to 3 push the totals to the reservation form, and 4 pushes them
             ' to the save-credit form. Any other value updates neither form. My.Forms returns
             ' the default instance and creates it if it is not open.
             If _batchNo = 1 Or _batchNo = 2 Or _batchNo = 0 Or _batchNo = 3 Then
-                My.Forms.ReservationForm.txtTotalAmtPaid.Text = Format(dblSelectedAmtTotal, AppState.TempPath)
-                My.Forms.ReservationForm.txtAuthorizePayment.Text = Format(strSelectedAuthorizePayment, AppState.TempPath)
+                My.Forms.ReservationForm.txtTotalAmtPaid.Text = Format(dblSelectedAmtTotal, AppState.AmountFormat)
+                My.Forms.ReservationForm.txtAuthorizePayment.Text = Format(strSelectedAuthorizePayment, AppState.AmountFormat)
             ElseIf _batchNo = 4 Then
-                My.Forms.CheckOutFolioForm.SetTotalAmountPaid(Format(dblSelectedAmtTotal, AppState.TempPath))
+                My.Forms.CheckOutFolioForm.SetTotalAmountPaid(Format(dblSelectedAmtTotal, AppState.AmountFormat))
             End If
             'to avoid transfer amount to be payment amount.
             txtCurrencyAmtPaid.Focus()

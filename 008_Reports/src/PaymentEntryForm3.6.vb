@@ -231,14 +231,14 @@ Partial Public Class PaymentEntryForm3
                     .TransactionKey = _sessionUserId
                     .PayRevID = CInt(Me.cboDeposit.SelectedValue)
                     .PayMethod = Me.txtReceiptNo.Text
-                    ' Amounts are rounded through Format with AppState.TempPath as the pattern
+                    ' Amounts are rounded through Format with AppState.AmountFormat as the pattern
                     ' before being stored as Double.
-                    .PreviousBalance = CType(Format(Val(Me.txtCurrencyAmtPaid.Text), AppState.TempPath), Double)
+                    .PreviousBalance = CType(Format(Val(Me.txtCurrencyAmtPaid.Text), AppState.AmountFormat), Double)
                     .PayApplicationType = CInt(Me.cboCurrencySign.SelectedValue)
                     ' The exchange rate is kept to four decimals, for example 1.23456 is stored as
                     ' 1.2346.
                     .PayBalance = CType(Format(Val(Me.txtExchangeRate.Text), "#0.0000"), Double)
-                    .PayAmount = CType(Format(Val(Me.txtTotalAmtPaid.Text), AppState.TempPath), Double)
+                    .PayAmount = CType(Format(Val(Me.txtTotalAmtPaid.Text), AppState.AmountFormat), Double)
                     .RefNum = Me.txtRemark.Text
                     .TypeId = CInt(IIf(Me.chkAuthorize.CheckState = CheckState.Checked, ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.Authorized, ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.NotAuthorized))
                 End With

@@ -106,11 +106,11 @@ Partial Public Class PaymentEntryForm3
                 cboCreditCard.Text = .Cells(4).Value
                 txtAuthorizeNo.Text = .Cells(5).Value
                 txtReceiptNo.Text = .Cells(6).Value
-                txtCurrencyAmtPaid.Text = Format(Val(.Cells(7).Value), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(Val(.Cells(7).Value), AppState.AmountFormat)
                 cboCurrencySign.Text = .Cells(8).Value
                 ' The exchange rate always shows five decimals, for example 1.2 shows as 1.20000.
                 txtExchangeRate.Text = Format(Val(.Cells(9).Value), "0.00000")
-                txtTotalAmtPaid.Text = Format(Val(.Cells(10).Value), AppState.TempPath)
+                txtTotalAmtPaid.Text = Format(Val(.Cells(10).Value), AppState.AmountFormat)
                 txtRemark.Text = .Cells(12).Value
                 txtCardValidTill.Text = .Cells(13).Value
                 If _currencyId = 3 Then

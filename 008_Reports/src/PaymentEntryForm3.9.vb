@@ -135,9 +135,9 @@ Partial Public Class PaymentEntryForm3
             Else
                 _currencyId = 0
             End If
-            ' Formatting with the AppState.TempPath pattern and reading the result back with Val
+            ' Formatting with the AppState.AmountFormat pattern and reading the result back with Val
             ' makes the gateway get the amount at that pattern's precision.
-            refundAmount = Val(Format(refundAmount, AppState.TempPath))
+            refundAmount = Val(Format(refundAmount, AppState.AmountFormat))
             ' The form fields are changed and the payment is saved only when the gateway reports
             ' success.
             If My.Forms.PaymentGatewayForm.RefundPayment(_authorizationCode, paymentDate, payTypeId, description, refundAmount, remark, _currencyId) Then

@@ -85,7 +85,7 @@ Public Class PaymentForm
             ghPaymentDetails.ValuesPrimary.Description = pstrPayScheduleDescription
             txtPayType.Text = pstrPayTypeDescription
             txtDate.Text = pdaTransDate
-            txtAmount.Text = Format(pdblTransTotalAmount, AppState.TempPath)
+            txtAmount.Text = Format(pdblTransTotalAmount, AppState.AmountFormat)
 
             txtPayType.ReadOnly = True
             txtDate.ReadOnly = True
@@ -112,10 +112,10 @@ Public Class PaymentForm
             For lintRowCount = 0 To dgList.Rows.Count - 1
                 ' Unallocated is the payment total minus the sum of column 7. With a payment of
                 ' 1000 and rows of 300 and 450, allocated is 750 and unallocated is 250.
-                lblnAllocatedAmount = lblnAllocatedAmount + Format(Val(dgList.Rows(lintRowCount).Cells(7).Value), AppState.TempPath)
+                lblnAllocatedAmount = lblnAllocatedAmount + Format(Val(dgList.Rows(lintRowCount).Cells(7).Value), AppState.AmountFormat)
             Next
-            txtAllocatedAmount.Text = Format(lblnAllocatedAmount, AppState.TempPath)
-            txtUnallocatedAmount.Text = Format(Val(txtAmount.Text) - Val(txtAllocatedAmount.Text), AppState.TempPath)
+            txtAllocatedAmount.Text = Format(lblnAllocatedAmount, AppState.AmountFormat)
+            txtUnallocatedAmount.Text = Format(Val(txtAmount.Text) - Val(txtAllocatedAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(mstrPrefix & "ComputeAllocatedAmounts(): ", ex.Message, "")
         End Try
@@ -194,12 +194,12 @@ Public Class PaymentForm
     Private Sub dgList_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgList.CellEnter
         ' Prefills an empty or zero amount with the smaller of column 5 and the unallocated sum.
         ' With 250 unallocated, a charge of 400 gets 250 and a charge of 100 gets 100.
-        If e.ColumnIndex = 7 AndAlso Format(dgList.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, AppState.TempPath) = 0 Then
+        If e.ColumnIndex = 7 AndAlso Format(dgList.Rows(e.RowIndex).Cells(e.ColumnIndex).Value, AppState.AmountFormat) = 0 Then
             If Val(dgList.Rows(e.RowIndex).Cells(5).Value) >= Val(txtUnallocatedAmount.Text) Then
                 dgList.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Val(txtUnallocatedAmount.Text)
 
             Else
-                dgList.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Format(Val(dgList.Rows(e.RowIndex).Cells(5).Value), AppState.TempPath)
+                dgList.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = Format(Val(dgList.Rows(e.RowIndex).Cells(5).Value), AppState.AmountFormat)
             End If
             ComputeAllocatedAmounts()
 

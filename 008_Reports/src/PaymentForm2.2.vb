@@ -291,12 +291,12 @@ Partial Public Class PaymentForm2
                             End If
                             .Item(10, br).Value = _amountRows.Rows(row).Item(10)
                             ' On the reversal row, columns 11 and 14 become text. Format is
-                            ' applied with AppState.TempPath as the pattern and wrapped in
+                            ' applied with AppState.AmountFormat as the pattern and wrapped in
                             ' string-table text, while the original row keeps the raw values.
-                            .Item(11, br).Value = Resources2.StringTable.GetString2(140916) & Format(_amountRows.Rows(row).Item(11), AppState.TempPath) & Resources2.StringTable.GetString2(140920)
+                            .Item(11, br).Value = Resources2.StringTable.GetString2(140916) & Format(_amountRows.Rows(row).Item(11), AppState.AmountFormat) & Resources2.StringTable.GetString2(140920)
                             .Item(12, br).Value = _amountRows.Rows(row).Item(12)
                             .Item(13, br).Value = _amountRows.Rows(row).Item(13)
-                            .Item(14, br).Value = Resources2.StringTable.GetString2(140924) & Format(_amountRows.Rows(row).Item(14), AppState.TempPath) & Resources2.StringTable.GetString2(140928)
+                            .Item(14, br).Value = Resources2.StringTable.GetString2(140924) & Format(_amountRows.Rows(row).Item(14), AppState.AmountFormat) & Resources2.StringTable.GetString2(140928)
                             .Item(15, br).Value = _amountRows.Rows(row).Item(15)
                             .Item(16, br).Value = _amountRows.Rows(row).Item(32)
                             .Item(17, br).Value = _amountRows.Rows(row).Item(17)

@@ -33,7 +33,7 @@ Partial Public Class PaymentForm2
                             .Rows(iRow).Cells(iCol).Value = .Rows(iRow).Cells(iCol).Value
 
                         ElseIf .Columns(iCol).HeaderText = ResourceStrings.StringTable.GetString2(140944) Or .Columns(iCol).HeaderText = ResourceStrings.StringTable.GetString2(140948) Then
-                            .Rows(iRow).Cells(iCol).Value = Format(.Rows(iRow).Cells(iCol).Value, AppState.TempPath)
+                            .Rows(iRow).Cells(iCol).Value = Format(.Rows(iRow).Cells(iCol).Value, AppState.AmountFormat)
 
                         ElseIf .Columns(iCol).HeaderText = ResourceStrings.StringTable.GetString2(140952) Then
                             .Rows(iRow).Cells(iCol).Value = Format(.Rows(iRow).Cells(iCol).Value, ResourceStrings.StringTable.GetString2(140956))
@@ -125,23 +125,23 @@ Partial Public Class PaymentForm2
                 ' This runs in both cases, so the final width of column 17 comes from this call.
                 .Columns(17).Width = SalesHelpers.CalculateGridRemainingWidth(dgAmtPaid, 17, 6)
 
-                ' Columns 11, 14 and 15 display numbers in the AppState.TempPath format; column 13
+                ' Columns 11, 14 and 15 display numbers in the AppState.AmountFormat format; column 13
                 ' gets only the alignment.
                 Dim dgClmn = .Columns(11)
                 dgClmn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                dgClmn.DefaultCellStyle.Format = AppState.TempPath
+                dgClmn.DefaultCellStyle.Format = AppState.AmountFormat
                 dgClmn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 dgClmn = Nothing
 
                 dgClmn = .Columns(14)
                 dgClmn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                dgClmn.DefaultCellStyle.Format = AppState.TempPath
+                dgClmn.DefaultCellStyle.Format = AppState.AmountFormat
                 dgClmn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 dgClmn = Nothing
 
                 dgClmn = .Columns(15)
                 dgClmn.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                dgClmn.DefaultCellStyle.Format = AppState.TempPath
+                dgClmn.DefaultCellStyle.Format = AppState.AmountFormat
                 dgClmn.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 dgClmn = Nothing
 
@@ -193,7 +193,7 @@ Partial Public Class PaymentForm2
                 _isDepositRequired = True
                 ' Example: an amount of 100 at rate 1.5 shows 150. Val reads only the leading
                 ' number and always takes '.' as the decimal point.
-                txtCurrencyAmtPaid.Text = Format(Val(txtTotalAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(Val(txtTotalAmtPaid.Text) * Val(txtExchangeRate.Text), AppState.AmountFormat)
                 _isDepositRequired = False
 
                 UpdateTotalAmount()
@@ -286,7 +286,7 @@ Partial Public Class PaymentForm2
 
             txtGuestName.Text = ""
 
-            txtCurrencyAmtPaid.Text = Format(_amountPaid, AppState.TempPath)
+            txtCurrencyAmtPaid.Text = Format(_amountPaid, AppState.AmountFormat)
             txtReceiptNo.Text = ""
             txtExchangeRate.Text = Format(0, ResourceStrings.StringTable.GetString2(141088))
             cboCreditCard.Text = ""
@@ -466,7 +466,7 @@ Partial Public Class PaymentForm2
             _isDepositRequired = True
             ' Reverse of UpdateExchangeRate: 150 at rate 1.5 gives 100. Val returns Double, so a
             ' rate of zero gives a non-finite result, not an exception.
-            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) / Val(txtExchangeRate.Text), AppState.TempPath)
+            txtTotalAmtPaid.Text = Format(Val(txtCurrencyAmtPaid.Text) / Val(txtExchangeRate.Text), AppState.AmountFormat)
             _isDepositRequired = False
         Catch ex As Exception
             AppState.HandleError(_caption & ResourceStrings.StringTable.GetString2(141144), ex.Message, "")
@@ -494,9 +494,9 @@ Partial Public Class PaymentForm2
                 End If
             Next
             gbMiddle.ValuesSecondary.Heading = dgAmtPaid.RowCount & MessageCatalog.GetMessage(105, ResourceStrings.StringTable.GetString2(141148)) ' Records
-            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, ResourceStrings.StringTable.GetString2(141152)) & Format(dblAmountPaid, AppState.TempPath)
-            _amountTolerance = Format(_amountPaid - dblRefundPaid, AppState.TempPath)
-            txtCurrencyAmtPaid.Text = Format(_amountTolerance, AppState.TempPath)
+            gbMiddle.ValuesSecondary.Description = MessageCatalog.GetMessage(106, ResourceStrings.StringTable.GetString2(141152)) & Format(dblAmountPaid, AppState.AmountFormat)
+            _amountTolerance = Format(_amountPaid - dblRefundPaid, AppState.AmountFormat)
+            txtCurrencyAmtPaid.Text = Format(_amountTolerance, AppState.AmountFormat)
             txtCurrencyAmtPaid.Focus()
         Catch ex As Exception
             AppState.HandleError(_caption & ResourceStrings.StringTable.GetString2(141156), ex.Message, "")

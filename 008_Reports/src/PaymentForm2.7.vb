@@ -119,11 +119,11 @@ Partial Public Class PaymentForm2
                 txtAuthorizeNo.Text = CStr(.Cells(9).Value)
 
                 txtReceiptNo.Text = CStr(.Cells(10).Value)
-                txtCurrencyAmtPaid.Text = Format(CDbl(Val(.Cells(11).Value)), AppState.TempPath)
+                txtCurrencyAmtPaid.Text = Format(CDbl(Val(.Cells(11).Value)), AppState.AmountFormat)
 
                 cboCurrencySign.Text = CStr(.Cells(12).Value)
                 txtExchangeRate.Text = Format(CDbl(Val(.Cells(13).Value)), flagFormatExchangeRate)
-                txtTotalAmtPaid.Text = Format(CDbl(Val(.Cells(14).Value)), AppState.TempPath)
+                txtTotalAmtPaid.Text = Format(CDbl(Val(.Cells(14).Value)), AppState.AmountFormat)
                 txtRemark.Text = CStr(.Cells(17).Value)
 
                 txtCardValidTill.Text = CStr(.Cells(18).Value)

@@ -155,9 +155,9 @@ Partial Public Class PaymentForm2
                 newFunctionLevel = 0
             End If
 
-            ' The amount is formatted with AppState.TempPath and read back through Val, so the
+            ' The amount is formatted with AppState.AmountFormat and read back through Val, so the
             ' dialog and the saved record get the value at the display precision, not the raw sum.
-            newPriceLeft = Val(Format(newPriceLeft, AppState.TempPath))
+            newPriceLeft = Val(Format(newPriceLeft, AppState.AmountFormat))
             If My.Forms.RefundOnBehalfDialog.ShowRefundOnBehalf(newItineraryNumber, newPaymentDate, newPayID, newPayType, newPriceLeft, newRemark, newFunctionLevel) Then
                 txtRemark.Text = newRemark
                 If newFunctionLevel = 3 Then
@@ -300,8 +300,8 @@ Partial Public Class PaymentForm2
             objECTransaction.SetBalance(_amountTolerance)
             If objECTransaction.SelectCreditCard(dgAmtPaid, newTranDetailID, newPriceLeft, True) = True Then
                 ' Both totals show newPriceLeft as it stands after SelectCreditCard returns True.
-                txtTotalAmtPaid.Text = Format(newPriceLeft, AppState.TempPath)
-                txtCurrencyAmtPaid.Text = Format(newPriceLeft, AppState.TempPath)
+                txtTotalAmtPaid.Text = Format(newPriceLeft, AppState.AmountFormat)
+                txtCurrencyAmtPaid.Text = Format(newPriceLeft, AppState.AmountFormat)
 
                 If newTranDetailID > 0 And newPriceLeft > 0 Then
 

@@ -482,7 +482,7 @@ Public Class PaymentRecord
                     For intCol = 0 To dgvList.Columns.Count - 1
 
                         If dgvList.Columns(intCol).HeaderText = "Order Amount" Or dgvList.Columns(intCol).HeaderText = "Alloc. Amount" Then
-                            dgvList.Rows(intRow).Cells(intCol).Value = Format(dgvList.Rows(intRow).Cells(intCol).Value, AppState.TempPath)
+                            dgvList.Rows(intRow).Cells(intCol).Value = Format(dgvList.Rows(intRow).Cells(intCol).Value, AppState.AmountFormat)
                         ElseIf dgvList.Columns(intCol).HeaderText = "Order Date" Then
                             ' After this the cell holds text in day-month-year form rather than a
                             ' date. Any later comparison of the column is textual, and a column
@@ -535,22 +535,22 @@ Public Class PaymentRecord
                 ' already turned into text by the loop above are shown as they are.
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
 
                 With .Columns(8)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
 
                 With .Columns(9)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
 
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
                 .Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 

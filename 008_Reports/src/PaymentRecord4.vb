@@ -203,9 +203,9 @@ Public Class PaymentRecord4
                     mTransactionDate = reader(Resources2.StringTable.GetString2(1168))
                     mReferenceNumber = reader(Resources2.StringTable.GetString2(1172))
                     mBatchNumber = reader(Resources2.StringTable.GetString2(1176))
-                    mAmount = Format(reader(Resources2.StringTable.GetString2(1180)), AppState.TempPath)
-                    mSurcharge = Format(reader(Resources2.StringTable.GetString2(1184)), AppState.TempPath)
-                    mDiscount = Format(reader(Resources2.StringTable.GetString2(1188)), AppState.TempPath)
+                    mAmount = Format(reader(Resources2.StringTable.GetString2(1180)), AppState.AmountFormat)
+                    mSurcharge = Format(reader(Resources2.StringTable.GetString2(1184)), AppState.AmountFormat)
+                    mDiscount = Format(reader(Resources2.StringTable.GetString2(1188)), AppState.AmountFormat)
                     If Val(reader(Resources2.StringTable.GetString2(1192))) > 0 Then
                         paymentInfo = gateway.GetPaymentID(CInt(Val(reader(Resources2.StringTable.GetString2(1196)))), Nothing)
                         mCardNumber = paymentInfo.CardNumber
@@ -465,9 +465,9 @@ Public Class PaymentRecord4
                         .Item(6, rowIndex).Value = ""
                     End If
                     .Item(9, rowIndex).Value = reader(Resources2.StringTable.GetString2(1580))
-                    .Item(10, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1584)), AppState.TempPath)
-                    .Item(11, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1588)), AppState.TempPath)
-                    .Item(12, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1592)), AppState.TempPath)
+                    .Item(10, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1584)), AppState.AmountFormat)
+                    .Item(11, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1588)), AppState.AmountFormat)
+                    .Item(12, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1592)), AppState.AmountFormat)
                     .Item(13, rowIndex).Value = reader(Resources2.StringTable.GetString2(1596))
                     .Item(15, rowIndex).Value = reader(Resources2.StringTable.GetString2(1600))
                     .Item(14, rowIndex).Value = reader(Resources2.StringTable.GetString2(1604))
@@ -485,7 +485,7 @@ Public Class PaymentRecord4
                         .Item(1, rowIndex).Value = reader(Resources2.StringTable.GetString2(1640))
                         .Item(3, rowIndex).Value = reader(Resources2.StringTable.GetString2(1644))
                         .Item(2, rowIndex).Value = reader(Resources2.StringTable.GetString2(1648))
-                        .Item(12, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1652)), AppState.TempPath)
+                        .Item(12, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1652)), AppState.AmountFormat)
                         .Item(18, rowIndex).Value = reader(Resources2.StringTable.GetString2(1656))
                         If Val(reader(Resources2.StringTable.GetString2(1660))) > 0 Then
                             paymentInfo = gateway.GetPaymentID(CInt(Val(reader(Resources2.StringTable.GetString2(1664)))), IIf(Val(reader(Resources2.StringTable.GetString2(1668))) > 0, reader(Resources2.StringTable.GetString2(1672)), Nothing))
@@ -505,8 +505,8 @@ Public Class PaymentRecord4
                             .Item(6, rowIndex).Value = ""
                         End If
                         .Item(9, rowIndex).Value = reader(Resources2.StringTable.GetString2(1680))
-                        .Item(10, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1684)), AppState.TempPath)
-                        .Item(11, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1688)), AppState.TempPath)
+                        .Item(10, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1684)), AppState.AmountFormat)
+                        .Item(11, rowIndex).Value = Format(reader(Resources2.StringTable.GetString2(1688)), AppState.AmountFormat)
                         .Item(13, rowIndex).Value = reader(Resources2.StringTable.GetString2(1692))
                         .Item(15, rowIndex).Value = reader(Resources2.StringTable.GetString2(1696))
                         .Item(14, rowIndex).Value = reader(Resources2.StringTable.GetString2(1700))

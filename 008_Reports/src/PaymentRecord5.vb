@@ -199,9 +199,9 @@ Public Class PaymentRecord5
                     mdtTransactionDate = CDate(ldrPayment.Item(Resources2.StringTable.GetString2(1876)))
                     msReference = CStr(ldrPayment.Item(Resources2.StringTable.GetString2(1880)))
                     miTransactionType = CInt(ldrPayment.Item(Resources2.StringTable.GetString2(1884)))
-                    mdAmount = CDbl(Format(ldrPayment.Item(Resources2.StringTable.GetString2(1888)), AppState.TempPath))
-                    mdSurcharge = CDbl(Format(ldrPayment.Item(Resources2.StringTable.GetString2(1892)), AppState.TempPath))
-                    mdTax = CDbl(Format(ldrPayment.Item(Resources2.StringTable.GetString2(1896)), AppState.TempPath))
+                    mdAmount = CDbl(Format(ldrPayment.Item(Resources2.StringTable.GetString2(1888)), AppState.AmountFormat))
+                    mdSurcharge = CDbl(Format(ldrPayment.Item(Resources2.StringTable.GetString2(1892)), AppState.AmountFormat))
+                    mdTax = CDbl(Format(ldrPayment.Item(Resources2.StringTable.GetString2(1896)), AppState.AmountFormat))
                     If Val(ldrPayment.Item(Resources2.StringTable.GetString2(1900))) > 0 Then
                         loGateway = New ZALDETIAPaymentGateway.ASIPG(AppState.GatewaySource, AppState.ServerName, AppState.InstanceName, AppState.DatabaseNameAsipg, Resources2.StringTable.GetString2(1904), AppState.DatabasePassword, AppSettings.ShowParameters, AppState.InitStep)
                         loPaymentResponse = loGateway.GetPaymentID(CInt(Val(ldrPayment.Item(Resources2.StringTable.GetString2(1908)))), liPaymentId)
@@ -445,9 +445,9 @@ Public Class PaymentRecord5
                         .Item(6, liRow).Value = ""
                     End If
                     .Item(9, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2176))
-                    .Item(10, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2180)), AppState.TempPath)
-                    .Item(11, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2184)), AppState.TempPath)
-                    .Item(12, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2188)), AppState.TempPath)
+                    .Item(10, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2180)), AppState.AmountFormat)
+                    .Item(11, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2184)), AppState.AmountFormat)
+                    .Item(12, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2188)), AppState.AmountFormat)
                     .Item(13, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2192))
                     .Item(15, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2196))
                     .Item(14, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2200))
@@ -488,9 +488,9 @@ Public Class PaymentRecord5
                             .Item(6, liRow).Value = ""
                         End If
                         .Item(9, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2288))
-                        .Item(10, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2292)), AppState.TempPath)
-                        .Item(11, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2296)), AppState.TempPath)
-                        .Item(12, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2300)), AppState.TempPath)
+                        .Item(10, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2292)), AppState.AmountFormat)
+                        .Item(11, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2296)), AppState.AmountFormat)
+                        .Item(12, liRow).Value = Format(ldrPayments.Item(Resources2.StringTable.GetString2(2300)), AppState.AmountFormat)
                         .Item(13, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2304))
                         .Item(15, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2308))
                         .Item(14, liRow).Value = ldrPayments.Item(Resources2.StringTable.GetString2(2312))

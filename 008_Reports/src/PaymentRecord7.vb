@@ -817,10 +817,10 @@ Partial Public Class PaymentRecord7
                         .Item(5, Row).Value = ""
                     End If
                     .Item(6, Row).Value = _rd(StringTable.GetString2(3148))
-                    .Item(7, Row).Value = Format(_rd(StringTable.GetString2(3152)), AppState.TempPath)
+                    .Item(7, Row).Value = Format(_rd(StringTable.GetString2(3152)), AppState.AmountFormat)
                     .Item(8, Row).Value = _rd(StringTable.GetString2(3156))
                     .Item(9, Row).Value = Format(_rd(StringTable.GetString2(3160)), StringTable.GetString2(3164))
-                    .Item(10, Row).Value = Format(_rd(StringTable.GetString2(3168)), AppState.TempPath)
+                    .Item(10, Row).Value = Format(_rd(StringTable.GetString2(3168)), AppState.AmountFormat)
                     .Item(11, Row).Value = _rd(StringTable.GetString2(3172))
                     .Item(12, Row).Value = _rd(StringTable.GetString2(3176))
                     .Item(14, Row).Value = _rd(StringTable.GetString2(3180))
@@ -883,10 +883,10 @@ Partial Public Class PaymentRecord7
                         .Item(6, Row).Value = _rd(StringTable.GetString2(3324))
                         ' The second row wraps both amounts in fixed text, which the first row
                         ' does not.
-                        .Item(7, Row).Value = StringTable.GetString2(3328) & Format(_rd(StringTable.GetString2(3332)), AppState.TempPath) & StringTable.GetString2(3336)
+                        .Item(7, Row).Value = StringTable.GetString2(3328) & Format(_rd(StringTable.GetString2(3332)), AppState.AmountFormat) & StringTable.GetString2(3336)
                         .Item(8, Row).Value = _rd(StringTable.GetString2(3340))
                         .Item(9, Row).Value = Format(_rd(StringTable.GetString2(3344)), StringTable.GetString2(3348))
-                        .Item(10, Row).Value = StringTable.GetString2(3352) & Format(_rd(StringTable.GetString2(3356)), AppState.TempPath) & StringTable.GetString2(3360)
+                        .Item(10, Row).Value = StringTable.GetString2(3352) & Format(_rd(StringTable.GetString2(3356)), AppState.AmountFormat) & StringTable.GetString2(3360)
                         .Item(11, Row).Value = _rd(StringTable.GetString2(3364))
                         .Item(12, Row).Value = _rd(StringTable.GetString2(3368))
                         .Item(14, Row).Value = _rd(StringTable.GetString2(3372))

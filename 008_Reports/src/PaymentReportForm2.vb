@@ -651,24 +651,24 @@ Public Class PaymentReportForm2
                     If IsDBNull(dtItems.Rows(iRow)("Amount")) Then
                         drRow("Amount") = AppState.ConnectionTag
                     Else
-                        drRow("Amount") = Format(dtItems.Rows(iRow)("Amount"), AppState.TempPath)
-                        ' Each amount is formatted with the AppState.TempPath pattern and parsed
+                        drRow("Amount") = Format(dtItems.Rows(iRow)("Amount"), AppState.AmountFormat)
+                        ' Each amount is formatted with the AppState.AmountFormat pattern and parsed
                         ' back before it is added, so any rounding the pattern applies is carried
                         ' into the total.
-                        dcItemTotal += CDbl(Format(dtItems.Rows(iRow)("Amount"), AppState.TempPath))
+                        dcItemTotal += CDbl(Format(dtItems.Rows(iRow)("Amount"), AppState.AmountFormat))
                         bNoData = False
                     End If
                     If IsDBNull(dtItems.Rows(iRow)("Tax")) Then
                         drRow("Tax") = AppState.ConnectionTag
                     Else
-                        drRow("Tax") = Format(dtItems.Rows(iRow)("Tax"), AppState.TempPath)
-                        dcItemTax += CDbl(Format(dtItems.Rows(iRow)("Tax"), AppState.TempPath))
+                        drRow("Tax") = Format(dtItems.Rows(iRow)("Tax"), AppState.AmountFormat)
+                        dcItemTax += CDbl(Format(dtItems.Rows(iRow)("Tax"), AppState.AmountFormat))
                         bNoData = False
                     End If
                     If IsDBNull(dtItems.Rows(iRow)("Discount")) Then
                         drRow("Discount") = AppState.ConnectionTag
                     Else
-                        drRow("Discount") = Format(dtItems.Rows(iRow)("Discount"), AppState.TempPath)
+                        drRow("Discount") = Format(dtItems.Rows(iRow)("Discount"), AppState.AmountFormat)
                         bNoData = False
                     End If
                     Me.dsPrintReport.DataTables("Items").Rows.Add(drRow)
@@ -679,7 +679,7 @@ Public Class PaymentReportForm2
                 If bNoData Then
                     clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = AppState.ConnectionTag
                 Else
-                    clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = Format(dcItemTotal + dcItemTax, AppState.TempPath)
+                    clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = Format(dcItemTotal + dcItemTax, AppState.AmountFormat)
                 End If
             End If
 
@@ -744,9 +744,9 @@ Public Class PaymentReportForm2
                     clsPrintAddOn.FindTextObject("txtServiceTax", Me.loReport).Text = AppState.ConnectionTag
                     clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = AppState.ConnectionTag
                 Else
-                    clsPrintAddOn.FindTextObject("txtServiceAmount", Me.loReport).Text = Format(dcServiceTotal, AppState.TempPath)
-                    clsPrintAddOn.FindTextObject("txtServiceTax", Me.loReport).Text = Format(dcServiceTax, AppState.TempPath)
-                    clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = Format(dcServiceTotal + dcServiceTax, AppState.TempPath)
+                    clsPrintAddOn.FindTextObject("txtServiceAmount", Me.loReport).Text = Format(dcServiceTotal, AppState.AmountFormat)
+                    clsPrintAddOn.FindTextObject("txtServiceTax", Me.loReport).Text = Format(dcServiceTax, AppState.AmountFormat)
+                    clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = Format(dcServiceTotal + dcServiceTax, AppState.AmountFormat)
                 End If
 
                 ' The grand total shows the placeholder only when neither items nor services have
@@ -755,7 +755,7 @@ Public Class PaymentReportForm2
                 If clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = AppState.ConnectionTag And clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = AppState.ConnectionTag And dcAdjustments = 0 Then
                     clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = AppState.ConnectionTag
                 Else
-                    clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = Format(dcItemTotal + dcItemTax + dcServiceTotal + dcServiceTax - dcAdjustments, AppState.TempPath)
+                    clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = Format(dcItemTotal + dcItemTax + dcServiceTotal + dcServiceTax - dcAdjustments, AppState.AmountFormat)
                 End If
             End If
 
@@ -824,7 +824,7 @@ Public Class PaymentReportForm2
                 If bNoData Then
                     clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = AppState.ConnectionTag
                 Else
-                    clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = Format(dcCardTotal, AppState.TempPath)
+                    clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = Format(dcCardTotal, AppState.AmountFormat)
                 End If
 
                 ' The amount due shows the placeholder only when both the card total and the grand
@@ -834,7 +834,7 @@ Public Class PaymentReportForm2
                 Else
                     ' Worked example: items 100, item tax 8, services 50, service tax 4, card 60
                     ' and adjustments 2 give an amount due of 100, against a grand total of 160.
-                    clsPrintAddOn.FindTextObject("txtAmountDue", Me.loReport).Text = Format(dcItemTotal + dcItemTax + dcServiceTotal + dcServiceTax - dcCardTotal - dcAdjustments, AppState.TempPath)
+                    clsPrintAddOn.FindTextObject("txtAmountDue", Me.loReport).Text = Format(dcItemTotal + dcItemTax + dcServiceTotal + dcServiceTax - dcCardTotal - dcAdjustments, AppState.AmountFormat)
                 End If
             End If
 

@@ -115,24 +115,24 @@ Public Class ProcessGridManager
                 .SelectionMode = DataGridViewSelectionMode.CellSelect
                 With .Columns(7)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    ' All numeric columns share the AppState.TempPath format, which is the same
+                    ' All numeric columns share the AppState.AmountFormat format, which is the same
                     ' format RefreshProcessGrid uses for the values it writes.
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(8)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(9)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(6)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 .Columns(6).Width = 110
@@ -473,8 +473,8 @@ LnSigArr:       If RIC <> 0 Then
                                     If DaD(Resources2.StringTable.GetString2(38104)) = DtD.Rows(RO).Item(Resources2.StringTable.GetString2(38108)) And DaD(Resources2.StringTable.GetString2(38112)) = DtD.Rows(RO).Item(Resources2.StringTable.GetString2(38116)) Then
                                         ' Values are summed and stored as formatted text. For
                                         ' example, 2.5 already on the row plus 1.5 from the detail
-                                        ' becomes 4 in the AppState.TempPath format.
-                                        DaD(Resources2.StringTable.GetString2(38120)) = Format(Val(DaD(Resources2.StringTable.GetString2(38124))) + Val(DtD.Rows(RO).Item(Resources2.StringTable.GetString2(38128))), AppState.TempPath)
+                                        ' becomes 4 in the AppState.AmountFormat format.
+                                        DaD(Resources2.StringTable.GetString2(38120)) = Format(Val(DaD(Resources2.StringTable.GetString2(38124))) + Val(DtD.Rows(RO).Item(Resources2.StringTable.GetString2(38128))), AppState.AmountFormat)
                                         ' AcceptChanges runs after every merged value, so the
                                         ' table never holds pending changes when the grid is
                                         ' filled below.
@@ -530,22 +530,22 @@ LnSigArr:       If RIC <> 0 Then
                 .SelectionMode = DataGridViewSelectionMode.CellSelect
                 With .Columns(7)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(8)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(9)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(6)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 For RR = 0 To If(DT Is Nothing, 0, DT.Rows.Count) - 1
@@ -565,10 +565,10 @@ LnSigArr:       If RIC <> 0 Then
                             .Cells(2).Value = DaD(Resources2.StringTable.GetString2(38172))
                             .Cells(4).Value = DaD(Resources2.StringTable.GetString2(38176))
                             .Cells(5).Value = DaD(Resources2.StringTable.GetString2(38180))
-                            .Cells(8).Value = Format(Val(DaD(Resources2.StringTable.GetString2(38184))), AppState.TempPath)
-                            .Cells(7).Value = Format(Val(DaD(Resources2.StringTable.GetString2(38188))), AppState.TempPath)
+                            .Cells(8).Value = Format(Val(DaD(Resources2.StringTable.GetString2(38184))), AppState.AmountFormat)
+                            .Cells(7).Value = Format(Val(DaD(Resources2.StringTable.GetString2(38188))), AppState.AmountFormat)
                             If Not Dataenabled Then
-                                .Cells(9).Value = Format(Val(DaD(Resources2.StringTable.GetString2(38192))), AppState.TempPath) ' Cantidad
+                                .Cells(9).Value = Format(Val(DaD(Resources2.StringTable.GetString2(38192))), AppState.AmountFormat) ' Cantidad
                             Else
                                 ' Editable grids start the quantity at 0 for the user to fill in.
                                 ' Read-only grids show the stored quantity.

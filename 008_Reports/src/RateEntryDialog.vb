@@ -85,17 +85,17 @@ Public Class RateEntryDialog
             For i = 0 To dgRate.RowCount - 1
                 If blnIsMove = True Then
                     If dgRate.Item(1, i).Value > 0 Then
-                        dblOldPlan = dblOldPlan + Format(Val(dgRate.Item(1, i).Value), AppState.TempPath)
+                        dblOldPlan = dblOldPlan + Format(Val(dgRate.Item(1, i).Value), AppState.AmountFormat)
                     End If
                     If dgRate.Item(5, i).Value > 0 Then
-                        dblNewPlan = dblNewPlan + Format(Val(dgRate.Item(5, i).Value), AppState.TempPath)
+                        dblNewPlan = dblNewPlan + Format(Val(dgRate.Item(5, i).Value), AppState.AmountFormat)
                     End If
                 Else
                     If dgRate.Item(2, i).Value > 0 Then
-                        dblOldPlan = dblOldPlan + Format(Val(dgRate.Item(2, i).Value), AppState.TempPath)
+                        dblOldPlan = dblOldPlan + Format(Val(dgRate.Item(2, i).Value), AppState.AmountFormat)
                     End If
                     If dgRate.Item(6, i).Value > 0 Then
-                        dblNewPlan = dblNewPlan + Format(Val(dgRate.Item(6, i).Value), AppState.TempPath)
+                        dblNewPlan = dblNewPlan + Format(Val(dgRate.Item(6, i).Value), AppState.AmountFormat)
                     End If
                 End If
             Next i

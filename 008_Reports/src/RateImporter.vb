@@ -588,11 +588,11 @@ Public Class RateImporter
                                 lcDtReader.Close()
 
                                 .Item(172) = CStr(mvRateAmount)
-                                .Item(107) = Format(lcAmount1, AppState.TempPath)
-                                .Item(108) = Format(lcAmount2, AppState.TempPath)
-                                .Item(109) = Format(lcAmount3, AppState.TempPath)
-                                .Item(110) = Format(lcAmount4, AppState.TempPath)
-                                .Item(128) = Format(lcAmount1 + lcAmount2 + lcAmount3 + lcAmount4 - lcTotalDiscount - lcTotalDeposit, AppState.TempPath)
+                                .Item(107) = Format(lcAmount1, AppState.AmountFormat)
+                                .Item(108) = Format(lcAmount2, AppState.AmountFormat)
+                                .Item(109) = Format(lcAmount3, AppState.AmountFormat)
+                                .Item(110) = Format(lcAmount4, AppState.AmountFormat)
+                                .Item(128) = Format(lcAmount1 + lcAmount2 + lcAmount3 + lcAmount4 - lcTotalDiscount - lcTotalDeposit, AppState.AmountFormat)
                                 .Item(181) = CStr(IIf(mvHasDiscount, 1, 0))
                                 .Item(216) = CStr(0)
 
@@ -610,7 +610,7 @@ Public Class RateImporter
                                     .Item(186) = CStr(0)
                                     .Item(185) = CStr(0)
                                     .Item(187) = CStr(0)
-                                    .Item(118) = Format(mvFixedDiscount, AppState.TempPath)
+                                    .Item(118) = Format(mvFixedDiscount, AppState.AmountFormat)
                                 Else
                                     .Item(184) = CStr(mvDiscountRateA)
                                     .Item(186) = CStr(mvDiscountRateB)
@@ -629,7 +629,7 @@ Public Class RateImporter
                                     If mvDiscountRateD > 0 Then
                                         lcDiscount += lcAmount4 * mvDiscountRateD / 100
                                     End If
-                                    .Item(118) = Format(lcDiscount, AppState.TempPath)
+                                    .Item(118) = Format(lcDiscount, AppState.AmountFormat)
                                 End If
                             End With
 

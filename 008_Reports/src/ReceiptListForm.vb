@@ -323,7 +323,7 @@ Public Class ReceiptListForm
 
                     ' The same format string formats the overall total, so grid amounts and the
                     ' heading match.
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
@@ -331,7 +331,7 @@ Public Class ReceiptListForm
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
 
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
@@ -368,9 +368,9 @@ Public Class ReceiptListForm
                 D_TotalIRA += (dgList.Item(9, I2).Value)
             Next
 
-            G_STR_Total_IRA_Amount = Resources2.StringTable.GetString2(195452) & Format(D_TotalIRA, AppState.TempPath)
+            G_STR_Total_IRA_Amount = Resources2.StringTable.GetString2(195452) & Format(D_TotalIRA, AppState.AmountFormat)
             ' The selected amount is shown as 0 because the reload leaves every row unticked.
-            hgMiddle.ValuesSecondary.Description = Resources2.StringTable.GetString2(195456) & Format(0, AppState.TempPath) & Resources2.StringTable.GetString2(195460) & G_STR_Total_IRA_Amount
+            hgMiddle.ValuesSecondary.Description = Resources2.StringTable.GetString2(195456) & Format(0, AppState.AmountFormat) & Resources2.StringTable.GetString2(195460) & G_STR_Total_IRA_Amount
 
         Catch ex As Exception
             AppState.HandleError(S_ErrorHeader & Resources2.StringTable.GetString2(195464), ex.Message, "")

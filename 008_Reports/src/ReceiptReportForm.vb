@@ -91,11 +91,11 @@ Public Class ReceiptReportForm
 
             ' When every counted line was in currency type 1, the counter shows
             ' AppState.ConnectionTag. Otherwise it shows the total formatted with
-            ' AppState.TempPath as the format string; with "0.00", 150.5 prints as "150.50".
+            ' AppState.AmountFormat as the format string; with "0.00", 150.5 prints as "150.50".
             If allIncluded = True Then
                 reportHelper.FindTextObject("lblCounter", crReport).Text = AppState.ConnectionTag
             Else
-                reportHelper.FindTextObject("lblCounter", crReport).Text = Format(totalAmount, AppState.TempPath)
+                reportHelper.FindTextObject("lblCounter", crReport).Text = Format(totalAmount, AppState.AmountFormat)
             End If
 
             reportHelper.FindTextObject("lblprnDate", crReport).Text = AppState.DisabledMessage
@@ -345,7 +345,7 @@ Public Class ReceiptReportForm
                         ' A line with Show False prints AppState.ConnectionTag in place of its
                         ' amount.
                         If readerBridgeTicket("Show") = True Then
-                            dr1.Item("Amount") = Format((readerBridgeTicket("Amount")), AppState.TempPath)
+                            dr1.Item("Amount") = Format((readerBridgeTicket("Amount")), AppState.AmountFormat)
                         Else
                             dr1.Item("Amount") = AppState.ConnectionTag
                         End If
@@ -378,7 +378,7 @@ Public Class ReceiptReportForm
                             dr1.Item("OperatorName") = readerBridgeTicket("salesDetailDescription") & "      (<< Deliverd Sales)"
 
                             If readerBridgeTicket("Show") = True Then
-                                dr1.Item("Amount") = Format((-1 * readerBridgeTicket("Amount")), AppState.TempPath)
+                                dr1.Item("Amount") = Format((-1 * readerBridgeTicket("Amount")), AppState.AmountFormat)
                             Else
                                 dr1.Item("Amount") = AppState.ConnectionTag
                             End If

@@ -168,12 +168,12 @@ Public Class ReceiptReportForm2
             ' percent gives a discount of 50. Amount mode derives the percent: 50 against 500
             ' gives 10.
             If discountByPercent Then
-                discountAmount = CDbl(Format(baseAmount * discountPercent / 100, AppState.TempPath))
+                discountAmount = CDbl(Format(baseAmount * discountPercent / 100, AppState.AmountFormat))
             Else
                 ' With no positive base the percent is left as passed in, which avoids
                 ' dividing by zero. The Finally block still runs.
                 If baseAmount <= 0 Then Exit Sub
-                discountPercent = CDbl(Format(100 * discountAmount / baseAmount, AppState.TempPath))
+                discountPercent = CDbl(Format(100 * discountAmount / baseAmount, AppState.AmountFormat))
             End If
         Catch ex As Exception
             AppState.HandleError(errorPrefix & GetString2(334080), ex.Message, "")
@@ -454,28 +454,28 @@ Public Class ReceiptReportForm2
                 End If
             Next
 
-            frI.FindTextObject(GetString2(334680), reportDocument1).Text = Format(invoiceRange, AppState.TempPath)
+            frI.FindTextObject(GetString2(334680), reportDocument1).Text = Format(invoiceRange, AppState.AmountFormat)
 
             ' A value other than the unpriced marker is printed as a formatted number. The
             ' marker itself is printed as it stands.
             If adjustmentItemDescription <> AppState.ConnectionTag Then
-                frI.FindTextObject(GetString2(334684), reportDocument1).Text = Format(Val(adjustmentItemDescription), AppState.TempPath)
-                frI.FindTextObject(GetString2(334688), reportDocument1).Text = Format(cashInPayments, AppState.TempPath)
+                frI.FindTextObject(GetString2(334684), reportDocument1).Text = Format(Val(adjustmentItemDescription), AppState.AmountFormat)
+                frI.FindTextObject(GetString2(334688), reportDocument1).Text = Format(cashInPayments, AppState.AmountFormat)
             Else
                 frI.FindTextObject(GetString2(334692), reportDocument1).Text = adjustmentItemDescription
                 frI.FindTextObject(GetString2(334696), reportDocument1).Text = adjustmentItemDescription
             End If
 
             If generalAdjustmentItemDescription <> AppState.ConnectionTag Then
-                frI.FindTextObject(GetString2(334700), reportDocument1).Text = Format(Val(generalAdjustmentItemDescription), AppState.TempPath)
-                frI.FindTextObject(GetString2(334704), reportDocument1).Text = Format(cashOutPayments, AppState.TempPath)
+                frI.FindTextObject(GetString2(334700), reportDocument1).Text = Format(Val(generalAdjustmentItemDescription), AppState.AmountFormat)
+                frI.FindTextObject(GetString2(334704), reportDocument1).Text = Format(cashOutPayments, AppState.AmountFormat)
             Else
                 frI.FindTextObject(GetString2(334708), reportDocument1).Text = generalAdjustmentItemDescription
                 frI.FindTextObject(GetString2(334712), reportDocument1).Text = generalAdjustmentItemDescription
             End If
 
             If category <> AppState.ConnectionTag Then
-                frI.FindTextObject(GetString2(334716), reportDocument1).Text = Format(Val(category), AppState.TempPath)
+                frI.FindTextObject(GetString2(334716), reportDocument1).Text = Format(Val(category), AppState.AmountFormat)
             Else
                 frI.FindTextObject(GetString2(334720), reportDocument1).Text = category
             End If
@@ -645,12 +645,12 @@ Public Class ReceiptReportForm2
             ElseIf creditTotal <> 0 And AppState.IsCodeExpanded Then
                 dr = dtSource.NewRow()
                 dr(GetString2(335008)) = AppState.CodeTitle
-                dr(GetString2(335012)) = Format(Convert.ToDouble(creditTotal), AppState.TempPath)
+                dr(GetString2(335012)) = Format(Convert.ToDouble(creditTotal), AppState.AmountFormat)
                 dtSource.Rows.Add(dr)
             ElseIf creditTotal > 0 And dtCreditLines.Rows.Count = 0 And Not AppState.IsCodeExpanded Then
                 dr = dtSource.NewRow()
                 dr(GetString2(335016)) = AppState.CodeTitle
-                dr(GetString2(335020)) = Format(Convert.ToDouble(creditTotal), AppState.TempPath)
+                dr(GetString2(335020)) = Format(Convert.ToDouble(creditTotal), AppState.AmountFormat)
                 dtSource.Rows.Add(dr)
             End If
 
@@ -668,12 +668,12 @@ Public Class ReceiptReportForm2
             ElseIf adjustmentTotal <> 0 And AppState.IsCodeExpanded Then
                 dr = dtSource.NewRow()
                 dr(GetString2(335032)) = AppState.CodeKey
-                dr(GetString2(335036)) = Format(Convert.ToDouble(adjustmentTotal), AppState.TempPath)
+                dr(GetString2(335036)) = Format(Convert.ToDouble(adjustmentTotal), AppState.AmountFormat)
                 dtSource.Rows.Add(dr)
             ElseIf adjustmentTotal > 0 And dtAdjustmentLines.Rows.Count = 0 And Not AppState.IsCodeExpanded Then
                 dr = dtSource.NewRow()
                 dr(GetString2(335040)) = AppState.CodeKey
-                dr(GetString2(335044)) = Format(Convert.ToDouble(adjustmentTotal), AppState.TempPath)
+                dr(GetString2(335044)) = Format(Convert.ToDouble(adjustmentTotal), AppState.AmountFormat)
                 dtSource.Rows.Add(dr)
             End If
 
@@ -696,9 +696,9 @@ Public Class ReceiptReportForm2
             ' has to come after the payment and credit rows are added.
             For i = 0 To dtSource.Rows.Count - 1
                 If Not IsDBNull(dtSource.Rows(i)(GetString2(335048))) AndAlso dtSource.Rows(i)(GetString2(335052)) <> AppState.ConnectionTag Then
-                    lineTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335056))), AppState.TempPath))
-                    pricedTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335060))), AppState.TempPath))
-                    grossTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335064))), AppState.TempPath))
+                    lineTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335056))), AppState.AmountFormat))
+                    pricedTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335060))), AppState.AmountFormat))
+                    grossTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335064))), AppState.AmountFormat))
                 End If
             Next
 
@@ -708,7 +708,7 @@ Public Class ReceiptReportForm2
 
             dr = dtSource.NewRow()
             dr(GetString2(335068)) = GetString2(335072)
-            dr(GetString2(335076)) = Format(discountAmount, AppState.TempPath)
+            dr(GetString2(335076)) = Format(discountAmount, AppState.AmountFormat)
             ' discountValue is read back from the formatted text so that the subtraction below
             ' uses the figure that is printed.
             discountValue = Val(dr(GetString2(335080)))
@@ -735,20 +735,20 @@ Public Class ReceiptReportForm2
             ' the balance. Example: 500 - 50 = 450. Without any priced item but with unpriced
             ' ones the cell shows the marker.
             If totalCharges > 0 Or (pricedCount > 0 Or otherCount > 0) Then
-                dr(GetString2(335128)) = CDbl(Format(totalCharges, AppState.TempPath)) - discountValue
+                dr(GetString2(335128)) = CDbl(Format(totalCharges, AppState.AmountFormat)) - discountValue
                 totalCharges = CDbl(dr(GetString2(335132)))
             ElseIf unpricedTotal > 0 Or otherCharges > 0 Or (unpricedCount > 0 Or otherUnpricedCount > 0) Then
                 dr(GetString2(335136)) = AppState.ConnectionTag
             Else
-                dr(GetString2(335140)) = Format(0, AppState.TempPath)
+                dr(GetString2(335140)) = Format(0, AppState.AmountFormat)
             End If
 
             If totalPayments > 0 Or paidCount > 0 Then
-                dr(GetString2(335144)) = Format(totalPayments, AppState.TempPath)
+                dr(GetString2(335144)) = Format(totalPayments, AppState.AmountFormat)
             ElseIf unappliedPayments > 0 Or unpaidCount > 0 Then
                 dr(GetString2(335148)) = AppState.ConnectionTag
             Else
-                dr(GetString2(335152)) = Format(0, AppState.TempPath)
+                dr(GetString2(335152)) = Format(0, AppState.AmountFormat)
             End If
             dtSource.Rows.Add(dr)
 
@@ -757,11 +757,11 @@ Public Class ReceiptReportForm2
             dr = dtSource.NewRow()
             dr(GetString2(335156)) = GetString2(335160)
             If pricedCount > 0 Or otherCount > 0 Or paidCount > 0 Then
-                dr(GetString2(335164)) = Format(totalCharges - totalPayments, AppState.TempPath)
+                dr(GetString2(335164)) = Format(totalCharges - totalPayments, AppState.AmountFormat)
             ElseIf unpaidCount > 0 Then
                 dr(GetString2(335168)) = AppState.ConnectionTag
             Else
-                dr(GetString2(335172)) = Format(0, AppState.TempPath)
+                dr(GetString2(335172)) = Format(0, AppState.AmountFormat)
             End If
             dtSource.Rows.Add(dr)
 
@@ -904,9 +904,9 @@ Public Class ReceiptReportForm2
                 ' The fixed rate replaces the row's own price only when applyRate is set and
                 ' currentDate falls within the row's two dates.
                 If currentDate >= dtRows.Rows(j)(GetString2(335288)) And currentDate <= dtRows.Rows(j)(GetString2(335292)) And applyRate Then
-                    price = CDbl(Format(rate, AppState.TempPath))
+                    price = CDbl(Format(rate, AppState.AmountFormat))
                 Else
-                    price = CDbl(Format(dtRows.Rows(j)(GetString2(335296)), AppState.TempPath))
+                    price = CDbl(Format(dtRows.Rows(j)(GetString2(335296)), AppState.AmountFormat))
                 End If
 
                 newRow(GetString2(335300)) = IIf(dtRows.Rows(j)(GetString2(335304)).Equals(dtRows.Rows(j)(GetString2(335308))), Format(dtRows.Rows(j)(GetString2(335312)), AppState.ReportFilter), Format(dtRows.Rows(j)(GetString2(335316)), AppState.ReportFilter) & GetString2(335320) & Format(dtRows.Rows(j)(GetString2(335324)), AppState.ReportFilter)) & GetString2(335328) & AppState.AppName & GetString2(335332)
@@ -924,9 +924,9 @@ Public Class ReceiptReportForm2
                 End If
 
                 If currentDate >= dtRows.Rows(j)(GetString2(335348)) And currentDate <= dtRows.Rows(j)(GetString2(335352)) And applyRate Then
-                    price = CDbl(Format(rate, AppState.TempPath))
+                    price = CDbl(Format(rate, AppState.AmountFormat))
                 Else
-                    price = CDbl(Format(dtRows.Rows(j)(GetString2(335356)), AppState.TempPath))
+                    price = CDbl(Format(dtRows.Rows(j)(GetString2(335356)), AppState.AmountFormat))
                 End If
 
                 If Not groupByPeriod Then
@@ -945,9 +945,9 @@ Public Class ReceiptReportForm2
                 ' AppState.ConnectionTag in both amount cells. Later steps treat that tag as
                 ' "no amount".
                 If dtRows.Rows(j)(GetString2(335440)) = True Then
-                    newRow(GetString2(335444)) = Format(price, AppState.TempPath)
-                    newRow(GetString2(335448)) = Format(dtRows.Rows(j)(GetString2(335452)), AppState.TempPath)
-                    paymentSum = paymentSum + Val(Format(dtRows.Rows(j)(GetString2(335456)), AppState.TempPath))
+                    newRow(GetString2(335444)) = Format(price, AppState.AmountFormat)
+                    newRow(GetString2(335448)) = Format(dtRows.Rows(j)(GetString2(335452)), AppState.AmountFormat)
+                    paymentSum = paymentSum + Val(Format(dtRows.Rows(j)(GetString2(335456)), AppState.AmountFormat))
                     ' One priced row is enough to turn showDetails off for the whole
                     ' statement. GroupDetailRows then merges amounts by name instead of
                     ' listing names with the unpriced marker.
@@ -955,7 +955,7 @@ Public Class ReceiptReportForm2
                     creditSum = creditSum + Convert.ToDouble(dtRows.Rows(j)(GetString2(335460)))
                     pricedItems += 1
                 Else
-                    unpricedAmount = unpricedAmount + CDbl(Format(price, AppState.TempPath))
+                    unpricedAmount = unpricedAmount + CDbl(Format(price, AppState.AmountFormat))
                     unpricedUnits = unpricedUnits + dtRows.Rows(j)(GetString2(335464))
                     unpricedItems += 1
                     newRow(GetString2(335468)) = AppState.ConnectionTag
@@ -1087,15 +1087,15 @@ Public Class ReceiptReportForm2
                         ' e.g. 12.50 + 7.50 = 20.00. A marker is replaced by a number. A
                         ' number is never replaced by a marker.
                         If existingCharge(GetString2(335644)) <> AppState.ConnectionTag And dtDetailRows.Rows(j)(GetString2(335648)) <> AppState.ConnectionTag Then
-                            existingCharge(GetString2(335652)) = Val(existingCharge(GetString2(335656))) + Val(Format(Val(dtDetailRows.Rows(j)(GetString2(335660))), AppState.TempPath))
+                            existingCharge(GetString2(335652)) = Val(existingCharge(GetString2(335656))) + Val(Format(Val(dtDetailRows.Rows(j)(GetString2(335660))), AppState.AmountFormat))
                         ElseIf existingCharge(GetString2(335664)) = AppState.ConnectionTag And dtDetailRows.Rows(j)(GetString2(335668)) <> AppState.ConnectionTag Then
-                            existingCharge(GetString2(335672)) = Format(dtDetailRows.Rows(j)(GetString2(335676)), AppState.TempPath)
+                            existingCharge(GetString2(335672)) = Format(dtDetailRows.Rows(j)(GetString2(335676)), AppState.AmountFormat)
                         End If
                         dtCharges.AcceptChanges()
                     Else
                         newCharge = dtCharges.NewRow()
                         newCharge(GetString2(335680)) = dtDetailRows.Rows(j)(GetString2(335684))
-                        newCharge(GetString2(335688)) = Format(Val(dtDetailRows.Rows(j)(GetString2(335692))), AppState.TempPath)
+                        newCharge(GetString2(335688)) = Format(Val(dtDetailRows.Rows(j)(GetString2(335692))), AppState.AmountFormat)
                         If newCharge(GetString2(335696)) = AppState.ExportFileName Then
                             dtCharges.Rows.InsertAt(newCharge, 0)
                         Else
@@ -1164,9 +1164,9 @@ Public Class ReceiptReportForm2
                 ' their marker. Any other line is printed, without an amount, only when it
                 ' comes first.
                 If dtLines.Rows(i)(GetString2(335836)) <> GetString2(335840) And dtLines.Rows(i)(GetString2(335844)) <> AppState.ConnectionTag Then
-                    chargeSum += Val(Format(Val(dtLines.Rows(i)(GetString2(335848))), AppState.TempPath))
+                    chargeSum += Val(Format(Val(dtLines.Rows(i)(GetString2(335848))), AppState.AmountFormat))
                     lastIndex = dtSource.Rows.Count
-                    row(GetString2(335852)) = Format(Val(dtLines.Rows(i)(GetString2(335856))), AppState.TempPath)
+                    row(GetString2(335852)) = Format(Val(dtLines.Rows(i)(GetString2(335856))), AppState.AmountFormat)
                     dtSource.Rows.Add(row)
                 ElseIf dtLines.Rows(i)(GetString2(335860)) = AppState.ConnectionTag Then
                     row(GetString2(335864)) = dtLines.Rows(i)(GetString2(335868))
@@ -1175,7 +1175,7 @@ Public Class ReceiptReportForm2
                     dtSource.Rows.Add(row)
                 End If
             Next
-            pricedTotal = Val(Format(pricedTotal, AppState.TempPath))
+            pricedTotal = Val(Format(pricedTotal, AppState.AmountFormat))
             ' Makes the printed charge lines add up exactly to pricedTotal. Each line is
             ' formatted on its own, so the sum can drift from the total. The difference goes
             ' onto the last numeric line added. Example: three lines of 33.33 sum to 99.99
@@ -1184,7 +1184,7 @@ Public Class ReceiptReportForm2
             ' is adjusted.
             If pricedTotal <> chargeSum And lastIndex <> -1 And lastIndex <= dtSource.Rows.Count Then
                 row = dtSource.Rows(lastIndex)
-                row(GetString2(335872)) = Format(Val(row(GetString2(335876))) - (chargeSum - pricedTotal), AppState.TempPath)
+                row(GetString2(335872)) = Format(Val(row(GetString2(335876))) - (chargeSum - pricedTotal), AppState.AmountFormat)
                 dtSource.AcceptChanges()
             End If
         Catch ex As Exception
@@ -1201,7 +1201,7 @@ Public Class ReceiptReportForm2
                 row(GetString2(335884)) = dtLines.Rows(i)(GetString2(335888))
                 ' Lines with an empty amount are printed only in first place, as a label row.
                 If dtLines.Rows(i)(GetString2(335892)) <> AppState.ConnectionTag And dtLines.Rows(i)(GetString2(335896)) <> GetString2(335900) And dtLines.Rows(i)(GetString2(335904)) <> "" Then
-                    row(GetString2(335908)) = Format(Val(dtLines.Rows(i)(GetString2(335912))), AppState.TempPath)
+                    row(GetString2(335908)) = Format(Val(dtLines.Rows(i)(GetString2(335912))), AppState.AmountFormat)
                     dtSource.Rows.Add(row)
                 ElseIf dtLines.Rows(i)(GetString2(335916)) = AppState.ConnectionTag Then
                     row(GetString2(335920)) = dtLines.Rows(i)(GetString2(335924))
@@ -1223,7 +1223,7 @@ Public Class ReceiptReportForm2
             ' Numeric credit amounts are listed only when details are hidden. There is no Try
             ' here, so errors reach the handler in getLowerFrame.
             If dtLines.Rows(i)(GetString2(335940)) <> AppState.ConnectionTag And dtLines.Rows(i)(GetString2(335944)) <> GetString2(335948) And Not detailsVisible Then
-                row(GetString2(335952)) = Format(Val(dtLines.Rows(i)(GetString2(335956))), AppState.TempPath)
+                row(GetString2(335952)) = Format(Val(dtLines.Rows(i)(GetString2(335956))), AppState.AmountFormat)
                 dtSource.Rows.Add(row)
             ElseIf dtLines.Rows(i)(GetString2(335960)) = AppState.ConnectionTag Then
                 row(GetString2(335964)) = dtLines.Rows(i)(GetString2(335968))
@@ -1345,7 +1345,7 @@ Public Class ReceiptReportForm2
                         serviceRow = dtRentals.NewRow()
                         serviceRow(GetString2(336180)) = ""
                         serviceRow(GetString2(336184)) = GetString2(336188)
-                        serviceRow(GetString2(336192)) = Format(rentalReader(GetString2(336196)), AppState.ReportFilter) & GetString2(336200) & rentalReader(GetString2(336204)) & GetString2(336208) & Format(rentalReader(GetString2(336212)), AppState.TempPath) & GetString2(336216) & rentalReader(GetString2(336220)) & GetString2(336224) & rentalReader(GetString2(336228)) & IIf(rentalReader(GetString2(336232)) = "", "", GetString2(336236) & rentalReader(GetString2(336240)))
+                        serviceRow(GetString2(336192)) = Format(rentalReader(GetString2(336196)), AppState.ReportFilter) & GetString2(336200) & rentalReader(GetString2(336204)) & GetString2(336208) & Format(rentalReader(GetString2(336212)), AppState.AmountFormat) & GetString2(336216) & rentalReader(GetString2(336220)) & GetString2(336224) & rentalReader(GetString2(336228)) & IIf(rentalReader(GetString2(336232)) = "", "", GetString2(336236) & rentalReader(GetString2(336240)))
                         serviceRow(GetString2(336244)) = rentalReader(GetString2(336248))
                         serviceRow(GetString2(336252)) = rentalIndex
                         dtRentals.Rows.Add(serviceRow)
@@ -1449,19 +1449,19 @@ Public Class ReceiptReportForm2
                         ElseIf isFirst Then
                             row = dtSource.NewRow()
                             row(GetString2(336460)) = dtRentals.Rows(j)(GetString2(336464))
-                            row(GetString2(336468)) = Format(Val(dtRentals.Rows(j)(GetString2(336472))), AppState.TempPath)
+                            row(GetString2(336468)) = Format(Val(dtRentals.Rows(j)(GetString2(336472))), AppState.AmountFormat)
                             isFirst = False
                             dtSource.Rows.Add(row)
                             If Val(dtRentals.Rows(j)(GetString2(336476))) <> CDbl(GetString2(336480)) Then
                                 row = dtSource.NewRow()
                                 row(GetString2(336484)) = dtRentals.Rows(j)(GetString2(336488))
-                                row(GetString2(336492)) = Format(Val(dtRentals.Rows(j)(GetString2(336496))), AppState.TempPath)
+                                row(GetString2(336492)) = Format(Val(dtRentals.Rows(j)(GetString2(336496))), AppState.AmountFormat)
                                 dtSource.Rows.Add(row)
                             End If
                         ElseIf Val(dtRentals.Rows(j)(GetString2(336500))) <> CDbl(GetString2(336504)) Then
                             row = dtSource.NewRow()
                             row(GetString2(336508)) = dtRentals.Rows(j)(GetString2(336512))
-                            row(GetString2(336516)) = Format(Val(dtRentals.Rows(j)(GetString2(336520))), AppState.TempPath)
+                            row(GetString2(336516)) = Format(Val(dtRentals.Rows(j)(GetString2(336520))), AppState.AmountFormat)
                             dtSource.Rows.Add(row)
                         End If
                     End If
@@ -1601,7 +1601,7 @@ Public Class ReceiptReportForm2
                 End If
 
                 If dtPayments.Rows(i)(GetString2(336772)) = True Then
-                    row(GetString2(336776)) = Format(CDbl(dtPayments.Rows(i)(GetString2(336780))), AppState.TempPath)
+                    row(GetString2(336776)) = Format(CDbl(dtPayments.Rows(i)(GetString2(336780))), AppState.AmountFormat)
                     paidCount += 1
                 Else
                     ' unappliedPayments leaves out the value-1 rows and card payments. Every
@@ -1621,7 +1621,7 @@ Public Class ReceiptReportForm2
                     reversalRow = dtSource.NewRow()
                     reversalRow(GetString2(336804)) = Format(dtPayments.Rows(i)(GetString2(336808)), AppState.DateFormat) & GetString2(336812) & dtPayments.Rows(i)(GetString2(336816)) & cardText
                     If dtPayments.Rows(i)(GetString2(336820)) = True Then
-                        reversalRow(GetString2(336824)) = Format(-1 * Val(row(GetString2(336828))), AppState.TempPath)
+                        reversalRow(GetString2(336824)) = Format(-1 * Val(row(GetString2(336828))), AppState.AmountFormat)
                     Else
                         reversalRow(GetString2(336832)) = row(GetString2(336836))
                     End If
@@ -1637,7 +1637,7 @@ Public Class ReceiptReportForm2
                 reversalRow = Nothing
             Next
             ' depositTotal is a field that starts at zero only from its initializer.
-            frI.FindTextObject(GetString2(336848), reportDocument1).Text = Format(depositTotal, AppState.TempPath)
+            frI.FindTextObject(GetString2(336848), reportDocument1).Text = Format(depositTotal, AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(errorPrefix & GetString2(336852), ex.Message, "")
         Finally
@@ -1694,7 +1694,7 @@ Public Class ReceiptReportForm2
                             keyValues(0) = CDate(dtRows.Rows(rowIndex)(GetString2(336900))).Date.ToShortDateString()
                             keyValues(1) = GetString2(336904) & reader(GetString2(336908))
                             If isPriced Then
-                                keyValues(2) = Format(Val(reader(GetString2(336912))), AppState.TempPath)
+                                keyValues(2) = Format(Val(reader(GetString2(336912))), AppState.AmountFormat)
                             Else
                                 keyValues(2) = AppState.ConnectionTag
                             End If
@@ -1711,7 +1711,7 @@ Public Class ReceiptReportForm2
                                     ' Adds one more day's share to a detail row already found
                                     ' under the same key. Example: amount 300 over dayCount 3
                                     ' at a percent of 10 adds 300 / 3 * 10 / 100 = 10.
-                                    detailRow(GetString2(336924)) = Format(Val(detailRow(GetString2(336928))) + Val(Val(Val(dtRows.Rows(rowIndex)(GetString2(336932))) / dayCount) * Val(reader(GetString2(336936))) / 100), AppState.TempPath)
+                                    detailRow(GetString2(336924)) = Format(Val(detailRow(GetString2(336928))) + Val(Val(Val(dtRows.Rows(rowIndex)(GetString2(336932))) / dayCount) * Val(reader(GetString2(336936))) / 100), AppState.AmountFormat)
                                 End If
                                 dtTarget.AcceptChanges()
                             Else
@@ -1723,11 +1723,11 @@ Public Class ReceiptReportForm2
                                 detailRow(GetString2(336972)) = dtRows.Rows(rowIndex)(GetString2(336976))
                                 detailRow(GetString2(336980)) = GetString2(336984) & reader(GetString2(336988))
                                 If isPriced Then
-                                    detailRow(GetString2(336992)) = Format(Val(reader(GetString2(336996))), AppState.TempPath)
+                                    detailRow(GetString2(336992)) = Format(Val(reader(GetString2(336996))), AppState.AmountFormat)
                                     ' First day's share for a new detail row, using the same
                                     ' arithmetic as the merge above. Example: 300 / 3 at 10
                                     ' percent gives 10.
-                                    detailRow(GetString2(337000)) = Format(Val(Val(detailRow(GetString2(337004))) * Val(detailRow(GetString2(337008)) / dayCount) / 100), AppState.TempPath)
+                                    detailRow(GetString2(337000)) = Format(Val(Val(detailRow(GetString2(337004))) * Val(detailRow(GetString2(337008)) / dayCount) / 100), AppState.AmountFormat)
                                 ElseIf Not isPriced Then
                                     detailRow(GetString2(337012)) = AppState.ConnectionTag
                                     detailRow(GetString2(337016)) = AppState.ConnectionTag
@@ -1740,18 +1740,18 @@ Public Class ReceiptReportForm2
                 ElseIf dtRows.Rows(rowIndex)(GetString2(337028)) <> GetString2(337032) And dtRows.Rows(rowIndex)(GetString2(337036)) <> GetString2(337040) Then
                     emptyRow = dtTarget.NewRow()
                     emptyRow(GetString2(337044)) = currentDay
-                    emptyRow(GetString2(337048)) = Format(price, AppState.TempPath)
+                    emptyRow(GetString2(337048)) = Format(price, AppState.AmountFormat)
                     emptyRow(GetString2(337052)) = dtRows.Rows(rowIndex)(GetString2(337056))
                     emptyRow(GetString2(337060)) = dtRows.Rows(rowIndex)(GetString2(337064))
                     emptyRow(GetString2(337068)) = AppState.ExportFileName
                     If isPriced Then
                         ' On a day with no detail rows the whole per-day amount is used.
                         ' Example: 300 over 3 days gives 100.
-                        emptyRow(GetString2(337072)) = Format(dtRows.Rows(rowIndex)(GetString2(337076)) / dayCount, AppState.TempPath)
+                        emptyRow(GetString2(337072)) = Format(dtRows.Rows(rowIndex)(GetString2(337076)) / dayCount, AppState.AmountFormat)
                         If AppState.IsCodeExpanded Then
                             dtRows.Rows(rowIndex)(GetString2(337080)) = dtRows.Rows(rowIndex)(GetString2(337084)) - dtRows.Rows(rowIndex)(GetString2(337088)) - dtRows.Rows(rowIndex)(GetString2(337092))
                         End If
-                        emptyRow(GetString2(337096)) = Format(dtRows.Rows(rowIndex)(GetString2(337100)) / dayCount, AppState.TempPath)
+                        emptyRow(GetString2(337096)) = Format(dtRows.Rows(rowIndex)(GetString2(337100)) / dayCount, AppState.AmountFormat)
                     Else
                         emptyRow(GetString2(337104)) = AppState.ConnectionTag
                         emptyRow(GetString2(337108)) = AppState.ConnectionTag
@@ -1904,9 +1904,9 @@ Public Class ReceiptReportForm2
                 ElseIf dtCredits.Rows(i)(GetString2(337312)) = False Then
                     row(GetString2(337316)) = AppState.ConnectionTag
                 ElseIf dtCredits.Rows(i)(GetString2(337320)) = True And dtCredits.Rows(i)(GetString2(337324)) = True Then
-                    row(GetString2(337328)) = Format(CDbl(dtCredits.Rows(i)(GetString2(337332))), AppState.TempPath)
+                    row(GetString2(337328)) = Format(CDbl(dtCredits.Rows(i)(GetString2(337332))), AppState.AmountFormat)
                 ElseIf dtCredits.Rows(i)(GetString2(337336)) = True Then
-                    row(GetString2(337340)) = Format(CDbl(dtCredits.Rows(i)(GetString2(337344))) * -1, AppState.TempPath)
+                    row(GetString2(337340)) = Format(CDbl(dtCredits.Rows(i)(GetString2(337344))) * -1, AppState.AmountFormat)
                 End If
                 row(GetString2(337348)) = 0
                 dtSource.Rows.Add(row)

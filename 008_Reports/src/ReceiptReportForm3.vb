@@ -488,11 +488,11 @@ Partial Public Class ReceiptReportForm3
                 ' Only flagged rows carry a formatted amount and count toward the total. All
                 ' other rows show AppState.ConnectionTag in the amount cell.
                 If reader(Resources2.StringTable.GetString2(348752)) = True Then
-                    NewRow(Resources2.StringTable.GetString2(348756)) = Format(reader(Resources2.StringTable.GetString2(348760)), AppState.TempPath)
-                    ' Each amount is added after formatting with AppState.TempPath and
+                    NewRow(Resources2.StringTable.GetString2(348756)) = Format(reader(Resources2.StringTable.GetString2(348760)), AppState.AmountFormat)
+                    ' Each amount is added after formatting with AppState.AmountFormat and
                     ' converting back to Double. Any rounding the format applies is therefore
                     ' taken per row, before summing.
-                    Total += Format(reader(Resources2.StringTable.GetString2(348764)), AppState.TempPath)
+                    Total += Format(reader(Resources2.StringTable.GetString2(348764)), AppState.AmountFormat)
                     ' A single flagged row from any source switches the total cell from
                     ' ConnectionTag to the numeric total.
                     BillTotalArrow = False
@@ -527,8 +527,8 @@ Partial Public Class ReceiptReportForm3
                 End If
                 NewRow(Resources2.StringTable.GetString2(348860)) = reader(Resources2.StringTable.GetString2(348864))
                 If reader(Resources2.StringTable.GetString2(348868)) = True Then
-                    NewRow(Resources2.StringTable.GetString2(348872)) = Format(reader(Resources2.StringTable.GetString2(348876)), AppState.TempPath)
-                    Total += Format(reader(Resources2.StringTable.GetString2(348880)), AppState.TempPath)
+                    NewRow(Resources2.StringTable.GetString2(348872)) = Format(reader(Resources2.StringTable.GetString2(348876)), AppState.AmountFormat)
+                    Total += Format(reader(Resources2.StringTable.GetString2(348880)), AppState.AmountFormat)
                     BillTotalArrow = False
                 Else
                     NewRow(Resources2.StringTable.GetString2(348884)) = AppState.ConnectionTag
@@ -565,8 +565,8 @@ Partial Public Class ReceiptReportForm3
                     End If
                     NewRow(Resources2.StringTable.GetString2(348976)) = reader(Resources2.StringTable.GetString2(348980))
                     If reader(Resources2.StringTable.GetString2(348984)) = True Then
-                        NewRow(Resources2.StringTable.GetString2(348988)) = Format(reader(Resources2.StringTable.GetString2(348992)), AppState.TempPath)
-                        Total += Format(reader(Resources2.StringTable.GetString2(348996)), AppState.TempPath)
+                        NewRow(Resources2.StringTable.GetString2(348988)) = Format(reader(Resources2.StringTable.GetString2(348992)), AppState.AmountFormat)
+                        Total += Format(reader(Resources2.StringTable.GetString2(348996)), AppState.AmountFormat)
                         BillTotalArrow = False
                     Else
                         NewRow(Resources2.StringTable.GetString2(349000)) = AppState.ConnectionTag
@@ -583,7 +583,7 @@ Partial Public Class ReceiptReportForm3
             If BillTotalArrow Then
                 controller.FindTextObject(Resources2.StringTable.GetString2(349004), report).Text = AppState.ConnectionTag
             Else
-                controller.FindTextObject(Resources2.StringTable.GetString2(349008), report).Text = Format(Total, AppState.TempPath)
+                controller.FindTextObject(Resources2.StringTable.GetString2(349008), report).Text = Format(Total, AppState.AmountFormat)
             End If
 
         Catch ex As SqlClient.SqlException

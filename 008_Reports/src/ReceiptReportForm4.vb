@@ -207,7 +207,7 @@ Public Class ReceiptReportForm4
             ' _grandTotal.
             UpdateGrand()
 
-            _rptController.FindTextObject("Field_GRANDTOTALVAL", _objCR).Text = Format(_grandTotal, AppState.TempPath)
+            _rptController.FindTextObject("Field_GRANDTOTALVAL", _objCR).Text = Format(_grandTotal, AppState.AmountFormat)
 
             AddAddressee()
 

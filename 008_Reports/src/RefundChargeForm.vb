@@ -82,7 +82,7 @@ Public Class RefundChargeForm
 
                 .Columns(6).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns(6).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns(6).DefaultCellStyle.Format = AppState.TempPath
+                .Columns(6).DefaultCellStyle.Format = AppState.AmountFormat
 
             End With
         Catch ex As Exception
@@ -439,9 +439,9 @@ Public Class RefundChargeForm
                 ' and balance 40.00.
                 .Price = dUnitCharge
                 .Discount = dUnitCharge
-                ' Tax passes through the same AppState.TempPath format that the grid's Total
+                ' Tax passes through the same AppState.AmountFormat format that the grid's Total
                 ' column uses.
-                .Tax = CDbl(Format(AppState.OutputAmount01, AppState.TempPath))
+                .Tax = CDbl(Format(AppState.OutputAmount01, AppState.AmountFormat))
                 .Total = 0
                 .IsPaid = False
                 .IsCredit = True

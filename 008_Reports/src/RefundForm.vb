@@ -24,7 +24,7 @@ Public Class RefundForm
             End With
             miDays = iDays
 
-            txtOriginalAmount.Text = Format(dblAmt, TempPath)
+            txtOriginalAmount.Text = Format(dblAmt, AmountFormat)
             txtPaymentType.Text = strPaymentType
             mdblAmt = dblAmt
             ' Any other status leaves the title from the resources.
@@ -87,7 +87,7 @@ Public Class RefundForm
             mblnOK = True
             ' The amount is formatted and then converted back to Double, so it keeps only the
             ' precision of that format.
-            mdblAmt = Format(Val(txtRefundAmount.Text), TempPath)
+            mdblAmt = Format(Val(txtRefundAmount.Text), AmountFormat)
             msRemark = Trim(txtRemark.Text)
             Me.Close()
         Catch ex As Exception

@@ -556,7 +556,7 @@ Partial Public Class ReportBuilder
                         drLine(StringTable.GetString2(12016)) = lineDate
                         drLine(StringTable.GetString2(12020)) = lineReference
                         drLine(StringTable.GetString2(12024)) = AppState.CodeKey
-                        drLine(StringTable.GetString2(12028)) = Format(taxAmount, AppState.TempPath)
+                        drLine(StringTable.GetString2(12028)) = Format(taxAmount, AppState.AmountFormat)
                         drLine(StringTable.GetString2(12032)) = Val(LineType.ChargeTax)
                         drLine(StringTable.GetString2(12036)) = dr(StringTable.GetString2(12040))
                         drLine(StringTable.GetString2(12044)) = False
@@ -741,8 +741,8 @@ Partial Public Class ReportBuilder
                                     drTarget = dtTaxes.NewRow
                                     drTarget(StringTable.GetString2(12228)) = drSource(StringTable.GetString2(12232))
                                     drTarget(StringTable.GetString2(12236)) = drSource(StringTable.GetString2(12240))
-                                    drTarget(StringTable.GetString2(12244)) = Format(Val(drSource(StringTable.GetString2(12248))), AppState.TempPath)
-                                    runningTotal = CDbl(Format(runningTotal + Val(drSource(StringTable.GetString2(12252))), AppState.TempPath))
+                                    drTarget(StringTable.GetString2(12244)) = Format(Val(drSource(StringTable.GetString2(12248))), AppState.AmountFormat)
+                                    runningTotal = CDbl(Format(runningTotal + Val(drSource(StringTable.GetString2(12252))), AppState.AmountFormat))
                                     dtTaxes.Rows.Add(drTarget)
                                 End If
                             Next
@@ -772,8 +772,8 @@ Partial Public Class ReportBuilder
                                 ' while the tip fallback below takes the rate value as the
                                 ' amount. Example: a base of 100.00 with a rate of 5 gives
                                 ' 5.00 here and 5 for tip.
-                                drTarget(StringTable.GetString2(12280)) = Format(baseAmount * Val(vwRates(0)(StringTable.GetString2(12284))) / 100, AppState.TempPath)
-                                runningTotal = CDbl(Format(runningTotal + Val(drTarget(StringTable.GetString2(12288))), AppState.TempPath))
+                                drTarget(StringTable.GetString2(12280)) = Format(baseAmount * Val(vwRates(0)(StringTable.GetString2(12284))) / 100, AppState.AmountFormat)
+                                runningTotal = CDbl(Format(runningTotal + Val(drTarget(StringTable.GetString2(12288))), AppState.AmountFormat))
                                 dtTaxes.Rows.Add(drTarget)
                             End If
                             vwRates.RowFilter = ""
@@ -821,7 +821,7 @@ Partial Public Class ReportBuilder
                                     drTarget(StringTable.GetString2(12336)) = drSource(StringTable.GetString2(12340))
                                     drTarget(StringTable.GetString2(12344)) = drSource(StringTable.GetString2(12348))
                                     drTarget(StringTable.GetString2(12352)) = drSource(StringTable.GetString2(12356))
-                                    runningTotal = CDbl(Format(runningTotal + Val(drSource(StringTable.GetString2(12360))), AppState.TempPath))
+                                    runningTotal = CDbl(Format(runningTotal + Val(drSource(StringTable.GetString2(12360))), AppState.AmountFormat))
                                     dtTaxes.Rows.Add(drTarget)
                                 End If
                             Next
@@ -837,8 +837,8 @@ Partial Public Class ReportBuilder
                                 drTarget = dtTaxes.NewRow
                                 drTarget(StringTable.GetString2(12380)) = -2
                                 drTarget(StringTable.GetString2(12384)) = AppState.CodeTitle
-                                drTarget(StringTable.GetString2(12388)) = Format(Val(vwRates(0)(StringTable.GetString2(12392))), AppState.TempPath)
-                                runningTotal = CDbl(Format(runningTotal + Val(drTarget(StringTable.GetString2(12396))), AppState.TempPath))
+                                drTarget(StringTable.GetString2(12388)) = Format(Val(vwRates(0)(StringTable.GetString2(12392))), AppState.AmountFormat)
+                                runningTotal = CDbl(Format(runningTotal + Val(drTarget(StringTable.GetString2(12396))), AppState.AmountFormat))
                                 dtTaxes.Rows.Add(drTarget)
                             End If
                             vwRates.RowFilter = ""
@@ -849,7 +849,7 @@ Partial Public Class ReportBuilder
                     'adjust the last line so the total matches the charged amount
                     If Not (runningTotal = tipAmount) And dtTaxes.Rows.Count > tipFirstRow Then
                         drSource = dtTaxes.Rows(dtTaxes.Rows.Count - 1)
-                        drSource(StringTable.GetString2(12400)) = Format(Val(drSource(StringTable.GetString2(12404))) - (runningTotal - tipAmount), AppState.TempPath)
+                        drSource(StringTable.GetString2(12400)) = Format(Val(drSource(StringTable.GetString2(12404))) - (runningTotal - tipAmount), AppState.AmountFormat)
                         dtTaxes.AcceptChanges()
                     End If
                 Else
@@ -883,7 +883,7 @@ Partial Public Class ReportBuilder
                 drSource = dtTaxes.NewRow
                 drSource(StringTable.GetString2(12448)) = taxId
                 drSource(StringTable.GetString2(12452)) = taxNames(taxId)
-                drSource(StringTable.GetString2(12456)) = Format(taxTotals(taxId), AppState.TempPath)
+                drSource(StringTable.GetString2(12456)) = Format(taxTotals(taxId), AppState.AmountFormat)
                 dtTaxes.Rows.Add(drSource)
             Next
 
@@ -1211,8 +1211,8 @@ Partial Public Class ReportBuilder
                                 If Val(drSource(StringTable.GetString2(12816))) <> 0 Then
                                     drTarget = dtTaxes.NewRow
                                     drTarget(StringTable.GetString2(12820)) = drSource(StringTable.GetString2(12824))
-                                    drTarget(StringTable.GetString2(12828)) = Format(Val(drSource(StringTable.GetString2(12832))), AppState.TempPath)
-                                    runningTotal = CDbl(Format(runningTotal + Val(drSource(StringTable.GetString2(12836))), AppState.TempPath))
+                                    drTarget(StringTable.GetString2(12828)) = Format(Val(drSource(StringTable.GetString2(12832))), AppState.AmountFormat)
+                                    runningTotal = CDbl(Format(runningTotal + Val(drSource(StringTable.GetString2(12836))), AppState.AmountFormat))
                                     dtTaxes.Rows.Add(drTarget)
                                 End If
                             Next
@@ -1228,8 +1228,8 @@ Partial Public Class ReportBuilder
                                 drTarget = dtTaxes.NewRow
                                 ' The fallback line has no id. Totals here are keyed by name.
                                 drTarget(StringTable.GetString2(12856)) = AppState.ImportFileName
-                                drTarget(StringTable.GetString2(12860)) = Format(baseAmount * Val(vwRates(0)(StringTable.GetString2(12864))) / 100, AppState.TempPath)
-                                runningTotal = CDbl(Format(runningTotal + Val(drTarget(StringTable.GetString2(12868))), AppState.TempPath))
+                                drTarget(StringTable.GetString2(12860)) = Format(baseAmount * Val(vwRates(0)(StringTable.GetString2(12864))) / 100, AppState.AmountFormat)
+                                runningTotal = CDbl(Format(runningTotal + Val(drTarget(StringTable.GetString2(12868))), AppState.AmountFormat))
                                 dtTaxes.Rows.Add(drTarget)
                             End If
                             vwRates.RowFilter = ""
@@ -1271,7 +1271,7 @@ Partial Public Class ReportBuilder
             For Each taxName In taxTotals.Keys
                 drSource = dtTaxes.NewRow
                 drSource(StringTable.GetString2(12912)) = taxName
-                drSource(StringTable.GetString2(12916)) = Format(taxTotals(taxName), AppState.TempPath)
+                drSource(StringTable.GetString2(12916)) = Format(taxTotals(taxName), AppState.AmountFormat)
                 dtTaxes.Rows.Add(drSource)
             Next
 
@@ -1399,7 +1399,7 @@ Partial Public Class ReportBuilder
                 End If
 
                 drPayment(StringTable.GetString2(13052)) = drSource(StringTable.GetString2(13056))
-                drPayment(StringTable.GetString2(13060)) = Format(CDbl(drSource(StringTable.GetString2(13064))), AppState.TempPath)
+                drPayment(StringTable.GetString2(13060)) = Format(CDbl(drSource(StringTable.GetString2(13064))), AppState.AmountFormat)
                 drPayment(StringTable.GetString2(13068)) = drSource(StringTable.GetString2(13072))
                 drPayment(StringTable.GetString2(13076)) = drSource(StringTable.GetString2(13080))
                 drPayment(StringTable.GetString2(13084)) = drSource(StringTable.GetString2(13088))
@@ -1433,7 +1433,7 @@ Partial Public Class ReportBuilder
                     drReversal = daTBArTransactions.NewRow
                     drReversal(StringTable.GetString2(13152)) = drPayment(StringTable.GetString2(13156))
                     drReversal(StringTable.GetString2(13160)) = drSource(StringTable.GetString2(13164))
-                    drReversal(StringTable.GetString2(13168)) = Format(-1 * CDbl(drSource(StringTable.GetString2(13172))), AppState.TempPath)
+                    drReversal(StringTable.GetString2(13168)) = Format(-1 * CDbl(drSource(StringTable.GetString2(13172))), AppState.AmountFormat)
                     drReversal(StringTable.GetString2(13176)) = drSource(StringTable.GetString2(13180))
                     drReversal(StringTable.GetString2(13184)) = drSource(StringTable.GetString2(13188))
                     drReversal(StringTable.GetString2(13192)) = drSource(StringTable.GetString2(13196))
@@ -1497,13 +1497,13 @@ Partial Public Class ReportBuilder
                 drReceipt(StringTable.GetString2(13256)) = dtReceipts.Rows(r)(StringTable.GetString2(13260))
                 drReceipt(StringTable.GetString2(13264)) = 0
                 drReceipt(StringTable.GetString2(13268)) = dtReceipts.Rows(r)(StringTable.GetString2(13272))
-                drReceipt(StringTable.GetString2(13276)) = Format(CDbl(dtReceipts.Rows(r)(StringTable.GetString2(13280))), AppState.TempPath)
+                drReceipt(StringTable.GetString2(13276)) = Format(CDbl(dtReceipts.Rows(r)(StringTable.GetString2(13280))), AppState.AmountFormat)
                 ' Rows with this flag True add nothing to AdjustmentTotal.
                 If dtReceipts.Rows(r)(StringTable.GetString2(13284)) = True Then
                     drReceipt(StringTable.GetString2(13288)) = 0
                 Else
                     drReceipt(StringTable.GetString2(13292)) = 1
-                    CurrentAuthorizeAmountCardholder = CDbl(Format(CurrentAuthorizeAmountCardholder + -1 * Val(drReceipt(StringTable.GetString2(13296))), AppState.TempPath))
+                    CurrentAuthorizeAmountCardholder = CDbl(Format(CurrentAuthorizeAmountCardholder + -1 * Val(drReceipt(StringTable.GetString2(13296))), AppState.AmountFormat))
                 End If
                 daTBArTransactions.Rows.Add(drReceipt)
             Next
@@ -1578,7 +1578,7 @@ Partial Public Class ReportBuilder
                     drTotal(StringTable.GetString2(13336)) = drRow(StringTable.GetString2(13340))
                     drTotal(StringTable.GetString2(13344)) = drRow(StringTable.GetString2(13348))
                     drTotal(StringTable.GetString2(13352)) = drRow(StringTable.GetString2(13356))
-                    drTotal(StringTable.GetString2(13360)) = Format(Val(drRow(StringTable.GetString2(13364))), AppState.TempPath)
+                    drTotal(StringTable.GetString2(13360)) = Format(Val(drRow(StringTable.GetString2(13364))), AppState.AmountFormat)
                     drTotal(StringTable.GetString2(13368)) = ""
                     drTotal(StringTable.GetString2(13372)) = drRow(StringTable.GetString2(13376))
                     drTotal(StringTable.GetString2(13380)) = drRow(StringTable.GetString2(13384))
@@ -1666,7 +1666,7 @@ Partial Public Class ReportBuilder
                     drTotal(StringTable.GetString2(13416)) = drSource(StringTable.GetString2(13420))
                     drTotal(StringTable.GetString2(13424)) = drSource(StringTable.GetString2(13428))
                     drTotal(StringTable.GetString2(13432)) = drSource(StringTable.GetString2(13436))
-                    drTotal(StringTable.GetString2(13440)) = Format(Val(drSource(StringTable.GetString2(13444))), AppState.TempPath)
+                    drTotal(StringTable.GetString2(13440)) = Format(Val(drSource(StringTable.GetString2(13444))), AppState.AmountFormat)
                     drTotal(StringTable.GetString2(13448)) = ""
                     drTotal(StringTable.GetString2(13452)) = drSource(StringTable.GetString2(13456))
                     drTotal(StringTable.GetString2(13460)) = drSource(StringTable.GetString2(13464))
@@ -1688,14 +1688,14 @@ Partial Public Class ReportBuilder
                     ' type.
                     If drSource(StringTable.GetString2(13496)) = 0 Then
                         drTotal(StringTable.GetString2(13500)) = ""
-                        drTotal(StringTable.GetString2(13504)) = Format(Val(drSource(StringTable.GetString2(13508))), AppState.TempPath)
+                        drTotal(StringTable.GetString2(13504)) = Format(Val(drSource(StringTable.GetString2(13508))), AppState.AmountFormat)
                         If Val(drSource(StringTable.GetString2(13512))) = 1 Then
                             drTotal(StringTable.GetString2(13516)) = Val(LineType.Deposit)
                         Else
                             drTotal(StringTable.GetString2(13520)) = Val(LineType.Payment)
                         End If
                     ElseIf drSource(StringTable.GetString2(13524)) = 1 Then
-                        drTotal(StringTable.GetString2(13528)) = Format(-1 * Val(drSource(StringTable.GetString2(13532))), AppState.TempPath)
+                        drTotal(StringTable.GetString2(13528)) = Format(-1 * Val(drSource(StringTable.GetString2(13532))), AppState.AmountFormat)
                         drTotal(StringTable.GetString2(13536)) = ""
                         drTotal(StringTable.GetString2(13540)) = Val(LineType.Credit)
                     End If
@@ -1743,7 +1743,7 @@ Partial Public Class ReportBuilder
                     drTotal(StringTable.GetString2(13564)) = drSource(StringTable.GetString2(13568))
                     drTotal(StringTable.GetString2(13572)) = drSource(StringTable.GetString2(13576))
                     drTotal(StringTable.GetString2(13580)) = drSource(StringTable.GetString2(13584))
-                    drTotal(StringTable.GetString2(13588)) = Format(Val(drSource(StringTable.GetString2(13592))), AppState.TempPath)
+                    drTotal(StringTable.GetString2(13588)) = Format(Val(drSource(StringTable.GetString2(13592))), AppState.AmountFormat)
                     drTotal(StringTable.GetString2(13596)) = ""
                     drTotal(StringTable.GetString2(13600)) = drSource(StringTable.GetString2(13604))
                     drTotal(StringTable.GetString2(13608)) = drSource(StringTable.GetString2(13612))
@@ -1761,14 +1761,14 @@ Partial Public Class ReportBuilder
                     drTotal(StringTable.GetString2(13636)) = drSource(StringTable.GetString2(13640))
                     If drSource(StringTable.GetString2(13644)) = 0 Then
                         drTotal(StringTable.GetString2(13648)) = ""
-                        drTotal(StringTable.GetString2(13652)) = Format(Val(drSource(StringTable.GetString2(13656))), AppState.TempPath)
+                        drTotal(StringTable.GetString2(13652)) = Format(Val(drSource(StringTable.GetString2(13656))), AppState.AmountFormat)
                         If Val(drSource(StringTable.GetString2(13660))) = 1 Then
                             drTotal(StringTable.GetString2(13664)) = Val(LineType.Deposit)
                         Else
                             drTotal(StringTable.GetString2(13668)) = Val(LineType.Payment)
                         End If
                     ElseIf drSource(StringTable.GetString2(13672)) = 1 Then
-                        drTotal(StringTable.GetString2(13676)) = Format(-1 * Val(drSource(StringTable.GetString2(13680))), AppState.TempPath)
+                        drTotal(StringTable.GetString2(13676)) = Format(-1 * Val(drSource(StringTable.GetString2(13680))), AppState.AmountFormat)
                         drTotal(StringTable.GetString2(13684)) = ""
                         drTotal(StringTable.GetString2(13688)) = Val(LineType.Credit)
                     End If
@@ -1805,7 +1805,7 @@ Partial Public Class ReportBuilder
                     drTotal(StringTable.GetString2(13712)) = drSource(StringTable.GetString2(13716))
                     drTotal(StringTable.GetString2(13720)) = drSource(StringTable.GetString2(13724))
                     drTotal(StringTable.GetString2(13728)) = drSource(StringTable.GetString2(13732))
-                    drTotal(StringTable.GetString2(13736)) = Format(Val(drSource(StringTable.GetString2(13740))), AppState.TempPath)
+                    drTotal(StringTable.GetString2(13736)) = Format(Val(drSource(StringTable.GetString2(13740))), AppState.AmountFormat)
                     drTotal(StringTable.GetString2(13744)) = ""
                     drTotal(StringTable.GetString2(13748)) = drSource(StringTable.GetString2(13752))
                     drTotal(StringTable.GetString2(13756)) = drSource(StringTable.GetString2(13760))
@@ -1823,14 +1823,14 @@ Partial Public Class ReportBuilder
                     drTotal(StringTable.GetString2(13784)) = drSource(StringTable.GetString2(13788))
                     If drSource(StringTable.GetString2(13792)) = 0 Then
                         drTotal(StringTable.GetString2(13796)) = ""
-                        drTotal(StringTable.GetString2(13800)) = Format(Val(drSource(StringTable.GetString2(13804))), AppState.TempPath)
+                        drTotal(StringTable.GetString2(13800)) = Format(Val(drSource(StringTable.GetString2(13804))), AppState.AmountFormat)
                         If Val(drSource(StringTable.GetString2(13808))) = 1 Then
                             drTotal(StringTable.GetString2(13812)) = Val(LineType.Deposit)
                         Else
                             drTotal(StringTable.GetString2(13816)) = Val(LineType.Payment)
                         End If
                     ElseIf drSource(StringTable.GetString2(13820)) = 1 Then
-                        drTotal(StringTable.GetString2(13824)) = Format(-1 * Val(drSource(StringTable.GetString2(13828))), AppState.TempPath)
+                        drTotal(StringTable.GetString2(13824)) = Format(-1 * Val(drSource(StringTable.GetString2(13828))), AppState.AmountFormat)
                         drTotal(StringTable.GetString2(13832)) = ""
                         drTotal(StringTable.GetString2(13836)) = Val(LineType.Credit)
                     End If

@@ -149,10 +149,10 @@ Partial Public Class ReportBuilder2
                             updatePrice = True
                             ' Format returns a string, so these two fields receive formatted text,
                             ' not a number.
-                            nr(Resources2.StringTable.GetString2(261616)) = Format(Val(.Rows(j)(Resources2.StringTable.GetString2(261620))), AppState.TempPath)
+                            nr(Resources2.StringTable.GetString2(261616)) = Format(Val(.Rows(j)(Resources2.StringTable.GetString2(261620))), AppState.AmountFormat)
                             ' Three values from the same dt_QueriesCAPBIO row are added before
                             ' formatting. For example, 1 + 2 + 3 gives 6.
-                            nr(Resources2.StringTable.GetString2(261624)) = Format(Val(.Rows(j)(Resources2.StringTable.GetString2(261628))) + Val(.Rows(j)(Resources2.StringTable.GetString2(261632))) + Val(.Rows(j)(Resources2.StringTable.GetString2(261636))), AppState.TempPath)
+                            nr(Resources2.StringTable.GetString2(261624)) = Format(Val(.Rows(j)(Resources2.StringTable.GetString2(261628))) + Val(.Rows(j)(Resources2.StringTable.GetString2(261632))) + Val(.Rows(j)(Resources2.StringTable.GetString2(261636))), AppState.AmountFormat)
                             nr(Resources2.StringTable.GetString2(261640)) = .Rows(j)(Resources2.StringTable.GetString2(261644))
                             nr(Resources2.StringTable.GetString2(261648)) = .Rows(j)(Resources2.StringTable.GetString2(261652))
                             nr(Resources2.StringTable.GetString2(261656)) = .Rows(j)(Resources2.StringTable.GetString2(261660))

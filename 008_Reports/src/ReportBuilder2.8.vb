@@ -134,23 +134,23 @@ Partial Public Class ReportBuilder2
                     newRow("tPublicidades") = 0
                     newRow("tConstruccion") = 0
                     newRow("tOtros") = 0
-                    ' Each part is formatted with the pattern in AppState.TempPath and then read
+                    ' Each part is formatted with the pattern in AppState.AmountFormat and then read
                     ' back with Val, so it is rounded to that pattern first. Val reads only a
                     ' leading number with a period as the decimal separator, and non-numeric text
                     ' gives 0. For example, 100 + 20 + 5 gives 125 for both Asignacion and
                     ' Asignacion_Actualizada.
-                    total = Val(Format(Val(.Rows(index)("Ejecucion")), AppState.TempPath)) + Val(Format(Val(.Rows(index)("Traslados")), AppState.TempPath)) + Val(Format(Val(.Rows(index)("Ampliaciones")), AppState.TempPath))
-                    newRow("Ampliaciones") = Val(Format(Val(.Rows(index)("Ampliaciones")), AppState.TempPath))
-                    newRow("Existencias") = Val(Format(Val(.Rows(index)("Traslados")), AppState.TempPath))
-                    newRow("Pagado") = Val(Format(Val(.Rows(index)("Ejecucion")), AppState.TempPath))
-                    newRow("Disminuciones") = Val(Format(Val(.Rows(index)("Disminuciones")), AppState.TempPath))
-                    newRow("Gastos") = Format(Val(Val(.Rows(index)("Comprometer"))), AppState.TempPath)
+                    total = Val(Format(Val(.Rows(index)("Ejecucion")), AppState.AmountFormat)) + Val(Format(Val(.Rows(index)("Traslados")), AppState.AmountFormat)) + Val(Format(Val(.Rows(index)("Ampliaciones")), AppState.AmountFormat))
+                    newRow("Ampliaciones") = Val(Format(Val(.Rows(index)("Ampliaciones")), AppState.AmountFormat))
+                    newRow("Existencias") = Val(Format(Val(.Rows(index)("Traslados")), AppState.AmountFormat))
+                    newRow("Pagado") = Val(Format(Val(.Rows(index)("Ejecucion")), AppState.AmountFormat))
+                    newRow("Disminuciones") = Val(Format(Val(.Rows(index)("Disminuciones")), AppState.AmountFormat))
+                    newRow("Gastos") = Format(Val(Val(.Rows(index)("Comprometer"))), AppState.AmountFormat)
                     newRow("Asignacion") = total
                     newRow("Reintegro") = 0
                     newRow("Internos") = 0
                     newRow("Asignacion_Actualizada") = total
-                    newRow("Aprobado") = Val(Format(Val(.Rows(index)("Aprobado")), AppState.TempPath))
-                    newRow("Disminucion_Aprobados") = Val(Format(Val(.Rows(index)("RebajasAprobadas")), AppState.TempPath))
+                    newRow("Aprobado") = Val(Format(Val(.Rows(index)("Aprobado")), AppState.AmountFormat))
+                    newRow("Disminucion_Aprobados") = Val(Format(Val(.Rows(index)("RebajasAprobadas")), AppState.AmountFormat))
                     ' The caller chooses Descentralizado for "I" and "M" rows. "A", "C" and "D"
                     ' rows always get 1.
                     newRow("Descentralizado") = descentralizado
@@ -187,8 +187,8 @@ Partial Public Class ReportBuilder2
                     assigned = 0
                     newRow = reportTable.NewRow
                     newRow("CenCos") = .Rows(index)("fcencos")
-                    newRow("Ampliaciones") = Format(.Rows(index)("Ampliaciones"), AppState.TempPath)
-                    newRow("Disminuciones") = Format(.Rows(index)("Disminuciones"), AppState.TempPath)
+                    newRow("Ampliaciones") = Format(.Rows(index)("Ampliaciones"), AppState.AmountFormat)
+                    newRow("Disminuciones") = Format(.Rows(index)("Disminuciones"), AppState.AmountFormat)
                     newRow("Existencias") = .Rows(index)("Existencias")
                     newRow("Pagado") = .Rows(index)("Pagado")
                     If hasTaxData Then
@@ -248,7 +248,7 @@ Partial Public Class ReportBuilder2
                     newRow("Publicidades") = 0
                     newRow("Construccion") = 0
                     newRow("Otros") = 0
-                    accumulated = CDbl(Format(Val(.Rows(index)("acumula")), AppState.TempPath))
+                    accumulated = CDbl(Format(Val(.Rows(index)("acumula")), AppState.AmountFormat))
                     newRow("Asignacion") = 0
                     newRow("Asignacion_Actualizada") = 0
                     newRow("Reintegro") = 0
@@ -257,7 +257,7 @@ Partial Public Class ReportBuilder2
                     newRow("Disminuciones") = 0
                     ' On "C" rows only Orden_Cambio carries a value, and it comes from the monthly
                     ' Gastos. Every other amount column is 0.
-                    newRow("Orden_Cambio") = Format(.Rows(index)("Gastos"), AppState.TempPath)
+                    newRow("Orden_Cambio") = Format(.Rows(index)("Gastos"), AppState.AmountFormat)
                     newRow("Pedido") = 0
                     newRow("Getion") = 0
                     newRow("Gastos") = 0
@@ -339,10 +339,10 @@ Partial Public Class ReportBuilder2
                     ' total is never changed from 0, so Gastos is always 0 on "D" rows.
                     newRow("Gastos") = total
                     newRow("Disminucion_Aprobados") = 0
-                    newRow("Internos") = Val(Format(Val(.Rows(index)("Internos")), AppState.TempPath))
+                    newRow("Internos") = Val(Format(Val(.Rows(index)("Internos")), AppState.AmountFormat))
                     ' Reintegro takes the source Descentralizado column, while the row's own
                     ' Descentralizado is fixed at 1.
-                    newRow("Reintegro") = Val(Format(Val(.Rows(index)("Descentralizado")), AppState.TempPath))
+                    newRow("Reintegro") = Val(Format(Val(.Rows(index)("Descentralizado")), AppState.AmountFormat))
                     newRow("Aprobado") = 0
                     newRow("Asignacion") = 0
                     newRow("Descentralizado") = 1

@@ -154,11 +154,11 @@ Partial Public Class ReportBuilder2
                         If odrNewRow.Item(Resources2.StringTable.GetString2(265592)) = 1 Then
                             If Not studentBalances.ContainsKey(LastStudentID & Resources2.StringTable.GetString2(265600)) Then studentBalances.Add(LastStudentID & Resources2.StringTable.GetString2(265600), 0)
                             studentBalances(LastStudentID & Resources2.StringTable.GetString2(265596)) = Format(studentBalances(LastStudentID & Resources2.StringTable.GetString2(265600)) _
-                                                                  + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265604))), AppState.TempPath)
+                                                                  + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265604))), AppState.AmountFormat)
                         Else
                             ' The balance is the sum of this account's amounts in report
                             ' order. For example, 10 and then -4 gives 6.
-                            studentBalances(LastStudentID) = Format(studentBalances(LastStudentID) + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265608))), AppState.TempPath)
+                            studentBalances(LastStudentID) = Format(studentBalances(LastStudentID) + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265608))), AppState.AmountFormat)
                         End If
                         odtTransactions.Rows.Add(odrNewRow)
                     End If
@@ -197,9 +197,9 @@ Partial Public Class ReportBuilder2
                             If odrNewRow.Item(Resources2.StringTable.GetString2(265752)) = 1 Then
                                 If Not studentBalances.ContainsKey(LastStudentID & Resources2.StringTable.GetString2(265760)) Then studentBalances.Add(LastStudentID & Resources2.StringTable.GetString2(265760), 0)
                                 studentBalances(LastStudentID & Resources2.StringTable.GetString2(265756)) = Format(studentBalances(LastStudentID & Resources2.StringTable.GetString2(265760)) _
-                                                                      + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265764))), AppState.TempPath)
+                                                                      + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265764))), AppState.AmountFormat)
                             Else
-                                studentBalances(LastStudentID) = Format(studentBalances(LastStudentID) + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265768))), AppState.TempPath)
+                                studentBalances(LastStudentID) = Format(studentBalances(LastStudentID) + Val(odrNewRow.Item(Resources2.StringTable.GetString2(265768))), AppState.AmountFormat)
                             End If
                             odtTransactions.Rows.Add(odrNewRow)
                         End If

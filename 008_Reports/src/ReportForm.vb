@@ -232,14 +232,14 @@ Public Class ReportForm
                     drdet(TableFields.FeedName) = FormulationM.FormulationSBM
                     drdet(TableFields.FormCode) = dtHeadSBM.Rows(k)("FRMCD")
                     drdet(TableFields.FormTred) = Val(dtHeadSBM.Rows(k)("FRMTQT"))
-                    ' AppState.TempPath is used as the Format pattern for the Used, Dead and
+                    ' AppState.AmountFormat is used as the Format pattern for the Used, Dead and
                     ' Remaining text.
-                    drdet(TableFields.Used) = Format(intQty, AppState.TempPath)
-                    drdet(TableFields.Dead) = Format(intmortality, AppState.TempPath)
+                    drdet(TableFields.Used) = Format(intQty, AppState.AmountFormat)
+                    drdet(TableFields.Dead) = Format(intmortality, AppState.AmountFormat)
                     ' Remaining is the opening FRMTQT plus the FLNOH total minus the FLMCNT total.
                     ' For example, FRMTQT 100, FLNOH rows 12 and 8, and FLMCNT rows 3 and 2 give
                     ' 100 + 20 - 5 = 115.
-                    drdet(TableFields.Remaining) = Format((Val(dtHeadSBM.Rows(k)("FRMTQT")) + intQty - intmortality), AppState.TempPath)
+                    drdet(TableFields.Remaining) = Format((Val(dtHeadSBM.Rows(k)("FRMTQT")) + intQty - intmortality), AppState.AmountFormat)
                     _reportDataSet.DailyLivestockConsumption.Rows.Add(drdet)
                     '* ----------------------------------------------------------------------
                     intLvid = 0
@@ -299,9 +299,9 @@ Public Class ReportForm
                     drdet(TableFields.FeedName) = Feed.ricebran_text
                     drdet(TableFields.FormCode) = dtHeadRICEBRAN.Rows(k)("FRMCD")
                     drdet(TableFields.FormTred) = dtHeadRICEBRAN.Rows(k)("FRMTQT")
-                    drdet(TableFields.Used) = Format(intQty, AppState.TempPath)
-                    drdet(TableFields.Dead) = Format(intmortality, AppState.TempPath)
-                    drdet(TableFields.Remaining) = Format((Val(dtHeadRICEBRAN.Rows(k)("FRMTQT")) + intQty - intmortality), AppState.TempPath)
+                    drdet(TableFields.Used) = Format(intQty, AppState.AmountFormat)
+                    drdet(TableFields.Dead) = Format(intmortality, AppState.AmountFormat)
+                    drdet(TableFields.Remaining) = Format((Val(dtHeadRICEBRAN.Rows(k)("FRMTQT")) + intQty - intmortality), AppState.AmountFormat)
                     _reportDataSet.DailyLivestockConsumption.Rows.Add(drdet)
                     '* ----------------------------------------------------------------------
                     intLvid = 0

@@ -535,116 +535,116 @@ Public Class ReportForm4
                     ' before the division. It throws OverflowException once the sum passes
                     ' 21,474,836. The month and year products are Long because the row counts are
                     ' Long.
-                    .FindTextObject(StringTable.GetString2(358244), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.TempPath) & StringTable.GetString2(358248)
+                    .FindTextObject(StringTable.GetString2(358244), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.AmountFormat) & StringTable.GetString2(358248)
                 Else
                     ' Every zero-denominator branch writes a formatted 0 instead of dividing. That
                     ' keeps Infinity and NaN out of the report.
-                    .FindTextObject(StringTable.GetString2(358252), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358252), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9MonthF - status6Month <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358256), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.TempPath) & StringTable.GetString2(358260)
+                    .FindTextObject(StringTable.GetString2(358256), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.AmountFormat) & StringTable.GetString2(358260)
                 Else
-                    .FindTextObject(StringTable.GetString2(358264), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358264), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9YearF - status6Year <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358268), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.TempPath) & StringTable.GetString2(358272)
+                    .FindTextObject(StringTable.GetString2(358268), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.AmountFormat) & StringTable.GetString2(358272)
                 Else
-                    .FindTextObject(StringTable.GetString2(358276), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358276), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 ' These three blocks compute the same three percentages again and write them into
                 ' a second set of text objects.
                 If status9DayF - status6Day <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358280), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.TempPath) & StringTable.GetString2(358284)
+                    .FindTextObject(StringTable.GetString2(358280), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.AmountFormat) & StringTable.GetString2(358284)
                 Else
-                    .FindTextObject(StringTable.GetString2(358288), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358288), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9MonthF - status6Month <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358292), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.TempPath) & StringTable.GetString2(358296)
+                    .FindTextObject(StringTable.GetString2(358292), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.AmountFormat) & StringTable.GetString2(358296)
                 Else
-                    .FindTextObject(StringTable.GetString2(358300), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358300), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9YearF - status6Year <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358304), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.TempPath) & StringTable.GetString2(358308)
+                    .FindTextObject(StringTable.GetString2(358304), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.AmountFormat) & StringTable.GetString2(358308)
                 Else
-                    .FindTextObject(StringTable.GetString2(358312), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358312), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 ' Average amount per row. Example: 1500 over 60 rows gives 25. Day, month and
                 ' year all use the filtered pair.
                 If rowsDayF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358316), reportDoc).Text = Format(amountDayF / rowsDayF, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358316), reportDoc).Text = Format(amountDayF / rowsDayF, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358320), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358320), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If rowsMonthF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358324), reportDoc).Text = Format(amountMonthF / rowsMonthF, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358324), reportDoc).Text = Format(amountMonthF / rowsMonthF, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358328), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358328), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If rowsYearF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358332), reportDoc).Text = Format(amountYearF / rowsYearF, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358332), reportDoc).Text = Format(amountYearF / rowsYearF, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358336), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358336), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 ' Filtered value per filtered count plus rows. Example: 900 / (40 + 20) = 15.
                 If countDayF + rowsDayF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358340), reportDoc).Text = Format(valueDayF / (countDayF + rowsDayF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358340), reportDoc).Text = Format(valueDayF / (countDayF + rowsDayF), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358344), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358344), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If countMonthF + rowsMonthF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358348), reportDoc).Text = Format(valueMonthF / (countMonthF + rowsMonthF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358348), reportDoc).Text = Format(valueMonthF / (countMonthF + rowsMonthF), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358352), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358352), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If countYearF + rowsYearF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358356), reportDoc).Text = Format(valueYearF / (countYearF + rowsYearF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358356), reportDoc).Text = Format(valueYearF / (countYearF + rowsYearF), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358360), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358360), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
-                ' Numeric results are formatted with the pattern held in AppState.TempPath. The
+                ' Numeric results are formatted with the pattern held in AppState.AmountFormat. The
                 ' same pattern decides what the Val read-backs below can parse.
-                .FindTextObject(StringTable.GetString2(358364), reportDoc).Text = Format(salesDay, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358368), reportDoc).Text = Format(salesMonth, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358372), reportDoc).Text = Format(salesYear, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358376), reportDoc).Text = Format(sales2Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358380), reportDoc).Text = Format(sales2Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358384), reportDoc).Text = Format(sales2Year, AppState.TempPath)
+                .FindTextObject(StringTable.GetString2(358364), reportDoc).Text = Format(salesDay, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358368), reportDoc).Text = Format(salesMonth, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358372), reportDoc).Text = Format(salesYear, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358376), reportDoc).Text = Format(sales2Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358380), reportDoc).Text = Format(sales2Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358384), reportDoc).Text = Format(sales2Year, AppState.AmountFormat)
                 ' Combined totals. Day, month and year each add the first two sales series here
                 ' and all three series a few lines down.
-                .FindTextObject(StringTable.GetString2(358388), reportDoc).Text = Format(salesDay + sales2Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358392), reportDoc).Text = Format(salesMonth + sales2Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358396), reportDoc).Text = Format(salesYear + sales2Year, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358400), reportDoc).Text = Format(sales3Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358404), reportDoc).Text = Format(sales3Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358408), reportDoc).Text = Format(sales3Year, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358412), reportDoc).Text = Format(salesDay + sales2Day + sales3Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358416), reportDoc).Text = Format(salesMonth + sales2Month + sales3Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358420), reportDoc).Text = Format(salesYear + sales2Year + sales3Year, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358424), reportDoc).Text = Format(extraDay, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358428), reportDoc).Text = Format(extraMonth, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(358432), reportDoc).Text = Format(extraYear, AppState.TempPath)
+                .FindTextObject(StringTable.GetString2(358388), reportDoc).Text = Format(salesDay + sales2Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358392), reportDoc).Text = Format(salesMonth + sales2Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358396), reportDoc).Text = Format(salesYear + sales2Year, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358400), reportDoc).Text = Format(sales3Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358404), reportDoc).Text = Format(sales3Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358408), reportDoc).Text = Format(sales3Year, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358412), reportDoc).Text = Format(salesDay + sales2Day + sales3Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358416), reportDoc).Text = Format(salesMonth + sales2Month + sales3Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358420), reportDoc).Text = Format(salesYear + sales2Year + sales3Year, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358424), reportDoc).Text = Format(extraDay, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358428), reportDoc).Text = Format(extraMonth, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(358432), reportDoc).Text = Format(extraYear, AppState.AmountFormat)
 
                 ' These ratios read back text objects written above and parse them with Val. Val
                 ' stops at the first character that is not part of a number, so a format pattern
                 ' with group separators or currency symbols changes the result: Val("1,234.50") is
                 ' 1.
                 If Val(.FindTextObject(StringTable.GetString2(358436), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358440), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358444), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(358448), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358440), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358444), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(358448), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358452), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358452), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(358456), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358460), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358464), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(358468), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358460), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358464), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(358468), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358472), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358472), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(358476), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358480), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358484), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(358488), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358480), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358484), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(358488), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358492), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358492), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 .FindTextObject(StringTable.GetString2(358496), reportDoc).Text = CStr(qtyADay)
@@ -661,43 +661,43 @@ Public Class ReportForm4
                 ' Quantity A is divided by a divisor read back from a text object written earlier.
                 ' Each block uses the quantity of its own period as the numerator.
                 If Val(.FindTextObject(StringTable.GetString2(358532), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358536), reportDoc).Text = Format(qtyADay / Val(.FindTextObject(StringTable.GetString2(358540), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358536), reportDoc).Text = Format(qtyADay / Val(.FindTextObject(StringTable.GetString2(358540), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358544), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358544), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(358548), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358552), reportDoc).Text = Format(qtyAMonth / Val(.FindTextObject(StringTable.GetString2(358556), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358552), reportDoc).Text = Format(qtyAMonth / Val(.FindTextObject(StringTable.GetString2(358556), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358560), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358560), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(358564), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358568), reportDoc).Text = Format(qtyAYear / Val(.FindTextObject(StringTable.GetString2(358572), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358568), reportDoc).Text = Format(qtyAYear / Val(.FindTextObject(StringTable.GetString2(358572), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358576), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358576), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 ' Both text objects in each block are divided by the same quantity-A total.
                 ' Example: 300 over a quantity of 60 gives 5. A zero quantity writes 0 to both.
                 If qtyADay <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358580), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358584), reportDoc).Text) / qtyADay, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(358588), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358592), reportDoc).Text) / qtyADay, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358580), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358584), reportDoc).Text) / qtyADay, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(358588), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358592), reportDoc).Text) / qtyADay, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358596), reportDoc).Text = Format(0, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(358600), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358596), reportDoc).Text = Format(0, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(358600), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If qtyAMonth <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358604), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358608), reportDoc).Text) / qtyAMonth, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(358612), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358616), reportDoc).Text) / qtyAMonth, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358604), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358608), reportDoc).Text) / qtyAMonth, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(358612), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358616), reportDoc).Text) / qtyAMonth, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358620), reportDoc).Text = Format(0, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(358624), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358620), reportDoc).Text = Format(0, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(358624), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If qtyAYear <> 0 Then
-                    .FindTextObject(StringTable.GetString2(358628), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358632), reportDoc).Text) / qtyAYear, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(358636), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358640), reportDoc).Text) / qtyAYear, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358628), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358632), reportDoc).Text) / qtyAYear, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(358636), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(358640), reportDoc).Text) / qtyAYear, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(358644), reportDoc).Text = Format(0, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(358648), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(358644), reportDoc).Text = Format(0, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(358648), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 .FindTextObject(StringTable.GetString2(358652), reportDoc).Text = CStr(itemsDay)
@@ -1181,103 +1181,103 @@ Public Class ReportForm4
                 ' Filtered count plus rows times 100, over filtered status 9 minus filtered status
                 ' 6. A zero denominator writes a formatted 0 without the suffix.
                 If status9DayF - status6Day <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359472), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.TempPath) & StringTable.GetString2(359476)
+                    .FindTextObject(StringTable.GetString2(359472), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.AmountFormat) & StringTable.GetString2(359476)
                 Else
-                    .FindTextObject(StringTable.GetString2(359480), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359480), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9MonthF - status6Month <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359484), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.TempPath) & StringTable.GetString2(359488)
+                    .FindTextObject(StringTable.GetString2(359484), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.AmountFormat) & StringTable.GetString2(359488)
                 Else
-                    .FindTextObject(StringTable.GetString2(359492), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359492), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9YearF - status6Year <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359496), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.TempPath) & StringTable.GetString2(359500)
+                    .FindTextObject(StringTable.GetString2(359496), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.AmountFormat) & StringTable.GetString2(359500)
                 Else
-                    .FindTextObject(StringTable.GetString2(359504), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359504), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9DayF - status6Day <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359508), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.TempPath) & StringTable.GetString2(359512)
+                    .FindTextObject(StringTable.GetString2(359508), reportDoc).Text = Format((countDayF + rowsDayF) * 100 / (status9DayF - status6Day), AppState.AmountFormat) & StringTable.GetString2(359512)
                 Else
-                    .FindTextObject(StringTable.GetString2(359516), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359516), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9MonthF - status6Month <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359520), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.TempPath) & StringTable.GetString2(359524)
+                    .FindTextObject(StringTable.GetString2(359520), reportDoc).Text = Format((countMonthF + rowsMonthF) * 100 / (status9MonthF - status6Month), AppState.AmountFormat) & StringTable.GetString2(359524)
                 Else
-                    .FindTextObject(StringTable.GetString2(359528), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359528), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If status9YearF - status6Year <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359532), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.TempPath) & StringTable.GetString2(359536)
+                    .FindTextObject(StringTable.GetString2(359532), reportDoc).Text = Format((countYearF + rowsYearF) * 100 / (status9YearF - status6Year), AppState.AmountFormat) & StringTable.GetString2(359536)
                 Else
-                    .FindTextObject(StringTable.GetString2(359540), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359540), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 If rowsDayF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359544), reportDoc).Text = Format(amountDayF / rowsDayF, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359544), reportDoc).Text = Format(amountDayF / rowsDayF, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359548), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359548), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If rowsMonthF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359552), reportDoc).Text = Format(amountMonthF / rowsMonthF, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359552), reportDoc).Text = Format(amountMonthF / rowsMonthF, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359556), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359556), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If rowsYearF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359560), reportDoc).Text = Format(amountYearF / rowsYearF, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359560), reportDoc).Text = Format(amountYearF / rowsYearF, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359564), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359564), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 If countDayF + rowsDayF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359568), reportDoc).Text = Format(valueDayF / (countDayF + rowsDayF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359568), reportDoc).Text = Format(valueDayF / (countDayF + rowsDayF), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359572), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359572), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If countMonthF + rowsMonthF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359576), reportDoc).Text = Format(valueMonthF / (countMonthF + rowsMonthF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359576), reportDoc).Text = Format(valueMonthF / (countMonthF + rowsMonthF), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359580), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359580), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If countYearF + rowsYearF <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359584), reportDoc).Text = Format(valueYearF / (countYearF + rowsYearF), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359584), reportDoc).Text = Format(valueYearF / (countYearF + rowsYearF), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359588), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359588), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
-                .FindTextObject(StringTable.GetString2(359592), reportDoc).Text = Format(salesDay, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359596), reportDoc).Text = Format(salesMonth, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359600), reportDoc).Text = Format(salesYear, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359604), reportDoc).Text = Format(sales2Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359608), reportDoc).Text = Format(sales2Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359612), reportDoc).Text = Format(sales2Year, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359616), reportDoc).Text = Format(salesDay + sales2Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359620), reportDoc).Text = Format(salesMonth + sales2Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359624), reportDoc).Text = Format(salesYear + sales2Year, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359628), reportDoc).Text = Format(sales3Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359632), reportDoc).Text = Format(sales3Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359636), reportDoc).Text = Format(sales3Year, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359640), reportDoc).Text = Format(salesDay + sales2Day + sales3Day, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359644), reportDoc).Text = Format(salesMonth + sales2Month + sales3Month, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359648), reportDoc).Text = Format(salesYear + sales2Year + sales3Year, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359652), reportDoc).Text = Format(extraDay, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359656), reportDoc).Text = Format(extraMonth, AppState.TempPath)
-                .FindTextObject(StringTable.GetString2(359660), reportDoc).Text = Format(extraYear, AppState.TempPath)
+                .FindTextObject(StringTable.GetString2(359592), reportDoc).Text = Format(salesDay, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359596), reportDoc).Text = Format(salesMonth, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359600), reportDoc).Text = Format(salesYear, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359604), reportDoc).Text = Format(sales2Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359608), reportDoc).Text = Format(sales2Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359612), reportDoc).Text = Format(sales2Year, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359616), reportDoc).Text = Format(salesDay + sales2Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359620), reportDoc).Text = Format(salesMonth + sales2Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359624), reportDoc).Text = Format(salesYear + sales2Year, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359628), reportDoc).Text = Format(sales3Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359632), reportDoc).Text = Format(sales3Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359636), reportDoc).Text = Format(sales3Year, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359640), reportDoc).Text = Format(salesDay + sales2Day + sales3Day, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359644), reportDoc).Text = Format(salesMonth + sales2Month + sales3Month, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359648), reportDoc).Text = Format(salesYear + sales2Year + sales3Year, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359652), reportDoc).Text = Format(extraDay, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359656), reportDoc).Text = Format(extraMonth, AppState.AmountFormat)
+                .FindTextObject(StringTable.GetString2(359660), reportDoc).Text = Format(extraYear, AppState.AmountFormat)
 
                 ' Ratios computed from text objects written above. Val parsing stops at the first
                 ' character that is not part of a number.
                 If Val(.FindTextObject(StringTable.GetString2(359664), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359668), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359672), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(359676), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359668), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359672), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(359676), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359680), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359680), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(359684), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359688), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359692), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(359696), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359688), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359692), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(359696), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359700), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359700), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(359704), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359708), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359712), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(359716), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359708), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359712), reportDoc).Text) / Val(.FindTextObject(StringTable.GetString2(359716), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359720), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359720), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 .FindTextObject(StringTable.GetString2(359724), reportDoc).Text = CStr(qtyADay)
@@ -1291,43 +1291,43 @@ Public Class ReportForm4
                 .FindTextObject(StringTable.GetString2(359756), reportDoc).Text = CStr(qtyAYear + qtyBYear)
 
                 If Val(.FindTextObject(StringTable.GetString2(359760), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359764), reportDoc).Text = Format(qtyADay / Val(.FindTextObject(StringTable.GetString2(359768), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359764), reportDoc).Text = Format(qtyADay / Val(.FindTextObject(StringTable.GetString2(359768), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359772), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359772), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(359776), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359780), reportDoc).Text = Format(qtyAMonth / Val(.FindTextObject(StringTable.GetString2(359784), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359780), reportDoc).Text = Format(qtyAMonth / Val(.FindTextObject(StringTable.GetString2(359784), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359788), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359788), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If Val(.FindTextObject(StringTable.GetString2(359792), reportDoc).Text) <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359796), reportDoc).Text = Format(qtyAYear / Val(.FindTextObject(StringTable.GetString2(359800), reportDoc).Text), AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359796), reportDoc).Text = Format(qtyAYear / Val(.FindTextObject(StringTable.GetString2(359800), reportDoc).Text), AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359804), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359804), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 ' Each block divides two read-back text values by the same quantity-A total. A
                 ' zero total writes 0 to both objects.
                 If qtyADay <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359808), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359812), reportDoc).Text) / qtyADay, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(359816), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359820), reportDoc).Text) / qtyADay, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359808), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359812), reportDoc).Text) / qtyADay, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(359816), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359820), reportDoc).Text) / qtyADay, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359824), reportDoc).Text = Format(0, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(359828), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359824), reportDoc).Text = Format(0, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(359828), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If qtyAMonth <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359832), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359836), reportDoc).Text) / qtyAMonth, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(359840), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359844), reportDoc).Text) / qtyAMonth, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359832), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359836), reportDoc).Text) / qtyAMonth, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(359840), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359844), reportDoc).Text) / qtyAMonth, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359848), reportDoc).Text = Format(0, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(359852), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359848), reportDoc).Text = Format(0, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(359852), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
                 If qtyAYear <> 0 Then
-                    .FindTextObject(StringTable.GetString2(359856), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359860), reportDoc).Text) / qtyAYear, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(359864), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359868), reportDoc).Text) / qtyAYear, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359856), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359860), reportDoc).Text) / qtyAYear, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(359864), reportDoc).Text = Format(Val(.FindTextObject(StringTable.GetString2(359868), reportDoc).Text) / qtyAYear, AppState.AmountFormat)
                 Else
-                    .FindTextObject(StringTable.GetString2(359872), reportDoc).Text = Format(0, AppState.TempPath)
-                    .FindTextObject(StringTable.GetString2(359876), reportDoc).Text = Format(0, AppState.TempPath)
+                    .FindTextObject(StringTable.GetString2(359872), reportDoc).Text = Format(0, AppState.AmountFormat)
+                    .FindTextObject(StringTable.GetString2(359876), reportDoc).Text = Format(0, AppState.AmountFormat)
                 End If
 
                 .FindTextObject(StringTable.GetString2(359880), reportDoc).Text = CStr(itemsDay)

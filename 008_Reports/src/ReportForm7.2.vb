@@ -172,12 +172,12 @@ Partial Public Class ReportForm7
             datrow = _reportData.ReportTable.NewRow
 
             datrow.Item(ResourceStrings.StringTable.GetString2(382796)) = AppState.AppName + ResourceStrings.StringTable.GetString2(382800)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382804)) = Format(periodCurrent1, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382808)) = Format(periodPrior1, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382812)) = Format(periodDiff1, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382816)) = Format(totalCurrent1, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382820)) = Format(totalPrior1, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382824)) = Format(totalDiff1, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382804)) = Format(periodCurrent1, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382808)) = Format(periodPrior1, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382812)) = Format(periodDiff1, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382816)) = Format(totalCurrent1, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382820)) = Format(totalPrior1, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382824)) = Format(totalDiff1, AppState.AmountFormat)
             ' The RowKind value places this row in the net income section, together with the next
             ' two rows.
             datrow.Item(ResourceStrings.StringTable.GetString2(382828)) = RowKind.NetIncome
@@ -189,12 +189,12 @@ Partial Public Class ReportForm7
             datrow = _reportData.ReportTable.NewRow
 
             datrow.Item(ResourceStrings.StringTable.GetString2(382832)) = AppState.AppName + ResourceStrings.StringTable.GetString2(382836) + AppState.ExportFileName + ResourceStrings.StringTable.GetString2(382840)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382844)) = Format(periodCurrent2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382848)) = Format(periodPrior2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382852)) = Format(periodDiff2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382856)) = Format(totalCurrent2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382860)) = Format(totalPrior2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382864)) = Format(totalDiff2, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382844)) = Format(periodCurrent2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382848)) = Format(periodPrior2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382852)) = Format(periodDiff2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382856)) = Format(totalCurrent2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382860)) = Format(totalPrior2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382864)) = Format(totalDiff2, AppState.AmountFormat)
             datrow.Item(ResourceStrings.StringTable.GetString2(382868)) = RowKind.NetIncome
 
             _reportData.ReportTable.Rows.Add(datrow)
@@ -206,12 +206,12 @@ Partial Public Class ReportForm7
             ' 300 against prior 400 and 250, it shows 800, 650 and a difference of 150. Adding the
             ' two differences (100 + 50) gives the same result as subtracting the sums (800 −
             ' 650).
-            datrow.Item(ResourceStrings.StringTable.GetString2(382880)) = Format(periodCurrent1 + periodCurrent2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382884)) = Format(periodPrior1 + periodPrior2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382888)) = Format(periodDiff1 + periodDiff2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382892)) = Format(totalCurrent1 + totalCurrent2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382896)) = Format(totalPrior1 + totalPrior2, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382900)) = Format(totalDiff1 + totalDiff2, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382880)) = Format(periodCurrent1 + periodCurrent2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382884)) = Format(periodPrior1 + periodPrior2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382888)) = Format(periodDiff1 + periodDiff2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382892)) = Format(totalCurrent1 + totalCurrent2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382896)) = Format(totalPrior1 + totalPrior2, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382900)) = Format(totalDiff1 + totalDiff2, AppState.AmountFormat)
 
             datrow.Item(ResourceStrings.StringTable.GetString2(382904)) = RowKind.NetIncome
 
@@ -219,12 +219,12 @@ Partial Public Class ReportForm7
             datrow = _reportData.ReportTable.NewRow
 
             datrow.Item(ResourceStrings.StringTable.GetString2(382908)) = AppState.ExportFileName
-            datrow.Item(ResourceStrings.StringTable.GetString2(382912)) = Format(periodCurrent3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382916)) = Format(periodPrior3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382920)) = Format(periodDiff3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382924)) = Format(totalCurrent3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382928)) = Format(totalPrior3, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382932)) = Format(totalDiff3, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382912)) = Format(periodCurrent3, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382916)) = Format(periodPrior3, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382920)) = Format(periodDiff3, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382924)) = Format(totalCurrent3, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382928)) = Format(totalPrior3, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382932)) = Format(totalDiff3, AppState.AmountFormat)
             ' Categories 3 and 4 make up the operating receipts section. The section is always
             ' added, whatever their values.
             datrow.Item(ResourceStrings.StringTable.GetString2(382936)) = RowKind.OperatingReceipts
@@ -233,12 +233,12 @@ Partial Public Class ReportForm7
             datrow = _reportData.ReportTable.NewRow
 
             datrow.Item(ResourceStrings.StringTable.GetString2(382940)) = AppState.ExportFileName + ResourceStrings.StringTable.GetString2(382944)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382948)) = Format(periodCurrent4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382952)) = Format(periodPrior4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382956)) = Format(periodDiff4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382960)) = Format(totalCurrent4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382964)) = Format(totalPrior4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382968)) = Format(totalDiff4, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382948)) = Format(periodCurrent4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382952)) = Format(periodPrior4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382956)) = Format(periodDiff4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382960)) = Format(totalCurrent4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382964)) = Format(totalPrior4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382968)) = Format(totalDiff4, AppState.AmountFormat)
             datrow.Item(ResourceStrings.StringTable.GetString2(382972)) = RowKind.OperatingReceipts
 
             _reportData.ReportTable.Rows.Add(datrow)
@@ -246,12 +246,12 @@ Partial Public Class ReportForm7
 
             datrow.Item(ResourceStrings.StringTable.GetString2(382976)) = ResourceStrings.StringTable.GetString2(382980)
 
-            datrow.Item(ResourceStrings.StringTable.GetString2(382984)) = Format(periodCurrent3 + periodCurrent4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382988)) = Format(periodPrior3 + periodPrior4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382992)) = Format(periodDiff3 + periodDiff4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(382996)) = Format(totalCurrent3 + totalCurrent4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(383000)) = Format(totalPrior3 + totalPrior4, AppState.TempPath)
-            datrow.Item(ResourceStrings.StringTable.GetString2(383004)) = Format(totalDiff3 + totalDiff4, AppState.TempPath)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382984)) = Format(periodCurrent3 + periodCurrent4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382988)) = Format(periodPrior3 + periodPrior4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382992)) = Format(periodDiff3 + periodDiff4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(382996)) = Format(totalCurrent3 + totalCurrent4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(383000)) = Format(totalPrior3 + totalPrior4, AppState.AmountFormat)
+            datrow.Item(ResourceStrings.StringTable.GetString2(383004)) = Format(totalDiff3 + totalDiff4, AppState.AmountFormat)
             datrow.Item(ResourceStrings.StringTable.GetString2(383008)) = RowKind.OperatingReceipts
 
             _reportData.ReportTable.Rows.Add(datrow)
@@ -264,12 +264,12 @@ Partial Public Class ReportForm7
                 datrow = _reportData.ReportTable.NewRow
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383012)) = AppState.CodeTitle
-                datrow.Item(ResourceStrings.StringTable.GetString2(383016)) = Format(periodCurrent5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383020)) = Format(periodPrior5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383024)) = Format(periodDiff5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383028)) = Format(totalCurrent5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383032)) = Format(totalPrior5, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383036)) = Format(totalDiff5, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383016)) = Format(periodCurrent5, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383020)) = Format(periodPrior5, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383024)) = Format(periodDiff5, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383028)) = Format(totalCurrent5, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383032)) = Format(totalPrior5, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383036)) = Format(totalDiff5, AppState.AmountFormat)
                 ' Rows in this section are tagged OperatingExpenses and are added only inside the
                 ' gate above.
                 datrow.Item(ResourceStrings.StringTable.GetString2(383040)) = RowKind.OperatingExpenses
@@ -278,12 +278,12 @@ Partial Public Class ReportForm7
                 datrow = _reportData.ReportTable.NewRow
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383044)) = AppState.CodeTitle + ResourceStrings.StringTable.GetString2(383048)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383052)) = Format(periodCurrent6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383056)) = Format(periodPrior6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383060)) = Format(periodDiff6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383064)) = Format(totalCurrent6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383068)) = Format(totalPrior6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383072)) = Format(totalDiff6, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383052)) = Format(periodCurrent6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383056)) = Format(periodPrior6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383060)) = Format(periodDiff6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383064)) = Format(totalCurrent6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383068)) = Format(totalPrior6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383072)) = Format(totalDiff6, AppState.AmountFormat)
                 datrow.Item(ResourceStrings.StringTable.GetString2(383076)) = RowKind.OperatingExpenses
 
                 _reportData.ReportTable.Rows.Add(datrow)
@@ -291,12 +291,12 @@ Partial Public Class ReportForm7
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383080)) = ResourceStrings.StringTable.GetString2(383084)
 
-                datrow.Item(ResourceStrings.StringTable.GetString2(383088)) = Format(periodCurrent5 + periodCurrent6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383092)) = Format(periodPrior5 + periodPrior6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383096)) = Format(periodDiff5 + periodDiff6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383100)) = Format(totalCurrent5 + totalCurrent6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383104)) = Format(totalPrior5 + totalPrior6, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383108)) = Format(totalDiff5 + totalDiff6, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383088)) = Format(periodCurrent5 + periodCurrent6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383092)) = Format(periodPrior5 + periodPrior6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383096)) = Format(periodDiff5 + periodDiff6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383100)) = Format(totalCurrent5 + totalCurrent6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383104)) = Format(totalPrior5 + totalPrior6, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383108)) = Format(totalDiff5 + totalDiff6, AppState.AmountFormat)
                 datrow.Item(ResourceStrings.StringTable.GetString2(383112)) = RowKind.OperatingExpenses
 
                 _reportData.ReportTable.Rows.Add(datrow)
@@ -310,12 +310,12 @@ Partial Public Class ReportForm7
                 datrow = _reportData.ReportTable.NewRow
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383116)) = AppState.CodeKey
-                datrow.Item(ResourceStrings.StringTable.GetString2(383120)) = Format(periodCurrent7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383124)) = Format(periodPrior7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383128)) = Format(periodDiff7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383132)) = Format(totalCurrent7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383136)) = Format(totalPrior7, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383140)) = Format(totalDiff7, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383120)) = Format(periodCurrent7, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383124)) = Format(periodPrior7, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383128)) = Format(periodDiff7, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383132)) = Format(totalCurrent7, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383136)) = Format(totalPrior7, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383140)) = Format(totalDiff7, AppState.AmountFormat)
                 ' Rows in this section are tagged CostOfGoodsSold and are added only inside the
                 ' gate above.
                 datrow.Item(ResourceStrings.StringTable.GetString2(383144)) = RowKind.CostOfGoodsSold
@@ -324,12 +324,12 @@ Partial Public Class ReportForm7
                 datrow = _reportData.ReportTable.NewRow
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383148)) = AppState.CodeKey + ResourceStrings.StringTable.GetString2(383152)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383156)) = Format(periodCurrent8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383160)) = Format(periodPrior8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383164)) = Format(periodDiff8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383168)) = Format(totalCurrent8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383172)) = Format(totalPrior8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383176)) = Format(totalDiff8, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383156)) = Format(periodCurrent8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383160)) = Format(periodPrior8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383164)) = Format(periodDiff8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383168)) = Format(totalCurrent8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383172)) = Format(totalPrior8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383176)) = Format(totalDiff8, AppState.AmountFormat)
                 datrow.Item(ResourceStrings.StringTable.GetString2(383180)) = RowKind.CostOfGoodsSold
 
                 _reportData.ReportTable.Rows.Add(datrow)
@@ -337,12 +337,12 @@ Partial Public Class ReportForm7
 
                 datrow.Item(ResourceStrings.StringTable.GetString2(383184)) = ResourceStrings.StringTable.GetString2(383188)
 
-                datrow.Item(ResourceStrings.StringTable.GetString2(383192)) = Format(periodCurrent7 + periodCurrent8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383196)) = Format(periodPrior7 + periodPrior8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383200)) = Format(periodDiff7 + periodDiff8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383204)) = Format(totalCurrent7 + totalCurrent8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383208)) = Format(totalPrior7 + totalPrior8, AppState.TempPath)
-                datrow.Item(ResourceStrings.StringTable.GetString2(383212)) = Format(totalDiff7 + totalDiff8, AppState.TempPath)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383192)) = Format(periodCurrent7 + periodCurrent8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383196)) = Format(periodPrior7 + periodPrior8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383200)) = Format(periodDiff7 + periodDiff8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383204)) = Format(totalCurrent7 + totalCurrent8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383208)) = Format(totalPrior7 + totalPrior8, AppState.AmountFormat)
+                datrow.Item(ResourceStrings.StringTable.GetString2(383212)) = Format(totalDiff7 + totalDiff8, AppState.AmountFormat)
                 datrow.Item(ResourceStrings.StringTable.GetString2(383216)) = RowKind.CostOfGoodsSold
 
                 _reportData.ReportTable.Rows.Add(datrow)

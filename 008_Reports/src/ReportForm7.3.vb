@@ -176,13 +176,13 @@ Partial Public Class ReportForm7
                 If Not current1 = 0 Or Not prior1 = 0 Or Not diff1 = 0 Or Not year1 = 0 Or Not priorYear1 = 0 Or Not yearDiff1 = 0 Then
                     row = ReportData.SummaryTable.NewRow()
                     row(ResourceStrings.StringTable.GetString(383468)) = groups.Rows(groupIndex)(ResourceStrings.StringTable.GetString(383472)).ToString
-                    ' Each value is formatted with the pattern held in AppState.TempPath.
-                    row(ResourceStrings.StringTable.GetString(383476)) = Format(current1, AppState.TempPath)
-                    row(ResourceStrings.StringTable.GetString(383480)) = Format(prior1, AppState.TempPath)
-                    row(ResourceStrings.StringTable.GetString(383484)) = Format(diff1, AppState.TempPath)
-                    row(ResourceStrings.StringTable.GetString(383488)) = Format(year1, AppState.TempPath)
-                    row(ResourceStrings.StringTable.GetString(383492)) = Format(priorYear1, AppState.TempPath)
-                    row(ResourceStrings.StringTable.GetString(383496)) = Format(yearDiff1, AppState.TempPath)
+                    ' Each value is formatted with the pattern held in AppState.AmountFormat.
+                    row(ResourceStrings.StringTable.GetString(383476)) = Format(current1, AppState.AmountFormat)
+                    row(ResourceStrings.StringTable.GetString(383480)) = Format(prior1, AppState.AmountFormat)
+                    row(ResourceStrings.StringTable.GetString(383484)) = Format(diff1, AppState.AmountFormat)
+                    row(ResourceStrings.StringTable.GetString(383488)) = Format(year1, AppState.AmountFormat)
+                    row(ResourceStrings.StringTable.GetString(383492)) = Format(priorYear1, AppState.AmountFormat)
+                    row(ResourceStrings.StringTable.GetString(383496)) = Format(yearDiff1, AppState.AmountFormat)
                     row(ResourceStrings.StringTable.GetString(383500)) = RowKind.Summary
                     ReportData.SummaryTable.Rows.Add(row)
                 End If
@@ -205,12 +205,12 @@ Partial Public Class ReportForm7
             If Not totalCurrent = 0 Or Not totalPrior = 0 Or Not totalDiff = 0 Or Not totalYear = 0 Or Not totalPriorYear = 0 Or Not totalYearDiff = 0 Then
                 row = ReportData.SummaryTable.NewRow()
                 row(ResourceStrings.StringTable.GetString(383504)) = AppState.ImportFileName
-                row(ResourceStrings.StringTable.GetString(383508)) = Format(sumCurrent2, AppState.TempPath)
-                row(ResourceStrings.StringTable.GetString(383512)) = Format(sumPrior2, AppState.TempPath)
-                row(ResourceStrings.StringTable.GetString(383516)) = Format(sumDiff2, AppState.TempPath)
-                row(ResourceStrings.StringTable.GetString(383520)) = Format(sumYear2, AppState.TempPath)
-                row(ResourceStrings.StringTable.GetString(383524)) = Format(sumPriorYear2, AppState.TempPath)
-                row(ResourceStrings.StringTable.GetString(383528)) = Format(sumYearDiff2, AppState.TempPath)
+                row(ResourceStrings.StringTable.GetString(383508)) = Format(sumCurrent2, AppState.AmountFormat)
+                row(ResourceStrings.StringTable.GetString(383512)) = Format(sumPrior2, AppState.AmountFormat)
+                row(ResourceStrings.StringTable.GetString(383516)) = Format(sumDiff2, AppState.AmountFormat)
+                row(ResourceStrings.StringTable.GetString(383520)) = Format(sumYear2, AppState.AmountFormat)
+                row(ResourceStrings.StringTable.GetString(383524)) = Format(sumPriorYear2, AppState.AmountFormat)
+                row(ResourceStrings.StringTable.GetString(383528)) = Format(sumYearDiff2, AppState.AmountFormat)
                 row(ResourceStrings.StringTable.GetString(383532)) = RowKind.Summary
                 ReportData.SummaryTable.Rows.Add(row)
             End If
@@ -220,12 +220,12 @@ Partial Public Class ReportForm7
             ' all zeros.
             row = ReportData.SummaryTable.NewRow()
             row(ResourceStrings.StringTable.GetString(383536)) = ResourceStrings.StringTable.GetString(383540)
-            row(ResourceStrings.StringTable.GetString(383544)) = Format(totalCurrent, AppState.TempPath)
-            row(ResourceStrings.StringTable.GetString(383548)) = Format(totalPrior, AppState.TempPath)
-            row(ResourceStrings.StringTable.GetString(383552)) = Format(totalDiff, AppState.TempPath)
-            row(ResourceStrings.StringTable.GetString(383556)) = Format(totalYear, AppState.TempPath)
-            row(ResourceStrings.StringTable.GetString(383560)) = Format(totalPriorYear, AppState.TempPath)
-            row(ResourceStrings.StringTable.GetString(383564)) = Format(totalYearDiff, AppState.TempPath)
+            row(ResourceStrings.StringTable.GetString(383544)) = Format(totalCurrent, AppState.AmountFormat)
+            row(ResourceStrings.StringTable.GetString(383548)) = Format(totalPrior, AppState.AmountFormat)
+            row(ResourceStrings.StringTable.GetString(383552)) = Format(totalDiff, AppState.AmountFormat)
+            row(ResourceStrings.StringTable.GetString(383556)) = Format(totalYear, AppState.AmountFormat)
+            row(ResourceStrings.StringTable.GetString(383560)) = Format(totalPriorYear, AppState.AmountFormat)
+            row(ResourceStrings.StringTable.GetString(383564)) = Format(totalYearDiff, AppState.AmountFormat)
             row(ResourceStrings.StringTable.GetString(383568)) = RowKind.Summary
             ReportData.SummaryTable.Rows.Add(row)
 

@@ -264,12 +264,12 @@ Partial Public Class ReportForm7
 
                 Dim row As DataRow = ReportData.dtlabarugirinci.NewRow
                 row("coaid") = dtaktiva.Rows(bt)("coaid").ToString
-                row("totalkontrak") = Format(totakun01, AppState.TempPath)
-                row("totalperubahan") = Format(totakun02, AppState.TempPath)
-                row("totalsisa") = Format(tet, AppState.TempPath)
-                row("totalkontraktahunan") = Format(totakun021, AppState.TempPath)
-                row("totalperubahanlalu") = Format(totakun022, AppState.TempPath)
-                row("totalsisalalu") = Format(totakun03, AppState.TempPath)
+                row("totalkontrak") = Format(totakun01, AppState.AmountFormat)
+                row("totalperubahan") = Format(totakun02, AppState.AmountFormat)
+                row("totalsisa") = Format(tet, AppState.AmountFormat)
+                row("totalkontraktahunan") = Format(totakun021, AppState.AmountFormat)
+                row("totalperubahanlalu") = Format(totakun022, AppState.AmountFormat)
+                row("totalsisalalu") = Format(totakun03, AppState.AmountFormat)
                 row("urut") = RowKind.NetAssets
                 ReportData.dtlabarugirinci.Rows.Add(row)
 
@@ -283,12 +283,12 @@ Partial Public Class ReportForm7
 
             Dim rows As DataRow = ReportData.dtlabarugirinci.NewRow
             rows("coaid") = "TOTAL AKTIVA BERSIH"
-            rows("totalkontrak") = Format(ttotakun01, AppState.TempPath)
-            rows("totalperubahan") = Format(ttotakun02, AppState.TempPath)
-            rows("totalsisa") = Format(ttotakun03, AppState.TempPath)
-            rows("totalkontraktahunan") = Format(ttotakun021, AppState.TempPath)
-            rows("totalperubahanlalu") = Format(ttotakun022, AppState.TempPath)
-            rows("totalsisalalu") = Format(ttotakun033, AppState.TempPath)
+            rows("totalkontrak") = Format(ttotakun01, AppState.AmountFormat)
+            rows("totalperubahan") = Format(ttotakun02, AppState.AmountFormat)
+            rows("totalsisa") = Format(ttotakun03, AppState.AmountFormat)
+            rows("totalkontraktahunan") = Format(ttotakun021, AppState.AmountFormat)
+            rows("totalperubahanlalu") = Format(ttotakun022, AppState.AmountFormat)
+            rows("totalsisalalu") = Format(ttotakun033, AppState.AmountFormat)
             rows("urut") = RowKind.NetAssets
             ReportData.dtlabarugirinci.Rows.Add(rows)
 

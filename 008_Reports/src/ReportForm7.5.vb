@@ -114,14 +114,14 @@ Partial Public Class ReportForm7
                 ' there. Otherwise the assignment throws and the Catch reports it.
                 Dim row As DataRow = reportDataSet.TotalsTable.NewRow()
                 row(Resources2.StringTable.GetString2(384848)) = categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(384852)).ToString
-                ' Every amount is formatted with the pattern held in AppState.TempPath, so all
+                ' Every amount is formatted with the pattern held in AppState.AmountFormat, so all
                 ' amount columns share one number format.
-                row(Resources2.StringTable.GetString2(384856)) = Format(periodAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(384860)) = Format(compareAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(384864)) = Format(difference, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(384868)) = Format(ytdAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(384872)) = Format(compareYtdAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(384876)) = Format(ytdDifference, AppState.TempPath)
+                row(Resources2.StringTable.GetString2(384856)) = Format(periodAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(384860)) = Format(compareAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(384864)) = Format(difference, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(384868)) = Format(ytdAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(384872)) = Format(compareYtdAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(384876)) = Format(ytdDifference, AppState.AmountFormat)
                 ' Rows from this method are tagged RowKind.Asset; LoadCategoryTotalsB tags its
                 ' rows RowKind.Expense.
                 row(Resources2.StringTable.GetString2(384880)) = RowKind.Asset
@@ -142,12 +142,12 @@ Partial Public Class ReportForm7
             ' no categories it still appears, holding zeros.
             Dim totalRow As DataRow = reportDataSet.TotalsTable.NewRow
             totalRow(Resources2.StringTable.GetString2(384884)) = Resources2.StringTable.GetString2(384888)
-            totalRow(Resources2.StringTable.GetString2(384892)) = Format(periodTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(384896)) = Format(compareTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(384900)) = Format(differenceTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(384904)) = Format(ytdTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(384908)) = Format(compareYtdTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(384912)) = Format(ytdDifferenceTotal, AppState.TempPath)
+            totalRow(Resources2.StringTable.GetString2(384892)) = Format(periodTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(384896)) = Format(compareTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(384900)) = Format(differenceTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(384904)) = Format(ytdTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(384908)) = Format(compareYtdTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(384912)) = Format(ytdDifferenceTotal, AppState.AmountFormat)
             totalRow(Resources2.StringTable.GetString2(384916)) = RowKind.Asset
             reportDataSet.TotalsTable.Rows.Add(totalRow)
         Catch ex As Exception
@@ -236,12 +236,12 @@ Partial Public Class ReportForm7
 
                 Dim row As DataRow = reportDataSet.TotalsTable.NewRow()
                 row(Resources2.StringTable.GetString2(385084)) = categories.Rows(categoryIndex).Item(Resources2.StringTable.GetString2(385088)).ToString
-                row(Resources2.StringTable.GetString2(385092)) = Format(periodAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(385096)) = Format(compareAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(385100)) = Format(difference, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(385104)) = Format(ytdAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(385108)) = Format(compareYtdAmount, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(385112)) = Format(ytdDifference, AppState.TempPath)
+                row(Resources2.StringTable.GetString2(385092)) = Format(periodAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(385096)) = Format(compareAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(385100)) = Format(difference, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(385104)) = Format(ytdAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(385108)) = Format(compareYtdAmount, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(385112)) = Format(ytdDifference, AppState.AmountFormat)
                 ' RowKind.Expense separates these rows from the RowKind.Asset rows in the same
                 ' TotalsTable.
                 row(Resources2.StringTable.GetString2(385116)) = RowKind.Expense
@@ -260,12 +260,12 @@ Partial Public Class ReportForm7
             ' Added after every category row; with no categories it still appears, holding zeros.
             Dim totalRow As DataRow = reportDataSet.TotalsTable.NewRow
             totalRow(Resources2.StringTable.GetString2(385120)) = Resources2.StringTable.GetString2(385124)
-            totalRow(Resources2.StringTable.GetString2(385128)) = Format(periodTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(385132)) = Format(compareTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(385136)) = Format(differenceTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(385140)) = Format(ytdTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(385144)) = Format(compareYtdTotal, AppState.TempPath)
-            totalRow(Resources2.StringTable.GetString2(385148)) = Format(ytdDifferenceTotal, AppState.TempPath)
+            totalRow(Resources2.StringTable.GetString2(385128)) = Format(periodTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(385132)) = Format(compareTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(385136)) = Format(differenceTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(385140)) = Format(ytdTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(385144)) = Format(compareYtdTotal, AppState.AmountFormat)
+            totalRow(Resources2.StringTable.GetString2(385148)) = Format(ytdDifferenceTotal, AppState.AmountFormat)
             totalRow(Resources2.StringTable.GetString2(385152)) = RowKind.Expense
             reportDataSet.TotalsTable.Rows.Add(totalRow)
 

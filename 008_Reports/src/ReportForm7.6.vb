@@ -116,14 +116,14 @@ Partial Public Class ReportForm7
                 reportRow = ReportData.ReportTable.NewRow
                 reportRow(StringTable.GetString2(385320)) = setupTable.Rows(setupIndex)(StringTable.GetString2(385324)).ToString
                 ' Every amount is stored as text formatted with the pattern held in
-                ' AppState.TempPath, so later code reading these columns gets strings, not
+                ' AppState.AmountFormat, so later code reading these columns gets strings, not
                 ' numbers.
-                reportRow(StringTable.GetString2(385328)) = Format(currentAmount, AppState.TempPath)
-                reportRow(StringTable.GetString2(385332)) = Format(previousAmount, AppState.TempPath)
-                reportRow(StringTable.GetString2(385336)) = Format(difference, AppState.TempPath)
-                reportRow(StringTable.GetString2(385340)) = Format(encumbAmount, AppState.TempPath)
-                reportRow(StringTable.GetString2(385344)) = Format(encumbMonthAmount, AppState.TempPath)
-                reportRow(StringTable.GetString2(385348)) = Format(encumbDifference, AppState.TempPath)
+                reportRow(StringTable.GetString2(385328)) = Format(currentAmount, AppState.AmountFormat)
+                reportRow(StringTable.GetString2(385332)) = Format(previousAmount, AppState.AmountFormat)
+                reportRow(StringTable.GetString2(385336)) = Format(difference, AppState.AmountFormat)
+                reportRow(StringTable.GetString2(385340)) = Format(encumbAmount, AppState.AmountFormat)
+                reportRow(StringTable.GetString2(385344)) = Format(encumbMonthAmount, AppState.AmountFormat)
+                reportRow(StringTable.GetString2(385348)) = Format(encumbDifference, AppState.AmountFormat)
                 reportRow(StringTable.GetString2(385352)) = ReportForm7.RowKind.Level9
                 ReportData.ReportTable.Rows.Add(reportRow)
 
@@ -141,12 +141,12 @@ Partial Public Class ReportForm7
             ' first column sets it apart.
             reportRow = ReportData.ReportTable.NewRow
             reportRow(StringTable.GetString2(385356)) = StringTable.GetString2(385360)
-            reportRow(StringTable.GetString2(385364)) = Format(totalCurrent, AppState.TempPath)
-            reportRow(StringTable.GetString2(385368)) = Format(totalPrevious, AppState.TempPath)
-            reportRow(StringTable.GetString2(385372)) = Format(totalDifference, AppState.TempPath)
-            reportRow(StringTable.GetString2(385376)) = Format(totalEncumb, AppState.TempPath)
-            reportRow(StringTable.GetString2(385380)) = Format(totalEncumbMonth, AppState.TempPath)
-            reportRow(StringTable.GetString2(385384)) = Format(totalEncumbDifference, AppState.TempPath)
+            reportRow(StringTable.GetString2(385364)) = Format(totalCurrent, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385368)) = Format(totalPrevious, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385372)) = Format(totalDifference, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385376)) = Format(totalEncumb, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385380)) = Format(totalEncumbMonth, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385384)) = Format(totalEncumbDifference, AppState.AmountFormat)
             reportRow(StringTable.GetString2(385388)) = ReportForm7.RowKind.Level9
             ReportData.ReportTable.Rows.Add(reportRow)
 
@@ -242,12 +242,12 @@ Partial Public Class ReportForm7
                 If currentAmount > 0 Or difference > 0 Or previousAmount > 0 Or encumbAmount > 0 Or encumbDifference > 0 Or encumbMonthAmount > 0 Then
                     reportRow = ReportData.ReportTable.NewRow
                     reportRow(StringTable.GetString2(385508)) = setupTable.Rows(setupIndex)(StringTable.GetString2(385512)).ToString
-                    reportRow(StringTable.GetString2(385516)) = Format(currentAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385520)) = Format(previousAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385524)) = Format(difference, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385528)) = Format(encumbAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385532)) = Format(encumbMonthAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385536)) = Format(encumbDifference, AppState.TempPath)
+                    reportRow(StringTable.GetString2(385516)) = Format(currentAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385520)) = Format(previousAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385524)) = Format(difference, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385528)) = Format(encumbAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385532)) = Format(encumbMonthAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385536)) = Format(encumbDifference, AppState.AmountFormat)
                     reportRow(StringTable.GetString2(385540)) = ReportForm7.RowKind.Level11
                     ReportData.ReportTable.Rows.Add(reportRow)
                 End If
@@ -264,12 +264,12 @@ Partial Public Class ReportForm7
 
             reportRow = ReportData.ReportTable.NewRow
             reportRow(StringTable.GetString2(385544)) = StringTable.GetString2(385548)
-            reportRow(StringTable.GetString2(385552)) = Format(totalCurrent, AppState.TempPath)
-            reportRow(StringTable.GetString2(385556)) = Format(totalPrevious, AppState.TempPath)
-            reportRow(StringTable.GetString2(385560)) = Format(totalDifference, AppState.TempPath)
-            reportRow(StringTable.GetString2(385564)) = Format(totalEncumb, AppState.TempPath)
-            reportRow(StringTable.GetString2(385568)) = Format(totalEncumbMonth, AppState.TempPath)
-            reportRow(StringTable.GetString2(385572)) = Format(totalEncumbDifference, AppState.TempPath)
+            reportRow(StringTable.GetString2(385552)) = Format(totalCurrent, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385556)) = Format(totalPrevious, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385560)) = Format(totalDifference, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385564)) = Format(totalEncumb, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385568)) = Format(totalEncumbMonth, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385572)) = Format(totalEncumbDifference, AppState.AmountFormat)
             reportRow(StringTable.GetString2(385576)) = ReportForm7.RowKind.Level11
             ReportData.ReportTable.Rows.Add(reportRow)
         Catch ex As Exception
@@ -357,12 +357,12 @@ Partial Public Class ReportForm7
                 If currentAmount > 0 Or previousAmount > 0 Or difference > 0 Or yearAmount > 0 Or budgetAmount > 0 Or encumbAmount > 0 Then
                     reportRow = ReportData.ReportTable.NewRow
                     reportRow(StringTable.GetString2(385684)) = setupTable.Rows(setupIndex)(StringTable.GetString2(385688)).ToString
-                    reportRow(StringTable.GetString2(385692)) = Format(currentAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385696)) = Format(previousAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385700)) = Format(difference, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385704)) = Format(yearAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385708)) = Format(budgetAmount, AppState.TempPath)
-                    reportRow(StringTable.GetString2(385712)) = Format(encumbAmount, AppState.TempPath)
+                    reportRow(StringTable.GetString2(385692)) = Format(currentAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385696)) = Format(previousAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385700)) = Format(difference, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385704)) = Format(yearAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385708)) = Format(budgetAmount, AppState.AmountFormat)
+                    reportRow(StringTable.GetString2(385712)) = Format(encumbAmount, AppState.AmountFormat)
                     reportRow(StringTable.GetString2(385716)) = ReportForm7.RowKind.Level12
                     ReportData.ReportTable.Rows.Add(reportRow)
                 End If
@@ -380,12 +380,12 @@ Partial Public Class ReportForm7
             ' first column is a fixed label.
             reportRow = ReportData.ReportTable.NewRow
             reportRow(StringTable.GetString2(385720)) = StringTable.GetString2(385724)
-            reportRow(StringTable.GetString2(385728)) = Format(totalCurrent, AppState.TempPath)
-            reportRow(StringTable.GetString2(385732)) = Format(totalPrevious, AppState.TempPath)
-            reportRow(StringTable.GetString2(385736)) = Format(totalDifference, AppState.TempPath)
-            reportRow(StringTable.GetString2(385740)) = Format(totalYear, AppState.TempPath)
-            reportRow(StringTable.GetString2(385744)) = Format(totalBudget, AppState.TempPath)
-            reportRow(StringTable.GetString2(385748)) = Format(totalEncumb, AppState.TempPath)
+            reportRow(StringTable.GetString2(385728)) = Format(totalCurrent, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385732)) = Format(totalPrevious, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385736)) = Format(totalDifference, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385740)) = Format(totalYear, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385744)) = Format(totalBudget, AppState.AmountFormat)
+            reportRow(StringTable.GetString2(385748)) = Format(totalEncumb, AppState.AmountFormat)
             reportRow(StringTable.GetString2(385752)) = ReportForm7.RowKind.Level12
             ReportData.ReportTable.Rows.Add(reportRow)
 

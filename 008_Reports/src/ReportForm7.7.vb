@@ -100,12 +100,12 @@ Partial Public Class ReportForm7
 
                 dtRow = reportData.SummaryTable.NewRow
                 dtRow(ResourceStrings.StringTable.GetString2(386160)) = dtBudget.Rows(i)(ResourceStrings.StringTable.GetString2(386164)).ToString
-                dtRow(ResourceStrings.StringTable.GetString2(386168)) = Format(aloc_amt, AppState.TempPath)
-                dtRow(ResourceStrings.StringTable.GetString2(386172)) = Format(Av_Fund, AppState.TempPath)
-                dtRow(ResourceStrings.StringTable.GetString2(386176)) = Format(Rem_bal, AppState.TempPath)
-                dtRow(ResourceStrings.StringTable.GetString2(386180)) = Format(pre_encum, AppState.TempPath)
-                dtRow(ResourceStrings.StringTable.GetString2(386184)) = Format(obligation, AppState.TempPath)
-                dtRow(ResourceStrings.StringTable.GetString2(386188)) = Format(remain_amt, AppState.TempPath)
+                dtRow(ResourceStrings.StringTable.GetString2(386168)) = Format(aloc_amt, AppState.AmountFormat)
+                dtRow(ResourceStrings.StringTable.GetString2(386172)) = Format(Av_Fund, AppState.AmountFormat)
+                dtRow(ResourceStrings.StringTable.GetString2(386176)) = Format(Rem_bal, AppState.AmountFormat)
+                dtRow(ResourceStrings.StringTable.GetString2(386180)) = Format(pre_encum, AppState.AmountFormat)
+                dtRow(ResourceStrings.StringTable.GetString2(386184)) = Format(obligation, AppState.AmountFormat)
+                dtRow(ResourceStrings.StringTable.GetString2(386188)) = Format(remain_amt, AppState.AmountFormat)
                 dtRow(ResourceStrings.StringTable.GetString2(386192)) = RowKind.BudgetSummary
                 reportData.SummaryTable.Rows.Add(dtRow)
                 aloc_amt = 0.0
@@ -118,12 +118,12 @@ Partial Public Class ReportForm7
 
             dtRow = reportData.SummaryTable.NewRow
             dtRow(ResourceStrings.StringTable.GetString2(386196)) = ResourceStrings.StringTable.GetString2(386200)
-            dtRow(ResourceStrings.StringTable.GetString2(386204)) = Format(tt_fd_al, AppState.TempPath)
-            dtRow(ResourceStrings.StringTable.GetString2(386208)) = Format(tt_fd_av, AppState.TempPath)
-            dtRow(ResourceStrings.StringTable.GetString2(386212)) = Format(tt_rem_bal, AppState.TempPath)
-            dtRow(ResourceStrings.StringTable.GetString2(386216)) = Format(tt_pr_en, AppState.TempPath)
-            dtRow(ResourceStrings.StringTable.GetString2(386220)) = Format(tt_obl, AppState.TempPath)
-            dtRow(ResourceStrings.StringTable.GetString2(386224)) = Format(tt_rem, AppState.TempPath)
+            dtRow(ResourceStrings.StringTable.GetString2(386204)) = Format(tt_fd_al, AppState.AmountFormat)
+            dtRow(ResourceStrings.StringTable.GetString2(386208)) = Format(tt_fd_av, AppState.AmountFormat)
+            dtRow(ResourceStrings.StringTable.GetString2(386212)) = Format(tt_rem_bal, AppState.AmountFormat)
+            dtRow(ResourceStrings.StringTable.GetString2(386216)) = Format(tt_pr_en, AppState.AmountFormat)
+            dtRow(ResourceStrings.StringTable.GetString2(386220)) = Format(tt_obl, AppState.AmountFormat)
+            dtRow(ResourceStrings.StringTable.GetString2(386224)) = Format(tt_rem, AppState.AmountFormat)
             dtRow(ResourceStrings.StringTable.GetString2(386228)) = RowKind.BudgetSummary
 
             reportData.SummaryTable.Rows.Add(dtRow)

@@ -79,12 +79,12 @@ Partial Public Class ReportForm7
             row = ReportData.ComparisonTable.NewRow
 
             row(Resources2.StringTable.GetString2(386284)) = Resources2.StringTable.GetString2(386288) & AppState.AppName & Resources2.StringTable.GetString2(386292)
-            row(Resources2.StringTable.GetString2(386296)) = Format(currentPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386300)) = Format(priorPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386304)) = Format(periodChange, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386308)) = Format(currentYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386312)) = Format(priorYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386316)) = Format(yearChange, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(386296)) = Format(currentPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386300)) = Format(priorPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386304)) = Format(periodChange, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386308)) = Format(currentYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386312)) = Format(priorYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386316)) = Format(yearChange, AppState.AmountFormat)
 
             ' Every row in this method is tagged as a comparison row.
             row(Resources2.StringTable.GetString2(386320)) = RowKind.Comparison
@@ -117,12 +117,12 @@ Partial Public Class ReportForm7
             ' The row label combines a contact field with the application name. Each row uses a
             ' different contact field, so labels differ between rows.
             row(Resources2.StringTable.GetString2(386404)) = AppState.ContactState & Resources2.StringTable.GetString2(386408) & AppState.AppName & Resources2.StringTable.GetString2(386412)
-            row(Resources2.StringTable.GetString2(386416)) = Format(currentPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386420)) = Format(priorPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386424)) = Format(periodChange, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386428)) = Format(currentYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386432)) = Format(priorYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386436)) = Format(yearChange, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(386416)) = Format(currentPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386420)) = Format(priorPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386424)) = Format(periodChange, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386428)) = Format(currentYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386432)) = Format(priorYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386436)) = Format(yearChange, AppState.AmountFormat)
 
             row(Resources2.StringTable.GetString2(386440)) = RowKind.Comparison
             ReportData.ComparisonTable.Rows.Add(row)
@@ -149,12 +149,12 @@ Partial Public Class ReportForm7
             row = ReportData.ComparisonTable.NewRow
 
             row(Resources2.StringTable.GetString2(386524)) = AppState.ContactZip & Resources2.StringTable.GetString2(386528) & AppState.AppName & Resources2.StringTable.GetString2(386532)
-            row(Resources2.StringTable.GetString2(386536)) = Format(currentPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386540)) = Format(priorPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386544)) = Format(periodChange, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386548)) = Format(currentYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386552)) = Format(priorYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386556)) = Format(yearChange, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(386536)) = Format(currentPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386540)) = Format(priorPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386544)) = Format(periodChange, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386548)) = Format(currentYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386552)) = Format(priorYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386556)) = Format(yearChange, AppState.AmountFormat)
 
             row(Resources2.StringTable.GetString2(386560)) = RowKind.Comparison
             ReportData.ComparisonTable.Rows.Add(row)
@@ -181,12 +181,12 @@ Partial Public Class ReportForm7
             row = ReportData.ComparisonTable.NewRow
 
             row(Resources2.StringTable.GetString2(386644)) = AppState.ContactCity & Resources2.StringTable.GetString2(386648) & AppState.AppName & Resources2.StringTable.GetString2(386652)
-            row(Resources2.StringTable.GetString2(386656)) = Format(currentPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386660)) = Format(priorPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386664)) = Format(periodChange, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386668)) = Format(currentYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386672)) = Format(priorYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386676)) = Format(yearChange, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(386656)) = Format(currentPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386660)) = Format(priorPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386664)) = Format(periodChange, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386668)) = Format(currentYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386672)) = Format(priorYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386676)) = Format(yearChange, AppState.AmountFormat)
 
             row(Resources2.StringTable.GetString2(386680)) = RowKind.Comparison
             ReportData.ComparisonTable.Rows.Add(row)
@@ -213,12 +213,12 @@ Partial Public Class ReportForm7
             row = ReportData.ComparisonTable.NewRow
 
             row(Resources2.StringTable.GetString2(386764)) = AppState.ContactName & Resources2.StringTable.GetString2(386768) & AppState.AppName & Resources2.StringTable.GetString2(386772)
-            row(Resources2.StringTable.GetString2(386776)) = Format(currentPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386780)) = Format(priorPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386784)) = Format(periodChange, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386788)) = Format(currentYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386792)) = Format(priorYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386796)) = Format(yearChange, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(386776)) = Format(currentPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386780)) = Format(priorPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386784)) = Format(periodChange, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386788)) = Format(currentYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386792)) = Format(priorYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386796)) = Format(yearChange, AppState.AmountFormat)
 
             row(Resources2.StringTable.GetString2(386800)) = RowKind.Comparison
             ReportData.ComparisonTable.Rows.Add(row)
@@ -235,12 +235,12 @@ Partial Public Class ReportForm7
             row = ReportData.ComparisonTable.NewRow
 
             row(Resources2.StringTable.GetString2(386804)) = AppState.ContactPhone & Resources2.StringTable.GetString2(386808) & AppState.AppName & Resources2.StringTable.GetString2(386812)
-            row(Resources2.StringTable.GetString2(386816)) = Format(currentPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386820)) = Format(priorPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386824)) = Format(periodChange, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386828)) = Format(currentYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386832)) = Format(priorYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386836)) = Format(yearChange, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(386816)) = Format(currentPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386820)) = Format(priorPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386824)) = Format(periodChange, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386828)) = Format(currentYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386832)) = Format(priorYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386836)) = Format(yearChange, AppState.AmountFormat)
 
             row(Resources2.StringTable.GetString2(386840)) = RowKind.Comparison
             ReportData.ComparisonTable.Rows.Add(row)
@@ -269,12 +269,12 @@ Partial Public Class ReportForm7
             row = ReportData.ComparisonTable.NewRow
 
             row(Resources2.StringTable.GetString2(386924)) = AppState.ContactAddress & Resources2.StringTable.GetString2(386928) & AppState.AppName & Resources2.StringTable.GetString2(386932)
-            row(Resources2.StringTable.GetString2(386936)) = Format(currentPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386940)) = Format(priorPeriodCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386944)) = Format(periodChange, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386948)) = Format(currentYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386952)) = Format(priorYearCount, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(386956)) = Format(yearChange, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(386936)) = Format(currentPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386940)) = Format(priorPeriodCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386944)) = Format(periodChange, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386948)) = Format(currentYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386952)) = Format(priorYearCount, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(386956)) = Format(yearChange, AppState.AmountFormat)
 
             row(Resources2.StringTable.GetString2(386960)) = RowKind.Comparison
             ReportData.ComparisonTable.Rows.Add(row)

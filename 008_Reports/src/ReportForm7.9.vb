@@ -108,12 +108,12 @@ Partial Public Class ReportForm7
             dtrNew = ReportData.SummaryTable.NewRow
 
             dtrNew.Item("TColumn") = "Twigs"
-            dtrNew.Item("CYearVal") = Format(lcl_this_twigs_pct, AppState.TempPath)
-            dtrNew.Item("PYearVal") = Format(lcl_last_twigs_pct, AppState.TempPath)
-            dtrNew.Item("DeltaVal") = Format(lcl_twigs_pct_delta, AppState.TempPath)
-            dtrNew.Item("MulchVal") = Format(lcl_this_fracs_pct, AppState.TempPath)
-            dtrNew.Item("LastMulchVal") = Format(lcl_last_fracs_pct, AppState.TempPath)
-            dtrNew.Item("MDeltaVal") = Format(lcl_fracs_pct_delta, AppState.TempPath)
+            dtrNew.Item("CYearVal") = Format(lcl_this_twigs_pct, AppState.AmountFormat)
+            dtrNew.Item("PYearVal") = Format(lcl_last_twigs_pct, AppState.AmountFormat)
+            dtrNew.Item("DeltaVal") = Format(lcl_twigs_pct_delta, AppState.AmountFormat)
+            dtrNew.Item("MulchVal") = Format(lcl_this_fracs_pct, AppState.AmountFormat)
+            dtrNew.Item("LastMulchVal") = Format(lcl_last_fracs_pct, AppState.AmountFormat)
+            dtrNew.Item("MDeltaVal") = Format(lcl_fracs_pct_delta, AppState.AmountFormat)
             ' All three rows carry the same flag. The report tells them apart only by the order
             ' they are added in.
             dtrNew.Item("GPNSFlag") = RowKind.GPNS
@@ -178,12 +178,12 @@ Partial Public Class ReportForm7
             dtrNew = ReportData.SummaryTable.NewRow
 
             dtrNew.Item("TColumn") = "Twigs"
-            dtrNew.Item("CYearVal") = Format(lcl_twigs_gp, AppState.TempPath)
-            dtrNew.Item("PYearVal") = Format(lcl_last_twigs_gp, AppState.TempPath)
-            dtrNew.Item("DeltaVal") = Format(lcl_delta_gp_twigs, AppState.TempPath)
-            dtrNew.Item("MulchVal") = Format(lcl_mulch_gp, AppState.TempPath)
-            dtrNew.Item("LastMulchVal") = Format(lcl_last_mulch_gp, AppState.TempPath)
-            dtrNew.Item("MDeltaVal") = Format(lcl_delta_gp_mulch, AppState.TempPath)
+            dtrNew.Item("CYearVal") = Format(lcl_twigs_gp, AppState.AmountFormat)
+            dtrNew.Item("PYearVal") = Format(lcl_last_twigs_gp, AppState.AmountFormat)
+            dtrNew.Item("DeltaVal") = Format(lcl_delta_gp_twigs, AppState.AmountFormat)
+            dtrNew.Item("MulchVal") = Format(lcl_mulch_gp, AppState.AmountFormat)
+            dtrNew.Item("LastMulchVal") = Format(lcl_last_mulch_gp, AppState.AmountFormat)
+            dtrNew.Item("MDeltaVal") = Format(lcl_delta_gp_mulch, AppState.AmountFormat)
             dtrNew.Item("GPNSFlag") = RowKind.GPNS
 
             ReportData.SummaryTable.Rows.Add(dtrNew)
@@ -224,12 +224,12 @@ Partial Public Class ReportForm7
 
             ' The label includes AppState.AppName. The first two rows are labelled "Twigs".
             dtrNew.Item("TColumn") = "Net Sales " & AppState.AppName
-            dtrNew.Item("CYearVal") = Format(lcl_twigs_ns, AppState.TempPath)
-            dtrNew.Item("PYearVal") = Format(lcl_last_twigs_ns, AppState.TempPath)
-            dtrNew.Item("DeltaVal") = Format(lcl_delta_ns_twigs, AppState.TempPath)
-            dtrNew.Item("MulchVal") = Format(lcl_mulch_ns, AppState.TempPath)
-            dtrNew.Item("LastMulchVal") = Format(lcl_last_mulch_ns, AppState.TempPath)
-            dtrNew.Item("MDeltaVal") = Format(lcl_delta_ns_mulch, AppState.TempPath)
+            dtrNew.Item("CYearVal") = Format(lcl_twigs_ns, AppState.AmountFormat)
+            dtrNew.Item("PYearVal") = Format(lcl_last_twigs_ns, AppState.AmountFormat)
+            dtrNew.Item("DeltaVal") = Format(lcl_delta_ns_twigs, AppState.AmountFormat)
+            dtrNew.Item("MulchVal") = Format(lcl_mulch_ns, AppState.AmountFormat)
+            dtrNew.Item("LastMulchVal") = Format(lcl_last_mulch_ns, AppState.AmountFormat)
+            dtrNew.Item("MDeltaVal") = Format(lcl_delta_ns_mulch, AppState.AmountFormat)
             dtrNew.Item("GPNSFlag") = RowKind.GPNS
 
             ReportData.SummaryTable.Rows.Add(dtrNew)

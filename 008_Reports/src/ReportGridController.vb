@@ -231,19 +231,19 @@ Public Class ReportGridController
                 .Columns(8).Visible = False
                 With .Columns(3)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    ' The quantity format comes from AppState.TempPath. SaveGrid formats the saved
+                    ' The quantity format comes from AppState.AmountFormat. SaveGrid formats the saved
                     ' quantity with the same string.
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(4)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     ' Column 5 is display only. Column 7 below is the editable quantity that
                     ' SaveGrid writes back.
@@ -251,7 +251,7 @@ Public Class ReportGridController
                 End With
                 With .Columns(7)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .ReadOnly = False
                 End With
@@ -351,7 +351,7 @@ Public Class ReportGridController
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(14484), IIf(piOtherRefID = 0, DBNull.Value, piOtherRefID))
                             ' The quantity is formatted with the grid's display format before
                             ' saving.
-                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14488), Format(dblQtyInStk, AppState.TempPath))
+                            .Parameters.AddWithValue(Resources2.StringTable.GetString2(14488), Format(dblQtyInStk, AppState.AmountFormat))
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(14492), m_strLocDesc)
                             .Parameters.AddWithValue(Resources2.StringTable.GetString2(14496), Resources2.StringTable.GetString2(14500))
                             .ExecuteNonQuery()
@@ -366,7 +366,7 @@ Public Class ReportGridController
                             With .Parameters
                                 .Clear()
                                 .AddWithValue(Resources2.StringTable.GetString2(14512), piTranID)
-                                .AddWithValue(Resources2.StringTable.GetString2(14516), Format(dblQtyInStk, AppState.TempPath))
+                                .AddWithValue(Resources2.StringTable.GetString2(14516), Format(dblQtyInStk, AppState.AmountFormat))
                                 .AddWithValue(Resources2.StringTable.GetString2(14520), m_strLocDesc)
                                 .AddWithValue(Resources2.StringTable.GetString2(14524), strCase)
                                 .AddWithValue(Resources2.StringTable.GetString2(14528), piInvRefID)

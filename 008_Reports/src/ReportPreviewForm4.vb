@@ -636,18 +636,18 @@ Public Class ReportPreviewForm4
 
                 drCharges(StringTable.GetString2(340064)) = Val(dtMaster.Rows(0)(StringTable.GetString2(340068)))
                 drCharges(StringTable.GetString2(340072)) = dtMaster.Rows(0)(StringTable.GetString2(340076)).ToString
-                drCharges(StringTable.GetString2(340080)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340084))), AppState.TempPath)
-                drCharges(StringTable.GetString2(340088)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340092))), AppState.TempPath)
-                drCharges(StringTable.GetString2(340096)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340100))), AppState.TempPath)
-                drCharges(StringTable.GetString2(340104)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340108))), AppState.TempPath)
-                drCharges(StringTable.GetString2(340112)) = Format(Val(dtMaster.Rows(0)(StringTable.GetString2(340116))), AppState.TempPath)
-                drCharges(StringTable.GetString2(340120)) = Format(Val(dtMaster.Rows(0)(StringTable.GetString2(340124))), AppState.TempPath)
-                drCharges(StringTable.GetString2(340128)) = Format(Val(dtMaster.Rows(0)(StringTable.GetString2(340132))), AppState.TempPath)
+                drCharges(StringTable.GetString2(340080)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340084))), AppState.AmountFormat)
+                drCharges(StringTable.GetString2(340088)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340092))), AppState.AmountFormat)
+                drCharges(StringTable.GetString2(340096)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340100))), AppState.AmountFormat)
+                drCharges(StringTable.GetString2(340104)) = Format(Val(dtTotals.Rows(0)(StringTable.GetString2(340108))), AppState.AmountFormat)
+                drCharges(StringTable.GetString2(340112)) = Format(Val(dtMaster.Rows(0)(StringTable.GetString2(340116))), AppState.AmountFormat)
+                drCharges(StringTable.GetString2(340120)) = Format(Val(dtMaster.Rows(0)(StringTable.GetString2(340124))), AppState.AmountFormat)
+                drCharges(StringTable.GetString2(340128)) = Format(Val(dtMaster.Rows(0)(StringTable.GetString2(340132))), AppState.AmountFormat)
 
                 ' The net amount is the sum of five amounts already formatted above. For example
                 ' 100 + 20 + 5 + 0 + 0 = 125.
                 dblNetAmount = Val(drCharges(StringTable.GetString2(340136))) + Val(drCharges(StringTable.GetString2(340140))) + Val(drCharges(StringTable.GetString2(340144))) + Val(drCharges(StringTable.GetString2(340148))) + Val(drCharges(StringTable.GetString2(340152)))
-                drCharges(StringTable.GetString2(340156)) = Format(dblNetAmount, AppState.TempPath)
+                drCharges(StringTable.GetString2(340156)) = Format(dblNetAmount, AppState.AmountFormat)
 
                 ' The first argument is the totals amount and the second is the sum of three
                 ' charge fields. CalculateTax adds each to the tax base only if its settings flag
@@ -667,7 +667,7 @@ Public Class ReportPreviewForm4
 
                 crSection.FindTextObject(StringTable.GetString2(340192), rptDoc).Text = strItems
                 drCharges(StringTable.GetString2(340196)) = strItems
-                drCharges(StringTable.GetString2(340200)) = Format(dblItemTotal, AppState.TempPath)
+                drCharges(StringTable.GetString2(340200)) = Format(dblItemTotal, AppState.AmountFormat)
 
                 dsWorkArea.Tables(StringTable.GetString2(340204)).Rows.Add(drCharges)
             End If
@@ -820,9 +820,9 @@ Public Class ReportPreviewForm4
             ' Otherwise the stored amount is kept and the rate is derived back, 100 * 50 / 1000 =
             ' 5. A zero base skips that division, which would give Infinity or NaN for a Double.
             If blnIsPercent Then
-                dblTaxAmount = CDbl(Format(dblBaseAmount * dblTaxRate / 100, AppState.TempPath))
+                dblTaxAmount = CDbl(Format(dblBaseAmount * dblTaxRate / 100, AppState.AmountFormat))
             ElseIf dblBaseAmount > 0 Then
-                dblTaxRate = CDbl(Format(100 * dblTaxAmount / dblBaseAmount, AppState.TempPath))
+                dblTaxRate = CDbl(Format(100 * dblTaxAmount / dblBaseAmount, AppState.AmountFormat))
             End If
 
             Return dblTaxAmount

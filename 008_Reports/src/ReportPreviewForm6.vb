@@ -182,15 +182,15 @@ Partial Public Class ReportPreviewForm6
                     newRow.Item("fieldname") = records.Rows(index).Item("fieldname")
                     newRow.Item("fieldnumber") = records.Rows(index).Item("fieldnumber")
                     newRow.Item("fieldamount") = records.Rows(index).Item("fieldamount")
-                    ' Cells get the value formatted with the pattern in AppState.TempPath. The
+                    ' Cells get the value formatted with the pattern in AppState.AmountFormat. The
                     ' totals below add the raw values through Val instead, so display rounding
                     ' never builds up in a sum.
-                    newRow.Item("fieldtotal") = Format(records.Rows(index).Item("fieldtotal"), AppState.TempPath)
-                    newRow.Item("fieldinterest") = Format(records.Rows(index).Item("fieldinterest"), AppState.TempPath)
-                    newRow.Item("fieldpremium") = Format(records.Rows(index).Item("fieldpremium"), AppState.TempPath)
-                    newRow.Item("fieldpefh") = Format(records.Rows(index).Item("fieldpefh"), AppState.TempPath)
-                    newRow.Item("fieldpehf") = Format(records.Rows(index).Item("fieldpehf"), AppState.TempPath)
-                    newRow.Item("fieldmoratory") = Format(records.Rows(index).Item("fieldmoratory"), AppState.TempPath)
+                    newRow.Item("fieldtotal") = Format(records.Rows(index).Item("fieldtotal"), AppState.AmountFormat)
+                    newRow.Item("fieldinterest") = Format(records.Rows(index).Item("fieldinterest"), AppState.AmountFormat)
+                    newRow.Item("fieldpremium") = Format(records.Rows(index).Item("fieldpremium"), AppState.AmountFormat)
+                    newRow.Item("fieldpefh") = Format(records.Rows(index).Item("fieldpefh"), AppState.AmountFormat)
+                    newRow.Item("fieldpehf") = Format(records.Rows(index).Item("fieldpehf"), AppState.AmountFormat)
+                    newRow.Item("fieldmoratory") = Format(records.Rows(index).Item("fieldmoratory"), AppState.AmountFormat)
                     ' With fieldtotal values 10.5 and 4.25, totalAmount ends at 14.75, and only
                     ' that final sum is formatted for txtresum1.
                     totalAmount = totalAmount + Val(records.Rows(index).Item("fieldtotal"))
@@ -203,12 +203,12 @@ Partial Public Class ReportPreviewForm6
                 Next index
             End If
 
-            controller.FindTextObject("txtresum1", reportDocument).Text = Format(totalAmount, AppState.TempPath)
-            controller.FindTextObject("txtresum2", reportDocument).Text = Format(totalInterest, AppState.TempPath)
-            controller.FindTextObject("txtresum3", reportDocument).Text = Format(totalPremium, AppState.TempPath)
-            controller.FindTextObject("txtresum4", reportDocument).Text = Format(totalPefh, AppState.TempPath)
-            controller.FindTextObject("txtresum5", reportDocument).Text = Format(totalPehf, AppState.TempPath)
-            controller.FindTextObject("txtresum6", reportDocument).Text = Format(totalMoratory, AppState.TempPath)
+            controller.FindTextObject("txtresum1", reportDocument).Text = Format(totalAmount, AppState.AmountFormat)
+            controller.FindTextObject("txtresum2", reportDocument).Text = Format(totalInterest, AppState.AmountFormat)
+            controller.FindTextObject("txtresum3", reportDocument).Text = Format(totalPremium, AppState.AmountFormat)
+            controller.FindTextObject("txtresum4", reportDocument).Text = Format(totalPefh, AppState.AmountFormat)
+            controller.FindTextObject("txtresum5", reportDocument).Text = Format(totalPehf, AppState.AmountFormat)
+            controller.FindTextObject("txtresum6", reportDocument).Text = Format(totalMoratory, AppState.AmountFormat)
 
         Catch ex As Exception
             AppState.HandleError(moduleName & "ConnectCrystalSummary (): ", ex.Message, "")

@@ -1388,7 +1388,7 @@ Public Class ReportService
                         intAccountId = dtDetail.Rows(0)(Resources2.StringTable.GetString2(51908))
                         intBatchId = PaymentOperations.OpenBatch()
                         If intBatchId > 0 Then
-                            intChargeId = PaymentOperations.RecordRoomCharge(intBatchId, intAccountId, CDbl(Format(dblAmount, AppState.TempPath)), 5,
+                            intChargeId = PaymentOperations.RecordRoomCharge(intBatchId, intAccountId, CDbl(Format(dblAmount, AppState.AmountFormat)), 5,
                                                                              DateFormatting.FormatDate(CStr(dtDetail.Rows(0)(Resources2.StringTable.GetString2(51912)))),
                                                                              DateFormatting.FormatDate(CStr(dtDetail.Rows(0)(Resources2.StringTable.GetString2(51916)))),
                                                                              CInt(dtDetail.Rows(0)(Resources2.StringTable.GetString2(51920))),
@@ -1653,7 +1653,7 @@ Public Class ReportService
             If intTotal <> 0 Then
                 dblPercent = intCount / intTotal * 100
             End If
-            dicResult.Add(Resources2.StringTable.GetString2(52456), Format(dblPercent, AppState.TempPath))
+            dicResult.Add(Resources2.StringTable.GetString2(52456), Format(dblPercent, AppState.AmountFormat))
             strCommand = Resources2.StringTable.GetString2(52460) & strFilter
             dicParameters.Clear()
             dicParameters.Add(Resources2.StringTable.GetString2(52464), strDate)
@@ -1661,7 +1661,7 @@ Public Class ReportService
             If dblTotal1 > 0 And intCount > 0 Then
                 dblAverage = dblTotal1 / intCount
             End If
-            dicResult.Add(Resources2.StringTable.GetString2(52468), Format(dblAverage, AppState.TempPath))
+            dicResult.Add(Resources2.StringTable.GetString2(52468), Format(dblAverage, AppState.AmountFormat))
             strCommand = Resources2.StringTable.GetString2(52472)
             dicParameters.Clear()
             dicParameters.Add(Resources2.StringTable.GetString2(52476), strDate)
@@ -1669,7 +1669,7 @@ Public Class ReportService
             If dblTotal2 > 0 And intTotal > 0 Then
                 dblAveragePerUnit = dblTotal2 / intTotal
             End If
-            dicResult.Add(Replace(Resources2.StringTable.GetString2(52480), Resources2.StringTable.GetString2(52484), AppState.AppName), Format(dblAveragePerUnit, AppState.TempPath))
+            dicResult.Add(Replace(Resources2.StringTable.GetString2(52480), Resources2.StringTable.GetString2(52484), AppState.AppName), Format(dblAveragePerUnit, AppState.AmountFormat))
             Return dicResult
         Catch ex As Exception
             AppState.HandleError(strClassName & Resources2.StringTable.GetString2(52488), ex.Message, "")

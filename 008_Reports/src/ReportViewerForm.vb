@@ -276,8 +276,8 @@ Public Class ReportViewerForm
                         row(StringTable.GetString2(300560)) = AppState.ActiveReader(StringTable.GetString2(300564))
                         row(StringTable.GetString2(300568)) = AppState.ActiveReader(StringTable.GetString2(300572))
                         ' The amount goes through Val, so non-numeric text becomes 0. It is then
-                        ' formatted with the pattern held in AppState.TempPath.
-                        row(StringTable.GetString2(300576)) = Format(Val(AppState.ActiveReader(StringTable.GetString2(300580))), AppState.TempPath)
+                        ' formatted with the pattern held in AppState.AmountFormat.
+                        row(StringTable.GetString2(300576)) = Format(Val(AppState.ActiveReader(StringTable.GetString2(300580))), AppState.AmountFormat)
                         row(StringTable.GetString2(300584)) = 0
                         reportData.Tables(StringTable.GetString2(300588)).Rows.Add(row)
                     Loop

@@ -236,13 +236,13 @@ Public Class ReportViewerForm14
                     drReturn.Item(GetString2(374960)) = dt.Rows(i).Item(GetString2(374964))
                     drReturn.Item(GetString2(374968)) = dt.Rows(i).Item(GetString2(374972))
                     If dt.Rows(i).Item(GetString2(374976)) = True Then
-                        drReturn.Item(GetString2(374980)) = Format(dt.Rows(i).Item(GetString2(374984)), AppState.TempPath)
-                        drReturn.Item(GetString2(374988)) = Format(dt.Rows(i).Item(GetString2(374992)), AppState.TempPath)
-                        drReturn.Item(GetString2(374996)) = Format(dt.Rows(i).Item(GetString2(375000)), AppState.TempPath)
+                        drReturn.Item(GetString2(374980)) = Format(dt.Rows(i).Item(GetString2(374984)), AppState.AmountFormat)
+                        drReturn.Item(GetString2(374988)) = Format(dt.Rows(i).Item(GetString2(374992)), AppState.AmountFormat)
+                        drReturn.Item(GetString2(374996)) = Format(dt.Rows(i).Item(GetString2(375000)), AppState.AmountFormat)
                         ' The formatted text is converted back to Double and added, so the totals
                         ' sum the displayed amounts rather than the raw column values.
-                        deTotalAmount_D += Format(dt.Rows(i).Item(GetString2(375004)), AppState.TempPath)
-                        deTotalAmount_H += Format(dt.Rows(i).Item(GetString2(375008)), AppState.TempPath)
+                        deTotalAmount_D += Format(dt.Rows(i).Item(GetString2(375004)), AppState.AmountFormat)
+                        deTotalAmount_H += Format(dt.Rows(i).Item(GetString2(375008)), AppState.AmountFormat)
                         noData = False
                     Else
                         drReturn.Item(GetString2(375012)) = AppState.ConnectionTag
@@ -263,7 +263,7 @@ Public Class ReportViewerForm14
                             drReturn.Item(GetString2(375068)) = ""
                         Else
                             If dt.Rows(i).Item(GetString2(375072)) = True Then
-                                drReturn.Item(GetString2(375076)) = Format(dt.Rows(i).Item(GetString2(375080)), AppState.TempPath)
+                                drReturn.Item(GetString2(375076)) = Format(dt.Rows(i).Item(GetString2(375080)), AppState.AmountFormat)
                             Else
                                 drReturn.Item(GetString2(375084)) = AppState.ConnectionTag
                             End If
@@ -280,9 +280,9 @@ Public Class ReportViewerForm14
                 Me.controller.FindTextObject(GetString2(375096), Me.report).Text = AppState.ConnectionTag
                 Me.controller.FindTextObject(GetString2(375100), Me.report).Text = AppState.ConnectionTag
             Else
-                Me.controller.FindTextObject(GetString2(375104), Me.report).Text = Format(deTotalAmount_D, AppState.TempPath)
-                Me.controller.FindTextObject(GetString2(375108), Me.report).Text = Format(deTotalAmount_H, AppState.TempPath)
-                Me.controller.FindTextObject(GetString2(375112), Me.report).Text = Format(deTotalAmount_D + deTotalAmount_H, AppState.TempPath)
+                Me.controller.FindTextObject(GetString2(375104), Me.report).Text = Format(deTotalAmount_D, AppState.AmountFormat)
+                Me.controller.FindTextObject(GetString2(375108), Me.report).Text = Format(deTotalAmount_H, AppState.AmountFormat)
+                Me.controller.FindTextObject(GetString2(375112), Me.report).Text = Format(deTotalAmount_D + deTotalAmount_H, AppState.AmountFormat)
             End If
         Catch sqlEx As SqlClient.SqlException
             AppState.HandleError(Me.moduleName & GetString2(375116), sqlEx.Message, "")

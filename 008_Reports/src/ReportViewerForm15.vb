@@ -279,15 +279,15 @@ Public Class ReportViewerForm15
                 If chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375864)) = True Then
 
 
-                    chargeRow.Item(Resources2.StringTable.GetString2(375868)) = Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375872)), AppState.TempPath)
-                    chargeRow.Item(Resources2.StringTable.GetString2(375876)) = Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375880)), AppState.TempPath)
-                    chargeRow.Item(Resources2.StringTable.GetString2(375884)) = Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375888)), AppState.TempPath)
+                    chargeRow.Item(Resources2.StringTable.GetString2(375868)) = Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375872)), AppState.AmountFormat)
+                    chargeRow.Item(Resources2.StringTable.GetString2(375876)) = Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375880)), AppState.AmountFormat)
+                    chargeRow.Item(Resources2.StringTable.GetString2(375884)) = Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375888)), AppState.AmountFormat)
 
-                    ' Totals add the amounts after formatting with AppState.TempPath, not the raw
+                    ' Totals add the amounts after formatting with AppState.AmountFormat, not the raw
                     ' values, so they match the printed lines.
-                    totalCharge = totalCharge + CDbl(Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375892)), AppState.TempPath))
-                    totalDeduction = totalDeduction + CDbl(Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375896)), AppState.TempPath))
-                    netAmount = netAmount + CDbl(Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375900)), AppState.TempPath))
+                    totalCharge = totalCharge + CDbl(Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375892)), AppState.AmountFormat))
+                    totalDeduction = totalDeduction + CDbl(Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375896)), AppState.AmountFormat))
+                    netAmount = netAmount + CDbl(Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375900)), AppState.AmountFormat))
 
                     ' Stays True when the query returns no rows or no flagged rows. The three
                     ' total texts then show AppState.ConnectionTag.
@@ -317,9 +317,9 @@ Public Class ReportViewerForm15
                 controller.FindTextObject(Resources2.StringTable.GetString2(375956), crystalReport).Text = AppState.ConnectionTag
             Else
 
-                controller.FindTextObject(Resources2.StringTable.GetString2(375960), crystalReport).Text = Format(totalCharge, AppState.TempPath)
-                controller.FindTextObject(Resources2.StringTable.GetString2(375964), crystalReport).Text = Format(totalDeduction, AppState.TempPath)
-                controller.FindTextObject(Resources2.StringTable.GetString2(375968), crystalReport).Text = Format(netAmount, AppState.TempPath)
+                controller.FindTextObject(Resources2.StringTable.GetString2(375960), crystalReport).Text = Format(totalCharge, AppState.AmountFormat)
+                controller.FindTextObject(Resources2.StringTable.GetString2(375964), crystalReport).Text = Format(totalDeduction, AppState.AmountFormat)
+                controller.FindTextObject(Resources2.StringTable.GetString2(375968), crystalReport).Text = Format(netAmount, AppState.AmountFormat)
 
             End If
 

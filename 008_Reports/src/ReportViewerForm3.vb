@@ -367,17 +367,17 @@ Public Class ReportViewerForm3
             ' once this fill has been read.
             AppState.SqlAdapter = New SqlDataAdapter(sql, AppState.DbConnection)
             AppState.SqlAdapter.Fill(reportData, StringTable.GetString2(325320))
-            ' These lines overwrite each numeric column with its text in the AppState.TempPath
+            ' These lines overwrite each numeric column with its text in the AppState.AmountFormat
             ' pattern. CDbl throws on a DBNull value, so each of these columns must come back
             ' non-null, or the whole step is reported and the rest is skipped.
-            reportData.Tables(StringTable.GetString2(325324)).Rows(0)(StringTable.GetString2(325328)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325332)).Rows(0)(StringTable.GetString2(325336))), AppState.TempPath)
-            reportData.Tables(StringTable.GetString2(325340)).Rows(0)(StringTable.GetString2(325344)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325348)).Rows(0)(StringTable.GetString2(325352))), AppState.TempPath)
-            reportData.Tables(StringTable.GetString2(325356)).Rows(0)(StringTable.GetString2(325360)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325364)).Rows(0)(StringTable.GetString2(325368))), AppState.TempPath)
-            reportData.Tables(StringTable.GetString2(325372)).Rows(0)(StringTable.GetString2(325376)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325380)).Rows(0)(StringTable.GetString2(325384))), AppState.TempPath)
-            reportData.Tables(StringTable.GetString2(325388)).Rows(0)(StringTable.GetString2(325392)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325396)).Rows(0)(StringTable.GetString2(325400))), AppState.TempPath)
-            reportData.Tables(StringTable.GetString2(325404)).Rows(0)(StringTable.GetString2(325408)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325412)).Rows(0)(StringTable.GetString2(325416))), AppState.TempPath)
-            reportData.Tables(StringTable.GetString2(325420)).Rows(0)(StringTable.GetString2(325424)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325428)).Rows(0)(StringTable.GetString2(325432))), AppState.TempPath)
-            reportData.Tables(StringTable.GetString2(325436)).Rows(0)(StringTable.GetString2(325440)) = Format(0, AppState.TempPath)
+            reportData.Tables(StringTable.GetString2(325324)).Rows(0)(StringTable.GetString2(325328)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325332)).Rows(0)(StringTable.GetString2(325336))), AppState.AmountFormat)
+            reportData.Tables(StringTable.GetString2(325340)).Rows(0)(StringTable.GetString2(325344)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325348)).Rows(0)(StringTable.GetString2(325352))), AppState.AmountFormat)
+            reportData.Tables(StringTable.GetString2(325356)).Rows(0)(StringTable.GetString2(325360)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325364)).Rows(0)(StringTable.GetString2(325368))), AppState.AmountFormat)
+            reportData.Tables(StringTable.GetString2(325372)).Rows(0)(StringTable.GetString2(325376)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325380)).Rows(0)(StringTable.GetString2(325384))), AppState.AmountFormat)
+            reportData.Tables(StringTable.GetString2(325388)).Rows(0)(StringTable.GetString2(325392)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325396)).Rows(0)(StringTable.GetString2(325400))), AppState.AmountFormat)
+            reportData.Tables(StringTable.GetString2(325404)).Rows(0)(StringTable.GetString2(325408)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325412)).Rows(0)(StringTable.GetString2(325416))), AppState.AmountFormat)
+            reportData.Tables(StringTable.GetString2(325420)).Rows(0)(StringTable.GetString2(325424)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325428)).Rows(0)(StringTable.GetString2(325432))), AppState.AmountFormat)
+            reportData.Tables(StringTable.GetString2(325436)).Rows(0)(StringTable.GetString2(325440)) = Format(0, AppState.AmountFormat)
             AppState.SqlAdapter.Dispose()
             ' The amount uses the AppState.ReportFilter pattern, and the date part needs a
             ' column that CDate can read.
@@ -464,7 +464,7 @@ Public Class ReportViewerForm3
                 total += CDbl(reportData.Tables(StringTable.GetString2(325712)).Rows(0)(StringTable.GetString2(325716)))
                 total += CDbl(reportData.Tables(StringTable.GetString2(325720)).Rows(0)(StringTable.GetString2(325724)))
                 total += CDbl(reportData.Tables(StringTable.GetString2(325728)).Rows(0)(StringTable.GetString2(325732)))
-                controller.FindTextObject(StringTable.GetString2(325736), rptReport).Text = Format(total, AppState.TempPath)
+                controller.FindTextObject(StringTable.GetString2(325736), rptReport).Text = Format(total, AppState.AmountFormat)
             End If
             fromDate = DateFormatting.FormatDate(CStr(reportData.ReportTable.Rows(0)(StringTable.GetString2(325740))), False, True, True)
             toDate = DateFormatting.FormatDate(CStr(reportData.ReportTable.Rows(0)(StringTable.GetString2(325744))), False, True, True)
@@ -563,16 +563,16 @@ Public Class ReportViewerForm3
                             ' Status 0 or 2 adds the row's amount to the running value in row
                             ' 0. For any other status, a non-null amount replaces it.
                             If AppState.ActiveReader(StringTable.GetString2(325956)) = 0 Or AppState.ActiveReader(StringTable.GetString2(325960)) = 2 Then
-                                reportData.Tables(StringTable.GetString2(325964)).Rows(0)(StringTable.GetString2(325968)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325972)).Rows(0)(StringTable.GetString2(325976))) + CDbl(AppState.ActiveReader(StringTable.GetString2(325980))), AppState.TempPath)
+                                reportData.Tables(StringTable.GetString2(325964)).Rows(0)(StringTable.GetString2(325968)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325972)).Rows(0)(StringTable.GetString2(325976))) + CDbl(AppState.ActiveReader(StringTable.GetString2(325980))), AppState.AmountFormat)
                             ElseIf Not IsDBNull(AppState.ActiveReader(StringTable.GetString2(325984))) Then
-                                reportData.Tables(StringTable.GetString2(325988)).Rows(0)(StringTable.GetString2(325992)) = Format(CDbl(AppState.ActiveReader(StringTable.GetString2(325996))), AppState.TempPath)
+                                reportData.Tables(StringTable.GetString2(325988)).Rows(0)(StringTable.GetString2(325992)) = Format(CDbl(AppState.ActiveReader(StringTable.GetString2(325996))), AppState.AmountFormat)
                                 If Val(reportData.Tables(StringTable.GetString2(326000)).Rows(0)(StringTable.GetString2(326004))) > 0 And Val(reportData.Tables(StringTable.GetString2(326008)).Rows(0)(StringTable.GetString2(326012))) > reportData.Tables(StringTable.GetString2(326016)).Rows(0)(StringTable.GetString2(326020)) Then
-                                    reportData.Tables(StringTable.GetString2(326024)).Rows(0)(StringTable.GetString2(326028)) = Format(reportData.Tables(StringTable.GetString2(326032)).Rows(0)(StringTable.GetString2(326036)) - reportData.Tables(StringTable.GetString2(326040)).Rows(0)(StringTable.GetString2(326044)), AppState.TempPath)
+                                    reportData.Tables(StringTable.GetString2(326024)).Rows(0)(StringTable.GetString2(326028)) = Format(reportData.Tables(StringTable.GetString2(326032)).Rows(0)(StringTable.GetString2(326036)) - reportData.Tables(StringTable.GetString2(326040)).Rows(0)(StringTable.GetString2(326044)), AppState.AmountFormat)
                                 End If
                             End If
                         ElseIf rowType = StringTable.GetString2(326048) Then
                             chargeSum = chargeSum + AppState.ActiveReader(StringTable.GetString2(326052))
-                            reportData.Tables(StringTable.GetString2(326056)).Rows(0)(StringTable.GetString2(326060)) = Format(chargeSum, AppState.TempPath)
+                            reportData.Tables(StringTable.GetString2(326056)).Rows(0)(StringTable.GetString2(326060)) = Format(chargeSum, AppState.AmountFormat)
                             ' singleName holds a name only while the rows agree with it. A row
                             ' with a different name clears it for good, and a cleared value makes
                             ' the message below fall back to the generic text.
@@ -586,7 +586,7 @@ Public Class ReportViewerForm3
                             ' Credit rows arrive with the opposite sign and are flipped before
                             ' summing, so amounts of -20 and -5 give a creditSum of 25.
                             creditSum = creditSum + AppState.ActiveReader(StringTable.GetString2(326076)) * -1
-                            reportData.Tables(StringTable.GetString2(326080)).Rows(0)(StringTable.GetString2(326084)) = Format(creditSum, AppState.TempPath)
+                            reportData.Tables(StringTable.GetString2(326080)).Rows(0)(StringTable.GetString2(326084)) = Format(creditSum, AppState.AmountFormat)
                             ' A name is added only if nameList does not already contain it,
                             ' and each entry is followed by a separator. singleName and
                             ' nameList are form fields and are not reset between loads.
@@ -757,7 +757,7 @@ Public Class ReportViewerForm3
                 Else
                     refund += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326488))) * -1
                     ' Shows the negated value, so -15 prints as 15.
-                    controller.FindTextObject(StringTable.GetString2(326492), rptReport).Text = Format(CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326496))) * -1, AppState.TempPath)
+                    controller.FindTextObject(StringTable.GetString2(326492), rptReport).Text = Format(CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326496))) * -1, AppState.AmountFormat)
                     controller.FindTextObject(StringTable.GetString2(326500), rptReport).ObjectFormat.EnableSuppress = False
                     controller.FindTextObject(StringTable.GetString2(326504), rptReport).ObjectFormat.EnableSuppress = False
                     controller.FindTextObject(StringTable.GetString2(326508), rptReport).ObjectFormat.EnableSuppress = True
@@ -768,7 +768,7 @@ Public Class ReportViewerForm3
             ' amount gets a fixed text, a marked column passes the marker on, and if every
             ' candidate is null the text gets the marker.
             If refund > 0 Then
-                controller.FindTextObject(StringTable.GetString2(326516), rptReport).Text = Format(refund, AppState.TempPath)
+                controller.FindTextObject(StringTable.GetString2(326516), rptReport).Text = Format(refund, AppState.AmountFormat)
             ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326520)) <> AppState.ConnectionTag Then
                 If CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326524))) = 0 Then
                     controller.FindTextObject(StringTable.GetString2(326528), rptReport).Text = StringTable.GetString2(326532)
@@ -850,7 +850,7 @@ Public Class ReportViewerForm3
             If controller.FindTextObject(StringTable.GetString2(326700), rptReport).Text = AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326704)) = AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326708)) = AppState.ConnectionTag Then
                 controller.FindTextObject(StringTable.GetString2(326712), rptReport).Text = AppState.ConnectionTag
             Else
-                controller.FindTextObject(StringTable.GetString2(326716), rptReport).Text = Format(balance, AppState.TempPath)
+                controller.FindTextObject(StringTable.GetString2(326716), rptReport).Text = Format(balance, AppState.AmountFormat)
             End If
             ' When ShowCredits is off, or the credit is not positive, the two credit texts are
             ' hidden.
@@ -866,13 +866,13 @@ Public Class ReportViewerForm3
                 creditAmount = Val(DatabaseModule.QueryString(sql))
                 If creditAmount > 0 Then
                     ' The queried credit is positive and is printed negated, so a credit of 30
-                    ' is shown as -30 in the AppState.TempPath pattern.
-                    controller.FindTextObject(StringTable.GetString2(326756), rptReport).Text = Format(-creditAmount, AppState.TempPath)
+                    ' is shown as -30 in the AppState.AmountFormat pattern.
+                    controller.FindTextObject(StringTable.GetString2(326756), rptReport).Text = Format(-creditAmount, AppState.AmountFormat)
                     If controller.FindTextObject(StringTable.GetString2(326760), rptReport).Text <> AppState.ConnectionTag Then
                         ' Refund less credit: a refund of 50 and a credit of 30 print as 20.
                         ' This is written only when the target text is not the ConnectionTag
                         ' marker.
-                        controller.FindTextObject(StringTable.GetString2(326764), rptReport).Text = Format(refund - creditAmount, AppState.TempPath)
+                        controller.FindTextObject(StringTable.GetString2(326764), rptReport).Text = Format(refund - creditAmount, AppState.AmountFormat)
                     End If
                     ' Moves two objects up to the first visible row in this order. If the
                     ' first candidate is visible, the empty branch leaves positions as
@@ -892,7 +892,7 @@ Public Class ReportViewerForm3
                         ' Subtracting the negated credit adds it: a balance of 100 and a
                         ' credit of 30 print as 130. This is skipped when the balance text
                         ' holds the ConnectionTag marker, so a marked balance stays marked.
-                        controller.FindTextObject(StringTable.GetString2(326832), rptReport).Text = Format(balance - -creditAmount, AppState.TempPath)
+                        controller.FindTextObject(StringTable.GetString2(326832), rptReport).Text = Format(balance - -creditAmount, AppState.AmountFormat)
                     End If
                 Else
                     controller.FindTextObject(StringTable.GetString2(326836), rptReport).ObjectFormat.EnableSuppress = True
@@ -946,15 +946,15 @@ Public Class ReportViewerForm3
                 controller.FindFieldObject(StringTable.GetString2(326912), rptReport).ObjectFormat.EnableSuppress = False
             Else
                 ' Adds two amount columns, so a row of 40 and 60 prints as 100 in the
-                ' AppState.TempPath pattern.
-                controller.FindTextObject(StringTable.GetString2(326916), rptReport).Text = Format(CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326920))) + CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326924))), AppState.TempPath)
+                ' AppState.AmountFormat pattern.
+                controller.FindTextObject(StringTable.GetString2(326916), rptReport).Text = Format(CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326920))) + CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326924))), AppState.AmountFormat)
             End If
             ' If both totals hold numbers, their texts are parsed back with CDbl and added, so
             ' those texts must parse as numbers in the current culture. If both hold the
             ' marker, the result is the marker. If only one holds a number, that text is
             ' copied.
             If reportData.ReportTable.Rows(0)(StringTable.GetString2(326928)) <> AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326932)) <> AppState.ConnectionTag Then
-                controller.FindTextObject(StringTable.GetString2(326936), rptReport).Text = Format(CDbl(controller.FindTextObject(StringTable.GetString2(326940), rptReport).Text) + CDbl(controller.FindTextObject(StringTable.GetString2(326944), rptReport).Text), AppState.TempPath)
+                controller.FindTextObject(StringTable.GetString2(326936), rptReport).Text = Format(CDbl(controller.FindTextObject(StringTable.GetString2(326940), rptReport).Text) + CDbl(controller.FindTextObject(StringTable.GetString2(326944), rptReport).Text), AppState.AmountFormat)
             ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326948)) = AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326952)) = AppState.ConnectionTag Then
                 controller.FindTextObject(StringTable.GetString2(326956), rptReport).Text = AppState.ConnectionTag
             ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326960)) <> AppState.ConnectionTag Then
@@ -1165,7 +1165,7 @@ Public Class ReportViewerForm3
 
     ''' <summary>
     ''' Sums one amount column for the record's charge rows. Each value is formatted with the
-    ''' AppState.TempPath pattern and read back with Val before it is added.
+    ''' AppState.AmountFormat pattern and read back with Val before it is added.
     ''' </summary>
     Private Function GetChargeTotal() As Double
         Dim adapter As SqlDataAdapter
@@ -1192,7 +1192,7 @@ Public Class ReportViewerForm3
             adapter = New SqlDataAdapter(sql, AppState.DbConnection)
             adapter.Fill(table)
             For rowIndex = 0 To table.Rows.Count - 1
-                total += Val(Format(Convert.ToDouble(table.Rows(rowIndex)(StringTable.GetString2(327312))), AppState.TempPath))
+                total += Val(Format(Convert.ToDouble(table.Rows(rowIndex)(StringTable.GetString2(327312))), AppState.AmountFormat))
             Next
             Return Val(total)
         Catch ex As Exception
@@ -1232,7 +1232,7 @@ Public Class ReportViewerForm3
             adapter = New SqlDataAdapter(sql, AppState.DbConnection)
             adapter.Fill(table)
             For rowIndex = 0 To table.Rows.Count - 1
-                total += Val(Format(Convert.ToDouble(table.Rows(rowIndex)(StringTable.GetString2(327352))), AppState.TempPath))
+                total += Val(Format(Convert.ToDouble(table.Rows(rowIndex)(StringTable.GetString2(327352))), AppState.AmountFormat))
             Next
             Return total
         Catch ex As Exception

@@ -396,9 +396,9 @@ Public Class ReportViewerForm4
 
         Try
             For index As Integer = 0 To dtPercent.Rows.Count - 1
-                ' Passing the value through the AppState.TempPath format first makes
+                ' Passing the value through the AppState.AmountFormat format first makes
                 ' dblPercentage match the text the report prints.
-                dblPercentage = CDbl(Format(dtPercent.Rows(index).Item(GetString(327908)), AppState.TempPath))
+                dblPercentage = CDbl(Format(dtPercent.Rows(index).Item(GetString(327908)), AppState.AmountFormat))
                 ' The day count is inclusive: a period that starts and ends on the same day
                 ' gives 1, and one that ends two days after it starts gives 3. The per-day
                 ' share below divides by this value.
@@ -449,7 +449,7 @@ Public Class ReportViewerForm4
 
                                     aobjValues(0) = CDate(dtPercent.Rows(index).Item(GetString(327976))).Date.ToShortDateString
                                     aobjValues(1) = GetString(327980) & dbrItems(GetString(327984))
-                                    aobjValues(2) = Format(Val(dbrItems(GetString(327988))), AppState.TempPath)
+                                    aobjValues(2) = Format(Val(dbrItems(GetString(327988))), AppState.AmountFormat)
                                     aobjValues(3) = dbrItems(GetString(327992))
 
                                     ' Find only hits when the key columns of the rows added
@@ -464,7 +464,7 @@ Public Class ReportViewerForm4
                                         ' 300 over a three-day period at 10 percent adds 300 /
                                         ' 3 * 10 / 100 = 10 for each matching day, so a row
                                         ' found again on a later day keeps growing.
-                                        drExpense(GetString(327996)) = Format(Val(drExpense(GetString(328000))) + Val(Val(Val(dtPercent.Rows(index).Item(GetString(328004))) / intDaysTrip) * Val(dbrItems(GetString(328008))) / 100), AppState.TempPath)
+                                        drExpense(GetString(327996)) = Format(Val(drExpense(GetString(328000))) + Val(Val(Val(dtPercent.Rows(index).Item(GetString(328004))) / intDaysTrip) * Val(dbrItems(GetString(328008))) / 100), AppState.AmountFormat)
                                         dtExpenses.AcceptChanges()
                                     Else
                                         drExpense = dtExpenses.NewRow
@@ -474,9 +474,9 @@ Public Class ReportViewerForm4
                                         drExpense(GetString(328036)) = dtPercent.Rows(index).Item(GetString(328040))
                                         drExpense(GetString(328044)) = dtPercent.Rows(index).Item(GetString(328048))
                                         drExpense(GetString(328052)) = GetString(328056) & dbrItems(GetString(328060))
-                                        drExpense(GetString(328064)) = Format(Val(dbrItems(GetString(328068))), AppState.TempPath)
+                                        drExpense(GetString(328064)) = Format(Val(dbrItems(GetString(328068))), AppState.AmountFormat)
                                         drExpense(GetString(328072)) = dbrItems(GetString(328076))
-                                        drExpense(GetString(328080)) = Format(Val(Val(drExpense(GetString(328084))) * Val(drExpense(GetString(328088)) / intDaysTrip) / 100), AppState.TempPath)
+                                        drExpense(GetString(328080)) = Format(Val(Val(drExpense(GetString(328084))) * Val(drExpense(GetString(328088)) / intDaysTrip) / 100), AppState.AmountFormat)
 
                                         dtExpenses.Rows.Add(drExpense)
                                     End If
@@ -772,7 +772,7 @@ Public Class ReportViewerForm4
             ElseIf mblnNoPercent And dtTripExpenses.Rows.Count = 0 Then
                 objNewRow(GetString(328604)) = AppState.ConnectionTag
             ElseIf Not mblnZeroAmount And dtTripExpenses.Rows.Count = 0 And mdblPercentDiff > 0 Then
-                objNewRow(GetString(328608)) = Format(mdblPercentDiff, AppState.TempPath)
+                objNewRow(GetString(328608)) = Format(mdblPercentDiff, AppState.AmountFormat)
             Else
                 objNewRow(GetString(328612)) = GetString(328616)
             End If
@@ -822,7 +822,7 @@ Public Class ReportViewerForm4
                 objNewExpenseRow(GetString(328680)) = CallByName(CallByName(dtTripExpenses, GetString(328684), CallType.Get, intExpCount), GetString(328688), CallType.Get, GetString(328692))
 
                 If Not mblnNoPercent Then
-                    objNewExpenseRow(GetString(328696)) = Format(Val(CallByName(CallByName(dtTripExpenses, GetString(328700), CallType.Get, intExpCount), GetString(328704), CallType.Get, GetString(328708))), AppState.TempPath)
+                    objNewExpenseRow(GetString(328696)) = Format(Val(CallByName(CallByName(dtTripExpenses, GetString(328700), CallType.Get, intExpCount), GetString(328704), CallType.Get, GetString(328708))), AppState.AmountFormat)
 
                     If objNewExpenseRow(GetString(328712)) = 0 And CallByName(CallByName(dtTripExpenses, GetString(328716), CallType.Get), GetString(328720), CallType.Get) <> 0 Then
                         objNewExpenseRow(GetString(328724)) = ""
@@ -832,19 +832,19 @@ Public Class ReportViewerForm4
                     ' plus this row misses mdblPercentDiff. The row takes up the gap so the
                     ' column adds up to mdblPercentDiff exactly: a running total of 40, a last
                     ' row of 15 and a difference of 50 is 5 over, so the row becomes 10.
-                    If objNewExpenseRow(GetString(328728)) <> "" AndAlso (Math.Abs(dblTripFuelCost + Val(objNewExpenseRow(GetString(328732))) - Val(Format(mdblPercentDiff, AppState.TempPath))) <> 0 And intExpCount = CallByName(CallByName(dtTripExpenses, GetString(328736), CallType.Get), GetString(328740), CallType.Get) - 1) Then
+                    If objNewExpenseRow(GetString(328728)) <> "" AndAlso (Math.Abs(dblTripFuelCost + Val(objNewExpenseRow(GetString(328732))) - Val(Format(mdblPercentDiff, AppState.AmountFormat))) <> 0 And intExpCount = CallByName(CallByName(dtTripExpenses, GetString(328736), CallType.Get), GetString(328740), CallType.Get) - 1) Then
 
                         If dblTripFuelCost + Val(objNewExpenseRow(GetString(328744))) - mdblPercentDiff > 0 Then
                             objNewExpenseRow(GetString(328748)) = Format(Val(objNewExpenseRow(GetString(328752))) - (dblTripFuelCost +
-                                Val(objNewExpenseRow(GetString(328756))) - Val(Format(mdblPercentDiff, AppState.TempPath))), AppState.TempPath)
+                                Val(objNewExpenseRow(GetString(328756))) - Val(Format(mdblPercentDiff, AppState.AmountFormat))), AppState.AmountFormat)
 
                         ElseIf dblTripFuelCost + Val(objNewExpenseRow(GetString(328760))) - mdblPercentDiff < 0 Then
                             ' This is the short side of the same rule: a running total of 40,
                             ' a last row of 15 and a difference of 60 is 5 short, so the row
                             ' becomes 15 + 5 = 20 and the column totals 60.
                             objNewExpenseRow(GetString(328764)) = Format(Val(objNewExpenseRow(GetString(328768))) + (Val(
-                                Format(mdblPercentDiff, AppState.TempPath)) - (dblTripFuelCost + Val(
-                                objNewExpenseRow(GetString(328772))))), AppState.TempPath)
+                                Format(mdblPercentDiff, AppState.AmountFormat)) - (dblTripFuelCost + Val(
+                                objNewExpenseRow(GetString(328772))))), AppState.AmountFormat)
                         End If
 
                     End If
@@ -864,7 +864,7 @@ Public Class ReportViewerForm4
             If mblnNoPercent And CallByName(CallByName(dtTripExpenses, GetString(328800), CallType.Get), GetString(328804), CallType.Get) <> 0 Then
                 dsReport.TableList(GetString(328808)).Rows(dsReport.TableList(GetString(328812)).Rows.Count - 1).Item(GetString(328816)) = AppState.ConnectionTag
             ElseIf CallByName(CallByName(dtTripExpenses, GetString(328820), CallType.Get), GetString(328824), CallType.Get) <> 0 Then
-                dsReport.TableList(GetString(328828)).Rows(dsReport.TableList(GetString(328832)).Rows.Count - 1).Item(GetString(328836)) = Format(dblTripFuelCost, AppState.TempPath)
+                dsReport.TableList(GetString(328828)).Rows(dsReport.TableList(GetString(328832)).Rows.Count - 1).Item(GetString(328836)) = Format(dblTripFuelCost, AppState.AmountFormat)
             End If
 
             'Add the prepaids
@@ -876,10 +876,10 @@ Public Class ReportViewerForm4
                 objNewExpenseRow(GetString(328848)) = AppState.CodeTitle
 
                 If Not mblnNoPercent Then
-                    If CDbl(Format(mdblPrepaidPercent - mdblPrepaidTotal, AppState.TempPath)) = 0 Then
+                    If CDbl(Format(mdblPrepaidPercent - mdblPrepaidTotal, AppState.AmountFormat)) = 0 Then
                         objNewExpenseRow(GetString(328852)) = ""
                     Else
-                        objNewExpenseRow(GetString(328856)) = Format(mdblPrepaidPercent - mdblPrepaidTotal, AppState.TempPath)
+                        objNewExpenseRow(GetString(328856)) = Format(mdblPrepaidPercent - mdblPrepaidTotal, AppState.AmountFormat)
                     End If
                 Else
                     objNewExpenseRow(GetString(328860)) = AppState.ConnectionTag
@@ -895,7 +895,7 @@ Public Class ReportViewerForm4
                     If mblnNoPercent Then
                         objNewExpenseRow(GetString(328888)) = CallByName(CallByName(dtTripPrepaid, GetString(328892), CallType.Get, intIndex), GetString(328896), CallType.Get, GetString(328900))
                     Else
-                        objNewExpenseRow(GetString(328904)) = Format(Convert.ToDouble(CallByName(CallByName(dtTripPrepaid, GetString(328908), CallType.Get, intIndex), GetString(328912), CallType.Get, GetString(328916))), AppState.TempPath)
+                        objNewExpenseRow(GetString(328904)) = Format(Convert.ToDouble(CallByName(CallByName(dtTripPrepaid, GetString(328908), CallType.Get, intIndex), GetString(328912), CallType.Get, GetString(328916))), AppState.AmountFormat)
 
                         'Add to prepaid total
                         dblTripPrepaidCost += Val(objNewExpenseRow(GetString(328920)))
@@ -909,7 +909,7 @@ Public Class ReportViewerForm4
                 Else
                     ' The prepaid total goes into the last RecordTable row, which is the
                     ' prepaid line just added.
-                    dsReport.TableList(GetString(328944)).Rows(dsReport.TableList(GetString(328948)).Rows.Count - 1).Item(GetString(328952)) = Format(dblTripPrepaidCost, AppState.TempPath)
+                    dsReport.TableList(GetString(328944)).Rows(dsReport.TableList(GetString(328948)).Rows.Count - 1).Item(GetString(328952)) = Format(dblTripPrepaidCost, AppState.AmountFormat)
                 End If
             ElseIf mdblPrepaidPercent <> 0 And AppState.IsCodeExpanded Then
                 ' With no prepaid rows, the expanded layout still shows one line that carries
@@ -917,7 +917,7 @@ Public Class ReportViewerForm4
                 objNewExpenseRow = dsReport.RecordTable.NewRow()
                 objNewExpenseRow(GetString(328956)) = AppState.CodeTitle
                 If Not mblnNoPercent Then
-                    objNewExpenseRow(GetString(328960)) = Format(mdblPrepaidPercent, AppState.TempPath)
+                    objNewExpenseRow(GetString(328960)) = Format(mdblPrepaidPercent, AppState.AmountFormat)
                     dblTripPrepaidCost = mdblPrepaidPercent
                 Else
                     objNewExpenseRow(GetString(328964)) = AppState.ConnectionTag
@@ -928,7 +928,7 @@ Public Class ReportViewerForm4
                 If mblnNoPercent Then
                     dsReport.TableList(GetString(328972)).Rows(dsReport.TableList(GetString(328976)).Rows.Count - 1).Item(GetString(328980)) = AppState.ConnectionTag
                 Else
-                    dsReport.TableList(GetString(328984)).Rows(dsReport.TableList(GetString(328988)).Rows.Count - 1).Item(GetString(328992)) = Format(dblTripPrepaidCost, AppState.TempPath)
+                    dsReport.TableList(GetString(328984)).Rows(dsReport.TableList(GetString(328988)).Rows.Count - 1).Item(GetString(328992)) = Format(dblTripPrepaidCost, AppState.AmountFormat)
                 End If
             End If
 
@@ -956,7 +956,7 @@ Public Class ReportViewerForm4
                     If CallByName(CallByName(dtTripOutstanding, GetString(329048), CallType.Get, intIndex), GetString(329052), CallType.Get, GetString(329056)) = "" Then
                         objNewExpenseRow(GetString(329060)) = ""
                     ElseIf CallByName(CallByName(dtTripOutstanding, GetString(329064), CallType.Get, intIndex), GetString(329068), CallType.Get, GetString(329072)).ToString <> AppState.ConnectionTag Then
-                        objNewExpenseRow(GetString(329076)) = Format(Convert.ToDouble(CallByName(CallByName(dtTripOutstanding, GetString(329080), CallType.Get, intIndex), GetString(329084), CallType.Get, GetString(329088))), AppState.TempPath)
+                        objNewExpenseRow(GetString(329076)) = Format(Convert.ToDouble(CallByName(CallByName(dtTripOutstanding, GetString(329080), CallType.Get, intIndex), GetString(329084), CallType.Get, GetString(329088))), AppState.AmountFormat)
 
                         'Add to outstanding total
                         dblTripOutstandingCost += Val(objNewExpenseRow(GetString(329092)))
@@ -969,13 +969,13 @@ Public Class ReportViewerForm4
                 If mblnNoPercent Then
                     dsReport.TableList(GetString(329104)).Rows(dsReport.TableList(GetString(329108)).Rows.Count - 1).Item(GetString(329112)) = AppState.ConnectionTag
                 Else
-                    dsReport.TableList(GetString(329116)).Rows(dsReport.TableList(GetString(329120)).Rows.Count - 1).Item(GetString(329124)) = Format(dblTripOutstandingCost, AppState.TempPath)
+                    dsReport.TableList(GetString(329116)).Rows(dsReport.TableList(GetString(329120)).Rows.Count - 1).Item(GetString(329124)) = Format(dblTripOutstandingCost, AppState.AmountFormat)
                 End If
             ElseIf mdblOutstandingPercent <> 0 And AppState.IsCodeExpanded Then
                 objNewExpenseRow = dsReport.RecordTable.NewRow()
                 objNewExpenseRow(GetString(329128)) = AppState.CodeKey
                 If Not mblnNoPercent Then
-                    objNewExpenseRow(GetString(329132)) = Format(mdblOutstandingPercent, AppState.TempPath)
+                    objNewExpenseRow(GetString(329132)) = Format(mdblOutstandingPercent, AppState.AmountFormat)
                     dblTripOutstandingCost = mdblOutstandingPercent
                 Else
                     objNewExpenseRow(GetString(329136)) = AppState.ConnectionTag
@@ -986,7 +986,7 @@ Public Class ReportViewerForm4
                 If mblnNoPercent Then
                     dsReport.TableList(GetString(329144)).Rows(dsReport.TableList(GetString(329148)).Rows.Count - 1).Item(GetString(329152)) = AppState.ConnectionTag
                 Else
-                    dsReport.TableList(GetString(329156)).Rows(dsReport.TableList(GetString(329160)).Rows.Count - 1).Item(GetString(329164)) = Format(dblTripOutstandingCost, AppState.TempPath)
+                    dsReport.TableList(GetString(329156)).Rows(dsReport.TableList(GetString(329160)).Rows.Count - 1).Item(GetString(329164)) = Format(dblTripOutstandingCost, AppState.AmountFormat)
                 End If
             End If
         Catch ex As SqlClient.SqlException
@@ -1048,20 +1048,20 @@ Public Class ReportViewerForm4
                             End If
                         ElseIf blnFirstRow Then
                             dsReport.TableList(GetString(329224)).Rows(intRowIndex).Item(GetString(329228)) = dtTripExpenses.Rows(intItem).Item(GetString(329232)).ToString
-                            dsReport.TableList(GetString(329236)).Rows(intRowIndex).Item(GetString(329240)) = Format(Convert.ToDouble(dtTripExpenses.Rows(intItem).Item(GetString(329244))), AppState.TempPath)
+                            dsReport.TableList(GetString(329236)).Rows(intRowIndex).Item(GetString(329240)) = Format(Convert.ToDouble(dtTripExpenses.Rows(intItem).Item(GetString(329244))), AppState.AmountFormat)
 
                             ' A nonzero second amount gets its own line under the first row of
                             ' the group.
                             If dtTripExpenses.Rows(intItem).Item(GetString(329248)) <> 0 Then
                                 intRowIndex += 1
                                 dsReport.TableList(GetString(329252)).Rows(intRowIndex).Item(GetString(329256)) = AppState.ImportFileName
-                                dsReport.TableList(GetString(329260)).Rows(intRowIndex).Item(GetString(329264)) = Format(Convert.ToDouble(dtTripExpenses.Rows(intItem).Item(GetString(329268))), AppState.TempPath)
+                                dsReport.TableList(GetString(329260)).Rows(intRowIndex).Item(GetString(329264)) = Format(Convert.ToDouble(dtTripExpenses.Rows(intItem).Item(GetString(329268))), AppState.AmountFormat)
                             End If
 
                             blnFirstRow = False
                         Else
                             dsReport.TableList(GetString(329272)).Rows(intRowIndex).Item(GetString(329276)) = GetString(329280) & dtTripExpenses.Rows(intItem).Item(GetString(329284)).ToString
-                            dsReport.TableList(GetString(329288)).Rows(intRowIndex).Item(GetString(329292)) = Format(Convert.ToDouble(dtTripExpenses.Rows(intItem).Item(GetString(329296))), AppState.TempPath)
+                            dsReport.TableList(GetString(329288)).Rows(intRowIndex).Item(GetString(329292)) = Format(Convert.ToDouble(dtTripExpenses.Rows(intItem).Item(GetString(329296))), AppState.AmountFormat)
                         End If
 
                         intRowIndex += 1
@@ -1110,9 +1110,9 @@ Public Class ReportViewerForm4
                     drItem = dtItems.NewRow
                     drItem(GetString(329332)) = intItemCount
                     drItem(GetString(329336)) = dtTripItems.Rows(intRow).Item(GetString(329340))
-                    drItem(GetString(329344)) = Format(dtTripItems.Rows(intRow).Item(GetString(329348)), AppState.TempPath)
-                    drItem(GetString(329352)) = Format(dtTripItems.Rows(intRow).Item(GetString(329356)), AppState.TempPath)
-                    drItem(GetString(329360)) = Format(dtTripItems.Rows(intRow).Item(GetString(329364)), AppState.TempPath)
+                    drItem(GetString(329344)) = Format(dtTripItems.Rows(intRow).Item(GetString(329348)), AppState.AmountFormat)
+                    drItem(GetString(329352)) = Format(dtTripItems.Rows(intRow).Item(GetString(329356)), AppState.AmountFormat)
+                    drItem(GetString(329360)) = Format(dtTripItems.Rows(intRow).Item(GetString(329364)), AppState.AmountFormat)
                     dtItems.Rows.Add(drItem)
 
                     strCommand = GetString(329368) & mstrTripFilter & GetString(329372)
@@ -1134,7 +1134,7 @@ Public Class ReportViewerForm4
                                 drItem = dtItems.NewRow
                                 drItem(GetString(329392)) = intItemCount
                                 drItem(GetString(329396)) = GetString(329400) & dbrItems(GetString(329404))
-                                drItem(GetString(329408)) = Format(Convert.ToDouble(dbrItems(GetString(329412))), AppState.TempPath)
+                                drItem(GetString(329408)) = Format(Convert.ToDouble(dbrItems(GetString(329412))), AppState.AmountFormat)
                                 ' The amount is the trip item value times the row amount over
                                 ' 100: 8 and 250 give 20.
                                 drItem(GetString(329416)) = Val(dtTripItems.Rows(intRow).Item(GetString(329420))) * Val(drItem(GetString(329424))) / 100
@@ -1278,7 +1278,7 @@ Public Class ReportViewerForm4
                 ' A fuel total wins. Without one, a positive misc value gives the placeholder,
                 ' and otherwise a fixed text is used.
                 If dblFuel <> 0 Then
-                    mdrDetail(GetString(329624)) = Format(dblFuel, AppState.TempPath)
+                    mdrDetail(GetString(329624)) = Format(dblFuel, AppState.AmountFormat)
                 ElseIf dblMisc > 0 Then
                     mdrDetail(GetString(329628)) = AppState.ConnectionTag
                 Else
@@ -1681,7 +1681,7 @@ Public Class ReportViewerForm4
             For index As Integer = 0 To dtPercent.Rows.Count - 1
                 ' Only flagged rows count. Each adds the formatted difference of its two
                 ' columns, so 150 and 120 add 30 to mdblPercentDiff.
-                If dtPercent.Rows(index).Item(GetString(330364)) = True Then mdblPercentDiff += Val(Format(Val(dtPercent.Rows(index).Item(GetString(330368))) - Val(dtPercent.Rows(index).Item(GetString(330372))), AppState.TempPath))
+                If dtPercent.Rows(index).Item(GetString(330364)) = True Then mdblPercentDiff += Val(Format(Val(dtPercent.Rows(index).Item(GetString(330368))) - Val(dtPercent.Rows(index).Item(GetString(330372))), AppState.AmountFormat))
             Next
         Catch ex As SqlClient.SqlException
             AppState.HandleError(mstrClassName & GetString(330376), ex.Message, "")
@@ -1785,13 +1785,13 @@ Public Class ReportViewerForm4
                 End If
 
                 If dtPercent.Rows(intRow).Item(GetString(330504)) = True Then
-                    drRow(GetString(330508)) = Format(dtPercent.Rows(intRow).Item(GetString(330512)), AppState.TempPath)
+                    drRow(GetString(330508)) = Format(dtPercent.Rows(intRow).Item(GetString(330512)), AppState.AmountFormat)
                     dblPercentAmount = dblPercentAmount + Val(drRow(GetString(330516)))
-                    drRow(GetString(330520)) = Format(dtPercent.Rows(intRow).Item(GetString(330524)), AppState.TempPath)
+                    drRow(GetString(330520)) = Format(dtPercent.Rows(intRow).Item(GetString(330524)), AppState.AmountFormat)
                     dblPercentFee = dblPercentFee + Val(drRow(GetString(330528)))
                     ' The running sum of two columns is rounded through the format after each
                     ' row, so it matches the printed values.
-                    dblPercentTotal = Val(Format(dblPercentTotal + CDbl(Format(dtPercent.Rows(intRow).Item(GetString(330532)), AppState.TempPath)) + dtPercent.Rows(intRow).Item(GetString(330536)), AppState.TempPath))
+                    dblPercentTotal = Val(Format(dblPercentTotal + CDbl(Format(dtPercent.Rows(intRow).Item(GetString(330532)), AppState.AmountFormat)) + dtPercent.Rows(intRow).Item(GetString(330536)), AppState.AmountFormat))
                     intPercentCount += 1
                 Else
                     ' Non-percent periods show placeholders and add only to dblNonPercent.
@@ -1805,7 +1805,7 @@ Public Class ReportViewerForm4
                 ' percent rows: amounts of 400 and 600 at a 12 percent commission give 1000 *
                 ' 12 / 100 = 120. SetTripExpensesfuel may replace it later.
                 dblTripTotalPercent = dblPercentAmount * mdblCommissionPercent / 100
-                dsReport.DetailTable.Rows(0).Item(GetString(330552)) = Format(dblTripTotalPercent, AppState.TempPath)
+                dsReport.DetailTable.Rows(0).Item(GetString(330552)) = Format(dblTripTotalPercent, AppState.AmountFormat)
                 dsReport.RecordTable.Rows.Add(drRow)
             Next
 
@@ -1815,7 +1815,7 @@ Public Class ReportViewerForm4
             If intPercentCount = 0 And dblPercentAmount = 0 And intNonPercentCount > 0 Then
                 dsReport.RecordTable.Rows(intRow - 1).Item(GetString(330556)) = AppState.ConnectionTag
             Else
-                dsReport.RecordTable.Rows(intRow - 1).Item(GetString(330560)) = Format(dblPercentAmount, AppState.TempPath)
+                dsReport.RecordTable.Rows(intRow - 1).Item(GetString(330560)) = Format(dblPercentAmount, AppState.AmountFormat)
             End If
         Catch ex As Exception
             AppState.HandleError(mstrClassName & GetString(330564), ex.ToString, "")
@@ -1832,13 +1832,13 @@ Public Class ReportViewerForm4
                     If dtFuelItems.Rows(intFuelRow).Item(GetString(330568)) = True Then
                         If intFuelRow < intRowLimit Then
                             dsReport.RecordTable.Rows(intFuelRow).Item(GetString(330572)) = dtFuelItems.Rows(intFuelRow).Item(GetString(330576))
-                            dsReport.RecordTable.Rows(intFuelRow).Item(GetString(330580)) = Format(Val(dtFuelItems.Rows(intFuelRow).Item(GetString(330584))) * -1, AppState.TempPath)
+                            dsReport.RecordTable.Rows(intFuelRow).Item(GetString(330580)) = Format(Val(dtFuelItems.Rows(intFuelRow).Item(GetString(330584))) * -1, AppState.AmountFormat)
                             dblItemTotal = dblItemTotal + Val(dtFuelItems.Rows(intFuelRow).Item(GetString(330588))) * -1
                             intTargetRow += 1
                         Else
                             drFuel = dsReport.RecordTable.NewRow
                             drFuel(GetString(330592)) = dtFuelItems.Rows(intFuelRow).Item(GetString(330596))
-                            drFuel(GetString(330600)) = Format(Val(dtFuelItems.Rows(intFuelRow).Item(GetString(330604))) * -1, AppState.TempPath)
+                            drFuel(GetString(330600)) = Format(Val(dtFuelItems.Rows(intFuelRow).Item(GetString(330604))) * -1, AppState.AmountFormat)
                             dblItemTotal = dblItemTotal + Val(dtFuelItems.Rows(intFuelRow).Item(GetString(330608))) * -1
                             dsReport.RecordTable.Rows.Add(drFuel)
                         End If
@@ -1860,12 +1860,12 @@ Public Class ReportViewerForm4
                     ' Flagged trip items add to the item total and fee. The others go to the
                     ' other totals, which only decide whether the item total shows a
                     ' placeholder.
-                    dblItemTotal = dblItemTotal + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330640)), AppState.TempPath))
-                    dblItemFee = dblItemFee + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330644)), AppState.TempPath))
+                    dblItemTotal = dblItemTotal + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330640)), AppState.AmountFormat))
+                    dblItemFee = dblItemFee + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330644)), AppState.AmountFormat))
                     intItemCount += 1
                 Else
-                    dblItemOther = dblItemOther + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330648)), AppState.TempPath))
-                    dblItemOtherFee = dblItemOtherFee + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330652)), AppState.TempPath))
+                    dblItemOther = dblItemOther + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330648)), AppState.AmountFormat))
+                    dblItemOtherFee = dblItemOtherFee + Val(Format(dtTripItems.Rows(intRow).Item(GetString(330652)), AppState.AmountFormat))
                     intOtherCount += 1
                 End If
             Next
@@ -1923,13 +1923,13 @@ Public Class ReportViewerForm4
                     End If
 
                     If dtTripPayments.Rows(intTargetRow).Item(GetString(330716)) = True Then
-                        dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330720)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330724)), AppState.TempPath)
+                        dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330720)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330724)), AppState.AmountFormat)
 
                         If Val(dtTripPayments.Rows(intRow).Item(GetString(330728))) <> 1 Then
                             dblPaidTotal += dtTripPayments.Rows(intRow).Item(GetString(330732))
                         Else
-                            dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330736)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330740)), AppState.TempPath)
-                            mdblAdjustmentTotal = mdblAdjustmentTotal + CDbl(Format(dtTripPayments.Rows(intRow).Item(GetString(330744)), AppState.TempPath))
+                            dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330736)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330740)), AppState.AmountFormat)
+                            mdblAdjustmentTotal = mdblAdjustmentTotal + CDbl(Format(dtTripPayments.Rows(intRow).Item(GetString(330744)), AppState.AmountFormat))
                         End If
 
                         intPaidCount += 1
@@ -1984,7 +1984,7 @@ Public Class ReportViewerForm4
                     End If
 
                     If dtTripPayments.Rows(intRow).Item(GetString(330828)) = True Then
-                        drPayment(GetString(330832)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330836)), AppState.TempPath)
+                        drPayment(GetString(330832)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330836)), AppState.AmountFormat)
                         If dtTripPayments.Rows(intRow).Item(GetString(330840)) <> ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.Authorized Then
                             dblPaidTotal += dtTripPayments.Rows(intRow).Item(GetString(330844))
                         End If
@@ -2072,7 +2072,7 @@ Public Class ReportViewerForm4
                             End If
 
                             If drPayments(GetString(331004)) = True Then
-                                dsReport.RecordTable.Rows(intTargetRow).Item(GetString(331008)) = Format(-drPayments(GetString(331012)), AppState.TempPath)
+                                dsReport.RecordTable.Rows(intTargetRow).Item(GetString(331008)) = Format(-drPayments(GetString(331012)), AppState.AmountFormat)
                                 dblPaidTotal += -drPayments(GetString(331016))
                             Else
                                 dblMiscPayments = dblMiscPayments + -Val(drPayments(GetString(331020)))
@@ -2109,7 +2109,7 @@ Public Class ReportViewerForm4
                             End If
 
                             If drPayments(GetString(331088)) = True Then
-                                drExtra(GetString(331092)) = Format(-drPayments(GetString(331096)), AppState.TempPath)
+                                drExtra(GetString(331092)) = Format(-drPayments(GetString(331096)), AppState.AmountFormat)
                                 dblPaidTotal += -drPayments(GetString(331100))
                             Else
                                 dblMiscPayments = dblMiscPayments + -Val(drPayments(GetString(331104)))
@@ -2133,7 +2133,7 @@ Public Class ReportViewerForm4
                 dsReport.TableList(GetString(331124)).Rows(0).Item(GetString(331128)) = AppState.ConnectionTag
                 objReport.FindTextObject(GetString(331132), rptDocument).Text = AppState.ConnectionTag
             Else
-                objReport.FindTextObject(GetString(331136), rptDocument).Text = Format(dblPercentTotal, AppState.TempPath)
+                objReport.FindTextObject(GetString(331136), rptDocument).Text = Format(dblPercentTotal, AppState.AmountFormat)
             End If
 
             ' The item total shows a placeholder only when there are no flagged items and the
@@ -2141,7 +2141,7 @@ Public Class ReportViewerForm4
             If dblItemTotal = 0 And intItemCount = 0 And intOtherCount > 0 And dblItemOther > 0 Then
                 objReport.FindTextObject(GetString(331140), rptDocument).Text = AppState.ConnectionTag
             Else
-                objReport.FindTextObject(GetString(331144), rptDocument).Text = Format(dblItemTotal + dblItemFee, AppState.TempPath)
+                objReport.FindTextObject(GetString(331144), rptDocument).Text = Format(dblItemTotal + dblItemFee, AppState.AmountFormat)
             End If
 
             ' Payments show a placeholder only when nothing was paid and at least one unpaid
@@ -2150,8 +2150,8 @@ Public Class ReportViewerForm4
                 objReport.FindTextObject(GetString(331148), rptDocument).Text = AppState.ConnectionTag
                 objReport.FindTextObject(GetString(331152), rptDocument).Text = AppState.ConnectionTag
             Else
-                objReport.FindTextObject(GetString(331156), rptDocument).Text = Format(dblPaidTotal, AppState.TempPath)
-                objReport.FindTextObject(GetString(331160), rptDocument).Text = Format(dblPaidTotal, AppState.TempPath)
+                objReport.FindTextObject(GetString(331156), rptDocument).Text = Format(dblPaidTotal, AppState.AmountFormat)
+                objReport.FindTextObject(GetString(331160), rptDocument).Text = Format(dblPaidTotal, AppState.AmountFormat)
             End If
 
             objReport.FindTextObject(GetString(331164), rptDocument).ObjectFormat.EnableSuppress = True
@@ -2161,7 +2161,7 @@ Public Class ReportViewerForm4
             If objReport.FindTextObject(GetString(331172), rptDocument).Text = AppState.ConnectionTag And objReport.FindTextObject(GetString(331176), rptDocument).Text = AppState.ConnectionTag Then
                 objReport.FindTextObject(GetString(331180), rptDocument).Text = AppState.ConnectionTag
             Else
-                objReport.FindTextObject(GetString(331184), rptDocument).Text = Format(dblItemTotal + dblItemFee + dblPercentTotal, AppState.TempPath)
+                objReport.FindTextObject(GetString(331184), rptDocument).Text = Format(dblItemTotal + dblItemFee + dblPercentTotal, AppState.AmountFormat)
             End If
 
             If objReport.FindTextObject(GetString(331188), rptDocument).Text = AppState.ConnectionTag And objReport.FindTextObject(GetString(331192), rptDocument).Text = AppState.ConnectionTag And objReport.FindTextObject(GetString(331196), rptDocument).Text = AppState.ConnectionTag Then
@@ -2171,11 +2171,11 @@ Public Class ReportViewerForm4
                 ' placeholders, the commission values from earlier in this method stay as
                 ' computed.
                 SetTripExpensesfuel(dblPercentAmount, dblPercentFee, dblItemTotal)
-                dsReport.DetailTable.Rows(0).Item(GetString(331204)) = Format(mdblCreditCardExpense, AppState.TempPath)
+                dsReport.DetailTable.Rows(0).Item(GetString(331204)) = Format(mdblCreditCardExpense, AppState.AmountFormat)
                 ' The balance is the percent total plus items and fees, less payments and the
                 ' credit card expense. With 1000, 200, 20, 500 and 35, the result is 1000 +
                 ' 200 + 20 - 500 - 35 = 685.
-                objReport.FindTextObject(GetString(331208), rptDocument).Text = Format(dblPercentTotal + dblItemTotal + dblItemFee - dblPaidTotal - mdblCreditCardExpense, AppState.TempPath)
+                objReport.FindTextObject(GetString(331208), rptDocument).Text = Format(dblPercentTotal + dblItemTotal + dblItemFee - dblPaidTotal - mdblCreditCardExpense, AppState.AmountFormat)
             End If
 
             If AppState.IsCodeExpanded Then
@@ -2186,7 +2186,7 @@ Public Class ReportViewerForm4
                 objReport.FindFieldObject(GetString(331224), rptDocument).ObjectFormat.EnableSuppress = False
             End If
 
-            objReport.FindTextObject(GetString(331228), rptDocument).Text = Format(mdblAdjustmentTotal, AppState.TempPath)
+            objReport.FindTextObject(GetString(331228), rptDocument).Text = Format(mdblAdjustmentTotal, AppState.AmountFormat)
 
             intLength = 0
             drDetail = dsReport.DetailTable.Rows(0)
@@ -2333,7 +2333,7 @@ Public Class ReportViewerForm4
             ' A fixed commission recomputes the trip commission from the selected total: 2000
             ' at 5 percent gives 100. Exit Sub inside the Try still runs the Finally block.
             If mblnFixedCommission Then
-                dblTripTotalPercent = CDbl(Format(dblTotal * mdblCommissionPercent / 100, AppState.TempPath))
+                dblTripTotalPercent = CDbl(Format(dblTotal * mdblCommissionPercent / 100, AppState.AmountFormat))
                 Exit Sub
             End If
 
@@ -2341,7 +2341,7 @@ Public Class ReportViewerForm4
             ' on a total of 1000 gives 12. A total of zero or less keeps the stored percent,
             ' so no division by zero takes place.
             If Not (dblTotal <= 0) Then
-                mdblCommissionPercent = CDbl(Format(100 * dblTripTotalPercent / dblTotal, AppState.TempPath))
+                mdblCommissionPercent = CDbl(Format(100 * dblTripTotalPercent / dblTotal, AppState.AmountFormat))
             End If
 
         Catch ex As Exception

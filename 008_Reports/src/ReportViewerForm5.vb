@@ -838,8 +838,8 @@ Public Class ReportViewerForm5
                         mReportController.FindTextObject(StringTable.GetString2(341540), mReportDocument).Text = mPaymentMethod
                     End If
                     If mTotalFeePaid > 0 Then
-                        ' The format string passed to Format is AppState.TempPath as it stands.
-                        mReportController.FindTextObject(StringTable.GetString2(341544), mReportDocument).Text = Format(mTotalFeePaid, AppState.TempPath)
+                        ' The format string passed to Format is AppState.AmountFormat as it stands.
+                        mReportController.FindTextObject(StringTable.GetString2(341544), mReportDocument).Text = Format(mTotalFeePaid, AppState.AmountFormat)
                     Else
                         mReportController.FindTextObject(StringTable.GetString2(341548), mReportDocument).Text = AppState.ConnectionTag
                     End If
@@ -893,7 +893,7 @@ Public Class ReportViewerForm5
                     End If
                     mReportController.FindTextObject(StringTable.GetString2(341596), mReportDocument).Text = mDocName
                     If mTotalFeePaid > 0 Then
-                        mReportController.FindTextObject(StringTable.GetString2(341600), mReportDocument).Text = Format(mTotalFeePaid, AppState.TempPath)
+                        mReportController.FindTextObject(StringTable.GetString2(341600), mReportDocument).Text = Format(mTotalFeePaid, AppState.AmountFormat)
                     Else
                         mReportController.FindTextObject(StringTable.GetString2(341604), mReportDocument).Text = AppState.ConnectionTag
                     End If
@@ -950,7 +950,7 @@ Public Class ReportViewerForm5
                     mReportController.FindTextObject(StringTable.GetString2(341636), mReportDocument).Text = mPaymentMethod
                 End If
                 If mTotalFeePaid > 0 Then
-                    mReportController.FindTextObject(StringTable.GetString2(341640), mReportDocument).Text = Format(mTotalFeePaid, AppState.TempPath)
+                    mReportController.FindTextObject(StringTable.GetString2(341640), mReportDocument).Text = Format(mTotalFeePaid, AppState.AmountFormat)
                 Else
                     mReportController.FindTextObject(StringTable.GetString2(341644), mReportDocument).Text = AppState.ConnectionTag
                 End If
@@ -1165,11 +1165,11 @@ Public Class ReportViewerForm5
                         ' shown if the existence query found rows, else 0 in the same format. For
                         ' example, an amount of 0 with rows present shows ConnectionTag.
                         If Val(loReader(StringTable.GetString2(342152))) > 0 Then
-                            .FindTextObject(StringTable.GetString2(342156), mReportDocument).Text = Format(CDbl(loReader(StringTable.GetString2(342160))), AppState.TempPath)
+                            .FindTextObject(StringTable.GetString2(342156), mReportDocument).Text = Format(CDbl(loReader(StringTable.GetString2(342160))), AppState.AmountFormat)
                         ElseIf lbHasRows Then
                             .FindTextObject(StringTable.GetString2(342164), mReportDocument).Text = AppState.ConnectionTag
                         Else
-                            .FindTextObject(StringTable.GetString2(342168), mReportDocument).Text = Format(0, AppState.TempPath)
+                            .FindTextObject(StringTable.GetString2(342168), mReportDocument).Text = Format(0, AppState.AmountFormat)
                         End If
                         .FindTextObject(StringTable.GetString2(342172), mReportDocument).Text = CStr(loReader(StringTable.GetString2(342176)))
                         .FindTextObject(StringTable.GetString2(342180), mReportDocument).Text = CStr(loReader(StringTable.GetString2(342184)))

@@ -742,10 +742,10 @@ Public Class ReportViewerForm7
                         Format(mdr(GetString2(344156)), AppState.ReportFilter) & _
                         GetString2(344160) & DateFormatting.FormatDateTime(CDate(mdr(GetString2(344164))), True)
 
-                    mRow(GetString2(344168)) = Format(mdr(GetString2(344172)), AppState.TempPath)
-                    mRow(GetString2(344176)) = Format(mdr(GetString2(344180)), AppState.TempPath)
-                    mRow(GetString2(344184)) = Format(mdr(GetString2(344188)), AppState.TempPath)
-                    mRow(GetString2(344192)) = Format(mdr(GetString2(344196)), AppState.TempPath)
+                    mRow(GetString2(344168)) = Format(mdr(GetString2(344172)), AppState.AmountFormat)
+                    mRow(GetString2(344176)) = Format(mdr(GetString2(344180)), AppState.AmountFormat)
+                    mRow(GetString2(344184)) = Format(mdr(GetString2(344188)), AppState.AmountFormat)
+                    mRow(GetString2(344192)) = Format(mdr(GetString2(344196)), AppState.AmountFormat)
 
                     ' A null column leaves this dataset field unset rather than formatting it.
                     If Not IsDBNull(mdr(GetString2(344200))) Then
@@ -755,7 +755,7 @@ Public Class ReportViewerForm7
                     mRow(GetString2(344212)) = mdr(GetString2(344216))
 
                     ' Kept for FillTransactions, which subtracts it from the grand total.
-                    mDeduction = Format(mdr(GetString2(344220)), AppState.TempPath)
+                    mDeduction = Format(mdr(GetString2(344220)), AppState.AmountFormat)
                     ' Read by Form_Load for the viewer toolbar, but only when ShowParameters is
                     ' on.
                     mFileSuffix = mdr(GetString2(344224))
@@ -895,10 +895,10 @@ Public Class ReportViewerForm7
                             ' toward the totals. Unflagged rows get ConnectionTag in both amount
                             ' columns and leave noPostings set.
                             If mdr(GetString2(344456)) = True Then
-                                mRow(GetString2(344460)) = Format(mdr(GetString2(344464)), AppState.TempPath)
-                                mRow(GetString2(344468)) = Format(mdr(GetString2(344472)), AppState.TempPath)
-                                amountTotal = amountTotal + Format(mdr(GetString2(344476)), AppState.TempPath)
-                                taxTotal = taxTotal + Format(mdr(GetString2(344480)), AppState.TempPath)
+                                mRow(GetString2(344460)) = Format(mdr(GetString2(344464)), AppState.AmountFormat)
+                                mRow(GetString2(344468)) = Format(mdr(GetString2(344472)), AppState.AmountFormat)
+                                amountTotal = amountTotal + Format(mdr(GetString2(344476)), AppState.AmountFormat)
+                                taxTotal = taxTotal + Format(mdr(GetString2(344480)), AppState.AmountFormat)
                                 noPostings = False
                             Else
                                 mRow(GetString2(344484)) = AppState.ConnectionTag
@@ -910,7 +910,7 @@ Public Class ReportViewerForm7
                             ' The note is built while the rows are read and written once after the
                             ' loop. If it ends up empty, both note objects are suppressed instead.
                             If mdr(GetString2(344492)) > 0 Then
-                                note = AppState.ExportFileName & GetString2(344496) & Format(mdr(GetString2(344500)), AppState.TempPath) & GetString2(344504)
+                                note = AppState.ExportFileName & GetString2(344496) & Format(mdr(GetString2(344500)), AppState.AmountFormat) & GetString2(344504)
                             End If
                             If mExtraAmount > 0 Then
                                 If note <> "" Then
@@ -919,7 +919,7 @@ Public Class ReportViewerForm7
                                     note = note & GetString2(344508)
                                 End If
 
-                                note = note & AppState.ImportFileName & GetString2(344512) & Format(mExtraAmount, AppState.TempPath) & GetString2(344516)
+                                note = note & AppState.ImportFileName & GetString2(344512) & Format(mExtraAmount, AppState.AmountFormat) & GetString2(344516)
 
                             End If
 
@@ -931,11 +931,11 @@ Public Class ReportViewerForm7
                                     If note <> "" Then
                                         note = note & GetString2(344528)
                                     End If
-                                    note = note & AppState.CodeTitle & GetString2(344532) & Format(mdr(GetString2(344536)), AppState.TempPath) & AppState.CurrencyName
+                                    note = note & AppState.CodeTitle & GetString2(344532) & Format(mdr(GetString2(344536)), AppState.AmountFormat) & AppState.CurrencyName
                                 End If
 
                                 If mdr(GetString2(344540)) > 0 Then
-                                    mController.FindTextObject(GetString2(344544), mReport).Text = AppState.CodeKey & GetString2(344548) & Format(mdr(GetString2(344552)), AppState.TempPath) & AppState.CurrencyName
+                                    mController.FindTextObject(GetString2(344544), mReport).Text = AppState.CodeKey & GetString2(344548) & Format(mdr(GetString2(344552)), AppState.AmountFormat) & AppState.CurrencyName
                                 End If
                             Else
                                 If mdr(GetString2(344556)) > 0 Then
@@ -968,24 +968,24 @@ Public Class ReportViewerForm7
                                 ' so the total reduces to mBalanceTotal minus mDeduction, e.g. 80
                                 ' - 20 = 60. Format yields a String, which converts back to a
                                 ' Double on assignment.
-                                grandTotal = Format((amountTotal + taxTotal + mBalanceTotal - mDeduction), AppState.TempPath)
+                                grandTotal = Format((amountTotal + taxTotal + mBalanceTotal - mDeduction), AppState.AmountFormat)
 
                                 '--- total out
-                                mController.FindTextObject(GetString2(344612), mReport).Text = Format(grandTotal, AppState.TempPath)
+                                mController.FindTextObject(GetString2(344612), mReport).Text = Format(grandTotal, AppState.AmountFormat)
                             Else
 
                                 mController.FindTextObject(GetString2(344616), mReport).Text = AppState.ConnectionTag
                                 grandTotal = 0
                             End If
                         Else
-                            mController.FindTextObject(GetString2(344620), mReport).Text = Format(amountTotal, AppState.TempPath)
-                            mController.FindTextObject(GetString2(344624), mReport).Text = Format(taxTotal, AppState.TempPath)
+                            mController.FindTextObject(GetString2(344620), mReport).Text = Format(amountTotal, AppState.AmountFormat)
+                            mController.FindTextObject(GetString2(344624), mReport).Text = Format(taxTotal, AppState.AmountFormat)
 
-                            mController.FindTextObject(GetString2(344628), mReport).Text = Format(amountTotal + taxTotal, AppState.TempPath)
+                            mController.FindTextObject(GetString2(344628), mReport).Text = Format(amountTotal + taxTotal, AppState.AmountFormat)
                             ' Example: amounts 100, tax 10, balance 50 and deduction 20 give a
                             ' grand total of 140.
-                            grandTotal = Format((amountTotal + taxTotal + mBalanceTotal - mDeduction), AppState.TempPath)
-                            mController.FindTextObject(GetString2(344632), mReport).Text = Format(grandTotal, AppState.TempPath)
+                            grandTotal = Format((amountTotal + taxTotal + mBalanceTotal - mDeduction), AppState.AmountFormat)
+                            mController.FindTextObject(GetString2(344632), mReport).Text = Format(grandTotal, AppState.AmountFormat)
                         End If
 
                     End If
@@ -1021,18 +1021,18 @@ Public Class ReportViewerForm7
                         ' Only flagged charge rows are summed. If none is flagged, the label shows
                         ' ConnectionTag rather than 0.
                         If mdr(GetString2(344652)) = True Then
-                            chargesTotal = chargesTotal + Format(mdr(GetString2(344656)), AppState.TempPath)
+                            chargesTotal = chargesTotal + Format(mdr(GetString2(344656)), AppState.AmountFormat)
                             noCharges = False
                         End If
                     End While
 
                     If Not noCharges Then
-                        mController.FindTextObject(GetString2(344660), mReport).Text = Format(chargesTotal, AppState.TempPath)
+                        mController.FindTextObject(GetString2(344660), mReport).Text = Format(chargesTotal, AppState.AmountFormat)
                     Else
                         mController.FindTextObject(GetString2(344664), mReport).Text = AppState.ConnectionTag
                     End If
                 Else
-                    mController.FindTextObject(GetString2(344668), mReport).Text = AppState.TempPath
+                    mController.FindTextObject(GetString2(344668), mReport).Text = AppState.AmountFormat
                 End If
 
                 ' Only when neither a flagged posting nor a flagged charge was found does the
@@ -1040,14 +1040,14 @@ Public Class ReportViewerForm7
                 If noCharges And noPostings Then
 
                     If grandTotal <> 0 Then
-                        mController.FindTextObject(GetString2(344672), mReport).Text = Format((grandTotal), AppState.TempPath)
+                        mController.FindTextObject(GetString2(344672), mReport).Text = Format((grandTotal), AppState.AmountFormat)
                     Else
                         mController.FindTextObject(GetString2(344676), mReport).Text = AppState.ConnectionTag
                     End If
                 Else
                     ' Charges come off the grand total: with the 140 above and charges of 30, the
                     ' label shows 110.
-                    mController.FindTextObject(GetString2(344680), mReport).Text = Format(grandTotal - chargesTotal, AppState.TempPath)
+                    mController.FindTextObject(GetString2(344680), mReport).Text = Format(grandTotal - chargesTotal, AppState.AmountFormat)
                 End If
 
                 ' Supplier statements hide these two objects.
@@ -1184,8 +1184,8 @@ Public Class ReportViewerForm7
                                 ' Each amount is formatted before it is added, so the running
                                 ' totals sum the values as displayed rather than the raw column
                                 ' values.
-                                firstTotal = firstTotal + Format(mdr(GetString2(344760)), AppState.TempPath)
-                                secondTotal = secondTotal + Format(mdr(GetString2(344764)), AppState.TempPath)
+                                firstTotal = firstTotal + Format(mdr(GetString2(344760)), AppState.AmountFormat)
+                                secondTotal = secondTotal + Format(mdr(GetString2(344764)), AppState.AmountFormat)
                                 noBalance = False
                             End If
                             ' This is taken from every row, flagged or not, so the last row read
@@ -1199,20 +1199,20 @@ Public Class ReportViewerForm7
                         mBalanceTotal = firstTotal + secondTotal
 
                         If Not noBalance Then
-                            mController.FindTextObject(GetString2(344772), mReport).Text = Format(firstTotal, AppState.TempPath)
-                            mController.FindTextObject(GetString2(344776), mReport).Text = Format(secondTotal, AppState.TempPath)
-                            mController.FindTextObject(GetString2(344780), mReport).Text = Format(mBalanceTotal, AppState.TempPath)
+                            mController.FindTextObject(GetString2(344772), mReport).Text = Format(firstTotal, AppState.AmountFormat)
+                            mController.FindTextObject(GetString2(344776), mReport).Text = Format(secondTotal, AppState.AmountFormat)
+                            mController.FindTextObject(GetString2(344780), mReport).Text = Format(mBalanceTotal, AppState.AmountFormat)
                         Else
                             mController.FindTextObject(GetString2(344784), mReport).Text = AppState.ConnectionTag
                             mController.FindTextObject(GetString2(344788), mReport).Text = AppState.ConnectionTag
                             mController.FindTextObject(GetString2(344792), mReport).Text = AppState.ConnectionTag
-                            mBalanceTotal = AppState.TempPath
+                            mBalanceTotal = AppState.AmountFormat
                         End If
                     Else
-                        mController.FindTextObject(GetString2(344796), mReport).Text = AppState.TempPath
-                        mController.FindTextObject(GetString2(344800), mReport).Text = AppState.TempPath
-                        mBalanceTotal = AppState.TempPath
-                        mController.FindTextObject(GetString2(344804), mReport).Text = AppState.TempPath
+                        mController.FindTextObject(GetString2(344796), mReport).Text = AppState.AmountFormat
+                        mController.FindTextObject(GetString2(344800), mReport).Text = AppState.AmountFormat
+                        mBalanceTotal = AppState.AmountFormat
+                        mController.FindTextObject(GetString2(344804), mReport).Text = AppState.AmountFormat
                     End If
                 End With
                 mdr.Close()

@@ -245,26 +245,26 @@ Partial Public Class ReservationForm
             txtRemarkPayment.MaxLength = 256
 
             ' FINANCIAL
-            txtRatePeriod.Text = Format(ResourceStrings.StringTable.GetString(210032), AppState.TempPath)
+            txtRatePeriod.Text = Format(ResourceStrings.StringTable.GetString(210032), AppState.AmountFormat)
 
-            txtTotalOccupancyChargeAmt.Text = Format(ResourceStrings.StringTable.GetString(210036), AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(ResourceStrings.StringTable.GetString(210040), AppState.TempPath)
-            txtTotalRentAmt.Text = Format(ResourceStrings.StringTable.GetString(210044), AppState.TempPath)
-            txtTotalOtherChargesAmt.Text = Format(ResourceStrings.StringTable.GetString(210048), AppState.TempPath)
+            txtTotalOccupancyChargeAmt.Text = Format(ResourceStrings.StringTable.GetString(210036), AppState.AmountFormat)
+            txtTotalOccupancyTaxAmt.Text = Format(ResourceStrings.StringTable.GetString(210040), AppState.AmountFormat)
+            txtTotalRentAmt.Text = Format(ResourceStrings.StringTable.GetString(210044), AppState.AmountFormat)
+            txtTotalOtherChargesAmt.Text = Format(ResourceStrings.StringTable.GetString(210048), AppState.AmountFormat)
             _balanceValue = 0.0
 
-            txtDiscountAmount.Text = Format(ResourceStrings.StringTable.GetString(210052), AppState.TempPath)
+            txtDiscountAmount.Text = Format(ResourceStrings.StringTable.GetString(210052), AppState.AmountFormat)
 
             _chargeFlags = AppState.PreviewText
             txtDiscountAmount.ReadOnly = AppState.IsDiscountLocked
             _isTaxExempt = AppState.IsDiscountLocked
             _taxCode = ""
 
-            txtTotalAmt.Text = Format(ResourceStrings.StringTable.GetString(210056), AppState.TempPath)
-            txtTotalAmtPaid.Text = Format(ResourceStrings.StringTable.GetString(210060), AppState.TempPath)
-            txtAuthorizePayment.Text = Format(ResourceStrings.StringTable.GetString(210064), AppState.TempPath)
+            txtTotalAmt.Text = Format(ResourceStrings.StringTable.GetString(210056), AppState.AmountFormat)
+            txtTotalAmtPaid.Text = Format(ResourceStrings.StringTable.GetString(210060), AppState.AmountFormat)
+            txtAuthorizePayment.Text = Format(ResourceStrings.StringTable.GetString(210064), AppState.AmountFormat)
 
-            txtBalanceAmt.Text = Format(ResourceStrings.StringTable.GetString(210068), AppState.TempPath)
+            txtBalanceAmt.Text = Format(ResourceStrings.StringTable.GetString(210068), AppState.AmountFormat)
 
             ' The guest name is loaded only when this is not a block (type 3) and a unit is set.
             If _bookingType <> 3 And ChargeCodeA > 0 Then
@@ -1212,8 +1212,8 @@ Partial Public Class ReservationForm
 
                 ' occupancy
                 nduNoofGuest.Value = _adultGuests + _childGuests + GetSlotInt105() + GetSlotInt106() + GetSlotInt103()
-                txtTotalOccupancyChargeAmt.Text = Format(_rentalRate, AppState.TempPath)
-                txtTotalOccupancyTaxAmt.Text = Format(_otherChargeRate, AppState.TempPath)
+                txtTotalOccupancyChargeAmt.Text = Format(_rentalRate, AppState.AmountFormat)
+                txtTotalOccupancyTaxAmt.Text = Format(_otherChargeRate, AppState.AmountFormat)
                 chkOccupancyTaxCount.Checked = True
                 Call SetFlag5(True)
                 txtPhoneNumber.Text = GetText13()

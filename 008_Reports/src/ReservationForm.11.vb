@@ -379,7 +379,7 @@ Partial Class ReservationForm
         Try
             _bookingService.PostChargeRecords(_reservationNo, _bookingType, Me.dtpInDate.Value)
             sql = Resources2.StringTable.GetString2(210372) & _reservationNo & Resources2.StringTable.GetString2(210376)
-            Me.txtTotalOtherChargesAmt.Text = Format(Val(DatabaseModule.QueryString(sql)), AppState.TempPath)
+            Me.txtTotalOtherChargesAmt.Text = Format(Val(DatabaseModule.QueryString(sql)), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(210380), ex.Message, "")
         End Try

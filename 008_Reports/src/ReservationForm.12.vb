@@ -284,7 +284,7 @@ Partial Public Class ReservationForm
 
             LoadPlanTypes(dtpInDate.Value.Date)
 
-            dblRatePeriod = Format(_bookingService.Discount, AppState.TempPath)
+            dblRatePeriod = Format(_bookingService.Discount, AppState.AmountFormat)
 
 
             If ConfirmationNo = StringTable.GetString2(210584) Then
@@ -330,17 +330,17 @@ Partial Public Class ReservationForm
 
         Try
 
-            txtRatePeriod.Text = Format(dblRatePeriod, AppState.TempPath)
-            txtTotalOccupancyChargeAmt.Text = Format(Val(FieldValues(107)), AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(Val(FieldValues(108)), AppState.TempPath)
-            txtTotalOtherChargesAmt.Text = Format(Val(FieldValues(109)) + Val(FieldValues(110)), AppState.TempPath)
+            txtRatePeriod.Text = Format(dblRatePeriod, AppState.AmountFormat)
+            txtTotalOccupancyChargeAmt.Text = Format(Val(FieldValues(107)), AppState.AmountFormat)
+            txtTotalOccupancyTaxAmt.Text = Format(Val(FieldValues(108)), AppState.AmountFormat)
+            txtTotalOtherChargesAmt.Text = Format(Val(FieldValues(109)) + Val(FieldValues(110)), AppState.AmountFormat)
 
             _chargeFlags = FieldValues(156)
 
-            _balanceValue = Format(Val(FieldValues(111)), AppState.TempPath)
+            _balanceValue = Format(Val(FieldValues(111)), AppState.AmountFormat)
             _isLoaded = False
 
-            txtDiscountAmount.Text = Format(Val(FieldValues(112)), AppState.TempPath)
+            txtDiscountAmount.Text = Format(Val(FieldValues(112)), AppState.AmountFormat)
 
             If FieldValues(157) <> "" Then
 
@@ -361,11 +361,11 @@ Partial Public Class ReservationForm
             txtRemarkPayment.Text = FieldValues(124)
 
             txtDiscountAmount.ReadOnly = _isTaxExempt
-            txtTotalAmtPaid.Text = Format(Val(FieldValues(113)), AppState.TempPath)
-            txtAuthorizePayment.Text = Format(Val(FieldValues(199)), AppState.TempPath)
+            txtTotalAmtPaid.Text = Format(Val(FieldValues(113)), AppState.AmountFormat)
+            txtAuthorizePayment.Text = Format(Val(FieldValues(199)), AppState.AmountFormat)
 
             If Val(txtAuthorizePayment.Text) < 0 Then
-                txtAuthorizePayment.Text = Format(0, AppState.TempPath)
+                txtAuthorizePayment.Text = Format(0, AppState.AmountFormat)
             End If
 
             If ConfirmationNo = StringTable.GetString2(210608) Then
@@ -401,7 +401,7 @@ Partial Public Class ReservationForm
 
             End If
 
-            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
+            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.AmountFormat)
             IsFlagged = _bookingService.PopulatePlanTypeDetails(_reservationNo, _bookingType)
 
             If IsFlagged = True Then

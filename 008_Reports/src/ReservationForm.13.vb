@@ -182,7 +182,7 @@ Partial Public Class ReservationForm
                     .Item(185) = CStr(0)
                     .Item(186) = CStr(0)
                     .Item(187) = CStr(0)
-                    .Item(118) = Format(Val(FieldValues(118)), AppState.TempPath)
+                    .Item(118) = Format(Val(FieldValues(118)), AppState.AmountFormat)
                 Else
                     taxTotal = 0
                     If Val(.Item(184)) > 0 Then
@@ -204,7 +204,7 @@ Partial Public Class ReservationForm
                         strSql = StringTable.GetString2(210684) & _reservationNo & StringTable.GetString2(210688)
                         taxTotal += Val(DatabaseModule.QueryString(strSql)) * Val(.Item(187)) / 100
                     End If
-                    .Item(118) = Format(taxTotal, AppState.TempPath)
+                    .Item(118) = Format(taxTotal, AppState.AmountFormat)
                 End If
                 .Item(120) = CStr(1)
                 ' CInt rounds halves to even, so a stored 2.5 becomes 2 and 3.5 becomes 4.

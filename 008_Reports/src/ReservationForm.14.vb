@@ -290,10 +290,10 @@ Partial Public Class ReservationForm
                 .Sequence = ResultId
                 .IsSelected = discountConfirmed
                 If .SaveRecord(FieldValues, _reservationNo, _dayCount) Then
-                    txtAuthorizePayment.Text = Format(Val(FieldValues(199)), AppState.TempPath)
+                    txtAuthorizePayment.Text = Format(Val(FieldValues(199)), AppState.AmountFormat)
                     ' A negative authorized amount is shown as zero; FieldValues(199) keeps its
                     ' own value.
-                    If Val(txtAuthorizePayment.Text) < 0 Then txtAuthorizePayment.Text = Format(0, AppState.TempPath)
+                    If Val(txtAuthorizePayment.Text) < 0 Then txtAuthorizePayment.Text = Format(0, AppState.AmountFormat)
                     ' The dialog opens after a successful save when anything changed, and always
                     ' for booking type 2.
                     If HasBookingChanges() Or _bookingType = 2 Then OpenRecordDialog(.CompanyId, 0)

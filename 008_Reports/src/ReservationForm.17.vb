@@ -292,13 +292,13 @@ Partial Public Class ReservationForm
         ' Both sides use the same format string, so differences smaller than its precision count
         ' as equal. Val reads leading digits only: "85.50" gives 85.5, and text that does not
         ' start with a number gives 0.
-        If Format(dblOldRentalRate, AppState.TempPath) = Format(Val(Me.txtRatePeriod.Text), AppState.TempPath) Then
+        If Format(dblOldRentalRate, AppState.AmountFormat) = Format(Val(Me.txtRatePeriod.Text), AppState.AmountFormat) Then
           Return False
         Else
           Return True
         End If
       Else
-        If Format(dblOldRentalRate, AppState.TempPath) = Format(ratePassed, AppState.TempPath) Then
+        If Format(dblOldRentalRate, AppState.AmountFormat) = Format(ratePassed, AppState.AmountFormat) Then
           Return False
         Else
           Return True

@@ -173,7 +173,7 @@ Partial Public Class ReservationForm
                         dgBaby.Cell(e.Row, e.Col).Text = ""
                     End If
                     strsql = StringTable.GetString2(212236) & _reservationNo & StringTable.GetString2(212240)
-                    txtTotalOtherChargesAmt.Text = Format(Val(DatabaseModule.QueryString(strsql)), AppState.TempPath)
+                    txtTotalOtherChargesAmt.Text = Format(Val(DatabaseModule.QueryString(strsql)), AppState.AmountFormat)
                 Case 8
                     ColName = StringTable.GetString2(212244)
                 Case 12

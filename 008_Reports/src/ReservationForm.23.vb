@@ -232,8 +232,8 @@ Partial Public Class ReservationForm
             ' value is empty. When non-empty, the string itself is passed rather than True. The
             ' hourly argument is True when btnHourlyRental is unchecked.
             If oRateEntry.EditRates(Me._reservationNo, Me._bookingType, Me.FieldValues, Me.IsFlagged, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), IIf(FieldValues.Item(114) = "", False, FieldValues.Item(114)), SelectedRoomIds, ResourceStrings.StringTable.GetString(213416)) Then
-                txtTotalOccupancyChargeAmt.Text = Format(oRateEntry.GetTotalCharge(), AppState.TempPath)
-                txtTotalOccupancyTaxAmt.Text = Format(oRateEntry.GetTotalTax(), AppState.TempPath)
+                txtTotalOccupancyChargeAmt.Text = Format(oRateEntry.GetTotalCharge(), AppState.AmountFormat)
+                txtTotalOccupancyTaxAmt.Text = Format(oRateEntry.GetTotalTax(), AppState.AmountFormat)
 
                 ' Setting cboPlanType.Text can raise the combo's change events. The two flags are
                 ' held in this state for that span and swapped back after UpdatePlanDaysLimits.

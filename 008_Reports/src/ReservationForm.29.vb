@@ -299,7 +299,7 @@ Partial Public Class ReservationForm
                     If ConflictCount > 0 Then
                       dAmtPaid = _bookingService.CalculateRemainder(dr(ResourceStrings.StringTable.GetString(214648)), dr(ResourceStrings.StringTable.GetString(214652)), _bookingType)
                       If dAmtPaid > 0 Then
-                        _errorCount = PaymentOperations.RecordRoomCharge(ConflictCount, dr(ResourceStrings.StringTable.GetString(214656)), Format(dAmtPaid, AppState.TempPath), 1, DateFormatting.FormatDate(FieldValues(96), False, True, True), DateFormatting.FormatDate(FieldValues(98), False, True, True), _
+                        _errorCount = PaymentOperations.RecordRoomCharge(ConflictCount, dr(ResourceStrings.StringTable.GetString(214656)), Format(dAmtPaid, AppState.AmountFormat), 1, DateFormatting.FormatDate(FieldValues(96), False, True, True), DateFormatting.FormatDate(FieldValues(98), False, True, True), _
                                    FieldValues(100), FieldValues(178), Val(FieldValues(107)), Val(FieldValues(108)), Val(FieldValues(107)) + Val(FieldValues(107)), _
                                    Val(FieldValues(109)), Format(CDate(FieldValues(96)), ResourceStrings.StringTable.GetString(214660)), Format(CDate(FieldValues(98)), ResourceStrings.StringTable.GetString(214664)), 0, _
                                    False, dr(ResourceStrings.StringTable.GetString(214668)), False)

@@ -26,7 +26,7 @@ Partial Public Class ReservationForm
             ' text on the next line therefore does not start a second rebuild inside this one.
             SuppressRecalc = False
 
-            txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
+            txtRatePeriod.Text = Format(_bookingService.Discount, AppState.AmountFormat)
 
             ' This is set back to True only after the text is written. From here on, user edits of
             ' txtRatePeriod recalculate again.
@@ -55,7 +55,7 @@ Partial Public Class ReservationForm
             ' Val reads only the leading number, so "12abc" becomes 12 and text with no number
             ' becomes 0. Writing the text raises TextChanged, which RecalculateRental filters by
             ' its own guards.
-            txtRatePeriod.Text = Format(Val(txtRatePeriod.Text), AppState.TempPath)
+            txtRatePeriod.Text = Format(Val(txtRatePeriod.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(214980), ex.Message, "")
         End Try
@@ -183,7 +183,7 @@ Partial Public Class ReservationForm
 
     Private Sub FormatDiscountAmount(ByVal e As Object, ByVal [as] As System.EventArgs) Handles txtDiscountAmount.LostFocus
         Try
-            txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.TempPath)
+            txtDiscountAmount.Text = Format(Val(txtDiscountAmount.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & Resources2.StringTable.GetString2(215024), ex.Message, "")
         End Try

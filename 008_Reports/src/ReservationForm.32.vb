@@ -265,15 +265,15 @@ Partial Public Class ReservationForm
                     baseR = Val(txtRatePeriod.Text)
                     planR = _bookingService.Discount
                     If RateChanged(-1, _newsPaperCount, PlanTypeId, _parentRecordId, baseR) = False Then
-                        txtRatePeriod.Text = Format(planR, AppState.TempPath)
+                        txtRatePeriod.Text = Format(planR, AppState.AmountFormat)
                         _bookingService.Discount = planR
                     Else
                         SuppressRecalc = True
-                        txtRatePeriod.Text = Format(baseR, AppState.TempPath)
+                        txtRatePeriod.Text = Format(baseR, AppState.AmountFormat)
                         alertChanged = True
                     End If
                 Else
-                    txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
+                    txtRatePeriod.Text = Format(_bookingService.Discount, AppState.AmountFormat)
                 End If
             Else
                 ' IIf evaluates both arguments, so GetPlanRate is always called. A positive
@@ -287,22 +287,22 @@ Partial Public Class ReservationForm
                     planR = _bookingService.Discount
                     If Me.ConfirmationNo <> ResourceStrings.StringTable.GetString(215168) Then
                         If RateChanged(-1, _newsPaperCount, PlanTypeId, _parentRecordId, baseR) = False Then
-                            txtRatePeriod.Text = Format(planR, AppState.TempPath)
+                            txtRatePeriod.Text = Format(planR, AppState.AmountFormat)
                             _bookingService.Discount = planR
                         Else
                             SuppressRecalc = True
-                            txtRatePeriod.Text = Format(baseR, AppState.TempPath)
+                            txtRatePeriod.Text = Format(baseR, AppState.AmountFormat)
                             alertChanged = True
                         End If
                     Else
                         SuppressRecalc = True
-                        txtRatePeriod.Text = Format(baseR, AppState.TempPath)
+                        txtRatePeriod.Text = Format(baseR, AppState.AmountFormat)
                         alertChanged = True
                     End If
 
                 Else
                     If Me.ConfirmationNo <> ResourceStrings.StringTable.GetString(215172) Then
-                        txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
+                        txtRatePeriod.Text = Format(_bookingService.Discount, AppState.AmountFormat)
                     End If
                 End If
                 If _hasPendingInsert = False And _isSwipeActive = False Then
@@ -492,7 +492,7 @@ day1:
             _bookingService.GenerateMonthlyEntries(_reservationNo, DateFormatting.FormatDate(dtpOutDate.Value, False, True, True), planSdate, cboPlanType.SelectedValue, 0, "", -1)
             ChargesPosted = True
             _bookingService.LoadChargeTotals(_reservationNo)
-            txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.TempPath)
+            txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.AmountFormat)
             'code to compute total rental if hourly rate
 
 

@@ -356,9 +356,9 @@ Partial Public Class ReservationForm
             ' whether monthly entries are generated.
             IsFlagged = _bookingService.HasRecordAbove(_reservationNo, _bookingType)
             _bookingService.LoadRoomRate(IsFlagged, vPlanrateMessage, vRoomRate, _bookingType, vGuestCount, _reservationNo)
-            ' The rate is passed through Format with the AppState.TempPath pattern and parsed
+            ' The rate is passed through Format with the AppState.AmountFormat pattern and parsed
             ' back, so RateAmount holds the formatted precision.
-            RateAmount = CDbl(Format(vRoomRate, AppState.TempPath))
+            RateAmount = CDbl(Format(vRoomRate, AppState.AmountFormat))
             GuestCount = vGuestCount
             If DefaultPlanType <> vPlanrateMessage Then
                 ' _isLoaded is cleared while the plan text changes, as for the other changes made
@@ -385,7 +385,7 @@ Partial Public Class ReservationForm
                 End If
                 ChargesPosted = True
                 _bookingService.LoadChargeTotals(_reservationNo)
-                txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.TempPath)
+                txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.AmountFormat)
             End If
 
             _dataRepository = New PageRecord

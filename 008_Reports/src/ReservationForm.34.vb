@@ -99,7 +99,7 @@ Partial Public Class ReservationForm
                         If _bookingService.ConfirmAndDelete(dtpInDate.Value.Date, _reservationNo) = True Then
                             _bookingService.ApplyArrivalChange(_reservationNo, _primaryRateId, dtpOutDate.Value.Date, _bookingType, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), dtpInDate.Value.Date, False, True, False, 0)
                             _isLoaded = False
-                            txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
+                            txtRatePeriod.Text = Format(_bookingService.Discount, AppState.AmountFormat)
                             _isLoaded = True
                             ' The departure does not move, so the nights shrink by the shift. For
                             ' example, 5 nights moved 2 days later leaves 3. intDateDifference is
@@ -206,7 +206,7 @@ Partial Public Class ReservationForm
             _bookingService.CalculateTotal(cboPlanType.SelectedValue, SelectedRoomIds, dtpInDateTime)
             ' A plan change is forced when the displayed rate period differs from the service's
             ' value, or when any rate id is set.
-            If Val(txtRatePeriod.Text) <> Format(_bookingService.Discount, AppState.TempPath) Or (_primaryRateId > 0 Or _reservationId > 0 Or _tertiaryRateId > 0) Then
+            If Val(txtRatePeriod.Text) <> Format(_bookingService.Discount, AppState.AmountFormat) Or (_primaryRateId > 0 Or _reservationId > 0 Or _tertiaryRateId > 0) Then
                 blnIsPlanchangeRequired = True
             End If
             ' Charges, then rate dates, then the hourly charges, then the save, in that order. The
@@ -241,7 +241,7 @@ Partial Public Class ReservationForm
 
                 SaveRentalDetails(Val(txtPINnumberUsed.Text), dtpInDate.Value.Date & ResourceStrings.StringTable.GetString2(215388) & Format(dtpInTime.Value, ResourceStrings.StringTable.GetString2(215392)), ChargeCodeC, ChargeCodeA, ChargeCodeB, _bookingType, _reservationNo, False)
                 SuppressRecalc = False
-                txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
+                txtRatePeriod.Text = Format(_bookingService.Discount, AppState.AmountFormat)
             End If
             ' get unit for the selected unit type
             If AppState.IsRowSelectEnabled = True Then

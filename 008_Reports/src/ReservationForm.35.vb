@@ -641,9 +641,9 @@ Partial Public Class ReservationForm
 
                             'load total other charges
                             _bookingService.LoadChargeTotals(_reservationNo)
-                            ' The amount is formatted with AppState.TempPath as the format
+                            ' The amount is formatted with AppState.AmountFormat as the format
                             ' pattern.
-                            txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.TempPath)
+                            txtTotalOtherChargesAmt.Text = Format(_bookingService.Latitude, AppState.AmountFormat)
 
                         Else
                             _isLoaded = False

@@ -75,7 +75,7 @@ Partial Public Class ReservationForm
                     ' Same as "_isTwins And Not _isSwipeActive". The maximum rate is written only
                     ' then.
                     If Not (_isSwipeActive Or Not _isTwins) Then
-                        txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
+                        txtRatePeriod.Text = Format(_bookingService.Discount, AppState.AmountFormat)
                     End If
                 End If
             End If
@@ -93,13 +93,13 @@ Partial Public Class ReservationForm
                     ' passes _newsPaperCount, the type recorded by the last unit type change.
                     If RateChanged(-1, ChargeCodeC, planTypeId, _parentRecordId, ratePeriod) Then
                         SuppressRecalc = True
-                        txtRatePeriod.Text = Format(ratePeriod, AppState.TempPath)
+                        txtRatePeriod.Text = Format(ratePeriod, AppState.AmountFormat)
                     End If
                     _isTurnDownSet = True
                 Else
                     If RateChanged(-1, _newsPaperCount, planTypeId, _parentRecordId, ratePeriod) Then
                         SuppressRecalc = True
-                        txtRatePeriod.Text = Format(ratePeriod, AppState.TempPath)
+                        txtRatePeriod.Text = Format(ratePeriod, AppState.AmountFormat)
                     End If
                 End If
             End If
@@ -110,7 +110,7 @@ Partial Public Class ReservationForm
             ' maximum rate.
             If Val(txtRatePeriod.Text) = 0 Then
                 RateAmount = _bookingService.Discount
-                txtRatePeriod.Text = Format(RateAmount, AppState.TempPath)
+                txtRatePeriod.Text = Format(RateAmount, AppState.AmountFormat)
             End If
 
             If (_primaryRateId <= 0) And (_reservationId <= 0) And (_tertiaryRateId <= 0) Then
@@ -315,7 +315,7 @@ Partial Public Class ReservationForm
                         _isTurnDownSet = False
                         If RateChanged(-1, _newsPaperCount, intPlanTypeId, _parentRecordId, ratePeriod) Then
                             SuppressRecalc = True
-                            txtRatePeriod.Text = Format(ratePeriod, AppState.TempPath)
+                            txtRatePeriod.Text = Format(ratePeriod, AppState.AmountFormat)
                         End If
                         _isTurnDownSet = True
                     Else
@@ -324,7 +324,7 @@ Partial Public Class ReservationForm
                         If Not ConfirmationNo = ResourceStrings.StringTable.GetString(215700) Then
                             If RateChanged(-1, _newsPaperCount, intPlanTypeId, _parentRecordId, ratePeriod) Then
                                 SuppressRecalc = True
-                                txtRatePeriod.Text = Format(ratePeriod, AppState.TempPath)
+                                txtRatePeriod.Text = Format(ratePeriod, AppState.AmountFormat)
                             End If
                         End If
                         _isTurnDownSet = True
@@ -419,7 +419,7 @@ Partial Public Class ReservationForm
                 ' is False. SetFlag3 is left True afterwards.
                 txtRatePeriod.Text = CStr(ratePeriod)
                 SetFlag3(False)
-                txtRatePeriod.Text = Format(ratePeriod, AppState.TempPath)
+                txtRatePeriod.Text = Format(ratePeriod, AppState.AmountFormat)
                 SetFlag3(True)
                 objGuestGrid.WriteAuditLog(ratePeriod, CInt(cboPlanType.SelectedValue), GetText3())
 

@@ -193,7 +193,7 @@ Partial Public Class ReservationForm
                     ' SuppressRecalc is set before the text is written, so it is already in place
                     ' when the rate period field changes.
                     SuppressRecalc = True
-                    txtRatePeriod.Text = Format(RateAmount, AppState.TempPath)
+                    txtRatePeriod.Text = Format(RateAmount, AppState.AmountFormat)
                 End If
 
                 Dim intUnitType As Integer = CInt(cboUnitType.SelectedValue)
@@ -438,7 +438,7 @@ Partial Public Class ReservationForm
             dictPINDetails.Add("inPinCode", _reservationNo)
             ' Val turns an empty or non-numeric result into 0, so the rate period then shows a
             ' formatted zero.
-            txtRatePeriod.Text = Format(Val(DatabaseModule.ExecuteScalarString(strLoadFieldKey, dictPINDetails)), AppState.TempPath)
+            txtRatePeriod.Text = Format(Val(DatabaseModule.ExecuteScalarString(strLoadFieldKey, dictPINDetails)), AppState.AmountFormat)
 
             UpdateOccupancyAmounts()
             RecalculateDiscount(True)

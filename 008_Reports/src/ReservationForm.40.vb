@@ -63,9 +63,9 @@ Partial Public Class ReservationForm
                     ' per-day rate is read; the same pair is called in the same order again
                     ' below.
                     _bookingService.CalculateTotal(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
-                    ' Both sides are formatted with AppState.TempPath, so values that differ
+                    ' Both sides are formatted with AppState.AmountFormat, so values that differ
                     ' only beyond that precision count as equal.
-                    If Format(Val(txtRatePeriod.Text), AppState.TempPath) = Format(_bookingService.Discount, AppState.TempPath) Then
+                    If Format(Val(txtRatePeriod.Text), AppState.AmountFormat) = Format(_bookingService.Discount, AppState.AmountFormat) Then
                         _distributeNightsByPerDayRate = True
                     End If
 
@@ -106,7 +106,7 @@ Partial Public Class ReservationForm
             If _distributeNightsByPerDayRate Then
                 'distribute nights by current period rate
                 _bookingService.CalculateTotal(CStr(cboPlanType.SelectedValue), SelectedRoomIds, dtpInDate.Value)
-                txtRatePeriod.Text = Format(_bookingService.Discount, AppState.TempPath)
+                txtRatePeriod.Text = Format(_bookingService.Discount, AppState.AmountFormat)
             End If
 
 
@@ -216,7 +216,7 @@ Partial Public Class ReservationForm
                     End If
 
                     FieldValues(182) = My.Forms.CommissionForm.GetCommissionOnIndex()
-                    FieldValues(118) = Format(My.Forms.CommissionForm.GetCommissionAmount(), AppState.TempPath)
+                    FieldValues(118) = Format(My.Forms.CommissionForm.GetCommissionAmount(), AppState.AmountFormat)
                     FieldValues(184) = My.Forms.CommissionForm.GetRentPercent()
                     FieldValues(185) = My.Forms.CommissionForm.GetOccupancyTaxPercent()
                     FieldValues(183) = My.Forms.CommissionForm.GetDueDays()
@@ -245,7 +245,7 @@ Partial Public Class ReservationForm
                         ' text, so keep that assignment between the two lines.
                         SuppressRecalc = True
                         'get per day rate
-                        txtRatePeriod.Text = Format(_ratePlanByPerDayPerDayRate, AppState.TempPath)
+                        txtRatePeriod.Text = Format(_ratePlanByPerDayPerDayRate, AppState.AmountFormat)
                         SuppressRecalc = False
 
                         'get cboPlanType selection from prescribed plan type number

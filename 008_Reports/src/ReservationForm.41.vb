@@ -15,7 +15,7 @@ Partial Public Class ReservationForm
 
     Private Sub OnTotalRentAmtLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTotalRentAmt.LostFocus
         Try
-            txtTotalRentAmt.Text = Format(Val(txtTotalRentAmt.Text), AppState.TempPath)
+            txtTotalRentAmt.Text = Format(Val(txtTotalRentAmt.Text), AppState.AmountFormat)
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & "txtRatePeriod", ex.Message, "")
         End Try
@@ -75,7 +75,7 @@ Partial Public Class ReservationForm
                 sdaRatePeriod.Fill(dtRatePeriod)
                 ' In hourly mode the typed total is split evenly across the active rate periods,
                 ' which are ordered by INT_Hours.
-                dblTotalRentAmt = Format(Val(txtTotalRentAmt.Text) / dtRatePeriod.Rows.Count, AppState.TempPath)
+                dblTotalRentAmt = Format(Val(txtTotalRentAmt.Text) / dtRatePeriod.Rows.Count, AppState.AmountFormat)
                 For intLoop = 0 To dtRatePeriod.Rows.Count - 1
                     dblRentAmt = dblTotalRentAmt
                     dblDisPer = CStr(dtRatePeriod.Rows(intLoop)("dtFromDate"))
@@ -87,7 +87,7 @@ Partial Public Class ReservationForm
                         ' therefore lands here. For example, with a total of 300 over 3 periods,
                         ' the first two take 100 each, and the last takes 300 minus whatever the
                         ' first two actually used.
-                        dblRentAmt = Format(Val(txtTotalRentAmt.Text) - Val(AHourlyRental + dblTotalRentServiceTaxAmt + dblTotalRentExtraTaxRate + dblTotalRentExtraTaxAmt), AppState.TempPath)
+                        dblRentAmt = Format(Val(txtTotalRentAmt.Text) - Val(AHourlyRental + dblTotalRentServiceTaxAmt + dblTotalRentExtraTaxRate + dblTotalRentExtraTaxAmt), AppState.AmountFormat)
                     End If
                     ' The period's fixed charges and additional charges come off the share before
                     ' tax is split out. What remains is treated as tax-inclusive rent.
@@ -112,7 +112,7 @@ Partial Public Class ReservationForm
                     ' covers strDTCurrentDate replaces it, and if several periods match, the last
                     ' one wins.
                     If intLoop = 0 Then
-                        dblRatePeriod = Format(dblRentTaxAmt, AppState.TempPath)
+                        dblRatePeriod = Format(dblRentTaxAmt, AppState.AmountFormat)
                     End If
                     q = "Update Tra_Room_RateType_Rates Set CHR_RateType_Active = 0 Where INT_Room_ID = @vin_Room_ID and INT_RatePeriod_ID = @vin_RatePeriod_ID  "
                     ' Dictionary.Add throws on a repeated key, so the dictionary is cleared before
@@ -135,7 +135,7 @@ Partial Public Class ReservationForm
 
             Else
                 ' In daily mode the share per unit is the typed total divided by nduNoOfHours.
-                dblTotalRentAmt = Format(Val(txtTotalRentAmt.Text) / Convert.ToDouble((nduNoOfHours.Value)), AppState.TempPath)
+                dblTotalRentAmt = Format(Val(txtTotalRentAmt.Text) / Convert.ToDouble((nduNoOfHours.Value)), AppState.AmountFormat)
                 dblTotalRentServiceTaxAmt = 0
                 AHourlyRental = 0
                 q = "Select   CHR_RateType_Name, * from View_Room_RateType Where CHR_Active = 1 Order by INT_Hours"
@@ -151,9 +151,9 @@ Partial Public Class ReservationForm
                 dtRatePeriod.Rows.Clear()
                 sdaRatePeriod.Fill(dtRatePeriod)
                 For intItemLoop = 0 To dtRatePeriod.Rows.Count - 1
-                    dblRentAmt = Format(dblTotalRentAmt, AppState.TempPath)
+                    dblRentAmt = Format(dblTotalRentAmt, AppState.AmountFormat)
                     If dtRatePeriod.Rows.Count - 1 = intItemLoop Then
-                        dblRentAmt = Format(Val(txtTotalRentAmt.Text), AppState.TempPath) - (AHourlyRental + dblTotalRentServiceTaxAmt + dblTotalRentExtraTaxRate + dblTotalRentExtraTaxAmt)
+                        dblRentAmt = Format(Val(txtTotalRentAmt.Text), AppState.AmountFormat) - (AHourlyRental + dblTotalRentServiceTaxAmt + dblTotalRentExtraTaxRate + dblTotalRentExtraTaxAmt)
                     End If
                     dblRentAmt = dblRentAmt - Val(dtRatePeriod.Rows(intItemLoop)("dblCharges")) - Val(dtRatePeriod.Rows(intItemLoop)("dblAdditionalCharges"))
                     If dblRentAmt <= 0 Then
@@ -164,7 +164,7 @@ Partial Public Class ReservationForm
                         dblRentServiceTaxAmt = Format(dblRentAmt - dblRentTaxAmt, Resources2.StringTable.GetString2(216828))
                     End If
                     If intItemLoop = 0 Then
-                        dblRatePeriod = Format(dblRentTaxAmt, AppState.TempPath)
+                        dblRatePeriod = Format(dblRentTaxAmt, AppState.AmountFormat)
                     End If
                     q = "Update Tra_Room_RateType_Rates Set CHR_RateType_Active = 0 Where INT_Room_ID = @vin_Room_ID and INT_RatePeriod_ID = @vin_RatePeriod_ID  "
                     dtRateType.Clear()
@@ -207,18 +207,18 @@ Partial Public Class ReservationForm
             ' _isSplitFolio is true only while charges are regenerated. The Catch block does not
             ' reset it, so an exception leaves it set.
             _isSplitFolio = True
-            txtRatePeriod.Text = Format(dblRatePeriod, AppState.TempPath)
+            txtRatePeriod.Text = Format(dblRatePeriod, AppState.AmountFormat)
             ' The IIf passes True only when hourly rental is Unchecked, that is, in daily mode.
             _bookingService.BuildStatistics(GetText12(), dblRatePeriod, dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value, chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), False, "", -1, False, Date.MinValue)
             _bookingService.ExportReport(GetText12(), chkOccupancyTaxCount.Checked, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), "", -1, False, Date.MinValue)
-            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetTotal(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False)), AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
+            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetTotal(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False)), AppState.AmountFormat)
+            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked, True, False), "", -1), AppState.AmountFormat)
             ' The discount is recalculated first because the total reads txtDiscountAmount, and
             ' the balance is worked out after the total. For example, rent 500 + other charges 50
             ' − discount 20 gives a total of 530, and with 200 paid the balance is 330.
             RecalculateDiscount(False)
-            txtTotalAmt.Text = Format(Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text) - Val(txtDiscountAmount.Text), AppState.TempPath)
-            txtBalanceAmt.Text = Format(Val(txtTotalAmt.Text) - Val(txtTotalAmtPaid.Text), AppState.TempPath)
+            txtTotalAmt.Text = Format(Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text) - Val(txtDiscountAmount.Text), AppState.AmountFormat)
+            txtBalanceAmt.Text = Format(Val(txtTotalAmt.Text) - Val(txtTotalAmtPaid.Text), AppState.AmountFormat)
             ' Val stores the balance as a plain number string, without the display format.
             FieldValues(128) = CStr(Val(txtBalanceAmt.Text))
 

@@ -168,8 +168,8 @@ Partial Public Class ReservationForm
 
                 If .ShowStayDialog() Then
                     If .DialogAccepted Then
-                        txtTotalOccupancyChargeAmt.Text = Format(.GetSubtotal(), AppState.TempPath)
-                        txtTotalOccupancyTaxAmt.Text = Format(.GetBaseTotal(), AppState.TempPath)
+                        txtTotalOccupancyChargeAmt.Text = Format(.GetSubtotal(), AppState.AmountFormat)
+                        txtTotalOccupancyTaxAmt.Text = Format(.GetBaseTotal(), AppState.AmountFormat)
                         ' SuppressRecalc and IsCalculating are flipped before the plan type and
                         ' plan-day limits change. They are flipped back before
                         ' RecalculateDiscount, so that call runs with SuppressRecalc True and
@@ -180,7 +180,7 @@ Partial Public Class ReservationForm
                         IsFlagged = _bookingService.HasRecordAbove(_reservationNo, _bookingType)
 
                         Me.UpdatePlanDaysLimits()
-                        txtRatePeriod.Text = Format(.Total, AppState.TempPath)
+                        txtRatePeriod.Text = Format(.Total, AppState.AmountFormat)
                         SuppressRecalc = True
                         IsCalculating = False
                         Me.RecalculateDiscount(True)
@@ -329,7 +329,7 @@ Partial Public Class ReservationForm
                         ' FieldValues 96 and 98 must parse as dates. The amount argument is the
                         ' sum of FieldValues 107 and 108, each read with Val, so blank or
                         ' non-numeric entries count as 0.
-                        chargeResult = PaymentOperations.RecordRoomCharge(batchNumber, locationDocumentTypeID, CDbl(Format(1, AppState.TempPath)), 3, DateFormatting.FormatDate(FieldValues(96), False, True, True), DateFormatting.FormatDate(FieldValues(98), False, True, True), CInt(FieldValues(100)), FieldValues(178), Val(FieldValues(107)), Val(FieldValues(108)), Val(FieldValues(107)) + Val(FieldValues(108)), Val(FieldValues(109)), Format(CDate(FieldValues(96)), ResourceStrings.StringTable.GetString(218080)), Format(CDate(FieldValues(98)), ResourceStrings.StringTable.GetString(218084)), 0, False, chargeResult, True)
+                        chargeResult = PaymentOperations.RecordRoomCharge(batchNumber, locationDocumentTypeID, CDbl(Format(1, AppState.AmountFormat)), 3, DateFormatting.FormatDate(FieldValues(96), False, True, True), DateFormatting.FormatDate(FieldValues(98), False, True, True), CInt(FieldValues(100)), FieldValues(178), Val(FieldValues(107)), Val(FieldValues(108)), Val(FieldValues(107)) + Val(FieldValues(108)), Val(FieldValues(109)), Format(CDate(FieldValues(96)), ResourceStrings.StringTable.GetString(218080)), Format(CDate(FieldValues(98)), ResourceStrings.StringTable.GetString(218084)), 0, False, chargeResult, True)
                         PaymentOperations.QueueBatchProcess(batchNumber, chargeResult, CBool(overwriteAction), Nothing)
                         processResult = PaymentOperations.ProcessBatchResults(batchNumber, unitNumber, responsible, True, formName, errMsg, createCommitmentBoolean)
 

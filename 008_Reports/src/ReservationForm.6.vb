@@ -366,18 +366,18 @@ Partial Public Class ReservationForm
                 If Val(txtDiscountAmount.Text) > totalAmount Then
                     zaldetiaMsgBox.Show(MessageCatalog.GetMessage(717, ResourceStrings.StringTable.GetString(209660)), AppState.AppTitle, _
                        MessageBoxIcon.Warning)
-                    txtDiscountAmount.Text = Format(0, AppState.TempPath)
+                    txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
                     Return
                 End If
             End If
 
             ' Check wheter Percent field is to be calculated
             If _isTaxExempt Then
-                txtDiscountAmount.Text = Format((totalAmount * _balanceValue) / 100, AppState.TempPath)
+                txtDiscountAmount.Text = Format((totalAmount * _balanceValue) / 100, AppState.AmountFormat)
             ElseIf totalAmount = 0 Then
-                _balanceValue = Format(0, AppState.TempPath)
+                _balanceValue = Format(0, AppState.AmountFormat)
             Else
-                _balanceValue = Format((100 * Val(txtDiscountAmount.Text)) / totalAmount, AppState.TempPath)
+                _balanceValue = Format((100 * Val(txtDiscountAmount.Text)) / totalAmount, AppState.AmountFormat)
             End If
         Catch ex As Exception
             ' Copy Error Messages

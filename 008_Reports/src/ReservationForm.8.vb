@@ -355,7 +355,7 @@ Partial Public Class ReservationForm
             If Not _isLoaded Then
                 Exit Sub
             End If
-            txtRatePeriod.Text = Format(RateAmount, AppState.TempPath)
+            txtRatePeriod.Text = Format(RateAmount, AppState.AmountFormat)
             txtTotalRentAmt.Enabled = Not IsFlagged
             lblPlanDays.Text = CStr(GuestCount)
             If AppState.SystemDateText > DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
@@ -469,8 +469,8 @@ Partial Public Class ReservationForm
         Try
             ' The flag passed is True when hourly rental is unchecked. Charge and tax must be
             ' filled in before RecalculateTotals, because it reads these text boxes.
-            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetTotal(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), AppState.TempPath)
-            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.TempPath)
+            txtTotalOccupancyChargeAmt.Text = Format(_bookingService.GetTotal(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), AppState.AmountFormat)
+            txtTotalOccupancyTaxAmt.Text = Format(_bookingService.GetTotalForPeriod(_reservationNo, IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), "", -1), AppState.AmountFormat)
             RecalculateTotals()
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(209976), ex.Message, "")
@@ -485,11 +485,11 @@ Partial Public Class ReservationForm
             _isPreview = False
             ' For example, a charge of 100 plus tax of 12 gives rent of 112. With other charges of
             ' 30 and a discount of 10 the total is 132, and after 50 paid the balance is 82.
-            txtTotalRentAmt.Text = Format(Val(txtTotalOccupancyChargeAmt.Text) + Val(txtTotalOccupancyTaxAmt.Text), AppState.TempPath)
+            txtTotalRentAmt.Text = Format(Val(txtTotalOccupancyChargeAmt.Text) + Val(txtTotalOccupancyTaxAmt.Text), AppState.AmountFormat)
             ' Val stops at the first character it cannot read as part of a number. Every box read
             ' here must therefore hold plain numeric text for these sums to be correct.
-            txtTotalAmt.Text = Format(Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text) - Val(txtDiscountAmount.Text), AppState.TempPath)
-            txtBalanceAmt.Text = Format(Val(txtTotalAmt.Text) - Val(txtTotalAmtPaid.Text), AppState.TempPath)
+            txtTotalAmt.Text = Format(Val(txtTotalRentAmt.Text) + Val(txtTotalOtherChargesAmt.Text) - Val(txtDiscountAmount.Text), AppState.AmountFormat)
+            txtBalanceAmt.Text = Format(Val(txtTotalAmt.Text) - Val(txtTotalAmtPaid.Text), AppState.AmountFormat)
             If FieldValues IsNot Nothing Then
                 ' The balance is stored as plain numeric text, and only when the field array
                 ' exists.

@@ -278,9 +278,9 @@ Public Class RevParChartForm
                 Dim k As Integer
                 For k = 0 To dt.Columns.Count - 1
                     .Cell(8, k + 2).Text = dt.Columns.Item(k).ColumnName
-                    .Cell(9, k + 2).Text = Format(Val(dt.Rows(0).Item(k)), AppState.TempPath)
+                    .Cell(9, k + 2).Text = Format(Val(dt.Rows(0).Item(k)), AppState.AmountFormat)
                     If dt.Rows.Count = 2 Then
-                        .Cell(10, k + 2).Text = Format(Val(dt.Rows(1).Item(k)), AppState.TempPath)
+                        .Cell(10, k + 2).Text = Format(Val(dt.Rows(1).Item(k)), AppState.AmountFormat)
                         .Cell(10, k + 2).Alignment = AlignmentEnum.RightCenter
                     End If
                     .Cell(9, k + 2).Alignment = AlignmentEnum.RightCenter

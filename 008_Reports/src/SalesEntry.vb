@@ -435,7 +435,7 @@ Public Class SalesEntry
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(11)
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 With .Columns(9)
@@ -857,11 +857,11 @@ Public Class SalesEntry
                     dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53724)) = 0
                 Else
                     If dtmDate = AppState.ReferenceDate Then
-                        dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53728)) = Format(Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53732))) * AppState.OutputAmount01 / 100, AppState.TempPath)
+                        dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53728)) = Format(Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53732))) * AppState.OutputAmount01 / 100, AppState.AmountFormat)
                     ElseIf dtmDate > AppState.ReferenceDate Then
-                        dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53736)) = Format(Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53740))) * AppState.OutputAmount02 / 100, AppState.TempPath)
+                        dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53736)) = Format(Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53740))) * AppState.OutputAmount02 / 100, AppState.AmountFormat)
                     ElseIf dtmDate < AppState.ReferenceDate Then
-                        dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53744)) = Format(Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53748))) * dblExRate / 100, AppState.TempPath)
+                        dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53744)) = Format(Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53748))) * dblExRate / 100, AppState.AmountFormat)
                     End If
                 End If
                 dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53752)) = Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53756))) + Val(dtSA.Rows(i)(ResourceStrings.StringTable.GetString(53760)))

@@ -1965,7 +1965,7 @@ Module SalesHelpers
             ElseIf dicBusinessSourceRateOn(0) = 5 Then
                 dblRate0 = dicBusinessSourceRate(0)
                 If AppState.IsSearchCaseSensitive Then
-                    dblRate0 = CDbl(Format(100 * dblRate0 / (100 + AppState.OffsetX), AppState.TempPath))
+                    dblRate0 = CDbl(Format(100 * dblRate0 / (100 + AppState.OffsetX), AppState.AmountFormat))
                 End If
             End If
 
@@ -1980,7 +1980,7 @@ Module SalesHelpers
             ElseIf dicBusinessSourceRateOn(1) = 5 Then
                 dblRate1 = dicBusinessSourceRate(1)
                 If AppState.IsSearchCaseSensitive Then
-                    dblRate1 = CDbl(Format(100 * dblRate1 / (100 + AppState.OffsetX), AppState.TempPath))
+                    dblRate1 = CDbl(Format(100 * dblRate1 / (100 + AppState.OffsetX), AppState.AmountFormat))
                 End If
             End If
 
@@ -1995,7 +1995,7 @@ Module SalesHelpers
             ElseIf dicBusinessSourceRateOn(2) = 5 Then
                 dblRate2 = dicBusinessSourceRate(2)
                 If AppState.IsSearchCaseSensitive Then
-                    dblRate2 = CDbl(Format(100 * dblRate2 / (100 + AppState.OffsetX), AppState.TempPath))
+                    dblRate2 = CDbl(Format(100 * dblRate2 / (100 + AppState.OffsetX), AppState.AmountFormat))
                 End If
             End If
 
@@ -2010,7 +2010,7 @@ Module SalesHelpers
             ElseIf dicBusinessSourceRateOn(3) = 5 Then
                 dblRate3 = dicBusinessSourceRate(3)
                 If AppState.IsSearchCaseSensitive Then
-                    dblRate3 = CDbl(Format(100 * dblRate3 / (100 + AppState.OffsetX), AppState.TempPath))
+                    dblRate3 = CDbl(Format(100 * dblRate3 / (100 + AppState.OffsetX), AppState.AmountFormat))
                 End If
             End If
 
@@ -2025,7 +2025,7 @@ Module SalesHelpers
             ElseIf dicBusinessSourceRateOn(4) = 5 Then
                 dblRate4 = dicBusinessSourceRate(4)
                 If AppState.IsSearchCaseSensitive Then
-                    dblRate4 = CDbl(Format(100 * dblRate4 / (100 + AppState.OffsetX), AppState.TempPath))
+                    dblRate4 = CDbl(Format(100 * dblRate4 / (100 + AppState.OffsetX), AppState.AmountFormat))
                 End If
             End If
 
@@ -2040,7 +2040,7 @@ Module SalesHelpers
             ElseIf dicBusinessSourceRateOn(5) = 5 Then
                 dblRate5 = dicBusinessSourceRate(5)
                 If AppState.IsSearchCaseSensitive Then
-                    dblRate5 = CDbl(Format(100 * dblRate5 / (100 + AppState.OffsetX), AppState.TempPath))
+                    dblRate5 = CDbl(Format(100 * dblRate5 / (100 + AppState.OffsetX), AppState.AmountFormat))
                 End If
             End If
 

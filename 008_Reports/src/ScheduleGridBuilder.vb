@@ -1821,16 +1821,16 @@ Public Class ScheduleGridBuilder
                                 Dim _drwRate As DataRow = _rdtUnitTypeRate.Rows.Find(_objKey)
                                 If _drwRate IsNot Nothing Then
                                     ' Rates are formatted with the pattern held in
-                                    ' AppState.TempPath. When no rate is found, the cell stays
+                                    ' AppState.AmountFormat. When no rate is found, the cell stays
                                     ' empty but is still locked and coloured.
-                                    grdCalendar.Cell(_intLoopRowCalendar, _intColumn).Text = Format(CDbl(_drwRate.Item(ResourceStrings.StringTable.GetString(24896))), AppState.TempPath)
+                                    grdCalendar.Cell(_intLoopRowCalendar, _intColumn).Text = Format(CDbl(_drwRate.Item(ResourceStrings.StringTable.GetString(24896))), AppState.AmountFormat)
                                 End If
                             Else
                                 _objKey(0) = grdCalendar.Cell(0, _intColumn).Tag
                                 _objKey(1) = Val(grdCalendar.Cell(_intLoopRowCalendar, 1).Tag)
                                 Dim _drwRate As DataRow = _rdtUnitRate.Rows.Find(_objKey)
                                 If _drwRate IsNot Nothing Then
-                                    grdCalendar.Cell(_intLoopRowCalendar, _intColumn).Text = Format(CDbl(_drwRate.Item(ResourceStrings.StringTable.GetString(24900))), AppState.TempPath)
+                                    grdCalendar.Cell(_intLoopRowCalendar, _intColumn).Text = Format(CDbl(_drwRate.Item(ResourceStrings.StringTable.GetString(24900))), AppState.AmountFormat)
                                 End If
                             End If
                         End If

@@ -249,7 +249,7 @@ Public Class ReportStore
                 With .Columns(6)
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                     .HeaderText = Localizer.GetText(84, Resources2.StringTable.GetString2(103348))
                 End With
 

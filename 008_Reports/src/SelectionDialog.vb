@@ -105,7 +105,7 @@ Public Class SelectionDialog
           Dim r As Integer
           For r = 0 To .RowCount - 1
             ' Counts are reformatted in place, and Val turns non-numeric text into 0.
-            .Item(amountCol, r).Value = Format(Val(.Item(amountCol, r).Value), AppState.TempPath)
+            .Item(amountCol, r).Value = Format(Val(.Item(amountCol, r).Value), AppState.AmountFormat)
           Next
         End If
 
@@ -157,7 +157,7 @@ Public Class SelectionDialog
       ' grid. An empty table throws here, and the handler returns False, so the form closes.
       projName = Me.globalData.Rows(0)(2)
       projID = Me.globalData.Rows(0)(1)
-      patNo = Format(Val(Me.globalData.Rows(0)(3)), AppState.TempPath)
+      patNo = Format(Val(Me.globalData.Rows(0)(3)), AppState.AmountFormat)
       ans = zaldetiaMsgBox.Show(MessageCatalog.GetText(38, "Do you want to create a protocol called ") & projName & "?" & vbCrLf & _
                                   MessageCatalog.GetText(39, "The protocol contains ") & projID & " (" & patNo & " patients)", _
                                            AppState.AppTitle, _

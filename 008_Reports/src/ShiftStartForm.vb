@@ -113,9 +113,9 @@ Public Class ShiftStartForm
                 txtStartTime.Text = Format$(Now(), "h:mm tt")
                 txtCurrentTime.Text = Format$(Now(), "h:mm tt")
             End If
-            ' The balance starts at zero, formatted with AppState.TempPath, the same format
+            ' The balance starts at zero, formatted with AppState.AmountFormat, the same format
             ' applied on LostFocus.
-            txtOpeningBalance.Text = Format$(0, AppState.TempPath)
+            txtOpeningBalance.Text = Format$(0, AppState.AmountFormat)
 
             'Currency symbol
             btnCurrency.Text = DatabaseModule.QueryString("CurrencySymbolDefaultText")
@@ -213,7 +213,7 @@ Public Class ShiftStartForm
 
     Private Sub txtOpeningBalance_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) _
            Handles txtOpeningBalance.LostFocus
-        txtOpeningBalance.Text = Format$(Val(txtOpeningBalance.Text), AppState.TempPath)
+        txtOpeningBalance.Text = Format$(Val(txtOpeningBalance.Text), AppState.AmountFormat)
     End Sub
 
 #End Region

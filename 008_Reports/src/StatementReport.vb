@@ -299,9 +299,9 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249040)) = _rateHistory.Rows(intRow)(StringTable.GetString2(249044))
                     rowReport(StringTable.GetString2(249048)) = _rateHistory.Rows(intRow)(StringTable.GetString2(249052))
                     ' Val turns a non-numeric value into 0 before it is formatted with the pattern
-                    ' held in AppState.TempPath.
-                    rowReport(StringTable.GetString2(249056)) = Format(Val(_rateHistory.Rows(intRow)(StringTable.GetString2(249060))), AppState.TempPath)
-                    rowReport(StringTable.GetString2(249064)) = Format(Val(_rateHistory.Rows(intRow)(StringTable.GetString2(249068))), AppState.TempPath)
+                    ' held in AppState.AmountFormat.
+                    rowReport(StringTable.GetString2(249056)) = Format(Val(_rateHistory.Rows(intRow)(StringTable.GetString2(249060))), AppState.AmountFormat)
+                    rowReport(StringTable.GetString2(249064)) = Format(Val(_rateHistory.Rows(intRow)(StringTable.GetString2(249068))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249072)) = _rateHistory.Rows(intRow)(StringTable.GetString2(249076))
 
                     REM // store current ID....
@@ -315,7 +315,7 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249100)) = ""
                     rowReport(StringTable.GetString2(249104)) = ""
                     rowReport(StringTable.GetString2(249108)) = ""
-                    rowReport(StringTable.GetString2(249112)) = Format(Val(_rateHistory.Rows(intRow)(StringTable.GetString2(249116))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249112)) = Format(Val(_rateHistory.Rows(intRow)(StringTable.GetString2(249116))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249120)) = _rateHistory.Rows(intRow)(StringTable.GetString2(249124))
                 End If
                 REM // We need to use the Val function here as some people enter nothing into 
@@ -342,8 +342,8 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249164)) = CDate(_constructionHistory.Rows(intRow)(StringTable.GetString2(249168))).ToShortDateString
                     rowReport(StringTable.GetString2(249172)) = _constructionHistory.Rows(intRow)(StringTable.GetString2(249176))
                     rowReport(StringTable.GetString2(249180)) = _constructionHistory.Rows(intRow)(StringTable.GetString2(249184))
-                    rowReport(StringTable.GetString2(249188)) = Format(Val(_constructionHistory.Rows(intRow)(StringTable.GetString2(249192))), AppState.TempPath)
-                    rowReport(StringTable.GetString2(249196)) = Format(Val(_constructionHistory.Rows(intRow)(StringTable.GetString2(249200))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249188)) = Format(Val(_constructionHistory.Rows(intRow)(StringTable.GetString2(249192))), AppState.AmountFormat)
+                    rowReport(StringTable.GetString2(249196)) = Format(Val(_constructionHistory.Rows(intRow)(StringTable.GetString2(249200))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249204)) = _constructionHistory.Rows(intRow)(StringTable.GetString2(249208))
 
                     REM // store current ID....
@@ -357,7 +357,7 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249232)) = ""
                     rowReport(StringTable.GetString2(249236)) = ""
                     rowReport(StringTable.GetString2(249240)) = ""
-                    rowReport(StringTable.GetString2(249244)) = Format(Val(_constructionHistory.Rows(intRow)(StringTable.GetString2(249248))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249244)) = Format(Val(_constructionHistory.Rows(intRow)(StringTable.GetString2(249248))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249252)) = _constructionHistory.Rows(intRow)(StringTable.GetString2(249256))
                 End If
                 REM // We need to use the Val function here as some people enter nothing into 
@@ -384,8 +384,8 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249296)) = CDate(_developerHistory.Rows(intRow)(StringTable.GetString2(249300))).ToShortDateString
                     rowReport(StringTable.GetString2(249304)) = _developerHistory.Rows(intRow)(StringTable.GetString2(249308))
                     rowReport(StringTable.GetString2(249312)) = _developerHistory.Rows(intRow)(StringTable.GetString2(249316))
-                    rowReport(StringTable.GetString2(249320)) = Format(Val(_developerHistory.Rows(intRow)(StringTable.GetString2(249324))), AppState.TempPath)
-                    rowReport(StringTable.GetString2(249328)) = Format(Val(_developerHistory.Rows(intRow)(StringTable.GetString2(249332))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249320)) = Format(Val(_developerHistory.Rows(intRow)(StringTable.GetString2(249324))), AppState.AmountFormat)
+                    rowReport(StringTable.GetString2(249328)) = Format(Val(_developerHistory.Rows(intRow)(StringTable.GetString2(249332))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249336)) = _developerHistory.Rows(intRow)(StringTable.GetString2(249340))
 
                     REM // store current ID....
@@ -399,7 +399,7 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249364)) = ""
                     rowReport(StringTable.GetString2(249368)) = ""
                     rowReport(StringTable.GetString2(249372)) = ""
-                    rowReport(StringTable.GetString2(249376)) = Format(Val(_developerHistory.Rows(intRow)(StringTable.GetString2(249380))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249376)) = Format(Val(_developerHistory.Rows(intRow)(StringTable.GetString2(249380))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249384)) = _developerHistory.Rows(intRow)(StringTable.GetString2(249388))
                 End If
                 REM // We need to use the Val function here as some people enter nothing into 
@@ -426,8 +426,8 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249428)) = CDate(_titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249432))).ToShortDateString
                     rowReport(StringTable.GetString2(249436)) = _titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249440))
                     rowReport(StringTable.GetString2(249444)) = _titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249448))
-                    rowReport(StringTable.GetString2(249452)) = Format(Val(_titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249456))), AppState.TempPath)
-                    rowReport(StringTable.GetString2(249460)) = Format(Val(_titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249464))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249452)) = Format(Val(_titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249456))), AppState.AmountFormat)
+                    rowReport(StringTable.GetString2(249460)) = Format(Val(_titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249464))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249468)) = _titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249472))
 
                     REM // store current ID....
@@ -441,7 +441,7 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249496)) = ""
                     rowReport(StringTable.GetString2(249500)) = ""
                     rowReport(StringTable.GetString2(249504)) = ""
-                    rowReport(StringTable.GetString2(249508)) = Format(Val(_titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249512))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249508)) = Format(Val(_titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249512))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249516)) = _titleOwnerHistory.Rows(intRow)(StringTable.GetString2(249520))
                 End If
                 REM // We need to use the Val function here as some people enter nothing into 
@@ -467,7 +467,7 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249548)) = ""
                     rowReport(StringTable.GetString2(249552)) = _operatorHistory.Rows(intRow)(StringTable.GetString2(249556))
                     rowReport(StringTable.GetString2(249560)) = ""
-                    rowReport(StringTable.GetString2(249564)) = Format(Val(_operatorHistory.Rows(intRow)(StringTable.GetString2(249568))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249564)) = Format(Val(_operatorHistory.Rows(intRow)(StringTable.GetString2(249568))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249572)) = _operatorHistory.Rows(intRow)(StringTable.GetString2(249576))
                 Else
                     rowReport(StringTable.GetString2(249580)) = ""
@@ -477,7 +477,7 @@ Public Class StatementReport
                     rowReport(StringTable.GetString2(249596)) = ""
                     rowReport(StringTable.GetString2(249600)) = _operatorHistory.Rows(intRow)(StringTable.GetString2(249604))
                     rowReport(StringTable.GetString2(249608)) = ""
-                    rowReport(StringTable.GetString2(249612)) = Format(Val(_operatorHistory.Rows(intRow)(StringTable.GetString2(249616))), AppState.TempPath)
+                    rowReport(StringTable.GetString2(249612)) = Format(Val(_operatorHistory.Rows(intRow)(StringTable.GetString2(249616))), AppState.AmountFormat)
                     rowReport(StringTable.GetString2(249620)) = _operatorHistory.Rows(intRow)(StringTable.GetString2(249624))
                 End If
                 REM // We need to use the Val function here as some people enter nothing into 
@@ -498,7 +498,7 @@ Public Class StatementReport
             rowReport(StringTable.GetString2(249656)) = ""
             rowReport(StringTable.GetString2(249660)) = ""
             ' The total uses the same format pattern as the amount cells above it.
-            rowReport(StringTable.GetString2(249664)) = Format(_totalAmount, AppState.TempPath)
+            rowReport(StringTable.GetString2(249664)) = Format(_totalAmount, AppState.AmountFormat)
             rowReport(StringTable.GetString2(249668)) = ""
             _reportTable.Rows.Add(rowReport)
 
@@ -547,7 +547,7 @@ Public Class StatementReport
                         REM // adjust starting rows accordingly....
                         If intRow > intHeaderRow Then
                             REM // fills our table layout with data from the corresponding data table....
-                            .Cell(intRow, intColumn).Text = IIf(IsDBNull(_reportTable.Rows(intRow - 1).Item(intColumn - 1)), AppState.TempPath, _reportTable.Rows(intRow - 1).Item(intColumn - 1))
+                            .Cell(intRow, intColumn).Text = IIf(IsDBNull(_reportTable.Rows(intRow - 1).Item(intColumn - 1)), AppState.AmountFormat, _reportTable.Rows(intRow - 1).Item(intColumn - 1))
                         ElseIf intRow = intHeaderRow - 1 Then
                             REM // do nothing for this row....
                             .Cell(intRow, intColumn).Text = ""

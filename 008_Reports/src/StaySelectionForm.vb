@@ -285,7 +285,7 @@ Public Class StaySelectionForm
             End If
             If AppState.IsCodeLocked Then
                 sGuestInfo = sGuestInfo & Resources2.StringTable.GetString2(199028) & AppState.ContactEmail & Resources2.StringTable.GetString2(199032) & sPlanTypeSelected & vbCrLf & _
-                Localizer.GetText(763, Resources2.StringTable.GetString2(199040)) & Format(Val(nRate), AppState.TempPath) & vbCrLf & _
+                Localizer.GetText(763, Resources2.StringTable.GetString2(199040)) & Format(Val(nRate), AppState.AmountFormat) & vbCrLf & _
                 Localizer.GetText(764, Resources2.StringTable.GetString2(199048))
             End If
             If AppState.IsCodeActive And AppState.IsCodeLocked Then
@@ -319,7 +319,7 @@ Public Class StaySelectionForm
                 My.Forms.ReservationForm.txtRatePeriod.Text = nRate
                 My.Forms.ReservationForm.EnableRateEvents(False)
 
-                My.Forms.ReservationForm.txtRatePeriod.Text = Format(nRate, AppState.TempPath)
+                My.Forms.ReservationForm.txtRatePeriod.Text = Format(nRate, AppState.AmountFormat)
                 My.Forms.ReservationForm.EnableRateEvents(True)
                 mbGuestSelected = True
                 ' The audit receives the period total, not the per-night rate.

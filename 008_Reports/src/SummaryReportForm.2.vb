@@ -162,10 +162,10 @@ Partial Public Class SummaryReportForm
                 If ExtendedCost <> 0 Or XPartNo <> 0 Or NewLabor <> 0 Then
                     myRow = _reportData.SummaryTable.NewRow
                     myRow(Resources2.StringTable.GetString2(317016)) = dtHeader.Rows(POS).Item(Resources2.StringTable.GetString2(317020)).ToString
-                    ' Amounts are formatted with the pattern held in AppState.TempPath.
-                    myRow(Resources2.StringTable.GetString2(317024)) = Format(ExtendedCost, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317028)) = Format(XPartNo, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317032)) = Format(NewLabor, AppState.TempPath)
+                    ' Amounts are formatted with the pattern held in AppState.AmountFormat.
+                    myRow(Resources2.StringTable.GetString2(317024)) = Format(ExtendedCost, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317028)) = Format(XPartNo, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317032)) = Format(NewLabor, AppState.AmountFormat)
                     myRow(Resources2.StringTable.GetString2(317036)) = RowKind.Data
                     _reportData.SummaryTable.Rows.Add(myRow)
                 End If
@@ -198,17 +198,17 @@ Partial Public Class SummaryReportForm
                     ' totals from rows whose flag was not set.
                     myRow = _reportData.SummaryTable.NewRow
                     myRow(Resources2.StringTable.GetString2(317040)) = Resources2.StringTable.GetString2(317044)
-                    myRow(Resources2.StringTable.GetString2(317048)) = Format(NewCost, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317052)) = Format(ZMileage, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317056)) = Format(FreightNewCost, AppState.TempPath)
+                    myRow(Resources2.StringTable.GetString2(317048)) = Format(NewCost, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317052)) = Format(ZMileage, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317056)) = Format(FreightNewCost, AppState.AmountFormat)
                     myRow(Resources2.StringTable.GetString2(317060)) = RowKind.Data
                     _reportData.SummaryTable.Rows.Add(myRow)
 
                     myRow = _reportData.SummaryTable.NewRow
                     myRow(Resources2.StringTable.GetString2(317064)) = Resources2.StringTable.GetString2(317068)
-                    myRow(Resources2.StringTable.GetString2(317072)) = Format(TotalCost, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317076)) = Format(TotalMileage, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317080)) = Format(FreightTotalCost, AppState.TempPath)
+                    myRow(Resources2.StringTable.GetString2(317072)) = Format(TotalCost, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317076)) = Format(TotalMileage, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317080)) = Format(FreightTotalCost, AppState.AmountFormat)
                     myRow(Resources2.StringTable.GetString2(317084)) = RowKind.Data
                     _reportData.SummaryTable.Rows.Add(myRow)
 
@@ -225,9 +225,9 @@ Partial Public Class SummaryReportForm
                         ' example, rows with 2 and 6 give a total of 8, so a PartQuantity of 40 is
                         ' split into 10 and 30. The labor and mileage columns below are split the
                         ' same way.
-                        myRow(Resources2.StringTable.GetString2(317116)) = Format(PartQuantity * (dtFreight.Rows(Pos1).Item(Resources2.StringTable.GetString2(317120)) / dblQuantity), AppState.TempPath)
-                        myRow(Resources2.StringTable.GetString2(317124)) = Format((YLabor * (dtFreight.Rows(Pos1).Item(Resources2.StringTable.GetString2(317128)) / dblQuantity)), AppState.TempPath)
-                        myRow(Resources2.StringTable.GetString2(317132)) = Format((NewMileage * (dtFreight.Rows(Pos1).Item(Resources2.StringTable.GetString2(317136)) / dblQuantity)), AppState.TempPath)
+                        myRow(Resources2.StringTable.GetString2(317116)) = Format(PartQuantity * (dtFreight.Rows(Pos1).Item(Resources2.StringTable.GetString2(317120)) / dblQuantity), AppState.AmountFormat)
+                        myRow(Resources2.StringTable.GetString2(317124)) = Format((YLabor * (dtFreight.Rows(Pos1).Item(Resources2.StringTable.GetString2(317128)) / dblQuantity)), AppState.AmountFormat)
+                        myRow(Resources2.StringTable.GetString2(317132)) = Format((NewMileage * (dtFreight.Rows(Pos1).Item(Resources2.StringTable.GetString2(317136)) / dblQuantity)), AppState.AmountFormat)
                         myRow(Resources2.StringTable.GetString2(317140)) = RowKind.Data
                         _reportData.SummaryTable.Rows.Add(myRow)
                     Next
@@ -237,9 +237,9 @@ Partial Public Class SummaryReportForm
                 If PartsCost <> 0 Or LaborCost <> 0 Or MileageCost <> 0 Then
                     myRow = _reportData.SummaryTable.NewRow
                     myRow(Resources2.StringTable.GetString2(317144)) = AppState.ImportFileName
-                    myRow(Resources2.StringTable.GetString2(317148)) = Format(PartQuantity, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317152)) = Format(YLabor, AppState.TempPath)
-                    myRow(Resources2.StringTable.GetString2(317156)) = Format(NewMileage, AppState.TempPath)
+                    myRow(Resources2.StringTable.GetString2(317148)) = Format(PartQuantity, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317152)) = Format(YLabor, AppState.AmountFormat)
+                    myRow(Resources2.StringTable.GetString2(317156)) = Format(NewMileage, AppState.AmountFormat)
                     myRow(Resources2.StringTable.GetString2(317160)) = RowKind.Data
                     _reportData.SummaryTable.Rows.Add(myRow)
                 End If
@@ -250,9 +250,9 @@ Partial Public Class SummaryReportForm
             If PartsCost <> 0 Or LaborCost <> 0 Or MileageCost <> 0 Then
                 myRow = _reportData.SummaryTable.NewRow
                 myRow(Resources2.StringTable.GetString2(317164)) = Resources2.StringTable.GetString2(317168)
-                myRow(Resources2.StringTable.GetString2(317172)) = Format((PartsCost + PartQuantity), AppState.TempPath)
-                myRow(Resources2.StringTable.GetString2(317176)) = Format((LaborCost + YLabor), AppState.TempPath)
-                myRow(Resources2.StringTable.GetString2(317180)) = Format((MileageCost + NewMileage), AppState.TempPath)
+                myRow(Resources2.StringTable.GetString2(317172)) = Format((PartsCost + PartQuantity), AppState.AmountFormat)
+                myRow(Resources2.StringTable.GetString2(317176)) = Format((LaborCost + YLabor), AppState.AmountFormat)
+                myRow(Resources2.StringTable.GetString2(317180)) = Format((MileageCost + NewMileage), AppState.AmountFormat)
                 myRow(Resources2.StringTable.GetString2(317184)) = RowKind.Data
                 _reportData.SummaryTable.Rows.Add(myRow)
             End If

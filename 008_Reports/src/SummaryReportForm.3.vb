@@ -252,12 +252,12 @@ Partial Public Class SummaryReportForm
                     If dAmtUtilize <> 0 Then
                         dwRt = _reportData.SummaryTable.NewRow()
                         dwRt.Item(Resources2.StringTable.GetString2(317836)) = ds_PV.Rows(irs).Item(Resources2.StringTable.GetString2(317840)).ToString
-                        ' Amounts are formatted with the pattern held in AppState.TempPath.
+                        ' Amounts are formatted with the pattern held in AppState.AmountFormat.
                         ' Rounding applies to the text only, and the totals are summed from the
                         ' unrounded Doubles.
-                        dwRt.Item(Resources2.StringTable.GetString2(317844)) = Format(dAmtReceipt, AppState.TempPath)
-                        dwRt.Item(Resources2.StringTable.GetString2(317848)) = Format(dAmtReceipt2, AppState.TempPath)
-                        dwRt.Item(Resources2.StringTable.GetString2(317852)) = Format(dAmtUtilize, AppState.TempPath)
+                        dwRt.Item(Resources2.StringTable.GetString2(317844)) = Format(dAmtReceipt, AppState.AmountFormat)
+                        dwRt.Item(Resources2.StringTable.GetString2(317848)) = Format(dAmtReceipt2, AppState.AmountFormat)
+                        dwRt.Item(Resources2.StringTable.GetString2(317852)) = Format(dAmtUtilize, AppState.AmountFormat)
                         dwRt.Item(Resources2.StringTable.GetString2(317856)) = RowKind.CashFlow
                         _reportData.SummaryTable.Rows.Add(dwRt)
                     End If
@@ -274,9 +274,9 @@ Partial Public Class SummaryReportForm
             ' written.
             dwRt = _reportData.SummaryTable.NewRow()
             dwRt.Item(Resources2.StringTable.GetString2(317860)) = Resources2.StringTable.GetString2(317864)
-            dwRt.Item(Resources2.StringTable.GetString2(317868)) = Format(TdAmtReceipt, AppState.TempPath)
-            dwRt.Item(Resources2.StringTable.GetString2(317872)) = Format(TdAmtReceipt2, AppState.TempPath)
-            dwRt.Item(Resources2.StringTable.GetString2(317876)) = Format(TdAmtUtilize, AppState.TempPath)
+            dwRt.Item(Resources2.StringTable.GetString2(317868)) = Format(TdAmtReceipt, AppState.AmountFormat)
+            dwRt.Item(Resources2.StringTable.GetString2(317872)) = Format(TdAmtReceipt2, AppState.AmountFormat)
+            dwRt.Item(Resources2.StringTable.GetString2(317876)) = Format(TdAmtUtilize, AppState.AmountFormat)
             dwRt.Item(Resources2.StringTable.GetString2(317880)) = RowKind.CashFlow
             _reportData.SummaryTable.Rows.Add(dwRt)
 

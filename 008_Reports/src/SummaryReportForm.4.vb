@@ -175,10 +175,10 @@ Partial Public Class SummaryReportForm
                     newRow = Me._reportData.SummaryTable.NewRow
                     newRow(StringTable.GetString2(318276)) = mainTable.Rows(rowIndex).Item(StringTable.GetString2(318280)).ToString
                     ' The amounts are stored as text formatted with the pattern in
-                    ' AppState.TempPath, not as numbers.
-                    newRow(StringTable.GetString2(318284)) = Format(firstAmount, AppState.TempPath)
-                    newRow(StringTable.GetString2(318288)) = Format(secondAmount, AppState.TempPath)
-                    newRow(StringTable.GetString2(318292)) = Format(thirdAmount, AppState.TempPath)
+                    ' AppState.AmountFormat, not as numbers.
+                    newRow(StringTable.GetString2(318284)) = Format(firstAmount, AppState.AmountFormat)
+                    newRow(StringTable.GetString2(318288)) = Format(secondAmount, AppState.AmountFormat)
+                    newRow(StringTable.GetString2(318292)) = Format(thirdAmount, AppState.AmountFormat)
                     newRow(StringTable.GetString2(318296)) = RowKind.Summary
                     Me._reportData.SummaryTable.Rows.Add(newRow)
                 End If
@@ -194,9 +194,9 @@ Partial Public Class SummaryReportForm
             If thirdTotal > 0 Then
                 newRow = Me._reportData.SummaryTable.NewRow
                 newRow(StringTable.GetString2(318300)) = StringTable.GetString2(318304)
-                newRow(StringTable.GetString2(318308)) = Format(firstTotal, AppState.TempPath)
-                newRow(StringTable.GetString2(318312)) = Format(secondTotal, AppState.TempPath)
-                newRow(StringTable.GetString2(318316)) = Format(thirdTotal, AppState.TempPath)
+                newRow(StringTable.GetString2(318308)) = Format(firstTotal, AppState.AmountFormat)
+                newRow(StringTable.GetString2(318312)) = Format(secondTotal, AppState.AmountFormat)
+                newRow(StringTable.GetString2(318316)) = Format(thirdTotal, AppState.AmountFormat)
                 newRow(StringTable.GetString2(318320)) = RowKind.Summary
                 Me._reportData.SummaryTable.Rows.Add(newRow)
             End If

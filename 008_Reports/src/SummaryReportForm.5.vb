@@ -173,11 +173,11 @@ Partial Public Class SummaryReportForm
                 If period1 > 0 Or period2 > 0 Or period3 > 0 Then
                     row = _reportData.ReportTable.NewRow
                     row(Resources2.StringTable.GetString2(318464)) = mainTable.Rows(rowIndex)(Resources2.StringTable.GetString2(318468)).ToString()
-                    ' AppState.TempPath is used as the format string for every amount in the
+                    ' AppState.AmountFormat is used as the format string for every amount in the
                     ' report.
-                    row(Resources2.StringTable.GetString2(318472)) = Format(period1, AppState.TempPath)
-                    row(Resources2.StringTable.GetString2(318476)) = Format(period2, AppState.TempPath)
-                    row(Resources2.StringTable.GetString2(318480)) = Format(period3, AppState.TempPath)
+                    row(Resources2.StringTable.GetString2(318472)) = Format(period1, AppState.AmountFormat)
+                    row(Resources2.StringTable.GetString2(318476)) = Format(period2, AppState.AmountFormat)
+                    row(Resources2.StringTable.GetString2(318480)) = Format(period3, AppState.AmountFormat)
                     ' The RowKind tag is what tells period rows, balance rows and summary rows
                     ' apart in the shared ReportTable.
                     row(Resources2.StringTable.GetString2(318484)) = RowKind.PeriodAmount
@@ -212,9 +212,9 @@ Partial Public Class SummaryReportForm
                 If balance1 <> 0 Or balance2 <> 0 Or balance3 <> 0 Then
                     row = _reportData.ReportTable.NewRow
                     row(Resources2.StringTable.GetString2(318524)) = mainTable.Rows(rowIndex)(Resources2.StringTable.GetString2(318528)).ToString()
-                    row(Resources2.StringTable.GetString2(318532)) = Format(balance1, AppState.TempPath)
-                    row(Resources2.StringTable.GetString2(318536)) = Format(balance2, AppState.TempPath)
-                    row(Resources2.StringTable.GetString2(318540)) = Format(balance3, AppState.TempPath)
+                    row(Resources2.StringTable.GetString2(318532)) = Format(balance1, AppState.AmountFormat)
+                    row(Resources2.StringTable.GetString2(318536)) = Format(balance2, AppState.AmountFormat)
+                    row(Resources2.StringTable.GetString2(318540)) = Format(balance3, AppState.AmountFormat)
                     row(Resources2.StringTable.GetString2(318544)) = RowKind.Balance
                     _reportData.ReportTable.Rows.Add(row)
                     ' Balances are totalled only for shown rows. Hidden rows have all three
@@ -236,18 +236,18 @@ Partial Public Class SummaryReportForm
             ' zero.
             row = _reportData.ReportTable.NewRow
             row(Resources2.StringTable.GetString2(318548)) = Resources2.StringTable.GetString2(318552)
-            row(Resources2.StringTable.GetString2(318556)) = Format(periodTotal1, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(318560)) = Format(periodTotal2, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(318564)) = Format(periodTotal3, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(318556)) = Format(periodTotal1, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(318560)) = Format(periodTotal2, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(318564)) = Format(periodTotal3, AppState.AmountFormat)
             row(Resources2.StringTable.GetString2(318568)) = RowKind.PeriodAmount
             _reportData.ReportTable.Rows.Add(row)
             ' The balance total row is added only when some balance total is non-zero.
             If balanceTotal1 <> 0 Or balanceTotal2 <> 0 Or balanceTotal3 <> 0 Then
                 row = _reportData.ReportTable.NewRow
                 row(Resources2.StringTable.GetString2(318572)) = Resources2.StringTable.GetString2(318576)
-                row(Resources2.StringTable.GetString2(318580)) = Format(balanceTotal1, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(318584)) = Format(balanceTotal2, AppState.TempPath)
-                row(Resources2.StringTable.GetString2(318588)) = Format(balanceTotal3, AppState.TempPath)
+                row(Resources2.StringTable.GetString2(318580)) = Format(balanceTotal1, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(318584)) = Format(balanceTotal2, AppState.AmountFormat)
+                row(Resources2.StringTable.GetString2(318588)) = Format(balanceTotal3, AppState.AmountFormat)
                 row(Resources2.StringTable.GetString2(318592)) = RowKind.Balance
                 _reportData.ReportTable.Rows.Add(row)
             End If
@@ -353,9 +353,9 @@ Partial Public Class SummaryReportForm
                 If amount1 > 0 Or amount2 > 0 Or amount3 > 0 Then
                     row = _reportData.ReportTable.NewRow
                     row(Resources2.StringTable.GetString2(318672)) = mainTable.Rows(rowIndex)(Resources2.StringTable.GetString2(318676)).ToString
-                    row(Resources2.StringTable.GetString2(318680)) = Format(amount1, AppState.TempPath)
-                    row(Resources2.StringTable.GetString2(318684)) = Format(amount2, AppState.TempPath)
-                    row(Resources2.StringTable.GetString2(318688)) = Format(amount3, AppState.TempPath)
+                    row(Resources2.StringTable.GetString2(318680)) = Format(amount1, AppState.AmountFormat)
+                    row(Resources2.StringTable.GetString2(318684)) = Format(amount2, AppState.AmountFormat)
+                    row(Resources2.StringTable.GetString2(318688)) = Format(amount3, AppState.AmountFormat)
                     row(Resources2.StringTable.GetString2(318692)) = RowKind.Summary
                     _reportData.ReportTable.Rows.Add(row)
                 End If
@@ -367,9 +367,9 @@ Partial Public Class SummaryReportForm
             ' The total row is always added once at least one lookup table returned rows.
             row = _reportData.ReportTable.NewRow
             row(Resources2.StringTable.GetString2(318696)) = Resources2.StringTable.GetString2(318700)
-            row(Resources2.StringTable.GetString2(318704)) = Format(total1, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(318708)) = Format(total2, AppState.TempPath)
-            row(Resources2.StringTable.GetString2(318712)) = Format(total3, AppState.TempPath)
+            row(Resources2.StringTable.GetString2(318704)) = Format(total1, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(318708)) = Format(total2, AppState.AmountFormat)
+            row(Resources2.StringTable.GetString2(318712)) = Format(total3, AppState.AmountFormat)
             row(Resources2.StringTable.GetString2(318716)) = RowKind.Summary
             _reportData.ReportTable.Rows.Add(row)
 

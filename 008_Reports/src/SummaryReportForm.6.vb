@@ -398,11 +398,11 @@ Partial Public Class SummaryReportForm
 
             dataRow = _reportData.SummaryTable.NewRow
             dataRow(Resources2.StringTable.GetString2(319416)) = Resources2.StringTable.GetString2(319420)
-            ' These cells receive text formatted with AppState.TempPath as the format string,
+            ' These cells receive text formatted with AppState.AmountFormat as the format string,
             ' not raw numbers as in the count rows.
-            dataRow(Resources2.StringTable.GetString2(319424)) = Format(dbIndexingEffeciencyToday, AppState.TempPath)
-            dataRow(Resources2.StringTable.GetString2(319428)) = Format(dbIndexingEffeciencyWeekToDate, AppState.TempPath)
-            dataRow(Resources2.StringTable.GetString2(319432)) = Format(dbIndexingEffeciencyMonthToDate, AppState.TempPath)
+            dataRow(Resources2.StringTable.GetString2(319424)) = Format(dbIndexingEffeciencyToday, AppState.AmountFormat)
+            dataRow(Resources2.StringTable.GetString2(319428)) = Format(dbIndexingEffeciencyWeekToDate, AppState.AmountFormat)
+            dataRow(Resources2.StringTable.GetString2(319432)) = Format(dbIndexingEffeciencyMonthToDate, AppState.AmountFormat)
             dataRow(Resources2.StringTable.GetString2(319436)) = RowKind.Detail
             _reportData.SummaryTable.Rows.Add(dataRow)
 
@@ -424,13 +424,13 @@ Partial Public Class SummaryReportForm
                 ' The alternate layout puts both counts and the ratio in one cell, with eight
                 ' spaces before the ratio. The last-study-set count is inserted without
                 ' Format.
-                dataRow(Resources2.StringTable.GetString2(319448)) = Resources2.StringTable.GetString2(319452) & Format(dbDocsEnteredBinToday, AppState.TempPath) & Resources2.StringTable.GetString2(319456) & dbDocsEnteredBinLastStudySetToday & Resources2.StringTable.GetString2(319460) & Space(8) & Format(dbProcessingEffeciencyToday, AppState.TempPath)
-                dataRow(Resources2.StringTable.GetString2(319464)) = Resources2.StringTable.GetString2(319468) & Format(dbDocsEnteredBinWeekToDate, AppState.TempPath) & Resources2.StringTable.GetString2(319472) & dbDocsEnteredBinLastStudySetWeek & Resources2.StringTable.GetString2(319476) & Space(8) & Format(dbProcessingEffeciencyWeekToDate, AppState.TempPath)
-                dataRow(Resources2.StringTable.GetString2(319480)) = Resources2.StringTable.GetString2(319484) & Format(dbDocsEnteredBinMonthToDate, AppState.TempPath) & Resources2.StringTable.GetString2(319488) & dbDocsEnteredBinLastStudySetMonth & Resources2.StringTable.GetString2(319492) & Space(8) & Format(dbProcessingEffeciencyMonthToDate, AppState.TempPath)
+                dataRow(Resources2.StringTable.GetString2(319448)) = Resources2.StringTable.GetString2(319452) & Format(dbDocsEnteredBinToday, AppState.AmountFormat) & Resources2.StringTable.GetString2(319456) & dbDocsEnteredBinLastStudySetToday & Resources2.StringTable.GetString2(319460) & Space(8) & Format(dbProcessingEffeciencyToday, AppState.AmountFormat)
+                dataRow(Resources2.StringTable.GetString2(319464)) = Resources2.StringTable.GetString2(319468) & Format(dbDocsEnteredBinWeekToDate, AppState.AmountFormat) & Resources2.StringTable.GetString2(319472) & dbDocsEnteredBinLastStudySetWeek & Resources2.StringTable.GetString2(319476) & Space(8) & Format(dbProcessingEffeciencyWeekToDate, AppState.AmountFormat)
+                dataRow(Resources2.StringTable.GetString2(319480)) = Resources2.StringTable.GetString2(319484) & Format(dbDocsEnteredBinMonthToDate, AppState.AmountFormat) & Resources2.StringTable.GetString2(319488) & dbDocsEnteredBinLastStudySetMonth & Resources2.StringTable.GetString2(319492) & Space(8) & Format(dbProcessingEffeciencyMonthToDate, AppState.AmountFormat)
             Else
-                dataRow(Resources2.StringTable.GetString2(319496)) = Format(dbProcessingEffeciencyToday, AppState.TempPath)
-                dataRow(Resources2.StringTable.GetString2(319500)) = Format(dbProcessingEffeciencyWeekToDate, AppState.TempPath)
-                dataRow(Resources2.StringTable.GetString2(319504)) = Format(dbProcessingEffeciencyMonthToDate, AppState.TempPath)
+                dataRow(Resources2.StringTable.GetString2(319496)) = Format(dbProcessingEffeciencyToday, AppState.AmountFormat)
+                dataRow(Resources2.StringTable.GetString2(319500)) = Format(dbProcessingEffeciencyWeekToDate, AppState.AmountFormat)
+                dataRow(Resources2.StringTable.GetString2(319504)) = Format(dbProcessingEffeciencyMonthToDate, AppState.AmountFormat)
             End If
             dataRow(Resources2.StringTable.GetString2(319508)) = RowKind.Detail
             _reportData.SummaryTable.Rows.Add(dataRow)
@@ -451,9 +451,9 @@ Partial Public Class SummaryReportForm
 
             dataRow = _reportData.SummaryTable.NewRow
             dataRow(Resources2.StringTable.GetString2(319512)) = Replace(Resources2.StringTable.GetString2(319516), Resources2.StringTable.GetString2(319520), AppState.AppName)
-            dataRow(Resources2.StringTable.GetString2(319524)) = Format(dbTotalEffeciencyToday, AppState.TempPath)
-            dataRow(Resources2.StringTable.GetString2(319528)) = Format(dbTotalEffeciencyWeekToDate, AppState.TempPath)
-            dataRow(Resources2.StringTable.GetString2(319532)) = Format(dbTotalEffeciencyMonthToDate, AppState.TempPath)
+            dataRow(Resources2.StringTable.GetString2(319524)) = Format(dbTotalEffeciencyToday, AppState.AmountFormat)
+            dataRow(Resources2.StringTable.GetString2(319528)) = Format(dbTotalEffeciencyWeekToDate, AppState.AmountFormat)
+            dataRow(Resources2.StringTable.GetString2(319532)) = Format(dbTotalEffeciencyMonthToDate, AppState.AmountFormat)
             dataRow(Resources2.StringTable.GetString2(319536)) = RowKind.Detail
             _reportData.SummaryTable.Rows.Add(dataRow)
 

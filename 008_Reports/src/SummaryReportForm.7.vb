@@ -145,10 +145,10 @@ Partial Public Class SummaryReportForm
                         newRow = _reportData.bdpl.NewRow
                         newRow(InstallationMode.Client.GetString("Const_sFundName")) = (fundTable.Rows(i)(InstallationMode.Client.GetString("Const_sOrganizationName"))).ToString
                         ' Amounts are stored as text formatted with the pattern held in
-                        ' AppState.TempPath, not as numbers.
-                        newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nAdjustments, AppState.TempPath)
-                        newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nRC, AppState.TempPath)
-                        newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nRC_PromoteExecomm, AppState.TempPath)
+                        ' AppState.AmountFormat, not as numbers.
+                        newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nAdjustments, AppState.AmountFormat)
+                        newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nRC, AppState.AmountFormat)
+                        newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nRC_PromoteExecomm, AppState.AmountFormat)
                         ' The total row carries the same kind, so it falls in the same report
                         ' group as these detail rows.
                         newRow(InstallationMode.Client.GetString("Const_nType")) = CType(7, RowKind)
@@ -166,9 +166,9 @@ Partial Public Class SummaryReportForm
             ' zeros.
             newRow = _reportData.bdpl.NewRow
             newRow(InstallationMode.Client.GetString("Const_sFundName")) = InstallationMode.Client.GetString("Const_EquityTotalTitle")
-            newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nTotalProfittaking, AppState.TempPath)
-            newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nTotalCarry, AppState.TempPath)
-            newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nTotals, AppState.TempPath)
+            newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nTotalProfittaking, AppState.AmountFormat)
+            newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nTotalCarry, AppState.AmountFormat)
+            newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nTotals, AppState.AmountFormat)
             newRow(InstallationMode.Client.GetString("Const_nType")) = CType(7, RowKind)
             _reportData.bdpl.Rows.Add(newRow)
 
@@ -293,9 +293,9 @@ Partial Public Class SummaryReportForm
                     If nSGPartnership > 0 Then
                         newRow = _reportData.bdpl.NewRow
                         newRow(InstallationMode.Client.GetString("Const_sFundName")) = (fundTable.Rows(i)(InstallationMode.Client.GetString("Const_sOrganizationName"))).ToString
-                        newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nCapitalGains, AppState.TempPath)
-                        newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nCapitalLoss, AppState.TempPath)
-                        newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nSGPartnership, AppState.TempPath)
+                        newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nCapitalGains, AppState.AmountFormat)
+                        newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nCapitalLoss, AppState.AmountFormat)
+                        newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nSGPartnership, AppState.AmountFormat)
                         newRow(InstallationMode.Client.GetString("Const_nType")) = CType(8, RowKind)
                         _reportData.bdpl.Rows.Add(newRow)
                     End If
@@ -309,9 +309,9 @@ Partial Public Class SummaryReportForm
             If nTotalPartnership > 0 Then
                 newRow = _reportData.bdpl.NewRow
                 newRow(InstallationMode.Client.GetString("Const_sFundName")) = InstallationMode.Client.GetString("Const_GainLossTotalTitle")
-                newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nTotalGain, AppState.TempPath)
-                newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nTotalLoss, AppState.TempPath)
-                newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nTotalPartnership, AppState.TempPath)
+                newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nTotalGain, AppState.AmountFormat)
+                newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nTotalLoss, AppState.AmountFormat)
+                newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nTotalPartnership, AppState.AmountFormat)
                 newRow(InstallationMode.Client.GetString("Const_nType")) = CType(8, RowKind)
                 _reportData.bdpl.Rows.Add(newRow)
             End If
@@ -424,9 +424,9 @@ Partial Public Class SummaryReportForm
                 If nPartnershipAdjustments > 0 Then
                     newRow = _reportData.bdpl.NewRow
                     newRow(InstallationMode.Client.GetString("Const_sFundName")) = (fundTable.Rows(i)(InstallationMode.Client.GetString("Const_sOrganizationName"))).ToString
-                    newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nAdjustments, AppState.TempPath)
-                    newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nRCAdjustments, AppState.TempPath)
-                    newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nPartnershipAdjustments, AppState.TempPath)
+                    newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nAdjustments, AppState.AmountFormat)
+                    newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nRCAdjustments, AppState.AmountFormat)
+                    newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nPartnershipAdjustments, AppState.AmountFormat)
                     newRow(InstallationMode.Client.GetString("Const_nType")) = CType(9, RowKind)
                     _reportData.bdpl.Rows.Add(newRow)
                 End If
@@ -440,9 +440,9 @@ Partial Public Class SummaryReportForm
             If nTotalPartnershipAdjustments > 0 Then
                 newRow = _reportData.bdpl.NewRow
                 newRow(InstallationMode.Client.GetString("Const_sFundName")) = InstallationMode.Client.GetString("Const_ExpensesTotalTitle")
-                newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nTotals, AppState.TempPath)
-                newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nTotalAdjustments, AppState.TempPath)
-                newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nTotalPartnershipAdjustments, AppState.TempPath)
+                newRow(InstallationMode.Client.GetString("Const_mAdjustments")) = Format(nTotals, AppState.AmountFormat)
+                newRow(InstallationMode.Client.GetString("Const_mRCAdjustments")) = Format(nTotalAdjustments, AppState.AmountFormat)
+                newRow(InstallationMode.Client.GetString("Const_mTotalAdjustments")) = Format(nTotalPartnershipAdjustments, AppState.AmountFormat)
                 newRow(InstallationMode.Client.GetString("Const_nType")) = CType(9, RowKind)
                 _reportData.bdpl.Rows.Add(newRow)
             End If

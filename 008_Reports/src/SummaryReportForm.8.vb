@@ -236,27 +236,27 @@ Partial Public Class SummaryReportForm
                 ' OpenCr/OpenDr/SLCr. Moving a variable to another row or slot changes the column
                 ' it shows in.
                 Temprow.Item(Resources2.StringTable.GetString2(320352)) = Space(5) & Resources2.StringTable.GetString2(320356)
-                ' Cells get the text produced with the pattern in AppState.TempPath, not the
+                ' Cells get the text produced with the pattern in AppState.AmountFormat, not the
                 ' number itself.
-                Temprow.Item(Resources2.StringTable.GetString2(320360)) = Format(HeadCr, AppState.TempPath)
-                Temprow.Item(Resources2.StringTable.GetString2(320364)) = Format(HeadDr, AppState.TempPath)
-                Temprow.Item(Resources2.StringTable.GetString2(320368)) = Format(SLDr, AppState.TempPath)
+                Temprow.Item(Resources2.StringTable.GetString2(320360)) = Format(HeadCr, AppState.AmountFormat)
+                Temprow.Item(Resources2.StringTable.GetString2(320364)) = Format(HeadDr, AppState.AmountFormat)
+                Temprow.Item(Resources2.StringTable.GetString2(320368)) = Format(SLDr, AppState.AmountFormat)
                 Temprow.Item(Resources2.StringTable.GetString2(320372)) = RowKind.VoucherLine
                 Me._reportData.bdpl.Rows.Add(Temprow)
 
                 Temprow = Me._reportData.bdpl.NewRow
                 Temprow.Item(Resources2.StringTable.GetString2(320376)) = Space(5) & Resources2.StringTable.GetString2(320380)
-                Temprow.Item(Resources2.StringTable.GetString2(320384)) = Format(EmpDr, AppState.TempPath)
-                Temprow.Item(Resources2.StringTable.GetString2(320388)) = Format(SanctionDr, AppState.TempPath)
-                Temprow.Item(Resources2.StringTable.GetString2(320392)) = Format(IterDr, AppState.TempPath)
+                Temprow.Item(Resources2.StringTable.GetString2(320384)) = Format(EmpDr, AppState.AmountFormat)
+                Temprow.Item(Resources2.StringTable.GetString2(320388)) = Format(SanctionDr, AppState.AmountFormat)
+                Temprow.Item(Resources2.StringTable.GetString2(320392)) = Format(IterDr, AppState.AmountFormat)
                 Temprow.Item(Resources2.StringTable.GetString2(320396)) = RowKind.VoucherLine
                 Me._reportData.bdpl.Rows.Add(Temprow)
 
                 Temprow = Me._reportData.bdpl.NewRow
                 Temprow.Item(Resources2.StringTable.GetString2(320400)) = Space(5) & Resources2.StringTable.GetString2(320404)
-                Temprow.Item(Resources2.StringTable.GetString2(320408)) = Format(OpenCr, AppState.TempPath)
-                Temprow.Item(Resources2.StringTable.GetString2(320412)) = Format(OpenDr, AppState.TempPath)
-                Temprow.Item(Resources2.StringTable.GetString2(320416)) = Format(SLCr, AppState.TempPath)
+                Temprow.Item(Resources2.StringTable.GetString2(320408)) = Format(OpenCr, AppState.AmountFormat)
+                Temprow.Item(Resources2.StringTable.GetString2(320412)) = Format(OpenDr, AppState.AmountFormat)
+                Temprow.Item(Resources2.StringTable.GetString2(320416)) = Format(SLCr, AppState.AmountFormat)
                 Temprow.Item(Resources2.StringTable.GetString2(320420)) = RowKind.VoucherLine
                 Me._reportData.bdpl.Rows.Add(Temprow)
 
@@ -590,7 +590,7 @@ Partial Public Class SummaryReportForm
                     For VhWise = 0 To dt2.Rows.Count - 1
 
                         'Get Voucher Amount Allocation
-                        values1 = values1 + Format(Val(dt2.Rows(VhWise).Item(1)), AppState.TempPath)
+                        values1 = values1 + Format(Val(dt2.Rows(VhWise).Item(1)), AppState.AmountFormat)
 
                     Next
 

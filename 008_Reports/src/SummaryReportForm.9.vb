@@ -150,9 +150,9 @@ Partial Public Class SummaryReportForm
                 ' Figures start as a formatted zero, so an item missing from a lookup table still
                 ' shows 0. The two header rows instead take a raw 0, and later raw values that are
                 ' not passed through Format.
-                drReportData(Resources2.StringTable.GetString2(320936)) = Format(0, AppState.TempPath)
-                drReportData(Resources2.StringTable.GetString2(320940)) = Format(0, AppState.TempPath)
-                drReportData(Resources2.StringTable.GetString2(320944)) = Format(0, AppState.TempPath)
+                drReportData(Resources2.StringTable.GetString2(320936)) = Format(0, AppState.AmountFormat)
+                drReportData(Resources2.StringTable.GetString2(320940)) = Format(0, AppState.AmountFormat)
+                drReportData(Resources2.StringTable.GetString2(320944)) = Format(0, AppState.AmountFormat)
                 drReportData(Resources2.StringTable.GetString2(320948)) = RowKind.Normal
 
                 drReportData_Header = _reportData.SummaryTable.NewRow
@@ -164,9 +164,9 @@ Partial Public Class SummaryReportForm
 
                 drReportData_Detail = _reportData.SummaryTable.NewRow
                 drReportData_Detail(Resources2.StringTable.GetString2(320976)) = Space(5) & Resources2.StringTable.GetString2(320980)
-                drReportData_Detail(Resources2.StringTable.GetString2(320984)) = Format(0, AppState.TempPath)
-                drReportData_Detail(Resources2.StringTable.GetString2(320988)) = Format(0, AppState.TempPath)
-                drReportData_Detail(Resources2.StringTable.GetString2(320992)) = Format(0, AppState.TempPath)
+                drReportData_Detail(Resources2.StringTable.GetString2(320984)) = Format(0, AppState.AmountFormat)
+                drReportData_Detail(Resources2.StringTable.GetString2(320988)) = Format(0, AppState.AmountFormat)
+                drReportData_Detail(Resources2.StringTable.GetString2(320992)) = Format(0, AppState.AmountFormat)
                 drReportData_Detail(Resources2.StringTable.GetString2(320996)) = RowKind.Normal
 
                 drReportData_DetailHeader = _reportData.SummaryTable.NewRow
@@ -178,65 +178,65 @@ Partial Public Class SummaryReportForm
 
                 drReportData_Summary = _reportData.SummaryTable.NewRow
                 drReportData_Summary(Resources2.StringTable.GetString2(321024)) = Space(5) & Resources2.StringTable.GetString2(321028)
-                drReportData_Summary(Resources2.StringTable.GetString2(321032)) = Format(0, AppState.TempPath)
-                drReportData_Summary(Resources2.StringTable.GetString2(321036)) = Format(0, AppState.TempPath)
-                drReportData_Summary(Resources2.StringTable.GetString2(321040)) = Format(0, AppState.TempPath)
+                drReportData_Summary(Resources2.StringTable.GetString2(321032)) = Format(0, AppState.AmountFormat)
+                drReportData_Summary(Resources2.StringTable.GetString2(321036)) = Format(0, AppState.AmountFormat)
+                drReportData_Summary(Resources2.StringTable.GetString2(321040)) = Format(0, AppState.AmountFormat)
                 drReportData_Summary(Resources2.StringTable.GetString2(321044)) = RowKind.Normal
 
                 drReportData_Total = _reportData.SummaryTable.NewRow
                 drReportData_Total(Resources2.StringTable.GetString2(321048)) = Space(5) & Resources2.StringTable.GetString2(321052)
-                drReportData_Total(Resources2.StringTable.GetString2(321056)) = Format(0, AppState.TempPath)
-                drReportData_Total(Resources2.StringTable.GetString2(321060)) = Format(0, AppState.TempPath)
-                drReportData_Total(Resources2.StringTable.GetString2(321064)) = Format(0, AppState.TempPath)
+                drReportData_Total(Resources2.StringTable.GetString2(321056)) = Format(0, AppState.AmountFormat)
+                drReportData_Total(Resources2.StringTable.GetString2(321060)) = Format(0, AppState.AmountFormat)
+                drReportData_Total(Resources2.StringTable.GetString2(321064)) = Format(0, AppState.AmountFormat)
                 drReportData_Total(Resources2.StringTable.GetString2(321068)) = RowKind.Normal
 
                 ' The three sales tables fill the figures, summary and header rows. The three
                 ' return tables below fill the detail, detail header and total rows.
                 drFoundRow = _currentSales.Rows.Find(iStationId)
                 If Not IsNothing(drFoundRow) Then
-                    drReportData(Resources2.StringTable.GetString2(321072)) = Format(drFoundRow(Resources2.StringTable.GetString2(321076)), AppState.TempPath)
-                    drReportData_Summary(Resources2.StringTable.GetString2(321080)) = Format(drFoundRow(Resources2.StringTable.GetString2(321084)), AppState.TempPath)
+                    drReportData(Resources2.StringTable.GetString2(321072)) = Format(drFoundRow(Resources2.StringTable.GetString2(321076)), AppState.AmountFormat)
+                    drReportData_Summary(Resources2.StringTable.GetString2(321080)) = Format(drFoundRow(Resources2.StringTable.GetString2(321084)), AppState.AmountFormat)
                     drReportData_Header(Resources2.StringTable.GetString2(321088)) = drFoundRow(Resources2.StringTable.GetString2(321092))
                 End If
                 drFoundRow = Nothing
 
                 drFoundRow = _periodSales.Rows.Find(iStationId)
                 If Not IsNothing(drFoundRow) Then
-                    drReportData(Resources2.StringTable.GetString2(321096)) = Format(drFoundRow(Resources2.StringTable.GetString2(321100)), AppState.TempPath)
-                    drReportData_Summary(Resources2.StringTable.GetString2(321104)) = Format(drFoundRow(Resources2.StringTable.GetString2(321108)), AppState.TempPath)
+                    drReportData(Resources2.StringTable.GetString2(321096)) = Format(drFoundRow(Resources2.StringTable.GetString2(321100)), AppState.AmountFormat)
+                    drReportData_Summary(Resources2.StringTable.GetString2(321104)) = Format(drFoundRow(Resources2.StringTable.GetString2(321108)), AppState.AmountFormat)
                     drReportData_Header(Resources2.StringTable.GetString2(321112)) = drFoundRow(Resources2.StringTable.GetString2(321116))
                 End If
                 drFoundRow = Nothing
 
                 drFoundRow = _guestTable.Rows.Find(iStationId)
                 If Not IsNothing(drFoundRow) Then
-                    drReportData(Resources2.StringTable.GetString2(321120)) = Format(drFoundRow(Resources2.StringTable.GetString2(321124)), AppState.TempPath)
-                    drReportData_Summary(Resources2.StringTable.GetString2(321128)) = Format(drFoundRow(Resources2.StringTable.GetString2(321132)), AppState.TempPath)
+                    drReportData(Resources2.StringTable.GetString2(321120)) = Format(drFoundRow(Resources2.StringTable.GetString2(321124)), AppState.AmountFormat)
+                    drReportData_Summary(Resources2.StringTable.GetString2(321128)) = Format(drFoundRow(Resources2.StringTable.GetString2(321132)), AppState.AmountFormat)
                     drReportData_Header(Resources2.StringTable.GetString2(321136)) = drFoundRow(Resources2.StringTable.GetString2(321140))
                 End If
                 drFoundRow = Nothing
 
                 drFoundRow = _currentReturns.Rows.Find(iStationId)
                 If Not IsNothing(drFoundRow) Then
-                    drReportData_Detail(Resources2.StringTable.GetString2(321144)) = Format(drFoundRow(Resources2.StringTable.GetString2(321148)), AppState.TempPath)
+                    drReportData_Detail(Resources2.StringTable.GetString2(321144)) = Format(drFoundRow(Resources2.StringTable.GetString2(321148)), AppState.AmountFormat)
                     drReportData_DetailHeader(Resources2.StringTable.GetString2(321152)) = drFoundRow(Resources2.StringTable.GetString2(321156))
-                    drReportData_Total(Resources2.StringTable.GetString2(321160)) = Format(drFoundRow(Resources2.StringTable.GetString2(321164)), AppState.TempPath)
+                    drReportData_Total(Resources2.StringTable.GetString2(321160)) = Format(drFoundRow(Resources2.StringTable.GetString2(321164)), AppState.AmountFormat)
                 End If
                 drFoundRow = Nothing
 
                 drFoundRow = _periodReturns.Rows.Find(iStationId)
                 If Not IsNothing(drFoundRow) Then
-                    drReportData_Detail(Resources2.StringTable.GetString2(321168)) = Format(drFoundRow(Resources2.StringTable.GetString2(321172)), AppState.TempPath)
+                    drReportData_Detail(Resources2.StringTable.GetString2(321168)) = Format(drFoundRow(Resources2.StringTable.GetString2(321172)), AppState.AmountFormat)
                     drReportData_DetailHeader(Resources2.StringTable.GetString2(321176)) = drFoundRow(Resources2.StringTable.GetString2(321180))
-                    drReportData_Total(Resources2.StringTable.GetString2(321184)) = Format(drFoundRow(Resources2.StringTable.GetString2(321188)), AppState.TempPath)
+                    drReportData_Total(Resources2.StringTable.GetString2(321184)) = Format(drFoundRow(Resources2.StringTable.GetString2(321188)), AppState.AmountFormat)
                 End If
                 drFoundRow = Nothing
 
                 drFoundRow = _guestReturns.Rows.Find(iStationId)
                 If Not IsNothing(drFoundRow) Then
-                    drReportData_Detail(Resources2.StringTable.GetString2(321192)) = Format(drFoundRow(Resources2.StringTable.GetString2(321196)), AppState.TempPath)
+                    drReportData_Detail(Resources2.StringTable.GetString2(321192)) = Format(drFoundRow(Resources2.StringTable.GetString2(321196)), AppState.AmountFormat)
                     drReportData_DetailHeader(Resources2.StringTable.GetString2(321200)) = drFoundRow(Resources2.StringTable.GetString2(321204))
-                    drReportData_Total(Resources2.StringTable.GetString2(321208)) = Format(drFoundRow(Resources2.StringTable.GetString2(321212)), AppState.TempPath)
+                    drReportData_Total(Resources2.StringTable.GetString2(321208)) = Format(drFoundRow(Resources2.StringTable.GetString2(321212)), AppState.AmountFormat)
                 End If
                 drFoundRow = Nothing
 
@@ -538,9 +538,9 @@ Partial Public Class SummaryReportForm
             If Not dMonth = 0.0 Or Not dDay = 0.0 Or Not dLastYear = 0.0 Then
                 drEndDate = _reportData.SummaryTable.NewRow()
                 drEndDate(Resources2.StringTable.GetString2(321428)) = Resources2.StringTable.GetString2(321432)
-                drEndDate(Resources2.StringTable.GetString2(321436)) = Format(dMonth, AppState.TempPath)
-                drEndDate(Resources2.StringTable.GetString2(321440)) = Format(dDay, AppState.TempPath)
-                drEndDate(Resources2.StringTable.GetString2(321444)) = Format(dLastYear, AppState.TempPath)
+                drEndDate(Resources2.StringTable.GetString2(321436)) = Format(dMonth, AppState.AmountFormat)
+                drEndDate(Resources2.StringTable.GetString2(321440)) = Format(dDay, AppState.AmountFormat)
+                drEndDate(Resources2.StringTable.GetString2(321444)) = Format(dLastYear, AppState.AmountFormat)
                 drEndDate(Resources2.StringTable.GetString2(321448)) = RowKind.Normal
                 _reportData.SummaryTable.Rows.Add(drEndDate)
             End If
@@ -568,9 +568,9 @@ Partial Public Class SummaryReportForm
             If Not Period_Total = 0 Or Not Guest_Total = 0 Or Not Current_Total = 0 Then
                 Dim drEndDate As DataRow = _reportData.SummaryTable.NewRow()
                 drEndDate(Resources2.StringTable.GetString2(321456)) = Resources2.StringTable.GetString2(321460)
-                drEndDate(Resources2.StringTable.GetString2(321464)) = Format(Current_Total, AppState.TempPath)
-                drEndDate(Resources2.StringTable.GetString2(321468)) = Format(Period_Total, AppState.TempPath)
-                drEndDate(Resources2.StringTable.GetString2(321472)) = Format(Guest_Total, AppState.TempPath)
+                drEndDate(Resources2.StringTable.GetString2(321464)) = Format(Current_Total, AppState.AmountFormat)
+                drEndDate(Resources2.StringTable.GetString2(321468)) = Format(Period_Total, AppState.AmountFormat)
+                drEndDate(Resources2.StringTable.GetString2(321472)) = Format(Guest_Total, AppState.AmountFormat)
                 ' GrandTotal sets this row apart from the RowKind.Normal rows that the other
                 ' methods add.
                 drEndDate(Resources2.StringTable.GetString2(321476)) = RowKind.GrandTotal
@@ -610,9 +610,9 @@ Partial Public Class SummaryReportForm
             If oDataReader.HasRows Then
                 While oDataReader.Read()
                     ' The running total passes through Format and CDbl after every row. It is
-                    ' therefore rounded to the format in AppState.TempPath at each step, not once
+                    ' therefore rounded to the format in AppState.AmountFormat at each step, not once
                     ' at the end. Each row adds two columns.
-                    dValue = CDbl(Format(dValue + oDataReader(Resources2.StringTable.GetString2(321504)) + (+oDataReader(Resources2.StringTable.GetString2(321508))), AppState.TempPath))
+                    dValue = CDbl(Format(dValue + oDataReader(Resources2.StringTable.GetString2(321504)) + (+oDataReader(Resources2.StringTable.GetString2(321508))), AppState.AmountFormat))
                 End While
             End If
             oDataReader.Close()

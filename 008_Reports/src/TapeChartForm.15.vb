@@ -629,8 +629,8 @@ Partial Public Class TapeChartForm
 
             cmdHistory = Nothing
 
-            ' AppState.TempPath supplies the numeric format string for the amount.
-            lblShiftBalanceAmt.Text = AppState.CurrencySymbol & Space(1) & Format(dTotal, AppState.TempPath)
+            ' AppState.AmountFormat supplies the numeric format string for the amount.
+            lblShiftBalanceAmt.Text = AppState.CurrencySymbol & Space(1) & Format(dTotal, AppState.AmountFormat)
 
         Catch ex As Exception
             If dtrGetInfo IsNot Nothing AndAlso Not dtrGetInfo.IsClosed Then

@@ -148,7 +148,7 @@ Partial Public Class TapeChartForm
             Else
                 ' The paid amount is keys 107 to 110 minus 112, for example 100 + 20 + 5 + 0 - 10
                 ' = 115. Format returns text, which is converted back to Double on assignment.
-                amountPaid = Format(Val(_fieldValues(107)) + Val(_fieldValues(108)) + Val(_fieldValues(109)) + Val(_fieldValues(110)) - Val(_fieldValues(112)), AppState.TempPath)
+                amountPaid = Format(Val(_fieldValues(107)) + Val(_fieldValues(108)) + Val(_fieldValues(109)) + Val(_fieldValues(110)) - Val(_fieldValues(112)), AppState.AmountFormat)
                 If ActiveDay <= 0 Then
                 Else
                     ' The value of _currentIndex picks which id gets the status update: key 1, 89
@@ -426,11 +426,11 @@ Partial Public Class TapeChartForm
             ' 100 = 25. False turns an amount of 25 into 100 * 25 / 250 = 10 percent.
             If _fieldValues(157) <> "" Then
                 If CBool(_fieldValues(157)) Then
-                    _fieldValues(112) = Format(discountBase * Val(_fieldValues(111)) / 100, AppState.TempPath)
+                    _fieldValues(112) = Format(discountBase * Val(_fieldValues(111)) / 100, AppState.AmountFormat)
                 Else
                     ' With a base of 0, Double division gives Infinity or NaN instead of throwing,
                     ' and that result is what gets formatted and stored.
-                    _fieldValues(111) = Format(100 * Val(_fieldValues(112)) / discountBase, AppState.TempPath)
+                    _fieldValues(111) = Format(100 * Val(_fieldValues(112)) / discountBase, AppState.AmountFormat)
                 End If
             End If
         Catch ex As Exception

@@ -477,10 +477,10 @@ Partial Public Class TapeChartForm
                             lFolio = Val(_fieldValues(107)) + Val(_fieldValues(108)) + Val(_fieldValues(109)) + Val(_fieldValues(110))
                             hgTapeGuestInfo.Text = _fieldValues(4) & Resources2.StringTable.GetString2(180696) & _fieldValues(6)
                             lblStayPeriod.Text = CDate(_fieldValues(96)).Day & Resources2.StringTable.GetString2(180700) & Format(CDate(_fieldValues(96)), Resources2.StringTable.GetString2(180704)) & Resources2.StringTable.GetString2(180708) & CDate(_fieldValues(98)).Day & Resources2.StringTable.GetString2(180712) & Format(CDate(_fieldValues(98)), Resources2.StringTable.GetString2(180716))
-                            ' Amounts are formatted with the pattern held in AppState.TempPath.
-                            lblChargesValue.Text = Format(lFolio, AppState.TempPath)
-                            lblDiscountValue.Text = Format(Val(_fieldValues(112)), AppState.TempPath)
-                            lblPaymentValue.Text = Format(Val(_fieldValues(113)), AppState.TempPath)
+                            ' Amounts are formatted with the pattern held in AppState.AmountFormat.
+                            lblChargesValue.Text = Format(lFolio, AppState.AmountFormat)
+                            lblDiscountValue.Text = Format(Val(_fieldValues(112)), AppState.AmountFormat)
+                            lblPaymentValue.Text = Format(Val(_fieldValues(113)), AppState.AmountFormat)
                         End If
                     Else
                         SetGuestInfoVisibility(False)

@@ -301,13 +301,13 @@ Partial Public Class TapeChartForm
                             secoundString = dr.Item(Resources2.StringTable.GetString2(185768))
                             ' The third Val wraps the remaining fields. With numeric fields the
                             ' result is a+b+(c+d-e), for example 10+2+(3+1-1) = 15.
-                            ' AppState.TempPath is used as the format pattern.
+                            ' AppState.AmountFormat is used as the format pattern.
                             LOSDays = Val(dr.Item(Resources2.StringTable.GetString2(185772))) + Val(dr.Item(Resources2.StringTable.GetString2(185776))) + Val(dr.Item(Resources2.StringTable.GetString2(185780)) + Val(dr.Item(Resources2.StringTable.GetString2(185784))) - Val(dr.Item(Resources2.StringTable.GetString2(185788))))
-                            departDate = Format(LOSDays, AppState.TempPath)
+                            departDate = Format(LOSDays, AppState.AmountFormat)
                             ' LOSDays is reused for a different field. The previous value was
                             ' already formatted into departDate.
                             LOSDays = Val(dr.Item(Resources2.StringTable.GetString2(185792)))
-                            LOSDate = Format(LOSDays, AppState.TempPath)
+                            LOSDate = Format(LOSDays, AppState.AmountFormat)
 
                             If displayMode = 7 Then
                                 'leaving cot
@@ -529,8 +529,8 @@ Partial Public Class TapeChartForm
                 LOSDays = Val(dr.Item(Resources2.StringTable.GetString2(185992)))
 
 
-                departDate = Format(Val(dr.Item(Resources2.StringTable.GetString2(185996))), AppState.TempPath)
-                actualValue = Format(LOSDays, AppState.TempPath)
+                departDate = Format(Val(dr.Item(Resources2.StringTable.GetString2(185996))), AppState.AmountFormat)
+                actualValue = Format(LOSDays, AppState.AmountFormat)
 
 
                 ' LOSDays is reused as the indent width: the length of the arrival date plus 12.

@@ -381,7 +381,7 @@ Partial Public Class TapeChartForm
             If (LoadGuestBilling()) Then
                 ' Balance is fields 107+108+109+110 minus 112. For example, 100+20+30+5-50 = 105,
                 ' which is passed as the suggested amount paid.
-                balance = CDbl(Format(Val(_fieldValues(107)) + Val(_fieldValues(108)) + Val(_fieldValues(109)) + Val(_fieldValues(110)) - Val(_fieldValues(112)), AppState.TempPath))
+                balance = CDbl(Format(Val(_fieldValues(107)) + Val(_fieldValues(108)) + Val(_fieldValues(109)) + Val(_fieldValues(110)) - Val(_fieldValues(112)), AppState.AmountFormat))
                 ' Leaves after billing is loaded, without any refresh, when no unit is active.
                 If (ActiveDay <= 0) Then Exit Sub
 

@@ -373,13 +373,13 @@ Public Class TaxCalculator
                         dblPartSum = 0
                         For intCol = 0 To dtColumns.Rows.Count - 1
                             If intCol <> dtColumns.Rows.Count - 1 Then
-                                ' Q2 rounds each part with Format, using AppState.TempPath as
+                                ' Q2 rounds each part with Format, using AppState.AmountFormat as
                                 ' the pattern, before adding it to the running sum. The last
                                 ' column still receives the exact remainder.
-                                dblPart = CDbl(Format(Val(SplitAmount(CInt(dtColumns.Rows(intCol)(StringTable.GetString2(257552))), CInt(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257556))), intTypeID.ToString(), CDbl(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257560))), CDbl(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257564))), datCurrent.Date)), AppState.TempPath))
+                                dblPart = CDbl(Format(Val(SplitAmount(CInt(dtColumns.Rows(intCol)(StringTable.GetString2(257552))), CInt(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257556))), intTypeID.ToString(), CDbl(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257560))), CDbl(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257564))), datCurrent.Date)), AppState.AmountFormat))
                                 dblPartSum += dblPart
                             Else
-                                dblPart = CDbl(Format(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257568)) - dblPartSum, AppState.TempPath))
+                                dblPart = CDbl(Format(dtQ2.Rows(intRowQ2)(StringTable.GetString2(257568)) - dblPartSum, AppState.AmountFormat))
                             End If
                             dblSplit(intCol) = Val(dblSplit(intCol)) + dblPart
                         Next
@@ -420,12 +420,12 @@ Public Class TaxCalculator
                         dblPartSum = 0
                         For intCol = 0 To dtColumns.Rows.Count - 1
                             If intCol <> dtColumns.Rows.Count - 1 Then
-                                dblPart = CDbl(Format(Val(SplitAmount(CInt(dtColumns.Rows(intCol)(StringTable.GetString2(257684))), CInt(dtQ3.Rows(intRowQ3)(StringTable.GetString2(257688))), intTypeID.ToString(), dblTaxRate, CDbl(dtQ3.Rows(intRowQ3)(StringTable.GetString2(257692))), datCurrent.Date)), AppState.TempPath))
+                                dblPart = CDbl(Format(Val(SplitAmount(CInt(dtColumns.Rows(intCol)(StringTable.GetString2(257684))), CInt(dtQ3.Rows(intRowQ3)(StringTable.GetString2(257688))), intTypeID.ToString(), dblTaxRate, CDbl(dtQ3.Rows(intRowQ3)(StringTable.GetString2(257692))), datCurrent.Date)), AppState.AmountFormat))
                                 ' Q3 also rounds the running sum after every part, so the
                                 ' remainder in the last column is taken from rounded figures.
-                                dblPartSum = CDbl(Format(dblPartSum + dblPart, AppState.TempPath))
+                                dblPartSum = CDbl(Format(dblPartSum + dblPart, AppState.AmountFormat))
                             Else
-                                dblPart = CDbl(Format(dblTaxRate - dblPartSum, AppState.TempPath))
+                                dblPart = CDbl(Format(dblTaxRate - dblPartSum, AppState.AmountFormat))
                             End If
                             dblSplit(intCol) = Val(dblSplit(intCol)) + dblPart
                         Next
@@ -473,7 +473,7 @@ Public Class TaxCalculator
                 ' the two columns BuildSplitColumns creates per configured column. Example:
                 ' three configured columns fill 1, 3 and 5.
                 For intIdx = 0 To dblSplit.Length - 1
-                    drSplit(intColIndex) = Format(Val(dblSplit(intIdx)), AppState.TempPath)
+                    drSplit(intColIndex) = Format(Val(dblSplit(intIdx)), AppState.AmountFormat)
                     If intColIndex = 1 Then
                         intColIndex = intIdx + 3
                     Else

@@ -456,11 +456,11 @@ Public Class TaxReportBuilder2
 
             ' With no matching receipts, the cells keep the zeros from AddZero.
             If gMatch.Rows.Count > 0 Then
-                pTableRow.Item(Resources2.StringTable.GetString2(251860)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251864), "")), AppState.TempPath)
-                pTableRow.Item(Resources2.StringTable.GetString2(251868)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251872), "")), AppState.TempPath)
-                pTableRow.Item(Resources2.StringTable.GetString2(251876)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251880), "")), AppState.TempPath)
-                pTableRow.Item(Resources2.StringTable.GetString2(251884)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251888), "")), AppState.TempPath)
-                pTableRow.Item(Resources2.StringTable.GetString2(251892)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251896), "")), AppState.TempPath)
+                pTableRow.Item(Resources2.StringTable.GetString2(251860)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251864), "")), AppState.AmountFormat)
+                pTableRow.Item(Resources2.StringTable.GetString2(251868)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251872), "")), AppState.AmountFormat)
+                pTableRow.Item(Resources2.StringTable.GetString2(251876)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251880), "")), AppState.AmountFormat)
+                pTableRow.Item(Resources2.StringTable.GetString2(251884)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251888), "")), AppState.AmountFormat)
+                pTableRow.Item(Resources2.StringTable.GetString2(251892)) = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251896), "")), AppState.AmountFormat)
                 pTableRow.Item(Resources2.StringTable.GetString2(251900)) = pTableRow.Item(Resources2.StringTable.GetString2(251904))
                 pTableRow.Item(Resources2.StringTable.GetString2(251908)) = pTableRow.Item(Resources2.StringTable.GetString2(251912))
             End If
@@ -531,7 +531,7 @@ Public Class TaxReportBuilder2
                     ' The rate cell is named by gREC2Day as text, so a column with that name must
                     ' exist. Otherwise Item throws, and the catch drops the remaining rates for
                     ' this row.
-                    pTableRow.Item("" & gREC2Day & "") = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251992), "")), AppState.TempPath)
+                    pTableRow.Item("" & gREC2Day & "") = Format(Val(gMatch.Compute(Resources2.StringTable.GetString2(251992), "")), AppState.AmountFormat)
                 End If
 
                 If gRawCMsView.Count > 0 Then
@@ -543,9 +543,9 @@ Public Class TaxReportBuilder2
                         ' Val reads the formatted text back and stops at the first character it
                         ' cannot parse, so Val("1,234.00") is 1. The format must yield plain
                         ' digits and a decimal point.
-                        pTableRow.Item(Resources2.StringTable.GetString2(252000)) = Format(Val(pTableRow.Item(Resources2.StringTable.GetString2(252004))) + Val(pTableRow.Item("" & gREC2Day & "")), AppState.TempPath)
+                        pTableRow.Item(Resources2.StringTable.GetString2(252000)) = Format(Val(pTableRow.Item(Resources2.StringTable.GetString2(252004))) + Val(pTableRow.Item("" & gREC2Day & "")), AppState.AmountFormat)
                     ElseIf gRawCMsView(0).Item(Resources2.StringTable.GetString2(252008)) = ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.Quarterly Then
-                        pTableRow.Item(Resources2.StringTable.GetString2(252012)) = Format(Val(pTableRow.Item(Resources2.StringTable.GetString2(252016))) + Val(pTableRow.Item("" & gREC2Day & "")), AppState.TempPath)
+                        pTableRow.Item(Resources2.StringTable.GetString2(252012)) = Format(Val(pTableRow.Item(Resources2.StringTable.GetString2(252016))) + Val(pTableRow.Item("" & gREC2Day & "")), AppState.AmountFormat)
                     End If
                 End If
                 ' DefaultView is shared by every user of the table and keeps its filter. Both
@@ -618,11 +618,11 @@ Public Class TaxReportBuilder2
             If gBaddebtTable.Rows.Count > 0 Then
                 ' And evaluates both cells, so both must hold values even when the first is not 0.
                 If pTableRow.Item(Resources2.StringTable.GetString2(252064)) = 0 And pTableRow.Item(Resources2.StringTable.GetString2(252068)) = 0 Then
-                    pTableRow.Item(Resources2.StringTable.GetString2(252072)) = Format(Val(gBaddebtTable.Compute(Resources2.StringTable.GetString2(252076), "")), AppState.TempPath)
+                    pTableRow.Item(Resources2.StringTable.GetString2(252072)) = Format(Val(gBaddebtTable.Compute(Resources2.StringTable.GetString2(252076), "")), AppState.AmountFormat)
                     pTableRow.Item(Resources2.StringTable.GetString2(252080)) = pTableRow.Item(Resources2.StringTable.GetString2(252084))
                 End If
                 If pTableRow.Item(Resources2.StringTable.GetString2(252088)) = 0 And pTableRow.Item(Resources2.StringTable.GetString2(252092)) = 0 Then
-                    pTableRow.Item(Resources2.StringTable.GetString2(252096)) = Format(Val(gBaddebtTable.Compute(Resources2.StringTable.GetString2(252100), "")), AppState.TempPath)
+                    pTableRow.Item(Resources2.StringTable.GetString2(252096)) = Format(Val(gBaddebtTable.Compute(Resources2.StringTable.GetString2(252100), "")), AppState.AmountFormat)
                     pTableRow.Item(Resources2.StringTable.GetString2(252104)) = pTableRow.Item(Resources2.StringTable.GetString2(252108))
                 End If
             End If

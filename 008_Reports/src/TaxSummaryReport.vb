@@ -376,10 +376,10 @@ Public Class TaxSummaryReport
                 row.Item(StringTable.GetString2(259268)) = dt.Rows(0).Item(StringTable.GetString2(259272))
                 row.Item(StringTable.GetString2(259276)) = dt.Rows(0).Item(StringTable.GetString2(259280))
 
-                row.Item(StringTable.GetString2(259284)) = Format(Val(dt.Compute(StringTable.GetString2(259288), "")), TempPath)  '>COUNTED neg_TOT
-                row.Item(StringTable.GetString2(259292)) = Format(Val(dt.Compute(StringTable.GetString2(259296), "")), TempPath)  '>COUNTED neg_ERR
-                row.Item(StringTable.GetString2(259300)) = Format(Val(dt.Compute(StringTable.GetString2(259304), "")), TempPath)  '>COUNTED pos_TOT
-                row.Item(StringTable.GetString2(259308)) = Format(Val(dt.Compute(StringTable.GetString2(259312), "")), TempPath)  '>COUNTED pos_ERR
+                row.Item(StringTable.GetString2(259284)) = Format(Val(dt.Compute(StringTable.GetString2(259288), "")), AmountFormat)  '>COUNTED neg_TOT
+                row.Item(StringTable.GetString2(259292)) = Format(Val(dt.Compute(StringTable.GetString2(259296), "")), AmountFormat)  '>COUNTED neg_ERR
+                row.Item(StringTable.GetString2(259300)) = Format(Val(dt.Compute(StringTable.GetString2(259304), "")), AmountFormat)  '>COUNTED pos_TOT
+                row.Item(StringTable.GetString2(259308)) = Format(Val(dt.Compute(StringTable.GetString2(259312), "")), AmountFormat)  '>COUNTED pos_ERR
 
                 ' These read columns of the same row, so they must stay after the assignments
                 ' above.
@@ -435,7 +435,7 @@ Public Class TaxSummaryReport
                     ' The column name is the field id as text, and it must match a column
                     ' BuildTemplate added from transactions. A missing column throws here, and the
                     ' handler ends the loop for this row.
-                    row.Item("" & fieldId & "") = Format(Val(dt.Compute(StringTable.GetString2(259408), "")), TempPath) '$POS, $NEG
+                    row.Item("" & fieldId & "") = Format(Val(dt.Compute(StringTable.GetString2(259408), "")), AmountFormat) '$POS, $NEG
                 End If
                 If (dv2.Count > 0) Then
                     ' Only weekly Monday and weekly Friday fields are added into the two running
@@ -444,9 +444,9 @@ Public Class TaxSummaryReport
                     ' plus a field of 5 gives 15, and a field with no bank rows adds its 0 from
                     ' ZeroRow.
                     If dv2.Item(0).Item(StringTable.GetString2(259412)) = ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.aftf_WEEKLY_MONDAY Then
-                        row.Item(StringTable.GetString2(259416)) = Format(Val(row.Item(StringTable.GetString2(259420))) + Val(row.Item("" & fieldId & "")), TempPath)
+                        row.Item(StringTable.GetString2(259416)) = Format(Val(row.Item(StringTable.GetString2(259420))) + Val(row.Item("" & fieldId & "")), AmountFormat)
                     ElseIf dv2.Item(0).Item(StringTable.GetString2(259424)) = ELTETIX.Libraries.Enumerations.gEnumTaxFrequency.aftf_WEEKLY_FRIDAY Then
-                        row.Item(StringTable.GetString2(259428)) = Format(Val(row.Item(StringTable.GetString2(259432))) + Val(row.Item("" & fieldId & "")), TempPath)
+                        row.Item(StringTable.GetString2(259428)) = Format(Val(row.Item(StringTable.GetString2(259432))) + Val(row.Item("" & fieldId & "")), AmountFormat)
                     End If
                 End If
                 ' dv2 and dv3 are the shared DefaultViews of glRows and bankTransactions, so both

@@ -271,7 +271,7 @@ Public Class TransactionRecord
                         If .Columns(carCol).HeaderText = Resources2.StringTable.GetString2(13944) Then
                             .Rows(iCarRow).Cells(carCol).Value = .Rows(iCarRow).Cells(carCol).Value
                         ElseIf .Columns(carCol).HeaderText = Resources2.StringTable.GetString2(13948) Or .Columns(carCol).HeaderText = Resources2.StringTable.GetString2(13952) Then
-                            .Rows(iCarRow).Cells(carCol).Value = Format(.Rows(iCarRow).Cells(carCol).Value, AppState.TempPath)
+                            .Rows(iCarRow).Cells(carCol).Value = Format(.Rows(iCarRow).Cells(carCol).Value, AppState.AmountFormat)
                         ElseIf .Columns(carCol).HeaderText = Resources2.StringTable.GetString2(13956) Then
                             .Rows(iCarRow).Cells(carCol).Value = Format(.Rows(iCarRow).Cells(carCol).Value, Resources2.StringTable.GetString2(13960))
                         ElseIf .Columns(carCol).HeaderText = Resources2.StringTable.GetString2(13964) Then
@@ -326,19 +326,19 @@ Public Class TransactionRecord
                 .Columns(10).Width = SalesHelpers.CalculateGridRemainingWidth(grid, 10, 9)
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
                 With .Columns(8)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
                 With .Columns(9)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = AppState.TempPath
+                    .DefaultCellStyle.Format = AppState.AmountFormat
                 End With
                 .Columns(2).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 ' Columns 6 to 8 are shown only when IsCodeHidden is True.

@@ -840,11 +840,11 @@ Public Class TransactionRecord2
 							' matching grid row is marked, not just the first one.
 							If CDate(dgFirst.Rows(intLoop).Cells(2).Value) = CDate(drRecord.Item(Resources2.StringTable.GetString2(253164))) Then
 								dgFirst.Rows(intLoop).Cells(0).Value = True
-								' These cells hold text formatted with AppState.TempPath, and
+								' These cells hold text formatted with AppState.AmountFormat, and
 								' SaveAllGridRows reads them back with the current culture's
 								' number rules, so "1,250.00" reads back as 1250.
-								dgFirst.Rows(intLoop).Cells(9).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253168))), AppState.TempPath)
-								dgFirst.Rows(intLoop).Cells(10).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253172))), AppState.TempPath)
+								dgFirst.Rows(intLoop).Cells(9).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253168))), AppState.AmountFormat)
+								dgFirst.Rows(intLoop).Cells(10).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253172))), AppState.AmountFormat)
 							End If
 						Next
 					Loop
@@ -867,8 +867,8 @@ Public Class TransactionRecord2
 							' id.
 							If Val(dgSecond.Rows(intLoop2).Cells(1).Value) = Val(drRecord.Item(Resources2.StringTable.GetString2(253184))) Then
 								dgSecond.Rows(intLoop2).Cells(0).Value = True
-								dgSecond.Rows(intLoop2).Cells(8).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253188))), AppState.TempPath)
-								dgSecond.Rows(intLoop2).Cells(9).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253192))), AppState.TempPath)
+								dgSecond.Rows(intLoop2).Cells(8).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253188))), AppState.AmountFormat)
+								dgSecond.Rows(intLoop2).Cells(9).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253192))), AppState.AmountFormat)
 							End If
 						Next
 					Loop
@@ -888,7 +888,7 @@ Public Class TransactionRecord2
 						For intLoop3 = 0 To dgThird.RowCount - 1
 							If Val(dgThird.Rows(intLoop3).Cells(1).Value) = Val(drRecord.Item(Resources2.StringTable.GetString2(253204))) Then
 								dgThird.Rows(intLoop3).Cells(0).Value = True
-								dgThird.Rows(intLoop3).Cells(10).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253208))), AppState.TempPath)
+								dgThird.Rows(intLoop3).Cells(10).Value = Format(Val(drRecord.Item(Resources2.StringTable.GetString2(253208))), AppState.AmountFormat)
 							End If
 						Next
 					Loop
@@ -939,7 +939,7 @@ Public Class TransactionRecord2
 
 	''' <summary>
 	''' Returns dblAmount minus the number the query returns, rounded by formatting with
-	''' AppState.TempPath and parsing the text back. Example: 100 and "40.5" give 59.5. An empty
+	''' AppState.AmountFormat and parsing the text back. Example: 100 and "40.5" give 59.5. An empty
 	''' result reads as 0 through Val, so the amount comes back unchanged. On error 0 is
 	''' returned, the same as an exact zero result.
 	''' </summary>
@@ -955,7 +955,7 @@ Public Class TransactionRecord2
 				strSQL = strSQL & Resources2.StringTable.GetString2(253244) & intId & Resources2.StringTable.GetString2(253248)
 			End If
 			dblResult = dblAmount - Val(DatabaseModule.QueryString(strSQL))
-			Return CDbl(Format(dblResult, AppState.TempPath))
+			Return CDbl(Format(dblResult, AppState.AmountFormat))
 		Catch ex As Exception
 			Call AppState.HandleError(ToString() & Resources2.StringTable.GetString2(253252) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
 			Return 0
@@ -976,7 +976,7 @@ Public Class TransactionRecord2
 				strSQL = strSQL & Resources2.StringTable.GetString2(253268) & intId & Resources2.StringTable.GetString2(253272)
 			End If
 			dblResult = dblAmount - Val(DatabaseModule.QueryString(strSQL))
-			Return CDbl(Format(dblResult, AppState.TempPath))
+			Return CDbl(Format(dblResult, AppState.AmountFormat))
 		Catch ex As Exception
 			Call AppState.HandleError(ToString() & Resources2.StringTable.GetString2(253276) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
 			Return 0
@@ -997,7 +997,7 @@ Public Class TransactionRecord2
 				strSQL = strSQL & Resources2.StringTable.GetString2(253292) & intId & Resources2.StringTable.GetString2(253296)
 			End If
 			dblResult = dblAmount - Val(DatabaseModule.QueryString(strSQL))
-			Return CDbl(Format(dblResult, AppState.TempPath))
+			Return CDbl(Format(dblResult, AppState.AmountFormat))
 		Catch ex As Exception
 			Call AppState.HandleError(ToString() & Resources2.StringTable.GetString2(253300) & System.Reflection.MethodBase.GetCurrentMethod().Name, ex.Message, "")
 			Return 0

@@ -282,9 +282,9 @@ Partial Public Class TapeChartForm
                             dCalc = dCalc + Val(sCols(lCount))
                             ' The sum is formatted only when field 12 is reached. A record without
                             ' field 12 leaves the total text empty.
-                            sPallet_Text = Format(dCalc, AppState.TempPath)
+                            sPallet_Text = Format(dCalc, AppState.AmountFormat)
                         Case 13
-                            sUnits_Qty = Format(Val(sCols(lCount)), AppState.TempPath)
+                            sUnits_Qty = Format(Val(sCols(lCount)), AppState.AmountFormat)
                         Case 23
                             If sCols(lCount) <> "" Then
                                 sTransaction_Text = CStr(sCols(lCount))

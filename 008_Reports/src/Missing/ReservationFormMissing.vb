@@ -125,7 +125,7 @@ Partial Public Class ReservationForm
 
     ''' <summary>The payment form hands back the amount paid on the booking.</summary>
     Public Sub ApplyPaymentAmount(ByVal amount As Double)
-        txtTotalAmtPaid.Text = Format(amount, AppState.TempPath)
+        txtTotalAmtPaid.Text = Format(amount, AppState.AmountFormat)
     End Sub
 
     ''' <summary>Switches the recalculation on txtRatePeriod's text changes on or off.</summary>
