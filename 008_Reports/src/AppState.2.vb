@@ -141,7 +141,7 @@ Partial Module AppState
         If AppSettings.ShowParameters Then
             ' With ShowParameters set, both the date and the time pass through ApplyTimeOffset
             ' before formatting.
-            workDate = ReferenceDate & " " & Format(Now, ImportPath)
+            workDate = ReferenceDate & " " & Format(Now, ShortTimePattern)
             workDate = ApplyTimeOffset(workDate)
             errorDate = DateFormatting.FormatDateRange(workDate, workDate)
 

@@ -76,7 +76,7 @@ Partial Module AppState
     Public LicenseKey As String
     Public ActivationCode As String
     Public ShortDateFormat As String = ""
-    Public ImportPath As String = ""
+    Public ShortTimePattern As String = ""
     Public ExportPath As String = ""
     Public AmountFormat As String = ""
     Public ReportHeader1 As String

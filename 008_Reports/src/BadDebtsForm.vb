@@ -279,7 +279,7 @@ Public Class BadDebtsForm
                             If AppSettings.ShowParameters = True Then
                                 ' Joins the picked day with the current time of day, then applies
                                 ' the time offset.
-                                Dim dTransaction As Date = Format(dtpTransactionDate.Value, AppState.dateFormat) & " " & Format(Now(), AppState.ImportPath)
+                                Dim dTransaction As Date = Format(dtpTransactionDate.Value, AppState.dateFormat) & " " & Format(Now(), AppState.ShortTimePattern)
 
                                 dTransaction = AppState.ApplyTimeOffset(dTransaction)
                                 .Parameters.AddWithValue("@TransactionDate", DateFormatting.FormatDate(dTransaction, False, True, True) & " " & dTransaction.Hour & ":" & dTransaction.Minute & ":" & dTransaction.Second)

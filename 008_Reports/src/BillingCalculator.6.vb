@@ -26,7 +26,7 @@ Partial Public Class BillingCalculator
 
         ' Local time
         If AppSettings.ShowParameters Then
-          clockTime = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(34560) & Format(Now, AppState.ImportPath))
+          clockTime = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(34560) & Format(Now, AppState.ShortTimePattern))
           clockTime = AppState.ApplyTimeOffset(clockTime)
           localTime = CDate(clockTime.Hour & Resources2.StringTable.GetString2(34564) & clockTime.Minute & Resources2.StringTable.GetString2(34568))
         Else

@@ -317,10 +317,10 @@ Public Class BillingRepository
 
                     Dim vlFecha As Date
                     ' The timestamp goes through text and back. Now is formatted with
-                    ' AppState.dateFormat and AppState.ImportPath, the parts are joined, and the
+                    ' AppState.dateFormat and AppState.ShortTimePattern, the parts are joined, and the
                     ' result is converted to Date under the current culture. If the culture cannot
                     ' parse that text, the conversion throws and nothing is executed.
-                    vlFecha = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(41664) & Format(Now, AppState.ImportPath)
+                    vlFecha = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(41664) & Format(Now, AppState.ShortTimePattern)
                     ' The offset is applied before the value is formatted again for the parameter,
                     ' so the database receives the shifted time.
                     vlFecha = AppState.ApplyTimeOffset(vlFecha)
@@ -2433,7 +2433,7 @@ Public Class BillingRepository
                     .AddWithValue(Resources2.StringTable.GetString2(43808), AppSettings.ShowParameters)
 
                     Dim vlFecha As Date
-                    vlFecha = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(43812) & Format(Now, AppState.ImportPath)
+                    vlFecha = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(43812) & Format(Now, AppState.ShortTimePattern)
                     vlFecha = AppState.ApplyTimeOffset(vlFecha)
 
                     .AddWithValue(Resources2.StringTable.GetString2(43816), DateFormatting.FormatDate(CStr(vlFecha), False, True, True) & Resources2.StringTable.GetString2(43820) & Format(vlFecha, AppState.ExportPath))

@@ -690,7 +690,7 @@ Public Class BookingSelectForm
                             ' The text is built from the two AppState format strings and then
                             ' converted to Date. If that text does not convert, the row ends in
                             ' the Catch.
-                            Dim lpInsertDate As Date = Format(Now, AppState.dateFormat) & StringTable.GetString2(116928) & Format(Now, AppState.ImportPath)
+                            Dim lpInsertDate As Date = Format(Now, AppState.dateFormat) & StringTable.GetString2(116928) & Format(Now, AppState.ShortTimePattern)
                             lpInsertDate = AppState.ApplyTimeOffset(lpInsertDate)
                             .Item(130) = lpInsertDate
                         Else
@@ -712,7 +712,7 @@ Public Class BookingSelectForm
                         If AppSettings.ShowParameters Then
                             ' Here the date part comes from ReferenceDate and only the time part
                             ' comes from Now.
-                            Dim lpEditDate As Date = AppState.ReferenceDate & StringTable.GetString2(116948) & Format(Now, AppState.ImportPath)
+                            Dim lpEditDate As Date = AppState.ReferenceDate & StringTable.GetString2(116948) & Format(Now, AppState.ShortTimePattern)
                             lpEditDate = AppState.ApplyTimeOffset(lpEditDate)
                             .Item(148) = DateFormatting.FormatDate(CStr(lpEditDate), False, True, True) & StringTable.GetString2(116952) & Format(lpEditDate, AppState.ExportPath)
                         Else

@@ -337,7 +337,7 @@ Partial Public Class CheckInInfoLoader
                 With .Parameters
                     .Clear()
                     .AddWithValue(ResourceStrings.StringTable.GetString(91860), AppSettings.ShowParameters)
-                    Dim timestamp As Date = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(91864) & Format(Now, AppState.ImportPath))
+                    Dim timestamp As Date = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(91864) & Format(Now, AppState.ShortTimePattern))
                     timestamp = AppState.ApplyTimeOffset(timestamp)
                     .AddWithValue(ResourceStrings.StringTable.GetString(91868), DateFormatting.FormatDate(CStr(timestamp), False, True, True) & ResourceStrings.StringTable.GetString(91872) & Format(timestamp, AppState.ExportPath))
                     .AddWithValue(ResourceStrings.StringTable.GetString(91876), DateFormatting.FormatDate(CStr(transactionDate), False, True, True))

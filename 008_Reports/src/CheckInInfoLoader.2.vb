@@ -57,7 +57,7 @@ Partial Public Class CheckInInfoLoader
             junkDate = DatabaseModule.QueryString(Resources2.StringTable.GetString2(84292) & Val(e(1)) & Resources2.StringTable.GetString2(84296))
         End If
         Try
-            Dim now1 As Date = Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(84300) & Format(Now, AppState.ImportPath)
+            Dim now1 As Date = Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(84300) & Format(Now, AppState.ShortTimePattern)
             now1 = AppState.ApplyTimeOffset(now1)
             insSqlCmd = New SqlCommand()
             With insSqlCmd

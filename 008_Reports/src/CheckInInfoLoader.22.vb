@@ -124,7 +124,7 @@ Partial Public Class CheckInInfoLoader
                 ' parsing back into a Date.
                 If AppSettings.ShowParameters Then
                     Dim currentStamp As Date
-                    currentStamp = Format(Now.Date, AppState.dateFormat) & ResourceStrings.StringTable.GetString2(97400) & Format(Now, AppState.ImportPath)
+                    currentStamp = Format(Now.Date, AppState.dateFormat) & ResourceStrings.StringTable.GetString2(97400) & Format(Now, AppState.ShortTimePattern)
                     currentStamp = AppState.ApplyTimeOffset(currentStamp)
                     currentTime = DateFormatting.FormatDateRange(AppState.ReferenceDate, currentStamp)
                 Else

@@ -780,7 +780,7 @@ Partial Public Class CheckInInfoLoader
                             ' With ShowParameters set, "now" is rebuilt from today's date and
                             ' the current time and then shifted by ApplyTimeOffset. Otherwise
                             ' the local clock's hour and minute are used.
-                            dtNow = CDate(Format(Now.Date, AppState.dateFormat) & ResourceStrings.StringTable.GetString2(98052) & Format(Now, AppState.ImportPath))
+                            dtNow = CDate(Format(Now.Date, AppState.dateFormat) & ResourceStrings.StringTable.GetString2(98052) & Format(Now, AppState.ShortTimePattern))
                             dtNow = AppState.ApplyTimeOffset(dtNow)
                             dtNowTime = CDate(CStr(dtNow.Hour) & ResourceStrings.StringTable.GetString2(98056) & CStr(dtNow.Minute) & ResourceStrings.StringTable.GetString2(98060))
                         Else

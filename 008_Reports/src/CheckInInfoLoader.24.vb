@@ -462,7 +462,7 @@ Partial Public Class CheckInInfoLoader
                             ' Only the hour and minute of this value are kept. With
                             ' ShowParameters, the time comes from the current time after
                             ' ApplyTimeOffset; otherwise it comes from the local clock.
-                            dtCurrent = CDate(Format(Now.Date, AppState.dateFormat) & Resources2.StringTable.GetString2(98524) & Format(Now, AppState.ImportPath))
+                            dtCurrent = CDate(Format(Now.Date, AppState.dateFormat) & Resources2.StringTable.GetString2(98524) & Format(Now, AppState.ShortTimePattern))
                             dtCurrent = AppState.ApplyTimeOffset(dtCurrent)
                             dtTime = CDate(CStr(dtCurrent.Hour) & Resources2.StringTable.GetString2(98528) & CStr(dtCurrent.Minute) & Resources2.StringTable.GetString2(98532))
                         Else
@@ -609,7 +609,7 @@ Partial Public Class CheckInInfoLoader
                         Dim dtCurrent As Date
                         Dim dtTime As Date
                         If AppSettings.ShowParameters Then
-                            dtCurrent = CDate(Format(Now.Date, AppState.dateFormat) & Resources2.StringTable.GetString2(98684) & Format(Now, AppState.ImportPath))
+                            dtCurrent = CDate(Format(Now.Date, AppState.dateFormat) & Resources2.StringTable.GetString2(98684) & Format(Now, AppState.ShortTimePattern))
                             dtCurrent = AppState.ApplyTimeOffset(dtCurrent)
                             dtTime = CDate(CStr(dtCurrent.Hour) & Resources2.StringTable.GetString2(98688) & CStr(dtCurrent.Minute) & Resources2.StringTable.GetString2(98692))
                         Else

@@ -88,7 +88,7 @@ Partial Public Class CheckInInfoLoader
                         .Item(194) = ""
                         .Item(195) = 0
                         If AppSettings.ShowParameters = True Then
-                            Dim dtmEntryDate As DateTime = Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(99424) & Format(Now, AppState.ImportPath)
+                            Dim dtmEntryDate As DateTime = Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(99424) & Format(Now, AppState.ShortTimePattern)
                             dtmEntryDate = AppState.ApplyTimeOffset(dtmEntryDate)
                             .Item(196) = DateFormatting.FormatTime(dtmEntryDate, False)
                         Else

@@ -184,7 +184,7 @@ Partial Public Class CheckInInfoLoader
                     .AddWithValue(Resources2.StringTable.GetString2(85444), AppSettings.ShowParameters)
                     ' This is today's date plus the current time, shifted by ApplyTimeOffset. The
                     ' procedure records the shifted value, not Now.
-                    datCheckInDate = CDate(Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(85448) & Format(Now, AppState.ImportPath))
+                    datCheckInDate = CDate(Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(85448) & Format(Now, AppState.ShortTimePattern))
                     datCheckInDate = AppState.ApplyTimeOffset(datCheckInDate)
                     .AddWithValue(Resources2.StringTable.GetString2(85452), DateFormatting.FormatDate(CStr(datCheckInDate), False, True, True) & Resources2.StringTable.GetString2(85456) & Format(datCheckInDate, AppState.ExportPath))
                     .AddWithValue(Resources2.StringTable.GetString2(85460), dicCheckInInfo.Item(164))
@@ -350,7 +350,7 @@ Partial Public Class CheckInInfoLoader
                     ' current time and shifted by the offset. Otherwise it ends at the unshifted
                     ' Now.
                     If AppSettings.ShowParameters Then
-                        datCheckInDate = CDate(CStr(CDate(DateFormatting.FormatDate(dicCheckInInfo.Item(136), True, True, True)).Date) & Resources2.StringTable.GetString2(85960) & Format(Now, AppState.ImportPath))
+                        datCheckInDate = CDate(CStr(CDate(DateFormatting.FormatDate(dicCheckInInfo.Item(136), True, True, True)).Date) & Resources2.StringTable.GetString2(85960) & Format(Now, AppState.ShortTimePattern))
                         datCheckInDate = AppState.ApplyTimeOffset(datCheckInDate)
                         .AddWithValue(Resources2.StringTable.GetString2(85964), DateFormatting.FormatDateRange(CDate(DateFormatting.FormatDate(dicCheckInInfo.Item(136), True, True, True)), datCheckInDate))
                     Else

@@ -176,7 +176,7 @@ Partial Public Class CheckInInfoLoader
                     .AddWithValue(Resources2.StringTable.GetString2(86344), IIf(Val(dicCheckInInfo(91)) = 0, DBNull.Value, Val(dicCheckInInfo(91))))
                     .AddWithValue(Resources2.StringTable.GetString2(86348), AppSettings.ShowParameters)
 
-                    dtCreate = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(86352) & Format(Now, AppState.ImportPath))
+                    dtCreate = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(86352) & Format(Now, AppState.ShortTimePattern))
 
                     'Apply the time offset
                     dtCreate = AppState.ApplyTimeOffset(dtCreate)

@@ -145,9 +145,9 @@ Partial Public Class CheckInInfoLoader
                 If inMode = 1 Then
                     If AppSettings.ShowParameters Then
                         ' The check time joins the reference date with the current clock time,
-                        ' formatted by AppState.ImportPath, and then applies the application
+                        ' formatted by AppState.ShortTimePattern, and then applies the application
                         ' time offset.
-                        checkTime = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(87244) & Format(Now, AppState.ImportPath))
+                        checkTime = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(87244) & Format(Now, AppState.ShortTimePattern))
                         checkTime = AppState.ApplyTimeOffset(checkTime)
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(87248), checkTime)
                     Else
@@ -368,7 +368,7 @@ Partial Public Class CheckInInfoLoader
                     ' The stamp is today's date plus the current clock time, adjusted by the
                     ' application time offset. It is then sent as text: the formatted date, a
                     ' separator, and the time in AppState.ExportPath format.
-                    stamp = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(87420) & Format(Now, AppState.ImportPath))
+                    stamp = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(87420) & Format(Now, AppState.ShortTimePattern))
                     stamp = AppState.ApplyTimeOffset(stamp)
                     .AddWithValue(Resources2.StringTable.GetString2(87424), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(87428) & Format(stamp, AppState.ExportPath))
                     .AddWithValue(Resources2.StringTable.GetString2(87432), inReservationId)

@@ -140,11 +140,11 @@ Partial Public Class CheckInInfoLoader
 
                         ' A null value falls back to the current time. When
                         ' AppSettings.ShowParameters is set, today's date is joined to the time
-                        ' formatted with the AppState.ImportPath pattern and passed through
+                        ' formatted with the AppState.ShortTimePattern pattern and passed through
                         ' AppState.ApplyTimeOffset. Otherwise the plain local time is used. IIf
                         ' computes the fallback even when the column has a value.
                         If AppSettings.ShowParameters Then
-                            Dim dtTemp As Date = CDate(Now.Date & StringTable.GetString2(89752) & Format(Now, AppState.ImportPath))
+                            Dim dtTemp As Date = CDate(Now.Date & StringTable.GetString2(89752) & Format(Now, AppState.ShortTimePattern))
                             dtTemp = AppState.ApplyTimeOffset(dtTemp)
                             .Item(196) = IIf(IsDBNull(drTemp.Item(StringTable.GetString2(89756))) = True, DateFormatting.FormatTime(dtTemp.ToString, False), drTemp.Item(StringTable.GetString2(89760)))
                         Else

@@ -127,7 +127,7 @@ Partial Public Class CheckInInfoLoader
                         ' The date and the formatted time are joined as text and parsed back into
                         ' a Date. The joined text must therefore be parseable under the current
                         ' culture.
-                        Dim sysDT As Date = DateTime.Now.Date & Resources2.StringTable.GetString2(90368) & Format(DateTime.Now, AppState.ImportPath)
+                        Dim sysDT As Date = DateTime.Now.Date & Resources2.StringTable.GetString2(90368) & Format(DateTime.Now, AppState.ShortTimePattern)
                         ' The offset is applied only on this branch. The other branch uses the raw
                         ' local clock.
                         sysDT = AppState.ApplyTimeOffset(sysDT)

@@ -122,12 +122,12 @@ Public Class CheckInProcessor
                     .AddWithValue(StringTable.GetString2(10548), CInt(Val(dicCheckInInfo(126))))
                     If AppSettings.ShowParameters Then
                         ' The formatted date and time are parsed back with CDate under the current
-                        ' culture. AppState.dateFormat and AppState.ImportPath must therefore
+                        ' culture. AppState.dateFormat and AppState.ShortTimePattern must therefore
                         ' produce text that culture can read.
-                        dteNow = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(10552) & Format(Now, AppState.ImportPath))
+                        dteNow = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(10552) & Format(Now, AppState.ShortTimePattern))
                         dteNow = AppState.ApplyTimeOffset(dteNow)
                         .AddWithValue(StringTable.GetString2(10556), DateFormatting.FormatDateRange(dteNow, dteNow))
-                        dteNow = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(10560) & Format(Now, AppState.ImportPath))
+                        dteNow = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(10560) & Format(Now, AppState.ShortTimePattern))
                         dteNow = AppState.ApplyTimeOffset(dteNow)
                         .AddWithValue(StringTable.GetString2(10564), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dteNow, AppState.ExportPath))))
                     Else

@@ -252,7 +252,7 @@ Public Class CheckInRecorder
                             ' Combines the day from key 98 with the current clock time, then
                             ' applies the time offset. For example, a check-in day of the 3rd
                             ' scanned at 14:05 gives the 3rd at 14:05 before the offset.
-                            CheckinDate = CDate(Format(dicCheckInInfo(98), AppState.DateFormat) & Resources2.StringTable.GetString2(40796) & Format(Now, AppState.ImportPath))
+                            CheckinDate = CDate(Format(dicCheckInInfo(98), AppState.DateFormat) & Resources2.StringTable.GetString2(40796) & Format(Now, AppState.ShortTimePattern))
                             CheckinDate = AppState.ApplyTimeOffset(CheckinDate)
 
                             .AddWithValue(Resources2.StringTable.GetString2(40800), DateFormatting.FormatDateRange(CheckinDate, CheckinDate))
@@ -275,13 +275,13 @@ Public Class CheckInRecorder
 
 
                     If AppSettings.ShowParameters Then
-                        ActionRecordedDateTime = CDate(Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(40836) & Format(Now, AppState.ImportPath))
+                        ActionRecordedDateTime = CDate(Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(40836) & Format(Now, AppState.ShortTimePattern))
                         ActionRecordedDateTime = AppState.ApplyTimeOffset(ActionRecordedDateTime)
 
 
                         .AddWithValue(Resources2.StringTable.GetString2(40840), DateFormatting.FormatDateRange(ActionRecordedDateTime, CDate(Format(ActionRecordedDateTime, AppState.ExportPath))))
 
-                        EventStartDateTime = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(40844) & Format(Now, AppState.ImportPath))
+                        EventStartDateTime = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(40844) & Format(Now, AppState.ShortTimePattern))
                         EventStartDateTime = AppState.ApplyTimeOffset(EventStartDateTime)
 
                         .AddWithValue(Resources2.StringTable.GetString2(40848), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(EventStartDateTime, AppState.ExportPath))))

@@ -124,17 +124,17 @@ Partial Public Class CheckOutFolioForm
 
             If Not _isDateMode Then
                 ' Builds a date-time string from the picker's date formatted with ShortDateFormat
-                ' plus Now formatted with ImportPath. It then converts that string to DateTime
+                ' plus Now formatted with ShortTimePattern. It then converts that string to DateTime
                 ' using the current culture. ApplyTimeOffset is applied only in this branch.
                 If AppSettings.ShowParameters Then
                     '8:00 PM to 20:00
-                    lM_OutTime = Format(dtpOutTime.Value, AppState.ShortDateFormat) + ResourceStrings.StringTable.GetString2(127312) + Format(Now, AppState.ImportPath)
+                    lM_OutTime = Format(dtpOutTime.Value, AppState.ShortDateFormat) + ResourceStrings.StringTable.GetString2(127312) + Format(Now, AppState.ShortTimePattern)
 
                     lM_OutTime = AppState.ApplyTimeOffset(lM_OutTime)
 
                     dtpOutTime.Value = lM_OutTime
                 Else
-                    dtpOutTime.Value = Format(dtpOutTime.Value, AppState.ShortDateFormat) + ResourceStrings.StringTable.GetString2(127316) + Format(Now, AppState.ImportPath)
+                    dtpOutTime.Value = Format(dtpOutTime.Value, AppState.ShortDateFormat) + ResourceStrings.StringTable.GetString2(127316) + Format(Now, AppState.ShortTimePattern)
                 End If
             End If
 

@@ -1243,7 +1243,7 @@ Public Class CommissionForm
                         ' With ShowParameters set, the due date is joined with the current time of
                         ' day and shifted by AppState.ApplyTimeOffset; otherwise only the date is
                         ' sent. When commission is off the parameter is DBNull.
-                        Dim dtmDate As Date = CDate(Format(dtpDueDate.Value, AppState.dateFormat) & StringTable.GetString2(124808) & Format(Now, AppState.ImportPath))
+                        Dim dtmDate As Date = CDate(Format(dtpDueDate.Value, AppState.dateFormat) & StringTable.GetString2(124808) & Format(Now, AppState.ShortTimePattern))
                         dtmDate = AppState.ApplyTimeOffset(dtmDate)
                         .AddWithValue(StringTable.GetString2(124812), IIf(boolIsApplyCommission, DateFormatting.FormatDate(CStr(dtmDate), False, True, True) & StringTable.GetString2(124816) & Format(dtmDate, AppState.ExportPath), DBNull.Value))
                     Else

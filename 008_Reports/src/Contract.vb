@@ -342,11 +342,11 @@ Public Class Contract
                     .AddWithValue(Resources2.StringTable.GetString2(36888), Me._surcharge)
 
                     If AppSettings.ShowParameters Then
-                        dataTemp = Me._date & Resources2.StringTable.GetString2(36892) & Format(Now, AppState.ImportPath)
+                        dataTemp = Me._date & Resources2.StringTable.GetString2(36892) & Format(Now, AppState.ShortTimePattern)
                         dataTemp = AppState.ApplyTimeOffset(dataTemp)
 
                         If DateFormatting.FormatDate(CStr(dataTemp), False, True, True) > DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                            dataTemp = Me._date & Resources2.StringTable.GetString2(36896) & Format(dataTemp, AppState.ImportPath)
+                            dataTemp = Me._date & Resources2.StringTable.GetString2(36896) & Format(dataTemp, AppState.ShortTimePattern)
                         End If
                         .AddWithValue(Resources2.StringTable.GetString2(36900), DateFormatting.FormatDate(CStr(dataTemp), False, True, True) & Resources2.StringTable.GetString2(36904) & Format(dataTemp, AppState.ExportPath))
                     Else

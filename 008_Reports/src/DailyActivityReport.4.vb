@@ -388,7 +388,7 @@ Partial Public Class DailyActivityReport
                 ' This date lands in hidden grid column 1 of the totals row. The weekday colouring
                 ' skips that row.
                 If AppSettings.ShowParameters = True Then
-                    cr = Date.Now.Date & Resources2.StringTable.GetString2(19724) & Format(Date.Now, AppState.ImportPath)
+                    cr = Date.Now.Date & Resources2.StringTable.GetString2(19724) & Format(Date.Now, AppState.ShortTimePattern)
                     cr = AppState.ApplyTimeOffset(cr)
                     rw(Resources2.StringTable.GetString2(19728)) = cr
                 Else

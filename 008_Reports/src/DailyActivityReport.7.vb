@@ -21,7 +21,7 @@ Partial Public Class DailyActivityReport
         Dim args As Dictionary(Of String, String)
 
         If AppSettings.ShowParameters Then
-            sdt = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(20836) & Format(Now, AppState.ImportPath))
+            sdt = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(20836) & Format(Now, AppState.ShortTimePattern))
             sdt = AppState.ApplyTimeOffset(sdt)
             dtStartDt = sdt
         Else
@@ -148,8 +148,8 @@ Partial Public Class DailyActivityReport
             ' instants get the current time and are shifted by ApplyTimeOffset. Otherwise the
             ' ranges run from the reference date to now, and from now to now.
             If AppSettings.ShowParameters Then
-                dstart = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(20980) & Format(Now, AppState.ImportPath))
-                dend = CDate(CStr(Now.Date) & Resources2.StringTable.GetString2(20984) & Format(Now, AppState.ImportPath))
+                dstart = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(20980) & Format(Now, AppState.ShortTimePattern))
+                dend = CDate(CStr(Now.Date) & Resources2.StringTable.GetString2(20984) & Format(Now, AppState.ShortTimePattern))
 
                 dstart = AppState.ApplyTimeOffset(dstart)
                 dend = AppState.ApplyTimeOffset(dend)

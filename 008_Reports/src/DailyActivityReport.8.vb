@@ -51,9 +51,9 @@ Partial Public Class DailyActivityReport
         Dim tCurrentDate As Date
 
         ' The entry time is the reference date plus the current time. With ShowParameters set, the
-        ' time is formatted with ImportPath and then shifted by ApplyTimeOffset.
+        ' time is formatted with ShortTimePattern and then shifted by ApplyTimeOffset.
         If AppSettings.ShowParameters Then
-            tCurrentDate = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(21284) & Format(Now, AppState.ImportPath))
+            tCurrentDate = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(21284) & Format(Now, AppState.ShortTimePattern))
             tCurrentDate = AppState.ApplyTimeOffset(tCurrentDate)
             at_timeUpdate = tCurrentDate
         Else
@@ -95,7 +95,7 @@ Partial Public Class DailyActivityReport
                         dicParameter = New Dictionary(Of String, String)
                         dicParameter.Add(Resources2.StringTable.GetString2(21332), DateFormatting.FormatDateRange(at_timeUpdate, at_timeUpdate))
                         If AppSettings.ShowParameters Then
-                            bck_at_time = CDate(Now.Date & Resources2.StringTable.GetString2(21336) & Format(Now, AppState.ImportPath))
+                            bck_at_time = CDate(Now.Date & Resources2.StringTable.GetString2(21336) & Format(Now, AppState.ShortTimePattern))
                             bck_at_time = AppState.ApplyTimeOffset(bck_at_time)
                             dicParameter.Add(Resources2.StringTable.GetString2(21340), DateFormatting.FormatDateRange(bck_at_time, bck_at_time))
                         Else
@@ -386,7 +386,7 @@ Partial Public Class DailyActivityReport
 
         Dim tCurrentDate As Date
         If AppSettings.ShowParameters Then
-            tCurrentDate = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(21520) & Format(Now, AppState.ImportPath))
+            tCurrentDate = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(21520) & Format(Now, AppState.ShortTimePattern))
             tCurrentDate = AppState.ApplyTimeOffset(tCurrentDate)
             at_time = tCurrentDate
         Else
@@ -463,7 +463,7 @@ Partial Public Class DailyActivityReport
             dicParameter = New Dictionary(Of String, String)
             dicParameter.Add(Resources2.StringTable.GetString2(21620), DateFormatting.FormatDateRange(at_time, at_time))
             If AppSettings.ShowParameters Then
-                bck_at_time = CDate(Now.Date & Resources2.StringTable.GetString2(21624) & Format(Now, AppState.ImportPath))
+                bck_at_time = CDate(Now.Date & Resources2.StringTable.GetString2(21624) & Format(Now, AppState.ShortTimePattern))
                 bck_at_time = AppState.ApplyTimeOffset(bck_at_time)
                 dicParameter.Add(Resources2.StringTable.GetString2(21628), DateFormatting.FormatDateRange(bck_at_time, bck_at_time))
             Else

@@ -287,8 +287,8 @@ Public Class DailyReportForm3
                         detailRow = dt.Rows(j)
                         newRow = Me.reportDataSet.Tables(Resources2.StringTable.GetString2(308764)).NewRow()
                         ' The displayed value is a formatted date, a separator, then the time
-                        ' formatted with the pattern in AppState.ImportPath.
-                        newRow(Resources2.StringTable.GetString2(308768)) = DateFormatting.FormatDate(detailRow.Item(Resources2.StringTable.GetString2(308772)), True, True, True) & Resources2.StringTable.GetString2(308776) & Format(CDate(detailRow.Item(Resources2.StringTable.GetString2(308780))), AppState.ImportPath)
+                        ' formatted with the pattern in AppState.ShortTimePattern.
+                        newRow(Resources2.StringTable.GetString2(308768)) = DateFormatting.FormatDate(detailRow.Item(Resources2.StringTable.GetString2(308772)), True, True, True) & Resources2.StringTable.GetString2(308776) & Format(CDate(detailRow.Item(Resources2.StringTable.GetString2(308780))), AppState.ShortTimePattern)
                         newRow(Resources2.StringTable.GetString2(308784)) = detailRow.Item(Resources2.StringTable.GetString2(308788))
                         newRow(Resources2.StringTable.GetString2(308792)) = detailRow.Item(Resources2.StringTable.GetString2(308796)).ToString.Trim()
                         newRow(Resources2.StringTable.GetString2(308800)) = detailRow.Item(Resources2.StringTable.GetString2(308804))

@@ -2,7 +2,7 @@ Imports ComponentFactory.Krypton.Toolkit, ComponentFactory.Krypton.Navigator
 Imports System.Globalization
 ''' <summary>
 ''' The helpers below read the AppState fields set here, so InitRegionalFormats must run first.
-''' ImportPath receives the short time pattern and ScanFilter the date separator.
+''' ShortTimePattern receives the short time pattern and ScanFilter the date separator.
 ''' </summary>
 Module DateFormatting
     Public Sub InitRegionalFormats()
@@ -10,7 +10,7 @@ Module DateFormatting
         Dim current As NumberFormatInfo
         Dim dateParts(3) As String
         AppState.DateFormat = dtiInfo.ShortDatePattern
-        AppState.ImportPath = dtiInfo.ShortTimePattern
+        AppState.ShortTimePattern = dtiInfo.ShortTimePattern
         AppState.ScanFilter = dtiInfo.DateSeparator
         dtiInfo = Nothing
         current = CultureInfo.CurrentCulture.NumberFormat
@@ -99,9 +99,9 @@ Module DateFormatting
         If isStoredFormat = True Then
             ' The hours are in characters 1-2, the minutes in 4-5 and the seconds in 7-8;
             ' positions 3 and 6 are skipped.
-            FormatTime = Format(TimeSerial(CInt(Mid(value, 1, 2)), CInt(Mid(value, 4, 2)), CInt(Mid(value, 7, 2))), AppState.ImportPath)
+            FormatTime = Format(TimeSerial(CInt(Mid(value, 1, 2)), CInt(Mid(value, 4, 2)), CInt(Mid(value, 7, 2))), AppState.ShortTimePattern)
         Else
-            FormatTime = Format(CDate(value), AppState.ImportPath)
+            FormatTime = Format(CDate(value), AppState.ShortTimePattern)
         End If
     End Function
 

@@ -312,7 +312,7 @@ Public Class DeliveryMessagesForm
                     .Columns(10).HeaderText = MessageCatalog.GetMessage(658, "Message")
 
                     .Columns(2).DefaultCellStyle.Format = AppState.dateFormat
-                    .Columns(3).DefaultCellStyle.Format = AppState.ImportPath
+                    .Columns(3).DefaultCellStyle.Format = AppState.ShortTimePattern
 
                     .Columns(1).Visible = False
                     .Columns(11).Visible = False

@@ -623,7 +623,7 @@ Public Class DiscountDialog
                 .CommandText = "pInsert_ISP_Disc_Remark"
                 With .Parameters
                     Call .AddWithValue("@UserKey", AppSettings.ShowParameters)
-                    Dim timeobj As Date = Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath)
+                    Dim timeobj As Date = Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern)
                     timeobj = AppState.ApplyTimeOffset(timeobj)
                     Call .AddWithValue("@UpdateTime", DateFormatting.FormatDate(timeobj, False, True, True) & " " & Format(timeobj, AppState.ExportPath))
                     Call .AddWithValue("@ResNo", mintResNo)

@@ -128,15 +128,15 @@ Public Class EntryEditor
                     If mId <> 0 Then
                         .AddWithValue("", mId)
                     ElseIf AppSettings.ShowParameters Then
-                        dtStamp = CDate(CStr(AppState.ReferenceDate) & "" & Format(Now, AppState.ImportPath))
+                        dtStamp = CDate(CStr(AppState.ReferenceDate) & "" & Format(Now, AppState.ShortTimePattern))
                         dtStamp = AppState.ApplyTimeOffset(dtStamp)
                         .AddWithValue("", DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dtStamp, AppState.ExportPath))))
                         dtStamp = Now
                         dtStamp = AppState.ApplyTimeOffset(dtStamp)
                         .AddWithValue("", DateFormatting.FormatDateRange(dtStamp, CDate(Format(dtStamp, AppState.ExportPath))))
                     Else
-                        .AddWithValue("", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & "" & Format(DateTime.Now, AppState.ImportPath))
-                        .AddWithValue("", DateFormatting.FormatDate(CStr(Now.Date), False, True, True) & "" & Format(DateTime.Now, AppState.ImportPath))
+                        .AddWithValue("", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & "" & Format(DateTime.Now, AppState.ShortTimePattern))
+                        .AddWithValue("", DateFormatting.FormatDate(CStr(Now.Date), False, True, True) & "" & Format(DateTime.Now, AppState.ShortTimePattern))
                     End If
                 End With
                 .ExecuteNonQuery()

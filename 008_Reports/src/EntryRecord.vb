@@ -82,8 +82,8 @@ Public Class EntryRecord
 
             Values.Clear()
             ' The first value joins the formatted reference date, a fixed separator, and the
-            ' current time formatted with the pattern in AppState.ImportPath.
-            Values.Add(Resources2.StringTable.GetString2(40560), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & Resources2.StringTable.GetString2(40564) & Format(DateTime.Now, AppState.ImportPath))
+            ' current time formatted with the pattern in AppState.ShortTimePattern.
+            Values.Add(Resources2.StringTable.GetString2(40560), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & Resources2.StringTable.GetString2(40564) & Format(DateTime.Now, AppState.ShortTimePattern))
             Values.Add(Resources2.StringTable.GetString2(40568), CStr(AppState.ClientModuleId))
             Values.Add(Resources2.StringTable.GetString2(40572), CStr(AppState.ApiTimeout))
             Values.Add(Resources2.StringTable.GetString2(40576), CStr(adjustmentID))

@@ -64,9 +64,9 @@ Partial Public Class FolioForm
         txtUnitName.Tag = _guestCount
         txtNoOfGuest.Text = _guestCount2    'Shows the no. of guest
         ' .Date drops the time of _checkInDate; the time shown comes from _checkInDateTime,
-        ' formatted with AppState.ImportPath.
-        txtDateIn.Text = _checkInDate.Date + Resources2.StringTable.GetString2(345644) + Format(_checkInDateTime, AppState.ImportPath)
-        txtDateOut.Text = _checkOutDate.Date + Resources2.StringTable.GetString2(345648) + Format(_checkOutDateTime, AppState.ImportPath)
+        ' formatted with AppState.ShortTimePattern.
+        txtDateIn.Text = _checkInDate.Date + Resources2.StringTable.GetString2(345644) + Format(_checkInDateTime, AppState.ShortTimePattern)
+        txtDateOut.Text = _checkOutDate.Date + Resources2.StringTable.GetString2(345648) + Format(_checkOutDateTime, AppState.ShortTimePattern)
 
         'resets all the values.
         lblTotalRent.Text = Format(0, AppState.AmountFormat)

@@ -22,16 +22,16 @@ Partial Public Class FolioForm
             End If
 
             ' The entered check-in may not be earlier than the stored check-in date joined to
-            ' _checkInDateTime, which is formatted with the AppState.ImportPath pattern. An equal
+            ' _checkInDateTime, which is formatted with the AppState.ShortTimePattern pattern. An equal
             ' value passes.
-            If CDate(txtDateIn.Text) < CDate(_checkInDate & " " & Format(_checkInDateTime, AppState.ImportPath)) Then
+            If CDate(txtDateIn.Text) < CDate(_checkInDate & " " & Format(_checkInDateTime, AppState.ShortTimePattern)) Then
                 zaldetiaMsgBox.Show("Invalid date and time in.", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
 
             ' The entered check-out may not be later than the stored check-out date and time built
             ' the same way. An equal value passes.
-            If CDate(txtDateOut.Text) > CDate(_checkOutDate & " " & Format(_checkOutDateTime, AppState.ImportPath)) Then
+            If CDate(txtDateOut.Text) > CDate(_checkOutDate & " " & Format(_checkOutDateTime, AppState.ShortTimePattern)) Then
                 zaldetiaMsgBox.Show("Invalid date and time out.", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If

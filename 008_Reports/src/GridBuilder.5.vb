@@ -26,7 +26,7 @@ Partial Public Class GridBuilder
             Dim dtStartMonitoringTime As DateTime
             Dim strCurrentTime As DateTime
             If AppSettings.ShowParameters Then
-                dtStartMonitoringTime = Now.Date & Resources2.StringTable.GetString2(47992) & Format(Now, AppState.ImportPath)
+                dtStartMonitoringTime = Now.Date & Resources2.StringTable.GetString2(47992) & Format(Now, AppState.ShortTimePattern)
                 dtStartMonitoringTime = AppState.ApplyTimeOffset(dtStartMonitoringTime)
                 strCurrentTime = dtStartMonitoringTime.Hour & Resources2.StringTable.GetString2(47996) & dtStartMonitoringTime.Minute & Resources2.StringTable.GetString2(48000)
 

@@ -279,7 +279,7 @@ Public Class GroupAssignForm
                         ' With ShowParameters on, the date and time are each formatted with the
                         ' application's formats, joined, parsed back and shifted by the time
                         ' offset. Otherwise the local time is used without the offset.
-                        mdtmValue = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+                        mdtmValue = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                         mdtmValue = AppState.ApplyTimeOffset(mdtmValue)
                         vFields.Add(Resources2.StringTable.GetString2(133652), DateFormatting.FormatDate(CStr(mdtmValue), False, True, True))
                     Else
@@ -326,7 +326,7 @@ Public Class GroupAssignForm
 
             If AppSettings.ShowParameters Then
                 ' Same processing-date rule as in btnAdd_Click; keep the two in step.
-                mdtmValue = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+                mdtmValue = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                 mdtmValue = AppState.ApplyTimeOffset(mdtmValue)
                 vFields.Add(Resources2.StringTable.GetString2(133680), DateFormatting.FormatDate(CStr(mdtmValue), False, True, True))
             Else

@@ -301,13 +301,13 @@ Partial Public Class GroupBookingForm
 
                 ' With ShowParameters set, the timestamp is rebuilt from the current date
                 ' formatted with AppState.dateFormat plus the current time formatted with
-                ' AppState.ImportPath. It is then shifted by ApplyTimeOffset. Without it, the
+                ' AppState.ShortTimePattern. It is then shifted by ApplyTimeOffset. Without it, the
                 ' local clock is used as is.
                 If AppSettings.ShowParameters Then
 
                     Dim dte As Date
 
-                    dte = CDate(Format(Now(), AppState.dateFormat) & " " & Format(Now(), AppState.ImportPath))
+                    dte = CDate(Format(Now(), AppState.dateFormat) & " " & Format(Now(), AppState.ShortTimePattern))
                     dte = AppState.ApplyTimeOffset(dte)
 
                     vals.Item(130) = dte
@@ -328,7 +328,7 @@ Partial Public Class GroupBookingForm
 
                     ' Joins the reference date with the current clock time. CDate parses the
                     ' joined text, so it must produce a form that CDate accepts.
-                    dte = CDate(AppState.ReferenceDate & " " & Format(Now(), AppState.ImportPath))
+                    dte = CDate(AppState.ReferenceDate & " " & Format(Now(), AppState.ShortTimePattern))
                     dte = AppState.ApplyTimeOffset(dte)
 
                     vals.Item(136) = DateFormatting.FormatDate(dte, False, True, True) & " " & Format(dte, AppState.ExportPath)
@@ -373,7 +373,7 @@ Partial Public Class GroupBookingForm
 
                     Dim dte As Date
 
-                    dte = CDate(AppState.ReferenceDate & " " & Format(Now(), AppState.ImportPath))
+                    dte = CDate(AppState.ReferenceDate & " " & Format(Now(), AppState.ShortTimePattern))
                     dte = AppState.ApplyTimeOffset(dte)
                     vals.Item(148) = DateFormatting.FormatDate(dte, False, True, True) & " " & Format(dte, AppState.ExportPath)
 

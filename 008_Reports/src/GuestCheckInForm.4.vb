@@ -175,12 +175,12 @@ Partial Public Class GuestCheckInForm
                     ' The date and time are formatted to text and parsed back with CDate. Both
                     ' formats must therefore give text the current culture can parse, or the catch
                     ' skips the rest of setup.
-                    _CheckInDateAndTime = CDate(Format(Now, AppState.DateFormat) & " " & Format(Now, AppState.ImportPath))
+                    _CheckInDateAndTime = CDate(Format(Now, AppState.DateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                     _CheckInDateAndTime = AppState.ApplyTimeOffset(_CheckInDateAndTime)
                     .CustomFormat = AppState.ExportPath
                     .Value = _CheckInDateAndTime
                 Else
-                    .CustomFormat = AppState.ImportPath
+                    .CustomFormat = AppState.ShortTimePattern
                     .Value = System.DateTime.Now
                 End If
 
@@ -197,7 +197,7 @@ Partial Public Class GuestCheckInForm
                 .Format = DateTimePickerFormat.Custom
 
                 If AppSettings.ShowParameters Then
-                    _toDayCheckIn = CDate(Format(Now, AppState.DateFormat) & " " & Format(Now, AppState.ImportPath))
+                    _toDayCheckIn = CDate(Format(Now, AppState.DateFormat) & " " & Format(Now, AppState.ShortTimePattern))
 
                     _toDayCheckIn = AppState.ApplyTimeOffset(_toDayCheckIn)
 
@@ -207,7 +207,7 @@ Partial Public Class GuestCheckInForm
                     .Value = CDate(_toDayCheckIn.ToShortDateString & " " & AppState.DefaultCheckOutTime.ToShortTimeString)
 
                 Else
-                    .CustomFormat = AppState.ImportPath
+                    .CustomFormat = AppState.ShortTimePattern
                     .Value = CDate(System.DateTime.Now.Date.ToShortDateString & " " & AppState.DefaultCheckOutTime.ToShortTimeString)
 
                 End If

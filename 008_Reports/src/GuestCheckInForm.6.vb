@@ -75,7 +75,7 @@ Partial Public Class GuestCheckInForm
                     ' The date text, separator and time text are joined into one string and then
                     ' converted to Date by the current culture. If the result cannot be parsed,
                     ' the conversion throws and the remaining items are not set.
-                    Dim arrivalStamp As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(223656) & Format(Now, AppState.ImportPath)
+                    Dim arrivalStamp As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(223656) & Format(Now, AppState.ShortTimePattern)
                     arrivalStamp = AppState.ApplyTimeOffset(arrivalStamp)
                     .Item(130) = arrivalStamp
 
@@ -91,7 +91,7 @@ Partial Public Class GuestCheckInForm
 
                 If AppSettings.ShowParameters = True Then
 
-                    Dim checkStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223660) & Format(Now, AppState.ImportPath)
+                    Dim checkStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223660) & Format(Now, AppState.ShortTimePattern)
                     checkStamp = AppState.ApplyTimeOffset(checkStamp)
                     .Item(136) = DateFormatting.FormatDate(checkStamp, False, True, True) & Resources2.StringTable.GetString2(223664) & Format(checkStamp, AppState.ExportPath)
                 Else
@@ -105,7 +105,7 @@ Partial Public Class GuestCheckInForm
                     ' Uses the same pattern as the check stamp above: build date and time text,
                     ' convert it to Date, apply the time offset, then format it back to text for
                     ' the record.
-                    Dim cancelStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223668) & Format(Now, AppState.ImportPath)
+                    Dim cancelStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223668) & Format(Now, AppState.ShortTimePattern)
                     cancelStamp = AppState.ApplyTimeOffset(cancelStamp)
                     .Item(148) = DateFormatting.FormatDate(cancelStamp, False, True, True) & Resources2.StringTable.GetString2(223672) & Format(cancelStamp, AppState.ExportPath)
                 Else

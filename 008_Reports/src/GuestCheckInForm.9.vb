@@ -363,7 +363,7 @@ Partial Public Class GuestCheckInForm
         Try
             With dtpInTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
 
                 ' A check-in date after AppState.ReferenceDate, or the main form's UseCurrentDate
                 ' flag, takes today's date with the time part of AppState.LastBackupTime. Any
@@ -385,11 +385,11 @@ Partial Public Class GuestCheckInForm
                     timeText = (timeText + Resources2.StringTable.GetString2(224784) + (AppState.LastBackupTime.ToString).Substring(AppState.LastBackupTime.ToString.IndexOf(Resources2.StringTable.GetString2(224788))))
                 Else
                     If AppSettings.ShowParameters = True Then
-                        dateTimeValue = AppState.LastBusinessDate & Resources2.StringTable.GetString2(224792) & Format(Now, AppState.ImportPath)
+                        dateTimeValue = AppState.LastBusinessDate & Resources2.StringTable.GetString2(224792) & Format(Now, AppState.ShortTimePattern)
                         dateTimeValue = AppState.ApplyTimeOffset(dateTimeValue)
                         timeText = dateTimeValue.Date & Resources2.StringTable.GetString2(224796) & Format(dateTimeValue, AppState.ExportPath)
                     Else
-                        timeText = AppState.LastBusinessDate & Resources2.StringTable.GetString2(224800) & Format(System.DateTime.Now, AppState.ImportPath)
+                        timeText = AppState.LastBusinessDate & Resources2.StringTable.GetString2(224800) & Format(System.DateTime.Now, AppState.ShortTimePattern)
                     End If
                 End If
 
@@ -411,7 +411,7 @@ Partial Public Class GuestCheckInForm
         Try
             With dtpOutTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
 
                 ' With hourly rental off, check-out time is the check-in time plus the hours
                 ' spinner, so 14:00 plus 3 gives 17:00. With it on, AppState.DefaultCheckOutTime
@@ -427,7 +427,7 @@ Partial Public Class GuestCheckInForm
 
                     End If
 
-                    out = (out + Resources2.StringTable.GetString2(224816) + Format((dtpInTime.Value.AddHours(Convert.ToDouble(nduNoOfHours.Value))), AppState.ImportPath))
+                    out = (out + Resources2.StringTable.GetString2(224816) + Format((dtpInTime.Value.AddHours(Convert.ToDouble(nduNoOfHours.Value))), AppState.ShortTimePattern))
 
                 Else
                     If AppSettings.ShowParameters = True Then
@@ -439,7 +439,7 @@ Partial Public Class GuestCheckInForm
                         out = (System.DateTime.Now.ToString).Remove((System.DateTime.Now.ToString).IndexOf(Resources2.StringTable.GetString2(224824)))
                     End If
 
-                    out = (out + Resources2.StringTable.GetString2(224828) + Format(AppState.DefaultCheckOutTime, AppState.ImportPath))
+                    out = (out + Resources2.StringTable.GetString2(224828) + Format(AppState.DefaultCheckOutTime, AppState.ShortTimePattern))
                 End If
 
                 .Value = CDate(out)

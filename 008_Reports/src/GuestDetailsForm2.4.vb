@@ -214,13 +214,13 @@ Partial Public Class GuestDetailsForm2
                     ' The date part and time part are formatted separately, joined, and parsed
                     ' back into a Date by implicit conversion, which uses the current culture. The
                     ' time offset is applied after parsing.
-                    Dim tVar_DateTime As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(156648) & Format(Now, AppState.ImportPath)
+                    Dim tVar_DateTime As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(156648) & Format(Now, AppState.ShortTimePattern)
 
                     tVar_DateTime = AppState.ApplyTimeOffset(tVar_DateTime)
                     .CustomFormat = AppState.ExportPath
                     .Value = tVar_DateTime
                 Else
-                    .CustomFormat = AppState.ImportPath
+                    .CustomFormat = AppState.ShortTimePattern
                     .Value = Now
                 End If
             End With
@@ -234,7 +234,7 @@ Partial Public Class GuestDetailsForm2
                 .Format = DateTimePickerFormat.Custom
                 .CustomFormat = Resources2.StringTable.GetString2(156652)
                 If AppSettings.ShowParameters = True Then
-                    Dim tVar_DateTime As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(156656) & Format(Now, AppState.ImportPath)
+                    Dim tVar_DateTime As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(156656) & Format(Now, AppState.ShortTimePattern)
 
                     tVar_DateTime = AppState.ApplyTimeOffset(tVar_DateTime)
                     .CustomFormat = AppState.ExportPath
@@ -242,7 +242,7 @@ Partial Public Class GuestDetailsForm2
                     ' The short date and time strings are re-parsed with the current culture.
                     .Value = CDate(tVar_DateTime.ToShortDateString & Resources2.StringTable.GetString2(156660) & AppState.DefaultCheckOutTime.ToShortTimeString)
                 Else
-                    .CustomFormat = AppState.ImportPath
+                    .CustomFormat = AppState.ShortTimePattern
                     .Value = CDate(Now.Date.ToShortDateString & Resources2.StringTable.GetString2(156664) & AppState.DefaultCheckOutTime.ToShortTimeString)
                 End If
             End With

@@ -399,10 +399,10 @@ Partial Public Class GuestDetailsForm2
 
             If AppSettings.ShowParameters Then
                 Dim stampDate As Date
-                ' Joins the reference date with the current time of day, in the ImportPath format,
+                ' Joins the reference date with the current time of day, in the ShortTimePattern format,
                 ' into one value. This is parsed by CDate, so the result depends on the current
                 ' culture's date parsing.
-                stampDate = CDate(AppState.ReferenceDate & ": " & Format(DateAndTime.Now, AppState.ImportPath))
+                stampDate = CDate(AppState.ReferenceDate & ": " & Format(DateAndTime.Now, AppState.ShortTimePattern))
                 stampDate = AppState.ApplyTimeOffset(stampDate)
                 ' Stored as "<date> - <time>" text, with the time taken from the offset-adjusted
                 ' value.

@@ -245,7 +245,7 @@ Partial Public Class GuestFolioForm2
 
                     With .Parameters
                         .AddWithValue(StringTable.GetString2(147596), AppSettings.ShowParameters)
-                        ldtGroupCheckInDate = Format(Now, AppState.dateFormat) & StringTable.GetString2(147600) & Format(Now, AppState.ImportPath)
+                        ldtGroupCheckInDate = Format(Now, AppState.dateFormat) & StringTable.GetString2(147600) & Format(Now, AppState.ShortTimePattern)
                         ldtGroupCheckInDate = AppState.ApplyTimeOffset(ldtGroupCheckInDate)
                         .AddWithValue(StringTable.GetString2(147604), DateFormatting.FormatDate(ldtGroupCheckInDate, False, True, True) & StringTable.GetString2(147608) & Format(ldtGroupCheckInDate, AppState.ExportPath))
                         .AddWithValue(StringTable.GetString2(147612), _bookingId)

@@ -341,12 +341,12 @@ Partial Public Class GuestFolioForm2
 
                 .Item(120) = CStr(1)
 
-                ' Builds today's date in dateFormat plus the current time in ImportPath, then
+                ' Builds today's date in dateFormat plus the current time in ShortTimePattern, then
                 ' parses it with CDate. The joined text must parse under the current culture, or
                 ' the catch runs and the later items are not written.
                 If AppSettings.ShowParameters Then
                     Dim datNewDate As DateTime
-                    datNewDate = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145628) & Format(Now, AppState.ImportPath))
+                    datNewDate = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145628) & Format(Now, AppState.ShortTimePattern))
                     datNewDate = AppState.ApplyTimeOffset(datNewDate)
                     .Item(130) = CStr(datNewDate)
                 Else
@@ -358,7 +358,7 @@ Partial Public Class GuestFolioForm2
                 If AppSettings.ShowParameters Then
                     ' Combines the date of LastBusinessDate with the current clock time before the
                     ' offset is applied.
-                    datPaidDate = CDate(CStr(AppState.LastBusinessDate) & Resources2.StringTable.GetString2(145632) & Format(Now, AppState.ImportPath))
+                    datPaidDate = CDate(CStr(AppState.LastBusinessDate) & Resources2.StringTable.GetString2(145632) & Format(Now, AppState.ShortTimePattern))
                     datPaidDate = AppState.ApplyTimeOffset(datPaidDate)
                     .Item(136) = DateFormatting.FormatDate(datPaidDate, False, True, True) & Resources2.StringTable.GetString2(145636) & Format$(datPaidDate, AppState.ExportPath)
                 Else
@@ -370,7 +370,7 @@ Partial Public Class GuestFolioForm2
                 .Item(145) = CStr(AppState.ClientModuleId)
                 If AppSettings.ShowParameters Then
                     ' Same pattern with ReferenceDate as the date part.
-                    dtpMaxDate = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(145648) & Format(Now, AppState.ImportPath))
+                    dtpMaxDate = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(145648) & Format(Now, AppState.ShortTimePattern))
                     dtpMaxDate = AppState.ApplyTimeOffset(dtpMaxDate)
                     .Item(148) = DateFormatting.FormatDate(dtpMaxDate, False, True, True) & Resources2.StringTable.GetString2(145652) & Format$(dtpMaxDate, AppState.ExportPath)
                 Else
@@ -438,14 +438,14 @@ Partial Public Class GuestFolioForm2
             End If
             With dtpInTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
             End With
 
             ' The dates are compared as formatted strings, so the result follows date order only
             ' when FormatDate's output sorts that way.
             If DateFormatting.FormatDate(dtpInDate.Value, False, True, True) > DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) Then
                 If AppSettings.ShowParameters Then
-                    dtmNew = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145680) & Format(Now, AppState.ImportPath))
+                    dtmNew = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145680) & Format(Now, AppState.ShortTimePattern))
                     dtmNew = AppState.ApplyTimeOffset(dtmNew)
                     ' Takes the current date-time text up to a table separator, then appends the
                     ' tail of LastBackupTime from its separator. If either separator is missing,
@@ -458,7 +458,7 @@ Partial Public Class GuestFolioForm2
                 _currencyCode = _currencyCode & Resources2.StringTable.GetString2(145692) & AppState.LastBackupTime.ToString.Substring(AppState.LastBackupTime.ToString.IndexOf(Resources2.StringTable.GetString2(145696)))
             Else
                 If AppSettings.ShowParameters Then
-                    dtmIn = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145700) & Format(Now, AppState.ImportPath))
+                    dtmIn = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145700) & Format(Now, AppState.ShortTimePattern))
                     dtmIn = AppState.ApplyTimeOffset(dtmIn)
                     ' The DateTime is stored as culture text and parsed back at the end, which
                     ' drops fractions of a second.
@@ -488,11 +488,11 @@ Partial Public Class GuestFolioForm2
             End If
             With dtpOutTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
             End With
 
             If AppSettings.ShowParameters Then
-                dtmOut = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145708) & Format(Now, AppState.ImportPath))
+                dtmOut = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(145708) & Format(Now, AppState.ShortTimePattern))
                 dtmOut = AppState.ApplyTimeOffset(dtmOut)
                 _bookingReference = dtmOut.ToString.Remove(dtmOut.ToString.IndexOf(Resources2.StringTable.GetString2(145712)))
             Else

@@ -311,7 +311,7 @@ Partial Public Class GuestFolioForm2
 						' and time text and then shifted by ApplyTimeOffset. Otherwise the raw
 						' current time is used with no offset.
 						If AppSettings.ShowParameters Then
-							dtmOut = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(146592) & Format(Now, AppState.ImportPath))
+							dtmOut = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(146592) & Format(Now, AppState.ShortTimePattern))
 							dtmOut = AppState.ApplyTimeOffset(dtmOut)
 							.Item(130) = dtmOut
 						Else
@@ -323,7 +323,7 @@ Partial Public Class GuestFolioForm2
 						If AppSettings.ShowParameters Then
 							' This combines the last business date with the current clock time
 							' rather than today's date.
-							dtmRef = CDate(AppState.LastBusinessDate & StringTable.GetString2(146596) & Format(Now, AppState.ImportPath))
+							dtmRef = CDate(AppState.LastBusinessDate & StringTable.GetString2(146596) & Format(Now, AppState.ShortTimePattern))
 							dtmRef = AppState.ApplyTimeOffset(dtmRef)
 							.Item(136) = DateFormatting.FormatDate(CStr(dtmRef), False, True, True) & StringTable.GetString2(146600) & Format(dtmRef, AppState.ExportPath)
 						Else
@@ -345,7 +345,7 @@ Partial Public Class GuestFolioForm2
 						.Item(143) = 0
 						.Item(145) = AppState.ClientModuleId
 						If AppSettings.ShowParameters Then
-							dtmSet = CDate(AppState.ReferenceDate & StringTable.GetString2(146612) & Format(Now, AppState.ImportPath))
+							dtmSet = CDate(AppState.ReferenceDate & StringTable.GetString2(146612) & Format(Now, AppState.ShortTimePattern))
 							dtmSet = AppState.ApplyTimeOffset(dtmSet)
 							.Item(148) = DateFormatting.FormatDate(CStr(dtmSet), False, True, True) & StringTable.GetString2(146616) & Format(dtmSet, AppState.ExportPath)
 						Else

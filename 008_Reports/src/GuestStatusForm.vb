@@ -461,7 +461,7 @@ Public Class GuestStatusForm
 
                 ' Rows - 3 is the first row after the report rows, which is the row given the
                 ' 40-pixel height above.
-                .Cell(.Rows - 3, 1).Text = "Print by" & ": " & AppState.DisabledMessage & " " & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(System.DateTime.Now, AppState.ImportPath)
+                .Cell(.Rows - 3, 1).Text = "Print by" & ": " & AppState.DisabledMessage & " " & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(System.DateTime.Now, AppState.ShortTimePattern)
 
                 .Cell(headerRow, 1).Alignment = FlexCell.AlignmentEnum.RightCenter
                 .Cell(headerRow, 2).Alignment = FlexCell.AlignmentEnum.RightCenter

@@ -781,7 +781,7 @@ Public Class LostItemForm
                         ' The string is converted implicitly into a DateTime, so it must form a
                         ' parseable date and time. Otherwise the cast throws and is reported
                         ' through the handler.
-                        _textDate = CStr(AppState.ReferenceDate) & GetString2(170564) & Format$(Now, AppState.ImportPath)
+                        _textDate = CStr(AppState.ReferenceDate) & GetString2(170564) & Format$(Now, AppState.ShortTimePattern)
                         _textDate = AppState.ApplyTimeOffset(_textDate)
                         .Add(11, CStr(_textDate.Date) & GetString2(170568) & Format$(_textDate, GetString2(170572)))
                     Else

@@ -445,7 +445,7 @@ Partial Public Class MessageBookForm
               If AppSettings.ShowParameters Then
                   ' The combined date and time string is converted to Date implicitly, so it is
                   ' parsed with the current culture.
-                  Dim msgTime As Date = Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath)
+                  Dim msgTime As Date = Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern)
                   msgTime = AppState.ApplyTimeOffset(msgTime)
                   .Value = msgTime
               Else

@@ -692,7 +692,7 @@ Public Class MonthlyReport
                 .Cell(.Rows - 4, 1).WrapText = True
 
                 'footer remarks
-                .Cell(.Rows - 4, 1).Text = "Printed by: " & AppState.DisabledMessage & ". On " & Format(Date.Now, AppState.dateFormat) & " at " & Format(Date.Now, AppState.ImportPath)
+                .Cell(.Rows - 4, 1).Text = "Printed by: " & AppState.DisabledMessage & ". On " & Format(Date.Now, AppState.dateFormat) & " at " & Format(Date.Now, AppState.ShortTimePattern)
                 .Cell(.Rows - 4, 1).FontBold = True
 
                 ' The headings go on grid row 8, and the loop below merges each one with row 9 so

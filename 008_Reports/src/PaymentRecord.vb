@@ -662,15 +662,15 @@ Public Class PaymentRecord
                     .AddWithValue(StringTable.GetString2(8420), AppState.ClientModuleId)
                     If AppSettings.ShowParameters Then
                         ' The text is turned into a Date using the current culture, so
-                        ' AppState.ReferenceDate and the AppState.ImportPath time format must
+                        ' AppState.ReferenceDate and the AppState.ShortTimePattern time format must
                         ' combine into text that culture can parse.
-                        dtmDate = AppState.ReferenceDate & StringTable.GetString2(8424) & Format(Now, AppState.ImportPath)
+                        dtmDate = AppState.ReferenceDate & StringTable.GetString2(8424) & Format(Now, AppState.ShortTimePattern)
                         dtmDate = AppState.ApplyTimeOffset(dtmDate)
                         ' Only the time of the offset value is sent. The date part is
                         ' AppState.ReferenceDate as it stands.
                         .AddWithValue(StringTable.GetString2(8428), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & StringTable.GetString2(8432) & Format(dtmDate, AppState.ExportPath))
 
-                        dtmDate = Now.Date & StringTable.GetString2(8436) & Format(Now, AppState.ImportPath)
+                        dtmDate = Now.Date & StringTable.GetString2(8436) & Format(Now, AppState.ShortTimePattern)
                         dtmDate = AppState.ApplyTimeOffset(dtmDate)
                         .AddWithValue(StringTable.GetString2(8440), DateFormatting.FormatDate(dtmDate, False, True, True) & StringTable.GetString2(8444) & Format(dtmDate, AppState.ExportPath))
                     Else
@@ -755,7 +755,7 @@ Public Class PaymentRecord
                     ' transaction date is sent.
                     If AppSettings.ShowParameters Then
                         'Date plus Time
-                        dtmOrderDate = Format(mdtmTransactionDate, AppState.dateFormat) & StringTable.GetString2(8540) & Format(Now, AppState.ImportPath)
+                        dtmOrderDate = Format(mdtmTransactionDate, AppState.dateFormat) & StringTable.GetString2(8540) & Format(Now, AppState.ShortTimePattern)
                         dtmOrderDate = AppState.ApplyTimeOffset(dtmOrderDate)
 
                         .AddWithValue(StringTable.GetString2(8544), DateFormatting.FormatDate(dtmOrderDate, False, True, True) & StringTable.GetString2(8548) & Format(dtmOrderDate, AppState.ExportPath))

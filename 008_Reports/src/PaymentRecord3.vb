@@ -341,7 +341,7 @@ Public Class PaymentRecord3
                     .Clear()
                     .AddWithValue(StringTable.GetString2(25260), pId)
                     .AddWithValue(StringTable.GetString2(25264), AppSettings.ShowParameters)
-                    dtValue = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(25268) & Format(Now, AppState.ImportPath))
+                    dtValue = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(25268) & Format(Now, AppState.ShortTimePattern))
                     dtValue = AppState.ApplyTimeOffset(dtValue)
                     .AddWithValue(StringTable.GetString2(25272), DateFormatting.FormatDate(CStr(dtValue), False, True, True) & StringTable.GetString2(25276) & Format(dtValue, AppState.ExportPath))
                     .AddWithValue(StringTable.GetString2(25280), _userName)
@@ -583,7 +583,7 @@ Public Class PaymentRecord3
                     .AddWithValue(StringTable.GetString2(25588), _sequenceNumber)
                     If pIsUpdate Then
                         If AppSettings.ShowParameters Then
-                            dtValue = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(25592) & Format(Now, AppState.ImportPath))
+                            dtValue = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(25592) & Format(Now, AppState.ShortTimePattern))
                             dtValue = AppState.ApplyTimeOffset(dtValue)
                             .AddWithValue(StringTable.GetString2(25596), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dtValue, AppState.ExportPath))))
                             dtValue = Now
@@ -643,7 +643,7 @@ Public Class PaymentRecord3
                     With .Parameters
                         .Clear()
                         .AddWithValue(StringTable.GetString2(25664), AppSettings.ShowParameters)
-                        dtValue = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(25668) & Format(Now, AppState.ImportPath))
+                        dtValue = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(25668) & Format(Now, AppState.ShortTimePattern))
                         dtValue = AppState.ApplyTimeOffset(dtValue)
                         .AddWithValue(StringTable.GetString2(25672), DateFormatting.FormatDate(CStr(dtValue), False, True, True) & StringTable.GetString2(25676) & Format(dtValue, AppState.ExportPath))
                         .AddWithValue(StringTable.GetString2(25680), _userName)
@@ -862,7 +862,7 @@ Public Class PaymentRecord3
                     .AddWithValue(StringTable.GetString2(26032), 1)
                     .AddWithValue(StringTable.GetString2(26036), _sequenceNumber)
                     If AppSettings.ShowParameters Then
-                        dtValue = CDate(CStr(AppState.ReferenceDate.Date) & StringTable.GetString2(26040) & Format(Now, AppState.ImportPath))
+                        dtValue = CDate(CStr(AppState.ReferenceDate.Date) & StringTable.GetString2(26040) & Format(Now, AppState.ShortTimePattern))
                         dtValue = AppState.ApplyTimeOffset(dtValue)
                         .AddWithValue(StringTable.GetString2(26044), DateFormatting.FormatDateRange(AppState.ReferenceDate, dtValue))
                         dtValue = Now

@@ -293,7 +293,7 @@ Public Class PaymentRecord4
                     .AddWithValue(Resources2.StringTable.GetString2(1244), mStatusCode)
                     If AppSettings.ShowParameters = True Then
                         Dim dtmDateReceived As DateTime
-                        dtmDateReceived = Format(mTransactionDate, AppState.dateFormat) & Resources2.StringTable.GetString2(1248) & Format(Now, AppState.ImportPath)
+                        dtmDateReceived = Format(mTransactionDate, AppState.dateFormat) & Resources2.StringTable.GetString2(1248) & Format(Now, AppState.ShortTimePattern)
                         dtmDateReceived = AppState.ApplyTimeOffset(dtmDateReceived)
                         .AddWithValue(Resources2.StringTable.GetString2(1252), DateFormatting.FormatDate(CType(dtmDateReceived, String), False, True, True) & Resources2.StringTable.GetString2(1256) & Format(dtmDateReceived, AppState.ExportPath))
                     Else

@@ -319,7 +319,7 @@ Public Class PaymentRecord5
                     .AddWithValue(Resources2.StringTable.GetString2(1988), miTransactionType)
                     .AddWithValue(Resources2.StringTable.GetString2(1992), miBatchNumber)
                     If AppSettings.ShowParameters Then
-                        ldtPostedDate = CDate(Format(mdtTransactionDate, AppState.dateFormat) & Resources2.StringTable.GetString2(1996) & Format(Now, AppState.ImportPath))
+                        ldtPostedDate = CDate(Format(mdtTransactionDate, AppState.dateFormat) & Resources2.StringTable.GetString2(1996) & Format(Now, AppState.ShortTimePattern))
                         ldtPostedDate = AppState.ApplyTimeOffset(ldtPostedDate)
                         .AddWithValue(Resources2.StringTable.GetString2(2000), DateFormatting.FormatDateRange(mdtTransactionDate, ldtPostedDate))
                     Else

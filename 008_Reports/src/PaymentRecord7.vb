@@ -485,15 +485,15 @@ Partial Public Class PaymentRecord7
                     ' ProcessingDate must carry no time of day. CStr then yields the date alone,
                     ' so the appended time text still parses as one value. A date that already has
                     ' a time makes this CDate fail, and the whole payment is reported as an error.
-                    _BatchDate = CDate(CStr(ProcessingDate) & StringTable.GetString2(2688) & Format(Now, AppState.ImportPath))
+                    _BatchDate = CDate(CStr(ProcessingDate) & StringTable.GetString2(2688) & Format(Now, AppState.ShortTimePattern))
                     _BatchDate = AppState.ApplyTimeOffset(_BatchDate)
                     ' The end of each range is read back through the ExportPath format, so it
                     ' keeps only the precision that format keeps.
                     .Parameters.AddWithValue(StringTable.GetString2(2692), DateFormatting.FormatDateRange(ProcessingDate, CDate(Format(_BatchDate, AppState.ExportPath))))
-                    _BatchDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(2696) & Format(Now, AppState.ImportPath))
+                    _BatchDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(2696) & Format(Now, AppState.ShortTimePattern))
                     _BatchDate = AppState.ApplyTimeOffset(_BatchDate)
                     .Parameters.AddWithValue(StringTable.GetString2(2700), DateFormatting.FormatDateRange(_BatchDate, CDate(Format(_BatchDate, AppState.ExportPath))))
-                    _BatchDate = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(2704) & Format(Now, AppState.ImportPath))
+                    _BatchDate = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(2704) & Format(Now, AppState.ShortTimePattern))
                     _BatchDate = AppState.ApplyTimeOffset(_BatchDate)
                     .Parameters.AddWithValue(StringTable.GetString2(2708), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(_BatchDate, AppState.ExportPath))))
                 Else
@@ -540,14 +540,14 @@ Partial Public Class PaymentRecord7
                     .AddWithValue(StringTable.GetString2(2740), IIf(mAddressID > 0, mAddressID, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(2744), AppState.ClientModuleId)
                     If AppSettings.ShowParameters Then
-                        _LogDate = CDate(CStr(mPayDate) & StringTable.GetString2(2748) & Format(Now, AppState.ImportPath))
+                        _LogDate = CDate(CStr(mPayDate) & StringTable.GetString2(2748) & Format(Now, AppState.ShortTimePattern))
                         _LogDate = AppState.ApplyTimeOffset(_LogDate)
                         ' This compares the two formatted texts as strings. It orders them as
                         ' dates only if FormatDate puts the year first. When the shifted time
                         ' lands after the reference date, the pay date is kept and only the
                         ' shifted time of day is used.
                         If DateFormatting.FormatDate(CStr(_LogDate), False, True, True) > DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                            _LogDate = CDate(CStr(mPayDate) & StringTable.GetString2(2752) & Format(_LogDate, AppState.ImportPath))
+                            _LogDate = CDate(CStr(mPayDate) & StringTable.GetString2(2752) & Format(_LogDate, AppState.ShortTimePattern))
                         End If
                         .AddWithValue(StringTable.GetString2(2756), DateFormatting.FormatDate(CStr(_LogDate), False, True, True) & StringTable.GetString2(2760) & Format(_LogDate, AppState.ExportPath))
                     Else
@@ -1033,7 +1033,7 @@ Partial Public Class PaymentRecord7
                     .AddWithValue(StringTable.GetString2(3804), AppSettings.ShowParameters)
                     ' Today's date and time of day are joined and then shifted, so the offset can
                     ' move the value into another day.
-                    _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(3808) & Format(Now, AppState.ImportPath))
+                    _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(3808) & Format(Now, AppState.ShortTimePattern))
                     _CurrentDate = AppState.ApplyTimeOffset(_CurrentDate)
                     .AddWithValue(StringTable.GetString2(3812), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(3816) & Format(_CurrentDate, AppState.ExportPath))
                     .AddWithValue(StringTable.GetString2(3820), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
@@ -1102,7 +1102,7 @@ Partial Public Class PaymentRecord7
                 .Parameters.Clear()
                 With .Parameters
                     If AppSettings.ShowParameters Then
-                        _LogDate = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(3892) & Format(Now, AppState.ImportPath))
+                        _LogDate = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(3892) & Format(Now, AppState.ShortTimePattern))
                         _LogDate = AppState.ApplyTimeOffset(_LogDate)
                         .AddWithValue(StringTable.GetString2(3896), DateFormatting.FormatDateRange(AppState.ReferenceDate, _LogDate))
                     Else
@@ -1145,7 +1145,7 @@ Partial Public Class PaymentRecord7
                 .CommandType = CommandType.StoredProcedure
                 .Parameters.Clear()
                 .Parameters.AddWithValue(StringTable.GetString2(3948), AppSettings.ShowParameters)
-                _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(3952) & Format(Now, AppState.ImportPath))
+                _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(3952) & Format(Now, AppState.ShortTimePattern))
                 _CurrentDate = AppState.ApplyTimeOffset(_CurrentDate)
                 .Parameters.AddWithValue(StringTable.GetString2(3956), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(3960) & Format(_CurrentDate, AppState.ExportPath))
                 .Parameters.AddWithValue(StringTable.GetString2(3964), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
@@ -1303,7 +1303,7 @@ Partial Public Class PaymentRecord7
                 .CommandType = CommandType.StoredProcedure
                 .Parameters.Clear()
                 .Parameters.AddWithValue(StringTable.GetString2(4124), AppSettings.ShowParameters)
-                _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(4128) & Format(Now, AppState.ImportPath))
+                _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(4128) & Format(Now, AppState.ShortTimePattern))
                 _CurrentDate = AppState.ApplyTimeOffset(_CurrentDate)
                 .Parameters.AddWithValue(StringTable.GetString2(4132), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(4136) & Format(_CurrentDate, AppState.ExportPath))
                 .Parameters.AddWithValue(StringTable.GetString2(4140), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))

@@ -497,9 +497,9 @@ Public Class PaymentReportForm3
                         drNew(StringTable.GetString2(377284)) = IIf(dtr(StringTable.GetString2(377288)) = "", "", DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377292))), True, True, False))
                         drNew(StringTable.GetString2(377296)) = dtr(StringTable.GetString2(377300))
                         drNew(StringTable.GetString2(377304)) = dtr(StringTable.GetString2(377308))
-                        ' The time part is formatted with AppState.ImportPath as the format
+                        ' The time part is formatted with AppState.ShortTimePattern as the format
                         ' pattern.
-                        drNew(StringTable.GetString2(377312)) = DateFormatting.FormatDate(DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377316))), False, True, True), True, False, True) & StringTable.GetString2(377320) & Format(dtr(StringTable.GetString2(377324)), AppState.ImportPath)
+                        drNew(StringTable.GetString2(377312)) = DateFormatting.FormatDate(DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377316))), False, True, True), True, False, True) & StringTable.GetString2(377320) & Format(dtr(StringTable.GetString2(377324)), AppState.ShortTimePattern)
 
                         If DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377328))), False, True, True) >= DateFormatting.FormatDate(CStr(Me.dtpFrom.Value), False, True, True) And DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377332))), False, True, True) <= DateFormatting.FormatDate(CStr(Me.dtpTo.Value), False, True, True) Then
                             amountUntrackedTotal = amountUntrackedTotal + dtr(StringTable.GetString2(377336))
@@ -558,7 +558,7 @@ Public Class PaymentReportForm3
                         drNew(StringTable.GetString2(377556)) = IIf(dtr(StringTable.GetString2(377560)) = "", "", DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377564))), True, True, False))
                         drNew(StringTable.GetString2(377568)) = dtr(StringTable.GetString2(377572))
                         drNew(StringTable.GetString2(377576)) = dtr(StringTable.GetString2(377580))
-                        drNew(StringTable.GetString2(377584)) = DateFormatting.FormatDate(DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377588))), False, True, True), True, False, True) & StringTable.GetString2(377592) & Format(dtr(StringTable.GetString2(377596)), AppState.ImportPath)
+                        drNew(StringTable.GetString2(377584)) = DateFormatting.FormatDate(DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(377588))), False, True, True), True, False, True) & StringTable.GetString2(377592) & Format(dtr(StringTable.GetString2(377596)), AppState.ShortTimePattern)
                         drNew(StringTable.GetString2(377600)) = 0
 
                         If dtr(StringTable.GetString2(377604)) = gEnumPaymentCategorys.CreditCard Or dtr(StringTable.GetString2(377608)) = gEnumPaymentCategorys.DirectDebit Then
@@ -695,7 +695,7 @@ Public Class PaymentReportForm3
                         drWriteOff(StringTable.GetString2(378136)) = drNew(StringTable.GetString2(378140))
                         drWriteOff(StringTable.GetString2(378144)) = drNew(StringTable.GetString2(378148))
                         drWriteOff(StringTable.GetString2(378152)) = drNew(StringTable.GetString2(378156))
-                        drWriteOff(StringTable.GetString2(378160)) = DateFormatting.FormatDate(DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(378164))), False, True, True), True, False, True) & StringTable.GetString2(378168) & Format(dtr(StringTable.GetString2(378172)), AppState.ImportPath)
+                        drWriteOff(StringTable.GetString2(378160)) = DateFormatting.FormatDate(DateFormatting.FormatDate(CStr(dtr(StringTable.GetString2(378164))), False, True, True), True, False, True) & StringTable.GetString2(378168) & Format(dtr(StringTable.GetString2(378172)), AppState.ShortTimePattern)
                         drWriteOff(StringTable.GetString2(378176)) = drNew(StringTable.GetString2(378180))
                         ' Writes the negated amount into the write-off row's category column and
                         ' adjusts the matching running total.

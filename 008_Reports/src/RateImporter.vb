@@ -459,14 +459,14 @@ Public Class RateImporter
                                 .Item(88) = CStr(AppState.GenerateUniqueCode())
 
                                 If AppSettings.ShowParameters Then
-                                    lcTime1 = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(35904) & Format(Now, AppState.ImportPath))
+                                    lcTime1 = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(35904) & Format(Now, AppState.ShortTimePattern))
                                     lcTime1 = AppState.ApplyTimeOffset(lcTime1)
                                     .Item(130) = CStr(lcTime1)
                                 Else
                                     .Item(130) = CStr(DateTime.Now)
                                 End If
 
-                                .Item(131) = CStr(AppState.ReferenceDate) & StringTable.GetString2(35908) & Format(Now, AppState.ImportPath)
+                                .Item(131) = CStr(AppState.ReferenceDate) & StringTable.GetString2(35908) & Format(Now, AppState.ShortTimePattern)
                                 .Item(134) = CStr(AppState.ClientModuleId)
                                 .Item(135) = CStr(AppState.ClientModuleId)
                                 .Item(136) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
@@ -477,7 +477,7 @@ Public Class RateImporter
                                 .Item(143) = CStr(0)
 
                                 If AppSettings.ShowParameters Then
-                                    lcTime2 = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(35912) & Format(Now, AppState.ImportPath))
+                                    lcTime2 = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(35912) & Format(Now, AppState.ShortTimePattern))
                                     lcTime2 = AppState.ApplyTimeOffset(lcTime2)
                                     .Item(148) = DateFormatting.FormatDate(CStr(lcTime2), False, True, True) & StringTable.GetString2(35916) & Format(lcTime2, AppState.ExportPath)
                                 Else

@@ -379,9 +379,9 @@ Public Class DocumentRecord
                     ' The change type is always sent as 1 by this method.
                     .AddWithValue(Labels.GetLabel("changeType"), 1)
                     .AddWithValue(Labels.GetLabel("UNIID"), AppState.ClientModuleId)
-                    ' The current time is formatted with AppState.ImportPath as its format
+                    ' The current time is formatted with AppState.ShortTimePattern as its format
                     ' string and appended after the separator.
-                    .AddWithValue(Labels.GetLabel("lastEdit"), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & Labels.GetLabel("dateTimeSeparator") & Format(DateTime.Now, AppState.ImportPath))
+                    .AddWithValue(Labels.GetLabel("lastEdit"), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & Labels.GetLabel("dateTimeSeparator") & Format(DateTime.Now, AppState.ShortTimePattern))
                     .AddWithValue(Labels.GetLabel("endDate"), DateFormatting.FormatDateRange(Now, Now))
                     .AddWithValue(Labels.GetLabel("returnValue"), 0).Direction = ParameterDirection.Output
                     .AddWithValue(Labels.GetLabel("msg"), 0).Direction = ParameterDirection.Output

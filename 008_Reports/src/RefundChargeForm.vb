@@ -350,11 +350,11 @@ Public Class RefundChargeForm
                     .Parameters.Clear()
                     With .Parameters
                         ' With ShowParameters set, the transaction date is the reference date
-                        ' joined to the current clock time in the AppState.ImportPath format, then
+                        ' joined to the current clock time in the AppState.ShortTimePattern format, then
                         ' shifted by ApplyTimeOffset. Otherwise it spans the reference date to
                         ' now.
                         If AppSettings.ShowParameters Then
-                            dParamDate = CDate(AppState.ReferenceDate & " " & Format(Now, AppState.ImportPath))
+                            dParamDate = CDate(AppState.ReferenceDate & " " & Format(Now, AppState.ShortTimePattern))
                             dParamDate = AppState.ApplyTimeOffset(dParamDate)
                             .AddWithValue("@TranDate", DateFormatting.FormatDateRange(dParamDate, dParamDate))
                         Else

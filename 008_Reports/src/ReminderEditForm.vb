@@ -94,7 +94,7 @@ Public Class ReminderEditForm
                 If AppSettings.ShowParameters Then
                     ' Today's date and the current clock are rendered and parsed as text, then
                     ' shifted by ApplyTimeOffset.
-                    Dim adjustedTime As DateTime = CDate(Format$(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(196204) & Format$(Now, AppState.ImportPath))
+                    Dim adjustedTime As DateTime = CDate(Format$(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(196204) & Format$(Now, AppState.ShortTimePattern))
                     adjustedTime = AppState.ApplyTimeOffset(adjustedTime)
                     .Value = adjustedTime
                 Else

@@ -264,9 +264,9 @@ Public Class ReportController
             ' The date object gets only the date part in AppState.dateFormat. If either name
             ' is not a text object, the Nothing return makes .Text throw, and that is logged.
             FindTextObject(ldate, rptDoc).Text = Format(tstart.Date, AppState.dateFormat)
-            ' The value of AppState.ImportPath is used as the Format pattern for the time
+            ' The value of AppState.ShortTimePattern is used as the Format pattern for the time
             ' text.
-            FindTextObject(ltime, rptDoc).Text = Format(tstart, AppState.ImportPath)
+            FindTextObject(ltime, rptDoc).Text = Format(tstart, AppState.ShortTimePattern)
         Catch ex As Exception
             AppState.HandleError(Me.ToString & GetString2(266120), ex.Message, "")
         End Try

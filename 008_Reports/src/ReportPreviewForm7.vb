@@ -116,11 +116,11 @@ Public Class ReportPreviewForm7
                     ' With ShowParameters the stamp joins the reference date with the current time
                     ' of day and passes it through ApplyTimeOffset. The other branch applies no
                     ' offset.
-                    dDate = CDate(CStr(AppState.ReferenceDate) & " " & Format(Now, AppState.ImportPath))
+                    dDate = CDate(CStr(AppState.ReferenceDate) & " " & Format(Now, AppState.ShortTimePattern))
                     dDate = AppState.ApplyTimeOffset(dDate)
                     .FindTextObject("Textcacul", rpt).Text = "X" & Format(dDate, AppState.dateFormat) & " " & Format(dDate, AppState.ExportPath)
                 Else
-                    .FindTextObject("Textcacul", rpt).Text = "X" & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath)
+                    .FindTextObject("Textcacul", rpt).Text = "X" & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern)
                 End If
                 .FindTextObject("TextSubject1", rpt).Text = Replace(.FindTextObject("TextSubject1", rpt).Text, "< sss >", AppState.AppName, 1, -1, CompareMethod.Binary)
                 ' This reads TextSubject1 after its placeholder was replaced above, so swapping

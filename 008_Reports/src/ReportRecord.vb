@@ -115,7 +115,7 @@ Public Class ReportRecord
                     ' then shifted by ApplyTimeOffset. The current culture must be able to parse
                     ' the formatted text, or the conversion throws and the save returns False.
                     If AppSettings.ShowParameters = True Then
-                        modifiedDate = Now.Date & " " & Format(Now, AppState.ImportPath)
+                        modifiedDate = Now.Date & " " & Format(Now, AppState.ShortTimePattern)
                         modifiedDate = AppState.ApplyTimeOffset(modifiedDate)
                         .AddWithValue("@modifiedDate", DateFormatting.FormatDate(CStr(modifiedDate), False, True, True) & " " & Format(modifiedDate, AppState.ExportPath))
                     Else
@@ -927,7 +927,7 @@ Public Class ReportRecord
                     ' The date text is concatenated and converted implicitly to Date, so the
                     ' current culture must be able to parse the formatted text, or the conversion
                     ' throws.
-                    codeDate = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(6840) & Format(Now, AppState.ImportPath)
+                    codeDate = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(6840) & Format(Now, AppState.ShortTimePattern)
                     codeDate = AppState.ApplyTimeOffset(codeDate)
                     .AddWithValue(Resources2.StringTable.GetString2(6844), DateFormatting.FormatDate(CStr(codeDate), False, True, True) & Resources2.StringTable.GetString2(6848) & Format(codeDate, AppState.ExportPath))
                     .AddWithValue(Resources2.StringTable.GetString2(6852), codeType)

@@ -33,7 +33,7 @@ Public Class ReportService
                 With .Parameters
                     .Clear()
                     .AddWithValue(Resources2.StringTable.GetString2(50132), AppSettings.ShowParameters)
-                    Dim dtNow As Date = Format(Now(), AppState.dateFormat) & Resources2.StringTable.GetString2(50136) & Format(Now(), AppState.ImportPath)
+                    Dim dtNow As Date = Format(Now(), AppState.dateFormat) & Resources2.StringTable.GetString2(50136) & Format(Now(), AppState.ShortTimePattern)
                     dtNow = AppState.ApplyTimeOffset(dtNow)
                     .AddWithValue(Resources2.StringTable.GetString2(50140), DateFormatting.FormatDate(dtNow) & Resources2.StringTable.GetString2(50144) & Format(dtNow, AppState.ExportPath))
                     .AddWithValue(Resources2.StringTable.GetString2(50148), DateFormatting.FormatDate(dtFinalized.AddDays(-1)))
@@ -502,10 +502,10 @@ Public Class ReportService
                         .AddWithValue(Resources2.StringTable.GetString2(50500), AppState.ClientModuleId)
                         .AddWithValue(Resources2.StringTable.GetString2(50504), 0)
                         If AppSettings.ShowParameters Then
-                            dtDate = Format(Now(), AppState.dateFormat) & Resources2.StringTable.GetString2(50508) & Format(Now(), AppState.ImportPath)
+                            dtDate = Format(Now(), AppState.dateFormat) & Resources2.StringTable.GetString2(50508) & Format(Now(), AppState.ShortTimePattern)
                             dtDate = AppState.ApplyTimeOffset(dtDate)
                             .AddWithValue(Resources2.StringTable.GetString2(50512), DateFormatting.FormatDateRange(dtDate, Format(dtDate, AppState.ExportPath)))
-                            dtDate = AppState.ReferenceDate & Resources2.StringTable.GetString2(50516) & Format(Now(), AppState.ImportPath)
+                            dtDate = AppState.ReferenceDate & Resources2.StringTable.GetString2(50516) & Format(Now(), AppState.ShortTimePattern)
                             dtDate = AppState.ApplyTimeOffset(dtDate)
                             .AddWithValue(Resources2.StringTable.GetString2(50520), DateFormatting.FormatDateRange(AppState.ReferenceDate, Format(dtDate, AppState.ExportPath)))
                         Else

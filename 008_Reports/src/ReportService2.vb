@@ -274,7 +274,7 @@ Public Class ReportService2
                     ' The date part and time part of Now are formatted separately, joined, and
                     ' parsed back with CDate under the current culture. If that text does not
                     ' parse, the exception skips execution and the function returns False.
-                    Dim stamp As Date = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(83864) & Format(Now, AppState.ImportPath))
+                    Dim stamp As Date = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(83864) & Format(Now, AppState.ShortTimePattern))
                     stamp = AppState.ApplyTimeOffset(stamp)
                     .AddWithValue(Resources2.StringTable.GetString2(83868), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(83872) & Format(stamp, AppState.ExportPath))
                     .AddWithValue(Resources2.StringTable.GetString2(83876), existingAdoptionFollowUpid)
@@ -359,7 +359,7 @@ Public Class ReportService2
                 With .Parameters
                     .Clear()
                     .AddWithValue(Resources2.StringTable.GetString2(83968), AppSettings.ShowParameters)
-                    Dim stamp As Date = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(83972) & Format(Now, AppState.ImportPath))
+                    Dim stamp As Date = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(83972) & Format(Now, AppState.ShortTimePattern))
                     stamp = AppState.ApplyTimeOffset(stamp)
                     .AddWithValue(Resources2.StringTable.GetString2(83976), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(83980) & Format(stamp, AppState.ExportPath))
                     .AddWithValue(Resources2.StringTable.GetString2(83984), AnAdoptionFollowUpid)

@@ -241,11 +241,11 @@ Partial Public Class ReportViewerForm17
                 If AppSettings.ShowParameters Then
                     ' This joins the reference date to the current time of day, then applies the
                     ' configured time offset.
-                    siDate = CDate(AppState.ReferenceDate & " " & Format(Now, AppState.ImportPath))
+                    siDate = CDate(AppState.ReferenceDate & " " & Format(Now, AppState.ShortTimePattern))
                     siDate = AppState.ApplyTimeOffset(siDate)
                     .FindTextObject("txtExamineDate", m_Rpt).Text = AppState.AppName & " - " & Format(siDate, AppState.dateFormat) & " " & Format(siDate, AppState.ExportPath)
                 Else
-                    .FindTextObject("txtExamineDate", m_Rpt).Text = AppState.AppName & " - " & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath)
+                    .FindTextObject("txtExamineDate", m_Rpt).Text = AppState.AppName & " - " & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern)
                 End If
 
                 ' Start 1 and count -1 replace every occurrence of the caption token.

@@ -115,9 +115,9 @@ Partial Public Class CheckInInfoLoader
                     ' even when the column is not null.
                     If AppSettings.ShowParameters Then
                         ' The Date is built from text: Now formatted with dateFormat, a separator,
-                        ' then Now formatted with AppState.ImportPath. It is then converted
+                        ' then Now formatted with AppState.ShortTimePattern. It is then converted
                         ' implicitly to Date.
-                        dtCurrentDate = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(90968) & Format(Now, AppState.ImportPath)
+                        dtCurrentDate = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(90968) & Format(Now, AppState.ShortTimePattern)
                         ' Only this branch applies the offset. The Else fallback uses the
                         ' unadjusted local time.
                         dtCurrentDate = AppState.ApplyTimeOffset(dtCurrentDate)

@@ -103,7 +103,7 @@ Partial Public Class ReservationForm
             ' INTIME
             With dtpInTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
 
                 ' With auto time on, the current clock goes through ApplyTimeOffset before it is
                 ' shown. Otherwise the raw local time is used.
@@ -128,7 +128,7 @@ Partial Public Class ReservationForm
 
             With dtpTurnDownTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
 
                 If AppSettings.IsEnabledAutoTime Then
                     Dim ldDate As Date

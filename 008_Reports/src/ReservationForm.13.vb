@@ -261,7 +261,7 @@ Partial Public Class ReservationForm
                 If AppSettings.ShowParameters Then
                     ' The reference date string and the current time are joined and parsed back
                     ' with CDate under the current culture before the offset is applied.
-                    businessTime = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(210696) & Format(Now, AppState.ImportPath))
+                    businessTime = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(210696) & Format(Now, AppState.ShortTimePattern))
                     businessTime = AppState.ApplyTimeOffset(businessTime)
                     .Item(148) = DateFormatting.FormatDateRange(AppState.ReferenceDate, businessTime)
                 Else

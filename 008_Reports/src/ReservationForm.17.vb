@@ -327,7 +327,7 @@ Partial Public Class ReservationForm
       With Me.dtpInTime
         '- Block-Start - Date Time Picker format with Current Date time
         .Format = DateTimePickerFormat.Custom
-        .CustomFormat = AppState.ImportPath
+        .CustomFormat = AppState.ShortTimePattern
 
         ' The in-date being after the reference date, or the main form asking for current time,
         ' gives today's date with the stored time of day. Otherwise the last business date is
@@ -344,11 +344,11 @@ Partial Public Class ReservationForm
           End If
           _guestPhotoPath = _guestPhotoPath & Resources2.StringTable.GetString2(211232) & AppState.LastBackupTime.ToString.Substring(AppState.LastBackupTime.ToString.IndexOf(Resources2.StringTable.GetString2(211236)))
         ElseIf AppSettings.ShowParameters Then
-          dtEndAutoTime = CDate(AppState.LastBusinessDate & Resources2.StringTable.GetString2(211240) & Format(Now, AppState.ImportPath))
+          dtEndAutoTime = CDate(AppState.LastBusinessDate & Resources2.StringTable.GetString2(211240) & Format(Now, AppState.ShortTimePattern))
           dtEndAutoTime = AppState.ApplyTimeOffset(dtEndAutoTime)
           _guestPhotoPath = CStr(dtEndAutoTime.Date) & Resources2.StringTable.GetString2(211244) & Format(dtEndAutoTime, AppState.ExportPath)
         Else
-          _guestPhotoPath = AppState.LastBusinessDate & Resources2.StringTable.GetString2(211248) & Format(DateTime.Now, AppState.ImportPath) ' System Time
+          _guestPhotoPath = AppState.LastBusinessDate & Resources2.StringTable.GetString2(211248) & Format(DateTime.Now, AppState.ShortTimePattern) ' System Time
         End If
         ' CDate parses with the current culture, which matches the Date.ToString output used to
         ' build the date part.
@@ -375,7 +375,7 @@ Partial Public Class ReservationForm
 
         '- Block-Start - Date Time Picker format with Current Date time
         .Format = DateTimePickerFormat.Custom
-        .CustomFormat = AppState.ImportPath
+        .CustomFormat = AppState.ShortTimePattern
 
         ' When hourly is unchecked, out time is the in time plus the hours count: 14:00 plus 3
         ' gives 17:00. Otherwise it is the no-show time. In both cases the date part is today's,
@@ -389,7 +389,7 @@ Partial Public Class ReservationForm
           Else
             _idImagePath = DateTime.Now.ToString.Remove(DateTime.Now.ToString.IndexOf(Resources2.StringTable.GetString2(211260))) ' System Time
           End If
-          _idImagePath = _idImagePath & Resources2.StringTable.GetString2(211264) & Format(Me.dtpInTime.Value.AddHours(Convert.ToDouble(Me.nduNoOfHours.Value)), AppState.ImportPath)
+          _idImagePath = _idImagePath & Resources2.StringTable.GetString2(211264) & Format(Me.dtpInTime.Value.AddHours(Convert.ToDouble(Me.nduNoOfHours.Value)), AppState.ShortTimePattern)
         Else
           'add NoShowTime to the current date
           If AppSettings.ShowParameters Then
@@ -399,7 +399,7 @@ Partial Public Class ReservationForm
           Else
             _idImagePath = DateTime.Now.ToString.Remove(DateTime.Now.ToString.IndexOf(Resources2.StringTable.GetString2(211272)))
           End If
-          _idImagePath = _idImagePath & Resources2.StringTable.GetString2(211276) & Format(AppState.NoShowTime, AppState.ImportPath)
+          _idImagePath = _idImagePath & Resources2.StringTable.GetString2(211276) & Format(AppState.NoShowTime, AppState.ShortTimePattern)
         End If
 
         .Value = CDate(_idImagePath)

@@ -209,9 +209,9 @@ Partial Public Class ReservationForm
                         firstName = CType(reader(gSysTxNameCOL), String)
                         firstStart = DateFormatting.FormatDate(CType(reader(gSysTxStartDateCOL), String), True, True, True)
                         ' Start dates use AppState.dateFormat, while end dates use
-                        ' AppState.ImportPath as their format string.
+                        ' AppState.ShortTimePattern as their format string.
                         firstStart = Format(CDate(firstStart), AppState.dateFormat)
-                        firstEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ImportPath)
+                        firstEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ShortTimePattern)
                     Else
                         firstName = ""
                         firstStart = ""
@@ -244,7 +244,7 @@ Partial Public Class ReservationForm
                         secondName = CType(reader(gSysTxNameCOL), String)
                         secondStart = DateFormatting.FormatDate(CType(reader(gSysTxStartDateCOL), String), True, True, True)
                         secondStart = Format(CDate(secondStart), AppState.dateFormat)
-                        secondEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ImportPath)
+                        secondEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ShortTimePattern)
                     Else
                         secondName = ""
                         secondStart = ""
@@ -279,7 +279,7 @@ Partial Public Class ReservationForm
                         thirdName = CType(reader(gSysTxNameCOL), String)
                         thirdStart = DateFormatting.FormatDate(CType(reader(gSysTxStartDateCOL), String), True, True, True)
                         thirdStart = Format(CDate(thirdStart), AppState.dateFormat)
-                        thirdEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ImportPath)
+                        thirdEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ShortTimePattern)
                     Else
                         thirdName = ""
                         thirdStart = ""
@@ -319,7 +319,7 @@ Partial Public Class ReservationForm
                             extraName = CType(reader(gSysTxNameCOL), String)
                             extraStart = DateFormatting.FormatDate(CType(reader(gSysTxStartDateCOL), String), True, True, True)
                             extraStart = Format(CDate(extraStart), AppState.dateFormat)
-                            extraEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ImportPath)
+                            extraEnd = Format(CDate(reader(gSysTxEndDateCOL)), AppState.ShortTimePattern)
                         Else
                             extraName = ""
                             extraStart = ""
@@ -455,7 +455,7 @@ Partial Public Class ReservationForm
         txtTurnDownRemark.Text = IIf(dtpTurnDownTime.Checked, txtTurnDownRemark.Tag, "")
         If dtpTurnDownTime.Checked Then
             dtpTurnDownTime.Format = DateTimePickerFormat.Custom
-            dtpTurnDownTime.CustomFormat = AppState.ImportPath
+            dtpTurnDownTime.CustomFormat = AppState.ShortTimePattern
             ' When AppSettings.ShowParameters is on, the fallback time passes through
             ' AppState.ApplyTimeOffset. A saved time in Tag always takes priority.
             If AppSettings.ShowParameters Then

@@ -950,7 +950,7 @@ Partial Public Class RoomRateForm
         Dim dateNow As DateTime
         Dim dtmTemp As DateTime
         If AppSettings.ShowParameters Then
-            dtmTemp = CDate(CStr(AppState.ReferenceDate) & " " & Format(Now, AppState.ImportPath))
+            dtmTemp = CDate(CStr(AppState.ReferenceDate) & " " & Format(Now, AppState.ShortTimePattern))
             dtmTemp = AppState.ApplyTimeOffset(dtmTemp)
             dateNow = dtmTemp
         Else
@@ -1301,7 +1301,7 @@ Partial Public Class RoomRateForm
         Dim strSQLPara As String = ""
         Dim dtmTemp As DateTime
         If AppSettings.ShowParameters Then
-            dtmTemp = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+            dtmTemp = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
             dtmTemp = AppState.ApplyTimeOffset(dtmTemp)
             dateNow = dtmTemp
         Else
@@ -1332,13 +1332,13 @@ Partial Public Class RoomRateForm
             ' timestamps.
             If Not dicParamterValue.ContainsKey(BDATEFROM) Then
                 If AppSettings.ShowParameters Then
-                    dtmParam = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+                    dtmParam = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                     dtmParam = AppState.ApplyTimeOffset(dtmParam)
                     dicParamterValue.Add(BDATEFROM, DateFormatting.FormatDateRange(dtmParam, dtmParam))
                     ' BDATEFROM pairs the reference date with the current time, and BDATETO pairs
                     ' today's date with it. Each goes through ApplyTimeOffset when ShowParameters
                     ' is set.
-                    dtmParam = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+                    dtmParam = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                     dtmParam = AppState.ApplyTimeOffset(dtmParam)
                     dicParamterValue.Add(BDATETO, DateFormatting.FormatDateRange(dtmParam, dtmParam))
                 Else
@@ -1380,9 +1380,9 @@ Partial Public Class RoomRateForm
         rdr = Nothing
         Dim dtmTemp As DateTime
         ' dateNow joins the reference date with the clock time. With ShowParameters set, the time
-        ' is formatted with ImportPath and shifted by ApplyTimeOffset.
+        ' is formatted with ShortTimePattern and shifted by ApplyTimeOffset.
         If AppSettings.ShowParameters Then
-            dtmTemp = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+            dtmTemp = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
             dtmTemp = AppState.ApplyTimeOffset(dtmTemp)
             dateNow = dtmTemp
         Else
@@ -1418,7 +1418,7 @@ Partial Public Class RoomRateForm
                         dic.Clear()
                         dic.Add("", DateFormatting.FormatDateRange(dateNow, dateNow))
                         If AppSettings.ShowParameters Then
-                            dtmParam = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+                            dtmParam = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                             dtmParam = AppState.ApplyTimeOffset(dtmParam)
                             dic.Add("", DateFormatting.FormatDateRange(dtmParam, dtmParam))
                         Else

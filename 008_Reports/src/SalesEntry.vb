@@ -281,10 +281,10 @@ Public Class SalesEntry
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52816), mTax)
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52820), mTotal)
                 If AppSettings.ShowParameters Then
-                    dtmDate = CDate(CStr(mDate) & ResourceStrings.StringTable.GetString(52824) & Format(Now, AppState.ImportPath))
+                    dtmDate = CDate(CStr(mDate) & ResourceStrings.StringTable.GetString(52824) & Format(Now, AppState.ShortTimePattern))
                     dtmDate = AppState.ApplyTimeOffset(dtmDate)
                     If DateFormatting.FormatDate(CStr(dtmDate), False, True, True) > DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
-                        dtmDate = CDate(CStr(mDate) & ResourceStrings.StringTable.GetString(52828) & Format(dtmDate, AppState.ImportPath))
+                        dtmDate = CDate(CStr(mDate) & ResourceStrings.StringTable.GetString(52828) & Format(dtmDate, AppState.ShortTimePattern))
                     End If
                     .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52832), DateFormatting.FormatDate(CStr(dtmDate), False, True, True) & ResourceStrings.StringTable.GetString(52836) & Format(dtmDate, AppState.ExportPath))
                 Else
@@ -529,7 +529,7 @@ Public Class SalesEntry
                 .CommandType = CommandType.StoredProcedure
                 .Parameters.Clear()
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53188), AppSettings.ShowParameters)
-                dtmNow = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(53192) & Format(Now, AppState.ImportPath))
+                dtmNow = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(53192) & Format(Now, AppState.ShortTimePattern))
                 dtmNow = AppState.ApplyTimeOffset(dtmNow)
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53196), DateFormatting.FormatDate(CStr(dtmNow), False, True, True) & ResourceStrings.StringTable.GetString(53200) & Format(dtmNow, AppState.ExportPath))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53204), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
@@ -569,7 +569,7 @@ Public Class SalesEntry
                 .CommandType = CommandType.StoredProcedure
                 .Parameters.Clear()
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53264), AppSettings.ShowParameters)
-                dtmNow = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(53268) & Format(Now, AppState.ImportPath))
+                dtmNow = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(53268) & Format(Now, AppState.ShortTimePattern))
                 dtmNow = AppState.ApplyTimeOffset(dtmNow)
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53272), DateFormatting.FormatDate(CStr(dtmNow), False, True, True) & ResourceStrings.StringTable.GetString(53276) & Format(dtmNow, AppState.ExportPath))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53280), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))

@@ -234,7 +234,7 @@ Module SalesHelpers
                     With .Parameters
                         .Clear()
                         .AddWithValue(StringTable.GetString2(230380), AppSettings.ShowParameters)
-                        dtNow = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(230384) & Format(Now, AppState.ImportPath))
+                        dtNow = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(230384) & Format(Now, AppState.ShortTimePattern))
                         dtNow = AppState.ApplyTimeOffset(dtNow)
                         .AddWithValue(StringTable.GetString2(230388), DateFormatting.FormatDate(CStr(dtNow), False, True, True) & StringTable.GetString2(230392) & Format(dtNow, AppState.ExportPath))
                         .AddWithValue(StringTable.GetString2(230396), intRoomTypeID)

@@ -306,7 +306,7 @@ Public Class ReportStore
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(103396), AppState.ClientModuleId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(103400), nextId)
                 If AppSettings.ShowParameters Then
-                    Dim dtCreated As Date = AppState.ReferenceDate & Resources2.StringTable.GetString2(103404) & Format(Now, AppState.ImportPath)
+                    Dim dtCreated As Date = AppState.ReferenceDate & Resources2.StringTable.GetString2(103404) & Format(Now, AppState.ShortTimePattern)
                     dtCreated = AppState.ApplyTimeOffset(dtCreated)
                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(103408), DateFormatting.FormatDateRange(AppState.ReferenceDate, Format(dtCreated, AppState.ExportPath)))
                 Else

@@ -185,9 +185,9 @@ Public Class ShiftStartForm
             If AppSettings.ShowParameters Then
                 ' The text built here must parse back under the current culture. If it does not,
                 ' CType throws, the error is logged and the form stays open.
-                Dim startDateTime As DateTime = CType((CStr(AppState.ReferenceDate) + " " + Format$(Now(), AppState.ImportPath)), DateTime)
+                Dim startDateTime As DateTime = CType((CStr(AppState.ReferenceDate) + " " + Format$(Now(), AppState.ShortTimePattern)), DateTime)
                 startDateTime = AppState.ApplyTimeOffset(startDateTime)
-                Dim currentDateTime As DateTime = CType((CStr(Now().Date) + " " + Format$(Now(), AppState.ImportPath)), DateTime)
+                Dim currentDateTime As DateTime = CType((CStr(Now().Date) + " " + Format$(Now(), AppState.ShortTimePattern)), DateTime)
                 currentDateTime = AppState.ApplyTimeOffset(currentDateTime)
                 frmNewShift.InsertAuditRecord(startDateTime, Format$(startDateTime, AppState.ExportPath), Val(txtOpeningBalance.Text), currentDateTime, _
                                        Format$(currentDateTime, AppState.ExportPath))

@@ -375,7 +375,7 @@ Partial Public Class TapeChartForm
             End If
 
             If AppSettings.ShowParameters Then
-                ReportDateTime = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+                ReportDateTime = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                 ReportDateTime = AppState.ApplyTimeOffset(ReportDateTime)
 
                 If tabFlashViewInventory.SelectedIndex = 0 Then 'Unit Type available is always on Page 1

@@ -30,7 +30,7 @@ Partial Public Class TapeChartForm
 				' The date and time are joined as text and then parsed back with CDate, so parsing
 				' follows the current culture. A string it cannot read throws and goes to the
 				' Catch.
-				Dim dtTemp As DateTime = CDate(DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True) + Resources2.StringTable.Translate(183124) + Format(Now, AppState.ImportPath))
+				Dim dtTemp As DateTime = CDate(DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True) + Resources2.StringTable.Translate(183124) + Format(Now, AppState.ShortTimePattern))
 				dtTemp = AppState.ApplyTimeOffset(dtTemp)
 				' The parts are not zero-padded, so 09:05:03 appears as 9, 5 and 3.
 				CurDate = CStr(dtTemp.Date) + Resources2.StringTable.Translate(183128) + dtTemp.Hour.ToString + Resources2.StringTable.Translate(183132) + dtTemp.Minute.ToString + Resources2.StringTable.Translate(183136) + dtTemp.Second.ToString

@@ -37,7 +37,7 @@ Partial Public Class TapeChartForm
             footerColor = ColorTranslator.ToHtml(_flexGrid.Cell(0, 1).BackColor)
             l = l + StringTable.GetString2(183624)
             If AppSettings.ShowParameters Then
-                startday = CDate(DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True) + " " + Format(Now, AppState.ImportPath))
+                startday = CDate(DateFormatting.FormatDate(AppState.BusinessDateText, True, True, True) + " " + Format(Now, AppState.ShortTimePattern))
                 startday = AppState.ApplyTimeOffset(startday)
                 createdDate = startday.Date & " " & startday.Hour.ToString & ":" & startday.Minute.ToString & ":" & startday.Second.ToString
             Else
@@ -289,7 +289,7 @@ Partial Public Class TapeChartForm
             End If
 
             If AppSettings.ShowParameters Then
-                modifieddate = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & StringTable.GetString2(184248) & Format(Now, AppState.ImportPath))
+                modifieddate = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & StringTable.GetString2(184248) & Format(Now, AppState.ShortTimePattern))
                 modifieddate = AppState.ApplyTimeOffset(modifieddate)
                 m = AppState.ScreenshotFolder & StringTable.GetString2(184252) & AppState.BranchName & StringTable.GetString2(184256) & DateFormatting.FormatDate(modifieddate, False, True, True) & StringTable.GetString2(184260) & String.Format(StringTable.GetString2(184264), modifieddate.Hour) & String.Format(StringTable.GetString2(184268), modifieddate.Minute) & String.Format(StringTable.GetString2(184272), modifieddate.Second) & StringTable.GetString2(184276)
             Else

@@ -384,7 +384,7 @@ Public Class TransactionRecord
                         ' and converts the text to a Date under the current culture. If the text
                         ' does not parse, the conversion throws and the save returns False. Both
                         ' range parameters then get a single instant each.
-                        dtm = Format(AppState.ReferenceDate, AppState.DateFormat) & Resources2.StringTable.GetString2(14060) & Format(Now(), AppState.ImportPath)
+                        dtm = Format(AppState.ReferenceDate, AppState.DateFormat) & Resources2.StringTable.GetString2(14060) & Format(Now(), AppState.ShortTimePattern)
                         dtm = AppState.ApplyTimeOffset(dtm)
                         .AddWithValue(Resources2.StringTable.GetString2(14064), DateFormatting.FormatDateRange(dtm, dtm))
                         dtm = AppState.ApplyTimeOffset(Now())
@@ -454,7 +454,7 @@ Public Class TransactionRecord
                         ' This keeps the date of mTransactionDate, replaces its time with the
                         ' current time of day, then applies the offset. Text that does not parse
                         ' throws, and the update returns False.
-                        ladCreated = Format(mTransactionDate, AppState.DateFormat) & Resources2.StringTable.GetString2(14156) & Format(Now(), AppState.ImportPath)
+                        ladCreated = Format(mTransactionDate, AppState.DateFormat) & Resources2.StringTable.GetString2(14156) & Format(Now(), AppState.ShortTimePattern)
                         ladCreated = AppState.ApplyTimeOffset(ladCreated)
                         .AddWithValue(Resources2.StringTable.GetString2(14160), DateFormatting.FormatDate(ladCreated, False, True, True) & Resources2.StringTable.GetString2(14164) & Format(ladCreated, AppState.ExportPath))
                     Else

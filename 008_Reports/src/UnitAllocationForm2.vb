@@ -311,7 +311,7 @@ Public Class UnitAllocationForm2
             End With
             With dtpInTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
                 .Value = pdtmInDateTime
             End With
             With dtpOutDate
@@ -321,7 +321,7 @@ Public Class UnitAllocationForm2
             End With
             With dtpOutTime
                 .Format = DateTimePickerFormat.Custom
-                .CustomFormat = AppState.ImportPath
+                .CustomFormat = AppState.ShortTimePattern
                 .MaxDate = pdtmOutDate
                 .Value = pdtmOutDateTime
             End With

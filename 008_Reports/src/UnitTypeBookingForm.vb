@@ -521,11 +521,11 @@ Public Class UnitTypeBookingForm
                                     .Clear()
                                     .AddWithValue("@p1", AppSettings.ShowParameters)
                                     ' The date part is formatted with AppState.dateFormat and the
-                                    ' time part with AppState.ImportPath, then parsed back into
+                                    ' time part with AppState.ShortTimePattern, then parsed back into
                                     ' one DateTime. Both formats must round-trip through CDate in
                                     ' the current culture, or this line throws and the save is
                                     ' reported as an error.
-                                    dtPosting = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ImportPath))
+                                    dtPosting = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                                     dtPosting = AppState.ApplyTimeOffset(dtPosting)
                                     ' Sent as text: the date from DateFormatting.FormatDate, then
                                     ' the time formatted with AppState.ExportPath.

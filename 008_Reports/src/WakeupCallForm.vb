@@ -163,7 +163,7 @@ Public Class WakeupCallForm
                         ' is selected.
                         If dgWakeupCall(12, iRow).Value = True Then dgWakeupCall.Rows(iRow).DefaultCellStyle.ForeColor = System.Drawing.Color.Red : dgWakeupCall.Rows(iRow).DefaultCellStyle.SelectionForeColor = System.Drawing.Color.Red
                         dgWakeupCall.Rows(iRow).Cells(8).Value = Format(CDate(dgWakeupCall.Rows(iRow).Cells(8).Value), AppState.DateFormat)
-                        dgWakeupCall.Rows(iRow).Cells(9).Value = Format(CDate(dgWakeupCall.Rows(iRow).Cells(9).Value), AppState.ImportPath)
+                        dgWakeupCall.Rows(iRow).Cells(9).Value = Format(CDate(dgWakeupCall.Rows(iRow).Cells(9).Value), AppState.ShortTimePattern)
                     Next iRow
                 End If
             End With
