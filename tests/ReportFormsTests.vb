@@ -199,7 +199,7 @@ Public Class ReportFormsTests
     Public Sub OkWithNoYearInTheListKeepsTheWorkingYearAndTheDialog()
         ' The working-year dialog's list stays empty (its query fails, no server here): OK changes
         ' nothing and leaves the dialog open for Close.
-        Dim year As Integer = AppState.QueueLength
+        Dim year As Integer = AppState.WorkingYear
         Dim dialog As New YearSelectionForm
         Dim stillOpen As Object = RunClosingForms(Sub() dialog.ShowDialog(), GetType(YearSelectionForm),
             Function(f)
@@ -207,7 +207,7 @@ Public Class ReportFormsTests
                 Return dialog.Visible
             End Function)
         Assert.True(CBool(stillOpen))
-        Assert.Equal(year, AppState.QueueLength)
+        Assert.Equal(year, AppState.WorkingYear)
     End Sub
 
     <Fact>

@@ -358,7 +358,7 @@ Public Class AccountsPayableForm
             years.FillComboBox(cboYear)
 
             If cboYear.Items.Count > 0 Then
-                cboYear.SelectedItem = AppState.QueueLength
+                cboYear.SelectedItem = AppState.WorkingYear
             End If
 
             With cboAccountsCategory

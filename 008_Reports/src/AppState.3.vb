@@ -107,7 +107,7 @@ Partial Friend Module AppState
 
             ' Defaults are reset before the option rows are read, so any option absent from the
             ' table falls back to these values on every call. Fields not listed here, such as
-            ' ViewIndex or QueueLength, keep whatever value they already had.
+            ' ViewIndex or WorkingYear, keep whatever value they already had.
             FileNameLength = 0
             FileNameTemplate = ""
             MaxFileSize = 0
@@ -230,7 +230,7 @@ Partial Friend Module AppState
                                     ViewIndex = gEnumBusinessType.Medical
                             End Select
                         Case UCase(StringTable.GetString2(225728))
-                            QueueLength = rdLoadINI(StringTable.GetString2(225732))
+                            WorkingYear = rdLoadINI(StringTable.GetString2(225732))
                         Case UCase(StringTable.GetString2(225736))
                             FileNameLength = rdLoadINI(StringTable.GetString2(225740))
                         Case UCase(StringTable.GetString2(225744))

@@ -197,7 +197,7 @@ Partial Module AppState
     Public SelectionEnd As Integer = -1
     Public CursorIndex As Integer = 0
     Public CursorAnchor As Integer = -1
-    Public QueueLength As Integer
+    Public WorkingYear As Integer
     Public CloudScannerType As Integer
     Public IsScannerRegistered As Boolean
     Public ScannerName As String

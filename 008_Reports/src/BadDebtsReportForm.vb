@@ -48,7 +48,7 @@ Public Class BadDebtsReportForm
             With cboYear
                 _clsUtilities.FillComboBox(cboYear)
                 If .Items.Count > 0 Then
-                    .SelectedItem = AppState.QueueLength
+                    .SelectedItem = AppState.WorkingYear
                 End If
             End With
             ' The filler is only needed while the lists are filled during Load.

@@ -1207,9 +1207,9 @@ Public Class BillingRepository
             CargaTablaCalendarioEstatus(NoSeleccion)
 
             sqlCmd = New SqlClient.SqlCommand
-            ' AppState.QueueLength is written into the query text twice.
-            strSQL = Resources2.StringTable.GetString2(42964) & CStr(AppState.QueueLength) & Resources2.StringTable.GetString2(42968) _
-                & CStr(AppState.QueueLength) & Resources2.StringTable.GetString2(42972)
+            ' AppState.WorkingYear is written into the query text twice.
+            strSQL = Resources2.StringTable.GetString2(42964) & CStr(AppState.WorkingYear) & Resources2.StringTable.GetString2(42968) _
+                & CStr(AppState.WorkingYear) & Resources2.StringTable.GetString2(42972)
 
             With sqlCmd
                 .CommandType = CommandType.Text

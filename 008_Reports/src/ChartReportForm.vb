@@ -37,7 +37,7 @@ Public Class ChartReportForm
             bfcboYear = New ComboBoxFiller
             bfcboYear.FillComboBox(cboYear)
             If cboYear.Items.Count > 0 Then
-                cboYear.SelectedItem = AppState.QueueLength
+                cboYear.SelectedItem = AppState.WorkingYear
             End If
             ' =======================================================================================================================
             ' Populate Month combo box

@@ -477,11 +477,11 @@ Partial Public Class GuestLedgerForm2
             ' Val returns zero for a non-numeric result, so p is zero then.
             p = CInt(Val(DatabaseModule.QueryString(Resources2.StringTable.GetString2(191352))))
 
-            ' When the queue length changed, it is written to its own store. A fresh store is then
+            ' When the working year changed, it is written to its own store. A fresh store is then
             ' created for the setting below.
-            If AppState.QueueLength <> p Then
+            If AppState.WorkingYear <> p Then
                 args.SetValue(Resources2.StringTable.GetString2(191356), p)
-                AppState.QueueLength = p
+                AppState.WorkingYear = p
                 args = Nothing
             End If
             If args Is Nothing Then

@@ -40,7 +40,7 @@ Public Class MonthlyCreditCardForm
             oCurrentYear.FillComboBox(Me.cboYear)
             If cboYear.Items.Count > 0 Then
                 cboYear.SelectedIndex = 0
-                cboYear.SelectedItem = AppState.QueueLength
+                cboYear.SelectedItem = AppState.WorkingYear
             End If
             SalesHelpers.FillQuantityList(Me.cboZoom)
         Catch ex As Exception

@@ -181,7 +181,7 @@ Public Class MonthlyReportForm
 
             objDateProcess.FillComboBox(cboYear)
             ' The year is set only when the list has items.
-            If cboYear.Items.Count > 0 Then cboYear.SelectedItem = AppState.QueueLength
+            If cboYear.Items.Count > 0 Then cboYear.SelectedItem = AppState.WorkingYear
 
             ' The report for the default period is shown as soon as the form opens.
             Call btnShow_Click(sender, e)

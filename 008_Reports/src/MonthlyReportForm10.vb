@@ -465,7 +465,7 @@ Public Class MonthlyReportForm10
 
         myCboUtilities.FillComboBox(cboYear)
         If cboYear.Items.Count > 0 Then
-            cboYear.SelectedItem = AppState.QueueLength
+            cboYear.SelectedItem = AppState.WorkingYear
         End If
         myCboUtilities = Nothing
 

@@ -97,7 +97,7 @@ Public Class MonthlyReportForm2
             sYear.FillComboBox(Me.cboYear)
             ' The year is only pre-selected when FillComboBox added at least one item.
             If Me.cboYear.Items.Count > 0 Then
-                Me.cboYear.SelectedItem = AppState.QueueLength
+                Me.cboYear.SelectedItem = AppState.WorkingYear
             End If
         Catch ex As Exception
             AppState.HandleError(msModule & "LoadMonths2", ex.Message, "")

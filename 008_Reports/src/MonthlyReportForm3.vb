@@ -78,7 +78,7 @@ Public Class MonthlyReportForm3
         comboFiller.FillComboBox(Me.cboYear)
         ' Only attempted when the year list has items. If the value is not in the list, the
         ' current selection stays.
-        If Me.cboYear.Items.Count > 0 Then Me.cboYear.SelectedItem = AppState.QueueLength
+        If Me.cboYear.Items.Count > 0 Then Me.cboYear.SelectedItem = AppState.WorkingYear
         ' The filler is only needed while the combos are filled at load.
         comboFiller = Nothing
 

@@ -25,7 +25,7 @@ Public Class MonthlyReportForm4
 
             objFiller.FillComboBox(cboYear)
             If cboYear.Items.Count > 0 Then
-                cboYear.SelectedItem = AppState.QueueLength
+                cboYear.SelectedItem = AppState.WorkingYear
             End If
             ' The filler is needed only for the year list and is released here.
             objFiller = Nothing

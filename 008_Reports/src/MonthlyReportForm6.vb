@@ -55,7 +55,7 @@ Public Class MonthlyReportForm6
 			cboMonth.SelectedIndex = Month(AppState.ReferenceDate)
 			mdbMaintenance.FillComboBox(cboYear)
 			If cboYear.Items.Count > 0 Then
-				cboYear.SelectedItem = AppState.QueueLength
+				cboYear.SelectedItem = AppState.WorkingYear
 			End If
 
 			mdbMaintenance = Nothing

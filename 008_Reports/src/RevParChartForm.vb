@@ -32,7 +32,7 @@ Public Class RevParChartForm
             parentAgent = New ComboBoxFiller
             parentAgent.FillComboBox(cboYear) ' populate & set cboYear
             If cboYear.Items.Count > 0 Then
-                cboYear.SelectedItem = AppState.QueueLength
+                cboYear.SelectedItem = AppState.WorkingYear
             End If
 
             ' display 12 months

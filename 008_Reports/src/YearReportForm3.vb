@@ -42,7 +42,7 @@ Public Class YearReportForm3
             ' The selection only takes if this value equals an item already in the list. Otherwise
             ' nothing stays selected, and the year read in btnShow_Click comes from an empty
             ' selection.
-            Me.cboYear.SelectedItem = AppState.QueueLength
+            Me.cboYear.SelectedItem = AppState.WorkingYear
         End If
         ' The filler is needed only to fill the list, so it is dropped at once.
         combo = Nothing

@@ -18,7 +18,7 @@ Public Class YearSelectionForm
         gWeather = New BillingRepository
         cboYearList.FillComboBox(cboYear)
         ' Preselects the current working year, and only when the list has items.
-        If cboYear.Items.Count > 0 Then cboYear.SelectedItem = AppState.QueueLength
+        If cboYear.Items.Count > 0 Then cboYear.SelectedItem = AppState.WorkingYear
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
@@ -31,9 +31,9 @@ Public Class YearSelectionForm
         ' The list is DropDownList, so Text is always one of the filled years, or empty when
         ' nothing is selected.
         If String.IsNullOrEmpty(cboYear.Text) Then Exit Sub
-        AppState.QueueLength = CInt(cboYear.Text)
+        AppState.WorkingYear = CInt(cboYear.Text)
         Dim store As KeyValueStore = New KeyValueStore
-        store.SetValue(c20, AppState.QueueLength)
+        store.SetValue(c20, AppState.WorkingYear)
         store = Nothing
         Me.Close()
 
