@@ -868,12 +868,12 @@ Partial Friend Module AppState
             End If
 
             If osRegistry.GetValue(StringTable.GetString2(227492)) Is Nothing Then
-                HeaderText = ScreenshotFolder
+                PictureFolder = ScreenshotFolder
             Else
-                HeaderText = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227496)).ToString()) = "", ScreenshotFolder, osRegistry.GetValue(StringTable.GetString2(227500)).ToString())
+                PictureFolder = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227496)).ToString()) = "", ScreenshotFolder, osRegistry.GetValue(StringTable.GetString2(227500)).ToString())
             End If
-            If Not Directory.Exists(HeaderText) Then
-                Directory.CreateDirectory(HeaderText)
+            If Not Directory.Exists(PictureFolder) Then
+                Directory.CreateDirectory(PictureFolder)
             End If
 
             ' A version of zero, negative or non-numeric disables the config file and sticky
@@ -990,7 +990,7 @@ Partial Friend Module AppState
 
             If AppSettings.ShowParameters Then
                 LastMessage = NotesText & StringTable.GetString2(227576) & BranchName & StringTable.GetString2(227580)
-                StatusText = HeaderText & StringTable.GetString2(227584) & BranchName & StringTable.GetString2(227588)
+                StatusText = PictureFolder & StringTable.GetString2(227584) & BranchName & StringTable.GetString2(227588)
             End If
 
         Catch exSql As SqlException

@@ -157,7 +157,7 @@ Partial Module AppState
     Public RowHeight As Integer
     Public Culture As String
     Public NotesText As String
-    Public HeaderText As String
+    Public PictureFolder As String
     Public IsHeaderVisible As Boolean
     Public IsCrsLicensed As Boolean = False
     Public ConfigTable As DataTable

@@ -644,9 +644,9 @@ Partial Public Class AvailabilityUpdater
         Try
 
             If AppSettings.ShowParameters = False Then
-                rootFolder = AppState.HeaderText & Resources2.StringTable.GetString2(27932)
+                rootFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(27932)
             Else
-                rootFolder = AppState.HeaderText & Resources2.StringTable.GetString2(27936) & AppState.BranchName & Resources2.StringTable.GetString2(27940)
+                rootFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(27936) & AppState.BranchName & Resources2.StringTable.GetString2(27940)
             End If
 
             params = New Dictionary(Of String, String)

@@ -807,7 +807,7 @@ Public Class BookingSelectForm
                             DatabaseModule.FillDataTable(lpGuestPreferences, StringTable.GetString2(117112) & Val(mCheckInData.Item(90)) & "", Nothing, "")
                             For n As Integer = 0 To lpGuestPreferences.Rows.Count - 1
 
-                                lpFileName = AppState.HeaderText & StringTable.GetString2(117116) & Val(mCheckInData.Item(2)) & StringTable.GetString2(117120) & Val(lpGuestPreferences.Rows(n).Item(StringTable.GetString2(117124)).ToString) & StringTable.GetString2(117128)
+                                lpFileName = AppState.PictureFolder & StringTable.GetString2(117116) & Val(mCheckInData.Item(2)) & StringTable.GetString2(117120) & Val(lpGuestPreferences.Rows(n).Item(StringTable.GetString2(117124)).ToString) & StringTable.GetString2(117128)
                                 If System.IO.File.Exists(lpFileName) = True Then
                                     ' Set as soon as any one preference file exists, which makes
                                     ' the temp folder cleanup run after this row is saved.
@@ -830,9 +830,9 @@ Public Class BookingSelectForm
                             Dim lpTempPath As String = ""
                             Dim lpFile As String = ""
                             If AppSettings.ShowParameters = True Then 'Having Corporate folder 
-                                lpTempPath = AppState.HeaderText & StringTable.GetString2(117144) & AppState.BranchName & StringTable.GetString2(117148)
+                                lpTempPath = AppState.PictureFolder & StringTable.GetString2(117144) & AppState.BranchName & StringTable.GetString2(117148)
                             Else
-                                lpTempPath = AppState.HeaderText & StringTable.GetString2(117152)
+                                lpTempPath = AppState.PictureFolder & StringTable.GetString2(117152)
                             End If
                             ' Deletion runs only when at least one file matches the session
                             ' pattern. One named file is removed first, then the loop below

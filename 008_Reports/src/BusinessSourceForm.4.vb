@@ -301,9 +301,9 @@ Partial Public Class BusinessSourceForm
                 Dim strBuffer As String = ""
                 ' Every file name includes this form's session code, so only files from this form
                 ' instance are matched.
-                If Trim(Dir(AppState.HeaderText & Resources2.StringTable.GetString2(119472) & _agentCode & Resources2.StringTable.GetString2(119476), FileAttribute.Normal)) <> "" Then
+                If Trim(Dir(AppState.PictureFolder & Resources2.StringTable.GetString2(119472) & _agentCode & Resources2.StringTable.GetString2(119476), FileAttribute.Normal)) <> "" Then
 
-                    strBuffer = AppState.HeaderText & Resources2.StringTable.GetString2(119480) & _agentCode & Resources2.StringTable.GetString2(119484)
+                    strBuffer = AppState.PictureFolder & Resources2.StringTable.GetString2(119480) & _agentCode & Resources2.StringTable.GetString2(119484)
                     If System.IO.File.Exists(strBuffer) Then
                         System.IO.File.Delete(strBuffer)
                     End If
@@ -311,9 +311,9 @@ Partial Public Class BusinessSourceForm
                     ' return the next match. The loop ends when no match is left. If a delete
                     ' fails, the exception leaves the loop.
                     While True
-                        strBuffer = Trim(Dir(AppState.HeaderText & Resources2.StringTable.GetString2(119488) & _agentCode & Resources2.StringTable.GetString2(119492), FileAttribute.Normal))
+                        strBuffer = Trim(Dir(AppState.PictureFolder & Resources2.StringTable.GetString2(119488) & _agentCode & Resources2.StringTable.GetString2(119492), FileAttribute.Normal))
                         If strBuffer = "" Then Exit While
-                        System.IO.File.Delete(AppState.HeaderText & Resources2.StringTable.GetString2(119496) & strBuffer)
+                        System.IO.File.Delete(AppState.PictureFolder & Resources2.StringTable.GetString2(119496) & strBuffer)
                     End While
                 End If
             End If

@@ -564,9 +564,9 @@ Partial Public Class CheckInInfoLoader
                         ' The folder includes the branch name only when
                         ' AppSettings.ShowParameters is set.
                         If Not AppSettings.ShowParameters Then
-                            strBasePath = AppState.HeaderText & Resources2.StringTable.GetString2(92988)
+                            strBasePath = AppState.PictureFolder & Resources2.StringTable.GetString2(92988)
                         Else
-                            strBasePath = AppState.HeaderText & Resources2.StringTable.GetString2(92992) & AppState.BranchName & Resources2.StringTable.GetString2(92996)
+                            strBasePath = AppState.PictureFolder & Resources2.StringTable.GetString2(92992) & AppState.BranchName & Resources2.StringTable.GetString2(92996)
                         End If
 
                         strSourceFile = CStr(strBasePath & Resources2.StringTable.GetString2(93000) & drRow(Resources2.StringTable.GetString2(93004)) & Resources2.StringTable.GetString2(93008))

@@ -287,9 +287,9 @@ Partial Public Class CheckInInfoLoader
             ' The archive root includes BranchName only when ShowParameters is on. Source and
             ' target paths are both built from this root.
             If AppSettings.ShowParameters Then
-                strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(102968) & AppState.BranchName & Resources2.StringTable.GetString2(102972)
+                strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(102968) & AppState.BranchName & Resources2.StringTable.GetString2(102972)
             Else
-                strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(102976)
+                strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(102976)
             End If
 
             If dtTable.Rows.Count > 0 Then

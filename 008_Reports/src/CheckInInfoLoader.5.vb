@@ -81,9 +81,9 @@ Partial Public Class CheckInInfoLoader
                 strFolder = ""
                 dtFiles = Nothing
                 If AppSettings.ShowParameters Then
-                    strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(87188) & AppState.BranchName & Resources2.StringTable.GetString2(87192)
+                    strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(87188) & AppState.BranchName & Resources2.StringTable.GetString2(87192)
                 Else
-                    strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(87196)
+                    strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(87196)
                 End If
                 strSql = Resources2.StringTable.GetString2(87200) & inReservationId & Resources2.StringTable.GetString2(87204)
                 dtFiles = New DataTable
@@ -286,9 +286,9 @@ Partial Public Class CheckInInfoLoader
                 strFolder = ""
                 dtFiles = Nothing
                 If AppSettings.ShowParameters Then
-                    strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(87352) & AppState.BranchName & Resources2.StringTable.GetString2(87356)
+                    strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(87352) & AppState.BranchName & Resources2.StringTable.GetString2(87356)
                 Else
-                    strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(87360)
+                    strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(87360)
                 End If
                 strSql = Resources2.StringTable.GetString2(87364) & inReservationId & ""
                 dtFiles = New DataTable

@@ -29,9 +29,9 @@ Partial Public Class CheckInInfoLoader
             ' With ShowParameters on, the branch name is placed between two fixed parts, so
             ' every path below also varies per branch.
             If Not AppSettings.ShowParameters Then
-                basePath = AppState.HeaderText & StringTable.GetString2(88312)
+                basePath = AppState.PictureFolder & StringTable.GetString2(88312)
             Else
-                basePath = AppState.HeaderText & StringTable.GetString2(88316) & AppState.BranchName & StringTable.GetString2(88320)
+                basePath = AppState.PictureFolder & StringTable.GetString2(88316) & AppState.BranchName & StringTable.GetString2(88320)
             End If
 
             dictparm = New Dictionary(Of String, String)

@@ -351,7 +351,7 @@ Partial Public Class ComboBoxLoader
 44:                 sourceFolder = folderPath & Resources2.StringTable.GetString2(64668)
 45:                 sourceFile = ""
 46:                 sourceFile = sourceFolder & sessionDeviceId & Resources2.StringTable.GetString2(64672) & deviceId & Resources2.StringTable.GetString2(64676)
-47:                 targetFolder = AppState.HeaderText & Resources2.StringTable.GetString2(64680)
+47:                 targetFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(64680)
 48:                 targetFile = targetFolder & sessionDeviceId & Resources2.StringTable.GetString2(64684) & deviceId & Resources2.StringTable.GetString2(64688)
 49:                 If (Not System.IO.Directory.Exists(targetFolder)) Then
 50:                     System.IO.Directory.CreateDirectory(targetFolder)

@@ -330,9 +330,9 @@ Public Class ContactSearchForm
             DatabaseModule.ExecuteCommand(Resources2.StringTable.GetString2(130704) & sIDDocH & Resources2.StringTable.GetString2(130708))
             Dim sFM As String = ""
             If Not AppSettings.ShowParameters Then
-                sFM = AppState.HeaderText & Resources2.StringTable.GetString2(130712)
+                sFM = AppState.PictureFolder & Resources2.StringTable.GetString2(130712)
             Else
-                sFM = AppState.HeaderText & Resources2.StringTable.GetString2(130716) & AppState.BranchName & Resources2.StringTable.GetString2(130720)
+                sFM = AppState.PictureFolder & Resources2.StringTable.GetString2(130716) & AppState.BranchName & Resources2.StringTable.GetString2(130720)
             End If
             For iRow As Integer = 0 To dgList.RowCount - 1
                 If dgList(DGC_SELECT, iRow).Value = True Then

@@ -61,7 +61,7 @@ Friend Module FileArchiver
         Try
             ' Reset here and set True if either file is moved.
             IsCodeEnabled = False
-2:          Dim cDest As String = HeaderText & "TMP"
+2:          Dim cDest As String = PictureFolder & "TMP"
 3:          If Not Directory.Exists(cDest) Then
 4:              Directory.CreateDirectory(cDest)
 5:

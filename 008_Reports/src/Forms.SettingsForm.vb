@@ -124,7 +124,7 @@ Partial Public Class SettingsForm
                 If Not reg Is Nothing Then
                     reg.SetValue(StringTable.GetString2(201836), _ImageDocFolder, Microsoft.Win32.RegistryValueKind.String)
                 End If
-                AppState.HeaderText = _ImageDocFolder
+                AppState.PictureFolder = _ImageDocFolder
 
                 'SET SIGN IMAGE PATH
                 _SignPad = cboSignPad.SelectedIndex

@@ -31,9 +31,9 @@ Partial Public Class GuestDetailsForm3
             ' with & and not Path.Combine, so any separator has to come from the pieces
             ' themselves.
             If AppSettings.ShowParameters = False Then
-                basePath = AppState.HeaderText & Resources2.StringTable.GetString2(159944)
+                basePath = AppState.PictureFolder & Resources2.StringTable.GetString2(159944)
             Else
-                basePath = AppState.HeaderText & Resources2.StringTable.GetString2(159948) & AppState.BranchName & Resources2.StringTable.GetString2(159952)
+                basePath = AppState.PictureFolder & Resources2.StringTable.GetString2(159948) & AppState.BranchName & Resources2.StringTable.GetString2(159952)
             End If
             ' One dictionary serves every row and is cleared before each lookup.
             parameters = New Dictionary(Of String, String)

@@ -304,9 +304,9 @@ Partial Public Class GuestDetailsForm3
             ' as CleanUpTempFiles runs, in the working folder.
             If AppState.IsCodeEnabled And Action <> Resources2.StringTable.GetString2(158748) Then
                 If AppSettings.ShowParameters Then
-                    strPath = AppState.HeaderText & Resources2.StringTable.GetString2(158752) & AppState.BranchName & Resources2.StringTable.GetString2(158756)
+                    strPath = AppState.PictureFolder & Resources2.StringTable.GetString2(158752) & AppState.BranchName & Resources2.StringTable.GetString2(158756)
                 Else
-                    strPath = AppState.HeaderText & Resources2.StringTable.GetString2(158760)
+                    strPath = AppState.PictureFolder & Resources2.StringTable.GetString2(158760)
                 End If
 
                 If Trim(Dir(strPath & Resources2.StringTable.GetString2(158764) & GuestId & Resources2.StringTable.GetString2(158768), FileAttribute.Normal)) <> "" Then

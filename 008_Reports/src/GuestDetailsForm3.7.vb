@@ -565,9 +565,9 @@ Partial Public Class GuestDetailsForm3
             ' The folder depends on ShowParameters. When that setting is on, the path also
             ' includes BranchName.
             If Not AppSettings.ShowParameters Then
-                strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(159192)
+                strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(159192)
             Else
-                strFolder = AppState.HeaderText & Resources2.StringTable.GetString2(159196) & AppState.BranchName & Resources2.StringTable.GetString2(159200)
+                strFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(159196) & AppState.BranchName & Resources2.StringTable.GetString2(159200)
             End If
             ' With no rows nothing is copied. An exception on one row stops the copying of every
             ' later row.

@@ -501,9 +501,9 @@ Partial Public Class GuestDocumentForm
                 If Me.picDocumentImage.Image Is Nothing Then
                     Dim DocFilename As String = ""
                     If AppSettings.ShowParameters Then
-                        DocFilename = AppState.HeaderText & Resources2.StringTable.GetString2(134460) & AppState.BranchName & Resources2.StringTable.GetString2(134464) & ScanFileBaseName & Resources2.StringTable.GetString2(134468) & _cardNoLength & Resources2.StringTable.GetString2(134472) & _documentNoValue
+                        DocFilename = AppState.PictureFolder & Resources2.StringTable.GetString2(134460) & AppState.BranchName & Resources2.StringTable.GetString2(134464) & ScanFileBaseName & Resources2.StringTable.GetString2(134468) & _cardNoLength & Resources2.StringTable.GetString2(134472) & _documentNoValue
                     Else
-                        DocFilename = AppState.HeaderText & Resources2.StringTable.GetString2(134476) & ScanFileBaseName & Resources2.StringTable.GetString2(134480) & _cardNoLength & Resources2.StringTable.GetString2(134484) & _documentNoValue
+                        DocFilename = AppState.PictureFolder & Resources2.StringTable.GetString2(134476) & ScanFileBaseName & Resources2.StringTable.GetString2(134480) & _cardNoLength & Resources2.StringTable.GetString2(134484) & _documentNoValue
                     End If
 
                     If IO.File.Exists(DocFilename & Resources2.StringTable.GetString2(134488)) Then

@@ -267,13 +267,13 @@ Partial Public Class GuestDocumentForm
 
                     ' The target name includes the document type and number as they are when the
                     ' dialog closes. An empty number still produces a name.
-                    strTarget = AppState.HeaderText & ResourceStrings.StringTable.GetString2(135132) & AppState.BranchName & ResourceStrings.StringTable.GetString2(135136) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135140) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135148)
-                    strThumbnailTarget = AppState.HeaderText & ResourceStrings.StringTable.GetString2(135152) & AppState.BranchName & ResourceStrings.StringTable.GetString2(135156) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135160) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135168)
+                    strTarget = AppState.PictureFolder & ResourceStrings.StringTable.GetString2(135132) & AppState.BranchName & ResourceStrings.StringTable.GetString2(135136) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135140) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135148)
+                    strThumbnailTarget = AppState.PictureFolder & ResourceStrings.StringTable.GetString2(135152) & AppState.BranchName & ResourceStrings.StringTable.GetString2(135156) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135160) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135168)
 
 
                 Else
-                    strTarget = AppState.HeaderText & ResourceStrings.StringTable.GetString2(135172) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135176) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135184)
-                    strThumbnailTarget = AppState.HeaderText & ResourceStrings.StringTable.GetString2(135188) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135192) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135200)
+                    strTarget = AppState.PictureFolder & ResourceStrings.StringTable.GetString2(135172) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135176) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135184)
+                    strThumbnailTarget = AppState.PictureFolder & ResourceStrings.StringTable.GetString2(135188) & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135192) & Me.cboDocumentType.SelectedValue & "_" & Me.txtDocumentNo.Text & ResourceStrings.StringTable.GetString2(135200)
 
                 End If
 

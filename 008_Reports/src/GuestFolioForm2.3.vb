@@ -41,9 +41,9 @@ Partial Public Class GuestFolioForm2
         Try
             ' With ShowParameters True the folder path includes BranchName; otherwise it does not.
             If Not AppSettings.ShowParameters = True Then
-                tempDBPath = AppState.HeaderText & ResourceStrings.StringTable.GetString(144768)
+                tempDBPath = AppState.PictureFolder & ResourceStrings.StringTable.GetString(144768)
             Else
-                tempDBPath = AppState.HeaderText & ResourceStrings.StringTable.GetString(144772) & AppState.BranchName & ResourceStrings.StringTable.GetString(144776)
+                tempDBPath = AppState.PictureFolder & ResourceStrings.StringTable.GetString(144772) & AppState.BranchName & ResourceStrings.StringTable.GetString(144776)
             End If
             AppState.CurrentFolioFile = ""
             If AppState.IsCodeEnabled Then

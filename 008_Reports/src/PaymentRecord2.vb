@@ -792,16 +792,16 @@ Public Class PaymentRecord2
 
         Try
             If Not AppSettings.ShowParameters Then
-                If Not Directory.Exists(AppState.HeaderText & Resources2.StringTable.GetString2(16356)) Then _
-                   Directory.CreateDirectory(AppState.HeaderText & Resources2.StringTable.GetString2(16360))
-                strPhotoDirectory = AppState.HeaderText & Resources2.StringTable.GetString2(16364)
+                If Not Directory.Exists(AppState.PictureFolder & Resources2.StringTable.GetString2(16356)) Then _
+                   Directory.CreateDirectory(AppState.PictureFolder & Resources2.StringTable.GetString2(16360))
+                strPhotoDirectory = AppState.PictureFolder & Resources2.StringTable.GetString2(16364)
             Else
-                If Not Directory.Exists(AppState.HeaderText & Resources2.StringTable.GetString2(16368) & AppState.BranchName & Resources2.StringTable.GetString2(16372)) Then _
-                    Directory.CreateDirectory(AppState.HeaderText & Resources2.StringTable.GetString2(16376) & AppState.BranchName & Resources2.StringTable.GetString2(16380))
-                strPhotoDirectory = AppState.HeaderText & Resources2.StringTable.GetString2(16384) & AppState.BranchName & Resources2.StringTable.GetString2(16388)
+                If Not Directory.Exists(AppState.PictureFolder & Resources2.StringTable.GetString2(16368) & AppState.BranchName & Resources2.StringTable.GetString2(16372)) Then _
+                    Directory.CreateDirectory(AppState.PictureFolder & Resources2.StringTable.GetString2(16376) & AppState.BranchName & Resources2.StringTable.GetString2(16380))
+                strPhotoDirectory = AppState.PictureFolder & Resources2.StringTable.GetString2(16384) & AppState.BranchName & Resources2.StringTable.GetString2(16388)
             End If
 
-            strPhotoDirectory = AppState.HeaderText & Resources2.StringTable.GetString2(16392)
+            strPhotoDirectory = AppState.PictureFolder & Resources2.StringTable.GetString2(16392)
 
             GetOrigntPhotoName = strPhotoDirectory & GetOrigntPhotoName
 
@@ -1279,9 +1279,9 @@ Public Class PaymentRecord2
 
         Try
             If Not AppSettings.ShowParameters Then
-                strBaseLocation = AppState.HeaderText & Resources2.StringTable.GetString2(17312)
+                strBaseLocation = AppState.PictureFolder & Resources2.StringTable.GetString2(17312)
             Else
-                strBaseLocation = AppState.HeaderText & Resources2.StringTable.GetString2(17316) & AppState.BranchName & Resources2.StringTable.GetString2(17320)
+                strBaseLocation = AppState.PictureFolder & Resources2.StringTable.GetString2(17316) & AppState.BranchName & Resources2.StringTable.GetString2(17320)
             End If
 
             If GetOfficeID = 0 Or GetOfficeID = 1 Then
@@ -1385,9 +1385,9 @@ Public Class PaymentRecord2
 
         Try
             If Not AppSettings.ShowParameters Then
-                strPhotoLocation = AppState.HeaderText & Resources2.StringTable.GetString2(17548)
+                strPhotoLocation = AppState.PictureFolder & Resources2.StringTable.GetString2(17548)
             Else
-                strPhotoLocation = AppState.HeaderText & Resources2.StringTable.GetString2(17552) & AppState.BranchName & Resources2.StringTable.GetString2(17556)
+                strPhotoLocation = AppState.PictureFolder & Resources2.StringTable.GetString2(17552) & AppState.BranchName & Resources2.StringTable.GetString2(17556)
             End If
 
             If Not Directory.Exists(strPhotoLocation & Resources2.StringTable.GetString2(17560)) Then

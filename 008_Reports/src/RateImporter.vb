@@ -1345,9 +1345,9 @@ Public Class RateImporter
         lsqlDr = Nothing
         Try
             If AppSettings.ShowParameters Then
-                lcFolder = AppState.HeaderText & StringTable.GetString2(36760) & AppState.BranchName & StringTable.GetString2(36764)
+                lcFolder = AppState.PictureFolder & StringTable.GetString2(36760) & AppState.BranchName & StringTable.GetString2(36764)
             Else
-                lcFolder = AppState.HeaderText & StringTable.GetString2(36768)
+                lcFolder = AppState.PictureFolder & StringTable.GetString2(36768)
             End If
 
             lcCode = StringTable.GetString2(36772)

@@ -205,7 +205,7 @@ Public Class ReportRecord
 
     ''' <summary>
     ''' Moves or deletes the detail files of every step row returned for _fileName. Sources sit
-    ''' under HeaderText\detailsdesign and are keyed by _fileName and step id. Targets sit under
+    ''' under PictureFolder\detailsdesign and are keyed by _fileName and step id. Targets sit under
     ''' detailPath and are keyed by the saved formdesignID and step id. Each row has two files: an
     ''' update detail and a delete detail.
     ''' </summary>
@@ -242,15 +242,15 @@ Public Class ReportRecord
             ' The base detail folder is created before any file is moved into it, since File.Move
             ' does not create folders.
             If AppSettings.ShowParameters Then
-                If Not (IO.Directory.Exists(AppState.HeaderText & "detailsdesign\" & AppState.BranchName & Resources2.StringTable.GetString2(6380))) Then
-                    IO.Directory.CreateDirectory(AppState.HeaderText & "detailsdesign\" & AppState.BranchName & Resources2.StringTable.GetString2(6388))
+                If Not (IO.Directory.Exists(AppState.PictureFolder & "detailsdesign\" & AppState.BranchName & Resources2.StringTable.GetString2(6380))) Then
+                    IO.Directory.CreateDirectory(AppState.PictureFolder & "detailsdesign\" & AppState.BranchName & Resources2.StringTable.GetString2(6388))
                 End If
-                detailPath = AppState.HeaderText & "detailsdesign\" & AppState.BranchName & Resources2.StringTable.GetString2(6396)
+                detailPath = AppState.PictureFolder & "detailsdesign\" & AppState.BranchName & Resources2.StringTable.GetString2(6396)
             Else
-                If Not (IO.Directory.Exists(AppState.HeaderText & "detailsdesign")) Then
-                    IO.Directory.CreateDirectory(AppState.HeaderText & "detailsdesign")
+                If Not (IO.Directory.Exists(AppState.PictureFolder & "detailsdesign")) Then
+                    IO.Directory.CreateDirectory(AppState.PictureFolder & "detailsdesign")
                 End If
-                detailPath = AppState.HeaderText & "detailsdesign\"
+                detailPath = AppState.PictureFolder & "detailsdesign\"
             End If
 
             If data.HasRows Then
@@ -259,17 +259,17 @@ Public Class ReportRecord
                     tempUpdateDetailFileName = data("name")
 
                     If AppSettings.ShowParameters Then
-                        sqlCmd1 = AppState.HeaderText & "detailsdesign\" & AppState.BranchName & "\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6436)
+                        sqlCmd1 = AppState.PictureFolder & "detailsdesign\" & AppState.BranchName & "\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6436)
                     Else
-                        sqlCmd1 = AppState.HeaderText & "detailsdesign\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6452)
+                        sqlCmd1 = AppState.PictureFolder & "detailsdesign\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6452)
                     End If
 
                     tempUpdateDetailFullFileName = detailPath & formdesignID & Resources2.StringTable.GetString2(6456) & tempProcessStepID & Resources2.StringTable.GetString2(6460) & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6464)
 
                     If AppSettings.ShowParameters Then
-                        sqlCmd2 = AppState.HeaderText & "detailsdesign\" & AppState.BranchName & "\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6480)
+                        sqlCmd2 = AppState.PictureFolder & "detailsdesign\" & AppState.BranchName & "\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6480)
                     Else
-                        sqlCmd2 = AppState.HeaderText & "detailsdesign\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6480)
+                        sqlCmd2 = AppState.PictureFolder & "detailsdesign\" & Me._fileName & "\" & tempProcessStepID & "\" & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6480)
                     End If
 
                     tempDeleteDetailFullFileName = detailPath & formdesignID & Resources2.StringTable.GetString2(6484) & tempProcessStepID & Resources2.StringTable.GetString2(6488) & tempUpdateDetailFileName & Resources2.StringTable.GetString2(6492)

@@ -397,28 +397,28 @@ Partial Public Class ReservationForm
 
             If AppState.IsCodeEnabled Then
                 If Not AppSettings.ShowParameters Then
-                    If Trim(Dir(AppState.HeaderText & ResourceStrings.StringTable.GetString2(213236) & _reservationNo & ResourceStrings.StringTable.GetString2(213240), FileAttribute.Normal)) <> "" Then
-                        sFile = AppState.HeaderText & ResourceStrings.StringTable.GetString2(213244) & _reservationNo & ResourceStrings.StringTable.GetString2(213248)
+                    If Trim(Dir(AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213236) & _reservationNo & ResourceStrings.StringTable.GetString2(213240), FileAttribute.Normal)) <> "" Then
+                        sFile = AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213244) & _reservationNo & ResourceStrings.StringTable.GetString2(213248)
                         If System.IO.File.Exists(sFile) Then
                             System.IO.File.Delete(sFile)
                         End If
                         Do
-                            sFile = Trim(Dir(AppState.HeaderText & ResourceStrings.StringTable.GetString2(213252) & _reservationNo & ResourceStrings.StringTable.GetString2(213256), FileAttribute.Normal))
+                            sFile = Trim(Dir(AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213252) & _reservationNo & ResourceStrings.StringTable.GetString2(213256), FileAttribute.Normal))
                             If sFile = "" Then Exit Do
                             ' Here the file name is appended straight to the prefix, so that
                             ' prefix must end at the folder that Dir searched.
-                            System.IO.File.Delete(AppState.HeaderText & ResourceStrings.StringTable.GetString2(213260) & sFile)
+                            System.IO.File.Delete(AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213260) & sFile)
                         Loop
                     End If
-                ElseIf Trim(Dir(AppState.HeaderText & ResourceStrings.StringTable.GetString2(213264) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213268) & _reservationNo & ResourceStrings.StringTable.GetString2(213272), FileAttribute.Normal)) <> "" Then
-                    sFile = AppState.HeaderText & ResourceStrings.StringTable.GetString2(213276) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213280) & _reservationNo & ResourceStrings.StringTable.GetString2(213284)
+                ElseIf Trim(Dir(AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213264) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213268) & _reservationNo & ResourceStrings.StringTable.GetString2(213272), FileAttribute.Normal)) <> "" Then
+                    sFile = AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213276) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213280) & _reservationNo & ResourceStrings.StringTable.GetString2(213284)
                     If System.IO.File.Exists(sFile) Then
                         System.IO.File.Delete(sFile)
                     End If
                     Do
-                        sFile = Trim(Dir(AppState.HeaderText & ResourceStrings.StringTable.GetString2(213288) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213292) & _reservationNo & ResourceStrings.StringTable.GetString2(213296), FileAttribute.Normal))
+                        sFile = Trim(Dir(AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213288) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213292) & _reservationNo & ResourceStrings.StringTable.GetString2(213296), FileAttribute.Normal))
                         If sFile = "" Then Exit Do
-                        System.IO.File.Delete(AppState.HeaderText & ResourceStrings.StringTable.GetString2(213300) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213304) & sFile)
+                        System.IO.File.Delete(AppState.PictureFolder & ResourceStrings.StringTable.GetString2(213300) & AppState.BranchName & ResourceStrings.StringTable.GetString2(213304) & sFile)
                     Loop
                 End If
             End If

@@ -430,9 +430,9 @@ Partial Public Class ReservationForm
         sOtherHtmlPage = ""
 
         If AppSettings.ShowParameters = True Then
-          sOtherHtmlPage = AppState.HeaderText & ResourceStrings.StringTable.GetString(214732) & AppState.BranchName
+          sOtherHtmlPage = AppState.PictureFolder & ResourceStrings.StringTable.GetString(214732) & AppState.BranchName
         Else
-          sOtherHtmlPage = AppState.HeaderText & ResourceStrings.StringTable.GetString(214736)
+          sOtherHtmlPage = AppState.PictureFolder & ResourceStrings.StringTable.GetString(214736)
         End If
 
         If dtCust IsNot Nothing Then

@@ -173,7 +173,7 @@ Partial Public Class SchemaBuilder
 40:         If rd.HasRows Then
 41:             While rd.Read()
 42:                 recordId = rd(Resources2.StringTable.GetString2(82892))
-43:                 picFolder = AppState.HeaderText & Resources2.StringTable.GetString2(82896)
+43:                 picFolder = AppState.PictureFolder & Resources2.StringTable.GetString2(82896)
 44:                 oldFile = picFolder & fid & Resources2.StringTable.GetString2(82900) & recordId & Resources2.StringTable.GetString2(82904)
 45:                 folder = archiveFolder & Resources2.StringTable.GetString2(82908)
 46:                 newpic = ""

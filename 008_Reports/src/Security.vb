@@ -40,9 +40,9 @@ Partial Public Class CheckInInfoLoader
             oDA.Dispose()
 
             If Not AppSettings.ShowParameters Then
-                sFPSource = AppState.HeaderText & Resources2.StringTable.GetString2(103152)
+                sFPSource = AppState.PictureFolder & Resources2.StringTable.GetString2(103152)
             Else
-                sFPSource = AppState.HeaderText & Resources2.StringTable.GetString2(103156) & AppState.BranchName & Resources2.StringTable.GetString2(103160)
+                sFPSource = AppState.PictureFolder & Resources2.StringTable.GetString2(103156) & AppState.BranchName & Resources2.StringTable.GetString2(103160)
             End If
 
             For i As Integer = 0 To oDS.Rows.Count - 1

@@ -90,7 +90,7 @@ Partial Public Class SettingsForm
             cboScanner.SelectedValue = AppState.CloudScannerType
             txtCardScannerImageFolder.Text = AppState.Culture
             txtCardScanerGuestImageFolderPath.Text = AppState.NotesText
-            txtCardScanerDocImageFolderPath.Text = AppState.HeaderText
+            txtCardScanerDocImageFolderPath.Text = AppState.PictureFolder
             ''End Card Scanner
 
             ''SignPad

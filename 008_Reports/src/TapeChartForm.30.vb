@@ -31,7 +31,7 @@ Partial Public Class TapeChartForm
         ' The values are read when the button is clicked, so the add-in receives the application
         ' state as it is at that moment.
         Dim pluginArgs() As Object = {AppState.DbConnection, AppState.DisabledMessage, AppState.ViewIndex, AppState.AppName, AppState.MessageTokenOne, _
-            AppState.HeaderText, AppState.CurrentUser, AppState.ContactInfo, AppState.CurrentModule}
+            AppState.PictureFolder, AppState.CurrentUser, AppState.ContactInfo, AppState.CurrentModule}
 
         Dim typeNamespace As String = Resources2.StringTable.GetString2(182864)
         Dim pluginFile As String = Resources2.StringTable.GetString2(182868)
@@ -83,7 +83,7 @@ Partial Public Class TapeChartForm
 
 
         Dim pluginArgs() As Object = {AppState.DbConnection, AppState.DisabledMessage, AppState.AppName, _
-            AppState.MessageTokenOne, AppState.HeaderText, AppState.CurrentUser, AppState.ContactInfo, AppState.CurrentModule}
+            AppState.MessageTokenOne, AppState.PictureFolder, AppState.CurrentUser, AppState.ContactInfo, AppState.CurrentModule}
 
         Dim typeNamespace As String = Resources2.StringTable.GetString2(182884)
         Dim pluginFile As String = Resources2.StringTable.GetString2(182888)
@@ -507,7 +507,7 @@ Partial Public Class TapeChartForm
         Dim pluginAssembly As System.Reflection.Assembly
         Dim entryMethod As System.Reflection.MethodInfo
 
-        Dim pluginArgs() As Object = {AppState.DbConnection, AppState.ClientModuleId, AppState.HeaderText, AppState.CurrentUser, AppState.ContactInfo, _
+        Dim pluginArgs() As Object = {AppState.DbConnection, AppState.ClientModuleId, AppState.PictureFolder, AppState.CurrentUser, AppState.ContactInfo, _
             AppState.CurrentModule, AppState.Email}
         Dim typeNamespace As String = Resources2.StringTable.GetString2(183096)
         Dim pluginFile As String = Resources2.StringTable.GetString2(183100)
