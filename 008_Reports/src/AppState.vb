@@ -440,7 +440,7 @@ Partial Module AppState
     Public ApiEndpoint As String = ""
     Public ApiAuthScheme As String = ""
     Public ApiToken As String
-    Public ApiTimeout As Integer
+    Public ShiftId As Integer
     Public ApiBaseUrl As String
     Public ApiRetryCount As Integer
     Public CloudScanner As ReminderWindowController

@@ -44,7 +44,7 @@ Public Class AuditLogger
             End With
 
             'get the ID of the record just saved
-            AppState.ApiTimeout = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(68428)))
+            AppState.ShiftId = CInt(DatabaseModule.QueryString(Resources2.StringTable.GetString2(68428)))
 
         Catch caughtException As Exception
             ' Errors are reported and never rethrown, so callers cannot tell whether the insert

@@ -298,8 +298,8 @@ Public Class BadDebtsForm
                             .Parameters.AddWithValue("@Refund", 0)
                             .Parameters.AddWithValue("@MapID", "")
                             .Parameters.AddWithValue("@KeyNo", 1)
-                            .Parameters.AddWithValue("@BillToKeyNo", AppState.ApiTimeout)
-                            .Parameters.AddWithValue("@OriginBillToKeyNo", AppState.ApiTimeout)
+                            .Parameters.AddWithValue("@BillToKeyNo", AppState.ShiftId)
+                            .Parameters.AddWithValue("@OriginBillToKeyNo", AppState.ShiftId)
                             .Parameters.AddWithValue("@Level", 0)
                             .Parameters.AddWithValue("@User_ID", AppState.ClientModuleId)
 

@@ -344,7 +344,7 @@ Public Class BillingRepository
                     .AddWithValue(Resources2.StringTable.GetString2(41716), CN_ID)
                     .AddWithValue(Resources2.StringTable.GetString2(41720), AppState.ClientModuleId)
                     .AddWithValue(Resources2.StringTable.GetString2(41724), DateFormatting.FormatDate(CStr(Fecha), False, True, True))
-                    .AddWithValue(Resources2.StringTable.GetString2(41728), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(41728), AppState.ShiftId)
                     ' The 0 given to AddWithValue types this output parameter as Int.
                     .AddWithValue(Resources2.StringTable.GetString2(41732), 0).Direction = ParameterDirection.Output
                 End With

@@ -349,7 +349,7 @@ Partial Public Class CheckInInfoLoader
                     .AddWithValue(ResourceStrings.StringTable.GetString(91900), AppState.ClientModuleId)
                     .AddWithValue(ResourceStrings.StringTable.GetString(91904), userId)
                     .AddWithValue(ResourceStrings.StringTable.GetString(91908), reference)
-                    .AddWithValue(ResourceStrings.StringTable.GetString(91912), AppState.ApiTimeout)
+                    .AddWithValue(ResourceStrings.StringTable.GetString(91912), AppState.ShiftId)
                     .AddWithValue(ResourceStrings.StringTable.GetString(91916), quantity)
                     .AddWithValue(ResourceStrings.StringTable.GetString(91920), note)
 

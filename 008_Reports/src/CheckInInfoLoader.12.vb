@@ -247,8 +247,8 @@ Partial Public Class CheckInInfoLoader
                             .AddWithValue(Resources2.StringTable.GetString2(92492), 1)
                             .AddWithValue(Resources2.StringTable.GetString2(92496), Resources2.StringTable.GetString2(92500))
                             .AddWithValue(Resources2.StringTable.GetString2(92504), recordId)
-                            .AddWithValue(Resources2.StringTable.GetString2(92508), AppState.ApiTimeout)
-                            .AddWithValue(Resources2.StringTable.GetString2(92512), AppState.ApiTimeout)
+                            .AddWithValue(Resources2.StringTable.GetString2(92508), AppState.ShiftId)
+                            .AddWithValue(Resources2.StringTable.GetString2(92512), AppState.ShiftId)
                             .AddWithValue(Resources2.StringTable.GetString2(92516), Val(reader(Resources2.StringTable.GetString2(92520))))
                         End With
                         .ExecuteNonQuery()

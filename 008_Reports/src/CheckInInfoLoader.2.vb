@@ -322,7 +322,7 @@ Partial Public Class CheckInInfoLoader
                 .AddWithValue(Resources2.StringTable.GetString2(85088), Val(e(189))) 'Objective Table
                 .AddWithValue(Resources2.StringTable.GetString2(85092), Val(e(190))) 'Objective Child
                 .AddWithValue(Resources2.StringTable.GetString2(85096), Val(e(191))) 'Objective Master
-                .AddWithValue(Resources2.StringTable.GetString2(85100), AppState.ApiTimeout)
+                .AddWithValue(Resources2.StringTable.GetString2(85100), AppState.ShiftId)
                 .AddWithValue(Resources2.StringTable.GetString2(85104), Val(e(87))) 'worker comp
                 .AddWithValue(Resources2.StringTable.GetString2(85108), Val(e(195))) 'provider type code
                 If IsDate(e(196)) Then

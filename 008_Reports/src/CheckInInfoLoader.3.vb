@@ -390,7 +390,7 @@ Partial Public Class CheckInInfoLoader
                     .AddWithValue(Resources2.StringTable.GetString2(86096), Val(dicCheckInInfo.Item(190)))
                     .AddWithValue(Resources2.StringTable.GetString2(86100), Val(dicCheckInInfo.Item(191)))
 
-                    .AddWithValue(Resources2.StringTable.GetString2(86104), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(86104), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(86108), Val(dicCheckInInfo.Item(87)))
                     .AddWithValue(Resources2.StringTable.GetString2(86112), Val(dicCheckInInfo.Item(195)))
 

@@ -397,7 +397,7 @@ Partial Public Class CheckInInfoLoader
                     .AddWithValue(Resources2.StringTable.GetString2(86992), Val(dicCheckInInfo(189)))
                     .AddWithValue(Resources2.StringTable.GetString2(86996), Val(dicCheckInInfo(190)))
                     .AddWithValue(Resources2.StringTable.GetString2(87000), Val(dicCheckInInfo(191)))
-                    .AddWithValue(Resources2.StringTable.GetString2(87004), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(87004), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(87008), IIf(dicCheckInInfo(192) = "", DBNull.Value, DateFormatting.FormatDate(dicCheckInInfo(192), False, True, True)))
                     .AddWithValue(Resources2.StringTable.GetString2(87012), Val(dicCheckInInfo(195)))
 

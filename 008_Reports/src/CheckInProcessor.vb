@@ -144,7 +144,7 @@ Public Class CheckInProcessor
                         .AddWithValue(StringTable.GetString2(10588), 0)
                     End If
                     .AddWithValue(StringTable.GetString2(10592), Val(dicCheckInInfo(91)))
-                    .AddWithValue(StringTable.GetString2(10596), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(10596), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(10600), 0).Direction = ParameterDirection.Output
                 End With
 

@@ -299,7 +299,7 @@ Public Class CheckInRecorder
                     ' sides use the same sortable format.
                     .AddWithValue(Resources2.StringTable.GetString2(40868), CInt(Val(IIf(AppState.ReferenceDateText < DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True), 1, 0))))
 
-                    .AddWithValue(Resources2.StringTable.GetString2(40872), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(40872), AppState.ShiftId)
 
                     .AddWithValue(Resources2.StringTable.GetString2(40876), 0).Direction = ParameterDirection.Output
                 End With

@@ -369,8 +369,8 @@ Public Class Contract
 
                     .AddWithValue(Resources2.StringTable.GetString2(36956), Me._comment)
                     .AddWithValue(Resources2.StringTable.GetString2(36960), Me._kind)
-                    .AddWithValue(Resources2.StringTable.GetString2(36964), AppState.ApiTimeout)
-                    .AddWithValue(Resources2.StringTable.GetString2(36968), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(36964), AppState.ShiftId)
+                    .AddWithValue(Resources2.StringTable.GetString2(36968), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(36972), 1)
 
                 End With
@@ -465,7 +465,7 @@ Public Class Contract
                     .AddWithValue(Resources2.StringTable.GetString2(37116), IIf(Me._level2 > 0, Me._level2, DBNull.Value))
                     .AddWithValue(Resources2.StringTable.GetString2(37120), Me._sequence)
                     .AddWithValue(Resources2.StringTable.GetString2(37124), Me._kind)
-                    .AddWithValue(Resources2.StringTable.GetString2(37128), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(37128), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(37132), 1)
                     .AddWithValue(Resources2.StringTable.GetString2(37136), Me._comment)
 

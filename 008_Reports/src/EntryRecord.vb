@@ -53,7 +53,7 @@ Public Class EntryRecord
                 ' application's reference date.
                 .Add(Resources2.StringTable.GetString2(40528), DateFormatting.FormatDate(CStr(Now.Date), False, True, True))
                 .Add(Resources2.StringTable.GetString2(40532), CStr(AppState.ClientModuleId))
-                .Add(Resources2.StringTable.GetString2(40536), CStr(AppState.ApiTimeout))
+                .Add(Resources2.StringTable.GetString2(40536), CStr(AppState.ShiftId))
                 ' CStr on a Boolean sends the text True or False.
                 .Add(Resources2.StringTable.GetString2(40540), CStr(_isActive))
                 If _entryId <> 0 Then
@@ -85,7 +85,7 @@ Public Class EntryRecord
             ' current time formatted with the pattern in AppState.ShortTimePattern.
             Values.Add(Resources2.StringTable.GetString2(40560), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & Resources2.StringTable.GetString2(40564) & Format(DateTime.Now, AppState.ShortTimePattern))
             Values.Add(Resources2.StringTable.GetString2(40568), CStr(AppState.ClientModuleId))
-            Values.Add(Resources2.StringTable.GetString2(40572), CStr(AppState.ApiTimeout))
+            Values.Add(Resources2.StringTable.GetString2(40572), CStr(AppState.ShiftId))
             Values.Add(Resources2.StringTable.GetString2(40576), CStr(adjustmentID))
 
             Return DatabaseModule.ExecuteNonQueryWithParameters(Sql, Values)

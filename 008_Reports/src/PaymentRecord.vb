@@ -680,7 +680,7 @@ Public Class PaymentRecord
                         .AddWithValue(StringTable.GetString2(8456), DateFormatting.FormatDate(Now.Date, False, True, True) & StringTable.GetString2(8460) & Format(Now, AppState.ExportPath))
                     End If
 
-                    .AddWithValue(StringTable.GetString2(8464), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(8464), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(8468), mstrCardHolder)
                     ' Ids of zero or below are sent as NULL. For example, CustomerId 0 becomes
                     ' NULL and 42 is sent as 42.
@@ -773,7 +773,7 @@ Public Class PaymentRecord
                     .AddWithValue(StringTable.GetString2(8584), IIf(mblnIsPaid, 1, 0))
                     .AddWithValue(StringTable.GetString2(8588), IIf(mblnIsCancelled, 1, 0))
                     .AddWithValue(StringTable.GetString2(8592), mstrMemo)
-                    .AddWithValue(StringTable.GetString2(8596), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(8596), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(8600), IIf(mintDepartmentId > 0, mintDepartmentId, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(8604), IIf(mintProjectId > 0, mintProjectId, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(8608), IIf(mintCustomerId > 0, mintCustomerId, DBNull.Value))

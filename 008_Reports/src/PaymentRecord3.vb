@@ -576,8 +576,8 @@ Public Class PaymentRecord3
                     .AddWithValue(StringTable.GetString2(25556), IIf(_paymentMethod = StringTable.GetString2(25560), 1, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(25564), _invoiceNumber)
                     .AddWithValue(StringTable.GetString2(25568), _userName)
-                    .AddWithValue(StringTable.GetString2(25572), AppState.ApiTimeout)
-                    .AddWithValue(StringTable.GetString2(25576), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(25572), AppState.ShiftId)
+                    .AddWithValue(StringTable.GetString2(25576), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(25580), IIf(pIsUpdate, 1, 0))
                     .AddWithValue(StringTable.GetString2(25584), 1)
                     .AddWithValue(StringTable.GetString2(25588), _sequenceNumber)
@@ -593,7 +593,7 @@ Public Class PaymentRecord3
                             .AddWithValue(StringTable.GetString2(25604), DateFormatting.FormatDateRange(AppState.ReferenceDate, Now))
                             .AddWithValue(StringTable.GetString2(25608), DateFormatting.FormatDateRange(Now, Now))
                         End If
-                        .AddWithValue(StringTable.GetString2(25612), AppState.ApiTimeout)
+                        .AddWithValue(StringTable.GetString2(25612), AppState.ShiftId)
                     Else
                         .AddWithValue(StringTable.GetString2(25616), IIf(_detailIdOne <= 0, DBNull.Value, _detailIdOne))
                         .AddWithValue(StringTable.GetString2(25620), IIf(_detailIdTwo <= 0, DBNull.Value, _detailIdTwo))
@@ -854,8 +854,8 @@ Public Class PaymentRecord3
                     .AddWithValue(StringTable.GetString2(25996), IIf(_paymentMethod = StringTable.GetString2(26000), 1, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(26004), _invoiceNumber)
                     .AddWithValue(StringTable.GetString2(26008), _userName)
-                    .AddWithValue(StringTable.GetString2(26012), AppState.ApiTimeout)
-                    .AddWithValue(StringTable.GetString2(26016), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(26012), AppState.ShiftId)
+                    .AddWithValue(StringTable.GetString2(26016), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(26020), 1)
                     .AddWithValue(StringTable.GetString2(26024), IIf(_detailIdThree > 0, _detailIdThree, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(26028), IIf(_detailIdTwo > 0, _detailIdTwo, DBNull.Value))
@@ -872,7 +872,7 @@ Public Class PaymentRecord3
                         .AddWithValue(StringTable.GetString2(26052), DateFormatting.FormatDateRange(AppState.ReferenceDate, Now))
                         .AddWithValue(StringTable.GetString2(26056), DateFormatting.FormatDateRange(Now, Now))
                     End If
-                    .AddWithValue(StringTable.GetString2(26060), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(26060), AppState.ShiftId)
                 End With
                 .ExecuteNonQuery()
             End With
@@ -955,8 +955,8 @@ Public Class PaymentRecord3
                     .AddWithValue(StringTable.GetString2(26196), IIf(_paymentMethod = StringTable.GetString2(26200), 1, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(26204), _invoiceNumber)
                     .AddWithValue(StringTable.GetString2(26208), _userName)
-                    .AddWithValue(StringTable.GetString2(26212), AppState.ApiTimeout)
-                    .AddWithValue(StringTable.GetString2(26216), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(26212), AppState.ShiftId)
+                    .AddWithValue(StringTable.GetString2(26216), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(26220), 0)
                     .AddWithValue(StringTable.GetString2(26224), 1)
                     .AddWithValue(StringTable.GetString2(26228), _sequenceNumber)

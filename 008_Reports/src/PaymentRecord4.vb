@@ -310,7 +310,7 @@ Public Class PaymentRecord4
                     .AddWithValue(Resources2.StringTable.GetString2(1296), mAlternateNumbering)
                     .AddWithValue(Resources2.StringTable.GetString2(1300), errorCode).Direction = ParameterDirection.Output
                     .AddWithValue(Resources2.StringTable.GetString2(1304), SaveCode)
-                    .AddWithValue(Resources2.StringTable.GetString2(1308), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(1308), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(1312), 0)
                     .AddWithValue(Resources2.StringTable.GetString2(1316), IIf(mPaymentMethodId > 0, mPaymentMethodId, DBNull.Value))
                     .AddWithValue(Resources2.StringTable.GetString2(1320), IIf(receiptId > 0, receiptId, DBNull.Value))
@@ -603,7 +603,7 @@ Public Class PaymentRecord4
                         .AddWithValue(Resources2.StringTable.GetString2(1796), DateFormatting.FormatDateRange(AppState.ReferenceDate, Now))
                     End If
                     .AddWithValue(Resources2.StringTable.GetString2(1800), AppState.ClientModuleId)
-                    .AddWithValue(Resources2.StringTable.GetString2(1804), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(1804), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(1808), 0).Direction = ParameterDirection.Output
                 End With
                 .ExecuteNonQuery()

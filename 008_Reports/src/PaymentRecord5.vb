@@ -340,7 +340,7 @@ Public Class PaymentRecord5
                     .AddWithValue(Resources2.StringTable.GetString2(2044), mbIsPending)
                     .AddWithValue(Resources2.StringTable.GetString2(2048), liOutput).Direction = ParameterDirection.Output
                     .AddWithValue(Resources2.StringTable.GetString2(2052), aiAction)
-                    .AddWithValue(Resources2.StringTable.GetString2(2056), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(2056), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(2060), 0)
                     .AddWithValue(Resources2.StringTable.GetString2(2064), IIf(miGatewayPaymentId > 0, miGatewayPaymentId, DBNull.Value))
                     .AddWithValue(Resources2.StringTable.GetString2(2068), IIf(liBatchId > 0, liBatchId, DBNull.Value))
@@ -552,7 +552,7 @@ Public Class PaymentRecord5
                         .AddWithValue(Resources2.StringTable.GetString2(2388), DateFormatting.FormatDateRange(AppState.ReferenceDate, Now))
                     End If
                     .AddWithValue(Resources2.StringTable.GetString2(2392), AppState.ClientModuleId)
-                    .AddWithValue(Resources2.StringTable.GetString2(2396), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(2396), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(2400), 0).Direction = ParameterDirection.Output
                 End With
                 .ExecuteNonQuery()

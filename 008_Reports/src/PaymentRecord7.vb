@@ -466,9 +466,9 @@ Partial Public Class PaymentRecord7
             _com = New SqlClient.SqlCommand
 
             With _com
-                ' Only ClientModuleId and ApiTimeout are spliced into the text. Every other value
+                ' Only ClientModuleId and ShiftId are spliced into the text. Every other value
                 ' goes as a parameter.
-                _Query = StringTable.GetString2(2660) & CStr(AppState.ClientModuleId) & StringTable.GetString2(2664) & CStr(AppState.ApiTimeout) & StringTable.GetString2(2668)
+                _Query = StringTable.GetString2(2660) & CStr(AppState.ClientModuleId) & StringTable.GetString2(2664) & CStr(AppState.ShiftId) & StringTable.GetString2(2668)
                 .CommandType = CommandType.Text
                 .CommandText = _Query
                 .Connection = AppState.DbConnection
@@ -572,9 +572,9 @@ Partial Public Class PaymentRecord7
                     ' otherwise. IsParking, below, writes 0 instead of NULL.
                     .AddWithValue(StringTable.GetString2(2828), IIf(mParkingReference = StringTable.GetString2(2832), 1, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(2836), IIf(mIsParking, 1, 0))
-                    ' ApiTimeout is written to two columns.
-                    .AddWithValue(StringTable.GetString2(2840), AppState.ApiTimeout)
-                    .AddWithValue(StringTable.GetString2(2844), AppState.ApiTimeout)
+                    ' ShiftId is written to two columns.
+                    .AddWithValue(StringTable.GetString2(2840), AppState.ShiftId)
+                    .AddWithValue(StringTable.GetString2(2844), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(2848), IIf(mFromTaxReductionCredit > 0, mFromTaxReductionCredit, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(2852), IIf(mProcessCustomer > 0, mProcessCustomer, DBNull.Value))
                     .AddWithValue(StringTable.GetString2(2856), IIf(mProcessDR > 0, mProcessDR, DBNull.Value))
@@ -687,7 +687,7 @@ Partial Public Class PaymentRecord7
                     .AddWithValue(StringTable.GetString2(3028), mBuyerID)
                     .AddWithValue(StringTable.GetString2(3032), mProcessCashier)
                     .AddWithValue(StringTable.GetString2(3036), IIf(mIsParking, 1, 0))
-                    .AddWithValue(StringTable.GetString2(3040), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(3040), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(3044), IIf(mPayRevID > 0, mPayRevID, DBNull.Value))
                     If _MaxCheck <> 3 Then
                         .AddWithValue(StringTable.GetString2(3048), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
@@ -1043,7 +1043,7 @@ Partial Public Class PaymentRecord7
                     .AddWithValue(StringTable.GetString2(3836), pSecondId)
                     .AddWithValue(StringTable.GetString2(3840), pThirdId)
                     .AddWithValue(StringTable.GetString2(3844), AppState.ClientModuleId)
-                    .AddWithValue(StringTable.GetString2(3848), AppState.ApiTimeout)
+                    .AddWithValue(StringTable.GetString2(3848), AppState.ShiftId)
                     .AddWithValue(StringTable.GetString2(3852), 0).Direction = ParameterDirection.Output
                 End With
                 .ExecuteNonQuery()
@@ -1155,7 +1155,7 @@ Partial Public Class PaymentRecord7
                 .Parameters.AddWithValue(StringTable.GetString2(3980), pSecondId)
                 .Parameters.AddWithValue(StringTable.GetString2(3984), pThirdId)
                 .Parameters.AddWithValue(StringTable.GetString2(3988), AppState.ClientModuleId)
-                .Parameters.AddWithValue(StringTable.GetString2(3992), AppState.ApiTimeout)
+                .Parameters.AddWithValue(StringTable.GetString2(3992), AppState.ShiftId)
                 .Parameters.AddWithValue(StringTable.GetString2(3996), 0).Direction = ParameterDirection.Output
                 .ExecuteNonQuery()
                 If .Parameters(StringTable.GetString2(4000)).Value <> 0 Then
@@ -1313,7 +1313,7 @@ Partial Public Class PaymentRecord7
                 .Parameters.AddWithValue(StringTable.GetString2(4156), pSecondId)
                 .Parameters.AddWithValue(StringTable.GetString2(4160), pThirdId)
                 .Parameters.AddWithValue(StringTable.GetString2(4164), AppState.ClientModuleId)
-                .Parameters.AddWithValue(StringTable.GetString2(4168), AppState.ApiTimeout)
+                .Parameters.AddWithValue(StringTable.GetString2(4168), AppState.ShiftId)
                 .Parameters.AddWithValue(StringTable.GetString2(4172), 0).Direction = ParameterDirection.Output
                 .ExecuteNonQuery()
                 If .Parameters(StringTable.GetString2(4176)).Value <> 0 Then

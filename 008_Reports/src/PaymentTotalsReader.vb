@@ -53,7 +53,7 @@ Public Class PaymentTotalsReader
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68484), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Bet)
                 ' Both report values are read from AppState at call time. A call therefore uses
                 ' whatever selection is current at that moment.
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68488), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68488), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68492), AppState.ClientModuleId)
                 ' Until this reader is closed, the shared connection cannot run another command
                 ' unless it allows several active result sets. That is why the Finally block
@@ -130,7 +130,7 @@ Public Class PaymentTotalsReader
                 .Parameters.Clear()
                 ' The category value is the only bound value that differs from the Bet query.
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68556), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Misc_Earnings)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68560), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68560), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68564), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -187,7 +187,7 @@ Public Class PaymentTotalsReader
                 ' Commission is bound here. The other two values come from AppState as in the
                 ' other category queries.
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68628), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Commission)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68632), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68632), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68636), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -244,7 +244,7 @@ Public Class PaymentTotalsReader
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68700), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Bet)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68704), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68704), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68708), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -300,7 +300,7 @@ Public Class PaymentTotalsReader
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68772), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Misc_Earnings)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68776), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68776), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68780), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -356,7 +356,7 @@ Public Class PaymentTotalsReader
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68844), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Commission)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68848), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68848), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68852), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -411,7 +411,7 @@ Public Class PaymentTotalsReader
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68916), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Bet)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68920), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68920), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68924), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -466,7 +466,7 @@ Public Class PaymentTotalsReader
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68988), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Misc_Earnings)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68992), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(68992), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(68996), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -521,7 +521,7 @@ Public Class PaymentTotalsReader
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69060), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.Commission)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69064), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69064), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69068), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -568,7 +568,7 @@ Public Class PaymentTotalsReader
                 .CommandText = sql
                 .Parameters.Clear()
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69092), AppState.ClientModuleId)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69096), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69096), AppState.ShiftId)
                 ' The same shared-connection rule as in ReadCategory1Totals applies: this reader
                 ' must be closed before another command runs on the connection.
                 reader = .ExecuteReader
@@ -622,7 +622,7 @@ Public Class PaymentTotalsReader
                 ' Binding is by name, so keep each name paired with the same AppState value.
                 ' Swapping values between names would swap the filters.
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69120), AppState.ClientModuleId)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69124), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69124), AppState.ShiftId)
                 reader = .ExecuteReader
 
                 If reader.HasRows Then
@@ -675,7 +675,7 @@ Public Class PaymentTotalsReader
                 .Parameters.Clear()
                 ' The timeout value is added first here, unlike in the unfiltered queries. This is
                 ' harmless because binding is by name.
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69172), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69172), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69176), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -723,7 +723,7 @@ Public Class PaymentTotalsReader
                 .Parameters.Clear()
                 ' The same value-to-name pairing as in ReadRangeTotals. Each name's value matters,
                 ' not the order of the calls.
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69200), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69200), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69204), AppState.ClientModuleId)
                 reader = .ExecuteReader
 
@@ -781,7 +781,7 @@ Public Class PaymentTotalsReader
                 .Parameters.Clear()
                 ' PostDelete is the only bound value that differs from the other category queries.
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69268), ELTETIX.Libraries.Enumerations.gEnumPaymentCategorys.PostDelete)
-                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69272), AppState.ApiTimeout)
+                .Parameters.AddWithValue(Resources2.StringTable.GetString2(69272), AppState.ShiftId)
                 .Parameters.AddWithValue(Resources2.StringTable.GetString2(69276), AppState.ClientModuleId)
                 reader = .ExecuteReader
 

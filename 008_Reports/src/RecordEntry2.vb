@@ -254,8 +254,8 @@ Public Class RecordEntry2
                     .AddWithValue(Resources2.StringTable.GetString2(64840), mLabel)
                     .AddWithValue(Resources2.StringTable.GetString2(64844), mLevel)
                     If closed Then .AddWithValue(Resources2.StringTable.GetString2(64848), mClosedDate)
-                    If mRecordId = 0 Then .AddWithValue(Resources2.StringTable.GetString2(64852), AppState.ApiTimeout)
-                    .AddWithValue(Resources2.StringTable.GetString2(64856), AppState.ApiTimeout)
+                    If mRecordId = 0 Then .AddWithValue(Resources2.StringTable.GetString2(64852), AppState.ShiftId)
+                    .AddWithValue(Resources2.StringTable.GetString2(64856), AppState.ShiftId)
                     If mRecordId <> 0 Then .AddWithValue(Resources2.StringTable.GetString2(64860), mRecordId)
                 End With
 
@@ -283,8 +283,8 @@ Public Class RecordEntry2
                 parameters.Add(Resources2.StringTable.GetString2(64884), CStr(mRecordId))
                 parameters.Add(Resources2.StringTable.GetString2(64888), DateFormatting.FormatDateRange(mStartDate, mEndDate))
                 parameters.Add(Resources2.StringTable.GetString2(64892), s(i))
-                parameters.Add(Resources2.StringTable.GetString2(64896), CStr(AppState.ApiTimeout))
-                parameters.Add(Resources2.StringTable.GetString2(64900), CStr(AppState.ApiTimeout))
+                parameters.Add(Resources2.StringTable.GetString2(64896), CStr(AppState.ShiftId))
+                parameters.Add(Resources2.StringTable.GetString2(64900), CStr(AppState.ShiftId))
 
                 DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
 

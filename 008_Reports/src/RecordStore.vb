@@ -62,12 +62,12 @@ Public Class RecordStore
                .Parameters.AddWithValue(Resources2.StringTable.GetString2(103664), System.DBNull.Value)
                .Parameters.AddWithValue(Resources2.StringTable.GetString2(103668), 0)
                .Parameters.AddWithValue(Resources2.StringTable.GetString2(103672), System.DBNull.Value)
-               .Parameters.AddWithValue(Resources2.StringTable.GetString2(103676), IIf(AppState.ApiTimeout > 0, AppState.ApiTimeout, System.DBNull.Value))
-               .Parameters.AddWithValue(Resources2.StringTable.GetString2(103680), IIf(AppState.ApiTimeout > 0, AppState.ApiTimeout, System.DBNull.Value))
+               .Parameters.AddWithValue(Resources2.StringTable.GetString2(103676), IIf(AppState.ShiftId > 0, AppState.ShiftId, System.DBNull.Value))
+               .Parameters.AddWithValue(Resources2.StringTable.GetString2(103680), IIf(AppState.ShiftId > 0, AppState.ShiftId, System.DBNull.Value))
             Else
                .Parameters.AddWithValue(Resources2.StringTable.GetString2(103684), cRecordTitle)
                .Parameters.AddWithValue(Resources2.StringTable.GetString2(103688), AppState.ClientModuleId)
-               .Parameters.AddWithValue(Resources2.StringTable.GetString2(103692), IIf(AppState.ApiTimeout > 0, AppState.ApiTimeout, System.DBNull.Value))
+               .Parameters.AddWithValue(Resources2.StringTable.GetString2(103692), IIf(AppState.ShiftId > 0, AppState.ShiftId, System.DBNull.Value))
                .Parameters.AddWithValue(Resources2.StringTable.GetString2(103696), nRecordID)
             End If
             .ExecuteNonQuery()
@@ -220,7 +220,7 @@ Public Class RecordStore
             Else
                .Parameters.AddWithValue(Resources2.StringTable.GetString2(103812), DBNull.Value)
             End If
-            .Parameters.AddWithValue(Resources2.StringTable.GetString2(103816), AppState.ApiTimeout)
+            .Parameters.AddWithValue(Resources2.StringTable.GetString2(103816), AppState.ShiftId)
             .ExecuteNonQuery()
          End With
       Catch sqlEx As SqlClient.SqlException

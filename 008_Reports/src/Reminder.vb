@@ -1,7 +1,7 @@
 Imports ELTETIX.Libraries
 ''' <summary>
 ''' Status changes and alert records for a reminder. Every statement is scoped to
-''' AppState.ClientModuleId and embeds AppState.ApiTimeout.
+''' AppState.ClientModuleId and embeds AppState.ShiftId.
 ''' </summary>
 Public Class ReminderActions
     Dim sClassName As String
@@ -24,15 +24,15 @@ Public Class ReminderActions
             Select Case nStatus
                 Case 0
                     ' Unlike cases 1 to 4, this statement does not include the status value.
-                    sSql = Resources2.StringTable.GetString2(69304) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69308) & CStr(nReminderId) & Resources2.StringTable.GetString2(69312) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69304) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69308) & CStr(nReminderId) & Resources2.StringTable.GetString2(69312) & CStr(AppState.ClientModuleId)
                 Case 1
-                    sSql = Resources2.StringTable.GetString2(69316) & CStr(nStatus) & Resources2.StringTable.GetString2(69320) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69324) & CStr(nReminderId) & Resources2.StringTable.GetString2(69328) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69316) & CStr(nStatus) & Resources2.StringTable.GetString2(69320) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69324) & CStr(nReminderId) & Resources2.StringTable.GetString2(69328) & CStr(AppState.ClientModuleId)
                 Case 2
-                    sSql = Resources2.StringTable.GetString2(69332) & CStr(nStatus) & Resources2.StringTable.GetString2(69336) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69340) & CStr(nReminderId) & Resources2.StringTable.GetString2(69344) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69332) & CStr(nStatus) & Resources2.StringTable.GetString2(69336) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69340) & CStr(nReminderId) & Resources2.StringTable.GetString2(69344) & CStr(AppState.ClientModuleId)
                 Case 3
-                    sSql = Resources2.StringTable.GetString2(69348) & CStr(nStatus) & Resources2.StringTable.GetString2(69352) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69356) & CStr(nReminderId) & Resources2.StringTable.GetString2(69360) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69348) & CStr(nStatus) & Resources2.StringTable.GetString2(69352) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69356) & CStr(nReminderId) & Resources2.StringTable.GetString2(69360) & CStr(AppState.ClientModuleId)
                 Case 4
-                    sSql = Resources2.StringTable.GetString2(69364) & CStr(nStatus) & Resources2.StringTable.GetString2(69368) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69372) & CStr(nReminderId) & Resources2.StringTable.GetString2(69376) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69364) & CStr(nStatus) & Resources2.StringTable.GetString2(69368) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69372) & CStr(nReminderId) & Resources2.StringTable.GetString2(69376) & CStr(AppState.ClientModuleId)
             End Select
 
             ' This runs only if the read succeeded. LoadReportTable runs only if this command
@@ -58,29 +58,29 @@ Public Class ReminderActions
         Try
             Select Case nAlertType
                 Case 0
-                    sSql = Resources2.StringTable.GetString2(69388) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69392) & CStr(nReminderId) & Resources2.StringTable.GetString2(69396) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69388) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69392) & CStr(nReminderId) & Resources2.StringTable.GetString2(69396) & CStr(AppState.ClientModuleId)
                 Case 1
-                    sSql = Resources2.StringTable.GetString2(69400) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69404) & CStr(nReminderId) & Resources2.StringTable.GetString2(69408) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69400) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69404) & CStr(nReminderId) & Resources2.StringTable.GetString2(69408) & CStr(AppState.ClientModuleId)
                 Case 2
-                    sSql = Resources2.StringTable.GetString2(69412) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69416) & CStr(nReminderId) & Resources2.StringTable.GetString2(69420) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69412) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69416) & CStr(nReminderId) & Resources2.StringTable.GetString2(69420) & CStr(AppState.ClientModuleId)
                 Case 3
-                    sSql = Resources2.StringTable.GetString2(69424) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69428) & CStr(nReminderId) & Resources2.StringTable.GetString2(69432) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69424) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69428) & CStr(nReminderId) & Resources2.StringTable.GetString2(69432) & CStr(AppState.ClientModuleId)
                 Case 4
-                    sSql = Resources2.StringTable.GetString2(69436) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69440) & CStr(nReminderId) & Resources2.StringTable.GetString2(69444) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69436) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69440) & CStr(nReminderId) & Resources2.StringTable.GetString2(69444) & CStr(AppState.ClientModuleId)
                 Case 5
-                    sSql = Resources2.StringTable.GetString2(69448) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69452) & CStr(nReminderId) & Resources2.StringTable.GetString2(69456) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69448) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69452) & CStr(nReminderId) & Resources2.StringTable.GetString2(69456) & CStr(AppState.ClientModuleId)
                 Case 6
-                    sSql = Resources2.StringTable.GetString2(69460) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69464) & CStr(nReminderId) & Resources2.StringTable.GetString2(69468) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69460) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69464) & CStr(nReminderId) & Resources2.StringTable.GetString2(69468) & CStr(AppState.ClientModuleId)
                 Case 7
-                    sSql = Resources2.StringTable.GetString2(69472) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69476) & CStr(nReminderId) & Resources2.StringTable.GetString2(69480) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69472) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69476) & CStr(nReminderId) & Resources2.StringTable.GetString2(69480) & CStr(AppState.ClientModuleId)
                 Case 8
-                    sSql = Resources2.StringTable.GetString2(69484) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69488) & CStr(nReminderId) & Resources2.StringTable.GetString2(69492) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69484) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69488) & CStr(nReminderId) & Resources2.StringTable.GetString2(69492) & CStr(AppState.ClientModuleId)
                 Case 9
-                    sSql = Resources2.StringTable.GetString2(69496) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69500) & CStr(nReminderId) & Resources2.StringTable.GetString2(69504) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69496) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69500) & CStr(nReminderId) & Resources2.StringTable.GetString2(69504) & CStr(AppState.ClientModuleId)
                 Case 10
-                    sSql = Resources2.StringTable.GetString2(69508) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69512) & CStr(nReminderId) & Resources2.StringTable.GetString2(69516) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69508) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69512) & CStr(nReminderId) & Resources2.StringTable.GetString2(69516) & CStr(AppState.ClientModuleId)
                 Case 11
-                    sSql = Resources2.StringTable.GetString2(69520) & CStr(AppState.ApiTimeout) & Resources2.StringTable.GetString2(69524) & CStr(nReminderId) & Resources2.StringTable.GetString2(69528) & CStr(AppState.ClientModuleId)
+                    sSql = Resources2.StringTable.GetString2(69520) & CStr(AppState.ShiftId) & Resources2.StringTable.GetString2(69524) & CStr(nReminderId) & Resources2.StringTable.GetString2(69528) & CStr(AppState.ClientModuleId)
             End Select
 
             DatabaseModule.ExecuteCommand(sSql)

@@ -516,7 +516,7 @@ Public Class ReportService
                         .AddWithValue(Resources2.StringTable.GetString2(50540), dicEventValues(Resources2.StringTable.GetString2(50544)))
                         .AddWithValue(Resources2.StringTable.GetString2(50548), 0)
                         .AddWithValue(Resources2.StringTable.GetString2(50552), dicEventValues(Resources2.StringTable.GetString2(50556)))
-                        .AddWithValue(Resources2.StringTable.GetString2(50560), AppState.ApiTimeout)
+                        .AddWithValue(Resources2.StringTable.GetString2(50560), AppState.ShiftId)
                         .AddWithValue(Resources2.StringTable.GetString2(50564), intStatus_Task).Direction = ParameterDirection.Output
                     End With
                     With New Common
@@ -1450,8 +1450,8 @@ Public Class ReportService
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(52096), dtDetail.Rows(0)(Resources2.StringTable.GetString2(52100)))
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(52104), dtDetail.Rows(0)(Resources2.StringTable.GetString2(52108)))
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(52112), dtDetail.Rows(0)(Resources2.StringTable.GetString2(52116)))
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(52120), AppState.ApiTimeout)
-                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(52124), AppState.ApiTimeout)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(52120), AppState.ShiftId)
+                                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(52124), AppState.ShiftId)
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(52128), 0)
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(52132), AppState.ClientModuleId)
                                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(52136), dtDetail.Rows(0)(Resources2.StringTable.GetString2(52140)))

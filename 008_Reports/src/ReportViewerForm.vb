@@ -90,7 +90,7 @@ Public Class ReportViewerForm
     Private Sub LoadHeaderInfo()
         Dim isql As String = ""
         Try
-            isql = StringTable.GetString2(300088) & AppState.ApiTimeout & ""
+            isql = StringTable.GetString2(300088) & AppState.ShiftId & ""
             With AppState.CurrentCommand
                 .CommandType = CommandType.Text
                 .CommandText = isql
@@ -263,7 +263,7 @@ Public Class ReportViewerForm
         Dim isql As String = ""
         Try
             ' The module id and timeout are concatenated into the query text.
-            isql = StringTable.GetString2(300540) & AppState.ClientModuleId & StringTable.GetString2(300544) & AppState.ApiTimeout & ""
+            isql = StringTable.GetString2(300540) & AppState.ClientModuleId & StringTable.GetString2(300544) & AppState.ShiftId & ""
             With AppState.CurrentCommand
                 .CommandType = CommandType.Text
                 .CommandText = isql

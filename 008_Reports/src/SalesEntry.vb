@@ -299,8 +299,8 @@ Public Class SalesEntry
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52880), IIf(mIsLocked, 1, 0))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52884), "")
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52892), mComment)
-                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52896), AppState.ApiTimeout)
-                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52900), AppState.ApiTimeout)
+                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52896), AppState.ShiftId)
+                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52900), AppState.ShiftId)
                 .ExecuteNonQuery()
             End With
         Catch ex As SqlException
@@ -371,7 +371,7 @@ Public Class SalesEntry
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53044), IIf(mSlot2 > 0, mSlot2, DBNull.Value))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53048), mSlot4)
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53052), IIf(mIsLocked, 1, 0))
-                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53056), AppState.ApiTimeout)
+                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53056), AppState.ShiftId)
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53060), mComment)
                 .ExecuteNonQuery()
             End With

@@ -575,7 +575,7 @@ Partial Public Class TapeChartForm
 
         Try
 
-            sSQL = ResourceStrings.StringTable.GetString2(178304) & AppState.ApiTimeout & ""
+            sSQL = ResourceStrings.StringTable.GetString2(178304) & AppState.ShiftId & ""
 
             With cmdGetInfo
                 .CommandType = CommandType.Text

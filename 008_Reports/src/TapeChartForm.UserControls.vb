@@ -29,7 +29,7 @@ Partial Public Class TapeChartForm
                     My.Forms.SetRuleSetupForm(Nothing)
                 Else
                     'pass the database value to a global var that can be used in any program
-                    AppState.ApiTimeout = CInt(DatabaseModule.QueryString(sql))
+                    AppState.ShiftId = CInt(DatabaseModule.QueryString(sql))
                 End If
                 UpdateShiftBalance()
             End If

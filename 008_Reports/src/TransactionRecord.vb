@@ -396,7 +396,7 @@ Public Class TransactionRecord
                         .AddWithValue(Resources2.StringTable.GetString2(14076), DateFormatting.FormatDateRange(Now(), Now()))
                     End If
                     .AddWithValue(Resources2.StringTable.GetString2(14080), AppState.ClientModuleId)
-                    .AddWithValue(Resources2.StringTable.GetString2(14084), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(14084), AppState.ShiftId)
                     ' The output starts at 0. Any other value the procedure leaves there means it
                     ' rejected the record.
                     .AddWithValue(Resources2.StringTable.GetString2(14088), 0).Direction = ParameterDirection.Output
@@ -474,7 +474,7 @@ Public Class TransactionRecord
                     .AddWithValue(Resources2.StringTable.GetString2(14200), IIf(mSurchargeAmount > 0, mSurchargeAmount, DBNull.Value))
                     .AddWithValue(Resources2.StringTable.GetString2(14204), IIf(mCashbackAmount > 0, mCashbackAmount, DBNull.Value))
                     .AddWithValue(Resources2.StringTable.GetString2(14208), IIf(mFeeAmount > 0, mFeeAmount, DBNull.Value))
-                    .AddWithValue(Resources2.StringTable.GetString2(14212), AppState.ApiTimeout)
+                    .AddWithValue(Resources2.StringTable.GetString2(14212), AppState.ShiftId)
                     .AddWithValue(Resources2.StringTable.GetString2(14216), 0).Direction = ParameterDirection.Output
                 End With
                 .ExecuteNonQuery()

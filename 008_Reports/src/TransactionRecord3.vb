@@ -93,7 +93,7 @@ Public Class TransactionRecord3
 				prmCollection.AddWithValue(Resources2.StringTable.GetString2(4236), Reference)
 				prmCollection.AddWithValue(Resources2.StringTable.GetString2(4240), Description)
 				prmCollection.AddWithValue(Resources2.StringTable.GetString2(4244), AppState.ClientModuleId)
-				prmCollection.AddWithValue(Resources2.StringTable.GetString2(4248), AppState.ApiTimeout)
+				prmCollection.AddWithValue(Resources2.StringTable.GetString2(4248), AppState.ShiftId)
 			End With
 
 			' execute the query.
