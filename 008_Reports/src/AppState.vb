@@ -34,7 +34,7 @@ Partial Module AppState
     Public LastMessage As String = ""
     Public StatusText As String = ""
     Public PendingMessage As String = ""
-    Public ReportPath As String = "DRARORIO"
+    Public ScanResultFolder As String = "DRARORIO"
     Public LogPath As String = "dbo"
     Public IsDebugMode As Boolean = False
     Public IsTraceEnabled As Boolean = False

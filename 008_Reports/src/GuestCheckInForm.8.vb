@@ -333,7 +333,7 @@ Partial Public Class GuestCheckInForm
                 Else
                     _companyName = Resources2.StringTable.GetString2(224572)
                     With My.Forms.ProcessingForm
-                        .SetResultFile(AppState.ReportPath & _bookingId & Resources2.StringTable.GetString2(224576))
+                        .SetResultFile(AppState.ScanResultFolder & _bookingId & Resources2.StringTable.GetString2(224576))
                         .SetFileBase(_bookingId)
                         .SetMode(_companyName)
                         .ShowProgress(Resources2.StringTable.GetString2(224580))
@@ -394,8 +394,8 @@ Partial Public Class GuestCheckInForm
                             Exit Sub
                         End If
 
-                        If System.IO.File.Exists(AppState.ReportPath & _bookingId & Resources2.StringTable.GetString2(224604)) Then
-                            System.IO.File.Delete(AppState.ReportPath & _bookingId & Resources2.StringTable.GetString2(224608))
+                        If System.IO.File.Exists(AppState.ScanResultFolder & _bookingId & Resources2.StringTable.GetString2(224604)) Then
+                            System.IO.File.Delete(AppState.ScanResultFolder & _bookingId & Resources2.StringTable.GetString2(224608))
                         End If
 
                     End If
@@ -500,7 +500,7 @@ Partial Public Class GuestCheckInForm
                 Else
                     _companyName = Resources2.StringTable.GetString2(224648)
                     With My.Forms.ProcessingForm
-                        .SetResultFile(AppState.ReportPath & _bookingId & Resources2.StringTable.GetString2(224652))
+                        .SetResultFile(AppState.ScanResultFolder & _bookingId & Resources2.StringTable.GetString2(224652))
                         .SetMode(_companyName)
                         .SetFileBase(_bookingId)
                         .ShowProgress(Resources2.StringTable.GetString2(224656))
@@ -536,8 +536,8 @@ Partial Public Class GuestCheckInForm
                             picGuestPicture.ImageLocation = FileArchiver.MoveFileToArchive(_bookingId)
                             FileArchiver.ArchiveVersionedFiles(_bookingId, Resources2.StringTable.GetString2(224676), _floor)
                         Else
-                            If System.IO.File.Exists(AppState.ReportPath & _bookingId & Resources2.StringTable.GetString2(224680)) Then
-                                System.IO.File.Delete(AppState.ReportPath & _bookingId & Resources2.StringTable.GetString2(224684))
+                            If System.IO.File.Exists(AppState.ScanResultFolder & _bookingId & Resources2.StringTable.GetString2(224680)) Then
+                                System.IO.File.Delete(AppState.ScanResultFolder & _bookingId & Resources2.StringTable.GetString2(224684))
                             End If
                         End If
                     Else

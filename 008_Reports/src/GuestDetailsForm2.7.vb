@@ -300,7 +300,7 @@ Partial Public Class GuestDetailsForm2
                 Else
                     _emailValue = ResourceStrings.StringTable.GetString2(157284)
                     Dim ofDialogSelection As ProcessingForm = My.Forms.ProcessingForm
-                    ofDialogSelection.SetResultFile(AppState.ReportPath & Me._lastValue & ResourceStrings.StringTable.GetString2(157288))
+                    ofDialogSelection.SetResultFile(AppState.ScanResultFolder & Me._lastValue & ResourceStrings.StringTable.GetString2(157288))
                     ofDialogSelection.SetFileBase(Me._lastValue)
                     ofDialogSelection.SetMode(Me._emailValue)
                     ofDialogSelection.ShowProgress(ResourceStrings.StringTable.GetString2(157292))
@@ -365,8 +365,8 @@ Partial Public Class GuestDetailsForm2
                         Else
                             Exit Try
                         End If
-                        If File.Exists(AppState.ReportPath & Me._lastValue & ResourceStrings.StringTable.GetString2(157316)) Then
-                            File.Delete(AppState.ReportPath & Me._lastValue & ResourceStrings.StringTable.GetString2(157320))
+                        If File.Exists(AppState.ScanResultFolder & Me._lastValue & ResourceStrings.StringTable.GetString2(157316)) Then
+                            File.Delete(AppState.ScanResultFolder & Me._lastValue & ResourceStrings.StringTable.GetString2(157320))
                         End If
                     End If
                 End If
@@ -458,7 +458,7 @@ Partial Public Class GuestDetailsForm2
                     _emailValue = ResourceStrings.StringTable.GetString2(157364)
 
                     Dim ofDialogSelection As ProcessingForm = My.Forms.ProcessingForm
-                    ofDialogSelection.SetResultFile(AppState.ReportPath & Me._lastValue & ResourceStrings.StringTable.GetString2(157368))
+                    ofDialogSelection.SetResultFile(AppState.ScanResultFolder & Me._lastValue & ResourceStrings.StringTable.GetString2(157368))
                     ofDialogSelection.SetFileBase(Me._lastValue)
                     ofDialogSelection.SetMode(Me._emailValue)
                     ofDialogSelection.ShowProgress(ResourceStrings.StringTable.GetString2(157372))
@@ -503,8 +503,8 @@ Partial Public Class GuestDetailsForm2
                                 End If
                             End If
                         Else
-                            If File.Exists(AppState.ReportPath & Me._lastValue & ResourceStrings.StringTable.GetString2(157396)) Then
-                                File.Delete(AppState.ReportPath & Me._lastValue & ResourceStrings.StringTable.GetString2(157400))
+                            If File.Exists(AppState.ScanResultFolder & Me._lastValue & ResourceStrings.StringTable.GetString2(157396)) Then
+                                File.Delete(AppState.ScanResultFolder & Me._lastValue & ResourceStrings.StringTable.GetString2(157400))
                             End If
                         End If
                     Else

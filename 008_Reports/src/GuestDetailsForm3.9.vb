@@ -163,7 +163,7 @@ Partial Public Class GuestDetailsForm3
                 Else
                     Gender = "Passport"
                     Dim objFrmScan As ProcessingForm = My.Forms.ProcessingForm
-                    objFrmScan.SetResultFile(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(159636))
+                    objFrmScan.SetResultFile(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(159636))
                     objFrmScan.SetFileBase(GuestId)
                     objFrmScan.SetMode(Gender)
                     objFrmScan.ShowProgress(Resources2.StringTable.GetString2(159640))
@@ -200,8 +200,8 @@ Partial Public Class GuestDetailsForm3
                                 End If
                             End If
                         Else
-                            If File.Exists(AppState.ReportPath & GuestId & "\ID.jpg") Then
-                                File.Delete(AppState.ReportPath & GuestId & "\ID.jpg")
+                            If File.Exists(AppState.ScanResultFolder & GuestId & "\ID.jpg") Then
+                                File.Delete(AppState.ScanResultFolder & GuestId & "\ID.jpg")
                             End If
                         End If
                     Else
@@ -290,7 +290,7 @@ Partial Public Class GuestDetailsForm3
                 Else
                     Gender = "ID"
                     Dim frmScan As ProcessingForm = My.Forms.ProcessingForm
-                    frmScan.SetResultFile(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(159716))
+                    frmScan.SetResultFile(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(159716))
                     frmScan.SetMode(Gender)
                     frmScan.SetFileBase(GuestId)
                     frmScan.ShowProgress(Resources2.StringTable.GetString2(159720))
@@ -332,8 +332,8 @@ Partial Public Class GuestDetailsForm3
                         End If
                     Else
                         If Not SaveGuestDetails(False) Then Exit Sub
-                        If File.Exists(AppState.ReportPath & GuestId & "\ID.jpg") Then
-                            File.Delete(AppState.ReportPath & GuestId & "\ID.jpg")
+                        If File.Exists(AppState.ScanResultFolder & GuestId & "\ID.jpg") Then
+                            File.Delete(AppState.ScanResultFolder & GuestId & "\ID.jpg")
                         End If
                     End If
                 End If

@@ -471,18 +471,18 @@ Partial Public Class GuestDocumentForm
 
                     ' The report folder and an empty result file are created, if missing, before
                     ' the processing form runs.
-                    If Not System.IO.Directory.Exists(AppState.ReportPath) Then
-                        System.IO.Directory.CreateDirectory(AppState.ReportPath)
+                    If Not System.IO.Directory.Exists(AppState.ScanResultFolder) Then
+                        System.IO.Directory.CreateDirectory(AppState.ScanResultFolder)
                     End If
-                    If Not System.IO.File.Exists(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(134996)) Then
+                    If Not System.IO.File.Exists(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(134996)) Then
                         Dim h As IO.FileStream
-                        h = New IO.FileStream(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135000), IO.FileMode.Create)
+                        h = New IO.FileStream(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135000), IO.FileMode.Create)
                         h.Close()
                     End If
 
                     Dim objIDScan As ProcessingForm = My.Forms.ProcessingForm
 
-                    objIDScan.SetResultFile(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135004))
+                    objIDScan.SetResultFile(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135004))
                     objIDScan.SetFileBase(Me.ScanFileBaseName)
                     objIDScan.SetMode(Me._cardSide)
                     objIDScan.ShowProgress(ResourceStrings.StringTable.GetString(135008))
@@ -517,8 +517,8 @@ Partial Public Class GuestDocumentForm
                     End If
                     objIDScan = Nothing
 
-                    If System.IO.File.Exists(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135020)) = True Then
-                        System.IO.File.Delete(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135024))
+                    If System.IO.File.Exists(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135020)) = True Then
+                        System.IO.File.Delete(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(135024))
                     End If
 
                 End If

@@ -122,20 +122,20 @@ Partial Public Class GuestDocumentForm
                 Else
                     Me._cardSide = "TW"
 
-                    If Not IO.Directory.Exists(AppState.ReportPath) Then
-                        IO.Directory.CreateDirectory(AppState.ReportPath)
+                    If Not IO.Directory.Exists(AppState.ScanResultFolder) Then
+                        IO.Directory.CreateDirectory(AppState.ScanResultFolder)
                     End If
 
                     ' An empty result file is created when none exists, before the processing form
                     ' is pointed at it. The stream is closed at once so no handle stays open on
                     ' it.
-                    If Not IO.File.Exists(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135068)) Then
-                        Dim fsResult As New IO.FileStream(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135072), IO.FileMode.Create)
+                    If Not IO.File.Exists(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135068)) Then
+                        Dim fsResult As New IO.FileStream(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135072), IO.FileMode.Create)
                         fsResult.Close()
                     End If
 
                     With My.Forms.ProcessingForm
-                        .SetResultFile(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135076))
+                        .SetResultFile(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135076))
                         .SetFileBase(Me.ScanFileBaseName)
                         .SetMode(Me._cardSide)
                         .ShowProgress(ResourceStrings.StringTable.GetString2(135080))
@@ -180,8 +180,8 @@ Partial Public Class GuestDocumentForm
 
                     ' The result file is removed after it is read, so the next scan starts from a
                     ' new empty file.
-                    If IO.File.Exists(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135092)) = True Then
-                        IO.File.Delete(AppState.ReportPath & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135096))
+                    If IO.File.Exists(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135092)) = True Then
+                        IO.File.Delete(AppState.ScanResultFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString2(135096))
                     End If
                 End If
 

@@ -376,7 +376,7 @@ Partial Public Class GuestFolioForm2
                 Else
                     IdSource = Resources2.StringTable.GetString2(146956)
                     Dim frmProcess As ProcessingForm = My.Forms.ProcessingForm
-                    frmProcess.SetResultFile(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(146960))
+                    frmProcess.SetResultFile(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(146960))
                     frmProcess.SetFileBase(GuestId)
                     frmProcess.SetMode(IdSource)
                     frmProcess.ShowProgress(Resources2.StringTable.GetString2(146964))
@@ -436,8 +436,8 @@ Partial Public Class GuestFolioForm2
                         ' If loading the guest fails, the temporary result file is left in place.
                         If Not LoadGuestData() Then Exit Sub
                         ''Deleting the temporary file after the guest has been loaded.
-                        If System.IO.File.Exists(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(146988)) Then
-                            System.IO.File.Delete(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(146992))
+                        If System.IO.File.Exists(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(146988)) Then
+                            System.IO.File.Delete(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(146992))
                         End If
                     End If
                 End If
@@ -539,7 +539,7 @@ Partial Public Class GuestFolioForm2
                 Else
                     IdSource = Resources2.StringTable.GetString2(147036)
                     Dim frmProcess As ProcessingForm = My.Forms.ProcessingForm
-                    frmProcess.SetResultFile(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(147040))
+                    frmProcess.SetResultFile(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(147040))
                     frmProcess.SetFileBase(GuestId)
                     frmProcess.SetMode(IdSource)
                     frmProcess.ShowProgress(Resources2.StringTable.GetString2(147044))
@@ -586,8 +586,8 @@ Partial Public Class GuestFolioForm2
                             End If
                         Else
                             ''Deleting the temporary file after the guest has been loaded.
-                            If System.IO.File.Exists(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(147068)) Then
-                                System.IO.File.Delete(AppState.ReportPath & GuestId & Resources2.StringTable.GetString2(147072))
+                            If System.IO.File.Exists(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(147068)) Then
+                                System.IO.File.Delete(AppState.ScanResultFolder & GuestId & Resources2.StringTable.GetString2(147072))
                             End If
                         End If
                     Else

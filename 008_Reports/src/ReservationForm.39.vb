@@ -344,7 +344,7 @@ Partial Public Class ReservationForm
                 Else
                     TextSlot02 = ResourceStrings.StringTable.GetString2(216380)
                     With My.Forms.ProcessingForm
-                        .SetResultFile(AppState.ReportPath & _reservationNo & ResourceStrings.StringTable.GetString2(216384))
+                        .SetResultFile(AppState.ScanResultFolder & _reservationNo & ResourceStrings.StringTable.GetString2(216384))
                         .SetFileBase(_reservationNo)
                         .SetMode(TextSlot02)
                         .ShowProgress(ResourceStrings.StringTable.GetString2(216388))
@@ -412,8 +412,8 @@ Partial Public Class ReservationForm
 
                         ' The processing result file is removed from the report path so that the
                         ' next scan does not read it.
-                        If (System.IO.File.Exists(AppState.ReportPath & _reservationNo & ResourceStrings.StringTable.GetString2(216412)) = True) Then
-                            System.IO.File.Delete(AppState.ReportPath & _reservationNo & ResourceStrings.StringTable.GetString2(216416))
+                        If (System.IO.File.Exists(AppState.ScanResultFolder & _reservationNo & ResourceStrings.StringTable.GetString2(216412)) = True) Then
+                            System.IO.File.Delete(AppState.ScanResultFolder & _reservationNo & ResourceStrings.StringTable.GetString2(216416))
                         End If
                     End If
                 End If
@@ -501,7 +501,7 @@ Partial Public Class ReservationForm
                     TextSlot02 = ResourceStrings.StringTable.GetString2(216448)
 
                     With My.Forms.ProcessingForm
-                        .SetResultFile(AppState.ReportPath & _reservationNo & ResourceStrings.StringTable.GetString2(216452))
+                        .SetResultFile(AppState.ScanResultFolder & _reservationNo & ResourceStrings.StringTable.GetString2(216452))
                         .SetMode(TextSlot02)
                         .SetFileBase(_reservationNo)
                         .ShowProgress(ResourceStrings.StringTable.GetString2(216456))
@@ -551,8 +551,8 @@ Partial Public Class ReservationForm
                                     blnGuestPictureUpdated = True
                                 End If
                             End If
-                        ElseIf File.Exists(AppState.ReportPath & _reservationNo & ResourceStrings.StringTable.GetString2(216480)) Then
-                            File.Delete(AppState.ReportPath & _reservationNo & ResourceStrings.StringTable.GetString2(216484))
+                        ElseIf File.Exists(AppState.ScanResultFolder & _reservationNo & ResourceStrings.StringTable.GetString2(216480)) Then
+                            File.Delete(AppState.ScanResultFolder & _reservationNo & ResourceStrings.StringTable.GetString2(216484))
                         End If
                     ElseIf AppSettings.ShowParameters Then
                         Exit Sub
