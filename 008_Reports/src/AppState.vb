@@ -35,7 +35,7 @@ Partial Module AppState
     Public StatusText As String = ""
     Public PendingMessage As String = ""
     Public ScanResultFolder As String = "DRARORIO"
-    Public LogPath As String = "dbo"
+    Public OutputFolder As String = "dbo"
     Public IsDebugMode As Boolean = False
     Public IsTraceEnabled As Boolean = False
     Public LastError As String = ""

@@ -336,7 +336,7 @@ Partial Public Class GuestFolioForm
             Next
             strData.Append(ResourceStrings.StringTable.GetString(107976))
             If AppSettings.AutomatedMode Then
-                strPath = AppState.LogPath & ResourceStrings.StringTable.GetString(107980)
+                strPath = AppState.OutputFolder & ResourceStrings.StringTable.GetString(107980)
                 strPath = strPath & AppState.BranchName & ResourceStrings.StringTable.GetString(107984)
                 strPath = strPath & DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
                 strPath = strPath & ResourceStrings.StringTable.GetString(107988)
@@ -360,8 +360,8 @@ Partial Public Class GuestFolioForm
                 End If
                 ' The folder is created only in automated mode. A path chosen in the save dialog
                 ' is in a folder the dialog already showed.
-                If AppSettings.AutomatedMode AndAlso Not Directory.Exists(AppState.LogPath & ResourceStrings.StringTable.GetString(108016)) Then
-                    System.IO.Directory.CreateDirectory(AppState.LogPath & ResourceStrings.StringTable.GetString(108020))
+                If AppSettings.AutomatedMode AndAlso Not Directory.Exists(AppState.OutputFolder & ResourceStrings.StringTable.GetString(108016)) Then
+                    System.IO.Directory.CreateDirectory(AppState.OutputFolder & ResourceStrings.StringTable.GetString(108020))
                 End If
                 sr = File.CreateText(strPath)
                 Using (sr)

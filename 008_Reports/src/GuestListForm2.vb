@@ -177,7 +177,7 @@ Public Class GuestListForm2
                 Next
                 v_sCSV.Append(Resources2.StringTable.GetString2(162600))
                 If AppSettings.ShowParameters Then
-                    v_sFT = AppState.LogPath & Resources2.StringTable.GetString2(162604)
+                    v_sFT = AppState.OutputFolder & Resources2.StringTable.GetString2(162604)
                 Else
                     v_sFT = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162608)
                 End If
@@ -550,7 +550,7 @@ Public Class GuestListForm2
             End With
 
             If AppSettings.ShowParameters Then
-                v_sFT = AppState.LogPath & Resources2.StringTable.GetString2(162968)
+                v_sFT = AppState.OutputFolder & Resources2.StringTable.GetString2(162968)
             Else
                 v_sFT = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162972)
             End If

@@ -136,7 +136,7 @@ Public Class GuestStatusForm
         Try
             'set to report folder
             If AppSettings.ShowParameters Then
-                strFolder = AppState.LogPath & "\Reports"
+                strFolder = AppState.OutputFolder & "\Reports"
             Else
                 strFolder = AppState.FontName & "\Output\Reports"
             End If

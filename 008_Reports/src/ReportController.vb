@@ -410,7 +410,7 @@ Public Class ReportController
                 ' so the method logs it and returns False.
                 sFilename = sFilename.Substring(6) & GetString2(266256) & MonthName(CInt(sFilename.Substring(4, 2))).Substring(0, 3) & GetString2(266260) & sFilename.Substring(0, 4)
             End If
-            ' There are three ways to get a path. In ShowParameters mode it goes under LogPath
+            ' There are three ways to get a path. In ShowParameters mode it goes under OutputFolder
             ' with the branch name and offset time. When IsBoldText is set it goes under the
             ' configured base with local time and no branch name. Otherwise the user picks it
             ' in a save dialog.
@@ -418,10 +418,10 @@ Public Class ReportController
                 ' In ShowParameters mode this export is allowed only when AppState.IsDebugMode
                 ' is set.
                 If Not AppState.IsDebugMode Then Return False
-                ' LogPath is checked before CreateDirectory, which creates every missing
-                ' parent. Without this check, a missing LogPath root would be recreated
+                ' OutputFolder is checked before CreateDirectory, which creates every missing
+                ' parent. Without this check, a missing OutputFolder root would be recreated
                 ' silently.
-                If Not Directory.Exists(AppState.LogPath) Then
+                If Not Directory.Exists(AppState.OutputFolder) Then
                     zaldetiaMsgBox.Show(GetString2(266264), AppState.AppTitle, MessageBoxIcon.Information)
                     Return False
                 End If
@@ -478,7 +478,7 @@ Public Class ReportController
             End If
             If AppSettings.ShowParameters = True Then
                 If Not AppState.IsDebugMode Then Return False
-                If Not Directory.Exists(AppState.LogPath) Then
+                If Not Directory.Exists(AppState.OutputFolder) Then
                     zaldetiaMsgBox.Show(GetString2(266356), AppState.AppTitle, MessageBoxIcon.Information)
                     Return False
                 End If
@@ -511,7 +511,7 @@ Public Class ReportController
     End Function
 
     ''' <summary>
-    ''' The base folder is LogPath in ShowParameters mode and AppState.FontName otherwise. It
+    ''' The base folder is OutputFolder in ShowParameters mode and AppState.FontName otherwise. It
     ''' returns "" if an error is logged. A caller then fails in CreateDirectory(""), which
     ''' throws ArgumentException, and that caller logs it in turn.
     ''' </summary>
@@ -519,7 +519,7 @@ Public Class ReportController
         Dim sPath As String = ""
         Try
             If AppSettings.ShowParameters = True Then
-                sPath = AppState.LogPath
+                sPath = AppState.OutputFolder
             Else
                 sPath = AppState.FontName
             End If
@@ -590,7 +590,7 @@ Public Class ReportController
                 End If
                 If AppSettings.ShowParameters = True Then
                     If Not AppState.IsDebugMode Then Return False
-                    If Not Directory.Exists(AppState.LogPath) Then
+                    If Not Directory.Exists(AppState.OutputFolder) Then
                         zaldetiaMsgBox.Show(GetString2(266520), AppState.AppTitle, MessageBoxIcon.Information)
                         Return False
                     End If
@@ -1592,10 +1592,10 @@ Public Class ReportController
         sPathName = ""
         sFilename = ""
         Try
-            ' This needs IsDebugMode and an existing LogPath whatever ShowParameters is,
+            ' This needs IsDebugMode and an existing OutputFolder whatever ShowParameters is,
             ' although ReportsPath picks its base folder from ShowParameters.
             If Not AppState.IsDebugMode Then Exit Sub
-            If Not Directory.Exists(AppState.LogPath) Then
+            If Not Directory.Exists(AppState.OutputFolder) Then
                 zaldetiaMsgBox.Show(GetString2(267992), AppState.AppTitle, MessageBoxIcon.Information)
                 Exit Sub
             End If
@@ -1651,7 +1651,7 @@ Public Class ReportController
             End If
             If AppSettings.ShowParameters = True Then
                 If Not AppState.IsDebugMode Then Return False
-                If Not Directory.Exists(AppState.LogPath) Then
+                If Not Directory.Exists(AppState.OutputFolder) Then
                     zaldetiaMsgBox.Show(GetString2(268088), AppState.AppTitle, MessageBoxIcon.Information)
                     Return False
                 End If
