@@ -153,7 +153,7 @@ Partial Friend Module AppState
             ImportFileName = StringTable.GetString2(225680)
             CodeTitle = StringTable.GetString2(225684)
             CodeKey = StringTable.GetString2(225688)
-            ConnectionTag = MessageCatalog.GetText(2240, StringTable.GetString2(225692))
+            PlaceholderText = MessageCatalog.GetText(2240, StringTable.GetString2(225692))
             SignatureText = StringTable.GetString2(225696)
             IsPrinterReady = False
             PrinterQueue = ""

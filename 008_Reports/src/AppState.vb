@@ -30,7 +30,7 @@ Partial Module AppState
     Public IsRunning As Boolean = False
     Public IsCancelled As Boolean = False
 
-    Public ConnectionTag As String = "HP WIA"
+    Public PlaceholderText As String = "HP WIA"
     Public LastMessage As String = ""
     Public StatusText As String = ""
     Public PendingMessage As String = ""

@@ -646,10 +646,10 @@ Public Class PaymentReportForm2
                     drRow("Description") = dtItems.Rows(iRow)("Description")
                     drRow("Quantity") = dtItems.Rows(iRow)("Quantity")
                     drRow("UnitPrice") = dtItems.Rows(iRow)("UnitPrice")
-                    ' A null value shows the AppState.ConnectionTag placeholder and adds nothing
+                    ' A null value shows the AppState.PlaceholderText placeholder and adds nothing
                     ' to the totals.
                     If IsDBNull(dtItems.Rows(iRow)("Amount")) Then
-                        drRow("Amount") = AppState.ConnectionTag
+                        drRow("Amount") = AppState.PlaceholderText
                     Else
                         drRow("Amount") = Format(dtItems.Rows(iRow)("Amount"), AppState.AmountFormat)
                         ' Each amount is formatted with the AppState.AmountFormat pattern and parsed
@@ -659,14 +659,14 @@ Public Class PaymentReportForm2
                         bNoData = False
                     End If
                     If IsDBNull(dtItems.Rows(iRow)("Tax")) Then
-                        drRow("Tax") = AppState.ConnectionTag
+                        drRow("Tax") = AppState.PlaceholderText
                     Else
                         drRow("Tax") = Format(dtItems.Rows(iRow)("Tax"), AppState.AmountFormat)
                         dcItemTax += CDbl(Format(dtItems.Rows(iRow)("Tax"), AppState.AmountFormat))
                         bNoData = False
                     End If
                     If IsDBNull(dtItems.Rows(iRow)("Discount")) Then
-                        drRow("Discount") = AppState.ConnectionTag
+                        drRow("Discount") = AppState.PlaceholderText
                     Else
                         drRow("Discount") = Format(dtItems.Rows(iRow)("Discount"), AppState.AmountFormat)
                         bNoData = False
@@ -675,9 +675,9 @@ Public Class PaymentReportForm2
                 Next
 
                 ' bNoData stays True when there are no rows, or when every row has Amount, Tax and
-                ' Discount all null; the total then shows the AppState.ConnectionTag placeholder.
+                ' Discount all null; the total then shows the AppState.PlaceholderText placeholder.
                 If bNoData Then
-                    clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = AppState.ConnectionTag
+                    clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = AppState.PlaceholderText
                 Else
                     clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = Format(dcItemTotal + dcItemTax, AppState.AmountFormat)
                 End If
@@ -740,9 +740,9 @@ Public Class PaymentReportForm2
                 End If
 
                 If bNoData Then
-                    clsPrintAddOn.FindTextObject("txtServiceAmount", Me.loReport).Text = AppState.ConnectionTag
-                    clsPrintAddOn.FindTextObject("txtServiceTax", Me.loReport).Text = AppState.ConnectionTag
-                    clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = AppState.ConnectionTag
+                    clsPrintAddOn.FindTextObject("txtServiceAmount", Me.loReport).Text = AppState.PlaceholderText
+                    clsPrintAddOn.FindTextObject("txtServiceTax", Me.loReport).Text = AppState.PlaceholderText
+                    clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = AppState.PlaceholderText
                 Else
                     clsPrintAddOn.FindTextObject("txtServiceAmount", Me.loReport).Text = Format(dcServiceTotal, AppState.AmountFormat)
                     clsPrintAddOn.FindTextObject("txtServiceTax", Me.loReport).Text = Format(dcServiceTax, AppState.AmountFormat)
@@ -752,8 +752,8 @@ Public Class PaymentReportForm2
                 ' The grand total shows the placeholder only when neither items nor services have
                 ' a value and there are no adjustments. Example: items 100 + tax 8 + services 50 +
                 ' tax 4 - adjustments 2 = 160.
-                If clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = AppState.ConnectionTag And clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = AppState.ConnectionTag And dcAdjustments = 0 Then
-                    clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = AppState.ConnectionTag
+                If clsPrintAddOn.FindTextObject("txtItemTotal", Me.loReport).Text = AppState.PlaceholderText And clsPrintAddOn.FindTextObject("txtServiceTotal", Me.loReport).Text = AppState.PlaceholderText And dcAdjustments = 0 Then
+                    clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = AppState.PlaceholderText
                 Else
                     clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = Format(dcItemTotal + dcItemTax + dcServiceTotal + dcServiceTax - dcAdjustments, AppState.AmountFormat)
                 End If
@@ -822,15 +822,15 @@ Public Class PaymentReportForm2
                 End If
 
                 If bNoData Then
-                    clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = AppState.ConnectionTag
+                    clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = AppState.PlaceholderText
                 Else
                     clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = Format(dcCardTotal, AppState.AmountFormat)
                 End If
 
                 ' The amount due shows the placeholder only when both the card total and the grand
                 ' total show it; otherwise every missing part counts as zero.
-                If clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = AppState.ConnectionTag And clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = AppState.ConnectionTag Then
-                    clsPrintAddOn.FindTextObject("txtAmountDue", Me.loReport).Text = AppState.ConnectionTag
+                If clsPrintAddOn.FindTextObject("txtCardTotal", Me.loReport).Text = AppState.PlaceholderText And clsPrintAddOn.FindTextObject("txtGrandTotal", Me.loReport).Text = AppState.PlaceholderText Then
+                    clsPrintAddOn.FindTextObject("txtAmountDue", Me.loReport).Text = AppState.PlaceholderText
                 Else
                     ' Worked example: items 100, item tax 8, services 50, service tax 4, card 60
                     ' and adjustments 2 give an amount due of 100, against a grand total of 160.

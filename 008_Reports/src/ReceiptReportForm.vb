@@ -90,10 +90,10 @@ Public Class ReceiptReportForm
             reportHelper.FindTextObject("lblCancelled", crReport).Text = "[Status]".Replace("[Status]", AppState.MessageTokenOne)
 
             ' When every counted line was in currency type 1, the counter shows
-            ' AppState.ConnectionTag. Otherwise it shows the total formatted with
+            ' AppState.PlaceholderText. Otherwise it shows the total formatted with
             ' AppState.AmountFormat as the format string; with "0.00", 150.5 prints as "150.50".
             If allIncluded = True Then
-                reportHelper.FindTextObject("lblCounter", crReport).Text = AppState.ConnectionTag
+                reportHelper.FindTextObject("lblCounter", crReport).Text = AppState.PlaceholderText
             Else
                 reportHelper.FindTextObject("lblCounter", crReport).Text = Format(totalAmount, AppState.AmountFormat)
             End If
@@ -342,12 +342,12 @@ Public Class ReceiptReportForm
                             End If
 
                         End If
-                        ' A line with Show False prints AppState.ConnectionTag in place of its
+                        ' A line with Show False prints AppState.PlaceholderText in place of its
                         ' amount.
                         If readerBridgeTicket("Show") = True Then
                             dr1.Item("Amount") = Format((readerBridgeTicket("Amount")), AppState.AmountFormat)
                         Else
-                            dr1.Item("Amount") = AppState.ConnectionTag
+                            dr1.Item("Amount") = AppState.PlaceholderText
                         End If
 
                         dr1.Item("CurrencyType") = readerBridgeTicket("currencyType").ToString
@@ -380,7 +380,7 @@ Public Class ReceiptReportForm
                             If readerBridgeTicket("Show") = True Then
                                 dr1.Item("Amount") = Format((-1 * readerBridgeTicket("Amount")), AppState.AmountFormat)
                             Else
-                                dr1.Item("Amount") = AppState.ConnectionTag
+                                dr1.Item("Amount") = AppState.PlaceholderText
                             End If
 
                             dr1.Item("CurrencyType") = readerBridgeTicket("currencyType").ToString

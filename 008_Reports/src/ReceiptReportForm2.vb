@@ -439,7 +439,7 @@ Public Class ReceiptReportForm2
                         cashOutPayments += Val(dtSource.Rows(i)(GetString2(334632)))
                     End If
                 Else
-                    If dtSource.Rows(i)(GetString2(334636)) = GetString2(334640) AndAlso dtSource.Rows(i)(GetString2(334644)) <> AppState.ConnectionTag Then
+                    If dtSource.Rows(i)(GetString2(334636)) = GetString2(334640) AndAlso dtSource.Rows(i)(GetString2(334644)) <> AppState.PlaceholderText Then
                         invoiceRange = CDbl(dtSource.Rows(i)(GetString2(334648)))
                     End If
 
@@ -458,7 +458,7 @@ Public Class ReceiptReportForm2
 
             ' A value other than the unpriced marker is printed as a formatted number. The
             ' marker itself is printed as it stands.
-            If adjustmentItemDescription <> AppState.ConnectionTag Then
+            If adjustmentItemDescription <> AppState.PlaceholderText Then
                 frI.FindTextObject(GetString2(334684), reportDocument1).Text = Format(Val(adjustmentItemDescription), AppState.AmountFormat)
                 frI.FindTextObject(GetString2(334688), reportDocument1).Text = Format(cashInPayments, AppState.AmountFormat)
             Else
@@ -466,7 +466,7 @@ Public Class ReceiptReportForm2
                 frI.FindTextObject(GetString2(334696), reportDocument1).Text = adjustmentItemDescription
             End If
 
-            If generalAdjustmentItemDescription <> AppState.ConnectionTag Then
+            If generalAdjustmentItemDescription <> AppState.PlaceholderText Then
                 frI.FindTextObject(GetString2(334700), reportDocument1).Text = Format(Val(generalAdjustmentItemDescription), AppState.AmountFormat)
                 frI.FindTextObject(GetString2(334704), reportDocument1).Text = Format(cashOutPayments, AppState.AmountFormat)
             Else
@@ -474,7 +474,7 @@ Public Class ReceiptReportForm2
                 frI.FindTextObject(GetString2(334712), reportDocument1).Text = generalAdjustmentItemDescription
             End If
 
-            If category <> AppState.ConnectionTag Then
+            If category <> AppState.PlaceholderText Then
                 frI.FindTextObject(GetString2(334716), reportDocument1).Text = Format(Val(category), AppState.AmountFormat)
             Else
                 frI.FindTextObject(GetString2(334720), reportDocument1).Text = category
@@ -695,7 +695,7 @@ Public Class ReceiptReportForm2
             ' Sums every row with an amount that is neither null nor the unpriced marker. This
             ' has to come after the payment and credit rows are added.
             For i = 0 To dtSource.Rows.Count - 1
-                If Not IsDBNull(dtSource.Rows(i)(GetString2(335048))) AndAlso dtSource.Rows(i)(GetString2(335052)) <> AppState.ConnectionTag Then
+                If Not IsDBNull(dtSource.Rows(i)(GetString2(335048))) AndAlso dtSource.Rows(i)(GetString2(335052)) <> AppState.PlaceholderText Then
                     lineTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335056))), AppState.AmountFormat))
                     pricedTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335060))), AppState.AmountFormat))
                     grossTotal += CDbl(Format(CDbl(dtSource.Rows(i)(GetString2(335064))), AppState.AmountFormat))
@@ -721,12 +721,12 @@ Public Class ReceiptReportForm2
             For j = 0 To dtSource.Rows.Count - 1
                 ' Rows holding the unpriced marker, null, or the excluded label add nothing to
                 ' totalCharges.
-                If Not IsDBNull(dtSource.Rows(j)(GetString2(335092))) And dtSource.Rows(j)(GetString2(335096)) <> GetString2(335100) AndAlso dtSource.Rows(j)(GetString2(335104)) <> AppState.ConnectionTag Then
+                If Not IsDBNull(dtSource.Rows(j)(GetString2(335092))) And dtSource.Rows(j)(GetString2(335096)) <> GetString2(335100) AndAlso dtSource.Rows(j)(GetString2(335104)) <> AppState.PlaceholderText Then
                     totalCharges += Val(dtSource.Rows(j)(GetString2(335108)))
                 End If
 
                 ' Rows whose flag column is 1 add nothing to totalPayments.
-                If Not IsDBNull(dtSource.Rows(j)(GetString2(335112))) AndAlso dtSource.Rows(j)(GetString2(335116)) <> AppState.ConnectionTag AndAlso Val(dtSource.Rows(j)(GetString2(335120))) <> 1 Then
+                If Not IsDBNull(dtSource.Rows(j)(GetString2(335112))) AndAlso dtSource.Rows(j)(GetString2(335116)) <> AppState.PlaceholderText AndAlso Val(dtSource.Rows(j)(GetString2(335120))) <> 1 Then
                     totalPayments += Val(dtSource.Rows(j)(GetString2(335124)))
                 End If
             Next
@@ -738,7 +738,7 @@ Public Class ReceiptReportForm2
                 dr(GetString2(335128)) = CDbl(Format(totalCharges, AppState.AmountFormat)) - discountValue
                 totalCharges = CDbl(dr(GetString2(335132)))
             ElseIf unpricedTotal > 0 Or otherCharges > 0 Or (unpricedCount > 0 Or otherUnpricedCount > 0) Then
-                dr(GetString2(335136)) = AppState.ConnectionTag
+                dr(GetString2(335136)) = AppState.PlaceholderText
             Else
                 dr(GetString2(335140)) = Format(0, AppState.AmountFormat)
             End If
@@ -746,7 +746,7 @@ Public Class ReceiptReportForm2
             If totalPayments > 0 Or paidCount > 0 Then
                 dr(GetString2(335144)) = Format(totalPayments, AppState.AmountFormat)
             ElseIf unappliedPayments > 0 Or unpaidCount > 0 Then
-                dr(GetString2(335148)) = AppState.ConnectionTag
+                dr(GetString2(335148)) = AppState.PlaceholderText
             Else
                 dr(GetString2(335152)) = Format(0, AppState.AmountFormat)
             End If
@@ -759,7 +759,7 @@ Public Class ReceiptReportForm2
             If pricedCount > 0 Or otherCount > 0 Or paidCount > 0 Then
                 dr(GetString2(335164)) = Format(totalCharges - totalPayments, AppState.AmountFormat)
             ElseIf unpaidCount > 0 Then
-                dr(GetString2(335168)) = AppState.ConnectionTag
+                dr(GetString2(335168)) = AppState.PlaceholderText
             Else
                 dr(GetString2(335172)) = Format(0, AppState.AmountFormat)
             End If
@@ -942,7 +942,7 @@ Public Class ReceiptReportForm2
 
                 ' Priced rows carry their price and amount and add to paymentSum and
                 ' creditSum. Unpriced rows add to the unpriced totals and get
-                ' AppState.ConnectionTag in both amount cells. Later steps treat that tag as
+                ' AppState.PlaceholderText in both amount cells. Later steps treat that tag as
                 ' "no amount".
                 If dtRows.Rows(j)(GetString2(335440)) = True Then
                     newRow(GetString2(335444)) = Format(price, AppState.AmountFormat)
@@ -958,8 +958,8 @@ Public Class ReceiptReportForm2
                     unpricedAmount = unpricedAmount + CDbl(Format(price, AppState.AmountFormat))
                     unpricedUnits = unpricedUnits + dtRows.Rows(j)(GetString2(335464))
                     unpricedItems += 1
-                    newRow(GetString2(335468)) = AppState.ConnectionTag
-                    newRow(GetString2(335472)) = AppState.ConnectionTag
+                    newRow(GetString2(335468)) = AppState.PlaceholderText
+                    newRow(GetString2(335472)) = AppState.PlaceholderText
                 End If
 
                 ' Payment ids are attached per line only when lines are not grouped by period.
@@ -1041,7 +1041,7 @@ Public Class ReceiptReportForm2
                     If Not dtCharges.Rows.Contains(itemKey) Then
                         chargeRow = dtCharges.NewRow()
                         chargeRow(GetString2(335552)) = dtDetailRows.Rows(i)(GetString2(335556))
-                        chargeRow(GetString2(335560)) = AppState.ConnectionTag
+                        chargeRow(GetString2(335560)) = AppState.PlaceholderText
                         ' A row whose name equals AppState.ExportFileName always goes to index
                         ' 0, so it leads the charge lines.
                         If chargeRow(GetString2(335564)) = AppState.ExportFileName Then
@@ -1054,13 +1054,13 @@ Public Class ReceiptReportForm2
                     If Not dtCredits.Rows.Contains(itemKey) Then
                         creditRow = dtCredits.NewRow()
                         creditRow(GetString2(335576)) = dtDetailRows.Rows(i)(GetString2(335580))
-                        creditRow(GetString2(335584)) = AppState.ConnectionTag
+                        creditRow(GetString2(335584)) = AppState.PlaceholderText
                         dtCredits.Rows.Add(creditRow)
                     End If
                 ElseIf dtDetailRows.Rows(i)(GetString2(335588)) = GetString2(335592) AndAlso Not dtAdjustments.Rows.Contains(itemKey) Then
                     adjustmentRow = dtAdjustments.NewRow()
                     adjustmentRow(GetString2(335596)) = dtDetailRows.Rows(i)(GetString2(335600))
-                    adjustmentRow(GetString2(335604)) = AppState.ConnectionTag
+                    adjustmentRow(GetString2(335604)) = AppState.PlaceholderText
                     dtAdjustments.Rows.Add(adjustmentRow)
                 End If
             Next
@@ -1069,12 +1069,12 @@ Public Class ReceiptReportForm2
                 ' Only the first detail row can set openingAmount, which is adjustmentTotal in
                 ' the caller. If that row holds the unpriced marker and a non-zero value, a
                 ' CodeKey adjustment row with the marker is added instead.
-                If j = 0 And dtDetailRows.Rows(j)(GetString2(335608)) <> AppState.ConnectionTag Then
+                If j = 0 And dtDetailRows.Rows(j)(GetString2(335608)) <> AppState.PlaceholderText Then
                     openingAmount = CDbl(dtDetailRows.Rows(0)(GetString2(335612)))
-                ElseIf j = 0 And dtDetailRows.Rows(j)(GetString2(335616)) = AppState.ConnectionTag And Not Val(dtDetailRows.Rows(j)(GetString2(335620))) = 0 Then
+                ElseIf j = 0 And dtDetailRows.Rows(j)(GetString2(335616)) = AppState.PlaceholderText And Not Val(dtDetailRows.Rows(j)(GetString2(335620))) = 0 Then
                     firstRow = dtAdjustments.NewRow()
                     firstRow(GetString2(335624)) = AppState.CodeKey
-                    firstRow(GetString2(335628)) = AppState.ConnectionTag
+                    firstRow(GetString2(335628)) = AppState.PlaceholderText
                     dtAdjustments.Rows.Add(firstRow)
                 End If
 
@@ -1086,9 +1086,9 @@ Public Class ReceiptReportForm2
                         ' Merge rule for charges with the same name. Two numbers are added,
                         ' e.g. 12.50 + 7.50 = 20.00. A marker is replaced by a number. A
                         ' number is never replaced by a marker.
-                        If existingCharge(GetString2(335644)) <> AppState.ConnectionTag And dtDetailRows.Rows(j)(GetString2(335648)) <> AppState.ConnectionTag Then
+                        If existingCharge(GetString2(335644)) <> AppState.PlaceholderText And dtDetailRows.Rows(j)(GetString2(335648)) <> AppState.PlaceholderText Then
                             existingCharge(GetString2(335652)) = Val(existingCharge(GetString2(335656))) + Val(Format(Val(dtDetailRows.Rows(j)(GetString2(335660))), AppState.AmountFormat))
-                        ElseIf existingCharge(GetString2(335664)) = AppState.ConnectionTag And dtDetailRows.Rows(j)(GetString2(335668)) <> AppState.ConnectionTag Then
+                        ElseIf existingCharge(GetString2(335664)) = AppState.PlaceholderText And dtDetailRows.Rows(j)(GetString2(335668)) <> AppState.PlaceholderText Then
                             existingCharge(GetString2(335672)) = Format(dtDetailRows.Rows(j)(GetString2(335676)), AppState.AmountFormat)
                         End If
                         dtCharges.AcceptChanges()
@@ -1105,14 +1105,14 @@ Public Class ReceiptReportForm2
                 ElseIf dtDetailRows.Rows(j)(GetString2(335700)) = GetString2(335704) Then
                     ' Every numeric credit counts toward creditsApplied, whether it opens a
                     ' new line or is merged into an existing one.
-                    If dtDetailRows.Rows(j)(GetString2(335708)) <> AppState.ConnectionTag Then
+                    If dtDetailRows.Rows(j)(GetString2(335708)) <> AppState.PlaceholderText Then
                         creditsApplied = creditsApplied + Convert.ToDouble(dtDetailRows.Rows(j)(GetString2(335712)))
                     End If
                     If dtCredits.Rows.Contains(itemName) Then
                         existingCredit = dtCredits.Rows.Find(itemName)
-                        If existingCredit(GetString2(335716)) <> AppState.ConnectionTag And dtDetailRows.Rows(j)(GetString2(335720)) <> AppState.ConnectionTag Then
+                        If existingCredit(GetString2(335716)) <> AppState.PlaceholderText And dtDetailRows.Rows(j)(GetString2(335720)) <> AppState.PlaceholderText Then
                             existingCredit(GetString2(335724)) = Val(existingCredit(GetString2(335728))) + Convert.ToDouble(dtDetailRows.Rows(j)(GetString2(335732)))
-                        ElseIf existingCredit(GetString2(335736)) = AppState.ConnectionTag And dtDetailRows.Rows(j)(GetString2(335740)) <> AppState.ConnectionTag Then
+                        ElseIf existingCredit(GetString2(335736)) = AppState.PlaceholderText And dtDetailRows.Rows(j)(GetString2(335740)) <> AppState.PlaceholderText Then
                             existingCredit(GetString2(335744)) = Convert.ToDouble(dtDetailRows.Rows(j)(GetString2(335748)))
                         End If
                         dtCredits.AcceptChanges()
@@ -1123,7 +1123,7 @@ Public Class ReceiptReportForm2
                         dtCredits.Rows.Add(newCredit)
                     End If
                 ElseIf dtDetailRows.Rows(j)(GetString2(335768)) = GetString2(335772) And Not Val(dtDetailRows.Rows(j)(GetString2(335776))) = 0 AndAlso Not dtAdjustments.Rows.Contains(itemName) Then
-                    If dtDetailRows.Rows(j)(GetString2(335780)) <> AppState.ConnectionTag Then
+                    If dtDetailRows.Rows(j)(GetString2(335780)) <> AppState.PlaceholderText Then
                         adjustmentsApplied = adjustmentsApplied + Convert.ToDouble(dtDetailRows.Rows(j)(GetString2(335784)))
                     End If
                     newAdjustment = dtAdjustments.NewRow()
@@ -1143,7 +1143,7 @@ Public Class ReceiptReportForm2
             If dtCharges.Rows.Count = 0 And Not detailsVisible Then
                 totalRow(GetString2(335808)) = GetString2(335812)
             ElseIf detailsVisible And dtCharges.Rows.Count = 0 Then
-                totalRow(GetString2(335816)) = AppState.ConnectionTag
+                totalRow(GetString2(335816)) = AppState.PlaceholderText
             Else
                 totalRow(GetString2(335820)) = GetString2(335824)
             End If
@@ -1163,12 +1163,12 @@ Public Class ReceiptReportForm2
                 ' Only numeric lines count toward chargeSum. Marker lines are printed with
                 ' their marker. Any other line is printed, without an amount, only when it
                 ' comes first.
-                If dtLines.Rows(i)(GetString2(335836)) <> GetString2(335840) And dtLines.Rows(i)(GetString2(335844)) <> AppState.ConnectionTag Then
+                If dtLines.Rows(i)(GetString2(335836)) <> GetString2(335840) And dtLines.Rows(i)(GetString2(335844)) <> AppState.PlaceholderText Then
                     chargeSum += Val(Format(Val(dtLines.Rows(i)(GetString2(335848))), AppState.AmountFormat))
                     lastIndex = dtSource.Rows.Count
                     row(GetString2(335852)) = Format(Val(dtLines.Rows(i)(GetString2(335856))), AppState.AmountFormat)
                     dtSource.Rows.Add(row)
-                ElseIf dtLines.Rows(i)(GetString2(335860)) = AppState.ConnectionTag Then
+                ElseIf dtLines.Rows(i)(GetString2(335860)) = AppState.PlaceholderText Then
                     row(GetString2(335864)) = dtLines.Rows(i)(GetString2(335868))
                     dtSource.Rows.Add(row)
                 ElseIf i = 0 Then
@@ -1200,10 +1200,10 @@ Public Class ReceiptReportForm2
                 row = dtSource.NewRow()
                 row(GetString2(335884)) = dtLines.Rows(i)(GetString2(335888))
                 ' Lines with an empty amount are printed only in first place, as a label row.
-                If dtLines.Rows(i)(GetString2(335892)) <> AppState.ConnectionTag And dtLines.Rows(i)(GetString2(335896)) <> GetString2(335900) And dtLines.Rows(i)(GetString2(335904)) <> "" Then
+                If dtLines.Rows(i)(GetString2(335892)) <> AppState.PlaceholderText And dtLines.Rows(i)(GetString2(335896)) <> GetString2(335900) And dtLines.Rows(i)(GetString2(335904)) <> "" Then
                     row(GetString2(335908)) = Format(Val(dtLines.Rows(i)(GetString2(335912))), AppState.AmountFormat)
                     dtSource.Rows.Add(row)
-                ElseIf dtLines.Rows(i)(GetString2(335916)) = AppState.ConnectionTag Then
+                ElseIf dtLines.Rows(i)(GetString2(335916)) = AppState.PlaceholderText Then
                     row(GetString2(335920)) = dtLines.Rows(i)(GetString2(335924))
                     dtSource.Rows.Add(row)
                 ElseIf i = 0 Then
@@ -1222,10 +1222,10 @@ Public Class ReceiptReportForm2
             row(GetString2(335932)) = dtLines.Rows(i)(GetString2(335936))
             ' Numeric credit amounts are listed only when details are hidden. There is no Try
             ' here, so errors reach the handler in getLowerFrame.
-            If dtLines.Rows(i)(GetString2(335940)) <> AppState.ConnectionTag And dtLines.Rows(i)(GetString2(335944)) <> GetString2(335948) And Not detailsVisible Then
+            If dtLines.Rows(i)(GetString2(335940)) <> AppState.PlaceholderText And dtLines.Rows(i)(GetString2(335944)) <> GetString2(335948) And Not detailsVisible Then
                 row(GetString2(335952)) = Format(Val(dtLines.Rows(i)(GetString2(335956))), AppState.AmountFormat)
                 dtSource.Rows.Add(row)
-            ElseIf dtLines.Rows(i)(GetString2(335960)) = AppState.ConnectionTag Then
+            ElseIf dtLines.Rows(i)(GetString2(335960)) = AppState.PlaceholderText Then
                 row(GetString2(335964)) = dtLines.Rows(i)(GetString2(335968))
                 dtSource.Rows.Add(row)
             ElseIf i = 0 Then
@@ -1356,7 +1356,7 @@ Public Class ReceiptReportForm2
                         unpricedRow(GetString2(336268)) = ""
                         unpricedRow(GetString2(336272)) = ""
                         unpricedRow(GetString2(336276)) = Format(rentalReader(GetString2(336280)), AppState.ReportFilter) & GetString2(336284) & rentalReader(GetString2(336288))
-                        unpricedRow(GetString2(336292)) = AppState.ConnectionTag
+                        unpricedRow(GetString2(336292)) = AppState.PlaceholderText
                         unpricedRow(GetString2(336296)) = rentalIndex
                         dtRentals.Rows.Add(unpricedRow)
                         ' hasUnpricedRental is read only in AddRentalLines.
@@ -1380,7 +1380,7 @@ Public Class ReceiptReportForm2
                             itemRow(GetString2(336324)) = ""
                             itemRow(GetString2(336328)) = ""
                             itemRow(GetString2(336332)) = Format(rentalReader(GetString2(336336)), AppState.ReportFilter) & GetString2(336340) & rentalReader(GetString2(336344))
-                            itemRow(GetString2(336348)) = AppState.ConnectionTag
+                            itemRow(GetString2(336348)) = AppState.PlaceholderText
                             itemRow(GetString2(336352)) = itemGroupIndex
                             dtRentals.Rows.Add(itemRow)
 
@@ -1389,7 +1389,7 @@ Public Class ReceiptReportForm2
                                 itemRow(GetString2(336356)) = GetString2(336360) & itemReader(GetString2(336364))
                                 itemRow(GetString2(336368)) = itemReader(GetString2(336372))
                                 itemRow(GetString2(336376)) = GetString2(336380) & itemReader(GetString2(336384))
-                                itemRow(GetString2(336388)) = AppState.ConnectionTag
+                                itemRow(GetString2(336388)) = AppState.PlaceholderText
                                 itemRow(GetString2(336392)) = itemGroupIndex
                                 dtRentals.Rows.Add(itemRow)
                             Loop
@@ -1398,7 +1398,7 @@ Public Class ReceiptReportForm2
                             emptyRow(GetString2(336396)) = ""
                             emptyRow(GetString2(336400)) = ""
                             emptyRow(GetString2(336404)) = Format(rentalReader(GetString2(336408)), AppState.ReportFilter) & GetString2(336412) & rentalReader(GetString2(336416))
-                            emptyRow(GetString2(336420)) = AppState.ConnectionTag
+                            emptyRow(GetString2(336420)) = AppState.PlaceholderText
                             emptyRow(GetString2(336424)) = rentalIndex
                             dtRentals.Rows.Add(emptyRow)
                         End If
@@ -1441,7 +1441,7 @@ Public Class ReceiptReportForm2
                 For j = 0 To dtRentals.Rows.Count - 1
                     If dtRentals.Rows(j)(GetString2(336436)) = i Then
                         hasRentals = True
-                        If dtRentals.Rows(j)(GetString2(336440)) = AppState.ConnectionTag Then
+                        If dtRentals.Rows(j)(GetString2(336440)) = AppState.PlaceholderText Then
                             row = dtSource.NewRow()
                             row(GetString2(336444)) = dtRentals.Rows(j)(GetString2(336448))
                             row(GetString2(336452)) = dtRentals.Rows(j)(GetString2(336456))
@@ -1473,7 +1473,7 @@ Public Class ReceiptReportForm2
             ' added.
             If rentalTotal > 0 Then Exit Sub
             If hasRentals And Not hasUnpricedRental Then
-                row(GetString2(336528)) = AppState.ConnectionTag
+                row(GetString2(336528)) = AppState.PlaceholderText
                 dtSource.Rows.Add(row)
             End If
         Catch ex As Exception
@@ -1610,7 +1610,7 @@ Public Class ReceiptReportForm2
                         unappliedPayments = unappliedPayments + CDbl(dtPayments.Rows(i)(GetString2(336788)))
                     End If
                     unpaidCount += 1
-                    row(GetString2(336792)) = AppState.ConnectionTag
+                    row(GetString2(336792)) = AppState.PlaceholderText
                 End If
                 row(GetString2(336796)) = dtPayments.Rows(i)(GetString2(336800))
 
@@ -1696,7 +1696,7 @@ Public Class ReceiptReportForm2
                             If isPriced Then
                                 keyValues(2) = Format(Val(reader(GetString2(336912))), AppState.AmountFormat)
                             Else
-                                keyValues(2) = AppState.ConnectionTag
+                                keyValues(2) = AppState.PlaceholderText
                             End If
                             keyValues(3) = reader(GetString2(336916))
 
@@ -1706,7 +1706,7 @@ Public Class ReceiptReportForm2
                             detailRow = dtTarget.Rows.Find(keyValues)
                             If detailRow IsNot Nothing Then
                                 If Not isPriced Then
-                                    detailRow(GetString2(336920)) = AppState.ConnectionTag
+                                    detailRow(GetString2(336920)) = AppState.PlaceholderText
                                 Else
                                     ' Adds one more day's share to a detail row already found
                                     ' under the same key. Example: amount 300 over dayCount 3
@@ -1729,8 +1729,8 @@ Public Class ReceiptReportForm2
                                     ' percent gives 10.
                                     detailRow(GetString2(337000)) = Format(Val(Val(detailRow(GetString2(337004))) * Val(detailRow(GetString2(337008)) / dayCount) / 100), AppState.AmountFormat)
                                 ElseIf Not isPriced Then
-                                    detailRow(GetString2(337012)) = AppState.ConnectionTag
-                                    detailRow(GetString2(337016)) = AppState.ConnectionTag
+                                    detailRow(GetString2(337012)) = AppState.PlaceholderText
+                                    detailRow(GetString2(337016)) = AppState.PlaceholderText
                                 End If
                                 detailRow(GetString2(337020)) = reader(GetString2(337024))
                                 dtTarget.Rows.Add(detailRow)
@@ -1753,8 +1753,8 @@ Public Class ReceiptReportForm2
                         End If
                         emptyRow(GetString2(337096)) = Format(dtRows.Rows(rowIndex)(GetString2(337100)) / dayCount, AppState.AmountFormat)
                     Else
-                        emptyRow(GetString2(337104)) = AppState.ConnectionTag
-                        emptyRow(GetString2(337108)) = AppState.ConnectionTag
+                        emptyRow(GetString2(337104)) = AppState.PlaceholderText
+                        emptyRow(GetString2(337108)) = AppState.PlaceholderText
                     End If
                     emptyRow(GetString2(337112)) = GetString2(337116)
                     dtTarget.Rows.Add(emptyRow)
@@ -1900,9 +1900,9 @@ Public Class ReceiptReportForm2
                 row = dtSource.NewRow()
                 row(GetString2(337292)) = dtCredits.Rows(i)(GetString2(337296))
                 If dtCredits.Rows(i)(GetString2(337300)) = False And dtCredits.Rows(i)(GetString2(337304)) = True Then
-                    row(GetString2(337308)) = AppState.ConnectionTag
+                    row(GetString2(337308)) = AppState.PlaceholderText
                 ElseIf dtCredits.Rows(i)(GetString2(337312)) = False Then
-                    row(GetString2(337316)) = AppState.ConnectionTag
+                    row(GetString2(337316)) = AppState.PlaceholderText
                 ElseIf dtCredits.Rows(i)(GetString2(337320)) = True And dtCredits.Rows(i)(GetString2(337324)) = True Then
                     row(GetString2(337328)) = Format(CDbl(dtCredits.Rows(i)(GetString2(337332))), AppState.AmountFormat)
                 ElseIf dtCredits.Rows(i)(GetString2(337336)) = True Then

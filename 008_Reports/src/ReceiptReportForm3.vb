@@ -466,7 +466,7 @@ Partial Public Class ReceiptReportForm3
 
             reader = cmd.ExecuteReader
             ' Each source sets its own flag when it returns rows. These flags decide at the
-            ' end whether the total cell keeps the ConnectionTag text.
+            ' end whether the total cell keeps the PlaceholderText text.
             If reader.HasRows Then
                 MonthArrow = True
 
@@ -486,7 +486,7 @@ Partial Public Class ReceiptReportForm3
                 End If
                 NewRow(Resources2.StringTable.GetString2(348744)) = reader(Resources2.StringTable.GetString2(348748))
                 ' Only flagged rows carry a formatted amount and count toward the total. All
-                ' other rows show AppState.ConnectionTag in the amount cell.
+                ' other rows show AppState.PlaceholderText in the amount cell.
                 If reader(Resources2.StringTable.GetString2(348752)) = True Then
                     NewRow(Resources2.StringTable.GetString2(348756)) = Format(reader(Resources2.StringTable.GetString2(348760)), AppState.AmountFormat)
                     ' Each amount is added after formatting with AppState.AmountFormat and
@@ -494,10 +494,10 @@ Partial Public Class ReceiptReportForm3
                     ' taken per row, before summing.
                     Total += Format(reader(Resources2.StringTable.GetString2(348764)), AppState.AmountFormat)
                     ' A single flagged row from any source switches the total cell from
-                    ' ConnectionTag to the numeric total.
+                    ' PlaceholderText to the numeric total.
                     BillTotalArrow = False
                 Else
-                    NewRow(Resources2.StringTable.GetString2(348768)) = AppState.ConnectionTag
+                    NewRow(Resources2.StringTable.GetString2(348768)) = AppState.PlaceholderText
                 End If
                 reportData.AmountPaid.Rows.Add(NewRow)
             Loop
@@ -531,7 +531,7 @@ Partial Public Class ReceiptReportForm3
                     Total += Format(reader(Resources2.StringTable.GetString2(348880)), AppState.AmountFormat)
                     BillTotalArrow = False
                 Else
-                    NewRow(Resources2.StringTable.GetString2(348884)) = AppState.ConnectionTag
+                    NewRow(Resources2.StringTable.GetString2(348884)) = AppState.PlaceholderText
                 End If
                 reportData.AmountPaid.Rows.Add(NewRow)
             Loop
@@ -569,7 +569,7 @@ Partial Public Class ReceiptReportForm3
                         Total += Format(reader(Resources2.StringTable.GetString2(348996)), AppState.AmountFormat)
                         BillTotalArrow = False
                     Else
-                        NewRow(Resources2.StringTable.GetString2(349000)) = AppState.ConnectionTag
+                        NewRow(Resources2.StringTable.GetString2(349000)) = AppState.PlaceholderText
                     End If
                     reportData.AmountPaid.Rows.Add(NewRow)
                 Loop
@@ -579,9 +579,9 @@ Partial Public Class ReceiptReportForm3
                 BillTotalArrow = False                                                                      'just remove it from the report as no transactions are waiting to be posted. 
             End If
             ' True here means no flagged row was summed and the check above left the flag set.
-            ' The total cell then shows ConnectionTag instead of a formatted 0.
+            ' The total cell then shows PlaceholderText instead of a formatted 0.
             If BillTotalArrow Then
-                controller.FindTextObject(Resources2.StringTable.GetString2(349004), report).Text = AppState.ConnectionTag
+                controller.FindTextObject(Resources2.StringTable.GetString2(349004), report).Text = AppState.PlaceholderText
             Else
                 controller.FindTextObject(Resources2.StringTable.GetString2(349008), report).Text = Format(Total, AppState.AmountFormat)
             End If

@@ -202,7 +202,7 @@ Public Class ReportViewerForm14
 
     ''' <summary>
     ''' Builds one report row per charge line. Only lines whose flag is True get formatted amounts
-    ''' and count toward the two totals; the rest show the ConnectionTag placeholder. For example,
+    ''' and count toward the two totals; the rest show the PlaceholderText placeholder. For example,
     ''' flagged lines with amounts 100/20 and 50/5 give totals of 150 and 25 and a grand total of
     ''' 175.
     ''' </summary>
@@ -245,9 +245,9 @@ Public Class ReportViewerForm14
                         deTotalAmount_H += Format(dt.Rows(i).Item(GetString2(375008)), AppState.AmountFormat)
                         noData = False
                     Else
-                        drReturn.Item(GetString2(375012)) = AppState.ConnectionTag
-                        drReturn.Item(GetString2(375016)) = AppState.ConnectionTag
-                        drReturn.Item(GetString2(375020)) = AppState.ConnectionTag
+                        drReturn.Item(GetString2(375012)) = AppState.PlaceholderText
+                        drReturn.Item(GetString2(375016)) = AppState.PlaceholderText
+                        drReturn.Item(GetString2(375020)) = AppState.PlaceholderText
                     End If
                     drReturn.Item(GetString2(375024)) = dt.Rows(i).Item(GetString2(375028))
                     ' These extra columns are filled only for a record id. A null source column
@@ -265,7 +265,7 @@ Public Class ReportViewerForm14
                             If dt.Rows(i).Item(GetString2(375072)) = True Then
                                 drReturn.Item(GetString2(375076)) = Format(dt.Rows(i).Item(GetString2(375080)), AppState.AmountFormat)
                             Else
-                                drReturn.Item(GetString2(375084)) = AppState.ConnectionTag
+                                drReturn.Item(GetString2(375084)) = AppState.PlaceholderText
                             End If
                         End If
                     End If
@@ -276,9 +276,9 @@ Public Class ReportViewerForm14
             End If
 
             If noData Then
-                Me.controller.FindTextObject(GetString2(375092), Me.report).Text = AppState.ConnectionTag
-                Me.controller.FindTextObject(GetString2(375096), Me.report).Text = AppState.ConnectionTag
-                Me.controller.FindTextObject(GetString2(375100), Me.report).Text = AppState.ConnectionTag
+                Me.controller.FindTextObject(GetString2(375092), Me.report).Text = AppState.PlaceholderText
+                Me.controller.FindTextObject(GetString2(375096), Me.report).Text = AppState.PlaceholderText
+                Me.controller.FindTextObject(GetString2(375100), Me.report).Text = AppState.PlaceholderText
             Else
                 Me.controller.FindTextObject(GetString2(375104), Me.report).Text = Format(deTotalAmount_D, AppState.AmountFormat)
                 Me.controller.FindTextObject(GetString2(375108), Me.report).Text = Format(deTotalAmount_H, AppState.AmountFormat)

@@ -275,7 +275,7 @@ Public Class ReportViewerForm15
                 chargeRow.Item(Resources2.StringTable.GetString2(375856)) = chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375860))
 
                 ' Only flagged rows show amounts and count toward the totals. Unflagged rows show
-                ' AppState.ConnectionTag in the three amount columns.
+                ' AppState.PlaceholderText in the three amount columns.
                 If chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375864)) = True Then
 
 
@@ -290,12 +290,12 @@ Public Class ReportViewerForm15
                     netAmount = netAmount + CDbl(Format(chargeTable.Rows(rowIndex).Item(Resources2.StringTable.GetString2(375900)), AppState.AmountFormat))
 
                     ' Stays True when the query returns no rows or no flagged rows. The three
-                    ' total texts then show AppState.ConnectionTag.
+                    ' total texts then show AppState.PlaceholderText.
                     noCharges = False
                 Else
-                    chargeRow.Item(Resources2.StringTable.GetString2(375904)) = AppState.ConnectionTag
-                    chargeRow.Item(Resources2.StringTable.GetString2(375908)) = AppState.ConnectionTag
-                    chargeRow.Item(Resources2.StringTable.GetString2(375912)) = AppState.ConnectionTag
+                    chargeRow.Item(Resources2.StringTable.GetString2(375904)) = AppState.PlaceholderText
+                    chargeRow.Item(Resources2.StringTable.GetString2(375908)) = AppState.PlaceholderText
+                    chargeRow.Item(Resources2.StringTable.GetString2(375912)) = AppState.PlaceholderText
                 End If
 
                 ' When this column exceeds 1, the line shows two dates joined by a separator
@@ -312,9 +312,9 @@ Public Class ReportViewerForm15
 
             If noCharges = True Then
 
-                controller.FindTextObject(Resources2.StringTable.GetString2(375948), crystalReport).Text = AppState.ConnectionTag
-                controller.FindTextObject(Resources2.StringTable.GetString2(375952), crystalReport).Text = AppState.ConnectionTag
-                controller.FindTextObject(Resources2.StringTable.GetString2(375956), crystalReport).Text = AppState.ConnectionTag
+                controller.FindTextObject(Resources2.StringTable.GetString2(375948), crystalReport).Text = AppState.PlaceholderText
+                controller.FindTextObject(Resources2.StringTable.GetString2(375952), crystalReport).Text = AppState.PlaceholderText
+                controller.FindTextObject(Resources2.StringTable.GetString2(375956), crystalReport).Text = AppState.PlaceholderText
             Else
 
                 controller.FindTextObject(Resources2.StringTable.GetString2(375960), crystalReport).Text = Format(totalCharge, AppState.AmountFormat)

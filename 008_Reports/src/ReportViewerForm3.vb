@@ -198,7 +198,7 @@ Public Class ReportViewerForm3
                 controller.FindTextObject(StringTable.GetString2(324912), rptReport).ObjectFormat.EnableSuppress = True
             End If
             ' The order matters. LoadBalances clears and refills the table whose row 0
-            ' LoadTotals and LoadTransactions read, and both test for the ConnectionTag
+            ' LoadTotals and LoadTransactions read, and both test for the PlaceholderText
             ' markers it writes. Each step catches its own errors, so one failing section does
             ' not stop the next.
             LoadDetails()
@@ -330,7 +330,7 @@ Public Class ReportViewerForm3
 
     ''' <summary>
     ''' Fills the balance table from one query, formats its amounts and shows or hides each pair
-    ''' by value. It also writes the ConnectionTag markers that later steps test.
+    ''' by value. It also writes the PlaceholderText markers that later steps test.
     ''' </summary>
     Private Sub LoadBalances()
         Dim amount1, amount2, amount3, chargeTotal, paymentTotal As Double
@@ -441,19 +441,19 @@ Public Class ReportViewerForm3
             ' as zero.
             openCount = CInt(Val(DatabaseModule.QueryString(sql)))
             ' When this column is zero and the count query returns nothing, the amount columns
-            ' and their text are replaced by the ConnectionTag marker instead of a number.
+            ' and their text are replaced by the PlaceholderText marker instead of a number.
             ' LoadTotals and LoadTransactions later test for this marker to tell "no amount"
             ' from zero.
             If reportData.ReportTable.Rows(0)(StringTable.GetString2(325656)) = 0 And openCount = 0 Then
-                reportData.ReportTable.Rows(0)(StringTable.GetString2(325660)) = AppState.ConnectionTag
-                reportData.ReportTable.Rows(0)(StringTable.GetString2(325664)) = AppState.ConnectionTag
-                controller.FindTextObject(StringTable.GetString2(325668), rptReport).Text = AppState.ConnectionTag
+                reportData.ReportTable.Rows(0)(StringTable.GetString2(325660)) = AppState.PlaceholderText
+                reportData.ReportTable.Rows(0)(StringTable.GetString2(325664)) = AppState.PlaceholderText
+                controller.FindTextObject(StringTable.GetString2(325668), rptReport).Text = AppState.PlaceholderText
                 controller.FindTextObject(StringTable.GetString2(325672), rptReport).ObjectFormat.EnableSuppress = False
                 controller.FindFieldObject(StringTable.GetString2(325676), rptReport).ObjectFormat.EnableSuppress = False
-                reportData.ReportTable.Rows(0)(StringTable.GetString2(325680)) = AppState.ConnectionTag
+                reportData.ReportTable.Rows(0)(StringTable.GetString2(325680)) = AppState.PlaceholderText
                 controller.FindTextObject(StringTable.GetString2(325684), rptReport).ObjectFormat.EnableSuppress = False
                 controller.FindFieldObject(StringTable.GetString2(325688), rptReport).ObjectFormat.EnableSuppress = False
-                reportData.ReportTable.Rows(0)(StringTable.GetString2(325692)) = AppState.ConnectionTag
+                reportData.ReportTable.Rows(0)(StringTable.GetString2(325692)) = AppState.PlaceholderText
                 controller.FindTextObject(StringTable.GetString2(325696), rptReport).ObjectFormat.EnableSuppress = False
                 controller.FindFieldObject(StringTable.GetString2(325700), rptReport).ObjectFormat.EnableSuppress = False
             Else
@@ -658,7 +658,7 @@ Public Class ReportViewerForm3
             ' The marker is written only when the value is zero, the first count is zero and
             ' the second count is positive.
             If reportData.Tables(StringTable.GetString2(326252)).Rows(0)(StringTable.GetString2(326256)) = 0 And count1 = 0 And count2 > 0 Then
-                reportData.Tables(StringTable.GetString2(326260)).Rows(0)(StringTable.GetString2(326264)) = AppState.ConnectionTag
+                reportData.Tables(StringTable.GetString2(326260)).Rows(0)(StringTable.GetString2(326264)) = AppState.PlaceholderText
             End If
             If firstIdx > 0 Then
                 sql = StringTable.GetString2(326268) & firstIdx
@@ -675,7 +675,7 @@ Public Class ReportViewerForm3
             ' Uses the running chargeSum rather than a table column, so it reflects only the
             ' charge rows read above.
             If chargeSum = 0 And count3 = 0 And count4 > 0 Then
-                reportData.Tables(StringTable.GetString2(326292)).Rows(0)(StringTable.GetString2(326296)) = AppState.ConnectionTag
+                reportData.Tables(StringTable.GetString2(326292)).Rows(0)(StringTable.GetString2(326296)) = AppState.PlaceholderText
                 controller.FindTextObject(StringTable.GetString2(326300), rptReport).ObjectFormat.EnableSuppress = False
                 controller.FindFieldObject(StringTable.GetString2(326304), rptReport).ObjectFormat.EnableSuppress = False
             End If
@@ -703,51 +703,51 @@ Public Class ReportViewerForm3
                         controller.FindTextObject(StringTable.GetString2(326352), rptReport).ObjectFormat.EnableSuppress = False
                         controller.FindFieldObject(StringTable.GetString2(326356), rptReport).ObjectFormat.EnableSuppress = False
                     End If
-                    reportData.Tables(StringTable.GetString2(326360)).Rows(0)(StringTable.GetString2(326364)) = AppState.ConnectionTag
-                    controller.FindTextObject(StringTable.GetString2(326368), rptReport).Text = AppState.ConnectionTag
+                    reportData.Tables(StringTable.GetString2(326360)).Rows(0)(StringTable.GetString2(326364)) = AppState.PlaceholderText
+                    controller.FindTextObject(StringTable.GetString2(326368), rptReport).Text = AppState.PlaceholderText
                 End If
             End If
             balance = 0
             refund = 0
-            ' The balance is built only from columns that do not hold the ConnectionTag
+            ' The balance is built only from columns that do not hold the PlaceholderText
             ' marker. A marked column means "no amount", and CDbl on the marker text would
             ' throw. Six columns are added and two are subtracted, and the subtracted amounts
             ' also seed refund.
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326372)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326372)).ToString() <> AppState.PlaceholderText Then
                 balance = CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326376)))
             End If
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326380)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326380)).ToString() <> AppState.PlaceholderText Then
                 balance += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326384)))
             End If
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326388)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326388)).ToString() <> AppState.PlaceholderText Then
                 balance += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326392)))
             End If
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326396)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326396)).ToString() <> AppState.PlaceholderText Then
                 balance += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326400)))
             End If
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326404)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326404)).ToString() <> AppState.PlaceholderText Then
                 balance += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326408)))
             End If
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326412)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326412)).ToString() <> AppState.PlaceholderText Then
                 balance += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326416)))
             End If
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326420)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326420)).ToString() <> AppState.PlaceholderText Then
                 balance -= CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326424)))
             End If
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326428)).ToString() <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326428)).ToString() <> AppState.PlaceholderText Then
                 balance -= CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326432)))
                 refund = CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326436)))
             End If
             ' AndAlso stops the marker comparison from running on a DBNull value. A null
             ' column is left out of both balance and refund.
-            If Not IsDBNull(reportData.ReportTable.Rows(0)(StringTable.GetString2(326440))) AndAlso reportData.ReportTable.Rows(0)(StringTable.GetString2(326444)) <> AppState.ConnectionTag Then
+            If Not IsDBNull(reportData.ReportTable.Rows(0)(StringTable.GetString2(326440))) AndAlso reportData.ReportTable.Rows(0)(StringTable.GetString2(326444)) <> AppState.PlaceholderText Then
                 balance -= CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326448)))
                 refund += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326452)))
             End If
             ' A positive value here shows one label/field pair and hides the other. A zero or
             ' negative value is negated into refund, so -15 adds 15, and is shown in the
             ' opposite pair.
-            If Not IsDBNull(reportData.ReportTable.Rows(0)(StringTable.GetString2(326456))) AndAlso reportData.ReportTable.Rows(0)(StringTable.GetString2(326460)).ToString() <> AppState.ConnectionTag Then
+            If Not IsDBNull(reportData.ReportTable.Rows(0)(StringTable.GetString2(326456))) AndAlso reportData.ReportTable.Rows(0)(StringTable.GetString2(326460)).ToString() <> AppState.PlaceholderText Then
                 balance += CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326464)))
                 If Val(reportData.ReportTable.Rows(0)(StringTable.GetString2(326468))) > 0 Then
                     controller.FindTextObject(StringTable.GetString2(326472), rptReport).ObjectFormat.EnableSuppress = True
@@ -769,28 +769,28 @@ Public Class ReportViewerForm3
             ' candidate is null the text gets the marker.
             If refund > 0 Then
                 controller.FindTextObject(StringTable.GetString2(326516), rptReport).Text = Format(refund, AppState.AmountFormat)
-            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326520)) <> AppState.ConnectionTag Then
+            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326520)) <> AppState.PlaceholderText Then
                 If CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326524))) = 0 Then
                     controller.FindTextObject(StringTable.GetString2(326528), rptReport).Text = StringTable.GetString2(326532)
                 End If
             ElseIf Not IsDBNull(reportData.ReportTable.Rows(0)(StringTable.GetString2(326536))) Then
-                If reportData.ReportTable.Rows(0)(StringTable.GetString2(326540)) <> AppState.ConnectionTag Then
+                If reportData.ReportTable.Rows(0)(StringTable.GetString2(326540)) <> AppState.PlaceholderText Then
                     If CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326544))) = 0 Then
                         controller.FindTextObject(StringTable.GetString2(326548), rptReport).Text = StringTable.GetString2(326552)
                     End If
                 Else
-                    controller.FindTextObject(StringTable.GetString2(326556), rptReport).Text = AppState.ConnectionTag
+                    controller.FindTextObject(StringTable.GetString2(326556), rptReport).Text = AppState.PlaceholderText
                 End If
             ElseIf Not IsDBNull(reportData.ReportTable.Rows(0)(StringTable.GetString2(326560))) Then
-                If reportData.ReportTable.Rows(0)(StringTable.GetString2(326564)) <> AppState.ConnectionTag Then
+                If reportData.ReportTable.Rows(0)(StringTable.GetString2(326564)) <> AppState.PlaceholderText Then
                     If CDbl(reportData.ReportTable.Rows(0)(StringTable.GetString2(326568))) = 0 Then
                         controller.FindTextObject(StringTable.GetString2(326572), rptReport).Text = StringTable.GetString2(326576)
                     End If
                 Else
-                    controller.FindTextObject(StringTable.GetString2(326580), rptReport).Text = AppState.ConnectionTag
+                    controller.FindTextObject(StringTable.GetString2(326580), rptReport).Text = AppState.PlaceholderText
                 End If
             Else
-                controller.FindTextObject(StringTable.GetString2(326584), rptReport).Text = AppState.ConnectionTag
+                controller.FindTextObject(StringTable.GetString2(326584), rptReport).Text = AppState.PlaceholderText
             End If
             If firstIdx > 0 Then
                 ' The first kind shows this field 1485 twips wide. The other kinds collapse it
@@ -847,8 +847,8 @@ Public Class ReportViewerForm3
             ' The balance is printed as the marker only when all three checked places hold it.
             ' Otherwise the computed figure is shown, even if some of its parts were skipped
             ' as marked.
-            If controller.FindTextObject(StringTable.GetString2(326700), rptReport).Text = AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326704)) = AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326708)) = AppState.ConnectionTag Then
-                controller.FindTextObject(StringTable.GetString2(326712), rptReport).Text = AppState.ConnectionTag
+            If controller.FindTextObject(StringTable.GetString2(326700), rptReport).Text = AppState.PlaceholderText And reportData.ReportTable.Rows(0)(StringTable.GetString2(326704)) = AppState.PlaceholderText And reportData.ReportTable.Rows(0)(StringTable.GetString2(326708)) = AppState.PlaceholderText Then
+                controller.FindTextObject(StringTable.GetString2(326712), rptReport).Text = AppState.PlaceholderText
             Else
                 controller.FindTextObject(StringTable.GetString2(326716), rptReport).Text = Format(balance, AppState.AmountFormat)
             End If
@@ -868,9 +868,9 @@ Public Class ReportViewerForm3
                     ' The queried credit is positive and is printed negated, so a credit of 30
                     ' is shown as -30 in the AppState.AmountFormat pattern.
                     controller.FindTextObject(StringTable.GetString2(326756), rptReport).Text = Format(-creditAmount, AppState.AmountFormat)
-                    If controller.FindTextObject(StringTable.GetString2(326760), rptReport).Text <> AppState.ConnectionTag Then
+                    If controller.FindTextObject(StringTable.GetString2(326760), rptReport).Text <> AppState.PlaceholderText Then
                         ' Refund less credit: a refund of 50 and a credit of 30 print as 20.
-                        ' This is written only when the target text is not the ConnectionTag
+                        ' This is written only when the target text is not the PlaceholderText
                         ' marker.
                         controller.FindTextObject(StringTable.GetString2(326764), rptReport).Text = Format(refund - creditAmount, AppState.AmountFormat)
                     End If
@@ -888,10 +888,10 @@ Public Class ReportViewerForm3
                         controller.FindTextObject(StringTable.GetString2(326812), rptReport).Top = controller.FindTextObject(StringTable.GetString2(326816), rptReport).Top
                         controller.FindTextObject(StringTable.GetString2(326820), rptReport).Top = controller.FindTextObject(StringTable.GetString2(326824), rptReport).Top
                     End If
-                    If controller.FindTextObject(StringTable.GetString2(326828), rptReport).Text <> AppState.ConnectionTag Then
+                    If controller.FindTextObject(StringTable.GetString2(326828), rptReport).Text <> AppState.PlaceholderText Then
                         ' Subtracting the negated credit adds it: a balance of 100 and a
                         ' credit of 30 print as 130. This is skipped when the balance text
-                        ' holds the ConnectionTag marker, so a marked balance stays marked.
+                        ' holds the PlaceholderText marker, so a marked balance stays marked.
                         controller.FindTextObject(StringTable.GetString2(326832), rptReport).Text = Format(balance - -creditAmount, AppState.AmountFormat)
                     End If
                 Else
@@ -936,12 +936,12 @@ Public Class ReportViewerForm3
             count1 = CInt(Val(DatabaseModule.QueryString(sql)))
             count2 = CInt(Val(DatabaseModule.QueryString(sql2)))
             ' This is the same marker rule as in LoadBalances: a zero value with no rows in
-            ' the first count but rows in the second becomes the ConnectionTag marker instead
+            ' the first count but rows in the second becomes the PlaceholderText marker instead
             ' of a sum.
             If reportData.ReportTable.Rows(0)(StringTable.GetString2(326892)) = 0 And count1 = 0 And count2 > 0 Then
-                reportData.ReportTable.Rows(0)(StringTable.GetString2(326896)) = AppState.ConnectionTag
-                reportData.ReportTable.Rows(0)(StringTable.GetString2(326900)) = AppState.ConnectionTag
-                controller.FindTextObject(StringTable.GetString2(326904), rptReport).Text = AppState.ConnectionTag
+                reportData.ReportTable.Rows(0)(StringTable.GetString2(326896)) = AppState.PlaceholderText
+                reportData.ReportTable.Rows(0)(StringTable.GetString2(326900)) = AppState.PlaceholderText
+                controller.FindTextObject(StringTable.GetString2(326904), rptReport).Text = AppState.PlaceholderText
                 controller.FindTextObject(StringTable.GetString2(326908), rptReport).ObjectFormat.EnableSuppress = False
                 controller.FindFieldObject(StringTable.GetString2(326912), rptReport).ObjectFormat.EnableSuppress = False
             Else
@@ -953,13 +953,13 @@ Public Class ReportViewerForm3
             ' those texts must parse as numbers in the current culture. If both hold the
             ' marker, the result is the marker. If only one holds a number, that text is
             ' copied.
-            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326928)) <> AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326932)) <> AppState.ConnectionTag Then
+            If reportData.ReportTable.Rows(0)(StringTable.GetString2(326928)) <> AppState.PlaceholderText And reportData.ReportTable.Rows(0)(StringTable.GetString2(326932)) <> AppState.PlaceholderText Then
                 controller.FindTextObject(StringTable.GetString2(326936), rptReport).Text = Format(CDbl(controller.FindTextObject(StringTable.GetString2(326940), rptReport).Text) + CDbl(controller.FindTextObject(StringTable.GetString2(326944), rptReport).Text), AppState.AmountFormat)
-            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326948)) = AppState.ConnectionTag And reportData.ReportTable.Rows(0)(StringTable.GetString2(326952)) = AppState.ConnectionTag Then
-                controller.FindTextObject(StringTable.GetString2(326956), rptReport).Text = AppState.ConnectionTag
-            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326960)) <> AppState.ConnectionTag Then
+            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326948)) = AppState.PlaceholderText And reportData.ReportTable.Rows(0)(StringTable.GetString2(326952)) = AppState.PlaceholderText Then
+                controller.FindTextObject(StringTable.GetString2(326956), rptReport).Text = AppState.PlaceholderText
+            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326960)) <> AppState.PlaceholderText Then
                 controller.FindTextObject(StringTable.GetString2(326964), rptReport).Text = controller.FindTextObject(StringTable.GetString2(326968), rptReport).Text
-            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326972)) <> AppState.ConnectionTag Then
+            ElseIf reportData.ReportTable.Rows(0)(StringTable.GetString2(326972)) <> AppState.PlaceholderText Then
                 controller.FindTextObject(StringTable.GetString2(326976), rptReport).Text = controller.FindTextObject(StringTable.GetString2(326980), rptReport).Text
             End If
         Catch ex As SqlException

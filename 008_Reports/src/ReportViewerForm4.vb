@@ -552,9 +552,9 @@ Public Class ReportViewerForm4
                                 drExpense(GetString(328212)) = dtPercent.Rows(index).Item(GetString(328216))
                                 drExpense(GetString(328220)) = dtPercent.Rows(index).Item(GetString(328224))
                                 drExpense(GetString(328228)) = GetString(328232) & dbrItems(GetString(328236))
-                                drExpense(GetString(328240)) = AppState.ConnectionTag
+                                drExpense(GetString(328240)) = AppState.PlaceholderText
                                 drExpense(GetString(328244)) = dbrItems(GetString(328248))
-                                drExpense(GetString(328252)) = AppState.ConnectionTag
+                                drExpense(GetString(328252)) = AppState.PlaceholderText
 
                                 dtExpenses.Rows.Add(drExpense)
                             End If
@@ -567,9 +567,9 @@ Public Class ReportViewerForm4
                         drExpense(GetString(328280)) = dtPercent.Rows(index).Item(GetString(328284))
                         drExpense(GetString(328288)) = dtPercent.Rows(index).Item(GetString(328292))
                         drExpense(GetString(328296)) = AppState.ExportFileName
-                        drExpense(GetString(328300)) = AppState.ConnectionTag
+                        drExpense(GetString(328300)) = AppState.PlaceholderText
                         drExpense(GetString(328304)) = GetString(328308)
-                        drExpense(GetString(328312)) = AppState.ConnectionTag
+                        drExpense(GetString(328312)) = AppState.PlaceholderText
                         dtExpenses.Rows.Add(drExpense)
                     End If
 
@@ -654,18 +654,18 @@ Public Class ReportViewerForm4
                     strExpenseitemID = CStr(dtExpenses.Rows(intExpRow).Item(GetString(328388)))
 
                     ' Without percent rows no amounts are shown: every kept amount is the
-                    ' ConnectionTag placeholder, and the prepaid and outstanding totals are
+                    ' PlaceholderText placeholder, and the prepaid and outstanding totals are
                     ' held at 0.
                     If dtExpenses.Rows(intExpRow).Item(GetString(328392)) = GetString(328396) Then
 
                         If dtTripExpenses.Rows.Contains(strExpenseitemID) Then
                             objNewRow = dtTripExpenses.Rows.Find(dtExpenses.Rows(intExpRow).Item(GetString(328400)))
-                            objNewRow(GetString(328404)) = AppState.ConnectionTag
+                            objNewRow(GetString(328404)) = AppState.PlaceholderText
                             dtTripExpenses.AcceptChanges()
                         Else
                             drTripExpense = dtTripExpenses.NewRow
                             drTripExpense(GetString(328408)) = dtExpenses.Rows(intExpRow).Item(GetString(328412))
-                            drTripExpense(GetString(328416)) = AppState.ConnectionTag
+                            drTripExpense(GetString(328416)) = AppState.PlaceholderText
 
                             If drTripExpense(GetString(328420)) = AppState.ExportFileName Then
                                 'Keep these expenses at the top of the list
@@ -681,12 +681,12 @@ Public Class ReportViewerForm4
                         mdblPrepaidTotal = 0
                         If dtTripPrepaid.Rows.Contains(strExpenseitemID) Then
                             objNewRow = dtTripPrepaid.Rows.Find(strExpenseitemID)
-                            objNewRow(GetString(328432)) = AppState.ConnectionTag
+                            objNewRow(GetString(328432)) = AppState.PlaceholderText
                             dtTripPrepaid.AcceptChanges()
                         Else
                             drTripExpense = dtTripPrepaid.NewRow()
                             drTripExpense(GetString(328436)) = dtExpenses.Rows(intExpRow).Item(GetString(328440))
-                            drTripExpense(GetString(328444)) = AppState.ConnectionTag
+                            drTripExpense(GetString(328444)) = AppState.PlaceholderText
                             dtTripPrepaid.Rows.Add(drTripExpense)
                         End If
 
@@ -695,7 +695,7 @@ Public Class ReportViewerForm4
                             mdblOutstandingTotal = 0
                             drTripExpense = dtTripOutstanding.NewRow()
                             drTripExpense(GetString(328456)) = dtExpenses.Rows(intExpRow).Item(GetString(328460))
-                            drTripExpense(GetString(328464)) = AppState.ConnectionTag
+                            drTripExpense(GetString(328464)) = AppState.PlaceholderText
                             dtTripOutstanding.Rows.Add(drTripExpense)
                         End If
                     End If
@@ -704,9 +704,9 @@ Public Class ReportViewerForm4
                 For intExpRow As Integer = 0 To dtExpenses.Rows.Count - 1
                     strExpenseitemID = CStr(dtExpenses.Rows(intExpRow).Item(GetString(328468)))
 
-                    ' Rows with ConnectionTag in the checked column are skipped, so they never
+                    ' Rows with PlaceholderText in the checked column are skipped, so they never
                     ' reach the sums. Expense amounts for the same item ID are added together.
-                    If dtExpenses.Rows(intExpRow).Item(GetString(328472)) = GetString(328476) And dtExpenses.Rows(intExpRow).Item(GetString(328480)) <> AppState.ConnectionTag Then
+                    If dtExpenses.Rows(intExpRow).Item(GetString(328472)) = GetString(328476) And dtExpenses.Rows(intExpRow).Item(GetString(328480)) <> AppState.PlaceholderText Then
 
                         If dtTripExpenses.Rows.Contains(strExpenseitemID) Then
                             'The amount already in the report needs to be increased
@@ -727,7 +727,7 @@ Public Class ReportViewerForm4
                             End If
                         End If
 
-                    ElseIf dtExpenses.Rows(intExpRow).Item(GetString(328520)) = GetString(328524) And dtExpenses.Rows(intExpRow).Item(GetString(328528)) <> AppState.ConnectionTag Then
+                    ElseIf dtExpenses.Rows(intExpRow).Item(GetString(328520)) = GetString(328524) And dtExpenses.Rows(intExpRow).Item(GetString(328528)) <> AppState.PlaceholderText Then
                         mdblPrepaidTotal += Convert.ToDouble(dtExpenses.Rows(intExpRow).Item(GetString(328532)))
 
                         If dtTripPrepaid.Rows.Contains(strExpenseitemID) Then
@@ -742,7 +742,7 @@ Public Class ReportViewerForm4
                             dtTripPrepaid.Rows.Add(drTripExpense)
                         End If
 
-                    ElseIf dtExpenses.Rows(intExpRow).Item(GetString(328560)) = GetString(328564) And dtExpenses.Rows(intExpRow).Item(GetString(328568)) <> AppState.ConnectionTag Then
+                    ElseIf dtExpenses.Rows(intExpRow).Item(GetString(328560)) = GetString(328564) And dtExpenses.Rows(intExpRow).Item(GetString(328568)) <> AppState.PlaceholderText Then
 
                         ' Unlike expenses and prepaids, only the first outstanding row for
                         ' each item ID is kept and counted. Later rows with the same ID are
@@ -770,7 +770,7 @@ Public Class ReportViewerForm4
             If dtTripExpenses.Rows.Count = 0 And Not mblnNoPercent And mblnZeroAmount Then
                 objNewRow(GetString(328596)) = GetString(328600)
             ElseIf mblnNoPercent And dtTripExpenses.Rows.Count = 0 Then
-                objNewRow(GetString(328604)) = AppState.ConnectionTag
+                objNewRow(GetString(328604)) = AppState.PlaceholderText
             ElseIf Not mblnZeroAmount And dtTripExpenses.Rows.Count = 0 And mdblPercentDiff > 0 Then
                 objNewRow(GetString(328608)) = Format(mdblPercentDiff, AppState.AmountFormat)
             Else
@@ -853,7 +853,7 @@ Public Class ReportViewerForm4
                     ' equals the sum written to the last RecordTable row below.
                     dblTripFuelCost += Val(objNewExpenseRow(GetString(328776)))
                 Else
-                    objNewExpenseRow(GetString(328780)) = AppState.ConnectionTag
+                    objNewExpenseRow(GetString(328780)) = AppState.PlaceholderText
                 End If
 
                 If objNewExpenseRow(GetString(328784)) = GetString(328788) Then objNewExpenseRow(GetString(328792)) = ""
@@ -862,7 +862,7 @@ Public Class ReportViewerForm4
             Next
 
             If mblnNoPercent And CallByName(CallByName(dtTripExpenses, GetString(328800), CallType.Get), GetString(328804), CallType.Get) <> 0 Then
-                dsReport.TableList(GetString(328808)).Rows(dsReport.TableList(GetString(328812)).Rows.Count - 1).Item(GetString(328816)) = AppState.ConnectionTag
+                dsReport.TableList(GetString(328808)).Rows(dsReport.TableList(GetString(328812)).Rows.Count - 1).Item(GetString(328816)) = AppState.PlaceholderText
             ElseIf CallByName(CallByName(dtTripExpenses, GetString(328820), CallType.Get), GetString(328824), CallType.Get) <> 0 Then
                 dsReport.TableList(GetString(328828)).Rows(dsReport.TableList(GetString(328832)).Rows.Count - 1).Item(GetString(328836)) = Format(dblTripFuelCost, AppState.AmountFormat)
             End If
@@ -882,7 +882,7 @@ Public Class ReportViewerForm4
                         objNewExpenseRow(GetString(328856)) = Format(mdblPrepaidPercent - mdblPrepaidTotal, AppState.AmountFormat)
                     End If
                 Else
-                    objNewExpenseRow(GetString(328860)) = AppState.ConnectionTag
+                    objNewExpenseRow(GetString(328860)) = AppState.PlaceholderText
                 End If
 
                 dsReport.RecordTable.Rows.Add(objNewExpenseRow)
@@ -905,7 +905,7 @@ Public Class ReportViewerForm4
                 dsReport.TableList(GetString(328928)).AcceptChanges()
 
                 If mblnNoPercent Then
-                    dsReport.TableList(GetString(328932)).Rows(dsReport.TableList(GetString(328936)).Rows.Count - 1).Item(GetString(328940)) = AppState.ConnectionTag
+                    dsReport.TableList(GetString(328932)).Rows(dsReport.TableList(GetString(328936)).Rows.Count - 1).Item(GetString(328940)) = AppState.PlaceholderText
                 Else
                     ' The prepaid total goes into the last RecordTable row, which is the
                     ' prepaid line just added.
@@ -920,13 +920,13 @@ Public Class ReportViewerForm4
                     objNewExpenseRow(GetString(328960)) = Format(mdblPrepaidPercent, AppState.AmountFormat)
                     dblTripPrepaidCost = mdblPrepaidPercent
                 Else
-                    objNewExpenseRow(GetString(328964)) = AppState.ConnectionTag
+                    objNewExpenseRow(GetString(328964)) = AppState.PlaceholderText
                 End If
 
                 dsReport.TableList(GetString(328968)).Rows.Add(objNewExpenseRow)
 
                 If mblnNoPercent Then
-                    dsReport.TableList(GetString(328972)).Rows(dsReport.TableList(GetString(328976)).Rows.Count - 1).Item(GetString(328980)) = AppState.ConnectionTag
+                    dsReport.TableList(GetString(328972)).Rows(dsReport.TableList(GetString(328976)).Rows.Count - 1).Item(GetString(328980)) = AppState.PlaceholderText
                 Else
                     dsReport.TableList(GetString(328984)).Rows(dsReport.TableList(GetString(328988)).Rows.Count - 1).Item(GetString(328992)) = Format(dblTripPrepaidCost, AppState.AmountFormat)
                 End If
@@ -955,19 +955,19 @@ Public Class ReportViewerForm4
                     ' real amounts are formatted and summed into the total on the last line.
                     If CallByName(CallByName(dtTripOutstanding, GetString(329048), CallType.Get, intIndex), GetString(329052), CallType.Get, GetString(329056)) = "" Then
                         objNewExpenseRow(GetString(329060)) = ""
-                    ElseIf CallByName(CallByName(dtTripOutstanding, GetString(329064), CallType.Get, intIndex), GetString(329068), CallType.Get, GetString(329072)).ToString <> AppState.ConnectionTag Then
+                    ElseIf CallByName(CallByName(dtTripOutstanding, GetString(329064), CallType.Get, intIndex), GetString(329068), CallType.Get, GetString(329072)).ToString <> AppState.PlaceholderText Then
                         objNewExpenseRow(GetString(329076)) = Format(Convert.ToDouble(CallByName(CallByName(dtTripOutstanding, GetString(329080), CallType.Get, intIndex), GetString(329084), CallType.Get, GetString(329088))), AppState.AmountFormat)
 
                         'Add to outstanding total
                         dblTripOutstandingCost += Val(objNewExpenseRow(GetString(329092)))
                     Else
-                        objNewExpenseRow(GetString(329096)) = AppState.ConnectionTag
+                        objNewExpenseRow(GetString(329096)) = AppState.PlaceholderText
                     End If
                     dsReport.TableList(GetString(329100)).Rows.Add(objNewExpenseRow)
                 Next
 
                 If mblnNoPercent Then
-                    dsReport.TableList(GetString(329104)).Rows(dsReport.TableList(GetString(329108)).Rows.Count - 1).Item(GetString(329112)) = AppState.ConnectionTag
+                    dsReport.TableList(GetString(329104)).Rows(dsReport.TableList(GetString(329108)).Rows.Count - 1).Item(GetString(329112)) = AppState.PlaceholderText
                 Else
                     dsReport.TableList(GetString(329116)).Rows(dsReport.TableList(GetString(329120)).Rows.Count - 1).Item(GetString(329124)) = Format(dblTripOutstandingCost, AppState.AmountFormat)
                 End If
@@ -978,13 +978,13 @@ Public Class ReportViewerForm4
                     objNewExpenseRow(GetString(329132)) = Format(mdblOutstandingPercent, AppState.AmountFormat)
                     dblTripOutstandingCost = mdblOutstandingPercent
                 Else
-                    objNewExpenseRow(GetString(329136)) = AppState.ConnectionTag
+                    objNewExpenseRow(GetString(329136)) = AppState.PlaceholderText
                 End If
 
                 dsReport.TableList(GetString(329140)).Rows.Add(objNewExpenseRow)
 
                 If mblnNoPercent Then
-                    dsReport.TableList(GetString(329144)).Rows(dsReport.TableList(GetString(329148)).Rows.Count - 1).Item(GetString(329152)) = AppState.ConnectionTag
+                    dsReport.TableList(GetString(329144)).Rows(dsReport.TableList(GetString(329148)).Rows.Count - 1).Item(GetString(329152)) = AppState.PlaceholderText
                 Else
                     dsReport.TableList(GetString(329156)).Rows(dsReport.TableList(GetString(329160)).Rows.Count - 1).Item(GetString(329164)) = Format(dblTripOutstandingCost, AppState.AmountFormat)
                 End If
@@ -1035,7 +1035,7 @@ Public Class ReportViewerForm4
                     Loop
 
                     If dtTripExpenses.Rows(intItem).Item(GetString(329176)) = intIndex Then
-                        If dtTripExpenses.Rows(intItem).Item(GetString(329180)) = AppState.ConnectionTag Then
+                        If dtTripExpenses.Rows(intItem).Item(GetString(329180)) = AppState.PlaceholderText Then
                             dsReport.TableList(GetString(329184)).Rows(intRowIndex).Item(GetString(329188)) = dtTripExpenses.Rows(intItem).Item(GetString(329192)).ToString
                             dsReport.TableList(GetString(329196)).Rows(intRowIndex).Item(GetString(329200)) = dtTripExpenses.Rows(intItem).Item(GetString(329204))
 
@@ -1044,7 +1044,7 @@ Public Class ReportViewerForm4
                             If Not mblnSkipExtraRow Then
                                 intRowIndex += 1
                                 dsReport.TableList(GetString(329208)).Rows(intRowIndex).Item(GetString(329212)) = AppState.ImportFileName
-                                dsReport.TableList(GetString(329216)).Rows(intRowIndex).Item(GetString(329220)) = AppState.ConnectionTag
+                                dsReport.TableList(GetString(329216)).Rows(intRowIndex).Item(GetString(329220)) = AppState.PlaceholderText
                             End If
                         ElseIf blnFirstRow Then
                             dsReport.TableList(GetString(329224)).Rows(intRowIndex).Item(GetString(329228)) = dtTripExpenses.Rows(intItem).Item(GetString(329232)).ToString
@@ -1153,7 +1153,7 @@ Public Class ReportViewerForm4
                     drMiscItem(GetString(329428)) = intItemCount
                     drMiscItem(GetString(329432)) = dtTripItems.Rows(intRow).Item(GetString(329436))
                     drMiscItem(GetString(329440)) = ""
-                    drMiscItem(GetString(329444)) = AppState.ConnectionTag
+                    drMiscItem(GetString(329444)) = AppState.PlaceholderText
                     dtItems.Rows.Add(drMiscItem)
 
                     drMiscItem = dtItems.NewRow
@@ -1177,8 +1177,8 @@ Public Class ReportViewerForm4
                                 drMiscItem = dtItems.NewRow
                                 drMiscItem(GetString(329472)) = intItemCount
                                 drMiscItem(GetString(329476)) = GetString(329480) & dbrItems(GetString(329484))
-                                drMiscItem(GetString(329488)) = AppState.ConnectionTag
-                                drMiscItem(GetString(329492)) = AppState.ConnectionTag
+                                drMiscItem(GetString(329488)) = AppState.PlaceholderText
+                                drMiscItem(GetString(329492)) = AppState.PlaceholderText
                                 dtItems.Rows.Add(drMiscItem)
                             End If
                         End While
@@ -1280,7 +1280,7 @@ Public Class ReportViewerForm4
                 If dblFuel <> 0 Then
                     mdrDetail(GetString(329624)) = Format(dblFuel, AppState.AmountFormat)
                 ElseIf dblMisc > 0 Then
-                    mdrDetail(GetString(329628)) = AppState.ConnectionTag
+                    mdrDetail(GetString(329628)) = AppState.PlaceholderText
                 Else
                     mdrDetail(GetString(329632)) = GetString(329636)
                 End If
@@ -1797,8 +1797,8 @@ Public Class ReportViewerForm4
                     ' Non-percent periods show placeholders and add only to dblNonPercent.
                     dblNonPercent += dtPercent.Rows(intRow).Item(GetString(330540))
                     intNonPercentCount += 1
-                    drRow(GetString(330544)) = AppState.ConnectionTag
-                    drRow(GetString(330548)) = AppState.ConnectionTag
+                    drRow(GetString(330544)) = AppState.PlaceholderText
+                    drRow(GetString(330548)) = AppState.PlaceholderText
                 End If
 
                 ' This is recomputed on every pass, so the value after the loop covers all
@@ -1813,7 +1813,7 @@ Public Class ReportViewerForm4
             ' period row as long as RecordTable held no rows before the loop. With no percent
             ' rows the index is -1, and the catch below reports the error.
             If intPercentCount = 0 And dblPercentAmount = 0 And intNonPercentCount > 0 Then
-                dsReport.RecordTable.Rows(intRow - 1).Item(GetString(330556)) = AppState.ConnectionTag
+                dsReport.RecordTable.Rows(intRow - 1).Item(GetString(330556)) = AppState.PlaceholderText
             Else
                 dsReport.RecordTable.Rows(intRow - 1).Item(GetString(330560)) = Format(dblPercentAmount, AppState.AmountFormat)
             End If
@@ -1844,12 +1844,12 @@ Public Class ReportViewerForm4
                         End If
                     ElseIf intFuelRow < intRowLimit Then
                         dsReport.RecordTable.Rows(intFuelRow).Item(GetString(330612)) = dtFuelItems.Rows(intFuelRow).Item(GetString(330616))
-                        dsReport.RecordTable.Rows(intFuelRow).Item(GetString(330620)) = AppState.ConnectionTag
+                        dsReport.RecordTable.Rows(intFuelRow).Item(GetString(330620)) = AppState.PlaceholderText
                         intTargetRow += 1
                     Else
                         drFuel = dsReport.RecordTable.NewRow
                         drFuel(GetString(330624)) = dtFuelItems.Rows(intFuelRow).Item(GetString(330628))
-                        drFuel(GetString(330632)) = AppState.ConnectionTag
+                        drFuel(GetString(330632)) = AppState.PlaceholderText
                         dsReport.RecordTable.Rows.Add(drFuel)
                     End If
                 Next
@@ -1939,7 +1939,7 @@ Public Class ReportViewerForm4
                         End If
 
                         intUnpaidCount += 1
-                        dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330756)) = AppState.ConnectionTag
+                        dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330756)) = AppState.PlaceholderText
                     End If
                     dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330760)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330764)), AppState.ReportFilter)
 
@@ -1992,7 +1992,7 @@ Public Class ReportViewerForm4
                         If dtTripPayments.Rows(intRow).Item(GetString(330848)) <> ELTETIX.Libraries.Enumerations.gEnumAuthorizeStatus.Authorized Then
                             dblMiscPayments = dblMiscPayments + Val(dtTripPayments.Rows(intRow).Item(GetString(330852)))
                         End If
-                        drPayment(GetString(330856)) = AppState.ConnectionTag
+                        drPayment(GetString(330856)) = AppState.PlaceholderText
                     End If
                     drPayment(GetString(330860)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330864)), AppState.ReportFilter)
 
@@ -2113,7 +2113,7 @@ Public Class ReportViewerForm4
                                 dblPaidTotal += -drPayments(GetString(331100))
                             Else
                                 dblMiscPayments = dblMiscPayments + -Val(drPayments(GetString(331104)))
-                                drExtra(GetString(331108)) = AppState.ConnectionTag
+                                drExtra(GetString(331108)) = AppState.PlaceholderText
                             End If
 
                             drExtra(GetString(331112)) = Format(drPayments(GetString(331116)), AppState.ReportFilter)
@@ -2130,8 +2130,8 @@ Public Class ReportViewerForm4
 
         Try
             If intPercentCount = 0 And dblPercentAmount = 0 And intNonPercentCount > 0 Then
-                dsReport.TableList(GetString(331124)).Rows(0).Item(GetString(331128)) = AppState.ConnectionTag
-                objReport.FindTextObject(GetString(331132), rptDocument).Text = AppState.ConnectionTag
+                dsReport.TableList(GetString(331124)).Rows(0).Item(GetString(331128)) = AppState.PlaceholderText
+                objReport.FindTextObject(GetString(331132), rptDocument).Text = AppState.PlaceholderText
             Else
                 objReport.FindTextObject(GetString(331136), rptDocument).Text = Format(dblPercentTotal, AppState.AmountFormat)
             End If
@@ -2139,7 +2139,7 @@ Public Class ReportViewerForm4
             ' The item total shows a placeholder only when there are no flagged items and the
             ' other items add up to more than zero.
             If dblItemTotal = 0 And intItemCount = 0 And intOtherCount > 0 And dblItemOther > 0 Then
-                objReport.FindTextObject(GetString(331140), rptDocument).Text = AppState.ConnectionTag
+                objReport.FindTextObject(GetString(331140), rptDocument).Text = AppState.PlaceholderText
             Else
                 objReport.FindTextObject(GetString(331144), rptDocument).Text = Format(dblItemTotal + dblItemFee, AppState.AmountFormat)
             End If
@@ -2147,8 +2147,8 @@ Public Class ReportViewerForm4
             ' Payments show a placeholder only when nothing was paid and at least one unpaid
             ' payment exists.
             If dblPaidTotal = 0 And intPaidCount = 0 And intUnpaidCount > 0 Then
-                objReport.FindTextObject(GetString(331148), rptDocument).Text = AppState.ConnectionTag
-                objReport.FindTextObject(GetString(331152), rptDocument).Text = AppState.ConnectionTag
+                objReport.FindTextObject(GetString(331148), rptDocument).Text = AppState.PlaceholderText
+                objReport.FindTextObject(GetString(331152), rptDocument).Text = AppState.PlaceholderText
             Else
                 objReport.FindTextObject(GetString(331156), rptDocument).Text = Format(dblPaidTotal, AppState.AmountFormat)
                 objReport.FindTextObject(GetString(331160), rptDocument).Text = Format(dblPaidTotal, AppState.AmountFormat)
@@ -2158,14 +2158,14 @@ Public Class ReportViewerForm4
             objReport.FindTextObject(GetString(331168), rptDocument).ObjectFormat.EnableSuppress = True
 
             ' The combined total is a placeholder only when both of its parts are.
-            If objReport.FindTextObject(GetString(331172), rptDocument).Text = AppState.ConnectionTag And objReport.FindTextObject(GetString(331176), rptDocument).Text = AppState.ConnectionTag Then
-                objReport.FindTextObject(GetString(331180), rptDocument).Text = AppState.ConnectionTag
+            If objReport.FindTextObject(GetString(331172), rptDocument).Text = AppState.PlaceholderText And objReport.FindTextObject(GetString(331176), rptDocument).Text = AppState.PlaceholderText Then
+                objReport.FindTextObject(GetString(331180), rptDocument).Text = AppState.PlaceholderText
             Else
                 objReport.FindTextObject(GetString(331184), rptDocument).Text = Format(dblItemTotal + dblItemFee + dblPercentTotal, AppState.AmountFormat)
             End If
 
-            If objReport.FindTextObject(GetString(331188), rptDocument).Text = AppState.ConnectionTag And objReport.FindTextObject(GetString(331192), rptDocument).Text = AppState.ConnectionTag And objReport.FindTextObject(GetString(331196), rptDocument).Text = AppState.ConnectionTag Then
-                objReport.FindTextObject(GetString(331200), rptDocument).Text = AppState.ConnectionTag
+            If objReport.FindTextObject(GetString(331188), rptDocument).Text = AppState.PlaceholderText And objReport.FindTextObject(GetString(331192), rptDocument).Text = AppState.PlaceholderText And objReport.FindTextObject(GetString(331196), rptDocument).Text = AppState.PlaceholderText Then
+                objReport.FindTextObject(GetString(331200), rptDocument).Text = AppState.PlaceholderText
             Else
                 ' SetTripExpensesfuel runs only in this branch. When all three totals are
                 ' placeholders, the commission values from earlier in this method stay as

@@ -829,7 +829,7 @@ Public Class ReportViewerForm5
 
                     ' The sum is divided by the count. For example, two paid rows of 40 and 60
                     ' give 100 / 2 = 50. With a count of 0, the Double division 0 / 0 gives NaN,
-                    ' NaN > 0 is false, and the ConnectionTag text is shown.
+                    ' NaN > 0 is false, and the PlaceholderText text is shown.
                     mTotalFeePaid /= mPaymentCount
                     If mPaymentCount > 1 Then
                         mMultiplePayments = True
@@ -841,7 +841,7 @@ Public Class ReportViewerForm5
                         ' The format string passed to Format is AppState.AmountFormat as it stands.
                         mReportController.FindTextObject(StringTable.GetString2(341544), mReportDocument).Text = Format(mTotalFeePaid, AppState.AmountFormat)
                     Else
-                        mReportController.FindTextObject(StringTable.GetString2(341548), mReportDocument).Text = AppState.ConnectionTag
+                        mReportController.FindTextObject(StringTable.GetString2(341548), mReportDocument).Text = AppState.PlaceholderText
                     End If
                 Else
                     If mApplicationID > 0 Then
@@ -895,7 +895,7 @@ Public Class ReportViewerForm5
                     If mTotalFeePaid > 0 Then
                         mReportController.FindTextObject(StringTable.GetString2(341600), mReportDocument).Text = Format(mTotalFeePaid, AppState.AmountFormat)
                     Else
-                        mReportController.FindTextObject(StringTable.GetString2(341604), mReportDocument).Text = AppState.ConnectionTag
+                        mReportController.FindTextObject(StringTable.GetString2(341604), mReportDocument).Text = AppState.PlaceholderText
                     End If
                 End If
 
@@ -952,7 +952,7 @@ Public Class ReportViewerForm5
                 If mTotalFeePaid > 0 Then
                     mReportController.FindTextObject(StringTable.GetString2(341640), mReportDocument).Text = Format(mTotalFeePaid, AppState.AmountFormat)
                 Else
-                    mReportController.FindTextObject(StringTable.GetString2(341644), mReportDocument).Text = AppState.ConnectionTag
+                    mReportController.FindTextObject(StringTable.GetString2(341644), mReportDocument).Text = AppState.PlaceholderText
                 End If
             End If
 
@@ -1015,7 +1015,7 @@ Public Class ReportViewerForm5
                 lsSQL = StringTable.GetString2(341664) & mTransactionID
             End If
             ' lbHasRows only records whether this first query returns rows. Later it decides
-            ' whether a zero amount shows ConnectionTag or a formatted 0.
+            ' whether a zero amount shows PlaceholderText or a formatted 0.
             If lsSQL <> "" AndAlso DatabaseModule.QueryHasRows(lsSQL) Then
                 lbHasRows = True
             End If
@@ -1161,13 +1161,13 @@ Public Class ReportViewerForm5
                         If Not IsDBNull(loReader(StringTable.GetString2(342140))) Then
                             .FindTextObject(StringTable.GetString2(342144), mReportDocument).Text = CStr(loReader(StringTable.GetString2(342148)))
                         End If
-                        ' The amount is shown only when it is positive. Otherwise ConnectionTag is
+                        ' The amount is shown only when it is positive. Otherwise PlaceholderText is
                         ' shown if the existence query found rows, else 0 in the same format. For
-                        ' example, an amount of 0 with rows present shows ConnectionTag.
+                        ' example, an amount of 0 with rows present shows PlaceholderText.
                         If Val(loReader(StringTable.GetString2(342152))) > 0 Then
                             .FindTextObject(StringTable.GetString2(342156), mReportDocument).Text = Format(CDbl(loReader(StringTable.GetString2(342160))), AppState.AmountFormat)
                         ElseIf lbHasRows Then
-                            .FindTextObject(StringTable.GetString2(342164), mReportDocument).Text = AppState.ConnectionTag
+                            .FindTextObject(StringTable.GetString2(342164), mReportDocument).Text = AppState.PlaceholderText
                         Else
                             .FindTextObject(StringTable.GetString2(342168), mReportDocument).Text = Format(0, AppState.AmountFormat)
                         End If

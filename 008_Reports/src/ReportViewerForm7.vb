@@ -892,7 +892,7 @@ Public Class ReportViewerForm7
                             mRow(GetString2(344448)) = mdr(GetString2(344452))
 
                             ' The flag column decides whether a row shows its amounts and counts
-                            ' toward the totals. Unflagged rows get ConnectionTag in both amount
+                            ' toward the totals. Unflagged rows get PlaceholderText in both amount
                             ' columns and leave noPostings set.
                             If mdr(GetString2(344456)) = True Then
                                 mRow(GetString2(344460)) = Format(mdr(GetString2(344464)), AppState.AmountFormat)
@@ -901,8 +901,8 @@ Public Class ReportViewerForm7
                                 taxTotal = taxTotal + Format(mdr(GetString2(344480)), AppState.AmountFormat)
                                 noPostings = False
                             Else
-                                mRow(GetString2(344484)) = AppState.ConnectionTag
-                                mRow(GetString2(344488)) = AppState.ConnectionTag
+                                mRow(GetString2(344484)) = AppState.PlaceholderText
+                                mRow(GetString2(344488)) = AppState.PlaceholderText
                             End If
 
                             mDataSet.Guest.Rows.Add(mRow)
@@ -924,7 +924,7 @@ Public Class ReportViewerForm7
                             End If
 
                             ' Flagged rows show the formatted value followed by the currency name;
-                            ' unflagged rows show ConnectionTag in its place.
+                            ' unflagged rows show PlaceholderText in its place.
                             If mdr(GetString2(344520)) = True Then
                                 If mdr(GetString2(344524)) > 0 Then
 
@@ -942,11 +942,11 @@ Public Class ReportViewerForm7
                                     If note <> "" Then
                                         note = note & GetString2(344560)
                                     End If
-                                    note = note & AppState.CodeTitle & GetString2(344564) & AppState.ConnectionTag & GetString2(344568) & AppState.CurrencyName
+                                    note = note & AppState.CodeTitle & GetString2(344564) & AppState.PlaceholderText & GetString2(344568) & AppState.CurrencyName
                                 End If
 
                                 If mdr(GetString2(344572)) > 0 Then
-                                    mController.FindTextObject(GetString2(344576), mReport).Text = AppState.CodeKey & GetString2(344580) & AppState.ConnectionTag & GetString2(344584) & AppState.CurrencyName
+                                    mController.FindTextObject(GetString2(344576), mReport).Text = AppState.CodeKey & GetString2(344580) & AppState.PlaceholderText & GetString2(344584) & AppState.CurrencyName
                                 End If
                             End If
                         End While
@@ -959,9 +959,9 @@ Public Class ReportViewerForm7
                         End If
 
                         If noPostings Then
-                            mController.FindTextObject(GetString2(344600), mReport).Text = AppState.ConnectionTag
-                            mController.FindTextObject(GetString2(344604), mReport).Text = AppState.ConnectionTag
-                            mController.FindTextObject(GetString2(344608), mReport).Text = AppState.ConnectionTag
+                            mController.FindTextObject(GetString2(344600), mReport).Text = AppState.PlaceholderText
+                            mController.FindTextObject(GetString2(344604), mReport).Text = AppState.PlaceholderText
+                            mController.FindTextObject(GetString2(344608), mReport).Text = AppState.PlaceholderText
 
                             If mBalanceTotal <> 0 Or mDeduction <> 0 Then
                                 ' With no flagged postings, amountTotal and taxTotal are 0 here,
@@ -974,7 +974,7 @@ Public Class ReportViewerForm7
                                 mController.FindTextObject(GetString2(344612), mReport).Text = Format(grandTotal, AppState.AmountFormat)
                             Else
 
-                                mController.FindTextObject(GetString2(344616), mReport).Text = AppState.ConnectionTag
+                                mController.FindTextObject(GetString2(344616), mReport).Text = AppState.PlaceholderText
                                 grandTotal = 0
                             End If
                         Else
@@ -1019,7 +1019,7 @@ Public Class ReportViewerForm7
                 If (mdr.HasRows = True) Then
                     While (mdr.Read())
                         ' Only flagged charge rows are summed. If none is flagged, the label shows
-                        ' ConnectionTag rather than 0.
+                        ' PlaceholderText rather than 0.
                         If mdr(GetString2(344652)) = True Then
                             chargesTotal = chargesTotal + Format(mdr(GetString2(344656)), AppState.AmountFormat)
                             noCharges = False
@@ -1029,20 +1029,20 @@ Public Class ReportViewerForm7
                     If Not noCharges Then
                         mController.FindTextObject(GetString2(344660), mReport).Text = Format(chargesTotal, AppState.AmountFormat)
                     Else
-                        mController.FindTextObject(GetString2(344664), mReport).Text = AppState.ConnectionTag
+                        mController.FindTextObject(GetString2(344664), mReport).Text = AppState.PlaceholderText
                     End If
                 Else
                     mController.FindTextObject(GetString2(344668), mReport).Text = AppState.AmountFormat
                 End If
 
                 ' Only when neither a flagged posting nor a flagged charge was found does the
-                ' label fall back to grandTotal alone, or to ConnectionTag when that is 0.
+                ' label fall back to grandTotal alone, or to PlaceholderText when that is 0.
                 If noCharges And noPostings Then
 
                     If grandTotal <> 0 Then
                         mController.FindTextObject(GetString2(344672), mReport).Text = Format((grandTotal), AppState.AmountFormat)
                     Else
-                        mController.FindTextObject(GetString2(344676), mReport).Text = AppState.ConnectionTag
+                        mController.FindTextObject(GetString2(344676), mReport).Text = AppState.PlaceholderText
                     End If
                 Else
                     ' Charges come off the grand total: with the 140 above and charges of 30, the
@@ -1203,9 +1203,9 @@ Public Class ReportViewerForm7
                             mController.FindTextObject(GetString2(344776), mReport).Text = Format(secondTotal, AppState.AmountFormat)
                             mController.FindTextObject(GetString2(344780), mReport).Text = Format(mBalanceTotal, AppState.AmountFormat)
                         Else
-                            mController.FindTextObject(GetString2(344784), mReport).Text = AppState.ConnectionTag
-                            mController.FindTextObject(GetString2(344788), mReport).Text = AppState.ConnectionTag
-                            mController.FindTextObject(GetString2(344792), mReport).Text = AppState.ConnectionTag
+                            mController.FindTextObject(GetString2(344784), mReport).Text = AppState.PlaceholderText
+                            mController.FindTextObject(GetString2(344788), mReport).Text = AppState.PlaceholderText
+                            mController.FindTextObject(GetString2(344792), mReport).Text = AppState.PlaceholderText
                             mBalanceTotal = AppState.AmountFormat
                         End If
                     Else

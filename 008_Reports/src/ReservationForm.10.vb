@@ -312,7 +312,7 @@ Partial Public Class ReservationForm
                 btnLock.Text = ResourceStrings.StringTable.GetString(210084)
             End If
 
-            btnPrepaid.Text = AppState.ConnectionTag
+            btnPrepaid.Text = AppState.PlaceholderText
             btnPrepaid.Checked = ButtonCheckState.Checked
 
             ' CHECK IN DURAITON
