@@ -120,7 +120,7 @@ Partial Module AppState
     Private _platformType As Short = 1
     Public ScannerProfile As String = ""
     Public Const ListViewColumnWidthKey As String = "FD_LIST_VIEW_COLUMN_WINDTH"
-    Public ScanFilter As String = ""
+    Public DateSeparator As String = ""
     Public ReportFilter As String = ""
     Public AllowFormChrome As Boolean = True
     Public LabelPrinter As String

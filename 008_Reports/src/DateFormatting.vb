@@ -2,7 +2,7 @@ Imports ComponentFactory.Krypton.Toolkit, ComponentFactory.Krypton.Navigator
 Imports System.Globalization
 ''' <summary>
 ''' The helpers below read the AppState fields set here, so InitRegionalFormats must run first.
-''' ShortTimePattern receives the short time pattern and ScanFilter the date separator.
+''' ShortTimePattern receives the short time pattern and DateSeparator the date separator.
 ''' </summary>
 Module DateFormatting
     Public Sub InitRegionalFormats()
@@ -11,7 +11,7 @@ Module DateFormatting
         Dim dateParts(3) As String
         AppState.DateFormat = dtiInfo.ShortDatePattern
         AppState.ShortTimePattern = dtiInfo.ShortTimePattern
-        AppState.ScanFilter = dtiInfo.DateSeparator
+        AppState.DateSeparator = dtiInfo.DateSeparator
         dtiInfo = Nothing
         current = CultureInfo.CurrentCulture.NumberFormat
         Dim intNumberDigits As Integer = current.NumberDecimalDigits
@@ -36,21 +36,21 @@ Module DateFormatting
         AppState.ReportFilter = ""
         ' Each date-pattern part is classified by its upper-cased first character; parts that
         ' match no Case are dropped.
-        dateParts = Split(AppState.DateFormat, AppState.ScanFilter)
+        dateParts = Split(AppState.DateFormat, AppState.DateSeparator)
         Dim aOneChar As String
         For index As Integer = 0 To dateParts.Length - 1
             aOneChar = UCase(dateParts(index)(0))
             Select Case aOneChar
                 Case Resources2.StringTable.GetString2(235036)
                     If dateParts(index).Length > 2 Then
-                        AppState.ReportFilter &= dateParts(index).ToString & AppState.ScanFilter
+                        AppState.ReportFilter &= dateParts(index).ToString & AppState.DateSeparator
                     Else
-                        AppState.ReportFilter &= Resources2.StringTable.GetString2(235040) & AppState.ScanFilter
+                        AppState.ReportFilter &= Resources2.StringTable.GetString2(235040) & AppState.DateSeparator
                     End If
                 Case Resources2.StringTable.GetString2(235044)
-                    AppState.ReportFilter &= Resources2.StringTable.GetString2(235048) & AppState.ScanFilter
+                    AppState.ReportFilter &= Resources2.StringTable.GetString2(235048) & AppState.DateSeparator
                 Case Resources2.StringTable.GetString2(235052)
-                    AppState.ReportFilter &= dateParts(index) & AppState.ScanFilter
+                    AppState.ReportFilter &= dateParts(index) & AppState.DateSeparator
             End Select
         Next
         ' Drops the last character, the separator appended after the final part.
@@ -80,7 +80,7 @@ Module DateFormatting
             If fourDigitYear = False Then
                 ' Needs at least three parts. A four-digit year at the end keeps only its last two
                 ' digits, so 2031 becomes 31.
-                Dim parts As String() = Split(formatted, AppState.ScanFilter)
+                Dim parts As String() = Split(formatted, AppState.DateSeparator)
                 If parts(2).Length = 2 Then
                     FormatDate = formatted
                 Else
