@@ -121,7 +121,7 @@ Partial Module AppState
     Public ScannerProfile As String = ""
     Public Const ListViewColumnWidthKey As String = "FD_LIST_VIEW_COLUMN_WINDTH"
     Public DateSeparator As String = ""
-    Public ReportFilter As String = ""
+    Public ReportDateFormat As String = ""
     Public AllowFormChrome As Boolean = True
     Public LabelPrinter As String
     Public LabelCopies As Integer

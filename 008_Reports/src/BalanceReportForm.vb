@@ -105,8 +105,8 @@ Public Class BalanceReportForm
             CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297588), rptDoc).Text = AppState.CurrentUser
             CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297592), rptDoc).Text = AppState.ContactInfo
             CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297596), rptDoc).Text = AppState.CurrentModule
-            CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297600), rptDoc).Text = Format(dtpFromDate.Value.Date, AppState.ReportFilter)
-            CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297604), rptDoc).Text = Format(dtpToDate.Value.Date, AppState.ReportFilter)
+            CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297600), rptDoc).Text = Format(dtpFromDate.Value.Date, AppState.ReportDateFormat)
+            CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297604), rptDoc).Text = Format(dtpToDate.Value.Date, AppState.ReportDateFormat)
             CReportUtilityLib.FindTextObject(Resources2.StringTable.GetString2(297608), rptDoc).Text = Format(_Balance, AppState.AmountFormat)
             ' Each click loads a fresh document, so both branches set these objects explicitly
             ' instead of relying on an earlier run's state.
@@ -338,8 +338,8 @@ Public Class BalanceReportForm
             End If
             For i = 0 To GetPayRows.Rows.Count - 1
                 SiteRow = _StatementData.TableCollection(Resources2.StringTable.GetString2(297900)).NewRow()
-                SiteRow.Item(Resources2.StringTable.GetString2(297904)) = Format(CType(GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297908)).ToString, Date), AppState.ReportFilter)
-                SiteRow.Item(Resources2.StringTable.GetString2(297912)) = Format(CType(GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297916)).ToString, Date), AppState.ReportFilter)
+                SiteRow.Item(Resources2.StringTable.GetString2(297904)) = Format(CType(GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297908)).ToString, Date), AppState.ReportDateFormat)
+                SiteRow.Item(Resources2.StringTable.GetString2(297912)) = Format(CType(GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297916)).ToString, Date), AppState.ReportDateFormat)
                 SiteRow.Item(Resources2.StringTable.GetString2(297920)) = GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297924))
                 If GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297928)).ToString = "" Then
                     SiteRow.Item(Resources2.StringTable.GetString2(297932)) = GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297936)) & Resources2.StringTable.GetString2(297940) & GetPayRows.Rows(i).Item(Resources2.StringTable.GetString2(297944)) & Resources2.StringTable.GetString2(297948)
@@ -358,7 +358,7 @@ Public Class BalanceReportForm
 
             For i = 0 To GetChargeRows.Rows.Count - 1
                 SiteRow = _StatementData.TableCollection(Resources2.StringTable.GetString2(298016)).NewRow()
-                SiteRow.Item(Resources2.StringTable.GetString2(298020)) = Format(CType(GetChargeRows.Rows(i).Item(Resources2.StringTable.GetString2(298024)).ToString, Date), AppState.ReportFilter)
+                SiteRow.Item(Resources2.StringTable.GetString2(298020)) = Format(CType(GetChargeRows.Rows(i).Item(Resources2.StringTable.GetString2(298024)).ToString, Date), AppState.ReportDateFormat)
                 SiteRow.Item(Resources2.StringTable.GetString2(298028)) = ""
                 SiteRow.Item(Resources2.StringTable.GetString2(298032)) = GetChargeRows.Rows(i).Item(Resources2.StringTable.GetString2(298036))
                 SiteRow.Item(Resources2.StringTable.GetString2(298040)) = GetChargeRows.Rows(i).Item(Resources2.StringTable.GetString2(298044))
@@ -372,7 +372,7 @@ Public Class BalanceReportForm
 
             For i = 0 To GetCurrentCharge.Rows.Count - 1
                 SiteRow = _StatementData.TableCollection(Resources2.StringTable.GetString2(298080)).NewRow()
-                SiteRow.Item(Resources2.StringTable.GetString2(298084)) = Format(CType(GetCurrentCharge.Rows(i).Item(Resources2.StringTable.GetString2(298088)).ToString, Date), AppState.ReportFilter)
+                SiteRow.Item(Resources2.StringTable.GetString2(298084)) = Format(CType(GetCurrentCharge.Rows(i).Item(Resources2.StringTable.GetString2(298088)).ToString, Date), AppState.ReportDateFormat)
                 SiteRow.Item(Resources2.StringTable.GetString2(298092)) = ""
                 SiteRow.Item(Resources2.StringTable.GetString2(298096)) = ""
                 ' The gateway object is created once per run, and only if a current charge row
@@ -427,8 +427,8 @@ Public Class BalanceReportForm
 
                 For j As Integer = 0 To _LateFeesSet.Rows.Count - 1
                     SiteRow = _StatementData.TableCollection(Resources2.StringTable.GetString2(298248)).NewRow()
-                    SiteRow.Item(Resources2.StringTable.GetString2(298252)) = Format(CType(_LateFeesSet.Rows(j).Item(Resources2.StringTable.GetString2(298256)).ToString, Date), AppState.ReportFilter)
-                    SiteRow.Item(Resources2.StringTable.GetString2(298260)) = Format(CType(_LateFeesSet.Rows(j).Item(Resources2.StringTable.GetString2(298264)).ToString, Date), AppState.ReportFilter)
+                    SiteRow.Item(Resources2.StringTable.GetString2(298252)) = Format(CType(_LateFeesSet.Rows(j).Item(Resources2.StringTable.GetString2(298256)).ToString, Date), AppState.ReportDateFormat)
+                    SiteRow.Item(Resources2.StringTable.GetString2(298260)) = Format(CType(_LateFeesSet.Rows(j).Item(Resources2.StringTable.GetString2(298264)).ToString, Date), AppState.ReportDateFormat)
                     SiteRow.Item(Resources2.StringTable.GetString2(298268)) = ""
                     SiteRow.Item(Resources2.StringTable.GetString2(298272)) = _LateFeesSet.Rows(j).Item(Resources2.StringTable.GetString2(298276)) & Resources2.StringTable.GetString2(298280) & _LateFeesSet.Rows(j).Item(Resources2.StringTable.GetString2(298284)) & Resources2.StringTable.GetString2(298288)
                     SiteRow.Item(Resources2.StringTable.GetString2(298292)) = _LateFeesSet.Rows(j).Item(Resources2.StringTable.GetString2(298296))
@@ -442,7 +442,7 @@ Public Class BalanceReportForm
 
                 For j As Integer = 0 To GetPaymentDue.Rows.Count - 1
                     SiteRow = _StatementData.TableCollection(Resources2.StringTable.GetString2(298324)).NewRow()
-                    SiteRow.Item(Resources2.StringTable.GetString2(298328)) = Format(CType(GetPaymentDue.Rows(j).Item(Resources2.StringTable.GetString2(298332)).ToString, Date), AppState.ReportFilter)
+                    SiteRow.Item(Resources2.StringTable.GetString2(298328)) = Format(CType(GetPaymentDue.Rows(j).Item(Resources2.StringTable.GetString2(298332)).ToString, Date), AppState.ReportDateFormat)
                     SiteRow.Item(Resources2.StringTable.GetString2(298336)) = ""
                     SiteRow.Item(Resources2.StringTable.GetString2(298340)) = ""
                     SiteRow.Item(Resources2.StringTable.GetString2(298344)) = GetPaymentDue.Rows(j).Item(Resources2.StringTable.GetString2(298348))

@@ -33,7 +33,7 @@ Module DateFormatting
                 AppState.AmountFormat &= Resources2.StringTable.GetString2(235032)
             Next
         End If
-        AppState.ReportFilter = ""
+        AppState.ReportDateFormat = ""
         ' Each date-pattern part is classified by its upper-cased first character; parts that
         ' match no Case are dropped.
         dateParts = Split(AppState.DateFormat, AppState.DateSeparator)
@@ -43,19 +43,19 @@ Module DateFormatting
             Select Case aOneChar
                 Case Resources2.StringTable.GetString2(235036)
                     If dateParts(index).Length > 2 Then
-                        AppState.ReportFilter &= dateParts(index).ToString & AppState.DateSeparator
+                        AppState.ReportDateFormat &= dateParts(index).ToString & AppState.DateSeparator
                     Else
-                        AppState.ReportFilter &= Resources2.StringTable.GetString2(235040) & AppState.DateSeparator
+                        AppState.ReportDateFormat &= Resources2.StringTable.GetString2(235040) & AppState.DateSeparator
                     End If
                 Case Resources2.StringTable.GetString2(235044)
-                    AppState.ReportFilter &= Resources2.StringTable.GetString2(235048) & AppState.DateSeparator
+                    AppState.ReportDateFormat &= Resources2.StringTable.GetString2(235048) & AppState.DateSeparator
                 Case Resources2.StringTable.GetString2(235052)
-                    AppState.ReportFilter &= dateParts(index) & AppState.DateSeparator
+                    AppState.ReportDateFormat &= dateParts(index) & AppState.DateSeparator
             End Select
         Next
         ' Drops the last character, the separator appended after the final part.
-        If AppState.ReportFilter.Length > 0 Then
-            AppState.ReportFilter = Mid(AppState.ReportFilter, 1, AppState.ReportFilter.Length - 1)
+        If AppState.ReportDateFormat.Length > 0 Then
+            AppState.ReportDateFormat = Mid(AppState.ReportDateFormat, 1, AppState.ReportDateFormat.Length - 1)
         End If
     End Sub
 

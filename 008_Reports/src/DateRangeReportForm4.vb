@@ -177,9 +177,9 @@ Public Class DateRangeReportForm4
         Try
             With controller
                 With .FindTextObject(Resources2.StringTable.GetString2(357296), report)
-                    ' The header range uses the same ReportFilter format as the date columns in
+                    ' The header range uses the same ReportDateFormat format as the date columns in
                     ' the rows.
-                    .Text = AppState.MessageTokenOne + Resources2.StringTable.GetString2(357300) + Format$(dtpFromDate.Value.Date, AppState.ReportFilter) + Resources2.StringTable.GetString2(357304) + Format$(dtpToDate.Value.Date, AppState.ReportFilter)
+                    .Text = AppState.MessageTokenOne + Resources2.StringTable.GetString2(357300) + Format$(dtpFromDate.Value.Date, AppState.ReportDateFormat) + Resources2.StringTable.GetString2(357304) + Format$(dtpToDate.Value.Date, AppState.ReportDateFormat)
                 End With
                 .FindTextObject(Resources2.StringTable.GetString2(357308), report).Text = AppState.MessageTokenOne + Resources2.StringTable.GetString2(357312)
                 .FindTextObject(Resources2.StringTable.GetString2(357316), report).Text = AppState.AppName
@@ -222,8 +222,8 @@ Public Class DateRangeReportForm4
                     objDataRow.Item(Resources2.StringTable.GetString2(357344)) = objSQLDataReader.Item(Resources2.StringTable.GetString2(357348))
                     ' CDate throws on a DBNull or non-date value. The loop then stops, and only
                     ' the rows added before it remain in the table.
-                    objDataRow.Item(Resources2.StringTable.GetString2(357352)) = Format$(CDate(objSQLDataReader.Item(Resources2.StringTable.GetString2(357356))), AppState.ReportFilter)
-                    objDataRow.Item(Resources2.StringTable.GetString2(357360)) = Format$(CDate(objSQLDataReader.Item(Resources2.StringTable.GetString2(357364))), AppState.ReportFilter)
+                    objDataRow.Item(Resources2.StringTable.GetString2(357352)) = Format$(CDate(objSQLDataReader.Item(Resources2.StringTable.GetString2(357356))), AppState.ReportDateFormat)
+                    objDataRow.Item(Resources2.StringTable.GetString2(357360)) = Format$(CDate(objSQLDataReader.Item(Resources2.StringTable.GetString2(357364))), AppState.ReportDateFormat)
                     objDataRow.Item(Resources2.StringTable.GetString2(357368)) = objSQLDataReader.Item(Resources2.StringTable.GetString2(357372))
                     objDataRow.Item(Resources2.StringTable.GetString2(357376)) = objSQLDataReader.Item(Resources2.StringTable.GetString2(357380))
 

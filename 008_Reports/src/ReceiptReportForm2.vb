@@ -217,8 +217,8 @@ Public Class ReceiptReportForm2
                 frI.FindTextObject(GetString2(334124), reportDocument1).Width = 0
                 reportDocument1.ReportDefinition.ReportObjects(GetString2(334128)).Border.BorderColor = Color.Transparent
             End If
-            frI.FindTextObject(GetString2(334132), reportDocument1).Text = Format(invoice.DataTables(GetString2(334136)).Rows(0)(GetString2(334140)), AppState.ReportFilter) & GetString2(334144) & DateFormatting.FormatDateTime(CDate(invoice.DataTables(GetString2(334148)).Rows(0)(GetString2(334152))), True)
-            frI.FindTextObject(GetString2(334156), reportDocument1).Text = Format(invoice.DataTables(GetString2(334160)).Rows(0)(GetString2(334164)), AppState.ReportFilter) & GetString2(334168) & DateFormatting.FormatDateTime(CDate(invoice.DataTables(GetString2(334172)).Rows(0)(GetString2(334176))), True)
+            frI.FindTextObject(GetString2(334132), reportDocument1).Text = Format(invoice.DataTables(GetString2(334136)).Rows(0)(GetString2(334140)), AppState.ReportDateFormat) & GetString2(334144) & DateFormatting.FormatDateTime(CDate(invoice.DataTables(GetString2(334148)).Rows(0)(GetString2(334152))), True)
+            frI.FindTextObject(GetString2(334156), reportDocument1).Text = Format(invoice.DataTables(GetString2(334160)).Rows(0)(GetString2(334164)), AppState.ReportDateFormat) & GetString2(334168) & DateFormatting.FormatDateTime(CDate(invoice.DataTables(GetString2(334172)).Rows(0)(GetString2(334176))), True)
             ' With zero seats, four objects are hidden by setting their widths to 0.
             If AppState.LicenseSeats = 0 Then
                 frI.FindTextObject(GetString2(334180), reportDocument1).Width = 0
@@ -909,7 +909,7 @@ Public Class ReceiptReportForm2
                     price = CDbl(Format(dtRows.Rows(j)(GetString2(335296)), AppState.AmountFormat))
                 End If
 
-                newRow(GetString2(335300)) = IIf(dtRows.Rows(j)(GetString2(335304)).Equals(dtRows.Rows(j)(GetString2(335308))), Format(dtRows.Rows(j)(GetString2(335312)), AppState.ReportFilter), Format(dtRows.Rows(j)(GetString2(335316)), AppState.ReportFilter) & GetString2(335320) & Format(dtRows.Rows(j)(GetString2(335324)), AppState.ReportFilter)) & GetString2(335328) & AppState.AppName & GetString2(335332)
+                newRow(GetString2(335300)) = IIf(dtRows.Rows(j)(GetString2(335304)).Equals(dtRows.Rows(j)(GetString2(335308))), Format(dtRows.Rows(j)(GetString2(335312)), AppState.ReportDateFormat), Format(dtRows.Rows(j)(GetString2(335316)), AppState.ReportDateFormat) & GetString2(335320) & Format(dtRows.Rows(j)(GetString2(335324)), AppState.ReportDateFormat)) & GetString2(335328) & AppState.AppName & GetString2(335332)
                 DateFormatting.FormatDate(DateFormatting.FormatDate(CStr(dtRows.Rows(j)(GetString2(335336))), False, True, True), True, False, True)
 
                 If dtRows.Rows(j)(GetString2(335340)) >= endDate Then
@@ -930,7 +930,7 @@ Public Class ReceiptReportForm2
                 End If
 
                 If Not groupByPeriod Then
-                    newRow(GetString2(335360)) = IIf(dtRows.Rows(j)(GetString2(335364)) = dtRows.Rows(j)(GetString2(335368)), Format(dtRows.Rows(j)(GetString2(335372)), AppState.ReportFilter), Format(dtRows.Rows(j)(GetString2(335376)), AppState.ReportFilter) & GetString2(335380) & Format(dtRows.Rows(j)(GetString2(335384)), AppState.ReportFilter)) & GetString2(335388) & AppState.AppName & GetString2(335392)
+                    newRow(GetString2(335360)) = IIf(dtRows.Rows(j)(GetString2(335364)) = dtRows.Rows(j)(GetString2(335368)), Format(dtRows.Rows(j)(GetString2(335372)), AppState.ReportDateFormat), Format(dtRows.Rows(j)(GetString2(335376)), AppState.ReportDateFormat) & GetString2(335380) & Format(dtRows.Rows(j)(GetString2(335384)), AppState.ReportDateFormat)) & GetString2(335388) & AppState.AppName & GetString2(335392)
                 Else
                     periodFrom = CDate(dtRows.Rows(j)(GetString2(335396)))
                     periodTo = CDate(dtRows.Rows(j)(GetString2(335400)))
@@ -1308,7 +1308,7 @@ Public Class ReceiptReportForm2
                             newRow = dtRentals.NewRow()
                             newRow(GetString2(336036)) = ""
                             newRow(GetString2(336040)) = ""
-                            newRow(GetString2(336044)) = Format(rentalReader(GetString2(336048)), AppState.ReportFilter) & GetString2(336052) & rentalReader(GetString2(336056))
+                            newRow(GetString2(336044)) = Format(rentalReader(GetString2(336048)), AppState.ReportDateFormat) & GetString2(336052) & rentalReader(GetString2(336056))
                             newRow(GetString2(336060)) = rentalReader(GetString2(336064))
                             newRow(GetString2(336068)) = groupIndex
                             ' rentalTotal is only read at the end of AddRentalLines, where a
@@ -1320,7 +1320,7 @@ Public Class ReceiptReportForm2
                                 newRow = dtRentals.NewRow()
                                 newRow(GetString2(336076)) = GetString2(336080) & itemReader(GetString2(336084))
                                 newRow(GetString2(336088)) = itemReader(GetString2(336092))
-                                newRow(GetString2(336096)) = Format(rentalReader(GetString2(336100)), AppState.ReportFilter) & GetString2(336104) & rentalReader(GetString2(336108))
+                                newRow(GetString2(336096)) = Format(rentalReader(GetString2(336100)), AppState.ReportDateFormat) & GetString2(336104) & rentalReader(GetString2(336108))
                                 ' An item's amount is its share of the rental amount. Example:
                                 ' a rental of 200 with an item value of 25 gives 200 * 25 /
                                 ' 100 = 50.
@@ -1333,7 +1333,7 @@ Public Class ReceiptReportForm2
                             singleRow = dtRentals.NewRow()
                             singleRow(GetString2(336132)) = AppState.ImportFileName
                             singleRow(GetString2(336136)) = rentalReader(GetString2(336140))
-                            singleRow(GetString2(336144)) = Format(rentalReader(GetString2(336148)), AppState.ReportFilter) & GetString2(336152) & rentalReader(GetString2(336156))
+                            singleRow(GetString2(336144)) = Format(rentalReader(GetString2(336148)), AppState.ReportDateFormat) & GetString2(336152) & rentalReader(GetString2(336156))
                             singleRow(GetString2(336160)) = rentalReader(GetString2(336164))
                             singleRow(GetString2(336168)) = rentalIndex
                             rentalTotal = rentalTotal + rentalReader(GetString2(336172))
@@ -1345,7 +1345,7 @@ Public Class ReceiptReportForm2
                         serviceRow = dtRentals.NewRow()
                         serviceRow(GetString2(336180)) = ""
                         serviceRow(GetString2(336184)) = GetString2(336188)
-                        serviceRow(GetString2(336192)) = Format(rentalReader(GetString2(336196)), AppState.ReportFilter) & GetString2(336200) & rentalReader(GetString2(336204)) & GetString2(336208) & Format(rentalReader(GetString2(336212)), AppState.AmountFormat) & GetString2(336216) & rentalReader(GetString2(336220)) & GetString2(336224) & rentalReader(GetString2(336228)) & IIf(rentalReader(GetString2(336232)) = "", "", GetString2(336236) & rentalReader(GetString2(336240)))
+                        serviceRow(GetString2(336192)) = Format(rentalReader(GetString2(336196)), AppState.ReportDateFormat) & GetString2(336200) & rentalReader(GetString2(336204)) & GetString2(336208) & Format(rentalReader(GetString2(336212)), AppState.AmountFormat) & GetString2(336216) & rentalReader(GetString2(336220)) & GetString2(336224) & rentalReader(GetString2(336228)) & IIf(rentalReader(GetString2(336232)) = "", "", GetString2(336236) & rentalReader(GetString2(336240)))
                         serviceRow(GetString2(336244)) = rentalReader(GetString2(336248))
                         serviceRow(GetString2(336252)) = rentalIndex
                         dtRentals.Rows.Add(serviceRow)
@@ -1355,7 +1355,7 @@ Public Class ReceiptReportForm2
                         unpricedRow = dtRentals.NewRow()
                         unpricedRow(GetString2(336268)) = ""
                         unpricedRow(GetString2(336272)) = ""
-                        unpricedRow(GetString2(336276)) = Format(rentalReader(GetString2(336280)), AppState.ReportFilter) & GetString2(336284) & rentalReader(GetString2(336288))
+                        unpricedRow(GetString2(336276)) = Format(rentalReader(GetString2(336280)), AppState.ReportDateFormat) & GetString2(336284) & rentalReader(GetString2(336288))
                         unpricedRow(GetString2(336292)) = AppState.PlaceholderText
                         unpricedRow(GetString2(336296)) = rentalIndex
                         dtRentals.Rows.Add(unpricedRow)
@@ -1379,7 +1379,7 @@ Public Class ReceiptReportForm2
                             itemRow = dtRentals.NewRow()
                             itemRow(GetString2(336324)) = ""
                             itemRow(GetString2(336328)) = ""
-                            itemRow(GetString2(336332)) = Format(rentalReader(GetString2(336336)), AppState.ReportFilter) & GetString2(336340) & rentalReader(GetString2(336344))
+                            itemRow(GetString2(336332)) = Format(rentalReader(GetString2(336336)), AppState.ReportDateFormat) & GetString2(336340) & rentalReader(GetString2(336344))
                             itemRow(GetString2(336348)) = AppState.PlaceholderText
                             itemRow(GetString2(336352)) = itemGroupIndex
                             dtRentals.Rows.Add(itemRow)
@@ -1397,7 +1397,7 @@ Public Class ReceiptReportForm2
                             emptyRow = dtRentals.NewRow()
                             emptyRow(GetString2(336396)) = ""
                             emptyRow(GetString2(336400)) = ""
-                            emptyRow(GetString2(336404)) = Format(rentalReader(GetString2(336408)), AppState.ReportFilter) & GetString2(336412) & rentalReader(GetString2(336416))
+                            emptyRow(GetString2(336404)) = Format(rentalReader(GetString2(336408)), AppState.ReportDateFormat) & GetString2(336412) & rentalReader(GetString2(336416))
                             emptyRow(GetString2(336420)) = AppState.PlaceholderText
                             emptyRow(GetString2(336424)) = rentalIndex
                             dtRentals.Rows.Add(emptyRow)
@@ -1581,10 +1581,10 @@ Public Class ReceiptReportForm2
                     ' Nothing for a method code missing from dtPaymentMethods, and the next
                     ' line then throws.
                     methodRow = dtPaymentMethods.Rows.Find(dtPayments.Rows(i)(GetString2(336696)).ToString())
-                    row(GetString2(336700)) = Format(dtPayments.Rows(i)(GetString2(336704)), AppState.ReportFilter) & GetString2(336708) & dtPayments.Rows(i)(GetString2(336712)) & GetString2(336716) & GetString2(336720) & methodRow(GetString2(336724))
+                    row(GetString2(336700)) = Format(dtPayments.Rows(i)(GetString2(336704)), AppState.ReportDateFormat) & GetString2(336708) & dtPayments.Rows(i)(GetString2(336712)) & GetString2(336716) & GetString2(336720) & methodRow(GetString2(336724))
                     methodRow = Nothing
                 Else
-                    row(GetString2(336728)) = Format(dtPayments.Rows(i)(GetString2(336732)), AppState.ReportFilter) & GetString2(336736) & dtPayments.Rows(i)(GetString2(336740))
+                    row(GetString2(336728)) = Format(dtPayments.Rows(i)(GetString2(336732)), AppState.ReportDateFormat) & GetString2(336736) & dtPayments.Rows(i)(GetString2(336740))
                 End If
 
                 ' Rows whose value is 1 get a prefix. Unless they are card payments, their

@@ -621,8 +621,8 @@ Public Class ReportPreviewForm4
 
                 drCharges = dsWorkArea.Tables(StringTable.GetString2(340000)).NewRow
                 drCharges(StringTable.GetString2(340004)) = Val(dtMaster.Rows(0)(StringTable.GetString2(340008)))
-                drCharges(StringTable.GetString2(340012)) = Format(dtMaster.Rows(0)(StringTable.GetString2(340016)), AppState.ReportFilter) & StringTable.GetString2(340020) & DateFormatting.FormatDateTime(CDate(dtMaster.Rows(0)(StringTable.GetString2(340024))), True)
-                drCharges(StringTable.GetString2(340028)) = Format(dtMaster.Rows(0)(StringTable.GetString2(340032)), AppState.ReportFilter) & StringTable.GetString2(340036) & DateFormatting.FormatDateTime(CDate(dtMaster.Rows(0)(StringTable.GetString2(340040))), True)
+                drCharges(StringTable.GetString2(340012)) = Format(dtMaster.Rows(0)(StringTable.GetString2(340016)), AppState.ReportDateFormat) & StringTable.GetString2(340020) & DateFormatting.FormatDateTime(CDate(dtMaster.Rows(0)(StringTable.GetString2(340024))), True)
+                drCharges(StringTable.GetString2(340028)) = Format(dtMaster.Rows(0)(StringTable.GetString2(340032)), AppState.ReportDateFormat) & StringTable.GetString2(340036) & DateFormatting.FormatDateTime(CDate(dtMaster.Rows(0)(StringTable.GetString2(340040))), True)
                 drCharges(StringTable.GetString2(340044)) = dtMaster.Rows(0)(StringTable.GetString2(340048)).ToString
                 drCharges(StringTable.GetString2(340052)) = dtMaster.Rows(0)(StringTable.GetString2(340056)).ToString
 

@@ -379,10 +379,10 @@ Public Class ReportViewerForm3
             reportData.Tables(StringTable.GetString2(325420)).Rows(0)(StringTable.GetString2(325424)) = Format(CDbl(reportData.Tables(StringTable.GetString2(325428)).Rows(0)(StringTable.GetString2(325432))), AppState.AmountFormat)
             reportData.Tables(StringTable.GetString2(325436)).Rows(0)(StringTable.GetString2(325440)) = Format(0, AppState.AmountFormat)
             AppState.SqlAdapter.Dispose()
-            ' The amount uses the AppState.ReportFilter pattern, and the date part needs a
+            ' The amount uses the AppState.ReportDateFormat pattern, and the date part needs a
             ' column that CDate can read.
-            controller.FindTextObject(StringTable.GetString2(325444), rptReport).Text = Format(reportData.Tables(StringTable.GetString2(325448)).Rows(0)(StringTable.GetString2(325452)), AppState.ReportFilter) & StringTable.GetString2(325456) & DateFormatting.FormatDateTime(CDate(reportData.Tables(StringTable.GetString2(325460)).Rows(0)(StringTable.GetString2(325464))), True)
-            controller.FindTextObject(StringTable.GetString2(325468), rptReport).Text = Format(reportData.Tables(StringTable.GetString2(325472)).Rows(0)(StringTable.GetString2(325476)), AppState.ReportFilter) & StringTable.GetString2(325480) & DateFormatting.FormatDateTime(CDate(reportData.Tables(StringTable.GetString2(325484)).Rows(0)(StringTable.GetString2(325488))), True)
+            controller.FindTextObject(StringTable.GetString2(325444), rptReport).Text = Format(reportData.Tables(StringTable.GetString2(325448)).Rows(0)(StringTable.GetString2(325452)), AppState.ReportDateFormat) & StringTable.GetString2(325456) & DateFormatting.FormatDateTime(CDate(reportData.Tables(StringTable.GetString2(325460)).Rows(0)(StringTable.GetString2(325464))), True)
+            controller.FindTextObject(StringTable.GetString2(325468), rptReport).Text = Format(reportData.Tables(StringTable.GetString2(325472)).Rows(0)(StringTable.GetString2(325476)), AppState.ReportDateFormat) & StringTable.GetString2(325480) & DateFormatting.FormatDateTime(CDate(reportData.Tables(StringTable.GetString2(325484)).Rows(0)(StringTable.GetString2(325488))), True)
             ' An empty column blanks the text. Any other value prints AppState.PrinterQueue.
             If reportData.Tables(StringTable.GetString2(325492)).Rows(0)(StringTable.GetString2(325496)) = "" Then
                 controller.FindTextObject(StringTable.GetString2(325500), rptReport).Text = ""

@@ -1290,8 +1290,8 @@ Public Class ReportViewerForm4
 
             mdrCreditCard.Close()
 
-            objReport.FindTextObject(GetString(329640), rptDocument).Text = Format(dsReport.TableList(GetString(329644)).Rows(0).Item(GetString(329648)), AppState.ReportFilter) & GetString(329652) & DateFormatting.FormatDateTime(CDate(dsReport.TableList(GetString(329656)).Rows(0).Item(GetString(329660))), True)
-            objReport.FindTextObject(GetString(329664), rptDocument).Text = Format(dsReport.TableList(GetString(329668)).Rows(0).Item(GetString(329672)), AppState.ReportFilter) & GetString(329676) & DateFormatting.FormatDateTime(CDate(dsReport.TableList(GetString(329680)).Rows(0).Item(GetString(329684))), True)
+            objReport.FindTextObject(GetString(329640), rptDocument).Text = Format(dsReport.TableList(GetString(329644)).Rows(0).Item(GetString(329648)), AppState.ReportDateFormat) & GetString(329652) & DateFormatting.FormatDateTime(CDate(dsReport.TableList(GetString(329656)).Rows(0).Item(GetString(329660))), True)
+            objReport.FindTextObject(GetString(329664), rptDocument).Text = Format(dsReport.TableList(GetString(329668)).Rows(0).Item(GetString(329672)), AppState.ReportDateFormat) & GetString(329676) & DateFormatting.FormatDateTime(CDate(dsReport.TableList(GetString(329680)).Rows(0).Item(GetString(329684))), True)
 
             ' The body does not use intIndex: the same four clean-ups run once per character
             ' of the value, and each pass sees the result of the one before. The bound is
@@ -1747,15 +1747,15 @@ Public Class ReportViewerForm4
                     ' A one-day period shows a single date; any other period shows its start
                     ' and end.
                     If DateFormatting.FormatDate(CStr(dtPercent.Rows(intRow).Item(GetString(330388))), False, True, True).Equals(DateFormatting.FormatDate(CStr(dtPercent.Rows(intRow).Item(GetString(330392))), False, True, True)) Then
-                        drRow(GetString(330396)) = Format(dtPercent.Rows(intRow).Item(GetString(330400)), AppState.ReportFilter)
+                        drRow(GetString(330396)) = Format(dtPercent.Rows(intRow).Item(GetString(330400)), AppState.ReportDateFormat)
                     Else
-                        drRow(GetString(330404)) = Format(dtPercent.Rows(intRow).Item(GetString(330408)), AppState.ReportFilter) & GetString(330412) & Format(dtPercent.Rows(intRow).Item(GetString(330416)), AppState.ReportFilter)
+                        drRow(GetString(330404)) = Format(dtPercent.Rows(intRow).Item(GetString(330408)), AppState.ReportDateFormat) & GetString(330412) & Format(dtPercent.Rows(intRow).Item(GetString(330416)), AppState.ReportDateFormat)
                     End If
                 Else
                     ' With stops, both ends show a date and a time.
                     dtStartDate = CDate(dtPercent.Rows(intRow).Item(GetString(330420)))
                     dtEndDate = CDate(dtPercent.Rows(intRow).Item(GetString(330424)))
-                    drRow(GetString(330428)) = Format(dtStartDate, AppState.ReportFilter) & GetString(330432) & DateFormatting.FormatDateTime(dtStartDate, False) & GetString(330436) & Format(dtEndDate, AppState.ReportFilter) & GetString(330440) & DateFormatting.FormatDateTime(dtEndDate, False)
+                    drRow(GetString(330428)) = Format(dtStartDate, AppState.ReportDateFormat) & GetString(330432) & DateFormatting.FormatDateTime(dtStartDate, False) & GetString(330436) & Format(dtEndDate, AppState.ReportDateFormat) & GetString(330440) & DateFormatting.FormatDateTime(dtEndDate, False)
                 End If
 
                 If Not mblnUseStops Then
@@ -1769,9 +1769,9 @@ Public Class ReportViewerForm4
                         strPaymentIds = strPaymentIds.Replace(GetString(330456), "")
 
                         If DateFormatting.FormatDate(CStr(dtPercent.Rows(intRow).Item(GetString(330460))), False, True, True).Equals(DateFormatting.FormatDate(CStr(dtPercent.Rows(intRow).Item(GetString(330464))), False, True, True)) Then
-                            drRow(GetString(330468)) = Format(dtPercent.Rows(intRow).Item(GetString(330472)), AppState.ReportFilter) & GetString(330476) & strPaymentIds
+                            drRow(GetString(330468)) = Format(dtPercent.Rows(intRow).Item(GetString(330472)), AppState.ReportDateFormat) & GetString(330476) & strPaymentIds
                         Else
-                            drRow(GetString(330480)) = Format(dtPercent.Rows(intRow).Item(GetString(330484)), AppState.ReportFilter) & GetString(330488) & Format(dtPercent.Rows(intRow).Item(GetString(330492)), AppState.ReportFilter) & GetString(330496) & strPaymentIds
+                            drRow(GetString(330480)) = Format(dtPercent.Rows(intRow).Item(GetString(330484)), AppState.ReportDateFormat) & GetString(330488) & Format(dtPercent.Rows(intRow).Item(GetString(330492)), AppState.ReportDateFormat) & GetString(330496) & strPaymentIds
                         End If
 
                         ' Only an identical list string is skipped. Lists that share some IDs
@@ -1941,7 +1941,7 @@ Public Class ReportViewerForm4
                         intUnpaidCount += 1
                         dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330756)) = AppState.PlaceholderText
                     End If
-                    dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330760)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330764)), AppState.ReportFilter)
+                    dsReport.RecordTable.Rows(intTargetRow).Item(GetString(330760)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330764)), AppState.ReportDateFormat)
 
                     intTargetRow += 1
                 Else
@@ -1994,7 +1994,7 @@ Public Class ReportViewerForm4
                         End If
                         drPayment(GetString(330856)) = AppState.PlaceholderText
                     End If
-                    drPayment(GetString(330860)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330864)), AppState.ReportFilter)
+                    drPayment(GetString(330860)) = Format(dtTripPayments.Rows(intRow).Item(GetString(330864)), AppState.ReportDateFormat)
 
                     dsReport.RecordTable.Rows.Add(drPayment)
                 End If
@@ -2080,7 +2080,7 @@ Public Class ReportViewerForm4
                             End If
 
                             dsReport.RecordTable.Rows(intTargetRow).Item(GetString(331024)) = drPayments(GetString(331028))
-                            dsReport.RecordTable.Rows(intTargetRow).Item(GetString(331032)) = Format(drPayments(GetString(331036)), AppState.ReportFilter)
+                            dsReport.RecordTable.Rows(intTargetRow).Item(GetString(331032)) = Format(drPayments(GetString(331036)), AppState.ReportDateFormat)
                             intTargetRow += 1
                         Else
                             drExtra = dsReport.RecordTable.NewRow
@@ -2116,7 +2116,7 @@ Public Class ReportViewerForm4
                                 drExtra(GetString(331108)) = AppState.PlaceholderText
                             End If
 
-                            drExtra(GetString(331112)) = Format(drPayments(GetString(331116)), AppState.ReportFilter)
+                            drExtra(GetString(331112)) = Format(drPayments(GetString(331116)), AppState.ReportDateFormat)
                             dsReport.RecordTable.Rows.Add(drExtra)
                         End If
                     End While

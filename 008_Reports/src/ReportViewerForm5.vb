@@ -1064,8 +1064,8 @@ Public Class ReportViewerForm5
                         .FindTextObject(StringTable.GetString2(341752), mReportDocument).Text = CStr(loReader(StringTable.GetString2(341756)))
                         .FindTextObject(StringTable.GetString2(341760), mReportDocument).Text = CStr(loReader(StringTable.GetString2(341764)))
                         .FindTextObject(StringTable.GetString2(341768), mReportDocument).Text = CStr(loReader(StringTable.GetString2(341772)))
-                        .FindTextObject(StringTable.GetString2(341776), mReportDocument).Text = Format(loReader(StringTable.GetString2(341780)), AppState.ReportFilter) & StringTable.GetString2(341784) & DateFormatting.FormatDateTime(CDate(loReader(StringTable.GetString2(341788))), True)
-                        .FindTextObject(StringTable.GetString2(341792), mReportDocument).Text = Format(loReader(StringTable.GetString2(341796)), AppState.ReportFilter) & StringTable.GetString2(341800) & DateFormatting.FormatDateTime(CDate(loReader(StringTable.GetString2(341804))), True)
+                        .FindTextObject(StringTable.GetString2(341776), mReportDocument).Text = Format(loReader(StringTable.GetString2(341780)), AppState.ReportDateFormat) & StringTable.GetString2(341784) & DateFormatting.FormatDateTime(CDate(loReader(StringTable.GetString2(341788))), True)
+                        .FindTextObject(StringTable.GetString2(341792), mReportDocument).Text = Format(loReader(StringTable.GetString2(341796)), AppState.ReportDateFormat) & StringTable.GetString2(341800) & DateFormatting.FormatDateTime(CDate(loReader(StringTable.GetString2(341804))), True)
                         ' A DBNull count shows as 0; any other value is read as a number through
                         ' Val.
                         .FindTextObject(StringTable.GetString2(341808), mReportDocument).Text = CStr(IIf(IsDBNull(loReader(StringTable.GetString2(341812))), 0, Val(loReader(StringTable.GetString2(341816)))))
@@ -1156,7 +1156,7 @@ Public Class ReportViewerForm5
                         .FindTextObject(StringTable.GetString2(342124), mReportDocument).Text = lsPostalCode
 
                         If Not IsDBNull(loReader(StringTable.GetString2(342128))) Then
-                            .FindTextObject(StringTable.GetString2(342132), mReportDocument).Text = Format(loReader(StringTable.GetString2(342136)), AppState.ReportFilter)
+                            .FindTextObject(StringTable.GetString2(342132), mReportDocument).Text = Format(loReader(StringTable.GetString2(342136)), AppState.ReportDateFormat)
                         End If
                         If Not IsDBNull(loReader(StringTable.GetString2(342140))) Then
                             .FindTextObject(StringTable.GetString2(342144), mReportDocument).Text = CStr(loReader(StringTable.GetString2(342148)))

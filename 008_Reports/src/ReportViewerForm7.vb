@@ -726,7 +726,7 @@ Public Class ReportViewerForm7
                     mRow(GetString2(344072)) = mdr(GetString2(344076))
 
                     mRow(GetString2(344080)) = _
-                        Format(mdr(GetString2(344084)), AppState.ReportFilter) & _
+                        Format(mdr(GetString2(344084)), AppState.ReportDateFormat) & _
                         GetString2(344088) & DateFormatting.FormatDateTime(CDate(mdr(GetString2(344092))), True)
 
                     mRow(GetString2(344096)) = mdr(GetString2(344100))
@@ -735,11 +735,11 @@ Public Class ReportViewerForm7
                         mdr(GetString2(344132))
 
                     mRow(GetString2(344136)) = _
-                        Format(mdr(GetString2(344140)), AppState.ReportFilter) & _
+                        Format(mdr(GetString2(344140)), AppState.ReportDateFormat) & _
                         GetString2(344144) & DateFormatting.FormatDateTime(CDate(mdr(GetString2(344148))), True)
 
                     mRow(GetString2(344152)) = _
-                        Format(mdr(GetString2(344156)), AppState.ReportFilter) & _
+                        Format(mdr(GetString2(344156)), AppState.ReportDateFormat) & _
                         GetString2(344160) & DateFormatting.FormatDateTime(CDate(mdr(GetString2(344164))), True)
 
                     mRow(GetString2(344168)) = Format(mdr(GetString2(344172)), AppState.AmountFormat)
@@ -749,7 +749,7 @@ Public Class ReportViewerForm7
 
                     ' A null column leaves this dataset field unset rather than formatting it.
                     If Not IsDBNull(mdr(GetString2(344200))) Then
-                        mRow(GetString2(344204)) = Format(mdr(GetString2(344208)), AppState.ReportFilter)
+                        mRow(GetString2(344204)) = Format(mdr(GetString2(344208)), AppState.ReportDateFormat)
                     End If
 
                     mRow(GetString2(344212)) = mdr(GetString2(344216))
@@ -887,8 +887,8 @@ Public Class ReportViewerForm7
 
                             '--- Period start date and end date
                             mRow(GetString2(344432)) = _
-                                Format(mdr(GetString2(344436)), AppState.ReportFilter) & _
-                                GetString2(344440) & Format(mdr(GetString2(344444)), AppState.ReportFilter)
+                                Format(mdr(GetString2(344436)), AppState.ReportDateFormat) & _
+                                GetString2(344440) & Format(mdr(GetString2(344444)), AppState.ReportDateFormat)
                             mRow(GetString2(344448)) = mdr(GetString2(344452))
 
                             ' The flag column decides whether a row shows its amounts and counts
