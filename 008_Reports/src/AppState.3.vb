@@ -589,7 +589,7 @@ Partial Friend Module AppState
                                 InitStep = 0
                             End If
                         Case UCase(StringTable.GetString2(227000))
-                            TimeFormat = rdLoadINI(StringTable.GetString2(227004))
+                            CheckInCcAddress = rdLoadINI(StringTable.GetString2(227004))
                         Case UCase(StringTable.GetString2(227008))
                             DateFormat = rdLoadINI(StringTable.GetString2(227012))
                         Case UCase(StringTable.GetString2(227016))

@@ -299,7 +299,7 @@ Partial Module AppState
     Public AssignBadDebtRight As Integer
     Public NumberFormat As String = ""
     Public DateFormat As String = ""
-    Public TimeFormat As String = ""
+    Public CheckInCcAddress As String = ""
     Public IsUtc As Boolean = False
     Public MinValue As Double
     Public MaxValue As Double

@@ -760,11 +760,11 @@ Public Class CheckInProcessor
                         .DatabaseConnection = AppState.DbConnection
                         .FromAddress = AppState.Email
                         .strDisplayName = AppState.headerText1
-                        ' In fallback mode the recipient is already AppState.TimeFormat, so it is
+                        ' In fallback mode the recipient is already AppState.CheckInCcAddress, so it is
                         ' not added again as CC.
                         If Not bolUseFallbackAddress Then
                             .ToAddress = strToAddress
-                            .CC = AppState.TimeFormat
+                            .CC = AppState.CheckInCcAddress
                         Else
                             .ToAddress = strToAddress
                         End If
@@ -847,10 +847,10 @@ Public Class CheckInProcessor
                 My.Forms.EmailSelectionForm = Nothing
             End If
 
-            ' Falls back to the trimmed AppState.TimeFormat. If that is empty too, no mail is
+            ' Falls back to the trimmed AppState.CheckInCcAddress. If that is empty too, no mail is
             ' sent.
             If strToAddress = "" Then
-                strToAddress = Trim(AppState.TimeFormat)
+                strToAddress = Trim(AppState.CheckInCcAddress)
                 If strToAddress = "" Then
                     Return False
                 End If

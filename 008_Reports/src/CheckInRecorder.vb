@@ -433,7 +433,7 @@ Public Class CheckInRecorder
                         .strDisplayName = AppState.HeaderText1
                         .ToAddress = strTo
 
-                        .CC = AppState.TimeFormat
+                        .CC = AppState.CheckInCcAddress
                         .Subject = AppState.HeaderText1 & Resources2.StringTable.GetString2(40984) & dicCheckInInfo(4) & Resources2.StringTable.GetString2(40988) & dicCheckInInfo(6)
 
                         If .SendEmail(AppState.ServerHost & Resources2.StringTable.GetString2(40992) & lTemplateUse & Resources2.StringTable.GetString2(40996), Nothing) Then

@@ -298,7 +298,7 @@ Partial Public Class SettingsForm
                     AppState.DateFormat = Trim(txtResCCTo.Text)
 
                     .SetSchemaValue(StringTable.GetString2(201992), Trim(txtCheckInCCTo.Text))
-                    AppState.TimeFormat = Trim(txtCheckInCCTo.Text)
+                    AppState.CheckInCcAddress = Trim(txtCheckInCCTo.Text)
 
                     .SetSchemaValue(StringTable.GetString2(201996), chkConfirmationBookingLetter.CheckState)
                     .SetSchemaValue(StringTable.GetString2(202000), chkConfirmation.CheckState)

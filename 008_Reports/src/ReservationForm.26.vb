@@ -164,7 +164,7 @@ Partial Public Class ReservationForm
                                 .ToAddress = sTODsip
                             Else
                                 .ToAddress = sTODsip
-                                .CC = AppState.TimeFormat
+                                .CC = AppState.CheckInCcAddress
                             End If
                             .Body = Resources2.StringTable.GetString2(213760) & sEmailBody
                             .Subject = AppState.ContactName & Resources2.StringTable.GetString2(213764) & sEmailCC & Resources2.StringTable.GetString2(213768) & FieldValues(4) & Resources2.StringTable.GetString2(213772) & FieldValues(6)

@@ -85,7 +85,7 @@ Partial Public Class ReservationForm
             ' tertiary rate. Type 6 takes the page footer or header instead.
             If errMessage = "" And rqstTypeID >= 0 Then
                 If _primaryRateId > 0 Then
-                    errMessage = Trim(AppState.TimeFormat)
+                    errMessage = Trim(AppState.CheckInCcAddress)
                 ElseIf _reservationId > 0 Then
                     If rqstTypeID <> 6 Then
                         errMessage = Trim(AppState.DateFormat)
