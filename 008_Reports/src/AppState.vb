@@ -77,7 +77,7 @@ Partial Module AppState
     Public ActivationCode As String
     Public ShortDateFormat As String = ""
     Public ShortTimePattern As String = ""
-    Public ExportPath As String = ""
+    Public TimeDisplayFormat As String = ""
     Public AmountFormat As String = ""
     Public ReportHeader1 As String
     Public AddressLine1 As String

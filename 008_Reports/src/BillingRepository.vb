@@ -325,7 +325,7 @@ Public Class BillingRepository
                     ' so the database receives the shifted time.
                     vlFecha = AppState.ApplyTimeOffset(vlFecha)
 
-                    .AddWithValue(Resources2.StringTable.GetString2(41668), DateFormatting.FormatDate(CStr(vlFecha), False, True, True) & Resources2.StringTable.GetString2(41672) & Format(vlFecha, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(41668), DateFormatting.FormatDate(CStr(vlFecha), False, True, True) & Resources2.StringTable.GetString2(41672) & Format(vlFecha, AppState.TimeDisplayFormat))
 
                     If Operacion = 1 Then
                         .AddWithValue(Resources2.StringTable.GetString2(41676), ID_Contador)
@@ -2436,7 +2436,7 @@ Public Class BillingRepository
                     vlFecha = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(43812) & Format(Now, AppState.ShortTimePattern)
                     vlFecha = AppState.ApplyTimeOffset(vlFecha)
 
-                    .AddWithValue(Resources2.StringTable.GetString2(43816), DateFormatting.FormatDate(CStr(vlFecha), False, True, True) & Resources2.StringTable.GetString2(43820) & Format(vlFecha, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(43816), DateFormatting.FormatDate(CStr(vlFecha), False, True, True) & Resources2.StringTable.GetString2(43820) & Format(vlFecha, AppState.TimeDisplayFormat))
                     ' The 0 given to AddWithValue types both outputs as Int.
                     .AddWithValue(Resources2.StringTable.GetString2(43824), 0).Direction = ParameterDirection.Output
                     .AddWithValue(Resources2.StringTable.GetString2(43828), 0).Direction = ParameterDirection.Output

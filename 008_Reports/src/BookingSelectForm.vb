@@ -714,7 +714,7 @@ Public Class BookingSelectForm
                             ' comes from Now.
                             Dim lpEditDate As Date = AppState.ReferenceDate & StringTable.GetString2(116948) & Format(Now, AppState.ShortTimePattern)
                             lpEditDate = AppState.ApplyTimeOffset(lpEditDate)
-                            .Item(148) = DateFormatting.FormatDate(CStr(lpEditDate), False, True, True) & StringTable.GetString2(116952) & Format(lpEditDate, AppState.ExportPath)
+                            .Item(148) = DateFormatting.FormatDate(CStr(lpEditDate), False, True, True) & StringTable.GetString2(116952) & Format(lpEditDate, AppState.TimeDisplayFormat)
                         Else
                             .Item(148) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & StringTable.GetString2(116956) & Format(Now, StringTable.GetString2(116960))
                         End If

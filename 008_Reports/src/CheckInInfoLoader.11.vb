@@ -339,7 +339,7 @@ Partial Public Class CheckInInfoLoader
                     .AddWithValue(ResourceStrings.StringTable.GetString(91860), AppSettings.ShowParameters)
                     Dim timestamp As Date = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(91864) & Format(Now, AppState.ShortTimePattern))
                     timestamp = AppState.ApplyTimeOffset(timestamp)
-                    .AddWithValue(ResourceStrings.StringTable.GetString(91868), DateFormatting.FormatDate(CStr(timestamp), False, True, True) & ResourceStrings.StringTable.GetString(91872) & Format(timestamp, AppState.ExportPath))
+                    .AddWithValue(ResourceStrings.StringTable.GetString(91868), DateFormatting.FormatDate(CStr(timestamp), False, True, True) & ResourceStrings.StringTable.GetString(91872) & Format(timestamp, AppState.TimeDisplayFormat))
                     .AddWithValue(ResourceStrings.StringTable.GetString(91876), DateFormatting.FormatDate(CStr(transactionDate), False, True, True))
                     .AddWithValue(ResourceStrings.StringTable.GetString(91880), transactionType)
                     .AddWithValue(ResourceStrings.StringTable.GetString(91884), AdultCount)

@@ -108,7 +108,7 @@ Partial Public Class CheckInInfoLoader
             End Select
             With insSqlCmd.Parameters
                 .AddWithValue(Resources2.StringTable.GetString2(84408), AppSettings.ShowParameters)
-                .AddWithValue(Resources2.StringTable.GetString2(84412), DateFormatting.FormatDate(now1, False, True, True) & Resources2.StringTable.GetString2(84416) & Format(now1, AppState.ExportPath))
+                .AddWithValue(Resources2.StringTable.GetString2(84412), DateFormatting.FormatDate(now1, False, True, True) & Resources2.StringTable.GetString2(84416) & Format(now1, AppState.TimeDisplayFormat))
                 .AddWithValue(Resources2.StringTable.GetString2(84420), e(164))
                 .AddWithValue(Resources2.StringTable.GetString2(84424), e(159))
                 .AddWithValue(Resources2.StringTable.GetString2(84428), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True))

@@ -186,7 +186,7 @@ Partial Public Class CheckInInfoLoader
                     ' procedure records the shifted value, not Now.
                     datCheckInDate = CDate(Format(Now, AppState.DateFormat) & Resources2.StringTable.GetString2(85448) & Format(Now, AppState.ShortTimePattern))
                     datCheckInDate = AppState.ApplyTimeOffset(datCheckInDate)
-                    .AddWithValue(Resources2.StringTable.GetString2(85452), DateFormatting.FormatDate(CStr(datCheckInDate), False, True, True) & Resources2.StringTable.GetString2(85456) & Format(datCheckInDate, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(85452), DateFormatting.FormatDate(CStr(datCheckInDate), False, True, True) & Resources2.StringTable.GetString2(85456) & Format(datCheckInDate, AppState.TimeDisplayFormat))
                     .AddWithValue(Resources2.StringTable.GetString2(85460), dicCheckInInfo.Item(164))
                     .AddWithValue(Resources2.StringTable.GetString2(85464), dicCheckInInfo.Item(159))
                     .AddWithValue(Resources2.StringTable.GetString2(85468), dicCheckInInfo.Item(90))

@@ -181,7 +181,7 @@ Partial Public Class CheckInInfoLoader
                     'Apply the time offset
                     dtCreate = AppState.ApplyTimeOffset(dtCreate)
 
-                    .AddWithValue(Resources2.StringTable.GetString2(86356), DateFormatting.FormatDate(CStr(dtCreate), False, True, True) & Resources2.StringTable.GetString2(86360) & Format(dtCreate, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(86356), DateFormatting.FormatDate(CStr(dtCreate), False, True, True) & Resources2.StringTable.GetString2(86360) & Format(dtCreate, AppState.TimeDisplayFormat))
                     .AddWithValue(Resources2.StringTable.GetString2(86364), dicCheckInInfo(128))
                     .AddWithValue(Resources2.StringTable.GetString2(86368), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                     .AddWithValue(Resources2.StringTable.GetString2(86372), strPatientID)

@@ -367,10 +367,10 @@ Partial Public Class CheckInInfoLoader
                     .AddWithValue(Resources2.StringTable.GetString2(87416), AppSettings.ShowParameters)
                     ' The stamp is today's date plus the current clock time, adjusted by the
                     ' application time offset. It is then sent as text: the formatted date, a
-                    ' separator, and the time in AppState.ExportPath format.
+                    ' separator, and the time in AppState.TimeDisplayFormat format.
                     stamp = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(87420) & Format(Now, AppState.ShortTimePattern))
                     stamp = AppState.ApplyTimeOffset(stamp)
-                    .AddWithValue(Resources2.StringTable.GetString2(87424), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(87428) & Format(stamp, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(87424), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(87428) & Format(stamp, AppState.TimeDisplayFormat))
                     .AddWithValue(Resources2.StringTable.GetString2(87432), inReservationId)
                     ' The audit range comes from the caller and is separate from the period
                     ' dates loaded above for the inventory request.

@@ -129,7 +129,7 @@ Public Class CheckInProcessor
                         .AddWithValue(StringTable.GetString2(10556), DateFormatting.FormatDateRange(dteNow, dteNow))
                         dteNow = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(10560) & Format(Now, AppState.ShortTimePattern))
                         dteNow = AppState.ApplyTimeOffset(dteNow)
-                        .AddWithValue(StringTable.GetString2(10564), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dteNow, AppState.ExportPath))))
+                        .AddWithValue(StringTable.GetString2(10564), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dteNow, AppState.TimeDisplayFormat))))
                     Else
                         ' This branch sends the machine clock with no time offset applied.
                         .AddWithValue(StringTable.GetString2(10568), DateFormatting.FormatDateRange(DateTime.Now, DateTime.Now))

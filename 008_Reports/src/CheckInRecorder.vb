@@ -279,12 +279,12 @@ Public Class CheckInRecorder
                         ActionRecordedDateTime = AppState.ApplyTimeOffset(ActionRecordedDateTime)
 
 
-                        .AddWithValue(Resources2.StringTable.GetString2(40840), DateFormatting.FormatDateRange(ActionRecordedDateTime, CDate(Format(ActionRecordedDateTime, AppState.ExportPath))))
+                        .AddWithValue(Resources2.StringTable.GetString2(40840), DateFormatting.FormatDateRange(ActionRecordedDateTime, CDate(Format(ActionRecordedDateTime, AppState.TimeDisplayFormat))))
 
                         EventStartDateTime = CDate(AppState.ReferenceDate & Resources2.StringTable.GetString2(40844) & Format(Now, AppState.ShortTimePattern))
                         EventStartDateTime = AppState.ApplyTimeOffset(EventStartDateTime)
 
-                        .AddWithValue(Resources2.StringTable.GetString2(40848), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(EventStartDateTime, AppState.ExportPath))))
+                        .AddWithValue(Resources2.StringTable.GetString2(40848), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(EventStartDateTime, AppState.TimeDisplayFormat))))
                     Else
 
                         .AddWithValue(Resources2.StringTable.GetString2(40852), DateFormatting.FormatDateRange(DateTime.Now, DateTime.Now))

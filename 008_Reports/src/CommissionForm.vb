@@ -1245,7 +1245,7 @@ Public Class CommissionForm
                         ' sent. When commission is off the parameter is DBNull.
                         Dim dtmDate As Date = CDate(Format(dtpDueDate.Value, AppState.dateFormat) & StringTable.GetString2(124808) & Format(Now, AppState.ShortTimePattern))
                         dtmDate = AppState.ApplyTimeOffset(dtmDate)
-                        .AddWithValue(StringTable.GetString2(124812), IIf(boolIsApplyCommission, DateFormatting.FormatDate(CStr(dtmDate), False, True, True) & StringTable.GetString2(124816) & Format(dtmDate, AppState.ExportPath), DBNull.Value))
+                        .AddWithValue(StringTable.GetString2(124812), IIf(boolIsApplyCommission, DateFormatting.FormatDate(CStr(dtmDate), False, True, True) & StringTable.GetString2(124816) & Format(dtmDate, AppState.TimeDisplayFormat), DBNull.Value))
                     Else
                         .AddWithValue(StringTable.GetString2(124820), IIf(boolIsApplyCommission, DateFormatting.FormatDate(CStr(dtpDueDate.Value), False, True, True), DBNull.Value))
                     End If

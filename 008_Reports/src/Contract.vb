@@ -348,7 +348,7 @@ Public Class Contract
                         If DateFormatting.FormatDate(CStr(dataTemp), False, True, True) > DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
                             dataTemp = Me._date & Resources2.StringTable.GetString2(36896) & Format(dataTemp, AppState.ShortTimePattern)
                         End If
-                        .AddWithValue(Resources2.StringTable.GetString2(36900), DateFormatting.FormatDate(CStr(dataTemp), False, True, True) & Resources2.StringTable.GetString2(36904) & Format(dataTemp, AppState.ExportPath))
+                        .AddWithValue(Resources2.StringTable.GetString2(36900), DateFormatting.FormatDate(CStr(dataTemp), False, True, True) & Resources2.StringTable.GetString2(36904) & Format(dataTemp, AppState.TimeDisplayFormat))
                     Else
                         .AddWithValue(Resources2.StringTable.GetString2(36908), DateFormatting.FormatDate(CStr(Me._date), False, True, True) & Resources2.StringTable.GetString2(36912) & Now.Hour & Resources2.StringTable.GetString2(36916) & Now.Minute & Resources2.StringTable.GetString2(36920) & Now.Second)
                     End If

@@ -625,7 +625,7 @@ Public Class DiscountDialog
                     Call .AddWithValue("@UserKey", AppSettings.ShowParameters)
                     Dim timeobj As Date = Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern)
                     timeobj = AppState.ApplyTimeOffset(timeobj)
-                    Call .AddWithValue("@UpdateTime", DateFormatting.FormatDate(timeobj, False, True, True) & " " & Format(timeobj, AppState.ExportPath))
+                    Call .AddWithValue("@UpdateTime", DateFormatting.FormatDate(timeobj, False, True, True) & " " & Format(timeobj, AppState.TimeDisplayFormat))
                     Call .AddWithValue("@ResNo", mintResNo)
                     Call .AddWithValue("@DiscTypeKey", mstrChargeType)
                     Call .AddWithValue("@RemarkDiscDefault", IIf(rdbtnPercentage.Checked = True, 1, 0))

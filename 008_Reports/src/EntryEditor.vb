@@ -130,10 +130,10 @@ Public Class EntryEditor
                     ElseIf AppSettings.ShowParameters Then
                         dtStamp = CDate(CStr(AppState.ReferenceDate) & "" & Format(Now, AppState.ShortTimePattern))
                         dtStamp = AppState.ApplyTimeOffset(dtStamp)
-                        .AddWithValue("", DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dtStamp, AppState.ExportPath))))
+                        .AddWithValue("", DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dtStamp, AppState.TimeDisplayFormat))))
                         dtStamp = Now
                         dtStamp = AppState.ApplyTimeOffset(dtStamp)
-                        .AddWithValue("", DateFormatting.FormatDateRange(dtStamp, CDate(Format(dtStamp, AppState.ExportPath))))
+                        .AddWithValue("", DateFormatting.FormatDateRange(dtStamp, CDate(Format(dtStamp, AppState.TimeDisplayFormat))))
                     Else
                         .AddWithValue("", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & "" & Format(DateTime.Now, AppState.ShortTimePattern))
                         .AddWithValue("", DateFormatting.FormatDate(CStr(Now.Date), False, True, True) & "" & Format(DateTime.Now, AppState.ShortTimePattern))

@@ -331,7 +331,7 @@ Partial Public Class GroupBookingForm
                     dte = CDate(AppState.ReferenceDate & " " & Format(Now(), AppState.ShortTimePattern))
                     dte = AppState.ApplyTimeOffset(dte)
 
-                    vals.Item(136) = DateFormatting.FormatDate(dte, False, True, True) & " " & Format(dte, AppState.ExportPath)
+                    vals.Item(136) = DateFormatting.FormatDate(dte, False, True, True) & " " & Format(dte, AppState.TimeDisplayFormat)
 
                 Else
 
@@ -375,7 +375,7 @@ Partial Public Class GroupBookingForm
 
                     dte = CDate(AppState.ReferenceDate & " " & Format(Now(), AppState.ShortTimePattern))
                     dte = AppState.ApplyTimeOffset(dte)
-                    vals.Item(148) = DateFormatting.FormatDate(dte, False, True, True) & " " & Format(dte, AppState.ExportPath)
+                    vals.Item(148) = DateFormatting.FormatDate(dte, False, True, True) & " " & Format(dte, AppState.TimeDisplayFormat)
 
                 Else
 

@@ -177,7 +177,7 @@ Partial Public Class GuestCheckInForm
                     ' skips the rest of setup.
                     _CheckInDateAndTime = CDate(Format(Now, AppState.DateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                     _CheckInDateAndTime = AppState.ApplyTimeOffset(_CheckInDateAndTime)
-                    .CustomFormat = AppState.ExportPath
+                    .CustomFormat = AppState.TimeDisplayFormat
                     .Value = _CheckInDateAndTime
                 Else
                     .CustomFormat = AppState.ShortTimePattern
@@ -201,7 +201,7 @@ Partial Public Class GuestCheckInForm
 
                     _toDayCheckIn = AppState.ApplyTimeOffset(_toDayCheckIn)
 
-                    .CustomFormat = AppState.ExportPath
+                    .CustomFormat = AppState.TimeDisplayFormat
                     ' The default check-out is today's date with the configured check-out time,
                     ' not the in date plus nights.
                     .Value = CDate(_toDayCheckIn.ToShortDateString & " " & AppState.DefaultCheckOutTime.ToShortTimeString)

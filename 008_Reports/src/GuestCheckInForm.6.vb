@@ -93,7 +93,7 @@ Partial Public Class GuestCheckInForm
 
                     Dim checkStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223660) & Format(Now, AppState.ShortTimePattern)
                     checkStamp = AppState.ApplyTimeOffset(checkStamp)
-                    .Item(136) = DateFormatting.FormatDate(checkStamp, False, True, True) & Resources2.StringTable.GetString2(223664) & Format(checkStamp, AppState.ExportPath)
+                    .Item(136) = DateFormatting.FormatDate(checkStamp, False, True, True) & Resources2.StringTable.GetString2(223664) & Format(checkStamp, AppState.TimeDisplayFormat)
                 Else
                     .Item(136) = DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True)
                 End If
@@ -107,7 +107,7 @@ Partial Public Class GuestCheckInForm
                     ' the record.
                     Dim cancelStamp As Date = DateFormatting.FormatDate(AppState.ReferenceTimeText, True, True, True) & Resources2.StringTable.GetString2(223668) & Format(Now, AppState.ShortTimePattern)
                     cancelStamp = AppState.ApplyTimeOffset(cancelStamp)
-                    .Item(148) = DateFormatting.FormatDate(cancelStamp, False, True, True) & Resources2.StringTable.GetString2(223672) & Format(cancelStamp, AppState.ExportPath)
+                    .Item(148) = DateFormatting.FormatDate(cancelStamp, False, True, True) & Resources2.StringTable.GetString2(223672) & Format(cancelStamp, AppState.TimeDisplayFormat)
                 Else
 
                     .Item(148) = AppState.ReferenceTimeText & Resources2.StringTable.GetString2(223676) & Format(Now, Resources2.StringTable.GetString2(223680))

@@ -387,7 +387,7 @@ Partial Public Class GuestCheckInForm
                     If AppSettings.ShowParameters = True Then
                         dateTimeValue = AppState.LastBusinessDate & Resources2.StringTable.GetString2(224792) & Format(Now, AppState.ShortTimePattern)
                         dateTimeValue = AppState.ApplyTimeOffset(dateTimeValue)
-                        timeText = dateTimeValue.Date & Resources2.StringTable.GetString2(224796) & Format(dateTimeValue, AppState.ExportPath)
+                        timeText = dateTimeValue.Date & Resources2.StringTable.GetString2(224796) & Format(dateTimeValue, AppState.TimeDisplayFormat)
                     Else
                         timeText = AppState.LastBusinessDate & Resources2.StringTable.GetString2(224800) & Format(System.DateTime.Now, AppState.ShortTimePattern)
                     End If

@@ -217,7 +217,7 @@ Partial Public Class GuestDetailsForm2
                     Dim tVar_DateTime As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(156648) & Format(Now, AppState.ShortTimePattern)
 
                     tVar_DateTime = AppState.ApplyTimeOffset(tVar_DateTime)
-                    .CustomFormat = AppState.ExportPath
+                    .CustomFormat = AppState.TimeDisplayFormat
                     .Value = tVar_DateTime
                 Else
                     .CustomFormat = AppState.ShortTimePattern
@@ -237,7 +237,7 @@ Partial Public Class GuestDetailsForm2
                     Dim tVar_DateTime As Date = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(156656) & Format(Now, AppState.ShortTimePattern)
 
                     tVar_DateTime = AppState.ApplyTimeOffset(tVar_DateTime)
-                    .CustomFormat = AppState.ExportPath
+                    .CustomFormat = AppState.TimeDisplayFormat
                     ' The date comes from the offset clock and the time from DefaultCheckOutTime.
                     ' The short date and time strings are re-parsed with the current culture.
                     .Value = CDate(tVar_DateTime.ToShortDateString & Resources2.StringTable.GetString2(156660) & AppState.DefaultCheckOutTime.ToShortTimeString)

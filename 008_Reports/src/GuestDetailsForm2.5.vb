@@ -406,7 +406,7 @@ Partial Public Class GuestDetailsForm2
                 stampDate = AppState.ApplyTimeOffset(stampDate)
                 ' Stored as "<date> - <time>" text, with the time taken from the offset-adjusted
                 ' value.
-                _choicesByIndex(148) = DateFormatting.FormatDate(stampDate, False, True, True) & " - " & Format(stampDate, AppState.ExportPath)
+                _choicesByIndex(148) = DateFormatting.FormatDate(stampDate, False, True, True) & " - " & Format(stampDate, AppState.TimeDisplayFormat)
             Else
                 _choicesByIndex(148) = DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & " - " & Format(DateAndTime.Now, Resources2.StringTable.GetString2(156888))
             End If

@@ -247,7 +247,7 @@ Partial Public Class GuestFolioForm2
                         .AddWithValue(StringTable.GetString2(147596), AppSettings.ShowParameters)
                         ldtGroupCheckInDate = Format(Now, AppState.dateFormat) & StringTable.GetString2(147600) & Format(Now, AppState.ShortTimePattern)
                         ldtGroupCheckInDate = AppState.ApplyTimeOffset(ldtGroupCheckInDate)
-                        .AddWithValue(StringTable.GetString2(147604), DateFormatting.FormatDate(ldtGroupCheckInDate, False, True, True) & StringTable.GetString2(147608) & Format(ldtGroupCheckInDate, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(147604), DateFormatting.FormatDate(ldtGroupCheckInDate, False, True, True) & StringTable.GetString2(147608) & Format(ldtGroupCheckInDate, AppState.TimeDisplayFormat))
                         .AddWithValue(StringTable.GetString2(147612), _bookingId)
                         .AddWithValue(StringTable.GetString2(147616), GuestId)
                         .AddWithValue(StringTable.GetString2(147620), 0).Direction = ParameterDirection.Output

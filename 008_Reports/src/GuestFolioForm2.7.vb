@@ -360,7 +360,7 @@ Partial Public Class GuestFolioForm2
                     ' offset is applied.
                     datPaidDate = CDate(CStr(AppState.LastBusinessDate) & Resources2.StringTable.GetString2(145632) & Format(Now, AppState.ShortTimePattern))
                     datPaidDate = AppState.ApplyTimeOffset(datPaidDate)
-                    .Item(136) = DateFormatting.FormatDate(datPaidDate, False, True, True) & Resources2.StringTable.GetString2(145636) & Format$(datPaidDate, AppState.ExportPath)
+                    .Item(136) = DateFormatting.FormatDate(datPaidDate, False, True, True) & Resources2.StringTable.GetString2(145636) & Format$(datPaidDate, AppState.TimeDisplayFormat)
                 Else
                     .Item(136) = AppState.CurrentDate & Resources2.StringTable.GetString2(145640) & Format(Now, Resources2.StringTable.GetString2(145644))
                 End If
@@ -372,7 +372,7 @@ Partial Public Class GuestFolioForm2
                     ' Same pattern with ReferenceDate as the date part.
                     dtpMaxDate = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(145648) & Format(Now, AppState.ShortTimePattern))
                     dtpMaxDate = AppState.ApplyTimeOffset(dtpMaxDate)
-                    .Item(148) = DateFormatting.FormatDate(dtpMaxDate, False, True, True) & Resources2.StringTable.GetString2(145652) & Format$(dtpMaxDate, AppState.ExportPath)
+                    .Item(148) = DateFormatting.FormatDate(dtpMaxDate, False, True, True) & Resources2.StringTable.GetString2(145652) & Format$(dtpMaxDate, AppState.TimeDisplayFormat)
                 Else
                     .Item(148) = DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & Resources2.StringTable.GetString2(145656) & Format(Now, Resources2.StringTable.GetString2(145660))
                 End If

@@ -325,7 +325,7 @@ Partial Public Class GuestFolioForm2
 							' rather than today's date.
 							dtmRef = CDate(AppState.LastBusinessDate & StringTable.GetString2(146596) & Format(Now, AppState.ShortTimePattern))
 							dtmRef = AppState.ApplyTimeOffset(dtmRef)
-							.Item(136) = DateFormatting.FormatDate(CStr(dtmRef), False, True, True) & StringTable.GetString2(146600) & Format(dtmRef, AppState.ExportPath)
+							.Item(136) = DateFormatting.FormatDate(CStr(dtmRef), False, True, True) & StringTable.GetString2(146600) & Format(dtmRef, AppState.TimeDisplayFormat)
 						Else
 							.Item(136) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True)
 						End If
@@ -347,7 +347,7 @@ Partial Public Class GuestFolioForm2
 						If AppSettings.ShowParameters Then
 							dtmSet = CDate(AppState.ReferenceDate & StringTable.GetString2(146612) & Format(Now, AppState.ShortTimePattern))
 							dtmSet = AppState.ApplyTimeOffset(dtmSet)
-							.Item(148) = DateFormatting.FormatDate(CStr(dtmSet), False, True, True) & StringTable.GetString2(146616) & Format(dtmSet, AppState.ExportPath)
+							.Item(148) = DateFormatting.FormatDate(CStr(dtmSet), False, True, True) & StringTable.GetString2(146616) & Format(dtmSet, AppState.TimeDisplayFormat)
 						Else
 							.Item(148) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & StringTable.GetString2(146620) & Format(Now, StringTable.GetString2(146624))
 						End If

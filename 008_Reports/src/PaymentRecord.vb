@@ -668,16 +668,16 @@ Public Class PaymentRecord
                         dtmDate = AppState.ApplyTimeOffset(dtmDate)
                         ' Only the time of the offset value is sent. The date part is
                         ' AppState.ReferenceDate as it stands.
-                        .AddWithValue(StringTable.GetString2(8428), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & StringTable.GetString2(8432) & Format(dtmDate, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(8428), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & StringTable.GetString2(8432) & Format(dtmDate, AppState.TimeDisplayFormat))
 
                         dtmDate = Now.Date & StringTable.GetString2(8436) & Format(Now, AppState.ShortTimePattern)
                         dtmDate = AppState.ApplyTimeOffset(dtmDate)
-                        .AddWithValue(StringTable.GetString2(8440), DateFormatting.FormatDate(dtmDate, False, True, True) & StringTable.GetString2(8444) & Format(dtmDate, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(8440), DateFormatting.FormatDate(dtmDate, False, True, True) & StringTable.GetString2(8444) & Format(dtmDate, AppState.TimeDisplayFormat))
                     Else
                         ' Without AppSettings.ShowParameters the local clock time is sent with no
                         ' offset applied.
-                        .AddWithValue(StringTable.GetString2(8448), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & StringTable.GetString2(8452) & Format(Now, AppState.ExportPath))
-                        .AddWithValue(StringTable.GetString2(8456), DateFormatting.FormatDate(Now.Date, False, True, True) & StringTable.GetString2(8460) & Format(Now, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(8448), DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & StringTable.GetString2(8452) & Format(Now, AppState.TimeDisplayFormat))
+                        .AddWithValue(StringTable.GetString2(8456), DateFormatting.FormatDate(Now.Date, False, True, True) & StringTable.GetString2(8460) & Format(Now, AppState.TimeDisplayFormat))
                     End If
 
                     .AddWithValue(StringTable.GetString2(8464), AppState.ShiftId)
@@ -758,7 +758,7 @@ Public Class PaymentRecord
                         dtmOrderDate = Format(mdtmTransactionDate, AppState.dateFormat) & StringTable.GetString2(8540) & Format(Now, AppState.ShortTimePattern)
                         dtmOrderDate = AppState.ApplyTimeOffset(dtmOrderDate)
 
-                        .AddWithValue(StringTable.GetString2(8544), DateFormatting.FormatDate(dtmOrderDate, False, True, True) & StringTable.GetString2(8548) & Format(dtmOrderDate, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(8544), DateFormatting.FormatDate(dtmOrderDate, False, True, True) & StringTable.GetString2(8548) & Format(dtmOrderDate, AppState.TimeDisplayFormat))
                     Else
                         .AddWithValue(StringTable.GetString2(8552), DateFormatting.FormatDate(mdtmTransactionDate, False, True, True))
                     End If

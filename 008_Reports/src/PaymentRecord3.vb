@@ -343,7 +343,7 @@ Public Class PaymentRecord3
                     .AddWithValue(StringTable.GetString2(25264), AppSettings.ShowParameters)
                     dtValue = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(25268) & Format(Now, AppState.ShortTimePattern))
                     dtValue = AppState.ApplyTimeOffset(dtValue)
-                    .AddWithValue(StringTable.GetString2(25272), DateFormatting.FormatDate(CStr(dtValue), False, True, True) & StringTable.GetString2(25276) & Format(dtValue, AppState.ExportPath))
+                    .AddWithValue(StringTable.GetString2(25272), DateFormatting.FormatDate(CStr(dtValue), False, True, True) & StringTable.GetString2(25276) & Format(dtValue, AppState.TimeDisplayFormat))
                     .AddWithValue(StringTable.GetString2(25280), _userName)
                     .AddWithValue(StringTable.GetString2(25284), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                     .AddWithValue(StringTable.GetString2(25288), 0).Direction = ParameterDirection.Output
@@ -585,10 +585,10 @@ Public Class PaymentRecord3
                         If AppSettings.ShowParameters Then
                             dtValue = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(25592) & Format(Now, AppState.ShortTimePattern))
                             dtValue = AppState.ApplyTimeOffset(dtValue)
-                            .AddWithValue(StringTable.GetString2(25596), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dtValue, AppState.ExportPath))))
+                            .AddWithValue(StringTable.GetString2(25596), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(dtValue, AppState.TimeDisplayFormat))))
                             dtValue = Now
                             dtValue = AppState.ApplyTimeOffset(dtValue)
-                            .AddWithValue(StringTable.GetString2(25600), DateFormatting.FormatDateRange(dtValue, CDate(Format(dtValue, AppState.ExportPath))))
+                            .AddWithValue(StringTable.GetString2(25600), DateFormatting.FormatDateRange(dtValue, CDate(Format(dtValue, AppState.TimeDisplayFormat))))
                         Else
                             .AddWithValue(StringTable.GetString2(25604), DateFormatting.FormatDateRange(AppState.ReferenceDate, Now))
                             .AddWithValue(StringTable.GetString2(25608), DateFormatting.FormatDateRange(Now, Now))
@@ -645,7 +645,7 @@ Public Class PaymentRecord3
                         .AddWithValue(StringTable.GetString2(25664), AppSettings.ShowParameters)
                         dtValue = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(25668) & Format(Now, AppState.ShortTimePattern))
                         dtValue = AppState.ApplyTimeOffset(dtValue)
-                        .AddWithValue(StringTable.GetString2(25672), DateFormatting.FormatDate(CStr(dtValue), False, True, True) & StringTable.GetString2(25676) & Format(dtValue, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(25672), DateFormatting.FormatDate(CStr(dtValue), False, True, True) & StringTable.GetString2(25676) & Format(dtValue, AppState.TimeDisplayFormat))
                         .AddWithValue(StringTable.GetString2(25680), _userName)
                         .AddWithValue(StringTable.GetString2(25684), _recordId)
                         .AddWithValue(StringTable.GetString2(25688), _actionType)

@@ -295,7 +295,7 @@ Public Class PaymentRecord4
                         Dim dtmDateReceived As DateTime
                         dtmDateReceived = Format(mTransactionDate, AppState.dateFormat) & Resources2.StringTable.GetString2(1248) & Format(Now, AppState.ShortTimePattern)
                         dtmDateReceived = AppState.ApplyTimeOffset(dtmDateReceived)
-                        .AddWithValue(Resources2.StringTable.GetString2(1252), DateFormatting.FormatDate(CType(dtmDateReceived, String), False, True, True) & Resources2.StringTable.GetString2(1256) & Format(dtmDateReceived, AppState.ExportPath))
+                        .AddWithValue(Resources2.StringTable.GetString2(1252), DateFormatting.FormatDate(CType(dtmDateReceived, String), False, True, True) & Resources2.StringTable.GetString2(1256) & Format(dtmDateReceived, AppState.TimeDisplayFormat))
                     Else
                         .AddWithValue(Resources2.StringTable.GetString2(1260), DateFormatting.FormatDate(CType(mTransactionDate, String), False, True, True))
                     End If
@@ -588,13 +588,13 @@ Public Class PaymentRecord4
                     .AddWithValue(Resources2.StringTable.GetString2(1760), IIf(mCardTypeId > 0, mCardTypeId, DBNull.Value))
                     If AppSettings.ShowParameters = True Then
                         Dim dtmDateReceived As DateTime
-                        dtmDateReceived = CType(AppState.ReferenceDate, String) & Resources2.StringTable.GetString2(1764) & Format(Now, AppState.ExportPath)
+                        dtmDateReceived = CType(AppState.ReferenceDate, String) & Resources2.StringTable.GetString2(1764) & Format(Now, AppState.TimeDisplayFormat)
                         dtmDateReceived = AppState.ApplyTimeOffset(dtmDateReceived)
                         .AddWithValue(Resources2.StringTable.GetString2(1768), DateFormatting.FormatDateRange(AppState.ReferenceDate, dtmDateReceived))
-                        dtmDateReceived = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(1772) & Format(Now, AppState.ExportPath)
+                        dtmDateReceived = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(1772) & Format(Now, AppState.TimeDisplayFormat)
                         dtmDateReceived = AppState.ApplyTimeOffset(dtmDateReceived)
                         .AddWithValue(Resources2.StringTable.GetString2(1776), DateFormatting.FormatDateRange(dtmDateReceived, dtmDateReceived))
-                        dtmDateReceived = CType(AppState.ReferenceDate, String) & Resources2.StringTable.GetString2(1780) & Format(Now, AppState.ExportPath)
+                        dtmDateReceived = CType(AppState.ReferenceDate, String) & Resources2.StringTable.GetString2(1780) & Format(Now, AppState.TimeDisplayFormat)
                         dtmDateReceived = AppState.ApplyTimeOffset(dtmDateReceived)
                         .AddWithValue(Resources2.StringTable.GetString2(1784), DateFormatting.FormatDateRange(AppState.ReferenceDate, dtmDateReceived))
                     Else

@@ -537,13 +537,13 @@ Public Class PaymentRecord5
                     .AddWithValue(Resources2.StringTable.GetString2(2348), IIf(miBillingId > 0, miBillingId, DBNull.Value))
                     .AddWithValue(Resources2.StringTable.GetString2(2352), IIf(miSettlementId > 0, miSettlementId, DBNull.Value))
                     If AppSettings.ShowParameters Then
-                        ldtStamp = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(2356) & Format(Now, AppState.ExportPath))
+                        ldtStamp = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(2356) & Format(Now, AppState.TimeDisplayFormat))
                         ldtStamp = AppState.ApplyTimeOffset(ldtStamp)
                         .AddWithValue(Resources2.StringTable.GetString2(2360), DateFormatting.FormatDateRange(AppState.ReferenceDate, ldtStamp))
-                        ldtStamp = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(2364) & Format(Now, AppState.ExportPath))
+                        ldtStamp = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(2364) & Format(Now, AppState.TimeDisplayFormat))
                         ldtStamp = AppState.ApplyTimeOffset(ldtStamp)
                         .AddWithValue(Resources2.StringTable.GetString2(2368), DateFormatting.FormatDateRange(ldtStamp, ldtStamp))
-                        ldtStamp = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(2372) & Format(Now, AppState.ExportPath))
+                        ldtStamp = CDate(CStr(AppState.ReferenceDate) & Resources2.StringTable.GetString2(2372) & Format(Now, AppState.TimeDisplayFormat))
                         ldtStamp = AppState.ApplyTimeOffset(ldtStamp)
                         .AddWithValue(Resources2.StringTable.GetString2(2376), DateFormatting.FormatDateRange(AppState.ReferenceDate, ldtStamp))
                     Else

@@ -487,15 +487,15 @@ Partial Public Class PaymentRecord7
                     ' a time makes this CDate fail, and the whole payment is reported as an error.
                     _BatchDate = CDate(CStr(ProcessingDate) & StringTable.GetString2(2688) & Format(Now, AppState.ShortTimePattern))
                     _BatchDate = AppState.ApplyTimeOffset(_BatchDate)
-                    ' The end of each range is read back through the ExportPath format, so it
+                    ' The end of each range is read back through the TimeDisplayFormat format, so it
                     ' keeps only the precision that format keeps.
-                    .Parameters.AddWithValue(StringTable.GetString2(2692), DateFormatting.FormatDateRange(ProcessingDate, CDate(Format(_BatchDate, AppState.ExportPath))))
+                    .Parameters.AddWithValue(StringTable.GetString2(2692), DateFormatting.FormatDateRange(ProcessingDate, CDate(Format(_BatchDate, AppState.TimeDisplayFormat))))
                     _BatchDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(2696) & Format(Now, AppState.ShortTimePattern))
                     _BatchDate = AppState.ApplyTimeOffset(_BatchDate)
-                    .Parameters.AddWithValue(StringTable.GetString2(2700), DateFormatting.FormatDateRange(_BatchDate, CDate(Format(_BatchDate, AppState.ExportPath))))
+                    .Parameters.AddWithValue(StringTable.GetString2(2700), DateFormatting.FormatDateRange(_BatchDate, CDate(Format(_BatchDate, AppState.TimeDisplayFormat))))
                     _BatchDate = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(2704) & Format(Now, AppState.ShortTimePattern))
                     _BatchDate = AppState.ApplyTimeOffset(_BatchDate)
-                    .Parameters.AddWithValue(StringTable.GetString2(2708), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(_BatchDate, AppState.ExportPath))))
+                    .Parameters.AddWithValue(StringTable.GetString2(2708), DateFormatting.FormatDateRange(AppState.ReferenceDate, CDate(Format(_BatchDate, AppState.TimeDisplayFormat))))
                 Else
                     .Parameters.AddWithValue(StringTable.GetString2(2712), DateFormatting.FormatDateRange(ProcessingDate, Now))
                     .Parameters.AddWithValue(StringTable.GetString2(2716), DateFormatting.FormatDateRange(Now.Date, Now))
@@ -549,7 +549,7 @@ Partial Public Class PaymentRecord7
                         If DateFormatting.FormatDate(CStr(_LogDate), False, True, True) > DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
                             _LogDate = CDate(CStr(mPayDate) & StringTable.GetString2(2752) & Format(_LogDate, AppState.ShortTimePattern))
                         End If
-                        .AddWithValue(StringTable.GetString2(2756), DateFormatting.FormatDate(CStr(_LogDate), False, True, True) & StringTable.GetString2(2760) & Format(_LogDate, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(2756), DateFormatting.FormatDate(CStr(_LogDate), False, True, True) & StringTable.GetString2(2760) & Format(_LogDate, AppState.TimeDisplayFormat))
                     Else
                         ' Hour, minute and second are joined without zero padding. For example,
                         ' 9:05:03 gives the pieces "9", "5" and "3", not "09", "05" and "03".
@@ -1035,7 +1035,7 @@ Partial Public Class PaymentRecord7
                     ' move the value into another day.
                     _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(3808) & Format(Now, AppState.ShortTimePattern))
                     _CurrentDate = AppState.ApplyTimeOffset(_CurrentDate)
-                    .AddWithValue(StringTable.GetString2(3812), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(3816) & Format(_CurrentDate, AppState.ExportPath))
+                    .AddWithValue(StringTable.GetString2(3812), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(3816) & Format(_CurrentDate, AppState.TimeDisplayFormat))
                     .AddWithValue(StringTable.GetString2(3820), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                     .AddWithValue(StringTable.GetString2(3824), DateFormatting.FormatDate(CStr(pRecordDate), False, True, True))
                     .AddWithValue(StringTable.GetString2(3828), pReference)
@@ -1147,7 +1147,7 @@ Partial Public Class PaymentRecord7
                 .Parameters.AddWithValue(StringTable.GetString2(3948), AppSettings.ShowParameters)
                 _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(3952) & Format(Now, AppState.ShortTimePattern))
                 _CurrentDate = AppState.ApplyTimeOffset(_CurrentDate)
-                .Parameters.AddWithValue(StringTable.GetString2(3956), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(3960) & Format(_CurrentDate, AppState.ExportPath))
+                .Parameters.AddWithValue(StringTable.GetString2(3956), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(3960) & Format(_CurrentDate, AppState.TimeDisplayFormat))
                 .Parameters.AddWithValue(StringTable.GetString2(3964), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                 .Parameters.AddWithValue(StringTable.GetString2(3968), pReference)
                 .Parameters.AddWithValue(StringTable.GetString2(3972), DateFormatting.FormatDate(CStr(pRecordDate), False, True, True))
@@ -1305,7 +1305,7 @@ Partial Public Class PaymentRecord7
                 .Parameters.AddWithValue(StringTable.GetString2(4124), AppSettings.ShowParameters)
                 _CurrentDate = CDate(Format(Now, AppState.DateFormat) & StringTable.GetString2(4128) & Format(Now, AppState.ShortTimePattern))
                 _CurrentDate = AppState.ApplyTimeOffset(_CurrentDate)
-                .Parameters.AddWithValue(StringTable.GetString2(4132), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(4136) & Format(_CurrentDate, AppState.ExportPath))
+                .Parameters.AddWithValue(StringTable.GetString2(4132), DateFormatting.FormatDate(CStr(_CurrentDate), False, True, True) & StringTable.GetString2(4136) & Format(_CurrentDate, AppState.TimeDisplayFormat))
                 .Parameters.AddWithValue(StringTable.GetString2(4140), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                 .Parameters.AddWithValue(StringTable.GetString2(4144), pReference)
                 .Parameters.AddWithValue(StringTable.GetString2(4148), DateFormatting.FormatDate(CStr(pRecordDate), False, True, True))

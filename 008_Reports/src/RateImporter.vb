@@ -479,7 +479,7 @@ Public Class RateImporter
                                 If AppSettings.ShowParameters Then
                                     lcTime2 = CDate(CStr(AppState.ReferenceDate) & StringTable.GetString2(35912) & Format(Now, AppState.ShortTimePattern))
                                     lcTime2 = AppState.ApplyTimeOffset(lcTime2)
-                                    .Item(148) = DateFormatting.FormatDate(CStr(lcTime2), False, True, True) & StringTable.GetString2(35916) & Format(lcTime2, AppState.ExportPath)
+                                    .Item(148) = DateFormatting.FormatDate(CStr(lcTime2), False, True, True) & StringTable.GetString2(35916) & Format(lcTime2, AppState.TimeDisplayFormat)
                                 Else
                                     .Item(148) = DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) & StringTable.GetString2(35920) & Format(Now, StringTable.GetString2(35924))
                                 End If

@@ -118,7 +118,7 @@ Public Class ReportPreviewForm7
                     ' offset.
                     dDate = CDate(CStr(AppState.ReferenceDate) & " " & Format(Now, AppState.ShortTimePattern))
                     dDate = AppState.ApplyTimeOffset(dDate)
-                    .FindTextObject("Textcacul", rpt).Text = "X" & Format(dDate, AppState.dateFormat) & " " & Format(dDate, AppState.ExportPath)
+                    .FindTextObject("Textcacul", rpt).Text = "X" & Format(dDate, AppState.dateFormat) & " " & Format(dDate, AppState.TimeDisplayFormat)
                 Else
                     .FindTextObject("Textcacul", rpt).Text = "X" & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern)
                 End If

@@ -117,10 +117,10 @@ Public Class ReportRecord
                     If AppSettings.ShowParameters = True Then
                         modifiedDate = Now.Date & " " & Format(Now, AppState.ShortTimePattern)
                         modifiedDate = AppState.ApplyTimeOffset(modifiedDate)
-                        .AddWithValue("@modifiedDate", DateFormatting.FormatDate(CStr(modifiedDate), False, True, True) & " " & Format(modifiedDate, AppState.ExportPath))
+                        .AddWithValue("@modifiedDate", DateFormatting.FormatDate(CStr(modifiedDate), False, True, True) & " " & Format(modifiedDate, AppState.TimeDisplayFormat))
                     Else
                         ' Without ShowParameters the local clock is used unshifted.
-                        .AddWithValue("@modifiedDate", DateFormatting.FormatDate(CStr(Now.Date), False, True, True) & " " & Format(Now, AppState.ExportPath))
+                        .AddWithValue("@modifiedDate", DateFormatting.FormatDate(CStr(Now.Date), False, True, True) & " " & Format(Now, AppState.TimeDisplayFormat))
                     End If
 
                     .AddWithValue("@deletedDate", DBNull.Value)
@@ -929,7 +929,7 @@ Public Class ReportRecord
                     ' throws.
                     codeDate = Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(6840) & Format(Now, AppState.ShortTimePattern)
                     codeDate = AppState.ApplyTimeOffset(codeDate)
-                    .AddWithValue(Resources2.StringTable.GetString2(6844), DateFormatting.FormatDate(CStr(codeDate), False, True, True) & Resources2.StringTable.GetString2(6848) & Format(codeDate, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(6844), DateFormatting.FormatDate(CStr(codeDate), False, True, True) & Resources2.StringTable.GetString2(6848) & Format(codeDate, AppState.TimeDisplayFormat))
                     .AddWithValue(Resources2.StringTable.GetString2(6852), codeType)
                     .AddWithValue(Resources2.StringTable.GetString2(6856), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                     .AddWithValue(Resources2.StringTable.GetString2(6860), "").Direction = ParameterDirection.Output

@@ -35,7 +35,7 @@ Public Class ReportService
                     .AddWithValue(Resources2.StringTable.GetString2(50132), AppSettings.ShowParameters)
                     Dim dtNow As Date = Format(Now(), AppState.dateFormat) & Resources2.StringTable.GetString2(50136) & Format(Now(), AppState.ShortTimePattern)
                     dtNow = AppState.ApplyTimeOffset(dtNow)
-                    .AddWithValue(Resources2.StringTable.GetString2(50140), DateFormatting.FormatDate(dtNow) & Resources2.StringTable.GetString2(50144) & Format(dtNow, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(50140), DateFormatting.FormatDate(dtNow) & Resources2.StringTable.GetString2(50144) & Format(dtNow, AppState.TimeDisplayFormat))
                     .AddWithValue(Resources2.StringTable.GetString2(50148), DateFormatting.FormatDate(dtFinalized.AddDays(-1)))
                     .AddWithValue(Resources2.StringTable.GetString2(50152), DateFormatting.FormatDate(dtFinalized))
                     .AddWithValue(Resources2.StringTable.GetString2(50156), AppState.ScanCount)
@@ -504,10 +504,10 @@ Public Class ReportService
                         If AppSettings.ShowParameters Then
                             dtDate = Format(Now(), AppState.dateFormat) & Resources2.StringTable.GetString2(50508) & Format(Now(), AppState.ShortTimePattern)
                             dtDate = AppState.ApplyTimeOffset(dtDate)
-                            .AddWithValue(Resources2.StringTable.GetString2(50512), DateFormatting.FormatDateRange(dtDate, Format(dtDate, AppState.ExportPath)))
+                            .AddWithValue(Resources2.StringTable.GetString2(50512), DateFormatting.FormatDateRange(dtDate, Format(dtDate, AppState.TimeDisplayFormat)))
                             dtDate = AppState.ReferenceDate & Resources2.StringTable.GetString2(50516) & Format(Now(), AppState.ShortTimePattern)
                             dtDate = AppState.ApplyTimeOffset(dtDate)
-                            .AddWithValue(Resources2.StringTable.GetString2(50520), DateFormatting.FormatDateRange(AppState.ReferenceDate, Format(dtDate, AppState.ExportPath)))
+                            .AddWithValue(Resources2.StringTable.GetString2(50520), DateFormatting.FormatDateRange(AppState.ReferenceDate, Format(dtDate, AppState.TimeDisplayFormat)))
                         Else
                             .AddWithValue(Resources2.StringTable.GetString2(50524), DateFormatting.FormatDateRange(Date.Now, Date.Now))
                             .AddWithValue(Resources2.StringTable.GetString2(50528), DateFormatting.FormatDateRange(AppState.ReferenceDate, Date.Now))

@@ -276,7 +276,7 @@ Public Class ReportService2
                     ' parse, the exception skips execution and the function returns False.
                     Dim stamp As Date = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(83864) & Format(Now, AppState.ShortTimePattern))
                     stamp = AppState.ApplyTimeOffset(stamp)
-                    .AddWithValue(Resources2.StringTable.GetString2(83868), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(83872) & Format(stamp, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(83868), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(83872) & Format(stamp, AppState.TimeDisplayFormat))
                     .AddWithValue(Resources2.StringTable.GetString2(83876), existingAdoptionFollowUpid)
                     .AddWithValue(Resources2.StringTable.GetString2(83880), adopterid)
                     .AddWithValue(Resources2.StringTable.GetString2(83884), animalid)
@@ -361,7 +361,7 @@ Public Class ReportService2
                     .AddWithValue(Resources2.StringTable.GetString2(83968), AppSettings.ShowParameters)
                     Dim stamp As Date = CDate(Format(Now, AppState.dateFormat) & Resources2.StringTable.GetString2(83972) & Format(Now, AppState.ShortTimePattern))
                     stamp = AppState.ApplyTimeOffset(stamp)
-                    .AddWithValue(Resources2.StringTable.GetString2(83976), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(83980) & Format(stamp, AppState.ExportPath))
+                    .AddWithValue(Resources2.StringTable.GetString2(83976), DateFormatting.FormatDate(CStr(stamp), False, True, True) & Resources2.StringTable.GetString2(83980) & Format(stamp, AppState.TimeDisplayFormat))
                     .AddWithValue(Resources2.StringTable.GetString2(83984), AnAdoptionFollowUpid)
                     .AddWithValue(Resources2.StringTable.GetString2(83988), animalid)
                     .AddWithValue(Resources2.StringTable.GetString2(83992), adopterid)

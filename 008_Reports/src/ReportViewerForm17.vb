@@ -243,7 +243,7 @@ Partial Public Class ReportViewerForm17
                     ' configured time offset.
                     siDate = CDate(AppState.ReferenceDate & " " & Format(Now, AppState.ShortTimePattern))
                     siDate = AppState.ApplyTimeOffset(siDate)
-                    .FindTextObject("txtExamineDate", m_Rpt).Text = AppState.AppName & " - " & Format(siDate, AppState.dateFormat) & " " & Format(siDate, AppState.ExportPath)
+                    .FindTextObject("txtExamineDate", m_Rpt).Text = AppState.AppName & " - " & Format(siDate, AppState.dateFormat) & " " & Format(siDate, AppState.TimeDisplayFormat)
                 Else
                     .FindTextObject("txtExamineDate", m_Rpt).Text = AppState.AppName & " - " & Format(AppState.ReferenceDate, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern)
                 End If

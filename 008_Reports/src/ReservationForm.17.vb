@@ -346,7 +346,7 @@ Partial Public Class ReservationForm
         ElseIf AppSettings.ShowParameters Then
           dtEndAutoTime = CDate(AppState.LastBusinessDate & Resources2.StringTable.GetString2(211240) & Format(Now, AppState.ShortTimePattern))
           dtEndAutoTime = AppState.ApplyTimeOffset(dtEndAutoTime)
-          _guestPhotoPath = CStr(dtEndAutoTime.Date) & Resources2.StringTable.GetString2(211244) & Format(dtEndAutoTime, AppState.ExportPath)
+          _guestPhotoPath = CStr(dtEndAutoTime.Date) & Resources2.StringTable.GetString2(211244) & Format(dtEndAutoTime, AppState.TimeDisplayFormat)
         Else
           _guestPhotoPath = AppState.LastBusinessDate & Resources2.StringTable.GetString2(211248) & Format(DateTime.Now, AppState.ShortTimePattern) ' System Time
         End If

@@ -160,7 +160,7 @@ Partial Public Class ReservationForm
                     If AppSettings.ShowParameters Then
                         objDateTime = AppState.ReferenceDate & ResourceStrings.StringTable.GetString2(213480) & Format(Now(), AppState.ShortTimePattern)
                         objDateTime = AppState.ApplyTimeOffset(objDateTime)
-                        agentDateTime = AppState.ReferenceDate.Date & ResourceStrings.StringTable.GetString2(213484) & Format(objDateTime, AppState.ExportPath)
+                        agentDateTime = AppState.ReferenceDate.Date & ResourceStrings.StringTable.GetString2(213484) & Format(objDateTime, AppState.TimeDisplayFormat)
                     Else
                         agentDateTime = AppState.ReferenceDate & ResourceStrings.StringTable.GetString2(213488) & Format(DateTime.Now, AppState.ShortTimePattern)
                     End If

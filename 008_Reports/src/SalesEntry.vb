@@ -286,7 +286,7 @@ Public Class SalesEntry
                     If DateFormatting.FormatDate(CStr(dtmDate), False, True, True) > DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) Then
                         dtmDate = CDate(CStr(mDate) & ResourceStrings.StringTable.GetString(52828) & Format(dtmDate, AppState.ShortTimePattern))
                     End If
-                    .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52832), DateFormatting.FormatDate(CStr(dtmDate), False, True, True) & ResourceStrings.StringTable.GetString(52836) & Format(dtmDate, AppState.ExportPath))
+                    .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52832), DateFormatting.FormatDate(CStr(dtmDate), False, True, True) & ResourceStrings.StringTable.GetString(52836) & Format(dtmDate, AppState.TimeDisplayFormat))
                 Else
                     .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(52840), DateFormatting.FormatDate(CStr(mDate), False, True, True) & ResourceStrings.StringTable.GetString(52844) & DateTime.Now.Hour & ResourceStrings.StringTable.GetString(52848) & DateTime.Now.Minute & ResourceStrings.StringTable.GetString(52852) & DateTime.Now.Second)
                 End If
@@ -531,7 +531,7 @@ Public Class SalesEntry
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53188), AppSettings.ShowParameters)
                 dtmNow = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(53192) & Format(Now, AppState.ShortTimePattern))
                 dtmNow = AppState.ApplyTimeOffset(dtmNow)
-                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53196), DateFormatting.FormatDate(CStr(dtmNow), False, True, True) & ResourceStrings.StringTable.GetString(53200) & Format(dtmNow, AppState.ExportPath))
+                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53196), DateFormatting.FormatDate(CStr(dtmNow), False, True, True) & ResourceStrings.StringTable.GetString(53200) & Format(dtmNow, AppState.TimeDisplayFormat))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53204), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53208), strCode)
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53212), DateFormatting.FormatDate(CStr(dtmDate), False, True, True))
@@ -571,7 +571,7 @@ Public Class SalesEntry
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53264), AppSettings.ShowParameters)
                 dtmNow = CDate(Format(Now, AppState.dateFormat) & ResourceStrings.StringTable.GetString(53268) & Format(Now, AppState.ShortTimePattern))
                 dtmNow = AppState.ApplyTimeOffset(dtmNow)
-                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53272), DateFormatting.FormatDate(CStr(dtmNow), False, True, True) & ResourceStrings.StringTable.GetString(53276) & Format(dtmNow, AppState.ExportPath))
+                .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53272), DateFormatting.FormatDate(CStr(dtmNow), False, True, True) & ResourceStrings.StringTable.GetString(53276) & Format(dtmNow, AppState.TimeDisplayFormat))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53280), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53284), strCode)
                 .Parameters.AddWithValue(ResourceStrings.StringTable.GetString(53288), DateFormatting.FormatDate(CStr(dtmDate), False, True, True))

@@ -236,7 +236,7 @@ Module SalesHelpers
                         .AddWithValue(StringTable.GetString2(230380), AppSettings.ShowParameters)
                         dtNow = CDate(Format(Now, AppState.dateFormat) & StringTable.GetString2(230384) & Format(Now, AppState.ShortTimePattern))
                         dtNow = AppState.ApplyTimeOffset(dtNow)
-                        .AddWithValue(StringTable.GetString2(230388), DateFormatting.FormatDate(CStr(dtNow), False, True, True) & StringTable.GetString2(230392) & Format(dtNow, AppState.ExportPath))
+                        .AddWithValue(StringTable.GetString2(230388), DateFormatting.FormatDate(CStr(dtNow), False, True, True) & StringTable.GetString2(230392) & Format(dtNow, AppState.TimeDisplayFormat))
                         .AddWithValue(StringTable.GetString2(230396), intRoomTypeID)
                         .AddWithValue(StringTable.GetString2(230400), 0).Direction = ParameterDirection.Output
                         .AddWithValue(StringTable.GetString2(230404), 0).Direction = ParameterDirection.Output

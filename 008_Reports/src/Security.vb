@@ -308,7 +308,7 @@ Public Class ReportStore
                 If AppSettings.ShowParameters Then
                     Dim dtCreated As Date = AppState.ReferenceDate & Resources2.StringTable.GetString2(103404) & Format(Now, AppState.ShortTimePattern)
                     dtCreated = AppState.ApplyTimeOffset(dtCreated)
-                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(103408), DateFormatting.FormatDateRange(AppState.ReferenceDate, Format(dtCreated, AppState.ExportPath)))
+                    .Parameters.AddWithValue(Resources2.StringTable.GetString2(103408), DateFormatting.FormatDateRange(AppState.ReferenceDate, Format(dtCreated, AppState.TimeDisplayFormat)))
                 Else
                     .Parameters.AddWithValue(Resources2.StringTable.GetString2(103412), DateFormatting.FormatDateRange(AppState.ReferenceDate, Now))
                 End If

@@ -189,8 +189,8 @@ Public Class ShiftStartForm
                 startDateTime = AppState.ApplyTimeOffset(startDateTime)
                 Dim currentDateTime As DateTime = CType((CStr(Now().Date) + " " + Format$(Now(), AppState.ShortTimePattern)), DateTime)
                 currentDateTime = AppState.ApplyTimeOffset(currentDateTime)
-                frmNewShift.InsertAuditRecord(startDateTime, Format$(startDateTime, AppState.ExportPath), Val(txtOpeningBalance.Text), currentDateTime, _
-                                       Format$(currentDateTime, AppState.ExportPath))
+                frmNewShift.InsertAuditRecord(startDateTime, Format$(startDateTime, AppState.TimeDisplayFormat), Val(txtOpeningBalance.Text), currentDateTime, _
+                                       Format$(currentDateTime, AppState.TimeDisplayFormat))
             Else
                 ' Val reads only the leading number with "." as the decimal point. An empty box
                 ' gives 0.

@@ -456,7 +456,7 @@ Public Class TransactionRecord
                         ' throws, and the update returns False.
                         ladCreated = Format(mTransactionDate, AppState.DateFormat) & Resources2.StringTable.GetString2(14156) & Format(Now(), AppState.ShortTimePattern)
                         ladCreated = AppState.ApplyTimeOffset(ladCreated)
-                        .AddWithValue(Resources2.StringTable.GetString2(14160), DateFormatting.FormatDate(ladCreated, False, True, True) & Resources2.StringTable.GetString2(14164) & Format(ladCreated, AppState.ExportPath))
+                        .AddWithValue(Resources2.StringTable.GetString2(14160), DateFormatting.FormatDate(ladCreated, False, True, True) & Resources2.StringTable.GetString2(14164) & Format(ladCreated, AppState.TimeDisplayFormat))
                     Else
                         ' Here mTransactionDate is used as it stands, with no offset and no
                         ' current time.

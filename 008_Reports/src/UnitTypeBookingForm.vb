@@ -528,8 +528,8 @@ Public Class UnitTypeBookingForm
                                     dtPosting = CDate(Format(Now, AppState.dateFormat) & " " & Format(Now, AppState.ShortTimePattern))
                                     dtPosting = AppState.ApplyTimeOffset(dtPosting)
                                     ' Sent as text: the date from DateFormatting.FormatDate, then
-                                    ' the time formatted with AppState.ExportPath.
-                                    .AddWithValue("@p2", DateFormatting.FormatDate(CStr(dtPosting), False, True, True) & " " & Format(dtPosting, AppState.ExportPath))
+                                    ' the time formatted with AppState.TimeDisplayFormat.
+                                    .AddWithValue("@p2", DateFormatting.FormatDate(CStr(dtPosting), False, True, True) & " " & Format(dtPosting, AppState.TimeDisplayFormat))
                                     .AddWithValue("@p3", 0)
                                     .AddWithValue("@p4", 0)
                                     .AddWithValue("@p5", DBNull.Value)
