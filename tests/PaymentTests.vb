@@ -220,11 +220,11 @@ Public Class PaymentTests
 
     <Fact>
     Public Sub TheBookingsDiscountDialogShowsAndKeepsTheBookingsDiscount()
-        Dim cap As Double = AppState.RefreshInterval
+        Dim cap As Double = AppState.MaxDiscountPercent
         Dim booking As ReservationForm = Reports.My.MyProject.Forms.ReservationForm
         Dim shown As String = "", remark As String = ""
         Try
-            AppState.RefreshInterval = 100
+            AppState.MaxDiscountPercent = 100
             booking.SetAmount1(12.5)
             booking.SetText1("R-C-")
             booking.SetFlag2(True)
@@ -242,7 +242,7 @@ Public Class PaymentTests
             Assert.Equal(10.0, booking.GetAmount1())
             Assert.Equal("new", booking.GetText2())
         Finally
-            AppState.RefreshInterval = cap
+            AppState.MaxDiscountPercent = cap
             Reports.My.MyProject.Forms.ReservationForm = Nothing
             Reports.My.MyProject.Forms.DiscountDialog = Nothing
         End Try
@@ -253,10 +253,10 @@ Public Class PaymentTests
         ' The guest folio's discount link sets the dialog's type from a hidden string, which is
         ' empty here, so it never takes the co-payer ("C") branch; this is the dialog opened as that
         ' link opens it, with the type "C", and its question answered Yes.
-        Dim cap As Double = AppState.RefreshInterval
+        Dim cap As Double = AppState.MaxDiscountPercent
         Dim folio As GuestFolioForm2 = Reports.My.MyProject.Forms.GuestFolioForm2
         Try
-            AppState.RefreshInterval = 100
+            AppState.MaxDiscountPercent = 100
             Dim dialog As DiscountDialog = Reports.My.MyProject.Forms.DiscountDialog
             dialog.DiscountType = "C"
             dialog.Quantity = 1
@@ -269,7 +269,7 @@ Public Class PaymentTests
                 End Sub, DialogResult.Yes)
             Assert.Equal(Format(25, AppState.AmountFormat), folio.txtDiscountAmount.Text)
         Finally
-            AppState.RefreshInterval = cap
+            AppState.MaxDiscountPercent = cap
             Reports.My.MyProject.Forms.DiscountDialog = Nothing
             Reports.My.MyProject.Forms.GuestFolioForm2 = Nothing
         End Try
@@ -279,10 +279,10 @@ Public Class PaymentTests
     Public Sub ACoPayersDiscountAnsweredNoStillKeepsTheMasterSettings()
         ' No on the co-payer question is "update only master settings": the dialog still reports
         ' the discount as taken.
-        Dim cap As Double = AppState.RefreshInterval
+        Dim cap As Double = AppState.MaxDiscountPercent
         Dim dialog As DiscountDialog = Reports.My.MyProject.Forms.DiscountDialog
         Try
-            AppState.RefreshInterval = 100
+            AppState.MaxDiscountPercent = 100
             dialog.DiscountType = "C"
             Dim taken As Boolean = False
             WithDialog(Of DiscountDialog)(Sub() taken = dialog.ShowTotals(100, 0, 100, 0, 0, 0, 0),
@@ -294,7 +294,7 @@ Public Class PaymentTests
                 End Sub, DialogResult.No)
             Assert.True(taken)
         Finally
-            AppState.RefreshInterval = cap
+            AppState.MaxDiscountPercent = cap
             Reports.My.MyProject.Forms.DiscountDialog = Nothing
         End Try
     End Sub

@@ -144,10 +144,10 @@ Partial Friend Module AppState
             IsAutoRotate = False
             IsBlankRemoved = False
             IsAutoRefresh = True
-            ' A positive interval from an earlier call is kept. Only zero or a negative value is
+            ' A positive cap from an earlier call is kept. Only zero or a negative value is
             ' replaced with 100.
-            If RefreshInterval <= 0 Then
-                RefreshInterval = 100
+            If MaxDiscountPercent <= 0 Then
+                MaxDiscountPercent = 100
             End If
             ExportFileName = StringTable.GetString2(225676)
             ImportFileName = StringTable.GetString2(225680)

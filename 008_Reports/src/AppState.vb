@@ -221,7 +221,7 @@ Partial Module AppState
     Public ImportFileName As String
     Public IsImportEnabled As Boolean
     Public IsAutoRefresh As Boolean
-    Public RefreshInterval As Double
+    Public MaxDiscountPercent As Double
     Public TimeoutSeconds As Double
     Public IsPrinterReady As Boolean
     Public PrinterQueue As String

@@ -130,14 +130,14 @@ Public Class CheckoutService
                         ' If several rows come back, the last row's values win.
                         While reader.Read
                             DisabledMessage = reader(GetString2(41092))
-                            ' The flag maps to 1 or 0. Fixed uses RefreshInterval, and the other
+                            ' The flag maps to 1 or 0. Fixed uses MaxDiscountPercent, and the other
                             ' type uses TimeoutSeconds, so one of the two is always zero.
                             If IIf(reader(GetString2(41096)) = True, 1, 0) = gEnumDiscountLimitType.Fixed Then
-                                RefreshInterval = Val(reader(GetString2(41100)))
+                                MaxDiscountPercent = Val(reader(GetString2(41100)))
                                 TimeoutSeconds = 0
                             Else
                                 TimeoutSeconds = Val(reader(GetString2(41104)))
-                                RefreshInterval = 0
+                                MaxDiscountPercent = 0
                             End If
                             ApiRetryCount = Val(reader(GetString2(41108)))
                             ContactPriority = Val(reader(GetString2(41112)))

@@ -320,11 +320,11 @@ Public Class DiscountDialog
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim MsgBoxResult As MsgBoxResult
         Try
-            ' Configured caps. The percentage may not exceed AppState.RefreshInterval. The amount
+            ' Configured caps. The percentage may not exceed AppState.MaxDiscountPercent. The amount
             ' may not exceed AppState.TimeoutSeconds unless that value is zero or less, which
             ' leaves the amount uncapped. A breach zeroes both fields and keeps the dialog open.
-            If Val(txtDiscountPercentage.Text) > AppState.RefreshInterval Then
-                zaldetiaMsgBox.Show("Invalid entry. Discount Percentage must not be more than " & AppState.RefreshInterval & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If Val(txtDiscountPercentage.Text) > AppState.MaxDiscountPercent Then
+                zaldetiaMsgBox.Show("Invalid entry. Discount Percentage must not be more than " & AppState.MaxDiscountPercent & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtDiscountPercentage.Text = Format(0, AppState.AmountFormat)
                 txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
                 Exit Sub
