@@ -222,7 +222,7 @@ Partial Module AppState
     Public IsImportEnabled As Boolean
     Public IsAutoRefresh As Boolean
     Public MaxDiscountPercent As Double
-    Public TimeoutSeconds As Double
+    Public MaxDiscountAmount As Double
     Public IsPrinterReady As Boolean
     Public PrinterQueue As String
     Public CopyCount As Integer

@@ -131,12 +131,12 @@ Public Class CheckoutService
                         While reader.Read
                             DisabledMessage = reader(GetString2(41092))
                             ' The flag maps to 1 or 0. Fixed uses MaxDiscountPercent, and the other
-                            ' type uses TimeoutSeconds, so one of the two is always zero.
+                            ' type uses MaxDiscountAmount, so one of the two is always zero.
                             If IIf(reader(GetString2(41096)) = True, 1, 0) = gEnumDiscountLimitType.Fixed Then
                                 MaxDiscountPercent = Val(reader(GetString2(41100)))
-                                TimeoutSeconds = 0
+                                MaxDiscountAmount = 0
                             Else
-                                TimeoutSeconds = Val(reader(GetString2(41104)))
+                                MaxDiscountAmount = Val(reader(GetString2(41104)))
                                 MaxDiscountPercent = 0
                             End If
                             ApiRetryCount = Val(reader(GetString2(41108)))

@@ -321,7 +321,7 @@ Public Class DiscountDialog
         Dim MsgBoxResult As MsgBoxResult
         Try
             ' Configured caps. The percentage may not exceed AppState.MaxDiscountPercent. The amount
-            ' may not exceed AppState.TimeoutSeconds unless that value is zero or less, which
+            ' may not exceed AppState.MaxDiscountAmount unless that value is zero or less, which
             ' leaves the amount uncapped. A breach zeroes both fields and keeps the dialog open.
             If Val(txtDiscountPercentage.Text) > AppState.MaxDiscountPercent Then
                 zaldetiaMsgBox.Show("Invalid entry. Discount Percentage must not be more than " & AppState.MaxDiscountPercent & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -330,8 +330,8 @@ Public Class DiscountDialog
                 Exit Sub
             End If
 
-            If Val(txtDiscountAmount.Text) > AppState.TimeoutSeconds And AppState.TimeoutSeconds > 0 Then
-                zaldetiaMsgBox.Show("Invalid entry. Discount Amount must not be more than " & Format(AppState.TimeoutSeconds, AppState.AmountFormat) & " " & AppState.LocalCurrency & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If Val(txtDiscountAmount.Text) > AppState.MaxDiscountAmount And AppState.MaxDiscountAmount > 0 Then
+                zaldetiaMsgBox.Show("Invalid entry. Discount Amount must not be more than " & Format(AppState.MaxDiscountAmount, AppState.AmountFormat) & " " & AppState.LocalCurrency & ".", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtDiscountAmount.Text = Format(0, AppState.AmountFormat)
                 txtDiscountPercentage.Text = Format(0, AppState.AmountFormat)
                 Exit Sub
