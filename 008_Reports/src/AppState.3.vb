@@ -859,12 +859,12 @@ Partial Friend Module AppState
             ' Unlike the folder above, a blank or whitespace-only registry value also falls back
             ' to ScreenshotFolder.
             If osRegistry.GetValue(StringTable.GetString2(227480)) Is Nothing Then
-                NotesText = ScreenshotFolder
+                GuestImageFolder = ScreenshotFolder
             Else
-                NotesText = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227484)).ToString()) = "", ScreenshotFolder, osRegistry.GetValue(StringTable.GetString2(227488)).ToString())
+                GuestImageFolder = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227484)).ToString()) = "", ScreenshotFolder, osRegistry.GetValue(StringTable.GetString2(227488)).ToString())
             End If
-            If Not Directory.Exists(NotesText) Then
-                Directory.CreateDirectory(NotesText)
+            If Not Directory.Exists(GuestImageFolder) Then
+                Directory.CreateDirectory(GuestImageFolder)
             End If
 
             If osRegistry.GetValue(StringTable.GetString2(227492)) Is Nothing Then
@@ -989,7 +989,7 @@ Partial Friend Module AppState
             DatabaseModule.UpdateStatusFlag()
 
             If AppSettings.ShowParameters Then
-                LastMessage = NotesText & StringTable.GetString2(227576) & BranchName & StringTable.GetString2(227580)
+                LastMessage = GuestImageFolder & StringTable.GetString2(227576) & BranchName & StringTable.GetString2(227580)
                 StatusText = PictureFolder & StringTable.GetString2(227584) & BranchName & StringTable.GetString2(227588)
             End If
 

@@ -156,7 +156,7 @@ Partial Module AppState
     Public IsGridVisible As Boolean
     Public RowHeight As Integer
     Public Culture As String
-    Public NotesText As String
+    Public GuestImageFolder As String
     Public PictureFolder As String
     Public IsHeaderVisible As Boolean
     Public IsCrsLicensed As Boolean = False

@@ -457,16 +457,16 @@ Partial Public Class CheckInInfoLoader
         did = CInt(Val(DatabaseModule.QueryString(sql)))
 
         If Not AppSettings.ShowParameters Then
-          If Not Directory.Exists(AppState.NotesText & StringTable.GetString2(88272)) Then
-            Directory.CreateDirectory(AppState.NotesText & StringTable.GetString2(88276))
+          If Not Directory.Exists(AppState.GuestImageFolder & StringTable.GetString2(88272)) Then
+            Directory.CreateDirectory(AppState.GuestImageFolder & StringTable.GetString2(88276))
           End If
-          folderName = AppState.NotesText & StringTable.GetString2(88280)
+          folderName = AppState.GuestImageFolder & StringTable.GetString2(88280)
           fileName = folderName & did & StringTable.GetString2(88284)
         Else
-          If Not Directory.Exists(AppState.NotesText & StringTable.GetString2(88288) & AppState.BranchName) Then
-            Directory.CreateDirectory(AppState.NotesText & StringTable.GetString2(88292) & AppState.BranchName)
+          If Not Directory.Exists(AppState.GuestImageFolder & StringTable.GetString2(88288) & AppState.BranchName) Then
+            Directory.CreateDirectory(AppState.GuestImageFolder & StringTable.GetString2(88292) & AppState.BranchName)
           End If
-          folderName = AppState.NotesText & StringTable.GetString2(88296) & AppState.BranchName & StringTable.GetString2(88300)
+          folderName = AppState.GuestImageFolder & StringTable.GetString2(88296) & AppState.BranchName & StringTable.GetString2(88300)
           fileName = folderName & did & StringTable.GetString2(88304)
         End If
 

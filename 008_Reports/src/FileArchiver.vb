@@ -5,14 +5,14 @@ Friend Module FileArchiver
     Public IsTransactionMoved As Boolean
 
     ''' <summary>
-    ''' Moves NotesText &amp; trxFile &amp; ".tmp" into NotesText\tmp, e.g. trxFile "A1" gives
+    ''' Moves GuestImageFolder &amp; trxFile &amp; ".tmp" into GuestImageFolder\tmp, e.g. trxFile "A1" gives
     ''' tmp\A1.tmp. The destination path is returned even when no source existed; IsTransactionMoved
     ''' tells which.
     ''' </summary>
     Public Function MoveFileToArchive(ByVal trxFile As String) As String
         Try
 
-            Dim desFile As String = NotesText & "\tmp"
+            Dim desFile As String = GuestImageFolder & "\tmp"
 
             If Not Directory.Exists(desFile) Then
                 Directory.CreateDirectory(desFile)
@@ -27,10 +27,10 @@ Friend Module FileArchiver
 
             ' File.Move throws if the destination exists, so an older archive copy is removed
             ' first when a source exists to replace it.
-            If File.Exists(desFile) AndAlso File.Exists(NotesText & trxFile & ".tmp") Then
+            If File.Exists(desFile) AndAlso File.Exists(GuestImageFolder & trxFile & ".tmp") Then
                 File.Delete(desFile)
             End If
-            Dim srcFile As String = NotesText & trxFile & ".tmp"
+            Dim srcFile As String = GuestImageFolder & trxFile & ".tmp"
 
             If File.Exists(srcFile) Then
                 File.Move(srcFile, desFile)

@@ -106,7 +106,7 @@ Partial Public Class SettingsForm
                 If Not reg Is Nothing Then
                     reg.SetValue(StringTable.GetString2(201820), _ImageFormFolder, Microsoft.Win32.RegistryValueKind.String)
                 End If
-                AppState.NotesText = _ImageFormFolder
+                AppState.GuestImageFolder = _ImageFormFolder
 
                 'DOC IMAGE FOLDER
                 _ImageDocFolder = txtCardScanerDocImageFolderPath.Text

@@ -300,7 +300,7 @@ Partial Public Class GuestCheckInForm
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, gEnumScanShell.ScanShell800, AppState.CloudScannerType))
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = strIDImagePath
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImagePath
 
                             ' On failure only the ID number is replaced by fixed text. The name
@@ -469,7 +469,7 @@ Partial Public Class GuestCheckInForm
                             .CardScanner = AppState.CloudScannerType
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = strIDImagePath
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImagePath
 
                             ' Fields, including _companyName, are copied only when the card is

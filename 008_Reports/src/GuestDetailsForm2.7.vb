@@ -268,7 +268,7 @@ Partial Public Class GuestDetailsForm2
                             .CardScanner = IIf(AppState.CloudScannerType = 2, gEnumScanShell.ScanShell800, AppState.CloudScannerType)
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = oIDFileName
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = oFaceFileName
                             ' Unlike the passport path, the name, date and address fields
                             ' below are copied whether or not ProcessIDCard succeeded; only
@@ -430,7 +430,7 @@ Partial Public Class GuestDetailsForm2
                             .CardScanner = AppState.CloudScannerType
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = oIDFileName
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = oFaceFileName
                             If .ProcessIDCard("", "") Then
                                 Me._phoneNumberValue = .FirstName & ResourceStrings.StringTable.GetString2(157348) & .MiddleName & ResourceStrings.StringTable.GetString2(157352) & .LastName               'Full Name

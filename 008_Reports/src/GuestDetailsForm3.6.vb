@@ -264,9 +264,9 @@ Partial Public Class GuestDetailsForm3
                 If AppSettings.ShowParameters Then
                     ' With ShowParameters on, the branch name is part of the folder, so each
                     ' branch only removes its own files.
-                    strPath = AppState.NotesText & Resources2.StringTable.GetString2(158704) & AppState.BranchName & Resources2.StringTable.GetString2(158708)
+                    strPath = AppState.GuestImageFolder & Resources2.StringTable.GetString2(158704) & AppState.BranchName & Resources2.StringTable.GetString2(158708)
                 Else
-                    strPath = AppState.NotesText & Resources2.StringTable.GetString2(158712)
+                    strPath = AppState.GuestImageFolder & Resources2.StringTable.GetString2(158712)
                 End If
 
                 ' This guest's temp files are removed only when at least one matches. The one

@@ -139,7 +139,7 @@ Partial Public Class GuestDetailsForm3
                             .CardScanner = AppState.CloudScannerType
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = strIDFileName
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = _selectedImagePath
                             If .ProcessIDCard("", "") Then
                                 FullName = .FirstName & " " & .MiddleName & " " & .LastName
@@ -260,7 +260,7 @@ Partial Public Class GuestDetailsForm3
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, ELTETIX.Libraries.Enumerations.gEnumScanShell.Standard, AppState.CloudScannerType))
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = _IDFrontPath
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = _selectedImagePath
                             FieldValues(79) = ""
                             If .ProcessIDCard("", "") Then

@@ -341,7 +341,7 @@ Partial Public Class GuestFolioForm2
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, ELTETIX.Libraries.Enumerations.gEnumScanShell.Standard, AppState.CloudScannerType))
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = strIDImageName
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImageName
                             ' When the card is not read, IdNumber takes a fixed text and the name
                             ' and address fields are still copied from whatever the scanner holds.
@@ -506,7 +506,7 @@ Partial Public Class GuestFolioForm2
                             .CardScanner = AppState.CloudScannerType
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = strIDImageName
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImageName
                             ' Here every field, including IdSource, is copied only when the
                             ' document is read; a failed read leaves them cleared.

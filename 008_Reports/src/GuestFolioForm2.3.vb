@@ -69,11 +69,11 @@ Partial Public Class GuestFolioForm2
 
             If AppState.UseNotesFolder Then
                 Dim tempDBPath3 As String = ""
-                ' Same folder rule as above, with NotesText as the root.
+                ' Same folder rule as above, with GuestImageFolder as the root.
                 If AppSettings.ShowParameters = True Then
-                    tempDBPath3 = AppState.NotesText & ResourceStrings.StringTable.GetString(144808) & AppState.BranchName & ResourceStrings.StringTable.GetString(144812)
+                    tempDBPath3 = AppState.GuestImageFolder & ResourceStrings.StringTable.GetString(144808) & AppState.BranchName & ResourceStrings.StringTable.GetString(144812)
                 Else
-                    tempDBPath3 = AppState.NotesText & ResourceStrings.StringTable.GetString(144816)
+                    tempDBPath3 = AppState.GuestImageFolder & ResourceStrings.StringTable.GetString(144816)
                 End If
                 If Not Trim(Dir(tempDBPath3 & ResourceStrings.StringTable.GetString(144820) & GuestId & ResourceStrings.StringTable.GetString(144824), FileAttribute.Normal)) = "" Then
                     tempDBPath2 = tempDBPath3 & ResourceStrings.StringTable.GetString(144828) & GuestId & ResourceStrings.StringTable.GetString(144832)

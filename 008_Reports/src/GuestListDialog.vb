@@ -741,9 +741,9 @@ Public Class GuestListDialog
             picGuestPicture.Image = Nothing
             If Val(vdictGuestInfo(2)) > 0 Then
                 If Not AppSettings.ShowParameters Then
-                    strGuestPictureFileName = AppState.NotesText & StringTable.GetString2(198356)
+                    strGuestPictureFileName = AppState.GuestImageFolder & StringTable.GetString2(198356)
                 Else
-                    strGuestPictureFileName = AppState.NotesText & StringTable.GetString2(198360) & AppState.BranchName & StringTable.GetString2(198364)
+                    strGuestPictureFileName = AppState.GuestImageFolder & StringTable.GetString2(198360) & AppState.BranchName & StringTable.GetString2(198364)
                 End If
                 If System.IO.File.Exists(strGuestPictureFileName & CInt(vdictGuestInfo(2)) & StringTable.GetString2(198368)) Then
                     picGuestPicture.ImageLocation = strGuestPictureFileName & CInt(vdictGuestInfo(2)) & StringTable.GetString2(198372)

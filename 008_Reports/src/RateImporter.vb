@@ -1373,9 +1373,9 @@ Public Class RateImporter
             End While
 
             If AppSettings.ShowParameters Then
-                lcFolder = AppState.NotesText & StringTable.GetString2(36804) & AppState.BranchName & StringTable.GetString2(36808)
+                lcFolder = AppState.GuestImageFolder & StringTable.GetString2(36804) & AppState.BranchName & StringTable.GetString2(36808)
             Else
-                lcFolder = AppState.NotesText & StringTable.GetString2(36812)
+                lcFolder = AppState.GuestImageFolder & StringTable.GetString2(36812)
             End If
 
             If Trim(Dir(lcFolder & CStr(pReportID) & StringTable.GetString2(36816), FileAttribute.Normal)) <> "" Then

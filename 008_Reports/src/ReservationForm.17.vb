@@ -437,13 +437,13 @@ Partial Public Class ReservationForm
       If dtrVehicleRate.HasRows Then
         While dtrVehicleRate.Read
 
-          strFromFilePath = AppState.NotesText & Resources2.StringTable.GetString2(211292) & Me._reservationId & Resources2.StringTable.GetString2(211296) & dtrVehicleRate(Resources2.StringTable.GetString2(211300)) & Resources2.StringTable.GetString2(211304)
+          strFromFilePath = AppState.GuestImageFolder & Resources2.StringTable.GetString2(211292) & Me._reservationId & Resources2.StringTable.GetString2(211296) & dtrVehicleRate(Resources2.StringTable.GetString2(211300)) & Resources2.StringTable.GetString2(211304)
 
           ' Rows whose source file is missing are skipped silently and their records are left
           ' alone.
           If File.Exists(strFromFilePath) Then
 
-            strToFilePath = AppState.NotesText & Resources2.StringTable.GetString2(211308) & Me._reservationNo _
+            strToFilePath = AppState.GuestImageFolder & Resources2.StringTable.GetString2(211308) & Me._reservationNo _
                                             & Resources2.StringTable.GetString2(211312) & dtrVehicleRate(Resources2.StringTable.GetString2(211316)) _
                                             & Resources2.StringTable.GetString2(211320) & dtrVehicleRate(Resources2.StringTable.GetString2(211324)) & Resources2.StringTable.GetString2(211328)
 

@@ -307,7 +307,7 @@ Partial Public Class ReservationForm
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, gEnumScanShell.Passport, AppState.CloudScannerType))
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = strIDFilename
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strIDFaceFilename
 
 
@@ -471,7 +471,7 @@ Partial Public Class ReservationForm
                             .CardScanner = AppState.CloudScannerType
                             .CardScannerFolder = AppState.Culture
                             .IDFileName = strIDPassportFilename
-                            .FaceScannerFolder = AppState.NotesText
+                            .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strIDFaceTempFilename
                             ' On a failed read, every slot stays blank from the reset above.
                             If .ProcessIDCard("", "") Then

@@ -115,9 +115,9 @@ Partial Public Class ReservationForm
         Try
             If GuestCount2 > 0 Then
                 If Not AppSettings.ShowParameters Then
-                    _guestPhotoFolder = AppState.NotesText & StringTable.GetString2(217392)
+                    _guestPhotoFolder = AppState.GuestImageFolder & StringTable.GetString2(217392)
                 Else
-                    _guestPhotoFolder = AppState.NotesText & StringTable.GetString2(217396) & AppState.BranchName & StringTable.GetString2(217400)
+                    _guestPhotoFolder = AppState.GuestImageFolder & StringTable.GetString2(217396) & AppState.BranchName & StringTable.GetString2(217400)
                 End If
                 If IO.File.Exists(_guestPhotoFolder & CStr(GuestCount2) & StringTable.GetString2(217404)) Then
                     picGuestPicture.ImageLocation = _guestPhotoFolder & CStr(GuestCount2) & StringTable.GetString2(217408)

@@ -360,9 +360,9 @@ Partial Public Class ReservationForm
                 ' The photo folder is chosen per branch only when
                 ' AppSettings.UseBranchPhotoFolders is set.
                 If AppSettings.UseBranchPhotoFolders Then
-                    _guestPhotoFolder = AppState.NotesText & ResourceStrings.StringTable.GetString(218116) & AppState.BranchName & ResourceStrings.StringTable.GetString(218120)
+                    _guestPhotoFolder = AppState.GuestImageFolder & ResourceStrings.StringTable.GetString(218116) & AppState.BranchName & ResourceStrings.StringTable.GetString(218120)
                 Else
-                    _guestPhotoFolder = AppState.NotesText & ResourceStrings.StringTable.GetString(218124)
+                    _guestPhotoFolder = AppState.GuestImageFolder & ResourceStrings.StringTable.GetString(218124)
                 End If
 
                 If File.Exists(_guestPhotoFolder & guestId & ResourceStrings.StringTable.GetString(218128)) Then

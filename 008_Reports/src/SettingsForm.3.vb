@@ -89,7 +89,7 @@ Partial Public Class SettingsForm
             updCaptureDelayTime.Value = iCaptureDelayTime
             cboScanner.SelectedValue = AppState.CloudScannerType
             txtCardScannerImageFolder.Text = AppState.Culture
-            txtCardScanerGuestImageFolderPath.Text = AppState.NotesText
+            txtCardScanerGuestImageFolderPath.Text = AppState.GuestImageFolder
             txtCardScanerDocImageFolderPath.Text = AppState.PictureFolder
             ''End Card Scanner
 

@@ -61,7 +61,7 @@ Public Class ProcessingForm
                 .CardScanner = CInt(IIf(_mode = "Passport" Or AppState.CloudScannerType = 2, ELTETIX.Libraries.Enumerations.gEnumScanShell.Passport, AppState.CloudScannerType))
                 .CardScannerFolder = AppState.Culture
                 .IDFileName = _fileBase
-                .FaceScannerFolder = AppState.NotesText
+                .FaceScannerFolder = AppState.GuestImageFolder
                 .FaceFileName = _fileBase
                 If .ProcessIDCard("", "") Then _exitCode = 1
             End With
