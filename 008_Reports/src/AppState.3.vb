@@ -841,19 +841,19 @@ Partial Friend Module AppState
             End If
 
             If osRegistry.GetValue(StringTable.GetString2(227464)) Is Nothing Then
-                Culture = ScreenshotFolder
+                CardScannerFolder = ScreenshotFolder
             Else
-                Culture = CStr(osRegistry.GetValue(StringTable.GetString2(227468)))
+                CardScannerFolder = CStr(osRegistry.GetValue(StringTable.GetString2(227468)))
             End If
             ' A trailing separator is appended when missing, so later code can join file names
             ' directly onto this folder.
-            If Right(Culture, 1) <> StringTable.GetString2(227472) Then
-                Culture &= StringTable.GetString2(227476)
+            If Right(CardScannerFolder, 1) <> StringTable.GetString2(227472) Then
+                CardScannerFolder &= StringTable.GetString2(227476)
             End If
             ' CreateDirectory also creates any missing parent folders. If it fails, the exception
             ' goes to the general handler and the remaining steps are skipped.
-            If Not Directory.Exists(Culture) Then
-                Directory.CreateDirectory(Culture)
+            If Not Directory.Exists(CardScannerFolder) Then
+                Directory.CreateDirectory(CardScannerFolder)
             End If
 
             ' Unlike the folder above, a blank or whitespace-only registry value also falls back

@@ -155,7 +155,7 @@ Partial Module AppState
     Public RowLimit As Integer
     Public IsGridVisible As Boolean
     Public RowHeight As Integer
-    Public Culture As String
+    Public CardScannerFolder As String
     Public GuestImageFolder As String
     Public PictureFolder As String
     Public IsHeaderVisible As Boolean

@@ -80,17 +80,17 @@ Friend Module FileArchiver
             End If
 16:         desFileName = cDest & desFileName
 17:         ODBFile = cDest & ODBFile
-18:         If File.Exists(desFileName) AndAlso (File.Exists(Culture & set_nNum & ".TMP") OrElse File.Exists(Culture & set_nNum & "-1.TMP")) Then
+18:         If File.Exists(desFileName) AndAlso (File.Exists(CardScannerFolder & set_nNum & ".TMP") OrElse File.Exists(CardScannerFolder & set_nNum & "-1.TMP")) Then
                 ' File.Move will not overwrite, so the old copy is deleted first.
                 File.Delete(desFileName)
             End If
-19:         srcFile = Culture & set_nNum & ".TMP"
+19:         srcFile = CardScannerFolder & set_nNum & ".TMP"
 20:         If File.Exists(srcFile) Then
 21:             File.Move(srcFile, desFileName)
 22:             IsCodeEnabled = True
 23:
             Else
-24:             srcFile = Culture & set_nNum & "-1.TMP"
+24:             srcFile = CardScannerFolder & set_nNum & "-1.TMP"
 25:             If File.Exists(srcFile) Then
 26:                 File.Move(srcFile, desFileName)
 27:                 IsCodeEnabled = True
@@ -98,8 +98,8 @@ Friend Module FileArchiver
                 End If
 29:
             End If
-30:         srcFile = Culture & set_nNum & ".ODB"
-            If File.Exists(ODBFile) AndAlso (File.Exists(srcFile) OrElse File.Exists(Culture & set_nNum & "-1.ODB")) Then
+30:         srcFile = CardScannerFolder & set_nNum & ".ODB"
+            If File.Exists(ODBFile) AndAlso (File.Exists(srcFile) OrElse File.Exists(CardScannerFolder & set_nNum & "-1.ODB")) Then
                 File.Delete(ODBFile)
             End If
 31:         If File.Exists(srcFile) Then
@@ -107,7 +107,7 @@ Friend Module FileArchiver
 33:             IsCodeEnabled = True
 34:
             Else
-35:             srcFile = Culture & set_nNum & "-1.ODB"
+35:             srcFile = CardScannerFolder & set_nNum & "-1.ODB"
 36:             If File.Exists(srcFile) Then
 37:                 File.Move(srcFile, ODBFile)
 38:                 IsCodeEnabled = True

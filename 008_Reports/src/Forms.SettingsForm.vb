@@ -88,7 +88,7 @@ Partial Public Class SettingsForm
                     reg.SetValue(StringTable.GetString2(201804), _ImageFolder, Microsoft.Win32.RegistryValueKind.String)
                 End If
                 AppState.CloudScannerType = _ScannerKey
-                AppState.Culture = _ImageFolder
+                AppState.CardScannerFolder = _ImageFolder
 
                 'GUEST IMAGE FORM FOLDER
                 _ImageFormFolder = txtCardScanerGuestImageFolderPath.Text

@@ -298,7 +298,7 @@ Partial Public Class GuestCheckInForm
                             ' Scanner type 2 is mapped to ScanShell800. Any other value is passed
                             ' to IDScan unchanged.
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, gEnumScanShell.ScanShell800, AppState.CloudScannerType))
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strIDImagePath
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImagePath
@@ -467,7 +467,7 @@ Partial Public Class GuestCheckInForm
                             ' Unlike ScanIdCard, the scanner type is passed without mapping type
                             ' 2.
                             .CardScanner = AppState.CloudScannerType
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strIDImagePath
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImagePath

@@ -266,7 +266,7 @@ Partial Public Class GuestDetailsForm2
                             ' passes through. IIf evaluates both arms, which here are plain
                             ' values.
                             .CardScanner = IIf(AppState.CloudScannerType = 2, gEnumScanShell.ScanShell800, AppState.CloudScannerType)
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = oIDFileName
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = oFaceFileName
@@ -428,7 +428,7 @@ Partial Public Class GuestDetailsForm2
                         With oIDScan
                             .ApplicationName = AppState.AppTitle
                             .CardScanner = AppState.CloudScannerType
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = oIDFileName
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = oFaceFileName

@@ -137,7 +137,7 @@ Partial Public Class GuestDetailsForm3
                         With _IDScan
                             .ApplicationName = AppState.AppTitle
                             .CardScanner = AppState.CloudScannerType
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strIDFileName
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = _selectedImagePath
@@ -258,7 +258,7 @@ Partial Public Class GuestDetailsForm3
                         With _IDScan
                             .ApplicationName = AppState.AppTitle
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, ELTETIX.Libraries.Enumerations.gEnumScanShell.Standard, AppState.CloudScannerType))
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = _IDFrontPath
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = _selectedImagePath

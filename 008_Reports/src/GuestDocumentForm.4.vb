@@ -420,7 +420,7 @@ Partial Public Class GuestDocumentForm
                             ' Scanner type 2 maps to the ZALDETIAScanWEB value; any other type is
                             ' passed through unchanged.
                             .CardScanner = IIf(AppState.CloudScannerType = 2, ELTETIX.Libraries.Enumerations.gEnumScanShell.ZALDETIAScanWEB, AppState.CloudScannerType)
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
 
                             .IDFileName = strFileIDFolder
                             .FaceFileName = strFileFaceFolder
@@ -454,7 +454,7 @@ Partial Public Class GuestDocumentForm
                             ' The document image loads only when stored values apply and the scan
                             ' file exists. _isDirty then marks the entry as changed.
                             If ApplyStoredValues() Then
-                                If System.IO.File.Exists(AppState.Culture & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(134980)) Then
+                                If System.IO.File.Exists(AppState.CardScannerFolder & Me.ScanFileBaseName & ResourceStrings.StringTable.GetString(134980)) Then
                                     Me.picDocumentImage.ImageLocation = FileArchiver.ArchiveVersionedFiles(Me.ScanFileBaseName, ResourceStrings.StringTable.GetString(134984), Me._idNumber)
                                     Me._isDirty = True
                                     AppState.IsCodeEnabled = True

@@ -74,7 +74,7 @@ Partial Public Class GuestDocumentForm
 
                             .ApplicationName = AppState.AppTitle
                             .CardScanner = AppState.CloudScannerType
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strLocalIDFilename
                             .FaceFileName = strLocalFaceFilename
 
@@ -105,7 +105,7 @@ Partial Public Class GuestDocumentForm
                                 ' AndAlso runs ApplyStoredValues first, and looks for the face
                                 ' file only if the fields were applied. The archived path returned
                                 ' replaces whatever image ApplyStoredValues set.
-                                If Me.ApplyStoredValues() = True AndAlso IO.File.Exists(AppState.Culture & Me.ScanFileBaseName & "\" & "Face.Jpg") = True Then
+                                If Me.ApplyStoredValues() = True AndAlso IO.File.Exists(AppState.CardScannerFolder & Me.ScanFileBaseName & "\" & "Face.Jpg") = True Then
                                     Me.picDocumentImage.ImageLocation = FileArchiver.ArchiveVersionedFiles(Me.ScanFileBaseName, "Face", Me._idNumber)
                                     Me._isDirty = True
                                     AppState.IsCodeEnabled = True
@@ -214,10 +214,10 @@ Partial Public Class GuestDocumentForm
                 Me.txtIssuePlace.Text = dicUserInfo(ScanInfo.City) & ResourceStrings.StringTable.GetString2(135104) & dicUserInfo(ScanInfo.State)
             End If
 
-            If IO.File.Exists(AppState.Culture & Me.ScanFileBaseName & "\" & "Face.Jpg") = True Then
+            If IO.File.Exists(AppState.CardScannerFolder & Me.ScanFileBaseName & "\" & "Face.Jpg") = True Then
                 ' Image.FromFile keeps the file open until the image is disposed, so Face.Jpg
                 ' stays locked while it is shown.
-                Me.picDocumentImage.Image = System.Drawing.Image.FromFile(AppState.Culture & Me.ScanFileBaseName & "\" & "Face.Jpg")
+                Me.picDocumentImage.Image = System.Drawing.Image.FromFile(AppState.CardScannerFolder & Me.ScanFileBaseName & "\" & "Face.Jpg")
             End If
 
         Catch ex As Exception

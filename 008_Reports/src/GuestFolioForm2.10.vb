@@ -339,7 +339,7 @@ Partial Public Class GuestFolioForm2
                             ' Scanner type 2 is mapped to the standard scan shell; every other
                             ' type is passed on unchanged.
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, ELTETIX.Libraries.Enumerations.gEnumScanShell.Standard, AppState.CloudScannerType))
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strIDImageName
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImageName
@@ -504,7 +504,7 @@ Partial Public Class GuestFolioForm2
                             ' Unlike the ID card handler, scanner type 2 is passed here without
                             ' mapping.
                             .CardScanner = AppState.CloudScannerType
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strIDImageName
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strFaceImageName

@@ -305,7 +305,7 @@ Partial Public Class ReservationForm
                             ' A scanner type of 2 is passed as gEnumScanShell.Passport, and any
                             ' other value is passed through unchanged.
                             .CardScanner = CInt(IIf(AppState.CloudScannerType = 2, gEnumScanShell.Passport, AppState.CloudScannerType))
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strIDFilename
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strIDFaceFilename
@@ -469,7 +469,7 @@ Partial Public Class ReservationForm
                             ' Unlike the ID card scan, the scanner type here is passed as stored,
                             ' without mapping 2 to Passport.
                             .CardScanner = AppState.CloudScannerType
-                            .CardScannerFolder = AppState.Culture
+                            .CardScannerFolder = AppState.CardScannerFolder
                             .IDFileName = strIDPassportFilename
                             .FaceScannerFolder = AppState.GuestImageFolder
                             .FaceFileName = strIDFaceTempFilename

@@ -88,7 +88,7 @@ Partial Public Class SettingsForm
             ' ArgumentOutOfRangeException.
             updCaptureDelayTime.Value = iCaptureDelayTime
             cboScanner.SelectedValue = AppState.CloudScannerType
-            txtCardScannerImageFolder.Text = AppState.Culture
+            txtCardScannerImageFolder.Text = AppState.CardScannerFolder
             txtCardScanerGuestImageFolderPath.Text = AppState.GuestImageFolder
             txtCardScanerDocImageFolderPath.Text = AppState.PictureFolder
             ''End Card Scanner

@@ -59,7 +59,7 @@ Public Class ProcessingForm
             With _scan
                 .ApplicationName = AppState.AppTitle
                 .CardScanner = CInt(IIf(_mode = "Passport" Or AppState.CloudScannerType = 2, ELTETIX.Libraries.Enumerations.gEnumScanShell.Passport, AppState.CloudScannerType))
-                .CardScannerFolder = AppState.Culture
+                .CardScannerFolder = AppState.CardScannerFolder
                 .IDFileName = _fileBase
                 .FaceScannerFolder = AppState.GuestImageFolder
                 .FaceFileName = _fileBase
