@@ -528,14 +528,14 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226804))
                             IsHeaderVisible = IIf(rdLoadINI(StringTable.GetString2(226808)) = StringTable.GetString2(226812), True, False)
                         Case UCase(StringTable.GetString2(226816))
-                            FontName = rdLoadINI(StringTable.GetString2(226820))
+                            ExportFolder = rdLoadINI(StringTable.GetString2(226820))
                             ' A non-empty font name turns bold text on. The suffix is appended
                             ' before the replacement, so the replacement also applies to the
                             ' suffix.
-                            If FontName <> "" Then
+                            If ExportFolder <> "" Then
                                 IsBoldText = True
-                                FontName &= StringTable.GetString2(226824)
-                                FontName = Replace(FontName, StringTable.GetString2(226828), StringTable.GetString2(226832))
+                                ExportFolder &= StringTable.GetString2(226824)
+                                ExportFolder = Replace(ExportFolder, StringTable.GetString2(226828), StringTable.GetString2(226832))
                             End If
                         Case UCase(StringTable.GetString2(226836))
                             ' A null value becomes an empty string instead of failing the

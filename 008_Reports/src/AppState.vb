@@ -283,7 +283,7 @@ Partial Module AppState
     Public SequenceValue As Integer
     Public PrimaryFont As System.Drawing.Font
     Public SecondaryFont As System.Drawing.Font
-    Public FontName As String
+    Public ExportFolder As String
     Public IsBoldText As Boolean
     Public DisplayLabel As String = ""
     Public Precision As Integer

@@ -138,7 +138,7 @@ Public Class GuestStatusForm
             If AppSettings.ShowParameters Then
                 strFolder = AppState.OutputFolder & "\Reports"
             Else
-                strFolder = AppState.FontName & "\Output\Reports"
+                strFolder = AppState.ExportFolder & "\Output\Reports"
             End If
 
             'Check Existing

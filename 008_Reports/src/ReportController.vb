@@ -511,7 +511,7 @@ Public Class ReportController
     End Function
 
     ''' <summary>
-    ''' The base folder is OutputFolder in ShowParameters mode and AppState.FontName otherwise. It
+    ''' The base folder is OutputFolder in ShowParameters mode and AppState.ExportFolder otherwise. It
     ''' returns "" if an error is logged. A caller then fails in CreateDirectory(""), which
     ''' throws ArgumentException, and that caller logs it in turn.
     ''' </summary>
@@ -521,7 +521,7 @@ Public Class ReportController
             If AppSettings.ShowParameters = True Then
                 sPath = AppState.OutputFolder
             Else
-                sPath = AppState.FontName
+                sPath = AppState.ExportFolder
             End If
             ' Kinds outside 1 to 17, including the default 0, add no subfolder and use the
             ' base folder itself.

@@ -354,7 +354,7 @@ Partial Public Class TapeChartForm
     End Sub
 
     ''' <summary>
-    ''' Builds a timestamped PDF in the AppState.FontName folder and hands it on for e-mail, so no
+    ''' Builds a timestamped PDF in the AppState.ExportFolder folder and hands it on for e-mail, so no
     ''' success box is shown.
     ''' </summary>
     Private Sub SaveInventoryReport _
@@ -366,7 +366,7 @@ Partial Public Class TapeChartForm
         Dim ReportDateTime As DateTime
 
         Try
-            PDFFolder = AppState.FontName & "\"
+            PDFFolder = AppState.ExportFolder & "\"
 
             'Ensure directory exists
             If Not System.IO.Directory.Exists(PDFFolder) Then
