@@ -529,11 +529,11 @@ Partial Friend Module AppState
                             IsHeaderVisible = IIf(rdLoadINI(StringTable.GetString2(226808)) = StringTable.GetString2(226812), True, False)
                         Case UCase(StringTable.GetString2(226816))
                             ExportFolder = rdLoadINI(StringTable.GetString2(226820))
-                            ' A non-empty font name turns bold text on. The suffix is appended
+                            ' A non-empty folder name turns HasExportFolder on. The suffix is appended
                             ' before the replacement, so the replacement also applies to the
                             ' suffix.
                             If ExportFolder <> "" Then
-                                IsBoldText = True
+                                HasExportFolder = True
                                 ExportFolder &= StringTable.GetString2(226824)
                                 ExportFolder = Replace(ExportFolder, StringTable.GetString2(226828), StringTable.GetString2(226832))
                             End If

@@ -284,7 +284,7 @@ Partial Module AppState
     Public PrimaryFont As System.Drawing.Font
     Public SecondaryFont As System.Drawing.Font
     Public ExportFolder As String
-    Public IsBoldText As Boolean
+    Public HasExportFolder As Boolean
     Public DisplayLabel As String = ""
     Public Precision As Integer
     Public GracePeriodDays As Integer

@@ -411,7 +411,7 @@ Public Class ReportController
                 sFilename = sFilename.Substring(6) & GetString2(266256) & MonthName(CInt(sFilename.Substring(4, 2))).Substring(0, 3) & GetString2(266260) & sFilename.Substring(0, 4)
             End If
             ' There are three ways to get a path. In ShowParameters mode it goes under OutputFolder
-            ' with the branch name and offset time. When IsBoldText is set it goes under the
+            ' with the branch name and offset time. When HasExportFolder is set it goes under the
             ' configured base with local time and no branch name. Otherwise the user picks it
             ' in a save dialog.
             If AppSettings.ShowParameters = True Then
@@ -431,7 +431,7 @@ Public Class ReportController
                 ' The name carries only hour, minute and second after sFilename, so two
                 ' exports of the same report in the same second build the same path.
                 sPath = sPathName & AppState.BranchName & GetString2(266268) & _sReport & GetString2(266272) & sFilename & GetString2(266276) & String.Format(GetString2(266280), d.Hour) & String.Format(GetString2(266284), d.Minute) & String.Format(GetString2(266288), d.Second) & GetString2(266292)
-            ElseIf AppState.IsBoldText = True Then
+            ElseIf AppState.HasExportFolder = True Then
                 sPathName = ReportsPath()
                 If Not Directory.Exists(sPathName) Then Directory.CreateDirectory(sPathName)
                 sPath = sPathName & _sReport & GetString2(266296) & sFilename & GetString2(266300) & String.Format(GetString2(266304), Date.Now.Hour) & String.Format(GetString2(266308), Date.Now.Minute) & String.Format(GetString2(266312), Date.Now.Second) & GetString2(266316)
@@ -486,7 +486,7 @@ Public Class ReportController
                 If Not Directory.Exists(sPathName) Then Directory.CreateDirectory(sPathName)
                 Dim d As Date = AppState.ApplyTimeOffset(Now)
                 sPath = sPathName & AppState.BranchName & GetString2(266360) & _sReport & GetString2(266364) & sFilename & GetString2(266368) & String.Format(GetString2(266372), d.Hour) & String.Format(GetString2(266376), d.Minute) & String.Format(GetString2(266380), d.Second) & GetString2(266384)
-            ElseIf AppState.IsBoldText = True Then
+            ElseIf AppState.HasExportFolder = True Then
                 sPathName = ReportsPath()
                 If Not Directory.Exists(sPathName) Then Directory.CreateDirectory(sPathName)
                 sPath = sPathName & _sReport & GetString2(266388) & sFilename & GetString2(266392) & String.Format(GetString2(266396), Date.Now.Hour) & String.Format(GetString2(266400), Date.Now.Minute) & String.Format(GetString2(266404), Date.Now.Second) & GetString2(266408)
@@ -598,7 +598,7 @@ Public Class ReportController
                     If Not Directory.Exists(sPathName) Then Directory.CreateDirectory(sPathName)
                     Dim d As Date = AppState.ApplyTimeOffset(Now)
                     sPath = sPathName & AppState.BranchName & GetString2(266524) & _sReport & GetString2(266528) & sFilename & GetString2(266532) & String.Format(GetString2(266536), d.Hour) & String.Format(GetString2(266540), d.Minute) & String.Format(GetString2(266544), d.Second) & GetString2(266548)
-                ElseIf AppState.IsBoldText = True Then
+                ElseIf AppState.HasExportFolder = True Then
                     sPathName = ReportsPath()
                     If Not Directory.Exists(sPathName) Then Directory.CreateDirectory(sPathName)
                     sPath = sPathName & _sReport & GetString2(266552) & sFilename & GetString2(266556) & String.Format(GetString2(266560), Date.Now.Hour) & String.Format(GetString2(266564), Date.Now.Minute) & String.Format(GetString2(266568), Date.Now.Second) & GetString2(266572)
@@ -1659,7 +1659,7 @@ Public Class ReportController
                 If Not Directory.Exists(sPathName) Then Directory.CreateDirectory(sPathName)
                 Dim d As Date = AppState.ApplyTimeOffset(Now)
                 sPath = sPathName & AppState.BranchName & GetString2(268092) & _sReport & GetString2(268096) & sFilename & GetString2(268100) & String.Format(GetString2(268104), d.Hour) & String.Format(GetString2(268108), d.Minute) & String.Format(GetString2(268112), d.Second) & GetString2(268116)
-            ElseIf AppState.IsBoldText = True Then
+            ElseIf AppState.HasExportFolder = True Then
                 sPathName = ReportsPath()
                 If Not Directory.Exists(sPathName) Then Directory.CreateDirectory(sPathName)
                 sPath = sPathName & _sReport & GetString2(268120) & sFilename & GetString2(268124) & String.Format(GetString2(268128), Date.Now.Hour) & String.Format(GetString2(268132), Date.Now.Minute) & String.Format(GetString2(268136), Date.Now.Second) & GetString2(268140)
