@@ -362,7 +362,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226196))
                             ReportHeaderText = rdLoadINI(StringTable.GetString2(226200))
                         Case UCase(StringTable.GetString2(226204))
-                            GraceDays = rdLoadINI(StringTable.GetString2(226208))
+                            ShowGuestSignature = rdLoadINI(StringTable.GetString2(226208))
                         Case UCase(StringTable.GetString2(226212))
                             LicenseSeats = rdLoadINI(StringTable.GetString2(226216))
                         Case UCase(StringTable.GetString2(226220))

@@ -173,7 +173,7 @@ Partial Module AppState
     Public LicenseSeats As Integer
     Public IsTrialActive As Boolean
     Public TrialDays As Integer
-    Public GraceDays As Integer
+    Public ShowGuestSignature As Integer
     Public ReminderDays As Integer
     Public WarningDays As Integer
     Public AlertThreshold As Integer

@@ -209,7 +209,7 @@ Partial Public Class SettingsForm
                     AppState.LicenseSeats = Me.chkShowDeskClerk.CheckState
 
                     .SetSchemaValue(StringTable.GetString2(201892), Me.chkShowGuestSignature.CheckState)
-                    AppState.GraceDays = Me.chkShowGuestSignature.CheckState
+                    AppState.ShowGuestSignature = Me.chkShowGuestSignature.CheckState
 
                     .SetSchemaValue(StringTable.GetString2(201896), Me.chkShowFolioNo.CheckState)
                     AppState.ReminderDays = Me.chkShowFolioNo.CheckState

@@ -213,7 +213,7 @@ Public Class ReceiptReportForm2
                 invoice.DataTables(GetString2(334112)).Rows(0)(GetString2(334116)) = ""
                 frI.FindTextObject(GetString2(334120), reportDocument1).Width = 0
             End If
-            If AppState.GraceDays = 0 Then
+            If AppState.ShowGuestSignature = 0 Then
                 frI.FindTextObject(GetString2(334124), reportDocument1).Width = 0
                 reportDocument1.ReportDefinition.ReportObjects(GetString2(334128)).Border.BorderColor = Color.Transparent
             End If

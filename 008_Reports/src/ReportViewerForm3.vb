@@ -1019,9 +1019,9 @@ Public Class ReportViewerForm3
             reportData.Tables(StringTable.GetString2(327068)).Rows(0)(StringTable.GetString2(327072)) = ""
             controller.FindTextObject(StringTable.GetString2(327076), rptReport).Width = 0
         End If
-        If AppState.GraceDays = 0 Then
+        If AppState.ShowGuestSignature = 0 Then
             controller.FindTextObject(StringTable.GetString2(327080), rptReport).Width = 0
-            ' A zero grace period also hides this object's border by making it transparent.
+            ' A zero ShowGuestSignature also hides this object's border by making it transparent.
             rptReport.ReportDefinition.ReportObjects(StringTable.GetString2(327084)).Border.BorderColor = Color.Transparent
         End If
         If AppState.LicenseSeats = 0 Then

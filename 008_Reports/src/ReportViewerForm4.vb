@@ -1368,7 +1368,7 @@ Public Class ReportViewerForm4
                 objReport.FindTextObject(GetString(329968), rptDocument).ObjectFormat.EnableSuppress = True
             End If
 
-            If AppState.GraceDays = 0 Then
+            If AppState.ShowGuestSignature = 0 Then
                 objReport.FindTextObject(GetString(329972), rptDocument).ObjectFormat.EnableSuppress = True
                 ' The border goes transparent, so the object leaves no visible outline next to
                 ' the suppressed text.
