@@ -364,7 +364,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226204))
                             ShowGuestSignature = rdLoadINI(StringTable.GetString2(226208))
                         Case UCase(StringTable.GetString2(226212))
-                            LicenseSeats = rdLoadINI(StringTable.GetString2(226216))
+                            ShowDeskClerk = rdLoadINI(StringTable.GetString2(226216))
                         Case UCase(StringTable.GetString2(226220))
                             ReminderDays = rdLoadINI(StringTable.GetString2(226224))
                         Case UCase(StringTable.GetString2(226228))

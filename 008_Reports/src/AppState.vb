@@ -170,7 +170,7 @@ Partial Module AppState
     Public ActiveSessions As Integer
     Public SessionTimeout As Integer
     Public IsMultiUser As Boolean
-    Public LicenseSeats As Integer
+    Public ShowDeskClerk As Integer
     Public IsTrialActive As Boolean
     Public TrialDays As Integer
     Public ShowGuestSignature As Integer

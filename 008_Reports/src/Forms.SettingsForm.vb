@@ -206,7 +206,7 @@ Partial Public Class SettingsForm
                     AppState.IsMultiUser = Me.chkShowChkOutTime.CheckState
                     'Version 3.0
                     .SetSchemaValue(StringTable.GetString2(201888), Me.chkShowDeskClerk.CheckState)
-                    AppState.LicenseSeats = Me.chkShowDeskClerk.CheckState
+                    AppState.ShowDeskClerk = Me.chkShowDeskClerk.CheckState
 
                     .SetSchemaValue(StringTable.GetString2(201892), Me.chkShowGuestSignature.CheckState)
                     AppState.ShowGuestSignature = Me.chkShowGuestSignature.CheckState

@@ -219,8 +219,8 @@ Public Class ReceiptReportForm2
             End If
             frI.FindTextObject(GetString2(334132), reportDocument1).Text = Format(invoice.DataTables(GetString2(334136)).Rows(0)(GetString2(334140)), AppState.ReportDateFormat) & GetString2(334144) & DateFormatting.FormatDateTime(CDate(invoice.DataTables(GetString2(334148)).Rows(0)(GetString2(334152))), True)
             frI.FindTextObject(GetString2(334156), reportDocument1).Text = Format(invoice.DataTables(GetString2(334160)).Rows(0)(GetString2(334164)), AppState.ReportDateFormat) & GetString2(334168) & DateFormatting.FormatDateTime(CDate(invoice.DataTables(GetString2(334172)).Rows(0)(GetString2(334176))), True)
-            ' With zero seats, four objects are hidden by setting their widths to 0.
-            If AppState.LicenseSeats = 0 Then
+            ' With ShowDeskClerk zero, four objects are hidden by setting their widths to 0.
+            If AppState.ShowDeskClerk = 0 Then
                 frI.FindTextObject(GetString2(334180), reportDocument1).Width = 0
                 frI.FindTextObject(GetString2(334184), reportDocument1).Width = 0
                 frI.FindFieldObject(GetString2(334188), reportDocument1).Width = 0

@@ -1024,7 +1024,7 @@ Public Class ReportViewerForm3
             ' A zero ShowGuestSignature also hides this object's border by making it transparent.
             rptReport.ReportDefinition.ReportObjects(StringTable.GetString2(327084)).Border.BorderColor = Color.Transparent
         End If
-        If AppState.LicenseSeats = 0 Then
+        If AppState.ShowDeskClerk = 0 Then
             reportData.Tables(StringTable.GetString2(327088)).Rows(0)(StringTable.GetString2(327092)) = ""
             reportData.Tables(StringTable.GetString2(327096)).Rows(0)(StringTable.GetString2(327100)) = ""
             controller.FindTextObject(StringTable.GetString2(327104), rptReport).Width = 0

@@ -1375,7 +1375,7 @@ Public Class ReportViewerForm4
                 rptDocument.ReportDefinition.ReportObjects(GetString(329976)).Border.BorderColor = Color.Transparent
             End If
 
-            If AppState.LicenseSeats = 0 Then
+            If AppState.ShowDeskClerk = 0 Then
                 dsReport.TableList(GetString(329980)).Rows(0).Item(GetString(329984)) = ""
                 dsReport.TableList(GetString(329988)).Rows(0).Item(GetString(329992)) = ""
                 objReport.FindTextObject(GetString(329996), rptDocument).ObjectFormat.EnableSuppress = True
