@@ -366,7 +366,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226212))
                             ShowDeskClerk = rdLoadINI(StringTable.GetString2(226216))
                         Case UCase(StringTable.GetString2(226220))
-                            ReminderDays = rdLoadINI(StringTable.GetString2(226224))
+                            ShowFolioNumber = rdLoadINI(StringTable.GetString2(226224))
                         Case UCase(StringTable.GetString2(226228))
                             ArchiveDays = rdLoadINI(StringTable.GetString2(226232))
                         Case UCase(StringTable.GetString2(226236))

@@ -174,7 +174,7 @@ Partial Module AppState
     Public IsTrialActive As Boolean
     Public TrialDays As Integer
     Public ShowGuestSignature As Integer
-    Public ReminderDays As Integer
+    Public ShowFolioNumber As Integer
     Public WarningDays As Integer
     Public AlertThreshold As Integer
     Public RetentionDays As Integer

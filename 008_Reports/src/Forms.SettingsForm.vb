@@ -212,7 +212,7 @@ Partial Public Class SettingsForm
                     AppState.ShowGuestSignature = Me.chkShowGuestSignature.CheckState
 
                     .SetSchemaValue(StringTable.GetString2(201896), Me.chkShowFolioNo.CheckState)
-                    AppState.ReminderDays = Me.chkShowFolioNo.CheckState
+                    AppState.ShowFolioNumber = Me.chkShowFolioNo.CheckState
 
                     .SetSchemaValue(StringTable.GetString2(201900), Me.chkShowBusinessSource.CheckState)
                     AppState.ArchiveDays = Me.chkShowBusinessSource.CheckState

@@ -209,7 +209,7 @@ Public Class ReceiptReportForm2
             AppState.SqlAdapter.Dispose()
             ' A zero setting clears the field and hides its text object by setting its width
             ' to 0.
-            If AppState.ReminderDays = 0 Then
+            If AppState.ShowFolioNumber = 0 Then
                 invoice.DataTables(GetString2(334112)).Rows(0)(GetString2(334116)) = ""
                 frI.FindTextObject(GetString2(334120), reportDocument1).Width = 0
             End If

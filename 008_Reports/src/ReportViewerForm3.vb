@@ -1015,7 +1015,7 @@ Public Class ReportViewerForm3
     Private Sub ApplyVisibility()
         ' A zero setting hides the item by setting its width to 0 and blanking its value,
         ' rather than by suppressing it. Rows(0) of each table must already exist.
-        If AppState.ReminderDays = 0 Then
+        If AppState.ShowFolioNumber = 0 Then
             reportData.Tables(StringTable.GetString2(327068)).Rows(0)(StringTable.GetString2(327072)) = ""
             controller.FindTextObject(StringTable.GetString2(327076), rptReport).Width = 0
         End If

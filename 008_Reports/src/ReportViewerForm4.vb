@@ -1363,7 +1363,7 @@ Public Class ReportViewerForm4
 
             ' Each zero setting blanks the matching data and hides its labels; a nonzero
             ' setting leaves them as loaded.
-            If AppState.ReminderDays = 0 Then
+            If AppState.ShowFolioNumber = 0 Then
                 dsReport.TableList(GetString(329960)).Rows(0).Item(GetString(329964)) = ""
                 objReport.FindTextObject(GetString(329968), rptDocument).ObjectFormat.EnableSuppress = True
             End If
