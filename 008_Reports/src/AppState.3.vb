@@ -368,7 +368,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226220))
                             ShowFolioNumber = rdLoadINI(StringTable.GetString2(226224))
                         Case UCase(StringTable.GetString2(226228))
-                            ArchiveDays = rdLoadINI(StringTable.GetString2(226232))
+                            ShowBusinessSource = rdLoadINI(StringTable.GetString2(226232))
                         Case UCase(StringTable.GetString2(226236))
                             CodeCount = rdLoadINI(StringTable.GetString2(226240))
                         Case UCase(StringTable.GetString2(226244))

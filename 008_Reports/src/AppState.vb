@@ -178,7 +178,7 @@ Partial Module AppState
     Public WarningDays As Integer
     Public AlertThreshold As Integer
     Public RetentionDays As Integer
-    Public ArchiveDays As Integer
+    Public ShowBusinessSource As Integer
     Public PurgeDays As Integer
     Public CurrentIndex As Integer = 0
     Public PreviousIndex As Integer = -1

@@ -215,7 +215,7 @@ Partial Public Class SettingsForm
                     AppState.ShowFolioNumber = Me.chkShowFolioNo.CheckState
 
                     .SetSchemaValue(StringTable.GetString2(201900), Me.chkShowBusinessSource.CheckState)
-                    AppState.ArchiveDays = Me.chkShowBusinessSource.CheckState
+                    AppState.ShowBusinessSource = Me.chkShowBusinessSource.CheckState
 
                     'version 4.0
                     If chkbtnCheckIn_RegForm.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
