@@ -169,7 +169,7 @@ Partial Module AppState
     Public UserSlots As Integer
     Public ActiveSessions As Integer
     Public SessionTimeout As Integer
-    Public IsMultiUser As Boolean
+    Public ShowCheckOutTime As Boolean
     Public ShowDeskClerk As Integer
     Public IsTrialActive As Boolean
     Public TrialDays As Integer

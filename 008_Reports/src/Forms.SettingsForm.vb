@@ -203,7 +203,7 @@ Partial Public Class SettingsForm
 
                     'Version 2.6
                     .SetSchemaValue(StringTable.GetString2(201884), Me.chkShowChkOutTime.CheckState)
-                    AppState.IsMultiUser = Me.chkShowChkOutTime.CheckState
+                    AppState.ShowCheckOutTime = Me.chkShowChkOutTime.CheckState
                     'Version 3.0
                     .SetSchemaValue(StringTable.GetString2(201888), Me.chkShowDeskClerk.CheckState)
                     AppState.ShowDeskClerk = Me.chkShowDeskClerk.CheckState
