@@ -173,7 +173,7 @@ Partial Friend Module AppState
             MinUsers = 0
             UserSlots = 0
             ActiveSessions = 0
-            SessionTimeout = 1
+            DefaultCopies = 1
             ' The scanner type is reset only in this mode, and it is read back from the registry
             ' later under the same condition. In the other mode it keeps its previous value.
             If Not AppSettings.ShowParameters Then
@@ -354,7 +354,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226164))
                             ActiveSessions = rdLoadINI(StringTable.GetString2(226168))
                         Case UCase(StringTable.GetString2(226172))
-                            SessionTimeout = rdLoadINI(StringTable.GetString2(226176))
+                            DefaultCopies = rdLoadINI(StringTable.GetString2(226176))
                         Case UCase(StringTable.GetString2(226180))
                             ReportName = rdLoadINI(StringTable.GetString2(226184))
                         Case UCase(StringTable.GetString2(226188))

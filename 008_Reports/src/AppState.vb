@@ -168,7 +168,7 @@ Partial Module AppState
     Public MinUsers As Integer
     Public UserSlots As Integer
     Public ActiveSessions As Integer
-    Public SessionTimeout As Integer
+    Public DefaultCopies As Integer
     Public ShowCheckOutTime As Boolean
     Public ShowDeskClerk As Integer
     Public IsTrialActive As Boolean

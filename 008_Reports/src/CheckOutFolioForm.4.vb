@@ -23,16 +23,16 @@ Partial Public Class CheckOutFolioForm
                 Case Is = 0
                     ' This call gets the raw strings. The calls below pass them through Val, so
                     ' non-numeric text becomes 0 there.
-                    _reportPrinter.InvokeExternalSecondary(_fieldValues(1), _fieldValues(89), _fieldValues(90), True, False, AppState.SessionTimeout)
+                    _reportPrinter.InvokeExternalSecondary(_fieldValues(1), _fieldValues(89), _fieldValues(90), True, False, AppState.DefaultCopies)
                 Case Is = 1
-                    _reportPrinter.InvokeExternalPrimary(Val(_fieldValues(1)), Val(_fieldValues(89)), Val(_fieldValues(90)), True, False, AppState.SessionTimeout)
+                    _reportPrinter.InvokeExternalPrimary(Val(_fieldValues(1)), Val(_fieldValues(89)), Val(_fieldValues(90)), True, False, AppState.DefaultCopies)
                 Case Is = 2
                     ' The date-only path drops the time parts. The hourly path combines each date
                     ' with its time picker.
                     If Not _isDateMode Then
-                        _reportPrinter.InvokeExternalWithDates(Val(_fieldValues(1)), Val(_fieldValues(89)), Val(_fieldValues(90)), dtpInDate.Value.Date, dtpOutDate.Value.Date, _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, _fieldValues(157), True, False, AppState.SessionTimeout)
+                        _reportPrinter.InvokeExternalWithDates(Val(_fieldValues(1)), Val(_fieldValues(89)), Val(_fieldValues(90)), dtpInDate.Value.Date, dtpOutDate.Value.Date, _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, _fieldValues(157), True, False, AppState.DefaultCopies)
                     Else 'Hourly Rate -------------------------
-                        _reportPrinter.InvokeExternalWithDates(Val(_fieldValues(1)), Val(_fieldValues(89)), Val(_fieldValues(90)), (DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), (DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, _fieldValues(157), True, False, AppState.SessionTimeout)
+                        _reportPrinter.InvokeExternalWithDates(Val(_fieldValues(1)), Val(_fieldValues(89)), Val(_fieldValues(90)), (DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), (DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), _discountRate, Val(_fieldValues(112)), Val(_fieldValues(111)), _isDateMode, _includeEmpty, _fieldValues(157), True, False, AppState.DefaultCopies)
                     End If
             End Select
         Catch ex As Exception

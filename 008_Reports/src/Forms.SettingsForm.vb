@@ -199,7 +199,7 @@ Partial Public Class SettingsForm
 
                     'Version 2.6
                     .SetSchemaValue(StringTable.GetString2(201880), Me.nduCopies.Value)
-                    AppState.SessionTimeout = Convert.ToInt32(nduCopies.Value)
+                    AppState.DefaultCopies = Convert.ToInt32(nduCopies.Value)
 
                     'Version 2.6
                     .SetSchemaValue(StringTable.GetString2(201884), Me.chkShowChkOutTime.CheckState)

@@ -39,23 +39,23 @@ Partial Public Class GuestFolioForm2
             ' Only session values 0, 1 and 2 do anything; any other value prints nothing.
             Select Case AppState.ActiveSessions
                 Case 0
-                    obclsHC.InvokeExternalSecondary(nGuestGroupMgrID, nBookingReceptionID, nRoomID, True, False, AppState.SessionTimeout)
+                    obclsHC.InvokeExternalSecondary(nGuestGroupMgrID, nBookingReceptionID, nRoomID, True, False, AppState.DefaultCopies)
                 Case 1
-                    obclsHC.InvokeExternalPrimary(nGuestGroupMgrID, nBookingReceptionID, nRoomID, True, False, AppState.SessionTimeout)
+                    obclsHC.InvokeExternalPrimary(nGuestGroupMgrID, nBookingReceptionID, nRoomID, True, False, AppState.DefaultCopies)
                 Case 2
                     ' Members (gcIsMember True) use the gcNew date and night columns, without
                     ' truncating the time. Non-members use the original columns with the time
                     ' dropped.
                     If nBookingReceptionID > 0 Or nGuestGroupMgrID > 0 Then
                         If Me.dgGroupMembers.SelectedRows(0).Cells("gcIsMember").Value = False Then
-                            obclsHC.InvokeExternalWithDates(nGuestGroupMgrID, nBookingReceptionID, nRoomID, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcInDate").Value).Date, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcOutDate").Value).Date, Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcNoOfNights").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcAdults").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcChildren").Value), Me.dgGroupMembers.SelectedRows(0).Cells("gcIsMember").Value, False, Me.dgGroupMembers.SelectedRows(0).Cells("gcIsTBGuest").Value, True, False, AppState.SessionTimeout)
+                            obclsHC.InvokeExternalWithDates(nGuestGroupMgrID, nBookingReceptionID, nRoomID, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcInDate").Value).Date, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcOutDate").Value).Date, Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcNoOfNights").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcAdults").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcChildren").Value), Me.dgGroupMembers.SelectedRows(0).Cells("gcIsMember").Value, False, Me.dgGroupMembers.SelectedRows(0).Cells("gcIsTBGuest").Value, True, False, AppState.DefaultCopies)
                         Else
-                            obclsHC.InvokeExternalWithDates(nGuestGroupMgrID, nBookingReceptionID, nRoomID, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcNewInDate").Value), CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcNewOutDate").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcNewNoOfNights").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcAdults").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcChildren").Value), Me.dgGroupMembers.SelectedRows(0).Cells("gcIsMember").Value, False, Me.dgGroupMembers.SelectedRows(0).Cells("gcIsTBGuest").Value, True, False, AppState.SessionTimeout)
+                            obclsHC.InvokeExternalWithDates(nGuestGroupMgrID, nBookingReceptionID, nRoomID, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcNewInDate").Value), CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcNewOutDate").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcNewNoOfNights").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcAdults").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcChildren").Value), Me.dgGroupMembers.SelectedRows(0).Cells("gcIsMember").Value, False, Me.dgGroupMembers.SelectedRows(0).Cells("gcIsTBGuest").Value, True, False, AppState.DefaultCopies)
                         End If
                     Else
                         ' With no positive id, the row is passed as a non-member whatever
                         ' gcIsMember holds.
-                        obclsHC.InvokeExternalWithDates(nGuestGroupMgrID, nBookingReceptionID, nRoomID, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcInDate").Value).Date, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcOutDate").Value).Date, Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcNoOfNights").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcAdults").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcChildren").Value), False, False, Me.dgGroupMembers.SelectedRows(0).Cells("gcIsTBGuest").Value, True, False, AppState.SessionTimeout)
+                        obclsHC.InvokeExternalWithDates(nGuestGroupMgrID, nBookingReceptionID, nRoomID, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcInDate").Value).Date, CDate(Me.dgGroupMembers.SelectedRows(0).Cells("gcOutDate").Value).Date, Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcNoOfNights").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcAdults").Value), Val(Me.dgGroupMembers.SelectedRows(0).Cells("gcChildren").Value), False, False, Me.dgGroupMembers.SelectedRows(0).Cells("gcIsTBGuest").Value, True, False, AppState.DefaultCopies)
                     End If
 
             End Select

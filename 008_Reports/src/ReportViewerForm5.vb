@@ -184,8 +184,8 @@ Public Class ReportViewerForm5
             If mPrintOnly Then
                 ' Crystal's PrintToPrinter takes a copy count, a collate flag, and a start and end
                 ' page; 0 and 0 print every page. The copy count is taken from
-                ' AppState.SessionTimeout as it stands.
-                mReportDocument.PrintToPrinter(AppState.SessionTimeout, True, 0, 0)
+                ' AppState.DefaultCopies as it stands.
+                mReportDocument.PrintToPrinter(AppState.DefaultCopies, True, 0, 0)
                 Me.Close()
                 Exit Sub
             End If

@@ -404,9 +404,9 @@ Partial Public Class ReportViewerForm6
 
             'Print Report 
             If printOnLoad = True Then
-                ' Copies come from AppState.SessionTimeout and collation is on; a start and end
+                ' Copies come from AppState.DefaultCopies and collation is on; a start and end
                 ' page of 0 prints every page.
-                reportDocument.PrintToPrinter(AppState.SessionTimeout, True, 0, 0)
+                reportDocument.PrintToPrinter(AppState.DefaultCopies, True, 0, 0)
                 Close()
 
             End If

@@ -19,15 +19,15 @@ Partial Public Class ReservationForm
             ' instead of checking in directly.
             Select Case AppState.ActiveSessions
                 Case 0
-                    _dataAccess.SelfCheckin(_primaryRateId, _reservationId, _tertiaryRateId, True, False, AppState.SessionTimeout)
+                    _dataAccess.SelfCheckin(_primaryRateId, _reservationId, _tertiaryRateId, True, False, AppState.DefaultCopies)
                 Case 1
-                    _dataAccess.FullCheckin(_primaryRateId, _reservationId, _tertiaryRateId, True, False, AppState.SessionTimeout)
+                    _dataAccess.FullCheckin(_primaryRateId, _reservationId, _tertiaryRateId, True, False, AppState.DefaultCopies)
                 Case 2
                     'check time/date variance and show prompt
                     If btnHourlyRental.Checked = ButtonCheckState.Checked Then
-                        _dataAccess.CheckTimeDateVariance(_primaryRateId, _reservationId, _tertiaryRateId, dtpInDate.Value.Date, dtpOutDate.Value.Date, Val(txtRatePeriod.Text), Val(FieldValues(112)), Val(FieldValues(111)), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), False, FieldValues(157), True, False, AppState.SessionTimeout)
+                        _dataAccess.CheckTimeDateVariance(_primaryRateId, _reservationId, _tertiaryRateId, dtpInDate.Value.Date, dtpOutDate.Value.Date, Val(txtRatePeriod.Text), Val(FieldValues(112)), Val(FieldValues(111)), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), False, FieldValues(157), True, False, AppState.DefaultCopies)
                     Else
-                        _dataAccess.CheckTimeDateVariance(_primaryRateId, _reservationId, _tertiaryRateId, CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), Val(txtRatePeriod.Text), Val(FieldValues(112)), Val(FieldValues(111)), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), False, FieldValues(157), True, False, AppState.SessionTimeout)
+                        _dataAccess.CheckTimeDateVariance(_primaryRateId, _reservationId, _tertiaryRateId, CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)), CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), Val(txtRatePeriod.Text), Val(FieldValues(112)), Val(FieldValues(111)), IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False), False, FieldValues(157), True, False, AppState.DefaultCopies)
                     End If
 
             End Select
