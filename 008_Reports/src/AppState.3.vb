@@ -605,7 +605,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(227056))
                             InputCount = rdLoadINI(StringTable.GetString2(227060))
                         Case UCase(StringTable.GetString2(227064))
-                            OutputCount = rdLoadINI(StringTable.GetString2(227068))
+                            CheckInFolioCopies = rdLoadINI(StringTable.GetString2(227068))
                         Case UCase(StringTable.GetString2(227072))
                             WarningCount = rdLoadINI(StringTable.GetString2(227076))
                         Case UCase(StringTable.GetString2(227080))

@@ -305,7 +305,7 @@ Partial Module AppState
     Public MaxValue As Double
     Public IsRangeValidated As Boolean = False
     Public InputCount As Integer = 0
-    Public OutputCount As Integer = 0
+    Public CheckInFolioCopies As Integer = 0
     Public WarningCount As Integer = 0
     Public InfoCount As Integer = 0
     Public IsVerbose As Boolean = False

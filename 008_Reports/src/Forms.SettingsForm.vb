@@ -181,7 +181,7 @@ Partial Public Class SettingsForm
                     ' The Decimal from the control goes to the store as it is, and AppState gets
                     ' it as Int32.
                     .SetSchemaValue(StringTable.GetString2(201856), nduCheckInFolio_Copies.Value)
-                    AppState.OutputCount = Convert.ToInt32(nduCheckInFolio_Copies.Value)
+                    AppState.CheckInFolioCopies = Convert.ToInt32(nduCheckInFolio_Copies.Value)
                     .SetSchemaValue(StringTable.GetString2(201860), nduCheckOutFolio_Copies.Value)
                     AppState.WarningCount = Convert.ToInt32(nduCheckOutFolio_Copies.Value)
 

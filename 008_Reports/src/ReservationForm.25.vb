@@ -24,9 +24,9 @@ Partial Class ReservationForm
 					Case 1, 3
 						Select Case AppState.MinUsers
 							Case 0
-								_dataAccess.InvokeExternalSecondary(_primaryRateId, 0, 0, True, False, AppState.OutputCount)
+								_dataAccess.InvokeExternalSecondary(_primaryRateId, 0, 0, True, False, AppState.CheckInFolioCopies)
 							Case 1
-								_dataAccess.InvokeExternalPrimary(_primaryRateId, 0, 0, True, False, AppState.OutputCount)
+								_dataAccess.InvokeExternalPrimary(_primaryRateId, 0, 0, True, False, AppState.CheckInFolioCopies)
 							Case 2
 								' Hourly rentals pass only the dates, dropping the times through
 								' .Date; otherwise date and time are merged. So the IIf flag is
@@ -39,14 +39,14 @@ Partial Class ReservationForm
 																			Val(FieldValues(111)),
 																			CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)),
 																			False, CBool(FieldValues(157)),
-																			True, False, AppState.OutputCount)
+																			True, False, AppState.CheckInFolioCopies)
 								Else
 									_dataAccess.InvokeExternalWithDates(_primaryRateId, 0, 0,
 																			CDate(DateFormatting.FormatDateRange(dtpInDate.Value, dtpInTime.Value)),
 																			CDate(DateFormatting.FormatDateRange(dtpOutDate.Value, dtpOutTime.Value)), Val(txtRatePeriod.Text),
 																						Val(FieldValues(112)),
 																						Val(FieldValues(111)),
-																						CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), False, CBool(FieldValues(157)), True, False, AppState.OutputCount)
+																						CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), False, CBool(FieldValues(157)), True, False, AppState.CheckInFolioCopies)
 								End If
 								' Focus moves on only after the date-based call, not after the
 								' Case 0 or Case 1 calls.
