@@ -607,7 +607,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(227064))
                             CheckInFolioCopies = rdLoadINI(StringTable.GetString2(227068))
                         Case UCase(StringTable.GetString2(227072))
-                            WarningCount = rdLoadINI(StringTable.GetString2(227076))
+                            CheckOutFolioCopies = rdLoadINI(StringTable.GetString2(227076))
                         Case UCase(StringTable.GetString2(227080))
                             ScannerModel = rdLoadINI(StringTable.GetString2(227084))
                         Case UCase(StringTable.GetString2(227088))

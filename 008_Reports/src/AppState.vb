@@ -306,7 +306,7 @@ Partial Module AppState
     Public IsRangeValidated As Boolean = False
     Public InputCount As Integer = 0
     Public CheckInFolioCopies As Integer = 0
-    Public WarningCount As Integer = 0
+    Public CheckOutFolioCopies As Integer = 0
     Public InfoCount As Integer = 0
     Public IsVerbose As Boolean = False
     Public IsDebugLogging As Boolean = False

@@ -128,11 +128,11 @@ Partial Public Class CheckOutFolioForm
                             ' same three keys through Val, which turns text that is not numeric
                             ' into 0.
                             _reportPrinter.InvokeExternalSecondary(_fieldValues(1), _fieldValues(89), _fieldValues(90), True, False,
-                                     AppState.WarningCount)
+                                     AppState.CheckOutFolioCopies)
                         Case 1
                             _reportPrinter.InvokeExternalPrimary(Val(_fieldValues(1)), Val(_fieldValues(89)), Val(_fieldValues(90)),
                                                            True, False,
-                                     AppState.WarningCount)
+                                     AppState.CheckOutFolioCopies)
                         Case 2
                             ' Outside date mode only the calendar dates are sent. In date mode the
                             ' date and time of each picker are combined, because an hourly stay
@@ -145,7 +145,7 @@ Partial Public Class CheckOutFolioForm
                                                            _discountRate,
                                                            Val(_fieldValues(112)),
                                                            Val(_fieldValues(111)), _isDateMode, _includeEmpty, _fieldValues(157),
-                                                           True, False, AppState.WarningCount)
+                                                           True, False, AppState.CheckOutFolioCopies)
                             Else
                                 _reportPrinter.InvokeExternalWithDates(Val(_fieldValues(1)), Val(_fieldValues(89)),
                                                            Val(_fieldValues(90)),
@@ -156,7 +156,7 @@ Partial Public Class CheckOutFolioForm
                                                            _discountRate,
                                                            Val(_fieldValues(112)),
                                                            Val(_fieldValues(111)), _isDateMode, _includeEmpty, _fieldValues(157),
-                                                           True, False, AppState.WarningCount)
+                                                           True, False, AppState.CheckOutFolioCopies)
                             End If
                     End Select
                 Case 4

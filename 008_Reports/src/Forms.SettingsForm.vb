@@ -183,7 +183,7 @@ Partial Public Class SettingsForm
                     .SetSchemaValue(StringTable.GetString2(201856), nduCheckInFolio_Copies.Value)
                     AppState.CheckInFolioCopies = Convert.ToInt32(nduCheckInFolio_Copies.Value)
                     .SetSchemaValue(StringTable.GetString2(201860), nduCheckOutFolio_Copies.Value)
-                    AppState.WarningCount = Convert.ToInt32(nduCheckOutFolio_Copies.Value)
+                    AppState.CheckOutFolioCopies = Convert.ToInt32(nduCheckOutFolio_Copies.Value)
 
                     .SetSchemaValue(StringTable.GetString2(201864), _AutoFolio)
                     AppState.MaxUsers = _AutoFolio
