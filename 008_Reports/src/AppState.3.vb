@@ -558,7 +558,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226904))
                             PageCount = rdLoadINI(StringTable.GetString2(226908))
                         Case UCase(StringTable.GetString2(226912))
-                            PageFooter = rdLoadINI(StringTable.GetString2(226916))
+                            ReservationCancelCcAddress = rdLoadINI(StringTable.GetString2(226916))
                         Case UCase(StringTable.GetString2(226920))
                             PageHeader = rdLoadINI(StringTable.GetString2(226924))
                         Case UCase(StringTable.GetString2(226928))

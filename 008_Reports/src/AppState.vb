@@ -189,7 +189,7 @@ Partial Module AppState
     Public RowCount As Integer
     Public PageSize As Integer
     Public PageHeader As String
-    Public PageFooter As String
+    Public ReservationCancelCcAddress As String
     Public IsPageBreak As Boolean = False
     Public FirstIndex As Integer = 0
     Public LastIndex As Integer = -1

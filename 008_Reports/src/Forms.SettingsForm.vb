@@ -340,7 +340,7 @@ Partial Public Class SettingsForm
                     .SetSchemaValue(StringTable.GetString2(202048), chkCancelResLetter.CheckState)
                     AppState.CancelResLetter = chkCancelResLetter.CheckState
                     .SetSchemaValue(StringTable.GetString2(202052), Trim(txtResCancelCCTo.Text))
-                    AppState.PageFooter = Trim(txtResCancelCCTo.Text)
+                    AppState.ReservationCancelCcAddress = Trim(txtResCancelCCTo.Text)
                     .SetSchemaValue(StringTable.GetString2(202056), Trim(txtBookingCancelCCTo.Text))
                     AppState.PageHeader = Trim(txtBookingCancelCCTo.Text)
                     .SetSchemaValue(StringTable.GetString2(202060), nduCloudScanIntervalTime.Value)

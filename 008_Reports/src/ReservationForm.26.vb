@@ -258,7 +258,7 @@ Partial Public Class ReservationForm
                                 If type <> 6 Then
                                     .CC = AppState.DateFormat
                                 Else 'condo 
-                                    .CC = AppState.PageFooter
+                                    .CC = AppState.ReservationCancelCcAddress
                                 End If
                             End If
                             If type <> 6 Then
@@ -402,7 +402,7 @@ Partial Public Class ReservationForm
                                 .ToAddress = sTODsip
                                 ' Land uses AppState.NumberFormat as CC for normal types and
                                 ' AppState.PageHeader for type 6. Condo uses DateFormat and
-                                ' PageFooter instead.
+                                ' ReservationCancelCcAddress instead.
                                 If type <> 6 Then
                                     .CC = AppState.NumberFormat
                                 Else 'condo 

@@ -90,7 +90,7 @@ Partial Public Class ReservationForm
                     If rqstTypeID <> 6 Then
                         errMessage = Trim(AppState.DateFormat)
                     Else
-                        errMessage = Trim(AppState.PageFooter)
+                        errMessage = Trim(AppState.ReservationCancelCcAddress)
                     End If
                 ElseIf _tertiaryRateId > 0 Then
                     If rqstTypeID <> 6 Then

@@ -223,7 +223,7 @@ Partial Public Class SettingsForm
             chkCancelBookingLetter.CheckState = AppState.RowCount
             chkCancelResLetter.CheckState = AppState.CancelResLetterState
             txtBookingCancelCCTo.Text = AppState.PageHeader
-            txtResCancelCCTo.Text = AppState.PageFooter
+            txtResCancelCCTo.Text = AppState.ReservationCancelCcAddress
             ''End Folio Printing Tab
 
             Call LoadDeviceOptions()
