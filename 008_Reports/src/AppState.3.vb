@@ -560,7 +560,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226912))
                             ReservationCancelCcAddress = rdLoadINI(StringTable.GetString2(226916))
                         Case UCase(StringTable.GetString2(226920))
-                            PageHeader = rdLoadINI(StringTable.GetString2(226924))
+                            BookingCancelCcAddress = rdLoadINI(StringTable.GetString2(226924))
                         Case UCase(StringTable.GetString2(226928))
                             PaddingValue = rdLoadINI(StringTable.GetString2(226932))
                         Case UCase(StringTable.GetString2(226936))

@@ -188,7 +188,7 @@ Partial Module AppState
     Public RowIndex As Integer = 0
     Public RowCount As Integer
     Public PageSize As Integer
-    Public PageHeader As String
+    Public BookingCancelCcAddress As String
     Public ReservationCancelCcAddress As String
     Public IsPageBreak As Boolean = False
     Public FirstIndex As Integer = 0

@@ -342,7 +342,7 @@ Partial Public Class SettingsForm
                     .SetSchemaValue(StringTable.GetString2(202052), Trim(txtResCancelCCTo.Text))
                     AppState.ReservationCancelCcAddress = Trim(txtResCancelCCTo.Text)
                     .SetSchemaValue(StringTable.GetString2(202056), Trim(txtBookingCancelCCTo.Text))
-                    AppState.PageHeader = Trim(txtBookingCancelCCTo.Text)
+                    AppState.BookingCancelCcAddress = Trim(txtBookingCancelCCTo.Text)
                     .SetSchemaValue(StringTable.GetString2(202060), nduCloudScanIntervalTime.Value)
                     AppState.RetryCount = Convert.ToInt32(nduCloudScanIntervalTime.Value)
 

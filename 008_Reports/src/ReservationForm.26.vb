@@ -401,12 +401,12 @@ Partial Public Class ReservationForm
                             Else
                                 .ToAddress = sTODsip
                                 ' Land uses AppState.NumberFormat as CC for normal types and
-                                ' AppState.PageHeader for type 6. Condo uses DateFormat and
+                                ' AppState.BookingCancelCcAddress for type 6. Condo uses DateFormat and
                                 ' ReservationCancelCcAddress instead.
                                 If type <> 6 Then
                                     .CC = AppState.NumberFormat
                                 Else 'condo 
-                                    .CC = AppState.PageHeader
+                                    .CC = AppState.BookingCancelCcAddress
                                 End If
                             End If
                             If type <> 6 Then

@@ -82,7 +82,7 @@ Partial Public Class ReservationForm
             End If
 
             ' Skipped for a negative rqstTypeID. The order is primary rate, then reservation, then
-            ' tertiary rate. Type 6 takes the page footer or header instead.
+            ' tertiary rate. Type 6 takes the ReservationCancelCcAddress or BookingCancelCcAddress instead.
             If errMessage = "" And rqstTypeID >= 0 Then
                 If _primaryRateId > 0 Then
                     errMessage = Trim(AppState.CheckInCcAddress)
@@ -96,7 +96,7 @@ Partial Public Class ReservationForm
                     If rqstTypeID <> 6 Then
                         errMessage = Trim(AppState.NumberFormat)
                     Else
-                        errMessage = Trim(AppState.PageHeader)
+                        errMessage = Trim(AppState.BookingCancelCcAddress)
                     End If
                 End If
                 If errMessage = "" Then Return False

@@ -222,7 +222,7 @@ Partial Public Class SettingsForm
             chkConfirmationBookingLetter.CheckState = AppState.SelectedIndex
             chkCancelBookingLetter.CheckState = AppState.RowCount
             chkCancelResLetter.CheckState = AppState.CancelResLetterState
-            txtBookingCancelCCTo.Text = AppState.PageHeader
+            txtBookingCancelCCTo.Text = AppState.BookingCancelCcAddress
             txtResCancelCCTo.Text = AppState.ReservationCancelCcAddress
             ''End Folio Printing Tab
 
