@@ -172,7 +172,7 @@ Partial Friend Module AppState
             MaxUsers = 4
             MinUsers = 0
             UserSlots = 0
-            ActiveSessions = 0
+            DefaultFolio = 0
             DefaultCopies = 1
             ' The scanner type is reset only in this mode, and it is read back from the registry
             ' later under the same condition. In the other mode it keeps its previous value.
@@ -352,7 +352,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226156))
                             UserSlots = rdLoadINI(StringTable.GetString2(226160))
                         Case UCase(StringTable.GetString2(226164))
-                            ActiveSessions = rdLoadINI(StringTable.GetString2(226168))
+                            DefaultFolio = rdLoadINI(StringTable.GetString2(226168))
                         Case UCase(StringTable.GetString2(226172))
                             DefaultCopies = rdLoadINI(StringTable.GetString2(226176))
                         Case UCase(StringTable.GetString2(226180))

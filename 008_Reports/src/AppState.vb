@@ -167,7 +167,7 @@ Partial Module AppState
     Public MaxUsers As Integer
     Public MinUsers As Integer
     Public UserSlots As Integer
-    Public ActiveSessions As Integer
+    Public DefaultFolio As Integer
     Public DefaultCopies As Integer
     Public ShowCheckOutTime As Boolean
     Public ShowDeskClerk As Integer

@@ -18,8 +18,8 @@ Partial Public Class CheckOutFolioForm
 
     Private Sub SubmitReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Try
-            ' Only session counts 0, 1 and 2 print. Any other value does nothing.
-            Select Case AppState.ActiveSessions
+            ' Only DefaultFolio values 0, 1 and 2 print. Any other value does nothing.
+            Select Case AppState.DefaultFolio
                 Case Is = 0
                     ' This call gets the raw strings. The calls below pass them through Val, so
                     ' non-numeric text becomes 0 there.

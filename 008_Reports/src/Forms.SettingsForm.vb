@@ -195,7 +195,7 @@ Partial Public Class SettingsForm
                     AppState.UserSlots = _selectedManual
 
                     .SetSchemaValue(StringTable.GetString2(201876), Me.cboDefaultFolio.SelectedIndex)
-                    AppState.ActiveSessions = Me.cboDefaultFolio.SelectedIndex
+                    AppState.DefaultFolio = Me.cboDefaultFolio.SelectedIndex
 
                     'Version 2.6
                     .SetSchemaValue(StringTable.GetString2(201880), Me.nduCopies.Value)

@@ -166,7 +166,7 @@ Partial Public Class GroupBookingForm
 
             ' The active-session count picks the entry point. Any value other than 0, 1 or 2 does
             ' nothing.
-            Select Case AppState.ActiveSessions
+            Select Case AppState.DefaultFolio
                 Case 0
                     scheduler.InvokeExternalSecondary(memberId, bookingId, unitId, True, False, AppState.DefaultCopies)
                 Case 1

@@ -37,7 +37,7 @@ Partial Public Class GuestFolioForm2
             nRoomID = IIf(IsDBNull(Me.dgGroupMembers.SelectedRows(0).Cells("gcRoomID").Value), -1, Me.dgGroupMembers.SelectedRows(0).Cells("gcRoomID").Value)
 
             ' Only session values 0, 1 and 2 do anything; any other value prints nothing.
-            Select Case AppState.ActiveSessions
+            Select Case AppState.DefaultFolio
                 Case 0
                     obclsHC.InvokeExternalSecondary(nGuestGroupMgrID, nBookingReceptionID, nRoomID, True, False, AppState.DefaultCopies)
                 Case 1

@@ -17,7 +17,7 @@ Partial Public Class ReservationForm
             ' Only session counts 0, 1 and 2 do anything; any other value returns after the
             ' confirmation with no check-in call. Case 2 checks the time and date variance
             ' instead of checking in directly.
-            Select Case AppState.ActiveSessions
+            Select Case AppState.DefaultFolio
                 Case 0
                     _dataAccess.SelfCheckin(_primaryRateId, _reservationId, _tertiaryRateId, True, False, AppState.DefaultCopies)
                 Case 1

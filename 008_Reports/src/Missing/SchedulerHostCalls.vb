@@ -1,6 +1,6 @@
 ' SchedulerHost's reports under the names ReservationForm calls. Each runs the routine that
 ' CheckOutFolioForm reaches from the same menu entry (kcmFolio, kcmFolio2, kcmFolioRegistrationForm,
-' kcmPaymentReport, kcmOtherChargesReport) and from the same ActiveSessions cases.
+' kcmPaymentReport, kcmOtherChargesReport) and from the same DefaultFolio cases.
 Partial Public Class SchedulerHost
 
     Public Sub Folio(ByVal eventId As Integer, ByVal programEventId As Integer, ByVal areaEventEventId As Integer, ByVal isInitial As Boolean, Optional ByVal isReactive As Boolean = False, Optional ByVal jobCountId As Integer = 1)
