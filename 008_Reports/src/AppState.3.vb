@@ -546,7 +546,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226856))
                             PreviousIndex = rdLoadINI(StringTable.GetString2(226860))
                         Case UCase(StringTable.GetString2(226864))
-                            PurgeDays = rdLoadINI(StringTable.GetString2(226868))
+                            BookingCopies = rdLoadINI(StringTable.GetString2(226868))
                         Case UCase(StringTable.GetString2(226872))
                             StartIndex = rdLoadINI(StringTable.GetString2(226876))
                         Case UCase(StringTable.GetString2(226880))

@@ -179,7 +179,7 @@ Partial Module AppState
     Public AlertThreshold As Integer
     Public RetentionDays As Integer
     Public ShowBusinessSource As Integer
-    Public PurgeDays As Integer
+    Public BookingCopies As Integer
     Public CurrentIndex As Integer = 0
     Public PreviousIndex As Integer = -1
     Public SelectedIndex As Integer

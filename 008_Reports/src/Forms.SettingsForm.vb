@@ -316,9 +316,9 @@ Partial Public Class SettingsForm
                         .SetSchemaValue(StringTable.GetString2(202020), 0)
                     End If
                     ' Val turns the control value into a Double before it is assigned to
-                    ' PurgeDays.
+                    ' BookingCopies.
                     .SetSchemaValue(StringTable.GetString2(202024), Me.nudBooking.Value)
-                    AppState.PurgeDays = Val(nudBooking.Value)
+                    AppState.BookingCopies = Val(nudBooking.Value)
                     AppState.RowIndex = IIf(Me.chkbtnBookingPrintAdd.Checked = True, 1, 0)
                     AppState.PreviousIndex = cboFolio_BookingPrintAdd.SelectedIndex
 

@@ -100,9 +100,9 @@ Partial Class ReservationForm
 			If _tertiaryRateId > 0 AndAlso AppState.RowIndex <> 0 Then
 				Select Case AppState.PreviousIndex
 					Case 0
-						_dataAccess.InvokeExternalSecondary(0, 0, _tertiaryRateId, True, False, AppState.PurgeDays)
+						_dataAccess.InvokeExternalSecondary(0, 0, _tertiaryRateId, True, False, AppState.BookingCopies)
 					Case 1
-						_dataAccess.InvokeExternalPrimary(0, 0, _tertiaryRateId, True, False, AppState.PurgeDays)
+						_dataAccess.InvokeExternalPrimary(0, 0, _tertiaryRateId, True, False, AppState.BookingCopies)
 					Case 2
 						If btnHourlyRental.Checked = ButtonCheckState.Checked Then
 							_dataAccess.InvokeExternalWithDates(0, 0, _tertiaryRateId,
@@ -111,7 +111,7 @@ Partial Class ReservationForm
 																Val(FieldValues(112)),
 																Val(FieldValues(111)), CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)),
 																False, CBool(FieldValues(157)),
-																True, False, AppState.PurgeDays)
+																True, False, AppState.BookingCopies)
 
 						Else
 							_dataAccess.InvokeExternalWithDates(0, 0, _tertiaryRateId,
@@ -121,7 +121,7 @@ Partial Class ReservationForm
 																Val(FieldValues(112)),
 																Val(FieldValues(111)),
 																CBool(IIf(btnHourlyRental.Checked = ButtonCheckState.Unchecked, True, False)), False, CBool(FieldValues(157)),
-																True, False, AppState.PurgeDays)
+																True, False, AppState.BookingCopies)
 						End If
 						My.Forms.SelectNextControlOnActiveChild(Nothing)
 				End Select
