@@ -459,7 +459,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226560))
                             CursorAnchor = rdLoadINI(StringTable.GetString2(226564))
                         Case UCase(StringTable.GetString2(226568))
-                            RetentionDays = rdLoadINI(StringTable.GetString2(226572))
+                            PrintConfirmation = rdLoadINI(StringTable.GetString2(226572))
                         Case UCase(StringTable.GetString2(226576))
                             CodeSource = rdLoadINI(StringTable.GetString2(226580))
                         Case UCase(StringTable.GetString2(226584))

@@ -177,7 +177,7 @@ Partial Module AppState
     Public ShowFolioNumber As Integer
     Public WarningDays As Integer
     Public AlertThreshold As Integer
-    Public RetentionDays As Integer
+    Public PrintConfirmation As Integer
     Public ShowBusinessSource As Integer
     Public BookingCopies As Integer
     Public CurrentIndex As Integer = 0

@@ -367,14 +367,14 @@ Partial Public Class ReservationForm
 
                                 ' The e-mail goes out when either setting is 1. With a pending
                                 ' note it also needs Padding = 1. The second argument is True only
-                                ' when RetentionDays = 1.
-                                If AppState.CursorIndex = 1 Or AppState.RetentionDays = 1 Then
+                                ' when PrintConfirmation = 1.
+                                If AppState.CursorIndex = 1 Or AppState.PrintConfirmation = 1 Then
                                     If _pendingNote <> "" Then
                                         If AppState.PaddingValue = 1 Then
-                                            SendReservationEmail(AppState.CursorAnchor, CBool(IIf(AppState.RetentionDays = 1, True, False)))
+                                            SendReservationEmail(AppState.CursorAnchor, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))
                                         End If
                                     Else
-                                        SendReservationEmail(AppState.CursorAnchor, CBool(IIf(AppState.RetentionDays = 1, True, False)))
+                                        SendReservationEmail(AppState.CursorAnchor, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))
                                     End If
                                 End If
 

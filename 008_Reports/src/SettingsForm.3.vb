@@ -197,7 +197,7 @@ Partial Public Class SettingsForm
                 cboFolio_ReservationMailAdd.SelectedIndex = 0
             End If
             ' Numeric states map onto CheckState as 0 Unchecked, 1 Checked and 2 Indeterminate.
-            chkConfirmation.CheckState = AppState.RetentionDays
+            chkConfirmation.CheckState = AppState.PrintConfirmation
             chkOnlineReservation.CheckState = AppState.PaddingValue
 
             If .GetSchemaValue(Resources2.StringTable.GetString2(201648)) = 1 Then
