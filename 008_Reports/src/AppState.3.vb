@@ -169,7 +169,7 @@ Partial Friend Module AppState
             LastCode = ""
             ' Default user limit of 4 and session timeout of 1 apply when the table has no
             ' matching rows.
-            MaxUsers = 4
+            AutoFolioPrint = 4
             MinUsers = 0
             UserSlots = 0
             DefaultFolio = 0
@@ -346,7 +346,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226132))
                             LastCode = rdLoadINI(StringTable.GetString2(226136))
                         Case UCase(StringTable.GetString2(226140))
-                            MaxUsers = rdLoadINI(StringTable.GetString2(226144))
+                            AutoFolioPrint = rdLoadINI(StringTable.GetString2(226144))
                         Case UCase(StringTable.GetString2(226148))
                             MinUsers = rdLoadINI(StringTable.GetString2(226152))
                         Case UCase(StringTable.GetString2(226156))

@@ -164,7 +164,7 @@ Partial Module AppState
     Public IsConfigLoaded As Boolean
     Public ConfigFile As String
     Public IsNetworkSite As Boolean
-    Public MaxUsers As Integer
+    Public AutoFolioPrint As Integer
     Public MinUsers As Integer
     Public UserSlots As Integer
     Public DefaultFolio As Integer

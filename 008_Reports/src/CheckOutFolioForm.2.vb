@@ -117,9 +117,9 @@ Partial Public Class CheckOutFolioForm
 
     Private Sub PostFolioCharges()
         Try
-            ' Charges are posted only when MaxUsers is 2 or 3 and UserSlots is 0, 1 or 2. Case 4
+            ' Charges are posted only when AutoFolioPrint is 2 or 3 and UserSlots is 0, 1 or 2. Case 4
             ' and every other value post nothing, and nothing reports it.
-            Select Case AppState.MaxUsers
+            Select Case AppState.AutoFolioPrint
                 Case 2, 3
 
                     Select Case AppState.UserSlots

@@ -186,7 +186,7 @@ Partial Public Class SettingsForm
                     AppState.CheckOutFolioCopies = Convert.ToInt32(nduCheckOutFolio_Copies.Value)
 
                     .SetSchemaValue(StringTable.GetString2(201864), _AutoFolio)
-                    AppState.MaxUsers = _AutoFolio
+                    AppState.AutoFolioPrint = _AutoFolio
 
                     .SetSchemaValue(StringTable.GetString2(201868), _SelectedAuto)
                     AppState.MinUsers = _SelectedAuto

@@ -20,7 +20,7 @@ Partial Class ReservationForm
 			' the reservation and tertiary paths run only when the id is zero or bskipverify is
 			' True.
 			If _primaryRateId > 0 And (Not bskipverify) Then
-				Select Case AppState.MaxUsers
+				Select Case AppState.AutoFolioPrint
 					Case 1, 3
 						Select Case AppState.MinUsers
 							Case 0
@@ -55,7 +55,7 @@ Partial Class ReservationForm
 					Case 2
 					Case 4
 				End Select
-				' Runs for every MaxUsers value, including 2 and 4, which compute no charges.
+				' Runs for every AutoFolioPrint value, including 2 and 4, which compute no charges.
 				If AppState.IsTrialActive Then
 					_dataAccess.RunExternalWithText(_primaryRateId, 0, 0, AppState.PrinterQueue, True, False)
 				End If

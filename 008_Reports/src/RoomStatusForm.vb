@@ -188,11 +188,11 @@ Partial Public Class RoomStatusForm
         Dim clsPrint As SchedulerHost
         Try
             clsPrint = New SchedulerHost
-            ' Only MaxUsers 2 or 3 print anything, and then only for UserSlots 0, 1 or 2. Any
+            ' Only AutoFolioPrint 2 or 3 print anything, and then only for UserSlots 0, 1 or 2. Any
             ' other value does nothing. This reads the dictionary filled by the latest
             ' Get_Arrival_Info, so it must run after that call for the same row. An empty or
             ' non-numeric entry makes CInt or CDate throw, which lands in the Catch.
-            Select Case AppState.MaxUsers
+            Select Case AppState.AutoFolioPrint
                 Case 2, 3
                     Select Case AppState.UserSlots
                         Case 0
