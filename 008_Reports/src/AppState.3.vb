@@ -170,7 +170,7 @@ Partial Friend Module AppState
             ' Default user limit of 4 and session timeout of 1 apply when the table has no
             ' matching rows.
             AutoFolioPrint = 4
-            MinUsers = 0
+            CheckInFolio = 0
             UserSlots = 0
             DefaultFolio = 0
             DefaultCopies = 1
@@ -348,7 +348,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226140))
                             AutoFolioPrint = rdLoadINI(StringTable.GetString2(226144))
                         Case UCase(StringTable.GetString2(226148))
-                            MinUsers = rdLoadINI(StringTable.GetString2(226152))
+                            CheckInFolio = rdLoadINI(StringTable.GetString2(226152))
                         Case UCase(StringTable.GetString2(226156))
                             UserSlots = rdLoadINI(StringTable.GetString2(226160))
                         Case UCase(StringTable.GetString2(226164))

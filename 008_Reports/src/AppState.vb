@@ -165,7 +165,7 @@ Partial Module AppState
     Public ConfigFile As String
     Public IsNetworkSite As Boolean
     Public AutoFolioPrint As Integer
-    Public MinUsers As Integer
+    Public CheckInFolio As Integer
     Public UserSlots As Integer
     Public DefaultFolio As Integer
     Public DefaultCopies As Integer

@@ -189,7 +189,7 @@ Partial Public Class SettingsForm
                     AppState.AutoFolioPrint = _AutoFolio
 
                     .SetSchemaValue(StringTable.GetString2(201868), _SelectedAuto)
-                    AppState.MinUsers = _SelectedAuto
+                    AppState.CheckInFolio = _SelectedAuto
 
                     .SetSchemaValue(StringTable.GetString2(201872), _selectedManual)
                     AppState.UserSlots = _selectedManual

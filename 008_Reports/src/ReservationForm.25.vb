@@ -22,7 +22,7 @@ Partial Class ReservationForm
 			If _primaryRateId > 0 And (Not bskipverify) Then
 				Select Case AppState.AutoFolioPrint
 					Case 1, 3
-						Select Case AppState.MinUsers
+						Select Case AppState.CheckInFolio
 							Case 0
 								_dataAccess.InvokeExternalSecondary(_primaryRateId, 0, 0, True, False, AppState.CheckInFolioCopies)
 							Case 1
