@@ -171,7 +171,7 @@ Partial Friend Module AppState
             ' matching rows.
             AutoFolioPrint = 4
             CheckInFolio = 0
-            UserSlots = 0
+            CheckOutFolio = 0
             DefaultFolio = 0
             DefaultCopies = 1
             ' The scanner type is reset only in this mode, and it is read back from the registry
@@ -350,7 +350,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226148))
                             CheckInFolio = rdLoadINI(StringTable.GetString2(226152))
                         Case UCase(StringTable.GetString2(226156))
-                            UserSlots = rdLoadINI(StringTable.GetString2(226160))
+                            CheckOutFolio = rdLoadINI(StringTable.GetString2(226160))
                         Case UCase(StringTable.GetString2(226164))
                             DefaultFolio = rdLoadINI(StringTable.GetString2(226168))
                         Case UCase(StringTable.GetString2(226172))

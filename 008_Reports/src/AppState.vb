@@ -166,7 +166,7 @@ Partial Module AppState
     Public IsNetworkSite As Boolean
     Public AutoFolioPrint As Integer
     Public CheckInFolio As Integer
-    Public UserSlots As Integer
+    Public CheckOutFolio As Integer
     Public DefaultFolio As Integer
     Public DefaultCopies As Integer
     Public ShowCheckOutTime As Boolean

@@ -117,12 +117,12 @@ Partial Public Class CheckOutFolioForm
 
     Private Sub PostFolioCharges()
         Try
-            ' Charges are posted only when AutoFolioPrint is 2 or 3 and UserSlots is 0, 1 or 2. Case 4
+            ' Charges are posted only when AutoFolioPrint is 2 or 3 and CheckOutFolio is 0, 1 or 2. Case 4
             ' and every other value post nothing, and nothing reports it.
             Select Case AppState.AutoFolioPrint
                 Case 2, 3
 
-                    Select Case AppState.UserSlots
+                    Select Case AppState.CheckOutFolio
                         Case 0
                             ' Slot 0 passes the raw text from the dictionary. Slot 1 passes the
                             ' same three keys through Val, which turns text that is not numeric

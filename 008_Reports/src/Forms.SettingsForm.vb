@@ -192,7 +192,7 @@ Partial Public Class SettingsForm
                     AppState.CheckInFolio = _SelectedAuto
 
                     .SetSchemaValue(StringTable.GetString2(201872), _selectedManual)
-                    AppState.UserSlots = _selectedManual
+                    AppState.CheckOutFolio = _selectedManual
 
                     .SetSchemaValue(StringTable.GetString2(201876), Me.cboDefaultFolio.SelectedIndex)
                     AppState.DefaultFolio = Me.cboDefaultFolio.SelectedIndex

@@ -188,13 +188,13 @@ Partial Public Class RoomStatusForm
         Dim clsPrint As SchedulerHost
         Try
             clsPrint = New SchedulerHost
-            ' Only AutoFolioPrint 2 or 3 print anything, and then only for UserSlots 0, 1 or 2. Any
+            ' Only AutoFolioPrint 2 or 3 print anything, and then only for CheckOutFolio 0, 1 or 2. Any
             ' other value does nothing. This reads the dictionary filled by the latest
             ' Get_Arrival_Info, so it must run after that call for the same row. An empty or
             ' non-numeric entry makes CInt or CDate throw, which lands in the Catch.
             Select Case AppState.AutoFolioPrint
                 Case 2, 3
-                    Select Case AppState.UserSlots
+                    Select Case AppState.CheckOutFolio
                         Case 0
                             clsPrint.InvokeExternalSecondary(CInt(dicArrivalInfo(1)), CInt(dicArrivalInfo(89)), _
                                                         CInt(dicArrivalInfo(90)), True, False, 1)
