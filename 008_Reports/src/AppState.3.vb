@@ -188,7 +188,7 @@ Partial Friend Module AppState
             IsContactVerified = False
             IsContactActive = False
             IsCodePrefixed = False
-            IsMapLoaded = False
+            ShowPlanType = False
             IsMapDirty = False
             IsMapReadOnly = False
             IsAlertSound = False
@@ -631,7 +631,7 @@ Partial Friend Module AppState
                                 IsLogEnabled = False
                             End If
                         Case UCase(StringTable.GetString2(227120))
-                            IsMapLoaded = IIf(Val(rdLoadINI(StringTable.GetString2(227124))) = 0, False, True)
+                            ShowPlanType = IIf(Val(rdLoadINI(StringTable.GetString2(227124))) = 0, False, True)
                         Case UCase(StringTable.GetString2(227128))
                             IsInitialized = IIf(rdLoadINI(StringTable.GetString2(227132)) = 1, True, False)
                         Case UCase(StringTable.GetString2(227136))

@@ -314,7 +314,7 @@ Partial Module AppState
     Public IsLogEnabled As Boolean = False
     Public LabelMap As Dictionary(Of Integer, String)
     Public IndexMap As Dictionary(Of Integer, Integer)
-    Public IsMapLoaded As Boolean = False
+    Public ShowPlanType As Boolean = False
     Public IsMapDirty As Boolean = False
     Public IsMapReadOnly As Boolean = False
     Public IsMapEditable As Boolean = True

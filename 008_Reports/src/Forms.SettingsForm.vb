@@ -256,7 +256,7 @@ Partial Public Class SettingsForm
                     AppState.DisplayDeletedCardPayment = chkDisplayDeletedCardPayment.Checked
 
                     .SetSchemaValue(StringTable.GetString2(201944), IIf(Me.chkShowPlanType.Checked = True, 1, 0))
-                    AppState.IsMapLoaded = chkShowPlanType.Checked
+                    AppState.ShowPlanType = chkShowPlanType.Checked
 
                     If chkbtnReservationAdd.Checked = True Then
                         ThemeOptions.SetSchemaValue(StringTable.GetString2(201948), 1)

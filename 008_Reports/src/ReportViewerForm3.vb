@@ -212,7 +212,7 @@ Public Class ReportViewerForm3
             ' that follow, unlike the Load* steps, which report and carry on.
             ApplyVisibility()
             SetNoticeTexts()
-            If AppState.IsMapLoaded Then
+            If AppState.ShowPlanType Then
                 lookupText = ""
                 ' Lookup kinds 1, 2 and 3 follow the index order. With no positive index the
                 ' lookup text stays empty and only the email and separator print.
