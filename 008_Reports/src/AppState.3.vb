@@ -457,7 +457,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226552))
                             CursorIndex = rdLoadINI(StringTable.GetString2(226556))
                         Case UCase(StringTable.GetString2(226560))
-                            CursorAnchor = rdLoadINI(StringTable.GetString2(226564))
+                            ReservationMailFolio = rdLoadINI(StringTable.GetString2(226564))
                         Case UCase(StringTable.GetString2(226568))
                             PrintConfirmation = rdLoadINI(StringTable.GetString2(226572))
                         Case UCase(StringTable.GetString2(226576))

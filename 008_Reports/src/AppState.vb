@@ -196,7 +196,7 @@ Partial Module AppState
     Public SelectionStart As Integer = 0
     Public SelectionEnd As Integer = -1
     Public CursorIndex As Integer = 0
-    Public CursorAnchor As Integer = -1
+    Public ReservationMailFolio As Integer = -1
     Public WorkingYear As Integer
     Public CloudScannerType As Integer
     Public IsScannerRegistered As Boolean

@@ -282,13 +282,13 @@ Partial Public Class SettingsForm
                     End If
 
                     If chkbtnReservationMailAdd.Checked = True Then
-                        AppState.CursorAnchor = cboFolio_ReservationMailAdd.SelectedIndex
+                        AppState.ReservationMailFolio = cboFolio_ReservationMailAdd.SelectedIndex
                         ThemeOptions.SetSchemaValue(StringTable.GetString2(201976), cboFolio_ReservationMailAdd.SelectedIndex)
                     Else
                         .SetSchemaValue(StringTable.GetString2(201980), 0)
                         ' -1 marks the reservation mail template as off in AppState. The store
                         ' gets 0.
-                        AppState.CursorAnchor = -1
+                        AppState.ReservationMailFolio = -1
                     End If
 
                     .SetSchemaValue(StringTable.GetString2(201984), Trim(txtBookingCCTo.Text))

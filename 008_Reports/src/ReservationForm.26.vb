@@ -278,11 +278,11 @@ Partial Public Class ReservationForm
                     ' The summary email is sent after the per-type email, even when that email was
                     ' skipped because its file was missing.
                     If bPrint = True Then
-                        ' When no recipient resolved and AppState.CursorAnchor is negative,
+                        ' When no recipient resolved and AppState.ReservationMailFolio is negative,
                         ' resolution is retried with type 0. If the recipient is still blank, the
                         ' method returns without sending the summary, and Finally still resets
                         ' _isDirty.
-                        If sTODsip.Trim = "" And AppState.CursorAnchor < 0 Then
+                        If sTODsip.Trim = "" And AppState.ReservationMailFolio < 0 Then
                             TryResolveEmail(sTODsip, 0)
                             If sTODsip.Trim = "" Then
                                 Exit Sub
@@ -425,7 +425,7 @@ Partial Public Class ReservationForm
                     End If
                     If bPrint = True Then
                         ' The land summary checks AppState.EndIndex where the condo summary checks
-                        ' AppState.CursorAnchor. The retry and the silent return work the same
+                        ' AppState.ReservationMailFolio. The retry and the silent return work the same
                         ' way.
                         If sTODsip.Trim = "" And AppState.EndIndex < 0 Then
                             TryResolveEmail(sTODsip, 0)

@@ -371,10 +371,10 @@ Partial Public Class ReservationForm
                                 If AppState.CursorIndex = 1 Or AppState.PrintConfirmation = 1 Then
                                     If _pendingNote <> "" Then
                                         If AppState.PaddingValue = 1 Then
-                                            SendReservationEmail(AppState.CursorAnchor, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))
+                                            SendReservationEmail(AppState.ReservationMailFolio, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))
                                         End If
                                     Else
-                                        SendReservationEmail(AppState.CursorAnchor, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))
+                                        SendReservationEmail(AppState.ReservationMailFolio, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))
                                     End If
                                 End If
 

@@ -191,7 +191,7 @@ Partial Public Class SettingsForm
                 chkbtnReservationMailAdd.Checked = True
                 ' A stored -1 is mapped to 0 so that the first folio is shown instead of no
                 ' selection.
-                cboFolio_ReservationMailAdd.SelectedIndex = IIf(AppState.CursorAnchor = -1, 0, AppState.CursorAnchor)
+                cboFolio_ReservationMailAdd.SelectedIndex = IIf(AppState.ReservationMailFolio = -1, 0, AppState.ReservationMailFolio)
             Else
                 chkbtnReservationMailAdd.Checked = False
                 cboFolio_ReservationMailAdd.SelectedIndex = 0
