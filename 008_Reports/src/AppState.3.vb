@@ -455,7 +455,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226544))
                             WarningDays = rdLoadINI(StringTable.GetString2(226548))
                         Case UCase(StringTable.GetString2(226552))
-                            CursorIndex = rdLoadINI(StringTable.GetString2(226556))
+                            MailOnReservationAdd = rdLoadINI(StringTable.GetString2(226556))
                         Case UCase(StringTable.GetString2(226560))
                             ReservationMailFolio = rdLoadINI(StringTable.GetString2(226564))
                         Case UCase(StringTable.GetString2(226568))

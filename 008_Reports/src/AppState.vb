@@ -195,7 +195,7 @@ Partial Module AppState
     Public LastIndex As Integer = -1
     Public SelectionStart As Integer = 0
     Public SelectionEnd As Integer = -1
-    Public CursorIndex As Integer = 0
+    Public MailOnReservationAdd As Integer = 0
     Public ReservationMailFolio As Integer = -1
     Public WorkingYear As Integer
     Public CloudScannerType As Integer

@@ -303,7 +303,7 @@ Partial Public Class SettingsForm
                     .SetSchemaValue(StringTable.GetString2(201996), chkConfirmationBookingLetter.CheckState)
                     .SetSchemaValue(StringTable.GetString2(202000), chkConfirmation.CheckState)
                     AppState.PrintConfirmation = chkConfirmation.CheckState
-                    AppState.CursorIndex = IIf(Me.chkbtnReservationMailAdd.Checked = True, 1, 0)
+                    AppState.MailOnReservationAdd = IIf(Me.chkbtnReservationMailAdd.Checked = True, 1, 0)
                     .SetSchemaValue(StringTable.GetString2(202004), chkOnlineReservation.CheckState)
                     AppState.PaddingValue = chkOnlineReservation.CheckState
 

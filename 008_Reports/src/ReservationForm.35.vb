@@ -368,7 +368,7 @@ Partial Public Class ReservationForm
                                 ' The e-mail goes out when either setting is 1. With a pending
                                 ' note it also needs Padding = 1. The second argument is True only
                                 ' when PrintConfirmation = 1.
-                                If AppState.CursorIndex = 1 Or AppState.PrintConfirmation = 1 Then
+                                If AppState.MailOnReservationAdd = 1 Or AppState.PrintConfirmation = 1 Then
                                     If _pendingNote <> "" Then
                                         If AppState.PaddingValue = 1 Then
                                             SendReservationEmail(AppState.ReservationMailFolio, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))

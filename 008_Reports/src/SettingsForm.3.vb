@@ -187,7 +187,7 @@ Partial Public Class SettingsForm
             nduReservation.Value = .GetSchemaValue(Resources2.StringTable.GetString2(201644))
             ' A stored 0 is raised to 1 copy. For example, 0 becomes 1, and 3 stays 3.
             If Trim(nduReservation.Value) = 0 Then nduReservation.Value = 1
-            If AppState.CursorIndex = 1 Then
+            If AppState.MailOnReservationAdd = 1 Then
                 chkbtnReservationMailAdd.Checked = True
                 ' A stored -1 is mapped to 0 so that the first folio is shown instead of no
                 ' selection.
