@@ -271,7 +271,7 @@ Partial Module AppState
 
         Try
 
-            Dim folder As String = ScreenshotFolder & "\Snapshots\"
+            Dim folder As String = AppDataFolder & "\Snapshots\"
 
             If Not Directory.Exists(folder) Then
                 Directory.CreateDirectory(folder)

@@ -103,7 +103,7 @@ Partial Friend Module AppState
                 objCommon = Nothing
             End If
 
-            ServerHost = ScreenshotFolder & StringTable.GetString2(225664)
+            ServerHost = AppDataFolder & StringTable.GetString2(225664)
 
             ' Defaults are reset before the option rows are read, so any option absent from the
             ' table falls back to these values on every call. Fields not listed here, such as
@@ -841,7 +841,7 @@ Partial Friend Module AppState
             End If
 
             If osRegistry.GetValue(StringTable.GetString2(227464)) Is Nothing Then
-                CardScannerFolder = ScreenshotFolder
+                CardScannerFolder = AppDataFolder
             Else
                 CardScannerFolder = CStr(osRegistry.GetValue(StringTable.GetString2(227468)))
             End If
@@ -857,20 +857,20 @@ Partial Friend Module AppState
             End If
 
             ' Unlike the folder above, a blank or whitespace-only registry value also falls back
-            ' to ScreenshotFolder.
+            ' to AppDataFolder.
             If osRegistry.GetValue(StringTable.GetString2(227480)) Is Nothing Then
-                GuestImageFolder = ScreenshotFolder
+                GuestImageFolder = AppDataFolder
             Else
-                GuestImageFolder = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227484)).ToString()) = "", ScreenshotFolder, osRegistry.GetValue(StringTable.GetString2(227488)).ToString())
+                GuestImageFolder = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227484)).ToString()) = "", AppDataFolder, osRegistry.GetValue(StringTable.GetString2(227488)).ToString())
             End If
             If Not Directory.Exists(GuestImageFolder) Then
                 Directory.CreateDirectory(GuestImageFolder)
             End If
 
             If osRegistry.GetValue(StringTable.GetString2(227492)) Is Nothing Then
-                PictureFolder = ScreenshotFolder
+                PictureFolder = AppDataFolder
             Else
-                PictureFolder = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227496)).ToString()) = "", ScreenshotFolder, osRegistry.GetValue(StringTable.GetString2(227500)).ToString())
+                PictureFolder = IIf(Trim(osRegistry.GetValue(StringTable.GetString2(227496)).ToString()) = "", AppDataFolder, osRegistry.GetValue(StringTable.GetString2(227500)).ToString())
             End If
             If Not Directory.Exists(PictureFolder) Then
                 Directory.CreateDirectory(PictureFolder)

@@ -541,7 +541,7 @@ Partial Module AppState
             bdb = New ELTETIX.Libraries.BackupDatabase
 
             bdb.BackupPath = backupPath
-            bdb.ApplicationWorkingPath = ScreenshotFolder
+            bdb.ApplicationWorkingPath = AppDataFolder
             bdb.DatabaseName = DatabaseName
             bdb.DatabaseName_QUATAZA = DatabaseNameQuataza
             bdb.ServerName = ServerName

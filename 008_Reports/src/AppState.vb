@@ -55,7 +55,7 @@ Partial Module AppState
     Public ResultSet As System.Data.DataSet
     Public AppTitle As String
     Public DataDirectory As String
-    Public ScreenshotFolder As String
+    Public AppDataFolder As String
     Public RegistryKeyPath As String
     Public ServerHost As String
     Public DatabaseUser As String = ""
@@ -737,17 +737,17 @@ Partial Module AppState
             ' The folder name depends on the brand. CurrentMode must already be set by
             ' LoadOemInformation, or the fallback folder is used.
             If CurrentMode = "CDX" Or CurrentMode = "CDN" Then
-                ScreenshotFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\WELSANEX"
+                AppDataFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\WELSANEX"
             ElseIf CurrentMode = "HLTQ" Then
-                ScreenshotFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\IDHAILTQ"
+                AppDataFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\IDHAILTQ"
             Else
-                ScreenshotFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\IDDEMO"
+                AppDataFolder = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\IDDEMO"
             End If
 
             ' Created under the all-users application data folder, so every user on the machine
             ' shares it.
-            If Not IO.Directory.Exists(ScreenshotFolder) Then
-                IO.Directory.CreateDirectory(ScreenshotFolder)
+            If Not IO.Directory.Exists(AppDataFolder) Then
+                IO.Directory.CreateDirectory(AppDataFolder)
             End If
 
             Try

@@ -582,9 +582,9 @@ Partial Public Class AvailabilityUpdater
             consCod = CInt(Val(DatabaseModule.QueryString(Immagine)))
 
             If AppSettings.ShowParameters = False Then
-                rootSaveFile = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(27912)
+                rootSaveFile = AppState.AppDataFolder & Resources2.StringTable.GetString2(27912)
             Else
-                rootSaveFile = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(27916) & AppState.BranchName & Resources2.StringTable.GetString2(27920)
+                rootSaveFile = AppState.AppDataFolder & Resources2.StringTable.GetString2(27916) & AppState.BranchName & Resources2.StringTable.GetString2(27920)
             End If
 
             'percorso completo del file

@@ -101,7 +101,7 @@ Public Class BackupForm
             If sLocation <> "" Then
                 txtPath.Text = sLocation
             Else
-                txtPath.Text = AppState.ScreenshotFolder
+                txtPath.Text = AppState.AppDataFolder
             End If
             pbBackUp.Value = 0 'value of 100 is completed
 

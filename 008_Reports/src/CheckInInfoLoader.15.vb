@@ -474,9 +474,9 @@ Partial Public Class CheckInInfoLoader
                     Else
                         uniqueCode = AppState.GenerateUniqueCode()
 
-                        If IO.File.Exists(AppState.ScreenshotFolder & Resources2.StringTable.GetString2(94480) & sessionCode & Resources2.StringTable.GetString2(94484) & dRRList.Item(Resources2.StringTable.GetString2(94488)) & Resources2.StringTable.GetString2(94492)) Then
-                            Dim sourceFile As String = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(94496) & sessionCode & Resources2.StringTable.GetString2(94500) & dRRList.Item(Resources2.StringTable.GetString2(94504)) & Resources2.StringTable.GetString2(94508)
-                            IO.File.Move(sourceFile, AppState.ScreenshotFolder & Resources2.StringTable.GetString2(94512) & sessionCode & Resources2.StringTable.GetString2(94516) & uniqueCode & Resources2.StringTable.GetString2(94520))
+                        If IO.File.Exists(AppState.AppDataFolder & Resources2.StringTable.GetString2(94480) & sessionCode & Resources2.StringTable.GetString2(94484) & dRRList.Item(Resources2.StringTable.GetString2(94488)) & Resources2.StringTable.GetString2(94492)) Then
+                            Dim sourceFile As String = AppState.AppDataFolder & Resources2.StringTable.GetString2(94496) & sessionCode & Resources2.StringTable.GetString2(94500) & dRRList.Item(Resources2.StringTable.GetString2(94504)) & Resources2.StringTable.GetString2(94508)
+                            IO.File.Move(sourceFile, AppState.AppDataFolder & Resources2.StringTable.GetString2(94512) & sessionCode & Resources2.StringTable.GetString2(94516) & uniqueCode & Resources2.StringTable.GetString2(94520))
                         End If
 
                         sSQL = Resources2.StringTable.GetString2(94524)

@@ -179,9 +179,9 @@ Partial Public Class CheckInInfoLoader
     Try
       ' With ShowParameters set, all paths get the branch name as an extra folder level.
       If Not AppSettings.ShowParameters Then
-        destFolder = AppState.ScreenshotFolder & StringTable.GetString2(87740)
+        destFolder = AppState.AppDataFolder & StringTable.GetString2(87740)
       Else
-        destFolder = AppState.ScreenshotFolder & StringTable.GetString2(87744) & AppState.BranchName & StringTable.GetString2(87748)
+        destFolder = AppState.AppDataFolder & StringTable.GetString2(87744) & AppState.BranchName & StringTable.GetString2(87748)
       End If
 
       info = New Dictionary(Of String, String)
@@ -208,9 +208,9 @@ Partial Public Class CheckInInfoLoader
             sourceFile = destFolder & fDir & StringTable.GetString2(87796) & dt.Rows(i).Item(StringTable.GetString2(87800)) & StringTable.GetString2(87804)
             destFile = destFolder & docNum & StringTable.GetString2(87808)
 
-            ' For type 1 this creates a fixed subfolder of ScreenshotFolder, not destFolder.
-            If Not Directory.Exists(AppState.ScreenshotFolder & StringTable.GetString2(87812)) Then
-              Directory.CreateDirectory(AppState.ScreenshotFolder & StringTable.GetString2(87816))
+            ' For type 1 this creates a fixed subfolder of AppDataFolder, not destFolder.
+            If Not Directory.Exists(AppState.AppDataFolder & StringTable.GetString2(87812)) Then
+              Directory.CreateDirectory(AppState.AppDataFolder & StringTable.GetString2(87816))
             End If
 
             ' A file already at the destination is never overwritten here. The source then stays
@@ -244,8 +244,8 @@ Partial Public Class CheckInInfoLoader
               sourceFile = existingFile
               destFile = destFolder & docNum & StringTable.GetString2(87880)
 
-              If Not Directory.Exists(AppState.ScreenshotFolder & StringTable.GetString2(87884)) Then
-                Directory.CreateDirectory(AppState.ScreenshotFolder & StringTable.GetString2(87888))
+              If Not Directory.Exists(AppState.AppDataFolder & StringTable.GetString2(87884)) Then
+                Directory.CreateDirectory(AppState.AppDataFolder & StringTable.GetString2(87888))
               End If
 
               ' This check matters because the destination is deleted before the move. If both

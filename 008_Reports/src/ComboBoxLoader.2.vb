@@ -324,7 +324,7 @@ Partial Public Class ComboBoxLoader
 18:         sessionDeviceId = CInt(Val(DatabaseModule.QueryString(sql)))
 19:         databaseFolder = folderPath & Resources2.StringTable.GetString2(64636)
 20:         sourceFile = databaseFolder & Resources2.StringTable.GetString2(64640) & sessionDeviceId & Resources2.StringTable.GetString2(64644)
-21:         backupFolder = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(64648)
+21:         backupFolder = AppState.AppDataFolder & Resources2.StringTable.GetString2(64648)
 22:         backupFile = backupFolder & sessionDeviceId & Resources2.StringTable.GetString2(64652)
 23:         If (Not System.IO.Directory.Exists(backupFolder)) Then
 24:             System.IO.Directory.CreateDirectory(backupFolder)

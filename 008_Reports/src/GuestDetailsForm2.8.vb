@@ -81,10 +81,10 @@ Partial Public Class GuestDetailsForm2
 
         Try
             ' Nothing is written unless _hasPicture was set. The file is named after _guestId
-            ' inside a folder under AppState.ScreenshotFolder, and the folder is created on first
+            ' inside a folder under AppState.AppDataFolder, and the folder is created on first
             ' use.
             If _hasPicture Then
-                siteimagepath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(157452)
+                siteimagepath = AppState.AppDataFolder & Resources2.StringTable.GetString2(157452)
                 fn = siteimagepath & _guestId & Resources2.StringTable.GetString2(157456)
 
                 If Not Directory.Exists(siteimagepath) Then

@@ -11,9 +11,9 @@ Partial Public Class GuestDetailsForm3
         Try
             If RoomId > 0 Then
                 If Not AppSettings.ShowParameters Then
-                    _lastPhone = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159456)
+                    _lastPhone = AppState.AppDataFolder & Resources2.StringTable.GetString2(159456)
                 Else
-                    _lastPhone = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159460) & AppState.BranchName & Resources2.StringTable.GetString2(159464)
+                    _lastPhone = AppState.AppDataFolder & Resources2.StringTable.GetString2(159460) & AppState.BranchName & Resources2.StringTable.GetString2(159464)
                 End If
                 If File.Exists(_lastPhone & RoomId & "-FrontDesk.jpg") Then
                     picGuestPicture.ImageLocation = _lastPhone & RoomId & "-FrontDesk.jpg"
@@ -21,9 +21,9 @@ Partial Public Class GuestDetailsForm3
                 End If
             ElseIf _documentIndex > 0 Then
                 If Not AppSettings.ShowParameters Then
-                    _lastPhone = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159476)
+                    _lastPhone = AppState.AppDataFolder & Resources2.StringTable.GetString2(159476)
                 Else
-                    _lastPhone = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159480) & AppState.BranchName & Resources2.StringTable.GetString2(159484)
+                    _lastPhone = AppState.AppDataFolder & Resources2.StringTable.GetString2(159480) & AppState.BranchName & Resources2.StringTable.GetString2(159484)
                 End If
                 If File.Exists(_lastPhone & GetReference() & Resources2.StringTable.GetString2(159488) & _documentIndex & Resources2.StringTable.GetString2(159492)) Then
                     picGuestPicture.ImageLocation = _lastPhone & GetReference() & Resources2.StringTable.GetString2(159496) & _documentIndex & Resources2.StringTable.GetString2(159500)
@@ -31,9 +31,9 @@ Partial Public Class GuestDetailsForm3
                 End If
             ElseIf _addressMode > 0 Then
                 If Not AppSettings.ShowParameters Then
-                    _lastPhone = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159504)
+                    _lastPhone = AppState.AppDataFolder & Resources2.StringTable.GetString2(159504)
                 Else
-                    _lastPhone = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159508) & AppState.BranchName & Resources2.StringTable.GetString2(159512)
+                    _lastPhone = AppState.AppDataFolder & Resources2.StringTable.GetString2(159508) & AppState.BranchName & Resources2.StringTable.GetString2(159512)
                 End If
                 If File.Exists(_lastPhone & _addressMode & "-FrontDesk.jpg") Then
                     picGuestPicture.ImageLocation = _lastPhone & _addressMode & "-FrontDesk.jpg"
@@ -54,9 +54,9 @@ Partial Public Class GuestDetailsForm3
         Try
             If HasPicture Then
                 If Not AppSettings.ShowParameters Then
-                    strFolder = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159528)
+                    strFolder = AppState.AppDataFolder & Resources2.StringTable.GetString2(159528)
                 Else
-                    strFolder = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(159532) & AppState.BranchName & Resources2.StringTable.GetString2(159536)
+                    strFolder = AppState.AppDataFolder & Resources2.StringTable.GetString2(159532) & AppState.BranchName & Resources2.StringTable.GetString2(159536)
                 End If
                 If RoomId > 0 Then
                     strPictureLocation = strFolder & RoomId & "-FrontDesk.jpg"

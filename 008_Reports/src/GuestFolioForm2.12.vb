@@ -531,7 +531,7 @@ Partial Public Class GuestFolioForm2
             If _bookingId > 0 Then
                 ' The file name is built from the booking id. With no booking or no file, the
                 ' current picture is left unchanged.
-                _picturePath = AppState.ScreenshotFolder + Resources2.StringTable.GetString2(147960)
+                _picturePath = AppState.AppDataFolder + Resources2.StringTable.GetString2(147960)
                 If System.IO.File.Exists(_picturePath + CStr(_bookingId) + Resources2.StringTable.GetString2(147964)) Then
                     Using fsPicture As New FileStream(_picturePath + CStr(_bookingId) + Resources2.StringTable.GetString2(147968), FileMode.Open)
                         Using imgPicture As Image = Image.FromStream(fsPicture)

@@ -267,7 +267,7 @@ Partial Class GuestFolioForm2
     End Function
 
     ''' <summary>
-    ''' Writes the picture to ScreenshotFolder\Images\&lt;bookingId&gt;.jpg, and only when
+    ''' Writes the picture to AppDataFolder\Images\&lt;bookingId&gt;.jpg, and only when
     ''' _hasPicture is set. An empty picture box writes nothing.
     ''' </summary>
     Private Sub SaveGuestPicture()
@@ -281,7 +281,7 @@ Partial Class GuestFolioForm2
             If _hasPicture = True Then
 
 
-                lsDirectory = AppState.ScreenshotFolder & "\Images\"
+                lsDirectory = AppState.AppDataFolder & "\Images\"
                 lsImagePath = lsDirectory & _bookingId & ".jpg"
 
                 If Not IO.Directory.Exists(lsDirectory) Then

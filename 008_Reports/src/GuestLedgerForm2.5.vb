@@ -184,9 +184,9 @@ Partial Public Class GuestLedgerForm2
         chkAll.Left = dgOtherCharges.Location.X + 3
         _isCalendarReady = False
         ' The new-day group is shown only for license modes 128 or 64, when Fix_Time.SCM exists in
-        ' ScreenshotFolder, and when the query returns 1.
+        ' AppDataFolder, and when the query returns 1.
         If AppState.LicenseMode = 128 Or AppState.LicenseMode = 64 Then
-            If System.IO.File.Exists(AppState.ScreenshotFolder & "\Fix_Time.SCM") Then
+            If System.IO.File.Exists(AppState.AppDataFolder & "\Fix_Time.SCM") Then
                 If DatabaseModule.QueryString(ResourceStrings.StringTable.GetString(191436) & AppState.ClientModuleId & "") = 1 Then
                     hgAutomaticNewDay.Visible = True
                 Else
@@ -329,7 +329,7 @@ Partial Public Class GuestLedgerForm2
         Dim lsTimeInINI As String = ""
         Dim lsOptionInstallationPath As String = ""
         Try
-            lsOptionInstallationPath = SalesHelpers.GetShortPath(AppState.ScreenshotFolder) & AppState.ApiAuthScheme
+            lsOptionInstallationPath = SalesHelpers.GetShortPath(AppState.AppDataFolder) & AppState.ApiAuthScheme
             ' "HH" is the 24-hour hour, so 14:30:00 is written as 14:30:00.
             lsTimeInINI = ResourceStrings.StringTable.GetString(191480) & Format(dtAutomaticNewDay.Value, "HH:mm:ss")
             If chkAutomaticNewDay.Checked Then

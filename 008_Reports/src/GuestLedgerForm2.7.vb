@@ -80,9 +80,9 @@ Partial Public Class GuestLedgerForm2
         Dim basePath = "", subPath1 = "", subPath2 = "", subPath3 = ""
         Try
             If Not AppSettings.ShowParameters Then
-                basePath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(191992) : subPath1 = basePath & Resources2.StringTable.GetString2(191996) : subPath2 = basePath & Resources2.StringTable.GetString2(192000) : subPath3 = basePath & Resources2.StringTable.GetString2(192004)
+                basePath = AppState.AppDataFolder & Resources2.StringTable.GetString2(191992) : subPath1 = basePath & Resources2.StringTable.GetString2(191996) : subPath2 = basePath & Resources2.StringTable.GetString2(192000) : subPath3 = basePath & Resources2.StringTable.GetString2(192004)
             Else
-                basePath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(192008) & AppState.BranchName & Resources2.StringTable.GetString2(192012) : subPath1 = basePath & Resources2.StringTable.GetString2(192016) & AppState.BranchName & Resources2.StringTable.GetString2(192020) : subPath2 = basePath & Resources2.StringTable.GetString2(192024) & AppState.BranchName & Resources2.StringTable.GetString2(192028) : subPath3 = basePath & Resources2.StringTable.GetString2(192032) & AppState.BranchName & Resources2.StringTable.GetString2(192036)
+                basePath = AppState.AppDataFolder & Resources2.StringTable.GetString2(192008) & AppState.BranchName & Resources2.StringTable.GetString2(192012) : subPath1 = basePath & Resources2.StringTable.GetString2(192016) & AppState.BranchName & Resources2.StringTable.GetString2(192020) : subPath2 = basePath & Resources2.StringTable.GetString2(192024) & AppState.BranchName & Resources2.StringTable.GetString2(192028) : subPath3 = basePath & Resources2.StringTable.GetString2(192032) & AppState.BranchName & Resources2.StringTable.GetString2(192036)
             End If
             ' Without the base folder there is nothing to archive, so no folder is created and no
             ' zip is written.

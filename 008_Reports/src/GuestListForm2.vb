@@ -179,7 +179,7 @@ Public Class GuestListForm2
                 If AppSettings.ShowParameters Then
                     v_sFT = AppState.OutputFolder & Resources2.StringTable.GetString2(162604)
                 Else
-                    v_sFT = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162608)
+                    v_sFT = AppState.AppDataFolder & Resources2.StringTable.GetString2(162608)
                 End If
                 If Not (System.IO.Directory.Exists(v_sFT)) Then System.IO.Directory.CreateDirectory(v_sFT)
                 If AppSettings.ShowParameters Then
@@ -342,15 +342,15 @@ Public Class GuestListForm2
     End Sub
 
     ''' <summary>
-    ''' When Dir finds a match for the guest ID in ScreenshotFolder, the file at the derived path is
+    ''' When Dir finds a match for the guest ID in AppDataFolder, the file at the derived path is
     ''' deleted. Because File.Exists is checked first, a missing file is not an error.
     ''' </summary>
     Private Sub UpdateBufferAndRefresh(ByVal iGuestID As Integer)
         Dim v_sQuery As String = ""
 
         Try
-            If Trim(Dir(AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162880) & CStr(iGuestID) & Resources2.StringTable.GetString2(162884), vbNormal)) <> "" Then
-                v_sQuery = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162888) & CStr(iGuestID) & Resources2.StringTable.GetString2(162892)
+            If Trim(Dir(AppState.AppDataFolder & Resources2.StringTable.GetString2(162880) & CStr(iGuestID) & Resources2.StringTable.GetString2(162884), vbNormal)) <> "" Then
+                v_sQuery = AppState.AppDataFolder & Resources2.StringTable.GetString2(162888) & CStr(iGuestID) & Resources2.StringTable.GetString2(162892)
                 If IO.File.Exists(v_sQuery) Then IO.File.Delete(v_sQuery)
             End If
         Catch v_oException As Exception
@@ -552,7 +552,7 @@ Public Class GuestListForm2
             If AppSettings.ShowParameters Then
                 v_sFT = AppState.OutputFolder & Resources2.StringTable.GetString2(162968)
             Else
-                v_sFT = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162972)
+                v_sFT = AppState.AppDataFolder & Resources2.StringTable.GetString2(162972)
             End If
             If Not (System.IO.Directory.Exists(v_sFT)) Then System.IO.Directory.CreateDirectory(v_sFT)
             If AppSettings.ShowParameters Then
@@ -916,9 +916,9 @@ Public Class GuestListForm2
 
                         Dim sPath As String = ""
                         If AppSettings.ShowParameters Then
-                            sPath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162760) & AppState.BranchName & Resources2.StringTable.GetString2(162764)
+                            sPath = AppState.AppDataFolder & Resources2.StringTable.GetString2(162760) & AppState.BranchName & Resources2.StringTable.GetString2(162764)
                         Else
-                            sPath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(162768)
+                            sPath = AppState.AppDataFolder & Resources2.StringTable.GetString2(162768)
                         End If
                         For z = 0 To v_oDT.Rows.Count - 1
                             DeleteBufferFile(CInt(Val(v_oDT.Rows(z).Item(Resources2.StringTable.GetString2(162772)).ToString)), sPath & Resources2.StringTable.GetString2(162776))

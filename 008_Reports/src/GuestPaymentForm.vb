@@ -41,9 +41,9 @@ Public Class GuestPaymentForm
             End With
 
             If AppSettings.ShowParameters Then
-                txtBrowseForFolder.Text = AppState.ScreenshotFolder & "\DButil\Backup\" & AppState.BranchName & ""
+                txtBrowseForFolder.Text = AppState.AppDataFolder & "\DButil\Backup\" & AppState.BranchName & ""
             Else
-                txtBrowseForFolder.Text = AppState.ScreenshotFolder & "\Backup\"
+                txtBrowseForFolder.Text = AppState.AppDataFolder & "\Backup\"
             End If
             txtBrowseForFolder.ReadOnly = True
 

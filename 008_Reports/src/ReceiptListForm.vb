@@ -78,9 +78,9 @@ Public Class ReceiptListForm
 
 #Region "Do Dims"
             If AppSettings.ShowParameters Then
-                txtBrowseForFile.Text = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(195288) & AppState.BranchName & Resources2.StringTable.GetString2(195292)
+                txtBrowseForFile.Text = AppState.AppDataFolder & Resources2.StringTable.GetString2(195288) & AppState.BranchName & Resources2.StringTable.GetString2(195292)
             Else
-                txtBrowseForFile.Text = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(195296)
+                txtBrowseForFile.Text = AppState.AppDataFolder & Resources2.StringTable.GetString2(195296)
             End If
             txtBrowseForFile.ReadOnly = True
 
@@ -94,10 +94,10 @@ Public Class ReceiptListForm
 
             Call OnLoad_cboMonth()
 
-            S_TempDBPath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(195300)
+            S_TempDBPath = AppState.AppDataFolder & Resources2.StringTable.GetString2(195300)
 
             If AppSettings.ShowParameters Then
-                S_TempDBPath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(195304) & AppState.BranchName & Resources2.StringTable.GetString2(195308)
+                S_TempDBPath = AppState.AppDataFolder & Resources2.StringTable.GetString2(195304) & AppState.BranchName & Resources2.StringTable.GetString2(195308)
             End If
 
             S_TempDBName = ""

@@ -467,14 +467,14 @@ Friend Module RecordParser
             Dim msSetting As String = StringTable.GetString2(235640)
 
             If DatabaseModule.QueryString(msSetting) = StringTable.GetString2(235644) Then
-                If File.Exists(AppState.ScreenshotFolder & StringTable.GetString2(235648)) Then
-                    File.AppendAllText(AppState.ScreenshotFolder & StringTable.GetString2(235652), msValue)
+                If File.Exists(AppState.AppDataFolder & StringTable.GetString2(235648)) Then
+                    File.AppendAllText(AppState.AppDataFolder & StringTable.GetString2(235652), msValue)
                 Else
                     ' FileMode.Append creates the file when it is missing. The stream is closed
                     ' before WriteAllText so the file is not still held open when it is written.
-                    Dim stream As New FileStream(AppState.ScreenshotFolder & StringTable.GetString2(235656), FileMode.Append)
+                    Dim stream As New FileStream(AppState.AppDataFolder & StringTable.GetString2(235656), FileMode.Append)
                     stream.Close()
-                    File.WriteAllText(AppState.ScreenshotFolder & StringTable.GetString2(235660), msValue)
+                    File.WriteAllText(AppState.AppDataFolder & StringTable.GetString2(235660), msValue)
                 End If
             End If
 

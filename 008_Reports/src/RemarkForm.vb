@@ -46,7 +46,7 @@ Public Class RemarkForm
         ' as saved.
         If Trim(txtRemark.Text) <> "" Then
 
-            Dim swPath As String = AppState.ScreenshotFolder & Language("110876")
+            Dim swPath As String = AppState.AppDataFolder & Language("110876")
             ' The name comes from the current time. Saves within the same formatted time go to the
             ' same file, because AppendText adds to an existing file.
             Dim swFile As String = Format(Now(), Language("110880")) & Language("110884")
@@ -82,7 +82,7 @@ Public Class RemarkForm
         Dim drow As DataRow
 
         Try
-            swPath = AppState.ScreenshotFolder & Language("110888")
+            swPath = AppState.AppDataFolder & Language("110888")
             swFileTo = ""
             swFileOrg = ""
             swFileName = ""
@@ -184,7 +184,7 @@ Public Class RemarkForm
 
     Private Sub dgAttechFile_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgAttechFile.CellContentClick
 
-        Dim swPath As String = AppState.ScreenshotFolder & Language("110936")
+        Dim swPath As String = AppState.AppDataFolder & Language("110936")
         Dim swFile As String = ""
 
         Try

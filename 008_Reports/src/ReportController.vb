@@ -437,7 +437,7 @@ Public Class ReportController
                 sPath = sPathName & _sReport & GetString2(266296) & sFilename & GetString2(266300) & String.Format(GetString2(266304), Date.Now.Hour) & String.Format(GetString2(266308), Date.Now.Minute) & String.Format(GetString2(266312), Date.Now.Second) & GetString2(266316)
             Else
                 dlg = New SaveFileDialog()
-                dlg.InitialDirectory = AppState.ScreenshotFolder
+                dlg.InitialDirectory = AppState.AppDataFolder
                 dlg.Filter = GetString2(266320)
                 If dlg.ShowDialog() = DialogResult.OK Then sPath = dlg.FileName
             End If
@@ -492,7 +492,7 @@ Public Class ReportController
                 sPath = sPathName & _sReport & GetString2(266388) & sFilename & GetString2(266392) & String.Format(GetString2(266396), Date.Now.Hour) & String.Format(GetString2(266400), Date.Now.Minute) & String.Format(GetString2(266404), Date.Now.Second) & GetString2(266408)
             Else
                 dlg = New SaveFileDialog()
-                dlg.InitialDirectory = AppState.ScreenshotFolder
+                dlg.InitialDirectory = AppState.AppDataFolder
                 dlg.Filter = GetString2(266412)
                 If dlg.ShowDialog() = DialogResult.OK Then sPath = dlg.FileName
             End If
@@ -604,7 +604,7 @@ Public Class ReportController
                     sPath = sPathName & _sReport & GetString2(266552) & sFilename & GetString2(266556) & String.Format(GetString2(266560), Date.Now.Hour) & String.Format(GetString2(266564), Date.Now.Minute) & String.Format(GetString2(266568), Date.Now.Second) & GetString2(266572)
                 Else
                     dlg = New SaveFileDialog()
-                    dlg.InitialDirectory = AppState.ScreenshotFolder
+                    dlg.InitialDirectory = AppState.AppDataFolder
                     dlg.Filter = GetString2(266576)
                     If dlg.ShowDialog() = DialogResult.OK Then sPath = dlg.FileName
                 End If
@@ -1665,7 +1665,7 @@ Public Class ReportController
                 sPath = sPathName & _sReport & GetString2(268120) & sFilename & GetString2(268124) & String.Format(GetString2(268128), Date.Now.Hour) & String.Format(GetString2(268132), Date.Now.Minute) & String.Format(GetString2(268136), Date.Now.Second) & GetString2(268140)
             Else
                 dlg = New SaveFileDialog()
-                dlg.InitialDirectory = AppState.ScreenshotFolder
+                dlg.InitialDirectory = AppState.AppDataFolder
                 dlg.Filter = GetString2(268144)
                 If dlg.ShowDialog() = DialogResult.OK Then sPath = dlg.FileName
             End If

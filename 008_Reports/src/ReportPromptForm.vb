@@ -73,7 +73,7 @@ Public Class ReportPromptForm
                 If AppSettings.ShowParameters = False And AppSettings.ShowDetails = False Then
                     Dim oReport As BackupForm = My.Forms.BackupForm
                     oReport.SetIsLocked(True)
-                    oReport.txtPath.Text = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(130024)
+                    oReport.txtPath.Text = AppState.AppDataFolder & Resources2.StringTable.GetString2(130024)
                     oReport.OnBackupClick(sender, e)
                     oReport.SetIsLocked(False)
                     oReport = Nothing

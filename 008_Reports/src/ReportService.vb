@@ -1702,11 +1702,11 @@ Public Class ReportService
             dataAdapter.Fill(dtExport)
             My.Forms.frmExportData.PrepareExport(dtExport)
             My.Forms.frmExportData = Nothing
-            strFilePath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(52512)
+            strFilePath = AppState.AppDataFolder & Resources2.StringTable.GetString2(52512)
             If Not System.IO.Directory.Exists(strFilePath) Then
                 System.IO.Directory.CreateDirectory(strFilePath)
             End If
-            strFilePath = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(52516) & strFileName
+            strFilePath = AppState.AppDataFolder & Resources2.StringTable.GetString2(52516) & strFileName
             If dtExport.Rows.Count > 0 Then
                 writer = System.IO.File.AppendText(strFilePath)
                 For intRow = 0 To dtExport.Rows.Count - 1

@@ -548,8 +548,8 @@ Partial Public Class ReservationForm
 
                     ' The scan file is deleted only if it exists, so guests without a scan are
                     ' still removed.
-                    If System.IO.File.Exists(AppState.ScreenshotFolder & ResourceStrings.StringTable.GetString(216016) & _reservationNo & ResourceStrings.StringTable.GetString(216020) & DatabaseModule.QueryString(ResourceStrings.StringTable.GetString(216024) & Guest_id & "") & ResourceStrings.StringTable.GetString(216028)) = True Then
-                        System.IO.File.Delete(AppState.ScreenshotFolder & ResourceStrings.StringTable.GetString(216032) & _reservationNo & ResourceStrings.StringTable.GetString(216036) & DatabaseModule.QueryString(ResourceStrings.StringTable.GetString(216040) & Guest_id & "") & ResourceStrings.StringTable.GetString(216044))
+                    If System.IO.File.Exists(AppState.AppDataFolder & ResourceStrings.StringTable.GetString(216016) & _reservationNo & ResourceStrings.StringTable.GetString(216020) & DatabaseModule.QueryString(ResourceStrings.StringTable.GetString(216024) & Guest_id & "") & ResourceStrings.StringTable.GetString(216028)) = True Then
+                        System.IO.File.Delete(AppState.AppDataFolder & ResourceStrings.StringTable.GetString(216032) & _reservationNo & ResourceStrings.StringTable.GetString(216036) & DatabaseModule.QueryString(ResourceStrings.StringTable.GetString(216040) & Guest_id & "") & ResourceStrings.StringTable.GetString(216044))
                     End If
 
                 End If

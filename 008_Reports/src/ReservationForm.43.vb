@@ -211,9 +211,9 @@ Partial Public Class ReservationForm
 
             If rsTemp.HasRows Then
                 Do While rsTemp.Read()
-                    lstrExsistingFilePath = AppState.ScreenshotFolder & StringTable.GetString2(217472) & rsTemp.Item(StringTable.GetString2(217476)) & StringTable.GetString2(217480)
+                    lstrExsistingFilePath = AppState.AppDataFolder & StringTable.GetString2(217472) & rsTemp.Item(StringTable.GetString2(217476)) & StringTable.GetString2(217480)
                     If File.Exists(lstrExsistingFilePath) Then
-                        lstrNewFilePath = AppState.ScreenshotFolder & StringTable.GetString2(217484) & _reservationNo & StringTable.GetString2(217488) & rsTemp.Item(StringTable.GetString2(217492)) & StringTable.GetString2(217496)
+                        lstrNewFilePath = AppState.AppDataFolder & StringTable.GetString2(217484) & _reservationNo & StringTable.GetString2(217488) & rsTemp.Item(StringTable.GetString2(217492)) & StringTable.GetString2(217496)
                         IO.File.Copy(lstrExsistingFilePath, lstrNewFilePath)
                     End If
                 Loop
@@ -231,26 +231,26 @@ Partial Public Class ReservationForm
     Public Sub ClearTempDocumentFiles()
         Dim strFileName As String = ""
         Try
-            If Trim(Dir(AppState.ScreenshotFolder & StringTable.GetString2(217504) & _reservationNo & StringTable.GetString2(217508))) <> "" Then
+            If Trim(Dir(AppState.AppDataFolder & StringTable.GetString2(217504) & _reservationNo & StringTable.GetString2(217508))) <> "" Then
                 strFileName = AppState.ConfigFile & StringTable.GetString2(217512) & _reservationNo & StringTable.GetString2(217516)
                 If File.Exists(strFileName) Then
                     File.Delete(strFileName)
                 End If
                 Do
-                    strFileName = Trim(Dir(AppState.ScreenshotFolder & StringTable.GetString2(217520) & _reservationNo & StringTable.GetString2(217524)))
+                    strFileName = Trim(Dir(AppState.AppDataFolder & StringTable.GetString2(217520) & _reservationNo & StringTable.GetString2(217524)))
                     If strFileName = "" Then Exit Do
-                    File.Delete(AppState.ScreenshotFolder & StringTable.GetString2(217528) & strFileName)
+                    File.Delete(AppState.AppDataFolder & StringTable.GetString2(217528) & strFileName)
                 Loop
             End If
-            If Trim(Dir(AppState.ScreenshotFolder & StringTable.GetString2(217532) & _reservationNo & StringTable.GetString2(217536))) <> "" Then
+            If Trim(Dir(AppState.AppDataFolder & StringTable.GetString2(217532) & _reservationNo & StringTable.GetString2(217536))) <> "" Then
                 strFileName = AppState.ConfigFile & StringTable.GetString2(217540) & _reservationNo & StringTable.GetString2(217544)
                 If File.Exists(strFileName) Then
                     File.Delete(strFileName)
                 End If
                 Do
-                    strFileName = Trim(Dir(AppState.ScreenshotFolder & StringTable.GetString2(217548) & _reservationNo & StringTable.GetString2(217552)))
+                    strFileName = Trim(Dir(AppState.AppDataFolder & StringTable.GetString2(217548) & _reservationNo & StringTable.GetString2(217552)))
                     If strFileName = "" Then Exit Do
-                    File.Delete(AppState.ScreenshotFolder & StringTable.GetString2(217556) & strFileName)
+                    File.Delete(AppState.AppDataFolder & StringTable.GetString2(217556) & strFileName)
                 Loop
             End If
         Catch ex As Exception

@@ -144,7 +144,7 @@ Partial Public Class SchemaBuilder
 16:         sql = Resources2.StringTable.GetString2(82856) & formId & Resources2.StringTable.GetString2(82860)
 17:         fid = Val(DatabaseModule.QueryString(sql))
 
-18:         oldpic = AppState.ScreenshotFolder & Resources2.StringTable.GetString2(82864)
+18:         oldpic = AppState.AppDataFolder & Resources2.StringTable.GetString2(82864)
 19:         pic = oldpic & fid & Resources2.StringTable.GetString2(82868)
 20:         alt = archiveFolder & Resources2.StringTable.GetString2(82872)
 21:         newpic = alt & Resources2.StringTable.GetString2(82876) & fid & Resources2.StringTable.GetString2(82880)

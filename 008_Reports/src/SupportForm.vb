@@ -237,7 +237,7 @@ Partial Public Class SupportForm
         Dim CurBackupFile As String
         Try
             Me.Cursor = Cursors.WaitCursor
-            CurBackupFile = AppState.ScreenshotFolder & "\backups"
+            CurBackupFile = AppState.AppDataFolder & "\backups"
             Dim f As BackupForm = My.Forms.BackupForm
             f.SetIsSilent(True)
 

@@ -279,7 +279,7 @@ Partial Public Class TapeChartForm
                         ' SaveColumnSettings; _isHighlighted is true only while each width is
                         ' being assigned here.
                         _isHighlighted = True
-                        locking = AppState.RenderTemplateText(Resources2.StringTable.GetString2(177224), key, AppState.ScreenshotFolder + AppState.ScannerProfile)
+                        locking = AppState.RenderTemplateText(Resources2.StringTable.GetString2(177224), key, AppState.AppDataFolder + AppState.ScannerProfile)
                         ' A saved width from the template text wins whenever it is non-empty;
                         ' only columns without one get the even share computed above.
                         .Columns(key).Width = IIf(locking = "", temp, locking)

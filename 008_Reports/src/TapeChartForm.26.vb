@@ -383,7 +383,7 @@ Partial Public Class TapeChartForm
             Next
 
             For Each sFieldName In dctColumns.Keys
-                AppState.ExecuteSafely("SwitchOut", sFieldName, dctColumns(sFieldName), AppState.ScreenshotFolder & AppState.ScannerProfile)
+                AppState.ExecuteSafely("SwitchOut", sFieldName, dctColumns(sFieldName), AppState.AppDataFolder & AppState.ScannerProfile)
             Next
         Catch ex As Exception
             AppState.HandleError(_errorPrefix & ".dgForecast_ColumnDisplayIndexChanged Error: ", ex.Message, "")

@@ -230,8 +230,8 @@ Partial Public Class TapeChartForm
 			sTableHTML += Resources2.StringTable.Translate(183512)
 
 			'@ Create Directory if not exist
-			If Directory.Exists(AppState.ScreenshotFolder + Resources2.StringTable.Translate(183516)) = False Then
-				Directory.CreateDirectory(AppState.ScreenshotFolder + Resources2.StringTable.Translate(183520))
+			If Directory.Exists(AppState.AppDataFolder + Resources2.StringTable.Translate(183516)) = False Then
+				Directory.CreateDirectory(AppState.AppDataFolder + Resources2.StringTable.Translate(183520))
 			End If
 
 			Dim sSaveFile As String
@@ -239,9 +239,9 @@ Partial Public Class TapeChartForm
 				' The name uses the reference date and the local clock, down to the second. Two
 				' exports in the same second get the same name. Only this branch puts the branch
 				' name into the file name.
-				sSaveFile = AppState.ScreenshotFolder + Resources2.StringTable.Translate(183524) + AppState.BranchName + Resources2.StringTable.Translate(183528) + DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) + Resources2.StringTable.Translate(183532) + String.Format(Resources2.StringTable.Translate(183536), Date.Now.Hour) + String.Format(Resources2.StringTable.Translate(183540), Date.Now.Minute) + String.Format(Resources2.StringTable.Translate(183544), Date.Now.Second) + Resources2.StringTable.Translate(183548)
+				sSaveFile = AppState.AppDataFolder + Resources2.StringTable.Translate(183524) + AppState.BranchName + Resources2.StringTable.Translate(183528) + DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) + Resources2.StringTable.Translate(183532) + String.Format(Resources2.StringTable.Translate(183536), Date.Now.Hour) + String.Format(Resources2.StringTable.Translate(183540), Date.Now.Minute) + String.Format(Resources2.StringTable.Translate(183544), Date.Now.Second) + Resources2.StringTable.Translate(183548)
 			Else
-				sSaveFile = AppState.ScreenshotFolder + Resources2.StringTable.Translate(183552) + DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) + Resources2.StringTable.Translate(183556) + String.Format(Resources2.StringTable.Translate(183560), Date.Now.Hour) + String.Format(Resources2.StringTable.Translate(183564), Date.Now.Minute) + String.Format(Resources2.StringTable.Translate(183568), Date.Now.Second) + Resources2.StringTable.Translate(183572)
+				sSaveFile = AppState.AppDataFolder + Resources2.StringTable.Translate(183552) + DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True) + Resources2.StringTable.Translate(183556) + String.Format(Resources2.StringTable.Translate(183560), Date.Now.Hour) + String.Format(Resources2.StringTable.Translate(183564), Date.Now.Minute) + String.Format(Resources2.StringTable.Translate(183568), Date.Now.Second) + Resources2.StringTable.Translate(183572)
 			End If
 
 			' In silent mode this check is skipped, and CreateText overwrites any existing file.

@@ -284,16 +284,16 @@ Partial Public Class TapeChartForm
 
             l = l + StringTable.GetString2(184236)
 
-            If Not Directory.Exists(AppState.ScreenshotFolder + StringTable.GetString2(184240)) Then
-                Directory.CreateDirectory(AppState.ScreenshotFolder + StringTable.GetString2(184244))
+            If Not Directory.Exists(AppState.AppDataFolder + StringTable.GetString2(184240)) Then
+                Directory.CreateDirectory(AppState.AppDataFolder + StringTable.GetString2(184244))
             End If
 
             If AppSettings.ShowParameters Then
                 modifieddate = CDate(Format(AppState.ReferenceDate, AppState.dateFormat) & StringTable.GetString2(184248) & Format(Now, AppState.ShortTimePattern))
                 modifieddate = AppState.ApplyTimeOffset(modifieddate)
-                m = AppState.ScreenshotFolder & StringTable.GetString2(184252) & AppState.BranchName & StringTable.GetString2(184256) & DateFormatting.FormatDate(modifieddate, False, True, True) & StringTable.GetString2(184260) & String.Format(StringTable.GetString2(184264), modifieddate.Hour) & String.Format(StringTable.GetString2(184268), modifieddate.Minute) & String.Format(StringTable.GetString2(184272), modifieddate.Second) & StringTable.GetString2(184276)
+                m = AppState.AppDataFolder & StringTable.GetString2(184252) & AppState.BranchName & StringTable.GetString2(184256) & DateFormatting.FormatDate(modifieddate, False, True, True) & StringTable.GetString2(184260) & String.Format(StringTable.GetString2(184264), modifieddate.Hour) & String.Format(StringTable.GetString2(184268), modifieddate.Minute) & String.Format(StringTable.GetString2(184272), modifieddate.Second) & StringTable.GetString2(184276)
             Else
-                m = AppState.ScreenshotFolder & StringTable.GetString2(184280) & DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & StringTable.GetString2(184284) & String.Format(StringTable.GetString2(184288), DateTime.Now.Hour) & String.Format(StringTable.GetString2(184292), DateTime.Now.Minute) & String.Format(StringTable.GetString2(184296), DateTime.Now.Second) & StringTable.GetString2(184300)
+                m = AppState.AppDataFolder & StringTable.GetString2(184280) & DateFormatting.FormatDate(AppState.ReferenceDate, False, True, True) & StringTable.GetString2(184284) & String.Format(StringTable.GetString2(184288), DateTime.Now.Hour) & String.Format(StringTable.GetString2(184292), DateTime.Now.Minute) & String.Format(StringTable.GetString2(184296), DateTime.Now.Second) & StringTable.GetString2(184300)
             End If
 
             If emailReport = False AndAlso File.Exists(m) Then
