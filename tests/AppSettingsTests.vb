@@ -156,7 +156,7 @@ Public Class AppSettingsTests
     <Fact>
     Public Sub PropertyDetailsShowTheTypedNameOnTheMainWindowEvenUnsaved()
         WhileShown(Function() New PropertyDetailsForm, Sub(form) form.txtPropertyName.Text = "Seaside Inn")
-        Assert.Equal("Seaside" & vbCrLf & "Inn", App.Core.AppAccessors.Forms.GetMainWindow().lblCompanyName.Text)
+        Assert.Equal("Seaside" & vbCrLf & "Inn", App.Settings.My.MyProject.Forms.FloorPlanForm.lblCompanyName.Text)
     End Sub
 
     ' A password that reaches seven characters only with spaces around it is too short: the

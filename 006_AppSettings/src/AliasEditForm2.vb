@@ -271,7 +271,7 @@ Public Class AliasEditForm2
         'Global Variables:	
         '===================================================================
         Try
-            Me.Icon = AppAccessors.Forms.mdiMain.Icon     ' set icon of form to the main form icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon     ' set icon of form to the main form icon
 
             AllowFormChrome = GlobalState.IsInitialized
 

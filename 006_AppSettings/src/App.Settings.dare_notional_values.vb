@@ -19,7 +19,7 @@ Public Class RateEditForm
     Private Sub RateEditForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             mblnInUse = False
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' oRate must exist before FillControls, which calls DeleteEntry on it.

@@ -242,14 +242,14 @@ Public Class ContactEditForm
                 End Select
             End If
             ' This line runs whether the close goes ahead or is cancelled.
-            AppAccessors.Forms.GetMainWindow().timerNetwork.Start()
+            My.Forms.FloorPlanForm.timerNetwork.Start()
         Catch ex As Exception
             Call GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             If (Common.GetDPI(Me) > 96) Then
                 hdrTitle.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)

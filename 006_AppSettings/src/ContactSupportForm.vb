@@ -58,7 +58,7 @@ Public Class ContactSupportForm
     End Sub
 
     Private Sub dCallForHelp_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
-        Me.Icon = App.Core.AppAccessors.Forms.mnuMain.Icon
+        Me.Icon = My.Forms.FloorPlanForm.Icon
         ' Form chrome is shown only after global state is initialised.
         Me.AllowFormChrome = GlobalState.IsInitialized
 

@@ -196,7 +196,7 @@ Public Class CurrencyEditForm
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             If GetDPI(Me) > 96 Then
                 hdrTitle.StateCommon.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)

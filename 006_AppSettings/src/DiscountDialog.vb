@@ -141,7 +141,7 @@ Public Class DiscountDialog
     End Sub
 
     Private Sub DiscountDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+        Me.Icon = My.Forms.FloorPlanForm.Icon
         Me.AllowFormChrome = GlobalState.IsInitialized
         RegisterComponents()
         ' The list must be filled before InitializeParameters selects index 1 in it; otherwise

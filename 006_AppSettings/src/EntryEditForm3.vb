@@ -239,7 +239,7 @@ Public Class EntryEditForm3
     Private Sub frmDrugDispensingReason_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' The dialog borrows the main window's icon.
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             'Set Form look
             Me.AllowFormChrome = GlobalState.IsInitialized

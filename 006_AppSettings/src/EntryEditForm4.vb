@@ -160,7 +160,7 @@ Partial Public Class EntryEditForm4
 
     Private Sub EntryEditForm4_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             ' Above 96 DPI (100% scaling), the header padding is tightened.
             If Common.GetDPI(Me) > 96 Then

@@ -197,7 +197,7 @@ Public Class EntryEditForm5
     Private Sub frmSecurityGroup_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
 
         Try
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             ' Above 96 DPI, the header padding is tightened.
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then

@@ -248,7 +248,7 @@ Public Class EntryEditForm6
         Try
 
             ' Get main form icon
-            Me.Icon = Global.App.Core.AppAccessors.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             ' Format form
             Me.AllowFormChrome = GlobalState.IsInitialized

@@ -348,8 +348,8 @@ Partial Public Class GeneralSettingsForm
                 .Setting(GB.acT) = chkReservation.CheckState
                 ' Applied to the main form at once, so the buttons change without a restart.
                 ' Indeterminate counts as shown.
-                AppAccessors.Forms.MainForm.btnBusinessSource.Visible = IIf(chkBusinessSource.CheckState, True, False)
-                AppAccessors.Forms.MainForm.btnBusinessSourceCategory.Visible = IIf(chkBusinessSource.CheckState, True, False)
+                My.Forms.FloorPlanForm.btnBusinessSource.Visible = IIf(chkBusinessSource.CheckState, True, False)
+                My.Forms.FloorPlanForm.btnBusinessSourceCategory.Visible = IIf(chkBusinessSource.CheckState, True, False)
                 GlobalState.AllowWalkIn = chkReservation.Checked
                 .Setting(GB.TempReservationUse) = chkDispalySmokingImage.CheckState
                 .Setting(GB.acV) = chkDispalyNoSmokingImage.CheckState

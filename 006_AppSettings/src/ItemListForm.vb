@@ -100,7 +100,7 @@ Public Class ItemListForm
     Private Sub frmLibFRPayr_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             bInit = False
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             ' Delete uses this object, so it must exist before any rows can be ticked.
             rst = New Product

@@ -9,7 +9,7 @@ Public Class LanguageForm
 #Region "Form Event"
 	Private Sub LanguageForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 		Try
-			Me.Icon = App.Core.AppAccessors.Forms.GetMainWindow().Icon
+			Me.Icon = My.Forms.FloorPlanForm.Icon
 			Me.AllowFormChrome = GlobalState.IsInitialized
 
 			' OnCellClick ignores clicks while this is False.

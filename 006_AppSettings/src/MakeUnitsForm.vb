@@ -168,7 +168,7 @@ Public Class MakeUnitsForm
     Private Sub frmAddUnits_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             CheckTrackFlag = False
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             SetHandlers()
             ' Must exist before SetDefaults, which calls it.

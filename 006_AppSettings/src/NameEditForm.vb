@@ -196,7 +196,7 @@ Public Class NameEditForm
 
         Try
 
-            Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Icon = My.Forms.FloorPlanForm.Icon
 
             Me.AllowFormChrome = GlobalState.IsInitialized
 

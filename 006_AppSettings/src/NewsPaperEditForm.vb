@@ -181,7 +181,7 @@ Public Class NewsPaperEditForm
 
     Private Sub formLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             ' Variable Initialization
             oNewsPaper = New ItemRecord

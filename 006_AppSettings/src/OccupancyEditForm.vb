@@ -195,7 +195,7 @@ Public Class OccupancyEditForm
         Try
 
             ' Show Form's Icon
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             ' Habilitar Efectos de la Ventana
             Me.AllowFormChrome = GlobalState.IsInitialized
@@ -266,7 +266,7 @@ Public Class OccupancyEditForm
     Private Sub Frm_dmg_TourFileRates_SetColorChange()
         If _pIdTourFileRate > 0 Then
             If _intColorBk <> 0 And _intColorBk <> btnColor.SelectedColor.ToArgb Then
-                AppAccessors.Forms.GetMainWindow().LoadBuildingMenu()
+                My.Forms.FloorPlanForm.LoadBuildingMenu()
             End If
         End If
     End Sub

@@ -217,7 +217,7 @@ Public Class OtherChargeEditForm
     Private Sub OtherChargeEditForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             Me.AllowFormChrome = GlobalState.IsInitialized
 

@@ -72,7 +72,7 @@ Public Class PasswordForm
     End Sub
 
     Private Sub PasswordForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Icon = AppAccessors.Forms.GetMainWindow().Icon
+        Icon = My.Forms.FloorPlanForm.Icon
         AllowFormChrome = GlobalState.IsInitialized
 
         If sReason.ToUpper.Trim = "MESSAGE_TEXT".ToUpper.Trim Then CenterToScreen()

@@ -118,7 +118,7 @@ Public Class RateEntryForm2
 
     Private Sub RateEntryForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = AppAccessors.Forms.POSDayForm().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             mblnFinish = False
             mclsList = New TaxCalculator

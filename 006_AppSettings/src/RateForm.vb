@@ -42,7 +42,7 @@ Partial Public Class RateForm
 
             'Initialize Variables
             blnShown = False
-            Me.Icon = AppAccessors.Forms.GetMainForm().Icon ' Load Icon from MDI Parent
+            Me.Icon = My.Forms.FloorPlanForm.Icon ' Load Icon from MDI Parent
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' Initialize FlexCell Grid

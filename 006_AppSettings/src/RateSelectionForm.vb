@@ -43,7 +43,7 @@ Public Class RateSelectionForm
 
         Try
             mbOK = False
-            Me.Icon = AppAccessors.Forms.GetMainForm().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             moiForms = New ReportGridService
             ' FillCombo must run before FillReportGrid because it creates the _SaveTable name the

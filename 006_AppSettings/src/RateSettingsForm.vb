@@ -498,7 +498,7 @@ Public Class RateSettingsForm
 #Region "Frmae Layer"
     Private Sub RateSettingsForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = AppAccessors.Forms.MainForm.Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             Me.Cursor = Cursors.WaitCursor
             ClearControls()

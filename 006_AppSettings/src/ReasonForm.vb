@@ -189,7 +189,7 @@ Public Class ReasonForm
       ' This subroutine loads the form, display mode.
 
       Try
-         Icon = AppAccessors.Forms.GetMainWindow().Icon
+         Icon = My.Forms.FloorPlanForm.Icon
          Me.AllowFormChrome = GlobalState.IsInitialized
          ' _account is created only here, so ShowForItem must set dgID before ShowDialog triggers Load.
          _account = New Account

@@ -283,7 +283,7 @@ Public Class RoomStatusForm
     Private Sub frmColorsEtAl_Load(sender As Object, Args As System.EventArgs) Handles Me.Load
 
         Try
-            Me.Icon = AppAccessors.Forms.MainForm().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             ' 96 DPI is 100% scaling, and above it the header padding is tightened. The form sets
             ' AutoScaleMode to None, so it does not rescale itself.
@@ -314,7 +314,7 @@ Public Class RoomStatusForm
     Private Sub btnSave_Click(sender As System.Object, Args As System.EventArgs) Handles btnSave.Click
         color_Save()
         ' Runs whether or not color_Save succeeded.
-        AppAccessors.Forms.MainForm().LoadBuildingMenu()
+        My.Forms.FloorPlanForm.LoadBuildingMenu()
     End Sub
 
     Private Function color_VerifySave() As Boolean

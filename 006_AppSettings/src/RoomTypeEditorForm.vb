@@ -349,7 +349,7 @@ Public Class RoomTypeEditorForm
         ''Initializes the form
         Dim str As String = ""
         Try
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             Dim DPI As Single = ELTETIX.Libraries.Common.GetDPI(Me)
             ' Above 96 DPI the header padding is reduced.
@@ -422,7 +422,7 @@ Public Class RoomTypeEditorForm
             ' The main window is refreshed only for an existing type whose loaded colour was
             ' non-zero and differs from the one now selected.
             If Not (bgColor = 0) And Not (bgColor = btnColor.SelectedColor.ToArgb()) Then
-                AppAccessors.Forms.GetMainWindow().LoadBuildingMenu()
+                My.Forms.FloorPlanForm.LoadBuildingMenu()
             End If
         End If
     End Sub

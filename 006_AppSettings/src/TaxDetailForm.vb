@@ -217,7 +217,7 @@ Public Class TaxDetailForm
 
     Private Sub frmDetailedTax_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             ' Above 96 DPI the header padding is tightened.
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then

@@ -33,7 +33,7 @@ Public Class UnitAssignForm
   Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Try
       bolFormLoading = False
-      Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+      Me.Icon = My.Forms.FloorPlanForm.Icon
       Me.AllowFormChrome = GlobalState.IsInitialized
       ' Above the 96-DPI baseline, the header content and button padding shrink by 1 px
       ' horizontally and 2 px vertically.

@@ -501,7 +501,7 @@ Public Class UnitRateForm
             ' cascade during load.
             isLoaded = False
 
-            Me.Icon = App.Core.AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
 
             ' The record object must exist before any Save or IsDataOK call.

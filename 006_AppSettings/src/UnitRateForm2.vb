@@ -242,7 +242,7 @@ Public Class UnitRateForm2
         End With
     End Sub
     Private Sub s_SetupIcon()
-        Dim m_Temp As FloorPlanForm = AppAccessors.Forms.GetMainWindow()
+        Dim m_Temp As FloorPlanForm = My.Forms.FloorPlanForm
         btnAll.StateCommon.Back.Image = m_Temp.IconStatus.Images("ChkBoth")
         btnAll.StateCommon.Back.ImageStyle = CType(5, PaletteImageStyle)
         btnActive.StateCommon.Back.Image = m_Temp.IconStatus.Images("ChkSuccess")
@@ -262,7 +262,7 @@ Public Class UnitRateForm2
     Private Sub s_Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             mb_Loaded = False
-            Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             cai_Manage = New RecordWriter()
             ApplyLocalizedText()

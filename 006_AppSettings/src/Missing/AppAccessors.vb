@@ -18,36 +18,6 @@ Namespace Global.App.Core
                 _others(name) = value
             End Sub
 
-            Public Shared Function GetMainWindow() As Global.App.Settings.FloorPlanForm
-                Return Global.App.Settings.My.Forms.FloorPlanForm
-            End Function
-
-            Public Shared Function GetMainForm() As Global.App.Settings.FloorPlanForm
-                Return Global.App.Settings.My.Forms.FloorPlanForm
-            End Function
-
-            Public Shared ReadOnly Property MainForm() As Global.App.Settings.FloorPlanForm
-                Get
-                    Return Global.App.Settings.My.Forms.FloorPlanForm
-                End Get
-            End Property
-
-            Public Shared ReadOnly Property mdiMain() As Global.App.Settings.FloorPlanForm
-                Get
-                    Return Global.App.Settings.My.Forms.FloorPlanForm
-                End Get
-            End Property
-
-            Public Shared ReadOnly Property mnuMain() As Global.App.Settings.FloorPlanForm
-                Get
-                    Return Global.App.Settings.My.Forms.FloorPlanForm
-                End Get
-            End Property
-
-            Public Shared Function POSDayForm() As Global.App.Settings.FloorPlanForm
-                Return Global.App.Settings.My.Forms.FloorPlanForm
-            End Function
-
             Public Shared Function GetPayrollMethodForm() As Global.App.Settings.ChargeEditForm
                 Return Global.App.Settings.My.Forms.ChargeEditForm
             End Function

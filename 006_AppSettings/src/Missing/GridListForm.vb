@@ -54,7 +54,7 @@ Public MustInherit Class GridListForm
     End Sub
 
     Private Sub GridListForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.Icon = AppAccessors.Forms.GetMainWindow().Icon
+        Me.Icon = My.Forms.FloorPlanForm.Icon
         LoadGrid(dgList, True)
     End Sub
 
