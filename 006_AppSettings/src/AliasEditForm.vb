@@ -178,7 +178,7 @@ Public Class AliasEditForm
 
     Private Sub Form_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = App.Core.AppAccessors.MainFormProvider.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             MyBase.AllowFormChrome = GlobalState.IsInitialized
             If Common.GetDPI(Me) > 96 Then
                 CType(hdrTitle.StateCommon, PaletteTripleRedirect).Content.Padding = _

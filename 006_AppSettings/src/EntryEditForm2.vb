@@ -180,7 +180,7 @@ Public Class EntryEditForm2
 
     Private Sub frmDeptDetail_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = AppAccessors.MainFormProvider.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
 
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then

@@ -546,7 +546,7 @@ Partial Public Class GeneralSettingsForm
     ''' _settingsData is released here. Anything using it after close will find Nothing.
     ''' </summary>
     Private Sub OnFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
-        AppAccessors.MainFormProvider.GetMainForm().ReplaceButtonLabels()
+        My.Forms.FloorPlanForm.ReplaceButtonLabels()
         _settingsData = Nothing
     End Sub
 
@@ -557,7 +557,7 @@ Partial Public Class GeneralSettingsForm
             ' remains False.
             _isActive = False
             Cursor = Cursors.WaitCursor
-            Icon = AppAccessors.MainFormProvider.GetMainForm().Icon
+            Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
 
             InitializeEventHandlers()
@@ -623,10 +623,10 @@ Partial Public Class GeneralSettingsForm
             _isActive = True
             ' The main form's cursor is reset here as well as this form's. The catch below does
             ' the same so neither is left waiting.
-            AppAccessors.MainFormProvider.GetMainForm().Cursor = Cursors.Default
+            My.Forms.FloorPlanForm.Cursor = Cursors.Default
             Cursor = Cursors.Default
         Catch eX As Exception
-            AppAccessors.MainFormProvider.GetMainForm().Cursor = Cursors.Default
+            My.Forms.FloorPlanForm.Cursor = Cursors.Default
             Cursor = Cursors.Default
             GlobalState.LogError(eX.Source, eX.Message, "")
         End Try

@@ -113,7 +113,7 @@ Public Class ItemSelectionForm
 
         Try
 
-            Me.Icon = AppAccessors.MainFormProvider.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             Me.AllowFormChrome = GlobalState.IsInitialized
 

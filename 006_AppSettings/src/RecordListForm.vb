@@ -80,7 +80,7 @@ Public Class RecordListForm
         Try
 
             'Set the form's iocn to be the same as the main form
-            Me.Icon = AppAccessors.MainFormProvider.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             'Get the form chrome
             Me.AllowFormChrome = GlobalState.IsInitialized
 

@@ -95,7 +95,7 @@ Public Class RoomStatusLegendForm
 
     Private Sub background_color_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Me.Icon = AppAccessors.MainFormProvider.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
             ' Every occurrence of the resolved token in the heading becomes the property unit
             ' text.

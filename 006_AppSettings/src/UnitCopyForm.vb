@@ -423,7 +423,7 @@ Public Class UnitCopyForm
             ' While this is False, the SelectedIndexChanged handlers return at once, so filling
             ' the combos in LoadForm does not cascade into refills.
             m_IsShown = False
-            Me.Icon = App.Core.AppAccessors.MainFormProvider.GetMainForm().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             m_Units = New ProjectRepository
             tbCopy.SelectedIndex = 0

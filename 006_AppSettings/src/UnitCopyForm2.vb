@@ -213,7 +213,7 @@ Public Class UnitCopyForm2
             ' touch reportData before it is ready.
             Me.formReady = False
 
-            Me.Icon = App.Core.AppAccessors.MainFormProvider.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             'allow form chrome
             Me.AllowFormChrome = GlobalState.IsInitialized

@@ -322,7 +322,7 @@ Public Class UnitEngineForm
     '########################################################## EVENT HANDLERS ##########################################################
     Private Sub OnLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = AppAccessors.MainFormProvider.GetMainWindow().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             If ELTETIX.Libraries.Common.GetDPI(Me) > 96 Then Me.gbTop.StateCommon.HeaderPrimary.Content.Padding = New System.Windows.Forms.Padding(-1, -2, -1, -2)
 

@@ -770,7 +770,7 @@ Imports App.Localization
                     .AddWithValue(ProcessMemoryHelper.ResolveName(17284), IIf(isActive, 1, 0))
                     .AddWithValue(ProcessMemoryHelper.ResolveName(17288), sText)
                     .AddWithValue(ProcessMemoryHelper.ResolveName(17292), GlobalState.TableStartRow)
-                    .AddWithValue(ProcessMemoryHelper.ResolveName(17296), AppAccessors.MainFormProvider.GetMainForm().tabFloor.Width)
+                    .AddWithValue(ProcessMemoryHelper.ResolveName(17296), My.Forms.FloorPlanForm.tabFloor.Width)
                     .AddWithValue(ProcessMemoryHelper.ResolveName(17300), GlobalState.TableEndRow)
                     .AddWithValue(ProcessMemoryHelper.ResolveName(17304), 0).Direction = ParameterDirection.Output
                 End With
@@ -1449,7 +1449,7 @@ Imports App.Localization
             mvarPosition.Y = yCoord
 
             'Check if unit locate outside the floor
-            If mvarPosition.X + mvarSize.Width > AppAccessors.MainFormProvider.GetMainForm().tabFloor.Width Then
+            If mvarPosition.X + mvarSize.Width > My.Forms.FloorPlanForm.tabFloor.Width Then
                 mvarPosition.X = GlobalState.TableStartRow
                 mvarPosition.Y = yCoord + mvarSize.Height + GlobalState.TableEndRow
 

@@ -116,14 +116,6 @@ Namespace Global.App.Core
         Public NotInheritable Class MainFormProvider
             Private Shared _others As New Dictionary(Of String, Object)
 
-            Public Shared Function GetMainForm() As Global.App.Settings.FloorPlanForm
-                Return Global.App.Settings.My.Forms.FloorPlanForm
-            End Function
-
-            Public Shared Function GetMainWindow() As Global.App.Settings.FloorPlanForm
-                Return Global.App.Settings.My.Forms.FloorPlanForm
-            End Function
-
             Public Shared Function GetListForm() As Object
                 Return GetOther("ListForm")
             End Function
