@@ -14,7 +14,7 @@ Partial Public Class ConfigWizardForm
             _gridReady = False
 
             '--- Add an icon to the form
-            Me.Icon = MainFormHolder.GetMainForm().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
 
             '--- Set the form caption style
             Me.AllowFormChrome = GlobalState.IsInitialized

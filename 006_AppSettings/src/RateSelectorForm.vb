@@ -26,7 +26,7 @@ Public Class RateSelectorForm
     Private Sub JCActivityGeneralInputDesktop_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             IsFormLoaded = False
-            Me.Icon = MainFormHolder.GetMainForm().Icon
+            Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
             TaskRate = New SheetController
             TaskRate.DetailMode = True

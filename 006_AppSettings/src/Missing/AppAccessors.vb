@@ -145,11 +145,3 @@ Namespace Global.App.Core
     End Class
 
 End Namespace
-
-Namespace Global.App.Settings
-    Friend NotInheritable Class MainFormHolder
-        Public Shared Function GetMainForm() As FloorPlanForm
-            Return My.Forms.FloorPlanForm
-        End Function
-    End Class
-End Namespace
