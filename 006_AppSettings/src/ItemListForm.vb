@@ -115,8 +115,8 @@ Public Class ItemListForm
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Try
-            AppAccessors.Forms.GetPayrollMethodForm().OpenForRecord(0)
-            AppAccessors.Forms.SetPayrollMethodForm(Nothing)
+            My.Forms.ChargeEditForm.OpenForRecord(0)
+            My.Forms.ChargeEditForm = Nothing
             Call RefreshGrid(dgList)
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -132,8 +132,8 @@ Public Class ItemListForm
             ' This is the column index of the sequence value, not a sequence number.
             iSEQ = 1
             icurr_row = dgList.SelectedRows.Item(0).Index
-            AppAccessors.Forms.GetPayrollMethodForm().OpenForRecord(CInt(dgList.Item(iSEQ, icurr_row).Value.ToString))
-            AppAccessors.Forms.SetPayrollMethodForm(Nothing)
+            My.Forms.ChargeEditForm.OpenForRecord(CInt(dgList.Item(iSEQ, icurr_row).Value.ToString))
+            My.Forms.ChargeEditForm = Nothing
             Call RefreshGrid(dgList)
 
             ' The selection is restored by row position after the refill, not by sequence.

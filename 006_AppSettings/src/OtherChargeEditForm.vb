@@ -332,8 +332,8 @@ Public Class OtherChargeEditForm
             Dim intpreviousrowcount As Integer = cboOtherCharge.Items.Count
 
             '   Set incomingID so the add dialog is actually used
-            AppAccessors.Forms.GetOtherChargeWindow().OpenForRecord(0)
-            AppAccessors.Forms.SetOtherChargeWindow(Nothing)
+            My.Forms.ChargeEditForm.OpenForRecord(0)
+            My.Forms.ChargeEditForm = Nothing
 
             LoadOtherCharges()
 

@@ -18,25 +18,9 @@ Namespace Global.App.Core
                 _others(name) = value
             End Sub
 
-            Public Shared Function GetPayrollMethodForm() As Global.App.Settings.ChargeEditForm
-                Return Global.App.Settings.My.Forms.ChargeEditForm
-            End Function
-
-            Public Shared Sub SetPayrollMethodForm(ByVal value As Global.App.Settings.ChargeEditForm)
-                Global.App.Settings.My.Forms.ChargeEditForm = value
-            End Sub
-
             Public Shared Function GetListWindow() As Object
                 Return GetOther("ListWindow")
             End Function
-
-            Public Shared Function GetOtherChargeWindow() As Global.App.Settings.ChargeEditForm
-                Return Global.App.Settings.My.Forms.ChargeEditForm
-            End Function
-
-            Public Shared Sub SetOtherChargeWindow(ByVal value As Global.App.Settings.ChargeEditForm)
-                Global.App.Settings.My.Forms.ChargeEditForm = value
-            End Sub
 
             Public Shared Function GetMainParent() As Object
                 Return GetOther("MainParent")
