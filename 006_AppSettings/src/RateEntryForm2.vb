@@ -51,8 +51,8 @@ Public Class RateEntryForm2
 
                 ' The last two flags are False for a new day, where edit passes True and the
                 ' computed closed state.
-                AppAccessors.Forms.DailyCashDetail().ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, False, False)
-                AppAccessors.Forms.SetDailyCashDetail(Nothing)
+                My.Forms.OccupancyTaxForm.ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, False, False)
+                My.Forms.OccupancyTaxForm = Nothing
                 mclsList.FillTaxSummaryGrid(dgList)
             End If
 
@@ -98,9 +98,9 @@ Public Class RateEntryForm2
             mintLastDrawerUsed = GlobalState.ReservationWindow
             mintLastDrawerReplenished = GlobalState.ReservationMargin
             mclsList.RecordTaxDate(mdtpCurrent)
-            AppAccessors.Forms.DailyCashDetail().ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, True, blnIsClosed)
+            My.Forms.OccupancyTaxForm.ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, True, blnIsClosed)
             'Set the current index on OK
-            Call AppAccessors.Forms.SetDailyCashDetail(Nothing)
+            My.Forms.OccupancyTaxForm = Nothing
             ' The grid is refilled after the detail dialog so saved changes show.
             mclsList.FillTaxSummaryGrid(dgList)
         Catch ex As Exception

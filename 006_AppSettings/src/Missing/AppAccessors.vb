@@ -46,14 +46,6 @@ Namespace Global.App.Core
                 Return GetOther("NewsPaperList")
             End Function
 
-            Public Shared Function DailyCashDetail() As Global.App.Settings.OccupancyTaxForm
-                Return Global.App.Settings.My.Forms.OccupancyTaxForm
-            End Function
-
-            Public Shared Sub SetDailyCashDetail(ByVal value As Global.App.Settings.OccupancyTaxForm)
-                Global.App.Settings.My.Forms.OccupancyTaxForm = value
-            End Sub
-
             Public Shared Function ReportSettings() As Global.App.Settings.TaxDetailForm
                 Return Global.App.Settings.My.Forms.TaxDetailForm
             End Function
