@@ -152,9 +152,9 @@ Public Class RateEntryForm2
     End Sub
 
     Private Sub lnkDetailTax_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDetailTax.LinkClicked
-        AppAccessors.Forms.ReportSettings().ShowDialog()
+        My.Forms.TaxDetailForm.ShowDialog()
         ' This runs only after the modal dialog closes.
-        AppAccessors.Forms.SetReportSettings(Nothing)
+        My.Forms.TaxDetailForm = Nothing
 
     End Sub
 

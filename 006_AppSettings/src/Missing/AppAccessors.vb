@@ -46,14 +46,6 @@ Namespace Global.App.Core
                 Return GetOther("NewsPaperList")
             End Function
 
-            Public Shared Function ReportSettings() As Global.App.Settings.TaxDetailForm
-                Return Global.App.Settings.My.Forms.TaxDetailForm
-            End Function
-
-            Public Shared Sub SetReportSettings(ByVal value As Global.App.Settings.TaxDetailForm)
-                Global.App.Settings.My.Forms.TaxDetailForm = value
-            End Sub
-
             Public Shared Function GetProductionForm() As Object
                 Return GetOther("ProductionForm")
             End Function
