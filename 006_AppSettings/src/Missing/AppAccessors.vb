@@ -1,6 +1,5 @@
-' The code's own renamed My.Forms accessors (App.Core): Get/Set
-' pairs over the default form instances. The main window is FloorPlanForm. A form that no class of
-' the project stands for is held as an Object that nothing sets, so its callers take their own
+' The code's own renamed My.Forms accessors (App.Core) for forms that no class of the project
+' stands for. Each form is held as an Object that nothing sets, so its callers take their own
 ' error path.
 Namespace Global.App.Core
     Friend NotInheritable Class AppAccessors
