@@ -231,7 +231,7 @@ Module GlobalState
 
 #Region " Print Options "
 
-    Public ReservationWindow As Int32
+    Public OccTaxExemptDays As Int32
     Public ReservationMargin As Int32
 
 #End Region
@@ -809,7 +809,7 @@ Module GlobalState
             GuestDataText = ProcessMemoryHelper.ResolveName(69720)
             IsOptionEnabled = False
 
-            ReservationWindow = 0
+            OccTaxExemptDays = 0
             ReservationMargin = 0
 
             IsLateChargeEnabled = False
@@ -883,7 +883,7 @@ Module GlobalState
                             End Select
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69792))
-                            ReservationWindow = DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69796))
+                            OccTaxExemptDays = DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69796))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69800))
                             IsMicroUnitEnabled = IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69804)) = 1, True, False)

@@ -114,7 +114,7 @@ Public Class OccupancyTaxForm
 
             ' Overwritten by LoadTaxValues, which runs right after this during Load.
             Me.chkOccTaxExemptDays.CheckState = _
-                CType(IIf(GlobalState.ReservationWindow > 0, CheckState.Checked, CheckState.Unchecked), CheckState)
+                CType(IIf(GlobalState.OccTaxExemptDays > 0, CheckState.Checked, CheckState.Unchecked), CheckState)
 
             Me.chkOccTaxPerDayExemptDays.CheckState = _
                 CType(IIf(GlobalState.ReservationMargin > 0, CheckState.Checked, CheckState.Unchecked), CheckState)
@@ -182,8 +182,8 @@ Public Class OccupancyTaxForm
             End If
 
             ' These final check states override the ones SetupFormCaptions derived from
-            ' ReservationWindow and ReservationMargin, so the box contents decide. Example: text
-            ' "0" leaves the box unchecked even when ReservationWindow is 5.
+            ' OccTaxExemptDays and ReservationMargin, so the box contents decide. Example: text
+            ' "0" leaves the box unchecked even when OccTaxExemptDays is 5.
             Me.chkOccTaxExemptDays.CheckState = _
                 CType(IIf(Val(txtOccTaxExemptDays.Text) > 0, CheckState.Checked, CheckState.Unchecked), CheckState)
 

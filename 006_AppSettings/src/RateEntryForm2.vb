@@ -95,7 +95,7 @@ Public Class RateEntryForm2
             mdCashSales = CDbl(dgList.Item(4, dgList.SelectedRows.Item(0).Index).Value)
             mdCashOut = CDbl(dgList.Item(5, dgList.SelectedRows.Item(0).Index).Value)
             ' The drawer numbers come from GlobalState, not from the selected row.
-            mintLastDrawerUsed = GlobalState.ReservationWindow
+            mintLastDrawerUsed = GlobalState.OccTaxExemptDays
             mintLastDrawerReplenished = GlobalState.ReservationMargin
             mclsList.RecordTaxDate(mdtpCurrent)
             My.Forms.OccupancyTaxForm.ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, True, blnIsClosed)

@@ -226,11 +226,11 @@ Public Class TaxCalculator
             pCmd.Setting(ResolveName(15404)) = iTaxID
             pCmd.Setting(ResolveName(15408)) = iTIID
 
-            ' These two values become the night limits in CalculateTaxBreakdown. ReservationWindow
+            ' These two values become the night limits in CalculateTaxBreakdown. OccTaxExemptDays
             ' caps the nights charged the occupancy table rate, and ReservationMargin caps those
             ' charged the flat sales rate; 0 means no limit. Both also decide whether the
             ' whole-row shortcut is allowed.
-            GlobalState.ReservationWindow = iTaxID
+            GlobalState.OccTaxExemptDays = iTaxID
             GlobalState.ReservationMargin = iTIID
 
             SaveTaxSettings = True
@@ -517,10 +517,10 @@ Public Class TaxCalculator
                         diCnt = 0
 
                         ' The whole-row shortcut is taken only for rows longer than one day where
-                        ' neither night limit can be reached. ReservationWindow and
+                        ' neither night limit can be reached. OccTaxExemptDays and
                         ' ReservationMargin must each be 0, meaning no limit, or larger than the
                         ' days counted so far.
-                        If iDayCount > 1 And Not GlobalState.CanBookDateRange(dtFromTaxDate, iDayCount, iTotalDays) And (GlobalState.ReservationWindow > iTotalDays Or GlobalState.ReservationWindow = 0) And (GlobalState.ReservationMargin > iTotalDays Or GlobalState.ReservationMargin = 0) Then
+                        If iDayCount > 1 And Not GlobalState.CanBookDateRange(dtFromTaxDate, iDayCount, iTotalDays) And (GlobalState.OccTaxExemptDays > iTotalDays Or GlobalState.OccTaxExemptDays = 0) And (GlobalState.ReservationMargin > iTotalDays Or GlobalState.ReservationMargin = 0) Then
 
                             ' With no overlapping bookings and no exclusions, one rate covers
                             ' every night of the row. The tax is then charged on the row total in
@@ -672,9 +672,9 @@ Public Class TaxCalculator
                                                 End If
                                             Next
                                         End With
-                                    ElseIf (GlobalState.ReservationWindow = 0 Or iStayCount <= GlobalState.ReservationWindow) And Not dicTaxHistoryData.ContainsKey(-1) Then
+                                    ElseIf (GlobalState.OccTaxExemptDays = 0 Or iStayCount <= GlobalState.OccTaxExemptDays) And Not dicTaxHistoryData.ContainsKey(-1) Then
                                         ' The in-memory occupancy rate applies only up to
-                                        ' ReservationWindow nights (0 means no limit), and only
+                                        ' OccTaxExemptDays nights (0 means no limit), and only
                                         ' when key -1 does not exclude it. Past that point the
                                         ' night is marked exempt.
                                         If m_OccFlatTax.ContainsKey(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))) Then
@@ -904,9 +904,9 @@ Public Class TaxCalculator
                                             End If
                                         Next
                                     End With
-                                ElseIf (GlobalState.ReservationWindow = 0 Or iStayCount <= GlobalState.ReservationWindow) And Not dicTaxHistoryData.ContainsKey(-1) Then
+                                ElseIf (GlobalState.OccTaxExemptDays = 0 Or iStayCount <= GlobalState.OccTaxExemptDays) And Not dicTaxHistoryData.ContainsKey(-1) Then
 
-                                    If GlobalState.ReservationWindow = 0 Or iStayCount <= GlobalState.ReservationWindow Then
+                                    If GlobalState.OccTaxExemptDays = 0 Or iStayCount <= GlobalState.OccTaxExemptDays Then
 
                                         If m_OccFlatTax.ContainsKey(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))) Then
                                             dbOccRate = CDbl(m_OccFlatTax(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))))
