@@ -232,7 +232,7 @@ Module GlobalState
 #Region " Print Options "
 
     Public OccTaxExemptDays As Int32
-    Public ReservationMargin As Int32
+    Public OccTaxPerDayExemptDays As Int32
 
 #End Region
 
@@ -810,7 +810,7 @@ Module GlobalState
             IsOptionEnabled = False
 
             OccTaxExemptDays = 0
-            ReservationMargin = 0
+            OccTaxPerDayExemptDays = 0
 
             IsLateChargeEnabled = False
 
@@ -954,7 +954,7 @@ Module GlobalState
                             MaxRoomsPerBlock = CInt(Val(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69964))))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69968))
-                            ReservationMargin = CInt(Val(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69972))))
+                            OccTaxPerDayExemptDays = CInt(Val(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69972))))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69976))
                             IsPosEnabled = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69980)) = 0, False, True))

@@ -117,7 +117,7 @@ Public Class OccupancyTaxForm
                 CType(IIf(GlobalState.OccTaxExemptDays > 0, CheckState.Checked, CheckState.Unchecked), CheckState)
 
             Me.chkOccTaxPerDayExemptDays.CheckState = _
-                CType(IIf(GlobalState.ReservationMargin > 0, CheckState.Checked, CheckState.Unchecked), CheckState)
+                CType(IIf(GlobalState.OccTaxPerDayExemptDays > 0, CheckState.Checked, CheckState.Unchecked), CheckState)
 
             ' Three digits cap the day count at 999.
             txtOccTaxExemptDays.MaxLength = 3
@@ -182,7 +182,7 @@ Public Class OccupancyTaxForm
             End If
 
             ' These final check states override the ones SetupFormCaptions derived from
-            ' OccTaxExemptDays and ReservationMargin, so the box contents decide. Example: text
+            ' OccTaxExemptDays and OccTaxPerDayExemptDays, so the box contents decide. Example: text
             ' "0" leaves the box unchecked even when OccTaxExemptDays is 5.
             Me.chkOccTaxExemptDays.CheckState = _
                 CType(IIf(Val(txtOccTaxExemptDays.Text) > 0, CheckState.Checked, CheckState.Unchecked), CheckState)

@@ -96,7 +96,7 @@ Public Class RateEntryForm2
             mdCashOut = CDbl(dgList.Item(5, dgList.SelectedRows.Item(0).Index).Value)
             ' The drawer numbers come from GlobalState, not from the selected row.
             mintLastDrawerUsed = GlobalState.OccTaxExemptDays
-            mintLastDrawerReplenished = GlobalState.ReservationMargin
+            mintLastDrawerReplenished = GlobalState.OccTaxPerDayExemptDays
             mclsList.RecordTaxDate(mdtpCurrent)
             My.Forms.OccupancyTaxForm.ShowForEdit(mdtpCurrent, mdCashDrawerStart, mdCashFund, mdCashSales, mdCashOut, mintLastDrawerUsed, mintLastDrawerReplenished, True, blnIsClosed)
             'Set the current index on OK

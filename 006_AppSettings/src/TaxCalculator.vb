@@ -227,11 +227,11 @@ Public Class TaxCalculator
             pCmd.Setting(ResolveName(15408)) = iTIID
 
             ' These two values become the night limits in CalculateTaxBreakdown. OccTaxExemptDays
-            ' caps the nights charged the occupancy table rate, and ReservationMargin caps those
+            ' caps the nights charged the occupancy table rate, and OccTaxPerDayExemptDays caps those
             ' charged the flat sales rate; 0 means no limit. Both also decide whether the
             ' whole-row shortcut is allowed.
             GlobalState.OccTaxExemptDays = iTaxID
-            GlobalState.ReservationMargin = iTIID
+            GlobalState.OccTaxPerDayExemptDays = iTIID
 
             SaveTaxSettings = True
 
@@ -518,9 +518,9 @@ Public Class TaxCalculator
 
                         ' The whole-row shortcut is taken only for rows longer than one day where
                         ' neither night limit can be reached. OccTaxExemptDays and
-                        ' ReservationMargin must each be 0, meaning no limit, or larger than the
+                        ' OccTaxPerDayExemptDays must each be 0, meaning no limit, or larger than the
                         ' days counted so far.
-                        If iDayCount > 1 And Not GlobalState.CanBookDateRange(dtFromTaxDate, iDayCount, iTotalDays) And (GlobalState.OccTaxExemptDays > iTotalDays Or GlobalState.OccTaxExemptDays = 0) And (GlobalState.ReservationMargin > iTotalDays Or GlobalState.ReservationMargin = 0) Then
+                        If iDayCount > 1 And Not GlobalState.CanBookDateRange(dtFromTaxDate, iDayCount, iTotalDays) And (GlobalState.OccTaxExemptDays > iTotalDays Or GlobalState.OccTaxExemptDays = 0) And (GlobalState.OccTaxPerDayExemptDays > iTotalDays Or GlobalState.OccTaxPerDayExemptDays = 0) Then
 
                             ' With no overlapping bookings and no exclusions, one rate covers
                             ' every night of the row. The tax is then charged on the row total in
@@ -734,9 +734,9 @@ Public Class TaxCalculator
                                                 End If
                                             Next
                                         End With
-                                    ElseIf (GlobalState.ReservationMargin = 0 Or iStayCount <= GlobalState.ReservationMargin) And Not dicTaxHistoryData.ContainsKey(-2) Then
+                                    ElseIf (GlobalState.OccTaxPerDayExemptDays = 0 Or iStayCount <= GlobalState.OccTaxPerDayExemptDays) And Not dicTaxHistoryData.ContainsKey(-2) Then
                                         ' Flat sales rates follow the same rule, with
-                                        ' ReservationMargin as the night limit and key -2 as the
+                                        ' OccTaxPerDayExemptDays as the night limit and key -2 as the
                                         ' exclusion.
                                         If m_SalesFlatTax.ContainsKey(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))) Then
                                             dbSalesRate += CDbl(m_SalesFlatTax(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))))
@@ -966,7 +966,7 @@ Public Class TaxCalculator
                                             End If
                                         Next
                                     End With
-                                ElseIf (GlobalState.ReservationMargin = 0 Or iStayCount <= GlobalState.ReservationMargin) And Not dicTaxHistoryData.ContainsKey(-2) Then
+                                ElseIf (GlobalState.OccTaxPerDayExemptDays = 0 Or iStayCount <= GlobalState.OccTaxPerDayExemptDays) And Not dicTaxHistoryData.ContainsKey(-2) Then
 
                                     If m_SalesFlatTax.ContainsKey(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))) Then
                                         dbSalesRate = CDbl(m_SalesFlatTax(CInt(RegionalFormats.FormatDisplayDate(CStr(dtFromTaxDate), False))))
