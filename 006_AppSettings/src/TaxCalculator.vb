@@ -164,7 +164,7 @@ Public Class TaxCalculator
     ''' user to confirm. A date of midnight, the default, means no date was given; StartDate is then
     ''' used without a prompt. Returns False when the user declines or the save fails.
     ''' </summary>
-    Public Function SaveTaxSettings(ByVal iTaxID As Integer, ByVal iTIID As Integer, Optional ByVal dtTaxDate As Date = #12:00:00 AM#) As Boolean
+    Public Function SaveTaxSettings(ByVal iOccTaxExemptDays As Integer, ByVal iOccTaxPerDayExemptDays As Integer, Optional ByVal dtTaxDate As Date = #12:00:00 AM#) As Boolean
 
         Dim tmp As Integer
         Dim objCmd As SqlCommand = New SqlCommand
@@ -223,15 +223,15 @@ Public Class TaxCalculator
                 Return False
             End If
 
-            pCmd.Setting(ResolveName(15404)) = iTaxID
-            pCmd.Setting(ResolveName(15408)) = iTIID
+            pCmd.Setting(ResolveName(15404)) = iOccTaxExemptDays
+            pCmd.Setting(ResolveName(15408)) = iOccTaxPerDayExemptDays
 
             ' These two values become the night limits in CalculateTaxBreakdown. OccTaxExemptDays
             ' caps the nights charged the occupancy table rate, and OccTaxPerDayExemptDays caps those
             ' charged the flat sales rate; 0 means no limit. Both also decide whether the
             ' whole-row shortcut is allowed.
-            GlobalState.OccTaxExemptDays = iTaxID
-            GlobalState.OccTaxPerDayExemptDays = iTIID
+            GlobalState.OccTaxExemptDays = iOccTaxExemptDays
+            GlobalState.OccTaxPerDayExemptDays = iOccTaxPerDayExemptDays
 
             SaveTaxSettings = True
 
