@@ -175,7 +175,7 @@ Public Class RateEditForm
             ' Only rows with a positive value in column 0 get reformatted. Val gives 0 for empty
             ' or non-numeric text, so those rows are left as typed.
             If Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0 Then
-                flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
             End If
 
             bDone = False
@@ -198,7 +198,7 @@ Public Class RateEditForm
                             For iOtherRow = .ActiveCell.Row + 1 To .Rows - 1
                                 If .Cell(iOtherRow, 10).Text = SERVICE_VALUES_DESIGN_TERM Then
                                     dPercentFound = dPercentBase * Val(.Cell(iOtherRow, 11).Text) / 100
-                                    .Cell(iOtherRow, 2).Text = Format(dPercentFound, GlobalState.PendingValue)
+                                    .Cell(iOtherRow, 2).Text = Format(dPercentFound, GlobalState.DecimalFormat)
                                     bDone = True
                                     ' ActiveCell.Col is the same column written just above, so the
                                     ' grid text and the stored value stay in step.
@@ -222,7 +222,7 @@ Public Class RateEditForm
                             For iOtherRow = .ActiveCell.Row + 1 To .Rows - 1
                                 If .Cell(iOtherRow, 10).Text = SERVICE_VALUES_PREP_TERM Then
                                     dPercentFound = dPercentBase * Val(.Cell(iOtherRow, 12).Text) / 100
-                                    .Cell(iOtherRow, 3).Text = Format(dPercentFound, GlobalState.PendingValue)
+                                    .Cell(iOtherRow, 3).Text = Format(dPercentFound, GlobalState.DecimalFormat)
                                     bDone = True
                                     oRate.SetSecondaryValue(iOtherRow, .ActiveCell.Col, dPercentFound)
                                 Else
@@ -240,7 +240,7 @@ Public Class RateEditForm
                             For iOtherRow = .ActiveCell.Row + 1 To .Rows - 1
                                 If .Cell(iOtherRow, 10).Text = SERVICE_VALUES_CARE_AND_FEEDING_TERM Then
                                     dPercentFound = dPercentBase * Val(.Cell(iOtherRow, 13).Text) / 100
-                                    .Cell(iOtherRow, 5).Text = Format(dPercentFound, GlobalState.PendingValue)
+                                    .Cell(iOtherRow, 5).Text = Format(dPercentFound, GlobalState.DecimalFormat)
                                     bDone = True
                                     oRate.SetSecondaryValue(iOtherRow, .ActiveCell.Col, dPercentFound)
                                 Else
@@ -258,7 +258,7 @@ Public Class RateEditForm
                             For iOtherRow = .ActiveCell.Row + 1 To .Rows - 1
                                 If .Cell(iOtherRow, 10).Text = SERVICE_VALUES_MAP_TERM Then
                                     dPercentFound = dPercentBase * Val(.Cell(iOtherRow, 14).Text) / 100
-                                    .Cell(iOtherRow, 6).Text = Format(dPercentFound, GlobalState.PendingValue)
+                                    .Cell(iOtherRow, 6).Text = Format(dPercentFound, GlobalState.DecimalFormat)
                                     bDone = True
                                     oRate.SetSecondaryValue(iOtherRow, .ActiveCell.Col, dPercentFound)
                                 Else
@@ -276,7 +276,7 @@ Public Class RateEditForm
                             For iOtherRow = .ActiveCell.Row + 1 To .Rows - 1
                                 If .Cell(iOtherRow, 10).Text = SERVICE_VALUES_NEPA_TERM Then
                                     dPercentFound = dPercentBase * Val(.Cell(iOtherRow, 15).Text) / 100
-                                    .Cell(iOtherRow, 4).Text = Format(dPercentFound, GlobalState.PendingValue)
+                                    .Cell(iOtherRow, 4).Text = Format(dPercentFound, GlobalState.DecimalFormat)
                                     bDone = True
                                     oRate.SetSecondaryValue(iOtherRow, .ActiveCell.Col, dPercentFound)
                                 Else
@@ -294,7 +294,7 @@ Public Class RateEditForm
                             For iOtherRow = .ActiveCell.Row + 1 To .Rows - 1
                                 If .Cell(iOtherRow, 10).Text = "NIRP" Then
                                     dPercentFound = dPercentBase * Val(.Cell(iOtherRow, 16).Text) / 100
-                                    .Cell(iOtherRow, 7).Text = Format(dPercentFound, GlobalState.PendingValue)
+                                    .Cell(iOtherRow, 7).Text = Format(dPercentFound, GlobalState.DecimalFormat)
                                     bDone = True
                                     oRate.SetSecondaryValue(iOtherRow, .ActiveCell.Col, dPercentFound)
                                 Else

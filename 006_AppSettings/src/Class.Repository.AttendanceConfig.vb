@@ -136,12 +136,12 @@ Public Class ReportGridController
                     ' it is a positive number, so header, caption and blank rows are skipped.
                     .Cell(R, 0).Text = dt.Rows(m)("AttdCatID")
                     .Cell(R, 1).Text = dt.Rows(m)("Days")
-                    .Cell(R, 2).Text = Format((dt.Rows(m)("TimeIn")), GlobalState.PendingValue)
-                    .Cell(R, 3).Text = Format((dt.Rows(m)("TimeOut")), GlobalState.PendingValue)
-                    .Cell(R, 4).Text = Format((dt.Rows(m)("ToleranceSTime")), GlobalState.PendingValue)
-                    .Cell(R, 5).Text = Format((dt.Rows(m)("LateETime")), GlobalState.PendingValue)
-                    .Cell(R, 6).Text = Format((dt.Rows(m)("TimeOutEarly")), GlobalState.PendingValue)
-                    .Cell(R, 7).Text = Format((dt.Rows(m)("OTSTime")), GlobalState.PendingValue)
+                    .Cell(R, 2).Text = Format((dt.Rows(m)("TimeIn")), GlobalState.DecimalFormat)
+                    .Cell(R, 3).Text = Format((dt.Rows(m)("TimeOut")), GlobalState.DecimalFormat)
+                    .Cell(R, 4).Text = Format((dt.Rows(m)("ToleranceSTime")), GlobalState.DecimalFormat)
+                    .Cell(R, 5).Text = Format((dt.Rows(m)("LateETime")), GlobalState.DecimalFormat)
+                    .Cell(R, 6).Text = Format((dt.Rows(m)("TimeOutEarly")), GlobalState.DecimalFormat)
+                    .Cell(R, 7).Text = Format((dt.Rows(m)("OTSTime")), GlobalState.DecimalFormat)
                     .Cell(R, 8).Text = dt.Rows(m)("POEID")
                     .Cell(R, 9).Text = ""
 

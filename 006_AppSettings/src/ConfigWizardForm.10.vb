@@ -225,7 +225,7 @@ Partial Public Class ConfigWizardForm
         ' Only data rows (column 0 above 0) and price columns (past column 1) are reformatted. The
         ' header and label columns keep their text.
         If (Val(flxgdRate.Cell(e.Row, 0).Text) > 0 And e.Col > 1) Then
-            flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+            flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
         End If
         With flxgdRate
             ' The switch uses the active cell, not e.Col. The save path calls this handler
@@ -242,7 +242,7 @@ Partial Public Class ConfigWizardForm
                         For i = .ActiveCell.Row + 1 To .Rows - 1
                             If Val(.Cell(i, 11).Text) > 0 Then
                                 currentPrice = ddlPrice * Val(.Cell(i, 11).Text) / 100
-                                .Cell(i, 2).Text = Format(currentPrice, GlobalState.PendingValue)
+                                .Cell(i, 2).Text = Format(currentPrice, GlobalState.DecimalFormat)
                                 ' The table is updated as well as the cell, because the grid text
                                 ' is refilled from the table and would otherwise lose the derived
                                 ' price.
@@ -259,7 +259,7 @@ Partial Public Class ConfigWizardForm
                         For i = .ActiveCell.Row + 1 To .Rows - 1
                             If Val(.Cell(i, 11).Text) > 0 Then
                                 currentPrice = ddtPrice * Val(.Cell(i, 11).Text) / 100
-                                .Cell(i, 3).Text = Format(currentPrice, GlobalState.PendingValue)
+                                .Cell(i, 3).Text = Format(currentPrice, GlobalState.DecimalFormat)
                                 Me._gridFormatter.SetPrimaryValue(i, .ActiveCell.Col, currentPrice)
                             ElseIf (.Cell(i, 10).Text = ProcessMemoryHelper.ResolveName(26160)) Then
                                 Return
@@ -274,7 +274,7 @@ Partial Public Class ConfigWizardForm
                         For i = .ActiveCell.Row + 1 To .Rows - 1
                             If Val(.Cell(i, 11).Text) > 0 Then
                                 currentPrice = ddLowPrice * Val(.Cell(i, 11).Text) / 100
-                                .Cell(i, 5).Text = Format(currentPrice, GlobalState.PendingValue)
+                                .Cell(i, 5).Text = Format(currentPrice, GlobalState.DecimalFormat)
                                 Me._gridFormatter.SetPrimaryValue(i, .ActiveCell.Col, currentPrice)
                             ElseIf (.Cell(i, 10).Text = ProcessMemoryHelper.ResolveName(26164)) Then
                                 Return
@@ -546,7 +546,7 @@ Partial Public Class ConfigWizardForm
     Private Sub OnMicroUnitRateLeaveCell(ByVal sender As Object, ByVal e As FlexCell.Grid.LeaveCellEventArgs) Handles flxgdMicroUnitTypeRate.LeaveCell
         Dim currentPrice As Double = 0
         If (Val(flxgdMicroUnitTypeRate.Cell(e.Row, 0).Text) > 0 And e.Col > 1) Then
-            flxgdMicroUnitTypeRate.ActiveCell.Text = Format(Val(flxgdMicroUnitTypeRate.ActiveCell.Text), GlobalState.PendingValue)
+            flxgdMicroUnitTypeRate.ActiveCell.Text = Format(Val(flxgdMicroUnitTypeRate.ActiveCell.Text), GlobalState.DecimalFormat)
         End If
         With flxgdMicroUnitTypeRate
             Select Case .ActiveCell.Col
@@ -558,7 +558,7 @@ Partial Public Class ConfigWizardForm
                         For i = .ActiveCell.Row + 1 To .Rows - 1
                             If Val(.Cell(i, 11).Text) > 0 Then
                                 currentPrice = ddlPrice * Val(.Cell(i, 11).Text) / 100
-                                .Cell(i, 2).Text = Format(currentPrice, GlobalState.PendingValue)
+                                .Cell(i, 2).Text = Format(currentPrice, GlobalState.DecimalFormat)
                                 ' The derived price is also written to the sub-unit table, so a
                                 ' refill does not revert it.
                                 Me._gridFormatter.SetSecondaryValue(i, .ActiveCell.Col, currentPrice)

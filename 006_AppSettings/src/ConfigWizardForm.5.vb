@@ -560,7 +560,7 @@ Partial Public Class ConfigWizardForm
             txtUnitTypeName.Text = ""
             gbUnitInformation.ValuesPrimary.Heading = Replace(ProcessMemoryHelper.ResolveName(25340), ProcessMemoryHelper.ResolveName(25344), GlobalState.PropertyUnitText, 1, -1, CompareMethod.Binary)
             txtBindWithRack.Visible = False '-12/11/2013 ẩn textbox này
-            txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25348), GlobalState.PendingValue)
+            txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25348), GlobalState.DecimalFormat)
             ' Storing the number in Tag makes the plan check see no change until the user edits
             ' the field.
             txtBindWithRack.Tag = Val(txtBindWithRack.Text)

@@ -226,7 +226,7 @@ Partial Public Class ConfigWizardForm
                 ' Setting index 0 raises OnPlanReoccuranceChanged, which hides both text boxes.
                 ' The fee is then reset below.
                 cboPlanReoccurance.SelectedIndex = 0
-                txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25400), GlobalState.PendingValue)
+                txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25400), GlobalState.DecimalFormat)
                 ' The Tag is kept in step with the text so the "fee unchanged" check compares
                 ' against this fresh default.
                 txtBindWithRack.Tag = Val(txtBindWithRack.Text)
@@ -273,13 +273,13 @@ Partial Public Class ConfigWizardForm
                 Me.txtBindWithRack.Focus()
                 ' The default is copied into the Tag so that validation can reject a fee left
                 ' untouched.
-                txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25428), GlobalState.PendingValue)
+                txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25428), GlobalState.DecimalFormat)
                 txtBindWithRack.Tag = Val(txtBindWithRack.Text)
                 ' The whole text is selected so the first keystroke replaces the default.
                 txtBindWithRack.Select(0, txtBindWithRack.Text.Length)
             Else
                 txtBindWithRack.Visible = False
-                txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25432), GlobalState.PendingValue)
+                txtBindWithRack.Text = Format(ProcessMemoryHelper.ResolveName(25432), GlobalState.DecimalFormat)
                 txtBindWithRack.Tag = Val(txtBindWithRack.Text)
             End If
         Catch ex As Exception

@@ -26,7 +26,7 @@ Public Class CurrencyEntryForm
                 If .Load() Then
                     ' Marking the loaded value as saved right away keeps an unchanged edit from
                     ' triggering the close prompt.
-                    txtCurrency.Text = Format$(.Total, GlobalState.PendingValue)
+                    txtCurrency.Text = Format$(.Total, GlobalState.DecimalFormat)
                     markSaved()
                 Else
                     Return False
@@ -71,7 +71,7 @@ Public Class CurrencyEntryForm
                 ' amount formatted as on load.
                 If .Exists() Then Return True
                 zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(648, ProcessMemoryHelper.ResolveName(27892)) & Format$(Val(txtCurrency.Text),
-                                                                               GlobalState.PendingValue) &
+                                                                               GlobalState.DecimalFormat) &
                                ResourceHelper.GetLocalizedString(649, ProcessMemoryHelper.ResolveName(27896)),
                                GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False

@@ -27,7 +27,7 @@ Public Class EntryListForm
 
                 With pList
                     .Columns(2).Width = UiHelpers.GetRemainingWidth(pList, 2, 15, False)
-                    .Columns(2).DefaultCellStyle.Format = GlobalState.PendingValue
+                    .Columns(2).DefaultCellStyle.Format = GlobalState.DecimalFormat
                 End With
 
                 ' This places the checkbox at the vertical middle of the column header. For

@@ -471,7 +471,7 @@ Partial Public Class GeneralSettingsForm
             _isActive = False
             ' A negative entry is replaced by the last accepted value, formatted with the
             ' pending-value pattern.
-            txtAuthorizePer.Text = Format(_rate, GlobalState.PendingValue)
+            txtAuthorizePer.Text = Format(_rate, GlobalState.DecimalFormat)
             _isActive = True
         End If
         ' _rate always holds the last value that passed the check and is what a rejected entry

@@ -82,7 +82,7 @@ Module GlobalState
     Public DateFormat As String = ""
     Public TimeFormat As String = ""
     Public SecondaryConfig As String = ProcessMemoryHelper.ResolveName(69460)
-    Public PendingValue As String = ""
+    Public DecimalFormat As String = ""
 
     Public StartDate As DateTime
     Public StartDateText As String

@@ -167,12 +167,12 @@ Public Class GridReportLoader
                     ' SaveGridValues reads these texts back with Val, which stops at the first
                     ' character it cannot parse. With a format that inserts group separators,
                     ' "1,234" is read back as 1.
-                    .Cell(gridRow, 2).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Agustus"), GlobalState.PendingValue)
-                    .Cell(gridRow, 3).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_September"), GlobalState.PendingValue)
-                    .Cell(gridRow, 4).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Oktober"), GlobalState.PendingValue)
-                    .Cell(gridRow, 5).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Nopember"), GlobalState.PendingValue)
-                    .Cell(gridRow, 6).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Desember"), GlobalState.PendingValue)
-                    .Cell(gridRow, 7).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Januari"), GlobalState.PendingValue)
+                    .Cell(gridRow, 2).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Agustus"), GlobalState.DecimalFormat)
+                    .Cell(gridRow, 3).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_September"), GlobalState.DecimalFormat)
+                    .Cell(gridRow, 4).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Oktober"), GlobalState.DecimalFormat)
+                    .Cell(gridRow, 5).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Nopember"), GlobalState.DecimalFormat)
+                    .Cell(gridRow, 6).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Desember"), GlobalState.DecimalFormat)
+                    .Cell(gridRow, 7).Text = Format(reportTable.Rows(dataRowIndex).Item("Jumlah_Januari"), GlobalState.DecimalFormat)
 
                     .Cell(gridRow, 8).Text = CStr(reportTable.Rows(dataRowIndex).Item("LoginId"))
                     .Cell(gridRow, 9).Text = CStr(reportTable.Rows(dataRowIndex).Item("Tgl_"))

@@ -75,7 +75,7 @@ Public Class Invoice
             If _ID <> 0 Then
                 SQLStr = SQLStr & ProcessMemoryHelper.ResolveName(2256)
             End If
-            If Not DataAccess.RecordExists(SQLStr, Format(_Sellrate, PendingValue), _ID) Then
+            If Not DataAccess.RecordExists(SQLStr, Format(_Sellrate, DecimalFormat), _ID) Then
                 Return True
             Else
                 Return False

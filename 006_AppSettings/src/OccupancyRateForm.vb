@@ -50,8 +50,8 @@ Public Class OccupancyRateForm
                 .Columns(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns(4).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
-                .Columns(3).DefaultCellStyle.Format = GlobalState.PendingValue
-                .Columns(4).DefaultCellStyle.Format = GlobalState.PendingValue
+                .Columns(3).DefaultCellStyle.Format = GlobalState.DecimalFormat
+                .Columns(4).DefaultCellStyle.Format = GlobalState.DecimalFormat
             End With
 
             ' This places chkAll over the column 0 header. With a header 30 high, Top is Y+10.

@@ -55,12 +55,12 @@ Partial Public Class RateEditForm2
                         cboDays.SelectedIndex = -1 * .Quantity - 1
                         txtDays.Visible = False
                     End If
-                    txtAdultRate.Text = Format(.BaseFee, GlobalState.PendingValue)
-                    txtChildRate.Text = Format(.MonthlyFee, GlobalState.PendingValue)
-                    txtDefaultRate.Text = Format(.SetupFee, GlobalState.PendingValue)
-                    txtInfantRate.Text = Format(.Discount, GlobalState.PendingValue)
-                    txtPetRate.Text = Format(.Tax, GlobalState.PendingValue)
-                    txtTeenRate.Text = Format(.YearlyFee, GlobalState.PendingValue)
+                    txtAdultRate.Text = Format(.BaseFee, GlobalState.DecimalFormat)
+                    txtChildRate.Text = Format(.MonthlyFee, GlobalState.DecimalFormat)
+                    txtDefaultRate.Text = Format(.SetupFee, GlobalState.DecimalFormat)
+                    txtInfantRate.Text = Format(.Discount, GlobalState.DecimalFormat)
+                    txtPetRate.Text = Format(.Tax, GlobalState.DecimalFormat)
+                    txtTeenRate.Text = Format(.YearlyFee, GlobalState.DecimalFormat)
                     ' The checkboxes follow the loaded amounts: only a rate above zero is checked.
                     ' CDbl throws on text it cannot parse, and LoadRate then returns False.
                     chkAdultRate.Checked = IIf(CDbl(txtAdultRate.Text) > 0, True, False)
@@ -166,13 +166,13 @@ Partial Public Class RateEditForm2
             chkInfantRate.Checked = False
             chkPetRate.Checked = False
             chkTeenRate.Checked = False
-            txtAdultRate.Text = GlobalState.PendingValue
-            txtChildRate.Text = GlobalState.PendingValue
-            txtDefaultRate.Text = GlobalState.PendingValue
-            txtInfantRate.Text = GlobalState.PendingValue
-            txtPetRate.Text = GlobalState.PendingValue
-            txtTeenRate.Text = GlobalState.PendingValue
-            ' The texts were just reset, so Val gives 0 here, unless PendingValue itself parses as
+            txtAdultRate.Text = GlobalState.DecimalFormat
+            txtChildRate.Text = GlobalState.DecimalFormat
+            txtDefaultRate.Text = GlobalState.DecimalFormat
+            txtInfantRate.Text = GlobalState.DecimalFormat
+            txtPetRate.Text = GlobalState.DecimalFormat
+            txtTeenRate.Text = GlobalState.DecimalFormat
+            ' The texts were just reset, so Val gives 0 here, unless DecimalFormat itself parses as
             ' positive.
             txtAdultRate.Enabled = IIf(Val(txtAdultRate.Text) > 0, True, False)
             txtChildRate.Enabled = IIf(Val(txtChildRate.Text) > 0, True, False)
@@ -752,9 +752,9 @@ Partial Public Class RateEditForm2
         ' For a new record, clicking toggles on the current text rather than the check state: 0
         ' becomes 100, and anything else becomes 0.
         If mRateId = 0 Then
-            txtDefaultRate.Text = IIf(Val(txtDefaultRate.Text) = 0, Format(100, GlobalState.PendingValue), Format(0, GlobalState.PendingValue))
+            txtDefaultRate.Text = IIf(Val(txtDefaultRate.Text) = 0, Format(100, GlobalState.DecimalFormat), Format(0, GlobalState.DecimalFormat))
         Else
-            txtDefaultRate.Text = IIf(chkDefaultRate.Checked, Format(Val(txtDefaultRate.Tag), GlobalState.PendingValue), Format(0, GlobalState.PendingValue))
+            txtDefaultRate.Text = IIf(chkDefaultRate.Checked, Format(Val(txtDefaultRate.Tag), GlobalState.DecimalFormat), Format(0, GlobalState.DecimalFormat))
         End If
         If chkDefaultRate.Checked Then
             txtDefaultRate.Focus()
@@ -771,18 +771,18 @@ Partial Public Class RateEditForm2
         ' filled in from the default rate, and a nonzero rate is reset to 0.
         If mRateId = 0 Then
             cboAdult.SelectedIndex = cboBase.SelectedIndex
-            txtAdultRate.Text = IIf(Val(txtAdultRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.PendingValue), Format(0, GlobalState.PendingValue))
+            txtAdultRate.Text = IIf(Val(txtAdultRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat), Format(0, GlobalState.DecimalFormat))
         ElseIf chkAdultRate.Checked Then
             ' For an existing record, the value loaded from the record (the tag) is restored if it
             ' was nonzero. Otherwise the default rate and the base adjustment type are copied in.
             If Val(txtAdultRate.Tag) = 0 Then
                 cboAdult.SelectedIndex = cboBase.SelectedIndex
-                txtAdultRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.PendingValue)
+                txtAdultRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat)
             Else
-                txtAdultRate.Text = Format(Val(txtAdultRate.Tag), GlobalState.PendingValue)
+                txtAdultRate.Text = Format(Val(txtAdultRate.Tag), GlobalState.DecimalFormat)
             End If
         Else
-            txtAdultRate.Text = Format(0, GlobalState.PendingValue)
+            txtAdultRate.Text = Format(0, GlobalState.DecimalFormat)
         End If
         If chkAdultRate.Checked Then
             txtAdultRate.Focus()
@@ -797,16 +797,16 @@ Partial Public Class RateEditForm2
         cboTeen.Enabled = IIf(chkTeenRate.Checked, True, False)
         If mRateId = 0 Then
             cboTeen.SelectedIndex = cboBase.SelectedIndex
-            txtTeenRate.Text = IIf(Val(txtTeenRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.PendingValue), Format(0, GlobalState.PendingValue))
+            txtTeenRate.Text = IIf(Val(txtTeenRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat), Format(0, GlobalState.DecimalFormat))
         ElseIf chkTeenRate.Checked Then
             If Val(txtTeenRate.Tag) = 0 Then
                 cboTeen.SelectedIndex = cboBase.SelectedIndex
-                txtTeenRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.PendingValue)
+                txtTeenRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat)
             Else
-                txtTeenRate.Text = Format(Val(txtTeenRate.Tag), GlobalState.PendingValue)
+                txtTeenRate.Text = Format(Val(txtTeenRate.Tag), GlobalState.DecimalFormat)
             End If
         Else
-            txtTeenRate.Text = Format(0, GlobalState.PendingValue)
+            txtTeenRate.Text = Format(0, GlobalState.DecimalFormat)
         End If
         If chkTeenRate.Checked Then
             txtTeenRate.Focus()
@@ -821,16 +821,16 @@ Partial Public Class RateEditForm2
         cboChild.Enabled = IIf(chkChildRate.Checked, True, False)
         If mRateId = 0 Then
             cboChild.SelectedIndex = cboBase.SelectedIndex
-            txtChildRate.Text = IIf(Val(txtChildRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.PendingValue), Format(0, GlobalState.PendingValue))
+            txtChildRate.Text = IIf(Val(txtChildRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat), Format(0, GlobalState.DecimalFormat))
         ElseIf chkChildRate.Checked Then
             If Val(txtChildRate.Tag) = 0 Then
                 cboChild.SelectedIndex = cboBase.SelectedIndex
-                txtChildRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.PendingValue)
+                txtChildRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat)
             Else
-                txtChildRate.Text = Format(Val(txtChildRate.Tag), GlobalState.PendingValue)
+                txtChildRate.Text = Format(Val(txtChildRate.Tag), GlobalState.DecimalFormat)
             End If
         Else
-            txtChildRate.Text = Format(0, GlobalState.PendingValue)
+            txtChildRate.Text = Format(0, GlobalState.DecimalFormat)
         End If
         If chkChildRate.Checked Then
             txtChildRate.Focus()
@@ -845,16 +845,16 @@ Partial Public Class RateEditForm2
         cboInfant.Enabled = IIf(chkInfantRate.Checked, True, False)
         If mRateId = 0 Then
             cboInfant.SelectedIndex = cboBase.SelectedIndex
-            txtInfantRate.Text = IIf(Val(txtInfantRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.PendingValue), Format(0, GlobalState.PendingValue))
+            txtInfantRate.Text = IIf(Val(txtInfantRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat), Format(0, GlobalState.DecimalFormat))
         ElseIf chkInfantRate.Checked Then
             If Val(txtInfantRate.Tag) = 0 Then
                 cboInfant.SelectedIndex = cboBase.SelectedIndex
-                txtInfantRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.PendingValue)
+                txtInfantRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat)
             Else
-                txtInfantRate.Text = Format(Val(txtInfantRate.Tag), GlobalState.PendingValue)
+                txtInfantRate.Text = Format(Val(txtInfantRate.Tag), GlobalState.DecimalFormat)
             End If
         Else
-            txtInfantRate.Text = Format(0, GlobalState.PendingValue)
+            txtInfantRate.Text = Format(0, GlobalState.DecimalFormat)
         End If
         If chkInfantRate.Checked Then
             txtInfantRate.Focus()
@@ -869,16 +869,16 @@ Partial Public Class RateEditForm2
         PetComboBox.Enabled = IIf(chkPetRate.Checked, True, False)
         If mRateId = 0 Then
             PetComboBox.SelectedIndex = cboBase.SelectedIndex
-            txtPetRate.Text = IIf(Val(txtPetRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.PendingValue), Format(0, GlobalState.PendingValue))
+            txtPetRate.Text = IIf(Val(txtPetRate.Text) = 0, Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat), Format(0, GlobalState.DecimalFormat))
         ElseIf chkPetRate.Checked Then
             If Val(txtPetRate.Tag) = 0 Then
                 PetComboBox.SelectedIndex = cboBase.SelectedIndex
-                txtPetRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.PendingValue)
+                txtPetRate.Text = Format(Val(txtDefaultRate.Text), GlobalState.DecimalFormat)
             Else
-                txtPetRate.Text = Format(Val(txtPetRate.Tag), GlobalState.PendingValue)
+                txtPetRate.Text = Format(Val(txtPetRate.Tag), GlobalState.DecimalFormat)
             End If
         Else
-            txtPetRate.Text = Format(0, GlobalState.PendingValue)
+            txtPetRate.Text = Format(0, GlobalState.DecimalFormat)
         End If
         If chkPetRate.Checked Then
             txtPetRate.Focus()

@@ -255,7 +255,7 @@ Public Class RateEntryForm
                 ' Only rows whose column 0 holds a number above 0 are reformatted. Val reads just
                 ' the leading number, so "12.5x" becomes 12.5 and blank text becomes 0.
                 If Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0 Then
-                    flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                    flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
                 End If
         End Select
     End Sub

@@ -303,7 +303,7 @@ Partial Public Class RateForm
                     ' Only rows with a positive value in column 0 are reformatted. Other rows keep
                     ' the text as typed.
                     If Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0 Then
-                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
                     End If
                     Dim bplx As Boolean = False, Amt As Double = 0
                     With Me.flxgdRate
@@ -325,7 +325,7 @@ Partial Public Class RateForm
                                     For nRow As Integer = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(nRow, 13).Text = lblUnitSetting Then
                                             Amt = dUnits * Val(.Cell(nRow, 14).Text) / 100
-                                            .Cell(nRow, 2).Text = Format(Amt, GlobalState.PendingValue)
+                                            .Cell(nRow, 2).Text = Format(Amt, GlobalState.DecimalFormat)
                                             bplx = True
                                             ' Each recalculated child is saved through the
                                             ' controller, not only redrawn, so leaving the parent
@@ -348,7 +348,7 @@ Partial Public Class RateForm
                                     For nRow As Integer = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(nRow, 13).Text = lblMinUnitSetting Then
                                             Amt = dMinUnit * Val(.Cell(nRow, 15).Text) / 100
-                                            .Cell(nRow, 3).Text = Format(Amt, GlobalState.PendingValue)
+                                            .Cell(nRow, 3).Text = Format(Amt, GlobalState.DecimalFormat)
                                             bplx = True
                                             cFlx.SetPrimaryValue(nRow, .ActiveCell.Col, Amt) ' update sql
                                         Else
@@ -370,7 +370,7 @@ Partial Public Class RateForm
                                     For nRow As Integer = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(nRow, 13).Text = lblMaxUnitSetting Then
                                             Amt = dMaxUnit * Val(.Cell(nRow, 16).Text) / 100
-                                            .Cell(nRow, 5).Text = Format(Amt, GlobalState.PendingValue)
+                                            .Cell(nRow, 5).Text = Format(Amt, GlobalState.DecimalFormat)
                                             bplx = True
                                             cFlx.SetPrimaryValue(nRow, .ActiveCell.Col, Amt) ' update sql
                                         Else
@@ -390,7 +390,7 @@ Partial Public Class RateForm
                                     For nRow As Integer = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(nRow, 13).Text = lblMonthlySetting Then
                                             Amt = dMonthly * Val(.Cell(nRow, 17).Text) / 100
-                                            .Cell(nRow, 6).Text = Format(Amt, GlobalState.PendingValue)
+                                            .Cell(nRow, 6).Text = Format(Amt, GlobalState.DecimalFormat)
                                             bplx = True
                                             cFlx.SetPrimaryValue(nRow, .ActiveCell.Col, Amt) ' update sql
                                         Else
@@ -410,7 +410,7 @@ Partial Public Class RateForm
                                     For nRow As Integer = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(nRow, 13).Text = lblWeeklySetting Then
                                             Amt = dWeekly * Val(.Cell(nRow, 18).Text) / 100
-                                            .Cell(nRow, 4).Text = Format(Amt, GlobalState.PendingValue)
+                                            .Cell(nRow, 4).Text = Format(Amt, GlobalState.DecimalFormat)
                                             bplx = True
                                             cFlx.SetPrimaryValue(nRow, .ActiveCell.Col, Amt) ' update sql
                                         Else
@@ -431,7 +431,7 @@ Partial Public Class RateForm
                                     For nRow As Integer = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(nRow, 13).Text = lblNightlySetting Then
                                             Amt = dNightly * Val(.Cell(nRow, 19).Text) / 100
-                                            .Cell(nRow, 7).Text = Format(Amt, GlobalState.PendingValue)
+                                            .Cell(nRow, 7).Text = Format(Amt, GlobalState.DecimalFormat)
                                             bplx = True
                                             cFlx.SetPrimaryValue(nRow, .ActiveCell.Col, Amt) ' update sql
                                         Else

@@ -181,7 +181,7 @@ Public Class RatePlanForm
                     ' Formatting applies only to rows with a positive number in column 0; other
                     ' rows keep the text as typed.
                     If Val(Me.flxgdRate.Cell(Me.flxgdRate.ActiveCell.Row, 0).Text) > 0 Then
-                        Me.flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                        Me.flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
                     End If
                     Dim blnFirstAlreadyDone As Boolean = False
                     Dim dblTotal As Double = 0
@@ -206,7 +206,7 @@ Public Class RatePlanForm
                                     For Counter = (.ActiveCell.Row + 1) To .Rows - 1
                                         If .Cell(Counter, 10).Text = "Fascia" Then
                                             dblTotal = dblAmount * Val(.Cell(Counter, 11).Text) / 100
-                                            .Cell(Counter, 2).Text = Format$(dblTotal, GlobalState.PendingValue)
+                                            .Cell(Counter, 2).Text = Format$(dblTotal, GlobalState.DecimalFormat)
 
                                             blnFirstAlreadyDone = True
                                             ' Child cells set in code are passed to the controller
@@ -228,7 +228,7 @@ Public Class RatePlanForm
                                     For Counter = (.ActiveCell.Row + 1) To .Rows - 1
                                         If .Cell(Counter, 10).Text = "Diets" Then
                                             dblTotal = dblAmount * Val(.Cell(Counter, 12).Text) / 100
-                                            .Cell(Counter, 3).Text = Format$(dblTotal, GlobalState.PendingValue)
+                                            .Cell(Counter, 3).Text = Format$(dblTotal, GlobalState.DecimalFormat)
 
                                             blnFirstAlreadyDone = True
                                             moRate.SetSecondaryValue(Counter, .ActiveCell.Col, dblTotal)
@@ -247,7 +247,7 @@ Public Class RatePlanForm
                                     For Counter = (.ActiveCell.Row + 1) To .Rows - 1
                                         If .Cell(Counter, 10).Text = "OPD" Then
                                             dblTotal = dblAmount * Val(.Cell(Counter, 13).Text) / 100
-                                            .Cell(Counter, 5).Text = Format$(dblTotal, GlobalState.PendingValue)
+                                            .Cell(Counter, 5).Text = Format$(dblTotal, GlobalState.DecimalFormat)
 
 
                                             blnFirstAlreadyDone = True
@@ -267,7 +267,7 @@ Public Class RatePlanForm
                                     For Counter = (.ActiveCell.Row + 1) To .Rows - 1
                                         If .Cell(Counter, 10).Text = "Anaesthesia" Then
                                             dblTotal = dblAmount * Val(.Cell(Counter, 14).Text) / 100
-                                            .Cell(Counter, 6).Text = Format$(dblTotal, GlobalState.PendingValue)
+                                            .Cell(Counter, 6).Text = Format$(dblTotal, GlobalState.DecimalFormat)
 
                                             blnFirstAlreadyDone = True
                                             moRate.SetSecondaryValue(Counter, .ActiveCell.Col, dblTotal)
@@ -286,7 +286,7 @@ Public Class RatePlanForm
                                     For Counter = (.ActiveCell.Row + 1) To .Rows - 1
                                         If .Cell(Counter, 10).Text = "Theatre" Then
                                             dblTotal = dblAmount * Val(.Cell(Counter, 15).Text) / 100
-                                            .Cell(Counter, 4).Text = Format$(dblTotal, GlobalState.PendingValue)
+                                            .Cell(Counter, 4).Text = Format$(dblTotal, GlobalState.DecimalFormat)
 
                                             blnFirstAlreadyDone = True
                                             moRate.SetSecondaryValue(Counter, .ActiveCell.Col, dblTotal)
@@ -305,7 +305,7 @@ Public Class RatePlanForm
                                     For Counter = (.ActiveCell.Row + 1) To .Rows - 1
                                         If .Cell(Counter, 10).Text = "Labour Room" Then
                                             dblTotal = dblAmount * Val(.Cell(Counter, 16).Text) / 100
-                                            .Cell(Counter, 7).Text = Format$(dblTotal, GlobalState.PendingValue)
+                                            .Cell(Counter, 7).Text = Format$(dblTotal, GlobalState.DecimalFormat)
 
                                             blnFirstAlreadyDone = True
                                             moRate.SetSecondaryValue(Counter, .ActiveCell.Col, dblTotal)

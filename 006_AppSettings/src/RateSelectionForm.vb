@@ -227,14 +227,14 @@ Public Class RateSelectionForm
 
     Private Sub flxgdRate_LeaveCell(ByVal sender As Object, ByVal e As FlexCell.Grid.LeaveCellEventArgs) Handles flxgdRate.LeaveCell
         ' Columns 0 and 1 keep their text as typed. Other cells are reformatted with the
-        ' PendingValue pattern only when column 0 of the row holds a positive number. Blank text
+        ' DecimalFormat pattern only when column 0 of the row holds a positive number. Blank text
         ' formats as 0.
         Select Case flxgdRate.ActiveCell.Col
             Case 0, 1
                 Exit Sub
             Case Else
                 If Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0 Then
-                    flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                    flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
                 End If
         End Select
     End Sub

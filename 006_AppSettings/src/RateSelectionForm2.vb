@@ -225,7 +225,7 @@ Partial Public Class RateSelectionForm2
                 Case Else
                     ' Only rows with a positive value in column 0 are reformatted.
                     If Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0 Then
-                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
                     End If
                     blnHit = False
                     RateValue = 0.0
@@ -248,7 +248,7 @@ Partial Public Class RateSelectionForm2
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 13).Text = "" Then
                                             RateValue = MathResult * Val(.Cell(i, 14).Text) / 100
-                                            .Cell(i, 2).Text = Format(RateValue, GlobalState.PendingValue)
+                                            .Cell(i, 2).Text = Format(RateValue, GlobalState.DecimalFormat)
                                             blnHit = True
                                             ' Each derived value goes to m_temprate under the
                                             ' edited column, the same as a typed value.
@@ -265,7 +265,7 @@ Partial Public Class RateSelectionForm2
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 13).Text = "" Then
                                             RateValue = MathResult * Val(.Cell(i, 15).Text) / 100
-                                            .Cell(i, 3).Text = Format(RateValue, GlobalState.PendingValue)
+                                            .Cell(i, 3).Text = Format(RateValue, GlobalState.DecimalFormat)
                                             blnHit = True
                                             m_temprate.SetPrimaryValue(i, .ActiveCell.Col, RateValue)
                                         ElseIf blnHit Then
@@ -280,7 +280,7 @@ Partial Public Class RateSelectionForm2
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 13).Text = "" Then
                                             RateValue = MathResult * Val(.Cell(i, 16).Text) / 100
-                                            .Cell(i, 5).Text = Format(RateValue, GlobalState.PendingValue)
+                                            .Cell(i, 5).Text = Format(RateValue, GlobalState.DecimalFormat)
                                             blnHit = True
                                             m_temprate.SetPrimaryValue(i, .ActiveCell.Col, RateValue)
                                         ElseIf blnHit Then
@@ -295,7 +295,7 @@ Partial Public Class RateSelectionForm2
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 13).Text = "" Then
                                             RateValue = MathResult * Val(.Cell(i, 17).Text) / 100
-                                            .Cell(i, 6).Text = Format(RateValue, GlobalState.PendingValue)
+                                            .Cell(i, 6).Text = Format(RateValue, GlobalState.DecimalFormat)
                                             blnHit = True
                                             m_temprate.SetPrimaryValue(i, .ActiveCell.Col, RateValue)
                                         ElseIf blnHit Then
@@ -310,7 +310,7 @@ Partial Public Class RateSelectionForm2
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 13).Text = "" Then
                                             RateValue = MathResult * Val(.Cell(i, 18).Text) / 100
-                                            .Cell(i, 4).Text = Format(RateValue, GlobalState.PendingValue)
+                                            .Cell(i, 4).Text = Format(RateValue, GlobalState.DecimalFormat)
                                             blnHit = True
                                             m_temprate.SetPrimaryValue(i, .ActiveCell.Col, RateValue)
                                         ElseIf blnHit Then
@@ -325,7 +325,7 @@ Partial Public Class RateSelectionForm2
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 13).Text = "" Then
                                             RateValue = MathResult * Val(.Cell(i, 19).Text) / 100
-                                            .Cell(i, 7).Text = Format(RateValue, GlobalState.PendingValue)
+                                            .Cell(i, 7).Text = Format(RateValue, GlobalState.DecimalFormat)
                                             blnHit = True
                                             m_temprate.SetPrimaryValue(i, .ActiveCell.Col, RateValue)
                                         ElseIf blnHit Then

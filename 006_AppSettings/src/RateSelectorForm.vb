@@ -171,9 +171,9 @@ Public Class RateSelectorForm
                     Exit Sub
                 Case Else
                     ' A non-zero value in column 0 marks a row whose entries are re-formatted with
-                    ' the PendingValue format; other rows keep their text as typed.
+                    ' the DecimalFormat format; other rows keep their text as typed.
                     If Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0.0# Then
-                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
                     End If
                     blnStarted = False
                     dblMarkup = 0.0#
@@ -194,7 +194,7 @@ Public Class RateSelectorForm
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 10).Text = "Standard" Then
                                             dblMarkup = dblHeaderValue * Val(.Cell(i, 11).Text) / 100.0#
-                                            .Cell(i, 2).Text = Format(dblMarkup, GlobalState.PendingValue)
+                                            .Cell(i, 2).Text = Format(dblMarkup, GlobalState.DecimalFormat)
                                             blnStarted = True
 
                                             ' Every matching row gets the new text, but only rows
@@ -217,7 +217,7 @@ Public Class RateSelectorForm
                                     For i = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(i, 10).Text = "Admin" Then
                                             dblMarkup = dblDblCurValue * Val(.Cell(i, 12).Text) / 100.0#
-                                            .Cell(i, 3).Text = Format(dblMarkup, GlobalState.PendingValue)
+                                            .Cell(i, 3).Text = Format(dblMarkup, GlobalState.DecimalFormat)
                                             blnStarted = True
                                             If intStartRow = .Cell(i, 9).Text Then
                                                 TaskRate.SetPrimaryValue(i, .ActiveCell.Col, dblMarkup)
@@ -236,7 +236,7 @@ Public Class RateSelectorForm
                                     For j = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(j, 10).Text = "Overhead" Then
                                             dblMarkup = dblSgDblCurValue * Val(.Cell(j, 13).Text) / 100.0#
-                                            .Cell(j, 5).Text = Format(dblMarkup, GlobalState.PendingValue)
+                                            .Cell(j, 5).Text = Format(dblMarkup, GlobalState.DecimalFormat)
                                             blnStarted = True
                                             If intStartRow = .Cell(j, 9).Text Then
                                                 TaskRate.SetPrimaryValue(j, .ActiveCell.Col, dblMarkup)
@@ -255,7 +255,7 @@ Public Class RateSelectorForm
                                     For k = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(k, 10).Text = "Profit" Then
                                             dblMarkup = dblTltCurValue * Val(.Cell(k, 14).Text) / 100.0#
-                                            .Cell(k, 6).Text = Format(dblMarkup, GlobalState.PendingValue)
+                                            .Cell(k, 6).Text = Format(dblMarkup, GlobalState.DecimalFormat)
                                             blnStarted = True
                                             If intStartRow = .Cell(k, 9).Text Then
                                                 blnStarted = True
@@ -278,7 +278,7 @@ Public Class RateSelectorForm
                                     For l = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(l, 10).Text = "Travel" Then
                                             dblMarkup = dblFcrDblCurValue * Val(.Cell(l, 15).Text) / 100.0#
-                                            .Cell(l, 4).Text = Format(dblMarkup, GlobalState.PendingValue)
+                                            .Cell(l, 4).Text = Format(dblMarkup, GlobalState.DecimalFormat)
                                             blnStarted = True
                                             If intStartRow = .Cell(l, 9).Text Then
                                                 TaskRate.SetPrimaryValue(l, .ActiveCell.Col, dblMarkup)
@@ -297,7 +297,7 @@ Public Class RateSelectorForm
                                     For m = .ActiveCell.Row + 1 To .Rows - 1
                                         If .Cell(m, 10).Text = "Other" Then
                                             dblMarkup = dblFirCurValue * Val(.Cell(m, 16).Text) / 100.0#
-                                            .Cell(m, 7).Text = Format(dblMarkup, GlobalState.PendingValue)
+                                            .Cell(m, 7).Text = Format(dblMarkup, GlobalState.DecimalFormat)
                                             blnStarted = True
                                             If intStartRow = .Cell(m, 9).Text Then
                                                 TaskRate.SetPrimaryValue(m, .ActiveCell.Col, dblMarkup)

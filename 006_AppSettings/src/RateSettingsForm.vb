@@ -60,12 +60,12 @@ Public Class RateSettingsForm
             chkFriday.Checked = blnValue
             chkSaturday.Checked = blnValue
             chkSunday.Checked = blnValue
-            txtBaseRate.Text = Format(0, GlobalState.PendingValue)
-            txtAdultRate.Text = Format(0, GlobalState.PendingValue)
-            txtChildRate.Text = Format(0, GlobalState.PendingValue)
-            txtTeenRate.Text = Format(0, GlobalState.PendingValue)
-            txtPetRate.Text = Format(0, GlobalState.PendingValue)
-            txtInfantRate.Text = Format(0, GlobalState.PendingValue)
+            txtBaseRate.Text = Format(0, GlobalState.DecimalFormat)
+            txtAdultRate.Text = Format(0, GlobalState.DecimalFormat)
+            txtChildRate.Text = Format(0, GlobalState.DecimalFormat)
+            txtTeenRate.Text = Format(0, GlobalState.DecimalFormat)
+            txtPetRate.Text = Format(0, GlobalState.DecimalFormat)
+            txtInfantRate.Text = Format(0, GlobalState.DecimalFormat)
             _prevIndex = 0
 
             Me.FillComboBox(cboBaseRate_Perce)
@@ -584,7 +584,7 @@ Public Class RateSettingsForm
         Try
             If TypeOf sender Is ComponentFactory.Krypton.Toolkit.KryptonTextBox Then
                 txtBox = sender
-                txtBox.Text = Format(Val(txtBox.Text), GlobalState.PendingValue)
+                txtBox.Text = Format(Val(txtBox.Text), GlobalState.DecimalFormat)
             End If
         Catch exErr As Exception
 

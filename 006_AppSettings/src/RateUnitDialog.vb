@@ -200,7 +200,7 @@ Public Class RateUnitDialog
                     ' The value is reformatted only on rows whose column 0 holds a positive
                     ' number. Other rows keep the text as typed.
                     If (Val(flxgdRate.Cell(flxgdRate.ActiveCell.Row, 0).Text) > 0) Then
-                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.PendingValue)
+                        flxgdRate.ActiveCell.Text = Format(Val(flxgdRate.ActiveCell.Text), GlobalState.DecimalFormat)
                     End If
 
                     blnIsMatched = False
@@ -228,7 +228,7 @@ Public Class RateUnitDialog
                                         If (.Cell(intCompanyLoop, 10).Text = ModuleConstants.gcMatchCompany) Then
                                             If (Val(.Cell(intCompanyLoop, 11).Text) > 0) Then
                                                 dblTargetCurrency = dblSourceCurrencyRegC * Val(.Cell(intCompanyLoop, 11).Text) / 100
-                                                .Cell(intCompanyLoop, 2).Text = Format(dblTargetCurrency, GlobalState.PendingValue)
+                                                .Cell(intCompanyLoop, 2).Text = Format(dblTargetCurrency, GlobalState.DecimalFormat)
                                                 blnIsMatched = True
 
                                                 ' The controller receives each derived value as well
@@ -254,7 +254,7 @@ Public Class RateUnitDialog
                                         If (.Cell(intRBCLoop, 10).Text = ModuleConstants.gcMatchBank) Then
                                             If (Val(.Cell(intRBCLoop, 12).Text) > 0) Then
                                                 dblTargetCurrency = dblSourceCurrencyB * Val(.Cell(intRBCLoop, 12).Text) / 100
-                                                .Cell(intRBCLoop, 3).Text = Format(dblTargetCurrency, GlobalState.PendingValue)
+                                                .Cell(intRBCLoop, 3).Text = Format(dblTargetCurrency, GlobalState.DecimalFormat)
                                                 blnIsMatched = True
 
                                                 lobjExchangeRate.SetPrimaryValue(intRBCLoop, .ActiveCell.Col, dblTargetCurrency)
@@ -276,7 +276,7 @@ Public Class RateUnitDialog
                                         If (.Cell(intHotelLoop, 10).Text = ModuleConstants.gcMatchHotel) Then
                                             If (Val(.Cell(intHotelLoop, 13).Text) > 0) Then
                                                 dblTargetCurrency = dblSourceCurrencyR * Val(.Cell(intHotelLoop, 13).Text) / 100
-                                                .Cell(intHotelLoop, 5).Text = Format(dblTargetCurrency, GlobalState.PendingValue)
+                                                .Cell(intHotelLoop, 5).Text = Format(dblTargetCurrency, GlobalState.DecimalFormat)
                                                 blnIsMatched = True
 
                                                 lobjExchangeRate.SetPrimaryValue(intHotelLoop, .ActiveCell.Col, dblTargetCurrency)
@@ -298,7 +298,7 @@ Public Class RateUnitDialog
                                         If (.Cell(intOthersLoop, 10).Text = ModuleConstants.gcMatchOthers) Then
                                             If (Val(.Cell(intOthersLoop, 14).Text) > 0) Then
                                                 dblTargetCurrency = dblSourceCurrencyO1 * Val(.Cell(intOthersLoop, 14).Text) / 100
-                                                .Cell(intOthersLoop, 6).Text = Format(dblTargetCurrency, GlobalState.PendingValue)
+                                                .Cell(intOthersLoop, 6).Text = Format(dblTargetCurrency, GlobalState.DecimalFormat)
                                                 blnIsMatched = True
 
                                                 lobjExchangeRate.SetPrimaryValue(intOthersLoop, .ActiveCell.Col, dblTargetCurrency)
@@ -321,7 +321,7 @@ Public Class RateUnitDialog
                                         If (.Cell(intChargesType, 10).Text = ModuleConstants.gcMatchOrganization) Then
                                             If (Val(.Cell(intChargesType, 15).Text) > 0) Then
                                                 dblTargetCurrency = dblSourceCurrencyO2 * Val(.Cell(intChargesType, 15).Text) / 100
-                                                .Cell(intChargesType, 4).Text = Format(dblTargetCurrency, GlobalState.PendingValue)
+                                                .Cell(intChargesType, 4).Text = Format(dblTargetCurrency, GlobalState.DecimalFormat)
                                                 blnIsMatched = True
 
                                                 lobjExchangeRate.SetPrimaryValue(intChargesType, .ActiveCell.Col, dblTargetCurrency)
@@ -346,7 +346,7 @@ Public Class RateUnitDialog
                                             If (Val(.Cell(intPostChargesLoop, 16).Text) > 0) Then
 
                                                 dblTargetCurrency = dblSourceCurrency * Val(.Cell(intPostChargesLoop, 16).Text) / 100
-                                                .Cell(intPostChargesLoop, 7).Text = Format(dblTargetCurrency, GlobalState.PendingValue)
+                                                .Cell(intPostChargesLoop, 7).Text = Format(dblTargetCurrency, GlobalState.DecimalFormat)
                                                 blnIsMatched = True
 
                                                 lobjExchangeRate.SetPrimaryValue(intPostChargesLoop, .ActiveCell.Col, dblTargetCurrency)

@@ -136,7 +136,7 @@ Public Class ReportGridService
                     .Cell(CurLine, 1).Text = reportData.Rows(i).Item(ProcessMemoryHelper.ResolveName(12424))
                     ' This uses the same format as column 4 in FormatGridColumns, so amounts
                     ' show alike in both grids.
-                    .Cell(CurLine, 2).Text = Format(reportData.Rows(i).Item(ProcessMemoryHelper.ResolveName(12428)), GlobalState.PendingValue)
+                    .Cell(CurLine, 2).Text = Format(reportData.Rows(i).Item(ProcessMemoryHelper.ResolveName(12428)), GlobalState.DecimalFormat)
                     .Cell(CurLine, 8).Text = reportData.Rows(i).Item(ProcessMemoryHelper.ResolveName(12432))
                     .Cell(CurLine, 9).Text = reportData.Rows(i).Item(ProcessMemoryHelper.ResolveName(12436))
                     .Cell(CurLine, 10).Text = reportData.Rows(i).Item(ProcessMemoryHelper.ResolveName(12440))
@@ -378,7 +378,7 @@ Public Class DataGridHelper
                 .Columns(1).Visible = False
                 With .Columns(4)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
                 .Columns(2).Width = 80

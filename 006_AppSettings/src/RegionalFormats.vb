@@ -44,16 +44,16 @@ Module RegionalFormats
 
 
             'DECIMAL FORMAT STRING
-            GlobalState.PendingValue = ProcessMemoryHelper.ResolveName(71292) & aliSep & ProcessMemoryHelper.ResolveName(71296)
+            GlobalState.DecimalFormat = ProcessMemoryHelper.ResolveName(71292) & aliSep & ProcessMemoryHelper.ResolveName(71296)
 
             ' One character is added per decimal digit of the culture, so 2 digits add two. With 0
             ' digits the format set above is kept.
             If aliDec > 0 Then
 
-                GlobalState.PendingValue = ProcessMemoryHelper.ResolveName(71300) & aliSep
+                GlobalState.DecimalFormat = ProcessMemoryHelper.ResolveName(71300) & aliSep
 
                 For aliTest = 1 To aliDec
-                    GlobalState.PendingValue = GlobalState.PendingValue & ProcessMemoryHelper.ResolveName(71304)
+                    GlobalState.DecimalFormat = GlobalState.DecimalFormat & ProcessMemoryHelper.ResolveName(71304)
                 Next
 
             End If

@@ -136,7 +136,7 @@ Public Class ReportDataAccess
 
                 With .Columns(4)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 

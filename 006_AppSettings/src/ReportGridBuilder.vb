@@ -127,7 +127,7 @@ Public Class ReportGridBuilder
                     ' SaveGridValues reads this back with Val, which stops at the first character
                     ' it cannot parse. The format must not put separators or symbols into or
                     ' before the number.
-                    .Cell(qualifierSortOrderNumber, 2).Text = Format(qualifierTable.Rows(qualRow)(ProcessMemoryHelper.ResolveName(12712)), GlobalState.PendingValue)
+                    .Cell(qualifierSortOrderNumber, 2).Text = Format(qualifierTable.Rows(qualRow)(ProcessMemoryHelper.ResolveName(12712)), GlobalState.DecimalFormat)
                     .Cell(qualifierSortOrderNumber, 8).Text = CType(qualifierTable.Rows(qualRow)(ProcessMemoryHelper.ResolveName(12716)), String)
                     .Cell(qualifierSortOrderNumber, 9).Text = CType(qualifierTable.Rows(qualRow)(ProcessMemoryHelper.ResolveName(12720)), String)
                     .Cell(qualifierSortOrderNumber, 10).Text = CType(qualifierTable.Rows(qualRow)(ProcessMemoryHelper.ResolveName(12724)), String)

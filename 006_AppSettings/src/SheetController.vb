@@ -108,7 +108,7 @@ Public Class SheetController
         Dim ldrFila As DataRow
         Try
             If lintFila > 0 Then
-                Me.dtOrigen.Rows(lintFila - 1)(lintColumna) = Format(ldbValor, GlobalState.PendingValue)
+                Me.dtOrigen.Rows(lintFila - 1)(lintColumna) = Format(ldbValor, GlobalState.DecimalFormat)
 
                 ' When licensed and the dialog's key table exists, the account is queued there
                 ' once. Rows.Contains searches that table's primary key, so the table needs one.
@@ -224,14 +224,14 @@ Public Class SheetController
                     ldrFila.Item(0) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdCuenta)
                     ldrFila.Item(1) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoCuenta)
                     ' Every Columns.Add above takes only a name, so all columns are String typed
-                    ' and amounts are kept as text in the PendingValue format.
-                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.PendingValue)
-                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.PendingValue)
+                    ' and amounts are kept as text in the DecimalFormat format.
+                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.DecimalFormat)
+                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.DecimalFormat)
 
-                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.PendingValue)
-                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.PendingValue)
-                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.PendingValue)
-                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.PendingValue)
+                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.DecimalFormat)
+                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.DecimalFormat)
+                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.DecimalFormat)
+                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.DecimalFormat)
 
                     ldrFila.Item(8) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdForma)
                     ldrFila.Item(9) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoIngresos)
@@ -244,12 +244,12 @@ Public Class SheetController
                         ldrFila.Item(10) = ""
                     End If
 
-                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.PendingValue)
-                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.PendingValue)
-                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.PendingValue)
-                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.PendingValue)
-                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.PendingValue)
-                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.PendingValue)
+                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.DecimalFormat)
+                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.DecimalFormat)
+                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.DecimalFormat)
+                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.DecimalFormat)
+                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.DecimalFormat)
+                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.DecimalFormat)
                     ' Column 17 is copied as it comes, unlike the other amount columns, which are
                     ' formatted.
                     ldrFila.Item(17) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MTotal)
@@ -618,25 +618,25 @@ Public Class SheetController
 
                     ldrFila.Item(0) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdCuenta)
                     ldrFila.Item(1) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoCuenta)
-                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.PendingValue)
-                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.PendingValue)
+                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.DecimalFormat)
+                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.DecimalFormat)
 
-                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.PendingValue)
-                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.PendingValue)
-                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.PendingValue)
-                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.PendingValue)
+                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.DecimalFormat)
+                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.DecimalFormat)
+                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.DecimalFormat)
+                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.DecimalFormat)
 
                     ldrFila.Item(8) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdForma)
                     ldrFila.Item(9) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoIngresos)
 
                     ldrFila.Item(10) = ""
 
-                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.PendingValue)
-                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.PendingValue)
-                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.PendingValue)
-                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.PendingValue)
-                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.PendingValue)
-                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.PendingValue)
+                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.DecimalFormat)
+                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.DecimalFormat)
+                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.DecimalFormat)
+                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.DecimalFormat)
+                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.DecimalFormat)
+                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.DecimalFormat)
                     ldrFila.Item(17) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MTotal)
 
                     lstrValorTotal = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoForma)
@@ -839,7 +839,7 @@ Public Class SheetController
                         With .Parameters
                             .Clear()
                             ' Val reads a leading number in invariant form and stops at the first
-                            ' character it cannot parse, so the PendingValue format must not add
+                            ' character it cannot parse, so the DecimalFormat format must not add
                             ' group separators: "1,234.50" would be sent as 1. Empty text gives 0.
                             .AddWithValue(CatalogoPresentacion(Constantes.gintCuenta2200Valor1), Val(Me.dtOrigen.Rows(i).Item(2)))
                             .AddWithValue(CatalogoPresentacion(Constantes.gintCuenta2200Valor2), Val(Me.dtOrigen.Rows(i).Item(3)))
@@ -1081,13 +1081,13 @@ Public Class SheetController
 
                     ldrFila.Item(0) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdCuenta)
                     ldrFila.Item(1) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoCuenta)
-                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.PendingValue)
-                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.PendingValue)
+                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.DecimalFormat)
+                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.DecimalFormat)
 
-                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.PendingValue)
-                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.PendingValue)
-                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.PendingValue)
-                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.PendingValue)
+                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.DecimalFormat)
+                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.DecimalFormat)
+                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.DecimalFormat)
+                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.DecimalFormat)
 
                     ldrFila.Item(8) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdForma)
                     ldrFila.Item(9) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoIngresos)
@@ -1098,12 +1098,12 @@ Public Class SheetController
                         ldrFila.Item(10) = ""
                     End If
 
-                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.PendingValue)
-                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.PendingValue)
-                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.PendingValue)
-                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.PendingValue)
-                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.PendingValue)
-                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.PendingValue)
+                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.DecimalFormat)
+                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.DecimalFormat)
+                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.DecimalFormat)
+                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.DecimalFormat)
+                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.DecimalFormat)
+                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.DecimalFormat)
                     ldrFila.Item(17) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MTotal)
 
                     lstrValorTotal = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoForma)
@@ -1474,25 +1474,25 @@ Public Class SheetController
 
                     ldrFila.Item(0) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdCuenta)
                     ldrFila.Item(1) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoCuenta)
-                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.PendingValue)
-                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.PendingValue)
+                    ldrFila.Item(2) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorPresupuesto2200), GlobalState.DecimalFormat)
+                    ldrFila.Item(3) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorReforma), GlobalState.DecimalFormat)
 
-                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.PendingValue)
-                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.PendingValue)
-                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.PendingValue)
-                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.PendingValue)
+                    ldrFila.Item(4) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorDefinitivo), GlobalState.DecimalFormat)
+                    ldrFila.Item(5) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre1), GlobalState.DecimalFormat)
+                    ldrFila.Item(6) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre2), GlobalState.DecimalFormat)
+                    ldrFila.Item(7) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValorCuatrimestre3), GlobalState.DecimalFormat)
 
                     ldrFila.Item(8) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrIdForma)
                     ldrFila.Item(9) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoIngresos)
 
                     ldrFila.Item(10) = ""
 
-                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.PendingValue)
-                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.PendingValue)
-                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.PendingValue)
-                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.PendingValue)
-                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.PendingValue)
-                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.PendingValue)
+                    ldrFila.Item(11) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3Modificaciones), GlobalState.DecimalFormat)
+                    ldrFila.Item(12) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MGeneralAporteComuna), GlobalState.DecimalFormat)
+                    ldrFila.Item(13) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionEPS), GlobalState.DecimalFormat)
+                    ldrFila.Item(14) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionARP), GlobalState.DecimalFormat)
+                    ldrFila.Item(15) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MCesantiaPensionAFP), GlobalState.DecimalFormat)
+                    ldrFila.Item(16) = Format(ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MMayores), GlobalState.DecimalFormat)
                     ldrFila.Item(17) = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrValor3MTotal)
 
                     lstrValorTotal = ldtAuxiliar.Rows(i).Item(CATConstantes.gstrCodigoForma)

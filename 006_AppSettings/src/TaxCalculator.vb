@@ -576,15 +576,15 @@ Public Class TaxCalculator
                                     dbSalesOnOccRate = 0
                                 End If
 
-                                ' Each amount is formatted with GlobalState.PendingValue and
+                                ' Each amount is formatted with GlobalState.DecimalFormat and
                                 ' converted back to Double, so every step is rounded. Example: a
                                 ' row total of 300 at a 10 percent rate gives 30, and a flat sales
                                 ' rate of 2 over 3 days gives 6.
-                                dbOccTaxRate = Format(dbStayTotal * dbOccRate / 100, GlobalState.PendingValue)
+                                dbOccTaxRate = Format(dbStayTotal * dbOccRate / 100, GlobalState.DecimalFormat)
                                 dbOccTaxTotal += dbStayTotal + dbOccTaxRate
-                                dbOccFTax = Format(dbOccFTax + dbStayTotal * dbOccRate / 100, GlobalState.PendingValue)
-                                dbSalesTax = Format(dbSalesRate * iDayCount, GlobalState.PendingValue)
-                                dbSalesOnOccTax = Format(dbSalesOnOccRate, GlobalState.PendingValue)
+                                dbOccFTax = Format(dbOccFTax + dbStayTotal * dbOccRate / 100, GlobalState.DecimalFormat)
+                                dbSalesTax = Format(dbSalesRate * iDayCount, GlobalState.DecimalFormat)
+                                dbSalesOnOccTax = Format(dbSalesOnOccRate, GlobalState.DecimalFormat)
 
                                 If dbOccRate > 0 Then
                                     dbOccTaxRateSum = dbOccTaxRateSum + dbOccRate
@@ -817,18 +817,18 @@ Public Class TaxCalculator
                                     End If
 
                                     ' Because each night is rounded separately, the split can
-                                    ' drift from the whole-stay figure. Example, if PendingValue
+                                    ' drift from the whole-stay figure. Example, if DecimalFormat
                                     ' rounds to two places: 100 over 3 nights at 10 percent
                                     ' accumulates 3.33, 6.66 and 9.99 rather than 10.00.
-                                    dbOccTaxRate = Format(dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.PendingValue)
+                                    dbOccTaxRate = Format(dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.DecimalFormat)
                                     dbOccTaxTotal += dbStayTotal / iDayCount + dbOccTaxRate
-                                    dbOccFTax = Format(dbOccFTax + dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.PendingValue)
-                                    dbSalesTax = Format(dbSalesTax + dbSalesRate, GlobalState.PendingValue)
+                                    dbOccFTax = Format(dbOccFTax + dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.DecimalFormat)
+                                    dbSalesTax = Format(dbSalesTax + dbSalesRate, GlobalState.DecimalFormat)
 
                                     ' The per-stay amount joins the total only on the stay's first
                                     ' night, and only when there is something to add.
                                     If iStayCount = 1 And dbSalesOnOccRate > 0 Then
-                                        dbSalesOnOccTax = Format(dbSalesOnOccTax + dbSalesOnOccRate, GlobalState.PendingValue)
+                                        dbSalesOnOccTax = Format(dbSalesOnOccTax + dbSalesOnOccRate, GlobalState.DecimalFormat)
                                     ElseIf iDayCount = 1 Then
                                         dbSalesOnOccRate = 0
                                     End If
@@ -1044,13 +1044,13 @@ Public Class TaxCalculator
                                     dbSalesOnOccRate = 0
                                 End If
 
-                                dbOccTaxRate = Format(dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.PendingValue)
+                                dbOccTaxRate = Format(dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.DecimalFormat)
                                 dbOccTaxTotal += dbStayTotal / iDayCount + dbOccTaxRate
-                                dbOccFTax = Format(dbOccFTax + dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.PendingValue)
-                                dbSalesTax = Format(dbSalesTax + dbSalesRate, GlobalState.PendingValue)
+                                dbOccFTax = Format(dbOccFTax + dbStayTotal / iDayCount * dbOccRate / 100, GlobalState.DecimalFormat)
+                                dbSalesTax = Format(dbSalesTax + dbSalesRate, GlobalState.DecimalFormat)
 
                                 If iStayCount = 1 And dbSalesOnOccRate > 0 Then
-                                    dbSalesOnOccTax = Format(dbSalesOnOccTax + dbSalesOnOccRate, GlobalState.PendingValue)
+                                    dbSalesOnOccTax = Format(dbSalesOnOccTax + dbSalesOnOccRate, GlobalState.DecimalFormat)
                                 ElseIf iDayCount = 1 Then
                                     dbSalesOnOccTax = 0
                                 End If
@@ -1076,7 +1076,7 @@ Public Class TaxCalculator
                         ' nights at 5, 5 and 8 percent store 6. Nights without a rate are not
                         ' counted, and when no night had one, the sum is stored unchanged.
                         If diCnt > 0 Then
-                            dbOccTaxRateSum = Format(dbOccTaxRateSum / diCnt, GlobalState.PendingValue)
+                            dbOccTaxRateSum = Format(dbOccTaxRateSum / diCnt, GlobalState.DecimalFormat)
                         End If
 
                         If i = 0 Then
@@ -1693,7 +1693,7 @@ Public Class TaxCalculator
 
                 With .Columns(2)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .SortMode = DataGridViewColumnSortMode.NotSortable
                     .ReadOnly = True
@@ -1701,7 +1701,7 @@ Public Class TaxCalculator
 
                 With .Columns(3)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .SortMode = DataGridViewColumnSortMode.NotSortable
                     .ReadOnly = True
@@ -1709,7 +1709,7 @@ Public Class TaxCalculator
 
                 With .Columns(4)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .SortMode = DataGridViewColumnSortMode.NotSortable
                     .ReadOnly = True
@@ -1717,7 +1717,7 @@ Public Class TaxCalculator
 
                 With .Columns(5)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .SortMode = DataGridViewColumnSortMode.NotSortable
                     .ReadOnly = True
@@ -1912,7 +1912,7 @@ Public Class TaxCalculator
 
                 With .Columns(ResolveName(16552))
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                     .SortMode = DataGridViewColumnSortMode.NotSortable
                     .ReadOnly = True
@@ -1974,14 +1974,14 @@ Public Class TaxCalculator
             s = ""
 
             If dbFlatOccTax <> 0 Then
-                s = GlobalState.MainTitleText & ResolveName(16608) & Format(dbFlatOccTax, GlobalState.PendingValue) & ResolveName(16612)
+                s = GlobalState.MainTitleText & ResolveName(16608) & Format(dbFlatOccTax, GlobalState.DecimalFormat) & ResolveName(16612)
             End If
 
             If dbSalesTaxRate <> 0 Then
                 If s <> "" Then
                     s = s & ResolveName(16616)
                 End If
-                s = s & GlobalState.CaptionThree & ResolveName(16620) & Format(dbSalesTaxRate, GlobalState.PendingValue) & ResolveName(16624) & GlobalState.CurrentStatus
+                s = s & GlobalState.CaptionThree & ResolveName(16620) & Format(dbSalesTaxRate, GlobalState.DecimalFormat) & ResolveName(16624) & GlobalState.CurrentStatus
             End If
 
 
@@ -1990,7 +1990,7 @@ Public Class TaxCalculator
                     s = s & ResolveName(16628)
                 End If
 
-                s = s & GlobalState.CaptionFour & ResolveName(16632) & Format(dbOccTaxRate, GlobalState.PendingValue) & ResolveName(16636) & GlobalState.CurrentStatus
+                s = s & GlobalState.CaptionFour & ResolveName(16632) & Format(dbOccTaxRate, GlobalState.DecimalFormat) & ResolveName(16636) & GlobalState.CurrentStatus
             End If
 
             If dbFlatSalesTax <> 0 Then
@@ -1998,7 +1998,7 @@ Public Class TaxCalculator
                     s = s & ResolveName(16640)
                 End If
 
-                s = s & GlobalState.SubTitleText & ResolveName(16644) & Format(dbFlatSalesTax, GlobalState.PendingValue) & ResolveName(16648)
+                s = s & GlobalState.SubTitleText & ResolveName(16644) & Format(dbFlatSalesTax, GlobalState.DecimalFormat) & ResolveName(16648)
             End If
 
         Catch ex As Exception

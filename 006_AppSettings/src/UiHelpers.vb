@@ -76,11 +76,11 @@ Module UiHelpers
             Dim t As TextBox = sender
             ' Val reads only the leading number, with a period as the decimal point whatever the
             ' culture. For example, "12.5kg" gives 12.5 and empty text gives 0, before the
-            ' PendingValue pattern is applied.
-            t.Text = Format(Val(t.Text), GlobalState.PendingValue)
+            ' DecimalFormat pattern is applied.
+            t.Text = Format(Val(t.Text), GlobalState.DecimalFormat)
         ElseIf TypeOf sender Is KryptonTextBox Then
             Dim t As KryptonTextBox = sender
-            t.Text = Format(Val(t.Text), GlobalState.PendingValue)
+            t.Text = Format(Val(t.Text), GlobalState.DecimalFormat)
         End If
     End Sub
 

@@ -1130,12 +1130,12 @@ Imports App.Localization
                     oRow = .NewRow
                     oRow(0) = dt.Rows(i)(ProcessMemoryHelper.ResolveName(17704))
                     oRow(1) = dt.Rows(i)(ProcessMemoryHelper.ResolveName(17708))
-                    oRow(2) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17712)), GlobalState.PendingValue)
-                    oRow(3) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17716)), GlobalState.PendingValue)
-                    oRow(4) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17720)), GlobalState.PendingValue)
-                    oRow(5) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17724)), GlobalState.PendingValue)
-                    oRow(6) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17728)), GlobalState.PendingValue)
-                    oRow(7) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17732)), GlobalState.PendingValue)
+                    oRow(2) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17712)), GlobalState.DecimalFormat)
+                    oRow(3) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17716)), GlobalState.DecimalFormat)
+                    oRow(4) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17720)), GlobalState.DecimalFormat)
+                    oRow(5) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17724)), GlobalState.DecimalFormat)
+                    oRow(6) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17728)), GlobalState.DecimalFormat)
+                    oRow(7) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17732)), GlobalState.DecimalFormat)
                     oRow(8) = dt.Rows(i)(ProcessMemoryHelper.ResolveName(17736))
 
                     If dt.Rows(i)(ProcessMemoryHelper.ResolveName(17740)) > 0 Or
@@ -1149,12 +1149,12 @@ Imports App.Localization
                         oRow(9) = ""
                     End If
 
-                    oRow(10) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17768)), GlobalState.PendingValue)
-                    oRow(11) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17772)), GlobalState.PendingValue)
-                    oRow(12) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17776)), GlobalState.PendingValue)
-                    oRow(13) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17780)), GlobalState.PendingValue)
-                    oRow(14) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17784)), GlobalState.PendingValue)
-                    oRow(15) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17788)), GlobalState.PendingValue)
+                    oRow(10) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17768)), GlobalState.DecimalFormat)
+                    oRow(11) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17772)), GlobalState.DecimalFormat)
+                    oRow(12) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17776)), GlobalState.DecimalFormat)
+                    oRow(13) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17780)), GlobalState.DecimalFormat)
+                    oRow(14) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17784)), GlobalState.DecimalFormat)
+                    oRow(15) = Format(dt.Rows(i)(ProcessMemoryHelper.ResolveName(17788)), GlobalState.DecimalFormat)
                     oRow(16) = dt.Rows(i)(ProcessMemoryHelper.ResolveName(17792))
 
                     If mvarID <= 0 Then

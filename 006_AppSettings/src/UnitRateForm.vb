@@ -74,7 +74,7 @@ Public Class UnitRateForm
 
             id = -1
 
-            Me.txtRate.Text = Format("0", GlobalState.PendingValue)
+            Me.txtRate.Text = Format("0", GlobalState.DecimalFormat)
 
             Me.QtyFromBox.Text = ""
             Me.QtyToBox.Text = ""
@@ -204,7 +204,7 @@ Public Class UnitRateForm
 
                 With .Columns(8)
                     .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    .DefaultCellStyle.Format = GlobalState.PendingValue
+                    .DefaultCellStyle.Format = GlobalState.DecimalFormat
                     .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 End With
 
@@ -467,7 +467,7 @@ Public Class UnitRateForm
 
             Me.QtyFromBox.Text = Me.dgList.SelectedRows(0).Cells(6).Value
             Me.QtyToBox.Text = Me.dgList.SelectedRows(0).Cells(7).Value
-            Me.txtRate.Text = Format(Me.dgList.SelectedRows(0).Cells(8).Value, GlobalState.PendingValue)
+            Me.txtRate.Text = Format(Me.dgList.SelectedRows(0).Cells(8).Value, GlobalState.DecimalFormat)
 
             ' This maps the stored Per level back to a position: 1 (Room) gives 1, anything
             ' else gives 0.
