@@ -210,7 +210,7 @@ Module GlobalState
     Public IsPetFriendly As Boolean = False
     Public MaxRoomsPerBlock As Int32
     Public IsAuditEnabled As Boolean = False
-    Public CurrencySymbol As String = ""
+    Public HighlightedDays As String = ""
 
 #Region " Global Market Segment Code Settings "
 
@@ -978,7 +978,7 @@ Module GlobalState
                             CaptionFour = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70028)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(70032))
-                            CurrencySymbol = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70036)))
+                            HighlightedDays = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70036)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(70040))
                             DisplayMode = CInt(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70044)))

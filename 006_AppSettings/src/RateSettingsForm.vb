@@ -108,13 +108,13 @@ Public Class RateSettingsForm
         Try
             ' Index 0 is Sunday, running up to 6 for Saturday, and "1" paints that day's text
             ' red. Colours are only ever set here and never cleared.
-            If CStr(GlobalState.CurrencySymbol(0)) = "1" Then chkSunday.StateNormal.ShortText.Color1 = Color.Red
-            If CStr(GlobalState.CurrencySymbol(1)) = "1" Then chkMonDay.StateNormal.ShortText.Color1 = Color.Red
-            If CStr(GlobalState.CurrencySymbol(2)) = "1" Then chkTuesDay.StateNormal.ShortText.Color1 = Color.Red
-            If CStr(GlobalState.CurrencySymbol(3)) = "1" Then chkWednesday.StateNormal.ShortText.Color1 = Color.Red
-            If CStr(GlobalState.CurrencySymbol(4)) = "1" Then chkThrusday.StateNormal.ShortText.Color1 = Color.Red
-            If CStr(GlobalState.CurrencySymbol(5)) = "1" Then chkFriday.StateNormal.ShortText.Color1 = Color.Red
-            If CStr(GlobalState.CurrencySymbol(6)) = "1" Then chkSaturday.StateNormal.ShortText.Color1 = Color.Red
+            If CStr(GlobalState.HighlightedDays(0)) = "1" Then chkSunday.StateNormal.ShortText.Color1 = Color.Red
+            If CStr(GlobalState.HighlightedDays(1)) = "1" Then chkMonDay.StateNormal.ShortText.Color1 = Color.Red
+            If CStr(GlobalState.HighlightedDays(2)) = "1" Then chkTuesDay.StateNormal.ShortText.Color1 = Color.Red
+            If CStr(GlobalState.HighlightedDays(3)) = "1" Then chkWednesday.StateNormal.ShortText.Color1 = Color.Red
+            If CStr(GlobalState.HighlightedDays(4)) = "1" Then chkThrusday.StateNormal.ShortText.Color1 = Color.Red
+            If CStr(GlobalState.HighlightedDays(5)) = "1" Then chkFriday.StateNormal.ShortText.Color1 = Color.Red
+            If CStr(GlobalState.HighlightedDays(6)) = "1" Then chkSaturday.StateNormal.ShortText.Color1 = Color.Red
 
         Catch exErr As Exception
             GlobalState.LogError("SetDaysColors: " + exErr.Source, exErr.Message, "")
