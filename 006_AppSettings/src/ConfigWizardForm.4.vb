@@ -159,7 +159,7 @@ Partial Public Class ConfigWizardForm
                 .Setting("Currency") = txtCurrency.Text
                 ' The global gets the trimmed currency, while the stored setting keeps the text as
                 ' typed.
-                GlobalState.CurrentStatus = txtCurrency.Text.Trim
+                GlobalState.CurrencySymbol = txtCurrency.Text.Trim
                 .Setting("LocalizationOccupancyTax") = txtLocalizationOccupancyTax.Text
                 .Setting("LocalizationSalesTax") = txtLocalizationSalesTax.Text
                 ' The stored TypeofBusiness is the list index, not the text, so the order of the

@@ -288,10 +288,10 @@ Partial Public Class ConfigWizardForm
                 gbTaxSettings.ValuesSecondary.Heading = _
                     Replace(gbTaxSettings.ValuesSecondary.Heading, ProcessMemoryHelper.ResolveName(25880), GlobalState.PropertyUnitText)
 
-                txtOccupancyFlatTaxPerStay.ButtonSpecs(0).Text = GlobalState.CurrentStatus
-                txtOccupancyFlatTaxPerDay.ButtonSpecs(0).Text = GlobalState.CurrentStatus
-                txtSalesFlatTaxPerStay.ButtonSpecs(0).Text = GlobalState.CurrentStatus
-                txtSalesFlatTaxPerDay.ButtonSpecs(0).Text = GlobalState.CurrentStatus
+                txtOccupancyFlatTaxPerStay.ButtonSpecs(0).Text = GlobalState.CurrencySymbol
+                txtOccupancyFlatTaxPerDay.ButtonSpecs(0).Text = GlobalState.CurrencySymbol
+                txtSalesFlatTaxPerStay.ButtonSpecs(0).Text = GlobalState.CurrencySymbol
+                txtSalesFlatTaxPerDay.ButtonSpecs(0).Text = GlobalState.CurrencySymbol
                 ' The modified and loaded flags are cleared after LoadTaxSettings, so nothing
                 ' set while loading carries over as page state.
                 LoadTaxSettings()

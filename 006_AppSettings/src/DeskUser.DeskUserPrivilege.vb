@@ -678,7 +678,7 @@ Public Class DeskUserCategoryForm
 
         If nNilaiDeduction >= 0 Then
             If Not bIsAllocateReportDeduction Then
-                dgList.Item(6, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "sPrivilegeDropdown") & CStr(nNilaiDeduction) & GlobalState.CurrentStatus & ""
+                dgList.Item(6, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "sPrivilegeDropdown") & CStr(nNilaiDeduction) & GlobalState.CurrencySymbol & ""
             Else
                 dgList.Item(6, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "sPrivilegeDropdown") & CStr(nNilaiDeduction) & GlobalState.CloudEndpoint & ""
             End If

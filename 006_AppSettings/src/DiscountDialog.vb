@@ -127,7 +127,7 @@ Public Class DiscountDialog
         Try
             With cboDiscountLimitType
                 .Items.Clear()
-                .Items.Add(GlobalState.CurrentStatus)
+                .Items.Add(GlobalState.CurrencySymbol)
                 .Items.Add(GlobalState.CloudEndpoint)
             End With
             cboDiscountLimitType.SelectedIndex = 0

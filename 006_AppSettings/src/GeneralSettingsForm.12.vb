@@ -179,7 +179,7 @@ Partial Public Class GeneralSettingsForm
         With Me.cboAuthCheckInChargeType
             .Items.Clear()
             .Items.Add(GlobalState.CloudEndpoint)
-            .Items.Add(GlobalState.CurrentStatus)
+            .Items.Add(GlobalState.CurrencySymbol)
             ' The first added item is the default choice.
             .SelectedIndex = 0
         End With

@@ -120,7 +120,7 @@ Partial Public Class GeneralSettingsForm
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39968)) = ZipTextBox.Text.ToString.Trim
                     GlobalState.CaptionOne = ZipTextBox.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39972)) = txtCurrency.Text.ToString.Trim
-                    GlobalState.CurrentStatus = txtCurrency.Text.ToString.Trim
+                    GlobalState.CurrencySymbol = txtCurrency.Text.ToString.Trim
 
                     m_SAString = ProcessMemoryHelper.ResolveName(39976) & CStr(m_CountryKey) & ""
                     ' Val turns an empty or non-numeric lookup result into 0. The value is

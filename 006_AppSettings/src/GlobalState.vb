@@ -106,7 +106,7 @@ Module GlobalState
     Public LastMessage As String
     Public CutoffDate As DateTime
 
-    Public CurrentStatus As String
+    Public CurrencySymbol As String
     Public Const NotApplicable As String = "--N/A--"
     Public Const AllFilter As String = "--ALL--"
 #End Region
@@ -1027,7 +1027,7 @@ Module GlobalState
             End With
             DatabaseReader.Close()
 
-            CurrentStatus = UiHelpers.LoadStringSetting()
+            CurrencySymbol = UiHelpers.LoadStringSetting()
 
             ' Replace works on the button's current text. Once the placeholder has been replaced
             ' it is no longer there, so a later call only changes the text if the new label still

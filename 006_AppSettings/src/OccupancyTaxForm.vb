@@ -123,8 +123,8 @@ Public Class OccupancyTaxForm
             txtOccTaxExemptDays.MaxLength = 3
             txtOccTaxPerDayExemptDays.MaxLength = 3
 
-            btnTaxPerDay.Text = GlobalState.CurrentStatus
-            btnTaxPerStay.Text = GlobalState.CurrentStatus
+            btnTaxPerDay.Text = GlobalState.CurrencySymbol
+            btnTaxPerStay.Text = GlobalState.CurrencySymbol
 
         Catch exc As Exception
             GlobalState.LogError(Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name.ToString, exc.Message, "")

@@ -928,8 +928,8 @@ Partial Public Class RateEditForm2
             ' item order must stay fixed, because CheckRateWarning and the stored limits depend on
             ' the indexes.
             .Items.Clear()
-            .Items.Add(ProcessMemoryHelper.ResolveName(56096) & GlobalState.CurrentStatus)
-            .Items.Add(ProcessMemoryHelper.ResolveName(56100) & GlobalState.CurrentStatus)
+            .Items.Add(ProcessMemoryHelper.ResolveName(56096) & GlobalState.CurrencySymbol)
+            .Items.Add(ProcessMemoryHelper.ResolveName(56100) & GlobalState.CurrencySymbol)
             .Items.Add(ProcessMemoryHelper.ResolveName(56104) & GlobalState.CloudEndpoint)
             .Items.Add(ProcessMemoryHelper.ResolveName(56108) & GlobalState.CloudEndpoint)
             .Items.Add(ProcessMemoryHelper.ResolveName(56112) & GlobalState.CloudEndpoint)

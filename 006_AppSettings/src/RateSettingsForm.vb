@@ -470,11 +470,11 @@ Public Class RateSettingsForm
         Try
             With cboCombo
                 .Items.Clear()
-                .Items.Add("Lower by " & GlobalState.CurrentStatus)
-                .Items.Add("Higher by " & GlobalState.CurrentStatus)
+                .Items.Add("Lower by " & GlobalState.CurrencySymbol)
+                .Items.Add("Higher by " & GlobalState.CurrencySymbol)
                 .Items.Add("Difference")
                 .Items.Add("Differences")
-                .Items.Add("Amount " & GlobalState.CurrentStatus)
+                .Items.Add("Amount " & GlobalState.CurrencySymbol)
                 .SelectedIndex = 0
                 .Enabled = False
             End With

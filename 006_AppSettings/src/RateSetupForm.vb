@@ -109,11 +109,11 @@ Public Class RateSetupForm
             ' mode is applied.
             combo = Me.cboRate_Perce
             combo.Items.Clear()
-            combo.Items.Add(ProcessMemoryHelper.ResolveName(47872) + GlobalState.CurrentStatus)
-            combo.Items.Add(ProcessMemoryHelper.ResolveName(47876) + GlobalState.CurrentStatus)
+            combo.Items.Add(ProcessMemoryHelper.ResolveName(47872) + GlobalState.CurrencySymbol)
+            combo.Items.Add(ProcessMemoryHelper.ResolveName(47876) + GlobalState.CurrencySymbol)
             combo.Items.Add(ProcessMemoryHelper.ResolveName(47880))
             combo.Items.Add(ProcessMemoryHelper.ResolveName(47884))
-            combo.Items.Add(ProcessMemoryHelper.ResolveName(47888) + GlobalState.CurrentStatus)
+            combo.Items.Add(ProcessMemoryHelper.ResolveName(47888) + GlobalState.CurrencySymbol)
             combo.SelectedIndex = 0
             combo = Nothing
 

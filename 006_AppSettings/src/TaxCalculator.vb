@@ -1615,8 +1615,8 @@ Public Class TaxCalculator
                 .Columns.Add(ResolveName(16160), ResourceHelper.GetLocalizedString(487, ResolveName(16164)))
                 .Columns.Add(ResolveName(16168), ResourceHelper.GetLocalizedString(488, ResolveName(16172)))
                 .Columns.Add(ResolveName(16176), GlobalState.MainTitleText & ResolveName(16180))
-                .Columns.Add(ResolveName(16184), GlobalState.CaptionThree & ResolveName(16188) & GlobalState.CurrentStatus & ResolveName(16192))
-                .Columns.Add(ResolveName(16196), GlobalState.CaptionFour & ResolveName(16200) & GlobalState.CurrentStatus & ResolveName(16204))
+                .Columns.Add(ResolveName(16184), GlobalState.CaptionThree & ResolveName(16188) & GlobalState.CurrencySymbol & ResolveName(16192))
+                .Columns.Add(ResolveName(16196), GlobalState.CaptionFour & ResolveName(16200) & GlobalState.CurrencySymbol & ResolveName(16204))
                 .Columns.Add(ResolveName(16208), GlobalState.SubTitleText & ResolveName(16212))
 
                 Dim m_DT As New DataTable
@@ -1885,11 +1885,11 @@ Public Class TaxCalculator
                             .Rows(ri).Cells(ResolveName(16488)).Value = ""
                             .Rows(ri).Cells(ResolveName(16492)).Tag = gEnumTaxFrequency.NoFrequency
                         ElseIf Val(m_DT.Rows(y)(ResolveName(16496))) = 1 Then
-                            .Rows(ri).Cells(ResolveName(16500)).Value = GlobalState.CurrentStatus
+                            .Rows(ri).Cells(ResolveName(16500)).Value = GlobalState.CurrencySymbol
                             .Rows(ri).Cells(ResolveName(16504)).Value = ResourceHelper.GetLocalizedString(497, ResolveName(16508))
                             .Rows(ri).Cells(ResolveName(16512)).Tag = gEnumTaxFrequency.TaxPerDay
                         ElseIf Val(m_DT.Rows(y)(ResolveName(16516))) = 2 Then
-                            .Rows(ri).Cells(ResolveName(16520)).Value = GlobalState.CurrentStatus
+                            .Rows(ri).Cells(ResolveName(16520)).Value = GlobalState.CurrencySymbol
                             .Rows(ri).Cells(ResolveName(16524)).Value = ResourceHelper.GetLocalizedString(498, ResolveName(16528))
                             .Rows(ri).Cells(ResolveName(16532)).Tag = gEnumTaxFrequency.TaxPerStay
                         End If
@@ -1981,7 +1981,7 @@ Public Class TaxCalculator
                 If s <> "" Then
                     s = s & ResolveName(16616)
                 End If
-                s = s & GlobalState.CaptionThree & ResolveName(16620) & Format(dbSalesTaxRate, GlobalState.DecimalFormat) & ResolveName(16624) & GlobalState.CurrentStatus
+                s = s & GlobalState.CaptionThree & ResolveName(16620) & Format(dbSalesTaxRate, GlobalState.DecimalFormat) & ResolveName(16624) & GlobalState.CurrencySymbol
             End If
 
 
@@ -1990,7 +1990,7 @@ Public Class TaxCalculator
                     s = s & ResolveName(16628)
                 End If
 
-                s = s & GlobalState.CaptionFour & ResolveName(16632) & Format(dbOccTaxRate, GlobalState.DecimalFormat) & ResolveName(16636) & GlobalState.CurrentStatus
+                s = s & GlobalState.CaptionFour & ResolveName(16632) & Format(dbOccTaxRate, GlobalState.DecimalFormat) & ResolveName(16636) & GlobalState.CurrencySymbol
             End If
 
             If dbFlatSalesTax <> 0 Then

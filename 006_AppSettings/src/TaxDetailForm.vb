@@ -241,11 +241,11 @@ Public Class TaxDetailForm
                 mTaxFieldMode = 0
             ElseIf lTaxActivityMode = 1 Then
                 hdrDetailedTax.Text = ResourceHelper.GetLocalizedString(1011, "") & GlobalState.CaptionThree
-                btnSpecTaxRate.Text = GlobalState.CurrentStatus
+                btnSpecTaxRate.Text = GlobalState.CurrencySymbol
                 mTaxFieldMode = 1
             ElseIf lTaxActivityMode = 2 Then
                 hdrDetailedTax.Text = ResourceHelper.GetLocalizedString(1011, "") & GlobalState.CaptionFour
-                btnSpecTaxRate.Text = GlobalState.CurrentStatus
+                btnSpecTaxRate.Text = GlobalState.CurrencySymbol
                 mTaxFieldMode = 2
                 ' Delete and View modes lock the exemption checkbox.
                 chkOccTaxExemptDays.Enabled = False

@@ -233,11 +233,11 @@ Public Class UnitRateForm2
     Private Sub s_ComboboxBaseRate_Perce(ByRef poCombobox As KryptonComboBox)
         With poCombobox
             .Items.Clear()
-            .Items.Add("% " & GlobalState.CurrentStatus)
-            .Items.Add(ProcessMemoryHelper.ResolveName(62640) & GlobalState.CurrentStatus)
+            .Items.Add("% " & GlobalState.CurrencySymbol)
+            .Items.Add(ProcessMemoryHelper.ResolveName(62640) & GlobalState.CurrencySymbol)
             .Items.Add(ProcessMemoryHelper.ResolveName(62644))
             .Items.Add("%")
-            .Items.Add("% " & GlobalState.CurrentStatus)
+            .Items.Add("% " & GlobalState.CurrencySymbol)
             .SelectedIndex = 0
         End With
     End Sub

@@ -702,7 +702,7 @@ Public Class UserEditForm
             ' dgList must already be populated. A negative amount shows text 444. Otherwise it
             ' shows text 672, the amount and a suffix chosen by the flag.
             If Not mbPrivsEstablished Then
-                dgList(miReadOnlyIndex, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "") & mdNumberOfAllowableUnitsLeft & GlobalState.CurrentStatus & ""
+                dgList(miReadOnlyIndex, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "") & mdNumberOfAllowableUnitsLeft & GlobalState.CurrencySymbol & ""
             Else
                 dgList(miReadOnlyIndex, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "") & mdNumberOfAllowableUnitsLeft & GlobalState.CloudEndpoint & ""
             End If
