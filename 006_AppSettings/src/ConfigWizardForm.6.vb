@@ -528,10 +528,10 @@ Partial Public Class ConfigWizardForm
 
     Private Sub RefreshTaxLabels()
         Try
-            lblOccupancyTax.Text = GlobalState.MainTitleText
+            lblOccupancyTax.Text = GlobalState.OccupancyTaxName
             ' The per-day and per-stay labels share the occupancy title as a prefix.
-            lblOccupancyFlatTaxPerDay.Text = GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(495, ProcessMemoryHelper.ResolveName(25468))
-            lblOccupancyFlatTaxPerStay.Text = GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(496, ProcessMemoryHelper.ResolveName(25472))
+            lblOccupancyFlatTaxPerDay.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(495, ProcessMemoryHelper.ResolveName(25468))
+            lblOccupancyFlatTaxPerStay.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(496, ProcessMemoryHelper.ResolveName(25472))
             lblSalesTax.Text = GlobalState.SubTitleText
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")

@@ -141,18 +141,18 @@ Partial Public Class ConfigWizardForm
             With _paletteHelper
                 ' The names go into GlobalState first because the labels and headings below read
                 ' them back from there.
-                GlobalState.MainTitleText = CStr(.Setting("OCCUPANCYTAX1NAME"))
+                GlobalState.OccupancyTaxName = CStr(.Setting("OCCUPANCYTAX1NAME"))
                 GlobalState.SubTitleText = CStr(.Setting("SALESTAXNAME"))
             End With
-            Me.lblOccTaxInTaxPanel.Text = GlobalState.MainTitleText
+            Me.lblOccTaxInTaxPanel.Text = GlobalState.OccupancyTaxName
             ' Replace only changes captions whose current text still contains the literal, and it
             ' matches case-sensitively; a caption without "Occupancy Tax" is left as it is.
-            Me.lblOccTaxInTaxPanel2.Text = Replace(Me.lblOccTaxInTaxPanel2.Text, "Occupancy Tax", GlobalState.MainTitleText)
+            Me.lblOccTaxInTaxPanel2.Text = Replace(Me.lblOccTaxInTaxPanel2.Text, "Occupancy Tax", GlobalState.OccupancyTaxName)
             Me.lblOccupancyFlatTaxPerDay.Text = GlobalState.CaptionThree
             Me.lblOccupancyFlatTaxPerStay.Text = GlobalState.CaptionFour
             Me.lblSalesTaxInTaxPanel.Text = GlobalState.SubTitleText
-            Me.hgOccupancyTax.Text = Replace(Me.hgOccupancyTax.Text, "Occupancy Tax", GlobalState.MainTitleText)
-            Me.hgOccupancyTax.ValuesSecondary.Heading = Replace(Me.hgOccupancyTax.ValuesSecondary.Heading, "Occupancy Tax", GlobalState.MainTitleText)
+            Me.hgOccupancyTax.Text = Replace(Me.hgOccupancyTax.Text, "Occupancy Tax", GlobalState.OccupancyTaxName)
+            Me.hgOccupancyTax.ValuesSecondary.Heading = Replace(Me.hgOccupancyTax.ValuesSecondary.Heading, "Occupancy Tax", GlobalState.OccupancyTaxName)
             ' This runs after the "Occupancy Tax" replacement on the same heading. "Occupancy Flat
             ' Tax Per Stay" does not contain that phrase, so it is still there to be replaced
             ' here.

@@ -46,7 +46,7 @@ Partial Public Class GeneralSettingsForm
             Return False
         End If
         If Trim(txtOccupancyTaxText.Text) = "" Then
-            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(725, ProcessMemoryHelper.ResolveName(38636)) + GlobalState.MainTitleText + ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38640)),
+            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(725, ProcessMemoryHelper.ResolveName(38636)) + GlobalState.OccupancyTaxName + ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38640)),
                            GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtOccupancyTaxText.Focus()
             Return False

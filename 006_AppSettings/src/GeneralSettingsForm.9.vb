@@ -338,7 +338,7 @@ Partial Public Class GeneralSettingsForm
             hgAutoChangeUnitStatusAtNewDay.ValuesPrimary.Heading = Replace(hgAutoChangeUnitStatusAtNewDay.ValuesPrimary.Heading, "Unit", GlobalState.PropertyUnitText, , , CompareMethod.Text)
             ' Searching the caption for its own full text makes the result just the title
             ' text.
-            chkOccupancyTax.Text = Replace(chkOccupancyTax.Text, chkOccupancyTax.Text, GlobalState.MainTitleText)
+            chkOccupancyTax.Text = Replace(chkOccupancyTax.Text, chkOccupancyTax.Text, GlobalState.OccupancyTaxName)
             chkSalesTax.Text = Replace(chkSalesTax.Text, chkSalesTax.Text, GlobalState.SubTitleText)
 
             chkMultipleUnitStay.Text = Replace(chkMultipleUnitStay.Text, "Unit", GlobalState.PropertyUnitText)

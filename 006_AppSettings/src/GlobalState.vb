@@ -164,7 +164,7 @@ Module GlobalState
 
 #Region " Database Conversion "
 
-    Public MainTitleText As String
+    Public OccupancyTaxName As String
     Public SubTitleText As String
 
 #End Region
@@ -929,7 +929,7 @@ Module GlobalState
                             UnitTypeText = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69908)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69912))
-                            MainTitleText = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69916)))
+                            OccupancyTaxName = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69916)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69920))
                             SubTitleText = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69924)))

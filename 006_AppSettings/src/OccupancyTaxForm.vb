@@ -104,10 +104,10 @@ Public Class OccupancyTaxForm
                 Me.Text = ResourceHelper.GetLocalizedString(997, "tax_rates_occupancy_update_tax_rate_differently") & CStr(dtpTaxApplicableFrom.Value)
             End If
 
-            Me.hgOccupancyTax.Text = GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
+            Me.hgOccupancyTax.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
             Me.hgSalesTax.Text = GlobalState.SubTitleText & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
 
-            Me.lnkOccupanyTaxRate.Text = GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
+            Me.lnkOccupanyTaxRate.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
             Me.lnkOccupancyFlatTaxPerDay.Text = GlobalState.CaptionThree
             Me.lnkOccupancyFlatTaxPerStay.Text = GlobalState.CaptionFour
             Me.lnkSalesTaxRate.Text = GlobalState.SubTitleText & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
@@ -225,7 +225,7 @@ Public Class OccupancyTaxForm
             ' from 367 to 999 therefore need a Yes to continue; answering No focuses the box and
             ' stops the save.
             If chkOccTaxExemptDays.Checked And Val(txtOccTaxExemptDays.Text) > 366 Then
-                If zaldetiaMsgBox.Show(GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(998, "tax_rates_occupancy_high_tax_rate_are_you_sure") _
+                If zaldetiaMsgBox.Show(GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(998, "tax_rates_occupancy_high_tax_rate_are_you_sure") _
                                 & "LINE_BREAK" _
                                 & ResourceHelper.GetLocalizedString(729, "QUESTION_YES_NO"), GlobalState.MessageTitle, _
                                   MessageBoxButtons.YesNo, _
@@ -237,7 +237,7 @@ Public Class OccupancyTaxForm
             End If
 
             If chkOccTaxPerDayExemptDays.CheckState = CheckState.Checked And Val(txtOccTaxPerDayExemptDays.Text) > 366 Then
-                If zaldetiaMsgBox.Show(GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(999, "tax_rates_occupancy_high_tax_rate_are_you_sure") _
+                If zaldetiaMsgBox.Show(GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(999, "tax_rates_occupancy_high_tax_rate_are_you_sure") _
                                 & "LINE_BREAK" _
                                 & ResourceHelper.GetLocalizedString(729, "QUESTION_YES_NO"), GlobalState.MessageTitle, _
                                   MessageBoxButtons.YesNo, _
@@ -251,14 +251,14 @@ Public Class OccupancyTaxForm
             ' A checked exemption with zero or empty days is rejected outright, unlike the
             ' over-366 case, which only asks.
             If chkOccTaxExemptDays.CheckState = CheckState.Checked And Val(txtOccTaxExemptDays.Text) <= 0 Then
-                zaldetiaMsgBox.Show(GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(1000, "tax_rates_occupancy_number_of_days_to_exempt_taxing") & "LINE_BREAK" _
+                zaldetiaMsgBox.Show(GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(1000, "tax_rates_occupancy_number_of_days_to_exempt_taxing") & "LINE_BREAK" _
                                & ResourceHelper.GetLocalizedString(1001, "ENTER_INFO"), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtOccTaxExemptDays.Focus()
                 Return False
             End If
 
             If chkOccTaxPerDayExemptDays.CheckState = CheckState.Checked And Val(txtOccTaxPerDayExemptDays.Text) <= 0 Then
-                zaldetiaMsgBox.Show(GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(1000, "tax_rates_occupancy_number_of_days_to_exempt_taxing") & "LINE_BREAK" _
+                zaldetiaMsgBox.Show(GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(1000, "tax_rates_occupancy_number_of_days_to_exempt_taxing") & "LINE_BREAK" _
                                & ResourceHelper.GetLocalizedString(1001, "ENTER_INFO"), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtOccTaxPerDayExemptDays.Focus()
                 Return False
@@ -268,14 +268,14 @@ Public Class OccupancyTaxForm
             ' An exemption is accepted only alongside its rate. The occupancy exemption needs a
             ' nonzero occupancy rate, and the per-day exemption needs a nonzero per-day flat tax.
             If chkOccTaxExemptDays.CheckState = CheckState.Checked And Val(txtOccupancyTax.Text) = 0 Then
-                zaldetiaMsgBox.Show(GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(1002, "tax_rates_occupancy_number_of_days_rate") & "LINE_BREAK" _
+                zaldetiaMsgBox.Show(GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(1002, "tax_rates_occupancy_number_of_days_rate") & "LINE_BREAK" _
                                & ResourceHelper.GetLocalizedString(1001, "ENTER_INFO"), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtOccupancyTax.Focus()
                 Return False
             End If
 
             If chkOccTaxPerDayExemptDays.CheckState = CheckState.Checked And Val(txtOccupancyFlatTaxPerDay.Text) = 0 Then
-                zaldetiaMsgBox.Show(GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(1002, "tax_rates_occupancy_number_of_days_rate") & "LINE_BREAK" _
+                zaldetiaMsgBox.Show(GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(1002, "tax_rates_occupancy_number_of_days_rate") & "LINE_BREAK" _
                                & ResourceHelper.GetLocalizedString(1001, "ENTER_INFO"), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtOccupancyFlatTaxPerDay.Focus()
                 Return False

@@ -1614,7 +1614,7 @@ Public Class TaxCalculator
 
                 .Columns.Add(ResolveName(16160), ResourceHelper.GetLocalizedString(487, ResolveName(16164)))
                 .Columns.Add(ResolveName(16168), ResourceHelper.GetLocalizedString(488, ResolveName(16172)))
-                .Columns.Add(ResolveName(16176), GlobalState.MainTitleText & ResolveName(16180))
+                .Columns.Add(ResolveName(16176), GlobalState.OccupancyTaxName & ResolveName(16180))
                 .Columns.Add(ResolveName(16184), GlobalState.CaptionThree & ResolveName(16188) & GlobalState.CurrencySymbol & ResolveName(16192))
                 .Columns.Add(ResolveName(16196), GlobalState.CaptionFour & ResolveName(16200) & GlobalState.CurrencySymbol & ResolveName(16204))
                 .Columns.Add(ResolveName(16208), GlobalState.SubTitleText & ResolveName(16212))
@@ -1840,7 +1840,7 @@ Public Class TaxCalculator
                         ' together.
                         If Val(m_DT.Rows(y)(ResolveName(16364))) <> preoccdt Then
                             ' 3 maps to SubTitleText, 1 to CaptionThree, 2 to CaptionFour, and any
-                            ' other value to MainTitleText.
+                            ' other value to OccupancyTaxName.
                             If Val(m_DT.Rows(y)(ResolveName(16368))) = 3 Then
                                 .Rows(ri).Cells(ResolveName(16372)).Value = GlobalState.SubTitleText
                             ElseIf Val(m_DT.Rows(y)(ResolveName(16376))) = 1 Then
@@ -1848,7 +1848,7 @@ Public Class TaxCalculator
                             ElseIf Val(m_DT.Rows(y)(ResolveName(16384))) = 2 Then
                                 .Rows(ri).Cells(ResolveName(16388)).Value = GlobalState.CaptionFour
                             Else
-                                .Rows(ri).Cells(ResolveName(16392)).Value = GlobalState.MainTitleText
+                                .Rows(ri).Cells(ResolveName(16392)).Value = GlobalState.OccupancyTaxName
                             End If
 
                             preoccdt = CInt(Val(m_DT.Rows(y)(ResolveName(16396))))
@@ -1862,7 +1862,7 @@ Public Class TaxCalculator
                             ElseIf Val(m_DT.Rows(y)(ResolveName(16420))) = 2 Then
                                 .Rows(ri).Cells(ResolveName(16424)).Value = GlobalState.CaptionFour
                             Else
-                                .Rows(ri).Cells(ResolveName(16428)).Value = GlobalState.MainTitleText
+                                .Rows(ri).Cells(ResolveName(16428)).Value = GlobalState.OccupancyTaxName
                             End If
 
                             preoccft = CInt(Val(m_DT.Rows(y)(ResolveName(16432))))
@@ -1974,7 +1974,7 @@ Public Class TaxCalculator
             s = ""
 
             If dbFlatOccTax <> 0 Then
-                s = GlobalState.MainTitleText & ResolveName(16608) & Format(dbFlatOccTax, GlobalState.DecimalFormat) & ResolveName(16612)
+                s = GlobalState.OccupancyTaxName & ResolveName(16608) & Format(dbFlatOccTax, GlobalState.DecimalFormat) & ResolveName(16612)
             End If
 
             If dbSalesTaxRate <> 0 Then

@@ -135,7 +135,7 @@ Public Class TaxDetailForm
             ' Above 366 days the user must confirm. Answering No keeps focus on the days box and
             ' fails validation.
             If chkOccTaxExemptDays.Checked = True And Microsoft.VisualBasic.Val(txtExemptAfterDays.Text) > 366 Then
-                If zaldetiaMsgBox.Show(GlobalState.MainTitleText & ResourceHelper.GetLocalizedString(998, "") & vbCrLf & vbCrLf & vbCrLf & vbCrLf & ResourceHelper.GetLocalizedString(729, ""), GlobalState.MessageTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
+                If zaldetiaMsgBox.Show(GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(998, "") & vbCrLf & vbCrLf & vbCrLf & vbCrLf & ResourceHelper.GetLocalizedString(729, ""), GlobalState.MessageTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
                     txtExemptAfterDays.Focus()
                     Return False
                 End If
@@ -236,7 +236,7 @@ Public Class TaxDetailForm
             ' IsTaxValid.
             txtExemptAfterDays.MaxLength = 3
             If lTaxActivityMode = 0 Then
-                hdrDetailedTax.Text = ResourceHelper.GetLocalizedString(1011, "") & GlobalState.MainTitleText
+                hdrDetailedTax.Text = ResourceHelper.GetLocalizedString(1011, "") & GlobalState.OccupancyTaxName
                 btnSpecTaxRate.Text = ""
                 mTaxFieldMode = 0
             ElseIf lTaxActivityMode = 1 Then
