@@ -26,7 +26,7 @@ Partial Public Class ConfigWizardForm
             gbPlanTypeSettings.Text = Replace(gbPlanTypeSettings.Text, GlobalState.UnitTypeText, txtPlanTypeTitle.Text)
             gbMicroUnitInformation.Text = Replace(gbMicroUnitInformation.Text, GlobalState.MicroUnitLabel, txtMicroUnitText.Text)
             hgOccupancyTax.Text = Replace(hgOccupancyTax.Text, ProcessMemoryHelper.ResolveName(26104), GlobalState.OccupancyTaxName)
-            hgSalesTax.Text = Replace(hgSalesTax.Text, ProcessMemoryHelper.ResolveName(26108), GlobalState.SubTitleText)
+            hgSalesTax.Text = Replace(hgSalesTax.Text, ProcessMemoryHelper.ResolveName(26108), GlobalState.SalesTaxName)
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try

@@ -532,7 +532,7 @@ Partial Public Class ConfigWizardForm
             ' The per-day and per-stay labels share the occupancy title as a prefix.
             lblOccupancyFlatTaxPerDay.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(495, ProcessMemoryHelper.ResolveName(25468))
             lblOccupancyFlatTaxPerStay.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(496, ProcessMemoryHelper.ResolveName(25472))
-            lblSalesTax.Text = GlobalState.SubTitleText
+            lblSalesTax.Text = GlobalState.SalesTaxName
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try

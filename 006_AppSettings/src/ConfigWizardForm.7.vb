@@ -142,7 +142,7 @@ Partial Public Class ConfigWizardForm
                 ' The names go into GlobalState first because the labels and headings below read
                 ' them back from there.
                 GlobalState.OccupancyTaxName = CStr(.Setting("OCCUPANCYTAX1NAME"))
-                GlobalState.SubTitleText = CStr(.Setting("SALESTAXNAME"))
+                GlobalState.SalesTaxName = CStr(.Setting("SALESTAXNAME"))
             End With
             Me.lblOccTaxInTaxPanel.Text = GlobalState.OccupancyTaxName
             ' Replace only changes captions whose current text still contains the literal, and it
@@ -150,15 +150,15 @@ Partial Public Class ConfigWizardForm
             Me.lblOccTaxInTaxPanel2.Text = Replace(Me.lblOccTaxInTaxPanel2.Text, "Occupancy Tax", GlobalState.OccupancyTaxName)
             Me.lblOccupancyFlatTaxPerDay.Text = GlobalState.CaptionThree
             Me.lblOccupancyFlatTaxPerStay.Text = GlobalState.CaptionFour
-            Me.lblSalesTaxInTaxPanel.Text = GlobalState.SubTitleText
+            Me.lblSalesTaxInTaxPanel.Text = GlobalState.SalesTaxName
             Me.hgOccupancyTax.Text = Replace(Me.hgOccupancyTax.Text, "Occupancy Tax", GlobalState.OccupancyTaxName)
             Me.hgOccupancyTax.ValuesSecondary.Heading = Replace(Me.hgOccupancyTax.ValuesSecondary.Heading, "Occupancy Tax", GlobalState.OccupancyTaxName)
             ' This runs after the "Occupancy Tax" replacement on the same heading. "Occupancy Flat
             ' Tax Per Stay" does not contain that phrase, so it is still there to be replaced
             ' here.
             Me.hgOccupancyTax.ValuesSecondary.Heading = Replace(Me.hgOccupancyTax.ValuesSecondary.Heading, "Occupancy Flat Tax Per Stay", GlobalState.PropertyUnitText)
-            Me.hgSalesTax.Text = Replace(Me.hgSalesTax.Text, "Sales Tax", GlobalState.SubTitleText)
-            Me.hgSalesTax.ValuesSecondary.Heading = Replace(Me.hgSalesTax.ValuesSecondary.Heading, "Sales Tax", GlobalState.SubTitleText)
+            Me.hgSalesTax.Text = Replace(Me.hgSalesTax.Text, "Sales Tax", GlobalState.SalesTaxName)
+            Me.hgSalesTax.ValuesSecondary.Heading = Replace(Me.hgSalesTax.ValuesSecondary.Heading, "Sales Tax", GlobalState.SalesTaxName)
             ' These read the labels set above, so they must stay after those assignments.
             Me.gbTaxSettings.ValuesSecondary.Heading = Replace(Me.gbTaxSettings.ValuesSecondary.Heading, "Occupancy Tax", Me.lblOccTaxInTaxPanel.Text)
             ' If the occupancy name itself contains "Sales Tax", this second replacement rewrites

@@ -52,7 +52,7 @@ Partial Public Class GeneralSettingsForm
             Return False
         End If
         If Trim(txtsalesTaxText.Text) = "" Then
-            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(725, ProcessMemoryHelper.ResolveName(38644)) + GlobalState.SubTitleText + ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38648)),
+            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(725, ProcessMemoryHelper.ResolveName(38644)) + GlobalState.SalesTaxName + ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38648)),
                            GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtsalesTaxText.Focus()
             Return False

@@ -339,7 +339,7 @@ Partial Public Class GeneralSettingsForm
             ' Searching the caption for its own full text makes the result just the title
             ' text.
             chkOccupancyTax.Text = Replace(chkOccupancyTax.Text, chkOccupancyTax.Text, GlobalState.OccupancyTaxName)
-            chkSalesTax.Text = Replace(chkSalesTax.Text, chkSalesTax.Text, GlobalState.SubTitleText)
+            chkSalesTax.Text = Replace(chkSalesTax.Text, chkSalesTax.Text, GlobalState.SalesTaxName)
 
             chkMultipleUnitStay.Text = Replace(chkMultipleUnitStay.Text, "Unit", GlobalState.PropertyUnitText)
 

@@ -165,7 +165,7 @@ Module GlobalState
 #Region " Database Conversion "
 
     Public OccupancyTaxName As String
-    Public SubTitleText As String
+    Public SalesTaxName As String
 
 #End Region
 
@@ -932,7 +932,7 @@ Module GlobalState
                             OccupancyTaxName = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69916)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69920))
-                            SubTitleText = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69924)))
+                            SalesTaxName = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69924)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69928))
                             ' CInt throws on non-numeric text. The outer handler then logs it, and

@@ -105,12 +105,12 @@ Public Class OccupancyTaxForm
             End If
 
             Me.hgOccupancyTax.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
-            Me.hgSalesTax.Text = GlobalState.SubTitleText & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
+            Me.hgSalesTax.Text = GlobalState.SalesTaxName & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
 
             Me.lnkOccupanyTaxRate.Text = GlobalState.OccupancyTaxName & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
             Me.lnkOccupancyFlatTaxPerDay.Text = GlobalState.CaptionThree
             Me.lnkOccupancyFlatTaxPerStay.Text = GlobalState.CaptionFour
-            Me.lnkSalesTaxRate.Text = GlobalState.SubTitleText & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
+            Me.lnkSalesTaxRate.Text = GlobalState.SalesTaxName & ResourceHelper.GetLocalizedString(465, "tax_rates_occupancy_tax_title")
 
             ' Overwritten by LoadTaxValues, which runs right after this during Load.
             Me.chkOccTaxExemptDays.CheckState = _

@@ -1617,7 +1617,7 @@ Public Class TaxCalculator
                 .Columns.Add(ResolveName(16176), GlobalState.OccupancyTaxName & ResolveName(16180))
                 .Columns.Add(ResolveName(16184), GlobalState.CaptionThree & ResolveName(16188) & GlobalState.CurrencySymbol & ResolveName(16192))
                 .Columns.Add(ResolveName(16196), GlobalState.CaptionFour & ResolveName(16200) & GlobalState.CurrencySymbol & ResolveName(16204))
-                .Columns.Add(ResolveName(16208), GlobalState.SubTitleText & ResolveName(16212))
+                .Columns.Add(ResolveName(16208), GlobalState.SalesTaxName & ResolveName(16212))
 
                 Dim m_DT As New DataTable
 
@@ -1839,10 +1839,10 @@ Public Class TaxCalculator
                         ' row's, so it heads each group once. The query must return equal values
                         ' together.
                         If Val(m_DT.Rows(y)(ResolveName(16364))) <> preoccdt Then
-                            ' 3 maps to SubTitleText, 1 to CaptionThree, 2 to CaptionFour, and any
+                            ' 3 maps to SalesTaxName, 1 to CaptionThree, 2 to CaptionFour, and any
                             ' other value to OccupancyTaxName.
                             If Val(m_DT.Rows(y)(ResolveName(16368))) = 3 Then
-                                .Rows(ri).Cells(ResolveName(16372)).Value = GlobalState.SubTitleText
+                                .Rows(ri).Cells(ResolveName(16372)).Value = GlobalState.SalesTaxName
                             ElseIf Val(m_DT.Rows(y)(ResolveName(16376))) = 1 Then
                                 .Rows(ri).Cells(ResolveName(16380)).Value = GlobalState.CaptionThree
                             ElseIf Val(m_DT.Rows(y)(ResolveName(16384))) = 2 Then
@@ -1856,7 +1856,7 @@ Public Class TaxCalculator
 
                         If Val(m_DT.Rows(y)(ResolveName(16400))) <> preoccft Then
                             If Val(m_DT.Rows(y)(ResolveName(16404))) = 3 Then
-                                .Rows(ri).Cells(ResolveName(16408)).Value = GlobalState.SubTitleText
+                                .Rows(ri).Cells(ResolveName(16408)).Value = GlobalState.SalesTaxName
                             ElseIf Val(m_DT.Rows(y)(ResolveName(16412))) = 1 Then
                                 .Rows(ri).Cells(ResolveName(16416)).Value = GlobalState.CaptionThree
                             ElseIf Val(m_DT.Rows(y)(ResolveName(16420))) = 2 Then
@@ -1998,7 +1998,7 @@ Public Class TaxCalculator
                     s = s & ResolveName(16640)
                 End If
 
-                s = s & GlobalState.SubTitleText & ResolveName(16644) & Format(dbFlatSalesTax, GlobalState.DecimalFormat) & ResolveName(16648)
+                s = s & GlobalState.SalesTaxName & ResolveName(16644) & Format(dbFlatSalesTax, GlobalState.DecimalFormat) & ResolveName(16648)
             End If
 
         Catch ex As Exception

@@ -250,7 +250,7 @@ Public Class TaxDetailForm
                 ' Delete and View modes lock the exemption checkbox.
                 chkOccTaxExemptDays.Enabled = False
             ElseIf lTaxActivityMode = 3 Then
-                hdrDetailedTax.Text = ResourceHelper.GetLocalizedString(1011, "") & GlobalState.SubTitleText
+                hdrDetailedTax.Text = ResourceHelper.GetLocalizedString(1011, "") & GlobalState.SalesTaxName
                 btnSpecTaxRate.Text = ""
                 mTaxFieldMode = 0
                 chkOccTaxExemptDays.Enabled = False
