@@ -113,7 +113,7 @@ Partial Public Class GeneralSettingsForm
                     ' Each saved value is also copied into GlobalState so the running session sees
                     ' it without reloading.
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39956)) = cboCountry.Text.ToString.Trim
-                    GlobalState.ReservationLabel = cboCountry.Text.ToString.Trim
+                    GlobalState.CountryName = cboCountry.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39960)) = txtCountryAlias.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39964)) = txtState.Text.ToString.Trim
                     GlobalState.CaptionTwo = txtState.Text.ToString.Trim

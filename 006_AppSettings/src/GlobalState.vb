@@ -152,7 +152,7 @@ Module GlobalState
 #Region " Application Options "
 
     Public ShowDeposits, ShowDiscounts As Boolean
-    Public ReservationLabel As String
+    Public CountryName As String
     ''' <summary>
     ''' This colour is read once, when the module is first used, from the palette active at that
     ''' moment. LoadPaletteColors does not refresh it.
@@ -898,7 +898,7 @@ Module GlobalState
                             UnitName = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69828)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69832))
-                            ReservationLabel = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69836)))
+                            CountryName = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69836)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69840))
                             UnitDescription = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69844)))
