@@ -40,7 +40,7 @@ Partial Public Class GeneralSettingsForm
 
 
         If Trim(txtState.Text) = "" Then
-            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(617, ProcessMemoryHelper.ResolveName(38628)) & GlobalState.CaptionTwo & ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38632)),
+            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(617, ProcessMemoryHelper.ResolveName(38628)) & GlobalState.StateCaption & ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38632)),
                            GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtState.Focus()
             Return False

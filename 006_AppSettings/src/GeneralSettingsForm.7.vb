@@ -116,7 +116,7 @@ Partial Public Class GeneralSettingsForm
                     GlobalState.CountryName = cboCountry.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39960)) = txtCountryAlias.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39964)) = txtState.Text.ToString.Trim
-                    GlobalState.CaptionTwo = txtState.Text.ToString.Trim
+                    GlobalState.StateCaption = txtState.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39968)) = ZipTextBox.Text.ToString.Trim
                     GlobalState.CaptionOne = ZipTextBox.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39972)) = txtCurrency.Text.ToString.Trim

@@ -195,7 +195,7 @@ Module GlobalState
     Public ReportTemplatePath As String = ProcessMemoryHelper.ResolveName(69464)
 
     Public CaptionOne As String = ""
-    Public CaptionTwo As String = ""
+    Public StateCaption As String = ""
     Public CaptionThree As String = ""
     Public CaptionFour As String = ""
 
@@ -969,7 +969,7 @@ Module GlobalState
                             CaptionOne = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70004)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(70008))
-                            CaptionTwo = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70012)))
+                            StateCaption = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70012)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(70016))
                             CaptionThree = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70020)))
