@@ -65,7 +65,7 @@ Partial Public Class GeneralSettingsForm
             Return False
         End If
         If Trim(ZipTextBox.Text) = "" Then
-            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(617, ProcessMemoryHelper.ResolveName(38656)) + GlobalState.CaptionOne + ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38660)),
+            zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(617, ProcessMemoryHelper.ResolveName(38656)) + GlobalState.ZipCaption + ResourceHelper.GetLocalizedString(724, ProcessMemoryHelper.ResolveName(38660)),
                            GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             ZipTextBox.Focus()
             Return False

@@ -118,7 +118,7 @@ Partial Public Class GeneralSettingsForm
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39964)) = txtState.Text.ToString.Trim
                     GlobalState.StateCaption = txtState.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39968)) = ZipTextBox.Text.ToString.Trim
-                    GlobalState.CaptionOne = ZipTextBox.Text.ToString.Trim
+                    GlobalState.ZipCaption = ZipTextBox.Text.ToString.Trim
                     _settingsData.Setting(ProcessMemoryHelper.ResolveName(39972)) = txtCurrency.Text.ToString.Trim
                     GlobalState.CurrencySymbol = txtCurrency.Text.ToString.Trim
 

@@ -194,7 +194,7 @@ Module GlobalState
     Public IsRestricted As Boolean = False
     Public ReportTemplatePath As String = ProcessMemoryHelper.ResolveName(69464)
 
-    Public CaptionOne As String = ""
+    Public ZipCaption As String = ""
     Public StateCaption As String = ""
     Public CaptionThree As String = ""
     Public CaptionFour As String = ""
@@ -966,7 +966,7 @@ Module GlobalState
                             ShowDeposits = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69996)) = 0, False, True))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(70000))
-                            CaptionOne = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70004)))
+                            ZipCaption = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70004)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(70008))
                             StateCaption = CStr(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(70012)))

@@ -328,7 +328,7 @@ Public Class PropertyDetailsForm
     Private Sub LoadNamesOfReports()
         Try
             Me.lblCityState.Text = Replace(lblCityState.Text, ResourceHelper.GetLocalizedString(592, "sa592"), GlobalState.StateCaption)
-            Me.lblZipCountry.Text = Replace(lblZipCountry.Text, ResourceHelper.GetLocalizedString(593, "sa593"), GlobalState.CaptionOne)
+            Me.lblZipCountry.Text = Replace(lblZipCountry.Text, ResourceHelper.GetLocalizedString(593, "sa593"), GlobalState.ZipCaption)
         Catch ex As Exception
             GlobalState.LogError(Me.Name & " - " & System.Reflection.MethodBase.GetCurrentMethod.Name, ex.Message, "")
         End Try
