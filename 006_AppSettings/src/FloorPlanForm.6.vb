@@ -547,9 +547,9 @@ Partial Public Class FloorPlanForm
             ' Kept False for the whole load so that resize events arriving meanwhile are ignored.
             _isBusy = False
 
-            ' With no placeholder text set, a default is used and BookingId is set to 1.
-            If Len(GlobalState.PlaceholderText) = 0 Then
-                GlobalState.PlaceholderText = ProcessMemoryHelper.ResolveName(44200)
+            ' With no desk user name set, a default is used and BookingId is set to 1.
+            If Len(GlobalState.DeskUserName) = 0 Then
+                GlobalState.DeskUserName = ProcessMemoryHelper.ResolveName(44200)
                 GlobalState.BookingId = 1
             End If
 
@@ -564,7 +564,7 @@ Partial Public Class FloorPlanForm
             ' built.
             Me.Text = Me.Text.Replace(ProcessMemoryHelper.ResolveName(44232), GlobalState.MessageTitle)
 
-            lblDeskClerkValue.Text = GlobalState.PlaceholderText
+            lblDeskClerkValue.Text = GlobalState.DeskUserName
 
             ' A missing resource here throws like the logo above and ends the load at this point.
             _cachedBitmap1 = New Bitmap(Me.[GetType]().Assembly.GetManifestResourceStream(ProcessMemoryHelper.ResolveName(44236)))
@@ -624,7 +624,7 @@ Partial Public Class FloorPlanForm
             sublanguage.Add(ProcessMemoryHelper.ResolveName(44300), My.Computer.Name)
 
             sublanguage.Add(ProcessMemoryHelper.ResolveName(44304), GlobalState.SessionId)
-            sublanguage.Add(ProcessMemoryHelper.ResolveName(44308), GlobalState.PlaceholderText)
+            sublanguage.Add(ProcessMemoryHelper.ResolveName(44308), GlobalState.DeskUserName)
 
             DataAccess.ExecuteNonQueryWithParams(pgname, sublanguage)
 

@@ -93,7 +93,7 @@ Module GlobalState
 
     Public Const DefaultVersion As Int32 = 1
 
-    Public PlaceholderText As String
+    Public DeskUserName As String
     Public BookingId As Int32
     Public AllowEdit As Boolean = True
     Public ErrorCount As Int32 = 0

@@ -127,7 +127,7 @@ Public Class PaymentManager
                     ' which yields False for a Boolean. No login record is written in that case.
                     If GlobalState.DatabaseReader.HasRows Then
                         Do While GlobalState.DatabaseReader.Read
-                            GlobalState.PlaceholderText = CStr(GlobalState.DatabaseReader.Item(ResolveName(5828)))
+                            GlobalState.DeskUserName = CStr(GlobalState.DatabaseReader.Item(ResolveName(5828)))
                             GlobalState.AllowEdit = CBool(GlobalState.DatabaseReader.Item(ResolveName(5832)))
                         Loop
 
@@ -138,12 +138,12 @@ Public Class PaymentManager
 
                         sSQL = ResolveName(5836)
 
-                        ' PlaceholderText must already be read at 100 before it is added at 111.
+                        ' DeskUserName must already be read at 100 before it is added at 111.
                         ' The dictionary is new for each call, so the four Adds cannot collide.
                         hshTable.Add(ResolveName(5840), CStr(lID))
                         hshTable.Add(ResolveName(5844), My.Computer.Name)
                         hshTable.Add(ResolveName(5848), GlobalState.SessionId)
-                        hshTable.Add(ResolveName(5852), GlobalState.PlaceholderText)
+                        hshTable.Add(ResolveName(5852), GlobalState.DeskUserName)
                         DataAccess.ExecuteNonQueryWithParams(sSQL, hshTable)
 
                         Return True
