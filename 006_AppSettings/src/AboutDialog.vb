@@ -17,13 +17,13 @@ Public NotInheritable Class AboutDialog
 
         ' MajorRevision and MinorRevision are the high and low 16 bits of Revision, e.g. Revision
         ' 65538 gives 1 and 2.
-        GlobalState.LastMessage = _
+        GlobalState.VersionText = _
                 My.Application.Info.Version.Major() & ProcessMemoryHelper.ResolveName(58408) & _
                 CInt(My.Application.Info.Version.MajorRevision()) & ProcessMemoryHelper.ResolveName(58412) & _
                 My.Application.Info.Version.Minor() & ProcessMemoryHelper.ResolveName(58416) & _
                 Format(My.Application.Info.Version.MinorRevision(), ProcessMemoryHelper.ResolveName(58420))
 
-        Version.Text = ResourceHelper.GetLocalizedString(966, ProcessMemoryHelper.ResolveName(58424)) & GlobalState.LastMessage
+        Version.Text = ResourceHelper.GetLocalizedString(966, ProcessMemoryHelper.ResolveName(58424)) & GlobalState.VersionText
 
         ' Bring form to the forefront
         Me.Show()

@@ -29,7 +29,7 @@ Public NotInheritable Class AboutForm
 
         Me.lblProductName.Text = GlobalState.ApplicationTitle
         Me.lblCompanyName.Text = GlobalState.CompanyName
-        Me.lblProductName.Text = GlobalState.ApplicationTitle + Chr(32) + GlobalState.LastMessage
+        Me.lblProductName.Text = GlobalState.ApplicationTitle + Chr(32) + GlobalState.VersionText
         Me.lblDatabaseVersion.Text = ResourceHelper.GetLocalizedString(508, ProcessMemoryHelper.ResolveName(20200)) + GlobalState.DatabaseVersion ' Database Version: 
         Me.lblCompiledDate.Text = ResourceHelper.GetLocalizedString(509, ProcessMemoryHelper.ResolveName(20204)) + CStr(GlobalState.CutoffDate)
 

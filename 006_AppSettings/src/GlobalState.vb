@@ -103,7 +103,7 @@ Module GlobalState
 
 #Region " Controlling Property General/Unit "
 
-    Public LastMessage As String
+    Public VersionText As String
     Public CutoffDate As DateTime
 
     Public CurrencySymbol As String

@@ -80,9 +80,9 @@ Public Class LoginForm
         ' straight to the password box.
         Dim Debugg As Integer = 0
         Try
-            GlobalState.LastMessage = Application.ProductVersion
+            GlobalState.VersionText = Application.ProductVersion
             GlobalState.CutoffDate = GlobalState.GetBuildDate()
-            Me.lblVersion.Text = ResourceHelper.GetLocalizedString(791, "Version ") & GlobalState.LastMessage & " " & Format(GlobalState.CutoffDate, "Medium Date") & ProcessMemoryHelper.ResolveName(42608)
+            Me.lblVersion.Text = ResourceHelper.GetLocalizedString(791, "Version ") & GlobalState.VersionText & " " & Format(GlobalState.CutoffDate, "Medium Date") & ProcessMemoryHelper.ResolveName(42608)
             Call GlobalState.RunApplication()
             m_bCancel = False
             m_bExit = False
