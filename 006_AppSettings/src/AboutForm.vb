@@ -31,7 +31,7 @@ Public NotInheritable Class AboutForm
         Me.lblCompanyName.Text = GlobalState.CompanyName
         Me.lblProductName.Text = GlobalState.ApplicationTitle + Chr(32) + GlobalState.VersionText
         Me.lblDatabaseVersion.Text = ResourceHelper.GetLocalizedString(508, ProcessMemoryHelper.ResolveName(20200)) + GlobalState.DatabaseVersion ' Database Version: 
-        Me.lblCompiledDate.Text = ResourceHelper.GetLocalizedString(509, ProcessMemoryHelper.ResolveName(20204)) + CStr(GlobalState.CutoffDate)
+        Me.lblCompiledDate.Text = ResourceHelper.GetLocalizedString(509, ProcessMemoryHelper.ResolveName(20204)) + CStr(GlobalState.BuildDate)
 
         Me.lblOperationMode.Text = ResourceHelper.GetLocalizedString(510, ProcessMemoryHelper.ResolveName(20208))
 

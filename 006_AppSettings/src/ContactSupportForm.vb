@@ -99,7 +99,7 @@ Public Class ContactSupportForm
         Dim sHelpEmailText As String = ProcessMemoryHelper.ResolveName(60584) & GlobalState.LicenseType & ProcessMemoryHelper.ResolveName(60588) & GlobalState.LicenseCount
         Dim sMailToBody As String = ""
 
-        sMailToBody = GlobalState.MessageTitle & ProcessMemoryHelper.ResolveName(60592) & GlobalState.VersionText & ProcessMemoryHelper.ResolveName(60596) & Format(GlobalState.CutoffDate, ProcessMemoryHelper.ResolveName(60600)) & ProcessMemoryHelper.ResolveName(60604)
+        sMailToBody = GlobalState.MessageTitle & ProcessMemoryHelper.ResolveName(60592) & GlobalState.VersionText & ProcessMemoryHelper.ResolveName(60596) & Format(GlobalState.BuildDate, ProcessMemoryHelper.ResolveName(60600)) & ProcessMemoryHelper.ResolveName(60604)
         sMailToBody &= ProcessMemoryHelper.ResolveName(60608)
         sMailToBody &= GlobalState.MessageTitle & ProcessMemoryHelper.ResolveName(60612) & GlobalState.DatabaseVersion & ProcessMemoryHelper.ResolveName(60616)
         sMailToBody &= ProcessMemoryHelper.ResolveName(60620)

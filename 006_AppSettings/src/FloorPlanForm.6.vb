@@ -555,9 +555,9 @@ Partial Public Class FloorPlanForm
 
             If AppSettings.IsReadOnly = True Then
                 ' The read-only title also shows CloudClientId.
-                Me.Text = ProcessMemoryHelper.ResolveName(44204) & GlobalState.VersionText & ProcessMemoryHelper.ResolveName(44208) & Format(GlobalState.CutoffDate, ProcessMemoryHelper.ResolveName(44212)) & ProcessMemoryHelper.ResolveName(44216) & GlobalState.CloudClientId
+                Me.Text = ProcessMemoryHelper.ResolveName(44204) & GlobalState.VersionText & ProcessMemoryHelper.ResolveName(44208) & Format(GlobalState.BuildDate, ProcessMemoryHelper.ResolveName(44212)) & ProcessMemoryHelper.ResolveName(44216) & GlobalState.CloudClientId
             Else
-                Me.Text = ProcessMemoryHelper.ResolveName(44220) & GlobalState.VersionText & ProcessMemoryHelper.ResolveName(44224) & Format(GlobalState.CutoffDate, ProcessMemoryHelper.ResolveName(44228))
+                Me.Text = ProcessMemoryHelper.ResolveName(44220) & GlobalState.VersionText & ProcessMemoryHelper.ResolveName(44224) & Format(GlobalState.BuildDate, ProcessMemoryHelper.ResolveName(44228))
             End If
 
             ' The token in either title is replaced with MessageTitle only after the full title is

@@ -104,7 +104,7 @@ Module GlobalState
 #Region " Controlling Property General/Unit "
 
     Public VersionText As String
-    Public CutoffDate As DateTime
+    Public BuildDate As DateTime
 
     Public CurrencySymbol As String
     Public Const NotApplicable As String = "--N/A--"

@@ -81,8 +81,8 @@ Public Class LoginForm
         Dim Debugg As Integer = 0
         Try
             GlobalState.VersionText = Application.ProductVersion
-            GlobalState.CutoffDate = GlobalState.GetBuildDate()
-            Me.lblVersion.Text = ResourceHelper.GetLocalizedString(791, "Version ") & GlobalState.VersionText & " " & Format(GlobalState.CutoffDate, "Medium Date") & ProcessMemoryHelper.ResolveName(42608)
+            GlobalState.BuildDate = GlobalState.GetBuildDate()
+            Me.lblVersion.Text = ResourceHelper.GetLocalizedString(791, "Version ") & GlobalState.VersionText & " " & Format(GlobalState.BuildDate, "Medium Date") & ProcessMemoryHelper.ResolveName(42608)
             Call GlobalState.RunApplication()
             m_bCancel = False
             m_bExit = False
