@@ -670,7 +670,7 @@ Public Class DeskUserCategoryForm
     End Sub
 
     ''' <summary>
-    ''' Writes the deduction text into column 6 of row GlobalState.DefaultMode. A value of 0 or
+    ''' Writes the deduction text into column 6 of row GlobalState.ApproveRatesRow. A value of 0 or
     ''' more shows the label, the number and a suffix chosen by bIsAllocateReportDeduction; a
     ''' negative value shows "none".
     ''' </summary>
@@ -678,12 +678,12 @@ Public Class DeskUserCategoryForm
 
         If nNilaiDeduction >= 0 Then
             If Not bIsAllocateReportDeduction Then
-                dgList.Item(6, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "sPrivilegeDropdown") & CStr(nNilaiDeduction) & GlobalState.CurrencySymbol & ""
+                dgList.Item(6, GlobalState.ApproveRatesRow).Value = ResourceHelper.GetLocalizedString(672, "sPrivilegeDropdown") & CStr(nNilaiDeduction) & GlobalState.CurrencySymbol & ""
             Else
-                dgList.Item(6, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "sPrivilegeDropdown") & CStr(nNilaiDeduction) & GlobalState.CloudEndpoint & ""
+                dgList.Item(6, GlobalState.ApproveRatesRow).Value = ResourceHelper.GetLocalizedString(672, "sPrivilegeDropdown") & CStr(nNilaiDeduction) & GlobalState.CloudEndpoint & ""
             End If
         Else
-            dgList.Item(6, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(444, "none")
+            dgList.Item(6, GlobalState.ApproveRatesRow).Value = ResourceHelper.GetLocalizedString(444, "none")
         End If
 
     End Sub

@@ -240,7 +240,7 @@ Module GlobalState
     Public IsPosEnabled As Boolean = False
     Public DisplayMode As Int32 = 1
     Public DisplayColumns As Int32 = 0
-    Public DefaultMode As Int32
+    Public ApproveRatesRow As Int32
 #End Region
 
 #Region " Privileges "

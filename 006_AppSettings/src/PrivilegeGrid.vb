@@ -296,7 +296,7 @@ Public Class PrivilegeGrid
                             End If
 
                             ' 22's companion, 41, is shown as a link rather than a checkbox.
-                            ' DefaultMode receives this row's grid index i, so it matches the row
+                            ' ApproveRatesRow receives this row's grid index i, so it matches the row
                             ' only until the grid is refilled or its rows change.
                             If dttpermissions.Rows(r).Item(0) = CType(22, gEnumPrivileges) Then
                                 Dim linkcell As DataGridViewLinkCell = New DataGridViewLinkCell()
@@ -304,7 +304,7 @@ Public Class PrivilegeGrid
                                 .Rows(i).Cells(6).Style.Font = New System.Drawing.Font(cntrl.Font.FontFamily, 9, FontStyle.Regular)
                                 .Rows(i).Cells(6).Value = ResourceHelper.GetLocalizedString(444, "Approve Rates")
                                 .Rows(i).Cells(1).Value = CType(41, gEnumPrivileges)
-                                GlobalState.DefaultMode = i
+                                GlobalState.ApproveRatesRow = i
                             End If
                             ' 43 pairs with 75 in the same way as the percentage rows, but with
                             ' its own label.

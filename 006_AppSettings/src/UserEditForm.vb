@@ -698,16 +698,16 @@ Public Class UserEditForm
     ' Shows the current amount in the privilege grid
     Private Sub SetBillingEndDateLabel()
         If mdNumberOfAllowableUnitsLeft >= 0 Then
-            ' Draws into column miReadOnlyIndex of row GlobalState.DefaultMode of dgList, so
+            ' Draws into column miReadOnlyIndex of row GlobalState.ApproveRatesRow of dgList, so
             ' dgList must already be populated. A negative amount shows text 444. Otherwise it
             ' shows text 672, the amount and a suffix chosen by the flag.
             If Not mbPrivsEstablished Then
-                dgList(miReadOnlyIndex, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "") & mdNumberOfAllowableUnitsLeft & GlobalState.CurrencySymbol & ""
+                dgList(miReadOnlyIndex, GlobalState.ApproveRatesRow).Value = ResourceHelper.GetLocalizedString(672, "") & mdNumberOfAllowableUnitsLeft & GlobalState.CurrencySymbol & ""
             Else
-                dgList(miReadOnlyIndex, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(672, "") & mdNumberOfAllowableUnitsLeft & GlobalState.CloudEndpoint & ""
+                dgList(miReadOnlyIndex, GlobalState.ApproveRatesRow).Value = ResourceHelper.GetLocalizedString(672, "") & mdNumberOfAllowableUnitsLeft & GlobalState.CloudEndpoint & ""
             End If
         Else
-            dgList(miReadOnlyIndex, GlobalState.DefaultMode).Value = ResourceHelper.GetLocalizedString(444, "")
+            dgList(miReadOnlyIndex, GlobalState.ApproveRatesRow).Value = ResourceHelper.GetLocalizedString(444, "")
         End If
     End Sub
 
