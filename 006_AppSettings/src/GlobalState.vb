@@ -621,7 +621,7 @@ Module GlobalState
 
             ' This is shown on every call, whether or not the insert ran, so each logged error
             ' also reaches the user.
-            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69640) & strSource & ProcessMemoryHelper.ResolveName(69644) & strDescription, strCaption, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69640) & strSource & ProcessMemoryHelper.ResolveName(69644) & strDescription, strCaption, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
 
         Catch sqlEx As SqlException
 
@@ -737,7 +737,7 @@ Module GlobalState
 
         Catch sqlEx As SqlException
 
-            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69700).Replace(ProcessMemoryHelper.ResolveName(69704), PropertyUnitText), MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+            zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(69700).Replace(ProcessMemoryHelper.ResolveName(69704), PropertyUnitText), MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
 
             ' A failed unit query turns IsCrsLicensed off, so the rest of LoadSettings runs as
             ' unlicensed for this feature.

@@ -1918,11 +1918,11 @@ Public Class PropertyEditForm2
                     ' shows 1043. Both leave the dialog open with the edits kept.
                     If x_graph_entity.Name = "" Then
                         s = ResourceHelper.GetLocalizedString(1042, "đơn vị đo lường chiều dài")
-                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67196), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67196), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                         Exit Sub
                     End If
                     s = ResourceHelper.GetLocalizedString(1043, "không phải ký tự số")
-                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67204), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67204), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                     Exit Sub
                 End If
                 ' After the save, mgImage is taken back from the entity, so later saves and the
@@ -1944,11 +1944,11 @@ Public Class PropertyEditForm2
                 If Not x_entity.Save(mstProperties_Name, False) Then
                     If x_entity.Name = "" Then
                         s = ResourceHelper.GetLocalizedString(1042, "đơn vị đo lường chiều dài")
-                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67212), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67212), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                         Exit Sub
                     End If
                     s = ResourceHelper.GetLocalizedString(1043, "không phải ký tự số")
-                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67220), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67220), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                     Exit Sub
                 End If
                 ' Item counterpart of the rebuild above: the baselines take the saved values.
@@ -1959,7 +1959,7 @@ Public Class PropertyEditForm2
             _closeRequested = False
             mbl_Modified = False
             _imageChanged = False
-            zaldetiaMsgBox.Show("Thông số đã được lưu thành công.", GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+            zaldetiaMsgBox.Show("Thông số đã được lưu thành công.", GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
         Catch ex As Exception
             GlobalState.LogError(Me.Name & "_btnSave_Click: ", ex.Message, "")
         End Try
@@ -1980,11 +1980,11 @@ Public Class PropertyEditForm2
                 If Not x_graph_entity.SaveUnit(mstProperties_Name, False) Then
                     If x_graph_entity.Name = "" Then
                         s = ResourceHelper.GetLocalizedString(1042, "đơn vị đo lường chiều dài")
-                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67240), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67240), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                         Exit Sub
                     End If
                     s = ResourceHelper.GetLocalizedString(1043, "không phải ký tự số")
-                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67248), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67248), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                     Exit Sub
                 End If
             Else
@@ -1995,11 +1995,11 @@ Public Class PropertyEditForm2
                 If Not x_entity.Save(mstProperties_Name, False) Then
                     If x_entity.Name = "" Then
                         s = ResourceHelper.GetLocalizedString(1042, "đơn vị đo lường chiều dài")
-                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67256), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                        zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67256), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                         Exit Sub
                     End If
                     s = ResourceHelper.GetLocalizedString(1043, "không phải ký tự số")
-                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67264), GlobalState.PropertyUnitText), GlobalState.MessageTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                    zaldetiaMsgBox.Show(Replace(s, ProcessMemoryHelper.ResolveName(67264), GlobalState.PropertyUnitText), GlobalState.MessageTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                     Exit Sub
                 End If
             End If
@@ -2494,7 +2494,7 @@ Public Class PropertyEditForm2
                 Next
                 If bl_modify Or _imageChanged Then
                     str_text = ResourceHelper.GetLocalizedString(531, "Do bạn đã thay đổi dữ liệu, bạn có muốn lưu nó không?")
-                    result = CInt(zaldetiaMsgBox.Show(str_text, GlobalState.MessageTitle, CType(5, MessageBoxButtons), CType(6, MessageBoxIcon), CType(2, MessageBoxDefaultButton)))
+                    result = CInt(zaldetiaMsgBox.Show(str_text, GlobalState.MessageTitle, MessageBoxButtons.RetryCancel, CType(6, MessageBoxIcon), CType(2, MessageBoxDefaultButton)))
                     If result = MsgBoxResult.Yes Then
                         flxProperties_LeaveCell(Me, _
                             New FlexCell.Grid.LeaveCellEventArgs(flxProperties.ActiveCell.Row, flxProperties.ActiveCell.Col, flxProperties.ActiveCell.Text, 1, 1, False))
@@ -2526,7 +2526,7 @@ Public Class PropertyEditForm2
 
                 If bl_modify Or _imageChanged Then
                     str_text = ResourceHelper.GetLocalizedString(531, "Do bạn đã thay đổi dữ liệu, bạn có muốn lưu nó không?")
-                    result = CInt(zaldetiaMsgBox.Show(str_text, GlobalState.MessageTitle, CType(5, MessageBoxButtons), CType(6, MessageBoxIcon), CType(2, MessageBoxDefaultButton)))
+                    result = CInt(zaldetiaMsgBox.Show(str_text, GlobalState.MessageTitle, MessageBoxButtons.RetryCancel, CType(6, MessageBoxIcon), CType(2, MessageBoxDefaultButton)))
                     If result = MsgBoxResult.Yes Then
                         flxProperties_LeaveCell(Me, _
                             New FlexCell.Grid.LeaveCellEventArgs(flxProperties.ActiveCell.Row, flxProperties.ActiveCell.Col, flxProperties.ActiveCell.Text, 1, 1, False))
