@@ -1646,9 +1646,9 @@ Imports App.Localization
                     .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18120), RegionalFormats.FormatDisplayDate(CStr(GlobalState.StartDate), False))
                     .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18124), iUnitID)
                     .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18128), iStatus)
-                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18132), CType(2, gEnumUnitStatus))
-                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18136), CType(3, gEnumUnitStatus))
-                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18140), CType(6, gEnumUnitStatus))
+                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18132), gEnumUnitStatus.OccupiedClean)
+                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18136), gEnumUnitStatus.OccupiedDirty)
+                    .Parameters.AddWithValue(ProcessMemoryHelper.ResolveName(18140), gEnumUnitStatus.VacantMaintenance)
                     .CommandTimeout = 180
                 End With
 
