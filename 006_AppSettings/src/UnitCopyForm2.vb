@@ -829,7 +829,7 @@ Public Class UnitCopyForm2
 
                             ' Inside this branch, CheckState is Checked, so this argument always
                             ' evaluates to False. In the Else branch below it is always True.
-                            reportData.SaveFloorCopies(floorList, floorId, buildingId, Me.cboTargetBuildingName.Text, IIf(Me.chkFloorName.CheckState = 0, True, False), floorCopyFlag)
+                            reportData.SaveFloorCopies(floorList, floorId, buildingId, Me.cboTargetBuildingName.Text, IIf(Me.chkFloorName.CheckState = CheckState.Unchecked, True, False), floorCopyFlag)
 
                         End If
 
@@ -837,7 +837,7 @@ Public Class UnitCopyForm2
 
                         ' This branch copies into a new building, so floorList is passed empty. It
                         ' is filled only when chkFloorName is checked.
-                        reportData.SaveFloorCopies(floorList, floorId, buildingId, Me.cboTargetBuildingName.Text, IIf(Me.chkFloorName.CheckState = 0, True, False), floorCopyFlag)
+                        reportData.SaveFloorCopies(floorList, floorId, buildingId, Me.cboTargetBuildingName.Text, IIf(Me.chkFloorName.CheckState = CheckState.Unchecked, True, False), floorCopyFlag)
 
                     End If
 
