@@ -123,8 +123,8 @@ Public Class ChargeEditForm
                 .CalendarTodayDate = GlobalState.StartDate
             End With
 
-            ' The call-logging flag can be changed only when IsPetFriendly is set.
-            If GlobalState.IsPetFriendly = True Then
+            ' The call-logging flag can be changed only when IsCallLogging is set.
+            If GlobalState.IsCallLogging = True Then
                 Me.chkCallLoggingCharge.Enabled = True
             Else
                 Me.chkCallLoggingCharge.Enabled = False

@@ -130,7 +130,7 @@ Partial Public Class FloorPlanForm
         btnExchangeRate.Enabled = GlobalState.IsPosEnabled
 
         ' Extension setup and assignment are always enabled or disabled together.
-        If GlobalState.IsPetFriendly Then
+        If GlobalState.IsCallLogging Then
             btnExtension.Enabled = True
             btnExtensionAssignment.Enabled = True
         Else

@@ -456,7 +456,7 @@ Partial Public Class GeneralSettingsForm
             chkMailSSL.Tag = IIf(chkMailSSL.Checked, 1, 0)
             LoadWeekdayChecks()
             'Call log writing setting
-            If GlobalState.IsPetFriendly Then
+            If GlobalState.IsCallLogging Then
                 btnCallLoggingOn.Checked = ButtonCheckState.Checked
                 cboCallLogging.Enabled = True
                 cboCallLogging.SelectedIndex = GlobalState.MaxRoomsPerBlock

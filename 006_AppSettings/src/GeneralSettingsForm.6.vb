@@ -438,13 +438,13 @@ Partial Public Class GeneralSettingsForm
                 If btnCallLoggingOn.Checked = ComponentFactory.Krypton.Toolkit.ButtonCheckState.Unchecked Then
                     .Setting(GB.aie) = "1"
                     .Setting(GB.aif) = cboCallLogging.SelectedIndex
-                    GlobalState.IsPetFriendly = True
+                    GlobalState.IsCallLogging = True
                     GlobalState.MaxRoomsPerBlock = cboCallLogging.SelectedIndex
 
                 Else
                     .Setting(GB.aie) = "0"
                     .Setting(GB.aif) = "0"
-                    GlobalState.IsPetFriendly = False
+                    GlobalState.IsCallLogging = False
                     GlobalState.MaxRoomsPerBlock = 0
                 End If
                 .Setting(GB.aih) = IIf(chkDisplayHandicappedImage.CheckState = CheckState.Checked, 1, 0)

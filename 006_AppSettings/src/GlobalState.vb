@@ -207,7 +207,7 @@ Module GlobalState
     Public DatabaseServiceType As Int32
     Public RegistryTimeoutMs As Double
     Public IsLateChargeEnabled As Boolean
-    Public IsPetFriendly As Boolean = False
+    Public IsCallLogging As Boolean = False
     Public MaxRoomsPerBlock As Int32
     Public IsAuditEnabled As Boolean = False
     Public HighlightedDays As String = ""
@@ -946,7 +946,7 @@ Module GlobalState
                             IsLateChargeEnabled = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69948)) = 0, False, True))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69952))
-                            IsPetFriendly = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69956)) = 0, False, True))
+                            IsCallLogging = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69956)) = 0, False, True))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69960))
                             ' Val turns non-numeric text into 0 instead of throwing, so a
