@@ -459,7 +459,7 @@ Partial Public Class GeneralSettingsForm
             If GlobalState.IsCallLogging Then
                 btnCallLoggingOn.Checked = ButtonCheckState.Checked
                 cboCallLogging.Enabled = True
-                cboCallLogging.SelectedIndex = GlobalState.MaxRoomsPerBlock
+                cboCallLogging.SelectedIndex = GlobalState.CallLoggingOption
             Else
                 btnCallLoggingOn.Checked = ButtonCheckState.Unchecked
                 cboCallLogging.Enabled = False

@@ -439,13 +439,13 @@ Partial Public Class GeneralSettingsForm
                     .Setting(GB.aie) = "1"
                     .Setting(GB.aif) = cboCallLogging.SelectedIndex
                     GlobalState.IsCallLogging = True
-                    GlobalState.MaxRoomsPerBlock = cboCallLogging.SelectedIndex
+                    GlobalState.CallLoggingOption = cboCallLogging.SelectedIndex
 
                 Else
                     .Setting(GB.aie) = "0"
                     .Setting(GB.aif) = "0"
                     GlobalState.IsCallLogging = False
-                    GlobalState.MaxRoomsPerBlock = 0
+                    GlobalState.CallLoggingOption = 0
                 End If
                 .Setting(GB.aih) = IIf(chkDisplayHandicappedImage.CheckState = CheckState.Checked, 1, 0)
                 .Setting(GB.aig) = IIf(chkDisplayPetImage.CheckState = CheckState.Checked, 1, 0)

@@ -208,7 +208,7 @@ Module GlobalState
     Public RegistryTimeoutMs As Double
     Public IsLateChargeEnabled As Boolean
     Public IsCallLogging As Boolean = False
-    Public MaxRoomsPerBlock As Int32
+    Public CallLoggingOption As Int32
     Public IsAuditEnabled As Boolean = False
     Public HighlightedDays As String = ""
 
@@ -951,7 +951,7 @@ Module GlobalState
                         Case UCase(ProcessMemoryHelper.ResolveName(69960))
                             ' Val turns non-numeric text into 0 instead of throwing, so a
                             ' malformed value gives 0 here and in the other Val-based settings.
-                            MaxRoomsPerBlock = CInt(Val(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69964))))
+                            CallLoggingOption = CInt(Val(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69964))))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69968))
                             OccTaxPerDayExemptDays = CInt(Val(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69972))))
