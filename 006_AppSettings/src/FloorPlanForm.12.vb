@@ -378,7 +378,7 @@ Partial Public Class FloorPlanForm
     Private Sub OnGroupChanged(sender As Object, e As System.EventArgs) Handles chkGroup.CheckedChanged
         Try
             _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46148)) = chkGroup.CheckState
-            GlobalState.AllowCancellation = chkGroup.CheckState
+            GlobalState.GroupCheckIn = chkGroup.CheckState
 
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46152) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")

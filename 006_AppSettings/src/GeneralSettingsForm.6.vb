@@ -281,7 +281,7 @@ Partial Public Class GeneralSettingsForm
                 _settingsData.Setting(GB.acI) = chkGroup.CheckState
                 ' The CheckState converts to Boolean, so both Checked and Indeterminate count as
                 ' True.
-                GlobalState.AllowCancellation = (chkGroup.CheckState)
+                GlobalState.GroupCheckIn = (chkGroup.CheckState)
 
                 _settingsData.Setting(GB.acJ) = chkDetailedTax.CheckState
                 _settingsData.Setting(GB.acK) = chkSelectAvailableUnit.CheckState

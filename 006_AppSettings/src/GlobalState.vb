@@ -138,7 +138,7 @@ Module GlobalState
     Public UnitDescription As String
     Public AllowOverbooking As Boolean
     Public AllowWalkIn As Boolean
-    Public AllowCancellation As Boolean
+    Public GroupCheckIn As Boolean
 
 #End Region
 
@@ -910,7 +910,7 @@ Module GlobalState
                             AllowWalkIn = CBool(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69860)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69864))
-                            AllowCancellation = CBool(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69868)))
+                            GroupCheckIn = CBool(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69868)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69872))
                             ' This and the similar flags below treat any non-zero value as True.
