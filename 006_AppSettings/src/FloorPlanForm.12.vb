@@ -389,7 +389,7 @@ Partial Public Class FloorPlanForm
             ' Saved before the dependent checkbox changes. Unchecking chkBookingAvailable below
             ' raises its own handler, which stores that switch separately.
             _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46156)) = chkReservation.CheckState
-            GlobalState.AllowWalkIn = chkReservation.CheckState
+            GlobalState.ReservationCheck = chkReservation.CheckState
 
             If chkReservation.Checked Then
                 chkBookingAvailable.Enabled = True

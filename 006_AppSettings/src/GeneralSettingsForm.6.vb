@@ -350,7 +350,7 @@ Partial Public Class GeneralSettingsForm
                 ' Indeterminate counts as shown.
                 My.Forms.FloorPlanForm.btnBusinessSource.Visible = IIf(chkBusinessSource.CheckState, True, False)
                 My.Forms.FloorPlanForm.btnBusinessSourceCategory.Visible = IIf(chkBusinessSource.CheckState, True, False)
-                GlobalState.AllowWalkIn = chkReservation.Checked
+                GlobalState.ReservationCheck = chkReservation.Checked
                 .Setting(GB.TempReservationUse) = chkDispalySmokingImage.CheckState
                 .Setting(GB.acV) = chkDispalyNoSmokingImage.CheckState
                 .Setting(GB.acW) = Trim(txtMsgCheckIn.Text)

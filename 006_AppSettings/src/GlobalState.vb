@@ -137,7 +137,7 @@ Module GlobalState
 
     Public UnitDescription As String
     Public AllowOverbooking As Boolean
-    Public AllowWalkIn As Boolean
+    Public ReservationCheck As Boolean
     Public GroupCheckIn As Boolean
 
 #End Region
@@ -907,7 +907,7 @@ Module GlobalState
                             AllowOverbooking = CBool(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69852)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69856))
-                            AllowWalkIn = CBool(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69860)))
+                            ReservationCheck = CBool(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69860)))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69864))
                             GroupCheckIn = CBool(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69868)))
