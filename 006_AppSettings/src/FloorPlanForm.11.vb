@@ -126,8 +126,8 @@ Partial Public Class FloorPlanForm
         ' Both business-source buttons follow the overbooking setting.
         btnBusinessSource.Enabled = GlobalState.AllowOverbooking
         btnBusinessSourceCategory.Enabled = GlobalState.AllowOverbooking
-        ' Exchange rates can be edited only when POS is enabled.
-        btnExchangeRate.Enabled = GlobalState.IsPosEnabled
+        ' Exchange rates can be edited only when multiple currency is enabled.
+        btnExchangeRate.Enabled = GlobalState.MultipleCurrency
 
         ' Extension setup and assignment are always enabled or disabled together.
         If GlobalState.IsCallLogging Then

@@ -465,9 +465,9 @@ Partial Public Class FloorPlanForm
         Try
             ' The global flag is set first because the exchange-rate button reads it back two
             ' lines below.
-            GlobalState.IsPosEnabled = chkMultipleCurrency.Checked
+            GlobalState.MultipleCurrency = chkMultipleCurrency.Checked
             _settingsStore.Setting(ProcessMemoryHelper.ResolveName(46216)) = chkMultipleCurrency.CheckState
-            btnExchangeRate.Enabled = GlobalState.IsPosEnabled
+            btnExchangeRate.Enabled = GlobalState.MultipleCurrency
         Catch ex As Exception
             GlobalState.LogError(Me.Name & ProcessMemoryHelper.ResolveName(46220) & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex.Message, "")
         End Try

@@ -344,7 +344,7 @@ Partial Public Class GeneralSettingsForm
                 .Setting(GB.acr) = chkBusinessSource.CheckState
                 .Setting(GB.acs) = chkUnitTransfer.CheckState
                 .Setting(GB.acS) = chkMultipleCurrency.CheckState
-                GlobalState.IsPosEnabled = chkMultipleCurrency.Checked
+                GlobalState.MultipleCurrency = chkMultipleCurrency.Checked
                 .Setting(GB.acT) = chkReservation.CheckState
                 ' Applied to the main form at once, so the buttons change without a restart.
                 ' Indeterminate counts as shown.

@@ -237,7 +237,7 @@ Module GlobalState
 #End Region
 
 #Region " Auto Update Properties"
-    Public IsPosEnabled As Boolean = False
+    Public MultipleCurrency As Boolean = False
     Public DisplayMode As Int32 = 1
     Public DisplayColumns As Int32 = 0
     Public ApproveRatesRow As Int32
@@ -957,7 +957,7 @@ Module GlobalState
                             OccTaxPerDayExemptDays = CInt(Val(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69972))))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69976))
-                            IsPosEnabled = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69980)) = 0, False, True))
+                            MultipleCurrency = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69980)) = 0, False, True))
 
                         Case UCase(ProcessMemoryHelper.ResolveName(69984))
                             ShowDiscounts = CBool(IIf(DatabaseReader.Item(ProcessMemoryHelper.ResolveName(69988)) = 0, False, True))
