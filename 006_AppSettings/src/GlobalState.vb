@@ -96,7 +96,7 @@ Module GlobalState
     Public DeskUserName As String
     Public BookingId As Int32
     Public AllowEdit As Boolean = True
-    Public ErrorCount As Int32 = 0
+    Public SignedInUserId As Int32 = 0
     Public IsCrsLicensed As Boolean = False
 
 #End Region

@@ -87,7 +87,7 @@ Public Class PaymentManager
                     ' CInt throws if the returned ID is not numeric. The general Catch then
                     ' returns False.
                     sDBID = CInt(myResult.ID)
-                    GlobalState.ErrorCount = sDBID
+                    GlobalState.SignedInUserId = sDBID
                 Else
                     sTemp = UiHelpers.GetErrorMessage(myResult.ErrorCode)
                     zaldetiaMsgBox.Show(sTemp, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -99,7 +99,7 @@ Public Class PaymentManager
                 ' at 0, which returns False at 118.
                 If Trim(sPassword) = ResolveName(5816) Then
                     sDBID = 1
-                    GlobalState.ErrorCount = sDBID
+                    GlobalState.SignedInUserId = sDBID
                 End If
             End If
             ' An ID of 0 or below returns False, even if the gateway reported ErrorCode 0.
