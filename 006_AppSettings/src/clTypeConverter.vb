@@ -332,10 +332,9 @@ Public Class RecordWriter
                     Case 5
                         strSql = strSql & ProcessMemoryHelper.ResolveName(18416)
                 End Select
-                ' A zero or negative intLimit adds no limit fragment. CInt widens the Short, so
-                ' the conversion cannot overflow.
+                ' A zero or negative intLimit adds no limit fragment.
                 If intLimit > 0 Then
-                    strSql = strSql & ProcessMemoryHelper.ResolveName(18420) & CStr(CInt(intLimit)) & ProcessMemoryHelper.ResolveName(18424)
+                    strSql = strSql & ProcessMemoryHelper.ResolveName(18420) & CStr(intLimit) & ProcessMemoryHelper.ResolveName(18424)
                 End If
                 If strSql <> "" Then
                     DataAccess.ExecuteNonQuery(strSql)
@@ -412,7 +411,7 @@ Public Class RecordWriter
             ' Unlike SaveRecord, a zero or negative limit still appends a fragment, so the
             ' statement text always has this part.
             If intLimit > 0 Then
-                strSql = strSql & ProcessMemoryHelper.ResolveName(18524) & CStr(CInt(intLimit)) & ProcessMemoryHelper.ResolveName(18528)
+                strSql = strSql & ProcessMemoryHelper.ResolveName(18524) & CStr(intLimit) & ProcessMemoryHelper.ResolveName(18528)
             Else
                 strSql = strSql & ProcessMemoryHelper.ResolveName(18532)
             End If
