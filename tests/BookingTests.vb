@@ -62,7 +62,7 @@ Public Class BookingTests
 
     <Fact>
     Public Sub APastStaysRatePeriodStaysEditableWithTheRateEditRight()
-        ' The hourly-rental button's handler (ReservationForm.37) locks the rate period of a stay
+        ' The hourly-rental button's handler (ReservationForm.HourlyRental.vb) locks the rate period of a stay
         ' already past unless EditPastRateRight, the right to edit a past stay's rates, is 1.
         ' ItemCount (the default hours) comes from the start-up's settings file, the plan's days
         ' from the database.
@@ -90,7 +90,7 @@ Public Class BookingTests
     <Fact>
     Public Sub SwitchingHourlyRentalOffPutsTheConfiguredCheckOutTimeInTheOutTime()
         ' Switched to daily (Checked), the hourly-rental button's handler takes the out time's
-        ' time from the check-out time that the start-up's settings loader (AppState.3.vb) sets
+        ' time from the check-out time that the start-up's settings loader (AppState.ReportConfiguration.vb) sets
         ' from the option's value, here its text.
         Dim saved As Date = AppState.DefaultCheckOutTime
         AppState.DefaultCheckOutTime = "11:30"
@@ -112,7 +112,7 @@ Public Class BookingTests
 
     <Fact>
     Public Sub AnEmptyAmountBoxStillAsksAboutUnsavedChanges()
-        ' ConfirmPendingChanges (ReservationForm.16) compares the amount boxes with CDbl; an
+        ' ConfirmPendingChanges (ReservationForm.PendingChanges.vb) compares the amount boxes with CDbl; an
         ' empty one throws. The check-in screen must then still ask (1 Yes, 2 No) rather than
         ' answer 0, "nothing changed", and let the edits go unsaved. The question has no close
         ' box, so its No button is pressed.
@@ -154,7 +154,7 @@ Public Class BookingTests
 
     <Fact>
     Public Sub ClosingTheTaxExemptionDialogFromItsTitleBarIsNoApproval()
-        ' The booking's tax remark link (ReservationForm.37) recalculates the stay only when the
+        ' The booking's tax remark link (ReservationForm.HourlyRental.vb) recalculates the stay only when the
         ' authorization dialog answers True; closed without OK, nothing was saved, so it answers
         ' False.
         Dim dialog As New TaxExemptForm2

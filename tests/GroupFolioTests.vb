@@ -129,7 +129,7 @@ Public Class GroupFolioTests
 
     <Fact>
     Public Sub ConfirmedTaxExemptionListsEndWithoutASeparator()
-        ' The folio's tax remark link (GuestFolioForm2.13) opens TaxExemptForm with the stay's tax
+        ' The folio's tax remark link (GuestFolioForm2.BookingRules.vb) opens TaxExemptForm with the stay's tax
         ' ids and passes the lists it hands back on to the folio's saved queries. Ticking the row
         ' of tax 102 and saving leaves 101 unticked: each list keeps its items, joined by ", ",
         ' with no separator left at the end.

@@ -120,7 +120,7 @@ Public Class NewDayTests
 
     <Fact>
     Public Sub TheRentalChargesPreviewOpensTheChargesReportForTheStaysKind()
-        ' The booking form's rental-charges preview (ReservationForm.42) hands the stay and its kind
+        ' The booking form's rental-charges preview (ReservationForm.FolioDetails.vb) hands the stay and its kind
         ' to SchedulerHost; with no add-on library it opens the built-in report.
         Dim seen = FormsOpenedBy(Sub() Call New SchedulerHost().QueueRemoteCall(5, 2, False))
         Assert.Contains("ReportViewerForm15", seen)
@@ -128,7 +128,7 @@ Public Class NewDayTests
 
     <Fact>
     Public Sub TheCancellationFolioOpensTheLetterForTheBooking()
-        ' The booking form's cancellation menu (ReservationForm.46) hands the booking to
+        ' The booking form's cancellation menu (ReservationForm.HousekeepingSchedule.vb) hands the booking to
         ' SchedulerHost; with no add-on library it opens the built-in letter.
         Dim seen = FormsOpenedBy(Sub() Call New SchedulerHost().RequestCallback(5, 0, False))
         Assert.Contains("ReportViewerForm6", seen)

@@ -102,7 +102,7 @@ Public Class ReportFormsTests
     <Fact>
     Public Sub AReportsSecondHeaderLineIsTheHotelsAddress()
         ' ReportForm2's Show (run by its Load) heads the report with the address line that the
-        ' start-up (AppState.2.vb) puts in CurrentUser, as the other reports do.
+        ' start-up (AppState.ErrorHandling.vb) puts in CurrentUser, as the other reports do.
         Dim address As String = AppState.CurrentUser
         AppState.CurrentUser = "Main Road : Harbour - 4100"
         Try

@@ -6,8 +6,8 @@
 # FlowLayoutPanel. Run: python3 tools/gen_general_settings_layout.py (from 006_AppSettings).
 import re
 src = 'src/'
-files = ['GeneralSettingsForm.vb', 'GeneralSettingsForm.Designer.vb', 'GeneralSettingsForm.2.Designer.vb',
-         'GeneralSettingsForm.3.Designer.vb', 'GeneralSettingsForm.4.Designer.vb']
+files = ['GeneralSettingsForm.vb', 'GeneralSettingsForm.Designer.vb', 'GeneralSettingsForm.FeatureControls.Designer.vb',
+         'GeneralSettingsForm.DisplayEmailControls.Designer.vb', 'GeneralSettingsForm.RateFontControls.Designer.vb']
 fields = []
 for f in files:
     for m in re.finditer(r'WithEvents (\w+) As ([\w.]+)', open(src + f).read()):

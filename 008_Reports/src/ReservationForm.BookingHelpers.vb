@@ -14,7 +14,7 @@ Partial Public Class ReservationForm
         Yes = 1
     End Enum
 
-    ' Texts of the service summary (ReservationForm.42): the SQL, column and caption texts stood in
+    ' Texts of the service summary (ReservationForm.FolioDetails.vb): the SQL, column and caption texts stood in
     ' a constants file that is not in the repo; the separators are what their names say.
     Private Shared ReadOnly CMD_BRK_TXTNAME_PRDATE As String = "", CMD_BRK_TXTNAME_PRDATEVT As String = "",
         CMD_DLXSRV_SRVNAME As String = "", CMD_DLXSRV_SRVNAME_DEP As String = "", CMD_DLXSRV_SRVNAME_DEP_SFX As String = "",
@@ -42,7 +42,7 @@ Partial Public Class ReservationForm
         CheckInCheckOut
     End Enum
 
-    ' The baby-details update (ReservationForm.21): value parameter, Y/N flag values, the table
+    ' The baby-details update (ReservationForm.BabyRecord.vb): value parameter, Y/N flag values, the table
     ' prefix joined after "Update", and the key SendKeys moves on with.
     Private Const g_ValueParam As String = "Value", g_True As String = "Y", g_False As String = "N",
         ASIPH As String = " ", g_Tab As String = "{TAB}"

@@ -3,7 +3,7 @@
 ' first number the nearby code uses.
 
 ''' <summary>
-''' Lock state of the flash view's unit list (TapeChartForm.15). The value is also the index of
+''' Lock state of the flash view's unit list (TapeChartForm.FrontDeskState.vb). The value is also the index of
 ''' the sort combo's two items, so Unlocked and Locked must be 0 and 1.
 ''' </summary>
 Public Enum LockState
@@ -12,7 +12,7 @@ Public Enum LockState
 End Enum
 
 ''' <summary>
-''' Keys of the colour map of the tape chart's status links (TapeChartForm.13). They take the
+''' Keys of the colour map of the tape chart's status links (TapeChartForm.StatusColors.vb). They take the
 ''' numbers of the matching gEnumUnitStatus members.
 ''' </summary>
 Public Enum TapeChartLinkLables
@@ -27,7 +27,7 @@ Public Enum TapeChartLinkLables
     TapeChartBooking = 9
 End Enum
 
-''' <summary>Values of the 0/1 system parameters in AppState (TapeChartForm.14).</summary>
+''' <summary>Values of the 0/1 system parameters in AppState (TapeChartForm.ViewState.vb).</summary>
 Public Enum SystemParamFlag
     No = 0
     Yes = 1
