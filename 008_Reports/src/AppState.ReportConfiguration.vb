@@ -167,7 +167,7 @@ Partial Friend Module AppState
             IsGridVisible = False
             SelectedCode = ""
             LastCode = ""
-            ' Default user limit of 4 and session timeout of 1 apply when the table has no
+            ' AutoFolioPrint of 4 and DefaultCopies of 1 apply when the table has no
             ' matching rows.
             AutoFolioPrint = 4
             CheckInFolio = 0
