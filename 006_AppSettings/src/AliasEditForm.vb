@@ -216,7 +216,7 @@ Public Class AliasEditForm
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
             If Me.SaveData() Then
-                App.Core.AppAccessors.MainFormProvider.GetListForm().FillList(App.Core.AppAccessors.MainFormProvider.GetListForm().dgList, False)
+                App.Core.AppAccessors.MoreForms.GetListForm().FillList(App.Core.AppAccessors.MoreForms.GetListForm().dgList, False)
                 ' Resetting also re-snapshots the blank fields, so closing next won't prompt.
                 ResetFormFields()
                 _data.SetItemNumber(0)

@@ -80,7 +80,7 @@ Namespace Global.App.Core
             End Property
         End Class
 
-        Public NotInheritable Class MainFormProvider
+        Public NotInheritable Class MoreForms
             Private Shared _others As New Dictionary(Of String, Object)
 
             Public Shared Function GetListForm() As Object

@@ -219,7 +219,7 @@ Public Class EntryEditForm2
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSave.Click
         Try
             If saveDepartment() Then
-                AppAccessors.MainFormProvider.GetListForm().ReloadDataGrid(AppAccessors.MainFormProvider.GetListForm().dgList, False)
+                AppAccessors.MoreForms.GetListForm().ReloadDataGrid(AppAccessors.MoreForms.GetListForm().dgList, False)
                 ' Clearing also resets the baseline, so the next close does not ask about the
                 ' record just saved.
                 clearForm()

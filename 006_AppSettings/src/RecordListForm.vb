@@ -113,9 +113,9 @@ Public Class RecordListForm
         Try
 
             'Reset this to zero to allow adding a record
-            AppAccessors.MainFormProvider.ChoiceEditor().SetChoiceID(0)
+            AppAccessors.MoreForms.ChoiceEditor().SetChoiceID(0)
             'Make sure the ID is cleared
-            AppAccessors.MainFormProvider.SetChoiceEditor(Nothing)
+            AppAccessors.MoreForms.SetChoiceEditor(Nothing)
             'Build the grid
             buildGrid(dgList)
 
@@ -135,9 +135,9 @@ Public Class RecordListForm
             Dim row As Integer = dgList.SelectedRows(0).Index
 
             'Get the choice ID
-            AppAccessors.MainFormProvider.ChoiceEditor().SetChoiceID(CInt(dgList(col, row).Value.ToString))
+            AppAccessors.MoreForms.ChoiceEditor().SetChoiceID(CInt(dgList(col, row).Value.ToString))
             'Make sure the ID is cleared
-            AppAccessors.MainFormProvider.SetChoiceEditor(Nothing)
+            AppAccessors.MoreForms.SetChoiceEditor(Nothing)
             'Display the grid
             buildGrid(dgList)
 

@@ -383,12 +383,12 @@ Public Class UnitEngineForm
     End Sub
     Private Sub OnClickSave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         ' Without the right, the save is dropped silently apart from resetting the status text.
-        If Not AppAccessors.MainFormProvider.GetPermissions().HasPermission(ProcessMemoryHelper.ResolveName(27480)) Then
-            AppAccessors.MainFormProvider.SetPermissions(Nothing)
+        If Not AppAccessors.MoreForms.GetPermissions().HasPermission(ProcessMemoryHelper.ResolveName(27480)) Then
+            AppAccessors.MoreForms.SetPermissions(Nothing)
             Exit Sub
         End If
 
-        AppAccessors.MainFormProvider.SetPermissions(Nothing)
+        AppAccessors.MoreForms.SetPermissions(Nothing)
 
         Dim success As Boolean = False
         Dim iRSID As Integer
