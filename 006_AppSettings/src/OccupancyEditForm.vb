@@ -278,14 +278,14 @@ Public Class OccupancyEditForm
                 ' Take a fresh snapshot before closing so FormClosing sees no changes and does not
                 ' ask to save again.
                 Frm_dmg_TourFileRates_SaveValuesIn_OldBuffer()
-                Frm_dmg_TourFileRates_btnClose_Click(sender, e)
+                Frm_dmg_TourFileRates_btnCancel_Click(sender, e)
             End If
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
 
-    Private Sub Frm_dmg_TourFileRates_btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+    Private Sub Frm_dmg_TourFileRates_btnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
 #End Region
