@@ -295,7 +295,7 @@ Public Class PropertyDetailsForm
     ''' <summary>
     ''' The link does two jobs. With no logo it picks one, otherwise it removes the current one.
     ''' </summary>
-    Private Sub picLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkRemove.LinkClicked
+    Private Sub lnkRemove_LinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkRemove.LinkClicked
         Try
             If picLogo.Image Is Nothing Then
                 With OpenFileDialog1
