@@ -264,7 +264,7 @@ Public Class ExtensionManagerForm
         End Try
     End Sub
 
-    Private Sub btnFONTClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Try
             ' An enabled Update button marks unsaved edits. No closes without saving; Cancel or a
             ' refused save keeps the form open.
