@@ -307,7 +307,7 @@ Public Class SortOrderForm
 
     End Sub
 
-    Private Sub btnMoveUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUp.Click
+    Private Sub btnUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUp.Click
 
         Dim dgRow As DataGridViewRow = New DataGridViewRow
         Dim dgRowOne As DataGridViewRow = New DataGridViewRow
@@ -376,7 +376,7 @@ Public Class SortOrderForm
 
     End Sub
 
-    Private Sub btnMoveDn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDown.Click
+    Private Sub btnDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDown.Click
 
         Dim dgRow As DataGridViewRow
         Dim dgRowOne As DataGridViewRow = New DataGridViewRow
