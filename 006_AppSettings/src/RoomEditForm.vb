@@ -462,7 +462,7 @@ Partial Public Class RoomEditForm
 #Region "Form Events"
 
 
-    Private Sub Form_Show(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub Form_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
     Private Sub Form_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
