@@ -60,7 +60,7 @@ Public Class UnitSettingsForm
 
 #Region " Events "
 
-    Private Sub Form_Show(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub Form_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Visible = True
         Me.BringToFront()
     End Sub
