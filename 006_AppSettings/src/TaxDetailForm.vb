@@ -205,7 +205,7 @@ Public Class TaxDetailForm
     ''' <summary>
     ''' Each activation keeps the dialog visible and brings it to the front.
     ''' </summary>
-    Private Sub utb_VisibleChanged(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub TaxDetailForm_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         Me.Visible = True
         Me.BringToFront()
     End Sub
