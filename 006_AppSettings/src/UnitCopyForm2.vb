@@ -193,7 +193,7 @@ Public Class UnitCopyForm2
     End Sub
 
 
-    Private Sub btnDisableUnit_FormClosed_Hd(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub UnitCopyForm2_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
         Try
             ' Dropping reportData and clearing formReady means a reopened instance rebuilds its
@@ -206,7 +206,7 @@ Public Class UnitCopyForm2
         End Try
     End Sub
 
-    Private Sub btnDisableUnit_Load_Hd(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub UnitCopyForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' While formReady is False, the SelectedIndexChanged handlers return at once. Binding
             ' the combos in InitializeForm therefore does not start the reload cascade early or
