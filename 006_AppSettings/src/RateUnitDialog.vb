@@ -408,7 +408,7 @@ Public Class RateUnitDialog
         End Try
     End Sub
 
-    Private Sub cboBusinessSource_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboUnitType.SelectedIndexChanged
+    Private Sub cboUnitType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboUnitType.SelectedIndexChanged
 
         Try
             ' This ignores selection changes made while the combo is bound during load.
