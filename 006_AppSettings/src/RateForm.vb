@@ -467,7 +467,7 @@ Partial Public Class RateForm
     ''' This runs on floor changes. Unit types and units are reloaded because both lists are
     ''' filtered by floor.
     ''' </summary>
-    Private Sub cboBuilding_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFloor.SelectedIndexChanged
+    Private Sub cboFloor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFloor.SelectedIndexChanged
         Try
             ' When the option is customized, changing a filter does not reload the dependent
             ' lists.
@@ -494,7 +494,7 @@ Partial Public Class RateForm
     ''' This runs on building changes and reloads all three dependent lists in the same order as
     ''' LoadControls.
     ''' </summary>
-    Private Sub cboVersion_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboBuilding.SelectedIndexChanged
+    Private Sub cboBuilding_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboBuilding.SelectedIndexChanged
         Try
             If GlobalState.IsCustomized Then Exit Sub
             LoadFloorInfo()
@@ -504,7 +504,7 @@ Partial Public Class RateForm
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
-    Private Sub KryptonHeaderGroup1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles gbButtons.Paint
+    Private Sub gbButtons_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles gbButtons.Paint
 
     End Sub
 
