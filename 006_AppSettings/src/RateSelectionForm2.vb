@@ -188,11 +188,11 @@ Partial Public Class RateSelectionForm2
     ''' A double-click becomes an F2 key press, so the active cell opens for editing the same way as
     ''' from the keyboard.
     ''' </summary>
-    Private Sub flxgdSubLeasable_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles flxgdRate.DoubleClick
+    Private Sub flxgdRate_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles flxgdRate.DoubleClick
         SendKeys.Send("{F2}")
     End Sub
 
-    Private Sub flxgdSubLeasable_CellChanging(ByVal sender As Object, ByVal e As FlexCell.Grid.CellChangingEventArgs) Handles flxgdRate.CellChanging
+    Private Sub flxgdRate_CellChanging(ByVal sender As Object, ByVal e As FlexCell.Grid.CellChangingEventArgs) Handles flxgdRate.CellChanging
         Dim RateValue As Double
         ' Val reads the leading number only, so empty or non-numeric text stores 0.
         RateValue = Val(flxgdRate.ActiveCell.Text)
@@ -201,7 +201,7 @@ Partial Public Class RateSelectionForm2
 
     End Sub
 
-    Private Sub flxgdSubLeasable_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles flxgdRate.KeyPress
+    Private Sub flxgdRate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles flxgdRate.KeyPress
         Try
             ' A True result sets Handled and swallows the key.
             e.Handled = UiHelpers.IsValidKeyForText(e.KeyChar, flxgdRate.ActiveCell.Text, True, False, False)
