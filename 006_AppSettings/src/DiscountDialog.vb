@@ -210,7 +210,7 @@ Public Class DiscountDialog
         txtDiscountAmount.Focus()
     End Sub
 
-    Private Sub txtDiscountLimitAmount_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDiscountAmount.KeyPress
+    Private Sub txtDiscountAmount_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDiscountAmount.KeyPress
         e.Handled = UiHelpers.IsValidKeyForObject(e.KeyChar, sender, True, False, False)
     End Sub
 End Class
