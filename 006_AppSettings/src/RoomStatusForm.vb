@@ -384,7 +384,7 @@ Public Class RoomStatusForm
         Return True
     End Function
 
-    Private Sub rbDefault_Click(sender As System.Object, Args As System.EventArgs) Handles btnStatusTitle.Click
+    Private Sub btnStatusTitle_Click(sender As System.Object, Args As System.EventArgs) Handles btnStatusTitle.Click
         ' Default titles come from localized strings 976 to 983. They reach the database only on
         ' Save.
         txtVacantReady.Text = ResourceHelper.GetLocalizedString(976, "")
@@ -397,7 +397,7 @@ Public Class RoomStatusForm
         txtReservationBooking.Text = ResourceHelper.GetLocalizedString(983, "")
     End Sub
 
-    Private Sub cbDefault_Click(sender As System.Object, Args As System.EventArgs) Handles btnDefault.Click
+    Private Sub btnDefault_Click(sender As System.Object, Args As System.EventArgs) Handles btnDefault.Click
         SetDefaultColors()
     End Sub
 
