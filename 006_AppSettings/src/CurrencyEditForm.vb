@@ -299,7 +299,7 @@ Public Class CurrencyEditForm
     End Sub
 
 
-    Private Sub exchangeratebox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtExchangeRate.KeyPress
+    Private Sub txtExchangeRate_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtExchangeRate.KeyPress
         Try
             ' Setting Handled to True drops the key, so only keys the helper accepts reach the
             ' box.
