@@ -394,7 +394,7 @@ Partial Public Class GeneralSettingsForm
   End Sub
 
 #Region "4. Holiday Effective Date change"
-  Private Sub RefreshSettingsState(sender As Object, e As EventArgs) Handles cboFromDay.SelectedIndexChanged
+  Private Sub cboFromDay_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboFromDay.SelectedIndexChanged
     Call UpdateSeasonEnd()
   End Sub
   Private Sub FromMonthChanged(sender As Object, e As EventArgs) Handles cboFromMonth.SelectedIndexChanged
@@ -496,7 +496,7 @@ Partial Public Class GeneralSettingsForm
     e.Handled = UiHelpers.IsValidKeyForObject(e.KeyChar, txtMinRentalAge, False, False, False)
   End Sub
 
-  Private Sub RentalAgeDigitsOnlyKeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLockDaysAfter.KeyPress
+  Private Sub txtLockDaysAfter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtLockDaysAfter.KeyPress
     e.Handled = UiHelpers.IsValidKeyForObject(e.KeyChar, txtMinRentalAge, False, False, False)
   End Sub
 
