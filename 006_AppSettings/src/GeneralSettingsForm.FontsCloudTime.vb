@@ -3,7 +3,7 @@ Imports ComponentFactory.Krypton.Toolkit
 Partial Public Class GeneralSettingsForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
-    Private Sub SelectFont2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultFontStyle.Click
+    Private Sub btnDefaultFontStyle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDefaultFontStyle.Click
 
         Dim SelectFontDialog As System.Windows.Forms.FontDialog
 
@@ -34,7 +34,7 @@ Partial Public Class GeneralSettingsForm
 
     End Sub
 
-    Private Sub SelectTapChartFont(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTapChartDefaultFont.Click
+    Private Sub btnTapChartDefaultFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTapChartDefaultFont.Click
 
         Dim SelectFontDialog As System.Windows.Forms.FontDialog
 
@@ -47,7 +47,7 @@ Partial Public Class GeneralSettingsForm
                 With .Font
                     Me.txtTapChartFont.Text = .FontFamily.Name & ",   " & CStr(.Size) & ",   " & .Style.ToString
                     ' These three fields hold the tap chart font family, size and style.
-                    ' LoadTapChartFont seeds the picker from them and writes the choice back.
+                    ' btnTapChartSelectFont_Click seeds the picker from them and writes the choice back.
                     Me._password = .FontFamily.Name
                     Me._counter = .Size
                     Me._limit = .Style
@@ -63,7 +63,7 @@ Partial Public Class GeneralSettingsForm
 
     End Sub
 
-    Private Sub LoadTapChartFont(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTapChartSelectFont.Click
+    Private Sub btnTapChartSelectFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTapChartSelectFont.Click
 
 
         Dim LastSelectedFont As String = ""
