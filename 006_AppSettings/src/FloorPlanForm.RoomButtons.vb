@@ -286,7 +286,7 @@ Partial Public Class FloorPlanForm
         End Try
     End Sub
 
-    Private Sub OnSettingsClicked(ByVal sender As Object, ByVal e As EventArgs) Handles mnuGuestDataCollection.Click
+    Private Sub mnuGuestDataCollection_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuGuestDataCollection.Click
         Try
             My.Forms.ItemSelectionForm.ShowDialog()
             ' Setting a My.Forms instance to Nothing disposes it, so the next open builds a fresh
