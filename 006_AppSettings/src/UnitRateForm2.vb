@@ -286,7 +286,7 @@ Public Class UnitRateForm2
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
-    Private Sub s_Combobox_Side_SelectedIndexChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles cboUnitType.SelectedIndexChanged
+    Private Sub cboUnitType_SelectedIndexChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles cboUnitType.SelectedIndexChanged
         Try
             If (mb_Loaded) Then
                 s_ShowGridData()
@@ -347,7 +347,7 @@ Public Class UnitRateForm2
     ''' <summary>
     ''' Handles the floor combo, not the unit type combo. A new floor reloads the unit types.
     ''' </summary>
-    Private Sub s_UnitTypeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboFloorName.SelectedIndexChanged
+    Private Sub cboFloorName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboFloorName.SelectedIndexChanged
         If (Not mb_Loaded) Then
             Return
         End If
@@ -382,7 +382,7 @@ Public Class UnitRateForm2
     ''' Changing the building reloads floors. That change reloads unit types, which in turn rebuilds
     ''' the grid.
     ''' </summary>
-    Private Sub s_Combobox_FloorName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBuildingName.SelectedIndexChanged
+    Private Sub cboBuildingName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBuildingName.SelectedIndexChanged
         If Not mb_Loaded Then Exit Sub
         Call s_ComboboxFloorName()
     End Sub
@@ -423,7 +423,7 @@ Public Class UnitRateForm2
     ''' Requires ticked rows or the unit-type option. The user confirms before validation and
     ''' saving. After a successful save the grid reloads, which also unticks chkAll.
     ''' </summary>
-    Private Sub s_Butonallsave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
+    Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         Try
             ' Without ticked rows and without the unit-type option there is nothing to update.
             If (UiHelpers.CountCheckedRows(dgList) = 0 And chkApplyUnitTypeRate.Checked = False) Then
@@ -453,7 +453,7 @@ Public Class UnitRateForm2
             GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
-    Private Sub dgList_Cell_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgList.CellContentClick
+    Private Sub dgList_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgList.CellContentClick
         Dim liColumIndex As Integer
         Try
             If (Not mb_Loaded) Then
