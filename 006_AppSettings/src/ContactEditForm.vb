@@ -13,7 +13,7 @@ Public Class ContactEditForm
 
     ''' <summary>
     ''' Zero opens the dialog for a new record and any other value edits that record. The id must be
-    ''' set before ShowDialog because Form1_Load reads it.
+    ''' set before ShowDialog because ContactEditForm_Load reads it.
     ''' </summary>
     Public Sub ShowEditor(ByVal pId As Integer)
         pWarehouseId = pId
@@ -215,7 +215,7 @@ Public Class ContactEditForm
 
 #Region "Form Events"
 
-    Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub ContactEditForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Me.BringToFront()
     End Sub
 
@@ -223,7 +223,7 @@ Public Class ContactEditForm
     ''' Yes saves, and the close is cancelled if the save fails. No closes and discards the changes.
     ''' Cancel or Esc keeps the dialog open. The prompt defaults to No.
     ''' </summary>
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub ContactEditForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             Dim llResponse As Integer
             Dim lcMessage As String = ""
@@ -247,7 +247,7 @@ Public Class ContactEditForm
             Call GlobalState.LogError(ex.Source, ex.Message, "")
         End Try
     End Sub
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ContactEditForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.Icon = My.Forms.FloorPlanForm.Icon
             Me.AllowFormChrome = GlobalState.IsInitialized
