@@ -48,15 +48,15 @@ Public Class EntryListForm
         End Try
     End Sub
 
-    Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub EntryListForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
 
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub EntryListForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         mToAdd = Nothing
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub EntryListForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
             mCanSort = False
@@ -221,7 +221,7 @@ Public Class EntryListForm
 
     End Sub
 
-    Private Sub Form1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub EntryListForm_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         Try
 
