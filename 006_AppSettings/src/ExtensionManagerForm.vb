@@ -33,11 +33,11 @@ Public Class ExtensionManagerForm
 
 #Region " Form Events "
 
-    Private Sub WebForm5_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub ExtensionManagerForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
 
-    Private Sub WebForm5_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ExtensionManagerForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
 
             ' Kept False during load so dgList_CellClick ignores clicks until the grid is filled.
