@@ -149,13 +149,13 @@ Public Class ReasonForm
 
    ' [ Other ]
 
-   Private Sub KryptonForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+   Private Sub ReasonForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
       ' This subroutine ensures the form is displayed to the front.
 
       Me.BringToFront()
    End Sub
 
-   Private Sub KryptonForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+   Private Sub ReasonForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
       ' This subroutine asks the user if they want to save any changes 
       ' if the form is closed without having been saved.
 
@@ -185,7 +185,7 @@ Public Class ReasonForm
       End Try
    End Sub
 
-   Private Sub KryptonForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+   Private Sub ReasonForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
       ' This subroutine loads the form, display mode.
 
       Try
