@@ -14,16 +14,16 @@ Public Class RateSelectorForm
         InitializeComponent()
 
     End Sub
-    Private Sub JCActivityGeneralInputDesktop_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub RateSelectorForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' The form is kept in front of other windows each time it is activated.
         Me.BringToFront()
     End Sub
-    Private Sub JCActivityGeneralInputDesktop_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub RateSelectorForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' This runs on every close, through OK, Cancel or the window frame, and stores this
         ' session's id against the estimate lock key.
         DataAccess.SaveValue(modRecordLocks.lockEstimateNumber, UniqueID)
     End Sub
-    Private Sub JCActivityGeneralInputDesktop_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub RateSelectorForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             IsFormLoaded = False
             Me.Icon = My.Forms.FloorPlanForm.Icon
