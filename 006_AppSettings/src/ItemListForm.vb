@@ -89,15 +89,15 @@ Public Class ItemListForm
         End Try
     End Sub
 
-    Private Sub frmLibFRPayr_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub ItemListForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
 
-    Private Sub frmLibFRPayr_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub ItemListForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         rst = Nothing
     End Sub
 
-    Private Sub frmLibFRPayr_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ItemListForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             bInit = False
             Me.Icon = My.Forms.FloorPlanForm.Icon
@@ -238,7 +238,7 @@ Public Class ItemListForm
         End Try
     End Sub
 
-    Private Sub frmLibFRPayr_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub ItemListForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
             ' When the list is empty, the editor opens in add mode as soon as the form is shown.
             If dgList.Rows.Count = 0 Then Call btnAdd_Click(sender, e)
