@@ -103,17 +103,17 @@ Public Class CurrencyEntryForm
     End Sub
 
 
-    Private Sub frmAnyCurrencyEditor_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
+    Private Sub CurrencyEntryForm_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
     End Sub
 
 
-    Private Sub frmAnyCurrencyEditor_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) _
+    Private Sub CurrencyEntryForm_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) _
         Handles Me.FormClosed
         _record = Nothing
     End Sub
 
-    Private Sub frmAnyCurrencyEditor_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) _
+    Private Sub CurrencyEntryForm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) _
         Handles Me.FormClosing
         Dim Response As Integer
         Dim Message As String
@@ -144,7 +144,7 @@ Public Class CurrencyEntryForm
         End Try
     End Sub
 
-    Private Sub frmUOMEditor_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub CurrencyEntryForm_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
             Me.Icon = My.Forms.FloorPlanForm.Icon
             AllowFormChrome = GlobalState.IsInitialized
