@@ -209,13 +209,13 @@ Public Class EntryEditForm6
 #Region " Form Events "
 
     ' Activated
-    Private Sub Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub EntryEditForm6_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.BringToFront()
 
     End Sub
 
     ' Closing
-    Private Sub FormStateFinishing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub EntryEditForm6_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim sAns As String = ""
         Try
 
@@ -244,7 +244,7 @@ Public Class EntryEditForm6
     End Sub
 
     ' Load
-    Private Sub FormStateStarting(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub EntryEditForm6_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
             ' Get main form icon
