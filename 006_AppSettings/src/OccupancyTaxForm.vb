@@ -533,7 +533,7 @@ Public Class OccupancyTaxForm
     ''' Activated fires each time the dialog regains focus, not only when first shown, so focus
     ''' returns to the occupancy rate every time.
     ''' </summary>
-    Private Sub InitializeAfterShown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub OccupancyTaxForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         txtOccupancyTax.Focus()
         Me.BringToFront()
     End Sub
