@@ -220,7 +220,7 @@ Public Class UnitActiveListForm
     ''' <summary>
     ''' DoubleClick fires anywhere on the grid, header included, and opens the selected row.
     ''' </summary>
-    Private Sub xEditTolerance(sender As Object, e As EventArgs) Handles dgList.DoubleClick
+    Private Sub dgList_DoubleClick(sender As Object, e As EventArgs) Handles dgList.DoubleClick
         Try
             If dgList.SelectedRows.Count = 0 Then Return
             xEdit(sender, e)
