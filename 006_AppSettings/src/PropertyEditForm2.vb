@@ -195,11 +195,11 @@ Public Class PropertyEditForm2
                 If flxProperties.ActiveCell.ImageKey = "collepse" Then
                     flxProperties.ActiveCell.SetImage("expanded")
                     Select Case flxProperties.ActiveCell.Row
-                        Case 1
+                        Case UnitRowKind.GeneralGroup
                             Changed_view_Properties(2, 6, True)
-                        Case 7
+                        Case UnitRowKind.AreaGroup
                             Changed_view_Properties(8, 9, True)
-                        Case 10
+                        Case UnitRowKind.OptionsGroup
                             ' The options section covers 11–17 only for a micro unit with the
                             ' feature on. Otherwise it stops at 16 and row 17 stays hidden.
                             If x_graph_entity.IsMicroUnit And GlobalState.IsMicroUnitEnabled Then
@@ -207,41 +207,41 @@ Public Class PropertyEditForm2
                             Else
                                 Changed_view_Properties(11, 16, True)
                             End If
-                        Case 18
+                        Case UnitRowKind.LayoutGroup
                             Changed_view_Properties(19, 23, True)
                             ' Expanding the layout section also shows the width and height rows
                             ' (21, 22), so the size sub-header's image is set to group0.
                             flxProperties.Cell(20, 1).SetImage("group0")
-                        Case 20
+                        Case UnitRowKind.Size
                             Changed_view_Properties(21, 22, True)
-                        Case 24
+                        Case UnitRowKind.LocationGroup
                             Changed_view_Properties(25, 29, True)
                             ' Expanding the location section also shows X and Y (28, 29), so the
                             ' location sub-header's image is set to group0.
                             flxProperties.Cell(27, 1).SetImage("group0")
-                        Case 27
+                        Case UnitRowKind.Location
                             Changed_view_Properties(28, 29, True)
                     End Select
                 ElseIf flxProperties.ActiveCell.ImageKey = "expanded" Then
                     flxProperties.ActiveCell.SetImage("collepse")
                     Select Case flxProperties.ActiveCell.Row
-                        Case 1
+                        Case UnitRowKind.GeneralGroup
                             Changed_view_Properties(2, 6, False)
-                        Case 7
+                        Case UnitRowKind.AreaGroup
                             Changed_view_Properties(8, 9, False)
-                        Case 10
+                        Case UnitRowKind.OptionsGroup
                             If x_graph_entity.IsMicroUnit And GlobalState.IsMicroUnitEnabled Then
                                 Changed_view_Properties(11, 17, False)
                             Else
                                 Changed_view_Properties(11, 16, False)
                             End If
-                        Case 18
+                        Case UnitRowKind.LayoutGroup
                             Changed_view_Properties(19, 23, False)
-                        Case 20
+                        Case UnitRowKind.Size
                             Changed_view_Properties(21, 22, False)
-                        Case 24
+                        Case UnitRowKind.LocationGroup
                             Changed_view_Properties(25, 29, False)
-                        Case 27
+                        Case UnitRowKind.Location
                             Changed_view_Properties(28, 29, False)
                     End Select
                 End If
@@ -249,35 +249,35 @@ Public Class PropertyEditForm2
                 If flxProperties.ActiveCell.ImageKey = "collepse" Then
                     flxProperties.ActiveCell.SetImage("expanded")
                     Select Case flxProperties.ActiveCell.Row
-                        Case 1
+                        Case ItemRowKind.GeneralGroup
                             Changed_view_Properties(2, 4, True)
-                        Case 5
+                        Case ItemRowKind.LayoutGroup
                             Changed_view_Properties(6, 10, True)
                             ' Item layout: expanding rows 6–10 also shows width and height (8, 9),
                             ' so the size sub-header at 7 is set to group0.
                             flxProperties.Cell(7, 1).SetImage("group0")
-                        Case 7 'kích thước
+                        Case ItemRowKind.Size 'kích thước
                             Changed_view_Properties(8, 9, True)
-                        Case 11
+                        Case ItemRowKind.LocationGroup
                             Changed_view_Properties(12, 16, True)
                             ' Item layout: expanding rows 12–16 also shows X and Y (15, 16), so
                             ' the location sub-header at 14 is set to group0.
                             flxProperties.Cell(14, 1).SetImage("group0")
-                        Case 14
+                        Case ItemRowKind.Location
                             Changed_view_Properties(15, 16, True)
                     End Select
                 ElseIf flxProperties.ActiveCell.ImageKey = "expanded" Then
                     flxProperties.ActiveCell.SetImage("collepse")
                     Select Case flxProperties.ActiveCell.Row
-                        Case 1
+                        Case ItemRowKind.GeneralGroup
                             Changed_view_Properties(2, 4, False)
-                        Case 5
+                        Case ItemRowKind.LayoutGroup
                             Changed_view_Properties(6, 10, False)
-                        Case 7 'kích thước
+                        Case ItemRowKind.Size 'kích thước
                             Changed_view_Properties(8, 9, False)
-                        Case 11
+                        Case ItemRowKind.LocationGroup
                             Changed_view_Properties(12, 16, False)
-                        Case 14
+                        Case ItemRowKind.Location
                             Changed_view_Properties(15, 16, False)
                     End Select
                 End If
