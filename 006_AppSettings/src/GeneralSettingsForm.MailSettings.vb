@@ -108,7 +108,7 @@ Partial Public Class GeneralSettingsForm
     ''' _settingsData before the test mail, and the Tag values are added after it. SendReportEmail
     ''' catches its own errors, so the second block runs whether the send succeeds or not.
     ''' </summary>
-    Private Sub SaveMailSettings(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEmailVerification.Click
+    Private Sub btnEmailVerification_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEmailVerification.Click
         Dim blnEmailRecordChanged As Boolean = False
         Try
             If ValidateMailSettings() = False Then Exit Sub
