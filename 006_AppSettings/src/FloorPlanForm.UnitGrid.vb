@@ -364,7 +364,7 @@ Partial Public Class FloorPlanForm
     ''' An empty grid is ignored. With rows but no selection, SelectedRows(0) throws and the error
     ''' is logged.
     ''' </summary>
-    Private Sub SelectUnitRow(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEditGrid.Click
+    Private Sub mnuEditGrid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEditGrid.Click
         Try
             Dim pGrid As KryptonDataGridView = tabFloor.SelectedTab.Controls(tabFloor.SelectedTab.Tag.ToString)
             If pGrid.Rows.Count = 0 Then Exit Sub
