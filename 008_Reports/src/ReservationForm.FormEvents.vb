@@ -209,7 +209,7 @@ Partial Public Class ReservationForm
         Dim blnIsDirty As Boolean = CBool(Trim(txtFullName.Text) <> txtFullName.Tag Or Trim(txtStreet.Text) <> txtStreet.Tag Or Trim(txtCity.Text) <> txtCity.Tag Or Trim(txtState.Text) <> txtState.Tag Or Trim(txtZipCode.Text) <> txtZipCode.Tag Or Trim(txtCountry.Text) <> txtCountry.Tag Or Trim(txtTotalAmtPaid.Text) <> txtTotalAmtPaid.Tag Or dgDocumentType.RowCount > 0 Or dgShared.RowCount > 0)
         ' Returns True only when there are changes and the user answers No. The caller then
         ' cancels the close. With no changes, or any other answer, the close goes ahead.
-        If blnIsDirty AndAlso zaldetiaMsgBox.Show(MessageCatalog.GetMessage(391, ResourceStrings.StringTable.GetString2(213176)) & ResourceStrings.StringTable.GetString2(213180) & MessageCatalog.GetMessage(392, ResourceStrings.StringTable.GetString2(213184)), AppState.AppTitle, CType(4, MessageBoxButtons), CType(6, MessageBoxIcon), CType(1, MessageBoxDefaultButton)) = System.Windows.Forms.DialogResult.No Then
+        If blnIsDirty AndAlso zaldetiaMsgBox.Show(MessageCatalog.GetMessage(391, ResourceStrings.StringTable.GetString2(213176)) & ResourceStrings.StringTable.GetString2(213180) & MessageCatalog.GetMessage(392, ResourceStrings.StringTable.GetString2(213184)), AppState.AppTitle, MessageBoxButtons.YesNo, CType(6, MessageBoxIcon), CType(1, MessageBoxDefaultButton)) = System.Windows.Forms.DialogResult.No Then
             Return True
         End If
         Return False
@@ -261,7 +261,7 @@ Partial Public Class ReservationForm
 
             If nPending = 1 Then
                 If CBool(FieldValues(114)) And AppState.IndentLevel = 0 Then
-                    zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(213192), AppState.AppTitle, CType(1, MessageBoxButtons), CType(4, MessageBoxIcon))
+                    zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(213192), AppState.AppTitle, MessageBoxButtons.OKCancel, CType(4, MessageBoxIcon))
                 ElseIf chkUnitCheckIn.Checked And _tertiaryRateId > 0 And _reservationId <= 0 Then
                     SubmitBooking(sender, e)
                 Else
