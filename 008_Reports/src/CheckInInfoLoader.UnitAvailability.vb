@@ -95,8 +95,8 @@ Partial Public Class CheckInInfoLoader
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94008), DateFormatting.FormatDate(CStr(dtR.Rows(i).Item(Resources2.StringTable.GetString2(94012))), False, True, True))
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94016), DateFormatting.FormatDate(CStr(dtR.Rows(i).Item(Resources2.StringTable.GetString2(94020))), False, True, True))
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94024), DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
-                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94028), CType(2, ELTETIX.Libraries.Enumerations.gEnumUnitStatus))
-                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94032), CType(3, ELTETIX.Libraries.Enumerations.gEnumUnitStatus))
+                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94028), ELTETIX.Libraries.Enumerations.gEnumUnitStatus.OccupiedClean)
+                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94032), ELTETIX.Libraries.Enumerations.gEnumUnitStatus.OccupiedDirty)
                         dRR = .ExecuteReader()
                     End With
 
@@ -172,7 +172,7 @@ Partial Public Class CheckInInfoLoader
                         .CommandText = sSQL
                         .Connection = AppState.DbConnection
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94172), dtR.Rows(i).Item(Resources2.StringTable.GetString2(94176)))
-                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94180), CType(6, ELTETIX.Libraries.Enumerations.gEnumUnitStatus))
+                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94180), ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantMaintenance)
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94184), DateFormatting.FormatDate(CStr(CDate(dtR.Rows(i).Item(Resources2.StringTable.GetString2(94188)))), False, True, True))
                         dRR = .ExecuteReader()
                     End With
@@ -201,7 +201,7 @@ Partial Public Class CheckInInfoLoader
                         .CommandText = sSQL
                         .Connection = AppState.DbConnection
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94200), general_ID)
-                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94204), CType(6, ELTETIX.Libraries.Enumerations.gEnumUnitStatus))
+                        .Parameters.AddWithValue(Resources2.StringTable.GetString2(94204), ELTETIX.Libraries.Enumerations.gEnumUnitStatus.VacantMaintenance)
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94208), DateFormatting.FormatDate(CStr(dtFrom), False, True, True))
                         .Parameters.AddWithValue(Resources2.StringTable.GetString2(94212), DateFormatting.FormatDate(CStr(dtTo), False, True, True))
                         dRR = .ExecuteReader()

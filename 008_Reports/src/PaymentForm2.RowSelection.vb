@@ -139,7 +139,7 @@ Partial Public Class PaymentForm2
                 If (.Cells(20).Value = True) Or _
                 (.Cells(21).Value = True) Or _
                  (CDbl(Val(.Cells(26).Value)) > 0) Or _
-                  (.Cells(19).Value = CType(2, gEnumAuthorizeStatus)) Then
+                  (.Cells(19).Value = gEnumAuthorizeStatus.AuthorizeToSale) Then
                     btnUpdate.Enabled = False
                 End If
 
@@ -201,7 +201,7 @@ Partial Public Class PaymentForm2
             ' editing instead.
             If dgAmtPaid.SelectedRows(0).Cells(31).Value = False And _
                 dgAmtPaid.SelectedRows(0).Cells(42).Value > 0 And _
-                dgAmtPaid.SelectedRows(0).Cells(19).Value <> CType(1, gEnumAuthorizeStatus) Then
+                dgAmtPaid.SelectedRows(0).Cells(19).Value <> gEnumAuthorizeStatus.AuthorizeOnly Then
                 btnBifurcation.Enabled = True
                 btnUpdate.Enabled = False
             Else
@@ -210,7 +210,7 @@ Partial Public Class PaymentForm2
 
             If dgAmtPaid.SelectedRows(0).Cells(31).Value = False And _
                 dgAmtPaid.SelectedRows(0).Cells(42).Value > 0 And _
-                dgAmtPaid.SelectedRows(0).Cells(19).Value = CType(1, gEnumAuthorizeStatus) And _
+                dgAmtPaid.SelectedRows(0).Cells(19).Value = gEnumAuthorizeStatus.AuthorizeOnly And _
                 dgAmtPaid.SelectedRows(0).Cells(39).Value <= 0 Then
                 btnCCAuthToSale.Enabled = True
             Else
