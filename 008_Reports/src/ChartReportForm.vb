@@ -190,7 +190,7 @@ Public Class ChartReportForm
                     End If
                 Next
                 ' Checked and Indeterminate both count as showing data labels.
-                DrawChart(chkDisplayText.CheckState <> 0)
+                DrawChart(chkDisplayText.CheckState <> CheckState.Unchecked)
             End If
         Catch ex As Exception
             AppState.HandleError(sModuleName & "Error: ", ex.Message, "")
@@ -379,7 +379,7 @@ Public Class ChartReportForm
         Try
             If bInitializing = False Then Exit Sub
             If dtInspectData.Rows.Count = 0 Then Exit Sub
-            DrawChart(chkDisplayText.CheckState <> 0)
+            DrawChart(chkDisplayText.CheckState <> CheckState.Unchecked)
         Catch ex As Exception
             AppState.HandleError(sModuleName & "Error: ", ex.Message, "")
         End Try

@@ -167,7 +167,7 @@ Public Class EmailEditDialog
 
         .SetPriority(mvar_lBusiness_id)
         ' A CheckState of 1 is Checked.
-        If chkIsEmail.CheckState = 1 Then
+        If chkIsEmail.CheckState = CheckState.Checked Then
           zaldetiaMsgBox.Show("You are selecting " & mvar_sTransType & _
                          " as an Email Contact", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
