@@ -182,7 +182,7 @@ Public Class DateRangeReportForm9
 
             ' Equal dates are allowed. When From is later than To, the previous report stays on
             ' screen.
-            If CType(dtpFromDate.Value, Date) > CType(dtpToDate.Value, Date) Then
+            If dtpFromDate.Value > dtpToDate.Value Then
                 zaldetiaMsgBox.Show("From Date cannot be greater than To Date", AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If

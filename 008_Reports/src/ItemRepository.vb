@@ -199,7 +199,7 @@ Public Class ItemRepository
 
             sPrint = Resources2.StringTable.GetString2(41612)
 
-            For nCount = 0 To CInt(dgrReceiving.RowCount) - 1 Step 1
+            For nCount = 0 To dgrReceiving.RowCount - 1 Step 1
                 If dgrReceiving(0, nCount).Value = True Then
                     sPrint = sPrint & Resources2.StringTable.GetString2(41616) & Trim(dgrReceiving(1, nCount).Value) & Resources2.StringTable.GetString2(41620)
                 End If

@@ -740,7 +740,7 @@ Public Class LoginForm2
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
         ' A clerk id of 0 marks the sign-in as cancelled.
-        AppState.ClientModuleId = CInt(0) 'setting deskclerk number to show cancel
+        AppState.ClientModuleId = 0 'setting deskclerk number to show cancel
         Me.Close()
 
     End Sub

@@ -43,7 +43,7 @@ Public Class PaymentRecord4
     End Sub
     Public Property PaymentId() As Integer
         Get
-            Return CType(Me.mPaymentId, Integer)
+            Return Me.mPaymentId
         End Get
         Set(ByVal Value As Integer)
             mPaymentId = Value
@@ -51,7 +51,7 @@ Public Class PaymentRecord4
     End Property
     Public Property StatusCode() As Integer
         Get
-            Return CType(Me.mStatusCode, Integer)
+            Return Me.mStatusCode
         End Get
         Set(ByVal Value As Integer)
             mStatusCode = Value
@@ -59,7 +59,7 @@ Public Class PaymentRecord4
     End Property
     Public Property BatchNumber() As Integer
         Get
-            Return CType(Me.mBatchNumber, Integer)
+            Return Me.mBatchNumber
         End Get
         Set(ByVal Value As Integer)
             mBatchNumber = Value
@@ -67,7 +67,7 @@ Public Class PaymentRecord4
     End Property
     Public Property CustomerName() As String
         Get
-            Return CType(Me.mCustomerName, String)
+            Return Me.mCustomerName
         End Get
         Set(ByVal Value As String)
             mCustomerName = Value
@@ -75,7 +75,7 @@ Public Class PaymentRecord4
     End Property
     Public Property ReferenceNumber() As String
         Get
-            Return CType(Me.mReferenceNumber, String)
+            Return Me.mReferenceNumber
         End Get
         Set(ByVal Value As String)
             mReferenceNumber = Value
@@ -83,7 +83,7 @@ Public Class PaymentRecord4
     End Property
     Public Property TransactionDate() As Date
         Get
-            Return CType(Me.mTransactionDate, Date)
+            Return Me.mTransactionDate
         End Get
         Set(ByVal Value As Date)
             mTransactionDate = Value
@@ -91,7 +91,7 @@ Public Class PaymentRecord4
     End Property
     Public Property Amount() As Double
         Get
-            Return CType(Me.mAmount, Double)
+            Return Me.mAmount
         End Get
         Set(ByVal Value As Double)
             mAmount = Value
@@ -99,7 +99,7 @@ Public Class PaymentRecord4
     End Property
     Public Property Surcharge() As Double
         Get
-            Return CType(Me.mSurcharge, Double)
+            Return Me.mSurcharge
         End Get
         Set(ByVal Value As Double)
             mSurcharge = Value
@@ -108,7 +108,7 @@ Public Class PaymentRecord4
 
     Public Property CardNumber() As String
         Get
-            Return CType(Me.mCardNumber, String)
+            Return Me.mCardNumber
         End Get
         Set(ByVal Value As String)
             mCardNumber = Value
@@ -116,7 +116,7 @@ Public Class PaymentRecord4
     End Property
     Public Property ExpiryDate() As String
         Get
-            Return CType(Me.mExpiryDate, String)
+            Return Me.mExpiryDate
         End Get
         Set(ByVal Value As String)
             mExpiryDate = Value
@@ -124,7 +124,7 @@ Public Class PaymentRecord4
     End Property
     Public Property AuthCode() As String
         Get
-            Return CType(Me.mAuthCode, String)
+            Return Me.mAuthCode
         End Get
         Set(ByVal Value As String)
             mAuthCode = Value
@@ -133,7 +133,7 @@ Public Class PaymentRecord4
 
     Public Property Discount() As Double
         Get
-            Return CType(Me.mDiscount, Double)
+            Return Me.mDiscount
         End Get
         Set(ByVal Value As Double)
             mDiscount = Value
@@ -142,7 +142,7 @@ Public Class PaymentRecord4
 
     Public Property Notes() As String
         Get
-            Return CType(Me.mNotes, String)
+            Return Me.mNotes
         End Get
         Set(ByVal Value As String)
             mNotes = Value
@@ -151,7 +151,7 @@ Public Class PaymentRecord4
 
     Public Property PaymentMethodId() As Integer
         Get
-            Return CType(Me.mPaymentMethodId, Integer)
+            Return Me.mPaymentMethodId
         End Get
         Set(ByVal Value As Integer)
             mPaymentMethodId = Value
@@ -160,7 +160,7 @@ Public Class PaymentRecord4
 
     Public Property CardTypeId() As Integer
         Get
-            Return CType(Me.mCardTypeId, Integer)
+            Return Me.mCardTypeId
         End Get
         Set(ByVal Value As Integer)
             mCardTypeId = Value
@@ -169,7 +169,7 @@ Public Class PaymentRecord4
 
     Public Property IssuerId() As Integer
         Get
-            Return CType(Me.mIssuerId, Integer)
+            Return Me.mIssuerId
         End Get
         Set(ByVal Value As Integer)
             mIssuerId = Value
