@@ -347,12 +347,10 @@ Public Class DiscountDialog
             mstrChargeType = mstrChargeType & IIf(chkSalesTax.Checked = True, "S", "-")
 
             If DiscountType = "C" Then
-                ' Adding MessageBoxButtons.OK, which is zero, leaves YesNoCancel and Question
-                ' unchanged.
                 MsgBoxResult = zaldetiaMsgBox.Show(MessageCatalog.GetText(333, "Update co-payers portion of discount?") & vbNewLine & _
                                   " Yes - to update co-payers portion of discount and the master settings for discount." & vbNewLine _
                                   & " No - to update only master settings for Discount." & vbNewLine _
-                                  & MessageCatalog.GetText(334, "Press 'Cancel' to continue amend the remark"), AppState.AppTitle, CType(MessageBoxButtons.YesNoCancel + MessageBoxButtons.OK, MessageBoxButtons), CType(MessageBoxIcon.Question + MessageBoxButtons.OK, MessageBoxIcon))
+                                  & MessageCatalog.GetText(334, "Press 'Cancel' to continue amend the remark"), AppState.AppTitle, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                 ' Returns without closing so the remark can still be edited.
                 If MsgBoxResult = vbCancel Then
                     Exit Sub
