@@ -112,7 +112,7 @@ Public Class UnitBlockForm
             ' integer keys in columns 1 and 2.
             My.Forms.GetUnitBlockEdit().SetEditMode(1)
 
-            My.Forms.GetUnitBlockEdit().SetCurrentKey(CDate(DateFormatting.FormatDate(CStr(DateFormatting.FormatDate(dgList(intColBuildValue, intCurrentRowIndex).Value.ToString, False, True, True)), True, True, True)), CInt(dgList(1, intCurrentRowIndex).Value.ToString), CInt(dgList(2, intCurrentRowIndex).Value.ToString))
+            My.Forms.GetUnitBlockEdit().SetCurrentKey(CDate(DateFormatting.FormatDate(DateFormatting.FormatDate(dgList(intColBuildValue, intCurrentRowIndex).Value.ToString, False, True, True), True, True, True)), CInt(dgList(1, intCurrentRowIndex).Value.ToString), CInt(dgList(2, intCurrentRowIndex).Value.ToString))
             My.Forms.SetUnitBlockEdit(Nothing)
             LoadGridFind()
             ' Reselects by the old index, which may point at a different row once the reload
