@@ -325,7 +325,7 @@ Public Class CheckInRepository
                     .AddWithValue(ELTETIXMessages("Messages", "Msg_68212"), Val(dicCheckInGuest(64)))
                     ' Val turns "-1" and "-1.0" into -1, which selects the first value. An empty
                     ' or non-numeric key 0 gives 0, which selects the second value.
-                    If CDbl(Val(dicCheckInGuest(0))) = -1 Then
+                    If Val(dicCheckInGuest(0)) = -1 Then
                         .AddWithValue("@AlwaysFromRegistration", ELTETIXMessages("Messages", "Msg_68220"))
                     Else
                         .AddWithValue("@AlwaysFromRegistration", ELTETIXMessages("Messages", "Msg_68228"))

@@ -92,7 +92,7 @@ Partial Public Class PaymentForm2
 
                 ' Val reads only the leading number, so "12abc" gives 12 and text with no number
                 ' gives 0. A reversal negates the amount, so 150 becomes -150.
-                dblAdjustment = CDbl(Val(txtCurrencyAmtPaid.Text))
+                dblAdjustment = Val(txtCurrencyAmtPaid.Text)
 
                 If blnReversePayment = True Then
                     dblAdjustment = dblAdjustment * -1
@@ -245,10 +245,10 @@ Partial Public Class PaymentForm2
                 .SetDepartmentId(-1)
                 .SetTransactionDate(dtpPaymentDate.Value)
                 .SetReference(Trim(txtReceiptNo.Text))
-                .SetAmount(CDbl(Val(txtCurrencyAmtPaid.Text)))
+                .SetAmount(Val(txtCurrencyAmtPaid.Text))
                 .SetQuantity(cboCurrencySign.SelectedValue)
-                .SetTaxAmount(CDbl(Val(txtExchangeRate.Text)))
-                .SetTotalAmount(CDbl(Val(txtTotalAmtPaid.Text)))
+                .SetTaxAmount(Val(txtExchangeRate.Text))
+                .SetTotalAmount(Val(txtTotalAmtPaid.Text))
                 .SetPaymentTermId(PaymentTypeID)
                 .SetOrderId(reservationBookingID)
                 .SetStatusText("")

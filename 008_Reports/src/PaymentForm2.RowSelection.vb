@@ -30,7 +30,7 @@ Partial Public Class PaymentForm2
             _isRefund = True
             If dgAmtPaid.SelectedRows(0).Cells(31).Value = True Then
                 btnUpdate.Enabled = False
-                If CDbl(Val(dgAmtPaid.SelectedRows(0).Cells(24).Value)) > 0 Then
+                If Val(dgAmtPaid.SelectedRows(0).Cells(24).Value) > 0 Then
                     If AppState.ClientModuleId = 1 Then
                         If 3 = DatabaseModule.ParseStoredValue(CInt(dgAmtPaid.SelectedRows(0).Cells(24).Value)) Then
                             If dgAmtPaid.SelectedRows(0).Cells(20).Value = True Then
@@ -58,14 +58,14 @@ Partial Public Class PaymentForm2
             With (dgAmtPaid.SelectedRows(0))
                 ' The time part is dropped so the picker holds only the payment date.
                 dtpPaymentDate.Value = CDate(.Cells(3).Value).Date
-                If CDbl(Val(.Cells(24).Value)) > 0 Then
+                If Val(.Cells(24).Value) > 0 Then
                     tabPaymentType.SelectedIndex = 0
                     ' Refund rows carry a "Refund - " prefix that the pay type list does not
                     ' contain.
                     cboPayType.Text = Replace(CStr(.Cells(6).Value), "Refund - ", "")
-                ElseIf CDbl(Val(.Cells(25).Value)) > 0 Then
+                ElseIf Val(.Cells(25).Value) > 0 Then
                     tabPaymentType.SelectedIndex = _bankTabIndex
-                    cboBusinessSource.SelectedValue = CDbl(Val(.Cells(25).Value))
+                    cboBusinessSource.SelectedValue = Val(.Cells(25).Value)
                 Else
                     tabPaymentType.SelectedIndex = _otherTabIndex
                     _itemCount = CInt(Val(.Cells(26).Value))
@@ -106,11 +106,11 @@ Partial Public Class PaymentForm2
                     drPayment.Close()
                 End If
 
-                If CDbl(Val(.Cells(22).Value)) <= 0 Then
+                If Val(.Cells(22).Value) <= 0 Then
                     chkDeposit.Checked = False
                 Else
                     chkDeposit.Checked = True
-                    cboDeposit.SelectedValue = CDbl(Val(.Cells(22).Value))
+                    cboDeposit.SelectedValue = Val(.Cells(22).Value)
                 End If
                 txtGuestName.Text = CStr(.Cells(5).Value)
                 ' The deposit list is usable only while the deposit box is ticked.
@@ -119,16 +119,16 @@ Partial Public Class PaymentForm2
                 txtAuthorizeNo.Text = CStr(.Cells(9).Value)
 
                 txtReceiptNo.Text = CStr(.Cells(10).Value)
-                txtCurrencyAmtPaid.Text = Format(CDbl(Val(.Cells(11).Value)), AppState.AmountFormat)
+                txtCurrencyAmtPaid.Text = Format(Val(.Cells(11).Value), AppState.AmountFormat)
 
                 cboCurrencySign.Text = CStr(.Cells(12).Value)
-                txtExchangeRate.Text = Format(CDbl(Val(.Cells(13).Value)), flagFormatExchangeRate)
-                txtTotalAmtPaid.Text = Format(CDbl(Val(.Cells(14).Value)), AppState.AmountFormat)
+                txtExchangeRate.Text = Format(Val(.Cells(13).Value), flagFormatExchangeRate)
+                txtTotalAmtPaid.Text = Format(Val(.Cells(14).Value), AppState.AmountFormat)
                 txtRemark.Text = CStr(.Cells(17).Value)
 
                 txtCardValidTill.Text = CStr(.Cells(18).Value)
                 ' Only status 1 ticks the box, and every other value clears it.
-                If CDbl(Val(.Cells(19).Value)) = 1 Then
+                If Val(.Cells(19).Value) = 1 Then
                     chkAuthorize.Checked = True
                 Else
                     chkAuthorize.Checked = False
@@ -138,12 +138,12 @@ Partial Public Class PaymentForm2
                 ' checks allowed.
                 If (.Cells(20).Value = True) Or _
                 (.Cells(21).Value = True) Or _
-                 (CDbl(Val(.Cells(26).Value)) > 0) Or _
+                 (Val(.Cells(26).Value) > 0) Or _
                   (.Cells(19).Value = gEnumAuthorizeStatus.AuthorizeToSale) Then
                     btnUpdate.Enabled = False
                 End If
 
-                If CDbl(Val(.Cells(2).Value)) > 0 Then
+                If Val(.Cells(2).Value) > 0 Then
                     ' A positive cell 2 means the row refers to another entry, and payment type 3
                     ' for it blocks editing.
                     _formMode = AppState.NodeParentMap(CInt(Val(.Cells(24).Value)))

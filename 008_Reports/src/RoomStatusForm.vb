@@ -384,7 +384,7 @@ Partial Public Class RoomStatusForm
             strSQL = ResourceStrings.StringTable.GetString2(168504) & dicArrivalInfo(1) & ResourceStrings.StringTable.GetString2(168508)
             ' Val returns 0 for a non-numeric or empty result, so key 172 is 0 rather than an
             ' error.
-            dicArrivalInfo(172) = CDbl(Val(DatabaseModule.QueryString(strSQL)))
+            dicArrivalInfo(172) = Val(DatabaseModule.QueryString(strSQL))
             Return True
         Catch ex As Exception
             If Not dtrArrival Is Nothing Then dtrArrival.Close()

@@ -175,7 +175,7 @@ Partial Public Class TapeChartForm
                 ' searched again.
                 _lastCell = gCell
                 Exit Sub
-            ElseIf CDbl(Val(_flexGrid.Cell(gCell.Row, 1).Tag)) <= 0 And CDbl(Val(gCell.Text)) > 0 And (_lastCell.Row <> gCell.Row Or _lastCell.Col <> gCell.Col) Then
+            ElseIf Val(_flexGrid.Cell(gCell.Row, 1).Tag) <= 0 And Val(gCell.Text) > 0 And (_lastCell.Row <> gCell.Row Or _lastCell.Col <> gCell.Col) Then
                 sColTag = _flexGrid.Cell(0, gCell.Col).Tag.ToString()
                 sToolTip = BuildUnitSummary(CInt(Val(_flexGrid.Cell(gCell.Row, 0).Tag)), sColTag)
                 ' The label is moved to the pointer so that Show places the tooltip 10 pixels
@@ -366,7 +366,7 @@ Partial Public Class TapeChartForm
                     .Show(sToolTip, lblToolTip, 0, -10, 50000)
                     ' When column 2's Tag is zero or empty, the title uses column 1's text.
                     ' Otherwise it maps column 1's Tag through LabelMap and adds column 2's text.
-                    If CDbl(Val(_flexGrid.Cell(gCell.Row, 2).Tag)) <= 0 Then
+                    If Val(_flexGrid.Cell(gCell.Row, 2).Tag) <= 0 Then
                         .ToolTipTitle = AppState.AppName & StringTable.GetString2(178068) & _flexGrid.Cell(gCell.Row, 1).Text
                     Else
                         .ToolTipTitle = AppState.AppName & StringTable.GetString2(178072) & AppState.LabelMap(CInt(_flexGrid.Cell(gCell.Row, 1).Tag)) & Space(5) &
