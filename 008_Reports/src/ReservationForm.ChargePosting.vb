@@ -13,7 +13,7 @@ Partial Public Class ReservationForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
 
-    Private Sub HandleAutoChargeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsExpressCheckIn.Click
+    Private Sub tsExpressCheckIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsExpressCheckIn.Click
         Try
             _hasDeposit = True
             _hasDiscount = False
@@ -175,7 +175,7 @@ Partial Public Class ReservationForm
             cmd = Nothing
         End Try
     End Function
-    Private Sub HandleRecalculateClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsCheckIn.Click
+    Private Sub tsCheckIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsCheckIn.Click
         Try
             OnCheckInClicked(sender, e)
 
@@ -301,7 +301,7 @@ Partial Public Class ReservationForm
         End Try
     End Function
 
-    Private Sub HandleManualChargeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsComplimentaryCheckIn.Click
+    Private Sub tsComplimentaryCheckIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsComplimentaryCheckIn.Click
         Try
             _hasDeposit = False
             _hasDiscount = True
@@ -312,7 +312,7 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub HandleRoomSelectClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPreviousCheckIn.Click, tsPreviousCheckIn_Checkout.Click
+    Private Sub tsPreviousCheckIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPreviousCheckIn.Click, tsPreviousCheckIn_Checkout.Click
         Try
             If AppState.AccessPastDatesRight = 0 Then
                 zaldetiaMsgBox.Show(MessageCatalog.GetText(1029, "Show checked-out rooms icon is unchecked"), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -352,7 +352,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub HandleApplyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsCheckOut.Click
+    Private Sub tsCheckOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsCheckOut.Click
         Try
             OnCheckInClicked(sender, e)
         Catch ex As Exception
@@ -360,7 +360,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub HandleOkClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsExpressCheckOut.Click
+    Private Sub tsExpressCheckOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsExpressCheckOut.Click
         Try
             Dim ReservationListprintstatus As Integer
             Dim Checkpoutobj As New CheckInProcessor

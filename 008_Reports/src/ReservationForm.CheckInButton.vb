@@ -101,7 +101,7 @@ Partial Public Class ReservationForm
             ' The button caption decides the action. When it matches the previous check-in item,
             ' the click opens room selection instead of checking in.
             If Me.btnChkIn.Text = Me.tsPreviousCheckIn.Text Then
-                HandleRoomSelectClick(sender, e)
+                tsPreviousCheckIn_Click(sender, e)
                 Exit Sub
             End If
 

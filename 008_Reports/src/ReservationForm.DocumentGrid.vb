@@ -89,7 +89,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnEditorEnter(ByVal e As Object, ByVal [as] As System.EventArgs) Handles tsVacant.Click
+    Private Sub tsVacant_Click(ByVal e As Object, ByVal [as] As System.EventArgs) Handles tsVacant.Click
         Try
             _isEarlyCheckIn = True
             OnCheckInClicked(e, [as])
@@ -98,7 +98,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnEditorLeave(ByVal e As Object, ByVal [as] As System.EventArgs) Handles tsClean.Click
+    Private Sub tsClean_Click(ByVal e As Object, ByVal [as] As System.EventArgs) Handles tsClean.Click
         Try
             _isEarlyCheckIn = False
             OnCheckInClicked(e, [as])
