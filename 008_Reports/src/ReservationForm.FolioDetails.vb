@@ -96,9 +96,9 @@ Partial Public Class ReservationForm
 
     ''' <summary>
     ''' Same id order as the other handlers. The third argument is False here and True in
-    ''' ShowUnitDetailEditable, which is the only difference between the two.
+    ''' tsPrintRentalCharges_Click, which is the only difference between the two.
     ''' </summary>
-    Private Sub ShowUnitDetail(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPreviewRentalCharges.Click
+    Private Sub tsPreviewRentalCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPreviewRentalCharges.Click
         If _primaryRateId > 0 Then
             _dataAccess.QueueRemoteCall(_primaryRateId, Enumerations.gEnumUnitStatus.IN_HOUSE_GUESTS, False, False)
         ElseIf _reservationId > 0 Then
@@ -108,7 +108,7 @@ Partial Public Class ReservationForm
         End If
     End Sub
 
-    Private Sub ShowUnitDetailEditable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPrintRentalCharges.Click
+    Private Sub tsPrintRentalCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPrintRentalCharges.Click
         If _primaryRateId > 0 Then
             _dataAccess.QueueRemoteCall(_primaryRateId, Enumerations.gEnumUnitStatus.IN_HOUSE_GUESTS, True, False)
         ElseIf _reservationId > 0 Then
@@ -118,7 +118,7 @@ Partial Public Class ReservationForm
         End If
     End Sub
 
-    Private Sub CloseUnitFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPreviewAmountPaidReceipt.Click
+    Private Sub tsPreviewAmountPaidReceipt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsPreviewAmountPaidReceipt.Click
         If _primaryRateId > 0 Then
             My.Forms.FolioReceiptForm.PreviewAmountPaidReceipt(_primaryRateId, Enumerations.gEnumUnitStatus.IN_HOUSE_GUESTS, False)
         ElseIf _reservationId > 0 Then
@@ -430,7 +430,7 @@ Partial Public Class ReservationForm
         reader = Nothing
     End Sub
 
-    Private Sub SaveUnitDetails(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmChangeUnitHistory.Click
+    Private Sub tsmChangeUnitHistory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmChangeUnitHistory.Click
         ' Passes _primaryRateId even when it is zero.
         My.Forms.UnitHistoryForm.ShowChangeUnitStatusReport(_primaryRateId, cboUnit.Text, txtFullName.Text)
         My.Forms.UnitHistoryForm = Nothing
@@ -468,15 +468,15 @@ Partial Public Class ReservationForm
         End If
     End Sub
 
-    Private Sub SetStatusZero(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsSendMailFolio.Click
+    Private Sub tsSendMailFolio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsSendMailFolio.Click
         SendReservationEmail(0, False)
     End Sub
 
-    Private Sub SetStatusOne(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsSendMailFolio1.Click
+    Private Sub tsSendMailFolio1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsSendMailFolio1.Click
         SendReservationEmail(1, False)
     End Sub
 
-    Private Sub SetStatusTwo(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsSendMailFolio2.Click
+    Private Sub tsSendMailFolio2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsSendMailFolio2.Click
         SendReservationEmail(2, False)
     End Sub
 

@@ -281,7 +281,7 @@ Partial Public Class ReservationForm
 #End Region
 
 #Region "Print Registration Form"
-    Private Sub RecalculateCharges2(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles tsPrintRegistrationForm.Click
+    Private Sub tsPrintRegistrationForm_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles tsPrintRegistrationForm.Click
         Try
             _dataAccess.PrintReports(_primaryRateId, _reservationId, _tertiaryRateId, cboMicroUnit.Text, True, False)
         Catch ex As Exception
@@ -379,13 +379,13 @@ Partial Public Class ReservationForm
 
 #End Region
 #Region "Print Reports"
-    Private Sub SaveGuestDetails(ByVal e As Object, ByVal as1 As System.EventArgs) Handles tssplitFolio.Click
+    Private Sub tssplitFolio_Click(ByVal e As Object, ByVal as1 As System.EventArgs) Handles tssplitFolio.Click
         My.Forms.RegistrationPrintForm.PrintDeterminantDataRegistration(_primaryRateId, GuestCount2, txtFullName.Text, CInt(Val(cboUnit.SelectedValue)), cboUnit.Text, txtFolioNumber.Text, CInt(nduNoofGuest.Value), dtpInDate.Value.Date, dtpInTime.Value, dtpOutDate.Value.Date, dtpOutTime.Value)
         My.Forms.RegistrationPrintForm = Nothing
     End Sub
 
 
-    Private Sub ReloadGuestList(ByVal e As Object, ByVal as1 As System.EventArgs) Handles mnuEmailResConfirmation.Click
+    Private Sub mnuEmailResConfirmation_Click(ByVal e As Object, ByVal as1 As System.EventArgs) Handles mnuEmailResConfirmation.Click
         SendReservationEmail(-1, True)
     End Sub
 #End Region

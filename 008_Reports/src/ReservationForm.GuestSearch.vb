@@ -605,7 +605,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub CalculateRentalClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewFolio2.Click
+    Private Sub tsPreviewFolio2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewFolio2.Click
         Try
             ' Nothing is calculated unless at least one of the three ids is above zero.
             If (_primaryRateId > 0) Or (_reservationId > 0) Or (_tertiaryRateId > 0) Then
@@ -629,7 +629,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub CalculateDailyRental(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPrintFolio.Click
+    Private Sub tsPrintFolio_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPrintFolio.Click
 
         Try
             _dataAccess.Folio(_primaryRateId, _reservationId, _tertiaryRateId, True, False, 1)
@@ -639,7 +639,7 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub CalculateMicroUnitRental(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewRegistrationForm.Click
+    Private Sub tsPreviewRegistrationForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewRegistrationForm.Click
         Try
 
             ' The micro unit text is passed as typed or selected, without trimming.
@@ -651,7 +651,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub CalculateByGuestName(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewAmountPaid.Click
+    Private Sub tsPreviewAmountPaid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewAmountPaid.Click
         Try
 
             ' The trimmed full name selects the charges, so a blank name box passes an empty
@@ -663,7 +663,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub CalculateByGuestAccount(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewOtherCharges.Click
+    Private Sub tsPreviewOtherCharges_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewOtherCharges.Click
 
         Try
 

@@ -467,7 +467,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub RefreshRoomAvailability(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewFolio1.Click
+    Private Sub tsPreviewFolio1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewFolio1.Click
         Try
             _dataAccess.PreviewFolio(_primaryRateId, _reservationId, _tertiaryRateId, False, False, 1)
         Catch ex As Exception

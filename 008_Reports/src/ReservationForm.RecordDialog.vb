@@ -52,10 +52,10 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub PrintButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMBRWristbandPreview.Click
+    Private Sub mnuMBRWristbandPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMBRWristbandPreview.Click
         RunPrintPlugin(False)
     End Sub
-    Private Sub PreviewButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMBRWristbandPrint.Click
+    Private Sub mnuMBRWristbandPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMBRWristbandPrint.Click
         RunPrintPlugin(True)
     End Sub
     Private Sub OpenRecordView(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsPreviewFolio_BusinessSource.Click
@@ -228,7 +228,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub UpdateButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMBRPrintBabyCard.Click
+    Private Sub mnuMBRPrintBabyCard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMBRPrintBabyCard.Click
         RunUpdatePlugin(False)
     End Sub
     Private Function IsStayWithinLimit()
@@ -366,7 +366,7 @@ Partial Public Class ReservationForm
         End If
     End Function
 
-    Private Sub ApplyStatusChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreviewResConfirmation.Click
+    Private Sub mnuPreviewResConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreviewResConfirmation.Click
         Try
             If Me._reservationId > 0 Or Me._tertiaryRateId > 0 Then
 

@@ -177,7 +177,7 @@ Partial Public Class ReservationForm
     ''' The folio title is FieldValues(4), a string-table entry and FieldValues(6). Errors here
     ''' start with ConfirmationNo instead of _errorPrefix.
     ''' </summary>
-    Private Sub OnSaveClick2(sender As Object, e As EventArgs) Handles tsPrintamountPaid.Click
+    Private Sub tsPrintamountPaid_Click(sender As Object, e As EventArgs) Handles tsPrintamountPaid.Click
         Try
             _dataAccess.PrintCurrentPageDeposit(_primaryRateId, _reservationId, _tertiaryRateId,
                                           FieldValues(4) & Resources2.StringTable.GetString2(217840) & FieldValues(6), True, False)
@@ -188,7 +188,7 @@ Partial Public Class ReservationForm
     ''' <summary>
     ''' Same layout as the deposit print. Only the string-table entry and the print call differ.
     ''' </summary>
-    Private Sub OnPreviewClick(sender As Object, e As EventArgs) Handles tsPrintOtherCharges.Click
+    Private Sub tsPrintOtherCharges_Click(sender As Object, e As EventArgs) Handles tsPrintOtherCharges.Click
         Try
             _dataAccess.PrintCurrentPageOtherCharges(_primaryRateId, _reservationId, _tertiaryRateId,
                                           FieldValues(4) & Resources2.StringTable.GetString2(217848) & FieldValues(6), True, False)
@@ -425,7 +425,7 @@ Partial Public Class ReservationForm
     ''' OnCheckInClicked runs with _isInitialized set to True. The flag is cleared again after a
     ''' normal return.
     ''' </summary>
-    Private Sub OnRefreshRequested2(sender As Object, e As EventArgs) Handles tsCheckInWithoutPrint.Click
+    Private Sub tsCheckInWithoutPrint_Click(sender As Object, e As EventArgs) Handles tsCheckInWithoutPrint.Click
         Try
             _isInitialized = True
             OnCheckInClicked(sender, e)

@@ -630,7 +630,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnPrintClicked(sender As Object, e As EventArgs) Handles tsPreviewFolio.Click
+    Private Sub tsPreviewFolio_Click(sender As Object, e As EventArgs) Handles tsPreviewFolio.Click
         Try
             _dataAccess.PreviewFolio(_primaryRateId, _reservationId, _tertiaryRateId, False, False, 1)
 
