@@ -22,7 +22,7 @@ Public Class FormJoinTests
 
     ' A link or button of a form, its handler, and the form it opens.
     <Theory>
-    <InlineData("ReservationForm", "lnkHKFreq", "OnSubmitBooking", "HouseKeepingTaskDialog")>
+    <InlineData("ReservationForm", "lnkHKFreq", "lnkHKFreq_LinkClicked", "HouseKeepingTaskDialog")>
     <InlineData("ReservationForm", "btnAddShared", "SaveNewReservation", "GuestDetailsForm3")>
     <InlineData("GuestListForm2", "btnAdd", "btnAdd_Click", "GuestDetailsForm3")>
     <InlineData("AddressEditForm2", "btnAddEmail", "btnAddEmail_Click", "EmailEditDialog")>

@@ -213,7 +213,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub SaveStayBooking(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnklblTaxRemark.LinkClicked
+    Private Sub lnklblTaxRemark_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnklblTaxRemark.LinkClicked
         Try
             ' Nothing is recalculated unless the authorization dialog approves this reservation.
             If Not My.Forms.TaxExemptForm2.PromptForExemption(FieldValues(147), _reservationNo) Then Exit Sub

@@ -130,7 +130,7 @@ Partial Public Class ReservationForm
         Return result
     End Function
 
-    Private Sub SaveBooking(ByVal sender As Object, ByVal e As EventArgs) Handles lnkUnit.Click
+    Private Sub lnkUnit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lnkUnit.Click
         Dim overrideUnitId As Integer = 0
 
         Try
@@ -286,7 +286,7 @@ Partial Public Class ReservationForm
     ''' Fires on check-out time changes. Like the check-out date handler, it rewrites the overlap
     ''' entries from all four current date and time values.
     ''' </summary>
-    Private Sub RefreshRateOnInDateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dtpOutTime.ValueChanged
+    Private Sub dtpOutTime_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dtpOutTime.ValueChanged
         Try
             If Not _isLoaded Then Return
             _bookingService.WriteOverlapEntries(GetText12(), dtpInDate.Value, dtpOutDate.Value, dtpInTime.Value, dtpOutTime.Value)

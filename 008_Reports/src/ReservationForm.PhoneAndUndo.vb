@@ -216,7 +216,7 @@ Partial Public Class ReservationForm
   End Sub
 #End Region
 
-  Private Sub SaveReservation(sender As Object, e As EventArgs) Handles btnUndo.Click
+  Private Sub btnUndo_Click(sender As Object, e As EventArgs) Handles btnUndo.Click
     Dim sFName, sTemp, sDotRptName, sHistLogRptName As String
     sFName = ""
     sTemp = ""

@@ -9,7 +9,7 @@ Imports ComponentFactory.Krypton.Workspace
 Partial Public Class ReservationForm
     Inherits KryptonForm
 
-    Private Sub SaveSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDocumentEdit.Click
+    Private Sub btnDocumentEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDocumentEdit.Click
 
         Try
 
@@ -80,7 +80,7 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub ConfirmSelectedRows(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDocumentDelete.Click
+    Private Sub btnDocumentDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDocumentDelete.Click
 
         ' Moving focus to chkAll and pumping messages lets a grid checkbox still in edit mode
         ' commit before the checked rows are counted.

@@ -377,7 +377,7 @@ Partial Public Class ReservationForm
     ''' The list is reloaded after the dialog closes, so a sect added there appears at once. Without
     ''' permission the dialog is not shown.
     ''' </summary>
-    Private Sub OnLookupClick(sender As Object, e As EventArgs) Handles btnAddJewishSects.Click
+    Private Sub btnAddJewishSects_Click(sender As Object, e As EventArgs) Handles btnAddJewishSects.Click
         Try
             If AppState.AllowAddLookup Then
                 Application.DoEvents()
@@ -401,7 +401,7 @@ Partial Public Class ReservationForm
     ''' Despite its name, this runs when txtTotalRentAmt is validated, not when the form closes.
     ''' Tax-exempt reservations keep their discount unchanged.
     ''' </summary>
-    Private Overloads Sub OnFormClosing(sender As Object, e As CancelEventArgs) Handles txtTotalRentAmt.Validating
+    Private Sub txtTotalRentAmt_Validating(sender As Object, e As CancelEventArgs) Handles txtTotalRentAmt.Validating
         Try
             If Not _isTaxExempt Then RecalculateDiscount(True)
         Catch ex As Exception
@@ -435,7 +435,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnSubmitBooking(sender As Object, e As EventArgs) Handles lnkHKFreq.LinkClicked
+    Private Sub lnkHKFreq_LinkClicked(sender As Object, e As EventArgs) Handles lnkHKFreq.LinkClicked
         Try
             ' A mode of 0 is raised to 1 when a housekeeping frequency above zero is entered.
             ' Modes other than 0 are passed through unchanged.

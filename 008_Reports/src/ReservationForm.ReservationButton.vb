@@ -59,7 +59,7 @@ Partial Public Class ReservationForm
     End Sub
 
 
-    Private Sub OnConfirmClick(ByVal sender As Object, ByVal e As EventArgs) Handles tsReservation.Click
+    Private Sub tsReservation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsReservation.Click
 
         Try
 
@@ -73,11 +73,11 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub OnBookingClick(ByVal sender As Object, ByVal e As EventArgs) Handles tsExpressReservation.Click
+    Private Sub tsExpressReservation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsExpressReservation.Click
 
         Try
 
-            ' OnConfirmClick does not touch these flags, so a plain confirm keeps whatever the
+            ' tsReservation_Click does not touch these flags, so a plain confirm keeps whatever the
             ' last express or complimentary click left.
             _isOptionE = True
             _isMainGuest = False
@@ -91,7 +91,7 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub OnReservationClick(ByVal sender As Object, ByVal e As EventArgs) Handles tsComplimentryReservation.Click
+    Private Sub tsComplimentryReservation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsComplimentryReservation.Click
 
         Try
 
