@@ -366,7 +366,7 @@ Partial Public Class ReservationForm
             Dim Checkpoutobj As New CheckInProcessor
             ReservationListprintstatus = ConfirmPendingChanges()
             If ReservationListprintstatus = 1 Then
-                SaveReservation_Click(sender, e)
+                btnUpdate_Click(sender, e)
             Else
                 SnapshotControlTags()
             End If

@@ -380,7 +380,7 @@ Partial Public Class ReservationForm
 
                     Select Case afterCheckInOptions
                         Case 1
-                            SaveReservation_Click(sender, e)
+                            btnUpdate_Click(sender, e)
                         Case 2
                             ' ChargeCodeA is set before LoadFormData so the reload uses the edited
                             ' value. _isLoaded stays False until BuildReservationValues has run
@@ -434,7 +434,7 @@ Partial Public Class ReservationForm
                     ' together with existing records stops the check-in after that save.
                     If AppState.ActiveRequestCount <> 4 Then
                         _isLoading = True
-                        SaveReservation_Click(sender, e)
+                        btnUpdate_Click(sender, e)
 
                         _isLoading = False
                         If _pendingNote <> "" And _bookingService.HasRecords(GetText12()) = True Then

@@ -265,7 +265,7 @@ Partial Public Class ReservationForm
                 ElseIf chkUnitCheckIn.Checked And _tertiaryRateId > 0 And _reservationId <= 0 Then
                     SubmitBooking(sender, e)
                 Else
-                    SaveReservation_Click(sender, e)
+                    btnUpdate_Click(sender, e)
                 End If
             End If
 

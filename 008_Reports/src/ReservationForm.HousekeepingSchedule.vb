@@ -474,11 +474,11 @@ Partial Public Class ReservationForm
                 Else
                     ' A direct check-in submission needs the unit check-in box checked, a tertiary
                     ' rate id and no reservation id. Every other case goes through
-                    ' SaveReservation_Click.
+                    ' btnUpdate_Click.
                     If chkUnitCheckIn.Checked And _tertiaryRateId > 0 And _reservationId <= 0 Then
                         Me.SubmitBooking(sender, e)
                     Else
-                        Me.SaveReservation_Click(sender, e)
+                        Me.btnUpdate_Click(sender, e)
                     End If
                 End If
             ElseIf pendingResult = 2 Then

@@ -247,7 +247,7 @@ Partial Public Class ReservationForm
 
       i = ConfirmPendingChanges()
       If i = 1 Then
-        SaveReservation_Click(sender, e)
+        btnUpdate_Click(sender, e)
       Else
         SnapshotControlTags()
       End If
@@ -404,7 +404,7 @@ Partial Public Class ReservationForm
       If _bookingService.SaveRecord(AppState.ReferenceDate, iPreviousPeriod, iCurrentPeriod, sFName, FieldValues(95), _primaryRateId, GuestCount2, _vehicleRow, _reservationNo) Then
         If iVoidNch Then
           If FieldValues(114) Then FieldValues(114) = 0
-          SaveReservation_Click(sender, e)
+          btnUpdate_Click(sender, e)
         End If
       Else
         If iVoidNch Then
@@ -478,7 +478,7 @@ Partial Public Class ReservationForm
         Case 2, 3
           intRetStatus = ConfirmPendingChanges()
           If intRetStatus = 1 Then
-            SaveReservation_Click(sender, e)
+            btnUpdate_Click(sender, e)
           ElseIf intRetStatus = 2 Then
             _isLoaded = False
             LoadFormData()

@@ -329,17 +329,17 @@ Partial Public Class ReservationForm
                     If cboUnit.SelectedValue <> Nothing Then
 
                         ' The test is strictly negative here, while the duplicate check at the top
-                        ' uses <= 0. A zero _reservationId skips SaveReservation_Click and the
+                        ' uses <= 0. A zero _reservationId skips btnUpdate_Click and the
                         ' document copy.
                         If _tertiaryRateId > 0 And _reservationId < 0 Then
                             _isDelivered = False
                             ' _isClosing2 is True only for the duration of the
-                            ' SaveReservation_Click call.
+                            ' btnUpdate_Click call.
                             _isClosing2 = True
-                            SaveReservation_Click(sender, e)
+                            btnUpdate_Click(sender, e)
                             _isClosing2 = False
                             ' With a pending note and shifting mode active, stop after
-                            ' SaveReservation_Click, and the reservation save below is skipped.
+                            ' btnUpdate_Click, and the reservation save below is skipped.
                             If Not _pendingNote = "" And _bookingService.CheckShiftingMode(GetText12()) Then
                                 Exit Sub
                             End If

@@ -15,7 +15,7 @@ Partial Public Class ReservationForm
     ''' </summary>
     ''' <param name="sender">The source of the event.</param>
     ''' <param name="e">The <see cref="System.EventArgs" /> instance containing the event data.</param>
-    Private Sub SaveReservation_Click(sender As Object, e As System.EventArgs) Handles btnUpdate.Click
+    Private Sub btnUpdate_Click(sender As Object, e As System.EventArgs) Handles btnUpdate.Click
         Dim strMessage As String = ""
         ' Starts True so request modes that never attempt a save are treated as saved and still
         ' run the status updates at the end.
