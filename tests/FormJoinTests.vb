@@ -23,16 +23,16 @@ Public Class FormJoinTests
     ' A link or button of a form, its handler, and the form it opens.
     <Theory>
     <InlineData("ReservationForm", "lnkHKFreq", "lnkHKFreq_LinkClicked", "HouseKeepingTaskDialog")>
-    <InlineData("ReservationForm", "btnAddShared", "SaveNewReservation", "GuestDetailsForm3")>
+    <InlineData("ReservationForm", "btnAddShared", "btnAddShared_Click", "GuestDetailsForm3")>
     <InlineData("GuestListForm2", "btnAdd", "btnAdd_Click", "GuestDetailsForm3")>
     <InlineData("AddressEditForm2", "btnAddEmail", "btnAddEmail_Click", "EmailEditDialog")>
     <InlineData("OtherChargesForm", "lblUnpostedcall", "lblUnpostedcall_LinkClicked", "PostingDialog")>
     <InlineData("PaymentEntryForm3", "btnSearch", "SavePayment2", "StayHistorySearchForm")>
     <InlineData("ContactSearchForm", "tsPreviewContactInfo", "tsPreviewContactInfo_Click", "ReportViewerForm2")>
     <InlineData("BusinessSourceListForm", "btnBusinessSourcePrintList", "daccount_Click", "GridReportForm3")>
-    <InlineData("ReservationForm", "btnUnitProperties", "ApplyInDateChange", "UnitDetailsForm")>
+    <InlineData("ReservationForm", "btnUnitProperties", "btnUnitProperties_Click", "UnitDetailsForm")>
     <InlineData("GuestCheckInForm", "btnUnitProperties", "OnCheckInDateChanged", "UnitDetailsForm")>
-    <InlineData("ReservationForm", "btnVehicleAdd", "DeleteVehicle", "VehicleDetailsForm")>
+    <InlineData("ReservationForm", "btnVehicleAdd", "btnVehicleAdd_Click", "VehicleDetailsForm")>
     <InlineData("GuestDetailsForm3", "btnVehicleAdd", "OnDeleteClick", "VehicleDetailsForm")>
     <InlineData("GroupAssignForm", "btnAdd", "btnAdd_Click", "TextInputForm")>
     <InlineData("GuestReportForm2", "btnFind", "btnFind_Click", "GuestListForm")>

@@ -229,7 +229,7 @@ Public Class PaymentTests
             booking.SetText1("R-C-")
             booking.SetFlag2(True)
             booking.SetText2("last")
-            WithDialog(Of DiscountDialog)(Sub() Press(booking, "RecalculateTotals", booking.lnkDiscount),
+            WithDialog(Of DiscountDialog)(Sub() Press(booking, "lnkDiscount_LinkClicked", booking.lnkDiscount),
                 Sub(f)
                     shown = f.txtDiscountPercentage.Text
                     remark = f.txtRemarkDiscount.Text

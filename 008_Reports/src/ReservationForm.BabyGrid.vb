@@ -44,7 +44,7 @@ Partial Public Class ReservationForm
             AppState.SuppressEvents = False
         End Try
     End Sub
-    Private Sub HandleDateChanged(sender As Object, e As EventArgs) Handles cboBabyNames.SelectedIndexChanged
+    Private Sub cboBabyNames_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboBabyNames.SelectedIndexChanged
         If Not _isLoaded Or AppState.SuppressEvents Then Exit Sub
         LoadBabyDetails()
     End Sub

@@ -450,7 +450,7 @@ Partial Public Class ReservationForm
     End Try
   End Sub
 
-  Private Sub OnSaveGuestClicked(ByVal sender As Object, ByVal e As EventArgs) Handles kcmSplitFolio.Click
+  Private Sub kcmSplitFolio_Click(ByVal sender As Object, ByVal e As EventArgs) Handles kcmSplitFolio.Click
     Try
       Call ConfirmCheckIn(sender, e)
       ' Val turns a missing unit selection into 0 before CInt.
@@ -501,7 +501,7 @@ Partial Public Class ReservationForm
     End Try
   End Sub
 
-  Private Sub OnBillClicked(ByVal sender As Object, ByVal e As EventArgs) Handles kcmPaymentReceipt.Click
+  Private Sub kcmPaymentReceipt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles kcmPaymentReceipt.Click
     Try
       Call ConfirmCheckIn(sender, e)
       ' Same id priority as stay details, but the receipt type codes are 2, 7 and 0.

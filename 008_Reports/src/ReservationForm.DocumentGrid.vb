@@ -331,7 +331,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub RemoveDocuments(ByVal e As Object, ByVal [as] As System.EventArgs) Handles btnDocumentAdd.Click
+    Private Sub btnDocumentAdd_Click(ByVal e As Object, ByVal [as] As System.EventArgs) Handles btnDocumentAdd.Click
         Try
             Dim intPickedCnt As Integer = 0
             For i As Integer = 0 To dgDocumentType.RowCount - 1

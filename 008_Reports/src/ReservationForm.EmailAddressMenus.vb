@@ -209,7 +209,7 @@ Partial Public Class ReservationForm
 
 #Region "Buttons Click Methods"
 
-    Private Sub OnSaveClick(ByVal sender As Object, ByVal e As EventArgs) Handles lnkRatePeriod.LinkClicked
+    Private Sub lnkRatePeriod_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) Handles lnkRatePeriod.LinkClicked
         Try
             ' Val returns 0 for empty or non-numeric text, so only text that starts with a
             ' negative number is rejected. Example: "-3 nights" gives -3 and is blocked, while

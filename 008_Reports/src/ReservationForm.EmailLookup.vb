@@ -126,7 +126,7 @@ Partial Public Class ReservationForm
     ''' <summary>
     ''' Runs on every text change, storing the text under EmailFieldKey before rechecking.
     ''' </summary>
-    Private Sub PickEmailClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEmail.TextChanged
+    Private Sub txtEmail_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEmail.TextChanged
         Try
             GuestFormModule.StoreDocumentNumber(FieldValues, EmailFieldKey, txtEmail)
             RefreshEmailChecks(0)

@@ -492,7 +492,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub SendNewsPaperSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewsPaperRemove.Click
+    Private Sub btnNewsPaperRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewsPaperRemove.Click
         ' Moving focus off the grid, then letting messages run, commits a pending checkbox edit so
         ' column 0 holds the latest click.
         chkAllNewsPaper.Focus()

@@ -138,7 +138,7 @@ Partial Public Class ReservationForm
 
 #Region "Baby Card"
 
-    Private Sub SaveFolio(ByVal sender As Object, ByVal e As EventArgs) Handles kcmMBRBabyCard.Click
+    Private Sub kcmMBRBabyCard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles kcmMBRBabyCard.Click
         Try
             ConfirmCheckIn(sender, e)
             RunUpdatePlugin(False)
@@ -701,7 +701,7 @@ Partial Public Class ReservationForm
     ''' EmailFieldKey and the check refresh always run. The button text and the address from
     ''' FieldValues(71) are set only when the first guest tab is selected.
     ''' </summary>
-    Private Sub HandleGuestTabChanged(ByVal sender As Object, ByVal e As EventArgs) Handles tsmBusinessEmail.Click
+    Private Sub tsmBusinessEmail_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsmBusinessEmail.Click
         Try
             EmailFieldKey = 1
             Dim nEmail As Integer = tbGuestInfo.SelectedIndex

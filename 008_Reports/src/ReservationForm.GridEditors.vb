@@ -279,7 +279,7 @@ Partial Public Class ReservationForm
         End Select
     End Sub
 
-    Private Sub HandleBabyNameSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgBaby.Scroll
+    Private Sub dgBaby_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgBaby.Scroll
         dgBaby.Cell(1, 2).Text = cboBabyNames.Text
         cboBabyNames.Visible = False
         cboMBRGender.Visible = False

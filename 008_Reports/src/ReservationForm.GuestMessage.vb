@@ -128,7 +128,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub ApplyGuestStatus(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles lnklblGuestMessage.LinkClicked
+    Private Sub lnklblGuestMessage_LinkClicked(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles lnklblGuestMessage.LinkClicked
         Try
             If _currentPage > 1 Then
                 My.Forms.GuestMessagesForm.LoadGuestMessages(_primaryRateId)
@@ -292,7 +292,7 @@ Partial Public Class ReservationForm
 
 #Region "Commitee Group"
 
-    Private Sub SaveNewReservation(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles btnAddShared.Click
+    Private Sub btnAddShared_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles btnAddShared.Click
 
         Try
             My.Forms.GuestDetailsForm3.SetReference(_reservationNo)
@@ -349,7 +349,7 @@ Partial Public Class ReservationForm
 #End Region
 
 #Region "New Baby Group"
-    Private Sub ShowDialogForm(ByVal e As Object, ByVal as1 As System.EventArgs) Handles btnAddMohelName.Click
+    Private Sub btnAddMohelName_Click(ByVal e As Object, ByVal as1 As System.EventArgs) Handles btnAddMohelName.Click
         Try
             Application.DoEvents()
             My.Forms.MohelAddForm.ShowDialog()

@@ -573,7 +573,7 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub PrintReceiptClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGuestSignature.Click
+    Private Sub btnGuestSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGuestSignature.Click
         Try
 
             Dim objSignature As SignatureForm = New SignatureForm()

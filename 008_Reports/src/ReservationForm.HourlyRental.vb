@@ -7,7 +7,7 @@ Imports ComponentFactory.Krypton.Toolkit
 Partial Public Class ReservationForm
     Inherits KryptonForm
 
-    Private Sub RecalculateTotals(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkDiscount.LinkClicked
+    Private Sub lnkDiscount_LinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkDiscount.LinkClicked
         Dim strPendingItem As String = ""
         Try
 

@@ -6,7 +6,7 @@ Partial Public Class ReservationForm
 
 #Region "Button events"
     'Print reservation
-    Private Sub ConfirmButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+    Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         Try
 
             ' A False result stops before any data access call.
@@ -331,7 +331,7 @@ Partial Public Class ReservationForm
     End Sub
 
     'Unit properties
-    Private Sub ApplyInDateChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnitProperties.Click
+    Private Sub btnUnitProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnitProperties.Click
         Try
             My.Forms.UnitDetailsForm.ShowUnit(ChargeCodeA, dtpInDate.Value)
         Catch ex As Exception

@@ -267,13 +267,13 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnFirstDoEventsPump(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDocumentType.ColumnHeaderMouseClick
+    Private Sub dgDocumentType_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDocumentType.ColumnHeaderMouseClick
         ' Processes pending window messages in the middle of the click. Other handlers can run
         ' before this one returns.
         Application.DoEvents()
     End Sub
 
-    Private Sub OnSecondDoEventsPump(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDocumentType.Click
+    Private Sub dgDocumentType_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDocumentType.Click
         Application.DoEvents()
     End Sub
 
@@ -294,7 +294,7 @@ Partial Public Class ReservationForm
         If cboPrimary.SelectedIndex = 0 Then
             BusinessPhone1Selected(sender, e)
             OnBusinessAddressClick(sender, e)
-            HandleGuestTabChanged(sender, e)
+            tsmBusinessEmail_Click(sender, e)
         ElseIf cboPrimary.SelectedIndex = 1 Then
             HomePhone1Selected(sender, e)
             OnHomeAddressClick(sender, e)

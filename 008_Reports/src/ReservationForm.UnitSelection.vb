@@ -600,7 +600,7 @@ Partial Public Class ReservationForm
 
     End Sub
 
-    Private Sub OnRefreshRequested(sender As Object, e As EventArgs) Handles tsBooking.Click
+    Private Sub tsBooking_Click(sender As Object, e As EventArgs) Handles tsBooking.Click
         Try
             SubmitBooking(sender, e)
         Catch exc As Exception
@@ -608,7 +608,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnFirstModeSelected(sender As Object, e As EventArgs) Handles tsExpressBooking.Click
+    Private Sub tsExpressBooking_Click(sender As Object, e As EventArgs) Handles tsExpressBooking.Click
         Try
             ' These flags persist after submitting, so tsBooking later submits with whichever mode
             ' was chosen last.
@@ -620,7 +620,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnSecondModeSelected(sender As Object, e As EventArgs) Handles tsComplimentaryBooking.Click
+    Private Sub tsComplimentaryBooking_Click(sender As Object, e As EventArgs) Handles tsComplimentaryBooking.Click
         Try
             _allowEdit = False
             _allowCheckIn = True

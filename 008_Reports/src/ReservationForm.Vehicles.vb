@@ -9,8 +9,8 @@ Partial Public Class ReservationForm
 
 #End Region
 
-#Region "SaveGuestName"
-    Private Sub SaveGuestName(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkDNRReason.LinkClicked
+#Region "lnkDNRReason_LinkClicked"
+    Private Sub lnkDNRReason_LinkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lnkDNRReason.LinkClicked
         Dim ex As Exception
         Try
             ' A blank name, or one equal to AppState.DeviceLocation, is refused before the reason
@@ -93,12 +93,12 @@ Partial Public Class ReservationForm
     End Sub
 #End Region
 
-#Region "DeleteVehicle"
+#Region "btnVehicleAdd_Click"
     ''' <summary>
     ''' This handles the add button. The 0 and -1 take the place of the values that edit reads from
     ''' columns 1 and 5 of the selected row. A booking type outside 0 to 3 opens no dialog.
     ''' </summary>
-    Private Sub DeleteVehicle(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnVehicleAdd.Click
+    Private Sub btnVehicleAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnVehicleAdd.Click
         Dim masterAID As Integer = 0
         Dim ex As Exception
 
@@ -159,8 +159,8 @@ Partial Public Class ReservationForm
     End Sub
 #End Region
 
-#Region "ConfirmVehicleSelection"
-    Private Sub ConfirmVehicleSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnVehicleDelete.Click
+#Region "btnVehicleDelete_Click"
+    Private Sub btnVehicleDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnVehicleDelete.Click
         ' Moving focus off the grid and letting pending events run ends any checkbox edit still
         ' open in the grid. The click then shows in the committed values that CountCheckedRows and
         ' the delete loop read.
