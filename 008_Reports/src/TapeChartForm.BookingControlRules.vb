@@ -10,7 +10,7 @@ Partial Public Class TapeChartForm
 	''' Setting the My.Forms default instance to Nothing disposes it, so the next open builds a
 	''' fresh form. The other report openers follow the same rule.
 	''' </summary>
-	Private Sub OpenRuleDialog(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles mnuMonthlyBusinessSourceSummaryReport.Click
+	Private Sub mnuMonthlyBusinessSourceSummaryReport_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles mnuMonthlyBusinessSourceSummaryReport.Click
 		Try
 
 			My.Forms.BusinessSourceReportForm.ShowDialog()
@@ -138,7 +138,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub OpenRateRulesDialog(ByVal e As Object, ByVal as1 As EventArgs) Handles mnuMonthlySalesReport.Click
+	Private Sub mnuMonthlySalesReport_Click(ByVal e As Object, ByVal as1 As EventArgs) Handles mnuMonthlySalesReport.Click
 		Try
 
 			My.Forms.MonthlySalesReportForm.ShowDialog()
@@ -147,7 +147,7 @@ Partial Public Class TapeChartForm
 			AppState.HandleError(Me._errorPrefix & "btnMonthlySalesReport_Click: ", ex.Message, "")
 		End Try
 	End Sub
-	Private Sub OpenUnitDialog(ByVal e As Object, ByVal as1 As EventArgs) Handles mnuRevenueReport.Click
+	Private Sub mnuRevenueReport_Click(ByVal e As Object, ByVal as1 As EventArgs) Handles mnuRevenueReport.Click
 		Try
 
 			My.Forms.RevenueReportForm.ShowDialog()
@@ -157,7 +157,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub OpenFlashDialog(ByVal e As Object, ByVal as1 As System.EventArgs) Handles lblShiftBalanceAmt.Click
+	Private Sub lblShiftBalanceAmt_Click(ByVal e As Object, ByVal as1 As System.EventArgs) Handles lblShiftBalanceAmt.Click
 		Try
 
 			My.Forms.PaymentReportForm3.ShowDialog()
@@ -167,7 +167,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub SaveCurrentRule(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmUnitOperation.Click
+	Private Sub kcmUnitOperation_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmUnitOperation.Click
 		Try
 			If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
 				' ValidateUnitChange returning True stops the change.
@@ -198,7 +198,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub SubmitRuleTypeThree(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeOccupiedClean.Click
+	Private Sub kcmMakeOccupiedClean_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeOccupiedClean.Click
 		Dim loader As CheckInInfoLoader = Nothing
 		Dim params As Dictionary(Of String, String) = Nothing
 		Try
@@ -269,7 +269,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub SubmitRuleTypeTwo(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeOccupiedDirty.Click
+	Private Sub kcmMakeOccupiedDirty_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeOccupiedDirty.Click
 		Dim loader As CheckInInfoLoader = Nothing
 		Try
 			If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then
@@ -321,7 +321,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub SubmitRuleTypeFour(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeClean.Click
+	Private Sub kcmMakeClean_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeClean.Click
 		Dim loader As CheckInInfoLoader = Nothing
 		Dim params As Dictionary(Of String, String) = Nothing
 		Try
@@ -377,7 +377,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub SubmitRuleTypeFourFive(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeVacant.Click
+	Private Sub kcmMakeVacant_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeVacant.Click
 		Dim cmd As System.Data.SqlClient.SqlCommand = New System.Data.SqlClient.SqlCommand
 		Dim reader As System.Data.SqlClient.SqlDataReader
 		Dim params As Dictionary(Of String, String) = Nothing
@@ -471,7 +471,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub SubmitRuleTypeOne(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeVacantDirty.Click
+	Private Sub kcmMakeVacantDirty_Click(ByVal e As System.Object, ByVal as1 As System.EventArgs) Handles kcmMakeVacantDirty.Click
 		Dim loader As CheckInInfoLoader = Nothing
 		Try
 			If AppState.ConfigValue102 = 1 Or AppState.ConfigValue102 = 2 Then

@@ -17,7 +17,7 @@ Partial Public Class TapeChartForm
 
 #Region "Event Handlers"
 
-    Private Sub OpenBookingDialog2(sender As Object, e As System.EventArgs) Handles mnuYearlySheet.Click
+    Private Sub mnuYearlySheet_Click(sender As Object, e As System.EventArgs) Handles mnuYearlySheet.Click
         ' Setting the My.Forms entry to Nothing disposes the instance, so the next click opens a
         ' fresh form. The same pattern is used by the other dialog handlers.
         My.Forms.YearReportForm.ShowDialog()
@@ -314,12 +314,12 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenReportDialog3(sender As Object, e As System.EventArgs) Handles btnBadDebtAssignment.Click
+    Private Sub btnBadDebtAssignment_Click(sender As Object, e As System.EventArgs) Handles btnBadDebtAssignment.Click
         My.Forms.BadDebtsForm.ShowDialog()
         My.Forms.BadDebtsForm = Nothing
     End Sub
 
-    Private Sub OpenOptionsDialog2(sender As Object, e As System.EventArgs) Handles mnuMonthlyCommissionReport.Click
+    Private Sub mnuMonthlyCommissionReport_Click(sender As Object, e As System.EventArgs) Handles mnuMonthlyCommissionReport.Click
         My.Forms.frmMonthlyCommissionReport.ShowDialog()
         My.Forms.frmMonthlyCommissionReport = Nothing
     End Sub

@@ -230,7 +230,7 @@ Partial Public Class TapeChartForm
     ''' Handles KeyUp. Not applies to the whole comparison, so every key except Apps refreshes the
     ''' details for the active cell, which keeps the labels in step with arrow-key moves.
     ''' </summary>
-    Private Sub OnGridKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles flxFlashView.KeyUp
+    Private Sub flxFlashView_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles flxFlashView.KeyUp
 
         If Not e.KeyCode = Keys.Apps Then
             _contextMenuOpen = True

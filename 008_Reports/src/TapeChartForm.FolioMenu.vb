@@ -121,7 +121,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub SaveFolioQuick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmMakeUnitUnblock.Click
+    Private Sub kcmMakeUnitUnblock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmMakeUnitUnblock.Click
         Dim unitCount As Integer
         Dim unitRec As UnitRecord = Nothing
         Try
@@ -261,7 +261,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub ApplyFolioUpdates(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmCheckOut.Click
+    Private Sub kcmCheckOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmCheckOut.Click
         Dim nameList As String = ""
 
         Try
@@ -316,7 +316,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub SetupFolioPrintJob(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmDiscount.Click
+    Private Sub kcmDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmDiscount.Click
         Dim nameList As String = ""
 
         Try
@@ -372,7 +372,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub ExportFolioRecord(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmAmountPaid.Click
+    Private Sub kcmAmountPaid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmAmountPaid.Click
         Dim balance As Double
         Dim nameList As String = ""
         Dim guestDays, hostDays As Integer
@@ -463,7 +463,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub ExportFolioToFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmOtherCharges.Click
+    Private Sub kcmOtherCharges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmOtherCharges.Click
         Dim nameList As String = ""
         Dim folioDays, splitDays As Integer
 
@@ -542,7 +542,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub SubmitFolioRecord(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmUnitProperties.Click
+    Private Sub kcmUnitProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles kcmUnitProperties.Click
         Try
             My.Forms.UnitDetailsForm.ShowUnit(ActiveDay, AppState.LastBusinessDate)
             ' Disposes the default instance so the next open loads the unit fresh.

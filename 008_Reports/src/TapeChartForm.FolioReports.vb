@@ -368,7 +368,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub RunPeriodClose(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGuestComplementaryReport.Click
+    Private Sub mnuGuestComplementaryReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGuestComplementaryReport.Click
         Try
 
             My.Forms.ComplimentarySheetForm.ShowReport()
@@ -381,7 +381,7 @@ Partial Public Class TapeChartForm
     End Sub
 
 
-    Private Sub OpenLinkedDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyUnitStatusReport.Click
+    Private Sub mnuDailyUnitStatusReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyUnitStatusReport.Click
 
         Try
             My.Forms.DailyUnitStatusForm.ShowDialog()
@@ -394,7 +394,7 @@ Partial Public Class TapeChartForm
     End Sub
 
 
-    Private Sub CommitChanges(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultiCurrencyReport.Click
+    Private Sub mnuMultiCurrencyReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultiCurrencyReport.Click
 
         Try
             My.Forms.ReportForm6.ShowReport(False, False)
@@ -449,7 +449,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenAvailabilityReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLadgerSummaryReport.Click
+    Private Sub btnLadgerSummaryReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLadgerSummaryReport.Click
 
         Try
 
@@ -467,7 +467,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenArrivalsReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGuestLedger.Click
+    Private Sub mnuGuestLedger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGuestLedger.Click
 
         Try
 
@@ -482,7 +482,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenDeparturesReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAccountsReceivableLedger.Click
+    Private Sub mnuAccountsReceivableLedger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAccountsReceivableLedger.Click
 
 
         Try
@@ -498,7 +498,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenOccupancyReport(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdvanceDepositLedger.Click
+    Private Sub mnuAdvanceDepositLedger_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdvanceDepositLedger.Click
 
 
         Try
@@ -514,7 +514,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ShowLookupDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTechnicalSupport.Click
+    Private Sub btnTechnicalSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTechnicalSupport.Click
 
         ' No Try here: an error while showing the dialog reaches the caller, and the form is not
         ' released.
@@ -524,7 +524,7 @@ Partial Public Class TapeChartForm
     End Sub
 
 
-    Private Sub OpenHelpLink2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFacebook.Click
+    Private Sub btnFacebook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFacebook.Click
 
         ' No external link is opened while AppSettings.ShowParameters is set.
         If AppSettings.ShowParameters Then Exit Sub
@@ -532,7 +532,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ShowSetupDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReservationAuthorization.Click
+    Private Sub btnReservationAuthorization_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReservationAuthorization.Click
 
 
         My.Forms.ReservationAuthorizationForm.ShowDialog()
@@ -541,7 +541,7 @@ Partial Public Class TapeChartForm
     End Sub
 
 
-    Private Sub ShowRoomDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBusinessSourceActivityReport.Click
+    Private Sub mnuBusinessSourceActivityReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBusinessSourceActivityReport.Click
 
 
         My.Forms.BusinessSourceActivityForm.ShowDialog()
@@ -585,7 +585,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ShowMainDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCRSLog.Click
+    Private Sub mnuCRSLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCRSLog.Click
         Try
 
             ' The log form is released in Finally, so it is freed even when the dialog fails.

@@ -551,7 +551,7 @@ Partial Public Class TapeChartForm
 
     Private Sub HandleRefreshAction(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles lblTechnicalSupport.Click
-        ShowLookupDialog(sender, e)
+        btnTechnicalSupport_Click(sender, e)
     End Sub
 
     Private Sub OpenPreferencesDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
