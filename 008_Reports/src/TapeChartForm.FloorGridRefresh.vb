@@ -446,12 +446,12 @@ Partial Public Class TapeChartForm
     Private Sub SubscribeControlEvents()
         Try
             AddHandler lblAllValue.LinkClicked, AddressOf ResetFlashPosition
-            AddHandler lblVacantValue.LinkClicked, AddressOf OnPeriodLink1Clicked
-            AddHandler lblCheckInValue.LinkClicked, AddressOf OnPeriodLink2Clicked
-            AddHandler lblDirtyValue.LinkClicked, AddressOf OnPeriodLink4Clicked
-            AddHandler lblBlockedValue.LinkClicked, AddressOf OnPeriodLink6Clicked
-            AddHandler lblCleanedValue.LinkClicked, AddressOf OnPeriodLink5Clicked
-            AddHandler lblReservedValue.LinkClicked, AddressOf OnPeriodLink7Clicked
+            AddHandler lblVacantValue.LinkClicked, AddressOf lblVacant_LinkClicked
+            AddHandler lblCheckInValue.LinkClicked, AddressOf lblCheckIn_LinkClicked
+            AddHandler lblDirtyValue.LinkClicked, AddressOf lblDirty_LinkClicked
+            AddHandler lblBlockedValue.LinkClicked, AddressOf lblBlocked_LinkClicked
+            AddHandler lblCleanedValue.LinkClicked, AddressOf lblCleaned_LinkClicked
+            AddHandler lblReservedValue.LinkClicked, AddressOf lblReserved_LinkClicked
 
             ' The three filter buttons share one handler, and sender is the only argument that
             ' tells them apart.

@@ -9,7 +9,7 @@ Partial Public Class TapeChartForm
     ''' <summary>
     ''' The reference is cleared in Finally whether ShowReport succeeds or throws.
     ''' </summary>
-    Private Sub OnRunDailyTaskClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyOtherChargesColumnWiseReport1.Click
+    Private Sub mnuMonthlyOtherChargesColumnWiseReport1_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyOtherChargesColumnWiseReport1.Click
         Dim i As ReportForm5
         Try
             i = New ReportForm5
@@ -21,7 +21,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnOpenFirstFormClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyCollectionReport.Click
+    Private Sub mnuMonthlyCollectionReport_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyCollectionReport.Click
         Try
             My.Forms.MonthlyReportForm3.ShowDialog()
             ' Assigning Nothing disposes the default instance. The next menu click then builds a
@@ -32,7 +32,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnOpenSecondFormClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyStatasticsReport.Click
+    Private Sub mnuMonthlyStatasticsReport_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyStatasticsReport.Click
         Try
             My.Forms.OccupancyReportForm.ShowDialog()
             My.Forms.OccupancyReportForm = Nothing
@@ -41,7 +41,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnOpenThirdFormClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyOtherChargesReport.Click
+    Private Sub mnuMonthlyOtherChargesReport_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyOtherChargesReport.Click
         Try
             My.Forms.MonthlyReportForm6.ShowDialog()
             My.Forms.MonthlyReportForm6 = Nothing
@@ -51,7 +51,7 @@ Partial Public Class TapeChartForm
     End Sub
 
 #Region " Delete"
-    Private Sub OnGoToMaxDateClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDeleteDay.Click
+    Private Sub mnuDeleteDay_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDeleteDay.Click
         Try
             If ValidateInventoryDate(AppState.ReferenceDate, ResourceStrings.StringTable.GetString2(178348)) = False Then Exit Sub
 
@@ -70,7 +70,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnSelectedDayChanged(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDeleteTransaction.Click
+    Private Sub mnuDeleteTransaction_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDeleteTransaction.Click
         Try
             ' With no node selected, SelectedNode is Nothing, and the NullReferenceException is
             ' reported through HandleError.
@@ -122,7 +122,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnRefreshAvailabilityClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDailyCollectionReport1.Click
+    Private Sub mnuDailyCollectionReport1_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDailyCollectionReport1.Click
         Try
             My.Forms.DailyCollectionReportForm.LoadReport(False, AppState.LastBusinessDate, False)
             My.Forms.DailyCollectionReportForm = Nothing
@@ -132,7 +132,7 @@ Partial Public Class TapeChartForm
     End Sub
 
 #Region "Lock Day"
-    Private Sub OnSelectLastDayNodeClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuLockDay.Click
+    Private Sub mnuLockDay_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuLockDay.Click
         Dim SelectedDate As Date
         Dim FinalDateAsString As TreeNode
         Dim mnuTempDate As String
@@ -189,7 +189,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnSelectNodeAndRefreshClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuUnlockDay.Click
+    Private Sub mnuUnlockDay_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuUnlockDay.Click
         Dim SelectedDate As Date
         Dim mnuTempDate As String = ""
         Dim SelectedNode As TreeNode
@@ -232,7 +232,7 @@ Partial Public Class TapeChartForm
 
 #Region " Booking Expiring Report Code Block Start"
 
-    Private Sub OnShowIconViewClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles btnMBRRepoprt.Click
+    Private Sub btnMBRRepoprt_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles btnMBRRepoprt.Click
         Try
             ' This report is modeless and is kept alive between clicks. A visible instance is
             ' brought forward instead of being opened again.
@@ -250,7 +250,7 @@ Partial Public Class TapeChartForm
     ''' <summary>
     ''' Unlike most handlers here, errors in this one are not routed to AppState.HandleError.
     ''' </summary>
-    Private Sub OnPostDeskUserClick(e As Object, e1 As EventArgs) Handles mnuBookingExpireReport1.Click
+    Private Sub mnuBookingExpireReport1_Click(e As Object, e1 As EventArgs) Handles mnuBookingExpireReport1.Click
         My.Forms.BookingExpireReportForm.LoadReport(False, AppState.LastBusinessDate, False)
         My.Forms.BookingExpireReportForm = Nothing
     End Sub
@@ -279,17 +279,17 @@ Partial Public Class TapeChartForm
         System.Diagnostics.Process.Start(AppState.CompanyUrl)
     End Sub
 
-    Private Sub OnShowOptionsDialogClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyUndoReport.Click
+    Private Sub mnuMonthlyUndoReport_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuMonthlyUndoReport.Click
         My.Forms.MonthlySummaryUndoReport.ShowDialog()
         My.Forms.MonthlySummaryUndoReport = Nothing
     End Sub
 
-    Private Sub OnCloseSessionMenuClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDailySummaryReport1.Click
+    Private Sub mnuDailySummaryReport1_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuDailySummaryReport1.Click
         My.Forms.DailySummaryReportForm.LoadReport(False, AppState.LastBusinessDate, False)
         My.Forms.DailySummaryReportForm = Nothing
     End Sub
 
-    Private Sub OnShowSetupDialogClick(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuRateChangeReport1.Click
+    Private Sub mnuRateChangeReport1_Click(ByVal e As System.Object, ByVal e1 As System.EventArgs) Handles mnuRateChangeReport1.Click
         Try
             My.Forms.RoomRateChangeReportForm.ShowDialog()
             My.Forms.RoomRateChangeReportForm = Nothing

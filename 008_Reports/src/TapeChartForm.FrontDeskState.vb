@@ -642,7 +642,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenSetupDialogClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChangeUnitStatus.Click
+    Private Sub btnChangeUnitStatus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnChangeUnitStatus.Click
         Try
             Call My.Forms.HousekeepingForm.ShowDialog()
             My.Forms.HousekeepingForm = Nothing
@@ -651,7 +651,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenSecondaryDialogClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuChangeYear.Click
+    Private Sub mnuChangeYear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuChangeYear.Click
         Try
             Call My.Forms.YearSelectionForm.ShowDialog()
             My.Forms.YearSelectionForm = Nothing
@@ -685,7 +685,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenMaintenanceDialogClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDailyBalanceReport1.Click
+    Private Sub mnuDailyBalanceReport1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDailyBalanceReport1.Click
         Try
             ' LoadReport is called in place of ShowDialog, passing the last business date set
             ' during load.

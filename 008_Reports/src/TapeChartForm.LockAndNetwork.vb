@@ -89,7 +89,7 @@ Partial Public Class TapeChartForm
     End Sub
 #End Region
 
-    Private Sub ShowSettingsDialog(ByVal sender As Object, ByVal e As EventArgs) Handles mnuGuestVehicleReport.Click
+    Private Sub mnuGuestVehicleReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuGuestVehicleReport.Click
         Try
             Dim reportForm As System.Windows.Forms.Form = My.Forms.GuestVehicleReportForm
             reportForm.ShowDialog()

@@ -549,7 +549,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub HandleRefreshAction(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub lblTechnicalSupport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles lblTechnicalSupport.Click
         btnTechnicalSupport_Click(sender, e)
     End Sub

@@ -142,7 +142,7 @@ Partial Public Class TapeChartForm
     Private Sub ConfigureNavigatorCell(ByVal sender As Object, ByVal e As ComponentFactory.Krypton.Workspace.WorkspaceCellEventArgs) Handles kryptonDockableWorkspace1.WorkspaceCellAdding
         CType(e.Cell, KryptonNavigator).NavigatorMode = NavigatorMode.OutlookMini
     End Sub
-    Private Sub OnPeriodLink3Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblOccupiedDirty.LinkClicked
+    Private Sub lblOccupiedDirty_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblOccupiedDirty.LinkClicked
         Try
             ' Value 1 is set by ActivateUnitView, and in that view these status links do
             ' nothing.
@@ -157,7 +157,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblOccupiedDirtyClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OnPeriodLink1Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblVacant.LinkClicked
+    Private Sub lblVacant_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblVacant.LinkClicked
         Try
             If AppState.ConfigValue102 = 1 Then Exit Sub
             ResetMenuChecks()
@@ -167,7 +167,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblVacantClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OnPeriodLink2Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCheckIn.LinkClicked
+    Private Sub lblCheckIn_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCheckIn.LinkClicked
         Try
             If AppState.ConfigValue102 = 1 Then Exit Sub
             ResetMenuChecks()
@@ -177,11 +177,11 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblCheckInClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OpenFirstReportForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTaxDetailReport.Click
+    Private Sub mnuTaxDetailReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTaxDetailReport.Click
         My.Forms.MonthlyReportForm2.ShowDialog()
         My.Forms.MonthlyReportForm2 = Nothing
     End Sub
-    Private Sub OnPeriodLink4Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblDirty.LinkClicked
+    Private Sub lblDirty_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblDirty.LinkClicked
         Try
             If AppState.ConfigValue102 = 1 Then Exit Sub
             ResetMenuChecks()
@@ -191,7 +191,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblDirtyClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OnPeriodLink6Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblBlocked.LinkClicked
+    Private Sub lblBlocked_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblBlocked.LinkClicked
         Try
             If AppState.ConfigValue102 = 1 Then Exit Sub
             ResetMenuChecks()
@@ -201,7 +201,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblBlockClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OnPeriodLink5Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCleaned.LinkClicked
+    Private Sub lblCleaned_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCleaned.LinkClicked
         Try
             If AppState.ConfigValue102 = 1 Then Exit Sub
             ResetMenuChecks()
@@ -211,7 +211,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgLnklblCleanClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OnPeriodLink7Clicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblReserved.LinkClicked
+    Private Sub lblReserved_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblReserved.LinkClicked
         Try
             If AppState.ConfigValue102 = 1 Then Exit Sub
             ResetMenuChecks()
@@ -247,11 +247,11 @@ Partial Public Class TapeChartForm
         End Try
 
     End Sub
-    Private Sub OpenSecondReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyTaxExemptClaimReport1.Click
+    Private Sub mnuMonthlyTaxExemptClaimReport1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyTaxExemptClaimReport1.Click
         My.Forms.frmMonthlyTaxExemptClaim.ShowDialog()
         My.Forms.frmMonthlyTaxExemptClaim = Nothing
     End Sub
-    Private Sub LaunchWorkflow(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyTaxExemptReport1.Click
+    Private Sub mnuMonthlyTaxExemptReport1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyTaxExemptReport1.Click
         Dim objFrmReport As ReportForm5
         Try
             ' A new report form is created on every click rather than reused.
@@ -289,15 +289,15 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgComboBoxSortByPropertiskySelectedIndexChanged), ex.Message, "")
         End Try
     End Sub
-    Private Sub RunSelectedReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMonthlyHotelStatatisticsReport.Click
+    Private Sub mnuMonthlyHotelStatatisticsReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMonthlyHotelStatatisticsReport.Click
         My.Forms.frmGuestReport.LoadGuestReport(False, AppState.LastBusinessDate, False)
         My.Forms.frmGuestReport = Nothing
     End Sub
-    Private Sub OpenThirdReportForm(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuYearlyMTDYTDReport.Click
+    Private Sub mnuYearlyMTDYTDReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuYearlyMTDYTDReport.Click
         My.Forms.frmReportScheduleType.ShowDialog()
         My.Forms.frmReportScheduleType = Nothing
     End Sub
-    Private Sub OpenFourthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyRefundReport1.Click
+    Private Sub mnuMonthlyRefundReport1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyRefundReport1.Click
         Try
             My.Forms.frmMonthlyRefunds.ShowDialog()
             ' If ShowDialog throws, the reference is not cleared because the assignment is
@@ -307,7 +307,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportMonthlyRefundClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OpenFifthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyCreditCardCollectionReport1.Click
+    Private Sub mnuDailyCreditCardCollectionReport1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyCreditCardCollectionReport1.Click
         Try
             My.Forms.DailyPaymentReportForm.ShowDialog()
             My.Forms.DailyPaymentReportForm = Nothing
@@ -315,7 +315,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportDailyCreditCardCollectionClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OpenSixthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelledResReport.Click
+    Private Sub btnCancelledResReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelledResReport.Click
         Try
             My.Forms.frmVoidBookingDetailReport.ShowDialog()
             My.Forms.frmVoidBookingDetailReport = Nothing
@@ -323,11 +323,11 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportCancelledResaervationReportError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OpenSeventhReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyCreditCardReport1.Click
+    Private Sub mnuMonthlyCreditCardReport1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlyCreditCardReport1.Click
         My.Forms.MonthlyCreditCardForm.ShowDialog()
         My.Forms.MonthlyCreditCardForm = Nothing
     End Sub
-    Private Sub OpenEighthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdultChildDetailReport.Click
+    Private Sub mnuAdultChildDetailReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdultChildDetailReport.Click
         Try
             My.Forms.frmAdultChildDetailReport.ShowDialog()
             My.Forms.frmAdultChildDetailReport = Nothing
@@ -335,7 +335,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportAdultChildDetailReportError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OpenNinthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthltBadDebtsReport.Click
+    Private Sub mnuMonthltBadDebtsReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthltBadDebtsReport.Click
         Try
             My.Forms.BadDebtsReportForm.ShowDialog()
             My.Forms.BadDebtsReportForm = Nothing
@@ -343,7 +343,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgReportBadDebtsReportClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OpenTenthReportForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyOtherChargeSummaryReport1.Click
+    Private Sub mnuDailyOtherChargeSummaryReport1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailyOtherChargeSummaryReport1.Click
         Try
             My.Forms.frmOtherChargeSummaryReport.ShowDialog()
             My.Forms.frmOtherChargeSummaryReport = Nothing
