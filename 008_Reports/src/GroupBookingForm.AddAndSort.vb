@@ -83,7 +83,7 @@ Partial Public Class GroupBookingForm
     End Sub
 
     Private Sub RefreshGroupView(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGroupAdd.Click
-        My.Forms.TapeChartForm.ApplyCatalogChanges(sender, e)
+        My.Forms.TapeChartForm.btnWizardGroup_Click(sender, e)
 
         ' The reload passes the stored group id, so the view returns to the same group after the
         ' add.

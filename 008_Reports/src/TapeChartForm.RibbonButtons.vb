@@ -7,7 +7,7 @@ Partial Public Class TapeChartForm
     ''' Switches to the tape chart view, which is mode 3. It runs both on startup and from the tape
     ''' chart button or menu.
     ''' </summary>
-    Public Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs) Handles btnTapeChartView.Click, mnuTapeChartVIew.Click
+    Public Sub btnTapeChartView_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTapeChartView.Click, mnuTapeChartVIew.Click
 
         Try
 
@@ -53,7 +53,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ValidateAndOpenRates(ByVal sender As Object, ByVal e As EventArgs) Handles btnWizardWalkIn.Click
+    Private Sub btnWizardWalkIn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnWizardWalkIn.Click
         Dim strMessage As String = ""
 
         Try
@@ -88,7 +88,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Friend Sub ApplyCatalogChanges(ByVal sender As Object, ByVal e As EventArgs) Handles btnWizardGroup.Click
+    Friend Sub btnWizardGroup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnWizardGroup.Click
 
         Try
 
@@ -103,7 +103,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ClearSelectionAndRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles btnReservation.Click
+    Private Sub btnReservation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnReservation.Click
 
         Try
             HandleReportClick(sender, e)
@@ -125,7 +125,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenUnPostingDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnEditDelReservation.Click
+    Private Sub btnEditDelReservation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnEditDelReservation.Click
 
         Try
             HandleReportClick(sender, e)
@@ -149,7 +149,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Public Sub OpenReportDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnGroupOpearation.Click
+    Public Sub btnGroupOpearation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGroupOpearation.Click
 
         Try
             HandleReportClick(sender, e)
@@ -163,7 +163,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ShowOrFocusWindow(ByVal sender As Object, ByVal e As EventArgs) Handles btnGroupDataBase.Click
+    Private Sub btnGroupDataBase_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGroupDataBase.Click
 
         Try
             HandleReportClick(sender, e)
@@ -182,7 +182,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenSecondaryDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnGroupTransaction.Click
+    Private Sub btnGroupTransaction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGroupTransaction.Click
 
         Try
             HandleReportClick(sender, e)
@@ -196,7 +196,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenAndRefreshDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnGuestLedger.Click
+    Private Sub btnGuestLedger_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGuestLedger.Click
 
         Try
             HandleReportClick(sender, e)
@@ -213,7 +213,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenAndRefreshPanel(ByVal sender As Object, ByVal e As EventArgs) Handles btnLateCheckOuts.Click
+    Private Sub btnLateCheckOuts_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLateCheckOuts.Click
 
         Try
             HandleReportClick(sender, e)
@@ -230,7 +230,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenDialogAndReload(ByVal sender As Object, ByVal e As EventArgs) Handles btnBlockUnits.Click
+    Private Sub btnBlockUnits_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBlockUnits.Click
 
         Try
             HandleReportClick(sender, e)
@@ -255,7 +255,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenSettingsDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitComments.Click
+    Private Sub btnUnitComments_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitComments.Click
 
         Try
             HandleReportClick(sender, e)
@@ -269,7 +269,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenSummaryDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnFindUnit.Click
+    Private Sub btnFindUnit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFindUnit.Click
 
         Try
             HandleReportClick(sender, e)
@@ -401,7 +401,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenStatementDialog(ByVal sender As Object, ByVal e As EventArgs) Handles mnuBackUp.Click
+    Private Sub mnuBackUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuBackUp.Click
 
         Try
             HandleReportClick(sender, e)
@@ -415,7 +415,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenAuditDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnGuestCategory.Click
+    Private Sub btnGuestCategory_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGuestCategory.Click
 
         Try
             HandleReportClick(sender, e)
@@ -429,7 +429,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenNotesDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdvanceGuestSearch.Click
+    Private Sub btnAdvanceGuestSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAdvanceGuestSearch.Click
 
         Try
             HandleReportClick(sender, e)
@@ -443,7 +443,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenRestrictedDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnContacMaster.Click
+    Private Sub btnContacMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnContacMaster.Click
 
         Try
             HandleReportClick(sender, e)
@@ -464,7 +464,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ShowOrFocusPanel(ByVal sender As Object, ByVal e As EventArgs) Handles btnContactCategory.Click
+    Private Sub btnContactCategory_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnContactCategory.Click
 
         Try
             HandleReportClick(sender, e)
@@ -483,7 +483,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub RefreshLedger(ByVal sender As Object, ByVal e As EventArgs) Handles btnLostAndFound.Click
+    Private Sub btnLostAndFound_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnLostAndFound.Click
 
         Try
             HandleReportClick(sender, e)
@@ -499,7 +499,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenTransferDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnGuestMessage.Click
+    Private Sub btnGuestMessage_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnGuestMessage.Click
 
         Try
             HandleReportClick(sender, e)
@@ -513,7 +513,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenDialogAndRefresh(ByVal sender As Object, ByVal e As EventArgs) Handles btnUndoTransaction.Click
+    Private Sub btnUndoTransaction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUndoTransaction.Click
 
         ' There is no Try block here, so any exception from the dialog or the refresh goes to the
         ' caller. The view is refreshed after the undo dialog closes.
@@ -526,7 +526,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenAdjustDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnRedoTransaction.Click
+    Private Sub btnRedoTransaction_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRedoTransaction.Click
 
         ' There is no Try block here, so any exception from the dialog or the refresh goes to the
         ' caller. The view is refreshed after the redo dialog closes.
@@ -553,7 +553,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenRestrictedReport(ByVal sender As Object, ByVal e As EventArgs) Handles btnAccountReceivable.Click
+    Private Sub btnAccountReceivable_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAccountReceivable.Click
 
         Dim strProgramName As String
         Try
@@ -633,7 +633,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenPriceDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnHouseKeepingReport.Click
+    Private Sub btnHouseKeepingReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnHouseKeepingReport.Click
 
         Try
             HandleReportClick(sender, e)
@@ -648,7 +648,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenOptionsDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnHouseKeepingTask.Click
+    Private Sub btnHouseKeepingTask_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnHouseKeepingTask.Click
 
         Try
             HandleReportClick(sender, e)
@@ -663,7 +663,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenFilterDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnHouseKeepingGroup.Click
+    Private Sub btnHouseKeepingGroup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnHouseKeepingGroup.Click
 
         Try
             HandleReportClick(sender, e)
@@ -677,7 +677,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenTaxDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitTurnDownReport.Click
+    Private Sub btnUnitTurnDownReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitTurnDownReport.Click
 
         Try
             HandleReportClick(sender, e)
@@ -691,7 +691,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenGuestDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnSpecialRequestReport.Click
+    Private Sub btnSpecialRequestReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnSpecialRequestReport.Click
 
         Try
             HandleReportClick(sender, e)
@@ -705,7 +705,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ReloadUnitsSelection(ByVal sender As Object, ByVal e As EventArgs) Handles btnDailyReport.Click
+    Private Sub btnDailyReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDailyReport.Click
 
         Try
             HandleReportClick(sender, e)
@@ -720,7 +720,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OpenHistoryDialog(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitPlanTypeReport.Click
+    Private Sub btnUnitPlanTypeReport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnitPlanTypeReport.Click
 
         Try
             HandleReportClick(sender, e)
