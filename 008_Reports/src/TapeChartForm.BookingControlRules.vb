@@ -97,7 +97,7 @@ Partial Public Class TapeChartForm
 		End Try
 	End Sub
 
-	Private Sub CloseRuleView(ByVal e As Object, ByVal as1 As System.EventArgs) Handles btnBCRBulkOperation.Click
+	Private Sub btnBCRBulkOperation_Click(ByVal e As Object, ByVal as1 As System.EventArgs) Handles btnBCRBulkOperation.Click
 		Try
 		Catch ex As Exception
 			AppState.HandleError(Me._errorPrefix & "btnBCRBulkOperation_Click: ", ex.Message, "")
@@ -191,7 +191,7 @@ Partial Public Class TapeChartForm
 				Me.ApplyFloorSelection(e, as1)
 				Me.RefreshCountLabels()
 			ElseIf AppState.ConfigValue102 = 3 Then
-				Me.OnStayChanged(Me._flexGrid, as1)
+				Me.lnkOpenUnit_LinkClicked(Me._flexGrid, as1)
 			End If
 		Catch ex As Exception
 			AppState.HandleError(Me._errorPrefix & "tknCOD_Click: ", ex.Message, "")

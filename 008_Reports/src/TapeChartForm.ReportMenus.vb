@@ -407,7 +407,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub cboRateType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboRatePlanType.SelectedIndexChanged
+    Private Sub cboRatePlanType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboRatePlanType.SelectedIndexChanged
         Try
             ' This skips refreshes while the form is still initializing or the screen is loading,
             ' so filling the combo does not redraw the grid.

@@ -328,29 +328,29 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ShowPrimaryDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFolioNotice.Click
+    Private Sub btnFolioNotice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFolioNotice.Click
         My.Forms.FolioNoticeForm.ShowDialog()
         My.Forms.FolioNoticeForm = Nothing
     End Sub
 
-    Private Sub ShowSecondaryDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailySheet.Click
+    Private Sub mnuDailySheet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDailySheet.Click
         My.Forms.DailySheetForm.ShowDialog()
         My.Forms.DailySheetForm = Nothing
     End Sub
 
-    Private Sub ApplyFirstOption(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCRSInventory.Click
+    Private Sub mnuCRSInventory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCRSInventory.Click
         If AppState.IsCrsLicensed = False Then Exit Sub
         My.Forms.CrsInterfaceForm.OpenSection(StringTable.GetString2(184348))
         My.Forms.CrsInterfaceForm = Nothing
     End Sub
 
-    Private Sub ApplySecondOption(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCRSRates.Click
+    Private Sub mnuCRSRates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCRSRates.Click
         If AppState.IsCrsLicensed = False Then Exit Sub
         My.Forms.CrsInterfaceForm.OpenSection(StringTable.GetString2(184352))
         My.Forms.CrsInterfaceForm = Nothing
     End Sub
 
-    Private Sub ShowThirdDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlySheet.Click
+    Private Sub mnuMonthlySheet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthlySheet.Click
         My.Forms.MonthlySheetForm.ShowDialog()
         My.Forms.MonthlySheetForm = Nothing
     End Sub

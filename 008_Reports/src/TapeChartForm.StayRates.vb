@@ -108,7 +108,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OnStayChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnkOpenUnit.LinkClicked, lnkOpenUnitData.LinkClicked
+    Private Sub lnkOpenUnit_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnkOpenUnit.LinkClicked, lnkOpenUnitData.LinkClicked
         Try
             ValidateAndCommitCell(sender, e)
         Catch ex As Exception
@@ -116,7 +116,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnSaveRateClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkAmountPaid.LinkClicked
+    Private Sub lnkAmountPaid_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkAmountPaid.LinkClicked
         Dim amountPaid As Double
         Dim message As String = ""
         Dim reason As String = ""
@@ -227,7 +227,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OnBookRateClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnkOtherCharges.LinkClicked
+    Private Sub lnkOtherCharges_LinkClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnkOtherCharges.LinkClicked
         Dim message As String = ""
         Dim reason As String = ""
         Dim cellTag, detailId As Integer
@@ -301,7 +301,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub OnPriceQuoteClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDiscount.LinkClicked
+    Private Sub lnkDiscount_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkDiscount.LinkClicked
         Dim message As String = ""
         Dim reason As String = ""
         Dim cellTag As Integer

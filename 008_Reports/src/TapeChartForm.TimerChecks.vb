@@ -172,7 +172,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub ForwardReminderTick(sender As Object, e As EventArgs) Handles chkShowRate.CheckedChanged
+    Private Sub chkShowRate_CheckedChanged(sender As Object, e As EventArgs) Handles chkShowRate.CheckedChanged
         RefreshRates(sender, e)
     End Sub
 

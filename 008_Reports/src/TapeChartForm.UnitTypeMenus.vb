@@ -363,7 +363,7 @@ Partial Public Class TapeChartForm
 
 #Region " Choose a Restricted Pane Filter Context Menu "
 
-    Private Sub OpenDetailsDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBusinessSourceCategory.Click
+    Private Sub btnBusinessSourceCategory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBusinessSourceCategory.Click
         Dim PF As BusinessSourceForm
         Try
             ' The report click runs first so that its work is done before the modal dialog opens.
