@@ -10,7 +10,7 @@ Partial Public Class TapeChartForm
 
 #Region " VI.0 Folio Module - Add Delete Reservations "
 
-    Private Sub SaveNewFolio(ByVal sender As System.Object, _
+    Private Sub kcmMakeUnitBlock_Click(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) Handles kcmMakeUnitBlock.Click
         Dim unitRec As UnitRecord
         Dim message As String = ""
@@ -172,7 +172,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub ReopenFolioSelection(ByVal sender As System.Object, _
+    Private Sub kcmCancelReservation_Click(ByVal sender As System.Object, _
                                      ByVal e As System.EventArgs) Handles kcmCancelReservation.Click
         Dim params As Dictionary(Of String, String)
         Dim sql As String = ""
@@ -556,7 +556,7 @@ Partial Public Class TapeChartForm
 
 #Region " VI.1 Output Module - Export List View "
 
-    Private Sub DisableFolioOptionOne(ByVal sender As System.Object, _
+    Private Sub kcmExportListView_Click(ByVal sender As System.Object, _
                                       ByVal e As System.EventArgs) Handles kcmExportListView.Click
         ' False means export only. The email handler passes True.
         SaveFloorStatusReport(False)
@@ -566,7 +566,7 @@ Partial Public Class TapeChartForm
 
 #Region " VI.2 Output Module - Email List View "
 
-    Private Sub EnableFolioOptionOne(ByVal sender As System.Object, _
+    Private Sub kcmEmailListView_Click(ByVal sender As System.Object, _
                                      ByVal e As System.EventArgs) Handles kcmEmailListView.Click
         SaveFloorStatusReport(True)
     End Sub
@@ -575,7 +575,7 @@ Partial Public Class TapeChartForm
 
 #Region " VI.3 Output Module - Export Tape Chart View "
 
-    Private Sub DisableFolioOptionTwo(ByVal sender As System.Object, _
+    Private Sub kcmExportTapChartView_Click(ByVal sender As System.Object, _
                                       ByVal e As System.EventArgs) Handles kcmExportTapChartView.Click
         ' False means export only. The email handler passes True.
         SaveScheduleReport(False)
@@ -585,7 +585,7 @@ Partial Public Class TapeChartForm
 
 #Region " VI.4 Output Module - Email Tape Chart View "
 
-    Private Sub EnableFolioOptionTwo(ByVal sender As System.Object, _
+    Private Sub kcmEmailTapChartView_Click(ByVal sender As System.Object, _
                                      ByVal e As System.EventArgs) Handles kcmEmailTapChartView.Click
         SaveScheduleReport(True)
     End Sub

@@ -205,7 +205,7 @@ Partial Public Class TapeChartForm
     ''' Exports a new grid copied from the visible one rather than the visible grid itself. Page 0
     ''' is dated by the inventory date, any other page by the From date.
     ''' </summary>
-    Private Sub BuildInventoryGrid _
+    Private Sub btnFlashInvExportToHTML_Click _
         (ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFlashInvExportToHTML.Click, btnExportToHtml.Click
 
         Dim grdFlashGrid As FlexCell.Grid
@@ -248,7 +248,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub BuildInventoryPreview _
+    Private Sub btnFlashInvExportToExcel_Click _
         (ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFlashInvExportToExcel.Click, btnExportToExcel.Click
 
         Dim grdFlashGrid As FlexCell.Grid
@@ -293,7 +293,7 @@ Partial Public Class TapeChartForm
     ''' PDF output passes True as the last CopyGridWithHeader argument where HTML, Excel and XML
     ''' pass False, and it also adds a subtitle.
     ''' </summary>
-    Private Sub PrintInventory _
+    Private Sub btnFlashInvExportToPDF_Click _
         (ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFlashInvExportToPDF.Click, btnExportToPDF.Click
         Dim grdFlashGrid As FlexCell.Grid
         Dim objExportList As ReportController
@@ -357,7 +357,7 @@ Partial Public Class TapeChartForm
     ''' Builds a timestamped PDF in the AppState.ExportFolder folder and hands it on for e-mail, so no
     ''' success box is shown.
     ''' </summary>
-    Private Sub SaveInventoryReport _
+    Private Sub btnEmailMeAvailabilitySummary_Click _
         (ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEmailMeAvailabilitySummary.Click, btnEmailMeUnitTypeInventory.Click
 
         Dim PDFFile As String = ""
@@ -518,7 +518,7 @@ Partial Public Class TapeChartForm
             With ReportGrid
                 ' Titles are appended to the grid's own collection and cleared in Finally, even on
                 ' failure. Without that clear, each e-mail of the on-screen grid passed in from
-                ' SaveInventoryReport would stack another header block onto the next report.
+                ' btnEmailMeAvailabilitySummary_Click would stack another header block onto the next report.
                 If bReportHeaders Then
                     'Add Header information for this report
                     .ReportTitles.Add(New FlexCell.ReportTitle(AppState.headerText1, New Font("Ariel", 14, FontStyle.Bold), HorizontalAlignment.Left, Color.Black, True, 0))

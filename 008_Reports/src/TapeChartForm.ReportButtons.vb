@@ -7,7 +7,7 @@ Imports ComponentFactory.Krypton.Ribbon
 Partial Public Class TapeChartForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
-    Private Sub OpenDialogAndClearState(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnUnitChangeReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnUnitChangeReport.Click
         Try
             HandleReportClick(sender, e)
@@ -21,7 +21,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub RunPluginOrOpenDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnGuestArrivalReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnGuestArrivalReport.Click
         Dim pluginType As System.Type
 
@@ -71,7 +71,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub RunSecondPluginOrOpenDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnGuestDepartureReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnGuestDepartureReport.Click
 
         Dim pluginType As System.Type
@@ -109,7 +109,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub ApplyRoomFilterAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnDailyRentalReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnDailyRentalReport.Click
         Try
             HandleReportClick(sender, e)
@@ -122,7 +122,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenDialogAndClearSelection(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnMonthlyReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnMonthlyReport.Click
         Try
             HandleReportClick(sender, e)
@@ -133,7 +133,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenStartupDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnMonthlyRentalReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnMonthlyRentalReport.Click
         Try
             My.Forms.GetMonthlyRentalReportForm().ShowDialog()
@@ -143,7 +143,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenDialogAndResetView(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnYearlyReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnYearlyReport.Click
         Try
             HandleReportClick(sender, e)
@@ -154,7 +154,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenPanelAndReset(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnYearlyRentalReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnYearlyRentalReport.Click
         Try
             My.Forms.GetYearlyRentalReportForm().ShowDialog()
@@ -164,7 +164,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenSummaryDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnGuestDataBase_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnGuestDataBase.Click
         Try
             HandleReportClick(sender, e)
@@ -175,7 +175,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenDetailDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuNetLock_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuNetLock.Click
         Try
             My.Forms.NetworkLocksForm.ShowDialog()
@@ -196,7 +196,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenDialogAndUpdateReminderTimer(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnReminder_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnReminder.Click
         Try
             HandleReportClick(sender, e)
@@ -218,7 +218,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub RefreshUnitsView(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnBusinessSourcePayment_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnBusinessSourcePayment.Click
         Try
             ShowLoginDialog()
@@ -227,7 +227,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenLedgerDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuRemainingGuestCheckOutReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuRemainingGuestCheckOutReport.Click
         Try
             My.Forms.GetRemainingGuestCheckOutReportForm().ShowDialog()
@@ -237,7 +237,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenRateDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnHouseKeepingUnitAssignment_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnHouseKeepingUnitAssignment.Click
         Try
             HandleReportClick(sender, e)
@@ -248,7 +248,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenBookingDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnAccountsPayable_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnAccountsPayable.Click
         Try
             HandleReportClick(sender, e)
@@ -259,7 +259,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenAccountDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuBlockUnitReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuBlockUnitReport.Click
         Try
             My.Forms.GetBlockUnitReportForm().ShowDialog()
@@ -269,7 +269,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub RefreshMainViewAndRoute(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuChangeDeskUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuChangeDeskUser.Click
         Try
             ' The network timer stays off for the whole user change. Only the Finally block calls
@@ -424,7 +424,7 @@ Partial Public Class TapeChartForm
         End If
     End Sub
 
-    Private Sub ApplyDisplayOption(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnRaltaVioUpdates_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnRaltaVioUpdates.Click
         If AppSettings.ShowParameters = True Then
             Exit Sub
@@ -442,7 +442,7 @@ Partial Public Class TapeChartForm
         System.Diagnostics.Process.Start(AppState.CompanyUrl)
     End Sub
 
-    Private Sub OpenReportDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnAbout.Click
         Try
             My.Forms.AboutForm.ShowDialog()
@@ -458,7 +458,7 @@ Partial Public Class TapeChartForm
         e.Cancel = True
     End Sub
 
-    Private Sub OpenSettingsDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuCreditCardActivityReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuCreditCardActivityReport.Click
         Try
             My.Forms.GetCreditCardActivityReportForm().ShowDialog()
@@ -468,7 +468,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenAuditDialog2(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnMohelRabbi_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnMohelRabbi.Click
         Try
             My.Forms.GetMohelRabbiForm().ShowDialog()
@@ -478,7 +478,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub OpenCashDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub btnMohelRabbiReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles btnMohelRabbiReport.Click
 
         My.Forms.GetMohelRabbiReportForm().ShowDialog()
@@ -486,7 +486,7 @@ Partial Public Class TapeChartForm
 
     End Sub
 
-    Private Sub EnableAndCloseDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuCashiersReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuCashiersReport.Click
         Try
             ' The cashiers report is started with ShowCashiersReport(True) rather than ShowDialog.
@@ -498,7 +498,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub RunSecondaryPluginOrOpenDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuGuestClassificationReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuGuestClassificationReport.Click
         Dim pluginType As System.Type
         Dim pluginInstance As Object
@@ -531,7 +531,7 @@ Partial Public Class TapeChartForm
         End Try
     End Sub
 
-    Private Sub LaunchTaskRunner(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuMonthlyTaxDetailReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuMonthlyTaxDetailReport.Click
 
         Dim report As ReportForm5
@@ -554,7 +554,7 @@ Partial Public Class TapeChartForm
         btnTechnicalSupport_Click(sender, e)
     End Sub
 
-    Private Sub OpenPreferencesDialog(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub mnuUnitsSoldReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles mnuUnitsSoldReport.Click
         Try
             My.Forms.GetUnitsSoldReportForm().ShowDialog()
