@@ -140,7 +140,7 @@ Public Class PaymentTests
             ' The payments grid takes its size from resources under hidden names; at its default
             ' width the grid's last column would get a negative width.
             Reports.My.MyProject.Forms.PaymentEntryForm3.dgAmtPaid.Width = 1000
-            WithDialog(Of PaymentEntryForm3)(Sub() Press(booking, "OnApplyBookingClick", booking.lnkAmountPaid), Sub(f) f.Close())
+            WithDialog(Of PaymentEntryForm3)(Sub() Press(booking, "lnkAmountPaid_LinkClicked", booking.lnkAmountPaid), Sub(f) f.Close())
             Assert.Equal(Format(0, AppState.AmountFormat), booking.txtTotalAmtPaid.Text)
             Assert.Equal(Format(0, AppState.AmountFormat), booking.txtAuthorizePayment.Text)
         Finally
@@ -170,7 +170,7 @@ Public Class PaymentTests
         Try
             booking.FieldValues = New Dictionary(Of Integer, String) From {{216, "0"}}
             booking.txtTotalOtherChargesAmt.Text = "55"
-            WithDialog(Of OtherChargesForm)(Sub() Press(booking, "OnSubmitClick", booking.lnkOtherCharges), Sub(f) f.Close())
+            WithDialog(Of OtherChargesForm)(Sub() Press(booking, "lnkOtherCharges_LinkClicked", booking.lnkOtherCharges), Sub(f) f.Close())
             Assert.Equal(Format(0, AppState.AmountFormat), booking.txtTotalOtherChargesAmt.Text)
         Finally
             Reports.My.MyProject.Forms.ReservationForm = Nothing

@@ -76,7 +76,7 @@ Partial Public Class ReservationForm
             ' check-in goes on only if a payment was entered there.
             If AppState.IsRunning = True And Val(txtTotalAmtPaid.Text) = 0 And Val(txtTotalAmt.Text) > 0 And _hasDeposit = False Then
                 If zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(213456), AppState.AppTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
-                    OnApplyBookingClick(sender, e)
+                    lnkAmountPaid_LinkClicked(sender, e)
                     If Val(txtTotalAmtPaid.Text) = 0 Then
                         Exit Sub
                     End If

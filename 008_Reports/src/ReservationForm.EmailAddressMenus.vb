@@ -269,7 +269,7 @@ Partial Public Class ReservationForm
             AppState.HandleError(_errorPrefix & ResourceStrings.StringTable.GetString(213420), ex.Message, BuildBookingStateKey() & ResourceStrings.StringTable.GetString(213424) & CStr(Erl()))
         End Try
     End Sub
-    Private Sub OnApplyBookingClick(ByVal sender As Object, ByVal e As EventArgs) _
+    Private Sub lnkAmountPaid_LinkClicked(ByVal sender As Object, ByVal e As EventArgs) _
         Handles lnkAmountPaid.LinkClicked
 
         Try
@@ -377,7 +377,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnSubmitClick _
+    Private Sub lnkOtherCharges_LinkClicked _
         (ByVal sender As Object, ByVal e As EventArgs) Handles lnkOtherCharges.LinkClicked
         Try
             ' The reservation type is saved only when the form has not finished loading.
