@@ -449,7 +449,7 @@ Partial Public Class ReservationForm
         End Try
     End Sub
 
-    Private Sub OnStayDatesChanged2(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpInTime.ValueChanged
+    Private Sub dtpInTime_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpInTime.ValueChanged
         Try
             ' The housekeeping limit is reloaded on every check-in time change after load. The
             ' checkout and early check-in amount are recomputed only in hourly mode.

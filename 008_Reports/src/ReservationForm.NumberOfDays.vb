@@ -11,7 +11,7 @@ Partial Public Class ReservationForm
     ''' while _isLoaded is False stop at the guard below. The step-backs by nduNoOfDays.Increment
     ''' leave _isLoaded True, so the handler runs again for the smaller count.
     ''' </summary>
-    Private Sub RecalculateStay2(ByVal sender As Object, ByVal e As System.EventArgs) Handles nduNoOfDays.ValueChanged
+    Private Sub nduNoOfDays_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nduNoOfDays.ValueChanged
 
         Dim vMUDateOut As DateTime
         Dim vCheckingPlanId As Integer
