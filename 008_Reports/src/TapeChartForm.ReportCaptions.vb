@@ -447,7 +447,7 @@ Partial Public Class TapeChartForm
             AppState.HandleError(_errorPrefix & MessageCatalog.ST(ASISTMSG.gmiMsgMnuFlashViewClickError), ex.Message, "")
         End Try
     End Sub
-    Private Sub OnGridKeyDown2(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnGridKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         Dim objEventArgs As System.Windows.Forms.MouseEventArgs
         If e.KeyCode = Windows.Forms.Keys.Apps Then
             ' The Apps (context menu) key is turned into a right-click at the active cell, so

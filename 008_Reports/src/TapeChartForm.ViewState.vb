@@ -359,7 +359,7 @@ Partial Public Class TapeChartForm
         Try
             AddHandler grid.MouseMove, AddressOf ShowCellTooltip
             AddHandler grid.MouseDown, AddressOf ConfigureContextMenu
-            AddHandler grid.KeyDown, AddressOf OnGridKeyDown2
+            AddHandler grid.KeyDown, AddressOf OnGridKeyDown
             AddHandler grid.DoubleClick, AddressOf ValidateAndCommitCell
             AddHandler grid.Click, AddressOf RefreshCellDetails
             AddHandler grid.OwnerDrawCell, AddressOf PaintCell
