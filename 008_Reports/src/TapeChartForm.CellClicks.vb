@@ -8,7 +8,7 @@ Partial Public Class TapeChartForm
 #End Region
 
 #Region "Choose Data"
-    Private Sub OnCellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub OnCellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
         'When click on empty row then return
         If e.RowIndex = -1 Then Exit Sub
 
@@ -128,7 +128,7 @@ Partial Public Class TapeChartForm
             Next
         End If
     End Sub
-    Private Sub OnCellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub OnColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
 
         Try
             ' Column 0 is never recorded; column 1 is skipped when any of the four flags below is

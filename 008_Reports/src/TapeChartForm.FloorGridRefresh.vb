@@ -477,8 +477,8 @@ Partial Public Class TapeChartForm
     ''' </summary>
     Public Sub SubscribeGridEvents(ByVal _sender As DataGridView)
         Try
-            AddHandler _sender.CellDoubleClick, AddressOf OnCellContentClick
-            AddHandler _sender.ColumnHeaderMouseClick, AddressOf OnCellMouseDown
+            AddHandler _sender.CellDoubleClick, AddressOf OnCellDoubleClick
+            AddHandler _sender.ColumnHeaderMouseClick, AddressOf OnColumnHeaderMouseClick
             AddHandler _sender.ColumnWidthChanged, AddressOf SaveColumnSettings
             AddHandler _sender.Sorted, AddressOf RefreshColumnNumbers
         Catch ex As Exception

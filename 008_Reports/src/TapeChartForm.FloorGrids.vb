@@ -34,7 +34,7 @@ Partial Public Class TapeChartForm
 16:             SubscribeInputEvents(roomGrid)
 17:             AddHandler roomGrid.SelectionChanged, AddressOf RefreshStatusColors
 18:             SubscribeGridEvents(roomGrid)
-19:             AddHandler roomGrid.ColumnHeaderMouseClick, AddressOf OnCellMouseDown
+19:             AddHandler roomGrid.ColumnHeaderMouseClick, AddressOf OnColumnHeaderMouseClick
 20:             tabFloor.Pages.Item(iCount).Controls.Add(roomGrid)
 
 21:             _flexGrid = New Grid
