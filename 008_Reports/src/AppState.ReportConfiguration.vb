@@ -447,7 +447,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226512))
                             FirstIndex = rdLoadINI(StringTable.GetString2(226516))
                         Case UCase(StringTable.GetString2(226520))
-                            LastIndex = rdLoadINI(StringTable.GetString2(226524))
+                            CheckInMailFolio = rdLoadINI(StringTable.GetString2(226524))
                         Case UCase(StringTable.GetString2(226528))
                             SelectionStart = rdLoadINI(StringTable.GetString2(226532))
                         Case UCase(StringTable.GetString2(226536))

@@ -192,7 +192,7 @@ Partial Module AppState
     Public ReservationCancelCcAddress As String
     Public IsPageBreak As Boolean = False
     Public FirstIndex As Integer = 0
-    Public LastIndex As Integer = -1
+    Public CheckInMailFolio As Integer = -1
     Public SelectionStart As Integer = 0
     Public SelectionEnd As Integer = -1
     Public MailOnReservationAdd As Integer = 0

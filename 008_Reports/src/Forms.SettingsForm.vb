@@ -245,11 +245,11 @@ Partial Public Class SettingsForm
                         AppState.IsRangeValidated = False
                     End If
 
-                    ' LastIndex takes the combo index whatever the check button state is.
+                    ' CheckInMailFolio takes the combo index whatever the check button state is.
                     ' FirstIndex tells whether it applies. The store holds 0 instead when
                     ' unchecked.
                     AppState.FirstIndex = IIf(Me.chkbtnMailCheckIn.Checked = True, 1, 0)
-                    AppState.LastIndex = Me.cboFolio_MailCheckIn.SelectedIndex
+                    AppState.CheckInMailFolio = Me.cboFolio_MailCheckIn.SelectedIndex
 
 
                     .SetSchemaValue(StringTable.GetString2(201940), IIf(Me.chkDisplayDeletedCardPayment.Checked = True, 1, 0))

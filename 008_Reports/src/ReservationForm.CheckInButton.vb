@@ -361,7 +361,7 @@ Partial Public Class ReservationForm
                         _primaryRateId = _bookingService.CompanyId
                         ApplyRentalCharges(_isInitialized)
                         If AppState.FirstIndex = 1 Then
-                            SendReservationEmail(AppState.LastIndex, False)
+                            SendReservationEmail(AppState.CheckInMailFolio, False)
 
                         End If
                     Else
@@ -526,7 +526,7 @@ Partial Public Class ReservationForm
                     _primaryRateId = _bookingService.CompanyId
                     ApplyRentalCharges(_isInitialized)
                     If AppState.FirstIndex = 1 Then
-                        SendReservationEmail(AppState.LastIndex, False)
+                        SendReservationEmail(AppState.CheckInMailFolio, False)
                     End If
                     ' After success the control tags are captured, and the member and mail flags
                     ' are reset.

@@ -163,7 +163,7 @@ Partial Public Class SettingsForm
             ' and the first folio is shown.
             If AppState.FirstIndex = 1 Then
                 chkbtnMailCheckIn.Checked = True
-                cboFolio_MailCheckIn.SelectedIndex = AppState.LastIndex
+                cboFolio_MailCheckIn.SelectedIndex = AppState.CheckInMailFolio
             Else
                 chkbtnMailCheckIn.Checked = False
                 cboFolio_MailCheckIn.SelectedIndex = 0
