@@ -449,7 +449,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226520))
                             CheckInMailFolio = rdLoadINI(StringTable.GetString2(226524))
                         Case UCase(StringTable.GetString2(226528))
-                            SelectionStart = rdLoadINI(StringTable.GetString2(226532))
+                            PrintOnReservationAdd = rdLoadINI(StringTable.GetString2(226532))
                         Case UCase(StringTable.GetString2(226536))
                             SelectionEnd = rdLoadINI(StringTable.GetString2(226540))
                         Case UCase(StringTable.GetString2(226544))

@@ -193,7 +193,7 @@ Partial Module AppState
     Public IsPageBreak As Boolean = False
     Public FirstIndex As Integer = 0
     Public CheckInMailFolio As Integer = -1
-    Public SelectionStart As Integer = 0
+    Public PrintOnReservationAdd As Integer = 0
     Public SelectionEnd As Integer = -1
     Public MailOnReservationAdd As Integer = 0
     Public ReservationMailFolio As Integer = -1

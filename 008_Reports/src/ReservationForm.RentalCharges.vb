@@ -61,10 +61,10 @@ Partial Class ReservationForm
 				End If
 				Exit Sub
 			End If
-			' Exits even when SelectionStart or SelectionEnd match no case, so the tertiary path
+			' Exits even when PrintOnReservationAdd or SelectionEnd match no case, so the tertiary path
 			' never runs while a reservation id is set.
 			If _reservationId > 0 Then
-				Select Case AppState.SelectionStart
+				Select Case AppState.PrintOnReservationAdd
 					Case 1
 						Select Case AppState.SelectionEnd
 							Case 0
