@@ -451,7 +451,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226528))
                             PrintOnReservationAdd = rdLoadINI(StringTable.GetString2(226532))
                         Case UCase(StringTable.GetString2(226536))
-                            SelectionEnd = rdLoadINI(StringTable.GetString2(226540))
+                            ReservationPrintFolio = rdLoadINI(StringTable.GetString2(226540))
                         Case UCase(StringTable.GetString2(226544))
                             WarningDays = rdLoadINI(StringTable.GetString2(226548))
                         Case UCase(StringTable.GetString2(226552))

@@ -194,7 +194,7 @@ Partial Module AppState
     Public FirstIndex As Integer = 0
     Public CheckInMailFolio As Integer = -1
     Public PrintOnReservationAdd As Integer = 0
-    Public SelectionEnd As Integer = -1
+    Public ReservationPrintFolio As Integer = -1
     Public MailOnReservationAdd As Integer = 0
     Public ReservationMailFolio As Integer = -1
     Public WorkingYear As Integer

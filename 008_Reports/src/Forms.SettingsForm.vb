@@ -268,7 +268,7 @@ Partial Public Class SettingsForm
                     .SetSchemaValue(StringTable.GetString2(201964), Me.nduReservation.Value)
                     AppState.WarningDays = Val(nduReservation.Value)
                     AppState.PrintOnReservationAdd = IIf(Me.chkbtnReservationAdd.Checked = True, 1, 0)
-                    AppState.SelectionEnd = cboFolio_ReservationAdd.SelectedIndex
+                    AppState.ReservationPrintFolio = cboFolio_ReservationAdd.SelectedIndex
                     ' EndIndex is set again by the booking print block below under the same
                     ' condition, so the later assignment is the one that remains.
                     If chkbtnBookingMailAdd.Checked = True Then

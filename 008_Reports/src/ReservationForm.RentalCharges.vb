@@ -61,12 +61,12 @@ Partial Class ReservationForm
 				End If
 				Exit Sub
 			End If
-			' Exits even when PrintOnReservationAdd or SelectionEnd match no case, so the tertiary path
+			' Exits even when PrintOnReservationAdd or ReservationPrintFolio match no case, so the tertiary path
 			' never runs while a reservation id is set.
 			If _reservationId > 0 Then
 				Select Case AppState.PrintOnReservationAdd
 					Case 1
-						Select Case AppState.SelectionEnd
+						Select Case AppState.ReservationPrintFolio
 							Case 0
 								_dataAccess.InvokeExternalSecondary(0, _reservationId, 0, True, False, AppState.WarningDays)
 							Case 1

@@ -172,7 +172,7 @@ Partial Public Class SettingsForm
 
             If .GetSchemaValue(Resources2.StringTable.GetString2(201640)) = 1 Then
                 chkbtnReservationAdd.Checked = True
-                cboFolio_ReservationAdd.SelectedIndex = AppState.SelectionEnd
+                cboFolio_ReservationAdd.SelectedIndex = AppState.ReservationPrintFolio
             Else
                 chkbtnReservationAdd.Checked = False
                 cboFolio_ReservationAdd.SelectedIndex = 0
