@@ -544,7 +544,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226848))
                             RowIndex = rdLoadINI(StringTable.GetString2(226852))
                         Case UCase(StringTable.GetString2(226856))
-                            PreviousIndex = rdLoadINI(StringTable.GetString2(226860))
+                            BookingPrintFolio = rdLoadINI(StringTable.GetString2(226860))
                         Case UCase(StringTable.GetString2(226864))
                             BookingCopies = rdLoadINI(StringTable.GetString2(226868))
                         Case UCase(StringTable.GetString2(226872))

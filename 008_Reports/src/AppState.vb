@@ -181,7 +181,7 @@ Partial Module AppState
     Public ShowBusinessSource As Integer
     Public BookingCopies As Integer
     Public CurrentIndex As Integer = 0
-    Public PreviousIndex As Integer = -1
+    Public BookingPrintFolio As Integer = -1
     Public SelectedIndex As Integer
     Public StartIndex As Integer = 0
     Public EndIndex As Integer = -1

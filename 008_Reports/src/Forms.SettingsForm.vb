@@ -320,7 +320,7 @@ Partial Public Class SettingsForm
                     .SetSchemaValue(StringTable.GetString2(202024), Me.nudBooking.Value)
                     AppState.BookingCopies = Val(nudBooking.Value)
                     AppState.RowIndex = IIf(Me.chkbtnBookingPrintAdd.Checked = True, 1, 0)
-                    AppState.PreviousIndex = cboFolio_BookingPrintAdd.SelectedIndex
+                    AppState.BookingPrintFolio = cboFolio_BookingPrintAdd.SelectedIndex
 
                     If chkbtnBookingMailAdd.Checked = True Then
                         .SetSchemaValue(StringTable.GetString2(202028), 1)

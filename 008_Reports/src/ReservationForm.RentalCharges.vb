@@ -98,7 +98,7 @@ Partial Class ReservationForm
 			' Needs a nonzero RowIndex as well as a positive tertiary id; otherwise nothing is
 			' calculated.
 			If _tertiaryRateId > 0 AndAlso AppState.RowIndex <> 0 Then
-				Select Case AppState.PreviousIndex
+				Select Case AppState.BookingPrintFolio
 					Case 0
 						_dataAccess.InvokeExternalSecondary(0, 0, _tertiaryRateId, True, False, AppState.BookingCopies)
 					Case 1

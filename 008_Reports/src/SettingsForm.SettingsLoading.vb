@@ -202,7 +202,7 @@ Partial Public Class SettingsForm
 
             If .GetSchemaValue(Resources2.StringTable.GetString2(201648)) = 1 Then
                 chkbtnBookingPrintAdd.Checked = True
-                cboFolio_BookingPrintAdd.SelectedIndex = AppState.PreviousIndex
+                cboFolio_BookingPrintAdd.SelectedIndex = AppState.BookingPrintFolio
             Else
                 chkbtnBookingPrintAdd.Checked = False
                 cboFolio_BookingPrintAdd.SelectedIndex = 0
