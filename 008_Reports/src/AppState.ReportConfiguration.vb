@@ -548,7 +548,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226864))
                             BookingCopies = rdLoadINI(StringTable.GetString2(226868))
                         Case UCase(StringTable.GetString2(226872))
-                            StartIndex = rdLoadINI(StringTable.GetString2(226876))
+                            MailOnBookingAdd = rdLoadINI(StringTable.GetString2(226876))
                         Case UCase(StringTable.GetString2(226880))
                             EndIndex = rdLoadINI(StringTable.GetString2(226884))
                         Case UCase(StringTable.GetString2(226888))

@@ -183,7 +183,7 @@ Partial Module AppState
     Public CurrentIndex As Integer = 0
     Public BookingPrintFolio As Integer = -1
     Public SelectedIndex As Integer
-    Public StartIndex As Integer = 0
+    Public MailOnBookingAdd As Integer = 0
     Public EndIndex As Integer = -1
     Public RowIndex As Integer = 0
     Public RowCount As Integer

@@ -334,7 +334,7 @@ Partial Public Class SettingsForm
                         AppState.EndIndex = -1
                     End If
                     AppState.SelectedIndex = chkConfirmationBookingLetter.CheckState
-                    AppState.StartIndex = IIf(Me.chkbtnBookingMailAdd.Checked = True, 1, 0)
+                    AppState.MailOnBookingAdd = IIf(Me.chkbtnBookingMailAdd.Checked = True, 1, 0)
                     .SetSchemaValue(StringTable.GetString2(202044), chkCancelBookingLetter.CheckState)
                     AppState.RowCount = chkCancelBookingLetter.CheckState
                     .SetSchemaValue(StringTable.GetString2(202048), chkCancelResLetter.CheckState)

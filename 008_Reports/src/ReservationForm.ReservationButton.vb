@@ -419,7 +419,7 @@ Partial Public Class ReservationForm
                                 My.Forms.GetPlanningForm().LoadBooking(_tertiaryRateId)
                             End If
 
-                            If AppState.StartIndex = 1 Or AppState.SelectedIndex = 1 Then
+                            If AppState.MailOnBookingAdd = 1 Or AppState.SelectedIndex = 1 Then
                                 SendReservationEmail(AppState.EndIndex, CBool(IIf(AppState.SelectedIndex = 1, True, False)))
                             End If
 

@@ -210,7 +210,7 @@ Partial Public Class SettingsForm
             nudBooking.Value = .GetSchemaValue(Resources2.StringTable.GetString2(201652))
             ' As with reservations, a stored 0 becomes 1 booking copy.
             If Trim(nudBooking.Value) = 0 Then nudBooking.Value = 1
-            If AppState.StartIndex = 1 Then
+            If AppState.MailOnBookingAdd = 1 Then
                 chkbtnBookingMailAdd.Checked = True
                 ' A stored -1 is shown as the first folio.
                 cboFolio_BookingMailAdd.SelectedIndex = IIf(AppState.EndIndex = -1, 0, AppState.EndIndex)
