@@ -550,7 +550,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226872))
                             MailOnBookingAdd = rdLoadINI(StringTable.GetString2(226876))
                         Case UCase(StringTable.GetString2(226880))
-                            EndIndex = rdLoadINI(StringTable.GetString2(226884))
+                            BookingMailFolio = rdLoadINI(StringTable.GetString2(226884))
                         Case UCase(StringTable.GetString2(226888))
                             SelectedIndex = rdLoadINI(StringTable.GetString2(226892))
                         Case UCase(StringTable.GetString2(226896))

@@ -184,7 +184,7 @@ Partial Module AppState
     Public BookingPrintFolio As Integer = -1
     Public SelectedIndex As Integer
     Public MailOnBookingAdd As Integer = 0
-    Public EndIndex As Integer = -1
+    Public BookingMailFolio As Integer = -1
     Public RowIndex As Integer = 0
     Public RowCount As Integer
     Public PageSize As Integer

@@ -269,16 +269,16 @@ Partial Public Class SettingsForm
                     AppState.WarningDays = Val(nduReservation.Value)
                     AppState.PrintOnReservationAdd = IIf(Me.chkbtnReservationAdd.Checked = True, 1, 0)
                     AppState.ReservationPrintFolio = cboFolio_ReservationAdd.SelectedIndex
-                    ' EndIndex is set again by the booking print block below under the same
+                    ' BookingMailFolio is set again by the booking print block below under the same
                     ' condition, so the later assignment is the one that remains.
                     If chkbtnBookingMailAdd.Checked = True Then
                         .SetSchemaValue(StringTable.GetString2(201968), 1)
-                        AppState.EndIndex = cboFolio_BookingMailAdd.SelectedIndex
+                        AppState.BookingMailFolio = cboFolio_BookingMailAdd.SelectedIndex
                     Else
                         .SetSchemaValue(StringTable.GetString2(201972), 0)
                         ' -1 marks the booking mail template as off. Index 0 would be a real
                         ' selection.
-                        AppState.EndIndex = -1
+                        AppState.BookingMailFolio = -1
                     End If
 
                     If chkbtnReservationMailAdd.Checked = True Then
@@ -325,13 +325,13 @@ Partial Public Class SettingsForm
                     If chkbtnBookingMailAdd.Checked = True Then
                         .SetSchemaValue(StringTable.GetString2(202028), 1)
                         ThemeOptions.SetSchemaValue(StringTable.GetString2(202032), Me.cboFolio_BookingMailAdd.SelectedIndex)
-                        AppState.EndIndex = cboFolio_BookingMailAdd.SelectedIndex
+                        AppState.BookingMailFolio = cboFolio_BookingMailAdd.SelectedIndex
                     Else
                         .SetSchemaValue(StringTable.GetString2(202036), 0)
                         ' Unlike the other unchecked template branches, this one stores -1 rather
                         ' than 0.
                         .SetSchemaValue(StringTable.GetString2(202040), -1)
-                        AppState.EndIndex = -1
+                        AppState.BookingMailFolio = -1
                     End If
                     AppState.SelectedIndex = chkConfirmationBookingLetter.CheckState
                     AppState.MailOnBookingAdd = IIf(Me.chkbtnBookingMailAdd.Checked = True, 1, 0)

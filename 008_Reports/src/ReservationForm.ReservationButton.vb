@@ -420,7 +420,7 @@ Partial Public Class ReservationForm
                             End If
 
                             If AppState.MailOnBookingAdd = 1 Or AppState.SelectedIndex = 1 Then
-                                SendReservationEmail(AppState.EndIndex, CBool(IIf(AppState.SelectedIndex = 1, True, False)))
+                                SendReservationEmail(AppState.BookingMailFolio, CBool(IIf(AppState.SelectedIndex = 1, True, False)))
                             End If
 
                             ApplyRentalCharges(False)

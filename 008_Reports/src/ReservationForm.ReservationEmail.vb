@@ -424,10 +424,10 @@ Partial Public Class ReservationForm
                         End With
                     End If
                     If bPrint = True Then
-                        ' The land summary checks AppState.EndIndex where the condo summary checks
+                        ' The land summary checks AppState.BookingMailFolio where the condo summary checks
                         ' AppState.ReservationMailFolio. The retry and the silent return work the same
                         ' way.
-                        If sTODsip.Trim = "" And AppState.EndIndex < 0 Then
+                        If sTODsip.Trim = "" And AppState.BookingMailFolio < 0 Then
                             TryResolveEmail(sTODsip, 0)
                             If sTODsip.Trim = "" Then
                                 Exit Sub

@@ -213,7 +213,7 @@ Partial Public Class SettingsForm
             If AppState.MailOnBookingAdd = 1 Then
                 chkbtnBookingMailAdd.Checked = True
                 ' A stored -1 is shown as the first folio.
-                cboFolio_BookingMailAdd.SelectedIndex = IIf(AppState.EndIndex = -1, 0, AppState.EndIndex)
+                cboFolio_BookingMailAdd.SelectedIndex = IIf(AppState.BookingMailFolio = -1, 0, AppState.BookingMailFolio)
             Else
                 chkbtnBookingMailAdd.Checked = False
                 cboFolio_BookingMailAdd.SelectedIndex = 0
