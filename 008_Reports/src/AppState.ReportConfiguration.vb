@@ -552,7 +552,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226880))
                             BookingMailFolio = rdLoadINI(StringTable.GetString2(226884))
                         Case UCase(StringTable.GetString2(226888))
-                            SelectedIndex = rdLoadINI(StringTable.GetString2(226892))
+                            ConfirmationBookingLetter = rdLoadINI(StringTable.GetString2(226892))
                         Case UCase(StringTable.GetString2(226896))
                             RowCount = rdLoadINI(StringTable.GetString2(226900))
                         Case UCase(StringTable.GetString2(226904))

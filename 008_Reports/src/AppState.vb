@@ -182,7 +182,7 @@ Partial Module AppState
     Public BookingCopies As Integer
     Public CurrentIndex As Integer = 0
     Public BookingPrintFolio As Integer = -1
-    Public SelectedIndex As Integer
+    Public ConfirmationBookingLetter As Integer
     Public MailOnBookingAdd As Integer = 0
     Public BookingMailFolio As Integer = -1
     Public RowIndex As Integer = 0

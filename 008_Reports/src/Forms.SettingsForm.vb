@@ -333,7 +333,7 @@ Partial Public Class SettingsForm
                         .SetSchemaValue(StringTable.GetString2(202040), -1)
                         AppState.BookingMailFolio = -1
                     End If
-                    AppState.SelectedIndex = chkConfirmationBookingLetter.CheckState
+                    AppState.ConfirmationBookingLetter = chkConfirmationBookingLetter.CheckState
                     AppState.MailOnBookingAdd = IIf(Me.chkbtnBookingMailAdd.Checked = True, 1, 0)
                     .SetSchemaValue(StringTable.GetString2(202044), chkCancelBookingLetter.CheckState)
                     AppState.RowCount = chkCancelBookingLetter.CheckState

@@ -419,8 +419,8 @@ Partial Public Class ReservationForm
                                 My.Forms.GetPlanningForm().LoadBooking(_tertiaryRateId)
                             End If
 
-                            If AppState.MailOnBookingAdd = 1 Or AppState.SelectedIndex = 1 Then
-                                SendReservationEmail(AppState.BookingMailFolio, CBool(IIf(AppState.SelectedIndex = 1, True, False)))
+                            If AppState.MailOnBookingAdd = 1 Or AppState.ConfirmationBookingLetter = 1 Then
+                                SendReservationEmail(AppState.BookingMailFolio, CBool(IIf(AppState.ConfirmationBookingLetter = 1, True, False)))
                             End If
 
                             ApplyRentalCharges(False)

@@ -219,7 +219,7 @@ Partial Public Class SettingsForm
                 cboFolio_BookingMailAdd.SelectedIndex = 0
             End If
 
-            chkConfirmationBookingLetter.CheckState = AppState.SelectedIndex
+            chkConfirmationBookingLetter.CheckState = AppState.ConfirmationBookingLetter
             chkCancelBookingLetter.CheckState = AppState.RowCount
             chkCancelResLetter.CheckState = AppState.CancelResLetterState
             txtBookingCancelCCTo.Text = AppState.BookingCancelCcAddress
