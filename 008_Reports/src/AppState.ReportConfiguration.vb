@@ -554,7 +554,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226888))
                             ConfirmationBookingLetter = rdLoadINI(StringTable.GetString2(226892))
                         Case UCase(StringTable.GetString2(226896))
-                            RowCount = rdLoadINI(StringTable.GetString2(226900))
+                            CancelBookingLetter = rdLoadINI(StringTable.GetString2(226900))
                         Case UCase(StringTable.GetString2(226904))
                             PageCount = rdLoadINI(StringTable.GetString2(226908))
                         Case UCase(StringTable.GetString2(226912))

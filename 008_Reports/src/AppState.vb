@@ -186,7 +186,7 @@ Partial Module AppState
     Public MailOnBookingAdd As Integer = 0
     Public BookingMailFolio As Integer = -1
     Public RowIndex As Integer = 0
-    Public RowCount As Integer
+    Public CancelBookingLetter As Integer
     Public PageSize As Integer
     Public BookingCancelCcAddress As String
     Public ReservationCancelCcAddress As String

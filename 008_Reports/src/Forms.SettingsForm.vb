@@ -336,7 +336,7 @@ Partial Public Class SettingsForm
                     AppState.ConfirmationBookingLetter = chkConfirmationBookingLetter.CheckState
                     AppState.MailOnBookingAdd = IIf(Me.chkbtnBookingMailAdd.Checked = True, 1, 0)
                     .SetSchemaValue(StringTable.GetString2(202044), chkCancelBookingLetter.CheckState)
-                    AppState.RowCount = chkCancelBookingLetter.CheckState
+                    AppState.CancelBookingLetter = chkCancelBookingLetter.CheckState
                     .SetSchemaValue(StringTable.GetString2(202048), chkCancelResLetter.CheckState)
                     AppState.CancelResLetter = chkCancelResLetter.CheckState
                     .SetSchemaValue(StringTable.GetString2(202052), Trim(txtResCancelCCTo.Text))

@@ -529,8 +529,8 @@ Partial Public Class ReservationForm
                 _activeRowIndex = 1
                 If Not CBool(DatabaseModule.QueryString(ResourceStrings.StringTable.GetString2(214432) + CStr(_tertiaryRateId) + ResourceStrings.StringTable.GetString2(214436))) Then
                     If CanExtendStay() Then
-                        ' In mode 5 the email is sent only when RowCount is 1.
-                        If AppState.RowCount = 1 Then
+                        ' In mode 5 the email is sent only when CancelBookingLetter is 1.
+                        If AppState.CancelBookingLetter = 1 Then
                             SendReservationEmail(6, False)
                         End If
                         zaldetiaMsgBox.Show(MessageCatalog.GetMessage(1097, ResourceStrings.StringTable.GetString2(214440)), AppState.AppTitle, MessageBoxIcon.Error)

@@ -220,7 +220,7 @@ Partial Public Class SettingsForm
             End If
 
             chkConfirmationBookingLetter.CheckState = AppState.ConfirmationBookingLetter
-            chkCancelBookingLetter.CheckState = AppState.RowCount
+            chkCancelBookingLetter.CheckState = AppState.CancelBookingLetter
             chkCancelResLetter.CheckState = AppState.CancelResLetterState
             txtBookingCancelCCTo.Text = AppState.BookingCancelCcAddress
             txtResCancelCCTo.Text = AppState.ReservationCancelCcAddress
