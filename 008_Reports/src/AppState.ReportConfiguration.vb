@@ -562,7 +562,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(226920))
                             BookingCancelCcAddress = rdLoadINI(StringTable.GetString2(226924))
                         Case UCase(StringTable.GetString2(226928))
-                            PaddingValue = rdLoadINI(StringTable.GetString2(226932))
+                            OnlineReservation = rdLoadINI(StringTable.GetString2(226932))
                         Case UCase(StringTable.GetString2(226936))
                             IsRightAligned = rdLoadINI(StringTable.GetString2(226940))
                         Case UCase(StringTable.GetString2(226944))

@@ -288,7 +288,7 @@ Partial Module AppState
     Public DisplayLabel As String = ""
     Public Precision As Integer
     Public GracePeriodDays As Integer
-    Public PaddingValue As Integer
+    Public OnlineReservation As Integer
     Public IsRightAligned As Boolean
     Public IsCentered As Boolean
     Public IsWrapped As Boolean = False

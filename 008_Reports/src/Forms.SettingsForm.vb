@@ -305,7 +305,7 @@ Partial Public Class SettingsForm
                     AppState.PrintConfirmation = chkConfirmation.CheckState
                     AppState.MailOnReservationAdd = IIf(Me.chkbtnReservationMailAdd.Checked = True, 1, 0)
                     .SetSchemaValue(StringTable.GetString2(202004), chkOnlineReservation.CheckState)
-                    AppState.PaddingValue = chkOnlineReservation.CheckState
+                    AppState.OnlineReservation = chkOnlineReservation.CheckState
 
 
                     If chkbtnBookingPrintAdd.Checked = True Then

@@ -366,11 +366,11 @@ Partial Public Class ReservationForm
                                 ApplyRentalCharges(False)
 
                                 ' The e-mail goes out when either setting is 1. With a pending
-                                ' note it also needs Padding = 1. The second argument is True only
+                                ' note it also needs OnlineReservation = 1. The second argument is True only
                                 ' when PrintConfirmation = 1.
                                 If AppState.MailOnReservationAdd = 1 Or AppState.PrintConfirmation = 1 Then
                                     If _pendingNote <> "" Then
-                                        If AppState.PaddingValue = 1 Then
+                                        If AppState.OnlineReservation = 1 Then
                                             SendReservationEmail(AppState.ReservationMailFolio, CBool(IIf(AppState.PrintConfirmation = 1, True, False)))
                                         End If
                                     Else

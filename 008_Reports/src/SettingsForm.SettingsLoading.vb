@@ -198,7 +198,7 @@ Partial Public Class SettingsForm
             End If
             ' Numeric states map onto CheckState as 0 Unchecked, 1 Checked and 2 Indeterminate.
             chkConfirmation.CheckState = AppState.PrintConfirmation
-            chkOnlineReservation.CheckState = AppState.PaddingValue
+            chkOnlineReservation.CheckState = AppState.OnlineReservation
 
             If .GetSchemaValue(Resources2.StringTable.GetString2(201648)) = 1 Then
                 chkbtnBookingPrintAdd.Checked = True
