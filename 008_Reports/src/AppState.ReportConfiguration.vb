@@ -601,7 +601,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(227040))
                             MaxValue = Val(rdLoadINI(StringTable.GetString2(227044)))
                         Case UCase(StringTable.GetString2(227048))
-                            IsRangeValidated = rdLoadINI(StringTable.GetString2(227052))
+                            MailOnCheckOut = rdLoadINI(StringTable.GetString2(227052))
                         Case UCase(StringTable.GetString2(227056))
                             InputCount = rdLoadINI(StringTable.GetString2(227060))
                         Case UCase(StringTable.GetString2(227064))

@@ -303,7 +303,7 @@ Partial Module AppState
     Public IsUtc As Boolean = False
     Public MinValue As Double
     Public MaxValue As Double
-    Public IsRangeValidated As Boolean = False
+    Public MailOnCheckOut As Boolean = False
     Public InputCount As Integer = 0
     Public CheckInFolioCopies As Integer = 0
     Public CheckOutFolioCopies As Integer = 0

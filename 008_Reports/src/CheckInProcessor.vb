@@ -726,7 +726,7 @@ Public Class CheckInProcessor
         intCheckIn = CInt(Val(dicCheckInInfo(1)))
 
         Try
-            If Not AppState.IsRangeValidated Or Not AppState.IsPageBreak Then
+            If Not AppState.MailOnCheckOut Or Not AppState.IsPageBreak Then
                 Exit Sub
             End If
 

@@ -364,7 +364,7 @@ Public Class CheckInRecorder
 
             ' Nothing is sent unless both flags are set. LocateEmailAddress checks IsPageBreak
             ' again on its own.
-            If Not AppState.IsRangeValidated Or Not AppState.IsPageBreak Then Exit Sub
+            If Not AppState.MailOnCheckOut Or Not AppState.IsPageBreak Then Exit Sub
 
             Dim omRechState As New SchedulerHost()
 

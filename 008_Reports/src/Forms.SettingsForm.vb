@@ -237,12 +237,12 @@ Partial Public Class SettingsForm
                     If chkbtnEmailCheckOut.Checked = True Then
                         .SetSchemaValue(StringTable.GetString2(201924), 1)
                         .SetSchemaValue(StringTable.GetString2(201928), Me.cboFolio_MailCheckOut.SelectedIndex)
-                        AppState.IsRangeValidated = True
+                        AppState.MailOnCheckOut = True
                         AppState.InputCount = Me.cboFolio_MailCheckOut.SelectedIndex
                     Else
                         .SetSchemaValue(StringTable.GetString2(201932), 0)
                         .SetSchemaValue(StringTable.GetString2(201936), 0)
-                        AppState.IsRangeValidated = False
+                        AppState.MailOnCheckOut = False
                     End If
 
                     ' CheckInMailFolio takes the combo index whatever the check button state is.

@@ -177,7 +177,7 @@ Partial Public Class SettingsForm
                 chkbtnReservationAdd.Checked = False
                 cboFolio_ReservationAdd.SelectedIndex = 0
             End If
-            If AppState.IsRangeValidated = True Then
+            If AppState.MailOnCheckOut = True Then
                 chkbtnEmailCheckOut.Checked = True
                 cboFolio_MailCheckOut.SelectedIndex = AppState.InputCount
             Else
