@@ -603,7 +603,7 @@ Partial Friend Module AppState
                         Case UCase(StringTable.GetString2(227048))
                             MailOnCheckOut = rdLoadINI(StringTable.GetString2(227052))
                         Case UCase(StringTable.GetString2(227056))
-                            InputCount = rdLoadINI(StringTable.GetString2(227060))
+                            CheckOutMailFolio = rdLoadINI(StringTable.GetString2(227060))
                         Case UCase(StringTable.GetString2(227064))
                             CheckInFolioCopies = rdLoadINI(StringTable.GetString2(227068))
                         Case UCase(StringTable.GetString2(227072))

@@ -304,7 +304,7 @@ Partial Module AppState
     Public MinValue As Double
     Public MaxValue As Double
     Public MailOnCheckOut As Boolean = False
-    Public InputCount As Integer = 0
+    Public CheckOutMailFolio As Integer = 0
     Public CheckInFolioCopies As Integer = 0
     Public CheckOutFolioCopies As Integer = 0
     Public InfoCount As Integer = 0

@@ -733,9 +733,9 @@ Public Class CheckInProcessor
             objScheduler = New SchedulerHost()
             If GetMailAddress(strToAddress, dicCheckInInfo) Then
 
-                ' InputCount chooses which scheduler call produces the confirmation file. With any
+                ' CheckOutMailFolio chooses which scheduler call produces the confirmation file. With any
                 ' other value nothing is produced, but an existing file is still mailed.
-                Select Case AppState.InputCount
+                Select Case AppState.CheckOutMailFolio
                     Case 0
                         objScheduler.InvokeExternalSecondary(CInt(dicCheckInInfo(1)), CInt(dicCheckInInfo(89)), CInt(dicCheckInInfo(90)), False, True, 1)
                     Case 1

@@ -404,9 +404,9 @@ Public Class CheckInRecorder
                 dtTimeGone = dtTimeWentOut
                 dtTimeBack = dtTimeCame
 
-                ' An InputCount other than 0, 1 or 2 invokes nothing, but the e-mail step below
+                ' A CheckOutMailFolio other than 0, 1 or 2 invokes nothing, but the e-mail step below
                 ' still runs.
-                Select Case AppState.InputCount
+                Select Case AppState.CheckOutMailFolio
                     Case 0
                         ' Case 0 converts with CInt directly, so empty or non-numeric values throw
                         ' here. The other cases go through Val and read them as 0.

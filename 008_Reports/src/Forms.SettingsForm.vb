@@ -238,7 +238,7 @@ Partial Public Class SettingsForm
                         .SetSchemaValue(StringTable.GetString2(201924), 1)
                         .SetSchemaValue(StringTable.GetString2(201928), Me.cboFolio_MailCheckOut.SelectedIndex)
                         AppState.MailOnCheckOut = True
-                        AppState.InputCount = Me.cboFolio_MailCheckOut.SelectedIndex
+                        AppState.CheckOutMailFolio = Me.cboFolio_MailCheckOut.SelectedIndex
                     Else
                         .SetSchemaValue(StringTable.GetString2(201932), 0)
                         .SetSchemaValue(StringTable.GetString2(201936), 0)

@@ -179,7 +179,7 @@ Partial Public Class SettingsForm
             End If
             If AppState.MailOnCheckOut = True Then
                 chkbtnEmailCheckOut.Checked = True
-                cboFolio_MailCheckOut.SelectedIndex = AppState.InputCount
+                cboFolio_MailCheckOut.SelectedIndex = AppState.CheckOutMailFolio
             Else
                 chkbtnEmailCheckOut.Checked = False
                 cboFolio_MailCheckOut.SelectedIndex = 0
