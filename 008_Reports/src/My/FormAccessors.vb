@@ -53,7 +53,6 @@ Namespace My
             Public Property BusinessSourceStatementForm As Object
             Public Property CategoryForm As Object
             Public Property cfs As Object
-            Public Property CheckInCounter As Object
             Public Sub ClearBusyState(ByVal value As Object)
             End Sub
             Public Property ClosingSummaryForm As Object
@@ -68,7 +67,6 @@ Namespace My
             Public Property DailyUnitStatusForm As Object
             Public Property DayPreferenceForm As Object
             Public Property DBRegister As Object
-            Public Property DetailsForm As Object
             Public Property DnrReasonForm As Object
             Public Property DocumentLoaderForm As Object
             Public Property DocumentTypeForm As Object
@@ -124,7 +122,6 @@ Namespace My
             Public Property frmReportOfPays As Object
             Public Property frmReportScheduleType As Object
             Public Property frmReservation As Object
-            Public Property frmSelectEmail As Object
             Public Property frmUnitHistoryReport As Object
             Public Property frmVoidBookingDetailReport As Object
             Public Property FrontPayments As Object
@@ -216,7 +213,6 @@ Namespace My
             End Property
             Public Property RegistrationPrintForm As Object
             Public Property ReportViewer As Object
-            Public Property ReportViewerForm11 As Object
             Public Property ReservationAuthorizationForm As Object
             Public Property ReservationListForm As Object
             Public Property RevenueReportForm As Object
@@ -293,9 +289,6 @@ Namespace My
             Public Property UnitHistoryForm As Object
             Public Property UnpostedBookingForm As Object
             Public Property UserAccessForm As Object
-            Public Property VehicleEditDialog As Object
-            Public Property VehicleForm As Object
-            Public Property VehicleListDialog As Object
 
             ' More forms that no class of this program has (the README lists them); DailySheetForm
             ' stays on the Compile Remove list.
