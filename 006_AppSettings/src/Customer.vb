@@ -89,14 +89,16 @@ Public Class Customer
         Try
             Dim SQLStr As String
             If firstNames <> "" Then
-                firstNames = ProcessMemoryHelper.ResolveName(2488) & Mid(firstNames, 1, Len(firstNames) - 1) & ProcessMemoryHelper.ResolveName(2492)
+                Dim parameters As New Dictionary(Of String, String)
+                firstNames = ProcessMemoryHelper.ResolveName(2488) & DataAccess.ListParameters(Mid(firstNames, 1, Len(firstNames) - 1), parameters) & ProcessMemoryHelper.ResolveName(2492)
                 SQLStr = ProcessMemoryHelper.ResolveName(2496) & firstNames
-                DataAccess.ExecuteNonQuery(SQLStr)
+                DataAccess.ExecuteNonQueryWithParams(SQLStr, parameters)
             End If
             If secondNames <> "" Then
-                secondNames = ProcessMemoryHelper.ResolveName(2500) & Mid(secondNames, 1, Len(secondNames) - 1) & ProcessMemoryHelper.ResolveName(2504)
+                Dim parameters As New Dictionary(Of String, String)
+                secondNames = ProcessMemoryHelper.ResolveName(2500) & DataAccess.ListParameters(Mid(secondNames, 1, Len(secondNames) - 1), parameters) & ProcessMemoryHelper.ResolveName(2504)
                 SQLStr = ProcessMemoryHelper.ResolveName(2508) & secondNames
-                DataAccess.ExecuteNonQuery(SQLStr)
+                DataAccess.ExecuteNonQueryWithParams(SQLStr, parameters)
             End If
         Catch ex As Exception
             LogError(ex.Source, ex.Message, "")

@@ -912,6 +912,24 @@ Module DataAccess
 
     End Function
 
+    ''' <summary>
+    ''' Adds each item of a gcListSep-separated list as a parameter of its own, and returns their
+    ''' names joined the same way, to stand in the SQL where the items stood. For example, "4,9"
+    ''' adds @item0 = 4 and @item1 = 9 and returns "@item0,@item1".
+    ''' </summary>
+    Function ListParameters(ByVal list As String, ByVal dicSqlParameter As Dictionary(Of String, String)) As String
+
+        Dim names As New List(Of String)
+
+        For Each item As String In Split(list, gcListSep)
+            names.Add("@item" & dicSqlParameter.Count)
+            dicSqlParameter.Add(names(names.Count - 1), item)
+        Next
+
+        Return Join(names.ToArray(), gcListSep)
+
+    End Function
+
 
 #Region " Compare Data "
 
