@@ -80,15 +80,17 @@ Public Class Account2
     Public Sub WriteLog(ByVal name As String, ByVal number As String)
         Try
             If name <> "" Then
-                name = ProcessMemoryHelper.ResolveName(5532) & Mid(name, 1, Len(name) - 1) & ProcessMemoryHelper.ResolveName(5536)
+                Dim parameters As New Dictionary(Of String, String)
+                name = ProcessMemoryHelper.ResolveName(5532) & DataAccess.ListParameters(Mid(name, 1, Len(name) - 1), parameters) & ProcessMemoryHelper.ResolveName(5536)
                 Dim sqlCall As String = ProcessMemoryHelper.ResolveName(5540) & name
-                DataAccess.ExecuteNonQuery(sqlCall)
+                DataAccess.ExecuteNonQueryWithParams(sqlCall, parameters)
             End If
 
             If number <> "" Then
-                number = ProcessMemoryHelper.ResolveName(5544) & Mid(number, 1, Len(number) - 1) & ProcessMemoryHelper.ResolveName(5548)
+                Dim parameters As New Dictionary(Of String, String)
+                number = ProcessMemoryHelper.ResolveName(5544) & DataAccess.ListParameters(Mid(number, 1, Len(number) - 1), parameters) & ProcessMemoryHelper.ResolveName(5548)
                 Dim sqlCall As String = ProcessMemoryHelper.ResolveName(5552) & number
-                DataAccess.ExecuteNonQuery(sqlCall)
+                DataAccess.ExecuteNonQueryWithParams(sqlCall, parameters)
             End If
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
