@@ -233,8 +233,8 @@ Public Class ExtensionManagerForm
                 If dgList.Item(CI_CHECK, intRowIndex).Value = True Then
                     intID = dgList.Item(CI_ID, intRowIndex).Value.ToString
                     If prDeleteApproval(intID) = True Then
-                        Dim sql As String = "Approval Deleted - " & intID & ""
-                        DataAccess.ExecuteNonQuery(sql)
+                        Dim sql As String = "DELETE FROM ZALDETIA_WAFER WHERE [id]=@id"
+                        DataAccess.ExecuteNonQueryWithParams(sql, New Dictionary(Of String, String) From {{"@id", CStr(intID)}})
 
                     Else
                         ' Extensions still in use are collected for one message instead of one
