@@ -248,7 +248,7 @@ Partial Public Class ConfigWizardForm
                             Dim deploymentType As String = DataAccess.GetStringValue(ProcessMemoryHelper.ResolveName(25768))
 
                             ' Only this deployment type requires micro-unit types and their rates.
-                            ' Every other type validates only the unit rates, and resumes at 7 or
+                            ' Every other type validates only the unit rates, and resumes at 8 or
                             ' 10.
                             If deploymentType = ProcessMemoryHelper.ResolveName(25772) Then
                                 If DataAccess.GetIntScalar(ProcessMemoryHelper.ResolveName(25776), "") <> 0 Then
@@ -292,7 +292,7 @@ Partial Public Class ConfigWizardForm
                             Else
                                 Call LoadRateGrid()
                                 If Not ValidateUnitOperations(1) Then
-                                    SelectedIndex = 7
+                                    SelectedIndex = 8
                                 Else
                                     SelectedIndex = 10
                                 End If
