@@ -428,7 +428,7 @@ Partial Public Class GeneralSettingsForm
             If Split(_settingsData.Setting(gEnumSettingCode.AuthorizePer), ZALDETIA.DatabaseConstant.SQLComma).Length > 1 Then
 
                 txtAuthorizePer.Text = Val(Split(_settingsData.Setting(gEnumSettingCode.AuthorizePer), ZALDETIA.DatabaseConstant.SQLComma)(0))
-                cboAuthCheckInChargeType.Text = Split(_settingsData.Setting(gEnumSettingCode.CheckInChargeType), ZALDETIA.DatabaseConstant.SQLComma)(1)
+                cboAuthCheckInChargeType.Text = Split(_settingsData.Setting(gEnumSettingCode.AuthorizePer), ZALDETIA.DatabaseConstant.SQLComma)(1)
             Else
                 ' With a single part, the charge type falls back to index 0.
                 txtAuthorizePer.Text = Val(_settingsData.Setting(gEnumSettingCode.AuthorizePer))
