@@ -45,9 +45,10 @@ Partial Public Class CheckInInfoLoader
         'Load the saved data
         If AppState.IsCodeEnabled Then
 
-            strSQL = Resources2.StringTable.GetString2(86232) & strPatientID & Resources2.StringTable.GetString2(86236)
+            strSQL = Resources2.StringTable.GetString2(86232).TrimEnd("'"c) & "@PatientID" & Resources2.StringTable.GetString2(86236).TrimStart("'"c)
 
             gteDataAdapter = New SqlClient.SqlDataAdapter(strSQL, AppState.DbConnection)
+            gteDataAdapter.SelectCommand.Parameters.AddWithValue("@PatientID", strPatientID)
             gteDataAdapter.Fill(gteSavedInvoiceTable)
             gteDataAdapter.Dispose()
 
