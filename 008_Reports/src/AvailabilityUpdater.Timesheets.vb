@@ -158,13 +158,14 @@ Partial Public Class AvailabilityUpdater
                     loader.LoadPaymentMaps(dStart, dEnd)
                     loader.BuildStatistics(RecNum, 0, dStart, dStart, dEnd, dEnd, True, False, False, "", -1, False, Nothing)
                     loader.ExportReport(RecNum, True, False, "", -1, False, Nothing)
-                    sqlString = Resources2.StringTable.GetString2(29296) & RecNum & Resources2.StringTable.GetString2(29300)
+                    sqlString = Resources2.StringTable.GetString2(29296).TrimEnd("'"c) & "@RecNum" & Resources2.StringTable.GetString2(29300).TrimStart("'"c)
 
                     With cmdSelect
                         .Parameters.Clear()
                         .Connection = AppState.DbConnection
                         .CommandType = CommandType.Text
                         .CommandText = sqlString
+                        .Parameters.AddWithValue("@RecNum", RecNum)
                         sqlReader = .ExecuteReader()
                     End With
 
