@@ -49,8 +49,8 @@ Partial Public Class CheckInInfoLoader
         Dim sql As String = ""
 
         Try
-            sql = ResourceStrings.StringTable.GetString(91620) & value & ResourceStrings.StringTable.GetString(91624)
-            DatabaseModule.ExecuteCommand(sql)
+            sql = ResourceStrings.StringTable.GetString(91620).TrimEnd("'"c) & "@Value" & ResourceStrings.StringTable.GetString(91624).TrimStart("'"c)
+            DatabaseModule.ExecuteNonQueryWithParameters(sql, New Dictionary(Of String, String) From {{"@Value", value}})
 
         Catch ex As Exception
             AppState.HandleError(_logPrefix & ResourceStrings.StringTable.GetString(91628), ex.ToString, "")
