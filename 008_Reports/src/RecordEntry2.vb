@@ -306,11 +306,16 @@ Public Class RecordEntry2
 
     Public Function RunStatements(ByVal key As String) As Boolean
         Try
-            Dim sql As String = Resources2.StringTable.GetString2(64912) & key & Resources2.StringTable.GetString2(64916)
-            DatabaseModule.ExecuteCommand(sql)
+            Dim keys() As String = key.Split(","c)
+            Dim parameters As New Dictionary(Of String, String)
+            For i As Integer = 0 To keys.Length - 1
+                parameters.Add("@Key" & i, keys(i).Trim())
+            Next
+            Dim sql As String = Resources2.StringTable.GetString2(64912) & String.Join(",", parameters.Keys) & Resources2.StringTable.GetString2(64916)
+            DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
 
-            sql = Resources2.StringTable.GetString2(64920) & key & Resources2.StringTable.GetString2(64924)
-            DatabaseModule.ExecuteCommand(sql)
+            sql = Resources2.StringTable.GetString2(64920) & String.Join(",", parameters.Keys) & Resources2.StringTable.GetString2(64924)
+            DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
 
             Return True
         Catch ex As SqlClient.SqlException
