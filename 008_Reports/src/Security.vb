@@ -211,12 +211,12 @@ Public Class ReportStore
     Public Sub ConfigureGrid(ByRef grid As KryptonDataGridView, ByVal reportId As Integer, ByVal keyValue As String, ByVal filter As String)
         Dim strSQL As String
         Try
-            strSQL = Resources2.StringTable.GetString2(103320) & keyValue & Resources2.StringTable.GetString2(103324)
+            strSQL = Resources2.StringTable.GetString2(103320).TrimEnd("'"c) & "@KeyValue" & Resources2.StringTable.GetString2(103324).TrimStart("'"c)
             If filter.Trim <> "" Then
                 strSQL = strSQL & Resources2.StringTable.GetString2(103328) & filter
             End If
 
-            DatabaseModule.BindGridFromQuery(strSQL, grid, True)
+            DatabaseModule.BindGridWithParameters(strSQL, grid, New Dictionary(Of String, String) From {{"@KeyValue", keyValue}}, True)
             With grid
                 .Columns.Item(1).Visible = False
                 .Columns.Item(7).Visible = False
