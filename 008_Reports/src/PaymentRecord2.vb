@@ -1531,15 +1531,15 @@ Public Class PaymentRecord2
 
         Try
             If mTransactionType = Resources2.StringTable.GetString2(17788) Or mTransactionType = Resources2.StringTable.GetString2(17792) Or mTransactionType = Resources2.StringTable.GetString2(17796) Then
-                strSQL = Resources2.StringTable.GetString2(17800) & strRecordKey & Resources2.StringTable.GetString2(17804)
+                strSQL = Resources2.StringTable.GetString2(17800) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17804)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17808) Then
-                strSQL = Resources2.StringTable.GetString2(17812) & strRecordKey & Resources2.StringTable.GetString2(17816)
+                strSQL = Resources2.StringTable.GetString2(17812) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17816)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17820) Then
-                strSQL = Resources2.StringTable.GetString2(17824) & strRecordKey & Resources2.StringTable.GetString2(17828)
+                strSQL = Resources2.StringTable.GetString2(17824) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17828)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17832) Then
-                strSQL = Resources2.StringTable.GetString2(17836) & strRecordKey & Resources2.StringTable.GetString2(17840)
+                strSQL = Resources2.StringTable.GetString2(17836) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17840)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17844) Then
-                strSQL = Resources2.StringTable.GetString2(17848) & strRecordKey & Resources2.StringTable.GetString2(17852)
+                strSQL = Resources2.StringTable.GetString2(17848) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17852)
             End If
 
             cmdDB = New SqlCommand
