@@ -1473,27 +1473,27 @@ Public Class PaymentRecord2
 
         Try
             If mTransactionType = Resources2.StringTable.GetString2(17672) Or mTransactionType = Resources2.StringTable.GetString2(17676) Or mTransactionType = Resources2.StringTable.GetString2(17680) Then
-                strSQL = Resources2.StringTable.GetString2(17684) & strPhotoName & Resources2.StringTable.GetString2(17688)
+                strSQL = Resources2.StringTable.GetString2(17684) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17688)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17692) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17696)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17700) Then
-                strSQL = Resources2.StringTable.GetString2(17704) & strPhotoName & Resources2.StringTable.GetString2(17708)
+                strSQL = Resources2.StringTable.GetString2(17704) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17708)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17712) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17716)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17720) Then
-                strSQL = Resources2.StringTable.GetString2(17724) & strPhotoName & Resources2.StringTable.GetString2(17728)
+                strSQL = Resources2.StringTable.GetString2(17724) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17728)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17732) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17736)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17740) Then
-                strSQL = Resources2.StringTable.GetString2(17744) & strPhotoName & Resources2.StringTable.GetString2(17748)
+                strSQL = Resources2.StringTable.GetString2(17744) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17748)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17752) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17756)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17760) Then
-                strSQL = Resources2.StringTable.GetString2(17764) & mOrderNumber & Resources2.StringTable.GetString2(17768)
+                strSQL = Resources2.StringTable.GetString2(17764) & If(mOrderNumber, "").Replace("'", "''") & Resources2.StringTable.GetString2(17768)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17772) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17776)
                 End If
