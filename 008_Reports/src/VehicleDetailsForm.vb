@@ -215,7 +215,7 @@ Public Class VehicleDetailsForm
             htTableInfo = New Dictionary(Of String, String)
 
             Dim sQuery As String = Resources2.StringTable.GetString2(221264)
-            Dim viCheckExist As Integer = DatabaseModule.QueryInt(sQuery, Resources2.StringTable.GetString2(221268) & Trim(Me.cboVehicleMake.Text) & Resources2.StringTable.GetString2(221272) & Trim(Me.cboVehicleModel.Text) & Resources2.StringTable.GetString2(221276))
+            Dim viCheckExist As Integer = DatabaseModule.QueryInt(sQuery, Resources2.StringTable.GetString2(221268) & Trim(Me.cboVehicleMake.Text).Replace("'", "''") & Resources2.StringTable.GetString2(221272) & Trim(Me.cboVehicleModel.Text).Replace("'", "''") & Resources2.StringTable.GetString2(221276))
 
             If viCheckExist <= 0 Then
 
