@@ -29,7 +29,7 @@ Public Class BusinessSourceReportForm2
 End Class
 
 ' Sends a backup file to the support upload page (SupportForm.UploadBackup); no class of this name
-' is in the repo. The file goes up as a plain HTTP form upload.
+' is in the repo. The file goes up as an HTTPS form upload.
 Public Class BackupUpload
     Public Property ModuleName As String
     Public Property ApplicationTitle As String

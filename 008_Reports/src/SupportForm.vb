@@ -271,7 +271,7 @@ Partial Public Class SupportForm
     Public Sub UploadBackup(ByVal myFileName As String, Optional ByVal CustomerID As String = "")
         Dim myBackupUpload As New BackupUpload
         Try
-            Dim uploadUrl As String = "http://uploads.example/update/uploader.php"
+            Dim uploadUrl As String = "https://uploads.example/update/uploader.php"
 
             With myBackupUpload
                 .ModuleName = "Backup Upload"
