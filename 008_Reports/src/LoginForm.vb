@@ -35,7 +35,7 @@ Public Class LoginForm
 
             Case "FORM_PASSWORD"
 
-                If txtUserName.Text = "Admin" And txtUserPassword.Text = "77547" Then
+                If txtUserName.Text = "Admin" And txtUserPassword.Text = My.Settings.FormPassword Then
                     pwVerified = True
                 Else
                     pwVerified = False
