@@ -26,7 +26,7 @@ Partial Public Class InventoryRequests
             With cmd
                 .Parameters.Clear()
                 .Connection = gdbConn
-                .CommandType = CommandType.Text
+                .CommandType = CommandType.StoredProcedure
                 .CommandText = strSQL
                 .Parameters.AddWithValue("@BookingFromDate", strDate)
                 .Parameters.AddWithValue("@UnitTypeName", strUnitTypeName)
@@ -53,7 +53,7 @@ Partial Public Class InventoryRequests
             With cmd
                 .Parameters.Clear()
                 .Connection = gdbConn
-                .CommandType = CommandType.Text
+                .CommandType = CommandType.StoredProcedure
                 .CommandText = strSQL
                 If intRateID > 0 Then
                     .Parameters.AddWithValue("@BaseAmount", dblBaseRate)
