@@ -91,6 +91,21 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub CalenderMonthViewKeepsTheSelectedDate()
+        Dim cal As Calender = ShowCalender()
+        Try
+            cal.Value = New Date(2024, 7, 2)
+            ClickCell(cal, 1, 3)
+            Assert.Equal(New Date(2024, 7, 2), cal.Value)
+            ' September is the first month of row 4.
+            ClickCell(cal, 4, 1)
+            Assert.Equal(New Date(2024, 9, 2), cal.Value)
+        Finally
+            cal.FindForm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CalenderValueOutsideTheRangeSelectsMinDate()
         Dim cal As New Calender With {.MinDate = New Date(2020, 1, 1), .MaxDate = New Date(2020, 12, 31)}
         cal.Value = New Date(2021, 5, 5)

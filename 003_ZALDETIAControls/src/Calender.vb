@@ -630,10 +630,9 @@ Public Class Calender
             .Refresh()
             .AutoRedraw = True
         End With
-        ' The selection is rebuilt from the shown year, the CurrentMonth value and today's day
-        ' number. DateSerial rolls an out-of-range day forward: day 31 in a 30-day month gives the
-        ' 1st of the next month.
-        mdtSelectedDate = DateSerial(mintCurrrentYear, mintSelectedMonth, Today.Day)
+        ' The selection moves to the shown year and keeps its month and day. AddYears turns 29
+        ' February into the 28th in a common year.
+        mdtSelectedDate = mdtSelectedDate.AddYears(mintCurrrentYear - mdtSelectedDate.Year)
     End Sub
     ''' <summary>
     ''' Shows twelve consecutive years starting at the shown year, four per row in rows 2 to 4.
@@ -1015,7 +1014,7 @@ Public Class Calender
             Return mintSelectedMonth
         End Get
         Set(ByVal Value As Integer)
-            ' Clamped to 1 to 12. setMonthsInGrid uses it as the month of the rebuilt selection.
+            ' Clamped to 1 to 12.
             mintSelectedMonth = Value
             If mintSelectedMonth < 1 Then
                 mintSelectedMonth = 1
