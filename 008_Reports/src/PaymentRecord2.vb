@@ -1473,27 +1473,27 @@ Public Class PaymentRecord2
 
         Try
             If mTransactionType = Resources2.StringTable.GetString2(17672) Or mTransactionType = Resources2.StringTable.GetString2(17676) Or mTransactionType = Resources2.StringTable.GetString2(17680) Then
-                strSQL = Resources2.StringTable.GetString2(17684) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17688)
+                strSQL = Resources2.StringTable.GetString2(17684).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17688).TrimStart("'"c)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17692) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17696)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17700) Then
-                strSQL = Resources2.StringTable.GetString2(17704) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17708)
+                strSQL = Resources2.StringTable.GetString2(17704).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17708).TrimStart("'"c)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17712) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17716)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17720) Then
-                strSQL = Resources2.StringTable.GetString2(17724) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17728)
+                strSQL = Resources2.StringTable.GetString2(17724).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17728).TrimStart("'"c)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17732) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17736)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17740) Then
-                strSQL = Resources2.StringTable.GetString2(17744) & If(strPhotoName, "").Replace("'", "''") & Resources2.StringTable.GetString2(17748)
+                strSQL = Resources2.StringTable.GetString2(17744).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17748).TrimStart("'"c)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17752) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17756)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17760) Then
-                strSQL = Resources2.StringTable.GetString2(17764) & If(mOrderNumber, "").Replace("'", "''") & Resources2.StringTable.GetString2(17768)
+                strSQL = Resources2.StringTable.GetString2(17764).TrimEnd("'"c) & "@OrderNumber" & Resources2.StringTable.GetString2(17768).TrimStart("'"c)
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17772) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17776)
                 End If
@@ -1505,6 +1505,8 @@ Public Class PaymentRecord2
                 .CommandType = CommandType.Text
                 .CommandText = strSQL
                 .Connection = AppState.DbConnection
+                .Parameters.AddWithValue("@PhotoName", If(strPhotoName, ""))
+                .Parameters.AddWithValue("@OrderNumber", If(mOrderNumber, ""))
                 objReturn = CType(.ExecuteScalar, Integer)
             End With
 
@@ -1531,15 +1533,15 @@ Public Class PaymentRecord2
 
         Try
             If mTransactionType = Resources2.StringTable.GetString2(17788) Or mTransactionType = Resources2.StringTable.GetString2(17792) Or mTransactionType = Resources2.StringTable.GetString2(17796) Then
-                strSQL = Resources2.StringTable.GetString2(17800) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17804)
+                strSQL = Resources2.StringTable.GetString2(17800).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17804).TrimStart("'"c)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17808) Then
-                strSQL = Resources2.StringTable.GetString2(17812) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17816)
+                strSQL = Resources2.StringTable.GetString2(17812).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17816).TrimStart("'"c)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17820) Then
-                strSQL = Resources2.StringTable.GetString2(17824) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17828)
+                strSQL = Resources2.StringTable.GetString2(17824).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17828).TrimStart("'"c)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17832) Then
-                strSQL = Resources2.StringTable.GetString2(17836) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17840)
+                strSQL = Resources2.StringTable.GetString2(17836).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17840).TrimStart("'"c)
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17844) Then
-                strSQL = Resources2.StringTable.GetString2(17848) & If(strRecordKey, "").Replace("'", "''") & Resources2.StringTable.GetString2(17852)
+                strSQL = Resources2.StringTable.GetString2(17848).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17852).TrimStart("'"c)
             End If
 
             cmdDB = New SqlCommand
@@ -1548,6 +1550,7 @@ Public Class PaymentRecord2
                 .CommandType = CommandType.Text
                 .CommandText = strSQL
                 .Connection = AppState.DbConnection
+                .Parameters.AddWithValue("@RecordKey", If(strRecordKey, ""))
                 .ExecuteNonQuery()
             End With
 
