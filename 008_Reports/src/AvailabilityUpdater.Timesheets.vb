@@ -158,7 +158,7 @@ Partial Public Class AvailabilityUpdater
                     loader.LoadPaymentMaps(dStart, dEnd)
                     loader.BuildStatistics(RecNum, 0, dStart, dStart, dEnd, dEnd, True, False, False, "", -1, False, Nothing)
                     loader.ExportReport(RecNum, True, False, "", -1, False, Nothing)
-                    sqlString = Resources2.StringTable.GetString2(29296).TrimEnd("'"c) & "@RecNum" & Resources2.StringTable.GetString2(29300).TrimStart("'"c)
+                    sqlString = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(29296), "@RecNum", Resources2.StringTable.GetString2(29300))
 
                     With cmdSelect
                         .Parameters.Clear()

@@ -45,7 +45,7 @@ Partial Public Class CheckInInfoLoader
         'Load the saved data
         If AppState.IsCodeEnabled Then
 
-            strSQL = Resources2.StringTable.GetString2(86232).TrimEnd("'"c) & "@PatientID" & Resources2.StringTable.GetString2(86236).TrimStart("'"c)
+            strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(86232), "@PatientID", Resources2.StringTable.GetString2(86236))
 
             gteDataAdapter = New SqlClient.SqlDataAdapter(strSQL, AppState.DbConnection)
             gteDataAdapter.SelectCommand.Parameters.AddWithValue("@PatientID", strPatientID)

@@ -49,7 +49,7 @@ Partial Public Class CheckInInfoLoader
         Dim sql As String = ""
 
         Try
-            sql = ResourceStrings.StringTable.GetString(91620).TrimEnd("'"c) & "@Value" & ResourceStrings.StringTable.GetString(91624).TrimStart("'"c)
+            sql = DatabaseModule.ParameterBetween(ResourceStrings.StringTable.GetString(91620), "@Value", ResourceStrings.StringTable.GetString(91624))
             DatabaseModule.ExecuteNonQueryWithParameters(sql, New Dictionary(Of String, String) From {{"@Value", value}})
 
         Catch ex As Exception

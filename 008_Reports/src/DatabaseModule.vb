@@ -643,6 +643,12 @@ Module DatabaseModule
         End Try
     End Function
 
+    ' Puts a parameter's name between the two pieces of SQL text that a value stood between. A
+    ' quote that the text puts round the value is dropped, as a parameter takes none.
+    Public Function ParameterBetween(ByVal before As String, ByVal name As String, ByVal after As String) As String
+        Return before.TrimEnd("'"c) & name & after.TrimStart("'"c)
+    End Function
+
     Public Function ExecuteNonQueryWithParameters(ByVal p_txtSQL As String, ByVal dicSqlParameter As System.Collections.Generic.Dictionary(Of String, String)) As Boolean
         Dim sqlCmd As SqlClient.SqlCommand = New SqlClient.SqlCommand
         Dim txtError As String = ""

@@ -1473,27 +1473,27 @@ Public Class PaymentRecord2
 
         Try
             If mTransactionType = Resources2.StringTable.GetString2(17672) Or mTransactionType = Resources2.StringTable.GetString2(17676) Or mTransactionType = Resources2.StringTable.GetString2(17680) Then
-                strSQL = Resources2.StringTable.GetString2(17684).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17688).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17684), "@PhotoName", Resources2.StringTable.GetString2(17688))
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17692) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17696)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17700) Then
-                strSQL = Resources2.StringTable.GetString2(17704).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17708).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17704), "@PhotoName", Resources2.StringTable.GetString2(17708))
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17712) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17716)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17720) Then
-                strSQL = Resources2.StringTable.GetString2(17724).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17728).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17724), "@PhotoName", Resources2.StringTable.GetString2(17728))
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17732) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17736)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17740) Then
-                strSQL = Resources2.StringTable.GetString2(17744).TrimEnd("'"c) & "@PhotoName" & Resources2.StringTable.GetString2(17748).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17744), "@PhotoName", Resources2.StringTable.GetString2(17748))
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17752) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17756)
                 End If
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17760) Then
-                strSQL = Resources2.StringTable.GetString2(17764).TrimEnd("'"c) & "@OrderNumber" & Resources2.StringTable.GetString2(17768).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17764), "@OrderNumber", Resources2.StringTable.GetString2(17768))
                 If GetPatientID > 0 Then
                     strSQL = strSQL & Resources2.StringTable.GetString2(17772) & CStr(GetPatientID) & Resources2.StringTable.GetString2(17776)
                 End If
@@ -1533,15 +1533,15 @@ Public Class PaymentRecord2
 
         Try
             If mTransactionType = Resources2.StringTable.GetString2(17788) Or mTransactionType = Resources2.StringTable.GetString2(17792) Or mTransactionType = Resources2.StringTable.GetString2(17796) Then
-                strSQL = Resources2.StringTable.GetString2(17800).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17804).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17800), "@RecordKey", Resources2.StringTable.GetString2(17804))
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17808) Then
-                strSQL = Resources2.StringTable.GetString2(17812).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17816).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17812), "@RecordKey", Resources2.StringTable.GetString2(17816))
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17820) Then
-                strSQL = Resources2.StringTable.GetString2(17824).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17828).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17824), "@RecordKey", Resources2.StringTable.GetString2(17828))
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17832) Then
-                strSQL = Resources2.StringTable.GetString2(17836).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17840).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17836), "@RecordKey", Resources2.StringTable.GetString2(17840))
             ElseIf mTransactionType = Resources2.StringTable.GetString2(17844) Then
-                strSQL = Resources2.StringTable.GetString2(17848).TrimEnd("'"c) & "@RecordKey" & Resources2.StringTable.GetString2(17852).TrimStart("'"c)
+                strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(17848), "@RecordKey", Resources2.StringTable.GetString2(17852))
             End If
 
             cmdDB = New SqlCommand

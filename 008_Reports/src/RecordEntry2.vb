@@ -311,10 +311,11 @@ Public Class RecordEntry2
             For i As Integer = 0 To keys.Length - 1
                 parameters.Add("@Key" & i, keys(i).Trim())
             Next
-            Dim sql As String = Resources2.StringTable.GetString2(64912) & String.Join(",", parameters.Keys) & Resources2.StringTable.GetString2(64916)
+            Dim names As String = String.Join(",", parameters.Keys)
+            Dim sql As String = Resources2.StringTable.GetString2(64912) & names & Resources2.StringTable.GetString2(64916)
             DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
 
-            sql = Resources2.StringTable.GetString2(64920) & String.Join(",", parameters.Keys) & Resources2.StringTable.GetString2(64924)
+            sql = Resources2.StringTable.GetString2(64920) & names & Resources2.StringTable.GetString2(64924)
             DatabaseModule.ExecuteNonQueryWithParameters(sql, parameters)
 
             Return True

@@ -211,7 +211,7 @@ Public Class ReportStore
     Public Sub ConfigureGrid(ByRef grid As KryptonDataGridView, ByVal reportId As Integer, ByVal keyValue As String, ByVal filter As String)
         Dim strSQL As String
         Try
-            strSQL = Resources2.StringTable.GetString2(103320).TrimEnd("'"c) & "@KeyValue" & Resources2.StringTable.GetString2(103324).TrimStart("'"c)
+            strSQL = DatabaseModule.ParameterBetween(Resources2.StringTable.GetString2(103320), "@KeyValue", Resources2.StringTable.GetString2(103324))
             If filter.Trim <> "" Then
                 strSQL = strSQL & Resources2.StringTable.GetString2(103328) & filter
             End If
