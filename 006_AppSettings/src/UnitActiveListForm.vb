@@ -62,7 +62,7 @@ Public Class UnitActiveListForm
                     dr = dt.Rows(i)
                     dgList.Rows.Add()
                     With dgList.Rows(dgList.RowCount - 1)
-                        .Cells(0).Value = dr("CODE")
+                        .Cells(0).Value = dr("ID")
                         .Cells(2).Value = dr("DESC")
                         .Cells(3).Value = dr("NOTE")
                         .Cells(4).Value = dr("ACTIVE")
