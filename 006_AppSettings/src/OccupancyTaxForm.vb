@@ -336,7 +336,7 @@ Public Class OccupancyTaxForm
             bkWorker.RunWorkerAsync()
 
             ' RunWorkerCompleted is raised on the UI thread, so it cannot run until WaitForm's
-            ' modal loop pumps messages. It is what closes WaitForm on success, and ShowDialog
+            ' modal loop pumps messages. It is what closes WaitForm, and ShowDialog
             ' blocks here until then.
             If bkWorker.IsBusy Then
                 My.Forms.LoadingDialog.ShowDialog()
@@ -706,6 +706,7 @@ Public Class OccupancyTaxForm
             ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
             Handles bkWorker.RunWorkerCompleted
 
+        My.Forms.LoadingDialog.Close()
         If e.Cancelled = True Then
             ' Canceled=True only if the user canceled 
             ' the worker in the DoWork event handler.
@@ -713,8 +714,6 @@ Public Class OccupancyTaxForm
         ElseIf Not (e.Error Is Nothing) Then
             ' An error occurred during DoWork.
             zaldetiaMsgBox.Show("system_working_save_error" & e.Error.Message.ToString, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        Else
-            My.Forms.LoadingDialog.Close()
         End If
 
     End Sub

@@ -912,13 +912,11 @@ Partial Public Class RateEditForm2
     End Sub
 
     Private Sub bkWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles bkWorker.RunWorkerCompleted
+        My.Forms.LoadingDialog.Close()
         If e.Cancelled Then
             zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(56088), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         ElseIf e.Error IsNot Nothing Then
             zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(56092) & e.Error.Message.ToString(), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        Else
-            ' The wait window is closed only in this branch.
-            My.Forms.LoadingDialog.Close()
         End If
     End Sub
 
