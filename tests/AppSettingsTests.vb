@@ -13,15 +13,15 @@ Public Class AppSettingsTests
 
     ' Makes and shows the form; once it is on screen, runs check on it from the message loop and
     ' then closes it. Returns the types of the other forms that came up meanwhile (all answered
-    ' No).
-    Friend Shared Function WhileShown(Of T As Form)(make As Func(Of T), check As Action(Of T)) As List(Of String)
+    ' No, except those of the type named leave, which the program closes itself).
+    Friend Shared Function WhileShown(Of T As Form)(make As Func(Of T), check As Action(Of T), Optional leave As String = "") As List(Of String)
         Dim seen As New List(Of String)
         Dim timer As New Timer With {.Interval = 200}
         Dim started As Boolean, form As T = Nothing
         AddHandler timer.Tick,
             Sub()
                 For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If open IsNot form Then
+                    If open IsNot form AndAlso open.GetType().Name <> leave Then
                         seen.Add(open.GetType().Name)
                         Dim other As Form = open
                         other.BeginInvoke(Sub() If other.Modal Then other.DialogResult = DialogResult.No Else other.Close())
@@ -258,6 +258,22 @@ Public Class AppSettingsTests
             End Sub)
         Assert.Null(thrown)
         Assert.False(found)
+    End Sub
+
+    ' An occupancy tax save that fails (here, with no database) is not taken as saved: Save and
+    ' Close leaves the form open once the wait dialog has closed. The form's close runs a
+    ' statement on the shared command, so one is set for it.
+    <Fact>
+    Public Sub OccupancyTaxSaveThatFailsKeepsTheFormOpen()
+        Dim before = GlobalState.DatabaseCommand, stillShown As Boolean
+        GlobalState.DatabaseCommand = New SqlClient.SqlCommand()
+        WhileShown(Function() New OccupancyTaxForm,
+            Sub(form)
+                form.btnSaveClose.PerformClick()
+                stillShown = form.Visible
+            End Sub, "LoadingDialog")
+        GlobalState.DatabaseCommand = before
+        Assert.True(stillShown)
     End Sub
 
 End Class

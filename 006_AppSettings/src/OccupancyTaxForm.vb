@@ -21,6 +21,7 @@ Public Class OccupancyTaxForm
     Dim m_blnOccupancyTaxChanged As Boolean, m_blnOccupancyFlatTaxPerDayChanged As Boolean, _
         m_blnOccupancyFlatTaxPerStayChanged As Boolean, m_blnSalesTaxChanged As Boolean
     Dim m_blnFirstTime As Boolean = False
+    Dim m_blnSaved As Boolean
     Dim m_blnShowSummaryDialog As Boolean
 
     ''' <summary>
@@ -336,11 +337,12 @@ Public Class OccupancyTaxForm
             bkWorker.RunWorkerAsync()
 
             ' RunWorkerCompleted is raised on the UI thread, so it cannot run until WaitForm's
-            ' modal loop pumps messages. It is what closes WaitForm, and ShowDialog
-            ' blocks here until then.
+            ' modal loop pumps messages. It is what closes WaitForm and sets m_blnSaved, and
+            ' ShowDialog blocks here until then.
             If bkWorker.IsBusy Then
                 My.Forms.LoadingDialog.ShowDialog()
             End If
+            If Not m_blnSaved Then Return False
 
             If blnClosing = False Then
                 ' The breakdown is recalculated here only when the exempt-day count differs from
@@ -692,7 +694,7 @@ Public Class OccupancyTaxForm
         ' Get the BackgroundWorker that raised this event.
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
 
-        RunSaveData()
+        e.Result = RunSaveData()
 
         ' If the operation was canceled by the user, 
         ' set the DoWorkEventArgs.Cancel property to true.
@@ -707,6 +709,7 @@ Public Class OccupancyTaxForm
             Handles bkWorker.RunWorkerCompleted
 
         My.Forms.LoadingDialog.Close()
+        m_blnSaved = False
         If e.Cancelled = True Then
             ' Canceled=True only if the user canceled 
             ' the worker in the DoWork event handler.
@@ -714,6 +717,8 @@ Public Class OccupancyTaxForm
         ElseIf Not (e.Error Is Nothing) Then
             ' An error occurred during DoWork.
             zaldetiaMsgBox.Show("system_working_save_error" & e.Error.Message.ToString, GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Else
+            m_blnSaved = CBool(e.Result)
         End If
 
     End Sub
@@ -732,5 +737,6 @@ Public Class OccupancyTaxForm
         Else
             Return False
         End If
+        Return True
     End Function
 End Class

@@ -14,6 +14,7 @@ Partial Public Class RateEditForm2
     Private mRateId As Integer
     Private mLoaded As Boolean
     Private mWasActive As Boolean = False
+    Private mSaved As Boolean
     Private mLimits As Dictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
 
     ''' <summary>
@@ -546,10 +547,10 @@ Partial Public Class RateEditForm2
             bkWorker.RunWorkerAsync()
             ' IsBusy stays True until RunWorkerCompleted runs on the UI thread, which cannot
             ' happen while this method is still running. ShowDialog then blocks until that handler
-            ' closes the wait window.
+            ' closes the wait window and sets mSaved.
             If bkWorker.IsBusy Then
                 My.Forms.LoadingDialog.ShowDialog()
-                Return True
+                Return mSaved
             End If
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
@@ -903,7 +904,7 @@ Partial Public Class RateEditForm2
         ' This runs on a worker thread, using the mRecord that SaveRate has just filled in. The
         ' modal wait window keeps the user from editing the form meanwhile. Any exception thrown
         ' here arrives as e.Error in RunWorkerCompleted.
-        mRecord.SaveRecord()
+        e.Result = mRecord.SaveRecord()
         ' Cancellation is checked only after SaveRecord returns, so it cannot stop a save that has
         ' already started.
         If worker.CancellationPending Then
@@ -913,10 +914,13 @@ Partial Public Class RateEditForm2
 
     Private Sub bkWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles bkWorker.RunWorkerCompleted
         My.Forms.LoadingDialog.Close()
+        mSaved = False
         If e.Cancelled Then
             zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(56088), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         ElseIf e.Error IsNot Nothing Then
             zaldetiaMsgBox.Show(ProcessMemoryHelper.ResolveName(56092) & e.Error.Message.ToString(), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Else
+            mSaved = CBool(e.Result)
         End If
     End Sub
 
