@@ -211,6 +211,21 @@ Public Class FrontDeskFormsTests
         Assert.Equal(New Boolean() {True, True, True}, ticks)
     End Sub
 
+    ' Save and close whose contact save fails keeps the guest form open with what was entered.
+    <Fact>
+    Public Sub AFailedSaveAndCloseKeepsTheGuestFormOpen()
+        Dim guest As New GuestDetailsForm3
+        Dim open As Boolean = False
+        RunWithForm(Sub() guest.ShowGuestDialog("Edit", 0, 0), GetType(GuestDetailsForm3),
+            Sub(f)
+                guest.txtFullName.Text = "Ana Cruz"
+                guest.btnSaveClose.PerformClick()
+                open = guest.Visible
+                f.Close()
+            End Sub)
+        Assert.True(open)
+    End Sub
+
     ' A changed remark on a document that is no card counts as an unsaved change: closing asks
     ' first, and No keeps the form.
     <Fact>

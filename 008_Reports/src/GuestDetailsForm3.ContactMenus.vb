@@ -449,10 +449,8 @@ Partial Public Class GuestDetailsForm3
                 ' discard check.
                 Call TagControlsWithValues()
                 Call OnCloseRequested(sender, e)
+                Me.Close()
             End If
-            ' This runs whether or not TrySaveContact returned True, so a failed save still closes
-            ' the form.
-            Me.Close()
         Catch ex As Exception
             AppState.HandleError(CaptionPrefix & Resources2.StringTable.GetString2(159144), ex.Message, "")
         End Try
