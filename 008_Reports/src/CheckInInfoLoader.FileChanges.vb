@@ -238,13 +238,12 @@ Partial Public Class CheckInInfoLoader
                             fileDestMain = recordId & StringTable.GetString2(88724) & photoNumber & StringTable.GetString2(88728)
                             fileDestMain = destDir & fileDestMain
 
-                            ' Unlike mode 1, the main target is deleted before the source is
-                            ' checked. A missing source main file therefore leaves no main
-                            ' file at the target.
-                            If File.Exists(fileDestMain) Then
-                                File.Delete(fileDestMain)
-                            End If
+                            ' As in mode 1, the old main file stays when the new source is
+                            ' missing.
                             If File.Exists(fileSourceMain) Then
+                                If File.Exists(fileDestMain) Then
+                                    File.Delete(fileDestMain)
+                                End If
                                 File.Copy(fileSourceMain, fileDestMain)
                             End If
 
