@@ -1415,7 +1415,7 @@ Public Class CardPaymentForm
     ''' Loads the invoice numbers that already have a payment for this folio into dicInvoicePayment.
     ''' </summary>
     Private Sub AddPayment()
-        Dim strSQL As String = "getPaymentList" & CStr(m_intMasterFolioID) & ""
+        Dim strSQL As String = "getPaymentList " & CStr(m_intMasterFolioID) & ""
         DatabaseModule.LoadIntDictionary(strSQL, dicInvoicePayment)
     End Sub
 
