@@ -101,6 +101,30 @@ Public Class GroupFolioTests
     End Sub
 
     <Fact>
+    Public Sub PrintComesBackWhenASearchFindsGuestsAfterAnEmptyOne()
+        ' The load's search finds nobody (no database here), which turns Print off; once the
+        ' bound list has a guest, the print right turns it back on.
+        Dim right As Integer = AppState.PrintGuestDataRight
+        AppState.PrintGuestDataRight = 1
+        Try
+            WithBoxesClosed(
+                Sub()
+                    Using list As New GuestListForm2
+                        list.Show()
+                        Application.DoEvents()
+                        Assert.False(list.btnPrint.Enabled)
+                        CType(list.dgList.DataSource, DataTable).Rows.Add()
+                        GetType(GuestListForm2).GetMethod("ControlButtons", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(list, Nothing)
+                        Assert.True(list.btnPrint.Enabled)
+                        list.Close()
+                    End Using
+                End Sub)
+        Finally
+            AppState.PrintGuestDataRight = right
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CancelOnTheDefaultRatePromptLeavesTheStayUnsaved()
         ' The prompt offers Yes, No and Cancel; Cancel, like No, ends the click before the save
         ' (whose attempt here, with no database, opens a box of its own).

@@ -857,7 +857,7 @@ Public Class GuestListForm2
                 If AppState.EditGuestRight = 0 Then btnEdit.Enabled = False Else btnEdit.Enabled = True
                 If AppState.DeleteGuestRight = 0 Then btnDelete.Enabled = False Else btnDelete.Enabled = True
                 If AppState.MergeGuestsRight = 0 Then lnkGuestConsolidate.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.False Else lnkGuestConsolidate.Enabled = ComponentFactory.Krypton.Toolkit.ButtonEnabled.True
-                If AppState.PrintGuestDataRight = 0 Then btnPrint.Enabled = False
+                If AppState.PrintGuestDataRight = 0 Then btnPrint.Enabled = False Else btnPrint.Enabled = True
             Else
                 If AppState.AddGuestRight = 0 Then btnAdd.Enabled = False
                 btnDelete.Enabled = False
