@@ -36,12 +36,13 @@ Partial Class GuestFolioForm2
         Dim liBedCount As Integer
         Dim liGroupedCount As Integer
         Try
-            lsSQL = "Select RoomTypeId, Count(*) RoomCount From vGuestLedgerRoomTypeLookup Where GuestLedgerId = @paramGuestLedgerId AND (Remove=0 OR " &
-                "Remove Is Null) Group by RoomTypeId order by RoomTypeId "
+            lsSQL = "Select RoomTypeId, Count(*) RoomCount From vGuestLedgerRoomTypeLookup Where GuestLedgerId"
             If pbType Then
                 lsSQL += " NOT IN("
+            Else
+                lsSQL += " IN("
             End If
-            lsSQL += " IN("
+            lsSQL += psGuestLedgerId & ") AND (Remove=0 OR Remove Is Null) Group by RoomTypeId order by RoomTypeId "
             lcGroupedBy = New DataTable
             lcRoomTypes = New DataTable
             lcAdapter = New SqlClient.SqlDataAdapter
@@ -52,7 +53,6 @@ Partial Class GuestFolioForm2
                 .CommandType = CommandType.Text
                 .CommandText = lsSQL
                 .Parameters.AddWithValue("@GuestLedgerId", _bookingId)
-                .Parameters.AddWithValue("@paramGuestLedgerId", psGuestLedgerId)
             End With
             lcAdapter.Fill(lcRoomTypes)
             ' Rows.Find and Rows.Contains below need a primary key. The Group By returns one row
