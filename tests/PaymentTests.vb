@@ -106,6 +106,21 @@ Public Class PaymentTests
     End Sub
 
     <Fact>
+    Public Sub WithTheAddRightTheFolioPaymentEntryOffersNoRefundForANegativeAmount()
+        Dim enabled As New List(Of Object)
+        AppState.AddPaymentRight = 1
+        For Each amount As String In {"-5", "5"}
+            enabled.Add(OpenPaymentEntry(
+                Function(f)
+                    f.txtCurrencyAmtPaid.Text = amount
+                    Return f.btnRefund.Enabled
+                End Function))
+        Next
+        AppState.AddPaymentRight = 0
+        Assert.Equal(New Object() {False, True}, enabled)
+    End Sub
+
+    <Fact>
     Public Sub AnAmountPaidInAForeignCurrencyIsConvertedAtTheExchangeRate()
         Dim total As Object = OpenPaymentEntry(
             Function(f)

@@ -71,11 +71,9 @@ Partial Public Class PaymentEntryForm3
                 End If
             End If
 
-            ' This step runs last and sets refund availability from the config value alone,
+            ' This step runs last: without the add-payment right, refund stays unavailable
             ' whatever the checks above decided.
-            If AppState.AddPaymentRight = 1 Then
-                btnRefund.Enabled = True
-            Else
+            If AppState.AddPaymentRight <> 1 Then
                 btnRefund.Enabled = False
             End If
 
