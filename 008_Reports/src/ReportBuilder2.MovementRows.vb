@@ -5,7 +5,7 @@ Partial Public Class ReportBuilder2
     ''' reports the error and returns, keeping only the rows added before it.
     ''' </summary>
     Private reportTable, accumulatedTable, monthlyTable, executionTable As DataTable
-    Private reportMode As Char
+    Private reportMode As String
     Private includeExpenses As Boolean
     Private periodFrom, periodTo As String
 
