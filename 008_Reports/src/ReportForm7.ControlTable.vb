@@ -29,7 +29,7 @@ Partial Public Class ReportForm7
             ' =================================================================== BUILD CONTROL TABLE
             '
             ' criteria shared by every query
-            lcl_query_criteria = "Production.BatchDate IS NOT NULL"
+            lcl_query_criteria = "BatchDate IS NOT NULL"
             '
             ' twigs produced, this year
             lcl_sql_string = "SELECT SUM (" & _thisYearTwigsColumn & ") AS [This Year Twigs] FROM Production WHERE BatchPeriod = '" & _thisYearPeriod & "'"
