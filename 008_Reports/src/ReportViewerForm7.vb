@@ -907,8 +907,10 @@ Public Class ReportViewerForm7
 
                             mDataSet.Guest.Rows.Add(mRow)
 
-                            ' The note is built while the rows are read and written once after the
-                            ' loop. If it ends up empty, both note objects are suppressed instead.
+                            ' The note is built anew from each row read and written once after the
+                            ' loop, so the last row decides it. If it ends up empty, both note objects
+                            ' are suppressed instead.
+                            note = ""
                             If mdr(GetString2(344492)) > 0 Then
                                 note = AppState.ExportFileName & GetString2(344496) & Format(mdr(GetString2(344500)), AppState.AmountFormat) & GetString2(344504)
                             End If
