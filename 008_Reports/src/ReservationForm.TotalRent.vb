@@ -188,7 +188,7 @@ Partial Public Class ReservationForm
                 dtRateType.Add("@vin_Rate", CStr(dblTotalRentServiceTaxAmt))
                 dtRateType.Add("@vin_RatePeriod_Type_ID", CStr(dblTotalRentExtraTaxRate))
                 dtRateType.Add(Resources2.StringTable.GetString2(216884), CStr(dblTotalRentExtraTaxAmt))
-                dtRateType.Add("@vin_Room_ID", _reservationNo)
+                dtRateType("@vin_Room_ID") = _reservationNo
                 DatabaseModule.ExecuteNonQueryWithParameters(q, dtRateType)
             End If
             ' The session's temporary tax rows are always deleted, but TraTax rows only in daily
