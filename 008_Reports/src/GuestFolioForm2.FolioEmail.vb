@@ -297,12 +297,11 @@ Partial Public Class GuestFolioForm2
     End Sub
 
     Private Sub OnPrepareCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bkWorker.RunWorkerCompleted
+        My.Forms.fwind.Close()
         If (e.Cancelled = True) Then
             zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(149708), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
         ElseIf Not (e.Error Is Nothing) Then
             zaldetiaMsgBox.Show(ResourceStrings.StringTable.GetString2(149712) & e.Error.Message.ToString(), AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-        Else
-            My.Forms.fwind.Close()
         End If
     End Sub
 
