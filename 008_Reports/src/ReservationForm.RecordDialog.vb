@@ -281,7 +281,7 @@ Partial Public Class ReservationForm
             Me.FormValues.Add(162, "")
 
             Me.FormValues(1) = recordId
-            xSQL = "select CHGGST, VIP FROM ResReservation WHERE ResvID = @ResvID and SUBTYP = 'RES'"
+            xSQL = "select * FROM ResReservation WHERE ResvID = @ResvID and SUBTYP = 'RES'"
             xDA = New SqlDataAdapter(xSQL, AppState.DbConnection)
             xDA.SelectCommand.Parameters.AddWithValue("@ResvID", CStr(recordId))
             xDA.Fill(xDT)
