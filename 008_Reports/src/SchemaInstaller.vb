@@ -1091,6 +1091,7 @@ Public Class SchemaInstaller
                 End If
 359:
             End If
+            reader.Close()
 360:        sql = "update users set EDIT_DATE = ?"
 361:        ExecuteSql(connection, sql, AppState.BackEndVersion)
 362:
