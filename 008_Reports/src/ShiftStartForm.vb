@@ -32,8 +32,8 @@ Public Class ShiftStartForm
             parameters = New Dictionary(Of String, String)()
             CurrentStartDate = "select sum(sh_after - sh_before) from shift " _
                         & "where dateshift = '" + CStr(AppState.ClientModuleId) + "'"
-            strSQL = CurrentStartDate + " and ( month(dateshift) = [THIS_MONTH] and " & _
-                        " year(dateshift) = [THIS_YEAR])"
+            strSQL = CurrentStartDate + " and ( month(dateshift) = @THIS_MONTH and " & _
+                        " year(dateshift) = @THIS_YEAR)"
 
             parameters.Add("THIS_MONTH", CStr(AppState.ReferenceDate.Month))
             parameters.Add("THIS_YEAR", CStr(AppState.ReferenceDate.Year))
@@ -51,7 +51,7 @@ Public Class ShiftStartForm
 
             'calculate week till date
             shiftTimeSum = ""
-            strSQL = CurrentStartDate + " and (dateshift >= [SUMMARYFROMDATE])"
+            strSQL = CurrentStartDate + " and (dateshift >= @SUMMARYFROMDATE)"
 
             ' Cleared before each query so a key is never added twice, because Dictionary.Add
             ' throws on a duplicate key.
@@ -69,7 +69,7 @@ Public Class ShiftStartForm
 
             'calculate yesterday
             shiftTimeSum = ""
-            strSQL = CurrentStartDate + " and (dateshift = [SUMMARYFROMDATE])"
+            strSQL = CurrentStartDate + " and (dateshift = @SUMMARYFROMDATE)"
 
             parameters.Clear()
             parameters.Add("SUMMARYFROMDATE", DateFormatting.FormatDate(CStr(AppState.ReferenceDate.AddDays(-1)), False, True, True))
@@ -80,7 +80,7 @@ Public Class ShiftStartForm
 
             'calculate today
             shiftTimeSum = ""
-            strSQL = CurrentStartDate + " and (dateshift = [SUMMARYFROMDATE])"
+            strSQL = CurrentStartDate + " and (dateshift = @SUMMARYFROMDATE)"
 
             parameters.Clear()
             parameters.Add("SUMMARYFROMDATE", DateFormatting.FormatDate(CStr(AppState.ReferenceDate), False, True, True))
