@@ -79,4 +79,16 @@ Public Class FormJoinTests
         Assert.Contains("StayHistoryDialog", found)
     End Sub
 
+    ' The group picker's Select button (and Enter, its AcceptButton) takes the selected block.
+    <Fact>
+    Public Sub TheGroupPickersSelectButtonTakesTheSelectedBlock()
+        Dim picker As New StayHistoryDialog
+        picker.dgList.Columns.Add("group", "group")
+        picker.dgList.Columns.Add("block", "block")
+        picker.dgList.Rows.Add("Smith party", "7")
+        picker.dgList.Rows(0).Selected = True
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(picker.btnSelect, {EventArgs.Empty})
+        Assert.Equal(7, CInt(GetType(StayHistoryDialog).GetField("_intSelectedBlockID", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(picker)))
+    End Sub
+
 End Class

@@ -24,8 +24,8 @@ Public Class StayHistoryDialog
             ' Must be set before ShowDialog, because Load reads it through LoadBlock.
             _blockIDGroups = dicFindGroup
             Me.ShowDialog()
-            ' This stays 0 when the dialog closes without a double-click, for example by Close or
-            ' Escape, so the caller must treat 0 as no selection.
+            ' This stays 0 when the dialog closes without a double-click or Select, for example by
+            ' Close or Escape, so the caller must treat 0 as no selection.
             ShowForGroups = _intSelectedBlockID
         Catch ex As Exception
             ' Errors are reported, not rethrown, and the function then returns 0.
@@ -89,7 +89,7 @@ Public Class StayHistoryDialog
 #End Region
 
 #Region "StayDoubleClick"
-    Private Sub dgList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgList.DoubleClick
+    Private Sub dgList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgList.DoubleClick, btnSelect.Click
         Try
             If dgList.Rows.Count = 0 Then
                 Exit Sub
