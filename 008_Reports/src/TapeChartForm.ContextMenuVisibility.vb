@@ -390,7 +390,7 @@ Partial Public Class TapeChartForm
 
                     ' bl ends at the last row that matched. If none matched, it stays 0, which is
                     ' the first building.
-                    If (Val(sql("activebuilding")) = AppState.setbuildid Or AppState.setbuildid <= 0) Then
+                    If (Val(sql("buildingid")) = AppState.setbuildid Or AppState.setbuildid <= 0) Then
                         AppState.setbuildid = Val(sql("buildingid"))
                         bl = row
                     End If
