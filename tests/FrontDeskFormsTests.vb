@@ -129,16 +129,18 @@ Public Class FrontDeskFormsTests
     End Sub
 
     ' The folio's report menu puts its notice (a hidden string, so "") on the main window's
-    ' status bar before it reads the stay.
+    ' status bar before it reads the stay; the index reset to -1 that re-enters it reads nothing,
+    ' so no error box comes of the query.
     <Fact>
-    Public Sub TheFolioReportMenuPutsItsNoticeOnTheMainWindow()
+    Public Sub TheFolioReportMenuPutsItsNoticeOnTheMainWindowAndItsResetRunsNoQuery()
         Dim chart As TapeChartForm = Reports.My.MyProject.Forms.TapeChartForm
         chart.lblBlankArea.Text = "unset"
         Dim folio As New GuestFolioForm
-        NewDayTests.FormsOpenedBy(Sub() GetType(GuestFolioForm).GetMethod("OnFolioMenuThreeSelected", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(folio, {folio.kcmFolio2, EventArgs.Empty}))
+        Dim seen = NewDayTests.FormsOpenedBy(Sub() GetType(GuestFolioForm).GetMethod("OnFolioMenuThreeSelected", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(folio, {folio.kcmFolio2, EventArgs.Empty}))
         Dim status As String = chart.lblBlankArea.Text
         Reports.My.MyProject.Forms.TapeChartForm = Nothing
         Assert.Equal("", status)
+        Assert.Empty(seen)
     End Sub
 
     <Fact>

@@ -415,6 +415,9 @@ Partial Public Class GuestFolioForm
 
         Try
             My.Forms.TapeChartForm.SetStatusText(Resources2.StringTable.GetString2(108168))
+            ' Returns on the re-entry caused by resetting the index to -1 below, so the reset
+            ' runs no query.
+            If kcmFolio2.SelectedIndex = -1 Then Exit Sub
 
             ' With neither id above zero the command text stays empty, and the query fails into
             ' the Catch below.
@@ -426,8 +429,6 @@ Partial Public Class GuestFolioForm
 
             'get hourly rental info
             command = New SqlCommand
-            ' The query runs before the menu index is checked. It therefore also runs on the
-            ' re-entry caused by the reset to -1.
             With command
                 .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
