@@ -507,6 +507,9 @@ Partial Public Class GuestFolioForm
         Catch ex As Exception
             AppState.HandleError(_captionPrefix & Resources2.StringTable.GetString2(108212), ex.Message, "")
         Finally
+            ' Closes the reader when an exception leaves it mid-read, so the shared connection
+            ' is free for later commands.
+            If reader IsNot Nothing Then reader.Close()
             loader = Nothing
             My.Forms.ReservationForm = Nothing
         End Try
