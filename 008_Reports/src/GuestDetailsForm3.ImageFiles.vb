@@ -10,10 +10,10 @@ Partial Public Class GuestDetailsForm3
     ''' </summary>
     Private Sub CopyRowFiles(ByVal table As DataTable, ByVal prefix As String)
         Dim parameters As Dictionary(Of String, String)
-        ' Nothing makes this 0. It is set only when the lookup finds rows, so a row whose lookup
-        ' finds nothing reuses the previous row's number, or 0 on the first row. The string result
-        ' is converted to Integer here, and non-numeric text raises InvalidCastException into the
-        ' Catch.
+        ' Nothing makes this 0. Each row starts again from 0 and takes the lookup's number only
+        ' when the lookup finds rows, so a row whose lookup finds nothing is named with 0, never
+        ' with another row's number. The string result is converted to Integer here, and
+        ' non-numeric text raises InvalidCastException into the Catch.
         Dim recordId As Integer = Nothing
         Dim fileKey As String
         Dim sourceFolder As String = ""
@@ -47,8 +47,9 @@ Partial Public Class GuestDetailsForm3
                     ' Rows whose value converts to 1 are skipped entirely. CInt throws on DBNull
                     ' or non-numeric text, and that ends the whole pass.
                     If CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(159968))) <> 1 Then
+                        recordId = 0
                         ' In this action the lookup is skipped for rows holding this value, so
-                        ' recordId keeps the number from an earlier row.
+                        ' recordId stays 0 for them.
                         If table.Rows(rowIndex)(Resources2.StringTable.GetString2(159972)) <> Resources2.StringTable.GetString2(159976) Then
                             queryText = Resources2.StringTable.GetString2(159980)
                             With parameters
@@ -167,6 +168,7 @@ Partial Public Class GuestDetailsForm3
                 End If
                 For rowIndex As Integer = 0 To table.Rows.Count - 1
                     If CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(160224))) <> 1 Then
+                        recordId = 0
                         queryText = Resources2.StringTable.GetString2(160228)
                         With parameters
                             .Clear()
@@ -204,7 +206,7 @@ Partial Public Class GuestDetailsForm3
                             fileKey = table.Rows(rowIndex)(Resources2.StringTable.GetString2(160320))
                             sourceFolder = basePath & Resources2.StringTable.GetString2(160324)
                             ' Old file names here combine recordId with the row value. A row whose
-                            ' lookup found nothing is named with the previous row's number, or 0.
+                            ' lookup found nothing is named with 0.
                             firstFile = recordId & Resources2.StringTable.GetString2(160328) & CStr(CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(160332)))) & Resources2.StringTable.GetString2(160336)
                             firstFile = sourceFolder & firstFile
                             If File.Exists(firstFile) Then
@@ -262,6 +264,7 @@ Partial Public Class GuestDetailsForm3
             ElseIf Me.Action = "" Then
                 For rowIndex As Integer = 0 To table.Rows.Count - 1
                     If CInt(table.Rows(rowIndex)(Resources2.StringTable.GetString2(160476))) <> 1 Then
+                        recordId = 0
                         queryText = Resources2.StringTable.GetString2(160480)
                         With parameters
                             .Clear()
