@@ -83,13 +83,14 @@ Partial Class GuestFolioForm2
             lcRooms.PrimaryKey = laGroupedByParams
 
             lsSQL = "Select RoomTypeId, COUNT(*) OccuiedRooms, SUM(NumberOfBeds) OccupiedBedCount From vGuestStayInformation Where AssociateId = @AssociateId AND " &
-                "GuestLedgerId = miReservationId And ReservationStatusId <> 4 AND (Remove = 0 OR Remove Is Null) Group By RoomTypeId"
+                "GuestLedgerId = @GuestLedgerId And ReservationStatusId <> 4 AND (Remove = 0 OR Remove Is Null) Group By RoomTypeId"
             With lcAdapter.SelectCommand
                 .Parameters.Clear()
                 .Connection = AppState.DbConnection
                 .CommandType = CommandType.Text
                 .CommandText = lsSQL
                 .Parameters.AddWithValue("@AssociateId", _bookingId)
+                .Parameters.AddWithValue("@GuestLedgerId", _bookingId)
             End With
 
             lcAdapter.Fill(lcGroupedBy)
