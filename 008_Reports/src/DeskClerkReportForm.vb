@@ -136,7 +136,8 @@ Public Class DeskClerkReportForm
                     .AddWithValue("@DeskClerk", Me.cboDeskClerk.SelectedValue)
                 End If
             End With
-            cmd.Fill(reportData.SummaryTable)
+            ' The batch returns one result set per procedure; each is added to the summary table.
+            cmd.Fill(0, 0, reportData.SummaryTable, reportData.SummaryTable, reportData.SummaryTable)
 
             report.SetDataSource(reportData)
             reportViewer.ReportSource = report
