@@ -106,6 +106,21 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub CalenderSelectionColorSetInTheMonthViewShowsOnTheDay()
+        Dim cal As Calender = ShowCalender()
+        Try
+            cal.Value = New Date(2024, 7, 2)
+            ClickCell(cal, 1, 3)
+            cal.SelectionDateColor = Color.Red
+            ClickCell(cal, 4, 1)
+            Dim p As Point = FindDay(cal, New Date(2024, 9, 2))
+            Assert.Equal(Color.Red, cal.flxCalender.Cell(p.Y, p.X).BackColor)
+        Finally
+            cal.FindForm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CalenderValueOutsideTheRangeSelectsMinDate()
         Dim cal As New Calender With {.MinDate = New Date(2020, 1, 1), .MaxDate = New Date(2020, 12, 31)}
         cal.Value = New Date(2021, 5, 5)

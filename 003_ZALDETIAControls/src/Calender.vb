@@ -862,9 +862,10 @@ Public Class Calender
             Return m_SelectDateColor
         End Get
         Set(ByVal Value As System.Drawing.Color)
-            ' Repaints the selected day's cell in place instead of refilling the grid.
+            ' Repaints the selected day's cell in place instead of refilling the grid. The month
+            ' and year views have no day cells; their next fill uses the new colour.
             m_SelectDateColor = Value
-            If mblnFormLoad Then
+            If mblnFormLoad And mintDisplay = Display.Day Then
                 '- First step set Selected day color
                 Dim strSysDate As String = convertDate(mdtSelectedDate, False, , )
                 For iRow As Integer = 3 To 8
