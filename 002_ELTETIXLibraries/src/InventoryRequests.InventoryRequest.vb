@@ -59,8 +59,8 @@ Partial Public Class InventoryRequests
         Dim j As Integer
         Dim dtCutOffDate As Date
         Dim dtEndDate As Date
-        ' Not reset per row or per unit type. A flags string that matches no case below keeps
-        ' the previous row's plan type, which is 0 on the very first row.
+        ' Reset to 0 for each request row, so a flags string that matches no case below, such as
+        ' the merged flags of positions 3, 4, 9 and 12, gets 0 and not the previous row's plan type.
         Dim intPlanType As Integer
         Dim k As Integer
         Dim strDate As String
@@ -397,6 +397,7 @@ Partial Public Class InventoryRequests
 231:
 232:
 233:
+                    intPlanType = 0
 234:                    Select Case strEngineCode
                         ' strEngineCode now holds this row's flags string, and that same value
                         ' goes to saveInventoryRequest as the code. Each known flags string

@@ -389,9 +389,10 @@ Partial Public Class InventoryRequests
                         End If
                     End If
 
-                    ' The code string picks the period type passed to getCutOffDate.
-                    ' intPeriodType is not reset per row, so a code matching no Case reuses
-                    ' the previous row's value, or 0 on the first row.
+                    ' The code string picks the period type passed to getCutOffDate. A code
+                    ' matching no Case, such as the merged code of positions 3, 4, 9 and 12,
+                    ' gets 0 and not the previous row's value.
+                    intPeriodType = 0
                     Select Case strType
                         Case StringDecryptor.DecryptString2(1640)
                             intPeriodType = 1
