@@ -10,9 +10,9 @@ Partial Public Class GuestDetailsForm3
     ''' </summary>
     Private Sub CopyRowFiles(ByVal table As DataTable, ByVal prefix As String)
         Dim parameters As Dictionary(Of String, String)
-        ' Nothing makes this 0. Each row starts again from 0 and takes the lookup's number only
-        ' when the lookup finds rows, so a row whose lookup finds nothing is named with 0, never
-        ' with another row's number. The string result is converted to Integer here, and
+        ' Each row starts again from 0 and takes the lookup's number only when the lookup finds
+        ' rows, so a row whose lookup finds nothing is named with 0, never with another row's
+        ' number. The string result is converted to Integer here, and
         ' non-numeric text raises InvalidCastException into the Catch.
         Dim recordId As Integer = Nothing
         Dim fileKey As String
