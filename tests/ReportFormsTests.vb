@@ -221,6 +221,17 @@ Public Class ReportFormsTests
     End Sub
 
     <Fact>
+    Public Sub TheMonthlyChargeCodeQueryFiltersOnEachValueItIsGiven()
+        ' MonthlyReportForm6's Show gives its query the picked month (0 for all) and year; with no
+        ' other charge picked it adds no @PID.
+        SetWorkingDays()
+        Dim command As SqlClient.SqlCommand = CType(RunClosingForms(Sub() Call New MonthlyReportForm6().ShowDialog(), GetType(MonthlyReportForm6),
+            Function(f) AppState.SqlAdapter.SelectCommand), SqlClient.SqlCommand)
+        Assert.Equal({"@Month", "@Year"}, command.Parameters.Cast(Of SqlClient.SqlParameter)().Select(Function(p) p.ParameterName).ToArray())
+        Assert.Contains("@Month", command.CommandText)
+    End Sub
+
+    <Fact>
     Public Sub TheMonthlyStatementCountsARowOnItsDayOfTheChosenMonth()
         ' MonthlyReportForm3 adds each row on its day (DATEOFEXAM) of the chosen month
         ' (MTSforMonth): a card payment with matching breakups and a cash payment add, a row of

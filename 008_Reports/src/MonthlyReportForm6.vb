@@ -133,7 +133,7 @@ Public Class MonthlyReportForm6
 				strSQL += "(TP05) "
 			End If
 
-			strSQL += "WHERE (((Year(SPNOTES.SPN_CONTACT_START))=@Year) AND TP05.UseTimeCode=1)"
+			strSQL += "WHERE (((Year(SPNOTES.SPN_CONTACT_START))=@Year) AND (@Month=0 OR Month(SPNOTES.SPN_CONTACT_START)=@Month) AND TP05.UseTimeCode=1)"
 
 			'Instantiate Our Table For Proof Listing
 			Dim ds As New DataSet
