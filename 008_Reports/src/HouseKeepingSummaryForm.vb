@@ -161,7 +161,7 @@ Public Class HouseKeepingSummaryForm
 
                     ' Each day and group makes four database calls, so 31 days and 10 groups make
                     ' 1,240 calls.
-                    sSql = "aviDoorItem_DoorItemCountByGroup"
+                    sSql = "EXEC aviDoorItem_DoorItemCountByGroup @DoorCode = @DoorCode, @DoorItemType = @DoorItemType, @DoorItemStatus = @DoorItemStatus, @CheckInDate = @CheckInDate"
                     oFields.Clear()
                     oFields.Add("@DoorCode", doorGroups.Rows(iCol).Item("DoorCode"))
                     oFields.Add("@DoorItemType", 0)
@@ -171,7 +171,7 @@ Public Class HouseKeepingSummaryForm
                     ' zero.
                     iDoorItemCheckInCount = Val(DatabaseModule.ExecuteScalarString(sSql, oFields))
 
-                    sSql = "aviDoorItem_DoorItemCountByGroupCheckOutDate"
+                    sSql = "EXEC aviDoorItem_DoorItemCountByGroupCheckOutDate @DoorCode = @DoorCode, @DoorItemType = @DoorItemType, @DoorItemStatus = @DoorItemStatus, @DoorItemCheckStatus = @DoorItemCheckStatus, @CheckOutDate = @CheckOutDate"
                     oFields.Clear()
                     oFields.Add("@DoorCode", doorGroups.Rows(iCol).Item("DoorCode"))
                     oFields.Add("@DoorItemType", 0)
@@ -180,7 +180,7 @@ Public Class HouseKeepingSummaryForm
                     oFields.Add("@CheckOutDate", DateFormatting.FormatDate(dtFromDate, False, True, True))
                     iDoorItemCheckOutCount = Val(DatabaseModule.ExecuteScalarString(sSql, oFields))
 
-                    sSql = "aviDoorItem_ItemCountByGroup"
+                    sSql = "EXEC aviDoorItem_ItemCountByGroup @DoorCode = @DoorCode, @DoorItemType = @DoorItemType, @DoorItemStatus = @DoorItemStatus, @DoorItemCheckStatus = @DoorItemCheckStatus, @CheckOutDate = @CheckOutDate"
                     oFields.Clear()
                     oFields.Add("@DoorCode", doorGroups.Rows(iCol).Item("DoorCode"))
                     oFields.Add("@DoorItemType", 0)
@@ -189,7 +189,7 @@ Public Class HouseKeepingSummaryForm
                     oFields.Add("@CheckOutDate", DateFormatting.FormatDate(dtFromDate, False, True, True))
                     iTotalDoorItemCount = Val(DatabaseModule.ExecuteScalarString(sSql, oFields))
 
-                    sSql = "aviDoorItem_OOSCount"
+                    sSql = "EXEC aviDoorItem_OOSCount @OutOfServiceStatus = @OutOfServiceStatus, @OutOfServiceCheckInDate = @OutOfServiceCheckInDate"
                     oFields.Clear()
                     oFields.Add("@OutOfServiceStatus", 0)
                     oFields.Add("@OutOfServiceCheckInDate", DateFormatting.FormatDate(dtFromDate, False, True, True))
