@@ -119,8 +119,8 @@ Partial Public Class ReservationForm
                     ' each statement's parameters are added.
                     dtRateType.Clear()
 
-                    dtRateType.Add("@vin_Room_ID", CStr(dblRentTaxAmt))
-                    dtRateType.Add("@vin_RatePeriod_ID", CStr(dblRentTaxAmt))
+                    dtRateType.Add("@vin_Room_ID", _reservationNo)
+                    dtRateType.Add("@vin_RatePeriod_ID", CStr(dtRatePeriod.Rows(intLoop)("Int_RatePeriod_ID")))
                     dtRateType.Add("@vin_Rate", CStr(dblRentServiceTaxAmt))
                     dtRateType.Add("@vin_RatePeriod_Type_ID", CStr(dtRatePeriod.Rows(intLoop)("Int_RatePeriod_ID")))
                     DatabaseModule.ExecuteNonQueryWithParameters(q, dtRateType)
@@ -169,8 +169,8 @@ Partial Public Class ReservationForm
                     q = "Update Tra_Room_RateType_Rates Set CHR_RateType_Active = 0 Where INT_Room_ID = @vin_Room_ID and INT_RatePeriod_ID = @vin_RatePeriod_ID  "
                     dtRateType.Clear()
 
-                    dtRateType.Add("@vin_Room_ID", CStr(dblRentTaxAmt))
-                    dtRateType.Add("@vin_RatePeriod_ID", CStr(dblRentTaxAmt))
+                    dtRateType.Add("@vin_Room_ID", _reservationNo)
+                    dtRateType.Add("@vin_RatePeriod_ID", CStr(dtRatePeriod.Rows(intItemLoop)("Int_RatePeriod_ID")))
                     dtRateType.Add("@vin_Rate", CStr(dblRentServiceTaxAmt))
                     dtRateType.Add("@vin_RatePeriod_Type_ID", CStr(dtRatePeriod.Rows(intItemLoop)("Int_RatePeriod_ID")))
                     DatabaseModule.ExecuteNonQueryWithParameters(q, dtRateType)
