@@ -173,6 +173,10 @@ Public Class ProcessGridManager
         Dim RPE As Integer = 0
         Try
             CMD = New SqlClient.SqlCommand
+            ' The clearing step and the inserts run in one transaction, which Finally rolls back
+            ' unless the save ends in a commit, so a stopped save keeps the previous records. It is
+            ' begun in SQL, so the cost lookup's own commands on this connection still run in it.
+            DatabaseModule.ExecuteCommand("BEGIN TRANSACTION")
             'Clears the previous data
             DatabaseModule.ExecuteCommand(Resources2.StringTable.GetString2(37872) & Replace(mProcessName, "'", "''") & Resources2.StringTable.GetString2(37876))
             'SQL Process
@@ -204,9 +208,8 @@ Public Class ProcessGridManager
                         MessageString = Localizer.GetText(37, Resources2.StringTable.GetString2(37880)) & RMostrarError & Resources2.StringTable.GetString2(37884) & Localizer.GetText(38, Resources2.StringTable.GetString2(37888)) & RDKostoModifica & Resources2.StringTable.GetString2(37892) & Localizer.GetText(39, Resources2.StringTable.GetString2(37896)) & RDKostoPadre & Resources2.StringTable.GetString2(37900)
                         MessageString = Replace(MessageString, Resources2.StringTable.GetString2(37904), AppState.AppName)
                         zaldetiaMsgBox.Show(MessageString, AppState.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                        ' Stopping here leaves every row inserted before this one in place, and
-                        ' the clearing step at the start is not undone, so the process holds only
-                        ' a partial set of records.
+                        ' Stopping here rolls back the clearing step and the rows inserted before
+                        ' this one, so the process keeps its previous records.
                         Exit Function
                     End If
                 End If
@@ -235,12 +238,13 @@ LnSigArr:       If RIC <> 0 Then
                     End With
                 End If
             Next
-            SaveProcessRecords = True
+            SaveProcessRecords = DatabaseModule.ExecuteCommand("COMMIT TRANSACTION")
         Catch exB As SqlClient.SqlException
             AppState.HandleError(mClassName & Resources2.StringTable.GetString2(37936), exB.Message, SQLQuery)
         Catch ex As Exception
             AppState.HandleError(mClassName & Resources2.StringTable.GetString2(37940), ex.Message, "")
         Finally
+            If Not SaveProcessRecords Then DatabaseModule.ExecuteCommand("IF @@TRANCOUNT > 0 ROLLBACK TRANSACTION")
             If Not CMD Is Nothing Then CMD = Nothing 'destroy Object
         End Try
     End Function
