@@ -241,15 +241,15 @@ Public Class SchemaInstaller
                     End If
 148:                If IsNothing(schemaTable) = False Then
 149:                    For rowIndex = 0 To schemaTable.Rows.Count - 1
-150:                        If schemaTable.Rows(rowIndex).Item("DataTypeName") = "LONGCHAR" And schemaTable.Rows(rowIndex).Item("ColumnSize") < 255 Then
+150:                        If UCase(schemaTable.Rows(rowIndex).Item("ColumnName").ToString()) = UCase("ShortWitMessage") And schemaTable.Rows(rowIndex).Item("DataTypeName") = "LONGCHAR" And schemaTable.Rows(rowIndex).Item("ColumnSize") < 255 Then
 151:                            sql = "Alter table CourtLocation alter column  [ShortWitMessage] memo "
 152:                            ExecuteSql(connection, sql)
 153:
-                            ElseIf schemaTable.Rows(rowIndex).Item("DataTypeName") = "LONGCHAR" And schemaTable.Rows(rowIndex).Item("ColumnSize") < 255 Then
+                            ElseIf UCase(schemaTable.Rows(rowIndex).Item("ColumnName").ToString()) = UCase("CodeOverride") And schemaTable.Rows(rowIndex).Item("DataTypeName") = "LONGCHAR" And schemaTable.Rows(rowIndex).Item("ColumnSize") < 255 Then
 154:                            sql = "Alter table CourtLocation alter column  [CodeOverride] memo "
 155:                            ExecuteSql(connection, sql)
 156:
-                            ElseIf schemaTable.Rows(rowIndex).Item("DataTypeName") = "LONGCHAR" And schemaTable.Rows(rowIndex).Item("ColumnSize") < 255 Then
+                            ElseIf UCase(schemaTable.Rows(rowIndex).Item("ColumnName").ToString()) = UCase("CrDocReqMessage") And schemaTable.Rows(rowIndex).Item("DataTypeName") = "LONGCHAR" And schemaTable.Rows(rowIndex).Item("ColumnSize") < 255 Then
 157:                            sql = "Alter table CourtLocation alter column  [CrDocReqMessage] memo "
 158:                            ExecuteSql(connection, sql)
 159:
