@@ -110,7 +110,7 @@ Partial Public Class TapeChartForm
                         ' Check-out and money actions are offered only when the reference date is
                         ' the last business date. Any other date hides them all.
                         If AppState.LastBusinessDate = AppState.ReferenceDate Then
-                            If DatabaseModule.ExecuteScalarString(activeBookingID, queryParameters) <> "" Then
+                            If Val(DatabaseModule.ExecuteScalarString(activeBookingID, queryParameters)) > 0 Then
                                 kcmCheckOut.Visible = True
                                 ' Each occupied status offers only the opposite housekeeping
                                 ' action. Status 2 shows make-dirty, and status 3 shows
