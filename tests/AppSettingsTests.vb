@@ -261,14 +261,17 @@ Public Class AppSettingsTests
     End Sub
 
     ' An occupancy tax save that fails (here, with no database) is not taken as saved: Save and
-    ' Close leaves the form open once the wait dialog has closed. The form's close runs a
-    ' statement on the shared command, so one is set for it.
-    <Fact>
-    Public Sub OccupancyTaxSaveThatFailsKeepsTheFormOpen()
+    ' Close leaves the form open once the wait dialog has closed, also after an earlier Save
+    ' that worked. The form's close runs a statement on the shared command, so one is set for it.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub OccupancyTaxSaveThatFailsKeepsTheFormOpen(savedBefore As Boolean)
         Dim before = GlobalState.DatabaseCommand, stillShown As Boolean
         GlobalState.DatabaseCommand = New SqlClient.SqlCommand()
         WhileShown(Function() New OccupancyTaxForm,
             Sub(form)
+                GetType(OccupancyTaxForm).GetField("m_blnFirstTime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(form, savedBefore)
                 form.btnSaveClose.PerformClick()
                 stillShown = form.Visible
             End Sub, "LoadingDialog")

@@ -428,12 +428,12 @@ Public Class OccupancyTaxForm
     End Sub
     ''' <summary>
     ''' On success the baseline tags reset, so a second Save with no edits compares equal.
-    ''' m_blnFirstTime is only ever set to True, and Save and Close reads it to decide whether to
-    ''' close.
+    ''' m_blnFirstTime holds whether this Save succeeded, and Save and Close reads it to decide
+    ''' whether to close.
     ''' </summary>
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Try
-
+            m_blnFirstTime = False
             If AreYouSureDialog() AndAlso SaveData() Then
                 SetControlTags()
                 m_blnFirstTime = True
