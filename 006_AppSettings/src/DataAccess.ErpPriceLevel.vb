@@ -177,13 +177,10 @@ Public Class Record4
 
         Try
             lstrSQLString = "SP_Select_PriceLevelName"
-            If _PriceLevelId > 0 Then
-                lstrSQLString = lstrSQLString & " where PriceLevelID <> Convert(varchar(2), @PriceLevelID)"
-            End If
 
             With lcmCommand
                 .Connection = GlobalState.DatabaseConnection
-                .CommandType = System.Data.CommandType.Text
+                .CommandType = System.Data.CommandType.StoredProcedure
                 .CommandText = lstrSQLString
 
                 .Parameters.Clear()
