@@ -279,4 +279,21 @@ Public Class AppSettingsTests
         Assert.True(stillShown)
     End Sub
 
+    ' A list order that fails to save (here, with no database) keeps the list view settings open
+    ' on OK, so the order can be saved again.
+    <Fact>
+    Public Sub ListOrderThatFailsToSaveKeepsTheDialogOpen()
+        Dim before = GlobalState.DatabaseCommand, stillShown As Boolean
+        GlobalState.DatabaseCommand = New SqlClient.SqlCommand()
+        WhileShown(Function() New SortableListForm,
+            Sub(form)
+                form.dgList.Columns.Add("id", "id")
+                form.dgList.Rows.Add(True, 1)
+                form.btnOK.PerformClick()
+                stillShown = form.Visible
+            End Sub)
+        GlobalState.DatabaseCommand = before
+        Assert.True(stillShown)
+    End Sub
+
 End Class

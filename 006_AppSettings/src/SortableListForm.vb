@@ -298,7 +298,7 @@ Public Class SortableListForm
                 zaldetiaMsgBox.Show(ResourceHelper.GetLocalizedString(658, gMsgNotSelectItemExcel), GlobalState.MessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Exit Sub
             End If
-            LoadData()
+            If Not LoadData() Then Exit Sub
             Me.Close()
         Catch ex As Exception
             GlobalState.LogError(Me.Name & gEnumExceptionMess.Exception_On_Click_Event.GetDescription, ex.Message, "")
@@ -308,9 +308,11 @@ Public Class SortableListForm
     ''' <summary>
     ''' Saves each row's 1-based grid position as its sort order, plus its tick as 1 or 0, with one
     ''' procedure call per row. An exception stops the loop, and rows already saved stay saved.
+    ''' Returns False when any row was not saved.
     ''' </summary>
-    Private Sub LoadData()
+    Private Function LoadData() As Boolean
         Dim dicParaPrintOption As Dictionary(Of String, String)
+        LoadData = True
         Try
             Dim i As Integer
             Dim strStoredProcedureName As String
@@ -321,17 +323,18 @@ Public Class SortableListForm
                 dicParaPrintOption.Add(gPara_Sort, i + 1)
                 dicParaPrintOption.Add(gPara_Tick, IIf(dgList.Rows(i).Cells(ListCheck).Value = True, 1, 0))
                 dicParaPrintOption.Add(gPara_ListViewQuestionID, dgList.Rows(i).Cells(ListID).Value)
-                DataAccess.ExecuteNonQueryWithParams(strStoredProcedureName, dicParaPrintOption)
+                If Not DataAccess.ExecuteNonQueryWithParams(strStoredProcedureName, dicParaPrintOption) Then LoadData = False
             Next
         Catch ex As Exception
             GlobalState.LogError(ex.Source, ex.Message, "")
+            LoadData = False
         Finally
             ' Always clears the shared command's parameters so they do not carry over to the next
             ' database call.
             GlobalState.DatabaseCommand.Parameters.Clear()
             dicParaPrintOption = Nothing
         End Try
-    End Sub
+    End Function
 
     Private Sub chkAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAll.Click
         Try
