@@ -439,6 +439,18 @@ Public Class PaymentTests
     End Sub
 
     <Fact>
+    Public Sub AnAllocationThatFailsToSaveKeepsTheDialogOpen()
+        ' OK on the allocation dialog saves through the process grid manager; a save that fails
+        ' (here, with no database) keeps the dialog open, so ShowForPayment returns False.
+        Dim saved As Boolean = True
+        Using dialog As New AllocationDialog
+            WithDialog(Of AllocationDialog)(Sub() saved = dialog.ShowForPayment("", 0, "", 0, Date.Today, "", 1, 2026, 2026, False),
+                Sub(f) f.btnOK.PerformClick(), DialogResult.OK)
+        End Using
+        Assert.False(saved)
+    End Sub
+
+    <Fact>
     Public Sub RefreshingTheAllocationGridAgainKeepsNoRowsOfTheLastRefresh()
         ' The allocation dialog's Cancel refreshes its grid through the process grid manager; the
         ' rows of the last refresh go, so none is listed (and saved) twice. No database here: the

@@ -446,9 +446,9 @@ Public Class AllocationDialog
                 Exit Sub
             End If
             ' The save receives the payment passed to ShowForPayment, not the text in txtAmount.
-            objProcessGrid.SaveProcessRecords(dgList, dblAmount, intFiscalYear, blIsCompleteOrder)
-            ' Set only after SaveProcessRecords returns; if it throws, the handler reports the
-            ' error, the dialog stays open and ShowForPayment returns False.
+            If Not objProcessGrid.SaveProcessRecords(dgList, dblAmount, intFiscalYear, blIsCompleteOrder) Then Exit Sub
+            ' Set only after SaveProcessRecords succeeds; if it fails, it has reported the error,
+            ' the dialog stays open and ShowForPayment returns False.
             blblIsUpdate = True
             Me.Close()
         Catch ex As Exception
